@@ -1,0 +1,232 @@
+Imports RENVATEC.Utilities
+
+#Region " ComboReplaceItem "
+
+''' <summary>
+''' Replace item record: ComboReplaceItemID, PLUToReplace, Description and PolledDataTranslationID.
+''' Every setter clears the cached Items dictionary so it is rebuilt on the next read.
+''' </summary>
+<Serializable()> _
+Public Class ComboReplaceItem
+    Inherits MxBusinessObject
+
+#Region " Properties "
+
+    Private _comboReplaceItemID As Int64
+    Private _pLUToReplace As Int64
+    Private _description As String
+    Private _polledDataTranslationID As Int64
+
+    Public Property ComboReplaceItemID() As Int64
+        Get
+            Return _comboReplaceItemID
+        End Get
+        Set(ByVal Value As Int64)
+            _comboReplaceItemID = Value
+            _items = Nothing
+        End Set
+    End Property
+    Public Property PLUToReplace() As Int64
+        Get
+            Return _pLUToReplace
+        End Get
+        Set(ByVal Value As Int64)
+            _pLUToReplace = Value
+            _items = Nothing
+        End Set
+    End Property
+    Public Property Description() As String
+        Get
+            Return _description
+        End Get
+        Set(ByVal Value As String)
+            _description = Value
+            _items = Nothing
+        End Set
+    End Property
+    Public Property PolledDataTranslationID() As Int64
+        Get
+            Return _polledDataTranslationID
+        End Get
+        Set(ByVal Value As Int64)
+            _polledDataTranslationID = Value
+            _items = Nothing
+        End Set
+    End Property
+
+#End Region
+
+#Region " Constructors "
+    ''' <summary>
+    ''' </summary>
+    ''' <remarks>
+    ''' This must be called in order to be serialized for caching
+    ''' </remarks>
+    Public Sub New()
+        MyBase.New()
+
+    End Sub
+
+    ''' <summary>
+    ''' Writes the fields directly instead of through the setters. This is fine because _items is
+    ''' still Nothing in a new object.
+    ''' </summary>
+    Public Sub New(ByVal comboReplaceItemID As Int64, ByVal pLUToReplace As Int64, ByVal description As String, ByVal polledDataTranslationID As Int64)
+        MyBase.New()
+
+        Me._comboReplaceItemID = comboReplaceItemID
+        Me._pLUToReplace = pLUToReplace
+        Me._description = description
+        Me._polledDataTranslationID = polledDataTranslationID
+
+
+    End Sub
+    ''' <summary>
+    ''' Reads only the current row, after Read has been called. The list constructor passes
+    ''' closeAfterRead False so later rows can still be read.
+    ''' </summary>
+    Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
+
+        _comboReplaceItemID = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of Int64)(reader, "ComboReplaceItemID", Int64.MinValue)
+        _pLUToReplace = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of Int64)(reader, "PLUToReplace", Int64.MinValue)
+        ' A missing Description becomes Nothing here, but String.Empty in the dictionary
+        ' constructor and on Empty. Code that tests for an empty description must handle both.
+        _description = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of String)(reader, "Description", Nothing)
+        _polledDataTranslationID = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of Int64)(reader, "PolledDataTranslationID", Int64.MinValue)
+
+
+
+        If closeAfterRead Then
+            reader.Close()
+        End If
+    End Sub
+    ''' <summary>
+    ''' The keys are the same names used for the reader columns and the Items keys.
+    ''' </summary>
+    Public Sub New(ByVal dictionary As IDictionary)
+
+        _comboReplaceItemID = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Int64)(dictionary, "ComboReplaceItemID", Int64.MinValue)
+        _pLUToReplace = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Int64)(dictionary, "PLUToReplace", Int64.MinValue)
+        _description = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(Of String)(dictionary, "Description", String.Empty)
+        _polledDataTranslationID = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Int64)(dictionary, "PolledDataTranslationID", Int64.MinValue)
+
+
+    End Sub
+
+    Public Sub New(ByVal source As ComboReplaceItem)
+
+        Me.ComboReplaceItemID = source.ComboReplaceItemID
+        Me.PLUToReplace = source.PLUToReplace
+        Me.Description = source.Description
+        Me.PolledDataTranslationID = source.PolledDataTranslationID
+
+    End Sub
+#End Region
+
+#Region " Overrides "
+
+    Private _items As Dictionary(Of String, Object)
+
+    ''' <summary>
+    ''' XmlSerializer cannot serialize a Dictionary, so XML output leaves this out. It is rebuilt
+    ''' from the fields on demand.
+    ''' </summary>
+    <Xml.Serialization.XmlIgnore()> _
+    Public Overrides ReadOnly Property Items() As Dictionary(Of String, Object)
+        Get
+            If _items Is Nothing Then
+                _items = New Dictionary(Of String, Object)
+                _items.Add("ComboReplaceItemID", _comboReplaceItemID)
+                _items.Add("PLUToReplace", _pLUToReplace)
+                _items.Add("Description", _description)
+                _items.Add("PolledDataTranslationID", _polledDataTranslationID)
+
+
+            End If
+
+            Return _items
+        End Get
+    End Property
+
+#End Region
+
+#Region " Shared "
+
+    Private Shared _empty As ComboReplaceItem
+    ''' <summary>
+    ''' The instance is built once and shared by every caller. Setting its properties changes it for
+    ''' all of them.
+    ''' </summary>
+    Public Shared ReadOnly Property Empty() As ComboReplaceItem
+        Get
+            If _empty Is Nothing Then
+                _empty = New ComboReplaceItem
+
+                With _empty
+                    .ComboReplaceItemID = Int64.MinValue
+                    .PLUToReplace = Int64.MinValue
+                    .Description = String.Empty
+                    .PolledDataTranslationID = Int64.MinValue
+                End With
+            End If
+
+            Return _empty
+        End Get
+    End Property
+
+
+#End Region
+
+End Class
+
+#Region " ComboReplaceItemList "
+
+<Serializable()> _
+Public Class ComboReplaceItemList
+    Inherits List(Of ComboReplaceItem)
+
+#Region " Constructors "
+
+    Public Sub New()
+        MyBase.New()
+    End Sub
+    ''' <summary>
+    ''' An empty result gives an empty list. The reader is always closed at the end, and there is no
+    ''' option to keep it open.
+    ''' </summary>
+    Public Sub New(ByVal reader As IDataReader)
+
+        MyBase.New()
+        While reader.Read
+
+            Me.Add(New ComboReplaceItem(reader, False))
+
+        End While
+
+        If reader.IsClosed = False Then
+            reader.Close()
+        End If
+
+    End Sub
+
+#End Region
+
+#Region "Overrides"
+
+    ''' <summary>
+    ''' The new list holds the same objects, not copies.
+    ''' </summary>
+    Public Function ToBusinessObjectList() As List(Of MxBusinessObject)
+
+        Return New List(Of MxBusinessObject)(Me.ToArray)
+
+    End Function
+
+
+#End Region
+
+End Class
+
+#End Region
+
+#End Region

@@ -1,0 +1,80 @@
+#Region "Generated Code"
+
+#Region "CustomIDMappedItemSubGroupImportList Class"
+''' <summary>
+''' List of CustomIDMappedItemSubGroupImport Objects
+''' </summary>
+<System.Serializable(), _
+    System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Usage", "CA2237:MarkISerializableTypesWithSerializable")> _
+Public Class CustomIDMappedItemSubGroupImportList
+    Inherits List(Of CustomIDMappedItemSubGroupImport)
+
+#Region " Construction "
+    ''' <summary>
+    ''' Constructor
+    ''' </summary>
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+    ''' <summary>
+    ''' Constructor
+    ''' </summary>
+    ''' <param name="reader">Data Reader</param>
+    ''' <param name="closeAfterRead">true/false</param>
+    Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
+        ' Reads every remaining row, and an exhausted reader yields an empty list. Passing False
+        ' keeps the reader open between rows.
+        While reader.Read()
+            Add(New CustomIDMappedItemSubGroupImport(reader, False))
+        End While
+
+        ' Close the reader.
+        If Not reader.IsClosed AndAlso closeAfterRead Then
+            ' Closed only when closeAfterRead is True and the reader is still open. Pass False to
+            ' keep reading further result sets.
+            reader.Close()
+        End If
+    End Sub
+
+#End Region
+
+#Region " Convenience Methods "
+
+    ''' <summary>
+    ''' Convenience method to explicitly create a list of base entities from this list.
+    ''' </summary>
+    ''' <returns>List of EntityBase.</returns>
+    Public Function ToBaseList() As List(Of Brinofen.Common.Domain.EntityBase)
+        ' Ensure references are not shared between these two copies.
+        Return New List(Of Brinofen.Common.Domain.EntityBase)(Me.ToArray())
+    End Function
+
+    ''' <summary>
+    ''' Convenience method to return a MxBusinessObjectDataReader for this list.
+    ''' </summary>
+    ''' <returns>MxBusinessObjectDataReader of CustomIDMappedItemSubGroupImport objects in this list</returns>
+    Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of CustomIDMappedItemSubGroupImport)
+        Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of CustomIDMappedItemSubGroupImport)(Me, CustomIDMappedItemSubGroupImport.ReaderPropertyInformation)
+    End Function
+
+    ''' <summary>
+    ''' Create a copy of this list (with copies of of the CustomIDMappedItemSubGroupImport Objects)
+    ''' </summary>
+    ''' <returns>Copy of CustomIDMappedItemSubGroupImportList</returns>
+    Public Function Copy() As CustomIDMappedItemSubGroupImportList
+        Dim result As New CustomIDMappedItemSubGroupImportList
+        ' Each element is rebuilt through its copy constructor. Edits to the copy's elements do
+        ' not reach this list's elements.
+        For Each item As CustomIDMappedItemSubGroupImport In Me
+            result.Add(New CustomIDMappedItemSubGroupImport(item))
+        Next
+        Return result
+    End Function
+
+#End Region
+
+End Class
+#End Region
+
+#End Region

@@ -1,0 +1,7 @@
+''' <summary>
+''' ReverseSale is zero by position, so it is the default.
+''' </summary>
+Public Enum DataCorrectionTypes
+    ReverseSale
+    InjectSale
+End Enum

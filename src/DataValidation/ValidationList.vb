@@ -1,0 +1,47 @@
+Imports Brinofen.Common.Domain
+Imports RENVATEC.Utilities
+Namespace DataValidation
+
+    ''' <summary>
+    ''' List of Validation records, loadable from a reader and convertible back to one.
+    ''' </summary>
+    <Serializable()> _
+    Public Class ValidationList
+        Inherits System.Collections.Generic.List(Of Validation)
+
+        Public Sub New()
+            MyBase.New()
+        End Sub
+
+        Public Sub New(ByVal collection As System.Collections.Generic.IEnumerable(Of Validation))
+            MyBase.New(collection)
+        End Sub
+
+        Public Sub New(ByVal reader As System.Data.IDataReader)
+            Me.New(reader, True)
+        End Sub
+
+        ''' <summary>
+        ''' Loads every remaining row with the reader kept open. It closes the reader only when it
+        ''' is still open and closeAfterRead is True.
+        ''' </summary>
+        Public Sub New(ByVal reader As System.Data.IDataReader, ByVal closeAfterRead As Boolean)
+            While reader.Read
+                MyBase.Add(New Validation(reader, False))
+            End While
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Sub
+
+        Public Function ToBaseList() As List(Of Brinofen.Common.Domain.EntityBase)
+            Return New List(Of Brinofen.Common.Domain.EntityBase)(Me.ToArray)
+        End Function
+
+        Public Function CreateReader() As MxBusinessObjectDataReader(Of Validation)
+            Return New MxBusinessObjectDataReader(Of Validation)(Me, Validation.ReaderPropertyInformation)
+        End Function
+
+    End Class
+
+End Namespace

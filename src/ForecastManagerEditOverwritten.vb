@@ -1,0 +1,17 @@
+#Region "Namespace imports"
+
+Imports Brinofen.Common.Domain
+
+#End Region
+
+
+''' <summary>
+''' Represents a <i>ForecastManagerEditOverwritten</i> entity
+''' </summary>
+''' <remarks>
+''' You may define additional functionality in this class.
+''' </remarks>
+Partial Public Class ForecastManagerEditOverwritten
+    Inherits EntityBase
+
+End Class

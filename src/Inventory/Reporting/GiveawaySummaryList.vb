@@ -1,0 +1,60 @@
+Imports Brinofen.Common.Domain
+Imports System.Collections.Generic
+Imports System.Collections
+Imports System.Collections.ObjectModel
+
+Imports RENVATEC.Utilities
+
+Namespace Inventory.Reporting
+
+    ''' <summary>
+    ''' Loads giveaway summaries from a data reader and exposes them again as a data reader.
+    ''' </summary>
+    <Serializable()> _
+    Public Class GiveawaySummaryList
+        Inherits List(Of GiveawaySummary)
+
+        Public Sub New()
+        End Sub
+
+        Public Sub New(ByVal collection As IEnumerable(Of GiveawaySummary))
+            MyBase.New(collection)
+        End Sub
+
+        ''' <summary>
+        ''' Closes the reader once all rows are read.
+        ''' </summary>
+        Public Sub New(ByVal reader As IDataReader)
+            Me.New(reader, True)
+        End Sub
+
+        Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
+
+            While reader.Read
+                ' False stops each summary from closing the shared reader while rows remain.
+                Me.Add(New GiveawaySummary(reader, False))
+            End While
+
+            ' Closes only when still open and asked to; an empty result still gets closed.
+            If reader.IsClosed = False AndAlso closeAfterRead Then
+                reader.Close()
+            End If
+
+        End Sub
+
+        Public Function ToBaseList() As List(Of EntityBase)
+
+            ' Returns a new list, so adding or removing there leaves this list unchanged.
+            Return New List(Of EntityBase)(Me.ToArray)
+
+        End Function
+
+        Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of GiveawaySummary)
+
+            Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of GiveawaySummary)(Me, GiveawaySummary.ReaderPropertyInformation())
+
+        End Function
+
+    End Class
+
+End Namespace

@@ -1,0 +1,2 @@
+Imports RENVATEC.Utilities, Brinofen.Common.Domain
+Imports System.data

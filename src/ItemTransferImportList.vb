@@ -1,0 +1,79 @@
+#Region "Generated Code"
+
+#Region "ItemTransferImportList Class"
+''' <summary>
+''' List of ItemTransferImport Objects
+''' </summary>
+<System.Serializable(), _
+    System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Usage", "CA2237:MarkISerializableTypesWithSerializable")> _
+Public Class ItemTransferImportList
+    Inherits List(Of ItemTransferImport)
+
+#Region " Construction "
+    ''' <summary>
+    ''' Constructor
+    ''' </summary>
+    Public Sub New()
+        MyBase.New()
+    End Sub
+
+    ''' <summary>
+    ''' Constructor
+    ''' </summary>
+    ''' <param name="reader">Data Reader</param>
+    ''' <param name="closeAfterRead">true/false</param>
+    Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
+        ' Consumes all remaining rows, and an exhausted reader gives an empty list. Elements get
+        ' closeAfterRead False so the reader stays open until the loop ends.
+        While reader.Read()
+            Add(New ItemTransferImport(reader, False))
+        End While
+
+        ' Close the reader.
+        If Not reader.IsClosed AndAlso closeAfterRead Then
+            ' Left open when closeAfterRead is False, so the caller can keep using the reader.
+            reader.Close()
+        End If
+    End Sub
+
+#End Region
+
+#Region " Convenience Methods "
+
+    ''' <summary>
+    ''' Convenience method to explicitly create a list of base entities from this list.
+    ''' </summary>
+    ''' <returns>List of EntityBase.</returns>
+    Public Function ToBaseList() As List(Of Brinofen.Common.Domain.EntityBase)
+        ' Ensure references are not shared between these two copies.
+        Return New List(Of Brinofen.Common.Domain.EntityBase)(Me.ToArray())
+    End Function
+
+    ''' <summary>
+    ''' Convenience method to return a MxBusinessObjectDataReader for this list.
+    ''' </summary>
+    ''' <returns>MxBusinessObjectDataReader of ItemTransferImport objects in this list</returns>
+    Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of ItemTransferImport)
+        Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of ItemTransferImport)(Me, ItemTransferImport.ReaderPropertyInformation)
+    End Function
+
+    ''' <summary>
+    ''' Create a copy of this list (with copies of of the ItemTransferImport Objects)
+    ''' </summary>
+    ''' <returns>Copy of ItemTransferImportList</returns>
+    Public Function Copy() As ItemTransferImportList
+        Dim result As New ItemTransferImportList
+        ' Each element goes through its copy constructor, so the copy holds new instances rather
+        ' than shared references.
+        For Each item As ItemTransferImport In Me
+            result.Add(New ItemTransferImport(item))
+        Next
+        Return result
+    End Function
+
+#End Region
+
+End Class
+#End Region
+
+#End Region

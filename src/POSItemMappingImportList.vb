@@ -1,0 +1,83 @@
+#Region " Option Statements "
+
+Option Explicit On
+Option Strict On
+
+#End Region
+
+#Region " Imports "
+
+Imports System.Collections.Generic
+
+Imports MMS.Utilities
+Imports Brinofen.Common.Domain
+
+#End Region
+
+''' <summary>
+''' List of POS item mapping import records, filled row by row from a data reader or copied
+''' entry by entry.
+''' </summary>
+<Serializable()> _
+Public Class POSItemMappingImportList
+    Inherits List(Of POSItemMappingImport)
+
+    Public Sub New()
+    End Sub
+
+    Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
+        MyBase.New()
+
+        Dim childReader As POSItemMappingImport
+
+        ' Each child is built with closeAfterRead False so it does not close the shared reader
+        ' before the later rows are read. A result with no rows gives an empty list.
+        Do While reader.Read
+            childReader = New POSItemMappingImport(reader, False)
+            Add(childReader)
+        Loop
+
+        ' The reader is closed only when the caller asks and it is still open. Pass False to
+        ' keep using the reader afterwards.
+        If Not reader.IsClosed Then
+            If closeAfterRead = True Then
+                reader.Close()
+            End If
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Converts the list to a generic list of EntityBase.
+    ''' </summary>
+    ''' <returns>A generic list of of EntityBase.</returns>
+    ''' <remarks></remarks>
+    Public Function ToBaseList() As List(Of EntityBase)
+        Return New List(Of EntityBase)(ToArray)
+    End Function
+
+    ''' <summary>
+    ''' Create a specific type reader over a business object list.
+    ''' </summary>
+    ''' <returns>A business object data reader of POSItemMappingImport type.</returns>
+    ''' <remarks></remarks>
+    Public Function CreateReader() As MxBusinessObjectDataReader(Of POSItemMappingImport)
+        Return New MxBusinessObjectDataReader(Of POSItemMappingImport)(Me, POSItemMappingImport.ReaderPropertyInformation)
+    End Function
+
+    ''' <summary>
+    ''' Each entry goes through the item's copy constructor, so the new list holds new objects,
+    ''' not the same instances.
+    ''' </summary>
+    Public Function Copy() As POSItemMappingImportList
+
+        Dim copyList As New POSItemMappingImportList
+
+        For Each item As POSItemMappingImport In Me
+            copyList.Add(New POSItemMappingImport(item))
+        Next
+
+        Return copyList
+
+    End Function
+
+End Class

@@ -1,0 +1,65 @@
+Imports Brinofen.Common.Data
+Imports Brinofen.Common.Domain
+Imports RENVATEC.Utilities
+
+Namespace Projections
+''' <summary>Represents a list of <see cref="ForecastingAdjustmentScale" /> objects.</summary>
+<Serializable()> _
+Public Class ForecastingAdjustmentScaleList
+	Inherits List(Of ForecastingAdjustmentScale)
+
+	Sub New()
+		MyBase.New()
+	End Sub
+
+	''' <summary>Initializes a new instance of <see cref="ForecastingAdjustmentScaleList" /></summary>
+	''' <param name="reader">The <see cref="IDataReader" /> representing the data.</param>
+	''' <param name="closeAfterRead">True if the reader should be closed after reading.</param>
+	''' <remarks>This method optionally closes the reader.</remarks>
+	Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
+
+		' Rows are read with closeAfterRead False so one reader serves every row; with no rows the
+		' list stays empty.
+		While reader.Read
+			Me.Add(New ForecastingAdjustmentScale(reader, False))
+		End While
+
+		' Passing False leaves the still-open reader with the caller, who must close it.
+		If Not reader.IsClosed Then
+			If closeAfterRead Then
+				reader.Close()
+			End If
+		End If
+
+	End Sub
+
+	''' <summary>Converts the list to its base generic type.</summary>
+	''' <returns>A list of <see cref="MxBusinessObject" /> objects.</returns>
+	Public Function ToBusinessObjectList() As List(Of MxBusinessObject)
+		' A new list over the same element objects; changing membership there leaves this list
+		' untouched.
+		Return New List(Of MxBusinessObject)(Me.ToArray)
+	End Function
+
+	''' <summary>Returns an <see cref="MxBusinessObjectDataReader" /> better suited for use in data binding.</summary>
+	Public Function CreateReader() As MxBusinessObjectDataReader(Of ForecastingAdjustmentScale)
+		Return New MxBusinessObjectDataReader(Of ForecastingAdjustmentScale)(Me, ForecastingAdjustmentScale.ReaderPropertyInformation)
+	End Function
+	
+	''' <summary>
+	'''   Creates a copy (deep-copy) of the list.
+	''' </summary>
+	''' <returns>
+	'''   A list equal to the source list, but not the same reference.
+	''' </returns>
+	Public Function Copy() As ForecastingAdjustmentScaleList
+		Dim _copy As New ForecastingAdjustmentScaleList
+		For Each _info As ForecastingAdjustmentScale In Me
+			' Every element is a new instance from the copy constructor, not a shared reference.
+			_copy.Add(New ForecastingAdjustmentScale(_info))
+		Next
+		Return _copy
+	End Function
+
+End Class
+End Namespace

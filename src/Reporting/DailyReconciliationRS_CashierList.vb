@@ -1,0 +1,88 @@
+Imports System
+Imports System.Collections
+Imports System.Collections.Generic
+Imports System.Collections.ObjectModel
+Imports System.Data
+
+Imports Brinofen.Common.Domain
+Imports Brinofen.Common.Data
+Imports RENVATEC.Utilities
+
+Namespace Reporting
+	''' <summary>
+	''' Lightweight generic list for DailyReconciliationRS_Cashier
+	''' </summary>
+	<Serializable()> _
+	Public Class DailyReconciliationRS_CashierList
+		Inherits List(Of DailyReconciliationRS_Cashier)
+		
+		Public Sub New()
+		End Sub
+		
+		''' <summary>
+		''' overloaded constructor
+		''' </summary>
+		''' <param name="collection">Pass a collection to build the generic list</param>
+		Public Sub New(ByVal collection As IEnumerable(Of DailyReconciliationRS_Cashier))
+			MyBase.New(collection)
+		End Sub
+		
+		''' <summary>
+		''' Initialize object from IDataReader and close it afterwards.
+		''' </summary>
+		''' <param name="reader"></param>
+		Public Sub New(ByVal reader As IDataReader)
+			Me.New(reader, True)
+		End Sub
+		
+		''' <summary>
+		''' Initialize object from IDataReader.
+		''' </summary>
+		''' <param name="reader"></param>
+		Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
+			Do While (reader.Read())
+				' False keeps the reader open between rows. Each entity reads only the current
+				' row.
+				Me.Add(New DailyReconciliationRS_Cashier(reader, False))
+			Loop
+			' Close is skipped when the reader is already closed. A reader with no rows gives an
+			' empty list.
+			If (reader.IsClosed = False) Then
+				If (closeAfterRead) Then
+					reader.Close()
+				End If
+			End If
+		End Sub
+		
+		''' <summary>
+		''' Initialize object from DataTable.
+		''' </summary>
+		''' <param name="table"></param>
+		Public Sub New(ByVal table As DataTable)
+			For Each row As DataRow In table.Rows
+				Me.Add(New DailyReconciliationRS_Cashier(row))
+			Next
+		End Sub
+		
+		''' <summary>
+		''' Returns a generic list of EntityBase.
+		''' </summary>
+		''' <returns></returns>
+		Public Function ToBaseList() As List(Of EntityBase)
+			' The new list holds the same entity references, so edits made through either list
+			' reach the same objects.
+			Return New List(Of EntityBase)(Me.ToArray())
+		End Function
+		
+		''' <summary>
+		''' Creates a MxBusinessObjectDataReader&lt;DailyReconciliationRS_CashierList&gt; object based on this
+		''' collection of DailyReconciliationRS_Cashier.  This is useful for when using a 
+		''' CompositeDataProvider or a Transformer.
+		''' </summary>
+		''' <returns></returns>
+		Public Function CreateReader() As MxBusinessObjectDataReader(Of DailyReconciliationRS_Cashier)
+			' The reader's columns come from ReaderPropertyInformation, in that order.
+			Return New MxBusinessObjectDataReader(Of DailyReconciliationRS_Cashier)(Me, DailyReconciliationRS_Cashier.ReaderPropertyInformation())
+		End Function
+	End Class
+End Namespace

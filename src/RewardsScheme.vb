@@ -1,0 +1,757 @@
+#Region " Imports "
+
+Imports Brinofen.Common.Domain
+Imports Brinofen.Common.Data
+Imports RENVATEC.Utilities
+
+#End Region
+
+''' <summary>
+''' Holds one rewards scheme's settings as plain fields behind change-reporting properties. The
+''' DataObjects part of this partial class repeats every property by name in the constructors,
+''' Items, Empty and PropertyInformation. Only those name strings tie the lists together, so
+''' adding or renaming a property means updating all five places. Serializable covers every
+''' instance field, the cached _items dictionary included. The shared _empty instance belongs to
+''' no object's serialized state.
+''' </summary>
+<Serializable()> _
+Public Class RewardsScheme
+    Inherits EntityBase
+
+#Region " Members "
+
+    ''' <summary>
+    ''' Name-to-value snapshot that Items builds lazily. After a real change, every setter sets
+    ''' this back to Nothing, so the next read of Items rebuilds it from the current fields. A
+    ''' setter that skipped that step would leave Items reporting the old value.
+    ''' </summary>
+    Private _items As Dictionary(Of String, Object)
+
+#End Region
+
+#Region " Properties "
+
+    ''' <summary>
+    ''' The reader and dictionary constructors and Empty fall back to Long.MinValue here. New()
+    ''' leaves the CLR default 0. Code looking for an unset ID therefore meets one of two
+    ''' values, depending on how the object was made.
+    ''' </summary>
+    Public Overridable Property RewardsSchemeID() As Long
+        Get
+            Return Me._rewardsSchemeID
+        End Get
+        Set(ByVal Value As Long)
+            ' Only a real change raises PropertyChanged and clears the cache. Assigning the
+            ' current value again does nothing.
+            If Not Me._rewardsSchemeID.Equals(Value) Then
+                Me._rewardsSchemeID = Value
+                Me.OnPropertyChanged("RewardsSchemeID")
+                ' The cache is cleared only after OnPropertyChanged returns. Anything that
+                ' reads Items during that call still gets the snapshot taken before this
+                ' change. Moving this line above the call would hand it the new value instead.
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    ''' <summary>
+    ''' Dim at class level declares a private field. DebuggerBrowsable Never hides it from
+    ''' debugger variable windows, so only the property shows there.
+    ''' </summary>
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _rewardsSchemeID As Long
+
+    Public Overridable Property RewardType() As String
+        Get
+            Return Me._rewardType
+        End Get
+        Set(ByVal Value As String)
+            ' Together the three clauses treat Nothing as a value. Nothing to text, text to
+            ' other text and text to Nothing all count as changes. Nothing to Nothing does
+            ' not. The first clause must stay ahead of the second: OrElse stops at the first
+            ' true clause, and that is what keeps Equals from being called on a stored
+            ' Nothing. String.Equals is ordinal and case-sensitive, so "A" to "a" is a change,
+            ' and so is Nothing to "".
+            If (Me._rewardType Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not Me._rewardType.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._rewardType IsNot Nothing) Then
+                Me._rewardType = Value
+                Me.OnPropertyChanged("RewardType")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _rewardType As String
+
+    ''' <summary>
+    ''' A Byte, not a Boolean, so any value from 0 to 255 can be stored. The loaders and Empty
+    ''' use 0 as the fallback, which is also the CLR default from New().
+    ''' </summary>
+    Public Overridable Property SchemeActive() As Byte
+        Get
+            Return Me._schemeActive
+        End Get
+        Set(ByVal Value As Byte)
+            If Not Me._schemeActive.Equals(Value) Then
+                Me._schemeActive = Value
+                Me.OnPropertyChanged("SchemeActive")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _schemeActive As Byte
+
+    Public Overridable Property SchemeName() As String
+        Get
+            Return Me._schemeName
+        End Get
+        Set(ByVal Value As String)
+            If (Me._schemeName Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not Me._schemeName.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._schemeName IsNot Nothing) Then
+                Me._schemeName = Value
+                Me.OnPropertyChanged("SchemeName")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _schemeName As String
+
+    ''' <summary>
+    ''' The loaders and Empty fall back to Double.MinValue, about -1.8E308, while New() leaves
+    ''' 0.0. Double.Equals treats NaN as equal to NaN, so assigning NaN twice raises only one
+    ''' change. It also treats 0.0 and -0.0 as equal, so switching between them raises none.
+    ''' </summary>
+    Public Overridable Property MaxLimit() As Double
+        Get
+            Return Me._maxLimit
+        End Get
+        Set(ByVal Value As Double)
+            If Not Me._maxLimit.Equals(Value) Then
+                Me._maxLimit = Value
+                Me.OnPropertyChanged("MaxLimit")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _maxLimit As Double
+
+    Public Overridable Property ValidityCode() As String
+        Get
+            Return Me._validityCode
+        End Get
+        Set(ByVal Value As String)
+            If (Me._validityCode Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not Me._validityCode.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._validityCode IsNot Nothing) Then
+                Me._validityCode = Value
+                Me.OnPropertyChanged("ValidityCode")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _validityCode As String
+
+    ''' <summary>
+    ''' DateTime.Equals compares ticks only. Changing just the Kind, say from Local to Utc with
+    ''' the same ticks, raises no change and leaves the cache as it was. The loaders and Empty
+    ''' use MxConstants.DATETIME_NULL as the fallback, whereas New() leaves DateTime.MinValue.
+    ''' </summary>
+    Public Overridable Property StartDate() As DateTime
+        Get
+            Return Me._startDate
+        End Get
+        Set(ByVal Value As DateTime)
+            If Not Me._startDate.Equals(Value) Then
+                Me._startDate = Value
+                Me.OnPropertyChanged("StartDate")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _startDate As DateTime
+
+    Public Overridable Property EndDate() As DateTime
+        Get
+            Return Me._endDate
+        End Get
+        Set(ByVal Value As DateTime)
+            If Not Me._endDate.Equals(Value) Then
+                Me._endDate = Value
+                Me.OnPropertyChanged("EndDate")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _endDate As DateTime
+
+    ''' <summary>
+    ''' A String, not the System.DayOfWeek enumeration. Inside this class the unqualified name
+    ''' binds to this property, so code here that needs the enumeration has to write
+    ''' System.DayOfWeek.
+    ''' </summary>
+    Public Overridable Property DayOfWeek() As String
+        Get
+            Return Me._dayOfWeek
+        End Get
+        Set(ByVal Value As String)
+            If (Me._dayOfWeek Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not Me._dayOfWeek.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._dayOfWeek IsNot Nothing) Then
+                Me._dayOfWeek = Value
+                Me.OnPropertyChanged("DayOfWeek")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _dayOfWeek As String
+
+    Public Overridable Property Note() As String
+        Get
+            Return Me._note
+        End Get
+        Set(ByVal Value As String)
+            If (Me._note Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not Me._note.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._note IsNot Nothing) Then
+                Me._note = Value
+                Me.OnPropertyChanged("Note")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _note As String
+
+    Public Overridable Property DefaultAdd() As Integer
+        Get
+            Return Me._defaultAdd
+        End Get
+        Set(ByVal Value As Integer)
+            If Not Me._defaultAdd.Equals(Value) Then
+                Me._defaultAdd = Value
+                Me.OnPropertyChanged("DefaultAdd")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _defaultAdd As Integer
+
+    Public Overridable Property RewardScheme() As String
+        Get
+            Return Me._rewardScheme
+        End Get
+        Set(ByVal Value As String)
+            If (Me._rewardScheme Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not Me._rewardScheme.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._rewardScheme IsNot Nothing) Then
+                Me._rewardScheme = Value
+                Me.OnPropertyChanged("RewardScheme")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _rewardScheme As String
+
+    ''' <summary>
+    ''' Stored exactly as given. Nothing here rejects a zero, negative or NaN rate, so any
+    ''' checks belong to the code that uses it.
+    ''' </summary>
+    Public Overridable Property ConversionRate() As Double
+        Get
+            Return Me._conversionRate
+        End Get
+        Set(ByVal Value As Double)
+            If Not Me._conversionRate.Equals(Value) Then
+                Me._conversionRate = Value
+                Me.OnPropertyChanged("ConversionRate")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _conversionRate As Double
+
+    Public Overridable Property RedeemConversionRate() As Double
+        Get
+            Return Me._redeemConversionRate
+        End Get
+        Set(ByVal Value As Double)
+            If Not Me._redeemConversionRate.Equals(Value) Then
+                Me._redeemConversionRate = Value
+                Me.OnPropertyChanged("RedeemConversionRate")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _redeemConversionRate As Double
+
+    Public Overridable Property FixedValue() As Double
+        Get
+            Return Me._fixedValue
+        End Get
+        Set(ByVal Value As Double)
+            If Not Me._fixedValue.Equals(Value) Then
+                Me._fixedValue = Value
+                Me.OnPropertyChanged("FixedValue")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _fixedValue As Double
+
+    ''' <summary>
+    ''' Kept as free text. No parsing or format check happens here, so any string, Nothing
+    ''' included, is accepted and compared ordinally by the setter.
+    ''' </summary>
+    Public Overridable Property TimeOfDayStart() As String
+        Get
+            Return Me._timeOfDayStart
+        End Get
+        Set(ByVal Value As String)
+            If (Me._timeOfDayStart Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not Me._timeOfDayStart.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._timeOfDayStart IsNot Nothing) Then
+                Me._timeOfDayStart = Value
+                Me.OnPropertyChanged("TimeOfDayStart")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _timeOfDayStart As String
+
+    Public Overridable Property TimeOfDayEnd() As String
+        Get
+            Return Me._timeOfDayEnd
+        End Get
+        Set(ByVal Value As String)
+            If (Me._timeOfDayEnd Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not Me._timeOfDayEnd.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._timeOfDayEnd IsNot Nothing) Then
+                Me._timeOfDayEnd = Value
+                Me.OnPropertyChanged("TimeOfDayEnd")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _timeOfDayEnd As String
+
+    Public Overridable Property Products() As String
+        Get
+            Return Me._products
+        End Get
+        Set(ByVal Value As String)
+            If (Me._products Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not Me._products.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._products IsNot Nothing) Then
+                Me._products = Value
+                Me.OnPropertyChanged("Products")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _products As String
+
+    Public Overridable Property Quantity1() As Double
+        Get
+            Return Me._quantity1
+        End Get
+        Set(ByVal Value As Double)
+            If Not Me._quantity1.Equals(Value) Then
+                Me._quantity1 = Value
+                Me.OnPropertyChanged("Quantity1")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _quantity1 As Double
+
+    Public Overridable Property Value1() As Double
+        Get
+            Return Me._value1
+        End Get
+        Set(ByVal Value As Double)
+            If Not Me._value1.Equals(Value) Then
+                Me._value1 = Value
+                Me.OnPropertyChanged("Value1")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _value1 As Double
+
+    Public Overridable Property nOfOneOfn() As Double
+        Get
+            Return Me._nOfOneOfn
+        End Get
+        Set(ByVal Value As Double)
+            If Not Me._nOfOneOfn.Equals(Value) Then
+                Me._nOfOneOfn = Value
+                Me.OnPropertyChanged("nOfOneOfn")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _nOfOneOfn As Double
+
+    Public Overridable Property OnlyShowIfValid() As Byte
+        Get
+            Return Me._onlyShowIfValid
+        End Get
+        Set(ByVal Value As Byte)
+            If Not Me._onlyShowIfValid.Equals(Value) Then
+                Me._onlyShowIfValid = Value
+                Me.OnPropertyChanged("OnlyShowIfValid")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _onlyShowIfValid As Byte
+
+    Public Overridable Property SchemeSubType() As String
+        Get
+            Return Me._schemeSubType
+        End Get
+        Set(ByVal Value As String)
+            If (Me._schemeSubType Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not Me._schemeSubType.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._schemeSubType IsNot Nothing) Then
+                Me._schemeSubType = Value
+                Me.OnPropertyChanged("SchemeSubType")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _schemeSubType As String
+
+    Public Overridable Property SchemeMessage() As String
+        Get
+            Return Me._schemeMessage
+        End Get
+        Set(ByVal Value As String)
+            If (Me._schemeMessage Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not Me._schemeMessage.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._schemeMessage IsNot Nothing) Then
+                Me._schemeMessage = Value
+                Me.OnPropertyChanged("SchemeMessage")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _schemeMessage As String
+
+    Public Overridable Property DefaultScheme() As Byte
+        Get
+            Return Me._defaultScheme
+        End Get
+        Set(ByVal Value As Byte)
+            If Not Me._defaultScheme.Equals(Value) Then
+                Me._defaultScheme = Value
+                Me.OnPropertyChanged("DefaultScheme")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _defaultScheme As Byte
+
+    Public Overridable Property CurrencyID() As Long
+        Get
+            Return Me._currencyID
+        End Get
+        Set(ByVal Value As Long)
+            If Not Me._currencyID.Equals(Value) Then
+                Me._currencyID = Value
+                Me.OnPropertyChanged("CurrencyID")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _currencyID As Long
+
+    Public Overridable Property VoucherLogoNumber() As Integer
+        Get
+            Return Me._voucherLogoNumber
+        End Get
+        Set(ByVal Value As Integer)
+            If Not Me._voucherLogoNumber.Equals(Value) Then
+                Me._voucherLogoNumber = Value
+                Me.OnPropertyChanged("VoucherLogoNumber")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _voucherLogoNumber As Integer
+
+    ''' <summary>
+    ''' A Short holds -32768 to 32767, and the fallback is Short.MinValue. Converting a larger
+    ''' Integer with CShort before assigning throws OverflowException rather than storing a
+    ''' wrapped value.
+    ''' </summary>
+    Public Overridable Property MemberPeriod() As Short
+        Get
+            Return Me._memberPeriod
+        End Get
+        Set(ByVal Value As Short)
+            If Not Me._memberPeriod.Equals(Value) Then
+                Me._memberPeriod = Value
+                Me.OnPropertyChanged("MemberPeriod")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _memberPeriod As Short
+
+    ''' <summary>
+    ''' The fallback is Integer.MinValue, -2147483648. Under Visual Basic's default overflow
+    ''' checking, Integer.MinValue - 1 or -Integer.MinValue throws OverflowException. Arithmetic
+    ''' on a count that fell back to the sentinel fails instead of wrapping.
+    ''' </summary>
+    Public Overridable Property MemberSpendCount() As Integer
+        Get
+            Return Me._memberSpendCount
+        End Get
+        Set(ByVal Value As Integer)
+            If Not Me._memberSpendCount.Equals(Value) Then
+                Me._memberSpendCount = Value
+                Me.OnPropertyChanged("MemberSpendCount")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _memberSpendCount As Integer
+
+    Public Overridable Property MemberVisitCount() As Integer
+        Get
+            Return Me._memberVisitCount
+        End Get
+        Set(ByVal Value As Integer)
+            If Not Me._memberVisitCount.Equals(Value) Then
+                Me._memberVisitCount = Value
+                Me.OnPropertyChanged("MemberVisitCount")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _memberVisitCount As Integer
+
+    Public Overridable Property MemberSecondarySpendCount() As Integer
+        Get
+            Return Me._memberSecondarySpendCount
+        End Get
+        Set(ByVal Value As Integer)
+            If Not Me._memberSecondarySpendCount.Equals(Value) Then
+                Me._memberSecondarySpendCount = Value
+                Me.OnPropertyChanged("MemberSecondarySpendCount")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _memberSecondarySpendCount As Integer
+
+    Public Overridable Property MemberSecondaryVisitCount() As Integer
+        Get
+            Return Me._memberSecondaryVisitCount
+        End Get
+        Set(ByVal Value As Integer)
+            If Not Me._memberSecondaryVisitCount.Equals(Value) Then
+                Me._memberSecondaryVisitCount = Value
+                Me.OnPropertyChanged("MemberSecondaryVisitCount")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _memberSecondaryVisitCount As Integer
+
+    Public Overridable Property MemberSecondarySampleSize() As Integer
+        Get
+            Return Me._memberSecondarySampleSize
+        End Get
+        Set(ByVal Value As Integer)
+            If Not Me._memberSecondarySampleSize.Equals(Value) Then
+                Me._memberSecondarySampleSize = Value
+                Me.OnPropertyChanged("MemberSecondarySampleSize")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _memberSecondarySampleSize As Integer
+
+    Public Overridable Property AnniversaryType() As String
+        Get
+            Return Me._anniversaryType
+        End Get
+        Set(ByVal Value As String)
+            If (Me._anniversaryType Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not Me._anniversaryType.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._anniversaryType IsNot Nothing) Then
+                Me._anniversaryType = Value
+                Me.OnPropertyChanged("AnniversaryType")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _anniversaryType As String
+
+    Public Overridable Property AnniversaryOffset() As Integer
+        Get
+            Return Me._anniversaryOffset
+        End Get
+        Set(ByVal Value As Integer)
+            If Not Me._anniversaryOffset.Equals(Value) Then
+                Me._anniversaryOffset = Value
+                Me.OnPropertyChanged("AnniversaryOffset")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _anniversaryOffset As Integer
+
+    Public Overridable Property AnniversaryLength() As Integer
+        Get
+            Return Me._anniversaryLength
+        End Get
+        Set(ByVal Value As Integer)
+            If Not Me._anniversaryLength.Equals(Value) Then
+                Me._anniversaryLength = Value
+                Me.OnPropertyChanged("AnniversaryLength")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _anniversaryLength As Integer
+
+    ''' <summary>
+    ''' The fallback is False in every loader and in Empty. A missing value therefore cannot be
+    ''' told apart from a stored False.
+    ''' </summary>
+    Public Overridable Property EntityOnly() As Boolean
+        Get
+            Return Me._entityOnly
+        End Get
+        Set(ByVal Value As Boolean)
+            If Not Me._entityOnly.Equals(Value) Then
+                Me._entityOnly = Value
+                Me.OnPropertyChanged("EntityOnly")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _entityOnly As Boolean
+
+    Public Overridable Property VoucherExpiry() As Integer
+        Get
+            Return Me._voucherExpiry
+        End Get
+        Set(ByVal Value As Integer)
+            If Not Me._voucherExpiry.Equals(Value) Then
+                Me._voucherExpiry = Value
+                Me.OnPropertyChanged("VoucherExpiry")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _voucherExpiry As Integer
+
+    Public Overridable Property VoucherLimit() As Integer
+        Get
+            Return Me._voucherLimit
+        End Get
+        Set(ByVal Value As Integer)
+            If Not Me._voucherLimit.Equals(Value) Then
+                Me._voucherLimit = Value
+                Me.OnPropertyChanged("VoucherLimit")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _voucherLimit As Integer
+
+    ''' <summary>
+    ''' Same Short range and Short.MinValue fallback as MemberPeriod.
+    ''' </summary>
+    Public Overridable Property VoucherLimitPeriod() As Short
+        Get
+            Return Me._voucherLimitPeriod
+        End Get
+        Set(ByVal Value As Short)
+            If Not Me._voucherLimitPeriod.Equals(Value) Then
+                Me._voucherLimitPeriod = Value
+                Me.OnPropertyChanged("VoucherLimitPeriod")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _voucherLimitPeriod As Short
+
+    Public Overridable Property VoucherAction() As String
+        Get
+            Return Me._voucherAction
+        End Get
+        Set(ByVal Value As String)
+            If (Me._voucherAction Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not Me._voucherAction.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._voucherAction IsNot Nothing) Then
+                Me._voucherAction = Value
+                Me.OnPropertyChanged("VoucherAction")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _voucherAction As String
+
+    Public Overridable Property PointsLimit() As Double
+        Get
+            Return Me._pointsLimit
+        End Get
+        Set(ByVal Value As Double)
+            If Not Me._pointsLimit.Equals(Value) Then
+                Me._pointsLimit = Value
+                Me.OnPropertyChanged("PointsLimit")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _pointsLimit As Double
+
+    Public Overridable Property VoucherFormat() As String
+        Get
+            Return Me._voucherFormat
+        End Get
+        Set(ByVal Value As String)
+            If (Me._voucherFormat Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not Me._voucherFormat.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._voucherFormat IsNot Nothing) Then
+                Me._voucherFormat = Value
+                Me.OnPropertyChanged("VoucherFormat")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _voucherFormat As String
+
+    Public Overridable Property UpsellVisits() As Integer
+        Get
+            Return Me._upsellVisits
+        End Get
+        Set(ByVal Value As Integer)
+            If Not Me._upsellVisits.Equals(Value) Then
+                Me._upsellVisits = Value
+                Me.OnPropertyChanged("UpsellVisits")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _upsellVisits As Integer
+
+    Public Overridable Property UpsellDays() As Integer
+        Get
+            Return Me._upsellDays
+        End Get
+        Set(ByVal Value As Integer)
+            If Not Me._upsellDays.Equals(Value) Then
+                Me._upsellDays = Value
+                Me.OnPropertyChanged("UpsellDays")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _upsellDays As Integer
+
+
+    ''' <summary>
+    ''' Like EntityOnly, a missing value falls back to False and looks the same as a stored
+    ''' False.
+    ''' </summary>
+    Public Overridable Property AllCustomers() As Boolean
+        Get
+            Return Me._allCustomers
+        End Get
+        Set(ByVal Value As Boolean)
+            If Not Me._allCustomers.Equals(Value) Then
+                Me._allCustomers = Value
+                Me.OnPropertyChanged("AllCustomers")
+                Me._items = Nothing
+            End If
+        End Set
+    End Property
+    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Dim _allCustomers As Boolean
+
+#End Region
+
+#Region " Public Methods "
+
+#End Region
+
+#Region " Private Methods "
+
+#End Region
+
+End Class

@@ -1,0 +1,3 @@
+Namespace Sales
+
+End Namespace

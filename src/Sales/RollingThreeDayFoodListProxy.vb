@@ -1,0 +1,2 @@
+Namespace Sales
+End Namespace

@@ -1,0 +1,220 @@
+Imports System.Xml.Serialization
+Imports System.Reflection
+Imports RENVATEC.Utilities
+
+Namespace Welmera
+    ''' <summary>
+    ''' One day's sales figures for one revenue centre. Items and PropertyInformation both list the
+    ''' same five properties in the same order.
+    ''' </summary>
+    <Serializable()> _
+    Public Class DailySales
+        Inherits Brinofen.Common.Domain.EntityBase
+#Region " Constructors "
+        Public Sub New()
+            MyBase.New()
+        End Sub
+        Public Sub New(ByVal businessDay As Date, ByVal revenueCentre As String, ByVal sales As Nullable(Of Decimal), ByVal quantity As Nullable(Of Long), ByVal grossSales As Nullable(Of Decimal))
+            MyBase.New()
+            _businessDay = businessDay
+            _revenueCentre = revenueCentre
+            _sales = sales
+            _quantity = quantity
+            _grossSales = grossSales
+        End Sub
+        Public Sub New(ByVal row As DataRow)
+            MyBase.New()
+            _businessDay = Brinofen.Common.Data.DataHelper.TryGetValueFromRow(Of Date)(row, "BusinessDay", MxConstants.DATETIME_NULL)
+            _revenueCentre = Brinofen.Common.Data.DataHelper.TryGetValueFromRow(Of String)(row, "RevenueCentre", Nothing)
+            _sales = Brinofen.Common.Data.DataHelper.TryGetValueFromRow(Of Nullable(Of Decimal))(row, "Sales", Nothing)
+            _quantity = Brinofen.Common.Data.DataHelper.TryGetValueFromRow(Of Nullable(Of Long))(row, "Quantity", Nothing)
+            _grossSales = Brinofen.Common.Data.DataHelper.TryGetValueFromRow(Of Nullable(Of Decimal))(row, "GrossSales", Nothing)
+        End Sub
+        ''' <summary>
+        ''' Closes the reader after taking the current row, so use the two-argument form while more
+        ''' rows are still to be read.
+        ''' </summary>
+        Public Sub New(ByVal reader As IDataReader)
+            Me.New(reader, True)
+        End Sub
+        ''' <summary>
+        ''' Reads only the row the reader is on, so the caller must have called Read first.
+        ''' DATETIME_NULL is passed as the day's fallback and Nothing for the other fields.
+        ''' </summary>
+        Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
+            _businessDay = Brinofen.Common.Data.DataHelper.TryGetValueFromReader(Of Date)(reader, "BusinessDay", MxConstants.DATETIME_NULL)
+            _revenueCentre = Brinofen.Common.Data.DataHelper.TryGetValueFromReader(Of String)(reader, "RevenueCentre", Nothing)
+            _sales = Brinofen.Common.Data.DataHelper.TryGetValueFromReader(Of Nullable(Of Decimal))(reader, "Sales", Nothing)
+            _quantity = Brinofen.Common.Data.DataHelper.TryGetValueFromReader(Of Nullable(Of Long))(reader, "Quantity", Nothing)
+            _grossSales = Brinofen.Common.Data.DataHelper.TryGetValueFromReader(Of Nullable(Of Decimal))(reader, "GrossSales", Nothing)
+
+            If closeAfterRead Then
+                reader.Close()
+            End If
+        End Sub
+        ''' <summary>
+        ''' Here a missing RevenueCentre falls back to String.Empty, not the Nothing used by the row
+        ''' and reader constructors. A test for Nothing therefore depends on where the object came
+        ''' from.
+        ''' </summary>
+        Public Sub New(ByVal dictionary As IDictionary)
+            _businessDay = Brinofen.Common.Data.DataHelper.TryGetValueFromDictionary(Of Date)(dictionary, "BusinessDay", MxConstants.DATETIME_NULL)
+            _revenueCentre = Brinofen.Common.Data.DataHelper.TryGetValueFromDictionary(Of String)(dictionary, "RevenueCentre", String.Empty)
+            _sales = Brinofen.Common.Data.DataHelper.TryGetValueFromDictionary(Of Nullable(Of Decimal))(dictionary, "Sales", Nothing)
+            _quantity = Brinofen.Common.Data.DataHelper.TryGetValueFromDictionary(Of Nullable(Of Long))(dictionary, "Quantity", Nothing)
+            _grossSales = Brinofen.Common.Data.DataHelper.TryGetValueFromDictionary(Of Nullable(Of Decimal))(dictionary, "GrossSales", Nothing)
+        End Sub
+
+#End Region
+
+#Region " Properties "
+        ''' <summary>
+        ''' Raises PropertyChanged and discards the Items cache only when the new value differs from
+        ''' the stored one.
+        ''' </summary>
+        Public Overridable Property BusinessDay() As Date
+            Get
+                Return _businessDay
+            End Get
+            Set(ByVal value As Date)
+                If (CObj(_businessDay) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _businessDay.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_businessDay) IsNot Nothing)) Then
+                    _businessDay = value
+                    OnPropertyChanged("BusinessDay")
+                    _items = Nothing
+                End If
+            End Set
+        End Property
+        ''' <summary>
+        ''' String.Equals is ordinal and case-sensitive, so a change only in letter case counts as a
+        ''' change and raises the notice.
+        ''' </summary>
+        Public Overridable Property RevenueCentre() As String
+            Get
+                Return _revenueCentre
+            End Get
+            Set(ByVal value As String)
+                If (_revenueCentre Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _revenueCentre.Equals(value)) OrElse (value Is Nothing AndAlso _revenueCentre IsNot Nothing)) Then
+                    _revenueCentre = value
+                    OnPropertyChanged("RevenueCentre")
+                    _items = Nothing
+                End If
+            End Set
+        End Property
+        Public Overridable Property Sales() As Nullable(Of Decimal)
+            Get
+                Return _sales
+            End Get
+            Set(ByVal value As Nullable(Of Decimal))
+                If (Not _sales.HasValue AndAlso value.HasValue) OrElse (_sales.HasValue AndAlso _sales <> value) Then
+                    _sales = value
+                    OnPropertyChanged("Sales")
+                End If
+            End Set
+        End Property
+        Public Overridable Property Quantity() As Nullable(Of Long)
+            Get
+                Return _quantity
+            End Get
+            Set(ByVal value As Nullable(Of Long))
+                If (Not _quantity.HasValue AndAlso value.HasValue) OrElse (_quantity.HasValue AndAlso _quantity <> value) Then
+                    _quantity = value
+                    OnPropertyChanged("Quantity")
+                End If
+            End Set
+        End Property
+        Public Overridable Property GrossSales() As Nullable(Of Decimal)
+            Get
+                Return _grossSales
+            End Get
+            Set(ByVal value As Nullable(Of Decimal))
+                If (Not _grossSales.HasValue AndAlso value.HasValue) OrElse (_grossSales.HasValue AndAlso _grossSales <> value) Then
+                    _grossSales = value
+                    OnPropertyChanged("GrossSales")
+                End If
+            End Set
+        End Property
+        ''' <summary>
+        ''' Built on first read from boxed copies of the field values. It is rebuilt only after
+        ''' _items has been set back to Nothing.
+        ''' </summary>
+        <XmlIgnoreAttribute()> _
+        Public Overrides ReadOnly Property Items() As Dictionary(Of String, Object)
+            Get
+                If _items Is Nothing Then
+                    _items = New Dictionary(Of String, Object)
+                    _items.Add("BusinessDay", _businessDay)
+                    _items.Add("RevenueCentre", _revenueCentre)
+                    _items.Add("Sales", _sales)
+                    _items.Add("Quantity", _quantity)
+                    _items.Add("GrossSales", _grossSales)
+                End If
+                Return _items
+            End Get
+        End Property
+        ''' <summary>
+        '''	Returns an Empty DailySales Object
+        ''' </summary>
+        Public Shared ReadOnly Property Empty() As DailySales
+            Get
+                ' Created on first use and shared by every caller. A change made through its
+                ' setters is seen by all later callers of Empty.
+                If _empty Is Nothing Then
+                    _empty = New DailySales()
+                    With _empty
+                        .BusinessDay = MxConstants.DATETIME_NULL
+                        .RevenueCentre = String.Empty
+                        .Sales = Nothing
+                        .Quantity = Nothing
+                        .GrossSales = Nothing
+                    End With
+                End If
+                Return _empty
+            End Get
+        End Property
+
+#End Region
+
+#Region " Static Methods "
+        '''-----------------------------------------------------------------------------
+        ''' <summary>
+        ''' Returns a Property Information Collection for the DailySales object.
+        ''' </summary>
+        '''-----------------------------------------------------------------------------
+        Public Shared Function PropertyInformation() As PropertyInfoCollection
+            ' Type.GetProperty returns Nothing for a name with no match, so renaming a property
+            ' also means updating its string here.
+            Dim t As Type = GetType(DailySales)
+            Dim props As New PropertyInfoCollection()
+            props.Add(t.GetProperty("BusinessDay"))
+            props.Add(t.GetProperty("RevenueCentre"))
+            props.Add(t.GetProperty("Sales"))
+            props.Add(t.GetProperty("Quantity"))
+            props.Add(t.GetProperty("GrossSales"))
+            Return props
+        End Function
+        Public Shared Function ReaderPropertyInformation() As PropertyInfoCollection
+            Return DailySales.PropertyInformation
+        End Function
+#End Region
+
+#Region " Data Members "
+        <DebuggerBrowsable(DebuggerBrowsableState.Never)> _
+        Private _businessDay As Date
+        <DebuggerBrowsable(DebuggerBrowsableState.Never)> _
+        Private _revenueCentre As String
+        <DebuggerBrowsable(DebuggerBrowsableState.Never)> _
+        Private _sales As Nullable(Of Decimal)
+        <DebuggerBrowsable(DebuggerBrowsableState.Never)> _
+        Private _quantity As Nullable(Of Long)
+        <DebuggerBrowsable(DebuggerBrowsableState.Never)> _
+        Private _grossSales As Nullable(Of Decimal)
+        <DebuggerBrowsable(DebuggerBrowsableState.Never)> _
+        Private Shared _empty As DailySales
+        ''' <summary>
+        ''' Cache behind Items. Nothing means it is rebuilt on the next read.
+        ''' </summary>
+        Private _items As Dictionary(Of String, Object)
+#End Region
+
+    End Class
+End Namespace
