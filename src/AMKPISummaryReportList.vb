@@ -1,5 +1,5 @@
 Imports Brinofen.Common.Domain
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 
 ' Root Type: AMKPISummaryReport

@@ -1,4 +1,4 @@
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 ''' <summary>
 ''' Account class record. Unlike the mapping records, its setters raise no change notification and
 ''' clear the Items cache on every assignment, even when the value is unchanged.

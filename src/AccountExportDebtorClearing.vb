@@ -1,5 +1,5 @@
 Imports System.Xml.Serialization
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 ''' <summary>
 ''' One debtor clearing row for the ledger export. Every setter discards the cached Items
 ''' dictionary, so Items always reflects the current field values.

@@ -1,7 +1,7 @@
 Option Explicit On
 Option Strict On
 
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 ''' <summary>
 ''' <see cref="AccountExportPettyCash" /> represents a AccountExportPettyCash object in the Brinofen system.

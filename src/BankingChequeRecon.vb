@@ -1,7 +1,7 @@
 Imports Brinofen.Common
 Imports System.Collections.Generic
 Imports Brinofen.XsltExports.BusinessObjects
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Imports System.Xml.Serialization
 ''' <summary>
 ''' Holds one cheque reconciliation record. Values are stored as supplied, and nothing here computes
@@ -327,7 +327,7 @@ Public Class BankingChequeRecon
 
         ' DATETIME_NULL marks a missing date, so tests for an unset date should compare against
         ' that constant.
-        Me._transactionDate = MxDataUtility.TryGetValueFromReader(Of DateTime)(reader, "TransactionDate", MMS.Utilities.MxConstants.DATETIME_NULL)
+        Me._transactionDate = MxDataUtility.TryGetValueFromReader(Of DateTime)(reader, "TransactionDate", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
 
         Me._batchNo = MxDataUtility.TryGetValueFromReader(Of String)(reader, "BatchNo", Nothing)
 
@@ -384,7 +384,7 @@ Public Class BankingChequeRecon
 
         Me._reconChequeNumber = MxDataUtility.TryGetValueFromDictionary(Of Int64)(dictionary, "ReconChequeNumber", Int64.MinValue)
 
-        Me._transactionDate = MxDataUtility.TryGetValueFromDictionary(Of DateTime)(dictionary, "TransactionDate", MMS.Utilities.MxConstants.DATETIME_NULL)
+        Me._transactionDate = MxDataUtility.TryGetValueFromDictionary(Of DateTime)(dictionary, "TransactionDate", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
 
         Me._batchNo = MxDataUtility.TryGetValueFromDictionary(Of String)(dictionary, "BatchNo", String.Empty)
 
@@ -503,7 +503,7 @@ Public Class BankingChequeRecon
                     .Bank = String.Empty
                     .ReconBank = String.Empty
                     .ReconChequeNumber = Int64.MinValue
-                    .TransactionDate = MMS.Utilities.MxConstants.DATETIME_NULL
+                    .TransactionDate = RENVATEC.Utilities.MxConstants.DATETIME_NULL
                     .BatchNo = String.Empty
                     .AmountDeposit = Decimal.MinValue
                     .Collected = False

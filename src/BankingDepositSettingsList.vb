@@ -1,6 +1,6 @@
 Imports System.Collections.Generic
 Imports Brinofen.Common.Domain
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Imports System.Data.SqlClient
 
 ''' <summary>

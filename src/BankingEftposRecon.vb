@@ -1,5 +1,5 @@
 Imports System.Collections.Generic
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 ''' <summary>
 ''' BankingEftposRecon entity.

@@ -7,7 +7,7 @@ Imports System.Configuration
 Imports System.Xml.Serialization
 Imports Brinofen.Common.Data
 Imports Brinofen.Common.Domain
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 '**********************************************************************************
 ' Class Name:	BankingVoucherRecon
 '**********************************************************************************

@@ -4,7 +4,7 @@ Imports System.Reflection
 Imports System.Xml.Serialization
 Imports Brinofen.Common
 Imports Brinofen.XsltExports.BusinessObjects
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 ''' <summary>
 ''' Serializable object for one checklist definition. XmlIgnore on Items keeps the cached dictionary
 ''' out of XML output, so only the properties are serialized.

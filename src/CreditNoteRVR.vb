@@ -1245,10 +1245,10 @@ Public Class CreditNoteRVR
     ''' <summary>
     ''' Returns a property information collection for the properties.
     ''' </summary>
-    Public Shared Function PropertyInformation() As MMS.Utilities.PropertyInfoCollection
+    Public Shared Function PropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
 
         ' Each call builds a new collection through reflection.
-        Dim pic As New MMS.Utilities.PropertyInfoCollection
+        Dim pic As New RENVATEC.Utilities.PropertyInfoCollection
         With GetType(CreditNoteRVR)
             ' Properties are looked up by name string, in field order. A renamed property makes
             ' GetProperty return Nothing for its entry; the lookup itself does not throw.
@@ -1287,7 +1287,7 @@ Public Class CreditNoteRVR
 
     End Function
 
-    Public Shared Function ReaderPropertyInformation() As MMS.Utilities.PropertyInfoCollection
+    Public Shared Function ReaderPropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
         ' The reader constructor uses the property names as column names, so the same collection
         ' serves for readers.
         Return PropertyInformation()

@@ -1,6 +1,6 @@
 Imports System.Xml.Serialization
 Imports System.Text
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 <Serializable()> _
 Public Class CustomIDMappedSalesItemGroupImport
 	Inherits MxBusinessObject
@@ -398,8 +398,8 @@ Public Class CustomIDMappedSalesItemGroupImport
 		''' A new collection is built on each call. Each name must match a public property
 		''' exactly, or GetProperty returns Nothing for that entry.
 		''' </summary>
-		Public Shared Function PropertyInformation() As MMS.Utilities.PropertyInfoCollection
-			Dim propertyInformations As MMS.Utilities.PropertyInfoCollection = New MMS.Utilities.PropertyInfoCollection()
+		Public Shared Function PropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
+			Dim propertyInformations As RENVATEC.Utilities.PropertyInfoCollection = New RENVATEC.Utilities.PropertyInfoCollection()
 			With GetType(CustomIDMappedSalesItemGroupImport)
 				propertyInformations.Add(.GetProperty("SalesItemGroupID"))
 				propertyInformations.Add(.GetProperty("SalesItemGroup"))
@@ -413,7 +413,7 @@ Public Class CustomIDMappedSalesItemGroupImport
 			Return propertyInformations
 		End Function
 
-		Public Shared Function ReaderPropertyInformation() As MMS.Utilities.PropertyInfoCollection
+		Public Shared Function ReaderPropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
 			' Reader loading uses the same property list as PropertyInformation.
 			Return PropertyInformation
 		End Function

@@ -1,6 +1,6 @@
 Imports Brinofen.Common.Domain
 Imports System.Data
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 ''' <summary>
 ''' Typed list of customer records. It can be filled from a data reader, a DataTable or another

@@ -5,7 +5,7 @@ Imports System.Security.Permissions
 Imports System.Data
 Imports Brinofen.Common.Domain
 Imports Brinofen.Common.Data
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 ''' <summary>
 ''' The CustomerLoyaltyAllInformationExportClass class.
@@ -589,7 +589,7 @@ Public Class CustomerLoyaltyAllInformationExportClass
         ' DateJoined and SoonestVoucherExpiry use MxConstants.DATETIME_NULL while Birthday uses
         ' DateTime.MinValue. Empty and the dictionary constructor use the same pairing, so keep
         ' all three in step.
-        _dateJoined = DataHelper.TryGetValueFromReader(reader, "DateJoined", MMS.Utilities.MxConstants.DATETIME_NULL)
+        _dateJoined = DataHelper.TryGetValueFromReader(reader, "DateJoined", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
         _customeraddress1 = DataHelper.TryGetValueFromReader(reader, "Customeraddress1", CType(Nothing, String))
         _customeraddress2 = DataHelper.TryGetValueFromReader(reader, "Customeraddress2", CType(Nothing, String))
         _customeraddress3 = DataHelper.TryGetValueFromReader(reader, "Customeraddress3", CType(Nothing, String))
@@ -606,7 +606,7 @@ Public Class CustomerLoyaltyAllInformationExportClass
         _voucherRedeemed = DataHelper.TryGetValueFromReader(reader, "VoucherRedeemed", CType(Nothing, Double))
         _vouchersOutstanding = DataHelper.TryGetValueFromReader(reader, "VouchersOutstanding", CType(Nothing, Double))
         _vouchersExpired = DataHelper.TryGetValueFromReader(reader, "VouchersExpired", CType(Nothing, Double))
-        _soonestVoucherExpiry = DataHelper.TryGetValueFromReader(reader, "SoonestVoucherExpiry", MMS.Utilities.MxConstants.DATETIME_NULL)
+        _soonestVoucherExpiry = DataHelper.TryGetValueFromReader(reader, "SoonestVoucherExpiry", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
         _signUpStoreName = DataHelper.TryGetValueFromReader(reader, "SignUpStoreName", CType(Nothing, String))
         _obletia_ID = DataHelper.TryGetValueFromReader(reader, "Obletia_ID", CType(Nothing, Long))
 
@@ -632,7 +632,7 @@ Public Class CustomerLoyaltyAllInformationExportClass
         _gender = DataHelper.TryGetValueFromDictionary(dictionary, "Gender", CType(Nothing, String))
         _currentPoints = DataHelper.TryGetValueFromDictionary(dictionary, "CurrentPoints", CType(Nothing, Double))
         _customerStatus = DataHelper.TryGetValueFromDictionary(dictionary, "CustomerStatus", CType(Nothing, String))
-        _dateJoined = DataHelper.TryGetValueFromDictionary(dictionary, "DateJoined", MMS.Utilities.MxConstants.DATETIME_NULL)
+        _dateJoined = DataHelper.TryGetValueFromDictionary(dictionary, "DateJoined", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
         _customeraddress1 = DataHelper.TryGetValueFromDictionary(dictionary, "Customeraddress1", CType(Nothing, String))
         _customeraddress2 = DataHelper.TryGetValueFromDictionary(dictionary, "Customeraddress2", CType(Nothing, String))
         _customeraddress3 = DataHelper.TryGetValueFromDictionary(dictionary, "Customeraddress3", CType(Nothing, String))
@@ -647,7 +647,7 @@ Public Class CustomerLoyaltyAllInformationExportClass
         _voucherRedeemed = DataHelper.TryGetValueFromDictionary(dictionary, "VoucherRedeemed", CType(Nothing, Double))
         _vouchersOutstanding = DataHelper.TryGetValueFromDictionary(dictionary, "VouchersOutstanding", CType(Nothing, Double))
         _vouchersExpired = DataHelper.TryGetValueFromDictionary(dictionary, "VouchersExpired", CType(Nothing, Double))
-        _soonestVoucherExpiry = DataHelper.TryGetValueFromDictionary(dictionary, "SoonestVoucherExpiry", MMS.Utilities.MxConstants.DATETIME_NULL)
+        _soonestVoucherExpiry = DataHelper.TryGetValueFromDictionary(dictionary, "SoonestVoucherExpiry", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
         _signUpStoreName = DataHelper.TryGetValueFromDictionary(dictionary, "SignUpStoreName", CType(Nothing, String))
         _obletia_ID = DataHelper.TryGetValueFromDictionary(dictionary, "Obletia_ID", CType(Nothing, Long))
     End Sub 'New
@@ -769,7 +769,7 @@ Public Class CustomerLoyaltyAllInformationExportClass
                     ' The two DATETIME_NULL dates match the fallback the reader and dictionary
                     ' constructors use. An empty record and a loaded record with those columns
                     ' missing then hold the same dates.
-                    .DateJoined = MMS.Utilities.MxConstants.DATETIME_NULL
+                    .DateJoined = RENVATEC.Utilities.MxConstants.DATETIME_NULL
                     .Customeraddress1 = Nothing
                     .Customeraddress2 = Nothing
                     .Customeraddress3 = Nothing
@@ -786,7 +786,7 @@ Public Class CustomerLoyaltyAllInformationExportClass
                     .VoucherRedeemed = Nothing
                     .VouchersOutstanding = Nothing
                     .VouchersExpired = Nothing
-                    .SoonestVoucherExpiry = MMS.Utilities.MxConstants.DATETIME_NULL
+                    .SoonestVoucherExpiry = RENVATEC.Utilities.MxConstants.DATETIME_NULL
                     .SignUpStoreName = Nothing
                     ' Nothing converts to 0 for a Long, the same as the default.
                     .Obletia_ID = Nothing
@@ -803,8 +803,8 @@ Public Class CustomerLoyaltyAllInformationExportClass
     ''' GetProperty returns Nothing for a name that does not match a public property. Renaming a
     ''' property without updating its string here adds a Nothing entry and raises no compile error.
     ''' </summary>
-    Public Shared Function PropertyInformation() As MMS.Utilities.PropertyInfoCollection
-        Dim props As New MMS.Utilities.PropertyInfoCollection()
+    Public Shared Function PropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
+        Dim props As New RENVATEC.Utilities.PropertyInfoCollection()
         Dim t As Type = GetType(CustomerLoyaltyAllInformationExportClass)
 
         props.Add(t.GetProperty("CardNumber"))
@@ -836,7 +836,7 @@ Public Class CustomerLoyaltyAllInformationExportClass
         Return props
     End Function 'PropertyInformation
 
-    Public Shared Function ReaderPropertyInformation() As MMS.Utilities.PropertyInfoCollection
+    Public Shared Function ReaderPropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
 
         ' Reader columns carry the same names as the properties, so the reader layout is the
         ' property list.

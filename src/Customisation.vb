@@ -2,7 +2,7 @@ Imports System.Collections.Generic
 Imports System.Data
 Imports System.Data.SqlClient
 Imports Brinofen.Common.Domain
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Imports System.Xml.Serialization
 
 ''' <summary>

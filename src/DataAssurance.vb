@@ -1,5 +1,5 @@
 Imports Brinofen.Common.Utils
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 ''' <summary>
 ''' Data Assurance Object

@@ -1,5 +1,5 @@
 Imports System.Xml.Serialization
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 ''' <summary>
 ''' Serializable so a batch can be copied whole. Items is a cache that is rebuilt on demand, so it

@@ -1,4 +1,4 @@
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 ''' <summary>
 ''' One drinks-incidence report row for a store and period. Setters raise PropertyChanged and drop
 ''' the cached Items dictionary.

@@ -1,4 +1,4 @@
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 <Serializable()> _
 Public Class DrinksIncidenceList
     Inherits System.Collections.Generic.List(Of DrinksIncidence)

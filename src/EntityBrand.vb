@@ -1,6 +1,6 @@
 Imports Brinofen.Common.Domain
 Imports System.Xml.Serialization
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 ''' <summary>
 ''' Links one brand, by BrandID and name, to an entity. Long.MinValue and Integer.MinValue are the

@@ -2,7 +2,7 @@ Imports System.Xml.Serialization
 Imports System.ComponentModel
 Imports System.Data.SqlTypes
 Imports System.Reflection
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 Imports Brinofen.Common.Domain
 

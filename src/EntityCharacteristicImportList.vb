@@ -38,8 +38,8 @@ Public Class EntityCharacteristicImportList
         Return New System.Collections.Generic.List(Of Global.Brinofen.Common.Domain.EntityBase)(Me.ToArray())
     End Function
 
-    Public Function CreateReader() As MMS.Utilities.MxBusinessObjectDataReader(Of EntityCharacteristicImport)
-        Return New MMS.Utilities.MxBusinessObjectDataReader(Of EntityCharacteristicImport)(Me, EntityCharacteristicImport.ReaderPropertyInformation())
+    Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of EntityCharacteristicImport)
+        Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of EntityCharacteristicImport)(Me, EntityCharacteristicImport.ReaderPropertyInformation())
     End Function
 
     Public Function Copy() As EntityCharacteristicImportList

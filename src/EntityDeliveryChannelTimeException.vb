@@ -1,7 +1,7 @@
 Imports System.Xml.Serialization
 
 Imports Brinofen.Common.Domain
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 ''' <summary>
 ''' Time exception of a delivery channel. Setters notify and clear the cached Items dictionary

@@ -1,4 +1,4 @@
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 <Serializable()> _
 Public Class EntityItemClassList
@@ -39,8 +39,8 @@ Public Class EntityItemClassList
     Public Function ToBaseList() As List(Of Brinofen.Common.Domain.EntityBase)
         Return New List(Of Brinofen.Common.Domain.EntityBase)(ToArray())
     End Function
-    Public Function CreateReader() As MMS.Utilities.MxBusinessObjectDataReader(Of EntityItemClass)
-        Return New MMS.Utilities.MxBusinessObjectDataReader(Of EntityItemClass)(Me, EntityItemClass.ReaderPropertyInformation)
+    Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of EntityItemClass)
+        Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of EntityItemClass)(Me, EntityItemClass.ReaderPropertyInformation)
     End Function
 #End Region
 

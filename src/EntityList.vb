@@ -2,7 +2,7 @@ Option Strict On
 
 Imports System.Collections.Generic
 Imports Brinofen.Common.Domain
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Imports System.Collections.ObjectModel
 
 Partial Public Class Entity

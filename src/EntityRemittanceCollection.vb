@@ -42,8 +42,8 @@ Public Class EntityRemittanceCollection
 	End Sub
 
 	' Create a new DataReader for this list
-	Public Function CreateReader() As MMS.Utilities.MxBusinessObjectDataReader(Of EntityRemittance)
-		Return New MMS.Utilities.MxBusinessObjectDataReader(Of EntityRemittance)(Me, EntityRemittance.ReaderPropertyInformation)
+	Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of EntityRemittance)
+		Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of EntityRemittance)(Me, EntityRemittance.ReaderPropertyInformation)
 	End Function
 
 	#End Region

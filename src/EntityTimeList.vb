@@ -1,5 +1,5 @@
 Imports Brinofen.Common.Domain
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 <Serializable()> _
 Public Class EntityTimeList

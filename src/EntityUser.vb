@@ -1,6 +1,6 @@
 Imports System.Collections.Generic
 Imports System.Reflection
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 #Region " EntityUser Class "
 

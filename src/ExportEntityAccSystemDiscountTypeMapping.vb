@@ -1,4 +1,4 @@
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 ''' <summary>
 ''' Maps one discount type to ledger accounts for one export entity and accounting system. A field
@@ -340,8 +340,8 @@ Public Class ExportEntityAccSystemDiscountTypeMappingList
         Return New List(Of Brinofen.Common.Domain.EntityBase)(ToArray())
     End Function
 
-    Public Function CreateReader() As MMS.Utilities.MxBusinessObjectDataReader(Of ExportEntityAccSystemDiscountTypeMapping)
-        Return New MMS.Utilities.MxBusinessObjectDataReader(Of ExportEntityAccSystemDiscountTypeMapping)(Me, ExportEntityAccSystemDiscountTypeMapping.ReaderPropertyInformation())
+    Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of ExportEntityAccSystemDiscountTypeMapping)
+        Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of ExportEntityAccSystemDiscountTypeMapping)(Me, ExportEntityAccSystemDiscountTypeMapping.ReaderPropertyInformation())
     End Function
     ''' <summary>
     ''' Unlike ToBaseList, each record is duplicated through the copy constructor, so edits to the

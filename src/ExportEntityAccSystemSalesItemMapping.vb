@@ -3,7 +3,7 @@ Imports System.Xml.Serialization
 Imports Mx.Common
 Imports Mx.Common.Data
 Imports Mx.Common.Domain
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 #Region "ExportEntityAccSystemSalesItemMapping"
 

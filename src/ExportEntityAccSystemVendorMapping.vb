@@ -1,6 +1,6 @@
 Imports System.Xml.Serialization
 Imports System.ComponentModel
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 #Region "ExportEntityAccSystemVendorMapping"
 ''' <summary>

@@ -38,8 +38,8 @@ Public Class FeeApplyObjectControlInfoList
 	End Function
 
 	' Create a new DataReader for this list
-	Public Function CreateReader() As MMS.Utilities.MxBusinessObjectDataReader(Of FeeApplyObjectControlInfo)
-		Return New MMS.Utilities.MxBusinessObjectDataReader(Of FeeApplyObjectControlInfo)(Me, FeeApplyObjectControlInfo.PropertyInformation)
+	Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of FeeApplyObjectControlInfo)
+		Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of FeeApplyObjectControlInfo)(Me, FeeApplyObjectControlInfo.PropertyInformation)
 	End Function
 
 End Class

@@ -37,8 +37,8 @@ Public Class FeeApplyObjectList
 	End Function
 
 	' Create a new DataReader for this list
-	Public Function CreateReader() As MMS.Utilities.MxBusinessObjectDataReader(Of FeeApplyObject)
-		Return New MMS.Utilities.MxBusinessObjectDataReader(Of FeeApplyObject)(Me, FeeApplyObject.PropertyInformation)
+	Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of FeeApplyObject)
+		Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of FeeApplyObject)(Me, FeeApplyObject.PropertyInformation)
 	End Function
 
 End Class

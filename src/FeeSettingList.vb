@@ -41,8 +41,8 @@ Public Class FeeSettingList
 	End Function
 
 	' Create a new DataReader for this list
-	Public Function CreateReader() As MMS.Utilities.MxBusinessObjectDataReader(Of FeeSetting)
-		Return New MMS.Utilities.MxBusinessObjectDataReader(Of FeeSetting)(Me, FeeSetting.ReaderPropertyInformation)
+	Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of FeeSetting)
+		Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of FeeSetting)(Me, FeeSetting.ReaderPropertyInformation)
 	End Function
 
 End Class

@@ -37,8 +37,8 @@ Public Class FeeTierList
 	End Function
 
 	' Create a new DataReader for this list
-	Public Function CreateReader() As MMS.Utilities.MxBusinessObjectDataReader(Of FeeTier)
-		Return New MMS.Utilities.MxBusinessObjectDataReader(Of FeeTier)(Me, FeeTier.PropertyInformation)
+	Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of FeeTier)
+		Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of FeeTier)(Me, FeeTier.PropertyInformation)
 	End Function
 
 End Class

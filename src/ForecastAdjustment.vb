@@ -175,38 +175,38 @@
     ''' rows from one reader must pass False.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-        _forecastAdjustmentId = MMS.Utilities.MxDataUtility.TryGetValueFromReader(Of Long)(reader, "ForecastAdjustmentId", Long.MinValue)
-        _forecastEntryId = MMS.Utilities.MxDataUtility.TryGetValueFromReader(Of Long)(reader, "ForecastEntryId", Long.MinValue)
+        _forecastAdjustmentId = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of Long)(reader, "ForecastAdjustmentId", Long.MinValue)
+        _forecastEntryId = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of Long)(reader, "ForecastEntryId", Long.MinValue)
         ' Name falls back to Nothing here, but to String.Empty in the dictionary constructor
         ' and in Empty. Code that tests for a missing name has to handle both.
-        _name = MMS.Utilities.MxDataUtility.TryGetValueFromReader(Of String)(reader, "Name", Nothing)
-        _dateStart = MMS.Utilities.MxDataUtility.TryGetValueFromReader(Of DateTime)(reader, "DateStart", MMS.Utilities.MxConstants.DATETIME_NULL)
-        _dateEnd = MMS.Utilities.MxDataUtility.TryGetValueFromReader(Of DateTime)(reader, "DateEnd", MMS.Utilities.MxConstants.DATETIME_NULL)
-        _position = MMS.Utilities.MxDataUtility.TryGetValueFromReader(Of Short)(reader, "Position", 0)
-        _amountScale = MMS.Utilities.MxDataUtility.TryGetValueFromReader(Of Double)(reader, "AmountScale", 1)
-        _amountFixed = MMS.Utilities.MxDataUtility.TryGetValueFromReader(Of Decimal)(reader, "AmountFixed", 0)
-        _countScale = MMS.Utilities.MxDataUtility.TryGetValueFromReader(Of Double)(reader, "CountScale", 1)
-        _countFixed = MMS.Utilities.MxDataUtility.TryGetValueFromReader(Of Integer)(reader, "CountFixed", 0)
+        _name = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of String)(reader, "Name", Nothing)
+        _dateStart = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of DateTime)(reader, "DateStart", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
+        _dateEnd = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of DateTime)(reader, "DateEnd", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
+        _position = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of Short)(reader, "Position", 0)
+        _amountScale = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of Double)(reader, "AmountScale", 1)
+        _amountFixed = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of Decimal)(reader, "AmountFixed", 0)
+        _countScale = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of Double)(reader, "CountScale", 1)
+        _countFixed = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of Integer)(reader, "CountFixed", 0)
         ' This id is an Integer with an Int32.MinValue sentinel, unlike the two Long ids
         ' above.
-        _forecastActionItemId = MMS.Utilities.MxDataUtility.TryGetValueFromReader(Of Integer)(reader, "ForecastActionItemId", Int32.MinValue)
+        _forecastActionItemId = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of Integer)(reader, "ForecastActionItemId", Int32.MinValue)
         If closeAfterRead Then reader.Close()
     End Sub
     ''' <summary>
     ''' Same defaults as the reader constructor, except for Name. The dictionary is only read.
     ''' </summary>
     Public Sub New(ByVal dictionary As IDictionary)
-        _forecastAdjustmentId = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Long)(dictionary, "ForecastAdjustmentId", Long.MinValue)
-        _forecastEntryId = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Long)(dictionary, "ForecastEntryId", Long.MinValue)
-        _name = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(Of String)(dictionary, "Name", String.Empty)
-        _dateStart = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(Of DateTime)(dictionary, "DateStart", MMS.Utilities.MxConstants.DATETIME_NULL)
-        _dateEnd = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(Of DateTime)(dictionary, "DateEnd", MMS.Utilities.MxConstants.DATETIME_NULL)
-        _position = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Short)(dictionary, "Position", 0)
-        _amountScale = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Double)(dictionary, "AmountScale", 1)
-        _amountFixed = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Decimal)(dictionary, "AmountFixed", 0)
-        _countScale = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Double)(dictionary, "CountScale", 1)
-        _countFixed = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Integer)(dictionary, "CountFixed", 0)
-        _forecastActionItemId = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Integer)(dictionary, "ForecastActionItemId", Int32.MinValue)
+        _forecastAdjustmentId = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Long)(dictionary, "ForecastAdjustmentId", Long.MinValue)
+        _forecastEntryId = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Long)(dictionary, "ForecastEntryId", Long.MinValue)
+        _name = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(Of String)(dictionary, "Name", String.Empty)
+        _dateStart = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(Of DateTime)(dictionary, "DateStart", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
+        _dateEnd = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(Of DateTime)(dictionary, "DateEnd", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
+        _position = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Short)(dictionary, "Position", 0)
+        _amountScale = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Double)(dictionary, "AmountScale", 1)
+        _amountFixed = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Decimal)(dictionary, "AmountFixed", 0)
+        _countScale = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Double)(dictionary, "CountScale", 1)
+        _countFixed = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Integer)(dictionary, "CountFixed", 0)
+        _forecastActionItemId = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Integer)(dictionary, "ForecastActionItemId", Int32.MinValue)
     End Sub
     ''' <summary>
     ''' Copies through the property setters, so the new object builds its own Items rather than
@@ -279,8 +279,8 @@
                     .ForecastAdjustmentId = Long.MinValue
                     .ForecastEntryId = Long.MinValue
                     .Name = String.Empty
-                    .DateStart = MMS.Utilities.MxConstants.DATETIME_NULL
-                    .DateEnd = MMS.Utilities.MxConstants.DATETIME_NULL
+                    .DateStart = RENVATEC.Utilities.MxConstants.DATETIME_NULL
+                    .DateEnd = RENVATEC.Utilities.MxConstants.DATETIME_NULL
                     .Position = 0
                     .AmountScale = 1
                     .AmountFixed = 0

@@ -181,28 +181,28 @@
     ''' closeAfterRead at its default of True, the reader is closed after this one row.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-        _forecastAdjustmentTypePeriodID = MMS.Utilities.MxDataUtility.TryGetValueFromReader(Of Int32)(reader, "ForecastAdjustmentTypePeriodID", Int32.MinValue)
-        _forecastAdjustmentTypeID = MMS.Utilities.MxDataUtility.TryGetValueFromReader(Of Int32)(reader, "ForecastAdjustmentTypeID", Int32.MinValue)
-        _minuteStart = MMS.Utilities.MxDataUtility.TryGetValueFromReader(Of Int32)(reader, "MinuteStart", 0)
-        _minuteEnd = MMS.Utilities.MxDataUtility.TryGetValueFromReader(Of Int32)(reader, "MinuteEnd", 1440)
-        _amountScale = MMS.Utilities.MxDataUtility.TryGetValueFromReader(Of Double)(reader, "AmountScale", 1)
-        _amountFixed = MMS.Utilities.MxDataUtility.TryGetValueFromReader(Of Decimal)(reader, "AmountFixed", 0)
-        _countScale = MMS.Utilities.MxDataUtility.TryGetValueFromReader(Of Double)(reader, "CountScale", 1)
-        _countFixed = MMS.Utilities.MxDataUtility.TryGetValueFromReader(Of Int32)(reader, "CountFixed", 0)
+        _forecastAdjustmentTypePeriodID = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of Int32)(reader, "ForecastAdjustmentTypePeriodID", Int32.MinValue)
+        _forecastAdjustmentTypeID = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of Int32)(reader, "ForecastAdjustmentTypeID", Int32.MinValue)
+        _minuteStart = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of Int32)(reader, "MinuteStart", 0)
+        _minuteEnd = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of Int32)(reader, "MinuteEnd", 1440)
+        _amountScale = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of Double)(reader, "AmountScale", 1)
+        _amountFixed = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of Decimal)(reader, "AmountFixed", 0)
+        _countScale = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of Double)(reader, "CountScale", 1)
+        _countFixed = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of Int32)(reader, "CountFixed", 0)
         If closeAfterRead Then reader.Close()
     End Sub
     ''' <summary>
     ''' Same defaults as the reader constructor. The dictionary is only read.
     ''' </summary>
     Public Sub New(ByVal dictionary As IDictionary)
-        _forecastAdjustmentTypePeriodID = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Int32)(dictionary, "ForecastAdjustmentTypePeriodID", Int32.MinValue)
-        _forecastAdjustmentTypeID = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Int32)(dictionary, "ForecastAdjustmentTypeID", Int32.MinValue)
-        _minuteStart = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Int32)(dictionary, "MinuteStart", 0)
-        _minuteEnd = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Int32)(dictionary, "MinuteEnd", 1440)
-        _amountScale = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Double)(dictionary, "AmountScale", 1)
-        _amountFixed = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Decimal)(dictionary, "AmountFixed", 0)
-        _countScale = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Double)(dictionary, "CountScale", 1)
-        _countFixed = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Int32)(dictionary, "CountFixed", 0)
+        _forecastAdjustmentTypePeriodID = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Int32)(dictionary, "ForecastAdjustmentTypePeriodID", Int32.MinValue)
+        _forecastAdjustmentTypeID = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Int32)(dictionary, "ForecastAdjustmentTypeID", Int32.MinValue)
+        _minuteStart = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Int32)(dictionary, "MinuteStart", 0)
+        _minuteEnd = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Int32)(dictionary, "MinuteEnd", 1440)
+        _amountScale = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Double)(dictionary, "AmountScale", 1)
+        _amountFixed = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Decimal)(dictionary, "AmountFixed", 0)
+        _countScale = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Double)(dictionary, "CountScale", 1)
+        _countFixed = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Int32)(dictionary, "CountFixed", 0)
     End Sub
     ''' <summary>
     ''' Copies through the setters, so the copy does not share the Items of source. A source of

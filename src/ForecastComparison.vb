@@ -1,4 +1,4 @@
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 ''' <summary>
 ''' Compares actual sales against projected, adjusted and planned figures for one date and interval.

@@ -1,6 +1,6 @@
 Imports System
 Imports System.Data
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 ''' <summary>
 ''' List of comparisons keyed in practice by weekday and HH:mm interval rather than by full date.

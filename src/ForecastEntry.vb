@@ -1,6 +1,6 @@
 Imports System.Collections.Generic
 Imports System.Data
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 
 ''' <summary>

@@ -182,17 +182,17 @@ Public Class ForecastIntroduce
     ''' reading.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-        _forecastIntroduceId = MMS.Utilities.MxDataUtility.TryGetValueFromReader(reader, "ForecastIntroduceId", Long.MinValue)
-        _forecastEntryId = MMS.Utilities.MxDataUtility.TryGetValueFromReader(reader, "ForecastEntryId", Long.MinValue)
-        _salesItemId = MMS.Utilities.MxDataUtility.TryGetValueFromReader(reader, "SalesItemId", Long.MinValue)
-        _copySalesItemId = MMS.Utilities.MxDataUtility.TryGetValueFromReader(reader, "CopySalesItemId", Long.MinValue)
-        _copyDateStart = MMS.Utilities.MxDataUtility.TryGetValueFromReader(reader, "CopyDateStart", MMS.Utilities.MxConstants.DATETIME_NULL)
-        _copyDateEnd = MMS.Utilities.MxDataUtility.TryGetValueFromReader(reader, "CopyDateEnd", MMS.Utilities.MxConstants.DATETIME_NULL)
-        _introduceDateStart = MMS.Utilities.MxDataUtility.TryGetValueFromReader(reader, "IntroduceDateStart", MMS.Utilities.MxConstants.DATETIME_NULL)
-        _introduceDateEnd = MMS.Utilities.MxDataUtility.TryGetValueFromReader(reader, "IntroduceDateEnd", MMS.Utilities.MxConstants.DATETIME_NULL)
-        _scale = MMS.Utilities.MxDataUtility.TryGetValueFromReader(Of Double)(reader, "Scale", 100)
-        _salesItemCode = MMS.Utilities.MxDataUtility.TryGetValueFromReader(Of String)(reader, "SalesItemCode", Nothing)
-        _copySalesItemCode = MMS.Utilities.MxDataUtility.TryGetValueFromReader(Of String)(reader, "CopySalesItemCode", Nothing)
+        _forecastIntroduceId = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(reader, "ForecastIntroduceId", Long.MinValue)
+        _forecastEntryId = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(reader, "ForecastEntryId", Long.MinValue)
+        _salesItemId = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(reader, "SalesItemId", Long.MinValue)
+        _copySalesItemId = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(reader, "CopySalesItemId", Long.MinValue)
+        _copyDateStart = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(reader, "CopyDateStart", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
+        _copyDateEnd = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(reader, "CopyDateEnd", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
+        _introduceDateStart = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(reader, "IntroduceDateStart", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
+        _introduceDateEnd = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(reader, "IntroduceDateEnd", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
+        _scale = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of Double)(reader, "Scale", 100)
+        _salesItemCode = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of String)(reader, "SalesItemCode", Nothing)
+        _copySalesItemCode = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of String)(reader, "CopySalesItemCode", Nothing)
         If closeAfterRead Then reader.Close()
     End Sub
 
@@ -201,17 +201,17 @@ Public Class ForecastIntroduce
     ''' compares against one of them will treat the two sources differently.
     ''' </summary>
     Public Sub New(ByVal dictionary As IDictionary)
-        _forecastIntroduceId = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "ForecastIntroduceId", Long.MinValue)
-        _forecastEntryId = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "ForecastEntryId", Long.MinValue)
-        _salesItemId = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "SalesItemId", Long.MinValue)
-        _copySalesItemId = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "CopySalesItemId", Long.MinValue)
-        _copyDateStart = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "CopyDateStart", MMS.Utilities.MxConstants.DATETIME_NULL)
-        _copyDateEnd = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "CopyDateEnd", MMS.Utilities.MxConstants.DATETIME_NULL)
-        _introduceDateStart = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "IntroduceDateStart", MMS.Utilities.MxConstants.DATETIME_NULL)
-        _introduceDateEnd = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "IntroduceDateEnd", MMS.Utilities.MxConstants.DATETIME_NULL)
-        _scale = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Double)(dictionary, "Scale", 100)
-        _salesItemCode = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "SalesItemCode", String.Empty)
-        _copySalesItemCode = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "CopySalesItemCode", String.Empty)
+        _forecastIntroduceId = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "ForecastIntroduceId", Long.MinValue)
+        _forecastEntryId = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "ForecastEntryId", Long.MinValue)
+        _salesItemId = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "SalesItemId", Long.MinValue)
+        _copySalesItemId = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "CopySalesItemId", Long.MinValue)
+        _copyDateStart = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "CopyDateStart", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
+        _copyDateEnd = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "CopyDateEnd", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
+        _introduceDateStart = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "IntroduceDateStart", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
+        _introduceDateEnd = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "IntroduceDateEnd", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
+        _scale = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Double)(dictionary, "Scale", 100)
+        _salesItemCode = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "SalesItemCode", String.Empty)
+        _copySalesItemCode = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "CopySalesItemCode", String.Empty)
     End Sub
 
     ''' <summary>
@@ -279,10 +279,10 @@ Public Class ForecastIntroduce
                     .ForecastEntryId = Long.MinValue
                     .SalesItemId = Long.MinValue
                     .CopySalesItemId = Long.MinValue
-                    .CopyDateStart = MMS.Utilities.MxConstants.DATETIME_NULL
-                    .CopyDateEnd = MMS.Utilities.MxConstants.DATETIME_NULL
-                    .IntroduceDateStart = MMS.Utilities.MxConstants.DATETIME_NULL
-                    .IntroduceDateEnd = MMS.Utilities.MxConstants.DATETIME_NULL
+                    .CopyDateStart = RENVATEC.Utilities.MxConstants.DATETIME_NULL
+                    .CopyDateEnd = RENVATEC.Utilities.MxConstants.DATETIME_NULL
+                    .IntroduceDateStart = RENVATEC.Utilities.MxConstants.DATETIME_NULL
+                    .IntroduceDateEnd = RENVATEC.Utilities.MxConstants.DATETIME_NULL
                     .Scale = 100
                     .SalesItemCode = String.Empty
                     .CopySalesItemCode = String.Empty
@@ -301,8 +301,8 @@ Public Class ForecastIntroduce
     ''' Names must match public properties exactly, or GetProperty returns Nothing. ScaleChange is
     ''' left out because it is not persisted.
     ''' </summary>
-    Public Shared Function PropertyInformation() As MMS.Utilities.PropertyInfoCollection
-        Dim infoList As New MMS.Utilities.PropertyInfoCollection
+    Public Shared Function PropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
+        Dim infoList As New RENVATEC.Utilities.PropertyInfoCollection
         Dim objType As Type = GetType(ForecastIntroduce)
         infoList.Add(objType.GetProperty("ForecastIntroduceId"))
         infoList.Add(objType.GetProperty("ForecastEntryId"))
@@ -318,7 +318,7 @@ Public Class ForecastIntroduce
         Return infoList
     End Function
 
-    Public Shared Overloads Function ReaderPropertyInformation() As MMS.Utilities.PropertyInfoCollection
+    Public Shared Overloads Function ReaderPropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
         Return PropertyInformation()
     End Function
 

@@ -1,7 +1,7 @@
 #Region " Imports "
 Imports System.Collections.Generic
 Imports System.Data
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 #End Region
 
 

@@ -1,9 +1,9 @@
 Imports System.Text
-Imports MMS.Utilities
-Imports MMS.Utilities.EntityHelper
-Imports MMS.Utilities.StringHelper
+Imports RENVATEC.Utilities
+Imports RENVATEC.Utilities.EntityHelper
+Imports RENVATEC.Utilities.StringHelper
 Imports Brinofen.Common.Data
-Imports MMS.Utilities.DateHelper
+Imports RENVATEC.Utilities.DateHelper
 
 ''' <summary>
 ''' Import record for one form row, keyed by store number, date and extra key, with the row's XML

@@ -2,7 +2,7 @@
 
 Imports System.Collections.Generic
 Imports System.Data
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 #End Region
 

@@ -1,8 +1,8 @@
-Imports MMS.Utilities
-Imports MMS.Utilities.EntityHelper
-Imports MMS.Utilities.StringHelper
+Imports RENVATEC.Utilities
+Imports RENVATEC.Utilities.EntityHelper
+Imports RENVATEC.Utilities.StringHelper
 Imports Brinofen.Common.Data
-Imports MMS.Utilities.DateHelper
+Imports RENVATEC.Utilities.DateHelper
 
 ''' <summary>
 ''' Import record for one gift card order line. It has no store entity and no built-in checks, so

@@ -3,7 +3,7 @@ Imports System.Reflection
 Imports System.Text
 Imports Brinofen.Common.Data
 Imports Brinofen.Common.Domain
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 ' <summary>
 ' This class is a generated business object.  It is used for the InventoryItemMasterImport table.

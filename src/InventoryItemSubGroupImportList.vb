@@ -1,6 +1,6 @@
 Imports Brinofen.Common.Domain
 Imports System.Data
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 ''' <summary>
 ''' Typed list of inventory item subgroup import rows, filled from a data reader.

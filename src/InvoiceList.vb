@@ -2,7 +2,7 @@ Imports System
 Imports System.Collections.Generic
 Imports System.Data
 Imports System.Xml.Serialization
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Imports Brinofen.Common.Domain
 
 ''' <summary>

@@ -1614,13 +1614,13 @@ Public Class Item
         ' Dates loaded without a value hold DATETIME_NULL. Dates the parameterless or import
         ' constructor never assigns hold Date's default instead.
         _lastSalesDate = _
-            DataHelper.TryGetValueFromRow(row, "LastSalesDate", MMS.Utilities.MxConstants.DATETIME_NULL)
+            DataHelper.TryGetValueFromRow(row, "LastSalesDate", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
         _lastSalesReturnDate = _
-            DataHelper.TryGetValueFromRow(row, "LastSalesReturnDate", MMS.Utilities.MxConstants.DATETIME_NULL)
+            DataHelper.TryGetValueFromRow(row, "LastSalesReturnDate", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
         _lastPurcahseDate = _
-            DataHelper.TryGetValueFromRow(row, "LastPurcahseDate", MMS.Utilities.MxConstants.DATETIME_NULL)
+            DataHelper.TryGetValueFromRow(row, "LastPurcahseDate", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
         _lastPurchaseRetrunDate = _
-            DataHelper.TryGetValueFromRow(row, "LastPurchaseRetrunDate", MMS.Utilities.MxConstants.DATETIME_NULL)
+            DataHelper.TryGetValueFromRow(row, "LastPurchaseRetrunDate", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
         _lastVendor = _
             DataHelper.TryGetValueFromRow(row, "LastVendor", CType(Nothing, String))
         _manufacturerID = _
@@ -1648,7 +1648,7 @@ Public Class Item
         _includeInYield = _
             DataHelper.TryGetValueFromRow(row, "IncludeInYield", Int32.MinValue)
         _lastPriceChange = _
-            DataHelper.TryGetValueFromRow(row, "LastPriceChange", MMS.Utilities.MxConstants.DATETIME_NULL)
+            DataHelper.TryGetValueFromRow(row, "LastPriceChange", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
         _lastPriceChangeUpdatedBy = _
             DataHelper.TryGetValueFromRow(row, "LastPriceChangeUpdatedBy", CType(Nothing, String))
         _countType = _
@@ -1797,13 +1797,13 @@ Public Class Item
         _lastCost = _
             DataHelper.TryGetValueFromReader(reader, "LastCost", Decimal.MinValue)
         _lastSalesDate = _
-            DataHelper.TryGetValueFromReader(reader, "LastSalesDate", MMS.Utilities.MxConstants.DATETIME_NULL)
+            DataHelper.TryGetValueFromReader(reader, "LastSalesDate", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
         _lastSalesReturnDate = _
-            DataHelper.TryGetValueFromReader(reader, "LastSalesReturnDate", MMS.Utilities.MxConstants.DATETIME_NULL)
+            DataHelper.TryGetValueFromReader(reader, "LastSalesReturnDate", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
         _lastPurcahseDate = _
-            DataHelper.TryGetValueFromReader(reader, "LastPurcahseDate", MMS.Utilities.MxConstants.DATETIME_NULL)
+            DataHelper.TryGetValueFromReader(reader, "LastPurcahseDate", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
         _lastPurchaseRetrunDate = _
-            DataHelper.TryGetValueFromReader(reader, "LastPurchaseRetrunDate", MMS.Utilities.MxConstants.DATETIME_NULL)
+            DataHelper.TryGetValueFromReader(reader, "LastPurchaseRetrunDate", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
         _lastVendor = _
             DataHelper.TryGetValueFromReader(reader, "LastVendor", CType(Nothing, String))
         _manufacturerID = _
@@ -1831,7 +1831,7 @@ Public Class Item
         _includeInYield = _
             DataHelper.TryGetValueFromReader(reader, "IncludeInYield", Int32.MinValue)
         _lastPriceChange = _
-            DataHelper.TryGetValueFromReader(reader, "LastPriceChange", MMS.Utilities.MxConstants.DATETIME_NULL)
+            DataHelper.TryGetValueFromReader(reader, "LastPriceChange", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
         _lastPriceChangeUpdatedBy = _
             DataHelper.TryGetValueFromReader(reader, "LastPriceChangeUpdatedBy", CType(Nothing, String))
         _countType = _
@@ -1972,13 +1972,13 @@ Public Class Item
         _lastCost = _
             DataHelper.TryGetValueFromDictionary(dictionary, "LastCost", Decimal.MinValue)
         _lastSalesDate = _
-            DataHelper.TryGetValueFromDictionary(dictionary, "LastSalesDate", MMS.Utilities.MxConstants.DATETIME_NULL)
+            DataHelper.TryGetValueFromDictionary(dictionary, "LastSalesDate", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
         _lastSalesReturnDate = _
-            DataHelper.TryGetValueFromDictionary(dictionary, "LastSalesReturnDate", MMS.Utilities.MxConstants.DATETIME_NULL)
+            DataHelper.TryGetValueFromDictionary(dictionary, "LastSalesReturnDate", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
         _lastPurcahseDate = _
-            DataHelper.TryGetValueFromDictionary(dictionary, "LastPurcahseDate", MMS.Utilities.MxConstants.DATETIME_NULL)
+            DataHelper.TryGetValueFromDictionary(dictionary, "LastPurcahseDate", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
         _lastPurchaseRetrunDate = _
-            DataHelper.TryGetValueFromDictionary(dictionary, "LastPurchaseRetrunDate", MMS.Utilities.MxConstants.DATETIME_NULL)
+            DataHelper.TryGetValueFromDictionary(dictionary, "LastPurchaseRetrunDate", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
         _lastVendor = _
             DataHelper.TryGetValueFromDictionary(dictionary, "LastVendor", String.Empty)
         _manufacturerID = _
@@ -2006,7 +2006,7 @@ Public Class Item
         _includeInYield = _
             DataHelper.TryGetValueFromDictionary(dictionary, "IncludeInYield", Int32.MinValue)
         _lastPriceChange = _
-            DataHelper.TryGetValueFromDictionary(dictionary, "LastPriceChange", MMS.Utilities.MxConstants.DATETIME_NULL)
+            DataHelper.TryGetValueFromDictionary(dictionary, "LastPriceChange", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
         _lastPriceChangeUpdatedBy = _
             DataHelper.TryGetValueFromDictionary(dictionary, "LastPriceChangeUpdatedBy", String.Empty)
         _countType = _
@@ -2320,10 +2320,10 @@ Public Class Item
                     .TrackSalesFlag = Int32.MinValue
                     .AverageCost = Decimal.MinValue
                     .LastCost = Decimal.MinValue
-                    .LastSalesDate = MMS.Utilities.MxConstants.DATETIME_NULL
-                    .LastSalesReturnDate = MMS.Utilities.MxConstants.DATETIME_NULL
-                    .LastPurcahseDate = MMS.Utilities.MxConstants.DATETIME_NULL
-                    .LastPurchaseRetrunDate = MMS.Utilities.MxConstants.DATETIME_NULL
+                    .LastSalesDate = RENVATEC.Utilities.MxConstants.DATETIME_NULL
+                    .LastSalesReturnDate = RENVATEC.Utilities.MxConstants.DATETIME_NULL
+                    .LastPurcahseDate = RENVATEC.Utilities.MxConstants.DATETIME_NULL
+                    .LastPurchaseRetrunDate = RENVATEC.Utilities.MxConstants.DATETIME_NULL
                     .LastVendor = String.Empty
                     .ManufacturerID = Int64.MinValue
                     .EasyOrderFlag = Int32.MinValue
@@ -2337,7 +2337,7 @@ Public Class Item
                     .StocktakeGroupID = Int64.MinValue
                     .YieldClassID = Int64.MinValue
                     .IncludeInYield = Int32.MinValue
-                    .LastPriceChange = MMS.Utilities.MxConstants.DATETIME_NULL
+                    .LastPriceChange = RENVATEC.Utilities.MxConstants.DATETIME_NULL
                     .LastPriceChangeUpdatedBy = String.Empty
                     .CountType = Int64.MinValue
                     .OtherID = String.Empty
@@ -2379,8 +2379,8 @@ Public Class Item
     ''' Builds a new collection by reflection on every call, in the same order as the fields in
     ''' the constructors and Items.
     ''' </summary>
-    Public Shared Function PropertyInformation() As MMS.Utilities.PropertyInfoCollection
-        Dim _info As New MMS.Utilities.PropertyInfoCollection
+    Public Shared Function PropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
+        Dim _info As New RENVATEC.Utilities.PropertyInfoCollection
         With GetType(Item)
 
             ' Type.GetProperty returns Nothing for a name with no matching public property. A
@@ -2474,7 +2474,7 @@ Public Class Item
     ''' The reader constructor uses the property names as column names, so the same list serves
     ''' for readers.
     ''' </summary>
-    Public Shared Function ReaderPropertyInformation() As MMS.Utilities.PropertyInfoCollection
+    Public Shared Function ReaderPropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
         Return Item.PropertyInformation()
     End Function
 

@@ -2,7 +2,7 @@ Imports System
 Imports System.Collections.Generic
 Imports System.Xml.Serialization
 
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Imports Brinofen.Common.Collections
 Imports Brinofen.Common.DataAccess
 Imports Brinofen.Common.Domain

@@ -1,5 +1,5 @@
 Imports System
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Imports System.Collections.Generic
 Imports Brinofen.Common.Security
 

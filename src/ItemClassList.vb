@@ -1,6 +1,6 @@
 Imports System.Collections
 Imports System.Collections.Generic
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 <Serializable()>
 Public Class ItemClassList

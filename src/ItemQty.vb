@@ -1,5 +1,5 @@
 Imports Brinofen.Common.Data
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Imports Brinofen.Common.Interfaces
 Imports Brinofen.BusinessObjects.BusinessLogic
 
@@ -109,11 +109,11 @@ Public Class ItemQty
 		_fInTransferOut_qty = DataHelper.TryGetValueFromReader(Of Double)(reader, "fInTransferOut_qty", Double.MinValue)
 		_fInTransferIn_qty = DataHelper.TryGetValueFromReader(Of Double)(reader, "fInTransferIn_qty", Double.MinValue)
 		_fAvailable_qty = DataHelper.TryGetValueFromReader(Of Double)(reader, "fAvailable_qty", Double.MinValue)
-		_iLastPhysInv_dt = DataHelper.TryGetValueFromReader(Of Date)(reader, "iLastPhysInv_dt", MMS.Utilities.MxConstants.DATETIME_NULL)
+		_iLastPhysInv_dt = DataHelper.TryGetValueFromReader(Of Date)(reader, "iLastPhysInv_dt", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
 		_mOrderCost_amt = DataHelper.TryGetValueFromReader(Of Decimal)(reader, "mOrderCost_amt", Decimal.MinValue)
 		_mCarryCost_amt = DataHelper.TryGetValueFromReader(Of Decimal)(reader, "mCarryCost_amt", Decimal.MinValue)
 		_sComment = DataHelper.TryGetValueFromReader(Of String)(reader, "sComment", Nothing)
-		_dtLastUpdate_dt = DataHelper.TryGetValueFromReader(Of Date)(reader, "dtLastUpdate_dt", MMS.Utilities.MxConstants.DATETIME_NULL)
+		_dtLastUpdate_dt = DataHelper.TryGetValueFromReader(Of Date)(reader, "dtLastUpdate_dt", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
 		_sLastUpdate_id = DataHelper.TryGetValueFromReader(Of String)(reader, "sLastUpdate_id", Nothing)
 		_inventoryUnit = DataHelper.TryGetValueFromReader(Of String)(reader, "InventoryUnit", Nothing)
 		_purchaseUnit = DataHelper.TryGetValueFromReader(Of String)(reader, "PurchaseUnit", Nothing)
@@ -142,11 +142,11 @@ Public Class ItemQty
 		_fInTransferOut_qty = DataHelper.TryGetValueFromDictionary(Of Double)(dictionary, "fInTransferOut_qty", Double.MinValue)
 		_fInTransferIn_qty = DataHelper.TryGetValueFromDictionary(Of Double)(dictionary, "fInTransferIn_qty", Double.MinValue)
 		_fAvailable_qty = DataHelper.TryGetValueFromDictionary(Of Double)(dictionary, "fAvailable_qty", Double.MinValue)
-		_iLastPhysInv_dt = DataHelper.TryGetValueFromDictionary(Of Date)(dictionary, "iLastPhysInv_dt", MMS.Utilities.MxConstants.DATETIME_NULL)
+		_iLastPhysInv_dt = DataHelper.TryGetValueFromDictionary(Of Date)(dictionary, "iLastPhysInv_dt", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
 		_mOrderCost_amt = DataHelper.TryGetValueFromDictionary(Of Decimal)(dictionary, "mOrderCost_amt", Decimal.MinValue)
 		_mCarryCost_amt = DataHelper.TryGetValueFromDictionary(Of Decimal)(dictionary, "mCarryCost_amt", Decimal.MinValue)
 		_sComment = DataHelper.TryGetValueFromDictionary(Of String)(dictionary, "sComment", String.Empty)
-		_dtLastUpdate_dt = DataHelper.TryGetValueFromDictionary(Of Date)(dictionary, "dtLastUpdate_dt", MMS.Utilities.MxConstants.DATETIME_NULL)
+		_dtLastUpdate_dt = DataHelper.TryGetValueFromDictionary(Of Date)(dictionary, "dtLastUpdate_dt", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
 		_sLastUpdate_id = DataHelper.TryGetValueFromDictionary(Of String)(dictionary, "sLastUpdate_id", String.Empty)
 		_inventoryUnit = DataHelper.TryGetValueFromDictionary(Of String)(dictionary, "InventoryUnit", String.Empty)
 		_purchaseUnit = DataHelper.TryGetValueFromDictionary(Of String)(dictionary, "PurchaseUnit", String.Empty)
@@ -266,11 +266,11 @@ Public Class ItemQty
 					.fInTransferOut_qty = Double.MinValue
 					.fInTransferIn_qty = Double.MinValue
 					.fAvailable_qty = Double.MinValue
-					.iLastPhysInv_dt = MMS.Utilities.MxConstants.DATETIME_NULL
+					.iLastPhysInv_dt = RENVATEC.Utilities.MxConstants.DATETIME_NULL
 					.mOrderCost_amt = Decimal.MinValue
 					.mCarryCost_amt = Decimal.MinValue
 					.sComment = String.Empty
-					.dtLastUpdate_dt = MMS.Utilities.MxConstants.DATETIME_NULL
+					.dtLastUpdate_dt = RENVATEC.Utilities.MxConstants.DATETIME_NULL
 					.sLastUpdate_id = String.Empty
 					.InventoryUnit = String.Empty
 					.PurchaseUnit = String.Empty

@@ -1,7 +1,7 @@
 Imports System.Collections.Generic
 Imports System.Data
 Imports System.Data.SqlClient
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Imports Brinofen.Common.Domain
 
 <Serializable()> _

@@ -1,6 +1,6 @@
 Imports System.ComponentModel
 Imports System.Text
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Imports Brinofen.Common.Domain
 
 ''' <summary>

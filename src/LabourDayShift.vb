@@ -10,7 +10,7 @@ Option Strict On
 Imports System.Collections.Generic
 Imports System.Xml.Serialization
 
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Imports Brinofen.Common.Domain
 
 #End Region

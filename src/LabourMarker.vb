@@ -1,6 +1,6 @@
 Option Explicit On 
 
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Imports System
 Imports System.Collections.Generic
 Imports System.Data

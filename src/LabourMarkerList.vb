@@ -2,7 +2,7 @@ Imports System.Collections.Generic
 Imports System.Data
 Imports System.Data.SqlClient
 Imports Brinofen.Common.Domain
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 <Serializable()> _
 Public Class LabourMarkerList
     Inherits List(Of LabourMarker)

@@ -1,7 +1,7 @@
 Option Explicit On 
 
 Imports System.Reflection
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Imports System
 Imports System.Collections.Generic
 Imports System.Data

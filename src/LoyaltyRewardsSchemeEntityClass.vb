@@ -1,7 +1,7 @@
 Imports System
 Imports System.Reflection
 Imports System.Data
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 ''' <summary>
 ''' Links a loyalty rewards scheme to an entity. It tracks its own edit state and persistence

@@ -1,6 +1,6 @@
 Imports System
 Imports System.Collections
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 ''' <summary>
 ''' Loyalty scheme quarter held as a list item. It carries its database id plus an in-memory Guid,

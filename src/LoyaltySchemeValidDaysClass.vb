@@ -1,6 +1,6 @@
 Imports System
 Imports System.Collections
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 ''' <summary>
 ''' Valid day and time window of a loyalty scheme, held as a list item. It carries its database id

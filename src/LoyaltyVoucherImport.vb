@@ -2,7 +2,7 @@ Imports System.Text
 Imports System.Xml.Serialization
 Imports System.Collections.Generic
 Imports Brinofen.Common.Data
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Imports Brinofen.Common.Domain
 
 ''' <summary>

@@ -4,7 +4,7 @@ Imports System.Collections.ObjectModel
 Imports System.Data
 Imports System.Data.SqlClient
 Imports Brinofen.Common.Domain
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 <Serializable()> _
 Public Class MenuStyleList

@@ -363,8 +363,8 @@ Public Class MobileOffsiteLocation
     ''' order. GetProperty returns Nothing for a name that does not exist, so these strings must
     ''' follow property renames.
     ''' </summary>
-    Public Shared Function PropertyInformation() As MMS.Utilities.PropertyInfoCollection
-        Dim mxPropertyInfoCollection As New MMS.Utilities.PropertyInfoCollection
+    Public Shared Function PropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
+        Dim mxPropertyInfoCollection As New RENVATEC.Utilities.PropertyInfoCollection
         Dim candidateType As Type = GetType(MobileOffsiteLocation)
         With mxPropertyInfoCollection
             .Add(candidateType.GetProperty("Id"))
@@ -386,7 +386,7 @@ Public Class MobileOffsiteLocation
     ''' <summary>
     ''' The data reader exposes exactly the properties listed by PropertyInformation.
     ''' </summary>
-    Public Shared Function ReaderPropertyInformation() As MMS.Utilities.PropertyInfoCollection
+    Public Shared Function ReaderPropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
         Return PropertyInformation()
     End Function
 

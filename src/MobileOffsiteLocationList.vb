@@ -52,8 +52,8 @@ Public Class MobileOffsiteLocationList
         Return New List(Of Brinofen.Common.Domain.EntityBase)(ToArray)
     End Function
 
-    Public Function CreateReader() As MMS.Utilities.MxBusinessObjectDataReader(Of MobileOffsiteLocation)
-        Return New MMS.Utilities.MxBusinessObjectDataReader(Of MobileOffsiteLocation)(Me, MobileOffsiteLocation.ReaderPropertyInformation)
+    Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of MobileOffsiteLocation)
+        Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of MobileOffsiteLocation)(Me, MobileOffsiteLocation.ReaderPropertyInformation)
     End Function
 
 #End Region

@@ -9,7 +9,7 @@ Option Strict On
 
 Imports System.Collections.Generic
 
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Imports Brinofen.Common.Domain
 
 #End Region

@@ -1,7 +1,7 @@
 Imports System
 Imports System.Data
 Imports System.Web.Profile
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 ''' <summary>
 ''' Represents a single period within a fiscal year.

@@ -1,7 +1,7 @@
 Imports System.Collections.Generic
 Imports System.ComponentModel
 Imports System.Xml.Serialization
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 #Region "NumberRange"
 ''' <summary>

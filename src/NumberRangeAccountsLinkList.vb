@@ -1,6 +1,6 @@
 Imports System.Collections.Generic
 Imports System.Xml.Serialization
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 #Region "NumberRangeAccountsLink"
 

@@ -42,8 +42,8 @@ Public Class OfflineCashManagementClientToServerList
 
 #Region "Reader Function"
 
-    Public Function CreateReader() As MMS.Utilities.MxBusinessObjectDataReader(Of OfflineCashManagementClientToServer)
-        Return New MMS.Utilities.MxBusinessObjectDataReader(Of OfflineCashManagementClientToServer)(Me, OfflineCashManagementClientToServer.ReaderPropertyInformation)
+    Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of OfflineCashManagementClientToServer)
+        Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of OfflineCashManagementClientToServer)(Me, OfflineCashManagementClientToServer.ReaderPropertyInformation)
     End Function
 
 #End Region

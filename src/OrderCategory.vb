@@ -1,6 +1,6 @@
 Imports System.Reflection
 Imports System.Collections.Generic
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 #Region " OrderCategory Class "
 

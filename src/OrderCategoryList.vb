@@ -40,8 +40,8 @@ Public Class OrderCategoryList
 	End Function
 
 	' Create a new DataReader for this list
-	Public Function CreateReader() As MMS.Utilities.MxBusinessObjectDataReader(Of OrderCategory)
-		Return New MMS.Utilities.MxBusinessObjectDataReader(Of OrderCategory)(Me, OrderCategory.ReaderPropertyInformation)
+	Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of OrderCategory)
+		Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of OrderCategory)(Me, OrderCategory.ReaderPropertyInformation)
 	End Function
 End Class
 

@@ -313,12 +313,12 @@ Public Class OrderConfirmationImport
     ''' Missing columns become Long.MinValue or Nothing, which Validate then reports as missing.
     ''' </summary>
     Public Sub New(ByVal row As DataRow)
-        _entityID = MMS.Utilities.MxDataUtility.TryGetValueFromRow(row, "EntityID", Long.MinValue)
-        _storeNumber = MMS.Utilities.MxDataUtility.TryGetValueFromRow(Of String)(row, "StoreNumber", Nothing)
-        _vendorName = MMS.Utilities.MxDataUtility.TryGetValueFromRow(Of String)(row, "VendorName", Nothing)
-        _vendorCode = MMS.Utilities.MxDataUtility.TryGetValueFromRow(Of String)(row, "VendorCode", Nothing)
-        _purchaseOrderNumber = MMS.Utilities.MxDataUtility.TryGetValueFromRow(row, "PurchaseOrderNumber", Long.MinValue)
-        _vendorID = MMS.Utilities.MxDataUtility.TryGetValueFromRow(row, "VendorID", Long.MinValue)
+        _entityID = RENVATEC.Utilities.MxDataUtility.TryGetValueFromRow(row, "EntityID", Long.MinValue)
+        _storeNumber = RENVATEC.Utilities.MxDataUtility.TryGetValueFromRow(Of String)(row, "StoreNumber", Nothing)
+        _vendorName = RENVATEC.Utilities.MxDataUtility.TryGetValueFromRow(Of String)(row, "VendorName", Nothing)
+        _vendorCode = RENVATEC.Utilities.MxDataUtility.TryGetValueFromRow(Of String)(row, "VendorCode", Nothing)
+        _purchaseOrderNumber = RENVATEC.Utilities.MxDataUtility.TryGetValueFromRow(row, "PurchaseOrderNumber", Long.MinValue)
+        _vendorID = RENVATEC.Utilities.MxDataUtility.TryGetValueFromRow(row, "VendorID", Long.MinValue)
     End Sub
 
     ''' <summary>
@@ -326,12 +326,12 @@ Public Class OrderConfirmationImport
     ''' same reader.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-        _entityID = MMS.Utilities.MxDataUtility.TryGetValueFromReader(reader, "EntityID", Long.MinValue)
-        _storeNumber = MMS.Utilities.MxDataUtility.TryGetValueFromReader(Of String)(reader, "StoreNumber", Nothing)
-        _vendorName = MMS.Utilities.MxDataUtility.TryGetValueFromReader(Of String)(reader, "VendorName", Nothing)
-        _vendorCode = MMS.Utilities.MxDataUtility.TryGetValueFromReader(Of String)(reader, "VendorCode", Nothing)
-        _purchaseOrderNumber = MMS.Utilities.MxDataUtility.TryGetValueFromReader(reader, "PurchaseOrderNumber", Long.MinValue)
-        _vendorID = MMS.Utilities.MxDataUtility.TryGetValueFromReader(reader, "VendorID", Long.MinValue)
+        _entityID = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(reader, "EntityID", Long.MinValue)
+        _storeNumber = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of String)(reader, "StoreNumber", Nothing)
+        _vendorName = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of String)(reader, "VendorName", Nothing)
+        _vendorCode = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of String)(reader, "VendorCode", Nothing)
+        _purchaseOrderNumber = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(reader, "PurchaseOrderNumber", Long.MinValue)
+        _vendorID = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(reader, "VendorID", Long.MinValue)
         If closeAfterRead Then reader.Close()
     End Sub
 
@@ -340,12 +340,12 @@ Public Class OrderConfirmationImport
     ''' constructors. Validate treats both as missing.
     ''' </summary>
     Public Sub New(ByVal dictionary As IDictionary)
-        _entityID = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "EntityID", Long.MinValue)
-        _storeNumber = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "StoreNumber", String.Empty)
-        _vendorName = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "VendorName", String.Empty)
-        _vendorCode = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "VendorCode", String.Empty)
-        _purchaseOrderNumber = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "PurchaseOrderNumber", Long.MinValue)
-        _vendorID = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "VendorID", Long.MinValue)
+        _entityID = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "EntityID", Long.MinValue)
+        _storeNumber = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "StoreNumber", String.Empty)
+        _vendorName = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "VendorName", String.Empty)
+        _vendorCode = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "VendorCode", String.Empty)
+        _purchaseOrderNumber = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "PurchaseOrderNumber", Long.MinValue)
+        _vendorID = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "VendorID", Long.MinValue)
     End Sub
 
     ''' <summary>
@@ -420,8 +420,8 @@ Public Class OrderConfirmationImport
     ''' Each name must match a public property exactly. GetProperty returns Nothing for a misspelled
     ''' name. The order here sets the column order for readers built from this list.
     ''' </summary>
-    Public Shared Function PropertyInformation() As MMS.Utilities.PropertyInfoCollection
-        Dim infoList As New MMS.Utilities.PropertyInfoCollection
+    Public Shared Function PropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
+        Dim infoList As New RENVATEC.Utilities.PropertyInfoCollection
         Dim objType As Type = GetType(OrderConfirmationImport)
         infoList.Add(objType.GetProperty("EntityID"))
         infoList.Add(objType.GetProperty("StoreNumber"))
@@ -432,7 +432,7 @@ Public Class OrderConfirmationImport
         Return infoList
     End Function
 
-    Public Shared Overloads Function ReaderPropertyInformation() As MMS.Utilities.PropertyInfoCollection
+    Public Shared Overloads Function ReaderPropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
         Return PropertyInformation()
     End Function
 

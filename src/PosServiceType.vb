@@ -1,4 +1,4 @@
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 Partial Public Class MxEnums
 
@@ -7,7 +7,7 @@ Partial Public Class MxEnums
     ''' other enum, or casts between them change meaning.
     ''' </summary>
     Public Enum PosServiceType
-        'Mirrors code in MMS MxEnumerators in MMS.Utilities. This allows us to cast
+        'Mirrors code in MMS MxEnumerators in RENVATEC.Utilities. This allows us to cast
         'from BO to the utilities Enum
         <EnumDescription("Take out")> CarryTakeout = 0
         <EnumDescription("Pickup")> Pickup = 1

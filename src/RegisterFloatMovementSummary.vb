@@ -8,7 +8,7 @@ Imports Brinofen.Common.Domain
 Imports System.Data
 
 Imports System.Xml.Serialization
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 #End Region
 

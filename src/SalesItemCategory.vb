@@ -8,7 +8,7 @@ Imports System.Reflection
 Imports System.Data
 
 Imports System.Xml.Serialization
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 #End Region
 

@@ -1,5 +1,5 @@
 Imports System.Xml.Serialization
-Imports MMS.Utilities.MxConstants
+Imports RENVATEC.Utilities.MxConstants
 
 ''' <summary>
 ''' TransactionCount is Decimal but LastYearCount is Double; convert one before comparing.

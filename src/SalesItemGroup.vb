@@ -1,5 +1,5 @@
 Imports System.Xml.Serialization
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Imports System.Collections.Generic
 
 

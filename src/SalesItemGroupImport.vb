@@ -4,7 +4,7 @@ Imports System.Data
 Imports System.Reflection
 Imports System.Text
 Imports System.Diagnostics
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Imports Brinofen.Common.Domain
 Imports System.Xml.Serialization
 

@@ -4,7 +4,7 @@ Imports System.Data
 Imports System.Collections.Generic
 Imports Brinofen.Common.Data
 Imports Brinofen.Common.Domain
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Imports System.Reflection
 
 ''' <summary>

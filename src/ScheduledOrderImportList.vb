@@ -1,4 +1,4 @@
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Imports System.Collections.Generic
 Imports Brinofen.Common.Domain
 

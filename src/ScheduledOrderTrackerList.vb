@@ -12,7 +12,7 @@
         Return New List(Of MxBusinessObject)(Me.ToArray())
     End Function
 
-    Public Function CreateReader() As MMS.Utilities.MxBusinessObjectDataReader(Of ScheduledOrderTracker)
-        Return New MMS.Utilities.MxBusinessObjectDataReader(Of ScheduledOrderTracker)(Me, ScheduledOrderTracker.ReaderPropertyInformation)
+    Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of ScheduledOrderTracker)
+        Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of ScheduledOrderTracker)(Me, ScheduledOrderTracker.ReaderPropertyInformation)
     End Function
 End Class

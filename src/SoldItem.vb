@@ -3,7 +3,7 @@
 Imports System
 Imports System.Data
 Imports System.Collections.Generic
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Imports Brinofen.Common.Domain
 
 #End Region

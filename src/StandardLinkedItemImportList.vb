@@ -1,7 +1,7 @@
 Imports System
 Imports System.Data
 Imports System.Collections.Generic
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Imports Brinofen.Common.Domain
 
 

@@ -2,7 +2,7 @@ Imports Brinofen.Common
 Imports System.Reflection
 Imports System.Data.SqlClient
 Imports System.Xml.Serialization
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 
 ''' <summary>

@@ -5,8 +5,8 @@ Imports System.Reflection
 Imports System.Linq
 Imports System.Xml.Serialization
 
-Imports MMS.Utilities
-Imports MMS.Utilities.MxDataUtility
+Imports RENVATEC.Utilities
+Imports RENVATEC.Utilities.MxDataUtility
 
 ''' <summary>
 ''' One inventory item's stock adjustment record. Every setter clears the cached Items

@@ -2,7 +2,7 @@ Imports System
 Imports System.Collections.Generic
 Imports System.Data
 
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 ''' <summary>
 ''' A list of StockAdjustBOM records, filled from a data reader or served back as one.

@@ -1,5 +1,5 @@
 Imports Brinofen.Common.Data.DataHelper
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Imports System.Diagnostics
 
 ''' <summary>

@@ -1,7 +1,7 @@
 Imports Brinofen.Common.Domain
 Imports Brinofen.Common.Data
 Imports System.Reflection
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Imports Brinofen.Common.Constants
 Imports System.Xml.Serialization
 

@@ -34,8 +34,8 @@ Public Class TrafficDataImportList
         Return New System.Collections.Generic.List(Of Global.Brinofen.Common.Domain.EntityBase)(Me.ToArray())
     End Function
 
-    Public Function CreateReader() As MMS.Utilities.MxBusinessObjectDataReader(Of TrafficDataImport)
-        Return New MMS.Utilities.MxBusinessObjectDataReader(Of TrafficDataImport)(Me, TrafficDataImport.ReaderPropertyInformation())
+    Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of TrafficDataImport)
+        Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of TrafficDataImport)(Me, TrafficDataImport.ReaderPropertyInformation())
     End Function
 
     ''' <summary>

@@ -1,7 +1,7 @@
 Imports Brinofen.Common.Data
 Imports Brinofen.Common
 Imports Brinofen.Common.Domain
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 <Serializable()> _
 Public Class TransactionBudgetImport

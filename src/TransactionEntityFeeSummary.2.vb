@@ -5,7 +5,7 @@ Imports System.Collections.ObjectModel
 Imports System.Data
 Imports System.Data.SqlClient
 Imports System.Xml.Serialization
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Imports Brinofen.Common
 
 <Serializable()>Public Class TransactionEntityFeeSummaryList

@@ -1,4 +1,4 @@
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 ''' <summary>
 ''' One accounting period's progress for one entity, one status code per stage. Any property
@@ -356,8 +356,8 @@ Public Class TransactionStatus
     ''' A new collection is built on every call. Each name must match a public property exactly,
     ''' because Type.GetProperty returns Nothing for a name that does not match.
     ''' </summary>
-    Public Shared Function PropertyInformation() As MMS.Utilities.PropertyInfoCollection
-        Dim infoCollection As New MMS.Utilities.PropertyInfoCollection
+    Public Shared Function PropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
+        Dim infoCollection As New RENVATEC.Utilities.PropertyInfoCollection
         Dim type As Type = GetType(TransactionStatus)
 
         ' The order here follows the order of the fields and of Items. Keep it matched when
@@ -414,11 +414,11 @@ Public Class TransactionStatusList
         Return New Generic.List(Of MxBusinessObject)(Me.ToArray)
     End Function
 
-    Public Function CreateReader() As MMS.Utilities.MxBusinessObjectDataReader(Of TransactionStatus)
+    Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of TransactionStatus)
 
         ' The reader gets its column information from PropertyInformation, so a property
         ' missing there will not appear in the reader.
-        Return New MMS.Utilities.MxBusinessObjectDataReader(Of TransactionStatus)(Me, TransactionStatus.PropertyInformation)
+        Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of TransactionStatus)(Me, TransactionStatus.PropertyInformation)
 
     End Function
 

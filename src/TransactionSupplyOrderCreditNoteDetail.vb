@@ -3,7 +3,7 @@ Option Strict On
 
 Imports System.ComponentModel
 Imports Brinofen.Common.Domain
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 ''' <summary>
 ''' One line of a credit note raised against a supply order. Numeric fields that were missing at
@@ -784,8 +784,8 @@ Public Class TransactionSupplyOrderCreditNoteDetail
     ''' Nothing, and that Nothing would still be added to the collection. The names must track
     ''' the property declarations, and Short is looked up without brackets.
     ''' </summary>
-    Public Shared Function PropertyInformation() As MMS.Utilities.PropertyInfoCollection
-        Dim infoList As New MMS.Utilities.PropertyInfoCollection()
+    Public Shared Function PropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
+        Dim infoList As New RENVATEC.Utilities.PropertyInfoCollection()
         Dim entityType As Type = GetType(TransactionSupplyOrderCreditNoteDetail)
 
         infoList.Add(entityType.GetProperty("TransactionSupplyOrderCreditNoteDetailID"))
@@ -825,7 +825,7 @@ Public Class TransactionSupplyOrderCreditNoteDetail
     ''' names, not the sIVUnit_cd or sItem_cd columns that NewExtended actually reads for
     ''' ItemCode and Description.
     ''' </summary>
-    Public Shared Function ReaderPropertyInformation() As MMS.Utilities.PropertyInfoCollection
+    Public Shared Function ReaderPropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
         Return PropertyInformation()
     End Function
 

@@ -13,7 +13,7 @@ Imports System.Xml.Serialization
 Imports Brinofen.Common
 Imports Brinofen.Common.Domain
 Imports Brinofen.Common.Data
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 Partial Public Class TransactionSupplyOrderCreditNoteImport
   Inherits EntityBase

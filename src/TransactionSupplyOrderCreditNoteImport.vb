@@ -177,7 +177,7 @@ Partial Public Class TransactionSupplyOrderCreditNoteImport
       _validationErrors.Add(New MxEvent(MxEvent.EventType.DataError, String.Format("Import Record #{0}: Unrecognised Vendor Code {1}", RecordNumber, VendorCode)))
     End If
 
-    If InvoiceDate = MMS.Utilities.MxConstants.DATE_NULL Then
+    If InvoiceDate = RENVATEC.Utilities.MxConstants.DATE_NULL Then
       _isValid = False
       _validationErrors.Add(New MxEvent(MxEvent.EventType.DataError, String.Format("Import Record #{0}: Missing Invoice Date", RecordNumber)))
     End If
@@ -189,7 +189,7 @@ Partial Public Class TransactionSupplyOrderCreditNoteImport
       _validationErrors.Add(New MxEvent(MxEvent.EventType.DataError, String.Format("Import Record #{0}: Missing Invoice Total", RecordNumber)))
     End If
 
-    If CreditNoteDate = MMS.Utilities.MxConstants.DATETIME_NULL Then
+    If CreditNoteDate = RENVATEC.Utilities.MxConstants.DATETIME_NULL Then
       _isValid = False
       _validationErrors.Add(New MxEvent(MxEvent.EventType.DataError, String.Format("Import Record #{0}: Credit Note Date missing or could not be set", RecordNumber)))
     End If
@@ -211,7 +211,7 @@ Partial Public Class TransactionSupplyOrderCreditNoteImport
     For Each d As TransactionSupplyOrderCreditNoteDetailImport In LineItems
       lineItemTotalAmount += d.CreditAmount
       If d.TaxableFlag Then
-        lineItemTotalTaxAmount += MMS.Utilities.MxDataUtility.CoalesceDecimal(d.CreditTaxAmount, Decimal.Zero)
+        lineItemTotalTaxAmount += RENVATEC.Utilities.MxDataUtility.CoalesceDecimal(d.CreditTaxAmount, Decimal.Zero)
       End If
       ' Set before d.IsValid is read so the detail's own validation can quote the header record
       ' number.

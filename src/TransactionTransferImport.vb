@@ -1,4 +1,4 @@
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 ''' <summary> 
 ''' Represents the transactiontransfer record imported
@@ -454,8 +454,8 @@ Public Class TransactionTransferImport
 	''' for a name that matches no public property, so renaming a property means updating these
 	''' strings.
 	''' </summary>
-	Public Shared Function PropertyInformation() As MMS.Utilities.PropertyInfoCollection
-           Dim aPropInfoColl As New MMS.Utilities.PropertyInfoCollection
+	Public Shared Function PropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
+           Dim aPropInfoColl As New RENVATEC.Utilities.PropertyInfoCollection
 
            Dim aType As Type = GetType(TransactionTransferImport)
 
@@ -472,7 +472,7 @@ Public Class TransactionTransferImport
 	''' <summary>
 	''' Same list as PropertyInformation, because reader columns carry the property names.
 	''' </summary>
-	Public Shared Function ReaderPropertyInformation() As MMS.Utilities.PropertyInfoCollection
+	Public Shared Function ReaderPropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
            Return TransactionTransferImport.PropertyInformation()
 
        End Function
@@ -723,8 +723,8 @@ Namespace Sales
 		''' GetProperty returns Nothing for a name that matches no public property, so renaming a
 		''' property means updating these strings.
 		''' </summary>
-		Public Shared Function PropertyInformation() As MMS.Utilities.PropertyInfoCollection
-			Dim propColl As New MMS.Utilities.PropertyInfoCollection
+		Public Shared Function PropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
+			Dim propColl As New RENVATEC.Utilities.PropertyInfoCollection
 			Dim type As Type = GetType(TransactionTaxDetail)
 
             propColl.Add(type.GetProperty("TransactionTaxDetailID"))
@@ -737,7 +737,7 @@ Namespace Sales
             Return propColl
         End Function
 
-        Public Shared Function ReaderPropertyInformation() As MMS.Utilities.PropertyInfoCollection
+        Public Shared Function ReaderPropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
             Return PropertyInformation() 'no diffence w/r domain
         End Function
 		#End Region

@@ -1,6 +1,6 @@
 Imports Brinofen.Modules
 Imports System.Xml.Serialization
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 ''' <summary>
 ''' Import row for one unit conversion. IsValid caches its result, so re-validation happens only

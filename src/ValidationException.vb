@@ -4,7 +4,7 @@ Imports System.Text
 ''' Base Exception Thrown when Validation Errors are encountered.
 ''' </summary>
 Public Class ValidationException
-    Inherits MMS.Utilities.MxException
+    Inherits RENVATEC.Utilities.MxException
 
 #Region "private DataMembers"
     ''' <summary>

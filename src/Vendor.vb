@@ -1,6 +1,6 @@
 Imports System.Xml.Serialization
 Imports Brinofen.Common.Domain
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Imports Brinofen.Common.Data
 
 ''' <summary>
@@ -853,8 +853,8 @@ Public Class Vendor
     ''' Lists the properties by name through reflection. A renamed property makes GetProperty return
     ''' Nothing, and that Nothing is added to the collection without error. The order matches Items.
     ''' </summary>
-    Public Overloads Shared Function PropertyInformation() As MMS.Utilities.PropertyInfoCollection
-        Dim pic As New MMS.Utilities.PropertyInfoCollection
+    Public Overloads Shared Function PropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
+        Dim pic As New RENVATEC.Utilities.PropertyInfoCollection
         Dim type As Type = GetType(Vendor)
         pic.Add(type.GetProperty("VendorName"))
         pic.Add(type.GetProperty("VendorID"))
@@ -889,7 +889,7 @@ Public Class Vendor
     ''' <summary>
     ''' The reader maps the same columns as the full property list, so both methods return one set.
     ''' </summary>
-    Public Overloads Shared Function ReaderPropertyInformation() As MMS.Utilities.PropertyInfoCollection
+    Public Overloads Shared Function ReaderPropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
         Return PropertyInformation()
     End Function
 

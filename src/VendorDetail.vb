@@ -168,13 +168,13 @@ Public Class VendorDetail
         ' Reads only the current row, so the caller must have called Read first. The fallbacks
         ' passed here are MinValue for the numbers, False for Active and Nothing for GLN.
         ' These match Empty except for GLN, which Empty sets to String.Empty.
-        _vendorDetailID = Global.MMS.Utilities.MxDataUtility.TryGetValueFromReader(reader, "VendorDetailID", Int64.MinValue)
-        _vendorID = Global.MMS.Utilities.MxDataUtility.TryGetValueFromReader(reader, "VendorID", Int64.MinValue)
-        _globalCustomerID = Global.MMS.Utilities.MxDataUtility.TryGetValueFromReader(reader, "GlobalCustomerID", Int32.MinValue)
-        _globalDepartmentID = Global.MMS.Utilities.MxDataUtility.TryGetValueFromReader(reader, "GlobalDepartmentID", Int32.MinValue)
-        _active = Global.MMS.Utilities.MxDataUtility.TryGetValueFromReader(reader, "Active", False)
-        _inUse = Global.MMS.Utilities.MxDataUtility.TryGetValueFromReader(reader, "InUse", Int32.MinValue)
-        _gLN = Global.MMS.Utilities.MxDataUtility.TryGetValueFromReader(Of String)(reader, "GLN", Nothing)
+        _vendorDetailID = Global.RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(reader, "VendorDetailID", Int64.MinValue)
+        _vendorID = Global.RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(reader, "VendorID", Int64.MinValue)
+        _globalCustomerID = Global.RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(reader, "GlobalCustomerID", Int32.MinValue)
+        _globalDepartmentID = Global.RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(reader, "GlobalDepartmentID", Int32.MinValue)
+        _active = Global.RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(reader, "Active", False)
+        _inUse = Global.RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(reader, "InUse", Int32.MinValue)
+        _gLN = Global.RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of String)(reader, "GLN", Nothing)
 
 
         ' The default is True, so a VendorDetail built on its own from a reader closes it
@@ -192,13 +192,13 @@ Public Class VendorDetail
         ' The fallbacks are the same as in the reader constructor except GLN, which becomes
         ' String.Empty here instead of Nothing. Code that tests GLN for an unset value has to
         ' accept both.
-        _vendorDetailID = Global.MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "VendorDetailID", Int64.MinValue)
-        _vendorID = Global.MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "VendorID", Int64.MinValue)
-        _globalCustomerID = Global.MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "GlobalCustomerID", Int32.MinValue)
-        _globalDepartmentID = Global.MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "GlobalDepartmentID", Int32.MinValue)
-        _active = Global.MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "Active", False)
-        _inUse = Global.MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "InUse", Int32.MinValue)
-        _gLN = Global.MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "GLN", String.Empty)
+        _vendorDetailID = Global.RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "VendorDetailID", Int64.MinValue)
+        _vendorID = Global.RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "VendorID", Int64.MinValue)
+        _globalCustomerID = Global.RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "GlobalCustomerID", Int32.MinValue)
+        _globalDepartmentID = Global.RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "GlobalDepartmentID", Int32.MinValue)
+        _active = Global.RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "Active", False)
+        _inUse = Global.RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "InUse", Int32.MinValue)
+        _gLN = Global.RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "GLN", String.Empty)
 
 
     End Sub

@@ -7,7 +7,7 @@ Imports Brinofen.Common.Utils
 Imports Brinofen.Common.Data
 Imports Brinofen.Configuration
 
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 Imports System.Reflection
 Imports System.Xml

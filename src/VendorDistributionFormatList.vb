@@ -66,8 +66,8 @@ Public Class VendorDistributionFormatList
     ''' Used to create an instance of <see cref="MxBusinessObjectDataReader(Of VendorDistributionFormat)" /> to a List.
     ''' </summary>
     ''' <returns>List containing the converted instance.</returns>
-    Public Function CreateReader() As MMS.Utilities.MxBusinessObjectDataReader(Of VendorDistributionFormat)
-        Return New MMS.Utilities.MxBusinessObjectDataReader(Of VendorDistributionFormat)(Me, VendorDistributionFormat.ReaderPropertyInformation)
+    Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of VendorDistributionFormat)
+        Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of VendorDistributionFormat)(Me, VendorDistributionFormat.ReaderPropertyInformation)
     End Function
 
     ''' <summary>

@@ -450,8 +450,8 @@ Public Class VendorDistributionMethod
        ''' without updating its string here puts Nothing into the collection. Each call builds a
        ''' new collection by reflection.
        ''' </summary>
-       Public Shared Function PropertyInformation() As MMS.Utilities.PropertyInfoCollection
-           Dim results As New MMS.Utilities.PropertyInfoCollection
+       Public Shared Function PropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
+           Dim results As New RENVATEC.Utilities.PropertyInfoCollection
            Dim objectType As Type = GetType(VendorDistributionMethod)
 
            results.Add(objectType.GetProperty("VendorDistributionMethodID"))
@@ -472,7 +472,7 @@ Public Class VendorDistributionMethod
            Return results
        End Function
 
-       Public Shared Function ReaderPropertyInformation() As MMS.Utilities.PropertyInfoCollection
+       Public Shared Function ReaderPropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
            ' Returns the same set as PropertyInformation.
            ' VendorDistributionMethodList.CreateReader passes this to the data reader it creates.
            Return PropertyInformation()
@@ -547,8 +547,8 @@ End Class
        ''' Used to create an instance of <see cref="MxBusinessObjectDataReader(Of VendorDistributionMethod)" /> to a List.
        ''' </summary>
        ''' <returns>List containing the converted instance.</returns>
-       Public Function CreateReader() As MMS.Utilities.MxBusinessObjectDataReader(Of VendorDistributionMethod)
-           Return New MMS.Utilities.MxBusinessObjectDataReader(Of VendorDistributionMethod)(Me, VendorDistributionMethod.ReaderPropertyInformation)
+       Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of VendorDistributionMethod)
+           Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of VendorDistributionMethod)(Me, VendorDistributionMethod.ReaderPropertyInformation)
        End Function
 
        ''' <summary>

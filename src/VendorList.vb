@@ -70,8 +70,8 @@ Public Class VendorList
     ''' Used to create an instance of <see cref="MxBusinessObjectDataReader(Of Vendor)" /> to a List.
     ''' </summary>
     ''' <returns>List containing the converted instance.</returns>
-    Public Function CreateReader() As MMS.Utilities.MxBusinessObjectDataReader(Of Vendor)
-        Return New MMS.Utilities.MxBusinessObjectDataReader(Of Vendor)(Me, Vendor.ReaderPropertyInformation)
+    Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of Vendor)
+        Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of Vendor)(Me, Vendor.ReaderPropertyInformation)
     End Function
 
 End Class

@@ -4,7 +4,7 @@ Imports System.Data.SqlClient
 Imports System.Collections
 Imports System.Collections.Generic
 Imports Brinofen.Common.Domain
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 
    ''' <summary>

@@ -1,7 +1,7 @@
 Imports Microsoft.VisualBasic
 Imports System
 Imports System.Collections.Generic
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 Namespace Accounting
 
@@ -664,8 +664,8 @@ Public Class SalesItemBudget
     ''' name that does not match, so renaming a property without updating this list adds a Nothing
     ''' entry.
     ''' </summary>
-    Public Shared Function PropertyInformation() As MMS.Utilities.PropertyInfoCollection
-        Dim info As New MMS.Utilities.PropertyInfoCollection
+    Public Shared Function PropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
+        Dim info As New RENVATEC.Utilities.PropertyInfoCollection
         Dim t As Type = GetType(SalesItemBudget)
         info.Add(t.GetProperty("SalesItemBudgetID"))
         info.Add(t.GetProperty("EntityID"))
@@ -696,7 +696,7 @@ Public Class SalesItemBudget
     ''' <summary>
     ''' Returns exactly the same list as PropertyInformation.
     ''' </summary>
-    Public Shared Function ReaderPropertyInformation() As MMS.Utilities.PropertyInfoCollection
+    Public Shared Function ReaderPropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
         Return PropertyInformation()
     End Function
 

@@ -2,7 +2,7 @@ Imports Brinofen.Common.Domain
 Imports System.Xml.Serialization
 Imports Brinofen.Common.Data.DataHelper
 Imports Brinofen.Common.Domain.EntityUtility
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 Namespace DataImports
 ''' <summary>

@@ -4,7 +4,7 @@ Option Explicit On
 Imports Brinofen.BusinessObjects.Utilities
 Imports System.Collections.Generic
 Imports System.Data
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 Namespace ElvoLio
 

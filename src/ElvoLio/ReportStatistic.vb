@@ -5,7 +5,7 @@ Imports System.Collections.Generic
 Imports System.Data
 Imports System.Reflection
 Imports System.Xml.Serialization
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 Namespace ElvoLio
 

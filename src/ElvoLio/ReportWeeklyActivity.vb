@@ -1,4 +1,4 @@
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Imports System.Reflection
 Imports System.Xml.Serialization
 
@@ -463,8 +463,8 @@ Namespace ElvoLio
     ''' Exposes the list as a data reader over the properties from ReaderPropertyInformation, one
     ''' row per record in list order.
     ''' </summary>
-    Public Function CreateReader() As MMS.Utilities.MxBusinessObjectDataReader(Of ReportWeeklyActivityds7)
-      Return New MMS.Utilities.MxBusinessObjectDataReader(Of ReportWeeklyActivityds7)(Me, ReportWeeklyActivityds7.ReaderPropertyInformation)
+    Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of ReportWeeklyActivityds7)
+      Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of ReportWeeklyActivityds7)(Me, ReportWeeklyActivityds7.ReaderPropertyInformation)
     End Function
   End Class
 
@@ -654,8 +654,8 @@ Namespace ElvoLio
       Return New List(Of MxBusinessObject)(Me.ToArray)
     End Function
 
-    Public Function CreateReader() As MMS.Utilities.MxBusinessObjectDataReader(Of ReportWeeklyActivityds8)
-      Return New MMS.Utilities.MxBusinessObjectDataReader(Of ReportWeeklyActivityds8)(Me, ReportWeeklyActivityds8.ReaderPropertyInformation)
+    Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of ReportWeeklyActivityds8)
+      Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of ReportWeeklyActivityds8)(Me, ReportWeeklyActivityds8.ReaderPropertyInformation)
     End Function
   End Class
 

@@ -190,16 +190,16 @@ Namespace ElvoLio
             ' These names must match the keys in Items, PropertyInformation and the reader and
             ' dictionary constructors. When a field is added or renamed, keep all five lists in
             ' step.
-            _counterCount = MMS.Utilities.MxDataUtility.TryGetValueFromRow(row, "CounterCount", CType(0, Decimal))
-            _salesItemQuantity = MMS.Utilities.MxDataUtility.TryGetValueFromRow(row, "SalesItemQuantity", CType(0, Decimal))
-            _totalOnlinePickupCount = MMS.Utilities.MxDataUtility.TryGetValueFromRow(row, "TotalOnlinePickupCount", CType(0, Decimal))
-            _totalPickupCount = MMS.Utilities.MxDataUtility.TryGetValueFromRow(row, "TotalPickupCount", CType(0, Decimal))
-            _totalOnlineDelCount = MMS.Utilities.MxDataUtility.TryGetValueFromRow(row, "TotalOnlineDelCount", CType(0, Decimal))
-            _totalDeliveryCount = MMS.Utilities.MxDataUtility.TryGetValueFromRow(row, "TotalDeliveryCount", CType(0, Decimal))
-            _ready2GoCount = MMS.Utilities.MxDataUtility.TryGetValueFromRow(row, "Ready2GoCount", CType(0, Decimal))
-            _other = MMS.Utilities.MxDataUtility.TryGetValueFromRow(row, "Other", CType(0, Decimal))
-            _lunchSalesTotal = MMS.Utilities.MxDataUtility.TryGetValueFromRow(row, "LunchSalesTotal", CType(0, Decimal))
-            _tradingDate = MMS.Utilities.MxDataUtility.TryGetValueFromRow(row, "TradingDate", CType(Nothing, String))
+            _counterCount = RENVATEC.Utilities.MxDataUtility.TryGetValueFromRow(row, "CounterCount", CType(0, Decimal))
+            _salesItemQuantity = RENVATEC.Utilities.MxDataUtility.TryGetValueFromRow(row, "SalesItemQuantity", CType(0, Decimal))
+            _totalOnlinePickupCount = RENVATEC.Utilities.MxDataUtility.TryGetValueFromRow(row, "TotalOnlinePickupCount", CType(0, Decimal))
+            _totalPickupCount = RENVATEC.Utilities.MxDataUtility.TryGetValueFromRow(row, "TotalPickupCount", CType(0, Decimal))
+            _totalOnlineDelCount = RENVATEC.Utilities.MxDataUtility.TryGetValueFromRow(row, "TotalOnlineDelCount", CType(0, Decimal))
+            _totalDeliveryCount = RENVATEC.Utilities.MxDataUtility.TryGetValueFromRow(row, "TotalDeliveryCount", CType(0, Decimal))
+            _ready2GoCount = RENVATEC.Utilities.MxDataUtility.TryGetValueFromRow(row, "Ready2GoCount", CType(0, Decimal))
+            _other = RENVATEC.Utilities.MxDataUtility.TryGetValueFromRow(row, "Other", CType(0, Decimal))
+            _lunchSalesTotal = RENVATEC.Utilities.MxDataUtility.TryGetValueFromRow(row, "LunchSalesTotal", CType(0, Decimal))
+            _tradingDate = RENVATEC.Utilities.MxDataUtility.TryGetValueFromRow(row, "TradingDate", CType(Nothing, String))
         End Sub
 
         ''' <summary>
@@ -209,16 +209,16 @@ Namespace ElvoLio
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
             Me.New()
-            _counterCount = MMS.Utilities.MxDataUtility.TryGetValueFromReader(reader, "CounterCount", CType(0, Decimal))
-            _salesItemQuantity = MMS.Utilities.MxDataUtility.TryGetValueFromReader(reader, "SalesItemQuantity", CType(0, Decimal))
-            _totalOnlinePickupCount = MMS.Utilities.MxDataUtility.TryGetValueFromReader(reader, "TotalOnlinePickupCount", CType(0, Decimal))
-            _totalPickupCount = MMS.Utilities.MxDataUtility.TryGetValueFromReader(reader, "TotalPickupCount", CType(0, Decimal))
-            _totalOnlineDelCount = MMS.Utilities.MxDataUtility.TryGetValueFromReader(reader, "TotalOnlineDelCount", CType(0, Decimal))
-            _totalDeliveryCount = MMS.Utilities.MxDataUtility.TryGetValueFromReader(reader, "TotalDeliveryCount", CType(0, Decimal))
-            _ready2GoCount = MMS.Utilities.MxDataUtility.TryGetValueFromReader(reader, "Ready2GoCount", CType(0, Decimal))
-            _other = MMS.Utilities.MxDataUtility.TryGetValueFromReader(reader, "Other", CType(0, Decimal))
-            _lunchSalesTotal = MMS.Utilities.MxDataUtility.TryGetValueFromReader(reader, "LunchSalesTotal", CType(0, Decimal))
-            _tradingDate = MMS.Utilities.MxDataUtility.TryGetValueFromReader(reader, "TradingDate", CType(Nothing, String))
+            _counterCount = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(reader, "CounterCount", CType(0, Decimal))
+            _salesItemQuantity = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(reader, "SalesItemQuantity", CType(0, Decimal))
+            _totalOnlinePickupCount = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(reader, "TotalOnlinePickupCount", CType(0, Decimal))
+            _totalPickupCount = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(reader, "TotalPickupCount", CType(0, Decimal))
+            _totalOnlineDelCount = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(reader, "TotalOnlineDelCount", CType(0, Decimal))
+            _totalDeliveryCount = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(reader, "TotalDeliveryCount", CType(0, Decimal))
+            _ready2GoCount = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(reader, "Ready2GoCount", CType(0, Decimal))
+            _other = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(reader, "Other", CType(0, Decimal))
+            _lunchSalesTotal = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(reader, "LunchSalesTotal", CType(0, Decimal))
+            _tradingDate = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(reader, "TradingDate", CType(Nothing, String))
 
             If closeAfterRead = True Then
                 reader.Close()
@@ -227,18 +227,18 @@ Namespace ElvoLio
 
         Public Sub New(ByVal dictionary As IDictionary)
             Me.New()
-            _counterCount = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "CounterCount", CType(0, Decimal))
-            _salesItemQuantity = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "SalesItemQuantity", CType(0, Decimal))
-            _totalOnlinePickupCount = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "TotalOnlinePickupCount", CType(0, Decimal))
-            _totalPickupCount = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "TotalPickupCount", CType(0, Decimal))
-            _totalOnlineDelCount = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "TotalOnlineDelCount", CType(0, Decimal))
-            _totalDeliveryCount = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "TotalDeliveryCount", CType(0, Decimal))
-            _ready2GoCount = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "Ready2GoCount", CType(0, Decimal))
-            _other = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "Other", CType(0, Decimal))
-            _lunchSalesTotal = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "LunchSalesTotal", CType(0, Decimal))
+            _counterCount = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "CounterCount", CType(0, Decimal))
+            _salesItemQuantity = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "SalesItemQuantity", CType(0, Decimal))
+            _totalOnlinePickupCount = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "TotalOnlinePickupCount", CType(0, Decimal))
+            _totalPickupCount = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "TotalPickupCount", CType(0, Decimal))
+            _totalOnlineDelCount = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "TotalOnlineDelCount", CType(0, Decimal))
+            _totalDeliveryCount = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "TotalDeliveryCount", CType(0, Decimal))
+            _ready2GoCount = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "Ready2GoCount", CType(0, Decimal))
+            _other = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "Other", CType(0, Decimal))
+            _lunchSalesTotal = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "LunchSalesTotal", CType(0, Decimal))
             ' Unlike the row and reader constructors, this one falls back to String.Empty rather
             ' than Nothing for TradingDate.
-            _tradingDate = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "TradingDate", String.Empty)
+            _tradingDate = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "TradingDate", String.Empty)
         End Sub
 
         ''' <summary>
@@ -308,8 +308,8 @@ Namespace ElvoLio
         ''' Type.GetProperty returns Nothing for a name it cannot find, so a rename missed here adds
         ''' Nothing instead of failing to compile.
         ''' </summary>
-        Public Shared Function PropertyInformation() As MMS.Utilities.PropertyInfoCollection
-            Dim pi As New MMS.Utilities.PropertyInfoCollection()
+        Public Shared Function PropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
+            Dim pi As New RENVATEC.Utilities.PropertyInfoCollection()
             Dim t As Type = GetType(ReportWeeklyActivityds1)
             pi.Add(t.GetProperty("CounterCount"))
             pi.Add(t.GetProperty("SalesItemQuantity"))
@@ -328,7 +328,7 @@ Namespace ElvoLio
         ''' Returns a fresh collection with the same properties in the same order as
         ''' PropertyInformation.
         ''' </summary>
-        Public Shared Function ReaderPropertyInformation() As MMS.Utilities.PropertyInfoCollection
+        Public Shared Function ReaderPropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
             Return ReportWeeklyActivityds1.PropertyInformation()
         End Function
     End Class
@@ -376,10 +376,10 @@ Namespace ElvoLio
             Return list
         End Function
 
-        Public Function CreateReader() As MMS.Utilities.MxBusinessObjectDataReader(Of ReportWeeklyActivityds1)
+        Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of ReportWeeklyActivityds1)
             ' Columns come from ReaderPropertyInformation, so reordering PropertyInformation
             ' changes the column order of this reader.
-            Return New MMS.Utilities.MxBusinessObjectDataReader(Of ReportWeeklyActivityds1)(Me, ReportWeeklyActivityds1.ReaderPropertyInformation)
+            Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of ReportWeeklyActivityds1)(Me, ReportWeeklyActivityds1.ReaderPropertyInformation)
         End Function
     End Class
 End Namespace

@@ -192,16 +192,16 @@ Namespace ElvoLio
             Me.New()
             ' Column names must match those in Items and PropertyInformation. Keep every list
             ' updated together.
-            _counterCount = MMS.Utilities.MxDataUtility.TryGetValueFromRow(row, "CounterCount", CType(0, Decimal))
-            _salesItemQuantity = MMS.Utilities.MxDataUtility.TryGetValueFromRow(row, "SalesItemQuantity", CType(0, Decimal))
-            _totalOnlinePickupCount = MMS.Utilities.MxDataUtility.TryGetValueFromRow(row, "TotalOnlinePickupCount", CType(0, Decimal))
-            _totalPickupCount = MMS.Utilities.MxDataUtility.TryGetValueFromRow(row, "TotalPickupCount", CType(0, Decimal))
-            _totalOnlineDelCount = MMS.Utilities.MxDataUtility.TryGetValueFromRow(row, "TotalOnlineDelCount", CType(0, Decimal))
-            _totalDeliveryCount = MMS.Utilities.MxDataUtility.TryGetValueFromRow(row, "TotalDeliveryCount", CType(0, Decimal))
-            _dinnerSalesTotal = MMS.Utilities.MxDataUtility.TryGetValueFromRow(row, "DinnerSalesTotal", CType(0, Decimal))
-            _ready2GoCount = MMS.Utilities.MxDataUtility.TryGetValueFromRow(row, "Ready2GoCount", CType(0, Decimal))
-            _other = MMS.Utilities.MxDataUtility.TryGetValueFromRow(row, "Other", CType(0, Decimal))
-            _tradingDate = MMS.Utilities.MxDataUtility.TryGetValueFromRow(row, "TradingDate", CType(Nothing, String))
+            _counterCount = RENVATEC.Utilities.MxDataUtility.TryGetValueFromRow(row, "CounterCount", CType(0, Decimal))
+            _salesItemQuantity = RENVATEC.Utilities.MxDataUtility.TryGetValueFromRow(row, "SalesItemQuantity", CType(0, Decimal))
+            _totalOnlinePickupCount = RENVATEC.Utilities.MxDataUtility.TryGetValueFromRow(row, "TotalOnlinePickupCount", CType(0, Decimal))
+            _totalPickupCount = RENVATEC.Utilities.MxDataUtility.TryGetValueFromRow(row, "TotalPickupCount", CType(0, Decimal))
+            _totalOnlineDelCount = RENVATEC.Utilities.MxDataUtility.TryGetValueFromRow(row, "TotalOnlineDelCount", CType(0, Decimal))
+            _totalDeliveryCount = RENVATEC.Utilities.MxDataUtility.TryGetValueFromRow(row, "TotalDeliveryCount", CType(0, Decimal))
+            _dinnerSalesTotal = RENVATEC.Utilities.MxDataUtility.TryGetValueFromRow(row, "DinnerSalesTotal", CType(0, Decimal))
+            _ready2GoCount = RENVATEC.Utilities.MxDataUtility.TryGetValueFromRow(row, "Ready2GoCount", CType(0, Decimal))
+            _other = RENVATEC.Utilities.MxDataUtility.TryGetValueFromRow(row, "Other", CType(0, Decimal))
+            _tradingDate = RENVATEC.Utilities.MxDataUtility.TryGetValueFromRow(row, "TradingDate", CType(Nothing, String))
         End Sub
 
         ''' <summary>
@@ -210,16 +210,16 @@ Namespace ElvoLio
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
             Me.New()
-            _counterCount = MMS.Utilities.MxDataUtility.TryGetValueFromReader(reader, "CounterCount", CType(0, Decimal))
-            _salesItemQuantity = MMS.Utilities.MxDataUtility.TryGetValueFromReader(reader, "SalesItemQuantity", CType(0, Decimal))
-            _totalOnlinePickupCount = MMS.Utilities.MxDataUtility.TryGetValueFromReader(reader, "TotalOnlinePickupCount", CType(0, Decimal))
-            _totalPickupCount = MMS.Utilities.MxDataUtility.TryGetValueFromReader(reader, "TotalPickupCount", CType(0, Decimal))
-            _totalOnlineDelCount = MMS.Utilities.MxDataUtility.TryGetValueFromReader(reader, "TotalOnlineDelCount", CType(0, Decimal))
-            _totalDeliveryCount = MMS.Utilities.MxDataUtility.TryGetValueFromReader(reader, "TotalDeliveryCount", CType(0, Decimal))
-            _dinnerSalesTotal = MMS.Utilities.MxDataUtility.TryGetValueFromReader(reader, "DinnerSalesTotal", CType(0, Decimal))
-            _ready2GoCount = MMS.Utilities.MxDataUtility.TryGetValueFromReader(reader, "Ready2GoCount", CType(0, Decimal))
-            _other = MMS.Utilities.MxDataUtility.TryGetValueFromReader(reader, "Other", CType(0, Decimal))
-            _tradingDate = MMS.Utilities.MxDataUtility.TryGetValueFromReader(reader, "TradingDate", CType(Nothing, String))
+            _counterCount = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(reader, "CounterCount", CType(0, Decimal))
+            _salesItemQuantity = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(reader, "SalesItemQuantity", CType(0, Decimal))
+            _totalOnlinePickupCount = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(reader, "TotalOnlinePickupCount", CType(0, Decimal))
+            _totalPickupCount = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(reader, "TotalPickupCount", CType(0, Decimal))
+            _totalOnlineDelCount = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(reader, "TotalOnlineDelCount", CType(0, Decimal))
+            _totalDeliveryCount = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(reader, "TotalDeliveryCount", CType(0, Decimal))
+            _dinnerSalesTotal = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(reader, "DinnerSalesTotal", CType(0, Decimal))
+            _ready2GoCount = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(reader, "Ready2GoCount", CType(0, Decimal))
+            _other = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(reader, "Other", CType(0, Decimal))
+            _tradingDate = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(reader, "TradingDate", CType(Nothing, String))
 
             If closeAfterRead = True Then
                 reader.Close()
@@ -228,18 +228,18 @@ Namespace ElvoLio
 
         Public Sub New(ByVal dictionary As IDictionary)
             Me.New()
-            _counterCount = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "CounterCount", CType(0, Decimal))
-            _salesItemQuantity = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "SalesItemQuantity", CType(0, Decimal))
-            _totalOnlinePickupCount = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "TotalOnlinePickupCount", CType(0, Decimal))
-            _totalPickupCount = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "TotalPickupCount", CType(0, Decimal))
-            _totalOnlineDelCount = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "TotalOnlineDelCount", CType(0, Decimal))
-            _totalDeliveryCount = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "TotalDeliveryCount", CType(0, Decimal))
-            _dinnerSalesTotal = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "DinnerSalesTotal", CType(0, Decimal))
-            _ready2GoCount = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "Ready2GoCount", CType(0, Decimal))
-            _other = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "Other", CType(0, Decimal))
+            _counterCount = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "CounterCount", CType(0, Decimal))
+            _salesItemQuantity = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "SalesItemQuantity", CType(0, Decimal))
+            _totalOnlinePickupCount = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "TotalOnlinePickupCount", CType(0, Decimal))
+            _totalPickupCount = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "TotalPickupCount", CType(0, Decimal))
+            _totalOnlineDelCount = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "TotalOnlineDelCount", CType(0, Decimal))
+            _totalDeliveryCount = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "TotalDeliveryCount", CType(0, Decimal))
+            _dinnerSalesTotal = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "DinnerSalesTotal", CType(0, Decimal))
+            _ready2GoCount = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "Ready2GoCount", CType(0, Decimal))
+            _other = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "Other", CType(0, Decimal))
             ' Falls back to String.Empty for TradingDate, where the row and reader constructors
             ' fall back to Nothing.
-            _tradingDate = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "TradingDate", String.Empty)
+            _tradingDate = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(dictionary, "TradingDate", String.Empty)
         End Sub
 
         ''' <summary>
@@ -304,8 +304,8 @@ Namespace ElvoLio
         ''' Order here decides the order the properties are handed on. GetProperty returns Nothing
         ''' for an unknown name, so a rename that skips this list surfaces only at run time.
         ''' </summary>
-        Public Shared Function PropertyInformation() As MMS.Utilities.PropertyInfoCollection
-            Dim pi As New MMS.Utilities.PropertyInfoCollection()
+        Public Shared Function PropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
+            Dim pi As New RENVATEC.Utilities.PropertyInfoCollection()
             Dim t As Type = GetType(ReportWeeklyActivityds2)
             pi.Add(t.GetProperty("CounterCount"))
             pi.Add(t.GetProperty("SalesItemQuantity"))
@@ -323,7 +323,7 @@ Namespace ElvoLio
         ''' <summary>
         ''' Gives the same properties, in the same order, as PropertyInformation.
         ''' </summary>
-        Public Shared Function ReaderPropertyInformation() As MMS.Utilities.PropertyInfoCollection
+        Public Shared Function ReaderPropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
             Return ReportWeeklyActivityds2.PropertyInformation()
         End Function
     End Class

@@ -49,18 +49,18 @@ Namespace ExportAndImports
         Public Sub New(ByVal reader As System.Data.IDataReader, _
             Optional ByVal closeAfterRead As Boolean = True)
             ' Int32.MinValue marks a missing value, the same marker Empty uses.
-            _mappingID = MMS.Utilities.MxDataUtility.TryGetValueFromReader(Of Int32)(reader, "MappingID", Int32.MinValue)
+            _mappingID = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of Int32)(reader, "MappingID", Int32.MinValue)
             ' A missing string column leaves Nothing here, while the dictionary constructor gives
             ' String.Empty for the same gap.
-            _mappingName = MMS.Utilities.MxDataUtility.TryGetValueFromReader(Of String)(reader, "MappingName", Nothing)
+            _mappingName = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of String)(reader, "MappingName", Nothing)
             If closeAfterRead Then
                 reader.Close()
             End If
         End Sub
 
         Public Sub New(ByVal dictionary As IDictionary)
-            _mappingID = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Int32)(dictionary, "MappingID", Int32.MinValue)
-            _mappingName = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(Of String)(dictionary, "MappingName", String.Empty)
+            _mappingID = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Int32)(dictionary, "MappingID", Int32.MinValue)
+            _mappingName = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(Of String)(dictionary, "MappingName", String.Empty)
         End Sub
 
 #End Region
@@ -125,8 +125,8 @@ Namespace ExportAndImports
 
 #Region " Public Methods "
 
-        Public Shared Function PropertyInformation() As MMS.Utilities.PropertyInfoCollection
-            Dim propInfo As New MMS.Utilities.PropertyInfoCollection
+        Public Shared Function PropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
+            Dim propInfo As New RENVATEC.Utilities.PropertyInfoCollection
             Dim objType As Type = GetType(TaxZoneMappingType)
             ' GetProperty looks up by name, so renaming a property without updating this string
             ' adds Nothing to the collection.
@@ -138,7 +138,7 @@ Namespace ExportAndImports
         ''' <summary>
         ''' Defines the columns exposed by CreateReader.
         ''' </summary>
-        Public Shared Function ReaderPropertyInformation() As MMS.Utilities.PropertyInfoCollection
+        Public Shared Function ReaderPropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
             Return PropertyInformation()
         End Function
 
@@ -185,8 +185,8 @@ Namespace ExportAndImports
         ''' <summary>
         ''' Column order follows ReaderPropertyInformation.
         ''' </summary>
-        Public Function CreateReader() As MMS.Utilities.MxBusinessObjectDataReader(Of TaxZoneMappingType)
-            Return New MMS.Utilities.MxBusinessObjectDataReader(Of TaxZoneMappingType)(Me, TaxZoneMappingType.ReaderPropertyInformation)
+        Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of TaxZoneMappingType)
+            Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of TaxZoneMappingType)(Me, TaxZoneMappingType.ReaderPropertyInformation)
         End Function
 
 
@@ -247,26 +247,26 @@ Namespace ExportAndImports
             Optional ByVal closeAfterRead As Boolean = True)
             ' A missing string column leaves Nothing here, while the dictionary constructor gives
             ' String.Empty for the same gap.
-            _taxZoneID = MMS.Utilities.MxDataUtility.TryGetValueFromReader(Of String)(reader, "TaxZoneID", Nothing)
-            _taxZoneDesc = MMS.Utilities.MxDataUtility.TryGetValueFromReader(Of String)(reader, "TaxZoneDesc", Nothing)
-            _itemMappingLevel = MMS.Utilities.MxDataUtility.TryGetValueFromReader(Of String)(reader, "ItemMappingLevel", Nothing)
-            _itemMappingID = MMS.Utilities.MxDataUtility.TryGetValueFromReader(Of Int32)(reader, "ItemMappingID", Int32.MinValue)
-            _taxType = MMS.Utilities.MxDataUtility.TryGetValueFromReader(Of Int32)(reader, "TaxType", Int32.MinValue)
+            _taxZoneID = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of String)(reader, "TaxZoneID", Nothing)
+            _taxZoneDesc = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of String)(reader, "TaxZoneDesc", Nothing)
+            _itemMappingLevel = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of String)(reader, "ItemMappingLevel", Nothing)
+            _itemMappingID = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of Int32)(reader, "ItemMappingID", Int32.MinValue)
+            _taxType = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of Int32)(reader, "TaxType", Int32.MinValue)
             ' Decimal.MinValue marks a missing rate, the same marker Empty uses, so it must not be
             ' treated as a real rate.
-            _rate = MMS.Utilities.MxDataUtility.TryGetValueFromReader(Of Decimal)(reader, "Rate", Decimal.MinValue)
+            _rate = RENVATEC.Utilities.MxDataUtility.TryGetValueFromReader(Of Decimal)(reader, "Rate", Decimal.MinValue)
             If closeAfterRead Then
                 reader.Close()
             End If
         End Sub
 
         Public Sub New(ByVal dictionary As IDictionary)
-            _taxZoneID = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(Of String)(dictionary, "TaxZoneID", String.Empty)
-            _taxZoneDesc = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(Of String)(dictionary, "TaxZoneDesc", String.Empty)
-            _itemMappingLevel = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(Of String)(dictionary, "ItemMappingLevel", String.Empty)
-            _itemMappingID = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Int32)(dictionary, "ItemMappingID", Int32.MinValue)
-            _taxType = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Int32)(dictionary, "TaxType", Int32.MinValue)
-            _rate = MMS.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Decimal)(dictionary, "Rate", Decimal.MinValue)
+            _taxZoneID = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(Of String)(dictionary, "TaxZoneID", String.Empty)
+            _taxZoneDesc = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(Of String)(dictionary, "TaxZoneDesc", String.Empty)
+            _itemMappingLevel = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(Of String)(dictionary, "ItemMappingLevel", String.Empty)
+            _itemMappingID = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Int32)(dictionary, "ItemMappingID", Int32.MinValue)
+            _taxType = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Int32)(dictionary, "TaxType", Int32.MinValue)
+            _rate = RENVATEC.Utilities.MxDataUtility.TryGetValueFromDictionary(Of Decimal)(dictionary, "Rate", Decimal.MinValue)
         End Sub
 
 #End Region
@@ -377,8 +377,8 @@ Namespace ExportAndImports
 
 #Region " Public Methods "
 
-        Public Shared Function PropertyInformation() As MMS.Utilities.PropertyInfoCollection
-            Dim propInfo As New MMS.Utilities.PropertyInfoCollection
+        Public Shared Function PropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
+            Dim propInfo As New RENVATEC.Utilities.PropertyInfoCollection
             Dim objType As Type = GetType(TaxZone)
             ' GetProperty looks up by name, so renaming a property without updating this string
             ' adds Nothing to the collection.
@@ -394,7 +394,7 @@ Namespace ExportAndImports
         ''' <summary>
         ''' Defines the columns exposed by CreateReader.
         ''' </summary>
-        Public Shared Function ReaderPropertyInformation() As MMS.Utilities.PropertyInfoCollection
+        Public Shared Function ReaderPropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
             Return PropertyInformation()
         End Function
 
@@ -434,8 +434,8 @@ Namespace ExportAndImports
             Return New List(Of MxBusinessObject)(Me.ToArray)
         End Function
 
-        Public Function CreateReader() As MMS.Utilities.MxBusinessObjectDataReader(Of TaxZone)
-            Return New MMS.Utilities.MxBusinessObjectDataReader(Of TaxZone)(Me, TaxZone.ReaderPropertyInformation)
+        Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of TaxZone)
+            Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of TaxZone)(Me, TaxZone.ReaderPropertyInformation)
         End Function
 
 

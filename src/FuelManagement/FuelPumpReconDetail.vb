@@ -1,6 +1,6 @@
 Imports System.Collections.Generic
 Imports System.Data
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Imports Brinofen.Common.Domain
 Imports System.Linq
 
@@ -537,7 +537,7 @@ Namespace FuelManagement
         ''' <summary>
         ''' Exposes the rows through the property set returned by ReaderPropertyInformation.
         ''' </summary>
-        Public Function CreateReader() As MMS.Utilities.MxBusinessObjectDataReader(Of FuelPumpReconDetail)
+        Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of FuelPumpReconDetail)
             Return New MxBusinessObjectDataReader(Of FuelPumpReconDetail)(Me, FuelPumpReconDetail.ReaderPropertyInformation)
         End Function
     End Class

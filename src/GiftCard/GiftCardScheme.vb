@@ -1,4 +1,4 @@
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Namespace GiftCard
 ''' <summary>
 ''' A gift card scheme with its brand, name and months to expiry. Both IDs are Nullable(Of Integer),

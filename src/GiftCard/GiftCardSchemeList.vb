@@ -38,8 +38,8 @@ Public Class GiftCardSchemeList
     ''' <summary>
     ''' The reader is built over this list with the properties from ReaderPropertyInformation.
     ''' </summary>
-    Public Function CreateReader() As MMS.Utilities.MxBusinessObjectDataReader(Of GiftCardScheme)
-        Return New MMS.Utilities.MxBusinessObjectDataReader(Of GiftCardScheme)(Me, GiftCardScheme.ReaderPropertyInformation())
+    Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of GiftCardScheme)
+        Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of GiftCardScheme)(Me, GiftCardScheme.ReaderPropertyInformation())
     End Function
 #End Region
 

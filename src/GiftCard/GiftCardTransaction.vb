@@ -1,6 +1,6 @@
 Imports Brinofen.Common.Domain
 Imports System.Xml.Serialization
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Imports Brinofen.Common
 
 Namespace GiftCard

@@ -3,7 +3,7 @@ Imports Brinofen.BusinessObjects.Inventory.StockCount
 Imports Brinofen.Common.Data
 Imports Brinofen.Common.Extensions
 Imports Brinofen.Common.Domain 
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Imports System.Reflection
 Imports System.Xml.Serialization
 Imports System.Collections.Generic

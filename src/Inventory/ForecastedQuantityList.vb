@@ -1,4 +1,4 @@
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Imports System.Collections
 Imports System.Collections.ObjectModel
 Imports System.Xml.Serialization

@@ -36,8 +36,8 @@ Public Class MobileDelivery
     Sub New(ByVal dictionary As IDictionary)
         _id = DataHelper.TryGetValueFromDictionary(Of Long)(dictionary, "Id", Long.MinValue)
         _invoiceNumber = DataHelper.TryGetValueFromDictionary(Of String)(dictionary, "InvoiceNumber", String.Empty)
-        _applyTime = DataHelper.TryGetValueFromDictionary(Of Date)(dictionary, "ApplyTime", MMS.Utilities.MxConstants.DATETIME_NULL)
-        _requestTime = DataHelper.TryGetValueFromDictionary(Of Date)(dictionary, "RequestTime", MMS.Utilities.MxConstants.DATETIME_NULL)
+        _applyTime = DataHelper.TryGetValueFromDictionary(Of Date)(dictionary, "ApplyTime", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
+        _requestTime = DataHelper.TryGetValueFromDictionary(Of Date)(dictionary, "RequestTime", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
         _requestUser = DataHelper.TryGetValueFromDictionary(Of String)(dictionary, "RequestUser", String.Empty)
         _isAdjustment = DataHelper.TryGetValueFromDictionary(Of Boolean)(dictionary, "IsAdjustment", False)
         ' Falls back to Nothing, not an empty list, so code that iterates Details must check for
@@ -82,8 +82,8 @@ Public Class MobileDelivery
                 With _empty
                     .Id = Long.MinValue
                     .InvoiceNumber = String.Empty
-                    .ApplyTime = MMS.Utilities.MxConstants.DATETIME_NULL
-                    .RequestTime = MMS.Utilities.MxConstants.DATETIME_NULL
+                    .ApplyTime = RENVATEC.Utilities.MxConstants.DATETIME_NULL
+                    .RequestTime = RENVATEC.Utilities.MxConstants.DATETIME_NULL
                     .RequestUser = String.Empty
                     .IsAdjustment = False
                     .Details = Nothing
@@ -215,8 +215,8 @@ Public Class MobileDelivery
     ''' Order here is the reader column order. GetProperty yields Nothing for a misspelled or
     ''' renamed property.
     ''' </summary>
-    Public Shared Function PropertyInformation() As MMS.Utilities.PropertyInfoCollection
-        Dim mxPropertyInfoCollection As New MMS.Utilities.PropertyInfoCollection
+    Public Shared Function PropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
+        Dim mxPropertyInfoCollection As New RENVATEC.Utilities.PropertyInfoCollection
         Dim candidateType As Type = GetType(MobileDelivery)
         With mxPropertyInfoCollection
             .Add(candidateType.GetProperty("Id"))
@@ -230,7 +230,7 @@ Public Class MobileDelivery
         Return mxPropertyInfoCollection
     End Function
 
-    Public Shared Function ReaderPropertyInformation() As MMS.Utilities.PropertyInfoCollection
+    Public Shared Function ReaderPropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
         Return PropertyInformation()
     End Function
 #End Region

@@ -1,5 +1,5 @@
 Imports Brinofen.Common.Data
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 Namespace Mobile
 ''' <summary>

@@ -37,7 +37,7 @@ Public Class MobileVendorItemRuleHeader
         _removedFromZoneIds = DataHelper.TryGetValueFromDictionary(Of List(Of Integer))(dictionary, "RemovedFromZoneIds", Nothing)
         ' DATETIME_NULL stands for an absent apply date, matching Empty. Absent lists stay Nothing
         ' rather than becoming empty lists.
-        _applyDate = DataHelper.TryGetValueFromDictionary(Of Date)(dictionary, "ApplyDate", MMS.Utilities.MxConstants.DATETIME_NULL)
+        _applyDate = DataHelper.TryGetValueFromDictionary(Of Date)(dictionary, "ApplyDate", RENVATEC.Utilities.MxConstants.DATETIME_NULL)
     End Sub
 
 #End Region
@@ -78,7 +78,7 @@ Public Class MobileVendorItemRuleHeader
                     .VendorCodes = Nothing
                     .CurrentlyInZoneIds = Nothing
                     .RemovedFromZoneIds = Nothing
-                    .ApplyDate = MMS.Utilities.MxConstants.DATETIME_NULL
+                    .ApplyDate = RENVATEC.Utilities.MxConstants.DATETIME_NULL
                 End With
             End If
             Return _empty
@@ -176,8 +176,8 @@ Public Class MobileVendorItemRuleHeader
     ''' Order here is the reader column order. The list-typed properties are exposed as whole list
     ''' objects.
     ''' </summary>
-    Public Shared Function PropertyInformation() As MMS.Utilities.PropertyInfoCollection
-        Dim mxPropertyInfoCollection As New MMS.Utilities.PropertyInfoCollection
+    Public Shared Function PropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
+        Dim mxPropertyInfoCollection As New RENVATEC.Utilities.PropertyInfoCollection
         Dim candidateType As Type = GetType(MobileVendorItemRuleHeader)
         With mxPropertyInfoCollection
             .Add(candidateType.GetProperty("Id"))
@@ -189,7 +189,7 @@ Public Class MobileVendorItemRuleHeader
         Return mxPropertyInfoCollection
     End Function
 
-    Public Shared Function ReaderPropertyInformation() As MMS.Utilities.PropertyInfoCollection
+    Public Shared Function ReaderPropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
         Return PropertyInformation()
     End Function
 #End Region

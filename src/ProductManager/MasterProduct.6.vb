@@ -4,7 +4,7 @@ Imports System
 Imports System.Collections
 Imports System.Collections.Generic
 
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Imports Brinofen.Common.Data
 
 #End Region

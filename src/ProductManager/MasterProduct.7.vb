@@ -273,7 +273,7 @@ Namespace ProductManager
                         .SalesUnitPrice3 = Decimal.MinValue
                         ' Date fields use the shared DATETIME_NULL constant as their marker.
                         ' Compare against that constant, not against Nothing or Date.MinValue.
-                        .LastPriceChange = MMS.Utilities.MxConstants.DATETIME_NULL
+                        .LastPriceChange = RENVATEC.Utilities.MxConstants.DATETIME_NULL
                         .LastPriceChangeUpdatedBy = String.Empty
                         .SalesItemGroup = String.Empty
                         .SalesItemTypeID = Nothing
@@ -317,10 +317,10 @@ Namespace ProductManager
                         .TrackSalesFlag = Integer.MinValue
                         .AverageCost = Decimal.MinValue
                         .LastCost = Decimal.MinValue
-                        .LastSalesDate = MMS.Utilities.MxConstants.DATETIME_NULL
-                        .LastSalesReturnDate = MMS.Utilities.MxConstants.DATETIME_NULL
-                        .LastPurcahseDate = MMS.Utilities.MxConstants.DATETIME_NULL
-                        .LastPurchaseRetrunDate = MMS.Utilities.MxConstants.DATETIME_NULL
+                        .LastSalesDate = RENVATEC.Utilities.MxConstants.DATETIME_NULL
+                        .LastSalesReturnDate = RENVATEC.Utilities.MxConstants.DATETIME_NULL
+                        .LastPurcahseDate = RENVATEC.Utilities.MxConstants.DATETIME_NULL
+                        .LastPurchaseRetrunDate = RENVATEC.Utilities.MxConstants.DATETIME_NULL
                         .LastVendor = String.Empty
                         .ManufacturerID = Long.MinValue
                         .EasyOrderFlag = Integer.MinValue

@@ -1,4 +1,4 @@
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Imports Brinofen.Common
 Imports Brinofen.Configuration
 
@@ -21,11 +21,11 @@ Namespace ProductManager
         ''' Code that calls PropertyInformation through EntityBase gets the base list, not this one.
         ''' Callers who want this list must name MasterProduct.
         ''' </summary>
-        Public Shared Shadows Function PropertyInformation() As MMS.Utilities.PropertyInfoCollection
+        Public Shared Shadows Function PropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
             ' A new collection is built on every call, so one caller can change its result without
             ' affecting others. The cost is that every reflection lookup below runs again on each
             ' call.
-            Dim myReturn As New MMS.Utilities.PropertyInfoCollection
+            Dim myReturn As New RENVATEC.Utilities.PropertyInfoCollection
             ' The type is fixed to MasterProduct. A subclass calling this gets no properties
             ' declared only on the subclass.
             Dim myType As System.Type = GetType(MasterProduct)

@@ -3,7 +3,7 @@ Imports Microsoft.SqlServer.Server
 Imports Brinofen.BusinessObjects.Base
 Imports System.Reflection
 Imports Brinofen.BusinessObjects.ReportManager
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 Namespace ProductManager
     Partial Public Class MasterProduct
@@ -278,10 +278,10 @@ Namespace ProductManager
         End Function
 
         ''' <summary>Creates an MxBusinessObjectDataReader that wraps this instance of MasterProductList.</summary>
-        Public Function CreateReader() As MMS.Utilities.MxBusinessObjectDataReader(Of MasterProduct)
+        Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of MasterProduct)
             ' The reader wraps this list instance rather than a copy. Its columns come from
             ' MasterProduct.ReaderPropertyInformation.
-            Return New MMS.Utilities.MxBusinessObjectDataReader(Of MasterProduct)(Me, MasterProduct.ReaderPropertyInformation())
+            Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of MasterProduct)(Me, MasterProduct.ReaderPropertyInformation())
         End Function
 
     End Class
@@ -329,10 +329,10 @@ Namespace ProductManager
         End Function
 
         ''' <summary>Creates an MxBusinessObjectDataReader that wraps this instance of ProductTemplateList.</summary>
-        Public Function CreateReader() As MMS.Utilities.MxBusinessObjectDataReader(Of ProductTemplate)
+        Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of ProductTemplate)
             ' The reader wraps this list instance. Its columns come from
             ' ProductTemplate.ReaderPropertyInformation.
-            Return New MMS.Utilities.MxBusinessObjectDataReader(Of ProductTemplate)(Me, ProductTemplate.ReaderPropertyInformation())
+            Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of ProductTemplate)(Me, ProductTemplate.ReaderPropertyInformation())
         End Function
 
     End Class

@@ -4,8 +4,8 @@ Imports System.Xml.Xsl
 Imports Brinofen.Common
 Imports Brinofen.Common.Diagnostics
 Imports Brinofen.Common.Configuration
-Imports MMS.Utilities.RequestAddresses
-Imports MMS.Utilities.XmlUtilities
+Imports RENVATEC.Utilities.RequestAddresses
+Imports RENVATEC.Utilities.XmlUtilities
 Imports System.Collections.Generic
 Imports Brinofen.Common.Domain
 

@@ -8,7 +8,7 @@ Imports System.Web
 
 Imports Brinofen.Common
 Imports Brinofen.Common.Domain
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 Namespace ProductManager
 

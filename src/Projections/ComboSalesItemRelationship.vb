@@ -1,6 +1,6 @@
 Imports System.Xml.Serialization
 Imports Brinofen.BusinessObjects.Projections
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 Namespace Projections
     ''' <summary>

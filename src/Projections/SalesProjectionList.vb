@@ -2,7 +2,7 @@ Imports System.Linq
 Imports System.Runtime.CompilerServices
 Imports Brinofen.BusinessObjects.Projections
 Imports Brinofen.Common.Domain
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Imports System.Collections.Generic
 
 Namespace Projections

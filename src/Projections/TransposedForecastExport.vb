@@ -2,7 +2,7 @@ Imports System.Runtime.CompilerServices
 Imports System.Text
 Imports System.Xml.Serialization
 Imports Brinofen.BusinessObjects.Projections
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 Namespace Projections
     ''' <summary>

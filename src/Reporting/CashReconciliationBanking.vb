@@ -388,8 +388,8 @@ Public Class CashReconciliationBanking
     ''' Shadows hides the base member of the same name. The result depends on the type the call is
     ''' made through: called via EntityBase it returns the base set, not these thirteen properties.
     ''' </summary>
-    Public Shared Shadows Function PropertyInformation() As MMS.Utilities.PropertyInfoCollection
-        Dim infoCollection As New MMS.Utilities.PropertyInfoCollection
+    Public Shared Shadows Function PropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
+        Dim infoCollection As New RENVATEC.Utilities.PropertyInfoCollection
         With GetType(CashReconciliationBanking)
             ' Each name must match its property exactly. Type.GetProperty returns Nothing for a
             ' name it cannot find, so renaming a property without updating its string here puts
@@ -415,7 +415,7 @@ Public Class CashReconciliationBanking
     ''' The reader uses the same property set, so adding a property to PropertyInformation also adds
     ''' it to what CreateReader is given.
     ''' </summary>
-    Public Shared Shadows Function ReaderPropertyInformation() As MMS.Utilities.PropertyInfoCollection
+    Public Shared Shadows Function ReaderPropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
         Return PropertyInformation()
     End Function
 
@@ -472,8 +472,8 @@ Public Class CashReconciliationBankingList
     ''' Wraps this list using ReaderPropertyInformation, so the properties offered are exactly those
     ''' named there.
     ''' </summary>
-    Public Function CreateReader() As MMS.Utilities.MxBusinessObjectDataReader(Of CashReconciliationBanking)
-        Return New MMS.Utilities.MxBusinessObjectDataReader(Of CashReconciliationBanking)(Me, CashReconciliationBanking.ReaderPropertyInformation)
+    Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of CashReconciliationBanking)
+        Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of CashReconciliationBanking)(Me, CashReconciliationBanking.ReaderPropertyInformation)
     End Function
 
 #End Region 'Methods

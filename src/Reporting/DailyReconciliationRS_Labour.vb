@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports Brinofen.Common.Data
 Imports Brinofen.Common.Domain
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 Namespace Reporting
     

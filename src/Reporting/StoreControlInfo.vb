@@ -213,8 +213,8 @@ Public Class StoreControlInfo
         End Get
     End Property
 
-    Public Shared Shadows Function PropertyInformation() As MMS.Utilities.PropertyInfoCollection
-        Dim infoCollection As New MMS.Utilities.PropertyInfoCollection
+    Public Shared Shadows Function PropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
+        Dim infoCollection As New RENVATEC.Utilities.PropertyInfoCollection
         With GetType(StoreControlInfo)
             ' Names must match the properties exactly. Type.GetProperty returns Nothing for an
             ' unknown name, so a renamed property adds Nothing here.
@@ -228,7 +228,7 @@ Public Class StoreControlInfo
         Return infoCollection
     End Function
 
-    Public Shared Shadows Function ReaderPropertyInformation() As MMS.Utilities.PropertyInfoCollection
+    Public Shared Shadows Function ReaderPropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
         Return PropertyInformation()
     End Function
 
@@ -279,8 +279,8 @@ Public Class StoreControlInfoList
         Return New List(Of Brinofen.Common.Domain.EntityBase)(Me.ToArray)
     End Function
 
-    Public Function CreateReader() As MMS.Utilities.MxBusinessObjectDataReader(Of StoreControlInfo)
-        Return New MMS.Utilities.MxBusinessObjectDataReader(Of StoreControlInfo)(Me, StoreControlInfo.ReaderPropertyInformation)
+    Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of StoreControlInfo)
+        Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of StoreControlInfo)(Me, StoreControlInfo.ReaderPropertyInformation)
     End Function
 
 #End Region 'Methods

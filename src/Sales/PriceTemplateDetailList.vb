@@ -45,8 +45,8 @@ Namespace Sales
             Return New List(Of Brinofen.Common.Domain.EntityBase)(Me.ToArray)
         End Function
 
-        Public Function CreateReader() As MMS.Utilities.MxBusinessObjectDataReader(Of PriceTemplateDetail)
-            Return New MMS.Utilities.MxBusinessObjectDataReader(Of PriceTemplateDetail)(Me, PriceTemplateDetail.ReaderPropertyInformation)
+        Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of PriceTemplateDetail)
+            Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of PriceTemplateDetail)(Me, PriceTemplateDetail.ReaderPropertyInformation)
         End Function
 
         ''' <summary>

@@ -1,7 +1,7 @@
 Imports System.Data
 Imports System.Collections.Generic
 Imports System.Reflection
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 Namespace Sales
 

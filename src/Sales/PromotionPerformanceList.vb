@@ -1,5 +1,5 @@
 Imports System.Data
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 Namespace Sales
 

@@ -1,7 +1,7 @@
 Imports System.Collections.Generic
 Imports System.Reflection
 Imports System.Data
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 Namespace Sales
 

@@ -1,6 +1,6 @@
 Imports System.Data
 Imports System.Collections.Generic
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 Namespace Sales
 

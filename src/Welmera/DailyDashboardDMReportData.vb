@@ -6,7 +6,7 @@ Imports System.Data
 Imports System.Xml.Serialization
 Imports Brinofen.Common.Data
 Imports Brinofen.Common.Domain
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 #End Region
 
 Namespace Welmera

@@ -1,6 +1,6 @@
 Imports System.Collections.Generic
 Imports Brinofen.Common.Domain
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Imports Brinofen.Common.Data
 
 Namespace WelmeraMy

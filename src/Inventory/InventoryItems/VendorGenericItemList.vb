@@ -1,4 +1,4 @@
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Imports System.Xml.Serialization
 Imports System.Data
 Imports Brinofen.Common.Domain

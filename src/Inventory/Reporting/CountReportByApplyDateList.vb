@@ -52,8 +52,8 @@ Namespace Inventory.Reporting
             Return New System.Collections.Generic.List(Of Common.Domain.EntityBase)(Me.ToArray)
         End Function
 
-        Public Function CreateReader() As MMS.Utilities.MxBusinessObjectDataReader(Of CountReportByApplyDate)
-            Return New MMS.Utilities.MxBusinessObjectDataReader(Of CountReportByApplyDate)(Me, CountReportByApplyDate.ReaderPropertyInformation())
+        Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of CountReportByApplyDate)
+            Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of CountReportByApplyDate)(Me, CountReportByApplyDate.ReaderPropertyInformation())
         End Function
 
     End Class

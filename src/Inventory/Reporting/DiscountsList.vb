@@ -1,5 +1,5 @@
 Imports Brinofen.BusinessObjects.Common.Interfaces
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 Namespace Inventory.Reporting
 	<Serializable()> _

@@ -43,8 +43,8 @@ Namespace Inventory.Reporting
 			Return New System.Collections.Generic.List(Of Common.Domain.EntityBase)(Me.ToArray)
 		End Function
 
-		Public Function CreateReader() As MMS.Utilities.MxBusinessObjectDataReader(Of InventoryActivitySummary)
-			Return New MMS.Utilities.MxBusinessObjectDataReader(Of InventoryActivitySummary)(Me, InventoryActivitySummary.ReaderPropertyInformation())
+		Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of InventoryActivitySummary)
+			Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of InventoryActivitySummary)(Me, InventoryActivitySummary.ReaderPropertyInformation())
 		End Function
 
 	End Class

@@ -43,8 +43,8 @@ Namespace Inventory.Reporting
 			Return New System.Collections.Generic.List(Of Common.Domain.EntityBase)(Me.ToArray)
 		End Function
 
-		Public Function CreateReader() As MMS.Utilities.MxBusinessObjectDataReader(Of InventoryOnHand)
-			Return New MMS.Utilities.MxBusinessObjectDataReader(Of InventoryOnHand)(Me, InventoryOnHand.ReaderPropertyInformation())
+		Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of InventoryOnHand)
+			Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of InventoryOnHand)(Me, InventoryOnHand.ReaderPropertyInformation())
 		End Function
 
 	End Class

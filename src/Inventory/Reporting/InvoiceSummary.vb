@@ -1,5 +1,5 @@
 Imports Brinofen.Configuration
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Namespace Inventory.Reporting
 
 

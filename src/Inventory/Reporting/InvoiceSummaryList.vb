@@ -43,8 +43,8 @@ Namespace Inventory.Reporting
 			Return New System.Collections.Generic.List(Of Common.Domain.EntityBase)(Me.ToArray)
 		End Function
 
-		Public Function CreateReader() As MMS.Utilities.MxBusinessObjectDataReader(Of InvoiceSummary)
-			Return New MMS.Utilities.MxBusinessObjectDataReader(Of InvoiceSummary)(Me, InvoiceSummary.ReaderPropertyInformation())
+		Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of InvoiceSummary)
+			Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of InvoiceSummary)(Me, InvoiceSummary.ReaderPropertyInformation())
 		End Function
 
 	End Class

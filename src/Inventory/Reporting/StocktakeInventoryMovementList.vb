@@ -42,8 +42,8 @@ Namespace Inventory.Reporting
 			Return New System.Collections.Generic.List(Of Common.Domain.EntityBase)(Me.ToArray)
 		End Function
 
-        Public Function CreateReader() As MMS.Utilities.MxBusinessObjectDataReader(Of StocktakeInventoryMovement)
-            Return New MMS.Utilities.MxBusinessObjectDataReader(Of StocktakeInventoryMovement)(Me, StocktakeInventoryMovement.ReaderPropertyInformation())
+        Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of StocktakeInventoryMovement)
+            Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of StocktakeInventoryMovement)(Me, StocktakeInventoryMovement.ReaderPropertyInformation())
         End Function
 
         ''' <summary>

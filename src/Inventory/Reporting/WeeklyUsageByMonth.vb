@@ -1,6 +1,6 @@
 Imports Brinofen.Common.Domain
 Imports Brinofen.Common.Data
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 Imports System.Xml.Serialization
 
 Namespace Inventory.Reporting

@@ -44,8 +44,8 @@ Namespace Inventory.Reporting
 			Return New System.Collections.Generic.List(Of Common.Domain.EntityBase)(Me.ToArray)
 		End Function
 
-		Public Function CreateReader() As MMS.Utilities.MxBusinessObjectDataReader(Of WeeklyUsageByMonth)
-			Return New MMS.Utilities.MxBusinessObjectDataReader(Of WeeklyUsageByMonth)(Me, WeeklyUsageByMonth.ReaderPropertyInformation())
+		Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of WeeklyUsageByMonth)
+			Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of WeeklyUsageByMonth)(Me, WeeklyUsageByMonth.ReaderPropertyInformation())
 		End Function
 
 	End Class

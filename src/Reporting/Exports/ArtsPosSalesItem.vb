@@ -2,7 +2,7 @@ Imports System.Collections.Generic
 Imports System.Reflection
 Imports Brinofen.Common.Data
 Imports Brinofen.Common.Domain
-Imports MMS.Utilities
+Imports RENVATEC.Utilities
 
 Namespace Reporting.Exports
 
