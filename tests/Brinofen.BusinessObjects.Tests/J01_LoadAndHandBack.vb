@@ -1,0 +1,53 @@
+Imports Brinofen.Common.Data
+
+''' <summary>J01: business objects load from a reader, a dictionary and a row, and hand their rows back.</summary>
+Public Class J01_LoadAndHandBack
+
+    Private Shared Function ZoneTable() As DataTable
+        ' No ZoneExtRef column, and a DBNull among the rows.
+        Dim table As New DataTable()
+        table.Columns.Add("ZoneId", GetType(Integer))
+        table.Columns.Add("Zone", GetType(String))
+        table.Columns.Add("ZoneType", GetType(String))
+        table.Columns.Add("ZoneTypeId", GetType(Integer))
+        table.Rows.Add(1, "North", "Retail", 7)
+        table.Rows.Add(2, "South", DBNull.Value, DBNull.Value)
+        Return table
+    End Function
+
+    <Fact>
+    Public Sub J01_ZoneList_loads_rows_and_hands_them_back_through_CreateReader()
+        Dim zones As New ZoneList(ZoneTable().CreateDataReader())
+
+        Assert.Equal(2, zones.Count)
+        Assert.Equal("Retail - North", zones(0).ZoneFullName)
+        Assert.Equal("South", zones(1).ZoneFullName)
+        Assert.Equal(Integer.MinValue, zones(1).ZoneTypeId)
+        Assert.Null(zones(0).ZoneExtRef)
+
+        Dim again As New ZoneList(zones.CreateReader())
+        Assert.Equal(zones.Select(Function(z) z.ZoneFullName), again.Select(Function(z) z.ZoneFullName))
+        Assert.Equal(zones.Select(Function(z) z.ZoneTypeId), again.Select(Function(z) z.ZoneTypeId))
+        Assert.Equal(7, again(0).Items("ZoneTypeId"))
+        Assert.Equal(2, zones.ToBaseList().Count)
+    End Sub
+
+    <Fact>
+    Public Sub J01_Zone_loads_from_a_dictionary_and_Empty_uses_the_same_sentinels()
+        Dim zone As New Zone(New Hashtable From {{"ZoneId", "12"}, {"Zone", "East"}, {"ZoneTypeId", "not a number"}})
+        Assert.Equal(12, zone.ZoneId)
+        Assert.Equal(Integer.MinValue, zone.ZoneTypeId)
+        Assert.Equal(String.Empty, zone.ZoneType)
+        Assert.Equal(Zone.Empty.ZoneTypeId, zone.ZoneTypeId)
+    End Sub
+
+    <Fact>
+    Public Sub J01_DataHelper_falls_back_to_the_default_for_a_missing_column_DBNull_or_a_bad_value()
+        Dim row As DataRow = ZoneTable().Rows(1)
+        Assert.Equal(-1, DataHelper.TryGetValueFromRow(Of Integer)(row, "ZoneTypeId", -1))
+        Assert.Equal(-1, DataHelper.TryGetValueFromRow(Of Integer)(row, "NoSuchColumn", -1))
+        Assert.Equal(2, DataHelper.TryGetValueFromRow(Of Integer?)(row, "ZoneId", Nothing))
+        Assert.Equal(-1, DataHelper.TryGetValueFromDictionary(Of Integer)(New Hashtable From {{"A", "x"}}, "A", -1))
+    End Sub
+
+End Class

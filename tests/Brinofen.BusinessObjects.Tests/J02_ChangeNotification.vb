@@ -1,0 +1,26 @@
+Imports System.ComponentModel
+
+''' <summary>J02: a setter that changes a value raises PropertyChanged and drops the cached Items.</summary>
+Public Class J02_ChangeNotification
+
+    <Fact>
+    Public Sub J02_A_changed_value_raises_PropertyChanged_and_refreshes_Items_an_equal_one_raises_nothing()
+        Dim zone As New Zone(1, "North", "Retail", 7, Nothing)
+        Dim raised As New List(Of String)
+        AddHandler zone.PropertyChanged, Sub(sender As Object, e As PropertyChangedEventArgs) raised.Add(e.PropertyName)
+        Assert.Equal("North", zone.Items("Zone"))
+
+        zone.Zone = "South"
+        Assert.Equal({"Zone"}, raised)
+        Assert.Equal("South", zone.Items("Zone"))
+
+        zone.Zone = "South"
+        zone.ZoneTypeId = 7
+        zone.ZoneExtRef = Nothing
+        Assert.Equal({"Zone"}, raised)
+
+        zone.ZoneExtRef = "X1"
+        Assert.Equal({"Zone", "ZoneExtRef"}, raised)
+    End Sub
+
+End Class
