@@ -20,12 +20,12 @@ Public Class ActionItemFactory
     End Function
 
     ''' <summary>
-    ''' Returns Nothing when TypeToDerive is Generic, so callers must check the result. Otherwise
+    ''' Returns Nothing when TypeToDerive is Generic or None, so callers must check the result. Otherwise
     ''' source and derived instances are linked both ways through DerivedInstance and DerivedFrom.
     ''' </summary>
     Public Shared Function CreateDerivedItemInstance(ByVal instance As ActionItemInstance, ByVal calculateDate As Boolean) As ActionItemInstance
         Dim derivedItemInstance As ActionItemInstance = Nothing
-        If instance.ActionItem.TypeToDerive <> ActionItem.ActionType.Generic Then
+        If instance.ActionItem.TypeToDerive <> ActionItem.ActionType.Generic AndAlso instance.ActionItem.TypeToDerive <> ActionItem.ActionType.None Then
             derivedItemInstance = New ActionItemInstance(instance)
             derivedItemInstance.ActionItem = CreateSubClass(New ActionItem(instance.ActionItem), instance.ActionItem.TypeToDerive)
             derivedItemInstance.ActionItem.Pattern = instance.ActionItem.Pattern

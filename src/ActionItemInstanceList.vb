@@ -68,30 +68,27 @@ Public Class ActionItemInstanceList
     Public Function Merge(ByVal otherList As ActionItemInstanceList, ByVal maxResults As Integer) As ActionItemInstanceList
 
         Dim mergedList As New ActionItemInstanceList()
-        Dim count As Integer = 0
         Dim myIndex As Integer = 0
         Dim otherIndex As Integer = 0
-        Do While count < maxResults AndAlso myIndex < Me.Count AndAlso otherIndex < otherList.Count
+        Do While mergedList.Count < maxResults AndAlso myIndex < Me.Count AndAlso otherIndex < otherList.Count
             If Me.Item(myIndex).ActionItemDate = otherList.Item(otherIndex).ActionItemDate Then
                 'Same day
                 otherIndex += 1
-            End If
-            If Me.Item(myIndex).ActionItemDate < otherList.Item(otherIndex).ActionItemDate Then
+            ElseIf Me.Item(myIndex).ActionItemDate < otherList.Item(otherIndex).ActionItemDate Then
                 mergedList.Add(Me.Item(myIndex))
                 myIndex += 1
             ElseIf Me.Item(myIndex).ActionItemDate > otherList.Item(otherIndex).ActionItemDate Then
                 mergedList.Add(otherList(otherIndex))
                 otherIndex += 1
             End If
-            count += 1
         Loop
-        If count < maxResults Then
+        If mergedList.Count < maxResults Then
             If myIndex < Me.Count Then
-                For i As Integer = myIndex To Math.Min(Me.Count - 1, maxResults - count)
+                For i As Integer = myIndex To Math.Min(Me.Count, myIndex + maxResults - mergedList.Count) - 1
                     mergedList.Add(Me.Item(i))
                 Next
             ElseIf otherIndex < otherList.Count Then
-                For i As Integer = otherIndex To Math.Min(otherList.Count - 1, maxResults - count)
+                For i As Integer = otherIndex To Math.Min(otherList.Count, otherIndex + maxResults - mergedList.Count) - 1
                     mergedList.Add(otherList.Item(i))
                 Next
             End If

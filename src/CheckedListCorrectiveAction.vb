@@ -377,7 +377,7 @@ Public Class CheckedListCorrectiveActionCollection
         ' Keeps the first item for each key. An item whose key is already present, including
         ' one added earlier in this same call, is skipped without error. A Nothing list or a
         ' Nothing item throws NullReferenceException.
-        For Each item In rangeToAdd
+        For Each item As CheckedListCorrectiveAction In rangeToAdd
             If Contains(item.Key) = False Then
                 MyBase.Add(item)
             End If

@@ -80,7 +80,7 @@ Imports RENVATEC.Utilities.MxDataUtility
                     result = String.Format("{0} %", Me.NumericAnswer)
                 Case CheckedListDetail.AnswerMode.YesNo
                     result = If(Me.NumericAnswer = 0, "Yes", "No")
-                Case CheckedListDetail.AnswerMode.MultipleSelection
+                Case CheckedListDetail.AnswerMode.MultipleSelection, CheckedListDetail.AnswerMode.[Date], CheckedListDetail.AnswerMode.DateTime
                     result = Me.TextAnswer
                 Case CheckedListDetail.AnswerMode.BarcodeScan
                     result = Me.TextAnswer

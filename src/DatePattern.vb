@@ -152,10 +152,11 @@ Public Class DatePattern
     End Function
 
     ''' <summary>
-    ''' Periodically has no rule, so such a pattern never matches any date.
+    ''' Every Interval days from StartDate, for Occurences occurrences when a count is set.
     ''' </summary>
     Private Function PeriodicallyMatch(ByVal testDate As DateTime) As Boolean
-        Return False
+        Dim days As Integer = (testDate - StartDate.Date).Days
+        Return days Mod Interval = 0 AndAlso (Occurences <= 0 OrElse days \ Interval < Occurences)
     End Function
 
     ''' <summary>
@@ -295,6 +296,7 @@ Public Class DatePattern
         End Get
         Set(ByVal Value As String)
             _daysOfWeek = Value
+            _weekDays = Nothing
             _items = Nothing
         End Set
     End Property
