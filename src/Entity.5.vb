@@ -11,11 +11,6 @@ Partial Public Class Entity
 
 
 
-    ''' <summary>
-    ''' This is the padded all-zero form that StoreIPAddressValue treats as "no address" and maps to
-    ''' Nothing.
-    ''' </summary>
-    Public Const EmptyIPAddress As String = "000.000.000.000"
 
 
 #Region "Rich Domain Code"  
@@ -205,7 +200,6 @@ Partial Public Class Entity
         End Get
     End Property
 
-    Private _entityBrandIDs As List(Of Integer)
 
     ''' <summary>
     ''' Stays Nothing until assigned. Callers must check for Nothing before iterating.
@@ -219,7 +213,6 @@ Partial Public Class Entity
         End Set
     End Property
 
-    Private _entityOrderChannelIDs As String
     Public Property EntityOrderChannelIDs() As String
         Get
             Return _entityOrderChannelIDs
@@ -229,7 +222,6 @@ Partial Public Class Entity
         End Set
     End Property
 
-    Private _entityDeliveryChannelIDs As String
     Public Property EntityDeliveryChannelIDs() As String
         Get
             Return _entityDeliveryChannelIDs

@@ -153,7 +153,7 @@ Public Class TransactionBudgetImport
     Public Sub New()
     End Sub
 
-    Public Sub New(ByVal storeNumber As String, ByVal budgetDate As DateTime, ByVal budgetValue As Nullable(Of Decimal), ByVal entity As v, ByVal forecast As Nullable(Of Decimal), ByVal transactionCount As Nullable(Of Decimal), ByVal forecastTransactionCount As Nullable(Of Decimal))
+    Public Sub New(ByVal storeNumber As String, ByVal budgetDate As DateTime, ByVal budgetValue As Nullable(Of Decimal), ByVal entity As Entity, ByVal forecast As Nullable(Of Decimal), ByVal transactionCount As Nullable(Of Decimal), ByVal forecastTransactionCount As Nullable(Of Decimal))
         _storeNumber = storeNumber
         _budgetDate = budgetDate
         _budgetValue = budgetValue
@@ -179,7 +179,7 @@ Public Class TransactionBudgetImport
         ' Nothing passed as a DateTime default is DateTime.MinValue.
         _budgetDate = DataHelper.TryGetValueFromReader(Of DateTime)(reader, "BudgetDate", Nothing)
         _budgetValue = DataHelper.TryGetValueFromReader(Of Nullable(Of Decimal))(reader, "BudgetValue", Nothing)
-        _entity = DataHelper.TryGetValueFromReader(Of v)(reader, "Entity", Nothing)
+        _entity = DataHelper.TryGetValueFromReader(Of Entity)(reader, "Entity", Nothing)
         _forecast = DataHelper.TryGetValueFromReader(Of Nullable(Of Decimal))(reader, "Forecast", Nothing)
         _transactionCount = DataHelper.TryGetValueFromReader(Of Nullable(Of Decimal))(reader, "TransactionCount", Nothing)
         _forecastTransactionCount = DataHelper.TryGetValueFromReader(Of Nullable(Of Decimal))(reader, "ForecastTransactionCount", Nothing)
@@ -194,7 +194,7 @@ Public Class TransactionBudgetImport
         _storeNumber = DataHelper.TryGetValueFromDictionary(Of String)(dictionary, "StoreNumber", String.Empty)
         _budgetDate = DataHelper.TryGetValueFromDictionary(Of DateTime)(dictionary, "BudgetDate", Nothing)
         _budgetValue = DataHelper.TryGetValueFromDictionary(Of Nullable(Of Decimal))(dictionary, "BudgetValue", Nothing)
-        _entity = DataHelper.TryGetValueFromDictionary(Of v)(dictionary, "Entity", Nothing)
+        _entity = DataHelper.TryGetValueFromDictionary(Of Entity)(dictionary, "Entity", Nothing)
         _forecast = DataHelper.TryGetValueFromDictionary(Of Nullable(Of Decimal))(dictionary, "Forecast", Nothing)
         _transactionCount = DataHelper.TryGetValueFromDictionary(Of Nullable(Of Decimal))(dictionary, "TransactionCount", Nothing)
         _forecastTransactionCount = DataHelper.TryGetValueFromDictionary(Of Nullable(Of Decimal))(dictionary, "ForecastTransactionCount", Nothing)
@@ -267,12 +267,12 @@ Public Class TransactionBudgetImport
         End Set
     End Property
 
-    Private _entity As v
-    Public Overridable Property Entity() As v
+    Private _entity As Entity
+    Public Overridable Property Entity() As Entity
         Get
             Return _entity
         End Get
-        Set(ByVal value As v)
+        Set(ByVal value As Entity)
             If _entity Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _entity.Equals(value)) OrElse (value Is Nothing AndAlso _entity IsNot Nothing) Then
                 _entity = value
                 OnPropertyChanged("Entity")

@@ -1,4 +1,4 @@
-Partial Public Class v
+Partial Public Class Entity
     Inherits Brinofen.Common.Domain.EntityBase
 
 
@@ -210,7 +210,7 @@ Partial Public Class v
     ''' added to the class must be added to both constructors; one left out here keeps its
     ''' default in the copy. Passing Nothing as source fails at the first read, source.EntityID.
     ''' </summary>
-    Public Sub New(ByVal source As v)
+    Public Sub New(ByVal source As Entity)
 
         ' The copy keeps the source's EntityID, so it names the same record rather than a new
         ' one.

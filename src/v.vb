@@ -1,6 +1,6 @@
 Imports Brinofen.Common.Domain
 
-Partial Public Class v
+Partial Public Class Entity
     Inherits EntityBase
 #Region "'v' ROW PROPERTIES"
 

@@ -206,7 +206,7 @@ Namespace Projections
         ''' IntervalID is not set here. The list methods set it after construction, so a row built
         ''' directly keeps the default 0 until a caller assigns it.
         ''' </summary>
-        Public Sub New(ByVal projection As SalesProjection, ByVal entity As v, ByVal isSalesItem As Boolean)
+        Public Sub New(ByVal projection As SalesProjection, ByVal entity As Entity, ByVal isSalesItem As Boolean)
             Me.New()
 
             Me.StoreName = entity.Entity
@@ -456,7 +456,7 @@ Namespace Projections
         ''' Decides sales-item handling per projection from its ContentType. IntervalID comes from
         ''' each projection's own IntervalNumber, so gaps or repeats in the source carry through.
         ''' </summary>
-        Public Sub AddProjections(ByVal projections As SalesProjectionList, ByVal entity As v)
+        Public Sub AddProjections(ByVal projections As SalesProjectionList, ByVal entity As Entity)
             Dim isSalesItem As Boolean = False
             For Each projection As SalesProjection In projections
                 isSalesItem = projection.ContentType = ProjectionContentType.SalesSummary
@@ -470,7 +470,7 @@ Namespace Projections
         ''' Uses one isSales flag for every projection. IntervalID is the 1-based position in
         ''' enumeration order, so the third projection gets 3 whatever its IntervalNumber is.
         ''' </summary>
-        Public Sub AddProjections(ByVal projections As SalesProjectionList, ByVal entity As v, ByVal isSales As Boolean)
+        Public Sub AddProjections(ByVal projections As SalesProjectionList, ByVal entity As Entity, ByVal isSales As Boolean)
             Dim projectionCounter As Integer = 1
             For Each projection As SalesProjection In projections
                 Dim exportItem As New ForecastExport(projection, entity, isSales)
@@ -484,7 +484,7 @@ Namespace Projections
         ''' Adds one row with an interval number chosen by the caller. No check is made for
         ''' duplicates already in the list.
         ''' </summary>
-        Public Sub AddProjection(ByVal projection As SalesProjection, ByVal entity As v, ByVal isSales As Boolean, ByVal intervalID As Integer)
+        Public Sub AddProjection(ByVal projection As SalesProjection, ByVal entity As Entity, ByVal isSales As Boolean, ByVal intervalID As Integer)
             Dim exportItem As New ForecastExport(projection, entity, isSales)
             exportItem.IntervalID = intervalID
             Me.Add(exportItem)

@@ -41,7 +41,7 @@ Namespace Projections
         ''' projections must hold at least one entry. The dates come from the first entry as passed,
         ''' before the sort below.
         ''' </summary>
-        Public Sub New(projections As SalesProjectionList, entity As v)
+        Public Sub New(projections As SalesProjectionList, entity As Entity)
             StoreName = entity.Entity
             StoreNumber = entity.StoreNumber
             CalendarDate = projections(0).CalendarDateTime.Date
@@ -236,7 +236,7 @@ Namespace Projections
         ''' Adds one export row for each calendar day in the range that has projections. Days
         ''' without any projections get no row.
         ''' </summary>
-        Public Sub AddProjections(projections As SalesProjectionList, entity As v, startCalendarDate As Date, endCalendarDate As Date)
+        Public Sub AddProjections(projections As SalesProjectionList, entity As Entity, startCalendarDate As Date, endCalendarDate As Date)
 
             Dim projectionsList = SplitProjectionsByDate(projections, startCalendarDate, endCalendarDate)
 
