@@ -459,7 +459,7 @@ Namespace Projections
         Public Sub AddProjections(ByVal projections As SalesProjectionList, ByVal entity As v)
             Dim isSalesItem As Boolean = False
             For Each projection As SalesProjection In projections
-                isSalesItem = projection.ContentType = ProjectionContentType.SalesSummary
+                isSalesItem = projection.ContentType <> ProjectionContentType.InventoryItem
                 Dim exportItem As New ForecastExport(projection, entity, isSalesItem)
                 exportItem.IntervalID = projection.IntervalNumber
                 Me.Add(exportItem)

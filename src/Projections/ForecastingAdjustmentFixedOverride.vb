@@ -231,9 +231,7 @@ Namespace Projections
     End Sub
 
     ''' <summary>
-    ''' Pass False for closeAfterRead to keep the reader open for more rows. OriginalForecastAmount
-    ''' is not read here and stays 0. This matches ReaderPropertyInformation, which also leaves it
-    ''' out.
+    ''' Pass False for closeAfterRead to keep the reader open for more rows.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
       Me._forecastingAdjustmentID = DataHelper.TryGetValueFromReader(reader, "ForecastingAdjustmentID", Int64.MinValue)
@@ -258,6 +256,7 @@ Namespace Projections
       Me._fixedStartTime = DataHelper.TryGetValueFromReader(reader, "FixedStartTime", MxConstants.DATETIME_NULL)
       Me._fixedEndTime = DataHelper.TryGetValueFromReader(reader, "FixedEndTime", MxConstants.DATETIME_NULL)
       Me._overrideActionItemID = DataHelper.TryGetValueFromReader(reader, "OverrideActionItemID", Int32.MinValue)
+      Me._originalForecastAmount = DataHelper.TryGetValueFromReader(reader, "OriginalForecastAmount", Decimal.MinValue)
       Me._aboveStoreFixed = DataHelper.TryGetValueFromReader(reader, "AboveStoreFixed", False)
       Me._aboveStoreOverride = DataHelper.TryGetValueFromReader(reader, "AboveStoreOverride", False)
 
@@ -267,8 +266,7 @@ Namespace Projections
     End Sub
 
     ''' <summary>
-    ''' Unlike the reader path, this reads OriginalForecastAmount and defaults missing strings to
-    ''' String.Empty.
+    ''' Unlike the reader path, this defaults missing strings to String.Empty.
     ''' </summary>
     Public Sub New(dictionary As System.Collections.IDictionary)
       Me._forecastingAdjustmentID = DataHelper.TryGetValueFromDictionary(dictionary, "ForecastingAdjustmentID", Int64.MinValue)
@@ -721,8 +719,7 @@ Namespace Projections
     End Function
 
     ''' <summary>
-    ''' Same as PropertyInformation but without OriginalForecastAmount, in step with the reader
-    ''' constructor, which does not read it.
+    ''' Same as PropertyInformation but without OriginalForecastAmount.
     ''' </summary>
     Public Shared Function ReaderPropertyInformation() As PropertyInfoCollection
 

@@ -803,7 +803,7 @@ Public Class ForecastingAdjustmentInfo
                 itemScales.AddRange(Me.GetIntroduceItemsScales(calculateTransaction, isForReversing, periodMinuteStart))
                 itemScales.AddRange(Me.GetIntroduceItemImpactsScales(calculateTransaction, isForReversing))
                 For Each itemScale As Double In itemScales
-                    If itemScale = Double.NaN OrElse itemScale = Double.MinValue Then
+                    If Double.IsNaN(itemScale) OrElse itemScale = Double.MinValue Then
                         itemScale = 0.0
                     End If
                     resultPercentage = resultPercentage + itemScale
@@ -827,7 +827,7 @@ Public Class ForecastingAdjustmentInfo
             End If
 
             For Each itemScale As Double In itemScales
-                If itemScale = Double.NaN OrElse itemScale = Double.MinValue Then
+                If Double.IsNaN(itemScale) OrElse itemScale = Double.MinValue Then
                     itemScale = 0.0
                 End If
                 ' A term at or below -100% makes the product 0 when applying. When reversing it is
@@ -838,7 +838,7 @@ Public Class ForecastingAdjustmentInfo
                 resultPercentage = resultPercentage * (1.0 + itemScale)
             Next
 
-            If resultPercentage = Double.NaN Then
+            If Double.IsNaN(resultPercentage) Then
                 resultPercentage = 1.0
             End If
 
@@ -1220,8 +1220,7 @@ Public Class ForecastingAdjustmentInfo
         End Sub
 
         ''' <summary>
-        ''' Missing columns default to Long.MinValue or DATETIME_NULL. StartDate, EndDate and
-        ''' IsCacheFinalScale are not read, which matches ReaderPropertyInformation.
+        ''' Missing columns default to Long.MinValue or DATETIME_NULL.
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
             MyBase.New()
@@ -1229,6 +1228,9 @@ Public Class ForecastingAdjustmentInfo
             Me._salesItemID = DataHelper.TryGetValueFromReader(Of Long)(reader, "SalesItemID", Long.MinValue)
             Me._itemID = DataHelper.TryGetValueFromReader(Of Long)(reader, "ItemID", Long.MinValue)
             Me._date = DataHelper.TryGetValueFromReader(Of Date)(reader, "Date", MxConstants.DATETIME_NULL)
+            Me._startDate = DataHelper.TryGetValueFromReader(Of Date)(reader, "StartDate", MxConstants.DATETIME_NULL)
+            Me._endDate = DataHelper.TryGetValueFromReader(Of Date)(reader, "EndDate", MxConstants.DATETIME_NULL)
+            Me._isCacheFinalScale = DataHelper.TryGetValueFromReader(Of Boolean)(reader, "IsCacheFinalScale", False)
             Me._pastAdjustmentsToReverse = DataHelper.TryGetValueFromReader(Of Long)(reader, "PastAdjustmentsToReverse", Long.MinValue)
             If closeAfterRead Then
                 reader.Close()

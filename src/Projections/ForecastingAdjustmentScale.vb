@@ -241,9 +241,7 @@ Public Class ForecastingAdjustmentScale
     End Property
 
     ''' <summary>
-    ''' BindingScaleID and OriginalForecastAmount are not read by the reader constructor and are not
-    ''' in ReaderPropertyInformation. On records loaded from a reader they stay at 0, whereas the
-    ''' dictionary constructor and Empty use their MinValue sentinels.
+    ''' BindingScaleID and OriginalForecastAmount are not in ReaderPropertyInformation.
     ''' </summary>
     <DebuggerBrowsable(DebuggerBrowsableState.Never)> _
     Private _bindingScaleID As Long
@@ -435,6 +433,8 @@ Public Class ForecastingAdjustmentScale
         _userGroup = MxDataUtility.TryGetValueFromReader(Of String)(reader, "UserGroup", Nothing)
         _itemID = MxDataUtility.TryGetValueFromReader(reader, "ItemID", 0L)
         _salesItemID = MxDataUtility.TryGetValueFromReader(reader, "SalesItemID", 0L)
+        _bindingScaleID = MxDataUtility.TryGetValueFromReader(reader, "BindingScaleID", Long.MinValue)
+        _originalForecastAmount = MxDataUtility.TryGetValueFromReader(reader, "OriginalForecastAmount", Decimal.MinValue)
         _name = MxDataUtility.TryGetValueFromReader(Of String)(reader, "Name", Nothing)
         _createdByEntityID = MxDataUtility.TryGetValueFromReader(reader, "CreatedByEntityID", Long.MinValue)
         _aboveStore = MxDataUtility.TryGetValueFromReader(reader, "AboveStore", False)
@@ -448,9 +448,8 @@ Public Class ForecastingAdjustmentScale
     End Sub
 
     ''' <summary>
-    ''' Unlike the reader constructor, this one also fills BindingScaleID and
-    ''' OriginalForecastAmount, and its string fallback is String.Empty. Key names must match the
-    ''' property names exactly.
+    ''' Unlike the reader constructor, its string fallback is String.Empty. Key names must match
+    ''' the property names exactly.
     ''' </summary>
     <System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Usage", "CA2214:DoNotCallOverridableMethodsInConstructors")> _
     Public Sub New(ByVal dictionary As System.Collections.IDictionary)
@@ -644,8 +643,7 @@ Public Class ForecastingAdjustmentScale
     End Function
 
     ''' <summary>
-    ''' Same list as PropertyInformation minus BindingScaleID and OriginalForecastAmount, which
-    ''' matches the columns the reader constructor reads. Add both here and there, or neither.
+    ''' Same list as PropertyInformation minus BindingScaleID and OriginalForecastAmount.
     ''' </summary>
     Public Shared Function ReaderPropertyInformation() As PropertyInfoCollection
         Dim infos As New PropertyInfoCollection

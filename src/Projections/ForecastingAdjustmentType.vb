@@ -227,6 +227,11 @@ Namespace Projections
             _entityID = MxDataUtility.TryGetValueFromReader(reader, "EntityID", System.Int64.MinValue)
             _wholeDayScale = MxDataUtility.TryGetValueFromReader(reader, "WholeDayScale", CType(0.0, Double))
             _createOnDate = MxDataUtility.TryGetValueFromReader(reader, "CreateOnDate", MxConstants.DATETIME_NULL)
+            _actionItemID = MxDataUtility.TryGetValueFromReader(reader, "ActionItemID", System.Int32.MinValue)
+            _actionItemInstanceID = MxDataUtility.TryGetValueFromReader(reader, "ActionItemInstanceID", System.Int32.MinValue)
+            _originalForecastAmount = MxDataUtility.TryGetValueFromReader(reader, "OriginalForecastAmount", Decimal.MinValue)
+            _originalForecastQuantity = MxDataUtility.TryGetValueFromReader(reader, "OriginalForecastQuantity", Double.MinValue)
+            _applyToDate = MxDataUtility.TryGetValueFromReader(reader, "ApplyToDate", MxConstants.DATETIME_NULL)
 
             ' With the default True the reader is closed after this one object is read. Pass False
             ' when the caller still needs the reader afterwards.

@@ -81,11 +81,11 @@ Namespace Projections
   Public Overloads Function ToString() As String
     Select Case ContentType
       Case ProjectionContentType.SalesSummary
-        Return EntityId.ToString & "_" & [Date].ToString("yyyyMMddhhmmss") & "_" & ProjectionContentType.SalesSummary.ToString
+        Return EntityId.ToString & "_" & [Date].ToString("yyyyMMddHHmmss") & "_" & ProjectionContentType.SalesSummary.ToString
       Case ProjectionContentType.SalesItem
-        Return EntityId.ToString & "_" & [Date].ToString("yyyyMMddhhmmss") & "_" & SalesItemId.ToString & "_" & ProjectionContentType.SalesItem.ToString
+        Return EntityId.ToString & "_" & [Date].ToString("yyyyMMddHHmmss") & "_" & SalesItemId.ToString & "_" & ProjectionContentType.SalesItem.ToString
       Case ProjectionContentType.InventoryItem
-        Return EntityId.ToString & "_" & [Date].ToString("yyyyMMddhhmmss") & "_" & ItemId.ToString & "_" & ProjectionContentType.InventoryItem.ToString
+        Return EntityId.ToString & "_" & [Date].ToString("yyyyMMddHHmmss") & "_" & ItemId.ToString & "_" & ProjectionContentType.InventoryItem.ToString
       Case Else
         Return ""
     End Select

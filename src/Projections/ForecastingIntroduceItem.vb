@@ -490,9 +490,8 @@ Namespace Projections
         ''' <summary>
         ''' Nothing here calls Read, so the caller positions the reader on the row to load. By
         ''' default the reader is closed afterwards. Pass False when more rows are to be read from
-        ''' the same reader. ScaleTotalSales, OriginalForecastQuantity and UpdateLinkedStores are
-        ''' not read, so they keep 0, 0 and False. Missing strings come back as Nothing here, while
-        ''' the dictionary constructor gives String.Empty.
+        ''' the same reader. Missing strings come back as Nothing here, while the dictionary
+        ''' constructor gives String.Empty.
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
             Me._forecastingIntroduceItemID = MxDataUtility.TryGetValueFromReader(Of Long)(reader, "ForecastingIntroduceItemID", [Int64].MinValue)
@@ -505,6 +504,7 @@ Namespace Projections
             Me._copyDateEnd = MxDataUtility.TryGetValueFromReader(Of DateTime)(reader, "CopyDateEnd", MxConstants.DATETIME_NULL)
             ' Double.MinValue marks a missing Scale, and PromotionItemSummary prints it as is.
             Me._scale = MxDataUtility.TryGetValueFromReader(Of Double)(reader, "Scale", [Double].MinValue)
+            Me._scaleTotalSales = MxDataUtility.TryGetValueFromReader(Of Double)(reader, "ScaleTotalSales", [Double].MinValue)
             Me._introduceDateStart = MxDataUtility.TryGetValueFromReader(Of DateTime)(reader, "IntroduceDateStart", MxConstants.DATETIME_NULL)
             Me._introduceDateEnd = MxDataUtility.TryGetValueFromReader(Of DateTime)(reader, "IntroduceDateEnd", MxConstants.DATETIME_NULL)
             Me._salesItemCode = MxDataUtility.TryGetValueFromReader(Of String)(reader, "SalesItemCode", CType(Nothing, System.String))
@@ -516,10 +516,12 @@ Namespace Projections
             ' A missing IsItemInserted column reads as True, matching the field initializer and
             ' Empty.
             Me._isItemInserted = MxDataUtility.TryGetValueFromReader(Of Boolean)(reader, "IsItemInserted", True)
+            Me._originalForecastQuantity = MxDataUtility.TryGetValueFromReader(Of Double)(reader, "OriginalForecastQuantity", [Double].MinValue)
             Me._aboveStore = MxDataUtility.TryGetValueFromReader(Of Boolean)(reader, "AboveStore", False)
             Me._limitedTimeOffer = MxDataUtility.TryGetValueFromReader(Of Boolean)(reader, "LimitedTimeOffer", False)
             Me._reverseOut = MxDataUtility.TryGetValueFromReader(Of Boolean)(reader, "ReverseOut", False)
             Me._entityName = MxDataUtility.TryGetValueFromReader(Of String)(reader, "EntityName", CType(Nothing, String))
+            Me._updateLinkedStores = MxDataUtility.TryGetValueFromReader(Of Boolean)(reader, "UpdateLinkedStores", False)
 
             If closeAfterRead Then
                 reader.Close()
@@ -527,8 +529,7 @@ Namespace Projections
         End Sub
 
         ''' <summary>
-        ''' Missing keys take the same defaults as Empty. Unlike the reader constructor, this one
-        ''' also reads ScaleTotalSales, OriginalForecastQuantity and UpdateLinkedStores.
+        ''' Missing keys take the same defaults as Empty.
         ''' </summary>
         Public Sub New(ByVal dictionary As IDictionary)
             Me._forecastingIntroduceItemID = MxDataUtility.TryGetValueFromDictionary(Of Long)(dictionary, "ForecastingIntroduceItemID", [Int64].MinValue)
@@ -710,8 +711,7 @@ Namespace Projections
         End Function
 
         ''' <summary>
-        ''' This lists the same values the IDataReader constructor reads and omits the three it
-        ''' skips. Keep the two in step when a column is added or dropped.
+        ''' This omits ScaleTotalSales, OriginalForecastQuantity and UpdateLinkedStores.
         ''' </summary>
         Public Shared Function ReaderPropertyInformation() As PropertyInfoCollection
             Dim info As New PropertyInfoCollection()

@@ -291,10 +291,7 @@ Namespace Projections
         End Sub
 
         ''' <summary>
-        ''' Reads exactly the columns listed in ReaderPropertyInformation. ScaleTotalSales,
-        ''' OriginalForecastQuantity and UpdateLinkedStores are never read here and keep their type
-        ''' defaults (0.0 and False), not the Double.MinValue or False fallbacks that the dictionary
-        ''' constructor uses. Keep this list and ReaderPropertyInformation in step.
+        ''' Missing columns take the same fallbacks as the dictionary constructor, strings aside.
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
 
@@ -304,14 +301,17 @@ Namespace Projections
             _dateStart = MxDataUtility.TryGetValueFromReader(Of Date)(reader, "DateStart", MxConstants.DATETIME_NULL)
             _dateEnd = MxDataUtility.TryGetValueFromReader(Of Date)(reader, "DateEnd", MxConstants.DATETIME_NULL)
             _scale = MxDataUtility.TryGetValueFromReader(Of Double)(reader, "Scale", Double.MinValue)
+            _scaleTotalSales = MxDataUtility.TryGetValueFromReader(Of Double)(reader, "ScaleTotalSales", Double.MinValue)
             ' String fallbacks here are Nothing, while the dictionary constructor and Empty use
             ' String.Empty. Callers testing for "no code" must handle both.
             _salesItemCode = MxDataUtility.TryGetValueFromReader(Of String)(reader, "SalesItemCode", Nothing)
             _salesItemDescription = MxDataUtility.TryGetValueFromReader(Of String)(reader, "SalesItemDescription", Nothing)
             _entityID = MxDataUtility.TryGetValueFromReader(Of Long)(reader, "EntityID", Long.MinValue)
+            _originalForecastQuantity = MxDataUtility.TryGetValueFromReader(Of Double)(reader, "OriginalForecastQuantity", Double.MinValue)
             _limitedTimeOffer = MxDataUtility.TryGetValueFromReader(Of Boolean)(reader, "LimitedTimeOffer", False)
             _reverseOut = MxDataUtility.TryGetValueFromReader(Of Boolean)(reader, "ReverseOut", False)
             _aboveStore = MxDataUtility.TryGetValueFromReader(Of Boolean)(reader, "AboveStore", False)
+            _updateLinkedStores = MxDataUtility.TryGetValueFromReader(Of Boolean)(reader, "UpdateLinkedStores", False)
 
             ' When closeAfterRead is False the caller keeps ownership of the reader and must close
             ' it. When True, the reader is closed after this single row, so it cannot be used to
@@ -486,8 +486,7 @@ Namespace Projections
 
         ''' <summary>
         ''' Same list as PropertyInformation minus ScaleTotalSales, OriginalForecastQuantity and
-        ''' UpdateLinkedStores. These are exactly the three values the IDataReader constructor does
-        ''' not read. Adding a column to the reader constructor means adding it here too.
+        ''' UpdateLinkedStores.
         ''' </summary>
         Public Shared Function ReaderPropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
 

@@ -812,35 +812,39 @@ Namespace Projections
 
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
             MyBase.New()
-            ' No Read is called here, so the reader must already be positioned on the row. Only
-            ' the 24 columns listed in ReaderPropertyInformation are read. CalendarDateTime,
-            ' StartDate, EndDate, the three no-past-adjustment values, IntervalNumber and
-            ' TimeFormat keep their field initial values. Keep this list and
-            ' ReaderPropertyInformation in step.
+            ' No Read is called here, so the reader must already be positioned on the row.
             Me._coverType = DataHelper.TryGetValueFromReader(Of ProjectionCoverType)(reader, "CoverType", CType(0, ProjectionCoverType))
             Me._contentType = DataHelper.TryGetValueFromReader(Of ProjectionContentType)(reader, "ContentType", CType(0, ProjectionContentType))
             Me._entityID = DataHelper.TryGetValueFromReader(Of Long)(reader, "EntityID", Long.MinValue)
             Me._tradingDate = DataHelper.TryGetValueFromReader(Of Date)(reader, "TradingDate", MxConstants.DATETIME_NULL)
             Me._serviceType = DataHelper.TryGetValueFromReader(Of Integer)(reader, "ServiceType", Integer.MinValue)
+            Me._calendarDateTime = DataHelper.TryGetValueFromReader(Of Date)(reader, "CalendarDateTime", MxConstants.DATETIME_NULL)
+            Me._startDate = DataHelper.TryGetValueFromReader(Of Date)(reader, "StartDate", MxConstants.DATETIME_NULL)
+            Me._endDate = DataHelper.TryGetValueFromReader(Of Date)(reader, "EndDate", MxConstants.DATETIME_NULL)
             Me._itemID = DataHelper.TryGetValueFromReader(Of Long)(reader, "ItemID", 0)
             Me._salesItemID = DataHelper.TryGetValueFromReader(Of Long)(reader, "SalesItemID", 0)
             Me._itemCode = DataHelper.TryGetValueFromReader(Of String)(reader, "ItemCode", Nothing)
             Me._actualAmount = DataHelper.TryGetValueFromReader(Of Decimal)(reader, "ActualAmount", Decimal.Zero)
             Me._originalForecastAmount = DataHelper.TryGetValueFromReader(Of Decimal)(reader, "OriginalForecastAmount", Decimal.Zero)
+            Me._originalForecastAmountNoPastAdjustment = DataHelper.TryGetValueFromReader(Of Decimal)(reader, "OriginalForecastAmountNoPastAdjustment", Decimal.Zero)
             Me._lastYearAmount = DataHelper.TryGetValueFromReader(Of Decimal)(reader, "LastYearAmount", Decimal.Zero)
             Me._planAmount = DataHelper.TryGetValueFromReader(Of Decimal)(reader, "PlanAmount", Decimal.Zero)
             Me._adjustedForecastAmount = DataHelper.TryGetValueFromReader(Of Decimal)(reader, "AdjustedForecastAmount", Decimal.Zero)
             Me._actualTransaction = DataHelper.TryGetValueFromReader(Of Double)(reader, "ActualTransaction", 0)
             Me._originalForecastTransaction = DataHelper.TryGetValueFromReader(Of Double)(reader, "OriginalForecastTransaction", 0)
+            Me._originalForecastTransactionNoPastAdjustment = DataHelper.TryGetValueFromReader(Of Double)(reader, "OriginalForecastTransactionNoPastAdjustment", 0)
             Me._lastYearTransaction = DataHelper.TryGetValueFromReader(Of Double)(reader, "LastYearTransaction", 0)
             Me._planTransaction = DataHelper.TryGetValueFromReader(Of Double)(reader, "PlanTransaction", 0)
             Me._adjustedForecastTransaction = DataHelper.TryGetValueFromReader(Of Double)(reader, "AdjustedForecastTransaction", 0)
             Me._actualQuantity = DataHelper.TryGetValueFromReader(Of Double)(reader, "ActualQuantity", 0)
             Me._originalForecastQuantity = DataHelper.TryGetValueFromReader(Of Double)(reader, "OriginalForecastQuantity", 0)
+            Me._originalForecastQuantityNoPastAdjustment = DataHelper.TryGetValueFromReader(Of Double)(reader, "OriginalForecastQuantityNoPastAdjustment", 0)
             Me._lastYearQuantity = DataHelper.TryGetValueFromReader(Of Double)(reader, "LastYearQuantity", 0)
             Me._planQuantity = DataHelper.TryGetValueFromReader(Of Double)(reader, "PlanQuantity", 0)
             Me._adjustedForecastQuantity = DataHelper.TryGetValueFromReader(Of Double)(reader, "AdjustedForecastQuantity", 0)
             Me._minuteStart = DataHelper.TryGetValueFromReader(Of Short)(reader, "MinuteStart", 0)
+            Me._intervalNumber = DataHelper.TryGetValueFromReader(Of Short)(reader, "IntervalNumber", 0)
+            Me._timeFormat = DataHelper.TryGetValueFromReader(Of String)(reader, "TimeFormat", "HH:mm")
             ' The reader is closed only after every column has been read. With False, the caller
             ' keeps ownership of the reader and must close it.
             If closeAfterRead Then

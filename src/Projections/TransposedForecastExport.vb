@@ -53,9 +53,10 @@ Namespace Projections
             ' Sorts the caller's list in place.
             projections.SortByCalendarDateItemCodePeriod()
             For Each projection As SalesProjection In projections
-                ' The separator goes before every value but the first, and n0 drops decimals.
+                ' The separator goes before every value but the first; "0" drops decimals and
+                ' writes no thousands separator.
                 ' Values 3, 5 and 0 give "3,5,0".
-                transactions.AppendFormat("{0}{1:n0}", If(transactions.Length = 0, "", ","), projection.AdjustedForecastTransactionRounded)
+                transactions.AppendFormat("{0}{1:0}", If(transactions.Length = 0, "", ","), projection.AdjustedForecastTransactionRounded)
             Next
 
             AdjustedForecastTransactions = transactions.ToString()
