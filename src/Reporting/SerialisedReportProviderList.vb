@@ -18,9 +18,11 @@ Namespace Reporting
     ''' </summary>
     Public Sub ReadXml(ByVal reader As System.Xml.XmlReader) Implements System.Xml.Serialization.IXmlSerializable.ReadXml
         Dim serialiser As XmlSerializer = New XmlSerializer(GetType(SerialisedReportProvider))
+        ' An empty list element has no children and no end tag to read.
+        Dim isEmpty As Boolean = reader.IsEmptyElement
         ' Steps off the list's own start element onto its first child.
         reader.Read()
-        If Not reader.IsEmptyElement Then
+        If Not isEmpty Then
             While (reader.NodeType <> XmlNodeType.EndElement)
                 ' Each entry arrives inside a SerialisedReportProvider wrapper, and the serializer
                 ' reads its own root element inside that.

@@ -183,10 +183,8 @@ Namespace Reporting
 
     ''' <summary>
     ''' Fills only nine fields from the row; the rest keep their defaults. So a record built this
-    ''' way shows 0 for SalesYTD, LastYearSales and every cost percent. The labour columns are read
-    ''' as LabourCost and PreviousYearLabourCost, not the LaborCostYTD and Prev_LaborCost names used
-    ''' by the reader and dictionary loaders. WeekNumber falls back to an empty string here, but to
-    ''' Nothing in the other loaders.
+    ''' way shows 0 for SalesYTD, LastYearSales and every cost percent. WeekNumber falls back to an
+    ''' empty string here, but to Nothing in the other loaders.
     ''' </summary>
     Public Sub New(ByVal row As DataRow)
         MyBase.New()
@@ -197,8 +195,8 @@ Namespace Reporting
         _previousYearRoyaltySales = MxDataUtility.TryGetValueFromRow(Of Decimal)(row, "PreviousYearRoyaltySales", 0)
         _adjustedSales = MxDataUtility.TryGetValueFromRow(Of Decimal)(row, "AdjustedSales", 0)
         _previousYearAdjustedSales = MxDataUtility.TryGetValueFromRow(Of Decimal)(row, "PreviousYearAdjustedSales", 0)
-        _laborCostYTD = MxDataUtility.TryGetValueFromRow(Of Decimal)(row, "LabourCost", 0)
-        _prev_LaborCost = MxDataUtility.TryGetValueFromRow(Of Decimal)(row, "PreviousYearLabourCost", 0)
+        _laborCostYTD = MxDataUtility.TryGetValueFromRow(Of Decimal)(row, "LaborCostYTD", 0)
+        _prev_LaborCost = MxDataUtility.TryGetValueFromRow(Of Decimal)(row, "Prev_LaborCost", 0)
     End Sub
 
     Public Sub New()

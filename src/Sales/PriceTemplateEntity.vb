@@ -109,8 +109,8 @@ Namespace Sales
                             Continue For
                         End If
 
-                        'Inclusive start, exclusive end
-                        If startDateTime.TimeOfDay < timeRange.End Then
+                        'Inclusive start, exclusive end; an open end takes any start
+                        If timeRange.End = TimeSpan.MinValue OrElse startDateTime.TimeOfDay < timeRange.End Then
 
                             Return True
                         End If
