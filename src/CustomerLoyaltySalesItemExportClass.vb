@@ -547,7 +547,7 @@ Public Class CustomerLoyaltySalesItemExportClassList
     ''' </summary>
     Public Function Copy() As CustomerLoyaltySalesItemExportClassList
         Dim list As New CustomerLoyaltySalesItemExportClassList
-        For Each item In Me
+        For Each item As CustomerLoyaltySalesItemExportClass In Me
             list.Add(New CustomerLoyaltySalesItemExportClass(item))
         Next
         Return (list)

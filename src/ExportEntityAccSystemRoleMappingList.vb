@@ -81,7 +81,7 @@ Public Class ExportEntityAccSystemRoleMappingList
 	''' </summary>
 	Public Function Copy() As ExportEntityAccSystemRoleMappingList
 		Dim list As New ExportEntityAccSystemRoleMappingList
-		For Each item In Me
+		For Each item As ExportEntityAccSystemRoleMapping In Me
 			' The copy constructor copies all eight fields into a new instance, so editing a
 			' copied item leaves the original unchanged.
 			list.Add(New ExportEntityAccSystemRoleMapping(item))

@@ -1,8 +1,8 @@
 Imports System.ComponentModel
 Imports System.Xml.Serialization
-Imports Mx.Common
-Imports Mx.Common.Data
-Imports Mx.Common.Domain
+Imports Brinofen.Common
+Imports Brinofen.Common.Data
+Imports Brinofen.Common.Domain
 Imports RENVATEC.Utilities
 
 #Region "ExportEntityAccSystemSalesItemMapping"

@@ -1,0 +1,26 @@
+Imports Brinofen.Common.Domain
+Imports RENVATEC.Utilities
+
+Namespace DataValidation
+
+    ''' <summary>
+    ''' A data validation row (ValidationList). No file of this code names its columns, so it loads none.
+    ''' </summary>
+    <Serializable()> _
+    Public Class Validation
+        Inherits EntityBase
+
+        Public Sub New()
+        End Sub
+
+        Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
+            If closeAfterRead Then reader.Close()
+        End Sub
+
+        Public Shared Function ReaderPropertyInformation() As PropertyInfoCollection
+            Return New PropertyInfoCollection()
+        End Function
+
+    End Class
+
+End Namespace
