@@ -5,7 +5,7 @@ Imports Brinofen.Common.Serialization
 Imports MxEvent = Brinofen.Common.Collections.MxEventList.MxEvent
 Imports System.Configuration
 Imports System.Text
-Imports MMS
+Imports RENVATEC
 
 ''' <summary>
 ''' An import record for one bill of materials. It is valid only when BOMItems is set,

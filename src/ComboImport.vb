@@ -4,7 +4,7 @@ Imports SystemAliases = System
 Imports Brinofen.Common.Collections
 Imports System.Configuration
 Imports System.Text
-Imports MMS
+Imports RENVATEC
 ''' <summary>
 ''' An import record for one combo. It is valid only when ComboItems is set and every item is
 ''' valid. The Combo text itself is not checked.

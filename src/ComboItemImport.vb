@@ -4,7 +4,7 @@ Imports SystemAliases = System
 Imports Brinofen.Common.Collections
 Imports System.Configuration
 Imports System.Text
-Imports MMS
+Imports RENVATEC
 ''' <summary>
 ''' One sales item line of a combo. Its RecordNumber is set by the parent ComboImport, so its
 ''' errors cite the parent's record number.

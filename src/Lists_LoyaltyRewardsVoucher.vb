@@ -31,8 +31,8 @@ Imports RENVATEC.Utilities
 	''' <summary>
 	''' Separate list holding the same voucher objects, copied at the time of the call.
 	''' </summary>
-	Public Function ToBusinessObjectList() As List(Of Brinofen.Common.DomainTypes.MxBusinessObject)
-		Return New List(Of Brinofen.Common.DomainTypes.MxBusinessObject)(ToArray)
+	Public Function ToBusinessObjectList() As List(Of MxBusinessObject)
+		Return New List(Of MxBusinessObject)(ToArray)
 	End Function
 
 	Public Function CreateReader() As MxBusinessObjectDataReader(Of Brinofen.BusinessObjects.LoyaltyRewardsVoucherClass)

@@ -32,8 +32,8 @@ Imports RENVATEC.Utilities
 	''' Returns a separate list of the same item objects, taken as a snapshot at the time of the
 	''' call.
 	''' </summary>
-	Public Function ToBusinessObjectList() As List(Of Brinofen.Common.DomainTypes.MxBusinessObject)
-		Return New List(Of Brinofen.Common.DomainTypes.MxBusinessObject)(ToArray)
+	Public Function ToBusinessObjectList() As List(Of MxBusinessObject)
+		Return New List(Of MxBusinessObject)(ToArray)
 	End Function
 
 	Public Function CreateReader() As MxBusinessObjectDataReader(Of Brinofen.BusinessObjects.LoyaltySchemeExceptionClass)

@@ -34,8 +34,8 @@ Imports RENVATEC.Utilities
 	''' The new list is a separate container holding the same item objects, so adding or
 	''' removing items on one side leaves the other unchanged.
 	''' </summary>
-	Public Function ToBusinessObjectList() As List(Of Brinofen.Common.DomainTypes.MxBusinessObject)
-		Return New List(Of Brinofen.Common.DomainTypes.MxBusinessObject)(ToArray)
+	Public Function ToBusinessObjectList() As List(Of MxBusinessObject)
+		Return New List(Of MxBusinessObject)(ToArray)
 	End Function
 
 	Public Function CreateReader() As MxBusinessObjectDataReader(Of Brinofen.BusinessObjects.LoyaltySchemeQuarterClass)

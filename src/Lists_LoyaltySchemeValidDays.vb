@@ -32,8 +32,8 @@ Imports RENVATEC.Utilities
 	''' <summary>
 	''' Separate list over the same items; later adds or removes here do not reach it.
 	''' </summary>
-	Public Function ToBusinessObjectList() As List(Of Brinofen.Common.DomainTypes.MxBusinessObject)
-		Return New List(Of Brinofen.Common.DomainTypes.MxBusinessObject)(ToArray)
+	Public Function ToBusinessObjectList() As List(Of MxBusinessObject)
+		Return New List(Of MxBusinessObject)(ToArray)
 	End Function
 
 	Public Function CreateReader() As MxBusinessObjectDataReader(Of Brinofen.BusinessObjects.LoyaltySchemeValidDaysClass)

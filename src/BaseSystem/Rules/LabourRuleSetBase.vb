@@ -333,7 +333,7 @@ Namespace BaseSystem.Rules
         ''' Groups that do not implement IValidator(Of T) are skipped. True means the subject holds
         ''' validation results, including any it held before this call.
         ''' </summary>
-        Public Overloads Function Validate(Of T As IValidatable)(ByVal subject As T) As Boolean Implements ILabourRuleset.Validate
+        Public Overloads Function Validate(Of T As Brinofen.Common.Domain.IValidatable)(ByVal subject As T) As Boolean Implements ILabourRuleset.Validate
             For Each item As RuleGroupBase In Me.RuleGroups
                 Dim validator As IValidator(Of T) = TryCast(item, IValidator(Of T))
                 If validator IsNot Nothing Then
@@ -351,7 +351,7 @@ Namespace BaseSystem.Rules
         ''' True if the subject passes validation, false if not.
         ''' </returns>
         ''' <remarks></remarks>
-        Public Function ValidateByName(Of T As IValidatable)(ByVal subject As T, ByVal validateName As String) As Boolean Implements ILabourRuleset.ValidateByName
+        Public Function ValidateByName(Of T As Brinofen.Common.Domain.IValidatable)(ByVal subject As T, ByVal validateName As String) As Boolean Implements ILabourRuleset.ValidateByName
 
             ' Only groups whose Name equals validateName run. The result means the same as in
             ' Validate.
