@@ -31,6 +31,16 @@ Namespace Global.Brinofen.Common.Data
         End Function
 
         ''' <summary>
+        ''' Reads the named attribute of the node, as the objects' ToXmlNode methods write them.
+        ''' </summary>
+        Public Shared Function TryGetValueFromNode(Of T)(ByVal node As Xml.XmlNode, ByVal name As String, ByVal defaultValue As T) As T
+            If node Is Nothing OrElse node.Attributes Is Nothing Then Return defaultValue
+            Dim attribute As Xml.XmlAttribute = node.Attributes(name)
+            If attribute Is Nothing Then Return defaultValue
+            Return ConvertValue(Of T)(attribute.Value, defaultValue)
+        End Function
+
+        ''' <summary>
         ''' The ordinal of the named column (case-insensitive), or -1 when the reader has no such column.
         ''' </summary>
         Public Shared Function GetOrdinal(ByVal reader As IDataRecord, ByVal name As String) As Integer
