@@ -5,11 +5,11 @@
 '   </configSections>
 '   <labour activeRuleset="Standard" version="1">
 '     <rulesets>
-'       <add name="Standard" type="Brinofen.BusinessObjects.BaseSystem.Rules.LabourRulesetBase"
-'            labourAnalyserType="Brinofen.BusinessObjects.Labour.BaseLabourAnalyser">
+'       <add name="Standard" type="Brinofen.BusinessObjects.BaseSystem.Rules.LabourRulesetBase, Brinofen.BusinessObjects"
+'            labourAnalyserType="Brinofen.BusinessObjects.Labour.BaseLabourAnalyser, Brinofen.BusinessObjects">
 '         <ruleGroups>
-'           <add name="Common" type="Brinofen.BusinessObjects.Labour.CommonRuleGroup" sequence="1"
-'                client="true" store="true" headOffice="true" />
+'           <add name="Common" type="Brinofen.BusinessObjects.Labour.CommonRuleGroup, Brinofen.BusinessObjects"
+'                sequence="1" client="true" store="true" headOffice="true" />
 '         </ruleGroups>
 '       </add>
 '     </rulesets>
@@ -17,8 +17,8 @@
 '
 ' The other modules' sections have the same shape under their own names (see ConfigurationHelper.GetSection): inventory,
 ' loyalty, cash, export, productValuesRule, productBatchTextRule, intervalRule, productItemMappingRule, mealPeriodsRule,
-' productionMealPeriodsRule, preAssemblyValuesRule, routesRule, routeMappingsRule. A type name without an assembly is
-' looked up in Brinofen.BusinessObjects.
+' productionMealPeriodsRule, preAssemblyValuesRule, routesRule, routeMappingsRule. Types are named with their assembly.
+Imports System.ComponentModel
 Imports System.Configuration
 
 Namespace Global.Brinofen.Configuration.Rules
@@ -92,20 +92,20 @@ Namespace Global.Brinofen.Configuration.Rules
             End Get
         End Property
 
-        <ConfigurationProperty("type", IsRequired:=True)> _
+        <ConfigurationProperty("type", IsRequired:=True), TypeConverter(GetType(TypeNameConverter))> _
         Public ReadOnly Property RulesetType() As Type
             Get
-                Return ConfiguredType(CStr(Me("type")))
+                Return CType(Me("type"), Type)
             End Get
         End Property
 
         ''' <summary>
         ''' Nothing when the ruleset names no analyser.
         ''' </summary>
-        <ConfigurationProperty("labourAnalyserType")> _
+        <ConfigurationProperty("labourAnalyserType"), TypeConverter(GetType(TypeNameConverter))> _
         Public ReadOnly Property LabourAnalyserType() As Type
             Get
-                Return ConfiguredType(CStr(Me("labourAnalyserType")))
+                Return CType(Me("labourAnalyserType"), Type)
             End Get
         End Property
 
@@ -115,14 +115,6 @@ Namespace Global.Brinofen.Configuration.Rules
                 Return CType(Me("ruleGroups"), RuleGroupConfigurationElementCollection)
             End Get
         End Property
-
-        ''' <summary>
-        ''' The named type (throws when there is none of that name); Nothing for no name.
-        ''' </summary>
-        Friend Shared Function ConfiguredType(ByVal name As String) As Type
-            If String.IsNullOrEmpty(name) Then Return Nothing
-            Return Type.GetType(name, True)
-        End Function
 
     End Class
 
@@ -149,10 +141,10 @@ Namespace Global.Brinofen.Configuration.Rules
             End Get
         End Property
 
-        <ConfigurationProperty("type", IsRequired:=True)> _
+        <ConfigurationProperty("type", IsRequired:=True), TypeConverter(GetType(TypeNameConverter))> _
         Public ReadOnly Property RuleGroupType() As Type
             Get
-                Return RulesetConfigurationElement.ConfiguredType(CStr(Me("type")))
+                Return CType(Me("type"), Type)
             End Get
         End Property
 
