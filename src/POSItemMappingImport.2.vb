@@ -1,6 +1,5 @@
 Imports RENVATEC.Utilities
 
-<Serializable()> _
 Partial Public Class POSItemMappingImport
     Inherits Brinofen.Common.Domain.EntityBase
 

@@ -15,7 +15,7 @@ Imports RENVATEC.Utilities
 ''' no object's serialized state.
 ''' </summary>
 <Serializable()> _
-Public Class RewardsScheme
+Partial Public Class RewardsScheme
     Inherits EntityBase
 
 #Region " Members "

@@ -8,7 +8,7 @@ Namespace CashManagement.Reporting
     ''' every instance field, including the msg text and the cached Items dictionary. The shared
     ''' Empty instance is not carried.
     ''' </summary>
-    <Serializable()> Public Class FloatMovementInfo
+    <Serializable()> Public Class OpeningCount
         Inherits EntityBase
         ''' <summary>
         ''' Holds the time text that Message appends. Only Validate sets it. It is left out of
@@ -388,16 +388,16 @@ Namespace CashManagement.Reporting
 #Region " Shared "
 
         <DebuggerBrowsable(DebuggerBrowsableState.Never)>
-        Private Shared _empty As FloatMovementInfo
+        Private Shared _empty As OpeningCount
 
         ''' <summary>
         ''' A single shared instance, created on first use. Every caller gets the same object, so
         ''' setting a property on it changes it for all of them.
         ''' </summary>
-        Public Shared ReadOnly Property Empty() As FloatMovementInfo
+        Public Shared ReadOnly Property Empty() As OpeningCount
             Get
                 If _empty Is Nothing Then
-                    _empty = New FloatMovementInfo()
+                    _empty = New OpeningCount()
                     ' Assigns through the properties. Numeric fields start at 0 and strings at
                     ' Nothing, so each of these assignments counts as a change and raises the
                     ' event.
@@ -429,7 +429,7 @@ Namespace CashManagement.Reporting
 
             Dim pic As New PropertyInfoCollection()
 
-            With GetType(FloatMovementInfo)
+            With GetType(OpeningCount)
                 pic.Add(.GetProperty("OrderBy"))
                 pic.Add(.GetProperty("EntityID"))
                 pic.Add(.GetProperty("NormalBalance"))
