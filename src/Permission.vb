@@ -3,7 +3,7 @@ Public Class Permission
     ''' These numbers share one bit space with Task. 1921 to 1923 are offsets 1 to 3 of word 30 (30
     ''' × 64 = 1920), that is bits 0 to 2. A Task member given one of these numbers would read and
     ''' write the same bit. Word 30 exists only in arrays of at least 31 words, as in the default
-    ''' array; AllPermissions has five, so these throw there.
+    ''' array and AllPermissions.
     ''' </summary>
     Public Enum WebServicePermissionEnum
         WebService_Loyalty_CanAccess = 1921
@@ -1544,7 +1544,7 @@ Public Class Permission
     'Note: always add new items to the end of the lists, to keep compatibility.
 
     ''' <summary>A permission which grants all possible permissions on all stores.</summary>
-    Public Shared ReadOnly AllPermissions As New Permission(New Long() {&H7FFFFFFFFFFFFFFFL, &H7FFFFFFFFFFFFFFFL, &H7FFFFFFFFFFFFFFFL, &H7FFFFFFFFFFFFFFFL, &H7FFFFFFFFFFFFFFFL}, New List(Of Long))
+    Public Shared ReadOnly AllPermissions As New Permission(Enumerable.Repeat(&H7FFFFFFFFFFFFFFFL, MaxNumberOfUsageFields).ToArray(), New List(Of Long))
 
 #End Region
 
@@ -1601,8 +1601,8 @@ Public Class Permission
     ''' reads and changes the caller's own array and list. SetPermission and ClearAll write through
     ''' to that array. usage must not be Nothing, because every lookup reads its Length. The array's
     ''' length, not MaxNumberOfUsageFields, then sets the range of task numbers. AllPermissions is
-    ''' built here from five words of &amp;H7FFFFFFFFFFFFFFF, which has bits 0 to 62 set. Those five
-    ''' words cover task numbers 0 to 319, and higher numbers throw for it. Shared ReadOnly only
+    ''' built here from MaxNumberOfUsageFields words of &amp;H7FFFFFFFFFFFFFFF, which has bits 0 to
+    ''' 62 set, so it covers the same task numbers as the default array. Shared ReadOnly only
     ''' fixes the reference. SetPermission, ClearAll or the Usage setter on AllPermissions would
     ''' change it for every caller.
     ''' </summary>
@@ -1695,10 +1695,9 @@ Public Class Permission
 #Region "Private Methods"
 
     ''' <summary>
-    ''' 2305843009213693951 is 2^61 - 1, with bits 0 to 60 set and bits 61 to 63 clear. It is
-    ''' smaller than Long.MaxValue, which is 2^63 - 1.
+    ''' 2^63 - 1, with bits 0 to 62 set: the revoke mask clears one task bit and keeps the other 62.
     ''' </summary>
-    Private Const LongMaxValue As Long = 2305843009213693951
+    Private Const LongMaxValue As Long = Long.MaxValue
     ''' <summary>
     ''' This only sizes the array made by the parameterless constructor. The other constructor keeps
     ''' whatever length it is given.
