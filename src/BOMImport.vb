@@ -2,10 +2,10 @@ Imports Brinofen.Common.Collections
 Imports Brinofen.Common.Domain
 Imports Brinofen.Common.Security
 Imports Brinofen.Common.Serialization
-Imports MxEvent = Brinofen.Common.Collections.MxEventList.MxEvent
+Imports MxEvent = Brinofen.BusinessObjects.MxEvent
 Imports System.Configuration
 Imports System.Text
-Imports MMS
+Imports RENVATEC
 
 ''' <summary>
 ''' An import record for one bill of materials. It is valid only when BOMItems is set,

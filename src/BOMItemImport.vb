@@ -217,7 +217,7 @@ Public Class BOMItemImport
     ''' entries a caller adds are never kept.
     ''' </summary>
     <XmlIgnore()> _
-    Public Property Translations() As System.Collections.Generic.Dictionary(Of String, String) Implements Brinofen.Common.Interfaces.IImportable.Translations
+    Public Property Translations() As System.Collections.Generic.Dictionary(Of String, String) Implements IImportable.Translations
         Get
             Return New Dictionary(Of String, String)
         End Get

@@ -1,10 +1,10 @@
 Imports Brinofen.Common.Domain
-Imports MxEvent = Brinofen.Common.Collections.MxEventList.MxEvent
+Imports MxEvent = Brinofen.BusinessObjects.MxEvent
 Imports SystemAliases = System
 Imports Brinofen.Common.Collections
 Imports System.Configuration
 Imports System.Text
-Imports MMS
+Imports RENVATEC
 ''' <summary>
 ''' An import record for one combo. It is valid only when ComboItems is set and every item is
 ''' valid. The Combo text itself is not checked.

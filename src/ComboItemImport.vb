@@ -1,10 +1,10 @@
 Imports Brinofen.Common.Domain
-Imports MxEvent = Brinofen.Common.Collections.MxEventList.MxEvent
+Imports MxEvent = Brinofen.BusinessObjects.MxEvent
 Imports SystemAliases = System
 Imports Brinofen.Common.Collections
 Imports System.Configuration
 Imports System.Text
-Imports MMS
+Imports RENVATEC
 ''' <summary>
 ''' One sales item line of a combo. Its RecordNumber is set by the parent ComboImport, so its
 ''' errors cite the parent's record number.

@@ -24,7 +24,7 @@ Public Class CustomIDMappedItemSubGroupImport
     Private _recordImported As Boolean = False
     Private _fieldCountCorrect As Boolean = True
 
-    Public ReadOnly Property IsValid() As Boolean Implements Common.IImportable.IsValid
+    Public ReadOnly Property IsValid() As Boolean Implements IImportable.IsValid
         Get
             ' The result is cached. Validate never clears _validationErrors, so it may run
             ' only once between clears. Only PropertyChangedHandler resets the flag and the
@@ -87,7 +87,7 @@ Public Class CustomIDMappedItemSubGroupImport
 
     End Sub
 
-    Public ReadOnly Property ValidationErrors() As Common.MxEventList Implements Common.IImportable.ValidationErrors
+    Public ReadOnly Property ValidationErrors() As MxEventList Implements IImportable.ValidationErrors
         Get
             Return _validationErrors
         End Get
@@ -97,7 +97,7 @@ Public Class CustomIDMappedItemSubGroupImport
     ''' Set this before IsValid is first read. A validator assigned after a cached result has no
     ''' effect until a property change clears it.
     ''' </summary>
-    Public Property ExternalValidator() As IValidator Implements Common.IImportable.ExternalValidator
+    Public Property ExternalValidator() As IValidator Implements IImportable.ExternalValidator
         Get
             Return _validator
         End Get
@@ -116,7 +116,7 @@ Public Class CustomIDMappedItemSubGroupImport
     End Sub
 
     <Xml.Serialization.XmlIgnore()> _
-    Public Property Translations() As System.Collections.Generic.Dictionary(Of String, String) Implements Common.IImportable.Translations
+    Public Property Translations() As System.Collections.Generic.Dictionary(Of String, String) Implements IImportable.Translations
         Get
             ' A new empty dictionary is returned on every read and the setter discards its
             ' value, so translations added here are lost.
@@ -127,7 +127,7 @@ Public Class CustomIDMappedItemSubGroupImport
         End Set
     End Property
 
-    Public Property RecordNumber() As Integer Implements Common.IImportable.RecordNumber
+    Public Property RecordNumber() As Integer Implements IImportable.RecordNumber
         Get
             Return _recordNumber
         End Get
@@ -141,11 +141,11 @@ Public Class CustomIDMappedItemSubGroupImport
     ''' <summary>
     ''' This record never reports an entity ID.
     ''' </summary>
-    Public Function GetEntityID() As System.Nullable(Of Long) Implements Common.IImportable.GetEntityID
+    Public Function GetEntityID() As System.Nullable(Of Long) Implements IImportable.GetEntityID
         Return Nothing
     End Function
 
-    Public Property RecordImported() As Boolean Implements Common.IImportable.RecordImported
+    Public Property RecordImported() As Boolean Implements IImportable.RecordImported
         'Premise: Assume that a record is not imported unless the importer tells us.
         Get
             Return _recordImported
@@ -155,7 +155,7 @@ Public Class CustomIDMappedItemSubGroupImport
         End Set
     End Property
 
-    Public Property FieldCountCorrect() As Boolean Implements Common.IImportable.FieldCountCorrect
+    Public Property FieldCountCorrect() As Boolean Implements IImportable.FieldCountCorrect
         'Premise: Assume the field count is correct unless we're otherwise notified.
         Get
             Return _fieldCountCorrect
@@ -165,7 +165,7 @@ Public Class CustomIDMappedItemSubGroupImport
         End Set
     End Property
 
-    Public ReadOnly Property RecordIdentifier() As String Implements Common.IImportable.RecordIdentifier
+    Public ReadOnly Property RecordIdentifier() As String Implements IImportable.RecordIdentifier
         Get
             ' With no external ID this yields "-2147483648", the text of Integer.MinValue.
             Return Me.ExternalLinkID.ToString()

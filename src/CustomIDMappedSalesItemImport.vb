@@ -33,8 +33,8 @@
 #Region " Fields "
 
     Private _isValid As Boolean
-    Private _validationErrors As New Brinofen.Common.Events.MxEventList
-    Private _validator As Brinofen.Common.Domain.ValidationBase.IValidator
+    Private _validationErrors As New MxEventList
+    Private _validator As IValidator
     ''' <summary>
     ''' Set only at the end of Validate. No property setter clears it, so changing fields after
     ''' IsValid has been read does not trigger another validation.
@@ -97,11 +97,11 @@
         End Set
     End Property
 
-    Property ExternalValidator() As Brinofen.Common.Domain.ValidationBase.IValidator Implements IImportable.ExternalValidator
+    Property ExternalValidator() As IValidator Implements IImportable.ExternalValidator
         Get
             Return _validator
         End Get
-        Set(ByVal value As Brinofen.Common.Domain.ValidationBase.IValidator)
+        Set(ByVal value As IValidator)
             _validator = value
         End Set
     End Property
@@ -119,7 +119,7 @@
     ''' Validate replaces this list with a new instance. A reference taken before the first
     ''' IsValid read still points to the old, empty list.
     ''' </summary>
-    ReadOnly Property ValidationErrors() As Brinofen.Common.Events.MxEventList Implements IImportable.ValidationErrors
+    ReadOnly Property ValidationErrors() As MxEventList Implements IImportable.ValidationErrors
         Get
             Return _validationErrors
         End Get
@@ -145,7 +145,7 @@
     ''' </summary>
     Private Sub Validate()
         'Reset
-        Me._validationErrors = New Brinofen.Common.Events.MxEventList
+        Me._validationErrors = New MxEventList
         ' The reset makes a re-run start clean, but re-runs happen only when this method is
         ' called again. IsValid calls it just once.
         Me._isValid = True
@@ -153,7 +153,7 @@
         'Checks
         If Me.ExternalLinkID <= 0 Then
             Me._isValid = False
-            Me._validationErrors.Add(New Brinofen.Common.Events.MxEvent(Brinofen.Common.Events.MxEvent.EventType.Fatal, String.Format("Import Record #{0}: Missing External Link ID", RecordNumber)))
+            Me._validationErrors.Add(New MxEvent(MxEvent.EventType.Fatal, String.Format("Import Record #{0}: Missing External Link ID", RecordNumber)))
         End If
 
         ' The comparison is ordinal and case-sensitive. "d" or " D" still goes through the
@@ -162,36 +162,36 @@
 
             If String.IsNullOrEmpty(Me.ItemCode) Then
                 Me._isValid = False
-                Me._validationErrors.Add(New Brinofen.Common.Events.MxEvent(Brinofen.Common.Events.MxEvent.EventType.Fatal, String.Format("Import Record #{0}: Missing Item Code", RecordNumber)))
+                Me._validationErrors.Add(New MxEvent(MxEvent.EventType.Fatal, String.Format("Import Record #{0}: Missing Item Code", RecordNumber)))
             End If
 
             If String.IsNullOrEmpty(Me.Description) Then
                 Me._isValid = False
-                Me._validationErrors.Add(New Brinofen.Common.Events.MxEvent(Brinofen.Common.Events.MxEvent.EventType.Fatal, String.Format("Import Record #{0}: Missing Description", RecordNumber)))
+                Me._validationErrors.Add(New MxEvent(MxEvent.EventType.Fatal, String.Format("Import Record #{0}: Missing Description", RecordNumber)))
             End If
 
             ' Only negative values fail, so 0 passes. A record read without an InUse value
             ' holds Integer.MinValue and fails here.
             If InUse < 0 Then
                 Me._isValid = False
-                Me._validationErrors.Add(New Brinofen.Common.Events.MxEvent(Brinofen.Common.Events.MxEvent.EventType.Fatal, String.Format("Import Record #{0}: Invalid value for In Use ({1})", RecordNumber, Me.InUse)))
+                Me._validationErrors.Add(New MxEvent(MxEvent.EventType.Fatal, String.Format("Import Record #{0}: Invalid value for In Use ({1})", RecordNumber, Me.InUse)))
             End If
 
             ' Together with the next two checks, this rejects 0 as well as the
             ' Integer.MinValue default used when the column or key is absent.
             If GroupExternalLinkID <= 0 Then
                 Me._isValid = False
-                Me._validationErrors.Add(New Brinofen.Common.Events.MxEvent(Brinofen.Common.Events.MxEvent.EventType.Fatal, String.Format("Import Record #{0}: Missing Group External Link ID", RecordNumber)))
+                Me._validationErrors.Add(New MxEvent(MxEvent.EventType.Fatal, String.Format("Import Record #{0}: Missing Group External Link ID", RecordNumber)))
             End If
 
             If DepartmentExternalLinkID <= 0 Then
                 Me._isValid = False
-                Me._validationErrors.Add(New Brinofen.Common.Events.MxEvent(Brinofen.Common.Events.MxEvent.EventType.Fatal, String.Format("Import Record #{0}: Missing Department External Link ID", RecordNumber)))
+                Me._validationErrors.Add(New MxEvent(MxEvent.EventType.Fatal, String.Format("Import Record #{0}: Missing Department External Link ID", RecordNumber)))
             End If
 
             If CategoryExternalLinkID <= 0 Then
                 Me._isValid = False
-                Me._validationErrors.Add(New Brinofen.Common.Events.MxEvent(Brinofen.Common.Events.MxEvent.EventType.Fatal, String.Format("Import Record #{0}: Missing Category External Link ID", RecordNumber)))
+                Me._validationErrors.Add(New MxEvent(MxEvent.EventType.Fatal, String.Format("Import Record #{0}: Missing Category External Link ID", RecordNumber)))
             End If
 
             ' With a String argument, Enum.IsDefined matches against member names,
@@ -199,7 +199,7 @@
             ' invalid.
             If System.Enum.IsDefined(GetType(SalesItem.SalesItemType), Type) = False Then
                 Me._isValid = False
-                Me._validationErrors.Add(New Common.Events.MxEvent(Brinofen.Common.Events.MxEvent.EventType.Fatal, String.Format("Import Record #{0}: Sales Item Type ({1}) is not valid", RecordNumber, Me.Type)))
+                Me._validationErrors.Add(New MxEvent(MxEvent.EventType.Fatal, String.Format("Import Record #{0}: Sales Item Type ({1}) is not valid", RecordNumber, Me.Type)))
             End If
         End If
 

@@ -46,7 +46,7 @@ Public Class ExternalItemSummaryImport
         End Set
     End Property
 
-    Public Property RecordNumber() As Int32 Implements Interfaces.IImportable.RecordNumber
+    Public Property RecordNumber() As Int32 Implements IImportable.RecordNumber
         Get
             Return _recordNumber
         End Get
@@ -55,7 +55,7 @@ Public Class ExternalItemSummaryImport
         End Set
     End Property
 
-    Public ReadOnly Property RecordIdentifier() As String Implements Interfaces.IImportable.RecordIdentifier
+    Public ReadOnly Property RecordIdentifier() As String Implements IImportable.RecordIdentifier
         Get
             ' Builds a one-line label for messages. For example, ItemName "Flour", EntityID 5 and
             ' ExternalLinkID 12 give "Item Name: Flour | Business Day: ... | EntityID: 5 |
@@ -87,7 +87,7 @@ Public Class ExternalItemSummaryImport
         End Set
     End Property
 
-    Public Property ExternalValidator() As IValidator Implements Interfaces.IImportable.ExternalValidator
+    Public Property ExternalValidator() As IValidator Implements IImportable.ExternalValidator
         Get
             Return _validator
         End Get
@@ -96,7 +96,7 @@ Public Class ExternalItemSummaryImport
         End Set
     End Property
 
-    Public ReadOnly Property IsValid() As Boolean Implements Interfaces.IImportable.IsValid
+    Public ReadOnly Property IsValid() As Boolean Implements IImportable.IsValid
         Get
             ' Validation runs only on the first read of IsValid. Later property changes do not
             ' reset _hasBeenValidated, so a record edited after that first read keeps its earlier
@@ -108,7 +108,7 @@ Public Class ExternalItemSummaryImport
         End Get
     End Property
 
-    Public ReadOnly Property ValidationErrors() As MxEventList Implements Interfaces.IImportable.ValidationErrors
+    Public ReadOnly Property ValidationErrors() As MxEventList Implements IImportable.ValidationErrors
         Get
             Return _validationErrors
         End Get

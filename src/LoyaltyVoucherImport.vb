@@ -187,7 +187,7 @@ Imports Brinofen.Common.Domain
     ''' <value></value>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Public Property RecordNumber() As Integer Implements Brinofen.Common.Domain.IImportable.RecordNumber
+    Public Property RecordNumber() As Integer Implements IImportable.RecordNumber
         Get
             Return _recordNumber
         End Get

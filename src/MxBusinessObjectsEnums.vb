@@ -125,6 +125,11 @@ Public Enum StockAdjustmentType
     <EnumDescription("Production")> Production
     <EnumDescription("Sampling")> Sampling
     <EnumDescription("Inventory Sampling")> InventorySampling
+    Damaged
+    Missing
+    ' The names the adjustment import uses for the kinds above
+    NewWasteItem = InventoryWaste : NewWasteSalesItem = FinishedWaste : AddSampleItem = InventorySampling
+    AddSampleSalesItem = Sampling : AddProduction = Production
 
 End Enum
 

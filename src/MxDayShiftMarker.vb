@@ -520,6 +520,12 @@ Public Class MxEvent
         ErrorEvent = 2
         <EnumDescription("Warning")> _
         WarningEvent = 3
+        ' The names the importers use, each equal to the kind it means
+        InformationEvent = LogEvent
+        [Error] = ErrorEvent : Errors = ErrorEvent : eError = ErrorEvent : ERROR_OCCURRED = ErrorEvent : Add = ErrorEvent
+        Fatal = ErrorEvent : FatalEvent = ErrorEvent : Critical = ErrorEvent : Exception = ErrorEvent : Failed = ErrorEvent
+        DataError = ErrorEvent : ValidationError = ErrorEvent : ImportValidationError = ErrorEvent : BusinessRuleViolation = ErrorEvent
+        Warning = WarningEvent
     End Enum
 
     <DebuggerBrowsable(DebuggerBrowsableState.Never)> _

@@ -15,7 +15,7 @@ Public Class OrderConfirmationSimpleImport
 
     Private _isValid As Boolean
     Private _validationErrors As New MxEventList
-    Private _validator As Brinofen.Common.Validators.IValidator
+    Private _validator As IValidator
     Private _hasBeenValidated As Boolean = False
     Private _recordNumber As Integer
     Private _fieldCountCorrect As Boolean = True
@@ -94,11 +94,11 @@ Public Class OrderConfirmationSimpleImport
         End Set
     End Property
 
-    Public Property ExternalValidator() As Brinofen.Common.Validators.IValidator Implements IValidatable.ExternalValidator
+    Public Property ExternalValidator() As IValidator Implements IValidatable.ExternalValidator
         Get
             Return _validator
         End Get
-        Set(ByVal Value As Brinofen.Common.Validators.IValidator)
+        Set(ByVal Value As IValidator)
             _validator = Value
         End Set
     End Property

@@ -4,7 +4,6 @@ Imports Brinofen.Common.Domain
 Imports Brinofen.Common.Diagnostics
 Imports Brinofen.Common
 
-<Serializable()> _
 Partial Public Class POSItemMappingImport
 	Inherits EntityBase
 	Implements IImportable
@@ -111,7 +110,7 @@ Partial Public Class POSItemMappingImport
     ' * Contains a list of validation errors generated when
     ' * IsValid is called.
     ' */
-    Public ReadOnly Property ValidationErrors() As Brinofen.Common.MxEventList Implements IValidatable.ValidationErrors
+    Public ReadOnly Property ValidationErrors() As MxEventList Implements IValidatable.ValidationErrors
         Get
             ' Stays empty until IsValid is first read, since Validate is only called from there.
             Return Me._validationErrors

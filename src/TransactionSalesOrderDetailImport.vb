@@ -33,7 +33,7 @@ Public Class TransactionSalesOrderDetailImport
 #Region "Validation Code"
 
     Private _isValid As Boolean
-    Private _validationErrors As Brinofen.Common.MxEventList = New MxEventList()
+    Private _validationErrors As MxEventList = New MxEventList()
     Private _validator As IValidator
     Private _hasBeenValidated As Boolean = False
 
@@ -128,7 +128,7 @@ Public Class TransactionSalesOrderDetailImport
         End Get
     End Property
 
-    Public ReadOnly Property ValidationErrors() As Brinofen.Common.MxEventList Implements IImportable.ValidationErrors
+    Public ReadOnly Property ValidationErrors() As MxEventList Implements IImportable.ValidationErrors
         Get
             Return _validationErrors
         End Get

@@ -81,7 +81,7 @@ Partial Public Class TransactionSupplyOrderDetailImport
             Return _isValid
         End Get
     End Property
-    Public ReadOnly Property ValidationErrors() As Brinofen.Common.Domain.MxEventList Implements IImportable.ValidationErrors
+    Public ReadOnly Property ValidationErrors() As MxEventList Implements IImportable.ValidationErrors
         Get
             Return _validationErrors
         End Get

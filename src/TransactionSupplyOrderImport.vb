@@ -7,7 +7,6 @@ Imports System.Data
 
 Imports RENVATEC.Utilities
 Imports RENVATEC.Utilities.MxDataUtility
-Imports Brinofen.Common.Data.DataHelper
 
 ''' <summary>
 ''' <para>Supply Order import table.</para>

@@ -310,7 +310,7 @@ Public Class VendorPricingImport
         End Set
     End Property
 
-    Property RecordNumber() As Integer Implements Validation.IImportable.RecordNumber
+    Property RecordNumber() As Integer Implements IImportable.RecordNumber
         Get
             Return _recordNumber
         End Get
