@@ -41,7 +41,7 @@ Namespace Projections
         ''' projections must hold at least one entry. The dates come from the first entry as passed,
         ''' before the sort below.
         ''' </summary>
-        Public Sub New(projections As SalesProjectionList, entity As v)
+        Public Sub New(projections As SalesProjectionList, entity As Entity)
             StoreName = entity.Entity
             StoreNumber = entity.StoreNumber
             CalendarDate = projections(0).CalendarDateTime.Date
@@ -53,9 +53,10 @@ Namespace Projections
             ' Sorts the caller's list in place.
             projections.SortByCalendarDateItemCodePeriod()
             For Each projection As SalesProjection In projections
-                ' The separator goes before every value but the first, and n0 drops decimals.
+                ' The separator goes before every value but the first; "0" drops decimals and
+                ' writes no thousands separator.
                 ' Values 3, 5 and 0 give "3,5,0".
-                transactions.AppendFormat("{0}{1:n0}", If(transactions.Length = 0, "", ","), projection.AdjustedForecastTransactionRounded)
+                transactions.AppendFormat("{0}{1:0}", If(transactions.Length = 0, "", ","), projection.AdjustedForecastTransactionRounded)
             Next
 
             AdjustedForecastTransactions = transactions.ToString()
@@ -236,7 +237,7 @@ Namespace Projections
         ''' Adds one export row for each calendar day in the range that has projections. Days
         ''' without any projections get no row.
         ''' </summary>
-        Public Sub AddProjections(projections As SalesProjectionList, entity As v, startCalendarDate As Date, endCalendarDate As Date)
+        Public Sub AddProjections(projections As SalesProjectionList, entity As Entity, startCalendarDate As Date, endCalendarDate As Date)
 
             Dim projectionsList = SplitProjectionsByDate(projections, startCalendarDate, endCalendarDate)
 
