@@ -2,7 +2,7 @@ Imports Brinofen.Common.Collections
 Imports Brinofen.Common.Domain
 Imports Brinofen.Common.Security
 Imports Brinofen.Common.Serialization
-Imports MxEvent = Brinofen.Common.Collections.MxEventList.MxEvent
+Imports MxEvent = Brinofen.BusinessObjects.MxEvent
 Imports System.Configuration
 Imports System.Text
 Imports RENVATEC
