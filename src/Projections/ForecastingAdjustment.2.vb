@@ -662,8 +662,8 @@ Namespace Projections
         ''' </summary>
         Public Function Copy() As ForecastingAdjustmentIdList
             Dim output = New ForecastingAdjustmentIdList
-            For Each item In Me
-                output.Add(New ForecastingAdjustmentId(item))
+            For Each idItem In Me
+                output.Add(New ForecastingAdjustmentId(idItem))
             Next
             Return output
         End Function
