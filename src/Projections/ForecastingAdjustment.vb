@@ -248,7 +248,7 @@ CheckPastDates:
     Public Function TryAddIntroduceItem(ByVal introItem As ForecastingIntroduceItem) As Boolean
         ' Ended limited-time offers are recorded before the relevance check below, so they are
         ' kept even for sales items that check rejects.
-        If introItem.LimitedTimeOffer AndAlso introItem.IntroduceDateEnd < CurrentAdjustmentInfo.[Date] Then
+        If introItem.LimitedTimeOffer AndAlso introItem.IntroduceDateEnd < CurrentAdjustmentInfo.[Date] AndAlso AdjustmentId.EntityId = introItem.EntityID Then
             CurrentAdjustmentInfo.EndedLimitTimeOfferItems.Add(introItem)
             For Each datePast As DateTime In PastDates
                 If datePast >= introItem.IntroduceDateStart AndAlso datePast <= introItem.IntroduceDateEnd AndAlso AdjustmentId.EntityId = introItem.EntityID Then
