@@ -1,0 +1,44 @@
+Imports Brinofen.BusinessObjects.Reporting
+Imports Brinofen.BusinessObjects.Sales
+
+''' <summary>J34: speed of service against its targets, and the threshold settings behind it.</summary>
+Public Class J34_SpeedOfService
+
+    Private Shared Function Store(ByVal orderActual As Short?, ByVal pickupActual As Short?) As EntitySpeedofService
+        Return New EntitySpeedofService(orderActual, 100S, pickupActual, 200S, "{0}s", "({0}s)", "green", "amber", "red", "n/a")
+    End Function
+
+    <Fact>
+    Public Sub J34_Stores_get_variance_colour_and_text_and_a_missing_actual_shows_not_available()
+        Dim stores = {Store(105, 260), Store(150, Nothing), Store(90, 221)}
+
+        Assert.Equal(5.0, stores(0)(SpeedOfServiceType.Order))
+        Assert.Equal(30.0, stores(0)(SpeedOfServiceType.Pickup))
+        Assert.Equal({"green", "red", "green"}, stores.Select(Function(s) s.OrderColour))
+        Assert.Equal({"amber", "amber", "amber"}, stores.Select(Function(s) s.PickupColour))
+        Assert.Equal("105s", stores(0).OrderActualFormatted)
+        Assert.Equal("(200s)", stores(1).PickupTargetFormatted)
+
+        Assert.Null(stores(1)(SpeedOfServiceType.Pickup))
+        Assert.Equal("n/a", stores(1).PickupActualFormatted)
+        Assert.Equal(10.5, stores(2)(SpeedOfServiceType.Pickup))
+    End Sub
+
+    <Fact>
+    Public Sub J34_Threshold_settings_load_keyed_by_id_and_add_only_new_ones()
+        Dim settings As New SOSThresholdSettingCollection(SalesRows.Table("SOSThresholdSettingID,TransactionType,ServiceEvent,Lower,Upper,MaxDuration,TargetPercent,TargetAverage",
+            {"DT-ORDER", "DriveThru", "Order", 0, 60, 300, 0.8D, 45D}, {"DT-PICKUP", "DriveThru", "Pickup", 0, 90, 600, 0.75D, 70D}).CreateDataReader())
+
+        Assert.Equal(60, settings("DT-ORDER").Upper)
+        settings.AddRange({New SOSThresholdSetting("DT-ORDER", "x", "x", 1, 1, 1, 0D, 0D), New SOSThresholdSetting("FC-ORDER", "FrontCounter", "Order", 0, 30, 120, 0.9D, 25D)})
+        Assert.Equal(3, settings.Count)
+        Assert.Equal("DriveThru", settings("DT-ORDER").TransactionType)
+
+        Dim found As SOSThresholdSetting = Nothing
+        settings.TryGetValue("FC-ORDER", found)
+        Assert.Equal(25D, found.TargetAverage)
+        settings.TryGetValue("NONE", found, SOSThresholdSetting.Empty)
+        Assert.Same(SOSThresholdSetting.Empty, found)
+    End Sub
+
+End Class
