@@ -56,4 +56,61 @@ Public Class J36_Dashboards
         Next
     End Sub
 
+    Private Shared Function Stored(ByVal value As Object) As Byte()
+        Return Text.Encoding.UTF8.GetBytes(Brinofen.Common.Serialization.SerializationHelper.Serialise(value))
+    End Function
+
+    <Fact>
+    Public Sub J36_Dashboards_and_widgets_load_their_stored_state_and_a_bad_state_falls_back_to_a_new_layout()
+        Dim table = SalesRows.Table("Id,Description,IsDefault,State",
+            {1, "Area", True, Stored(New DashboardLayout With {.ZoneTemplate = "A6,B6;C12", .Display = DashboardDisplay.NewWindow})},
+            {2, "Store", False, New Byte() {1, 2, 3}})
+        Dim reader = table.CreateDataReader()
+        Dim dashboards As New List(Of Dashboard)
+        While reader.Read()
+            dashboards.Add(New Dashboard(reader, False))
+        End While
+        Assert.Equal("A6,B6;C12", dashboards(0).Layout.ZoneTemplate)
+        Assert.Equal(DashboardDisplay.NewWindow, dashboards(0).Layout.Display)
+        Assert.Null(dashboards(1).Layout.ZoneTemplate)
+
+        Dim config As New WidgetConfig()
+        config("Rows") = 5
+        Dim widgets = SalesRows.Table("Id,DashboardId,WidgetTemplateId,Name,ConfigurationData,LayoutData",
+            {7, 1, 3, "Sales", Stored(config), Stored(New WidgetLayout With {.UIControlPath = "~/Dashboard/Widgets/Sales.ascx"})},
+            {8, 1, 4, "Labour", Nothing, Stored(New WidgetLayout())}).CreateDataReader()
+        widgets.Read()
+        Dim dashboard = dashboards(0)
+        dashboard.Widgets.Add(New Widget(widgets, False))
+        Assert.Equal(5, dashboard.FindWidgetByName("Sales").Config.GetSettingAsInt32("Rows"))
+        Assert.Equal("~/Areas/Reporting/Controls/Sales.ascx", dashboard.Widgets.FindById(7).Layout.UIControlPath)
+        Assert.Null(dashboard.FindWidgetByName("Labour"))
+        widgets.Read()
+        Assert.Throws(Of Exception)(Function() New Widget(widgets))
+
+        dashboard.EntitiesList = New List(Of Long) From {11, 12}
+        Assert.Equal({11L, 12L}, dashboard.EntitiesList)
+        Assert.All(dashboard.Entities, Sub(e) Assert.Equal(1, e.DashboardId))
+    End Sub
+
+    <Fact>
+    Public Sub J36_Dashboard_messages_reach_their_target_stores_until_they_expire()
+        Dim now = DateTime.Now
+        Dim messages As New DashboardMessageCollection()
+        messages.Add(New DashboardMessage("m1", 1, TimeUnit.Day, now.AddHours(-2), New List(Of Long) From {1, 2}, "Price change", MessageCategory.Alert, MessageVisibility.InStore, Nothing))
+        messages.Add(New DashboardMessage("m2", 1, TimeUnit.Hour, now.AddHours(-2), New List(Of Long) From {1}, "Old", MessageCategory.News, MessageVisibility.InStore, Nothing))
+        messages.Add(New DashboardMessage("m3", 3, TimeUnit.Hour, now, New List(Of Long) From {2, 3}, "Area", MessageCategory.Action, MessageVisibility.AboveStore, Nothing))
+        messages.Add(New DashboardMessage("m4", 2, TimeUnit.Hour, now, New List(Of Long) From {2}, "New", MessageCategory.News, MessageVisibility.InStore, Nothing))
+
+        Assert.Equal({1440, 60, 180, 120}, messages.Select(Function(m) m.GetExpiryIntervalByMinute()))
+        Assert.Equal({False, True, False, False}, messages.Select(Function(m) m.IsExpired))
+        Assert.Equal("dashBoardMessageCategoryAlert", messages("m1").CssClass)
+        Assert.Equal({"m1"}, messages.FindByEntityAndVisibility(1, MessageVisibility.InStore).Select(Function(m) m.Id))
+        Assert.Equal({"m1", "m4"}, messages.FindByEntityAndVisibility(New List(Of Long) From {1, 2, 3}, MessageVisibility.InStore).Select(Function(m) m.Id))
+        Assert.Equal({"m3"}, messages.FindByEntityAndVisibility(3, MessageVisibility.AboveStore).Select(Function(m) m.Id))
+        Dim found As DashboardMessage = Nothing
+        messages.TryGetValue("m9", found, messages("m4"))
+        Assert.Equal("New", found.Text)
+    End Sub
+
 End Class
