@@ -1,5 +1,5 @@
 Imports Brinofen.Common.Domain
-Imports MxEvent = Brinofen.Common.Collections.MxEventList.MxEvent
+Imports MxEvent = Brinofen.BusinessObjects.MxEvent
 Imports SystemAliases = System
 Imports Brinofen.Common.Collections
 Imports System.Configuration
