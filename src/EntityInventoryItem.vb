@@ -143,9 +143,9 @@ Public Class EntityInventoryItem
         Get
             If Me.CanBeConverted Then
                 Select Case UnitsToDisplay
-                    Case CostItem.UnitType.PurchaseUnit
+                    Case UOMUnit.PurchaseUnit
                         Return PurchaseUnit
-                    Case CostItem.UnitType.StockTakeUnit1
+                    Case UOMUnit.StockTakeUnit1
                         Return StockTakeUnit1
                 End Select
             End If
@@ -160,9 +160,9 @@ Public Class EntityInventoryItem
     ''' </summary>
     Public Overrides Function CanBeConverted() As Boolean
         Select Case Me.UnitsToDisplay
-            Case Brinofen.BusinessObjects.CostItem.UnitType.PurchaseUnit
+            Case UOMUnit.PurchaseUnit
                 Return (Not String.IsNullOrEmpty(Me.InventoryUnit)) AndAlso (Not String.IsNullOrEmpty(PurchaseUnit))
-            Case Brinofen.BusinessObjects.CostItem.UnitType.StockTakeUnit1
+            Case UOMUnit.StockTakeUnit1
                 Return (Not String.IsNullOrEmpty(Me.InventoryUnit)) AndAlso (Not String.IsNullOrEmpty(StockTakeUnit1))
             Case Else
                 Return (Not String.IsNullOrEmpty(Me.InventoryUnit))

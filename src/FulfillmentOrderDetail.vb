@@ -68,11 +68,10 @@ Public Class FulfillmentOrderDetail
                     Case "hold" : Return FulfillmentStateHelper.FulfillmentState.Hold
                     Case "void" : Return FulfillmentStateHelper.FulfillmentState.Void
                     ' An open supply order is split by its distribution authorisation flag.
-                    ' Authorised gives Open_Distribution; otherwise the result is Open_Working.
-                    Case "open" : If Me.GeneratedSupplyOrderDistribAuthorised Then Return FulfillmentStateHelper.FulfillmentState.Open_Distribution Else Return FulfillmentStateHelper.FulfillmentState.Open_Working
+                    ' Authorised gives Authorised; otherwise the order is still Submitted.
+                    Case "open" : If Me.GeneratedSupplyOrderDistribAuthorised Then Return FulfillmentStateHelper.FulfillmentState.Authorised Else Return FulfillmentStateHelper.FulfillmentState.Submitted
                     Case "cancelled" : Return FulfillmentStateHelper.FulfillmentState.Cancelled
-                    ' An invoiced supply order is reported here as Closed.
-                    Case "invoiced" : Return FulfillmentStateHelper.FulfillmentState.Closed
+                    Case "invoiced" : Return FulfillmentStateHelper.FulfillmentState.Invoiced
                     ' Any other text gives Nothing, the same result as a missing status, so
                     ' callers cannot tell an unrecognised status from no status.
                     Case Else : Return Nothing

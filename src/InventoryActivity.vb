@@ -99,11 +99,11 @@ Public Class InventoryActivity
                 Select Case Me.UnitsToDisplay
                     ' The unit name shown has to match the unit that ConvertQuantityToDisplayUnits
                     ' converts into for the same UnitsToDisplay.
-                    Case Enums.ReportingUnits.PurchaseUnit
+                    Case UOMUnit.PurchaseUnit
                         Return Me.PurchaseUnit
-                    Case Enums.ReportingUnits.StockUnit1
+                    Case UOMUnit.StockTakeUnit1
                         Return Me.StockTakeUnit1
-                    Case Enums.ReportingUnits.ReportingUnit
+                    Case UOMUnit.ReportingUnit
                         Return Me.ReportingUnit
                 End Select
             End If
@@ -123,11 +123,11 @@ Public Class InventoryActivity
         ' An empty string counts as missing, the same as Nothing, so values loaded with either
         ' default behave alike here. Every branch returns False when InventoryUnit is missing.
         Select Case Me.UnitsToDisplay
-            Case Enums.ReportingUnits.PurchaseUnit
+            Case UOMUnit.PurchaseUnit
                 Return (Not String.IsNullOrEmpty(Me.InventoryUnit) AndAlso Not String.IsNullOrEmpty(Me.PurchaseUnit))
-            Case Enums.ReportingUnits.StockUnit1
+            Case UOMUnit.StockTakeUnit1
                 Return (Not String.IsNullOrEmpty(Me.InventoryUnit) AndAlso Not String.IsNullOrEmpty(Me.StockTakeUnit1))
-            Case Enums.ReportingUnits.ReportingUnit
+            Case UOMUnit.ReportingUnit
                 Return (Not String.IsNullOrEmpty(Me.InventoryUnit) AndAlso Not String.IsNullOrEmpty(Me.ReportingUnit))
             Case Else
                 'will have to return true as well, because user bought it as barcode and wants to know the values in it

@@ -66,9 +66,9 @@ Public Class InventoryExtensionOverheadReport
     ''' </summary>
     Public Overrides Function CanBeConverted() As Boolean
         Select Case Me.UnitsToDisplay
-            Case UnitDisplay.ReportingUnitOnly
+            Case UOMUnit.ReportingUnit
                 Return Not String.IsNullOrEmpty(Me.InventoryUnit) AndAlso Not String.IsNullOrEmpty(Me.ReportingUnit)
-            Case UnitDisplay.StocktakeUnit1Only
+            Case UOMUnit.StockTakeUnit1
                 Return Not String.IsNullOrEmpty(Me.InventoryUnit) AndAlso Not String.IsNullOrEmpty(Me.StocktakeUnit1)
             Case Else
         End Select
@@ -76,10 +76,11 @@ Public Class InventoryExtensionOverheadReport
     End Function
 
     ''' <summary>
-    ''' Left empty, so nothing here turns converted values back into inventory units once they
-    ''' have been overwritten.
+    ''' Mirrors ConvertValuesToDisplayUnits, so a round trip gives back the inventory-unit values.
     ''' </summary>
     Protected Overrides Sub ConvertValuesToBaseUnits()
+        Me.ClosingCountByInventoryUnit = Me.ConvertQuantityToBaseUnits(Me.ClosingCountByInventoryUnit)
+        Me.InventoryUnitCost = Me.ConvertCostToBaseUnits(Me.InventoryUnitCost)
     End Sub
 
     ''' <summary>
@@ -100,9 +101,9 @@ Public Class InventoryExtensionOverheadReport
         Get
             If Me.CanBeConverted Then
                 Select Case Me.UnitsToDisplay
-                    Case UnitDisplay.ReportingUnitOnly
+                    Case UOMUnit.ReportingUnit
                         Return Me.ReportingUnit
-                    Case UnitDisplay.StocktakeUnit1Only
+                    Case UOMUnit.StockTakeUnit1
                         Return Me.StocktakeUnit1
                     Case Else
                 End Select

@@ -745,9 +745,9 @@ Public Class ItemQty
                ' "EA".
                If Me.CanBeConverted = True Then
                    Select Case UnitsToDisplay
-                       Case UnitOfMeasure.Purchase
+                       Case UOMUnit.PurchaseUnit
                            Return PurchaseUnit
-                       Case UnitOfMeasure.StockTakeUnit1
+                       Case UOMUnit.StockTakeUnit1
                            Return StockTakeUnit1
                        Case Else
                            Return InventoryUnit
@@ -762,10 +762,10 @@ Public Class ItemQty
            ' unit must be set, while any other UnitsToDisplay value needs only the inventory
            ' unit.
            Select Case UnitsToDisplay
-               Case UnitOfMeasure.Purchase
+               Case UOMUnit.PurchaseUnit
                    Return Not String.IsNullOrEmpty(Me.InventoryUnit) AndAlso _
                    Not String.IsNullOrEmpty(Me.PurchaseUnit)
-               Case UnitOfMeasure.StockTakeUnit1
+               Case UOMUnit.StockTakeUnit1
                    Return Not String.IsNullOrEmpty(Me.InventoryUnit) AndAlso _
                    Not String.IsNullOrEmpty(Me.StockTakeUnit1)
                Case Else

@@ -101,7 +101,7 @@ Public Class SimpleOrder
     ''' <summary>
     ''' Matches on TransactionSupplyOrderId alone; other fields of the detail play no part.
     ''' </summary>
-    Private Function BelongsToMe(ByVal val As SimpleOrderDetail) As Boolean
+    Private Function BelongsToMe(ByVal val As SimpleOrderReceive) As Boolean
         Return val.TransactionSupplyOrderId = TransactionSupplyOrderId
     End Function
 

@@ -1,8 +1,9 @@
 Namespace Enums
 ''' <summary>
-''' No zero member, so the type's default value is not a valid adjustment type.
+''' Adjustment, a plain stock adjustment, is the zero member: the type's default and the mobile header's fallback.
 ''' </summary>
 Public Enum InventoryAdjustmentStockAdjustType As Short
+    <RENVATEC.Utilities.EnumDescription("Adjustment")> Adjustment = 0
     <RENVATEC.Utilities.EnumDescription("Giveaway")> Giveaway = 1
     <RENVATEC.Utilities.EnumDescription("TRX_SAMPLING_TYPE")> Sample = 2
     <RENVATEC.Utilities.EnumDescription("TRX_SPOILAGE_TYPE")> Waste = 3

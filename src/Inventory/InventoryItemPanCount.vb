@@ -13,22 +13,25 @@ Public Class InventoryItemPanCount
 
 #Region "Methods"
     ''' <summary>
-    ''' Example with PieceCount 10: under EqualOrGreaterThan, 10 and 12 apply and 8 does not. Under
+    ''' Example with PieceCount 10: under GreaterThanOrEqualTo, 10 and 12 apply and 8 does not. Under
     ''' LessThan, 8 applies and 10 does not. A NaN count matches none of the three branches and
     ''' gives False.
     ''' </summary>
     Public Function PieceCountDoesApply(ByVal pieceCount As Double) As Boolean
+        ' PieceCountCondition holds a Conditions member by name or number; anything else applies to no count.
+        Dim condition As Conditions
+        [Enum].TryParse(PieceCountCondition, condition)
         ' Exact floating-point comparison, so 9.9999 against 10 takes the less-than branch.
         If pieceCount = Me.PieceCount Then
-            If PieceCountCondition = EntityItemPointsCondition.EqualTo OrElse PieceCountCondition = EntityItemPointsCondition.EqualOrGreaterThan OrElse PieceCountCondition = EntityItemPointsCondition.EqualOrLessThan Then
+            If condition = Conditions.EqualTo OrElse condition = Conditions.GreaterThanOrEqualTo OrElse condition = Conditions.LessThanOrEqualTo Then
                 Return True
             End If
         ElseIf pieceCount > Me.PieceCount Then
-            If PieceCountCondition = EntityItemPointsCondition.GreaterThan OrElse PieceCountCondition = EntityItemPointsCondition.EqualOrGreaterThan Then
+            If condition = Conditions.GreaterThan OrElse condition = Conditions.GreaterThanOrEqualTo Then
                 Return True
             End If
         ElseIf pieceCount < Me.PieceCount Then
-            If PieceCountCondition = EntityItemPointsCondition.LessThan OrElse PieceCountCondition = EntityItemPointsCondition.EqualOrLessThan Then
+            If condition = Conditions.LessThan OrElse condition = Conditions.LessThanOrEqualTo Then
                 Return True
             End If
         End If

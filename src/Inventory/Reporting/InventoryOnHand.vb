@@ -450,7 +450,7 @@ Namespace Inventory.Reporting
             Get
                 If CanBeConverted() Then
                     Select Case Me.UnitsToDisplay
-                        Case GroupUnits.ReportingUnit
+                        Case UOMUnit.ReportingUnit
                             Return Me.ReportingUnit
                     End Select
                 End If
@@ -465,7 +465,7 @@ Namespace Inventory.Reporting
         ''' </summary>
         Public Overrides Function CanBeConverted() As Boolean
             Select Case Me.UnitsToDisplay
-                Case GroupUnits.ReportingUnit
+                Case UOMUnit.ReportingUnit
                     Return Not String.IsNullOrEmpty(Me.InventoryUnit) AndAlso _
                         Not String.IsNullOrEmpty(Me.ReportingUnit)
             End Select

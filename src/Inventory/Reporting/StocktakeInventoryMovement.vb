@@ -741,7 +741,7 @@ Public Class StocktakeInventoryMovement
     Public Overrides Function CanBeConverted() As Boolean
         Select Case UnitsToDisplay
             ' An empty or Nothing unit name on either side leaves the row in inventory units.
-            Case Enums.Inventory.UnitsToDisplay.ReportingUnit : Return Not String.IsNullOrEmpty(InventoryUnit) AndAlso Not String.IsNullOrEmpty(ReportingUnit)
+            Case UOMUnit.ReportingUnit : Return Not String.IsNullOrEmpty(InventoryUnit) AndAlso Not String.IsNullOrEmpty(ReportingUnit)
             Case Else : Return False
         End Select
     End Function
@@ -794,7 +794,7 @@ Public Class StocktakeInventoryMovement
         Get
             If CanBeConverted() Then
                 Select Case UnitsToDisplay
-                    Case Enums.Inventory.UnitsToDisplay.ReportingUnit : Return ReportingUnit
+                    Case UOMUnit.ReportingUnit : Return ReportingUnit
                 End Select
             End If
             Return InventoryUnit
