@@ -1,11 +1,11 @@
 ''' <summary>
-''' A line of a supply order (TransactionSupplyOrderDetailID, item, ordered and shipped quantities,
-''' price): the row that Inventory.Ordering.ReceiveOrderDetail holds, under the name that
-''' TransactionSupplyOrderDetailList and the mobile ordering client give it.
+''' A line of a supply order (TransactionSupplyOrderDetailID, item, quantities, prices): the row that
+''' Inventory.Ordering.TransactionSupplyOrder holds, under the name that TransactionSupplyOrderDetailList
+''' and the mobile ordering client give it.
 ''' </summary>
 <Serializable()> _
 Public Class TransactionSupplyOrderDetail
-    Inherits Inventory.Ordering.ReceiveOrderDetail
+    Inherits Inventory.Ordering.TransactionSupplyOrder
 
     Public Sub New()
     End Sub

@@ -49,8 +49,8 @@ Namespace Inventory.Reporting
             ' gives an empty copy.
             Dim listCopy As New SampleSummaryList()
 
-            For Each item In Me
-                listCopy.Add(New SampleSummary(item))
+            For Each summary As SampleSummary In Me
+                listCopy.Add(New SampleSummary(summary))
             Next
 
             Return listCopy
