@@ -55,8 +55,12 @@ Namespace Inventory.Ordering
                 ' Example: A=1, B=2, C=3, and C is replaced with Sequence 1. A and B shift to 2
                 ' and 3, the sort gives C, A, B, and renumbering gives 1, 2, 3.
                 If MyBase.Item(index).Sequence <> replaceWith.Sequence Then
+                    ' An entry moved later makes room the other way: the others numbered up to its new number step back one.
+                    Dim movesLater As Boolean = MyBase.Item(index).Sequence < replaceWith.Sequence
                     For Each so As SortOrder In Me
-                        If so.Id <> replaceWith.Id AndAlso _
+                        If so.Id <> replaceWith.Id AndAlso movesLater AndAlso so.Sequence <= replaceWith.Sequence Then
+                            so.Sequence -= 1
+                        ElseIf so.Id <> replaceWith.Id AndAlso Not movesLater AndAlso _
                             so.Sequence >= replaceWith.Sequence Then
                             so.Sequence += 1
                         End If
