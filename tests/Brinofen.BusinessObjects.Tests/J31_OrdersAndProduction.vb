@@ -21,6 +21,37 @@ Public Class J31_OrdersAndProduction
     End Sub
 
     <Fact>
+    Public Sub J31_Generated_supply_orders_take_a_fulfilment_state_each_with_its_description_and_colour()
+        Dim details = {"Hold", "OPEN", "open", "Invoiced", "Cancelled", "Shipped", Nothing}.Select(
+            Function(status, i) New FulfillmentOrderDetail With {.GeneratedSupplyOrderStatusString = status, .GeneratedSupplyOrderDistribAuthorised = (i = 1)}).ToList()
+        Dim states = details.Select(Function(d) d.GeneratedSupplyOrderStatus).ToList()
+        Assert.Equal({"On Hold", "Authorised", "Submitted", "Invoiced", "Cancelled"},
+                     states.Take(5).Select(Function(s) FulfillmentStateHelper.GetStateFromFulfillmentState(s.Value).Description))
+        Assert.Equal("#72FE95", FulfillmentStateHelper.GetStateFromFulfillmentState(states(3).Value).Colour)
+        Assert.False(states(5).HasValue)
+        Assert.False(states(6).HasValue)
+
+        details(0).State = FulfillmentStateHelper.StateDictionary(FulfillmentStateHelper.FulfillmentState.Packed)
+        Assert.Equal(CShort(4), details(0).FulfillmentDetailStatus)
+        Dim production As New ProductionOrder With {.ProductionStatus = FulfillmentStateHelper.FulfillmentState.Produced}
+        Assert.Equal("Produced", production.State.Description)
+        Assert.Throws(Of KeyNotFoundException)(Function() FulfillmentStateHelper.GetStateFromFulfillmentState(CType(12, FulfillmentStateHelper.FulfillmentState)))
+    End Sub
+
+    <Fact>
+    Public Sub J31_Monthly_supply_order_rows_sort_by_date_then_vendor_and_spell_out_their_codes()
+        Dim rows As New List(Of SupplyOrderMonthlyReport) From {
+            New SupplyOrderMonthlyReport With {.OrderDate = #3/2/2024#, .VendorName = "Acme", .OrderStatusID = SupplyOrderMonthlyReport.SupplyOrderStatus.Received},
+            New SupplyOrderMonthlyReport With {.OrderDate = #3/1/2024#, .VendorName = "Zed", .RVRID = SupplyOrderMonthlyReport.SupplyOrderRVR.Yes},
+            New SupplyOrderMonthlyReport With {.OrderDate = #3/1/2024#, .VendorName = Nothing}}
+        rows.Sort()
+        Assert.Equal({Nothing, "Zed", "Acme"}, rows.Select(Function(r) r.VendorName))
+        rows.ForEach(Sub(r) r.PopulateSupplyOrderInternals())
+        Assert.Equal("Received", rows(2).OrderStatus)
+        Assert.Equal({"No", "Yes", "No"}, rows.Select(Function(r) r.RVR))
+    End Sub
+
+    <Fact>
     Public Sub J31_A_prep_segment_moves_with_its_preparation_and_keeps_its_length()
         Dim segment As New PrepSegment With {.PreparationStartTime = #6:45:00 AM#, .SegmentStartTime = #7:00:00 AM#, .SegmentEndTime = #7:30:00 AM#}
         segment.MoveSegment(90)
