@@ -54,6 +54,18 @@ Public Class J30_OrderingRules
     End Sub
 
     <Fact>
+    Public Sub J30_Safety_stock_rules_read_their_condition_and_unit_by_name_and_guides_describe_the_unit_code()
+        Dim rules = {New SafetyStockRule(1, "GreaterThan", 40, 2, "Days"), New SafetyStockRule(2, Nothing, 5, 10, "InventoryUnits")}
+        Assert.Equal({"Greater Than 40", " 5"}, rules.Select(Function(r) r.ToString()))
+        Assert.Equal({"Days", "InventoryUnits"}, rules.Select(Function(r) r.SafetyStockUnitValue.ToString()))
+        Assert.Equal("Inventory Units", rules(1).SafetyStockUnitText)
+        Assert.Throws(Of ArgumentException)(Function() New SafetyStockRule(3, "Above", 1, 1, "Days").UPTConditionValue)
+
+        Dim guides = {0, 2}.Select(Function(u) New PurchaseOrderGuideNonStandardWithAmounts With {.SafetyStockUnit = u})
+        Assert.Equal({"", "Percentage"}, guides.Select(Function(g) g.SafetyStockUnitDesc))
+    End Sub
+
+    <Fact>
     Public Sub J30_Route_rules_are_the_same_rule_by_their_ids_alone()
         Dim routes As New HashSet(Of RouteRule) From {New RouteRule(5, "North"), New RouteRule(5, "South"), New RouteRule(6, "North")}
         Assert.Equal(2, routes.Count)
