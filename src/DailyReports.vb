@@ -348,7 +348,7 @@ Imports System.Web
         ''' XmlSerializer can't serialize a Dictionary, so without this attribute, serializing the
         ''' report to XML would fail.
         ''' </summary>
-        <Xml.Serialization.XmlIgnore()>
+        <XmlIgnore()>
         Public Overrides ReadOnly Property Items() As Dictionary(Of String, Object)
             Get
                 ' Built once and then the same instance is returned until a setter clears it.

@@ -62,10 +62,10 @@ Public Class EntityFee
         Get
             ' The stored Long is cast straight to the enum. The cast does not check that the
             ' value is a defined member.
-            Dim feeTypeValue As FeeTypeEnum = CType(FeeTypeID, FeeTypeEnum)
+            Dim feeTypeValue As FeeEntity.FeeTypeEnum = CType(FeeTypeID, FeeEntity.FeeTypeEnum)
             ' For example, title "Admin" with a percentage type on "Rent" gives "Admin: <type
             ' description> of [Rent]". Other types get no bracketed suffix.
-            Return String.Format("{0}: {1}{2}", FeeTitle, EnumUtils(Of FeeTypeEnum).GetDescription(feeTypeValue), If(feeTypeValue = FeeTypeEnum.Percentage, String.Format(" of [{0}]", FeeApplyObjectName), String.Empty))
+            Return String.Format("{0}: {1}{2}", FeeTitle, EnumUtils(Of FeeEntity.FeeTypeEnum).GetDescription(feeTypeValue), If(feeTypeValue = FeeEntity.FeeTypeEnum.Percentage, String.Format(" of [{0}]", FeeApplyObjectName), String.Empty))
         End Get
     End Property
 

@@ -55,7 +55,7 @@ Public Class EntityRemittanceCollection
 	''' exception is thrown.
 	''' </summary>
 	Public Sub AddRange(ByVal rangeToAdd As IList(Of EntityRemittance))
-		For Each item In rangeToAdd
+		For Each item As EntityRemittance In rangeToAdd
 			If Not (Me.Contains(item.Key)) Then
 				Me.Add(item)
 			End If

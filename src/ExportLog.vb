@@ -266,13 +266,13 @@ End Class
    ''' </summary>
    <Serializable()> _
    Public Class FeeList
-       Inherits List(Of Fee)
+       Inherits List(Of FeeEntity)
 
        Public Sub New()
            MyBase.New()
        End Sub
 
-       Public Sub New(ByVal collection As System.Collections.Generic.IEnumerable(Of Fee))
+       Public Sub New(ByVal collection As System.Collections.Generic.IEnumerable(Of FeeEntity))
            MyBase.New(collection)
        End Sub
 
@@ -286,11 +286,11 @@ End Class
        ''' </summary>
        Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
            MyBase.New()
-           Dim ID As Fee
+           Dim ID As FeeEntity
            While reader.Read
                ' Passing False stops each Fee from closing the shared reader while rows remain.
                ' Without it, the loop would end after the first row.
-               ID = New Fee(reader, False)
+               ID = New FeeEntity(reader, False)
                MyBase.Add(ID)
            End While
            ' After the loop the reader is exhausted. It is closed only if it is still open and
@@ -308,18 +308,18 @@ End Class
            Return New System.Collections.Generic.List(Of Brinofen.Common.Domain.EntityBase)(Me.ToArray)
        End Function
 
-       Public Function CreateReader() As MxBusinessObjectDataReader(Of Fee)
+       Public Function CreateReader() As MxBusinessObjectDataReader(Of FeeEntity)
            ' The reader is built over this list and uses Fee's reader metadata for its columns.
-           Return New MxBusinessObjectDataReader(Of Fee)(Me, Fee.ReaderPropertyInformation)
+           Return New MxBusinessObjectDataReader(Of FeeEntity)(Me, FeeEntity.ReaderPropertyInformation)
        End Function
 
        Public Function Copy() As FeeList
            Dim newList As New FeeList
-           Dim index As Fee
+           Dim index As FeeEntity
            For Each index In Me
                ' Each Fee goes through Fee's own constructor instead of being added as is, so the
                ' copy does not hold the same Fee references as this list.
-               newList.Add(New Fee(index))
+               newList.Add(New FeeEntity(index))
            Next
            Return newList
        End Function
