@@ -94,7 +94,7 @@ Public Class LoyaltySchemeExceptionClass
 			Throw New ApplicationException(ERROR_CATEGORY_ADDED)
 		End If
 
-		Dim newItem As New LoyaltySchemeExceptionCategoryClass(Me.NewLoyaltySchemeExceptionID, salesItemGroupID, True)
+		Dim newItem As New LoyaltySchemeExceptionCategoryClass(newLoyaltySchemeExceptionID, salesItemGroupID, True)
 		ExceptionCategories.Add(newItem)
 		RaiseEvent CategoryAdded(newItem)
 		Return newItem
