@@ -1,7 +1,5 @@
 Imports System.Xml.Serialization
-Imports Brinofen.Common.Data
 Imports Brinofen.Common.Domain
-Imports RENVATEC.Utilities
 
 ''' <summary>
 ''' A store's banking header for one business day: the deposits and transactions of offline banking hang on its BankingID.

@@ -1,6 +1,5 @@
 Imports System.Xml.Serialization
 Imports Brinofen.Common.Data
-Imports Brinofen.Common.Domain
 Imports RENVATEC.Utilities
 
 ''' <summary>

@@ -1,5 +1,4 @@
 Imports System.Xml.Serialization
-Imports Brinofen.Common.Data
 Imports Brinofen.Common.Domain
 Imports RENVATEC.Utilities
 

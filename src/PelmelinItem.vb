@@ -1,7 +1,5 @@
 Imports System.Xml.Serialization
 Imports Brinofen.Common.Data
-Imports Brinofen.Common.Domain
-Imports RENVATEC.Utilities
 
 ''' <summary>
 ''' An item quantity tracked for the Pelmelin projection; TrackerType is one of PelmelinItemTrackerType.
