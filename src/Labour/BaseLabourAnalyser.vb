@@ -475,7 +475,7 @@ Public Class BaseLabourAnalyser
     Friend Overridable Function IncludeWholeShiftInTradingDay(ByVal tradingShiftIntersect As DateRange, ByVal shiftRange As DateRange) As Boolean
         Select Case CommonRules.TradingDayLinking
 
-            Case TradingDayLinkMethod.ByPercentageInPeriod
+            Case TradingDayLinkMethod.UseThreshold
                 ' With a threshold of 20, a shift with at least 20 percent inside the day is
                 ' linked whole. A threshold of zero or less never links whole.
                 Return (PercentageOfIntersectInShift(tradingShiftIntersect, shiftRange) >= CommonRules.TradingDayShiftThreshold _
@@ -566,7 +566,7 @@ Public Class BaseLabourAnalyser
 
         Select Case CommonRules.TradingDayLinking
 
-            Case TradingDayLinkMethod.ByPercentageInPeriod
+            Case TradingDayLinkMethod.UseThreshold
                 ' Normal shifts fit into the shift >= 80% of the time in the shift (if threshold property =20).
 
                 Dim includeLabourTimeSpan As Boolean = True

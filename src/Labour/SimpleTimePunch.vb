@@ -126,13 +126,14 @@ Public Class SimpleTimePunch
     End Function
 
     ''' <summary>
-    ''' A new empty list is returned on every read, so anything added to it is lost.
+    ''' The results that the ruleset's validators add to this punch.
     ''' </summary>
     Public ReadOnly Property ValidationResults() As System.Collections.Generic.List(Of Brinofen.Common.Domain.ValidationResult) Implements Brinofen.Common.Domain.IValidatable.ValidationResults
         Get
-            Return New List(Of ValidationResult)
+            Return _validationResults
         End Get
     End Property
+    Private _validationResults As New List(Of ValidationResult)
 
 #End Region
 

@@ -99,8 +99,9 @@ Public Class TimePunchValidator
     ''' <returns>True if no labour laws are violated by the time punch, false if they are.</returns>
     Friend Function ValidateTimePunchAgainstLabourLaws(ByVal target As SimpleTimePunch, ByVal rulesetValue As LabourRulesetBase) As Boolean
 
-        ' rulesetValue must not be Nothing. The ruleset decides the result and what it records.
-        Return rulesetValue.Validate(target)
+        ' rulesetValue must not be Nothing. The ruleset records what it finds on the punch and
+        ' returns True when the punch holds validation results, that is when a law is broken.
+        Return Not rulesetValue.Validate(target)
 
     End Function
 
