@@ -19,7 +19,7 @@ Public Class J20_LabourRules
     Public Sub J20_The_configured_ruleset_is_built_and_a_store_ruleset_takes_the_groups_it_lacks_from_it()
         Dim active = Configured()
         Assert.Equal("Standard", active.Name)
-        Assert.Equal(RulesetLevel.Global, active.Level)
+        Assert.Equal(RulesetLevel.NamedRuleSet, active.Level)
         Assert.Equal({"Common", "Scheduling", "NoDawnStart"}, Names(active.RuleGroups))
         Assert.All(active.RuleGroups, Sub(g) Assert.Same(active, g.Parent))
         Assert.Equal(2, active.RuleGroups("Scheduling").Sequence)

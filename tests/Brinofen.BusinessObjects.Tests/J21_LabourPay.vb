@@ -7,7 +7,7 @@ Public Class J21_LabourPay
 
     Private Shared ReadOnly Day As New Date(2024, 3, 10)
 
-    Private Shared Function Analyser(linking As TradingDayLinkMethod, Optional rounding As Integer = 0) As BaseLabourAnalyser
+    Private Shared Function NewAnalyser(linking As TradingDayLinkMethod, Optional rounding As Integer = 0) As BaseLabourAnalyser
         Dim ruleset As New LabourRulesetBase()
         ruleset.RuleGroups.Add(New CommonRuleGroup(rounding, 7, linking, 20D, 8D, False) With {.Name = "Common"})
         Dim jobs As New EmployeeJobInfoList From {
@@ -33,7 +33,7 @@ Public Class J21_LabourPay
     End Function
 
     ''' <summary>A shift with an unpaid lunch, one over midnight, one early the next morning and one the wrong way round.</summary>
-    Private Shared Function Shifts() As AttendShiftList
+    Private Shared Function NewShifts() As AttendShiftList
         Dim lunch = J23_ShiftsAndBusinessDays.Worked(1, Day.AddHours(9), Day.AddHours(17))
         lunch.Breaks.Add(New AttendShiftBreak With {.AttendShiftID = 1, .StartTime = Day.AddHours(12), .EndTime = Day.AddHours(12).AddMinutes(30)})
         Return New AttendShiftList From {
@@ -45,8 +45,8 @@ Public Class J21_LabourPay
     <Fact>
     Public Sub J21_Shifts_go_into_the_trading_day_that_holds_most_of_them_less_unpaid_breaks()
         Dim pay = Days(6)
-        Dim shifts = Shifts()
-        Analyser(TradingDayLinkMethod.UseThreshold).CalculateLabourPay(New DateRange(Day, Day.AddDays(2)), pay, shifts)
+        Dim shifts = NewShifts()
+        NewAnalyser(TradingDayLinkMethod.UseThreshold).CalculateLabourPay(New DateRange(Day, Day.AddDays(2)), pay, shifts)
 
         Dim lunch = shifts.Single(Function(s) s.AttendShiftID = 1)
         Assert.Equal(7.5, lunch.NetPayHours)
@@ -59,7 +59,7 @@ Public Class J21_LabourPay
 
         ' Linked by start time, the early shift belongs to the day in which it starts.
         pay = Days(6)
-        Analyser(TradingDayLinkMethod.UseStartTime).CalculateLabourPay(New DateRange(Day, Day.AddDays(2)), pay, Shifts())
+        NewAnalyser(TradingDayLinkMethod.UseStartTime).CalculateLabourPay(New DateRange(Day, Day.AddDays(2)), pay, NewShifts())
         Assert.Equal(7.5 + 9 + 6, Hours(pay(0), LabourPayCategory.Regular))
         Assert.Equal(0.0, Hours(pay(1), LabourPayCategory.Regular))
     End Sub
@@ -72,7 +72,7 @@ Public Class J21_LabourPay
             New EmployeeAbsence(1, 7, 100, 1, "Ann", Day, Day.AddDays(2), 0, 0D, 0D, Day, Day),
             New EmployeeAbsence(2, 7, 100, 2, "Ann", Day.AddDays(1), Day.AddDays(1), 0, 0D, 0D, Day, Day)}
 
-        Analyser(TradingDayLinkMethod.UseThreshold).CalculateLeave(pay, leave)
+        NewAnalyser(TradingDayLinkMethod.UseThreshold).CalculateLeave(pay, leave)
 
         Assert.Equal(8.0, Hours(pay(0), LabourPayCategory.Leave))
         Assert.Equal(1D, pay(0).PayAllocations.Single().PenaltyRate)
@@ -85,7 +85,7 @@ Public Class J21_LabourPay
 
     <Fact>
     Public Sub J21_Pay_rates_come_from_the_shift_the_job_or_the_primary_job_and_times_are_rounded()
-        Dim analyser = Analyser(TradingDayLinkMethod.UseThreshold, rounding:=15)
+        Dim analyser = NewAnalyser(TradingDayLinkMethod.UseThreshold, rounding:=15)
         Dim shift = J23_ShiftsAndBusinessDays.Worked(1, Day.AddHours(9).AddMinutes(6), Day.AddHours(17).AddMinutes(8))
         analyser.AdjustShift(shift)
         Assert.Equal(Day.AddHours(9), shift.PayStartTime)
@@ -107,7 +107,7 @@ Public Class J21_LabourPay
         shift.NetPayHours = 4
         shift.PayRate = 10D
         Assert.Equal(40.0, analyser.ShiftCost(shift, Nothing))
-        Assert.Throws(Of InvalidOperationException)(Sub() New BaseLabourAnalyser().PreProcessShifts(New AttendShiftList))
+        Assert.Throws(Of InvalidOperationException)(Sub() Call New BaseLabourAnalyser().PreProcessShifts(New AttendShiftList))
     End Sub
 
     <Fact>
