@@ -4,7 +4,24 @@ Imports System.Xml
 Imports Brinofen.BusinessObjects.BaseSystem.Rules
 Imports Brinofen.BusinessObjects.Labour
 
+' The rules come from this assembly's .config file. On Mono, System.Web (J17) takes the configuration system over
+' once it starts and reads the host's .config from then on, so the tests that read ours run first, one at a time.
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+<Assembly: TestCollectionOrderer("Brinofen.BusinessObjects.Tests.ConfigurationReadersFirst", "Brinofen.BusinessObjects.Tests")>
+
+Public Class ConfigurationReadersFirst
+    Implements ITestCollectionOrderer
+
+    Public Const Name As String = "Reads the application's configuration"
+
+    Public Function OrderTestCollections(ByVal collections As IEnumerable(Of Xunit.Abstractions.ITestCollection)) As IEnumerable(Of Xunit.Abstractions.ITestCollection) Implements ITestCollectionOrderer.OrderTestCollections
+        Return collections.OrderBy(Function(c) c.DisplayName <> Name)
+    End Function
+
+End Class
+
 ''' <summary>J20: labour rulesets come from the application's configuration, hold rule groups at a level and merge down.</summary>
+<Collection(ConfigurationReadersFirst.Name)>
 Public Class J20_LabourRules
 
     Private Shared Function Configured() As LabourRulesetBase

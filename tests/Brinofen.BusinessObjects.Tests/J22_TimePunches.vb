@@ -19,6 +19,7 @@ Public Class NoDawnStartRuleGroup
 End Class
 
 ''' <summary>J22: time punches are checked against the roster, its early/late windows and the labour laws.</summary>
+<Collection(ConfigurationReadersFirst.Name)>
 Public Class J22_TimePunches
 
     Private Shared ReadOnly Day As New Date(2024, 3, 10)
