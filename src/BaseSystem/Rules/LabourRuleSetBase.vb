@@ -348,7 +348,7 @@ Namespace BaseSystem.Rules
         ''' <param name="subject">The subject to validate.</param>
         ''' <param name="validateName">The name of legislation policy.</param>
         ''' <returns>
-        ''' True if the subject passes validation, false if not.
+        ''' True if the subject holds validation results (as Validate), false if not.
         ''' </returns>
         ''' <remarks></remarks>
         Public Function ValidateByName(Of T As Brinofen.Common.Domain.IValidatable)(ByVal subject As T, ByVal validateName As String) As Boolean Implements ILabourRuleset.ValidateByName
