@@ -52,7 +52,7 @@ Public Class ItemList
     End Function
 
     Public Function CreateReader() As MxBusinessObjectDataReader(Of Item)
-        Return New MxBusinessObjectDataReader(Of Item)(Me, Item.ReaderPropertyInformation)
+        Return New MxBusinessObjectDataReader(Of Item)(Me, BusinessObjects.Item.ReaderPropertyInformation)
     End Function
 
     ''' <summary>

@@ -37,6 +37,10 @@ Public Class J29_InventoryFigures
 
         Dim guide As New ProductionGuide With {.ActualSold = 12, .AvgQty = 9.5}
         Assert.Equal(2.5, guide.Variance)
+
+        Dim items = {84, 23, Int32.MinValue}.Select(Function(hours) New Item With {.ExpiryTime = hours}).ToList()
+        Assert.Equal({3, 0, Int32.MinValue}, items.Select(Function(i) i.ExpiryDays))
+        Assert.Equal({12, 23, Int32.MinValue}, items.Select(Function(i) i.ExpiryHours))
     End Sub
 
 End Class
