@@ -43,4 +43,21 @@ Public Class J29_InventoryFigures
         Assert.Equal({12, 23, Int32.MinValue}, items.Select(Function(i) i.ExpiryHours))
     End Sub
 
+    <Fact>
+    Public Sub J29_Report_rows_work_out_cost_of_sales_discounts_and_per_item_costs_and_skip_empty_counts()
+        Dim summary As New Inventory.Reporting.InventoryActivitySummary With {.OpeningStockValue = 500, .Purchases = 300, .TransferInCost = 50, .TransferOutCost = 20, .ClosingStockValue = 400}
+        Dim week As New Inventory.Reporting.WeeklySummary With {.Opening_Amt = 1000, .Purchase_Amt = 400, .Closing_Amt = 600}
+        Assert.Equal({430.0, 800.0}, {summary.CostOfSales, week.COST})
+
+        Dim discounts As New Inventory.Reporting.Discounts With {.GrossTotal = 1000D, .EmployeeMeals = 100D, .FoodCostPercentOfNet = 0.05D, .PaperCostPercentOfNet = 0.02D}
+        Assert.Equal({900D, 45D, 18D, 63D}, {discounts.NetTotal, discounts.FoodCost, discounts.PaperCost, discounts.TotalDiscounts})
+
+        Dim samples = {New Inventory.Reporting.SampleSummary With {.RegisterCount = 30, .AdjustedCount = 10, .FoodCost = 20D, .NetSales = 8000D},
+                       New Inventory.Reporting.SampleSummary With {.FoodCost = 5D, .NetSales = 1000D}}
+        Assert.Equal({0.5D, 0D}, samples.Select(Function(x) x.FoodCostPerItem))
+        Assert.Equal({5D, 0D}, samples.Select(Function(x) x.QuantityPerThousand))
+        Dim giveaways = {New Inventory.Reporting.Giveaway With {.PromoQuantity = 48, .PromoFoodCost = 120D}, New Inventory.Reporting.Giveaway With {.PromoFoodCost = 9D}}
+        Assert.Equal({2.5D, 0D}, giveaways.Select(Function(g) g.FoodCostPerItem))
+    End Sub
+
 End Class
