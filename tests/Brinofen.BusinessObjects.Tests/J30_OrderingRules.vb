@@ -39,6 +39,23 @@ Public Class J30_OrderingRules
     End Sub
 
     <Fact>
+    Public Sub J30_A_vendor_sort_rule_orders_lines_column_by_column_and_other_vendors_take_the_default()
+        Dim lines As New List(Of SimpleOrderReceive) From {
+            New SimpleOrderReceive With {.Group = "Dry", .ItemCode = "B2", .Description = "Buns"},
+            New SimpleOrderReceive With {.Group = Nothing, .ItemCode = "A0", .Description = "Salt"},
+            New SimpleOrderReceive With {.Group = "Chilled", .ItemCode = "A1", .Description = "Milk"},
+            New SimpleOrderReceive With {.Group = "Dry", .ItemCode = "A7", .Description = "Beans"}}
+        Dim vendorRule As New SortOrderList From {New SortOrder("c", SortOrderList.SortColumn.ItemCode, True, 2), New SortOrder("g", SortOrderList.SortColumn.Group, False, 1)}
+        Dim defaultRule As New SortOrderList From {New SortOrder("d", SortOrderList.SortColumn.Description, True, 1)}
+        Dim rules As New SortOrderRuleGroup(New VendorSortOrderCollection From {New VendorSortOrder("7", vendorRule)}, defaultRule)
+
+        rules.ApplySort(lines, 7)
+        Assert.Equal({"A7", "B2", "A1", "A0"}, lines.Select(Function(l) l.ItemCode))
+        rules.ApplySort(lines, 9)
+        Assert.Equal({"Beans", "Buns", "Milk", "Salt"}, lines.Select(Function(l) l.Description))
+    End Sub
+
+    <Fact>
     Public Sub J30_Pan_count_takes_the_nearest_rule_that_applies_whatever_form_its_condition_is_stored_in()
         Dim rules As New InventoryItemPanCountList From {
             New InventoryItemPanCount(1, 7, Nothing, Nothing, 10, "Ten up", "GreaterThanOrEqualTo"),
