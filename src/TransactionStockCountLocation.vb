@@ -688,7 +688,7 @@ Public Class TransactionSummaryList
 	Public Function Copy() As TransactionSummaryList
 		Dim retVal As New TransactionSummaryList()
 
-		For Each item In Me
+		For Each item As TransactionSummary In Me
 			retVal.Add(New TransactionSummary(item))
 		Next
 
