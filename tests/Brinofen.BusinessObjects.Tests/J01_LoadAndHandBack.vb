@@ -50,4 +50,19 @@ Public Class J01_LoadAndHandBack
         Assert.Equal(-1, DataHelper.TryGetValueFromDictionary(Of Integer)(New Hashtable From {{"A", "x"}}, "A", -1))
     End Sub
 
+    <Fact>
+    Public Sub J01_A_keyed_collection_adds_a_range_without_duplicates_and_hands_back_by_key()
+        Dim actions As New CheckedListCorrectiveActionCollection()
+        actions.AddRange({New CheckedListCorrectiveAction() With {.CheckedListCorrectiveActionID = 1, .Title = "First"},
+                          New CheckedListCorrectiveAction() With {.CheckedListCorrectiveActionID = 2},
+                          New CheckedListCorrectiveAction() With {.CheckedListCorrectiveActionID = 1, .Title = "Repeat"}})
+        Assert.Equal(2, actions.Count)
+        Dim found As CheckedListCorrectiveAction = Nothing
+        actions.TryGetValue(1, found)
+        Assert.Equal("First", found.Title)
+        actions.TryGetValue(3, found)
+        Assert.Null(found)
+        Assert.Equal(2, New CheckedListCorrectiveActionCollection(actions.CreateReader()).Count)
+    End Sub
+
 End Class
