@@ -30,25 +30,49 @@ Public Class J38_Cash
         Assert.Equal(1400D, deposits.TotalDailyDeposit)
         Assert.Equal("Ann Lee", deposits.ManagerFullName)
         Assert.Equal("bob", deposits.WitnessFullName)
+
+        Dim bags As New DataTable()
+        bags.Columns.Add("BagNo", GetType(String))
+        bags.Columns.Add("ManualCashAmount", GetType(Decimal))
+        bags.Columns.Add("ManualCheckAmount", GetType(Decimal))
+        bags.Columns.Add("DateAuthorised", GetType(DateTime))
+        bags.Rows.Add("B1", 120.5D, 30D, #3/2/2024#)
+        bags.Rows.Add("B2", 80D, DBNull.Value, DBNull.Value)
+        Dim banked As New BankingDepositList(bags.CreateDataReader())
+        Assert.Equal({150.5D, 80D}, banked.Select(Function(b) b.TotalManualAmount))
+        Assert.Equal({#3/2/2024#, Date.MinValue}, banked.Select(Function(b) b.DateAuthorised))
     End Sub
 
     <Fact>
-    Public Sub J38_CashCount_adds_the_lines_of_another_count_by_denomination()
-        Dim morning As New CashCount()
-        morning.Details.Add(Detail("Maj50", 2, 100D))
-        morning.Details.Add(Detail("Min20", 5, 1D))
-        Dim evening As New CashCount()
-        evening.Details.Add(Detail("Maj50", 1, 50D))
-        evening.Details.Add(Detail("Maj20", 3, 60D))
+    Public Sub J38_A_currency_definition_gives_its_denominations_and_a_cash_count_adds_their_lines()
+        ' "Dxx" has no numeric value: it is skipped.
+        Dim currency As New CurrencyInfo With {.Symbol = "$", .MinorSymbol = "c", .DenominationSet = "D50,D20R2,d50,Dxx"}
+        Dim denominations As Brinofen.Common.Domain.DenominationSet = currency.GetDenominationSet()
+        Dim found = denominations.Denominations
+        Assert.Equal({"Maj50", "Maj20", "Min50"}, found.Select(Function(d) d.Code))
+        Assert.Equal({50.0, 20.0, 50.0}, found.Select(Function(d) d.Value))
+        Assert.Equal({1, 1, 100}, found.Select(Function(d) d.Scale))
+        Assert.Equal({0, 2, 0}, found.Select(Function(d) d.SortingIndex))
+        Assert.Equal({"$", "$", "c"}, found.Select(Function(d) d.Symbol))
+        Assert.True(denominations.Maj50 AndAlso denominations.Maj20 AndAlso denominations.Min50)
+        Assert.False(denominations.Min20)
+        Assert.Equal({"Min50", "Maj20", "Maj50"}, found.OrderBy(Function(d) d, New DenominationComparer()).Select(Function(d) d.Code))
+        Assert.Empty(New CurrencyInfo().GetDenominationSet().Denominations)
 
-        morning.AddDetailsByDenomination(evening)
+        Dim counted As New CashCount()
+        For Each denomination In found
+            counted.Details.Add(Detail(denomination.Code, 2, CDec(2 * denomination.Value / denomination.Scale)))
+        Next
+        Dim total As New CashCount()
+        total.Details.Add(Detail("Maj50", 1, 50D))
+        total.AddDetailsByDenomination(counted)
 
-        Assert.Equal({"Maj50", "Min20", "Maj20"}, morning.Details.Select(Function(d) d.DenominationCode))
-        Assert.Equal({3, 5, 3}, morning.Details.Select(Function(d) d.Quantity))
-        Assert.Equal({150D, 1D, 60D}, morning.Details.Select(Function(d) d.Amount))
-        ' The added line is a copy: the evening count keeps its own figures.
-        morning.Details(2).Quantity = 9
-        Assert.Equal(3, evening.Details(1).Quantity)
+        Assert.Equal({"Maj50", "Maj20", "Min50"}, total.Details.Select(Function(d) d.DenominationCode))
+        Assert.Equal({3, 2, 2}, total.Details.Select(Function(d) d.Quantity))
+        Assert.Equal({150D, 40D, 1D}, total.Details.Select(Function(d) d.Amount))
+        ' An added line is a copy: the count it came from keeps its own figures.
+        total.Details(1).Quantity = 9
+        Assert.Equal(2, counted.Details(1).Quantity)
     End Sub
 
     <Fact>
@@ -59,6 +83,17 @@ Public Class J38_Cash
         Assert.Equal({"Cards", "2", "0", "2", "2", "8"}, {child.FgDescription, CStr(child.FgID), CStr(child.FgStatus), CStr(child.FgOperation), CStr(child.FgFunctionEnum), CStr(child.FgZoneID)})
         Assert.False(parent.IsChild)
         Assert.Equal({"Takings", "1", "1", "1", "1", "7"}, {parent.FgDescription, CStr(parent.FgID), CStr(parent.FgStatus), CStr(parent.FgOperation), CStr(parent.FgFunctionEnum), CStr(parent.FgZoneID)})
+    End Sub
+
+    <Fact>
+    Public Sub J38_Opening_count_lines_read_amount_text_name_and_time()
+        Dim line As New CashManagement.Reporting.OpeningCount With {.MessageAmount = "10.00", .MessageText = "paid in", .MessageName = "Till 1", .MessageDate = #3/1/2024 2:30:00 PM#}
+        Assert.Equal("10.00 paid in Till 1 ", line.Message)
+        line.Validate()
+        Assert.Equal("10.00 paid in Till 1 14:30", line.Message)
+        Dim undated As New CashManagement.Reporting.OpeningCount With {.MessageAmount = "5.00", .MessageText = "float", .MessageName = "Till 2"}
+        undated.Validate()
+        Assert.Equal("5.00 float Till 2 ", undated.Message)
     End Sub
 
     <Fact>

@@ -24,6 +24,12 @@ Public Class J39_FeesTaxRemittance
         Assert.NotSame(fees(1), fees.Copy()(1))
         Assert.True(New FeeTier With {.FeeTypeID = 2}.IsCurrency)
         Assert.Equal(FeeSetting.FeeRemittanceCycleType.Monthly, New FeeSetting With {.FeeRemittanceCycle = 2}.FeeRemittanceCycleEnum)
+
+        Dim storeFees As New EntityFeeList(New EntityFeeList From {
+            New EntityFee With {.FeeTitle = "Royalty", .FeeTypeID = 1, .FeeApplyObjectName = "Net Sales"},
+            New EntityFee With {.FeeTitle = "Rent", .FeeTypeID = 2, .FeeApplyObjectName = "Net Sales"}}.CreateReader())
+        Assert.Equal({"Royalty: % of [Net Sales]", "Rent: Set Fee"}, storeFees.Select(Function(f) f.FeeTitleFull))
+        Assert.Equal({False, True}, storeFees.Select(Function(f) f.IsCurrency))
     End Sub
 
     <Fact>
@@ -38,6 +44,30 @@ Public Class J39_FeesTaxRemittance
         Assert.False(open(#1/1/2030#))
         Assert.False(New EntityItemTax(1, 3, #3/1/2024#, 0.0, Date.MinValue).IsTaxable(#1/1/2030#))
         Assert.False(New EntityItemTax(1, 3, Date.MinValue, 10.0, Date.MinValue).IsTaxable(#1/1/2030#))
+    End Sub
+
+    <Fact>
+    Public Sub J39_A_remittance_is_closed_once_fees_and_payment_are_authorised()
+        Dim period As New MxPeriod With {.FiscalYear = "2024", .PeriodNo = 3, .StartDate = #3/1/2024#, .EndDate = #3/31/2024#}
+        Dim table As New DataTable()
+        table.Columns.Add("EntityID", GetType(Long))
+        table.Columns.Add("FeesAuthorised", GetType(Boolean))
+        table.Columns.Add("PaymentAuthorised", GetType(Boolean))
+        table.Columns.Add("PolledDays", GetType(Integer))
+        table.Columns.Add("DaysOpen", GetType(Integer))
+        table.Rows.Add(1L, True, True, 31, 31)
+        table.Rows.Add(2L, True, False, 28, 31)
+        table.Rows.Add(1L, False, False, 0, 0)
+        Dim remittances As New EntityRemittanceCollection()
+        remittances.AddRange(New EntityRemittanceList(table.CreateDataReader()))
+        Assert.Equal(2, remittances.Count)
+        Assert.Equal({True, False}, remittances.Select(Function(r) r.IsClosed))
+        Assert.Equal({"31 / 31", "28 / 31"}, remittances.Select(Function(r) r.PolledDaysText))
+        Assert.Equal({Drawing.Color.Black, Drawing.Color.Red}, remittances.Select(Function(r) r.PolledDaysTextColor))
+        Dim fresh As New EntityRemittance(3, period) With {.DaysOpen = 0, .PolledDays = 0}
+        Assert.Equal({#3/1/2024#, #3/31/2024#}, {fresh.StartDate, fresh.EndDate})
+        Assert.Equal("2024-3", fresh.FiscalYear & "-" & fresh.PeriodNo)
+        Assert.Equal(Drawing.Color.Red, fresh.PolledDaysTextColor)
     End Sub
 
     <Fact>

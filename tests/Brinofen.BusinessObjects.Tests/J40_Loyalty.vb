@@ -38,6 +38,25 @@ Public Class J40_Loyalty
     End Sub
 
     <Fact>
+    Public Sub J40_Scheme_exception_categories_are_added_once_per_sales_group_and_deleted_by_it()
+        Dim exception As New LoyaltySchemeExceptionClass With {.NewLoyaltySchemeExceptionID = 4}
+        Dim added As New List(Of Long), deleted As New List(Of Long)
+        AddHandler exception.CategoryAdded, Sub(c) added.Add(c.SalesItemGroupID)
+        AddHandler exception.CategoryDeleted, Sub(c) deleted.Add(c.SalesItemGroupID)
+        Dim first As LoyaltySchemeExceptionCategoryClass = exception.AddCategory(9, 100)
+        exception.AddCategory(9, 200)
+        Assert.Equal("|9|100", first.Key)
+        Dim refused = Assert.Throws(Of ApplicationException)(Function() exception.AddCategory(9, 100))
+        Assert.Equal(LoyaltySchemeExceptionClass.ERROR_CATEGORY_ADDED, refused.Message)
+
+        exception.DeleteCategory(100)
+        Assert.Equal({200L}, exception.ExceptionCategories.Select(Function(c) c.SalesItemGroupID))
+        Assert.Equal({100L, 200L}, added)
+        Assert.Equal({100L}, deleted)
+        Assert.Throws(Of InvalidOperationException)(Sub() exception.DeleteCategory(100))
+    End Sub
+
+    <Fact>
     Public Sub J40_Member_figures_give_redeemed_points_and_the_latest_visit()
         Dim info As New LoyaltySchemeInfo With {.TotalPoints = 900, .QuantityBalance = 250, .InternalLastVisit = #3/1/2020#, .ExternalLastVisit = #5/10/2020#}
         Assert.Equal(650.0, info.RedeemedPoints)
