@@ -44,7 +44,7 @@ Public Class CurrencyInfo
             End If
             ' The first character is the type letter and the rest must be numeric. Otherwise
             ' the whole token is skipped without an error.
-            Dim val = denom.Substring(1)
+            Dim val = Mid(denom, 2)
             If IsNumeric(val) Then
                 Dim denomVal As Double = CDbl(val)
                 Dim denomName As String

@@ -45,8 +45,8 @@ Public Class J38_Cash
 
     <Fact>
     Public Sub J38_A_currency_definition_gives_its_denominations_and_a_cash_count_adds_their_lines()
-        ' "Dxx" has no numeric value: it is skipped.
-        Dim currency As New CurrencyInfo With {.Symbol = "$", .MinorSymbol = "c", .DenominationSet = "D50,D20R2,d50,Dxx"}
+        ' "Dxx" has no numeric value and the trailing comma leaves an empty token: both are skipped.
+        Dim currency As New CurrencyInfo With {.Symbol = "$", .MinorSymbol = "c", .DenominationSet = "D50,D20R2,d50,Dxx,"}
         Dim denominations As Brinofen.Common.Domain.DenominationSet = currency.GetDenominationSet()
         Dim found = denominations.Denominations
         Assert.Equal({"Maj50", "Maj20", "Min50"}, found.Select(Function(d) d.Code))
