@@ -118,7 +118,7 @@ Public Class AllocationImport
   ''' Resets the cache so the next IsValid runs Validate again. The errors are cleared because
   ''' Validate only appends.
   ''' </summary>
-  Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs)
+  Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs) Handles Me.PropertyChanged
     _hasBeenValidated = False
     _validationErrors.Clear()
   End Sub

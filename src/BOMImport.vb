@@ -41,8 +41,7 @@ Public Class BOMImport
     ''' <summary>
     ''' Validation runs unless the EnableImportValidation app setting holds a value. If it does,
     ''' Boolean.Parse reads it and throws on anything other than true or false. When validation
-    ''' is off, neither _isValid nor _hasBeenValidated is touched. IsValid then returns the last
-    ''' result (False on a new record) and reads the setting again on every call.
+    ''' is off, the record is valid, and IsValid reads the setting again on every call.
     ''' </summary>
     Private Sub Validate()
         Dim isValidationActive As Boolean = True
@@ -50,8 +49,8 @@ Public Class BOMImport
             isValidationActive = Boolean.Parse(ConfigurationManager.AppSettings("EnableImportValidation"))
         End If
 
+        _isValid = True
         If isValidationActive Then
-            _isValid = True
             If BOMItems Is Nothing Then
                 _isValid = False
                 _validationErrors.Add(New MxEvent(MxEvent.EventType.Error, String.Format("Import Record #{0} : Missing BOM Items", RecordNumber)))
@@ -112,7 +111,7 @@ Public Class BOMImport
     ''' Drops the cached result and the collected errors, so the next IsValid read validates
     ''' again.
     ''' </summary>
-    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs) Handles Me.PropertyChanged
         _hasBeenValidated = False
         _validationErrors.Clear()
     End Sub

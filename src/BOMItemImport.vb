@@ -148,7 +148,7 @@ Public Class BOMItemImport
     ''' Clears the cached result and its errors, so the next IsValid read validates again from
     ''' scratch.
     ''' </summary>
-    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PropertyChanged
         'reset validation
         _hasBeenValidated = False
         _validationErrors.Clear()

@@ -31,7 +31,7 @@ Public Class ComboImport
     ''' <summary>
     ''' Validation runs unless the EnableImportValidation app setting holds a value. If it does,
     ''' Boolean.Parse reads it and throws on anything other than true or false. When validation
-    ''' is off, the cached state is left as it was, so IsValid returns False on a new record.
+    ''' is off, the record is valid.
     ''' </summary>
     Private Sub Validate()
         Dim isValidationActive As Boolean = True
@@ -39,8 +39,8 @@ Public Class ComboImport
             isValidationActive = Boolean.Parse(ConfigurationManager.AppSettings("EnableImportValidation"))
         End If
 
+        _isValid = True
         If isValidationActive Then
-            _isValid = True
             If Me.ComboItems Is Nothing Then
                 _isValid = False
                 _validationErrors.Add(New MxEvent(MxEvent.EventType.Error, String.Format("Import Record #{0} : Missing Combo Items", RecordNumber)))
@@ -87,7 +87,7 @@ Public Class ComboImport
         End Get
     End Property
 
-    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs) Handles Me.PropertyChanged
         _hasBeenValidated = False
         _validationErrors.Clear()
     End Sub

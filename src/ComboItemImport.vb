@@ -50,8 +50,8 @@ Public Class ComboItemImport
             isValidationActive = Boolean.Parse(ConfigurationManager.AppSettings("EnableImportValidation"))
         End If
 
+        _isValid = True
         If isValidationActive Then
-            _isValid = True
 
             ' SalesItemID is checked only when a code is present, so an empty code reports one
             ' error, not two.
@@ -115,7 +115,7 @@ Public Class ComboItemImport
         End Get
     End Property
 
-    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs) Handles Me.PropertyChanged
         _hasBeenValidated = False
         _validationErrors.Clear()
     End Sub

@@ -124,7 +124,7 @@ Imports RENVATEC.Utilities
 
     End Property
 
-    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs) Handles Me.PropertyChanged
         ' Clearing the errors here is what lets the next IsValid rebuild the list from
         ' scratch.
         _hasBeenValidated = False    ' If something changes, we need to recheck the validation logic

@@ -382,7 +382,7 @@ Public Class CustomIDMappedItemImport
         End Set
     End Property
 
-    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs) Handles Me.PropertyChanged
         _hasBeenValidated = False
         _validationErrors.Clear()
     End Sub

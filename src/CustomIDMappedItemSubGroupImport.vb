@@ -110,7 +110,7 @@ Public Class CustomIDMappedItemSubGroupImport
     ''' Clearing both the flag and the errors makes the next IsValid read re-run Validate
     ''' against a fresh error list instead of appending duplicates.
     ''' </summary>
-    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs) Handles Me.PropertyChanged
         _hasBeenValidated = False
         _validationErrors.Clear()
     End Sub

@@ -321,9 +321,9 @@ Public Class EntityCharacteristicImport
       _validationErrors.Add(New MxEvent(MxEvent.EventType.ERROR, String.Format("Store Number: {0} is invalid.", StoreNumber)))
     End If
 
-    ' The helper adds its own errors to the same list. Below, its result only decides whether the
-    ' external validator runs.
+    ' The helper adds its own errors to the same list, and its result counts like the ID test.
     internalValid = _importHelper.Validate(_validationErrors)
+    _isValid = _isValid AndAlso internalValid
 
     If _isValid Then
       'If the object is valid, call the external validator here.

@@ -126,20 +126,24 @@ Public Class EntityItemActivationImport
 
     ' Make sure store number exists
     If String.IsNullOrEmpty(Me.StoreNumber) Then
+      Me._isValid = False
       Me._validationErrors.Add(New MxEvent(MxEvent.EventType.Warning, String.Format("Import Record #{0}: Missing Store Number #{1}", Me.RecordNumber, Me.StoreNumber)))
     End If
     ' Make sure the activation date exists
     If Me.ActivationDate = Nothing Then
+      Me._isValid = False
       Me._validationErrors.Add(New MxEvent(MxEvent.EventType.Warning, String.Format("Import Record #{0}: Missing Activation Date #{1}", Me.RecordNumber, Me.ActivationDate)))
     End If
     ' Make sure item code exists
     If String.IsNullOrEmpty(Me.ItemCode) Then
+      Me._isValid = False
       Me._validationErrors.Add(New MxEvent(MxEvent.EventType.Warning, String.Format("Import Record #{0}: Missing Item Code #{1}", Me.RecordNumber, Me.ItemCode)))
     End If
     If Me._isValid _
     AndAlso Not Me._validator Is Nothing Then
       Me._isValid = Me._validator.Validate(Me)
     End If
+    Me._hasBeenValidated = True
   End Sub
 
 #End Region

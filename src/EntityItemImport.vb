@@ -347,7 +347,7 @@ Partial Public Class EntityItemImport
   ''' Resets the cached result and the collected messages together. The next IsValid read then
   ''' rebuilds the list from scratch instead of appending to the old messages.
   ''' </summary>
-  Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs)
+  Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs) Handles Me.PropertyChanged
     _hasBeenValidated = False
     _validationErrors.Clear()
   End Sub

@@ -114,7 +114,7 @@ Public Class EntitySalesItemCostImport
 			Return _validationErrors
 		End Get
 	End Property
-	Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs)
+	Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs) Handles Me.PropertyChanged
 		_hasBeenValidated = False
 		_validationErrors.Clear()
 	End Sub

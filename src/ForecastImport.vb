@@ -104,6 +104,8 @@ Public Class ForecastImport
   Public ReadOnly Property RecordIdentifier() As String Implements IImportable.RecordIdentifier
     Get
       Dim sb As New StringBuilder
+      sb.Append(String.Format("Store Number: {0} | ", StoreNumber))
+      sb.Append(String.Format("Business Day: {0}", BusinessDay))
       Return sb.ToString
     End Get
   End Property

@@ -145,7 +145,7 @@ Public Class InventoryItemCharacteristicImport
     ''' </summary>
     Private Sub Validate()
 
-        ' The result starts at True, and the ItemID check below can only turn it False.
+        ' The result starts at True, and the ItemID check and the helper below can turn it False.
         _isValid = True
 
         ' Only zero fails this check. The reader and dictionary constructors and Empty all use
@@ -159,6 +159,7 @@ Public Class InventoryItemCharacteristicImport
         ' failed. The helper therefore adds its own errors to the shared list, and one record
         ' can report several problems in a single pass.
         Dim validImportHelper As Boolean = _importHelper.Validate(_validationErrors)
+        _isValid = _isValid AndAlso validImportHelper
 
         ' The external validator is consulted only when the ItemID check and the helper both
         ' pass. Its result then overwrites _isValid, so it can turn a passing record invalid.

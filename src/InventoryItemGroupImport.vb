@@ -137,7 +137,7 @@ Public Class InventoryItemGroupImport
     ''' Clearing the errors here keeps a revalidation from appending the same messages a second
     ''' time.
     ''' </summary>
-    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs) Handles Me.PropertyChanged
         'flag to revalidate
         _hasBeenValidated = False
         _validationErrors.Clear()

@@ -36,8 +36,8 @@ Public Class InventoryItemMasterImport
   ''' </summary>
   Private _isValid As Boolean
   ''' <summary>
-  ''' Reset only by PropertyChangedHandler. Until then, IsValid returns the cached result even if
-  ''' fields were changed.
+  ''' Reset by PropertyChangedHandler when a property changes. Until then, IsValid returns the cached
+  ''' result.
   ''' </summary>
   Private _hasBeenValidated As Boolean = False
 
@@ -578,7 +578,7 @@ Public Class InventoryItemMasterImport
   ''' This is the only code in this class that resets the cached validation result or empties the
   ''' error list.
   ''' </summary>
-  Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs)
+  Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs) Handles Me.PropertyChanged
 
     'Set the HasBeenValidated flag to false so the isValid function will know to validate the fields again.
     _hasBeenValidated = False

@@ -156,7 +156,7 @@ Public Class InventoryItemSubGroupImport
     ''' Clears the errors along with the flag, since Validate appends without clearing and a rerun
     ''' would otherwise duplicate them.
     ''' </summary>
-    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs) Handles Me.PropertyChanged
         'flag to revalidate
         _hasBeenValidated = False
         _validationErrors.Clear()

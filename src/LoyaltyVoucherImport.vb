@@ -118,7 +118,7 @@ Imports Brinofen.Common.Domain
     ''' <param name="e"></param>
     ''' <remarks>Sets the _hasBeenValidated flag, so the next read of IsValid will 
     ''' force a re-validation.</remarks>
-    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs) Handles Me.PropertyChanged
         ' The next IsValid read validates afresh against an empty error list.
         _hasBeenValidated = False
         _validationErrors.Clear()

@@ -388,7 +388,7 @@ Public Class ShippingConfirmationImport
     ''' Resetting the flag makes the next read of IsValid run Validate again with an empty error
     ''' list.
     ''' </summary>
-    Private Sub PropertyChangedHandler(sender As Object, e As EventArgs)
+    Private Sub PropertyChangedHandler(sender As Object, e As EventArgs) Handles Me.PropertyChanged
         ' Re-Validate after changes
         _hasBeenValidated = False
         _validationErrors.Clear()

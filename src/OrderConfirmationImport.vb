@@ -120,7 +120,7 @@ Public Class OrderConfirmationImport
     ''' Clearing the flag makes the next IsValid read run Validate again. Clearing the errors stops
     ''' the new run from appending to the old messages.
     ''' </summary>
-    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs) Handles Me.PropertyChanged
         'if any of fields change then need to revalidate
         _hasBeenValidated = False
 

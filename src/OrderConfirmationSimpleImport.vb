@@ -124,7 +124,7 @@ Public Class OrderConfirmationSimpleImport
     ''' Clearing the flag and the list together lets the next IsValid run Validate again with a
     ''' fresh error list.
     ''' </summary>
-    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PropertyChanged
         _hasBeenValidated = False
         _validationErrors.Clear()
     End Sub

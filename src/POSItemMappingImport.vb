@@ -123,7 +123,7 @@ Partial Public Class POSItemMappingImport
     ' * When called, it will assert _hasBeenValidated to false
     ' * and clear out the errors collection.
     ' */
-    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PropertyChanged
         Me._hasBeenValidated = False
         Me._validationErrors.Clear()
     End Sub

@@ -170,7 +170,7 @@ Public Class RecipeClassImport
 	''' Resets both the cached result and the error list, so the next IsValid call validates
 	''' from scratch.
 	''' </summary>
-	Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs)
+	Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs) Handles Me.PropertyChanged
 		_hasBeenValidated = False
 		_validationErrors.Clear()
 	End Sub

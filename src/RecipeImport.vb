@@ -245,7 +245,7 @@ Public Class RecipeImport
         End Set
     End Property
 
-    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs) Handles Me.PropertyChanged
         '  when a property changes we know we'll have to revalidate and clear the previous validation erros from memory.
         _hasBeenValidated = False
         ' Clearing here is what keeps errors from a previous validation out of the next run.

@@ -148,7 +148,7 @@ Public Class RecipeItemImport
     ''' Clearing both the flag and the error list lets the next IsValid rebuild the errors from
     ''' scratch instead of appending to the old ones.
     ''' </summary>
-    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs) Handles Me.PropertyChanged
 
         Me._hasBeenValidated = False
         Me._validationErrors.Clear()

@@ -111,7 +111,7 @@ Public Class SalesAdjustmentImport
     ''' Resets the cached result and the error list together, so the next IsValid read validates the
     ''' current values again.
     ''' </summary>
-    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs) Handles Me.PropertyChanged
         _hasBeenValidated = False
         _validationErrors.Clear()
     End Sub

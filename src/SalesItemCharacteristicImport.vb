@@ -400,6 +400,7 @@ Private Sub Validate()
     ' The helper runs even when the item code or ID check has already failed. Its messages go
     ' into the same error list, so one pass reports every problem in the record.
     Dim characteristicImportFieldsAreValid As Boolean = _importHelper.Validate(_validationErrors)
+    _isValid = _isValid AndAlso characteristicImportFieldsAreValid
 
     ' The external validator is consulted only when the item checks passed and the helper
     ' reported its fields valid. When it runs, its result replaces the current value of

@@ -139,7 +139,7 @@ Public Class SalesItemGroupImport
     ''' Resets the cached result and the error list together, so the next IsValid read does not
     ''' append a second copy of each error.
     ''' </summary>
-    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs) Handles Me.PropertyChanged
         'flag to revalidate
         _hasBeenValidated = False
         _validationErrors.Clear()

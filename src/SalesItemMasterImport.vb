@@ -362,7 +362,7 @@ Imports Brinofen.Common.Data
     ''' Clears the cached result and the error list together. Validate appends without clearing,
     ''' so clearing here keeps a later run from reporting duplicate errors.
     ''' </summary>
-    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs) Handles Me.PropertyChanged
         _hasBeenValidated = False
         _validationErrors.Clear()
     End Sub

@@ -96,7 +96,7 @@ Public Class SalesItemRecipeImport
         End Get
     End Property
 
-    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs) Handles Me.PropertyChanged
 
         Me._hasBeenValidated = False
         Me._validationErrors.Clear()

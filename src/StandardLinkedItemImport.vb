@@ -85,7 +85,7 @@ Public Class StandardLinkedItemImport
     ''' Clears both the flag and the list, so the next IsValid call validates again without keeping
     ''' old messages.
     ''' </summary>
-    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.PropertyChanged
         _hasBeenValidated = False
         _validationErrors.Clear()
     End Sub

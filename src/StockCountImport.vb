@@ -56,7 +56,7 @@ Partial Public Class StockCountImport
         If _isValid AndAlso _validator IsNot Nothing Then
             _isValid = _validator.Validate(Me)
         End If
-
+        _hasBeenValidated = True
     End Sub
 
 
@@ -112,8 +112,10 @@ Partial Public Class StockCountImport
 
     Public Property FieldCountCorrect As Boolean Implements IImportable.FieldCountCorrect
         Get
+            Return _fieldCountCorrect
         End Get
         Set(value As Boolean)
+            _fieldCountCorrect = value
         End Set
     End Property
 
@@ -156,8 +158,7 @@ Partial Public Class StockCountImport
 
     Public ReadOnly Property IsValid As Boolean Implements IImportable.IsValid
         Get
-            ' Validate appends to _validationErrors, so each call adds its messages to the
-            ' ones already there.
+            ' Validate runs on the first read only; later reads return its result.
             If Not _hasBeenValidated Then Validate()
             Return _isValid
         End Get

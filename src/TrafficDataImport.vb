@@ -95,7 +95,7 @@ Public Class TrafficDataImport
     End Property
 
     'managing the cashed validation values
-    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs) Handles Me.PropertyChanged
         ' Resetting both together makes the next IsValid read revalidate from an empty error
         ' list.
         _hasBeenValidated = False

@@ -111,14 +111,13 @@ Partial Public Class TransactionSupplyOrderDetailImport
         End If
 
         ' Make sure the item is able to map to the system, if we are allowed to ignore the item create return (IsValid Always True)
-        If Me.ItemID = Long.MinValue AndAlso _
+        If Me.ItemID = Long.MinValue AndAlso _validator IsNot Nothing AndAlso _
             CheckFieldDirective(_validator.ValidationDirective, "ItemCode", "InsertVendorEntityItem") AndAlso _
             Me.ItemCodeItemID <> Long.MinValue Then
 
             ' An unmatched ItemID passes only when the validator's ItemCode field carries the
-            ' InsertVendorEntityItem directive and ItemCode resolves to an item. This path
-            ' reads ExternalValidator, so the validator must be set before IsValid is first
-            ' read.
+            ' InsertVendorEntityItem directive and ItemCode resolves to an item. Without a
+            ' validator, an unmatched ItemID is an error.
             _isValid = True
         Else
             If Me.ItemID = Long.MinValue Then

@@ -112,7 +112,7 @@ Public Class UnitsofMeasureImport
 	''' <summary>
 	''' Resets the validation state when a property changes
 	''' </summary>
-	Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs)
+	Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs) Handles Me.PropertyChanged
 		' Clearing both the flag and the list keeps the next Validate from stacking messages
 		' on top of stale ones.
 		Me._hasBeenValidated = False

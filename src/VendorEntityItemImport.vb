@@ -206,7 +206,7 @@ Public Class VendorEntityItemImport
         End Get
     End Property
 
-    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs) Handles Me.PropertyChanged
         ' Validate never clears _validationErrors itself. Clearing the list here together with
         ' the flag is what lets the next IsValid read rebuild the list from scratch rather
         ' than adding to the old one.

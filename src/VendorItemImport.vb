@@ -268,7 +268,7 @@ Public Class VendorItemImport
     ''' Resets the cached result and empties the error list, so the next IsValid read runs
     ''' Validate afresh without carrying old messages into the new run.
     ''' </summary>
-    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs) Handles Me.PropertyChanged
         _hasBeenValidated = False
         _validationErrors.Clear()
     End Sub

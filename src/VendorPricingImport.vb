@@ -222,10 +222,11 @@ Public Class VendorPricingImport
             _isValid = _validator.Validate(Me)
         End If
         If String.IsNullOrEmpty(ImportReference) Then
-            ' Filled in during validation. Reading IsValid can therefore change
-            ' ImportReference, raise its property change and drop the Items cache. The
+            ' Filled in during validation, so reading IsValid can change ImportReference. It is
+            ' set without a property change, which would clear the errors found above. The
             ' timestamp is UTC, formatted with the current culture.
-            ImportReference = String.Format("Vendor Price Import on {0}", DateTime.UtcNow.ToString)
+            _items = Nothing
+            _importReference = String.Format("Vendor Price Import on {0}", DateTime.UtcNow.ToString)
         End If
         Me._hasBeenValidated = True
     End Sub
@@ -251,8 +252,8 @@ Public Class VendorPricingImport
 
     Public ReadOnly Property IsValid() As Boolean Implements IValidatable.IsValid
         Get
-            ' Validation and error conversion run only on the first read; later reads return
-            ' the cached result. ValidationErrors stays empty until IsValid has been read.
+            ' Validation and error conversion run on the first read; later reads return the
+            ' cached result until a property changes. ValidationErrors stays empty until IsValid has been read.
             If Not Me._hasBeenValidated Then
                 Validate()
                 ' Must follow Validate, which fills the _errorList that ConvertErrors reads.
@@ -280,7 +281,7 @@ Public Class VendorPricingImport
     End Property
 
 
-    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub PropertyChangedHandler(ByVal sender As Object, ByVal e As EventArgs) Handles Me.PropertyChanged
         Me._hasBeenValidated = False
         Me._errorList.Clear()
         Me._validationErrors.Clear()
