@@ -67,7 +67,7 @@ Public Class UnitsofMeasureImport
 			End If
 		End If
 		' Once set, later IsValid calls return the cached _isValid without re-running any
-		' checks.
+		' checks, until a property changes.
 		Me._hasBeenValidated = True
 	End Sub
 
