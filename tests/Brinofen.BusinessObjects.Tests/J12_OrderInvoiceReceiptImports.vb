@@ -1,0 +1,44 @@
+''' <summary>J12: supply order invoices and credit notes with their lines, and the totals reconciliation.</summary>
+Public Class J12_OrderInvoiceReceiptImports
+
+    Private Shared Function Lines(ParamArray rows As Object()()) As TransactionSupplyOrderDetailImportList
+        Dim table As New DataTable()
+        For Each name In {"VendorItemCode", "ItemID", "OrderedQuantity", "InvoiceQuantity", "PurchasePrice", "InvoiceAmount", "InvoiceTaxAmount", "TaxableFlag"}
+            table.Columns.Add(name)
+        Next
+        For Each row In rows
+            table.Rows.Add(row)
+        Next
+        Return New TransactionSupplyOrderDetailImportList(table.CreateDataReader())
+    End Function
+
+    Private Shared Function Headers() As TransactionSupplyOrderImportList
+        Dim table As New DataTable()
+        For Each name In {"InvoiceType", "InvoiceNumber", "EntityID", "VendorCode", "VendorID", "InvoiceDate", "PurchaseOrderDate", "TotalAmount", "TaxAmount", "EntityTaxRate"}
+            table.Columns.Add(name)
+        Next
+        table.Rows.Add("Invoice", "INV-1", 101, "SYS", 4, "2024-03-01", "2024-02-27", "115", "15", "0.15")
+        table.Rows.Add("CreditNote", Nothing, 101, "SYS", 4, "2024-03-02", "2024-02-27", "-55", "-5", "0.15")
+        table.Rows.Add("Invoice", "INV-3", 102, "SYS", 4, "2024-03-03", "2024-02-28", "10", "0", "0.15")
+        Return New TransactionSupplyOrderImportList(table.CreateDataReader())
+    End Function
+
+    <Fact>
+    Public Sub J12_Invoices_and_credit_notes_reconcile_their_lines_and_an_unknown_item_fails_the_document()
+        Dim documents = Headers()
+        documents(0).LineItems = Lines({"M-1", 9, 10, 10, "6", "60", "9", True}, {"B-2", 12, 4, 4, "10", "40", "6", True})
+        documents(1).LineItems = Lines({"M-1", 9, -5, -5, "8", "-40", "-5", True})
+        documents(2).LineItems = Lines({"X-9", Nothing, 1, 1, "10", "10", "0", False})
+        For i As Integer = 0 To 2
+            documents(i).RecordNumber = i + 1
+        Next
+
+        Assert.Equal({True, True, False}, documents.Select(Function(d) d.IsValid))
+        Assert.Empty(documents(0).ValidationErrors)
+        Assert.Equal({"Import Record #2: Total of Line Items -40 does not equal Document Total -50)",
+                      "Import Record #2 : Import success with warnings - OrderNo : , OrderDate : " & documents(1).PurchaseOrderDate.ToString() & ", InvoiceNo :   StoreNo :  "},
+                     documents(1).ValidationErrors.Select(Function(e) e.Text))
+        Assert.Equal("Import Record #3, Line Item #0: Unrecognised Vendor Item Code X-9 ", documents(2).ValidationErrors.First().Text)
+    End Sub
+
+End Class

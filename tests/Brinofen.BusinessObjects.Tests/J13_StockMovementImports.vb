@@ -1,0 +1,33 @@
+''' <summary>J13: stock counts and store-to-store transfers with their lines.</summary>
+Public Class J13_StockMovementImports
+
+    Private Shared Function Transfer(ParamArray lines As TransactionTransferDetailImport()) As TransactionTransferImport
+        Dim result As New TransactionTransferImport(New Hashtable From {{"FromStoreNumber", "101"}, {"ToStoreNumber", "102"}, {"FromEntityID", 1L}, {"ToEntityID", 2L},
+                                                                        {"TransferDate", #3/1/2024#}, {"ReceivedDate", #3/2/2024#}})
+        result.LineItems = New TransactionTransferDetailImportList()
+        result.LineItems.AddRange(lines)
+        Return result
+    End Function
+
+    Private Shared Function Line(code As String, boxes As Double) As TransactionTransferDetailImport
+        Return New TransactionTransferDetailImport(New Hashtable From {{"ItemCode", code}, {"ItemID", 9L}, {"BoxQty", boxes}, {"InnerQty", 0.0}, {"InventoryUnitQty", 2.0}})
+    End Function
+
+    Private Shared Function Count(ParamArray itemIDs As Long()) As StockCountImport
+        Return New StockCountImport("101", #3/1/2024#, "Weekly", "Ann", itemIDs.Select(Function(id) New StockCountItemImport(id, 4, "EA")).ToList(), 1, 7, 1)
+    End Function
+
+    <Fact>
+    Public Sub J13_Transfers_and_counts_are_valid_and_a_negative_box_quantity_or_a_repeated_item_is_reported_once()
+        Dim transfers = {Transfer(Line("MILK", 1), Line("BUNS", 2)), Transfer(Line("CHEESE", 0)), Transfer(Line("MILK", -1))}
+        transfers(2).RecordNumber = 3
+        Assert.Equal({True, True, False}, transfers.Select(Function(t) t.IsValid))
+        Assert.Equal("Import Record #3, Line Item #0: BoxQty cannot be negative -1 ", transfers(2).ValidationErrors.Single().Text)
+
+        Dim counts = {Count(5, 6), Count(5), Count(5, 6, 5)}
+        Assert.Equal({True, True, False}, counts.Select(Function(c) c.IsValid))
+        Assert.False(counts(2).IsValid)
+        Assert.Equal({"Import Record #0: Item 5 appears more than once"}, counts(2).ValidationErrors.Select(Function(e) e.Text))
+    End Sub
+
+End Class
