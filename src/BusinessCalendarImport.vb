@@ -102,7 +102,7 @@ Public Class BusinessCalendarImport
             _isValid = _validator.Validate(Me)
         End If
 
-        ' Results are cached, so later IsValid calls return the stored answer without rechecking.
+        ' Results are cached, so later IsValid calls return the stored answer until a property changes.
         ' Validate never clears ValidationErrors itself; if it ran again without a reset, the same
         ' errors would be added twice.
         _hasBeenValidated = True

@@ -105,7 +105,7 @@ Public Class TimePunchImport
         End If
 
         'Validate LaborJobTypeId
-        If Me.JobCode <> Integer.MinValue OrElse Not String.IsNullOrEmpty(Me.JobName) OrElse Not String.IsNullOrEmpty(Me.PosJobCode) Then
+        If Me.JobCode > 0 OrElse Not String.IsNullOrEmpty(Me.JobName) OrElse Not String.IsNullOrEmpty(Me.PosJobCode) Then
             If Me.LaborJobTypeId = Long.MinValue OrElse Me.LaborJobTypeId = 0 Then
                 _isValid = False
                 Me.ValidationErrors.Add(New MxEvent(MxEvent.EventType.Error, String.Format("Import Record #{0}: LaborJobTypeId doesn't exists", RecordNumber)))
@@ -113,7 +113,7 @@ Public Class TimePunchImport
         End If
 
         'Validate RoleId
-        If Me.RoleCode <> Integer.MinValue OrElse Not String.IsNullOrEmpty(Me.RoleName) Then
+        If Me.RoleCode > 0 OrElse Not String.IsNullOrEmpty(Me.RoleName) Then
             If Me.LaborRoleId = Long.MinValue OrElse Me.LaborRoleId = 0 Then
                 _isValid = False
                 Me.ValidationErrors.Add(New MxEvent(MxEvent.EventType.Error, String.Format("Import Record #{0}: RoleId doesn't exists", RecordNumber)))
