@@ -15,9 +15,10 @@ Public Class J14_StoreOperationsImports
             New ForecastImport(New Hashtable From {{"StoreNumber", "101"}, {"EntityID", 1L}, {"BusinessDay", #3/1/2024#}, {"Sales", 1500.0}}),
             New TimePunchImport(New Hashtable From {{"StoreNumber", "101"}, {"EntityId", 1L}, {"EmployeeNumber", "E7"}, {"EmployeeId", 7L}, {"PunchType", "ss"},
                                                     {"LaborDay", #3/1/2024#}, {"Time", #3/1/2024 8:00:00 AM#}}),
+            New EmployeeImport(New Hashtable From {{"EmployeeNumber", "E7"}, {"Status", "Terminated"}, {"StoreNumber", "101"}, {"EntityID", 1L}, {"Operation", "D"}}),
             New TrafficDataImport(New Hashtable From {{"EntityID", 1L}, {"StoreNumber", "101"}, {"BusinessDay", #3/1/2024#}, {"ReadingMinutes", 60}, {"TrafficCount", 0}})}
-        Assert.Equal({True, True, True, True, True, False}, rows.Select(Function(r) r.IsValid))
-        Assert.Equal("Import Record #0: Missing Traffic Count", rows(5).ValidationErrors.Single().Text)
+        Assert.Equal({True, True, True, True, True, True, False}, rows.Select(Function(r) r.IsValid))
+        Assert.Equal("Import Record #0: Missing Traffic Count", rows(6).ValidationErrors.Single().Text)
         Assert.Equal("Store Number: 101 | Business Day: " & #3/1/2024#.ToString(), rows(3).RecordIdentifier)
     End Sub
 
@@ -30,6 +31,18 @@ Public Class J14_StoreOperationsImports
             Assert.Equal({"Import Record #0: Invalid Quarter No, must be greater than 0 and less than 5",
                           "Import Record #0: Invalid Month Period No, must be greater than 0 and less than 14"}, wrong.ValidationErrors.Select(Function(e) e.Text))
         Next
+    End Sub
+
+    <Fact>
+    Public Sub J14_An_activation_row_without_store_date_or_item_is_invalid_and_reports_each_gap_once()
+        Dim good As New EntityItemActivationImport("101", "MILK", #3/1/2024#, 12, 1.5D, 2)
+        Dim bad As New EntityItemActivationImport(New Hashtable From {{"StoreNumber", "101"}})
+        good.ExternalValidator = New RejectingValidator()
+        Assert.True(good.IsValid)
+        Assert.False(bad.IsValid)
+        Assert.False(bad.IsValid)
+        Assert.Equal(2, bad.ValidationErrors.Count)
+        Assert.StartsWith("Import Record #0: Missing Item Code", bad.ValidationErrors(1).Text)
     End Sub
 
 End Class
