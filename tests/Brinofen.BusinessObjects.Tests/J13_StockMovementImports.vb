@@ -30,4 +30,26 @@ Public Class J13_StockMovementImports
         Assert.Equal({"Import Record #0: Item 5 appears more than once"}, counts(2).ValidationErrors.Select(Function(e) e.Text))
     End Sub
 
+    Private Shared Function Adjustment(kind As StockAdjustmentType, wastable As Boolean, unitCost As Single) As InventoryAdjustmentImport
+        Dim result As New InventoryAdjustmentImport(New Hashtable From {{"StoreNumber", "101"}, {"EntityId", 1L}, {"AdjustmentType", kind.ToString()}, {"AdjustmentDate", #3/1/2024#},
+                                                                        {"ItemCode", "MILK"}, {"Reason", "Spilt"}, {"InventoryUnitQty", 2}, {"UnitCost", unitCost}})
+        result.AdjustmentProcessingType = kind
+        result.EntityItem = New EntityItem() With {.InUse = True, .Waste = wastable, .InventoryUnitCost = 1.25D}
+        Return result
+    End Function
+
+    <Fact>
+    Public Sub J13_Adjustments_check_the_store_item_for_their_kind_and_fill_a_missing_damage_cost()
+        Dim waste = Adjustment(StockAdjustmentType.NewWasteItem, True, 1)
+        Dim damaged = Adjustment(StockAdjustmentType.Damaged, False, 0)
+        Dim notWastable = Adjustment(StockAdjustmentType.NewWasteItem, False, 1)
+        Assert.Equal(StockAdjustmentType.InventoryWaste, StockAdjustmentType.NewWasteItem)
+        Assert.True(waste.IsValid)
+        Assert.True(damaged.IsValid)
+        Assert.Equal(1.25F, damaged.UnitCost)
+        Assert.Equal("Import Record #0: Setting unit cost of item code [MILK] to current store cost of 1.25", damaged.ValidationErrors.Single().Text)
+        Assert.False(notWastable.IsValid)
+        Assert.Equal("Import Record #0: Item code [MILK] is not wastable for store '101'", notWastable.ValidationErrors.Single().Text)
+    End Sub
+
 End Class
