@@ -29,4 +29,31 @@ Public Class J10_RecipeBomComboImports
         Assert.False(New ComboImport(New Hashtable From {{"Combo", "Empty"}}).IsValid)
     End Sub
 
+    Private Shared Function BomRecipe(code As String, waste As Decimal) As RecipeImport
+        Dim bom As New BOMImport(New Hashtable From {{"BOM", code}, {"BOMType", "Production"}})
+        bom.BOMItems = New BOMItemImportList()
+        bom.BOMItems.Add(New BOMItemImport(New Hashtable From {{"ItemCode", "FLOUR"}, {"ItemID", 4L}, {"RecipeUOM", "KG"}, {"RecipeUOMID", 2},
+                                                                {"Quantity", "0.5"}, {"ServiceTypeID", 1}, {"WastePercentage", waste}}))
+        Return New RecipeImport(New Hashtable From {{"RecordType", RecipeImport.RecipeRecordType.BOM}, {"ItemCode", code}, {"ItemID", 8L}, {"ItemType", "BOM"}}) With {.BOM = bom}
+    End Function
+
+    <Fact>
+    Public Sub J10_Recipe_rows_take_the_errors_of_their_BOM_or_linked_item_and_hash_their_content()
+        Dim dough = BomRecipe("DOUGH", 2D)
+        Dim linked As New RecipeImport(New Hashtable From {{"RecordType", RecipeImport.RecipeRecordType.StandardLinkedItem}, {"ItemCode", "BUN"}, {"ItemID", 3L}})
+        linked.StandardLinkedItem = New StandardLinkedItemImport(New Hashtable From {{"ItemCode", "BUN"}, {"ItemID", 3L}})
+        Dim allWaste = BomRecipe("SAUCE", 100D)
+        allWaste.RecordNumber = 2
+        Assert.Equal({True, True, False}, {dough, linked, allWaste}.Select(Function(r) r.IsValid))
+        Assert.Equal("Import Record #2 : Invalid WastePercentage for BOM Item 'FLOUR'", allWaste.ValidationErrors.Single().Text)
+
+        Dim hash As String = dough.BOM.RecordHash
+        Assert.Equal(40, hash.Length)
+        Assert.Equal(hash, BomRecipe("DOUGH", 2D).BOM.RecordHash)
+        Assert.NotEqual(hash, allWaste.BOM.RecordHash)
+        Dim sales As New SalesItemRecipeImport(New Hashtable From {{"SalesItemRecipe", "BURGER"}})
+        Assert.Equal(40, sales.RecordHash.Length)
+        Assert.False(sales.IsValid)
+    End Sub
+
 End Class
