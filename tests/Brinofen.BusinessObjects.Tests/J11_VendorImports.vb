@@ -28,4 +28,20 @@ Public Class J11_VendorImports
         Assert.False(rules.IsValid)
     End Sub
 
+    <Fact>
+    Public Sub J11_A_price_row_must_match_its_vendor_item_and_carry_a_price()
+        Dim row = Function(price As Object, itemID As Long) New VendorPricingImport(New Hashtable From {
+            {"VendorCode", "SYS"}, {"VendorItemCode", "M-1"}, {"ItemCode", "MILK"}, {"StoreNumber", "101"}, {"Price", price}, {"RecordNumber", 1}}) With {
+            .Vendors = New VendorList From {New Vendor()}, .VendorItem = New VendorItem() With {.ItemID = 9}, .Item = New Item() With {.ItemID = itemID}}
+        Dim good = row("2.5", 9)
+        Dim wrongItem = row("2.5", 10)
+        Dim noPrice = row(Nothing, 9)
+        Assert.True(good.IsValid)
+        Assert.StartsWith("Vendor Price Import on ", good.ImportReference)
+        Assert.False(wrongItem.IsValid)
+        Assert.StartsWith("<E: Vendor Item found by Vendor Item Code does not match Item found by Item Code :E>", wrongItem.ValidationErrors.Single().Text)
+        Assert.False(noPrice.IsValid)
+        Assert.StartsWith("<E: Missing Price :E>", noPrice.ValidationErrors.Single().Text)
+    End Sub
+
 End Class
