@@ -1,13 +1,12 @@
-Imports System.IO
 Imports System.Security.Principal
 Imports System.Threading
-Imports System.Web
 
 ''' <summary>
 ''' J17: the current user comes from the request's ASP.NET profile, else from an MxPrincipal on the thread.
-''' Outside a hosted web application Mono's System.Web reads the profile properties from the host process's
-''' config (xunit.console.exe here), which defines no "BusinessUser", so a request goes on to the thread's
-''' principal, whose MxProfile holds its user in memory.
+''' The request path needs a hosted web application: outside one, Mono's System.Web reads its configuration
+''' from the host process (xunit.console.exe) and puts its own configuration system in place for the whole
+''' AppDomain, which other jobs' configuration sections then no longer reach. So these tests run without a
+''' request, and the thread's MxPrincipal carries an MxProfile that holds its user in memory.
 ''' </summary>
 Public Class J17_CurrentUser
 
@@ -24,8 +23,6 @@ Public Class J17_CurrentUser
     Public Sub J17_The_thread_principal_gives_the_user_and_a_signed_out_one_gives_the_system_user()
         Dim saved = Thread.CurrentPrincipal
         Try
-            Assert.Null(MxProfile.Properties("BusinessUser"))
-            HttpContext.Current = New HttpContext(New HttpRequest("", "http://localhost/", ""), New HttpResponse(New StringWriter()))
             For Each user In {New BusinessUser() With {.UserID = 42, .UserName = "ann"}, New BusinessUser() With {.UserID = 7, .UserName = "bob"}}
                 Thread.CurrentPrincipal = Principal(user)
                 Assert.Same(CType(Thread.CurrentPrincipal, MxPrincipal).Profile, MxProfile.Current)
@@ -40,7 +37,6 @@ Public Class J17_CurrentUser
             Assert.Equal("System", MxProfile.CurrentOrSystemUser.UserName)
             Assert.Equal(0L, MxProfile.CurrentOrSystemUser.UserID)
         Finally
-            HttpContext.Current = Nothing
             Thread.CurrentPrincipal = saved
         End Try
     End Sub
