@@ -65,4 +65,25 @@ Public Class J01_LoadAndHandBack
         Assert.Equal(2, New CheckedListCorrectiveActionCollection(actions.CreateReader()).Count)
     End Sub
 
+    <Fact>
+    Public Sub J01_A_report_row_list_loads_from_a_reader_and_a_table_and_reads_back()
+        Dim table As New DataTable()
+        table.Columns.Add("EntityID", GetType(Long))
+        table.Columns.Add("Entity", GetType(String))
+        table.Columns.Add("NetSales", GetType(Decimal))
+        table.Columns.Add("Customers", GetType(Integer))
+        table.Rows.Add(10L, "Store 10", 1250.5D, 80)
+        table.Rows.Add(11L, DBNull.Value, DBNull.Value, 95)
+
+        Dim rows As New AMKPISummaryReportList(table.CreateDataReader())
+        Assert.Equal({1250.5D, 0D}, rows.Select(Function(r) r.NetSales))
+        Assert.Null(rows(1).Entity)
+        Assert.Equal(1, rows(0).StoreCount)   ' no StoreCount column: the row's default
+
+        Dim again As New AMKPISummaryReportList(rows.CreateReader())
+        Assert.Equal({10L, 11L}, again.Select(Function(r) r.EntityID))
+        Assert.Equal({80, 95}, again.Select(Function(r) r.Customers))
+        Assert.Equal(rows.Select(Function(r) r.NetSales), New AMKPISummaryReportList(table).Select(Function(r) r.NetSales))
+    End Sub
+
 End Class
