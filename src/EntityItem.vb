@@ -28,13 +28,8 @@ Public Class EntityItem
     <DebuggerBrowsable(DebuggerBrowsableState.Never)> Private _inUse As Boolean
     <DebuggerBrowsable(DebuggerBrowsableState.Never)> Private _waste As Boolean
     <DebuggerBrowsable(DebuggerBrowsableState.Never)> Private _canSample As Boolean
-    <DebuggerBrowsable(DebuggerBrowsableState.Never)> Private Shared _empty As EntityItem
 
     Public Sub New()
-    End Sub
-
-    Public Sub New(ByVal reader As IDataReader)
-        Me.New(reader, True)
     End Sub
 
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
@@ -99,22 +94,6 @@ Public Class EntityItem
             result.Add("Waste", _waste)
             result.Add("CanSample", _canSample)
             Return result
-        End Get
-    End Property
-
-    Public Shared Shadows ReadOnly Property Empty() As EntityItem
-        Get
-            If _empty Is Nothing Then
-                _empty = New EntityItem()
-                With _empty
-                    .ItemID = Long.MinValue
-                    .EntityID = Long.MinValue
-                    .InventoryUnitCost = Decimal.MinValue
-                    .ItemState = EntityItemState.NotInitialized
-                    .YieldCorrectionFactor = Double.MinValue
-                End With
-            End If
-            Return _empty
         End Get
     End Property
 
