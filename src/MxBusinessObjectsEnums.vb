@@ -127,9 +127,13 @@ Public Enum StockAdjustmentType
     <EnumDescription("Inventory Sampling")> InventorySampling
     Damaged
     Missing
-    ' The names the adjustment import uses for the kinds above
-    NewWasteItem = InventoryWaste : NewWasteSalesItem = FinishedWaste : AddSampleItem = InventorySampling
-    AddSampleSalesItem = Sampling : AddProduction = Production
+    ' The names the adjustment import uses for the kinds above. Enum.GetName may answer a value with either name, so
+    ' each carries its kind's description.
+    <EnumDescription("Inventory Waste")> NewWasteItem = InventoryWaste
+    <EnumDescription("Finished Waste")> NewWasteSalesItem = FinishedWaste
+    <EnumDescription("Inventory Sampling")> AddSampleItem = InventorySampling
+    <EnumDescription("Sampling")> AddSampleSalesItem = Sampling
+    <EnumDescription("Production")> AddProduction = Production
 
 End Enum
 

@@ -44,6 +44,7 @@ Public Class J13_StockMovementImports
         Dim damaged = Adjustment(StockAdjustmentType.Damaged, False, 0)
         Dim notWastable = Adjustment(StockAdjustmentType.NewWasteItem, False, 1)
         Assert.Equal(StockAdjustmentType.InventoryWaste, StockAdjustmentType.NewWasteItem)
+        Assert.Equal({"Inventory Waste", "Finished Waste"}, {StockAdjustmentType.InventoryWaste, StockAdjustmentType.FinishedWaste}.Select(Function(k) RENVATEC.Utilities.EnumUtils(Of StockAdjustmentType).GetDescription(k)))
         Assert.True(waste.IsValid)
         Assert.True(damaged.IsValid)
         Assert.Equal(1.25F, damaged.UnitCost)
