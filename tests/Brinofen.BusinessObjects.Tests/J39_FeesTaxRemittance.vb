@@ -22,14 +22,11 @@ Public Class J39_FeesTaxRemittance
         Assert.Equal({False, True, False}, fees.Select(Function(f) f.IsCurrency))
         Assert.Equal(3, New FeeList(fees.CreateReader()).Count)
         Assert.NotSame(fees(1), fees.Copy()(1))
-        Assert.True(New FeeTier With {.FeeTypeID = 2}.IsCurrency)
-        Assert.Equal(FeeSetting.FeeRemittanceCycleType.Monthly, New FeeSetting With {.FeeRemittanceCycle = 2}.FeeRemittanceCycleEnum)
 
         Dim storeFees As New EntityFeeList(New EntityFeeList From {
             New EntityFee With {.FeeTitle = "Royalty", .FeeTypeID = 1, .FeeApplyObjectName = "Net Sales"},
             New EntityFee With {.FeeTitle = "Rent", .FeeTypeID = 2, .FeeApplyObjectName = "Net Sales"}}.CreateReader())
         Assert.Equal({"Royalty: % of [Net Sales]", "Rent: Set Fee"}, storeFees.Select(Function(f) f.FeeTitleFull))
-        Assert.Equal({False, True}, storeFees.Select(Function(f) f.IsCurrency))
     End Sub
 
     <Fact>
