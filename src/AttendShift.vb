@@ -156,7 +156,6 @@ End Class
 Public Class AttendShiftBreak
     Inherits Brinofen.Common.Domain.EntityBase
 
-    Public Property AttendShiftBreakID As Long
     Public Property AttendShiftID As Long
     Public Property StartTime As Date
     Public Property EndTime As Date
