@@ -44,18 +44,17 @@ Partial Public Class Entity
         _status = Data.DataHelper.TryGetValueFromRow(row, "Status", MxConstants.STRING_NULL)
         _territory = Data.DataHelper.TryGetValueFromRow(row, "Territory", MxConstants.STRING_NULL)
         _ownership = Data.DataHelper.TryGetValueFromRow(row, "Ownership", MxConstants.STRING_NULL)
-        ' _entityOwnershipID is Integer?, but a missing column stores MxConstants.INT_NULL in
-        ' it, not Nothing. A HasValue check alone reports an absent column as present; compare
-        ' against INT_NULL as well.
+        ' A missing column stores MxConstants.INT_NULL in _entityOwnershipID; compare against
+        ' INT_NULL to tell it from a stored value.
         _entityOwnershipID = Data.DataHelper.TryGetValueFromRow(row, "EntityOwnershipID", MxConstants.INT_NULL)
         _areaManager = Data.DataHelper.TryGetValueFromRow(row, "AreaManager", MxConstants.STRING_NULL)
         _currentPeriod = Data.DataHelper.TryGetValueFromRow(row, "CurrentPeriod", MxConstants.LONG_NULL)
         _currency = Data.DataHelper.TryGetValueFromRow(row, "Currency", MxConstants.LONG_NULL)
         _taxCode = Data.DataHelper.TryGetValueFromRow(row, "TaxCode", MxConstants.SHORT_NULL)
-        ' As with EntityOwnershipID, these Integer? flags fall back to the INT_NULL sentinel.
+        ' As with EntityOwnershipID, these flags fall back to the INT_NULL sentinel.
         ' That applies here and to PerformForecast, PayNote, the IncludeIn* flags, the
         ' segments, KPICOGS, LanguageId, LabourZoneTypeID, the areas, TrafficCounterID and
-        ' TestMarketID, so HasValue is True even when the column was missing.
+        ' TestMarketID.
         _applyTax_Product = Data.DataHelper.TryGetValueFromRow(row, "ApplyTax_Product", MxConstants.INT_NULL)
         _fiscalYear = Data.DataHelper.TryGetValueFromRow(row, "FiscalYear", MxConstants.LONG_NULL)
         _aBN = Data.DataHelper.TryGetValueFromRow(row, "ABN", MxConstants.STRING_NULL)
@@ -143,7 +142,7 @@ Partial Public Class Entity
         ' A missing isactive column makes the entity read as inactive rather than leaving the
         ' state unknown.
         _isactive = DataHelper.TryGetValueFromRow(row, "isactive", False)
-        ' The float fields are Decimal? yet fall back to MxConstants.DECIMAL_NULL. Arithmetic
+        ' The float fields fall back to MxConstants.DECIMAL_NULL. Arithmetic
         ' on them without first excluding that sentinel folds it into the result.
         _defaultStoreFloat = Data.DataHelper.TryGetValueFromRow(row, "DefaultStoreFloat", MxConstants.DECIMAL_NULL)
         _defaultRegisterFloat = Data.DataHelper.TryGetValueFromRow(row, "DefaultRegisterFloat", MxConstants.DECIMAL_NULL)
@@ -155,9 +154,9 @@ Partial Public Class Entity
         _storeChangeFund = Data.DataHelper.TryGetValueFromRow(row, "StoreChangeFund", MxConstants.DOUBLE_NULL)
         _exportStartDate = Data.DataHelper.TryGetValueFromRow(row, "ExportStartDate", MxConstants.DATETIME_NULL)
         _defaultStoreTotalFloat = Data.DataHelper.TryGetValueFromRow(row, "DefaultStoreTotalFloat", MxConstants.DOUBLE_NULL)
-        ' These five rate fallbacks repeat the field initializers exactly (40, 1.5, 2.0, 0.0,
+        ' These five rate fallbacks repeat the defaults New() sets exactly (40, 1.5, 2.0, 0.0,
         ' 0.05). Change both places together. Otherwise an entity read from a row without
-        ' these columns would carry different rates from one whose fields were never assigned.
+        ' these columns would carry different rates from a new one.
         _overTimeThreshold = DataHelper.TryGetValueFromRow(row, "OverTimeThreshold", 40.0)
         _overTimeRate = DataHelper.TryGetValueFromRow(row, "OverTimeRate", 1.5)
         _holidayRate = DataHelper.TryGetValueFromRow(row, "HolidayRate", 2.0)
@@ -189,7 +188,7 @@ Partial Public Class Entity
         _timeZone = DataHelper.TryGetValueFromRow(row, "TimeZone", MxConstants.STRING_NULL)
         _aCN = DataHelper.TryGetValueFromRow(row, "ACN", MxConstants.STRING_NULL)
         _storeIPAddress = DataHelper.TryGetValueFromRow(row, "StoreIPAddress", MxConstants.STRING_NULL)
-        ' A missing LiveStatus column reads as 0, the same value the field initializer holds.
+        ' A missing LiveStatus column reads as 0, the same value New() sets.
         _liveStatus = DataHelper.TryGetValueFromRow(row, "LiveStatus", 0)
         _promotionPathID = DataHelper.TryGetValueFromRow(row, "PromotionPathID", MxConstants.LONG_NULL)
         _globalStoreNumber = DataHelper.TryGetValueFromRow(row, "GlobalStoreNumber", MxConstants.STRING_NULL)

@@ -52,8 +52,8 @@ Partial Public Class Entity
         _status = DataHelper.TryGetValueFromReader(reader, "Status", CType(Nothing, String))
         _territory = DataHelper.TryGetValueFromReader(reader, "Territory", CType(Nothing, String))
         _ownership = DataHelper.TryGetValueFromReader(reader, "Ownership", CType(Nothing, String))
-        ' Integer.MinValue keeps the type argument Integer, matching the field and its
-        ' initializer.
+        ' Integer.MinValue keeps the type argument Integer, matching the field and the value
+        ' New() sets.
         _entityOwnershipID = DataHelper.TryGetValueFromReader(reader, "EntityOwnershipID", Integer.MinValue)
         _areaManager = DataHelper.TryGetValueFromReader(reader, "AreaManager", CType(Nothing, String))
         _currentPeriod = DataHelper.TryGetValueFromReader(reader, "CurrentPeriod", Long.MinValue)
@@ -165,7 +165,7 @@ Partial Public Class Entity
         _holidayRate = DataHelper.TryGetValueFromReader(reader, "HolidayRate", 2R)
         _taxRate = DataHelper.TryGetValueFromReader(reader, "TaxRate", 0R)
         _dMRRate = DataHelper.TryGetValueFromReader(reader, "DMRRate", 0.05R)
-        ' Short.MinValue matches both the Short type and the initializer of this field.
+        ' Short.MinValue matches both the Short type and the value New() gives this field.
         _skinId = DataHelper.TryGetValueFromReader(reader, "SkinId", Short.MinValue)
         _vendorID = DataHelper.TryGetValueFromReader(reader, "VendorID", Long.MinValue)
         _gLN = DataHelper.TryGetValueFromReader(reader, "GLN", CType(Nothing, String))
@@ -190,8 +190,8 @@ Partial Public Class Entity
         _timeZone = DataHelper.TryGetValueFromReader(reader, "TimeZone", CType(Nothing, String))
         _aCN = DataHelper.TryGetValueFromReader(reader, "ACN", CType(Nothing, String))
         _storeIPAddress = DataHelper.TryGetValueFromReader(reader, "StoreIPAddress", CType(Nothing, String))
-        ' The bare 0 infers Integer, which matches this field. See the note on its initializer
-        ' about 0 meaning both "absent" and a real status.
+        ' The bare 0 infers Integer, which matches this field. A live status of 0 therefore
+        ' cannot be told apart from a row that gave no value.
         _liveStatus = DataHelper.TryGetValueFromReader(reader, "LiveStatus", 0)
         _promotionPathID = DataHelper.TryGetValueFromReader(reader, "PromotionPathID", Long.MinValue)
         _globalStoreNumber = DataHelper.TryGetValueFromReader(reader, "GlobalStoreNumber", CType(Nothing, String))
