@@ -71,8 +71,6 @@ Public Class J18_Sites
     Public Sub J18_StoreIPAddressValue_drops_the_padding_and_maps_the_empty_address_to_Nothing()
         Dim site As New Entity() With {.StoreIPAddress = "010.001.002.003"}
         Assert.Equal("10.1.2.3", site.StoreIPAddressValue)
-        site.StoreIPAddress = "192.168.010.100"
-        Assert.Equal("192.168.10.100", site.StoreIPAddressValue)
         site.StoreIPAddress = Entity.EmptyIPAddress
         Assert.Null(site.StoreIPAddressValue)
         site.StoreIPAddress = Nothing

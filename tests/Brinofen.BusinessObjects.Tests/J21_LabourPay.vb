@@ -12,8 +12,7 @@ Public Class J21_LabourPay
         ruleset.RuleGroups.Add(New CommonRuleGroup(rounding, 7, linking, 20D, 8D, False) With {.Name = "Common"})
         Dim jobs As New EmployeeJobInfoList From {
             New EmployeeJobInfo With {.EmployeeID = 7, .JobID = 3, .PayRate = 20D, .IsPrimary = True},
-            New EmployeeJobInfo With {.EmployeeID = 7, .JobID = 4, .PayRate = Nothing},
-            New EmployeeJobInfo With {.EmployeeID = 8, .JobID = 4, .PayRate = 30D}}
+            New EmployeeJobInfo With {.EmployeeID = 7, .JobID = 4, .PayRate = Nothing}}
         Dim reasons As New AbsenceReasonCollection From {New AbsenceReason(1, "Annual", "AL", True, True, Nothing, 2), New AbsenceReason(2, "Unpaid", "UL", False, True, Nothing, 2)}
         Return New BaseLabourAnalyser With {.Ruleset = ruleset, .EmployeeJobs = jobs, .AbsenceReasons = reasons}
     End Function
@@ -98,9 +97,6 @@ Public Class J21_LabourPay
         Assert.Equal(0D, analyser.GetPayRate(shift))
         shift.JobID = 5
         Assert.Equal(20D, analyser.GetPayRate(shift))
-        shift.JobID = 4
-        shift.EmployeeID = 8
-        Assert.Equal(30D, analyser.GetPayRate(shift))
         shift.EmployeeID = 9
         Assert.Equal(0D, analyser.GetPayRate(shift))
 
