@@ -216,10 +216,13 @@ Public Class FusionGadget
     End Property
 
     <XmlAttribute("baseFontColor")> _
-    Public ReadOnly Property BaseFontColorSer As String
+    Public Property BaseFontColorSer As String
         Get
             Return ColorToHexString(BaseFontColor)
         End Get
+        Set(ByVal value As String)
+            BaseFontColor = ColorTranslator.FromHtml(value)
+        End Set
     End Property
 
     <XmlIgnore()> _
@@ -277,10 +280,13 @@ Public Class FusionGadget
     End Property
 
     <XmlAttribute("toolTipBgColor")> _
-    Public ReadOnly Property ToolTipBgColorSer As String
+    Public Property ToolTipBgColorSer As String
         Get
             Return ColorToHexString(ToolTipBgColor)
         End Get
+        Set(ByVal value As String)
+            ToolTipBgColor = ColorTranslator.FromHtml(value)
+        End Set
     End Property
 
     <XmlIgnore()> _
