@@ -76,8 +76,8 @@ Public Class SalesItemForExport
        End Sub
 
        ''' <summary>
-       ''' Fields are written directly, so no PropertyChanged is raised. Script is not parsed, so
-       ''' GetScriptValue and IsCombo see no values for an item built this way.
+       ''' Fields are written directly, so no PropertyChanged is raised. Script is parsed, as the
+       ''' reader constructor does.
        ''' </summary>
        Public Sub New(ByVal salesItemID As Long, ByVal itemCode As String, ByVal onlineDescription As String, ByVal onlineName As String, ByVal onlineSummary As String, ByVal validForSaleFrom As Nullable(Of DateTime), ByVal validForSaleTo As Nullable(Of DateTime), ByVal productKey As Integer, ByVal productName As String, ByVal productCode As String, ByVal target As String, ByVal script As String, ByVal style As Nullable(Of Integer), ByVal size As String, ByVal base As Nullable(Of Integer), ByVal category As Nullable(Of Integer), ByVal isStyle As Boolean, ByVal isProduct As Boolean, ByVal taxRate As Decimal)
            Me._salesItemID = salesItemID
@@ -99,6 +99,7 @@ Public Class SalesItemForExport
            Me._isStyle = isStyle
            Me._isProduct = isProduct
            Me._taxRate = taxRate
+           NewExtended()
        End Sub
 
        Public Sub New(ByVal reader As IDataReader)
@@ -139,8 +140,8 @@ Public Class SalesItemForExport
 
        ''' <summary>
        ''' Missing text entries default to String.Empty here, while the reader constructor gives
-       ''' Nothing, so the same absent field differs by source. Script is not parsed, so no script
-       ''' values are available.
+       ''' Nothing, so the same absent field differs by source. Script is parsed, as the reader
+       ''' constructor does.
        ''' </summary>
        Public Sub New(ByVal dictionary As IDictionary)
            Me._salesItemID = DataHelper.TryGetValueFromDictionary(dictionary, "SalesItemID", Long.MinValue)
@@ -162,13 +163,14 @@ Public Class SalesItemForExport
            Me._isStyle = DataHelper.TryGetValueFromDictionary(dictionary, "IsStyle", False)
            Me._isProduct = DataHelper.TryGetValueFromDictionary(dictionary, "IsProduct", False)
            Me._taxRate = DataHelper.TryGetValueFromDictionary(dictionary, "TaxRate", Decimal.MinValue)
+           NewExtended()
        End Sub
 
        'copy constructor
        Public Sub New(ByVal source As SalesItemForExport)
            ' Copies through the property setters, so every value that differs from the default
-           ' raises PropertyChanged and clears the Items cache. Parsed script values and
-           ' AttributeValues are not copied, and Script is not parsed again.
+           ' raises PropertyChanged and clears the Items cache. AttributeValues
+           ' are not copied; the copied Script is parsed again.
            With Me
                .SalesItemID = source.SalesItemID
                .ItemCode = source.ItemCode
@@ -190,6 +192,7 @@ Public Class SalesItemForExport
                .IsProduct = source.IsProduct
                .TaxRate = source.TaxRate
            End With
+           NewExtended()
        End Sub
 #End Region 'Constructors
 
