@@ -122,8 +122,8 @@ Public Class DataAssuranceFailure : Implements IDataAssuranceFailure
 
     Public ReadOnly Property ActionDialog() As String Implements IDataAssuranceFailure.ActionDialog
         Get
-            ' Same rule: a non-zero action member takes precedence over _dialog.
-            Return If(_actionItem = Nothing, _dialog, EnumUtils(Of DaActionItemEnum).GetDescription(_actionItem))
+            ' A non-zero action member gives its description unless OverrideDialog set a dialog.
+            Return If(_actionItem = Nothing OrElse Not String.IsNullOrEmpty(_dialog), _dialog, EnumUtils(Of DaActionItemEnum).GetDescription(_actionItem))
         End Get
     End Property
 
@@ -141,8 +141,7 @@ Public Class DataAssuranceFailure : Implements IDataAssuranceFailure
     End Property
 
     ''' <summary>
-    ''' Visible through ActionDialog only when no non-zero action member was given. Otherwise the
-    ''' member's description still takes precedence.
+    ''' Replaces the dialog that ActionDialog shows, the action member's description included.
     ''' </summary>
     Public Sub OverrideDialog(ByVal dialog As String) Implements IDataAssuranceFailure.OverrideDialog
         _dialog = dialog
