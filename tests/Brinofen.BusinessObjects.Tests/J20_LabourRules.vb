@@ -4,8 +4,9 @@ Imports System.Xml
 Imports Brinofen.BusinessObjects.BaseSystem.Rules
 Imports Brinofen.BusinessObjects.Labour
 
-' The rules come from this assembly's .config file. On Mono, System.Web (J17) takes the configuration system over
-' once it starts and reads the host's .config from then on, so the tests that read ours run first, one at a time.
+' The rules come from this assembly's .config file. On Mono, System.Web takes the configuration system of an AppDomain
+' over once it starts there and reads the host's .config from then on (J17 plays its request in an AppDomain of its
+' own), so the tests that read ours run first, one at a time.
 <Assembly: CollectionBehavior(DisableTestParallelization:=True)>
 <Assembly: TestCollectionOrderer("Brinofen.BusinessObjects.Tests.ConfigurationReadersFirst", "Brinofen.BusinessObjects.Tests")>
 
