@@ -14,24 +14,10 @@ Namespace Global.RENVATEC.Utilities
         Private _current As T
         Private _closed As Boolean
 
-        ''' <summary>
-        ''' Columns are the public readable properties of T, but Items.
-        ''' </summary>
-        Public Sub New(ByVal list As IEnumerable(Of T))
-            Me.New(list, DefaultProperties())
-        End Sub
-
         Public Sub New(ByVal list As IEnumerable(Of T), ByVal properties As PropertyInfoCollection)
             _rows = If(list, Enumerable.Empty(Of T)()).ToList().GetEnumerator()
             _properties = properties.Where(Function(p) p IsNot Nothing).ToList()
         End Sub
-
-        Private Shared Function DefaultProperties() As PropertyInfoCollection
-            Dim result As New PropertyInfoCollection()
-            result.AddRange(GetType(T).GetProperties(BindingFlags.Public Or BindingFlags.Instance).Where( _
-                Function(p) p.CanRead AndAlso p.GetIndexParameters().Length = 0 AndAlso p.Name <> "Items"))
-            Return result
-        End Function
 
         Public Function Read() As Boolean Implements IDataReader.Read
             If _closed OrElse Not _rows.MoveNext() Then Return False
