@@ -70,6 +70,7 @@ Namespace Global.Brinofen.Common.Data
                     If text = "1" Then Return CType(CObj(True), T)
                     If text = "0" Then Return CType(CObj(False), T)
                 End If
+                If target Is GetType(String) Then Return CType(CObj(Convert.ToString(value, CultureInfo.InvariantCulture)), T)
                 If target Is GetType(Object) Then Return CType(value, T)
                 Dim converted As Object
                 If TypeOf value Is IConvertible AndAlso GetType(IConvertible).IsAssignableFrom(target) Then

@@ -86,4 +86,18 @@ Public Class J01_LoadAndHandBack
         Assert.Equal(rows.Select(Function(r) r.NetSales), New AMKPISummaryReportList(table).Select(Function(r) r.NetSales))
     End Sub
 
+    <Fact>
+    Public Sub J01_A_uniqueidentifier_column_loads_into_a_text_field_as_its_text()
+        Dim token As Guid = Guid.NewGuid()
+        Dim table As New DataTable()
+        table.Columns.Add("SyncToken", GetType(Guid))
+        table.Columns.Add("PLUCode", GetType(Integer))
+        table.Rows.Add(token, 42)
+        Dim reader As IDataReader = table.CreateDataReader()
+        reader.Read()
+        Dim row As New LiveLinkData(reader)
+        Assert.Equal(token.ToString(), row.SyncToken)
+        Assert.Equal("42", row.PLUCode)
+    End Sub
+
 End Class
