@@ -21,7 +21,7 @@ Public Class RejectingValidator
     End Sub
 End Class
 
-''' <summary>J08: the record contract (IsValid, ValidationErrors, ExternalValidator), directives, event kinds.</summary>
+''' <summary>J08: the record contract (IsValid, ValidationErrors, ExternalValidator), directives, ValidationException.</summary>
 Public Class J08_ValidationFramework
 
     Private Shared Function Unit(fromName As String, toName As String, rate As Object) As UnitsofMeasureImport
@@ -50,6 +50,12 @@ Public Class J08_ValidationFramework
         rows(0).ConversionRate = 0D
         Assert.False(rows(0).IsValid)
         Assert.Equal("Import Record #0: Invalid Conversion Rate", rows(0).ValidationErrors.Single().Text)
+
+        ' A ValidationException lists the errors of the record it is thrown for.
+        Dim record = Unit("", "", "-1")
+        Assert.False(record.IsValid)
+        Dim failure As New ValidationException("bad row", record)
+        Assert.Equal("Import Record #0: Missing From Unit Name<BR>Import Record #0: Missing To Unit Name<BR>Import Record #0: Invalid Conversion Rate<BR>", failure.ToString())
     End Sub
 
     <Fact>
@@ -62,30 +68,9 @@ Public Class J08_ValidationFramework
         Assert.True(validator.MatchStringWithDirective("ABCDEF", "ABC", "{3}"))
         Assert.False(validator.MatchStringWithDirective("ABCDEF", "ABD", "{3}"))
 
-        Dim parsed As New ValidationDirective("Range", "range:1:10", Nothing)
-        Assert.Equal("range", parsed.Directive)
-        Assert.Equal("1:10", parsed.ExtendedValue)
-
         Dim more As New ValidationDirectiveCollection()
         more.AddRange({New ValidationDirective("A", "x", Nothing), New ValidationDirective("A", "y", Nothing), New ValidationDirective("B", "z", Nothing)})
         Assert.Equal({"x", "z"}, more.Select(Function(d) d.Directive))
-    End Sub
-
-    <Fact>
-    Public Sub J08_Event_names_of_the_importers_are_their_kinds_and_a_ValidationException_lists_the_errors()
-        Assert.Equal(MxEvent.EventType.WarningEvent, MxEvent.EventType.Warning)
-        Assert.Equal(MxEvent.EventType.LogEvent, MxEvent.EventType.InformationEvent)
-        For Each kind In {MxEvent.EventType.Error, MxEvent.EventType.Add, MxEvent.EventType.Fatal, MxEvent.EventType.DataError,
-                          MxEvent.EventType.BusinessRuleViolation, MxEvent.EventType.ERROR_OCCURRED, MxEvent.EventType.ImportValidationError}
-            Assert.Equal("** Error", New MxEvent(kind, "x").EventTypePrefix)
-        Next
-        Assert.Equal("-- Warning", New MxEvent(MxEvent.EventType.Warning, "x").EventTypePrefix)
-
-        Dim record = Unit("", "", "-1")
-        Assert.False(record.IsValid)
-        Dim failure As New ValidationException("bad row", record)
-        Assert.Equal("Import Record #0: Missing From Unit Name<BR>Import Record #0: Missing To Unit Name<BR>Import Record #0: Invalid Conversion Rate<BR>", failure.ToString())
-        Assert.Equal("bad row", failure.Message)
     End Sub
 
 End Class

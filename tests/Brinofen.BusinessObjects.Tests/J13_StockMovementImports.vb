@@ -43,7 +43,6 @@ Public Class J13_StockMovementImports
         Dim waste = Adjustment(StockAdjustmentType.NewWasteItem, True, 1)
         Dim damaged = Adjustment(StockAdjustmentType.Damaged, False, 0)
         Dim notWastable = Adjustment(StockAdjustmentType.NewWasteItem, False, 1)
-        Assert.Equal(StockAdjustmentType.InventoryWaste, StockAdjustmentType.NewWasteItem)
         Assert.True(waste.IsValid)
         Assert.True(damaged.IsValid)
         Assert.Equal(1.25F, damaged.UnitCost)

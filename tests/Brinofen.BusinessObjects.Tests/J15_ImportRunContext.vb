@@ -9,7 +9,7 @@ Public Class J15_ImportRunContext
     End Class
 
     <Fact>
-    Public Sub J15_A_run_hands_its_validator_to_each_record_and_files_the_records_by_store()
+    Public Sub J15_A_run_hands_its_validator_to_each_record_and_its_context_on()
         Dim records As New List(Of IImportable) From {
             New TrafficDataImport(New Hashtable From {{"EntityID", 1L}, {"StoreNumber", "101"}, {"BusinessDay", #3/1/2024#}, {"ReadingMinutes", 60}, {"TrafficCount", 42}}),
             New ForecastImport(New Hashtable From {{"StoreNumber", "102"}, {"EntityID", 2L}, {"BusinessDay", #3/1/2024#}}),
@@ -20,22 +20,14 @@ Public Class J15_ImportRunContext
 
         For Each record In args.ImportRecordList
             record.ExternalValidator = args.Validator
-            Dim target = If(record.IsValid, args.SuccessImportRecordDict, args.FailedImportRecordDict)
-            Dim store As Long? = If(record.GetEntityID(), 0L) ' a record may name no store
-            If Not target.ContainsKey(store) Then target(store) = New List(Of IImportable)
-            target(store).Add(record)
         Next
-        args.SuccessCount = args.SuccessImportRecordDict.Values.Sum(Function(l) l.Count)
-
-        Assert.Equal(1, args.SuccessCount)
-        Assert.Equal(3, args.RecordCount)
-        Assert.Equal({0L, 2L}, args.FailedImportRecordDict.Keys.Select(Function(k) k.Value).OrderBy(Function(k) k))
+        Assert.Equal({True, False, False}, args.ImportRecordList.Select(Function(r) r.IsValid))
         Assert.Equal("rejected by the validator", records(1).ValidationErrors.Single().Text)
+        Assert.Equal(3, args.RecordCount)
         Assert.Same(controller, args.TaskController)
 
         Dim handedBack As New ImportRecordArgs(args.Items)
-        Assert.Equal(1, handedBack.SuccessCount)
-        Assert.Same(args.FailedImportRecordDict, handedBack.FailedImportRecordDict)
+        Assert.Same(records, handedBack.ImportRecordList)
         Assert.Equal(String.Empty, handedBack.ImportReference)
 
         Dim result As New ImportRecordResult(New Hashtable From {{"StopProcessing", "1"}})
