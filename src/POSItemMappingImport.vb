@@ -4,6 +4,7 @@ Imports Brinofen.Common.Domain
 Imports Brinofen.Common.Diagnostics
 Imports Brinofen.Common
 
+<Serializable()> _
 Partial Public Class POSItemMappingImport
 	Inherits EntityBase
 	Implements IImportable
