@@ -57,9 +57,9 @@ Public Class BusinessCalendarImport
             _isValid = False
             _validationErrors.Add(New MxEvent(MxEvent.EventType.Error, String.Format("Import Record #{0}: Missing Quarter No", RecordNumber)))
         End If
-        If QuarterNo < 1 OrElse QuarterNo > 366 Then
+        If QuarterNo < 1 OrElse QuarterNo > 4 Then
             _isValid = False
-            _validationErrors.Add(New MxEvent(MxEvent.EventType.Error, String.Format("Import Record #{0}: Invalid Quarter No, must be greater than 0 and less than 367", RecordNumber)))
+            _validationErrors.Add(New MxEvent(MxEvent.EventType.Error, String.Format("Import Record #{0}: Invalid Quarter No, must be greater than 0 and less than 5", RecordNumber)))
         End If
 
         If MonthPeriodName = Nothing Then
@@ -71,9 +71,9 @@ Public Class BusinessCalendarImport
             _isValid = False
             _validationErrors.Add(New MxEvent(MxEvent.EventType.Error, String.Format("Import Record #{0}: Missing Month Period No", RecordNumber)))
         End If
-        If MonthPeriodNo < 1 OrElse MonthPeriodNo > 366 Then
+        If MonthPeriodNo < 1 OrElse MonthPeriodNo > 13 Then
             _isValid = False
-            _validationErrors.Add(New MxEvent(MxEvent.EventType.Error, String.Format("Import Record #{0}: Invalid Month Period No, must be greater than 0 and less than 367", RecordNumber)))
+            _validationErrors.Add(New MxEvent(MxEvent.EventType.Error, String.Format("Import Record #{0}: Invalid Month Period No, must be greater than 0 and less than 14", RecordNumber)))
         End If
 
         If Sequence = 0 Then

@@ -161,9 +161,9 @@
             _isValid = False
             _validationErrors.Add(New MxEvent(MxEvent.EventType.Error, String.Format("Import Record #{0}: Missing Quarter No", RecordNumber)))
         End If
-        If _quarterNo < 1 OrElse _quarterNo > 366 Then
+        If _quarterNo < 1 OrElse _quarterNo > 4 Then
             _isValid = False
-            _validationErrors.Add(New MxEvent(MxEvent.EventType.Error, String.Format("Import Record #{0}: Invalid Quarter No, must be greater than 0 and less than 367", RecordNumber)))
+            _validationErrors.Add(New MxEvent(MxEvent.EventType.Error, String.Format("Import Record #{0}: Invalid Quarter No, must be greater than 0 and less than 5", RecordNumber)))
         End If
         If _monthPeriodName = Nothing Then
             _isValid = False
@@ -173,9 +173,9 @@
             _isValid = False
             _validationErrors.Add(New MxEvent(MxEvent.EventType.Error, String.Format("Import Record #{0}: Missing Month Period No", RecordNumber)))
         End If
-        If _monthPeriodNo < 1 OrElse _monthPeriodNo > 366 Then
+        If _monthPeriodNo < 1 OrElse _monthPeriodNo > 13 Then
             _isValid = False
-            _validationErrors.Add(New MxEvent(MxEvent.EventType.Error, String.Format("Import Record #{0}: Invalid Month Period No, must be greater than 0 and less than 367", RecordNumber)))
+            _validationErrors.Add(New MxEvent(MxEvent.EventType.Error, String.Format("Import Record #{0}: Invalid Month Period No, must be greater than 0 and less than 14", RecordNumber)))
         End If
         ' This only catches 0. Sequence has no range check, so Int32.MinValue from a missing
         ' column is not caught by this check.
