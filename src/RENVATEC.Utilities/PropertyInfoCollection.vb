@@ -9,6 +9,15 @@ Namespace Global.RENVATEC.Utilities
     Public Class PropertyInfoCollection
         Inherits List(Of PropertyInfo)
 
+        ''' <summary>
+        ''' The property of that name, or Nothing.
+        ''' </summary>
+        Default Public Overloads ReadOnly Property Item(ByVal name As String) As PropertyInfo
+            Get
+                Return Me.FirstOrDefault(Function(p) p IsNot Nothing AndAlso p.Name = name)
+            End Get
+        End Property
+
     End Class
 
 End Namespace
