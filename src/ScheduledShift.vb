@@ -67,6 +67,7 @@ Public Class ScheduledShift
                 Dim maximumScheduledShiftSpanInDays As Short = 1
                 If PayRange.Difference.TotalDays > maximumScheduledShiftSpanInDays Then
                     ValidationErrors.Add(New MxEvent(MxEvent.EventType.Errors, String.Format("Shift is greater than {0} day(s).", maximumScheduledShiftSpanInDays)))
+                    returnVal = False
                 End If
             End If
 

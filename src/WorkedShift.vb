@@ -49,6 +49,7 @@ Public Class WorkedShift
                 Dim maximumWorkedShiftSpanInDays As Short = 1
                 If PayRange.Difference.TotalDays > maximumWorkedShiftSpanInDays Then
                     ValidationErrors.Add(New MxEvent(MxEvent.EventType.Errors, String.Format("Shift is greater than {0} day(s).", maximumWorkedShiftSpanInDays)))
+                    returnVal = False
                 End If
             End If
 

@@ -18,10 +18,10 @@ Public Class J23_ShiftsAndBusinessDays
     End Function
 
     <Fact>
-    Public Sub J23_Shifts_are_checked_on_their_own_times_and_a_shift_over_a_day_is_flagged_but_kept()
+    Public Sub J23_Shifts_are_checked_on_their_own_times_and_a_shift_over_a_day_is_invalid()
         Dim shifts = {Worked(1, Day.AddHours(9), Day.AddHours(17)), Worked(2, Day.AddHours(22), Day.AddDays(1).AddHours(23)), Worked(3, Day.AddHours(17), Day.AddHours(9))}
 
-        Assert.Equal({True, True, False}, shifts.Select(Function(s) s.IsValid).ToArray())
+        Assert.Equal({True, False, False}, shifts.Select(Function(s) s.IsValid).ToArray())
         Assert.Empty(Errors(shifts(0)))
         Assert.Equal({"Shift is greater than 1 day(s)."}, Errors(shifts(1)))
         Assert.Equal({"PayStartTime is after PayEndTime"}, Errors(shifts(2)))
@@ -34,6 +34,7 @@ Public Class J23_ShiftsAndBusinessDays
         Dim missing = Scheduled(Nothing, Day.AddHours(8))
         Assert.False(missing.IsValid)
         Assert.Contains("RostStartTime is null", Errors(missing))
+        Assert.False(Scheduled(Day, Day.AddDays(2)).IsValid)
     End Sub
 
     <Fact>
