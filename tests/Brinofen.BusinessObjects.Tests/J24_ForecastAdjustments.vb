@@ -131,4 +131,23 @@ Public Class J24_ForecastAdjustments
         Assert.Equal(0.0, info.ModifyOriginalForecast(42, -1, False, False, 10, -1))
     End Sub
 
+    <Fact>
+    Public Sub J24_adjustment_rows_read_from_the_database_keep_the_columns_that_their_dictionary_loader_keeps()
+        Dim table As New DataTable()
+        Dim values As Object() = {D, D.AddDays(6), True, 3L, 900D, 0.25, 12.0, True}
+        For Each c In {"StartDate", "EndDate", "IsCacheFinalScale", "BindingScaleID", "OriginalForecastAmount", "ScaleTotalSales", "OriginalForecastQuantity", "UpdateLinkedStores"}
+            table.Columns.Add(c, values(table.Columns.Count).GetType())
+        Next
+        table.Rows.Add(values)
+        Dim info = New ForecastingAdjustmentInfoList(table.CreateDataReader()).Single()
+        Dim scale = New ForecastingAdjustmentScaleList(table.CreateDataReader()).Single()
+        Dim item = New ForecastingIntroduceItemList(table.CreateDataReader()).Single()
+        Dim impact = New ForecastingIntroduceItemImpactList(table.CreateDataReader()).Single()
+        Assert.Equal(values.Take(3), {info.StartDate, info.EndDate, info.IsCacheFinalScale})
+        Assert.Equal(values.Skip(3).Take(2), {scale.BindingScaleID, scale.OriginalForecastAmount})
+        Assert.Equal(900D, New ForecastingAdjustmentFixedOverrideList(table.CreateDataReader()).Single().OriginalForecastAmount)
+        Assert.Equal(values.Skip(5), {item.ScaleTotalSales, item.OriginalForecastQuantity, item.UpdateLinkedStores})
+        Assert.Equal(values.Skip(5), {impact.ScaleTotalSales, impact.OriginalForecastQuantity, impact.UpdateLinkedStores})
+    End Sub
+
 End Class
