@@ -53,6 +53,7 @@ Public Class J24_ForecastAdjustments
     Public Sub J24_final_percentage_multiplies_scales_and_special_events_and_ignores_NaN()
         Dim info As ForecastingAdjustmentInfo = Summary(1)
         info.ScaleAdjustments.AddRange({Scale(5, D, 0.1), Scale(5, D, Double.NaN)})
+        info.IntroduceItems.Add(New ForecastingIntroduceItem With {.Scale = Double.NaN})
         info.SpecialEvents.Add(New ForecastingAdjustmentType With {.WholeDayScale = 0.2, .Periods = New ForecastingAdjustmentTypePeriodList From {
                                New ForecastingAdjustmentTypePeriod With {.MinuteStart = 600, .Scale = 0.5}}})
 
