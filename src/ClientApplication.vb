@@ -18,9 +18,6 @@ Imports RENVATEC.Utilities
 		End Set
 	End Property
 
-	Public Sub New()
-	End Sub
-
 	Public Sub New(ByVal row As DataRow)
 		_applicationId = MxDataUtility.TryGetValueFromRow(Of String)(row, "ApplicationId", Nothing)
 	End Sub

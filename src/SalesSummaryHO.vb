@@ -7,10 +7,6 @@
 Public Class SalesSummaryHO
     Inherits SalesSummary
 
-    Public Sub New()
-        MyBase.New()
-    End Sub
-
     Public Sub New(ByVal row As DataRow)
         MyBase.New(row)
     End Sub

@@ -10,9 +10,6 @@ Namespace DataValidation
     Public Class ValidationDetailType
         Inherits EntityBase
 
-        Public Sub New()
-        End Sub
-
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
             If closeAfterRead Then reader.Close()
         End Sub
