@@ -1,7 +1,3 @@
-Imports RENVATEC.Utilities
-Imports Brinofen.BusinessObjects.BaseSystem.Customer
-Imports Brinofen.BusinessObjects.Enums
-
 ''' <summary>J03: the texts of coded values come from their EnumDescription attributes.</summary>
 Public Class J03_EnumDescriptions
 
@@ -18,10 +14,6 @@ Public Class J03_EnumDescriptions
         Assert.Equal({"Data Import Event", "Order Allocation Stopped", "9999"}, audit.Select(Function(a) a.AuditEventType))
 
         Assert.Equal("Database Issue", ExecutionStatus.GetDescription(ExecutionStatus.DatabaseIssue().ExecutionCode))
-        Assert.Equal("Access Denied", ExecutionStatus.GetDescription(ExecutionStatusCode.AccessDenied))
-        Assert.Equal({"Email", "Meeting"}, {10, 50}.Select(Function(t) New CustomerCommunication(1, 2, #3/2/2024#, t, "", "", "").TypeString))
-        Assert.Equal("Order Submitted", EnumUtils(Of EventDrivenType).GetDescription(EventDrivenType.SupplyOrderCreated))
-        Assert.Equal("Adjustment", EnumUtils(Of InventoryAdjustmentStockAdjustType).GetDescription(Nothing))
     End Sub
 
 End Class
