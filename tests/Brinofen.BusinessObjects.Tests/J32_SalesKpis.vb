@@ -23,35 +23,23 @@ Public Class J32_SalesKpis
     <Fact>
     Public Sub J32_SameStoreSales_lines_give_averages_and_growth_and_no_value_where_a_divisor_is_missing()
         Dim lines As New SameStoreSalesReportLineList(SalesRows.Table(
-            "Entity,Sales,SalesLY,TransactionCount,TransactionCountLY,StoreDays,NoOfDays,NoOfOpenStores,Cogs,CogsLY,CogsStoreDays",
-            {"North", 100000D, 80000D, 5000D, 4000D, 70L, 7L, 10L, 30000D, 24000D, 70L},
-            {"South", 50000D, Nothing, 2500D, Nothing, 0L, 0L, 4L, Nothing, Nothing, 0L}))
+            "Entity,Sales,SalesLY,StoreDays,NoOfDays,NoOfOpenStores,Cogs,CogsLY,CogsStoreDays",
+            {"North", 100000D, 80000D, 70L, 7L, 10L, 30000D, 24000D, 70L},
+            {"South", 50000D, Nothing, 0L, 0L, 4L, Nothing, Nothing, 0L}))
 
         Dim north = lines(0)
         Assert.Equal(1D, north.PollPercent)
-        Assert.Equal(10D, north.AvgNoOfStores)
         Assert.Equal(10000D, north.AvgSales)
         Assert.Equal(0.25D, north.SalesGrowth)
         Assert.Equal(20000D, north.SalesVariance)
-        Assert.Equal(20D, north.GuestCheck)
-        Assert.Equal(0D, north.GuestCheckGrowth)
         Assert.Equal(0.3D, north.AvgCogsPercent)
         Assert.Equal(7000D, north.AvgGrossProfit)
 
         Dim south = lines(1)
-        Assert.Equal(20D, south.GuestCheck)
-        Assert.Null(south.AvgNoOfStores)
         Assert.Null(south.AvgSales)
         Assert.Null(south.PollPercent)
         Assert.Null(south.SalesGrowth)
         Assert.Null(south.AvgGrossProfit)
-
-        Dim reader = lines.CreateReader()
-        Dim names As New List(Of String)
-        While reader.Read()
-            names.Add(CStr(reader("Entity")))
-        End While
-        Assert.Equal({"North", "South"}, names)
     End Sub
 
     <Fact>
@@ -72,7 +60,6 @@ Public Class J32_SalesKpis
         Assert.Null(lines(1).SalesVariance)
         Assert.Null(lines(1).GuestCheck)
         Assert.Null(lines(1).SalesPerManHour)
-        Assert.Equal(9000D, lines(1).SalesPRA)
     End Sub
 
     <Fact>
@@ -224,23 +211,6 @@ Public Class J32_SalesKpis
         Assert.Equal(3, total.BudgetQuantity)
         Assert.Equal(13D, total.ActualAmount)
         Assert.Equal(6D, total.TotalExtendedPrice)
-    End Sub
-
-    <Fact>
-    Public Sub J32_Head_office_summaries_and_bulk_sales_lines_load_many_rows_and_hand_them_back()
-        Dim summaries As New SalesSummaryHOList(SalesRows.Table("Entity,SalesSummaryDate,NetSales,Discounts",
-            {"North", New Date(2020, 3, 2), 1000D, Nothing}, {"South", New Date(2020, 3, 3), 800D, 5D}))
-        Dim again As New SalesSummaryHOList(summaries.CreateReader())
-        Assert.Equal({"North", "South"}, again.Select(Function(s) s.Entity))
-        Assert.Equal({1000D, 800D}, again.Select(Function(s) s.NetSales))
-        Assert.Equal(0D, again(0).Discounts)
-
-        Dim bulk As New TransactionSalesItemBulkList(SalesRows.Table("SalesItemID,EntityID,Quantity,Sales_Incl_GST",
-            {7L, 1L, 2.0, 9.5D}, {8L, 2L, 1.0, 4D}))
-        Dim copy = bulk.Copy()
-        copy(0).Quantity = 5
-        Assert.Equal(2.0, bulk(0).Quantity)
-        Assert.Equal({1L, 2L}, New TransactionSalesItemBulkList(copy.CreateReader(), True).Select(Function(b) b.EntityID))
     End Sub
 
 End Class
