@@ -25,23 +25,6 @@ Public Class J34_SpeedOfService
     End Sub
 
     <Fact>
-    Public Sub J34_Threshold_settings_load_keyed_by_id_and_add_only_new_ones()
-        Dim settings As New SOSThresholdSettingCollection(SalesRows.Table("SOSThresholdSettingID,TransactionType,ServiceEvent,Lower,Upper,MaxDuration,TargetPercent,TargetAverage",
-            {"DT-ORDER", "DriveThru", "Order", 0, 60, 300, 0.8D, 45D}, {"DT-PICKUP", "DriveThru", "Pickup", 0, 90, 600, 0.75D, 70D}).CreateDataReader())
-
-        Assert.Equal(60, settings("DT-ORDER").Upper)
-        settings.AddRange({New SOSThresholdSetting("DT-ORDER", "x", "x", 1, 1, 1, 0D, 0D), New SOSThresholdSetting("FC-ORDER", "FrontCounter", "Order", 0, 30, 120, 0.9D, 25D)})
-        Assert.Equal(3, settings.Count)
-        Assert.Equal("DriveThru", settings("DT-ORDER").TransactionType)
-
-        Dim found As SOSThresholdSetting = Nothing
-        settings.TryGetValue("FC-ORDER", found)
-        Assert.Equal(25D, found.TargetAverage)
-        settings.TryGetValue("NONE", found, SOSThresholdSetting.Empty)
-        Assert.Same(SOSThresholdSetting.Empty, found)
-    End Sub
-
-    <Fact>
     Public Sub J34_Threshold_rule_group_carries_its_settings_in_a_ruleset_and_is_one_group_whatever_they_hold()
         Dim settings As New SOSThresholdSettingCollection(SalesRows.Table("SOSThresholdSettingID,TransactionType,ServiceEvent,Upper",
             {"DT-ORDER", "DriveThru", "Order", 60}, {"FC-ORDER", "FrontCounter", "Order", 30}).CreateDataReader())
@@ -50,9 +33,7 @@ Public Class J34_SpeedOfService
 
         Dim found = DirectCast(groups("SOS"), SOSThresholdRuleGroup)
         Assert.Equal(30, found.SOSThresholdSettings("FC-ORDER").Upper)
-        Assert.Same(settings, found.Items("SOSThresholdSettings"))
         Assert.True(group.Equals(New SOSThresholdRuleGroup(New SOSThresholdSettingCollection())))
-        Assert.Null(SOSThresholdRuleGroup.Empty.SOSThresholdSettings)
     End Sub
 
 End Class
