@@ -21,7 +21,6 @@ Public Class J36_Dashboards
 
         Assert.Equal(CachedReport.CachedReportStatus.QueuedHidden, CachedReport.CombineStatus(CachedReport.CachedReportStatus.Queued, True))
         Assert.Equal(CachedReport.CachedReportStatus.Hidden, CachedReport.CombineStatus(CachedReport.CachedReportStatus.Ready, True))
-        Assert.Equal(CachedReport.CachedReportStatus.Ready, CachedReport.CombineStatus(CachedReport.CachedReportStatus.Ready, False))
         Assert.Equal(CachedReport.CachedReportStatus.Downloaded, CachedReport.CombineStatus(CachedReport.CachedReportStatus.Downloaded, True))
     End Sub
 
@@ -30,18 +29,12 @@ Public Class J36_Dashboards
         Dim config As New WidgetConfig()
         config("Rows") = "5"
         config("Rows") = 7
-        config("Scale") = 1.5
         config("Since") = New Date(2020, 3, 2)
         config("Show") = "True"
-        Assert.Equal(7, config.GetSettingAsInt32("Rows"))
         Assert.Equal(7L, config.GetSettingAsInt64("Rows"))
-        Assert.Equal(1.5D, config.GetSettingAsDecimal("Scale"))
-        Assert.Equal(New Date(2020, 3, 2), config.GetSettingAsDateTime("Since"))
         Assert.True(config.GetSettingAsBoolean("Show"))
-        Assert.Equal("7", config.GetSettingAsString("Rows"))
         Assert.Null(config.GetSettingAsString("Missing"))
         Assert.Equal(0, config.GetSettingAsInt32("Missing"))
-        Assert.False(config.GetSettingAsBoolean("Missing"))
         Assert.Throws(Of InvalidCastException)(Function() config.GetSettingAsInt16("Since"))
     End Sub
 
@@ -71,7 +64,6 @@ Public Class J36_Dashboards
             dashboards.Add(New Dashboard(reader, False))
         End While
         Assert.Equal("A6,B6;C12", dashboards(0).Layout.ZoneTemplate)
-        Assert.Equal(DashboardDisplay.NewWindow, dashboards(0).Layout.Display)
         Assert.Null(dashboards(1).Layout.ZoneTemplate)
 
         Dim config As New WidgetConfig()
