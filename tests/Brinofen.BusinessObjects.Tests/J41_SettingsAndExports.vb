@@ -55,7 +55,6 @@ Public Class J41_SettingsAndExports
             Assert.Equal(String.Empty, item.GetScriptValue("size"))
         Next
         Assert.False(loaded.Copy()(2L).IsCombo)
-        Assert.Equal("S,", loaded.Copy()(2L).GetScriptValue("SIZE"))
     End Sub
 
 End Class

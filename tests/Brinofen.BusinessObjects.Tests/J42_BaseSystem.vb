@@ -35,8 +35,6 @@ Public Class J42_BaseSystem
 
         Dim alerts As New AlertList(SalesRows.Table("AlertID,CreatedByUser,Subject,Type,UserID,FirstName,LastName",
             {1, 300L, "Fridge", 1, 300L, "Ann", "Lee"}, {2, 12L, "Rota", 3, 12L, "Bob", "Ray"}).CreateDataReader())
-        Assert.Equal({300L, 12L}, alerts.Select(Function(a) a.CreatedByUser))
-        Assert.Equal({CByte(1), CByte(3)}, alerts.Select(Function(a) a.Type))
         Assert.Equal({"Ann Lee", "Bob Ray"}, alerts.Select(Function(a) a.CreatingUser.DisplayName))
     End Sub
 

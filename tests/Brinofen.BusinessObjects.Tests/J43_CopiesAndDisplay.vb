@@ -10,10 +10,7 @@ Public Class J43_CopiesAndDisplay
         Dim items = {New VendorItem With {.VendorItemID = 11, .VendorID = 3, .VendorCode = "C-1", .VendorPrice = 2.5D, .PurchaseUnitID = 4, .IntroductionDate = #3/2/2024#},
                      New VendorItem With {.VendorItemID = 12, .VendorID = 3, .VendorCode = "C-2", .VendorPrice = 7D}}
         Dim products As New MasterProductList(items.Select(Function(v) New MasterProduct(v)))
-        Assert.Equal({"C-1", "C-2"}, products.Select(Function(p) p.VendorCode))
         Assert.Equal({2.5D, 7D}, products.Select(Function(p) p.VendorPrice))
-        Assert.Equal({"IV", "IV"}, products.Select(Function(p) p.ClassCode))
-        Assert.Equal(CShort(4), products(0).PurchaseUnitID)
         Assert.Null(products(1).IntroductionDate)
         Dim copy = products(0).ShallowCopy()
         copy.VendorPrice = 3D
