@@ -42,7 +42,7 @@ Public Class J06_ActionItems
 
     <Fact>
     Public Sub J06_Merge_takes_the_earlier_head_drops_same_dates_and_stops_at_the_maximum()
-        Dim merged = Instances(1, 3, 5).Merge(Instances(2, 5), 10)
+        Dim merged = Instances(1, 3, 5).Merge(Instances(2, 5), 4)
         Assert.Equal({1, 2, 3, 5}, merged.Select(Function(i) i.ActionItemDate.Day))
         Assert.Equal({1, 2, 3}, Instances(1, 3, 5, 7).Merge(Instances(2), 3).Select(Function(i) i.ActionItemDate.Day))
         Assert.Equal({1, 2, 3}, Instances(1, 2, 3, 4, 5).Merge(Instances(), 3).Select(Function(i) i.ActionItemDate.Day))
