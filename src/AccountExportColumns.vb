@@ -92,7 +92,7 @@ Public Class AccountExportColumns
     ''' _items caches the Items dictionary. Every property setter resets it to Nothing when a
     ''' value actually changes, and Items rebuilds it on the next read.
     ''' </summary>
-    Private _items As Collections.Generic.Dictionary(Of String, Object)
+    Private _items As System.Collections.Generic.Dictionary(Of String, Object)
 #End Region
 
 #Region " Properties "
@@ -1320,7 +1320,7 @@ Public Class AccountExportColumns
     ''' the whole record.
     ''' </summary>
     <System.Xml.Serialization.XmlIgnore()> _
-    Public Overrides ReadOnly Property Items() As Collections.Generic.Dictionary(Of String, Object)
+    Public Overrides ReadOnly Property Items() As System.Collections.Generic.Dictionary(Of String, Object)
         Get
             ' Items is built lazily and then reused until a property setter clears _items. A
             ' dictionary handed out earlier keeps the values it had when it was built. Edits a
@@ -1328,7 +1328,7 @@ Public Class AccountExportColumns
             ' setter runs. The constructors assign fields directly and never touch _items, so
             ' the first read after construction always builds a new snapshot.
             If _items Is Nothing Then
-                _items = New Collections.Generic.Dictionary(Of String, Object)
+                _items = New System.Collections.Generic.Dictionary(Of String, Object)
                 ' Every key is added even when its value is Nothing, so callers can rely on
                 ' all 61 keys being present. EntityID is stored boxed as a Long, and every
                 ' other entry is a String or Nothing. Add throws ArgumentException on a

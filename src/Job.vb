@@ -328,7 +328,7 @@ Public Class Job
 #Region "Methods"
 
     <System.Xml.Serialization.XmlIgnore()> _
-    Public Overrides ReadOnly Property Items() As Collections.Generic.Dictionary(Of String, Object)
+    Public Overrides ReadOnly Property Items() As System.Collections.Generic.Dictionary(Of String, Object)
         Get
             ' Keys are the same names the reader and dictionary constructors look up. The
             ' cached dictionary itself is returned, so caller edits persist until a setter
