@@ -12,7 +12,7 @@ Partial Public Class LiveData
     End Enum
 
     ''' <summary>
-    ''' Deserialise expects GZip-compressed bytes of this XML, not these bytes as they are.
+    ''' GZip-compressed XML of this object (as SerializationHelper.XmlSerialise writes it), the form Deserialise reads.
     ''' </summary>
     Public Function Serialise() As Byte()
         Return Brinofen.Common.Serialization.SerializationHelper.XmlSerialise(Of LiveData)(Me).ToArray

@@ -16,8 +16,7 @@ Namespace BaseSystem.Polling.iPOS
         ''' Serializes this object into a byte array
         ''' </summary>
         Public Function Serialise() As Byte()
-            ' Serialise does not itself call any compression step. Deserialise expects
-            ' GZip-compressed input, so check that both sides use the same format.
+            ' XmlSerialise writes GZip-compressed XML, the form Deserialise reads.
             Return SerializationHelper.XmlSerialise(Of StaffList)(Me).ToArray
         End Function
 
