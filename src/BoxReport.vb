@@ -226,6 +226,7 @@ Public Class BoxReport
         _period = MxDataUtility.TryGetValueFromReader(Of String)(reader, "Period", Nothing)
         ' MinValue marks a numeric value that was not supplied, matching Empty.
         _entityID = MxDataUtility.TryGetValueFromReader(Of Int64)(reader, "EntityID", System.Int64.MinValue)
+        _entity = MxDataUtility.TryGetValueFromReader(Of String)(reader, "Entity", Nothing)
         _store = MxDataUtility.TryGetValueFromReader(Of String)(reader, "Store", Nothing)
         _fiscalYear = MxDataUtility.TryGetValueFromReader(Of String)(reader, "FiscalYear", Nothing)
         _year = MxDataUtility.TryGetValueFromReader(Of String)(reader, "Year", Nothing)

@@ -34,6 +34,7 @@ Public Class J04_XmlAndCompressedPayloads
 
         Assert.Equal(2, ProductList.Deserialise(New ProductList From {New Product(), New Product()}.Serialise()).Count)
         Assert.Equal(2, StaffList.Deserialise(New StaffList From {New Staff(), New Staff()}.Serialise()).Count)
+        Assert.Equal(3, New StaffList From {New Staff(), New Staff(), New Staff()}.ToBusinessObjectList().Count)
     End Sub
 
     <Fact>

@@ -89,6 +89,13 @@ Public Class J20_LabourRules
         Dim retired = active.RuleData.Value.Replace("""NoDawnStartRuleGroup""", """RetiredRuleGroup""")
         loaded.RuleData = New SqlXml(XmlReader.Create(New StringReader(retired)))
         Assert.Equal({"Common", "Scheduling"}, Names(loaded.RuleGroups))
+
+        Dim rows As New DataTable()
+        rows.Columns.Add("ModuleId", GetType(Integer))
+        rows.Columns.Add("Ruledata")
+        rows.Rows.Add(RuleModule.Labour, active.RuleData.Value.Replace("<Name>Common</Name>", "<Name>Pause déjeuner über 30 Minuten</Name>"))
+        Dim fromRow = New LabourRulesetCollection(rows.CreateDataReader()).Single()
+        Assert.Equal("Pause déjeuner über 30 Minuten", fromRow.RuleGroups.FindByType(Of CommonRuleGroup)().Name)
     End Sub
 
     <Fact>

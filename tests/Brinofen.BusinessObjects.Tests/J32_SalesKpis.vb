@@ -155,8 +155,9 @@ Public Class J32_SalesKpis
         day.LastYearSales = 0
         Assert.Equal(0D, day.SalesPercent)
 
-        Dim boxes As New BoxReportList(SalesRows.Table("Store,TheoreticalBoxUsage,ActualBoxUsage,TotalIceCreamRelatedSalesOnly",
-            {"A", 3.0, 40.0, 1000D}, {"B", 0.0, 0.0, 500D}).CreateDataReader())
+        Dim boxes As New BoxReportList(SalesRows.Table("Entity,Store,TheoreticalBoxUsage,ActualBoxUsage,TotalIceCreamRelatedSalesOnly",
+            {"Store One", "A", 3.0, 40.0, 1000D}, {"Store Two", "B", 0.0, 0.0, 500D}).CreateDataReader())
+        Assert.Equal({"Store One", "Store Two"}, New BoxReportList(boxes.CreateReader()).Select(Function(b) b.Entity))
         Assert.Equal(333.3333D, boxes(0).TheoreticalBoxTurnover)
         Assert.Equal(-308.3333D, boxes(0).Difference)
         Assert.Equal(0D, boxes(1).ActualBoxTurnOver)

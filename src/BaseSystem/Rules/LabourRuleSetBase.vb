@@ -435,7 +435,7 @@ Namespace BaseSystem.Rules
                     MxLogger.LogWarning(MxLogger.LogCategory.ConfigurationSettings, MxLogger.EventId.InvalidConfiguration, 1, "RuleGroup not defined", Nothing, warningMessage, Me.EmployeeId, "Null")
                 End If
             Next
-            Dim bytes As Byte() = System.Text.Encoding.ASCII.GetBytes(doc.InnerXml)
+            Dim bytes As Byte() = System.Text.Encoding.UTF8.GetBytes(doc.InnerXml)
             Dim xmlStream As Stream = New System.IO.MemoryStream
             xmlStream.Write(bytes, 0, bytes.Length)
             ' Rewinds the stream so SqlXml reads the document from the start.

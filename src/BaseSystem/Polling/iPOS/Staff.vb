@@ -8,7 +8,7 @@ Namespace BaseSystem.Polling.iPOS
     ''' </summary>
     <Serializable()> _
     Public Class Staff
-        Inherits EntityBase
+        Inherits MxBusinessObject
 
         Public Sub New()
         End Sub
