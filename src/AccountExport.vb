@@ -849,11 +849,11 @@ Public Class AccountExport
             ' can each build an instance, and either may be stored.
             If _empty Is Nothing Then
                 '--- Populate the object with data.
-                _empty = New AccountExport
+                Dim emptyInstance As New AccountExport
                 ' Setting values through the properties clears _items on each line. That is
                 ' harmless here because nothing has read Items yet. The values match the fallbacks
                 ' used by the reader constructor for numbers and the date, but not for strings.
-                With _empty
+                With emptyInstance
                     ' Long.MinValue is the same EntityID fallback as in the reader and dictionary
                     ' constructors.
                     .EntityID = Long.MinValue
@@ -908,6 +908,7 @@ Public Class AccountExport
                     .glUnRedeemedVoucherAccountNumber = String.Empty
                     .glDebtorClearingAccountNumber = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             ' Always the same reference once built.
             Return _empty
