@@ -160,7 +160,7 @@ Public Class ActionItemInstance
             Return ((Me.Flags And InstanceFlags.EntityNotifiedOverdueOrder) = InstanceFlags.EntityNotifiedOverdueOrder)
         End Get
         Set(ByVal value As Boolean)
-            Me.Flags = (Me.Flags Or InstanceFlags.EntityNotifiedOverdueOrder)
+            Me.Flags = If(value, Me.Flags Or InstanceFlags.EntityNotifiedOverdueOrder, Me.Flags And Not InstanceFlags.EntityNotifiedOverdueOrder)
         End Set
     End Property
 
@@ -169,7 +169,7 @@ Public Class ActionItemInstance
             Return ((Me.Flags And InstanceFlags.VendorNotifiedNotPlaced) = InstanceFlags.VendorNotifiedNotPlaced)
         End Get
         Set(ByVal value As Boolean)
-            Me.Flags = (Me.Flags Or InstanceFlags.VendorNotifiedNotPlaced)
+            Me.Flags = If(value, Me.Flags Or InstanceFlags.VendorNotifiedNotPlaced, Me.Flags And Not InstanceFlags.VendorNotifiedNotPlaced)
         End Set
     End Property
 
@@ -178,7 +178,7 @@ Public Class ActionItemInstance
             Return ((Me.Flags And InstanceFlags.VendorNotifiedPlaced) = InstanceFlags.VendorNotifiedPlaced)
         End Get
         Set(ByVal value As Boolean)
-            Me.Flags = (Me.Flags Or InstanceFlags.VendorNotifiedPlaced)
+            Me.Flags = If(value, Me.Flags Or InstanceFlags.VendorNotifiedPlaced, Me.Flags And Not InstanceFlags.VendorNotifiedPlaced)
         End Set
     End Property
 
@@ -187,7 +187,7 @@ Public Class ActionItemInstance
             Return ((Me.Flags And InstanceFlags.VendorNotifiedNotRequired) = InstanceFlags.VendorNotifiedNotRequired)
         End Get
         Set(ByVal value As Boolean)
-            Me.Flags = (Me.Flags Or InstanceFlags.VendorNotifiedNotRequired)
+            Me.Flags = If(value, Me.Flags Or InstanceFlags.VendorNotifiedNotRequired, Me.Flags And Not InstanceFlags.VendorNotifiedNotRequired)
         End Set
     End Property
 
