@@ -20,13 +20,15 @@ Public Class BOMImportList
     Public Sub New(ByVal reader As System.Data.IDataReader, Optional ByVal closeAfterRead As Boolean = True)
         ' Each row is built with closeAfterRead False so the reader stays open for the next
         ' Read. An empty result set gives an empty list.
-        Do While reader.Read()
-            Me.Add(New BOMImport(reader, False))
-        Loop
-
-        If Not reader.IsClosed AndAlso closeAfterRead Then
-            reader.Close()
-        End If
+        Try
+            Do While reader.Read()
+                Me.Add(New BOMImport(reader, False))
+            Loop
+        Finally
+            If Not reader.IsClosed AndAlso closeAfterRead Then
+                reader.Close()
+            End If
+        End Try
     End Sub
     ''' <summary>
     ''' Creates a new, typed list of Entity objects from the existing list of BOMImports.
