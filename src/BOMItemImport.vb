@@ -70,8 +70,8 @@ Public Class BOMItemImport
             _isValid = False
             _validationErrors.Add(New MxEvent(MxEvent.EventType.Error, String.Format("Import Record #{0} : Invalid RecipeUOM for Item '{1}'", Me.RecordNumber, Me.ItemCode)))
         End If
-        ' Only exactly zero is rejected; negative quantities are not checked here.
-        If Me.Quantity = 0 Then
+        ' Zero and the missing-value fallback Decimal.MinValue are rejected; other negative quantities are not checked here.
+        If Me.Quantity = 0 OrElse Me.Quantity = Decimal.MinValue Then
             _isValid = False
             _validationErrors.Add(New MxEvent(MxEvent.EventType.Error, String.Format("Import Record #{0} : Missing quantity for BOM Item '{1}'", Me.RecordNumber, Me.ItemCode)))
         End If
@@ -393,6 +393,7 @@ Set(ByVal value As System.Nullable(Of Integer))
 If (Not _recipeUOMID.HasValue AndAlso value.HasValue) OrElse (_recipeUOMID.HasValue AndAlso Not _recipeUOMID.Value.Equals(value)) Then
 _recipeUOMID = value
 OnPropertyChanged("RecipeUOMID")
+_items = Nothing
 End If
 End Set
 End Property
@@ -405,6 +406,7 @@ Set(ByVal value As System.Nullable(Of Long))
 If (Not _itemID.HasValue AndAlso value.HasValue) OrElse (_itemID.HasValue AndAlso Not _itemID.Value.Equals(value)) Then
 _itemID = value
 OnPropertyChanged("ItemID")
+_items = Nothing
 End If
 End Set
 End Property
@@ -417,6 +419,7 @@ Set(ByVal value As System.Nullable(Of Integer))
 If (Not _zoneID.HasValue AndAlso value.HasValue) OrElse (_zoneID.HasValue AndAlso Not _zoneID.Value.Equals(value)) Then
 _zoneID = value
 OnPropertyChanged("ZoneID")
+_items = Nothing
 End If
 End Set
 End Property
@@ -429,6 +432,7 @@ Set(ByVal value As System.Nullable(Of Integer))
 If (Not _serviceTypeID.HasValue AndAlso value.HasValue) OrElse (_serviceTypeID.HasValue AndAlso Not _serviceTypeID.Value.Equals(value)) Then
 _serviceTypeID = value
 OnPropertyChanged("ServiceTypeID")
+_items = Nothing
 End If
 End Set
 End Property
@@ -560,8 +564,8 @@ End Property
 #Region " Shared Methods "
 
     ''' <summary>
-    ''' Lazily built name-to-value snapshot keyed by property name. The text, quantity and waste
-    ''' setters set it back to Nothing, so the next read rebuilds it.
+    ''' Lazily built name-to-value snapshot keyed by property name. The property setters set it
+    ''' back to Nothing, so the next read rebuilds it.
     ''' </summary>
     Private _items As Dictionary(Of String, Object)
     <XmlIgnore()> _
