@@ -297,6 +297,8 @@ Namespace BaseSystem.AutoNotification
         If (Not _entityId.HasValue AndAlso value.HasValue) OrElse (_entityId.HasValue AndAlso Not _entityId.Value.Equals(CObj(value))) Then
           _entityId = value
           OnPropertyChanged("EntityId")
+
+          _items = Nothing
         End If
       End Set
     End Property
