@@ -41,11 +41,13 @@ Namespace BaseSystem.Customer
                         _customerChildID = value
 
                         OnPropertyChanged("CustomerChildID")
+                        _items = Nothing
                     End If
                 Else
                     _customerChildID = value
 
                     OnPropertyChanged("CustomerChildID")
+                    _items = Nothing
                 End If
             End Set
         End Property
