@@ -64,11 +64,13 @@ Namespace BaseSystem.Customer
                         _customerCommunicationID = value
 
                         OnPropertyChanged("CustomerCommunicationID")
+                        _items = Nothing
                     End If
                 Else
                     _customerCommunicationID = value
 
                     OnPropertyChanged("CustomerCommunicationID")
+                    _items = Nothing
                 End If
             End Set
         End Property
