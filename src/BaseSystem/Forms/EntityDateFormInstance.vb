@@ -133,6 +133,7 @@ Namespace BaseSystem.Forms
         ''' copy constructor
         ''' </summary>
         Public Sub New(ByVal source As EntityDateFormInstance)
+            MyBase.New(source)
             ' Each setter clears the Items cache, which is still empty on a new object.
             EntityID = source.EntityID
             [Date] = source.[Date]
