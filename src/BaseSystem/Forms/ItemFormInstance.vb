@@ -108,6 +108,7 @@ Namespace BaseSystem.Forms
         ''' copy constructor
         ''' </summary>
         Public Sub New(ByVal source As ItemFormInstance)
+            MyBase.New(source)
             ItemID = source.ItemID
         End Sub
 
