@@ -167,6 +167,7 @@ Namespace BaseSystem.Polling
 				If Not _entityID.HasValue AndAlso value.HasValue OrElse _entityID.HasValue AndAlso Not _entityID.Value.Equals(value) Then
 					_entityID = value
 					Me.OnPropertyChanged("EntityID")
+					_items = Nothing
 				End If
 			End Set
 		End Property
@@ -179,6 +180,7 @@ Namespace BaseSystem.Polling
 				If Not _sessionCommandID.HasValue AndAlso value.HasValue OrElse _sessionCommandID.HasValue AndAlso Not _sessionCommandID.Value.Equals(value) Then
 					_sessionCommandID = value
 					Me.OnPropertyChanged("SessionCommandID")
+					_items = Nothing
 				End If
 			End Set
 		End Property
@@ -221,6 +223,7 @@ Namespace BaseSystem.Polling
 				If Not _dateAdded.HasValue AndAlso value.HasValue OrElse _dateAdded.HasValue AndAlso Not _dateAdded.Value.Equals(value) Then
 					_dateAdded = value
 					Me.OnPropertyChanged("DateAdded")
+					_items = Nothing
 				End If
 			End Set
 		End Property
@@ -248,6 +251,7 @@ Namespace BaseSystem.Polling
 				If Not _responseDate.HasValue AndAlso value.HasValue OrElse _responseDate.HasValue AndAlso Not _responseDate.Value.Equals(value) Then
 					_responseDate = value
 					Me.OnPropertyChanged("ResponseDate")
+					_items = Nothing
 				End If
 			End Set
 		End Property
@@ -312,6 +316,7 @@ Namespace BaseSystem.Polling
                 If Not _totalStores.HasValue AndAlso value.HasValue OrElse _totalStores.HasValue AndAlso Not _totalStores.Value.Equals(value) Then
                     _totalStores = value
                     Me.OnPropertyChanged("TotalStores")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -324,6 +329,7 @@ Namespace BaseSystem.Polling
                 If Not _totalSuccess.HasValue AndAlso value.HasValue OrElse _totalSuccess.HasValue AndAlso Not _totalSuccess.Value.Equals(value) Then
                     _totalSuccess = value
                     Me.OnPropertyChanged("TotalSuccess")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -336,6 +342,7 @@ Namespace BaseSystem.Polling
                 If Not _totalErrors.HasValue AndAlso value.HasValue OrElse _totalErrors.HasValue AndAlso Not _totalErrors.Value.Equals(value) Then
                     _totalErrors = value
                     Me.OnPropertyChanged("TotalErrors")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -348,6 +355,7 @@ Namespace BaseSystem.Polling
                 If Not _totalPending.HasValue AndAlso value.HasValue OrElse _totalPending.HasValue AndAlso Not _totalPending.Value.Equals(value) Then
                     _totalPending = value
                     Me.OnPropertyChanged("TotalPending")
+                    _items = Nothing
                 End If
             End Set
         End Property
