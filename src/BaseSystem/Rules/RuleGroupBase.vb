@@ -195,6 +195,7 @@ Namespace BaseSystem.Rules
         ''' Equality follows Key, so groups with equal keys compare equal.
         ''' </summary>
         Public Overrides Function Equals(obj As Object) As Boolean
+            If obj Is Nothing Then Return False
             Return GetHashCode() = obj.GetHashCode
         End Function
 
