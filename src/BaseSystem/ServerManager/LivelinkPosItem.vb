@@ -458,6 +458,7 @@ Public Overridable Property SequenceNo () As Nullable (Of Int32)
 		(Me._sequenceNo.HasValue AndAlso Not Me._sequenceNo.Value.Equals(CObj(Value))) Then
 		Me._sequenceNo = Value
 		OnPropertyChanged("SequenceNo")
+		Me._items = Nothing
 	End If
   End Set
 End Property
@@ -475,6 +476,7 @@ Public Overridable Property LocationNumber () As Nullable (Of Byte)
 		(Me._locationNumber.HasValue AndAlso Not Me._locationNumber.Value.Equals(CObj(Value))) Then
 		Me._locationNumber = Value
 		OnPropertyChanged("LocationNumber")
+		Me._items = Nothing
 	End If
   End Set
 End Property
@@ -488,6 +490,7 @@ Public Overridable Property TaxCodeID () As Nullable (Of Int16)
 		(Me._taxCodeID.HasValue AndAlso Not Me._taxCodeID.Value.Equals(CObj(Value))) Then
 		Me._taxCodeID = Value
 		OnPropertyChanged("TaxCodeID")
+		Me._items = Nothing
 	End If
   End Set
 End Property
@@ -602,6 +605,7 @@ Public Overridable Property CalculatedSalesUnitPrice () As Nullable (Of Decimal)
 		(Me._calculatedSalesUnitPrice.HasValue AndAlso Not Me._calculatedSalesUnitPrice.Value.Equals(CObj(Value))) Then
 		Me._calculatedSalesUnitPrice = Value
 		OnPropertyChanged("CalculatedSalesUnitPrice")
+		Me._items = Nothing
 	End If
   End Set
 End Property
@@ -643,6 +647,7 @@ Public Overridable Property UsageQuantity () As Nullable (Of Double)
 		(Me._usageQuantity.HasValue AndAlso Not Me._usageQuantity.Value.Equals(CObj(Value))) Then
 		Me._usageQuantity = Value
 		OnPropertyChanged("UsageQuantity")
+		Me._items = Nothing
 	End If
   End Set
 End Property
@@ -670,6 +675,7 @@ Public Overridable Property RefundQuantity () As Nullable (Of Int32)
 		(Me._refundQuantity.HasValue AndAlso Not Me._refundQuantity.Value.Equals(CObj(Value))) Then
 		Me._refundQuantity = Value
 		OnPropertyChanged("RefundQuantity")
+		Me._items = Nothing
 	End If
   End Set
 End Property
