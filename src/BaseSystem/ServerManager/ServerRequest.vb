@@ -12,7 +12,7 @@ Namespace BaseSystem.ServerManager
 
 #Region " Class Member Declarations "
         ''' <summary>
-        ''' Cached snapshot built on first read of Items. The setters from RequestID onward set it
+        ''' Cached snapshot built on first read of Items. Each property setter sets it
         ''' to Nothing when a value changes, so the next read rebuilds it from the fields.
         ''' </summary>
         Private _items As Dictionary(Of String, Object)
@@ -40,11 +40,12 @@ Namespace BaseSystem.ServerManager
             Set(ByVal Value As Nullable(Of Long))
                 ' Raises the change only when the two values differ, counting Nothing as a
                 ' distinct value. Nothing to 5 or 5 to Nothing raises it, 5 to 5 or Nothing to
-                ' Nothing does not. This setter does not clear the cached Items dictionary.
+                ' Nothing does not. A change also drops the cached Items dictionary.
                 If (_serverRequestID.HasValue = True Or Value.HasValue = True) AndAlso _
                  (_serverRequestID.HasValue = False OrElse Value.HasValue = False OrElse Not _serverRequestID.Value = Value.GetValueOrDefault()) Then
                     _serverRequestID = Value
                     OnPropertyChanged("ServerRequestID")
+                    _items = Nothing
                 End If
             End Set
         End Property
