@@ -11,6 +11,7 @@ Imports RENVATEC.Utilities.Extensions
 Imports Brinofen.Common.Data
 Imports System.Collections.Generic
 Imports System.Diagnostics
+Imports System.Threading
 
 ''' <summary>
 ''' Entity for one user: identity and employee fields, password-policy data, and preferences
@@ -578,10 +579,10 @@ Public Class BusinessUser
   Public Shared ReadOnly Property [Empty]() As BusinessUser
     Get
       If _empty Is Nothing Then
-        _empty = New BusinessUser()
+        Dim instance As New BusinessUser()
         ' Values are set through the setters, matching the placeholders the data constructors
         ' use for missing columns. UserPassword, PasswordVersion and PinSalt stay Nothing.
-        With _empty
+        With instance
           .UserID = Int64.MinValue
           .UserName = String.Empty
           .EntityID = Int64.MinValue
@@ -596,6 +597,7 @@ Public Class BusinessUser
           .PasswordPolicyExempt = False
           .User_Email = String.Empty
         End With
+        Interlocked.CompareExchange(_empty, instance, Nothing)
       End If
 
       Return _empty
