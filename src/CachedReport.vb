@@ -738,10 +738,10 @@ Public Class CachedReport
             ' Built once on first use and then shared. Every caller gets this same instance, so a
             ' value set on it is seen by all later callers.
             If _empty Is Nothing Then
-                _empty = New CachedReport()
-                With _empty
+                Dim instance As New CachedReport()
+                With instance
                     ' Assigned through the setters, so each assignment here raises a change
-                    ' notification on the shared instance as it is built.
+                    ' notification on the instance as it is built, before it is shared.
                     .CachedReportID = Integer.MinValue
                     .ReportFile = String.Empty
                     .Parameters = String.Empty
@@ -766,6 +766,7 @@ Public Class CachedReport
                     .XsltManagerId = Nothing
                     .ProviderType = Nothing
                 End With
+                System.Threading.Interlocked.CompareExchange(_empty, instance, Nothing)
             End If
             Return _empty
         End Get
