@@ -97,9 +97,10 @@ Namespace CashManagement
             End Get
             Set(ByVal value As Nullable(Of Short))
                 If (_financialGroupID Is Nothing AndAlso Not value Is Nothing) OrElse _
-                 (Not _financialGroupID Is Nothing AndAlso _financialGroupID.Value <> value) Then
+                 (Not _financialGroupID Is Nothing AndAlso (value Is Nothing OrElse _financialGroupID.Value <> value.Value)) Then
                     _financialGroupID = value
                     OnPropertyChanged("FinancialGroupID")
+                    _items = Nothing
                 End If
             End Set
         End Property
