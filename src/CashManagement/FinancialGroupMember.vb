@@ -131,9 +131,10 @@ Namespace CashManagement
             End Get
             Set(ByVal value As Nullable(Of Short))
                 If (_financialGroupMemberID Is Nothing AndAlso Not value Is Nothing) OrElse _
-                 (Not _financialGroupMemberID Is Nothing AndAlso _financialGroupMemberID.Value <> value) Then
+                 (Not _financialGroupMemberID Is Nothing AndAlso (value Is Nothing OrElse _financialGroupMemberID.Value <> value)) Then
                     _financialGroupMemberID = value
                     OnPropertyChanged("FinancialGroupMemberID")
+                    _items = Nothing
                 End If
             End Set
         End Property
