@@ -79,7 +79,7 @@ Imports RENVATEC.Utilities.MxDataUtility
                     ' would do: 85 shows as "85 %".
                     result = String.Format("{0} %", Me.NumericAnswer)
                 Case CheckedListDetail.AnswerMode.YesNo
-                    result = If(Me.NumericAnswer = 0, "Yes", "No")
+                    result = If(Me.NumericAnswer = 1, "Yes", "No")
                 Case CheckedListDetail.AnswerMode.MultipleSelection, CheckedListDetail.AnswerMode.[Date], CheckedListDetail.AnswerMode.DateTime
                     result = Me.TextAnswer
                 Case CheckedListDetail.AnswerMode.BarcodeScan
