@@ -25,7 +25,16 @@ Public Class ComboImport
     <DebuggerBrowsable(DebuggerBrowsableState.Never)>
     Private _combo As String
 
-    Public Property ComboItems As ComboItemImportList 
+    Private _ComboItems As ComboItemImportList
+    Public Property ComboItems As ComboItemImportList
+        Get
+            Return _ComboItems
+        End Get
+        Set(ByVal value As ComboItemImportList)
+            _ComboItems = value
+            PropertyChangedHandler(Me, EventArgs.Empty)
+        End Set
+    End Property
 
 #Region "  Validation  "
     ''' <summary>
