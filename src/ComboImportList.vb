@@ -20,13 +20,15 @@ Public Class ComboImportList
     Public Sub New(ByVal reader As System.Data.IDataReader, Optional ByVal closeAfterRead As Boolean = True)
         ' Rows are built with closeAfterRead False so the reader stays open during the loop.
         ' It is closed below only when requested and still open.
-        Do While reader.Read()
-            Me.Add(New ComboImport(reader, False))
-        Loop
-
-        If Not reader.IsClosed AndAlso closeAfterRead Then
-            reader.Close()
-        End If
+        Try
+            Do While reader.Read()
+                Me.Add(New ComboImport(reader, False))
+            Loop
+        Finally
+            If Not reader.IsClosed AndAlso closeAfterRead Then
+                reader.Close()
+            End If
+        End Try
     End Sub
     ''' <summary>
     ''' Creates a new, typed list of Entity objects from the existing list of ComboImports.
