@@ -197,7 +197,7 @@
             ' With a String argument, Enum.IsDefined matches against member names,
             ' case-sensitively. Numeric text or a name in different case is reported as
             ' invalid.
-            If System.Enum.IsDefined(GetType(SalesItem.SalesItemType), Type) = False Then
+            If Type Is Nothing OrElse System.Enum.IsDefined(GetType(SalesItem.SalesItemType), Type) = False Then
                 Me._isValid = False
                 Me._validationErrors.Add(New MxEvent(MxEvent.EventType.Fatal, String.Format("Import Record #{0}: Sales Item Type ({1}) is not valid", RecordNumber, Me.Type)))
             End If
