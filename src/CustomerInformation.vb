@@ -812,6 +812,7 @@ Public Class CustomerInformation
                 (Me._nationalityId.HasValue AndAlso Not Me._nationalityId.Value.Equals(value))) Then
                 Me._nationalityId = value
                 Me.OnPropertyChanged("NationalityId")
+                Me._items = Nothing
             End If
         End Set
     End Property
