@@ -51,6 +51,7 @@ Public Class CustomerTransaction
                 ) Then
                 _transactionSummaryID = value
                 OnPropertyChanged("TransactionSummaryID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -312,6 +313,7 @@ Public Class CustomerTransaction
                 ) Then
                 _externalTransactionSummaryID = value
                 OnPropertyChanged("ExternalTransactionSummaryID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -716,8 +718,8 @@ Public Class CustomerTransaction
             ' Created on first use with no lock. Two threads arriving together may each build
             ' one, and the last assignment wins; both instances hold the same sentinel values.
             If (_empty Is Nothing) Then
-                _empty = New CustomerTransaction
-                With _empty
+                Dim newEmpty As New CustomerTransaction
+                With newEmpty
                     ' Goes through the setters, so only fields whose sentinel differs from the
                     ' new object's default raise change events. TransactionSummaryID stays
                     ' Nothing and raises none.
@@ -754,6 +756,7 @@ Public Class CustomerTransaction
                     ' reports no points rather than a sentinel.
                     .BenefitPointsAdded = 0
                 End With
+                _empty = newEmpty
             End If
             Return _empty
         End Get
