@@ -47,9 +47,8 @@ Public Class CustomisationParameter
     Public ReadOnly Property IsDate() As Boolean
         Get
             ' ToUpper makes the test case-insensitive, so "d" and "D" both match.
-            ' ParameterType must not be Nothing here, or ToUpper throws a
-            ' NullReferenceException.
-            If ParameterType.ToUpper = "D" Then Return True
+            ' A ParameterType of Nothing is not a match, so it returns False.
+            If ParameterType IsNot Nothing AndAlso ParameterType.ToUpper = "D" Then Return True
             Return False
         End Get
     End Property
@@ -62,7 +61,7 @@ Public Class CustomisationParameter
     ''' <remarks></remarks>
     Public ReadOnly Property IsFloat() As Boolean
         Get
-            If ParameterType.ToUpper = "F" Then Return True
+            If ParameterType IsNot Nothing AndAlso ParameterType.ToUpper = "F" Then Return True
             Return False
         End Get
     End Property
@@ -75,7 +74,7 @@ Public Class CustomisationParameter
     ''' <remarks></remarks>
     Public ReadOnly Property IsString() As Boolean
         Get
-            If ParameterType.ToUpper = "V" Then Return True
+            If ParameterType IsNot Nothing AndAlso ParameterType.ToUpper = "V" Then Return True
             Return False
         End Get
     End Property
@@ -88,7 +87,7 @@ Public Class CustomisationParameter
     ''' <remarks></remarks>
     Public ReadOnly Property IsBigInt() As Boolean
         Get
-            If ParameterType.ToUpper = "L" Then Return True
+            If ParameterType IsNot Nothing AndAlso ParameterType.ToUpper = "L" Then Return True
             Return False
         End Get
     End Property
