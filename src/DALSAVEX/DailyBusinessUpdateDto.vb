@@ -227,6 +227,7 @@ Public Class DailyBusinessUpdateReportData
             If Not Me._sales.HasValue AndAlso Value.HasValue OrElse Me._sales.HasValue AndAlso Not Me._sales.Value.Equals(CObj(Value)) Then
                 Me._sales = Value
                 OnPropertyChanged("Sales")
+                _Items = Nothing
             End If
         End Set
     End Property
@@ -243,6 +244,7 @@ Public Class DailyBusinessUpdateReportData
             If Not Me._storeDays.HasValue AndAlso Value.HasValue OrElse Me._storeDays.HasValue AndAlso Not Me._storeDays.Value.Equals(CObj(Value)) Then
                 Me._storeDays = Value
                 OnPropertyChanged("StoreDays")
+                _Items = Nothing
             End If
         End Set
     End Property
@@ -257,6 +259,7 @@ Public Class DailyBusinessUpdateReportData
             If Not Me._transactionCount.HasValue AndAlso Value.HasValue OrElse Me._transactionCount.HasValue AndAlso Not Me._transactionCount.Value.Equals(CObj(Value)) Then
                 Me._transactionCount = Value
                 OnPropertyChanged("TransactionCount")
+                _Items = Nothing
             End If
         End Set
     End Property
@@ -271,6 +274,7 @@ Public Class DailyBusinessUpdateReportData
             If Not Me._covers.HasValue AndAlso Value.HasValue OrElse Me._covers.HasValue AndAlso Not Me._covers.Value.Equals(CObj(Value)) Then
                 Me._covers = Value
                 OnPropertyChanged("Covers")
+                _Items = Nothing
             End If
         End Set
     End Property
@@ -285,6 +289,7 @@ Public Class DailyBusinessUpdateReportData
             If Not Me._cogs.HasValue AndAlso Value.HasValue OrElse Me._cogs.HasValue AndAlso Not Me._cogs.Value.Equals(CObj(Value)) Then
                 Me._cogs = Value
                 OnPropertyChanged("Cogs")
+                _Items = Nothing
             End If
         End Set
     End Property
@@ -299,6 +304,7 @@ Public Class DailyBusinessUpdateReportData
             If Not Me._salesLastYear.HasValue AndAlso Value.HasValue OrElse Me._salesLastYear.HasValue AndAlso Not Me._salesLastYear.Value.Equals(CObj(Value)) Then
                 Me._salesLastYear = Value
                 OnPropertyChanged("SalesLastYear")
+                _Items = Nothing
             End If
         End Set
     End Property
@@ -313,6 +319,7 @@ Public Class DailyBusinessUpdateReportData
             If Not Me._storeDaysLastYear.HasValue AndAlso Value.HasValue OrElse Me._storeDaysLastYear.HasValue AndAlso Not Me._storeDaysLastYear.Value.Equals(CObj(Value)) Then
                 Me._storeDaysLastYear = Value
                 OnPropertyChanged("StoreDaysLastYear")
+                _Items = Nothing
             End If
         End Set
     End Property
@@ -327,6 +334,7 @@ Public Class DailyBusinessUpdateReportData
             If Not Me._transactionCountLastYear.HasValue AndAlso Value.HasValue OrElse Me._transactionCountLastYear.HasValue AndAlso Not Me._transactionCountLastYear.Value.Equals(CObj(Value)) Then
                 Me._transactionCountLastYear = Value
                 OnPropertyChanged("TransactionCountLastYear")
+                _Items = Nothing
             End If
         End Set
     End Property
@@ -341,6 +349,7 @@ Public Class DailyBusinessUpdateReportData
             If Not Me._coversLastYear.HasValue AndAlso Value.HasValue OrElse Me._coversLastYear.HasValue AndAlso Not Me._coversLastYear.Value.Equals(CObj(Value)) Then
                 Me._coversLastYear = Value
                 OnPropertyChanged("CoversLastYear")
+                _Items = Nothing
             End If
         End Set
     End Property
@@ -355,6 +364,7 @@ Public Class DailyBusinessUpdateReportData
             If Not Me._cogsLastYear.HasValue AndAlso Value.HasValue OrElse Me._cogsLastYear.HasValue AndAlso Not Me._cogsLastYear.Value.Equals(CObj(Value)) Then
                 Me._cogsLastYear = Value
                 OnPropertyChanged("CogsLastYear")
+                _Items = Nothing
             End If
         End Set
     End Property
