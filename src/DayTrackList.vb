@@ -115,17 +115,19 @@ Public Class DayTrackList
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
 
         ' Instantiate each object and call its constructor from a data reader that gets passed around.
-        Do While reader.Read()
-            Me.Add(New DayTrack(reader, False))
-        Loop
-
-        ' With closeAfterRead False the caller owns the reader and must close it. A reader
-        ' that is already closed is left alone.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read()
+                Me.Add(New DayTrack(reader, False))
+            Loop
+        Finally
+            ' With closeAfterRead False the caller owns the reader and must close it. A reader
+            ' that is already closed is left alone.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
 
     End Sub
 
