@@ -73,8 +73,8 @@ Imports System.Xml.Serialization
     ''' </summary>
     <DebuggerBrowsable(DebuggerBrowsableState.Never)> Private Shared _empty As DefaultStoreItemSettings
     ''' <summary>
-    ''' Cache behind Items; Nothing means it must be rebuilt. Every setter resets it, but the direct
-    ''' field writes in the constructors and CopyImportValues do not.
+    ''' Cache behind Items; Nothing means it must be rebuilt. Every setter and CopyImportValues reset
+    ''' it, but the direct field writes in the constructors do not.
     ''' </summary>
     Private _items As Dictionary(Of String, Object)
 
@@ -93,8 +93,8 @@ Imports System.Xml.Serialization
 
     ''' <summary>
     ''' Copies only ItemID, InUse and Waste, writing straight into the fields. No PropertyChanged
-    ''' events are raised, and an Items dictionary that was already built is not cleared, so it can
-    ''' still hold the previous values. Every other field keeps what it held before the call.
+    ''' events are raised, and an Items dictionary that was already built is cleared, so it is
+    ''' rebuilt from the new values. Every other field keeps what it held before the call.
     ''' Passing Nothing throws NullReferenceException at the first member access.
     ''' </summary>
     Public Sub CopyImportValues(ByVal itemImport As CustomIDMappedItemImport)
@@ -103,6 +103,7 @@ Imports System.Xml.Serialization
             _inUse = .InUse
             _waste = .Waste
         End With
+        _items = Nothing
     End Sub
 #End Region
 
@@ -117,11 +118,11 @@ Imports System.Xml.Serialization
             ' setter in this class follows the same rule.
             If (CObj(_defaultEntityItemID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _defaultEntityItemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_defaultEntityItemID) IsNot Nothing) Then
                 _defaultEntityItemID = value
-                ' The cache is cleared only after OnPropertyChanged returns. Anything that reads
-                ' Items during that call is served the dictionary built before this change. A new
-                ' setter must also clear _items, or Items keeps returning old values.
-                OnPropertyChanged("DefaultEntityItemID")
+                ' The cache is cleared before OnPropertyChanged runs, so anything that reads Items
+                ' during that call sees the new value. A new setter must also clear _items, or
+                ' Items keeps returning old values.
                 _items = Nothing
+                OnPropertyChanged("DefaultEntityItemID")
             End If
         End Set
     End Property
