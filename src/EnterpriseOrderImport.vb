@@ -37,9 +37,9 @@ Public Class EnterpriseOrderImport
     ''' Check that required fields exist
     ''' </summary>
     Private Sub CheckExistence()
-        ' For a Long, "= Nothing" compares with 0. The vendor is missing only when the code is
-        ' null or empty and VendorID is 0, so a VendorID of Long.MinValue counts as present.
-        If String.IsNullOrEmpty(VendorCode) And VendorID = Nothing Then
+        ' For a Long, "= Nothing" compares with 0. The vendor is missing when the code is
+        ' null or empty and VendorID is 0 or the Long.MinValue default.
+        If String.IsNullOrEmpty(VendorCode) AndAlso (VendorID = Nothing OrElse VendorID = Long.MinValue) Then
             _validationErrors.Add(New MxEvent(MxEvent.EventType.Error, String.Format("Import Record #{0}: Missing Vendor Number", RecordNumber)))
             _isValid = False
         End If
@@ -64,6 +64,10 @@ Public Class EnterpriseOrderImport
         If ItemCode Is Nothing Then
             _isValid = False
             _validationErrors.Add(New MxEvent(MxEvent.EventType.Error, String.Format("Import Record #{0}: Missing item codes", RecordNumber)))
+        End If
+        If Quantity Is Nothing Then
+            _isValid = False
+            _validationErrors.Add(New MxEvent(MxEvent.EventType.Error, String.Format("Import Record #{0}: Missing quantities", RecordNumber)))
         End If
     End Sub
     ''' <summary>
@@ -165,6 +169,9 @@ Public Class EnterpriseOrderImport
             Dim orderInfo As New System.Text.StringBuilder
             Dim quantityIndex As Integer = 0
             Dim itemIndex As Integer = 0
+            If EntityID Is Nothing OrElse ItemID Is Nothing Then
+                Return orderInfo.ToString
+            End If
             ' The n-th EntityID value is paired with Quantity(n) by position, so the dictionary's
             ' enumeration order has to match the order of the quantity rows.
             For Each entityValue As Long In EntityID.Values
