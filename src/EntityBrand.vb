@@ -141,12 +141,13 @@ Public Class EntityBrand
     Public Shared ReadOnly Property Empty() As EntityBrand
         Get
             If _empty Is Nothing Then
-                _empty = New EntityBrand
-                With _empty
+                Dim created As New EntityBrand
+                With created
                     .EntityID = Long.MinValue
                     .BrandID = Integer.MinValue
                     .Brand = String.Empty
                 End With
+                System.Threading.Interlocked.CompareExchange(_empty, created, Nothing)
             End If
             Return _empty
         End Get
