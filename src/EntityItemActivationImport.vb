@@ -96,6 +96,7 @@ Public Class EntityItemActivationImport
 
   Public ReadOnly Property ValidationErrors() As MxEventList Implements IImportable.ValidationErrors
     Get
+      If Me._validationErrors Is Nothing Then Me._validationErrors = New MxEventList
       Return Me._validationErrors
     End Get
   End Property
@@ -123,6 +124,7 @@ Public Class EntityItemActivationImport
 
     ' Clear validation
     Me._isValid = True
+    If Me._validationErrors Is Nothing Then Me._validationErrors = New MxEventList
 
     ' Make sure store number exists
     If String.IsNullOrEmpty(Me.StoreNumber) Then
