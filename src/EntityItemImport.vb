@@ -1011,6 +1011,7 @@ Partial Public Class EntityItemImport
                 _isSuggestedItem = False
             End If
             OnPropertyChanged("IsSuggestedItem")
+            _items = Nothing
         End Set
     End Property
 
@@ -1024,6 +1025,7 @@ Partial Public Class EntityItemImport
             If (Not _autoDepleteByUPT.HasValue AndAlso value.HasValue) OrElse (_autoDepleteByUPT.HasValue AndAlso Not _autoDepleteByUPT.Value.Equals(value)) Then
                 _autoDepleteByUPT = value
                 OnPropertyChanged("AutoDepleteByUPT")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -1053,6 +1055,7 @@ Partial Public Class EntityItemImport
             If (Not _entityID.HasValue AndAlso value.HasValue) OrElse (_entityID.HasValue AndAlso Not _entityID.Value.Equals(value)) Then
                 _entityID = value
                 OnPropertyChanged("EntityID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -1065,6 +1068,7 @@ Partial Public Class EntityItemImport
             If (Not _zoneID.HasValue AndAlso value.HasValue) OrElse (_zoneID.HasValue AndAlso Not _zoneID.Value.Equals(value)) Then
                 _zoneID = value
                 OnPropertyChanged("ZoneID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -1077,6 +1081,7 @@ Partial Public Class EntityItemImport
             If (Not _itemID.HasValue AndAlso value.HasValue) OrElse (_itemID.HasValue AndAlso Not _itemID.Value.Equals(value)) Then
                 _itemID = value
                 OnPropertyChanged("ItemID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -1089,6 +1094,7 @@ Partial Public Class EntityItemImport
             If (Not _orderCategoryID.HasValue AndAlso value.HasValue) OrElse (_orderCategoryID.HasValue AndAlso Not _orderCategoryID.Value.Equals(value)) Then
                 _orderCategoryID = value
                 OnPropertyChanged("OrderCategoryID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -1101,6 +1107,7 @@ Partial Public Class EntityItemImport
             If (Not _forecastSimilarToItemID.HasValue AndAlso value.HasValue) OrElse (_forecastSimilarToItemID.HasValue AndAlso Not _forecastSimilarToItemID.Value.Equals(value)) Then
                 _forecastSimilarToItemID = value
                 OnPropertyChanged("ForecastSimilarToItemID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -1113,6 +1120,7 @@ Partial Public Class EntityItemImport
             If (Not _defaultVendorID.HasValue AndAlso value.HasValue) OrElse (_defaultVendorID.HasValue AndAlso Not _defaultVendorID.Value.Equals(value)) Then
                 _defaultVendorID = value
                 OnPropertyChanged("DefaultVendorID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -1125,6 +1133,7 @@ Partial Public Class EntityItemImport
             If (Not _stockTakeOuterID.HasValue AndAlso value.HasValue) OrElse (_stockTakeOuterID.HasValue AndAlso Not _stockTakeOuterID.Value.Equals(value)) Then
                 _stockTakeOuterID = value
                 OnPropertyChanged("StockTakeOuterID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -1137,6 +1146,7 @@ Partial Public Class EntityItemImport
             If (Not _stockTakeInnerID.HasValue AndAlso value.HasValue) OrElse (_stockTakeInnerID.HasValue AndAlso Not _stockTakeInnerID.Value.Equals(value)) Then
                 _stockTakeInnerID = value
                 OnPropertyChanged("StockTakeInnerID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -1149,6 +1159,7 @@ Partial Public Class EntityItemImport
             If (Not _reportingUnitID.HasValue AndAlso value.HasValue) OrElse (_reportingUnitID.HasValue AndAlso Not _reportingUnitID.Value.Equals(value)) Then
                 _reportingUnitID = value
                 OnPropertyChanged("ReportingUnitID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -1161,6 +1172,7 @@ Partial Public Class EntityItemImport
             If (Not _receiveUnitID.HasValue AndAlso value.HasValue) OrElse (_receiveUnitID.HasValue AndAlso Not _receiveUnitID.Value.Equals(value)) Then
                 _receiveUnitID = value
                 OnPropertyChanged("ReceiveUnitID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -1173,6 +1185,7 @@ Partial Public Class EntityItemImport
             If (Not _stockTakeUnit4ID.HasValue AndAlso value.HasValue) OrElse (_stockTakeUnit4ID.HasValue AndAlso Not _stockTakeUnit4ID.Value.Equals(value)) Then
                 _stockTakeUnit4ID = value
                 OnPropertyChanged("StockTakeUnit4ID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -1185,6 +1198,7 @@ Partial Public Class EntityItemImport
             If (Not _inventoryUnitCost.HasValue AndAlso value.HasValue) OrElse (_inventoryUnitCost.HasValue AndAlso Not _inventoryUnitCost.Value.Equals(value)) Then
                 _inventoryUnitCost = value
                 OnPropertyChanged("InventoryUnitCost")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -1540,6 +1554,7 @@ Partial Public Class EntityItemImport
     SafetyStockValue = source.SafetyStockValue
     IsSuggestedItem = source.IsSuggestedItem
     AutoDepleteByUPT = source.AutoDepleteByUPT
+    UptQuantity = source.UptQuantity
     EntityID = source.EntityID
     ZoneID = source.ZoneID
     ItemID = source.ItemID
