@@ -166,10 +166,9 @@ Partial Public Class Entity
             CalendarID = If(.CalendarID <> Integer.MinValue, .CalendarID, CalendarID)
             ViewRightsEntityID = If(.ViewRightsEntityID <> Long.MinValue, .ViewRightsEntityID, ViewRightsEntityID)
             StoreEmail = If(Not String.IsNullOrEmpty(.StoreEmail), .StoreEmail, StoreEmail)
-            ' Latitude and Longitude have no unset check, so they are always overwritten,
-            ' including with whatever default newEntity holds.
-            Latitude = .Latitude
-            Longitude = .Longitude
+            ' Latitude and Longitude are only taken over when set (unset is Decimal.MinValue).
+            Latitude = If(.Latitude <> Decimal.MinValue, .Latitude, Latitude)
+            Longitude = If(.Longitude <> Decimal.MinValue, .Longitude, Longitude)
             TimeZone = If(Not String.IsNullOrEmpty(.TimeZone), .TimeZone, TimeZone)
             ACN = If(Not String.IsNullOrEmpty(.ACN), .ACN, ACN)
             StoreIPAddress = If(Not String.IsNullOrEmpty(.StoreIPAddress), .StoreIPAddress, StoreIPAddress)
