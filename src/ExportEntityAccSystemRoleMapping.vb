@@ -42,8 +42,8 @@ Public Class ExportEntityAccSystemRoleMapping
 		Set(ByVal nextValue As Long)
 			If Not _exportEntityID = nextValue Then
 				_exportEntityID = nextValue
-				OnPropertyChanged("ExportEntityID")
 				_items = Nothing
+				OnPropertyChanged("ExportEntityID")
 			End If
 		End Set
 	End Property
@@ -55,8 +55,8 @@ Public Class ExportEntityAccSystemRoleMapping
 		Set(ByVal nextValue As Long)
 			If Not _accSystemID = nextValue Then
 				_accSystemID = nextValue
-				OnPropertyChanged("AccSystemID")
 				_items = Nothing
+				OnPropertyChanged("AccSystemID")
 			End If
 		End Set
 	End Property
@@ -68,8 +68,8 @@ Public Class ExportEntityAccSystemRoleMapping
 		Set(ByVal nextValue As Long)
 			If Not _roleID = nextValue Then
 				_roleID = nextValue
-				OnPropertyChanged("RoleID")
 				_items = Nothing
+				OnPropertyChanged("RoleID")
 			End If
 		End Set
 	End Property
@@ -85,8 +85,8 @@ Public Class ExportEntityAccSystemRoleMapping
 			' comparison is ordinal, so "abc" to "ABC" is a change.
 			If (_roleName Is Nothing AndAlso nextValue IsNot Nothing) OrElse (nextValue IsNot Nothing AndAlso Not _roleName.Equals(nextValue)) OrElse (nextValue Is Nothing AndAlso _roleName IsNot Nothing) Then
 				_roleName = nextValue
-				OnPropertyChanged("RoleName")
 				_items = Nothing
+				OnPropertyChanged("RoleName")
 			End If
 		End Set
 	End Property
@@ -98,8 +98,8 @@ Public Class ExportEntityAccSystemRoleMapping
 		Set(ByVal nextValue As String)
 			If (_accountName Is Nothing AndAlso nextValue IsNot Nothing) OrElse (nextValue IsNot Nothing AndAlso Not _accountName.Equals(nextValue)) OrElse (nextValue Is Nothing AndAlso _accountName IsNot Nothing) Then
 				_accountName = nextValue
-				OnPropertyChanged("AccountName")
 				_items = Nothing
+				OnPropertyChanged("AccountName")
 			End If
 		End Set
 	End Property
@@ -111,8 +111,8 @@ Public Class ExportEntityAccSystemRoleMapping
 		Set(ByVal nextValue As String)
 			If (_accountNumber Is Nothing AndAlso nextValue IsNot Nothing) OrElse (nextValue IsNot Nothing AndAlso Not _accountNumber.Equals(nextValue)) OrElse (nextValue Is Nothing AndAlso _accountNumber IsNot Nothing) Then
 				_accountNumber = nextValue
-				OnPropertyChanged("AccountNumber")
 				_items = Nothing
+				OnPropertyChanged("AccountNumber")
 			End If
 		End Set
 	End Property
@@ -124,8 +124,8 @@ Public Class ExportEntityAccSystemRoleMapping
 		Set(ByVal nextValue As String)
 			If (_accountNameAdditional Is Nothing AndAlso nextValue IsNot Nothing) OrElse (nextValue IsNot Nothing AndAlso Not _accountNameAdditional.Equals(nextValue)) OrElse (nextValue Is Nothing AndAlso _accountNameAdditional IsNot Nothing) Then
 				_accountNameAdditional = nextValue
-				OnPropertyChanged("AccountNameAdditional")
 				_items = Nothing
+				OnPropertyChanged("AccountNameAdditional")
 			End If
 		End Set
 	End Property
@@ -137,8 +137,8 @@ Public Class ExportEntityAccSystemRoleMapping
 		Set(ByVal nextValue As String)
 			If (_accountNumberAdditional Is Nothing AndAlso nextValue IsNot Nothing) OrElse (nextValue IsNot Nothing AndAlso Not _accountNumberAdditional.Equals(nextValue)) OrElse (nextValue Is Nothing AndAlso _accountNumberAdditional IsNot Nothing) Then
 				_accountNumberAdditional = nextValue
-				OnPropertyChanged("AccountNumberAdditional")
 				_items = Nothing
+				OnPropertyChanged("AccountNumberAdditional")
 			End If
 		End Set
 	End Property
