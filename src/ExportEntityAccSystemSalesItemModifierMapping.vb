@@ -121,11 +121,12 @@ Imports Brinofen.Common.Data
         End Get
         Set(value as Integer?)
             ' Raises a change for Nothing to a value, a value to Nothing, and one value to a
-            ' different one. Nothing to Nothing raises none. Unlike the other setters, this
-            ' one does not reset the Items cache.
+            ' different one. Nothing to Nothing raises none. Like the other setters, this
+            ' one resets the Items cache.
             If Not Me._entityAccSystemSalesItemModifierMappingID.HasValue AndAlso value.HasValue OrElse Me._entityAccSystemSalesItemModifierMappingID.HasValue AndAlso Not Me._entityAccSystemSalesItemModifierMappingID.Value.Equals(value) Then
                 Me._entityAccSystemSalesItemModifierMappingID = value
                 OnPropertyChanged("EntityAccSystemSalesItemModifierMappingID")
+                Me._items = Nothing
             End If
         End Set
     End Property
