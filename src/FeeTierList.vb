@@ -19,14 +19,16 @@ Public Class FeeTierList
 	''' </summary>
 	Public Sub New(ByVal reader As IDataReader)
 		Dim item As FeeTier
-		While (reader.Read())
-			item = New FeeTier(reader, False)
-			Add(item)
-		End While
-
-		If Not reader.IsClosed Then
-			reader.Close()
-		End If
+		Try
+			While (reader.Read())
+				item = New FeeTier(reader, False)
+				Add(item)
+			End While
+		Finally
+			If Not reader.IsClosed Then
+				reader.Close()
+			End If
+		End Try
 	End Sub
 
 	''' <summary>
