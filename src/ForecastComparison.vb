@@ -190,8 +190,8 @@ Imports RENVATEC.Utilities
     ''' </summary>
     Private Function GetAmountRoundedForMpc(ByVal divisor As Integer, ByVal amount As Decimal) As Double
         Dim result As Double
-        Dim temp As Double = amount / divisor
-        If (temp - Math.Floor(temp)) >= 0.1 Then
+        Dim temp As Decimal = amount / divisor
+        If (temp - Math.Floor(temp)) >= 0.1D Then
             result = Math.Ceiling(temp)
         Else
             result = Math.Floor(temp)
@@ -212,13 +212,21 @@ Imports RENVATEC.Utilities
                 Me.AmountAdjusted += .AmountAdjusted
             End If
             If .AmountFixed <> Decimal.MinValue Then
-                Me.AmountFixed += .AmountFixed
+                If Me.AmountFixed = Decimal.MinValue Then
+                    Me.AmountFixed = .AmountFixed
+                Else
+                    Me.AmountFixed += .AmountFixed
+                End If
             End If
             If .AmountProjected <> Decimal.MinValue Then
                 Me.AmountProjected += .AmountProjected
             End If
             If .Plan <> Decimal.MinValue Then
-                Me.Plan += .Plan
+                If Me.Plan = Decimal.MinValue Then
+                    Me.Plan = .Plan
+                Else
+                    Me.Plan += .Plan
+                End If
             End If
             If .CountActual <> Integer.MinValue Then
                 Me.CountActual += .CountActual
@@ -227,7 +235,11 @@ Imports RENVATEC.Utilities
                 Me.CountAdjusted += .CountAdjusted
             End If
             If .CountFixed <> Integer.MinValue Then
-                Me.CountFixed += .CountFixed
+                If Me.CountFixed = Integer.MinValue Then
+                    Me.CountFixed = .CountFixed
+                Else
+                    Me.CountFixed += .CountFixed
+                End If
             End If
             If .CountProjected <> Integer.MinValue Then
                 Me.CountProjected += .CountProjected
