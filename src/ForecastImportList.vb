@@ -16,18 +16,21 @@ Public Class ForecastImportList
     End Sub
 
     ''' <summary>
-    ''' An exception from Read or a row constructor propagates and skips the close below.
+    ''' An exception from Read or a row constructor propagates after the close below.
     ''' </summary>
     Public Sub New(ByVal reader As System.Data.IDataReader, ByVal closeAfterRead As Boolean)
-        ' Each remaining row becomes one ForecastImport, appended in reader order.
-        While reader.Read
-            MyBase.Add(New Brinofen.BusinessObjects.ForecastImport(reader, False))
-        End While
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            ' Each remaining row becomes one ForecastImport, appended in reader order.
+            While reader.Read
+                MyBase.Add(New Brinofen.BusinessObjects.ForecastImport(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     Public Function ToBaseList() As System.Collections.Generic.List(Of Brinofen.Common.Domain.EntityBase)
