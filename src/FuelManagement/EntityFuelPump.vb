@@ -42,11 +42,12 @@ Namespace FuelManagement
                 Return _entityPumpID
             End Get
             Set(ByVal value As Nullable(Of Int64))
-                ' Raises the event when an ID is first assigned, or when it changes from one ID to
-                ' another.
-                If (Not _entityPumpID.HasValue AndAlso value.HasValue) OrElse (_entityPumpID.HasValue AndAlso _entityPumpID <> value) Then
+                ' Raises the event when an ID is first assigned, when it changes from one ID to
+                ' another, or when it is cleared.
+                If (Not _entityPumpID.HasValue AndAlso value.HasValue) OrElse (_entityPumpID.HasValue AndAlso Not _entityPumpID.Equals(value)) Then
                     _entityPumpID = value
                     OnPropertyChanged("EntityPumpID")
+                    _items = Nothing
                 End If
             End Set
         End Property
