@@ -24,9 +24,10 @@ Namespace FuelManagement
             Set(ByVal value As System.Nullable(Of Long))
                 ' A lifted <> with a Nothing operand yields Nothing, which If treats as False, so
                 ' the first clause is what catches the step from no ID to an ID.
-                If (Not _entityFuelPumpReconID.HasValue AndAlso value.HasValue) OrElse _entityFuelPumpReconID <> value Then
+                If (Not _entityFuelPumpReconID.HasValue AndAlso value.HasValue) OrElse (_entityFuelPumpReconID.HasValue AndAlso Not value.HasValue) OrElse _entityFuelPumpReconID <> value Then
                     _entityFuelPumpReconID = value
                     OnPropertyChanged("EntityFuelPumpReconID")
+                    _items = Nothing
                 End If
             End Set
         End Property
