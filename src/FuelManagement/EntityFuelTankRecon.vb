@@ -180,9 +180,10 @@ Namespace FuelManagement
             End Get
             Set(ByVal Value As Long?)
                 ' AndAlso binds tighter than OrElse, so each AndAlso pair is tested as one unit.
-                If Me._entityFuelTankReconID.HasValue = False AndAlso Value.HasValue = True OrElse Me._entityFuelTankReconID.HasValue = True AndAlso Me._entityFuelTankReconID.Value <> Value Then
+                If Me._entityFuelTankReconID.HasValue = False AndAlso Value.HasValue = True OrElse Me._entityFuelTankReconID.HasValue = True AndAlso Not Me._entityFuelTankReconID.Equals(Value) Then
                     Me._entityFuelTankReconID = Value
                     Me.OnPropertyChanged("EntityFuelTankReconID")
+                    _items = Nothing
                 End If
             End Set
         End Property
