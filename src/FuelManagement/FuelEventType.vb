@@ -123,11 +123,12 @@ Namespace FuelManagement
                 Return _fuelEventTypeID
             End Get
             Set(ByVal value As Short?)
-                ' A lifted <> with a Nothing operand is not True, so the change from Nothing to a
-                ' value needs its own test before the comparison.
-                If (_fuelEventTypeID Is Nothing AndAlso value IsNot Nothing) OrElse _fuelEventTypeID <> value Then
+                ' A lifted <> with a Nothing operand is not True, so changes to or from Nothing
+                ' need their own tests before the comparison.
+                If (_fuelEventTypeID Is Nothing AndAlso value IsNot Nothing) OrElse (value Is Nothing AndAlso _fuelEventTypeID IsNot Nothing) OrElse _fuelEventTypeID <> value Then
                     _fuelEventTypeID = value
                     OnPropertyChanged("FuelEventTypeID")
+                    _items = Nothing
                 End If
             End Set
         End Property
