@@ -7,7 +7,7 @@ Namespace FuelManagement
     ''' <summary>
     ''' Record of one fuel event on a device: what changed, where, when and by whom, with the new
     ''' and previous values. Setters raise OnPropertyChanged only when the stored value actually
-    ''' changes, and every setter except TransactionFuelEventID also drops the cached Items
+    ''' changes, and every setter also drops the cached Items
     ''' dictionary.
     ''' </summary>
     <Serializable()> _
@@ -58,9 +58,10 @@ Namespace FuelManagement
             End Get
             Set(ByVal value As System.Nullable(Of Int64))
                 If (Not _transactionFuelEventID.HasValue AndAlso value.HasValue) OrElse _
-                   (_transactionFuelEventID.HasValue AndAlso _transactionFuelEventID.Value <> value) Then
+                   (_transactionFuelEventID.HasValue AndAlso (Not value.HasValue OrElse _transactionFuelEventID.Value <> value.Value)) Then
                     _transactionFuelEventID = value
                     OnPropertyChanged("TransactionFuelEventID")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -706,9 +707,10 @@ Namespace FuelManagement
             End Get
             Set(ByVal value As System.Nullable(Of Int64))
                 If (Not _entityTankID.HasValue AndAlso value.HasValue) OrElse _
-                   (_entityTankID.HasValue AndAlso _entityTankID.Value <> value) Then
+                   (_entityTankID.HasValue AndAlso (Not value.HasValue OrElse _entityTankID.Value <> value.Value)) Then
                     _entityTankID = value
                     OnPropertyChanged("EntityTankID")
+                    _items = Nothing
                 End If
             End Set
         End Property
