@@ -54,10 +54,11 @@ Namespace FuelManagement
             End Get
             Set(ByVal value As Nullable(Of Int64))
                 ' Raises the event when an ID is first assigned, or when it changes from one ID to
-                ' another.
-                If (Not _transactionFuelEventID.HasValue AndAlso value.HasValue) OrElse (_transactionFuelEventID.HasValue AndAlso _transactionFuelEventID <> value) Then
+                ' another, or when it is cleared.
+                If (Not _transactionFuelEventID.HasValue AndAlso value.HasValue) OrElse (_transactionFuelEventID.HasValue AndAlso (Not value.HasValue OrElse _transactionFuelEventID.Value <> value.Value)) Then
                     _transactionFuelEventID = value
                     OnPropertyChanged("TransactionFuelEventID")
+                    _items = Nothing
                 End If
             End Set
         End Property
