@@ -129,11 +129,12 @@ Namespace FuelManagement
                 Return _transactionFuelSummaryID
             End Get
             Set(ByVal value As Long?)
-                ' A lifted <> with a Nothing operand is not True, so the change from Nothing to a
-                ' value is tested on its own first.
-                If (_transactionFuelSummaryID Is Nothing AndAlso value IsNot Nothing) OrElse _transactionFuelSummaryID <> value Then
+                ' A lifted <> with a Nothing operand is not True, so changes to or from Nothing are
+                ' tested on their own first.
+                If (_transactionFuelSummaryID Is Nothing AndAlso value IsNot Nothing) OrElse (value Is Nothing AndAlso _transactionFuelSummaryID IsNot Nothing) OrElse _transactionFuelSummaryID <> value Then
                     _transactionFuelSummaryID = value
                     OnPropertyChanged("TransactionFuelSummaryID")
+                    _items = Nothing
                 End If
             End Set
         End Property
