@@ -873,8 +873,8 @@ Public Class FulfillmentOrderDetail
             ' The instance is created on the first read and reused afterwards. Its properties have
             ' public setters, so a change made through Empty is seen by every later caller.
             If _empty Is Nothing Then
-                _empty = New FulfillmentOrderDetail()
-                With _empty
+                Dim newEmpty As New FulfillmentOrderDetail()
+                With newEmpty
                     ' The sentinels are MinValue for numbers and ids, String.Empty for text,
                     ' MxConstants.DATETIME_NULL for dates, and Nothing for the generated order
                     ' ids. Text here is String.Empty, as in the dictionary constructor, not the
@@ -919,6 +919,7 @@ Public Class FulfillmentOrderDetail
                     .TotalBackorderQty = Double.MinValue
                     .TotalAvailableQty = Double.MinValue
                 End With
+                System.Threading.Interlocked.CompareExchange(_empty, newEmpty, Nothing)
             End If
             Return _empty
         End Get
