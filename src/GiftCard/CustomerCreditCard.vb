@@ -172,6 +172,7 @@ Namespace GiftCard
                 If (Not _customerCreditCardId.HasValue AndAlso value.HasValue) OrElse (_customerCreditCardId.HasValue AndAlso Not value.HasValue) OrElse (_customerCreditCardId.HasValue AndAlso Not _customerCreditCardId.Value = value) Then
                     _customerCreditCardId = value
                     OnPropertyChanged("CustomerCreditCardId")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -183,6 +184,7 @@ Namespace GiftCard
                 If (Not _entityId.HasValue AndAlso value.HasValue) OrElse (_entityId.HasValue AndAlso Not value.HasValue) OrElse (_entityId.HasValue AndAlso Not _entityId.Value = value) Then
                     _entityId = value
                     OnPropertyChanged("EntityId")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -221,6 +223,7 @@ Namespace GiftCard
                 If (Not _trans.HasValue AndAlso value.HasValue) OrElse (_trans.HasValue AndAlso Not value.HasValue) OrElse (_trans.HasValue AndAlso Not _trans.Value = value) Then
                     _trans = value
                     OnPropertyChanged("Trans")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -232,6 +235,7 @@ Namespace GiftCard
                 If (Not _cardType.HasValue AndAlso value.HasValue) OrElse (_cardType.HasValue AndAlso Not value.HasValue) OrElse (_cardType.HasValue AndAlso Not _cardType.Value = value) Then
                     _cardType = value
                     OnPropertyChanged("CardType")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -318,6 +322,7 @@ Namespace GiftCard
                 If (Not _amount.HasValue AndAlso value.HasValue) OrElse (_amount.HasValue AndAlso Not value.HasValue) OrElse (_amount.HasValue AndAlso _amount.Value <> value) Then
                     _amount = value
                     OnPropertyChanged("Amount")
+                    _items = Nothing
                 End If
             End Set
         End Property
