@@ -226,9 +226,11 @@ Namespace GiftCard
         Set(ByVal value As System.Nullable(Of Integer))
             If _customerGiftCardId.HasValue = False AndAlso value.HasValue = True OrElse _
                  _customerGiftCardId.HasValue = True AndAlso value.HasValue = True AndAlso _
-                     _customerGiftCardId.Value <> value.Value Then
+                     _customerGiftCardId.Value <> value.Value OrElse _
+                 _customerGiftCardId.HasValue = True AndAlso value.HasValue = False Then
                 _customerGiftCardId = value
                 OnPropertyChanged("CustomerGiftCardId")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -239,9 +241,11 @@ Namespace GiftCard
         Set(ByVal value As System.Nullable(Of Long))
             If _entityId.HasValue = False AndAlso value.HasValue = True OrElse _
                  _entityId.HasValue = True AndAlso value.HasValue = True AndAlso _
-                     _entityId.Value <> value.Value Then
+                     _entityId.Value <> value.Value OrElse _
+                 _entityId.HasValue = True AndAlso value.HasValue = False Then
                 _entityId = value
                 OnPropertyChanged("EntityId")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -297,9 +301,11 @@ Namespace GiftCard
         Set(ByVal value As System.Nullable(Of Integer))
             If _transactionID.HasValue = False AndAlso value.HasValue = True OrElse _
                  _transactionID.HasValue = True AndAlso value.HasValue = True AndAlso _
-                     _transactionID.Value <> value.Value Then
+                     _transactionID.Value <> value.Value OrElse _
+                 _transactionID.HasValue = True AndAlso value.HasValue = False Then
                 _transactionID = value
                 OnPropertyChanged("TransactionID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -355,9 +361,11 @@ Namespace GiftCard
         Set(ByVal value As System.Nullable(Of Decimal))
             If _approvedAmount.HasValue = False AndAlso value.HasValue = True OrElse _
                  _approvedAmount.HasValue = True AndAlso value.HasValue = True AndAlso _
-                     _approvedAmount.Value <> value.Value Then
+                     _approvedAmount.Value <> value.Value OrElse _
+                 _approvedAmount.HasValue = True AndAlso value.HasValue = False Then
                 _approvedAmount = value
                 OnPropertyChanged("ApprovedAmount")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -368,9 +376,11 @@ Namespace GiftCard
         Set(ByVal value As System.Nullable(Of Short))
             If _sortGroup.HasValue = False AndAlso value.HasValue = True OrElse _
                  _sortGroup.HasValue = True AndAlso value.HasValue = True AndAlso _
-                     _sortGroup.Value <> value.Value Then
+                     _sortGroup.Value <> value.Value OrElse _
+                 _sortGroup.HasValue = True AndAlso value.HasValue = False Then
                 _sortGroup = value
                 OnPropertyChanged("SortGroup")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -396,9 +406,11 @@ Namespace GiftCard
         Set(ByVal value As System.Nullable(Of Short))
             If _sortOrder.HasValue = False AndAlso value.HasValue = True OrElse _
                  _sortOrder.HasValue = True AndAlso value.HasValue = True AndAlso _
-                     _sortOrder.Value <> value.Value Then
+                     _sortOrder.Value <> value.Value OrElse _
+                 _sortOrder.HasValue = True AndAlso value.HasValue = False Then
                 _sortOrder = value
                 OnPropertyChanged("SortOrder")
+                _items = Nothing
             End If
         End Set
     End Property
