@@ -155,6 +155,7 @@ Namespace GiftCard
                 If (Not _giftCardID.HasValue AndAlso value.HasValue) OrElse (_giftCardID.HasValue AndAlso Not value.HasValue) OrElse _giftCardID <> value Then
                     _giftCardID = value
                     OnPropertyChanged("GiftCardID")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -257,6 +258,7 @@ Namespace GiftCard
                 If (Not _customerInformationID.HasValue AndAlso value.HasValue) OrElse (_customerInformationID.HasValue AndAlso Not value.HasValue) OrElse _customerInformationID <> value Then
                     _customerInformationID = value
                     OnPropertyChanged("CustomerInformationID")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -326,6 +328,7 @@ Namespace GiftCard
                 If (Not _dateRedeemed.HasValue AndAlso value.HasValue) OrElse (_dateRedeemed.HasValue AndAlso Not value.HasValue) OrElse _dateRedeemed <> value Then
                     _dateRedeemed = value
                     OnPropertyChanged("DateRedeemed")
+                    _items = Nothing
                 End If
             End Set
         End Property
