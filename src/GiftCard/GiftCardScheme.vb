@@ -25,11 +25,12 @@ Public Class GiftCardScheme
             Return _giftCardSchemeID
         End Get
         Set(ByVal Value As System.Nullable(Of Integer))
-            ' Assigns and notifies when a value arrives where there was none, or when old and new
-            ' both hold values that differ.
-            If Not _giftCardSchemeID.HasValue AndAlso Value.HasValue OrElse _giftCardSchemeID.HasValue AndAlso _giftCardSchemeID <> Value Then
+            ' Assigns and notifies when a value arrives where there was none, or when the old value
+            ' differs from the new one or is cleared to Nothing.
+            If Not _giftCardSchemeID.HasValue AndAlso Value.HasValue OrElse _giftCardSchemeID.HasValue AndAlso Not _giftCardSchemeID.Equals(Value) Then
                 _giftCardSchemeID = Value
                 OnPropertyChanged("GiftCardSchemeID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -39,9 +40,10 @@ Public Class GiftCardScheme
             Return _brandID
         End Get
         Set(ByVal Value As System.Nullable(Of Integer))
-            If Not _brandID.HasValue AndAlso Value.HasValue OrElse _brandID.HasValue AndAlso _brandID <> Value Then
+            If Not _brandID.HasValue AndAlso Value.HasValue OrElse _brandID.HasValue AndAlso Not _brandID.Equals(Value) Then
                 _brandID = Value
                 OnPropertyChanged("BrandID")
+                _items = Nothing
             End If
         End Set
     End Property
