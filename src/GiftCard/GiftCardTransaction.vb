@@ -172,9 +172,11 @@ Public Class GiftCardTransaction
         Set(ByVal value As System.Nullable(Of Integer))
             If _giftCardTransactionID.HasValue = False AndAlso value.HasValue = True OrElse _
                  _giftCardTransactionID.HasValue = True AndAlso value.HasValue = True AndAlso _
-                     _giftCardTransactionID.Value <> value.Value Then
+                     _giftCardTransactionID.Value <> value.Value OrElse _
+                 _giftCardTransactionID.HasValue = True AndAlso value.HasValue = False Then
                 _giftCardTransactionID = value
                 OnPropertyChanged("GiftCardTransactionID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -254,9 +256,11 @@ Public Class GiftCardTransaction
         Set(ByVal value As System.Nullable(Of Long))
             If _customerInformationID.HasValue = False AndAlso value.HasValue = True OrElse _
                  _customerInformationID.HasValue = True AndAlso value.HasValue = True AndAlso _
-                     _customerInformationID.Value <> value.Value Then
+                     _customerInformationID.Value <> value.Value OrElse _
+                 _customerInformationID.HasValue = True AndAlso value.HasValue = False Then
                 _customerInformationID = value
                 OnPropertyChanged("CustomerInformationID")
+                _items = Nothing
             End If
         End Set
     End Property
