@@ -141,6 +141,7 @@ Public Class GoldCardOrderLineItem
             If (Not _customerInformationID.HasValue AndAlso value.HasValue) OrElse (_customerInformationID.HasValue AndAlso Not _customerInformationID.Value.Equals(value)) Then
                 _customerInformationID = value
                 OnPropertyChanged("CustomerInformationID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -198,6 +199,7 @@ Public Class GoldCardOrderLineItem
             If (Not _dateActivated.HasValue AndAlso value.HasValue) OrElse (_dateActivated.HasValue AndAlso Not _dateActivated.Value.Equals(value)) Then
                 _dateActivated = value
                 OnPropertyChanged("DateActivated")
+                _items = Nothing
             End If
         End Set
     End Property
