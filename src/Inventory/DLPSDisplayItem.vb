@@ -57,6 +57,7 @@ Namespace Inventory
                 If (Not _id.HasValue AndAlso value.HasValue) OrElse (_id.HasValue AndAlso Not _id.Value.Equals(value)) Then
                     _id = value
                     OnPropertyChanged("Id")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -235,6 +236,7 @@ Namespace Inventory
                 If (Not _timeOnDisplay.HasValue AndAlso value.HasValue) OrElse (_timeOnDisplay.HasValue AndAlso Not _timeOnDisplay.Value.Equals(value)) Then
                     _timeOnDisplay = value
                     OnPropertyChanged("TimeOnDisplay")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -247,6 +249,7 @@ Namespace Inventory
                 If (Not _timeOffDisplay.HasValue AndAlso value.HasValue) OrElse (_timeOffDisplay.HasValue AndAlso Not _timeOffDisplay.Value.Equals(value)) Then
                     _timeOffDisplay = value
                     OnPropertyChanged("TimeOffDisplay")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -272,6 +275,7 @@ Namespace Inventory
                 If (Not _salesItemId.HasValue AndAlso value.HasValue) OrElse (_salesItemId.HasValue AndAlso Not _salesItemId.Value.Equals(value)) Then
                     _salesItemId = value
                     OnPropertyChanged("SalesItemId")
+                    _items = Nothing
                 End If
             End Set
         End Property
