@@ -127,6 +127,9 @@ Public Class InventoryItemPanCount
             _salesItemId.HasValue AndAlso Not _salesItemId.Value.Equals(value) Then
                 _salesItemId = value
                 OnPropertyChanged("SalesItemId")
+                'Manually added code to enable the rule engine to work
+                'appropriately when the object actually changes
+                _items = Nothing
             End If
         End Set
     End Property
