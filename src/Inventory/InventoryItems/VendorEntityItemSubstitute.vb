@@ -48,11 +48,11 @@ Namespace Inventory.InventoryItems
                 ' When both the stored and new values are Nothing, nothing is assigned and no
                 ' change is raised.
                 If _vendorEntityItemSubstituteID.HasValue OrElse Value.HasValue Then
-                    ' AndAlso binds tighter than OrElse here. An equal non-null value raises no
-                    ' change event.
-                    If Not _vendorEntityItemSubstituteID.HasValue OrElse Value.HasValue AndAlso _vendorEntityItemSubstituteID.Value <> Value.GetValueOrDefault() Then
+                    ' An equal non-null value raises no change event.
+                    If Not _vendorEntityItemSubstituteID.HasValue OrElse Not Value.HasValue OrElse _vendorEntityItemSubstituteID.Value <> Value.GetValueOrDefault() Then
                         _vendorEntityItemSubstituteID = Value
                         OnPropertyChanged("VendorEntityItemSubstituteID")
+                        _items = Nothing
                     End If
                 End If
             End Set
@@ -64,9 +64,10 @@ Namespace Inventory.InventoryItems
             End Get
             Set(ByVal Value As Nullable(Of Long))
                 If _vendorID.HasValue OrElse Value.HasValue Then
-                    If Not _vendorID.HasValue OrElse Value.HasValue AndAlso _vendorID.Value <> Value.GetValueOrDefault() Then
+                    If Not _vendorID.HasValue OrElse Not Value.HasValue OrElse _vendorID.Value <> Value.GetValueOrDefault() Then
                         _vendorID = Value
                         OnPropertyChanged("VendorID")
+                        _items = Nothing
                     End If
                 End If
             End Set
@@ -78,9 +79,10 @@ Namespace Inventory.InventoryItems
             End Get
             Set(ByVal Value As Nullable(Of Long))
                 If _entityID.HasValue OrElse Value.HasValue Then
-                    If Not _entityID.HasValue OrElse Value.HasValue AndAlso _entityID.Value <> Value.GetValueOrDefault() Then
+                    If Not _entityID.HasValue OrElse Not Value.HasValue OrElse _entityID.Value <> Value.GetValueOrDefault() Then
                         _entityID = Value
                         OnPropertyChanged("EntityID")
+                        _items = Nothing
                     End If
                 End If
             End Set
@@ -92,9 +94,10 @@ Namespace Inventory.InventoryItems
             End Get
             Set(ByVal Value As Nullable(Of Long))
                 If _itemID.HasValue OrElse Value.HasValue Then
-                    If Not _itemID.HasValue OrElse Value.HasValue AndAlso _itemID.Value <> Value.GetValueOrDefault() Then
+                    If Not _itemID.HasValue OrElse Not Value.HasValue OrElse _itemID.Value <> Value.GetValueOrDefault() Then
                         _itemID = Value
                         OnPropertyChanged("ItemID")
+                        _items = Nothing
                     End If
                 End If
             End Set
@@ -106,9 +109,10 @@ Namespace Inventory.InventoryItems
             End Get
             Set(ByVal Value As Nullable(Of Long))
                 If _substituteItemID.HasValue OrElse Value.HasValue Then
-                    If Not _substituteItemID.HasValue OrElse Value.HasValue AndAlso _substituteItemID.Value <> Value.GetValueOrDefault() Then
+                    If Not _substituteItemID.HasValue OrElse Not Value.HasValue OrElse _substituteItemID.Value <> Value.GetValueOrDefault() Then
                         _substituteItemID = Value
                         OnPropertyChanged("SubstituteItemID")
+                        _items = Nothing
                     End If
                 End If
             End Set
