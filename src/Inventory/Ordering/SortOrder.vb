@@ -55,9 +55,9 @@ Namespace Inventory.Ordering
                 Return CType(_columnNameId, SortOrderList.SortColumn)
             End Get
             Set(ByVal value As SortOrderList.SortColumn)
-                ' Shares its backing field with ColumnNameId. This setter raises no
-                ' PropertyChanged and leaves any cached Items holding the earlier ColumnNameId.
-                _columnNameId = CInt(value)
+                ' Shares its backing field with ColumnNameId and goes through that setter, so
+                ' PropertyChanged is raised and any cached Items are cleared.
+                ColumnNameId = CInt(value)
             End Set
         End Property
 
@@ -222,8 +222,8 @@ Namespace Inventory.Ordering
 #Region "Items"
 
         ''' <summary>
-        ''' Cleared by the Id, ColumnNameId, SortAsc and Sequence setters, but not by the ColumnName
-        ''' setter.
+        ''' Cleared by the Id, ColumnNameId, SortAsc and Sequence setters, and by the ColumnName
+        ''' setter through ColumnNameId.
         ''' </summary>
         Private _items As Dictionary(Of String, Object)
         <XmlIgnore()>
