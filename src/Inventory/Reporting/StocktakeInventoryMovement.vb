@@ -690,12 +690,12 @@ Public Class StocktakeInventoryMovement
     End Property
 
     ''' <summary>
-    ''' Product of SoldValue and UnitCost. Both are Decimal, so no rounding occurs beyond Decimal
-    ''' precision.
+    ''' Product of Sold and UnitCost. Sold is converted to Decimal first, so the product is
+    ''' computed in Decimal.
     ''' </summary>
     Public ReadOnly Property ActualCost() As Decimal
         Get
-            Return SoldValue * UnitCost
+            Return CDec(Sold) * UnitCost
         End Get
     End Property
 
