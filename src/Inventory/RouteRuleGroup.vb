@@ -48,12 +48,12 @@ Public Class RouteRuleGroup
             Not value Is Nothing AndAlso Not _routes.Equals(value) _
             OrElse value Is Nothing AndAlso Not _routes Is Nothing Then
                 _routes = value
-                ' Only replacing the list raises the event and resets _items. Adding to or
-                ' removing from the same list does neither.
-                Me.OnPropertyChanged("Routes")
                 'Manually added code to enable the rule engine to work
                 'appropriately when the object actually changes
                 _items = Nothing
+                ' Only replacing the list raises the event and resets _items. Adding to or
+                ' removing from the same list does neither.
+                Me.OnPropertyChanged("Routes")
             End If
         End Set
     End Property
