@@ -142,9 +142,8 @@ Partial Public Class InventoryAdjustmentImport
     Public Overrides ReadOnly Property Items() As Dictionary(Of String, Object)
         Get
             ' Built on first read and held until a setter resets it. The same dictionary is
-            ' returned each time, so a caller's changes to it last until then. The EntityId,
-            ' AdjustmentProcessingType and ReasonTypeId setters never reset it, so once it is
-            ' built those three entries keep the values they had at that moment.
+            ' returned each time, so a caller's changes to it last until then. Every property
+            ' setter resets it when its value changes.
             If (Me._items Is Nothing) Then
                 Me._items = New Dictionary(Of String, Object)
                 Me._items.Add("StoreNumber", Me._storeNumber)
@@ -411,10 +410,10 @@ Partial Public Class InventoryAdjustmentImport
                         AndAlso value.HasValue)  _
                         OrElse (Me._entityId.HasValue  _
                         AndAlso Not Me._entityId.Value.Equals(CType(value,Object)))) Then
-                ' Unlike the reference-type setters, this one leaves the Items snapshot in
-                ' place.
+                ' Like the reference-type setters, this one resets the Items snapshot.
                 Me._entityId = value
                 Me.OnPropertyChanged("EntityId")
+                Me._items = nothing
             End If
         End Set
     End Property
@@ -425,13 +424,14 @@ Partial Public Class InventoryAdjustmentImport
         End Get
         Set
             ' Validate uses this value to choose between the sales-item and item checks. It
-            ' follows the same change rule as EntityId, and Items is left as built.
+            ' follows the same change rule as EntityId, and Items is reset as well.
             If ((Not (Me._adjustmentProcessingType.HasValue) _
                         AndAlso value.HasValue)  _
                         OrElse (Me._adjustmentProcessingType.HasValue  _
                         AndAlso Not Me._adjustmentProcessingType.Value.Equals(CType(value,Object)))) Then
                 Me._adjustmentProcessingType = value
                 Me.OnPropertyChanged("AdjustmentProcessingType")
+                Me._items = nothing
             End If
         End Set
     End Property
@@ -441,7 +441,7 @@ Partial Public Class InventoryAdjustmentImport
             Return Me._reasonTypeId
         End Get
         Set
-            ' Same change rule as EntityId, and the snapshot is not reset. Validate does not
+            ' Same change rule as EntityId, and the snapshot is reset. Validate does not
             ' read this value.
             If ((Not (Me._reasonTypeId.HasValue) _
                         AndAlso value.HasValue)  _
@@ -449,6 +449,7 @@ Partial Public Class InventoryAdjustmentImport
                         AndAlso Not Me._reasonTypeId.Value.Equals(CType(value,Object)))) Then
                 Me._reasonTypeId = value
                 Me.OnPropertyChanged("ReasonTypeId")
+                Me._items = nothing
             End If
         End Set
     End Property
