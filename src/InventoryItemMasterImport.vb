@@ -458,7 +458,7 @@ Public Class InventoryItemMasterImport
       End If
     End If
 
-    If Me.LinkedToSalesItem AndAlso Me.Status = "N" Then
+    If Me.LinkedToSalesItem AndAlso (Me.Status = "I" OrElse Me.Status = "0" OrElse Me.Status = "Inactive") Then
       _isValid = False
       _validationErrors.Add(New MxEvent(MxEvent.EventType.Error, String.Format("Import Record #{0}, Item Code '{1}': Can not set the item's status to Inactiv. It's linked to other salesitem, bom or recipe.", Me.RecordNumber, Me.ItemCode, Me.Brand)))
     End If
@@ -1534,6 +1534,7 @@ Public Class InventoryItemMasterImport
       Else
         _groupID = Value
         OnPropertyChanged("GroupID")
+        _items = Nothing
       End If
     End Set
   End Property
@@ -1549,6 +1550,7 @@ Public Class InventoryItemMasterImport
       Else
         _subGroupID = Value
         OnPropertyChanged("SubGroupID")
+        _items = Nothing
       End If
     End Set
   End Property
@@ -1564,6 +1566,7 @@ Public Class InventoryItemMasterImport
       Else
         _itemClassID = Value
         OnPropertyChanged("ItemClassID")
+        _items = Nothing
       End If
     End Set
   End Property
@@ -1579,6 +1582,7 @@ Public Class InventoryItemMasterImport
       Else
         _orderClassID = Value
         OnPropertyChanged("OrderClassID")
+        _items = Nothing
       End If
     End Set
   End Property
@@ -1594,6 +1598,7 @@ Public Class InventoryItemMasterImport
       Else
         _orderCategoryID = Value
         OnPropertyChanged("OrderCategoryID")
+        _items = Nothing
       End If
     End Set
   End Property
@@ -1609,6 +1614,7 @@ Public Class InventoryItemMasterImport
       Else
         _salesCategoryID = Value
         OnPropertyChanged("SalesCategoryID")
+        _items = Nothing
       End If
     End Set
   End Property
@@ -1624,6 +1630,7 @@ Public Class InventoryItemMasterImport
       Else
         _royaltyGroupID = Value
         OnPropertyChanged("RoyaltyGroupID")
+        _items = Nothing
       End If
     End Set
   End Property
@@ -1639,6 +1646,7 @@ Public Class InventoryItemMasterImport
       Else
         _stockTakeGroupID = Value
         OnPropertyChanged("StockTakeGroupID")
+        _items = Nothing
       End If
     End Set
   End Property
@@ -1654,6 +1662,7 @@ Public Class InventoryItemMasterImport
       Else
         _vendorID = Value
         OnPropertyChanged("VendorID")
+        _items = Nothing
       End If
     End Set
   End Property
@@ -1669,6 +1678,7 @@ Public Class InventoryItemMasterImport
       Else
         _reportingUnitID = Value
         OnPropertyChanged("ReportingUnitID")
+        _items = Nothing
       End If
     End Set
   End Property
@@ -1684,6 +1694,7 @@ Public Class InventoryItemMasterImport
       Else
         _brandID = Value
         OnPropertyChanged("BrandID")
+        _items = Nothing
       End If
     End Set
   End Property
@@ -1815,6 +1826,7 @@ Public Class InventoryItemMasterImport
       Else
         _itemID = Value
         OnPropertyChanged("ItemID")
+        _items = Nothing
       End If
     End Set
   End Property
@@ -2563,6 +2575,7 @@ Public Class InventoryItemMasterImport
     Me.LowVariance = source.LowVariance
     Me.HighVariance = source.HighVariance
     Me.UpdateEntityItemStatus = source.UpdateEntityItemStatus
+    Me.UpdateEntityItemWaste = source.UpdateEntityItemWaste
     Me.UpdateEntityItemPerformStockTake = source.UpdateEntityItemPerformStockTake
     Me.UpdateEntityItemPerformStockTakeExcludeCountType = source.UpdateEntityItemPerformStockTakeExcludeCountType
     Me.UpdateMissingReportingUnitToInventoryUnit = source.UpdateMissingReportingUnitToInventoryUnit
