@@ -18,6 +18,7 @@ Public Class ItemTransferImport
     Private _validationErrors As New MxEventList
     Private _validator As IValidator
     Private _hasBeenValidated As Boolean = False
+    Private _businessDayShifted As Boolean = False
 
     ''' <summary>
     ''' Excluded from XML serialization because the value is computed on read and never stored.
@@ -143,16 +144,17 @@ Public Class ItemTransferImport
             _validationErrors.Add(New MxEvent(MxEvent.EventType.Error, String.Format("Import Record #{0}: Missing Transfer Store", RecordNumber)))
         End If
 
-        ' Only Date.MinValue counts as missing. Any other date, including the sentinel the
-        ' loaders use as their default, goes on to the 12-hour shift.
+        ' Only Date.MinValue, which is also the loaders' default, counts as missing.
+        ' Any other date goes on to the 12-hour shift, applied once per stored date.
         If BusinessDay = Date.MinValue Then
             _isValid = False
             _validationErrors.Add(New MxEvent(MxEvent.EventType.Error, String.Format("Import Record #{0}: Missing Transfer Business Day", RecordNumber)))
-        Else
+        ElseIf Not _businessDayShifted Then
             'Real issue is that the date is passed with the time of 12:00 und UTC (noon UTC) 
             'A business day started on day 2 @ 09:00 Local time ends on Day 3 @ 3:00 AM local time i.e. business day 2 ends on Day 3.
             'Passing a business @ noon UTC should always ensure that it is put in the correct business day 
             BusinessDay = BusinessDay.AddHours(12)
+            _businessDayShifted = True
         End If
 
         'External Validation
@@ -272,6 +274,7 @@ Public Class ItemTransferImport
         EntityID = source.EntityID
         StoreNumber = source.StoreNumber
         BusinessDay = source.BusinessDay
+        _businessDayShifted = source._businessDayShifted
         TransferEntityID = source.TransferEntityID
         TransferStore = source.TransferStore
         Action = source.Action
@@ -364,6 +367,7 @@ Public Class ItemTransferImport
         Set(ByVal value As Date)
             If _businessDay <> value Then
                 _businessDay = value
+                _businessDayShifted = False
                 OnPropertyChanged("BusinessDay")
             End If
             'reset item dictionary
