@@ -272,6 +272,8 @@ Public Class TimePunchValidator
         _scheduleInfo = scheduleInfo
         _labourVersion = labourVersion
 
+        NewExtended(ruleset, scheduleInfo)
+
     End Sub
 
     ''' <summary>
