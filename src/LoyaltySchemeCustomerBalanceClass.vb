@@ -111,6 +111,7 @@ Public Class LoyaltySchemeCustomerBalanceClass
                _newLoyaltySchemeBalanceID.HasValue = True AndAlso _newLoyaltySchemeBalanceID.Value.Equals(value) = False Then
                 _newLoyaltySchemeBalanceID = value
                 OnPropertyChanged("NewLoyaltySchemeBalanceID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -208,6 +209,7 @@ Public Class LoyaltySchemeCustomerBalanceClass
                _transactionSummaryID.HasValue = True AndAlso _transactionSummaryID.Value.Equals(value) = False Then
                 _transactionSummaryID = value
                 OnPropertyChanged("TransactionSummaryID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -274,6 +276,7 @@ Public Class LoyaltySchemeCustomerBalanceClass
                _posTransactionID.HasValue = True AndAlso _posTransactionID.Value.Equals(value) = False Then
                 _posTransactionID = value
                 OnPropertyChanged("PosTransactionID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -286,6 +289,7 @@ Public Class LoyaltySchemeCustomerBalanceClass
                 _entityID.HasValue = True AndAlso _entityID.Value.Equals(value) = False Then
                 _entityID = value
                 OnPropertyChanged("EntityID")
+                _items = Nothing
             End If
         End Set
     End Property
