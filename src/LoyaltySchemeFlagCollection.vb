@@ -27,6 +27,7 @@ Public Class LoyaltySchemeFlagCollection
 	''' <param name="closeAfterRead"></param>
 	Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
 
+		Try
 		While reader.Read()
 			' Each row is read without closing the reader so the loop can continue. Add throws
 			' ArgumentException for a repeated flag ID, including rows that fall back to
@@ -34,12 +35,14 @@ Public Class LoyaltySchemeFlagCollection
 			Me.Add(New LoyaltySchemeFlag(reader, False))
 		End While
 
+		Finally
 		' Closed only when closeAfterRead is True. Otherwise the caller still owns the reader.
 		If Not reader.IsClosed Then
 			If closeAfterRead Then
 				reader.Close()
 			End If
 		End If
+		End Try
 
 	End Sub
 
