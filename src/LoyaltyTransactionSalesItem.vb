@@ -216,13 +216,14 @@ Public Class LoyaltyTransactionSalesItem
     Public Shared ReadOnly Property [Empty]() As LoyaltyTransactionSalesItem
         Get
             If _empty Is Nothing Then
-                _empty = New LoyaltyTransactionSalesItem
-                _empty.TransactionSalesItemID = Long.MinValue
-                _empty.SalesItemID = Long.MinValue
-                _empty.EntityID = Long.MinValue
-                _empty.Sales_Incl_GST = Decimal.MinValue
-                _empty.Sales_Excl_GST = Decimal.MinValue
-                _empty.Description = String.Empty
+                Dim item As New LoyaltyTransactionSalesItem
+                item.TransactionSalesItemID = Long.MinValue
+                item.SalesItemID = Long.MinValue
+                item.EntityID = Long.MinValue
+                item.Sales_Incl_GST = Decimal.MinValue
+                item.Sales_Excl_GST = Decimal.MinValue
+                item.Description = String.Empty
+                _empty = item
             End If
             Return _empty
         End Get
