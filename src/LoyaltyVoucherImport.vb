@@ -353,6 +353,7 @@ Imports Brinofen.Common.Domain
 
             Me._customerInformationID = value
             OnPropertyChanged("CustomerInformationID")
+            _items = Nothing
 
         End Set
     End Property
@@ -370,6 +371,7 @@ Imports Brinofen.Common.Domain
 
             Me._loyaltySchemeID = value
             OnPropertyChanged("LoyaltySchemeID")
+            _items = Nothing
 
         End Set
     End Property
@@ -448,7 +450,7 @@ Imports Brinofen.Common.Domain
     End Sub
 
     ''' <summary>
-    ''' Cached snapshot. The setters for the five imported fields set it to Nothing so it is
+    ''' Cached snapshot. The property setters set it to Nothing so it is
     ''' rebuilt on the next read.
     ''' </summary>
     Private _items As Dictionary(Of String, Object)
