@@ -68,11 +68,10 @@ Public Class MenuSection
 	'''  <see cref="MenuCustomSectionID"/>.
 	''' </remarks>
 	Public Overrides Function Equals(ByVal obj As Object) As Boolean
-		' throw InvalidCastException if obj is not MenuSection
+		' return False if obj is not MenuSection
 		If (TypeOf (obj) IsNot MenuSection) Then
-			' Nothing also fails the TypeOf test, so Equals(Nothing) throws instead of
-			' returning False.
-			Throw New InvalidCastException("The 'obj' argument is not a MenuSection object.")
+			' Nothing also fails the TypeOf test, so Equals(Nothing) returns False.
+			Return False
 		End If
 
 		' Only the id is compared. Sections with different names but the same id are equal,
