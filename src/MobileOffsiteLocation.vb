@@ -167,8 +167,8 @@ Public Class MobileOffsiteLocation
                     OrElse (CObj(value) Is Nothing AndAlso Not CObj(_id) Is Nothing)) Then
                 ' The field is written before OnPropertyChanged, so handlers read the new value.
                 _id = value
-                OnPropertyChanged("Id")
                 _items = Nothing
+                OnPropertyChanged("Id")
             End If
         End Set
     End Property
@@ -183,8 +183,8 @@ Public Class MobileOffsiteLocation
             If ((CObj(_entityId) Is Nothing And Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _entityId.Equals(value)) _
                     OrElse (CObj(value) Is Nothing AndAlso Not CObj(_entityId) Is Nothing)) Then
                 _entityId = value
-                OnPropertyChanged("EntityId")
                 _items = Nothing
+                OnPropertyChanged("EntityId")
             End If
         End Set
     End Property
@@ -202,8 +202,8 @@ Public Class MobileOffsiteLocation
             If ((_storeName Is Nothing And Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _storeName.Equals(value)) _
                     OrElse (value Is Nothing AndAlso Not _storeName Is Nothing)) Then
                 _storeName = value
-                OnPropertyChanged("StoreName")
                 _items = Nothing
+                OnPropertyChanged("StoreName")
             End If
         End Set
     End Property
@@ -218,8 +218,8 @@ Public Class MobileOffsiteLocation
             If ((_locationName Is Nothing And Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _locationName.Equals(value)) _
                     OrElse (value Is Nothing AndAlso Not _locationName Is Nothing)) Then
                 _locationName = value
-                OnPropertyChanged("LocationName")
                 _items = Nothing
+                OnPropertyChanged("LocationName")
             End If
         End Set
     End Property
@@ -234,8 +234,8 @@ Public Class MobileOffsiteLocation
             If ((_address1 Is Nothing And Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _address1.Equals(value)) _
                     OrElse (value Is Nothing AndAlso Not _address1 Is Nothing)) Then
                 _address1 = value
-                OnPropertyChanged("Address1")
                 _items = Nothing
+                OnPropertyChanged("Address1")
             End If
         End Set
     End Property
@@ -250,8 +250,8 @@ Public Class MobileOffsiteLocation
             If ((_address2 Is Nothing And Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _address2.Equals(value)) _
                     OrElse (value Is Nothing AndAlso Not _address2 Is Nothing)) Then
                 _address2 = value
-                OnPropertyChanged("Address2")
                 _items = Nothing
+                OnPropertyChanged("Address2")
             End If
         End Set
     End Property
@@ -266,8 +266,8 @@ Public Class MobileOffsiteLocation
             If ((_address3 Is Nothing And Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _address3.Equals(value)) _
                     OrElse (value Is Nothing AndAlso Not _address3 Is Nothing)) Then
                 _address3 = value
-                OnPropertyChanged("Address3")
                 _items = Nothing
+                OnPropertyChanged("Address3")
             End If
         End Set
     End Property
@@ -282,8 +282,8 @@ Public Class MobileOffsiteLocation
             If ((_city Is Nothing And Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _city.Equals(value)) _
                     OrElse (value Is Nothing AndAlso Not _city Is Nothing)) Then
                 _city = value
-                OnPropertyChanged("City")
                 _items = Nothing
+                OnPropertyChanged("City")
             End If
         End Set
     End Property
@@ -298,8 +298,8 @@ Public Class MobileOffsiteLocation
             If ((_county Is Nothing And Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _county.Equals(value)) _
                     OrElse (value Is Nothing AndAlso Not _county Is Nothing)) Then
                 _county = value
-                OnPropertyChanged("County")
                 _items = Nothing
+                OnPropertyChanged("County")
             End If
         End Set
     End Property
@@ -314,8 +314,8 @@ Public Class MobileOffsiteLocation
             If ((_state Is Nothing And Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _state.Equals(value)) _
                     OrElse (value Is Nothing AndAlso Not _state Is Nothing)) Then
                 _state = value
-                OnPropertyChanged("State")
                 _items = Nothing
+                OnPropertyChanged("State")
             End If
         End Set
     End Property
@@ -330,8 +330,8 @@ Public Class MobileOffsiteLocation
             If ((_zip Is Nothing And Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _zip.Equals(value)) _
                     OrElse (value Is Nothing AndAlso Not _zip Is Nothing)) Then
                 _zip = value
-                OnPropertyChanged("Zip")
                 _items = Nothing
+                OnPropertyChanged("Zip")
             End If
         End Set
     End Property
@@ -348,8 +348,8 @@ Public Class MobileOffsiteLocation
             If ((CObj(_active) Is Nothing And Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _active.Equals(value)) _
                     OrElse (CObj(value) Is Nothing AndAlso Not CObj(_active) Is Nothing)) Then
                 _active = value
-                OnPropertyChanged("Active")
                 _items = Nothing
+                OnPropertyChanged("Active")
             End If
         End Set
     End Property
