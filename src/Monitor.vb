@@ -470,8 +470,8 @@ Public Class Monitor
             ' Created on first use and then shared. Every caller gets this one instance, so a
             ' change made through a setter is seen by all.
             If _empty Is Nothing Then
-                _empty = New Monitor()
-                With _empty
+                Dim created As New Monitor()
+                With created
                     ' Defaults match the dictionary constructor (String.Empty, MinValue,
                     ' DATETIME_NULL, False), not the reader constructor's Nothing for strings.
                     .Entity = String.Empty
@@ -498,6 +498,7 @@ Public Class Monitor
                     .MaxStatusL2 = Int32.MinValue
 
                 End With
+                System.Threading.Interlocked.CompareExchange(_empty, created, Nothing)
             End If
 
             Return _empty
