@@ -463,12 +463,13 @@ Public Class MpcDetail
     Set(ByVal value As Decimal?)
       ' A change is detected when the old value was Nothing and the new one is set, or when the
       ' old value is set and not equal to the new one. Clearing to Nothing counts as a change.
-      ' This setter does not reset _items.
+      ' This setter resets _items like the others.
       If _actualPMAdjustment Is Nothing AndAlso value IsNot Nothing _
           OrElse _actualPMAdjustment IsNot Nothing AndAlso Not _actualPMAdjustment.Value.Equals(value) Then
 
         _actualPMAdjustment = value
         OnPropertyChanged("ActualPMAdjustment")
+        _items = Nothing
       End If
     End Set
   End Property
@@ -480,12 +481,13 @@ Public Class MpcDetail
     End Get
     Set(ByVal value As Date?)
       ' This uses the same comparison as ActualPMAdjustment. Clearing to Nothing counts as a
-      ' change, and _items is left as it is.
+      ' change, and _items is reset.
       If _pMStartTime Is Nothing AndAlso value IsNot Nothing _
           OrElse _pMStartTime IsNot Nothing AndAlso Not _pMStartTime.Value.Equals(value) Then
 
         _pMStartTime = value
         OnPropertyChanged("PMStartTime")
+        _items = Nothing
       End If
     End Set
   End Property
