@@ -112,8 +112,8 @@ Public Class MxDayShiftDetail
 			' notifying, so listeners see the new value.
 			If (CObj(_dayOpen) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _dayOpen.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_dayOpen) IsNot Nothing) Then
 				_dayOpen = value
-				OnPropertyChanged("DayOpen")
 				_items = Nothing
+				OnPropertyChanged("DayOpen")
 			End If
 		End Set
 	End Property
@@ -125,8 +125,8 @@ Public Class MxDayShiftDetail
 		Set(ByVal value As DateTime)
 			If (CObj(_dayClose) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _dayClose.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_dayClose) IsNot Nothing) Then
 				_dayClose = value
-				OnPropertyChanged("DayClose")
 				_items = Nothing
+				OnPropertyChanged("DayClose")
 			End If
 		End Set
 	End Property
@@ -140,8 +140,8 @@ Public Class MxDayShiftDetail
 			' Nothing is not, and any change to or from Nothing is.
 			If (_dayDesc Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _dayDesc.Equals(value)) OrElse (value Is Nothing AndAlso _dayDesc IsNot Nothing) Then
 				_dayDesc = value
-				OnPropertyChanged("DayDesc")
 				_items = Nothing
+				OnPropertyChanged("DayDesc")
 			End If
 		End Set
 	End Property
@@ -153,8 +153,8 @@ Public Class MxDayShiftDetail
 		Set(ByVal value As DateTime)
 			If (CObj(_shiftOpen) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _shiftOpen.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_shiftOpen) IsNot Nothing) Then
 				_shiftOpen = value
-				OnPropertyChanged("ShiftOpen")
 				_items = Nothing
+				OnPropertyChanged("ShiftOpen")
 			End If
 		End Set
 	End Property
@@ -166,8 +166,8 @@ Public Class MxDayShiftDetail
 		Set(ByVal value As DateTime)
 			If (CObj(_shiftClose) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _shiftClose.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_shiftClose) IsNot Nothing) Then
 				_shiftClose = value
-				OnPropertyChanged("ShiftClose")
 				_items = Nothing
+				OnPropertyChanged("ShiftClose")
 			End If
 		End Set
 	End Property
@@ -179,8 +179,8 @@ Public Class MxDayShiftDetail
 		Set(ByVal value As String)
 			If (_shiftDesc Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _shiftDesc.Equals(value)) OrElse (value Is Nothing AndAlso _shiftDesc IsNot Nothing) Then
 				_shiftDesc = value
-				OnPropertyChanged("ShiftDesc")
 				_items = Nothing
+				OnPropertyChanged("ShiftDesc")
 			End If
 		End Set
 	End Property
@@ -194,8 +194,8 @@ Public Class MxDayShiftDetail
 			' the cached Items.
 			If (CObj(_calendarDay) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _calendarDay.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_calendarDay) IsNot Nothing) Then
 				_calendarDay = value
-				OnPropertyChanged("CalendarDay")
 				_items = Nothing
+				OnPropertyChanged("CalendarDay")
 			End If
 		End Set
 	End Property
