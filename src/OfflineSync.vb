@@ -69,6 +69,7 @@ Public Class OfflineSync : Inherits MxBusinessObject
         _syncToken = MxDataUtility.TryGetValueFromReader(Of Guid)(reader, "SyncToken", Nothing)
         _created = MxDataUtility.TryGetValueFromReader(Of Date)(reader, "Created", MxConstants.DATETIME_NULL)
         _updated = MxDataUtility.TryGetValueFromReader(Of Date)(reader, "Updated", MxConstants.DATETIME_NULL)
+        _synchronisationType = MxDataUtility.TryGetValueFromReader(Of OfflineSyncType)(reader, "SynchronisationType", OfflineSyncType.SafeCount)
         If closeAfterRead Then reader.Close()
     End Sub
 
