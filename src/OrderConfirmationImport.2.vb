@@ -674,6 +674,7 @@ Public Class ShippingConfirmationImport
             If (Not _deliveryDate.HasValue AndAlso value.HasValue) OrElse (_deliveryDate.HasValue AndAlso Not _deliveryDate.Value.Equals(CObj(value))) Then
                 _deliveryDate = value
                 OnPropertyChanged("DeliveryDate")
+                _items = Nothing
             End If
         End Set
     End Property
