@@ -171,8 +171,8 @@ Public Class OrderConfirmationImportItem
 				' The field is stored before OnPropertyChanged so handlers read the new value, and
 				' clearing _items makes Items rebuild with it.
 				Me._vendorItemCode = value
-				OnPropertyChanged("VendorItemCode")
 				Me._items = Nothing
+				OnPropertyChanged("VendorItemCode")
 			End If
 		End Set
 	End Property
@@ -187,8 +187,8 @@ Public Class OrderConfirmationImportItem
 			(value Is Nothing AndAlso Me._messageCode IsNot Nothing) Then
 
 				Me._messageCode = value
-				OnPropertyChanged("MessageCode")
 				Me._items = Nothing
+				OnPropertyChanged("MessageCode")
 			End If
 		End Set
 	End Property
@@ -203,8 +203,8 @@ Public Class OrderConfirmationImportItem
 			(value Is Nothing AndAlso Me._message IsNot Nothing) Then
 
 				Me._message = value
-				OnPropertyChanged("Message")
 				Me._items = Nothing
+				OnPropertyChanged("Message")
 			End If
 		End Set
 	End Property
@@ -219,8 +219,8 @@ Public Class OrderConfirmationImportItem
 			(value Is Nothing AndAlso Me._newVendorItemCode IsNot Nothing) Then
 
 				Me._newVendorItemCode = value
-				OnPropertyChanged("NewVendorItemCode")
 				Me._items = Nothing
+				OnPropertyChanged("NewVendorItemCode")
 			End If
 		End Set
 	End Property
@@ -238,8 +238,8 @@ Public Class OrderConfirmationImportItem
 			(CObj(value) Is Nothing AndAlso CObj(Me._itemID) IsNot Nothing) Then
 
 				Me._itemID = value
-				OnPropertyChanged("ItemID")
 				Me._items = Nothing
+				OnPropertyChanged("ItemID")
 			End If
 		End Set
 	End Property
@@ -254,8 +254,8 @@ Public Class OrderConfirmationImportItem
 			(CObj(value) Is Nothing AndAlso CObj(Me._quantity) IsNot Nothing) Then
 
 				Me._quantity = value
-				OnPropertyChanged("Quantity")
 				Me._items = Nothing
+				OnPropertyChanged("Quantity")
 			End If
 		End Set
 	End Property
@@ -270,8 +270,8 @@ Public Class OrderConfirmationImportItem
 			(CObj(value) Is Nothing AndAlso CObj(Me._itemPrice) IsNot Nothing) Then
 
 				Me._itemPrice = value
-				OnPropertyChanged("ItemPrice")
 				Me._items = Nothing
+				OnPropertyChanged("ItemPrice")
 			End If
 		End Set
 	End Property
