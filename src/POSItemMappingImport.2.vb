@@ -335,6 +335,7 @@ Partial Public Class POSItemMappingImport
             _entityID.HasValue AndAlso _entityID.Value <> value Then
                 _entityID = value
                 OnPropertyChanged("EntityID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -349,6 +350,7 @@ Partial Public Class POSItemMappingImport
             _salesItemID.HasValue AndAlso _salesItemID.Value <> value Then
                 _salesItemID = value
                 OnPropertyChanged("SalesItemID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -379,6 +381,7 @@ Partial Public Class POSItemMappingImport
             _pOSTypeID.HasValue AndAlso _pOSTypeID.Value <> value Then
                 _pOSTypeID = value
                 OnPropertyChanged("POSTypeID")
+                _items = Nothing
             End If
         End Set
     End Property
