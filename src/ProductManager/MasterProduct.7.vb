@@ -199,15 +199,15 @@ Namespace ProductManager
         ''' </summary>
         Public Shared ReadOnly Property Empty() As MasterProduct
             Get
-                ' Empty is built only on the first read. The properties are set after _empty is
-                ' assigned, so the With block fills the same instance that is later returned.
+                ' Empty is built only on the first read. The properties are set on a new instance
+                ' before it is stored in _empty, and only the first completed instance is kept.
                 If _empty Is Nothing Then
 
                     ' This is one shared instance for every caller. Anything assigned to a
                     ' property of Empty is seen by everyone who reads Empty later. Callers that
                     ' need a blank product to fill in must not write to this one.
-                    _empty = New MasterProduct()
-                    With _empty
+                    Dim emptyProduct As New MasterProduct()
+                    With emptyProduct
                         .CommandToPerform = String.Empty
                         .Id = String.Empty
                         ' Long markers behave the same way. With Visual Basic's default overflow
@@ -372,6 +372,7 @@ Namespace ProductManager
                         .UpdateEntityUnit = False
                         .InnerUnitID = Int16.MinValue
                     End With
+                    System.Threading.Interlocked.CompareExchange(_empty, emptyProduct, Nothing)
 
                 End If
 
