@@ -43,6 +43,7 @@ Namespace ProductManager
                 If (Not _productPropertyId.HasValue AndAlso value.HasValue) OrElse _productPropertyId <> value OrElse (_productPropertyId.HasValue AndAlso Not value.HasValue) Then
                     _productPropertyId = value
                     OnPropertyChanged("ProductPropertyId")
+                    _items = Nothing
                 End If
             End Set
         End Property
