@@ -323,6 +323,7 @@ Namespace Projections
                 projection.AdjustedForecastQuantity = Math.Round(projection.AdjustedForecastQuantity, MidpointRounding.AwayFromZero)
             End If
 
+            Return If(Me.ContentType = ProjectionContentType.SalesSummary, If(calculateTransaction, projection.AdjustedForecastTransaction, Convert.ToDouble(projection.AdjustedForecastAmount)), projection.AdjustedForecastQuantity)
         End Function
 
     End Class
