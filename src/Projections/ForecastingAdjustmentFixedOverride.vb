@@ -109,15 +109,23 @@ Namespace Projections
         ' This instance itself is stored, not a copy, so later changes to it show up in info.
         info.FixedOverrides.Add(Me)
       Else
-        ' Only AmountOverride and AmountFixed are copied. Reasons, counts, times and the other
-        ' fields keep the values already held in info. A value that is not set here leaves the
-        ' stored one as it is.
+        ' Only the override and fixed values are copied, as counts for a count adjustment and as
+        ' amounts otherwise. Reasons, times and the other fields keep the values already held in
+        ' info. A value that is not set here leaves the stored one as it is.
         If Me.HasOverride() Then
-          fixedOverride.AmountOverride = Me.AmountOverride
+          If SalesItemID > 0 OrElse ItemID > 0 Then
+            fixedOverride.CountOverride = Me.CountOverride
+          Else
+            fixedOverride.AmountOverride = Me.AmountOverride
+          End If
         End If
 
         If Me.HasFixed() Then
-          fixedOverride.AmountFixed = Me.AmountFixed
+          If SalesItemID > 0 OrElse ItemID > 0 Then
+            fixedOverride.CountFixed = Me.CountFixed
+          Else
+            fixedOverride.AmountFixed = Me.AmountFixed
+          End If
         End If
       End If
     End Sub
