@@ -739,11 +739,11 @@ Public Class ForecastingAdjustmentInfo
                 If periodminuteStart >= 0 Then
                     ' SingleOrDefault throws if more than one cache matches; FirstOrDefault takes
                     ' the first.
-                    mirrorSummaryCache = Me.Caches.SingleOrDefault(Function(x)
+                    intervalCache = Me.Caches.SingleOrDefault(Function(x)
                                                                         Return x.SalesItemID = mirrorItemId AndAlso x.Date = mirrorDate _
                                                                             AndAlso x.Interval = periodminuteStart
                                                                     End Function)
-                    intervalCache = Me.Caches.FirstOrDefault(Function(x)
+                    mirrorSummaryCache = Me.Caches.FirstOrDefault(Function(x)
                                                                 Return x.SalesItemID = linkedSalesItemId AndAlso x.Date = Me.Date _
                                                                     AndAlso x.Interval = periodminuteStart
                                                             End Function)
@@ -800,8 +800,8 @@ Public Class ForecastingAdjustmentInfo
             Dim resultPercentage As Double = 1.0
             Dim itemScales As New List(Of Double)
             If isForItemImpact Then
-                itemScales.AddRange(Me.GetIntroduceItemsScales(calculateTransaction, isForReversing, periodMinuteStart))
-                itemScales.AddRange(Me.GetIntroduceItemImpactsScales(calculateTransaction, isForReversing))
+                itemScales.AddRange(If(Me.GetIntroduceItemsScales(calculateTransaction, isForReversing, periodMinuteStart), New List(Of Double)))
+                itemScales.AddRange(If(Me.GetIntroduceItemImpactsScales(calculateTransaction, isForReversing, periodMinuteStart), New List(Of Double)))
                 For Each itemScale As Double In itemScales
                     If Double.IsNaN(itemScale) OrElse itemScale = Double.MinValue Then
                         itemScale = 0.0
@@ -817,10 +817,10 @@ Public Class ForecastingAdjustmentInfo
 
             itemScales.Clear()
             If (isForScaling) Then
-                itemScales.AddRange(Me.GetScales(periodMinuteStart, calendarDateTime))
+                itemScales.AddRange(If(Me.GetScales(periodMinuteStart, calendarDateTime), New List(Of Double)))
             End If
             If (isForSpecialEvent) Then
-                itemScales.AddRange(Me.GetSpecialEventScales(periodMinuteStart))
+                itemScales.AddRange(If(Me.GetSpecialEventScales(periodMinuteStart), New List(Of Double)))
             End If
             If (isForFixed) Then
                 itemScales.Add(Me.GetFixedScale(periodMinuteStart, calendarDateTime))
