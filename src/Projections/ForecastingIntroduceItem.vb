@@ -120,7 +120,7 @@ Namespace Projections
             ' descriptions, ScaleTotalSales, the copy-from and creator IDs, the flags other than
             ' LimitedTimeOffer and ReverseOut, EntityName and UpdateLinkedStores keep their
             ' current values on this instance. Fields are written directly rather than through the
-            ' setters, so the Items dictionary is left as it was.
+            ' setters, so the Items dictionary is cleared at the end.
             With forecastItem
                 Me._name = .Name
                 Me._forecastingIntroduceItemID = .ForecastingIntroduceItemID
@@ -138,15 +138,16 @@ Namespace Projections
                 Me._limitedTimeOffer = .LimitedTimeOffer
                 Me._reverseOut = .ReverseOut
             End With
+            _items = Nothing
         End Sub
 
 
         Public Sub AddToAdjustmentInfo(ByVal info As ForecastingAdjustmentInfo)
             ' Any entry already holding this ID is removed before this instance is added, so the
             ' list keeps one entry per ID and this item ends up last. Unsaved items loaded without
-            ' an ID all carry Int64.MinValue, so adding one replaces any other unsaved item in the
-            ' list. The list holds this instance itself, so later edits to it show through.
-            info.IntroduceItems.RemoveAll(Function(x) x.ForecastingIntroduceItemID = Me.ForecastingIntroduceItemID)
+            ' an ID all carry Int64.MinValue, so for them only this same instance is replaced.
+            ' The list holds this instance itself, so later edits to it show through.
+            info.IntroduceItems.RemoveAll(Function(x) x Is Me OrElse (Me.ForecastingIntroduceItemID <> Int64.MinValue AndAlso x.ForecastingIntroduceItemID = Me.ForecastingIntroduceItemID))
             info.IntroduceItems.Add(Me)
         End Sub
 
