@@ -134,12 +134,11 @@ Public Class ReceiptAdviceImport
     ' Helper function to validate the current entity
     Private Sub validate()
         ' Every check below runs even after an earlier one fails, so one record can report
-        ' several messages. Only Long.MinValue counts as a missing order number; a value of 0
-        ' passes that check.
+        ' several messages. Both Long.MinValue and 0 count as a missing order number.
         _isValid = True
 
         'OrderNumbner mandatory Check
-        If OrderNumber = Long.MinValue Then
+        If OrderNumber = Long.MinValue OrElse OrderNumber = 0L Then
             _isValid = False
             _validationErrors.Add(New MxEvent(MxEvent.EventType.BusinessRuleViolation, _
                                              String.Format("Import Record #{0}: Missing Order Number", RecordNumber)))
