@@ -71,7 +71,7 @@ Public Class RecipeClassImport
 		End If
 
 		'Quantity Validation
-		If Me.Quantity = 0 Then
+		If Me.Quantity = 0 OrElse Me.Quantity = Decimal.MinValue Then
 			_isValid = False
 			_validationErrors.Add(New MxEvent(MxEvent.EventType.Error,
 											  String.Format("Import Record #{0} : Missing quantity for Recipe Class '{1}'",
@@ -387,6 +387,7 @@ Public Class RecipeClassImport
 			If (Not Me._recipeUOMID.HasValue AndAlso value.HasValue) OrElse (Me._recipeUOMID.HasValue AndAlso Not Me._recipeUOMID.Value.Equals(value)) Then
 				Me._recipeUOMID = value
 				Me.OnPropertyChanged("RecipeUOMID")
+				Me._items = Nothing
 			End If
 		End Set
 	End Property
@@ -401,6 +402,7 @@ Public Class RecipeClassImport
 			If (Not Me._classID.HasValue AndAlso value.HasValue) OrElse (Me._classID.HasValue AndAlso Not Me._classID.Value.Equals(value)) Then
 				Me._classID = value
 				Me.OnPropertyChanged("ClassID")
+				Me._items = Nothing
 			End If
 		End Set
 	End Property
@@ -415,6 +417,7 @@ Public Class RecipeClassImport
 			If (Not Me._zoneID.HasValue AndAlso value.HasValue) OrElse (Me._zoneID.HasValue AndAlso Not Me._zoneID.Value.Equals(value)) Then
 				Me._zoneID = value
 				Me.OnPropertyChanged("ZoneID")
+				Me._items = Nothing
 			End If
 		End Set
 	End Property
@@ -429,6 +432,7 @@ Public Class RecipeClassImport
 			If (Not Me._serviceTypeID.HasValue AndAlso value.HasValue) OrElse (Me._serviceTypeID.HasValue AndAlso Not Me._serviceTypeID.Value.Equals(value)) Then
 				Me._serviceTypeID = value
 				Me.OnPropertyChanged("ServiceTypeID")
+				Me._items = Nothing
 			End If
 		End Set
 	End Property
