@@ -27,14 +27,17 @@ Imports Brinofen.Common.Domain
     End Sub
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         ' Entities get False so only this loop's flag decides whether the reader is closed.
-        Do While reader.Read()
-            Me.Add(New RecipeClassImport(reader, False))
-        Loop
-        If Not (reader.IsClosed) Then
-            If (closeAfterRead = True) Then
-                reader.Close()
+        Try
+            Do While reader.Read()
+                Me.Add(New RecipeClassImport(reader, False))
+            Loop
+        Finally
+            If Not (reader.IsClosed) Then
+                If (closeAfterRead = True) Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
     Public Function ToBaseList() As List(Of EntityBase)
         Return New List(Of EntityBase)(Me.ToArray)
