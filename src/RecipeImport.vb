@@ -211,6 +211,10 @@ Public Class RecipeImport
                         Next
                     End If
                 End If
+
+            Case Else
+                _isValid = False
+                _validationErrors.Add(New MxEvent(MxEvent.EventType.Failed, String.Format("Import Record #{0} - Recipe Item Code '{1}': Invalid RecordType {2}", RecordNumber, ItemCode, RecordType)))
         End Select
 
         ' Validate with exeternally supplied validator
