@@ -63,8 +63,8 @@ Public Class RecipeItemImport
                     String.Format("Import Record #{0} : Invalid RecipeUOM for Item '{1}'", Me.RecordNumber, Me.ItemCode)))
         End If
 
-        ' Only an exact zero is rejected here.
-        If Me.Quantity = Decimal.Zero Then
+        ' An exact zero, or the Decimal.MinValue left by a missing Quantity, is rejected here.
+        If Me.Quantity = Decimal.Zero OrElse Me.Quantity = Decimal.MinValue Then
             Me._isValid = False
             _validationErrors.Add( _
                 New MxEvent( _
@@ -389,6 +389,7 @@ Public Class RecipeItemImport
             Then
                 _recipeUOMID = Value
                 OnPropertyChanged("RecipeUOMID")
+                Me._items = Nothing
             End If
         End Set
     End Property
@@ -404,6 +405,7 @@ Public Class RecipeItemImport
             Then
                 _itemID = Value
                 OnPropertyChanged("ItemID")
+                Me._items = Nothing
             End If
         End Set
     End Property
@@ -419,6 +421,7 @@ Public Class RecipeItemImport
             Then
                 _zoneID = Value
                 OnPropertyChanged("ZoneID")
+                Me._items = Nothing
             End If
         End Set
     End Property
@@ -434,6 +437,7 @@ Public Class RecipeItemImport
             Then
                 _serviceTypeID = Value
                 OnPropertyChanged("ServiceTypeID")
+                Me._items = Nothing
             End If
         End Set
     End Property
