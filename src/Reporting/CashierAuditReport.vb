@@ -389,8 +389,8 @@ Namespace Reporting
 				' arrive together may each build one. Changing a property on the returned object
 				' changes it for every later caller.
 				If _empty Is Nothing Then
-					_empty = New CashierAuditReport
-					With _empty
+					Dim instance As New CashierAuditReport
+					With instance
 						' Empty is filled through the property setters rather than the fields, so
 						' each assignment raises PropertyChanged while the instance is being
 						' built.
@@ -409,6 +409,8 @@ Namespace Reporting
 						.ControlInfoAmount = Decimal.MinValue
 						.Indicator = String.Empty
 					End With
+					Threading.Thread.MemoryBarrier()
+					_empty = instance
 				End If
 				Return _empty
 			End Get
