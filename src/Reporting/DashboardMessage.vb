@@ -45,6 +45,9 @@ Namespace Reporting
         ''' TimeUnit other than Hour or Day gives 0.
         ''' </summary>
         Public Function GetExpiryIntervalByMinute() As Integer
+            If Me.ExpiryUnit = Integer.MinValue Then
+                Return 0
+            End If
             Select Case Me.ExpiryInterval
                 Case TimeUnit.Hour
                     Return Me.ExpiryUnit * 60
