@@ -107,11 +107,11 @@ Namespace Reporting
                 Select Case type
                     Case SpeedOfServiceType.Order
                         If Me.OrderActual.HasValue Then
-                            varianceResult = (System.Math.Abs(Me.OrderActual.Value - Me.OrderTarget) / Me.OrderTarget) * 100
+                            varianceResult = (System.Math.Abs(CInt(Me.OrderActual.Value) - CInt(Me.OrderTarget)) / Me.OrderTarget) * 100
                         End If
                     Case SpeedOfServiceType.Pickup
                         If Me.PickupActual.HasValue Then
-                            varianceResult = (System.Math.Abs(Me.PickupActual.Value - Me.PickupTarget) / Me.PickupTarget) * 100
+                            varianceResult = (System.Math.Abs(CInt(Me.PickupActual.Value) - CInt(Me.PickupTarget)) / Me.PickupTarget) * 100
                         End If
                 End Select
                 Return varianceResult
