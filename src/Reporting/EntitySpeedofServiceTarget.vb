@@ -201,16 +201,19 @@ Namespace Reporting
         ''' empty reader gives an empty collection.
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-            Do While reader.Read
-                Me.Add(New EntitySpeedofServiceTarget(reader, False))
-            Loop
-            ' The reader is closed only when still open and closeAfterRead is True; with False the
-            ' caller keeps ownership of it.
-            If Not (reader.IsClosed) Then
-                If (closeAfterRead) Then
-                    reader.Close()
+            Try
+                Do While reader.Read
+                    Me.Add(New EntitySpeedofServiceTarget(reader, False))
+                Loop
+            Finally
+                ' The reader is closed only when still open and closeAfterRead is True; with False the
+                ' caller keeps ownership of it.
+                If Not (reader.IsClosed) Then
+                    If (closeAfterRead) Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
 #End Region
