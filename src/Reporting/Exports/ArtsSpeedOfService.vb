@@ -85,6 +85,7 @@ Public Class ArtsSpeedOfService
             If (Not _driverID.HasValue AndAlso Value.HasValue) OrElse (_driverID.HasValue AndAlso Not _driverID.Value.Equals(CObj(Value))) Then
                 Me._driverID = Value
                 OnPropertyChanged("DriverID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -152,6 +153,7 @@ Public Class ArtsSpeedOfService
             If (Not _value.HasValue AndAlso Value.HasValue) OrElse (_value.HasValue AndAlso Not _value.Value.Equals(CObj(Value))) Then
                 Me._value = Value
                 OnPropertyChanged("Value")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -164,6 +166,7 @@ Public Class ArtsSpeedOfService
             If (Not _clerkID.HasValue AndAlso Value.HasValue) OrElse (_clerkID.HasValue AndAlso Not _clerkID.Value.Equals(CObj(Value))) Then
                 Me._clerkID = Value
                 OnPropertyChanged("ClerkID")
+                _items = Nothing
             End If
         End Set
     End Property
