@@ -389,8 +389,8 @@ Public Class SameStoreSalesReportDate
 			' Creation is lazy, and every caller gets the same shared instance, so its properties
 			' must not be changed.
 			If _empty Is Nothing Then
-				_empty = New SameStoreSalesReportDate
-				With _empty
+				Dim instance As New SameStoreSalesReportDate
+				With instance
 					' The values go through the setters, so OnPropertyChanged fires for any value
 					' that differs from the field default.
 					.CurrentDate = MxConstants.DATETIME_NULL
@@ -407,6 +407,8 @@ Public Class SameStoreSalesReportDate
 					.MonthNo = Int32.MinValue
 					.WeekNo = Int32.MinValue
 				End With
+				System.Threading.Thread.MemoryBarrier()
+				_empty = instance
 			End If
 			Return _empty
 		End Get
