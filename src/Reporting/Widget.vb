@@ -94,7 +94,7 @@ Public Class Widget
     ''' </summary>
     Public Sub CheckForTruncation(ByVal checkConfig As Byte(), ByVal checkLayout As Byte())
         If checkLayout.Length > SerializationHelper.Serialise(Layout).Length Then
-            Throw New Exception(String.Format(ErrTruncate, WidgetId, "layout"))
+            Throw New Exception(String.Format(ErrTruncate, "layout", WidgetId))
         End If
     End Sub
 
