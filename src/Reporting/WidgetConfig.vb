@@ -53,7 +53,7 @@ Namespace Reporting
     Public Function GetSettingAsString(ByVal key As String) As String
         Dim value As Object = Nothing
         If SettingsDictionary.TryGetValue(key, value) Then
-            Return value.ToString
+            Return If(value Is Nothing, Nothing, value.ToString)
         Else
             Return Nothing
         End If
