@@ -254,6 +254,7 @@ Public Class RewardsCustomerCards
             If (Not _rewardsCustomerCardsID.HasValue AndAlso Value.HasValue) OrElse (_rewardsCustomerCardsID.HasValue AndAlso Not _rewardsCustomerCardsID.Value.Equals(Value)) Then
                 _rewardsCustomerCardsID = Value
                 OnPropertyChanged("RewardsCustomerCardsID")
+                _items = Nothing
             End If
         End Set
         Get
@@ -267,6 +268,7 @@ Public Class RewardsCustomerCards
             If (Not _customerInformationID.HasValue AndAlso Value.HasValue) OrElse (_customerInformationID.HasValue AndAlso Not _customerInformationID.Value.Equals(Value)) Then
                 _customerInformationID = Value
                 OnPropertyChanged("CustomerInformationID")
+                _items = Nothing
             End If
         End Set
         Get
@@ -327,6 +329,7 @@ Public Class RewardsCustomerCards
             If (Not _entityID.HasValue AndAlso Value.HasValue) OrElse (_entityID.HasValue AndAlso Not _entityID.Value.Equals(Value)) Then
                 _entityID = Value
                 OnPropertyChanged("EntityID")
+                _items = Nothing
             End If
         End Set
         Get
@@ -356,6 +359,7 @@ Public Class RewardsCustomerCards
             If (Not _dateExpires.HasValue AndAlso Value.HasValue) OrElse (_dateExpires.HasValue AndAlso Not _dateExpires.Value.Equals(Value)) Then
                 _dateExpires = Value
                 OnPropertyChanged("DateExpires")
+                _items = Nothing
             End If
         End Set
         Get
@@ -369,6 +373,7 @@ Public Class RewardsCustomerCards
             If (Not _dateActivated.HasValue AndAlso Value.HasValue) OrElse (_dateActivated.HasValue AndAlso Not _dateActivated.Value.Equals(Value)) Then
                 _dateActivated = Value
                 OnPropertyChanged("DateActivated")
+                _items = Nothing
             End If
         End Set
         Get
@@ -426,6 +431,7 @@ Public Class RewardsCustomerCards
             If (Not _newLoyaltySchemeID.HasValue AndAlso Value.HasValue) OrElse (_newLoyaltySchemeID.HasValue AndAlso Not _newLoyaltySchemeID.Value.Equals(Value)) Then
                 _newLoyaltySchemeID = Value
                 OnPropertyChanged("NewLoyaltySchemeID")
+                _items = Nothing
             End If
         End Set
         Get
@@ -439,6 +445,7 @@ Public Class RewardsCustomerCards
             If (Not _balance.HasValue AndAlso Value.HasValue) OrElse (_balance.HasValue AndAlso Not _balance.Value.Equals(Value)) Then
                 _balance = Value
                 OnPropertyChanged("Balance")
+                _items = Nothing
             End If
         End Set
         Get
@@ -452,6 +459,7 @@ Public Class RewardsCustomerCards
             If (Not _currencyID.HasValue AndAlso Value.HasValue) OrElse (_currencyID.HasValue AndAlso Not _currencyID.Value.Equals(Value)) Then
                 _currencyID = Value
                 OnPropertyChanged("CurrencyID")
+                _items = Nothing
             End If
         End Set
         Get
@@ -465,6 +473,7 @@ Public Class RewardsCustomerCards
             If (Not _storedValueCardType.HasValue AndAlso Value.HasValue) OrElse (_storedValueCardType.HasValue AndAlso Not _storedValueCardType.Value.Equals(Value)) Then
                 _storedValueCardType = Value
                 OnPropertyChanged("StoredValueCardType")
+                _items = Nothing
             End If
         End Set
         Get
@@ -478,6 +487,7 @@ Public Class RewardsCustomerCards
             If (Not _dateCancelled.HasValue AndAlso Value.HasValue) OrElse (_dateCancelled.HasValue AndAlso Not _dateCancelled.Value.Equals(Value)) Then
                 _dateCancelled = Value
                 OnPropertyChanged("DateCancelled")
+                _items = Nothing
             End If
         End Set
         Get
@@ -577,6 +587,7 @@ Public Class RewardsCustomerCards
             If (Not _cardTypeId.HasValue AndAlso Value.HasValue) OrElse (_cardTypeId.HasValue AndAlso Not _cardTypeId.Value.Equals(Value)) Then
                 _cardTypeId = Value
                 OnPropertyChanged("CardTypeId")
+                _items = Nothing
             End If
         End Set
         Get
@@ -899,5 +910,6 @@ Public Class RewardsCustomerCards
     ''' </summary>
     Public Sub ResetID()
         Me._rewardsCustomerCardsID = Nothing
+        Me._items = Nothing
     End Sub
 End Class
