@@ -32,14 +32,17 @@ Namespace Sales
     ''' caller.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-      Do While reader.Read()
-        Me.Add(New DailyDashboardByStore(reader, False))
-      Loop
-      If Not reader.IsClosed Then
-        If closeAfterRead Then
-          reader.Close()
+      Try
+        Do While reader.Read()
+          Me.Add(New DailyDashboardByStore(reader, False))
+        Loop
+      Finally
+        If Not reader.IsClosed Then
+          If closeAfterRead Then
+            reader.Close()
+          End If
         End If
-      End If
+      End Try
     End Sub
 
     Public Sub New(ByVal table As DataTable)
