@@ -34,9 +34,9 @@ Namespace Sales
   ''' </summary>
   Public ReadOnly Property SortOrder() As Integer
     Get
-      ' ToUpper makes the match case-insensitive. SalesItemCategory must not be Nothing here, or
-      ' ToUpper throws.
-      Select Case Me.SalesItemCategory.ToUpper
+      ' ToUpper makes the match case-insensitive. A Nothing SalesItemCategory is treated as empty
+      ' and gets 99.
+      Select Case If(Me.SalesItemCategory, String.Empty).ToUpper
         Case "FOOD"
           Return 1
         Case "MERCHANDISE"
@@ -234,7 +234,7 @@ Namespace Sales
 
   ''' <summary>
   ''' Missing string columns default to Nothing here, not String.Empty as in the dictionary
-  ''' constructor. SortOrder then throws for such a row until SalesItemCategory is set.
+  ''' constructor. SortOrder then returns 99 for such a row until SalesItemCategory is set.
   ''' </summary>
   Public Sub New(ByVal row As DataRow)
     MyBase.New()
@@ -252,7 +252,7 @@ Namespace Sales
 
   ''' <summary>
   ''' Missing string keys default to String.Empty, unlike the DataRow constructor, so SortOrder
-  ''' returns 99 rather than throwing.
+  ''' returns 99.
   ''' </summary>
   Public Sub New(ByVal dictionary As IDictionary)
     MyBase.New()
