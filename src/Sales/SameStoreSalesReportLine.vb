@@ -908,6 +908,7 @@ Namespace Sales
 
                 _sales = value
                 OnPropertyChanged("Sales")
+                _items = Nothing
             End Set
         End Property
         Public Overridable Property SalesLY() As Nullable(Of Decimal)
@@ -924,6 +925,7 @@ Namespace Sales
 
                 _salesLY = value
                 OnPropertyChanged("SalesLY")
+                _items = Nothing
             End Set
         End Property
         Public Overridable Property SalesLW() As Nullable(Of Decimal)
@@ -940,6 +942,7 @@ Namespace Sales
 
                 _salesLW = value
                 OnPropertyChanged("SalesLW")
+                _items = Nothing
             End Set
         End Property
         Public Overridable Property TransactionCount() As Nullable(Of Decimal)
@@ -956,6 +959,7 @@ Namespace Sales
 
                 _transactionCount = value
                 OnPropertyChanged("TransactionCount")
+                _items = Nothing
             End Set
         End Property
         Public Overridable Property TransactionCountLY() As Nullable(Of Decimal)
@@ -972,6 +976,7 @@ Namespace Sales
 
                 _transactionCountLY = value
                 OnPropertyChanged("TransactionCountLY")
+                _items = Nothing
             End Set
         End Property
         Public Overridable Property StoreDays() As Long
@@ -1141,6 +1146,7 @@ Namespace Sales
 
                 _covers = value
                 OnPropertyChanged("Covers")
+                _items = Nothing
             End Set
         End Property
         Public Overridable Property CoversLY() As Nullable(Of Decimal)
@@ -1157,6 +1163,7 @@ Namespace Sales
 
                 _coversLY = value
                 OnPropertyChanged("CoversLY")
+                _items = Nothing
             End Set
         End Property
         Public Overridable Property Cogs() As Nullable(Of Decimal)
@@ -1173,6 +1180,7 @@ Namespace Sales
 
                 _cogs = value
                 OnPropertyChanged("Cogs")
+                _items = Nothing
             End Set
         End Property
         Public Overridable Property CogsLY() As Nullable(Of Decimal)
@@ -1189,6 +1197,7 @@ Namespace Sales
 
                 _cogsLY = value
                 OnPropertyChanged("CogsLY")
+                _items = Nothing
             End Set
         End Property
         Public Overridable Property CogsStoreDays() As Long
