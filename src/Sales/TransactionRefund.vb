@@ -118,6 +118,7 @@ Namespace Sales
                  (value Is Nothing AndAlso _transactionRefundID IsNot Nothing) Then
                     _transactionRefundID = value
                     OnPropertyChanged("TransactionRefundID")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -170,6 +171,7 @@ Namespace Sales
                  (value Is Nothing AndAlso _authoriserID IsNot Nothing) Then
                     _authoriserID = value
                     OnPropertyChanged("AuthoriserID")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -202,6 +204,7 @@ Namespace Sales
                  (value Is Nothing AndAlso _parentPOSTransactionID IsNot Nothing) Then
                     _parentPOSTransactionID = value
                     OnPropertyChanged("ParentPOSTransactionID")
+                    _items = Nothing
                 End If
             End Set
         End Property
