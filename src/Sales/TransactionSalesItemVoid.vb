@@ -60,6 +60,8 @@ _transactionSalesItemVoidID.Value.Equals(Value) = False) Then
 
                     _TransactionSalesItemVoidID = Value
                     OnPropertyChanged("TransactionSalesItemVoidID")
+
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -155,6 +157,8 @@ _sequenceNo.Value.Equals(Value) = False) Then
 
                     _SequenceNo = Value
                     OnPropertyChanged("SequenceNo")
+
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -172,6 +176,8 @@ _transactionSalesItemID.Value.Equals(Value) = False) Then
 
                     _TransactionSalesItemID = Value
                     OnPropertyChanged("TransactionSalesItemID")
+
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -189,6 +195,8 @@ _voidedTransactionSalesItemId.Value.Equals(Value) = False) Then
 
                     _VoidedTransactionSalesItemId = Value
                     OnPropertyChanged("VoidedTransactionSalesItemId")
+
+                    _items = Nothing
                 End If
             End Set
         End Property
