@@ -160,10 +160,9 @@ Namespace Sales
         ' usd = SalesItemQuantity/NumOfDaysCovered
         Public ReadOnly Property USD() As Double
             Get
-                ' Only zero is guarded. When NumOfDaysCovered was missing from the row or
-                ' dictionary it holds Integer.MinValue, so the result is a tiny value with the
-                ' opposite sign: 1000 / -2147483648 gives about -4.66E-7.
-                If Me.NumOfDaysCovered = 0 Then
+                ' Zero, and the Integer.MinValue marker held when NumOfDaysCovered was missing
+                ' from the row or dictionary, both give 0.
+                If Me.NumOfDaysCovered = 0 OrElse Me.NumOfDaysCovered = Integer.MinValue Then
                     Return 0
                 End If
                 ' The result is a Double, so nothing is truncated. For example, 45 units over 7
