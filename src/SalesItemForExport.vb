@@ -332,6 +332,7 @@ Public Class SalesItemForExport
                If (_validForSaleFrom.HasValue = False AndAlso value.HasValue) OrElse (_validForSaleFrom.HasValue AndAlso value.HasValue = False) OrElse (_validForSaleFrom.HasValue AndAlso _validForSaleFrom.Value <> value.GetValueOrDefault) Then
                    _validForSaleFrom = value
                    OnPropertyChanged("ValidForSaleFrom")
+                   _items = Nothing
                End If
            End Set
        End Property
@@ -353,6 +354,7 @@ Public Class SalesItemForExport
                If (_validForSaleTo.HasValue = False AndAlso value.HasValue) OrElse (_validForSaleTo.HasValue AndAlso value.HasValue = False) OrElse (_validForSaleTo.HasValue AndAlso _validForSaleTo.Value <> value.GetValueOrDefault) Then
                    _validForSaleTo = value
                    OnPropertyChanged("ValidForSaleTo")
+                   _items = Nothing
                End If
            End Set
        End Property
@@ -484,6 +486,7 @@ Public Class SalesItemForExport
                If (_style.HasValue = False AndAlso value.HasValue) OrElse (_style.HasValue AndAlso value.HasValue = False) OrElse (_style.HasValue AndAlso _style.Value <> value.GetValueOrDefault) Then
                    _style = value
                    OnPropertyChanged("Style")
+                   _items = Nothing
                End If
            End Set
        End Property
@@ -527,6 +530,7 @@ Public Class SalesItemForExport
                If (_base.HasValue = False AndAlso value.HasValue) OrElse (_base.HasValue AndAlso value.HasValue = False) OrElse (_base.HasValue AndAlso _base.Value <> value.GetValueOrDefault) Then
                    _base = value
                    OnPropertyChanged("Base")
+                   _items = Nothing
                End If
            End Set
        End Property
@@ -548,6 +552,7 @@ Public Class SalesItemForExport
                If (_category.HasValue = False AndAlso value.HasValue) OrElse (_category.HasValue AndAlso value.HasValue = False) OrElse (_category.HasValue AndAlso _category.Value <> value.GetValueOrDefault) Then
                    _category = value
                    OnPropertyChanged("Category")
+                   _items = Nothing
                End If
            End Set
        End Property
