@@ -660,6 +660,7 @@ Imports Brinofen.Common.Data
             If (Not _itemGroupID.HasValue AndAlso Value.HasValue) OrElse (_itemGroupID.HasValue AndAlso Not _itemGroupID.Value.Equals(CObj(Value))) Then
                 _itemGroupID = Value
                 OnPropertyChanged("ItemGroupID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -672,6 +673,7 @@ Imports Brinofen.Common.Data
             If (Not _itemDepartmentID.HasValue AndAlso Value.HasValue) OrElse (_itemDepartmentID.HasValue AndAlso Not _itemDepartmentID.Value.Equals(CObj(Value))) Then
                 _itemDepartmentID = Value
                 OnPropertyChanged("ItemDepartmentID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -684,6 +686,7 @@ Imports Brinofen.Common.Data
             If (Not _itemCategoryID.HasValue AndAlso Value.HasValue) OrElse (_itemCategoryID.HasValue AndAlso Not _itemCategoryID.Value.Equals(CObj(Value))) Then
                 _itemCategoryID = Value
                 OnPropertyChanged("ItemCategoryID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -696,6 +699,7 @@ Imports Brinofen.Common.Data
             If (Not _brandID.HasValue AndAlso Value.HasValue) OrElse (_brandID.HasValue AndAlso Not _brandID.Value.Equals(CObj(Value))) Then
                 _brandID = Value
                 OnPropertyChanged("BrandID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -747,7 +751,7 @@ Imports Brinofen.Common.Data
     'Generic Property Accessor, defers to this class's generic object implementation.
     <Xml.Serialization.XmlIgnore()> Public Overrides ReadOnly Property Items() As Dictionary(Of String, Object)
         Get
-            ' Built lazily and cached. The string, decimal and boolean setters set _items to
+            ' Built lazily and cached. The property setters set _items to
             ' Nothing so the next read rebuilds it. Dictionary.Add throws on a repeated key,
             ' so each key must appear once.
             If _items Is Nothing Then
