@@ -91,6 +91,7 @@ Imports System.Reflection
             If (((Not _inventoryLinkID.HasValue) AndAlso (Value.HasValue)) OrElse ((_inventoryLinkID.HasValue) AndAlso (Not _inventoryLinkID.Value.Equals(CObj(Value))))) Then
                 _inventoryLinkID = Value
                 OnPropertyChanged("InventoryLinkID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -134,6 +135,7 @@ Imports System.Reflection
             If (((Not _itemClassID.HasValue) AndAlso (Value.HasValue)) OrElse ((_itemClassID.HasValue) AndAlso (Not _itemClassID.Value.Equals(CObj(Value))))) Then
                 _itemClassID = Value
                 OnPropertyChanged("ItemClassID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -147,6 +149,7 @@ Imports System.Reflection
             If (((Not _performVarianceAnalysis.HasValue) AndAlso (Value.HasValue)) OrElse ((_performVarianceAnalysis.HasValue) AndAlso (Not _performVarianceAnalysis.Value.Equals(CObj(Value))))) Then
                 _performVarianceAnalysis = Value
                 OnPropertyChanged("PerformVarianceAnalysis")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -216,6 +219,7 @@ Imports System.Reflection
             If (((Not _basketCategoryValueId.HasValue) AndAlso (Value.HasValue)) OrElse ((_basketCategoryValueId.HasValue) AndAlso (Not _basketCategoryValueId.Value.Equals(CObj(Value))))) Then
                 _basketCategoryValueId = Value
                 OnPropertyChanged("BasketCategoryValueId")
+                _items = Nothing
             End If
         End Set
     End Property
