@@ -23,9 +23,28 @@ Public Class SalesItemRecipeImport
     ''' Both lists start as Nothing. Assign them before RecordNumber so the children receive the
     ''' record number.
     ''' </summary>
-    Public Property RecipeItems() As RecipeItemImportList = Nothing
+    Private _recipeItems As RecipeItemImportList = Nothing
+    Private _recipeClasses As RecipeClassImportList = Nothing
 
-    Public Property RecipeClasses() As RecipeClassImportList = Nothing
+    Public Property RecipeItems() As RecipeItemImportList
+        Get
+            Return Me._recipeItems
+        End Get
+        Set(ByVal value As RecipeItemImportList)
+            Me._recipeItems = value
+            Me.PropertyChangedHandler(Me, EventArgs.Empty)
+        End Set
+    End Property
+
+    Public Property RecipeClasses() As RecipeClassImportList
+        Get
+            Return Me._recipeClasses
+        End Get
+        Set(ByVal value As RecipeClassImportList)
+            Me._recipeClasses = value
+            Me.PropertyChangedHandler(Me, EventArgs.Empty)
+        End Set
+    End Property
 
 
 #Region " Validation "
