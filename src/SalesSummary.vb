@@ -38,7 +38,7 @@ Imports RENVATEC.Utilities
             Return Me.POSTransactionID = -2
         End Get
         Set(ByVal value As Boolean)
-            Me.POSTransactionID = -2
+            If value Then Me.POSTransactionID = -2
         End Set
     End Property
 #End Region
@@ -51,7 +51,7 @@ Imports RENVATEC.Utilities
             Return Me.POSTransactionID = -1
         End Get
         Set(ByVal value As Boolean)
-            Me.POSTransactionID = -1
+            If value Then Me.POSTransactionID = -1
         End Set
     End Property
 #End Region
@@ -441,12 +441,12 @@ Imports RENVATEC.Utilities
             (Not value Is Nothing AndAlso (Me._entity.Equals(value) = False)) OrElse _
             (value Is Nothing AndAlso Not Me._entity Is Nothing)) Then
                 ' The field is written before the notification, so handlers read the new value
-                ' from the property. _items is cleared only after OnPropertyChanged returns, so a
-                ' handler that reads Items during the notification gets the cached dictionary with
-                ' the old value.
+                ' from the property. _items is cleared before OnPropertyChanged is called, so a
+                ' handler that reads Items during the notification gets a dictionary rebuilt with
+                ' the new value.
                 Me._entity = value
-                OnPropertyChanged("Entity")
                 _items = Nothing
+                OnPropertyChanged("Entity")
             End If
         End Set
     End Property
