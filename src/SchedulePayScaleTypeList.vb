@@ -13,10 +13,13 @@ Public Class SchedulePayScaleTypeList
     ''' closed; no overload keeps it open.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader)
-        Do While (reader.Read)
-            MyBase.Add(New SchedulePayScaleType(reader, False))
-        Loop
-        If Not reader.IsClosed Then reader.Close()
+        Try
+            Do While (reader.Read)
+                MyBase.Add(New SchedulePayScaleType(reader, False))
+            Loop
+        Finally
+            If Not reader.IsClosed Then reader.Close()
+        End Try
     End Sub
 
 #End Region
