@@ -317,8 +317,8 @@ Imports Brinofen.Common.Serialization
     Public Shared ReadOnly Property Empty As SessionCommandResponse
         Get
             If _empty Is Nothing Then
-                _empty = New SessionCommandResponse
-                With _empty
+                Dim newEmpty As New SessionCommandResponse
+                With newEmpty
                     .SessionCommandResponseID = Nothing
                     .SessionCommandID = Int32.MinValue
                     .EntityID = Int64.MinValue
@@ -329,6 +329,7 @@ Imports Brinofen.Common.Serialization
                     .Status = 0
                     .DateAdded = MxConstants.DATETIME_NULL
                 End With
+                _empty = newEmpty
             End If
             Return _empty
         End Get
