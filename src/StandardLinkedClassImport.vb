@@ -174,9 +174,10 @@ Public Class StandardLinkedClassImport
             Return _classID
         End Get
         Set(ByVal value As Long?)
-            If (_classID Is Nothing AndAlso value IsNot Nothing) OrElse (_classID <> value) Then
+            If (_classID.HasValue <> value.HasValue) OrElse (_classID.HasValue AndAlso _classID.Value <> value.Value) Then
                 _classID = value
                 Me.OnPropertyChanged("ClassID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -270,7 +271,7 @@ Public Class StandardLinkedClassImport
     <System.Xml.Serialization.XmlIgnore()> _
     Public Overrides ReadOnly Property Items() As Dictionary(Of String, Object)
         Get
-            ' The dictionary is built on first read and kept until a string property setter sets
+            ' The dictionary is built on first read and kept until a property setter sets
             ' _items back to Nothing.
             If _items Is Nothing Then
                 _items = New Dictionary(Of String, Object)
