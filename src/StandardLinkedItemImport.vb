@@ -174,9 +174,10 @@ Public Class StandardLinkedItemImport
             Return _itemID
         End Get
         Set(ByVal value As Long?)
-            If (_itemID Is Nothing AndAlso value IsNot Nothing) OrElse (_itemID <> value) Then
+            If Not Nullable.Equals(_itemID, value) Then
                 _itemID = value
                 Me.OnPropertyChanged("ItemID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -270,7 +271,7 @@ Public Class StandardLinkedItemImport
     <System.Xml.Serialization.XmlIgnore()> _
     Public Overrides ReadOnly Property Items() As Dictionary(Of String, Object)
         Get
-            ' The dictionary is built on first read and kept until a string property setter sets
+            ' The dictionary is built on first read and kept until a property setter sets
             ' _items back to Nothing.
             If _items Is Nothing Then
                 _items = New Dictionary(Of String, Object)
