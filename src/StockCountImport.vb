@@ -74,17 +74,17 @@ Partial Public Class StockCountImport
             ' quantity needs no unit.
             If Not (.BoxQty = Double.MinValue) And .BoxQty < 0 Then
                 AddError("Box quantity less than zero")
-            ElseIf String.IsNullOrEmpty(.BoxUnit) And .BoxQty <> 0 Then
+            ElseIf String.IsNullOrEmpty(.BoxUnit) And .BoxQty <> 0 And Not (.BoxQty = Double.MinValue) Then
                 AddError("Missing box unit")
             End If
             If Not (.InnerQty = Double.MinValue) And .InnerQty < 0 Then
                 AddError("Inner quantity less than zero")
-            ElseIf String.IsNullOrEmpty(.InnerUnit) And .InnerQty <> 0 Then
+            ElseIf String.IsNullOrEmpty(.InnerUnit) And .InnerQty <> 0 And Not (.InnerQty = Double.MinValue) Then
                 AddError("Missing inner unit")
             End If
             If Not (.Unit4Qty = Double.MinValue) And .Unit4Qty < 0 Then
                 AddError("Unit 4 quantity less than zero")
-            ElseIf String.IsNullOrEmpty(.Unit4Unit) And .Unit4Qty <> 0 Then
+            ElseIf String.IsNullOrEmpty(.Unit4Unit) And .Unit4Qty <> 0 And Not (.Unit4Qty = Double.MinValue) Then
                 AddError("Missing Unit 4 unit")
             End If
             If Not (.InventoryUnitQty = Double.MinValue) And .InventoryUnitQty < 0 Then
