@@ -26,18 +26,20 @@ Public Class SupplyOrderMonthlyReportList
     ''' closes. No rows gives an empty list.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read
-            Me.Add( _
-                New SupplyOrderMonthlyReport(reader, False))
+        Try
+            While reader.Read
+                Me.Add( _
+                    New SupplyOrderMonthlyReport(reader, False))
 
-        End While
-
-        ' An already closed reader is left alone even when closeAfterRead is True.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+            End While
+        Finally
+            ' An already closed reader is left alone even when closeAfterRead is True.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 #End Region
