@@ -44,7 +44,7 @@ Public Class TrafficDataImport
             _isValid = False
             _validationErrors.Add(New MxEvent(MxEvent.EventType.Warning, String.Format("Import Record #{0}: Invalid Reading Minutes, must be greater than 0 and less than or equal to 1440", RecordNumber)))
         End If
-        If TrafficCount = 0 Then
+        If TrafficCount <= 0 Then
             _isValid = False
             _validationErrors.Add(New MxEvent(MxEvent.EventType.Warning, String.Format("Import Record #{0}: Missing Traffic Count", RecordNumber)))
         End If
