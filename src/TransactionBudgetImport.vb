@@ -139,12 +139,11 @@ Public Class TransactionBudgetImport
     Property FieldCountCorrect() As Boolean = True Implements IImportable.FieldCountCorrect
 
     ''' <summary>
-    ''' This calls ToString on the field directly, so StoreNumber must be set before the identifier
-    ''' is read.
+    ''' Returns the store number, or String.Empty when the store number is not set.
     ''' </summary>
     Public ReadOnly Property RecordIdentifier() As String Implements IImportable.RecordIdentifier
         Get
-            Return _storeNumber.ToString
+            Return If(_storeNumber, String.Empty)
         End Get
     End Property
 
@@ -263,6 +262,7 @@ Public Class TransactionBudgetImport
             If (Not _budgetValue.HasValue AndAlso value.HasValue) OrElse (_budgetValue.HasValue AndAlso Not _budgetValue.Value.Equals(value)) Then
                 _budgetValue = value
                 OnPropertyChanged("BudgetValue")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -290,6 +290,7 @@ Public Class TransactionBudgetImport
             If (Not _forecast.HasValue AndAlso value.HasValue) OrElse (_forecast.HasValue AndAlso Not _forecast.Value.Equals(value)) Then
                 _forecast = value
                 OnPropertyChanged("Forecast")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -303,6 +304,7 @@ Public Class TransactionBudgetImport
             If (Not _transactionCount.HasValue AndAlso value.HasValue) OrElse (_transactionCount.HasValue AndAlso Not _transactionCount.Value.Equals(value)) Then
                 _transactionCount = value
                 OnPropertyChanged("TransactionCount")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -316,6 +318,7 @@ Public Class TransactionBudgetImport
             If (Not _forecastTransactionCount.HasValue AndAlso value.HasValue) OrElse (_forecastTransactionCount.HasValue AndAlso Not _forecastTransactionCount.Value.Equals(value)) Then
                 _forecastTransactionCount = value
                 OnPropertyChanged("ForecastTransactionCount")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -328,8 +331,8 @@ Public Class TransactionBudgetImport
     <Xml.Serialization.XmlIgnore()> _
     Public Overrides ReadOnly Property Items() As Dictionary(Of String, Object)
         Get
-            ' Items is built lazily and kept. Only the StoreNumber, BudgetDate and Entity setters
-            ' reset it to Nothing.
+            ' Items is built lazily and kept. Each property setter resets it to Nothing when its
+            ' value changes.
             If _items Is Nothing Then
                 _items = New Dictionary(Of String, Object)
                 _items.Add("StoreNumber", _storeNumber)
