@@ -125,6 +125,7 @@ Public Class TransactionDataCorrection
             If (Not _transactionSummaryId.HasValue AndAlso Value.HasValue) OrElse (_transactionSummaryId.HasValue AndAlso Not _transactionSummaryId.Value.Equals(Value)) Then
                 _transactionSummaryId = Value
                 OnPropertyChanged("TransactionSummaryId")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -174,6 +175,7 @@ Public Class TransactionDataCorrection
             If (Not _sourceEntityId.HasValue AndAlso Value.HasValue) OrElse (_sourceEntityId.HasValue AndAlso Not _sourceEntityId.Value.Equals(Value)) Then
                 _sourceEntityId = Value
                 OnPropertyChanged("SourceEntityId")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -188,6 +190,7 @@ Public Class TransactionDataCorrection
             If (Not _sourceDate.HasValue AndAlso Value.HasValue) OrElse (_sourceDate.HasValue AndAlso Not _sourceDate.Value.Equals(Value)) Then
                 _sourceDate = Value
                 OnPropertyChanged("SourceDate")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -232,6 +235,7 @@ Public Class TransactionDataCorrection
             If (Not _sourceStartMxday.HasValue AndAlso Value.HasValue) OrElse (_sourceStartMxday.HasValue AndAlso Not _sourceStartMxday.Value.Equals(Value)) Then
                 _sourceStartMxday = Value
                 OnPropertyChanged("SourceStartMxday")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -246,6 +250,7 @@ Public Class TransactionDataCorrection
             If (Not _targetStartMxday.HasValue AndAlso Value.HasValue) OrElse (_targetStartMxday.HasValue AndAlso Not _targetStartMxday.Value.Equals(Value)) Then
                 _targetStartMxday = Value
                 OnPropertyChanged("TargetStartMxday")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -260,6 +265,7 @@ Public Class TransactionDataCorrection
             If (Not _targetEndMxday.HasValue AndAlso Value.HasValue) OrElse (_targetEndMxday.HasValue AndAlso Not _targetEndMxday.Value.Equals(Value)) Then
                 _targetEndMxday = Value
                 OnPropertyChanged("TargetEndMxday")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -274,6 +280,7 @@ Public Class TransactionDataCorrection
             If (Not _targetSalesAmount.HasValue AndAlso Value.HasValue) OrElse (_targetSalesAmount.HasValue AndAlso Not _targetSalesAmount.Value.Equals(Value)) Then
                 _targetSalesAmount = Value
                 OnPropertyChanged("TargetSalesAmount")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -288,6 +295,7 @@ Public Class TransactionDataCorrection
             If (Not _transactionDate.HasValue AndAlso Value.HasValue) OrElse (_transactionDate.HasValue AndAlso Not _transactionDate.Value.Equals(Value)) Then
                 _transactionDate = Value
                 OnPropertyChanged("TransactionDate")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -302,6 +310,7 @@ Public Class TransactionDataCorrection
             If (Not _salesInjectionStatusId.HasValue AndAlso Value.HasValue) OrElse (_salesInjectionStatusId.HasValue AndAlso Not _salesInjectionStatusId.Value.Equals(Value)) Then
                 _salesInjectionStatusId = Value
                 OnPropertyChanged("SalesInjectionStatusId")
+                _items = Nothing
             End If
         End Set
     End Property
