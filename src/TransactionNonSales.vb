@@ -136,6 +136,7 @@ Public Class TransactionNonSales
 			If _transactionNonSalesID Is Nothing AndAlso value IsNot Nothing OrElse (_transactionNonSalesID IsNot Nothing AndAlso Not _transactionNonSalesID.Value.Equals(CObj(value))) Then
 				_transactionNonSalesID = value
 				OnPropertyChanged("TransactionNonSalesID")
+				_items = Nothing
 			End If
 		End Set
 	End Property
