@@ -697,6 +697,7 @@ Public Class TransactionSalesItem
             If ((Not _businessDay.HasValue AndAlso value.HasValue) OrElse (_businessDay.HasValue AndAlso Not _businessDay.Value.Equals(value))) Then
                 _businessDay = value
                 OnPropertyChanged("BusinessDay")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -735,6 +736,7 @@ Public Class TransactionSalesItem
             If ((Not _revenueCentreID.HasValue AndAlso value.HasValue) OrElse (_revenueCentreID.HasValue AndAlso Not _revenueCentreID.Value.Equals(value))) Then
                 _revenueCentreID = value
                 OnPropertyChanged("RevenueCentreID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -747,6 +749,7 @@ Public Class TransactionSalesItem
             If ((Not _sequenceNo.HasValue AndAlso value.HasValue) OrElse (_sequenceNo.HasValue AndAlso Not _sequenceNo.Value.Equals(value))) Then
                 _sequenceNo = value
                 OnPropertyChanged("SequenceNo")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -759,6 +762,7 @@ Public Class TransactionSalesItem
             If ((Not _locationNumber.HasValue AndAlso value.HasValue) OrElse (_locationNumber.HasValue AndAlso Not _locationNumber.Value.Equals(value))) Then
                 _locationNumber = value
                 OnPropertyChanged("LocationNumber")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -771,6 +775,7 @@ Public Class TransactionSalesItem
             If ((Not _taxCodeID.HasValue AndAlso value.HasValue) OrElse (_taxCodeID.HasValue AndAlso Not _taxCodeID.Value.Equals(value))) Then
                 _taxCodeID = value
                 OnPropertyChanged("TaxCodeID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -783,6 +788,7 @@ Public Class TransactionSalesItem
             If ((Not _usageQuantity.HasValue AndAlso value.HasValue) OrElse (_usageQuantity.HasValue AndAlso Not _usageQuantity.Value.Equals(value))) Then
                 _usageQuantity = value
                 OnPropertyChanged("UsageQuantity")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -795,6 +801,7 @@ Public Class TransactionSalesItem
             If ((Not _customerInformationId.HasValue AndAlso value.HasValue) OrElse (_customerInformationId.HasValue AndAlso Not _customerInformationId.Value.Equals(value))) Then
                 _customerInformationId = value
                 OnPropertyChanged("CustomerInformationId")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -807,6 +814,7 @@ Public Class TransactionSalesItem
             If ((Not _refundQuantity.HasValue AndAlso value.HasValue) OrElse (_refundQuantity.HasValue AndAlso Not _refundQuantity.Value.Equals(value))) Then
                 _refundQuantity = value
                 OnPropertyChanged("RefundQuantity")
+                _items = Nothing
             End If
         End Set
     End Property
