@@ -196,6 +196,7 @@ Public Overridable Property TransactionServiceTimeID() As long
                (_clerkID.HasValue AndAlso Not _clerkID.Value.Equals(CObj(value))) Then
                 _clerkID = value
                 OnPropertyChanged("ClerkID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -226,6 +227,7 @@ Public Overridable Property TransactionServiceTimeID() As long
                (_deviceID.HasValue AndAlso Not _deviceID.Value.Equals(CObj(value))) Then
                 _deviceID = value
                 OnPropertyChanged("DeviceID")
+                _items = Nothing
             End If
         End Set
     End Property
