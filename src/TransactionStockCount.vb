@@ -464,6 +464,7 @@ Public Class TransactionStockCount
             If Not _unitCost.HasValue AndAlso value.HasValue OrElse (_unitCost.HasValue AndAlso Not _unitCost.Value.Equals(value)) Then
                 _unitCost = value
                 OnPropertyChanged("UnitCost")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -478,6 +479,7 @@ Public Class TransactionStockCount
             If Not _originalApplyDate.HasValue AndAlso value.HasValue OrElse (_originalApplyDate.HasValue AndAlso Not _originalApplyDate.Value.Equals(value)) Then
                 _originalApplyDate = value
                 OnPropertyChanged("OriginalApplyDate")
+                _items = Nothing
             End If
         End Set
     End Property
