@@ -126,6 +126,7 @@ Public Class TransactionStockCountLocation
 			If (Not _applyDate.HasValue AndAlso value.HasValue) OrElse (_applyDate.HasValue AndAlso Not _applyDate.Value.Equals(value)) Then
 				_applyDate = value
 				OnPropertyChanged("ApplyDate")
+				_items = Nothing
 			End If
 		End Set
 	End Property
@@ -138,6 +139,7 @@ Public Class TransactionStockCountLocation
 			If (Not _applicablePeriod.HasValue AndAlso value.HasValue) OrElse (_applicablePeriod.HasValue AndAlso Not _applicablePeriod.Value.Equals(value)) Then
 				_applicablePeriod = value
 				OnPropertyChanged("ApplicablePeriod")
+				_items = Nothing
 			End If
 		End Set
 	End Property
@@ -243,6 +245,7 @@ Public Class TransactionStockCountLocation
 			If (Not _batchID.HasValue AndAlso value.HasValue) OrElse (_batchID.HasValue AndAlso Not _batchID.Value.Equals(value)) Then
 				_batchID = value
 				OnPropertyChanged("BatchID")
+				_items = Nothing
 			End If
 		End Set
 	End Property
@@ -255,6 +258,7 @@ Public Class TransactionStockCountLocation
 			If (Not _startTime.HasValue AndAlso value.HasValue) OrElse (_startTime.HasValue AndAlso Not _startTime.Value.Equals(value)) Then
 				_startTime = value
 				OnPropertyChanged("StartTime")
+				_items = Nothing
 			End If
 		End Set
 	End Property
@@ -267,6 +271,7 @@ Public Class TransactionStockCountLocation
 			If (Not _endTime.HasValue AndAlso value.HasValue) OrElse (_endTime.HasValue AndAlso Not _endTime.Value.Equals(value)) Then
 				_endTime = value
 				OnPropertyChanged("EndTime")
+				_items = Nothing
 			End If
 		End Set
 	End Property
@@ -279,6 +284,7 @@ Public Class TransactionStockCountLocation
 			If (Not _originalApplyDate.HasValue AndAlso value.HasValue) OrElse (_originalApplyDate.HasValue AndAlso Not _originalApplyDate.Value.Equals(value)) Then
 				_originalApplyDate = value
 				OnPropertyChanged("OriginalApplyDate")
+				_items = Nothing
 			End If
 		End Set
 	End Property
@@ -304,6 +310,7 @@ Public Class TransactionStockCountLocation
 			If (Not _dailyCreateDate.HasValue AndAlso value.HasValue) OrElse (_dailyCreateDate.HasValue AndAlso Not _dailyCreateDate.Value.Equals(value)) Then
 				_dailyCreateDate = value
 				OnPropertyChanged("DailyCreateDate")
+				_items = Nothing
 			End If
 		End Set
 	End Property
@@ -316,6 +323,7 @@ Public Class TransactionStockCountLocation
 			If (Not _monthlyCreateDate.HasValue AndAlso value.HasValue) OrElse (_monthlyCreateDate.HasValue AndAlso Not _monthlyCreateDate.Value.Equals(value)) Then
 				_monthlyCreateDate = value
 				OnPropertyChanged("MonthlyCreateDate")
+				_items = Nothing
 			End If
 		End Set
 	End Property
@@ -341,6 +349,7 @@ Public Class TransactionStockCountLocation
 			If (Not _referenceNumber.HasValue AndAlso value.HasValue) OrElse (_referenceNumber.HasValue AndAlso Not _referenceNumber.Value.Equals(value)) Then
 				_referenceNumber = value
 				OnPropertyChanged("ReferenceNumber")
+				_items = Nothing
 			End If
 		End Set
 	End Property
