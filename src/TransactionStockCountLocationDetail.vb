@@ -670,6 +670,7 @@ Public Class TransactionStockCountLocationDetail
 					_countTime.HasValue AndAlso Not _countTime.Value.Equals(CObj(Value)) Then
 				_countTime = Value
 				OnPropertyChanged("CountTime")
+				_items = Nothing
 			End If
 		End Set
 	End Property
@@ -686,6 +687,7 @@ Public Class TransactionStockCountLocationDetail
 					_vendorEntityItemID.HasValue AndAlso Not _vendorEntityItemID.Value.Equals(CObj(Value)) Then
 				_vendorEntityItemID = Value
 				OnPropertyChanged("VendorEntityItemID")
+				_items = Nothing
 			End If
 		End Set
 	End Property
