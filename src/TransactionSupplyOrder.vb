@@ -953,8 +953,8 @@ Public Class TransactionSupplyOrder
   ''' </summary>
   <DebuggerBrowsable(DebuggerBrowsableState.Never)> Private Shared _empty As TransactionSupplyOrder
   ''' <summary>
-  ''' Nothing means the Items snapshot must be rebuilt. Every setter except ParentOrderID and
-  ''' OriginalApplyDate sets it back to Nothing. The field carries no NonSerialized attribute, so
+  ''' Nothing means the Items snapshot must be rebuilt. Every setter sets it back to Nothing
+  ''' when its value changes. The field carries no NonSerialized attribute, so
   ''' a cached snapshot is serialized along with the instance.
   ''' </summary>
   Private _items As Dictionary(Of String, Object)
@@ -3170,6 +3170,7 @@ Public Class TransactionSupplyOrder
         _parentOrderID = value
 
         OnPropertyChanged("ParentOrderID")
+        _items = Nothing
 
       End If
     End Set
@@ -3190,6 +3191,7 @@ Public Class TransactionSupplyOrder
         _originalApplyDate = value
 
         OnPropertyChanged("OriginalApplyDate")
+        _items = Nothing
 
       End If
     End Set
