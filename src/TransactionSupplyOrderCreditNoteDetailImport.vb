@@ -583,6 +583,7 @@ Public Class TransactionSupplyOrderCreditNoteDetailImport
                 OrElse (_transactionCreditMemoTypeId.HasValue AndAlso Not _transactionCreditMemoTypeId.Value.Equals(DirectCast(value, Object))) Then
                 _transactionCreditMemoTypeId = value
                 OnPropertyChanged("TransactionCreditMemoTypeId")
+                _items = Nothing
             End If
         End Set
     End Property
