@@ -241,7 +241,7 @@ Partial Public Class TransactionSupplyOrderCreditNoteImport
 
     ' The header total includes tax, so lines are compared against the net figure. TotalAmount
     ' 115.00 with TaxAmount 15.00 expects line credits summing to 100.00.
-    If lineItemTotalAmount <> TotalAmount - TaxAmount Then
+    If TotalAmount <> Decimal.MinValue AndAlso TaxAmount <> Decimal.MinValue AndAlso lineItemTotalAmount <> TotalAmount - TaxAmount Then
       _validationErrors.Add(New MxEvent(MxEvent.EventType.Warning, String.Format("Import Record #{0}: Total of Line Items {1} does not equal Document Total {2})", RecordNumber, lineItemTotalAmount, TotalAmount - TaxAmount)))
     End If
 
