@@ -372,6 +372,7 @@ Public Class TransactionTransferDetail
             If Not _vendorID.HasValue AndAlso value.HasValue OrElse (_vendorID.HasValue AndAlso Not _vendorID.Value.Equals(CObj(value))) Then
                 _vendorID = value
                 OnPropertyChanged("VendorID")
+                _items = Nothing
             End If
         End Set
     End Property
