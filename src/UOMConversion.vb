@@ -25,9 +25,9 @@ Imports Brinofen.Common.Domain
             ' both are Nothing. A change between Nothing and String.Empty still notifies.
             If Not _sFromUnit_cd Is Nothing AndAlso Not value Is Nothing AndAlso _sFromUnit_cd.Equals(value) OrElse _sFromUnit_cd Is Nothing AndAlso value Is Nothing Then Return
             _sFromUnit_cd = value
-            OnPropertyChanged("sFromUnit_cd")
             ' Without this, Items would keep returning the old value.
             _Items = Nothing
+            OnPropertyChanged("sFromUnit_cd")
         End Set
     End Property
     Private _sToUnit_cd As String
@@ -38,8 +38,8 @@ Imports Brinofen.Common.Domain
         Set(ByVal value As String)
             If Not _sToUnit_cd Is Nothing AndAlso Not value Is Nothing AndAlso _sToUnit_cd.Equals(value) OrElse _sToUnit_cd Is Nothing AndAlso value Is Nothing Then Return
             _sToUnit_cd = value
-            OnPropertyChanged("sToUnit_cd")
             _Items = Nothing
+            OnPropertyChanged("sToUnit_cd")
         End Set
     End Property
     Private _fConversionRate As Double
@@ -51,8 +51,8 @@ Imports Brinofen.Common.Domain
             ' Double.Equals counts NaN as equal to NaN, so assigning NaN twice notifies only once.
             If _fConversionRate.Equals(value) Then Return
             _fConversionRate = value
-            OnPropertyChanged("fConversionRate")
             _Items = Nothing
+            OnPropertyChanged("fConversionRate")
         End Set
     End Property
     Private _fRoundTo_qty As Double
@@ -63,8 +63,8 @@ Imports Brinofen.Common.Domain
         Set(ByVal value As Double)
             If _fRoundTo_qty.Equals(value) Then Return
             _fRoundTo_qty = value
-            OnPropertyChanged("fRoundTo_qty")
             _Items = Nothing
+            OnPropertyChanged("fRoundTo_qty")
         End Set
     End Property
     Private _mRoundTo_amt As Decimal
@@ -75,8 +75,8 @@ Imports Brinofen.Common.Domain
         Set(ByVal value As Decimal)
             If _mRoundTo_amt.Equals(value) Then Return
             _mRoundTo_amt = value
-            OnPropertyChanged("mRoundTo_amt")
             _Items = Nothing
+            OnPropertyChanged("mRoundTo_amt")
         End Set
     End Property
     Private _sRemark As String
@@ -87,8 +87,8 @@ Imports Brinofen.Common.Domain
         Set(ByVal value As String)
             If Not _sRemark Is Nothing AndAlso Not value Is Nothing AndAlso _sRemark.Equals(value) OrElse _sRemark Is Nothing AndAlso value Is Nothing Then Return
             _sRemark = value
-            OnPropertyChanged("sRemark")
             _Items = Nothing
+            OnPropertyChanged("sRemark")
         End Set
     End Property
     Private _unitID As Integer
@@ -99,8 +99,8 @@ Imports Brinofen.Common.Domain
         Set(ByVal value As Integer)
             If _unitID.Equals(value) Then Return
             _unitID = value
-            OnPropertyChanged("UnitID")
             _Items = Nothing
+            OnPropertyChanged("UnitID")
         End Set
     End Property
     Private _fromUnit As Short
@@ -111,8 +111,8 @@ Imports Brinofen.Common.Domain
         Set(ByVal value As Short)
             If _fromUnit.Equals(value) Then Return
             _fromUnit = value
-            OnPropertyChanged("FromUnit")
             _Items = Nothing
+            OnPropertyChanged("FromUnit")
         End Set
     End Property
     Private _toUnit As Short
@@ -123,8 +123,8 @@ Imports Brinofen.Common.Domain
         Set(ByVal value As Short)
             If _toUnit.Equals(value) Then Return
             _toUnit = value
-            OnPropertyChanged("ToUnit")
             _Items = Nothing
+            OnPropertyChanged("ToUnit")
         End Set
     End Property
 
