@@ -495,6 +495,7 @@ Public Class VendorItemImport
             If (Not _vendorID.HasValue AndAlso value.HasValue) OrElse (_vendorID.HasValue AndAlso Not _vendorID.Value.Equals(value)) Then
                 _vendorID = value
                 OnPropertyChanged("VendorID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -506,6 +507,7 @@ Public Class VendorItemImport
             If (Not _itemID.HasValue AndAlso value.HasValue) OrElse (_itemID.HasValue AndAlso Not _itemID.Value.Equals(value)) Then
                 _itemID = value
                 OnPropertyChanged("ItemID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -517,6 +519,7 @@ Public Class VendorItemImport
             If (Not _purchaseUnitID.HasValue AndAlso value.HasValue) OrElse (_purchaseUnitID.HasValue AndAlso Not _purchaseUnitID.Value.Equals(value)) Then
                 _purchaseUnitID = value
                 OnPropertyChanged("PurchaseUnitID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -564,6 +567,7 @@ Public Class VendorItemImport
             If (Not _entityDiscontinueDateOverridden.HasValue AndAlso value.HasValue) OrElse (_entityDiscontinueDateOverridden.HasValue AndAlso Not _entityDiscontinueDateOverridden.Value.Equals(value)) Then
                 _entityDiscontinueDateOverridden = value
                 OnPropertyChanged("EntityDiscontinueDateOverridden")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -635,6 +639,7 @@ Public Class VendorItemImport
             If (Not _stockTakeInnerID.HasValue AndAlso value.HasValue) OrElse (_stockTakeInnerID.HasValue AndAlso Not _stockTakeInnerID.Value.Equals(value)) Then
                 _stockTakeInnerID = value
                 OnPropertyChanged("StockTakeInnerID")
+                _items = Nothing
             End If
         End Set
     End Property
