@@ -814,6 +814,7 @@ Public Class VendorItemSelector
             If (Not _introductionDate.HasValue AndAlso value.HasValue) OrElse (_introductionDate.HasValue AndAlso Not _introductionDate.Value.Equals(value)) Then
                 _introductionDate = value
                 OnPropertyChanged("IntroductionDate")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -830,6 +831,7 @@ Public Class VendorItemSelector
             If (Not _discontinueDate.HasValue AndAlso value.HasValue) OrElse (_discontinueDate.HasValue AndAlso Not _discontinueDate.Value.Equals(value)) Then
                 _discontinueDate = value
                 OnPropertyChanged("DiscontinueDate")
+                _items = Nothing
             End If
         End Set
     End Property
