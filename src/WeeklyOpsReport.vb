@@ -578,6 +578,7 @@ Public Class WeeklyOpsReport
             pic.Add(.GetProperty("SalesPerCrewHour"))
             pic.Add(.GetProperty("TransactionsPerCrewHour"))
             pic.Add(.GetProperty("BankedCashVariance"))
+            pic.Add(.GetProperty("ProjectedSales"))
             pic.Add(.GetProperty("Budget"))
             pic.Add(.GetProperty("WasteAmount"))
             pic.Add(.GetProperty("OrderedAmount"))
