@@ -117,8 +117,12 @@ Namespace Welmera
 			' With no trading date the label is the end date of the matching period. The key is
 			' the fiscal year, a dash and the period number padded to two digits, so period 3 must
 			' be stored as "03". SingleOrDefault throws if two periods share the key.
-			Return periods.SingleOrDefault(Function (x As MxPeriod) _
-					PeriodNo.Equals(x.FiscalYear & "-" & CStr(x.PeriodNo).PadLeft(2, "0"c))).EndDate.ToString("M-d")
+			Dim period As MxPeriod = periods.SingleOrDefault(Function (x As MxPeriod) _
+					String.Equals(PeriodNo, x.FiscalYear & "-" & CStr(x.PeriodNo).PadLeft(2, "0"c)))
+			If period Is Nothing Then
+				Return String.Empty
+			End If
+			Return period.EndDate.ToString("M-d")
 		End Function
 
 		''' <summary>
@@ -184,6 +188,7 @@ Namespace Welmera
 				If (Not _tradingDate.HasValue AndAlso value.HasValue) OrElse (_tradingDate.HasValue AndAlso Not _tradingDate.Value.Equals(value)) Then
 					_tradingDate = value
 					OnPropertyChanged("TradingDate")
+					_items = Nothing
 				End If
 			End Set
 		End Property
@@ -199,6 +204,7 @@ Namespace Welmera
 				If (Not _compSales.HasValue AndAlso value.HasValue) OrElse (_compSales.HasValue AndAlso Not _compSales.Value.Equals(value)) Then
 					_compSales = value
 					OnPropertyChanged("CompSales")
+					_items = Nothing
 				End If
 			End Set
 		End Property
@@ -211,6 +217,7 @@ Namespace Welmera
 				If (Not _nonCompSales.HasValue AndAlso value.HasValue) OrElse (_nonCompSales.HasValue AndAlso Not _nonCompSales.Value.Equals(value)) Then
 					_nonCompSales = value
 					OnPropertyChanged("NonCompSales")
+					_items = Nothing
 				End If
 			End Set
 		End Property
@@ -223,6 +230,7 @@ Namespace Welmera
 				If (Not _compSalesLY.HasValue AndAlso value.HasValue) OrElse (_compSalesLY.HasValue AndAlso Not _compSalesLY.Value.Equals(value)) Then
 					_compSalesLY = value
 					OnPropertyChanged("CompSalesLY")
+					_items = Nothing
 				End If
 			End Set
 		End Property
@@ -235,6 +243,7 @@ Namespace Welmera
 				If (Not _compTrans.HasValue AndAlso value.HasValue) OrElse (_compTrans.HasValue AndAlso Not _compTrans.Value.Equals(value)) Then
 					_compTrans = value
 					OnPropertyChanged("CompTrans")
+					_items = Nothing
 				End If
 			End Set
 		End Property
@@ -247,6 +256,7 @@ Namespace Welmera
 				If (Not _nonCompTrans.HasValue AndAlso value.HasValue) OrElse (_nonCompTrans.HasValue AndAlso Not _nonCompTrans.Value.Equals(value)) Then
 					_nonCompTrans = value
 					OnPropertyChanged("NonCompTrans")
+					_items = Nothing
 				End If
 			End Set
 		End Property
@@ -259,6 +269,7 @@ Namespace Welmera
 				If (Not _compTransLY.HasValue AndAlso value.HasValue) OrElse (_compTransLY.HasValue AndAlso Not _compTransLY.Value.Equals(value)) Then
 					_compTransLY = value
 					OnPropertyChanged("CompTransLY")
+					_items = Nothing
 				End If
 			End Set
 		End Property
@@ -271,6 +282,7 @@ Namespace Welmera
 				If (Not _compDays.HasValue AndAlso value.HasValue) OrElse (_compDays.HasValue AndAlso Not _compDays.Value.Equals(value)) Then
 					_compDays = value
 					OnPropertyChanged("CompDays")
+					_items = Nothing
 				End If
 			End Set
 		End Property
@@ -283,6 +295,7 @@ Namespace Welmera
 				If (Not _nonCompDays.HasValue AndAlso value.HasValue) OrElse (_nonCompDays.HasValue AndAlso Not _nonCompDays.Value.Equals(value)) Then
 					_nonCompDays = value
 					OnPropertyChanged("NonCompDays")
+					_items = Nothing
 				End If
 			End Set
 		End Property
@@ -295,6 +308,7 @@ Namespace Welmera
 				If (Not _totalSales.HasValue AndAlso value.HasValue) OrElse (_totalSales.HasValue AndAlso Not _totalSales.Value.Equals(value)) Then
 					_totalSales = value
 					OnPropertyChanged("TotalSales")
+					_items = Nothing
 				End If
 			End Set
 		End Property
@@ -307,6 +321,7 @@ Namespace Welmera
 				If (Not _totalTrans.HasValue AndAlso value.HasValue) OrElse (_totalTrans.HasValue AndAlso Not _totalTrans.Value.Equals(value)) Then
 					_totalTrans = value
 					OnPropertyChanged("TotalTrans")
+					_items = Nothing
 				End If
 			End Set
 		End Property
@@ -319,6 +334,7 @@ Namespace Welmera
 				If (Not _totalDays.HasValue AndAlso value.HasValue) OrElse (_totalDays.HasValue AndAlso Not _totalDays.Value.Equals(value)) Then
 					_totalDays = value
 					OnPropertyChanged("TotalDays")
+					_items = Nothing
 				End If
 			End Set
 		End Property
@@ -392,7 +408,7 @@ Namespace Welmera
 
 		''' <summary>
 		''' Built once on first read and cached, so it holds the field values from that moment. A
-		''' PeriodNo change discards it.
+		''' property change discards it.
 		''' </summary>
 		<Xml.Serialization.XmlIgnore()> Public Overrides ReadOnly Property Items() As System.Collections.Generic.Dictionary(Of String, Object)
 			Get
