@@ -105,9 +105,10 @@ Namespace Welmera
                 Return _sales
             End Get
             Set(ByVal value As Nullable(Of Decimal))
-                If (Not _sales.HasValue AndAlso value.HasValue) OrElse (_sales.HasValue AndAlso _sales <> value) Then
+                If (Not _sales.HasValue AndAlso value.HasValue) OrElse (_sales.HasValue AndAlso Not _sales.Equals(value)) Then
                     _sales = value
                     OnPropertyChanged("Sales")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -116,9 +117,10 @@ Namespace Welmera
                 Return _quantity
             End Get
             Set(ByVal value As Nullable(Of Long))
-                If (Not _quantity.HasValue AndAlso value.HasValue) OrElse (_quantity.HasValue AndAlso _quantity <> value) Then
+                If (Not _quantity.HasValue AndAlso value.HasValue) OrElse (_quantity.HasValue AndAlso Not _quantity.Equals(value)) Then
                     _quantity = value
                     OnPropertyChanged("Quantity")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -127,9 +129,10 @@ Namespace Welmera
                 Return _grossSales
             End Get
             Set(ByVal value As Nullable(Of Decimal))
-                If (Not _grossSales.HasValue AndAlso value.HasValue) OrElse (_grossSales.HasValue AndAlso _grossSales <> value) Then
+                If (Not _grossSales.HasValue AndAlso value.HasValue) OrElse (_grossSales.HasValue AndAlso Not _grossSales.Equals(value)) Then
                     _grossSales = value
                     OnPropertyChanged("GrossSales")
+                    _items = Nothing
                 End If
             End Set
         End Property
