@@ -30,10 +30,10 @@ Namespace Welmera
                 ' -12.5 over UsedAmount 250 gives -0.05, which is -5%. This value is computed on
                 ' each read, is not held in Items or PropertyInformation, and raises no
                 ' PropertyChanged of its own when VarianceAmount or UsedAmount changes.
-                If Me.UsedAmount <> 0 Then
-                    ' Only an exact zero is guarded. Any other UsedAmount is divided through,
-                    ' including the Double.MinValue that the reader, dictionary and Empty paths
-                    ' store for absent figures.
+                If Me.UsedAmount <> 0 AndAlso Me.UsedAmount <> Double.MinValue AndAlso _
+                   Me.VarianceAmount <> Double.MinValue Then
+                    ' A zero UsedAmount is guarded, as is the Double.MinValue that the reader,
+                    ' dictionary and Empty paths store for absent figures in either operand.
                     Return Me.VarianceAmount / Me.UsedAmount
                 End If
                 ' With no usage, the ratio is reported as 0 rather than as infinity or NaN.
