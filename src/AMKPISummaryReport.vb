@@ -823,8 +823,8 @@ Imports RENVATEC.Utilities
     Public Shared ReadOnly Property Empty() As AMKPISummaryReport
       Get
         If _empty Is Nothing Then
-          _empty = New AMKPISummaryReport()
-          With _empty
+          Dim emptyInstance As New AMKPISummaryReport()
+          With emptyInstance
                         ' Long.MinValue marks the absence of an ID, matching the fallback used by
                         ' the row, reader and dictionary constructors.
                         .EntityID = Long.MinValue
@@ -866,6 +866,7 @@ Imports RENVATEC.Utilities
                         ' event.
                         .StoreCount = 1
           End With
+          _empty = emptyInstance
         End If
         Return _empty
       End Get

@@ -123,12 +123,13 @@ Public Class AccountClass
     Public Shared ReadOnly Property Empty() As AccountClass
         Get
             If (_empty Is Nothing) Then
-                _empty = New AccountClass
-                With _empty
+                Dim emptyInstance As New AccountClass
+                With emptyInstance
                     .AccountClassID = Integer.MinValue
                     .kd = String.Empty
                     .AccountClassDesc = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

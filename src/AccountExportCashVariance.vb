@@ -248,8 +248,8 @@ Imports RENVATEC.Utilities
 	Public Shared ReadOnly Property Empty() As AccountExportCashVariance
 		Get
 			If _empty Is Nothing Then
-				_empty = New AccountExportCashVariance()
-				With _empty
+				Dim emptyInstance As New AccountExportCashVariance()
+				With emptyInstance
 					.EntityID = Long.MinValue
 					.eCompanyNumber = String.Empty
 					.eCountryCode = String.Empty
@@ -263,6 +263,7 @@ Imports RENVATEC.Utilities
 					.TransactionDate = MxConstants.DATETIME_NULL
 					.CashVariance = Double.MinValue
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

@@ -1412,8 +1412,8 @@ Public Class AccountExportColumns
             ' Empty is created on first access and then shared. Every caller of Empty gets the
             ' same instance, so a property set on it is visible to all later users of Empty.
             If _empty Is Nothing Then
-                _empty = New AccountExportColumns
-                With _empty
+                Dim emptyInstance As New AccountExportColumns
+                With emptyInstance
                     ' Each assignment in this block matches what New already left in the
                     ' field: 0 for EntityID and Nothing for every string. No setter passes its
                     ' change check, so no notification is raised and _items stays Nothing.
@@ -1479,6 +1479,7 @@ Public Class AccountExportColumns
                     .glBankClearingAccountName = Nothing
                     .glBankClearingAccountNumber = Nothing
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

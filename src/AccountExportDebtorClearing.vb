@@ -303,8 +303,8 @@ Imports RENVATEC.Utilities
 	Public Shared ReadOnly Property Empty() As AccountExportDebtorClearing
 		Get
 			If _empty Is Nothing Then
-				_empty = New AccountExportDebtorClearing()
-				With _empty
+				Dim emptyInstance As New AccountExportDebtorClearing()
+				With emptyInstance
 					.EntityID = Long.MinValue
 					.transactionDate = MxConstants.DATETIME_NULL
 					.CustomerInformationID = Long.MinValue
@@ -321,6 +321,7 @@ Imports RENVATEC.Utilities
 					.debtorAccountName = String.Empty
 					.debtorAccountNumber = String.Empty
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

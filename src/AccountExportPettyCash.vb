@@ -333,8 +333,8 @@ Public Class AccountExportPettyCash
             ' Created on first use and then returned to every caller. A property set on the
             ' returned object is seen by every later caller of Empty.
             If _empty Is Nothing Then
-                _empty = New AccountExportPettyCash
-                With _empty
+                Dim emptyInstance As New AccountExportPettyCash
+                With emptyInstance
                     .eCompanyNumber = String.Empty
                     .eCountryCode = String.Empty
                     .eBrandID = String.Empty
@@ -354,6 +354,7 @@ Public Class AccountExportPettyCash
                     .PettyCashAccountNumber = String.Empty
                     .PettyCashInvoiceNumber = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -544,8 +544,8 @@ Public Class AccountExportTransferFranchisee
     Public Shared ReadOnly Property Empty() As AccountExportTransferFranchisee
         Get
             If _empty Is Nothing Then
-                _empty = New AccountExportTransferFranchisee
-                With _empty
+                Dim emptyInstance As New AccountExportTransferFranchisee
+                With emptyInstance
                     .from_eCompanyNumber = String.Empty
                     .from_eCountryCode = String.Empty
                     .from_eBrandID = String.Empty
@@ -575,6 +575,7 @@ Public Class AccountExportTransferFranchisee
                     .receiveDate = MxConstants.DATETIME_NULL
                     .TransferCost = Decimal.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

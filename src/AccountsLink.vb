@@ -512,8 +512,8 @@ Public Class AccountsLink
     Public Overloads Shared ReadOnly Property Empty() As AccountsLink
         Get
             If (_empty Is Nothing) Then
-                _empty = New AccountsLink
-                With _empty
+                Dim emptyInstance As New AccountsLink
+                With emptyInstance
                     ' Int64.MinValue marks "no ID", the same value the reader and dictionary
                     ' constructors use when the ID is absent.
                     .AccountsLinkID = Int64.MinValue
@@ -541,6 +541,7 @@ Public Class AccountsLink
                     .ExportName = String.Empty
                     .ExportTitle = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get
@@ -718,11 +719,12 @@ Public Class AccountSystem
     Public Overloads Shared ReadOnly Property Empty() As AccountSystem
         Get
             If (_empty Is Nothing) Then
-                _empty = New AccountSystem
-                With _empty
+                Dim emptyInstance As New AccountSystem
+                With emptyInstance
                     .AccSystemID = Int64.MinValue
                     .AccSystem = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

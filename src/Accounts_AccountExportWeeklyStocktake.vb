@@ -227,8 +227,8 @@ Public Class AccountExportWeeklyStocktake
             ' Every caller gets this one instance, and its setters stay public, so a change made
             ' through Empty is seen by all later callers.
             If _empty Is Nothing Then
-                _empty = New AccountExportWeeklyStocktake
-                With _empty
+                Dim emptyInstance As New AccountExportWeeklyStocktake
+                With emptyInstance
                     .eCompanyNumber = String.Empty
                     .eCountryCode = String.Empty
                     .eBrandID = String.Empty
@@ -240,6 +240,7 @@ Public Class AccountExportWeeklyStocktake
                     .glInventoryAccountNumber = String.Empty
                     .TotalAdjustedStockValue = Double.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -93,11 +93,12 @@ Public Class AccountInventoryMapping
             ' This is a single shared instance with public setters, so changing it affects every
             ' caller.
             If _empty Is Nothing Then
-                _empty = New AccountInventoryMapping
-                With _empty
+                Dim emptyInstance As New AccountInventoryMapping
+                With emptyInstance
                     .InventoryMappingID = Int16.MinValue
                     .InventoryClassification = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -94,11 +94,12 @@ Public Class AccountMapping
             ' Every caller shares this instance, and its setters are public, so one change is seen
             ' everywhere.
             If _empty Is Nothing Then
-                _empty = New AccountMapping
-                With _empty
+                Dim emptyInstance As New AccountMapping
+                With emptyInstance
                     .AccountMappingID = Int32.MinValue
                     .AccountMapping = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -94,11 +94,12 @@ Public Class AccountSalesItemMapping
             ' This is one shared instance with public setters, so changing it changes it for every
             ' caller.
             If _empty Is Nothing Then
-                _empty = New AccountSalesItemMapping
-                With _empty
+                Dim emptyInstance As New AccountSalesItemMapping
+                With emptyInstance
                     .SalesItemMappingID = Int16.MinValue
                     .SalesItemClassification = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

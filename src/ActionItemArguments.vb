@@ -119,13 +119,14 @@ Public Class ActionItemArguments
     Public Shared ReadOnly Property Empty As ActionItemArguments
         Get
             If _empty Is Nothing Then
-                _empty = New ActionItemArguments
-                With _empty
+                Dim emptyInstance As New ActionItemArguments
+                With emptyInstance
                     .EntityID = Long.MinValue
                     .ActionItemInstanceID = Integer.MinValue
                     .ActionItemID = Integer.MinValue
                     .ActionItemDate = RENVATEC.Utilities.MxConstants.DATETIME_NULL
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -93,14 +93,15 @@ Public Class ActiveRewardsTransactionSalesItem
     Public Shared ReadOnly Property [Empty]() As ActiveRewardsTransactionSalesItem
         Get
             If _empty Is Nothing Then
-                _empty = New ActiveRewardsTransactionSalesItem
-                With _empty
+                Dim emptyInstance As New ActiveRewardsTransactionSalesItem
+                With emptyInstance
                     .SystemTransactionID = Int64.MinValue
                     .ItemCode = String.Empty
                     .Description = String.Empty
                     .Quantity = Double.MinValue
                     .Sales_Excl_GST = Decimal.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -91,13 +91,14 @@ Public Class ActiveRewardsTransactionSummary
     Public Shared ReadOnly Property [Empty]() As ActiveRewardsTransactionSummary
         Get
             If _empty Is Nothing Then
-                _empty = New ActiveRewardsTransactionSummary
-                With _empty
+                Dim emptyInstance As New ActiveRewardsTransactionSummary
+                With emptyInstance
                     .TransactionDate = MxConstants.DATETIME_NULL
                     .TransactionSummaryID = Int64.MinValue
                     .Sales_Excl_GST_EXCL = Decimal.MinValue
                     .NoOfCovers = Double.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -89,11 +89,12 @@ Public Class AdjustmentReason
     Public Shared ReadOnly Property Empty As AdjustmentReason
         Get
             If _empty Is Nothing Then
-                _empty = New AdjustmentReason
-                With _empty
+                Dim emptyInstance As New AdjustmentReason
+                With emptyInstance
                     .AdjustmentReasonID = Integer.MinValue
                     .Description = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

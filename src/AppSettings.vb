@@ -188,14 +188,15 @@ Imports RENVATEC.Utilities
          ' Empty everywhere. Its values are set through the setters, so PropertyChanged is
          ' raised on it when it is first created.
          If _empty Is Nothing Then
-            _empty = New AppSettings
+            Dim emptyInstance As New AppSettings
 
-            With _empty
+            With emptyInstance
                .SettingName = String.Empty
                .SettingKey = String.Empty
                .SettingValue = String.Empty
                .SettingDescription = String.Empty
             End With
+            _empty = emptyInstance
 
          End If
          Return _empty

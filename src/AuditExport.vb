@@ -266,9 +266,9 @@ Public Class AuditExport
         Get
             If _empty Is Nothing Then
 
-                _empty = New AuditExport()
+                Dim emptyInstance As New AuditExport()
 
-                With _empty
+                With emptyInstance
 
                     .AuditID = Long.MinValue
                     .StartDate = DATE_NULL
@@ -279,6 +279,7 @@ Public Class AuditExport
                     .Status = Nothing
 
                 End With
+                _empty = emptyInstance
 
             End If
 

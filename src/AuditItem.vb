@@ -1427,12 +1427,12 @@ Public Class AuditItem
             ' properties are settable, so a change made through one reference is seen by every
             ' later caller of Empty.
             If _empty Is Nothing Then
-                _empty = New AuditItem()
+                Dim emptyInstance As New AuditItem()
                 ' These are the same no-value markers the dictionary constructor falls back to. An
                 ' item built from a dictionary with none of the keys therefore matches Empty field
                 ' for field. Each assignment goes through a setter and clears _items, which has
                 ' not been built yet at this point.
-                With _empty
+                With emptyInstance
                     .AuditID = Int64.MinValue
                     .AuditDateTime = MxConstants.DATETIME_NULL
                     .AuditCategoryID = Int16.MinValue
@@ -1449,6 +1449,7 @@ Public Class AuditItem
                     .SourceIP = String.Empty
                     .HasChildren = False
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -178,8 +178,8 @@ Public Class AuditItemAttendance
     Public Shared ReadOnly Property Empty As AuditItemAttendance
         Get
             If _empty Is Nothing Then
-                _empty = New AuditItemAttendance
-                With _empty
+                Dim emptyInstance As New AuditItemAttendance
+                With emptyInstance
                     .AuditAttendanceID = Long.MinValue
                     .AuditID = Long.MinValue
                     .AuditDetails = String.Empty
@@ -187,6 +187,7 @@ Public Class AuditItemAttendance
                     .OldValue = String.Empty
                     .NewValue = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -225,8 +225,8 @@ Public Class AuditItemCashDeposit
     Public Shared ReadOnly Property Empty() As AuditItemCashDeposit
         Get
             If _empty Is Nothing Then
-                _empty = New AuditItemCashDeposit
-                With _empty
+                Dim emptyInstance As New AuditItemCashDeposit
+                With emptyInstance
                     ' These are the same fallback values the dictionary constructor uses.
                     .AuditCashDepositID = Int64.MinValue
                     .AuditID = Int64.MinValue
@@ -236,6 +236,7 @@ Public Class AuditItemCashDeposit
                     .NewValue = String.Empty
                     .TransactionCashDepositID = Int64.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

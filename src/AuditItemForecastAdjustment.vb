@@ -198,8 +198,8 @@ Public Class AuditItemForecastAdjustment
     Public Shared ReadOnly Property Empty() As AuditItemForecastAdjustment
         Get
             If _empty Is Nothing Then
-                _empty = New AuditItemForecastAdjustment
-                With _empty
+                Dim emptyInstance As New AuditItemForecastAdjustment
+                With emptyInstance
                     .AuditID = Int64.MinValue
                     .StartDate = RENVATEC.Utilities.MxConstants.DATETIME_NULL
                     .EndDate = RENVATEC.Utilities.MxConstants.DATETIME_NULL
@@ -207,6 +207,7 @@ Public Class AuditItemForecastAdjustment
                     .AdjustmentValue = Double.MinValue
                     .Reason = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

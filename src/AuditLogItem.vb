@@ -289,8 +289,8 @@ Public Class AuditLogItem
     Public Shared ReadOnly Property Empty As AuditLogItem
         Get
             If _empty Is Nothing Then
-                _empty = New AuditLogItem
-                With _empty
+                Dim emptyInstance As New AuditLogItem
+                With emptyInstance
                     .AuditLogID = Long.MinValue
                     .AuditDateTime = RENVATEC.Utilities.MxConstants.DATETIME_NULL
                     .AuditType = String.Empty
@@ -304,6 +304,7 @@ Public Class AuditLogItem
                     .LinkID = Long.MinValue
                     .AuditDetails = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

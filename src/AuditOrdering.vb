@@ -267,9 +267,9 @@ Public Class AuditOrdering
         Get
             If _empty Is Nothing Then
 
-                _empty = New AuditOrdering()
+                Dim emptyInstance As New AuditOrdering()
 
-                With _empty
+                With emptyInstance
 
                     .AuditID = Nothing
                     .AuditDetails = String.Empty
@@ -280,6 +280,7 @@ Public Class AuditOrdering
                     .OrderDetailID = Nothing
 
                 End With
+                _empty = emptyInstance
 
             End If
 

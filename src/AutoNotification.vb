@@ -1058,8 +1058,8 @@ Public Class AutoNotification
             ' New() leaves fields at CLR defaults (0, Nothing, False), so each sentinel below
             ' is set explicitly.
             If _empty Is Nothing Then
-                _empty = New AutoNotification()
-                With _empty
+                Dim emptyInstance As New AutoNotification()
+                With emptyInstance
                     .AutoNotificationID = Long.MinValue
                     .Notice = String.Empty
                     .NoticeType = String.Empty
@@ -1109,6 +1109,7 @@ Public Class AutoNotification
                     ' constructors give for a missing culture.
                     .CultureId = Long.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

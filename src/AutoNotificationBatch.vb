@@ -218,9 +218,9 @@ Get
 	' used for missing values, so a record loaded with every column missing has the
 	' same field values as Empty. A change made to Empty is seen by every caller.
 	If (_empty Is Nothing) Then
-		_empty = New AutoNotificationBatch
+		Dim emptyInstance As New AutoNotificationBatch
 
-		With _empty
+		With emptyInstance
 			.AutoNotificationBatchID = Int64.MinValue
 			.BatchingPeriod = Int16.MinValue
 			.BatchStartDate = MxConstants.DATETIME_NULL
@@ -230,6 +230,7 @@ Get
 			.IsSent = False
 			.SentDate = MxConstants.DATETIME_NULL
 		End With
+		_empty = emptyInstance
 
 	End If
 	Return _empty

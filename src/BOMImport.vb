@@ -342,13 +342,14 @@ Public Class BOMImport
     Public Shared ReadOnly Property [Empty]() As BOMImport
         Get
             If _empty Is Nothing Then
-                _empty = New BOMImport()
-                With _empty
+                Dim emptyInstance As New BOMImport()
+                With emptyInstance
                     .BOM = String.Empty
                     .BOMType = String.Empty
                     .ParentBOMType = String.Empty
                     .BOMTypeMatch = True
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

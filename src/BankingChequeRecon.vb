@@ -492,9 +492,9 @@ Public Class BankingChequeRecon
     Public Shared Shadows ReadOnly Property Empty() As BankingChequeRecon
         Get
             If _empty Is Nothing Then
-                _empty = New BankingChequeRecon()
+                Dim emptyInstance As New BankingChequeRecon()
 
-                With _empty
+                With emptyInstance
                     .BankingChequeReconID = Int64.MinValue
                     .EntityID = Int64.MinValue
                     .BankingCloseID = Int64.MinValue
@@ -517,6 +517,7 @@ Public Class BankingChequeRecon
                     .UpdateAuthorise = False
                     .NumberOfChildren = Int32.MinValue
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

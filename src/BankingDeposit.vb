@@ -785,11 +785,11 @@ Public Class BankingDeposit
             ' Created on the first read only. Every later call returns the same object, so a
             ' property set on it through one reference is seen by every caller of Empty.
             If _empty Is Nothing Then
-                _empty = New BankingDeposit()
+                Dim emptyInstance As New BankingDeposit()
                 ' Values are assigned through the setters, so each one is tested against the
                 ' field's default. Collected = False changes nothing, while BankingDepositID =
                 ' Long.MinValue raises an event and clears _items.
-                With _empty
+                With emptyInstance
                     .BankingDepositID = Long.MinValue
                     .BankingID = Long.MinValue
                     .Collected = False
@@ -819,6 +819,7 @@ Public Class BankingDeposit
                     .AlternateBagNo = String.Empty
                     .AchAmount = Decimal.Zero
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -179,13 +179,14 @@ Imports RENVATEC.Utilities
          ' Every caller shares this one instance, so a change to it is seen through Empty
          ' everywhere. Its VendorAmount is Decimal.MinValue, not the 0D held by a new instance.
          If _empty Is Nothing Then
-            _empty = New BankingDepositAch
+            Dim emptyInstance As New BankingDepositAch
 
-            With _empty
+            With emptyInstance
                .BankingId = 0
                .VendorDescription = Nothing
                .VendorAmount = Decimal.MinValue
             End With
+            _empty = emptyInstance
 
          End If
          Return _empty

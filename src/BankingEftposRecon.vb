@@ -289,8 +289,8 @@ Public Class BankingEftposRecon
     Public Shared ReadOnly Property Empty() As BankingEftposRecon
         Get
             If _empty Is Nothing Then
-                _empty = New BankingEftposRecon()
-                With _empty
+                Dim emptyInstance As New BankingEftposRecon()
+                With emptyInstance
                     .BankingEftposReconID = Long.MinValue
                     .BankingCloseID = Long.MinValue
                     .BatchNo = String.Empty
@@ -305,6 +305,7 @@ Public Class BankingEftposRecon
                     .HOConfirmedByUserID = Long.MinValue
                     .EntityID = Long.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

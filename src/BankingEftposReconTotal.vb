@@ -217,8 +217,8 @@ Public Class BankingEftposReconTotal
     Public Shared ReadOnly Property Empty() As BankingEftposReconTotal
         Get
             If _empty Is Nothing Then
-                _empty = New BankingEftposReconTotal()
-                With _empty
+                Dim emptyInstance As New BankingEftposReconTotal()
+                With emptyInstance
                     .BankingCloseID = Long.MinValue
                     .TransactionDate = MxConstants.DATETIME_NULL
                     .Collected = False
@@ -229,6 +229,7 @@ Public Class BankingEftposReconTotal
                     .WeeklyAmountCollectedTotal = Decimal.MinValue
                     .WeeklyVarianceTotal = Decimal.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -636,8 +636,8 @@ Public Class BankingPettyCashRecon
 	Public Shared ReadOnly Property Empty() As BankingPettyCashRecon
 		Get
 			If _empty Is Nothing Then
-				_empty = New BankingPettyCashRecon()
-				With _empty
+				Dim emptyInstance As New BankingPettyCashRecon()
+				With emptyInstance
 					' The MinValue values and DATETIME_NULL set here are the same "no value"
 					' markers that the reader and dictionary constructors pass as fallbacks. A
 					' field left unset by a load therefore holds the same numeric or date marker
@@ -681,6 +681,7 @@ Public Class BankingPettyCashRecon
 					.UpdateAuthorise = False
 					.NumberOfChildren = Integer.MinValue
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

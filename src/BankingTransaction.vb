@@ -815,8 +815,8 @@ Public Class BankingTransaction
         Get
             ' Built on first use and kept for the life of the process.
             If _empty Is Nothing Then
-                _empty = New BankingTransaction
-                With _empty
+                Dim emptyInstance As New BankingTransaction
+                With emptyInstance
                     ' The values are set through the setters on a new instance. Strings become
                     ' String.Empty, which differs from the Nothing a reader-loaded row gets
                     ' for a missing column. Comparing such a row field by field with Empty
@@ -852,6 +852,7 @@ Public Class BankingTransaction
                     .TransactionTime = CType(Nothing, String)
                     .BusinessDay = MxConstants.DATETIME_NULL
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -341,8 +341,8 @@ End Property
 Public Shared ReadOnly Property [Empty]() As BankingVoucherRecon
 	Get
 		If _empty Is Nothing Then
-			_empty = New BankingVoucherRecon()
-			With _empty
+			Dim emptyInstance As New BankingVoucherRecon()
+			With emptyInstance
 
 				.BankingVoucherReconID = Long.MinValue
 				.BankingCloseID = Long.MinValue
@@ -358,6 +358,7 @@ Public Shared ReadOnly Property [Empty]() As BankingVoucherRecon
 				.EntityID = Long.MinValue
 
 			End With
+			_empty = emptyInstance
 		End If
 		Return _empty
 	End Get

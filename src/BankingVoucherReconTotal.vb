@@ -319,8 +319,8 @@ Public Class BankingVoucherReconTotal
     Public Shared ReadOnly Property Empty() As BankingVoucherReconTotal
         Get
             If (m_empty Is Nothing) Then
-                m_empty = New BankingVoucherReconTotal()
-                With m_empty
+                Dim emptyInstance As New BankingVoucherReconTotal()
+                With emptyInstance
                     ' A new object starts with BankingCloseID 0, so this raises an event.
                     ' Collected is already False, so setting it below raises none.
                     .BankingCloseID = Int64.MinValue
@@ -333,6 +333,7 @@ Public Class BankingVoucherReconTotal
                     .WeeklyAmountCollectedTotal = Decimal.MinValue
                     .WeeklyVarianceTotal = Decimal.MinValue
                 End With
+                m_empty = emptyInstance
             End If
             Return m_empty
         End Get

@@ -205,8 +205,8 @@ Public Class BlanketOrder
             ' Created on first use and shared by every caller. Setting a property on Empty
             ' changes it for all of them.
             If _empty Is Nothing Then
-                _empty = New BlanketOrder()
-                With _empty
+                Dim emptyInstance As New BlanketOrder()
+                With emptyInstance
                     .BlanketOrderID = Long.MinValue
                     .EntityID = Long.MinValue
                     .VendorID = Long.MinValue
@@ -215,6 +215,7 @@ Public Class BlanketOrder
                     .Amount = Decimal.MinValue
                     .ExternalNo = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -474,8 +474,8 @@ End Sub
 	Public Shared ReadOnly Property Empty() As BomTreeView
 		Get
 			If _empty Is Nothing Then
-				_empty = New BomTreeView()
-						With _empty
+				Dim emptyInstance As New BomTreeView()
+						With emptyInstance
             ' These sentinels match the dictionary constructor's fallbacks, so a row loaded from
             ' an empty dictionary has the same values as Empty.
             .UniqueID = Integer.MinValue
@@ -498,6 +498,7 @@ End Sub
             .YieldUnit = String.Empty
             .YieldQty = Double.MinValue
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

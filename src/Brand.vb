@@ -87,13 +87,14 @@ Public Class Brand
 	Public Shared ReadOnly Property Empty() As Brand
 		Get
 			If _empty Is Nothing Then
-				_empty = New Brand()
-				With _empty
+				Dim emptyInstance As New Brand()
+				With emptyInstance
 					' Goes through the setters, so the shared Empty instance raises change
 					' events while it is being built.
 					.BrandID = Integer.MinValue
 					.Brand = String.Empty
 				End With
+				_empty = emptyInstance
 			End If
 
 			Return _empty

@@ -915,8 +915,8 @@ Partial Public Class SimpleOrderReceive
 				' of the dictionary constructor, not the Nothing strings of the reader
 				' constructor.
 				If _empty Is Nothing Then
-					_empty = New SimpleOrderReceive
-					With _empty
+					Dim emptyInstance As New SimpleOrderReceive
+					With emptyInstance
 						.TransactionSupplyOrderID = Long.MinValue
 						.TransactionSupplyOrderDetailID = Long.MinValue
 						.iTransaction_num = Integer.MinValue
@@ -957,6 +957,7 @@ Partial Public Class SimpleOrderReceive
 						.Group = String.Empty
 						.SubGroup = String.Empty
 					End With
+					_empty = emptyInstance
 				End If
 
 				Return _empty

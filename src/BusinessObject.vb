@@ -511,12 +511,12 @@ Public Class LiveLinkData
     Public Shared ReadOnly Property Empty() As LiveLinkData
         Get
             If _empty Is Nothing Then
-                _empty = New LiveLinkData()
+                Dim emptyInstance As New LiveLinkData()
                 ' The values are set through the properties, so each assignment also clears
                 ' the Items cache. They match the sentinels the DataRow and IDataReader
                 ' constructors use for absent numbers and dates. Strings here are
                 ' String.Empty, as in the dictionary constructor.
-                With _empty
+                With emptyInstance
                     .SalesMainID = Long.MinValue
                     .RecordType = String.Empty
                     .TransactionID = Long.MinValue
@@ -545,6 +545,7 @@ Public Class LiveLinkData
                     .ParentId = Nothing
                     .BusinessDay = Nothing
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

@@ -369,8 +369,8 @@ Imports Brinofen.XsltExports.BusinessObjects
             ' PropertyChanged for each field that differs from its default. Integer.MinValue
             ' marks an unset number, which matches the reader and dictionary defaults.
             If _empty Is Nothing Then
-                _empty = New MultiTask
-                With _empty
+                Dim emptyInstance As New MultiTask
+                With emptyInstance
                     .TaskNameId = Integer.MinValue
                     .TaskName = ""
                     .TaskDescription = ""
@@ -383,6 +383,7 @@ Imports Brinofen.XsltExports.BusinessObjects
                     .Steps = Nothing
                     .AutoStart = False
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get
@@ -650,8 +651,8 @@ End Class
     Public Overloads Shared ReadOnly Property Empty() As TimeZoneItem
         Get
             If _empty Is Nothing Then
-                _empty = New TimeZoneItem
-                With _empty
+                Dim emptyInstance As New TimeZoneItem
+                With emptyInstance
                     .Id = Integer.MinValue
                     ' The field is already Nothing on a new instance, so this assignment
                     ' raises no event; it stays Nothing to match the dictionary default,
@@ -659,6 +660,7 @@ End Class
                     .TimeZone = Nothing
                     .TimeZoneOffset = Double.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

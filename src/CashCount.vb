@@ -762,8 +762,8 @@ Public Class CashCount
     Public Shared Shadows ReadOnly Property Empty() As CashCount
         Get
             If _empty Is Nothing Then
-                _empty = New CashCount
-                With _empty
+                Dim emptyInstance As New CashCount
+                With emptyInstance
                     ' Values are set through the properties rather than the fields. Each one
                     ' that differs from the field default raises PropertyChanged and clears
                     ' _items. Used and ManagerAuthorisationOverride are already False, so they
@@ -798,6 +798,7 @@ Public Class CashCount
                     .CompareAmountDetail3 = Decimal.MinValue
                     .BusinessDay = MxConstants.DATETIME_NULL
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

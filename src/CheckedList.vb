@@ -197,10 +197,10 @@ Public Shared Shadows ReadOnly Property Empty As CheckedList
 		Get
 			If _empty Is Nothing Then
 
-				_empty = New CheckedList()
+				Dim emptyInstance As New CheckedList()
 
 
-				With _empty
+				With emptyInstance
 
 					.CheckedListID = Int32.MinValue
 					.Title = String.Empty
@@ -209,6 +209,7 @@ Public Shared Shadows ReadOnly Property Empty As CheckedList
 					.Active = False
 
 				End With
+				_empty = emptyInstance
 
 			End If
 

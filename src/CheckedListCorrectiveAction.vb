@@ -217,8 +217,8 @@ Public Class CheckedListCorrectiveAction
             ' Created on first use and shared by every caller. Setting a property on Empty
             ' changes it for all of them.
             If _empty Is Nothing Then
-                _empty = New CheckedListCorrectiveAction()
-                With _empty
+                Dim emptyInstance As New CheckedListCorrectiveAction()
+                With emptyInstance
                     .CheckedListCorrectiveActionID = Integer.MinValue
                     .CheckedListID = Integer.MinValue
                     .Title = String.Empty
@@ -229,6 +229,7 @@ Public Class CheckedListCorrectiveAction
                     .IsOptional = CType(0, Byte)
                     .CanAssignUser = CType(0, Byte)
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

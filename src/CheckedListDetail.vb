@@ -444,9 +444,9 @@ Imports RENVATEC.Utilities.MxDataUtility
     Public Shared ReadOnly Property [Empty]() As CheckedListDetail
         Get
             If _empty Is Nothing Then
-                _empty = New CheckedListDetail
+                Dim emptyInstance As New CheckedListDetail
 
-                With _empty
+                With emptyInstance
                     ' These go through the setters, so _items is cleared here too, before the
                     ' instance is first handed out.
                     .CheckedListDetailID = Integer.MinValue
@@ -470,6 +470,7 @@ Imports RENVATEC.Utilities.MxDataUtility
                     .IsOptional = CByte(0)
                     .CanAssignUser = CByte(0)
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

@@ -164,13 +164,14 @@ Public Class CheckedListDetailCategory
 	Public Shared ReadOnly Property Empty() As CheckedListDetailCategory
 		Get
 			If _empty Is Nothing Then
-				_empty = New CheckedListDetailCategory
+				Dim emptyInstance As New CheckedListDetailCategory
 
-				With _empty
+				With emptyInstance
 					.CheckedListDetailCategoryID = Int16.MinValue
 					.Category = String.Empty
 					.Description = String.Empty
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

@@ -155,13 +155,14 @@ Public Class CheckedListDetailSubCategory
             ' same fallback the reader and dictionary loaders use. The properties stay settable,
             ' so a change made through Empty is seen by all later callers.
             If _empty Is Nothing Then
-                _empty = New CheckedListDetailSubCategory()
-                With _empty
+                Dim emptyInstance As New CheckedListDetailSubCategory()
+                With emptyInstance
                     .CheckedListDetailSubCategoryID = Short.MinValue
                     .CheckedListDetailCategoryID = Short.MinValue
                     .Category = String.Empty
                     .Description = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

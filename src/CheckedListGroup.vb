@@ -92,12 +92,13 @@ Public Class CheckedListGroup
     Public Shared ReadOnly Property [Empty]() As CheckedListGroup
         Get
             If _empty Is Nothing Then
-                _empty = New CheckedListGroup
-                With _empty
+                Dim emptyInstance As New CheckedListGroup
+                With emptyInstance
                     .GroupID = Int64.MinValue
                     .CheckedListID = Int32.MinValue
                     .GroupName = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -394,8 +394,8 @@ Public Class CheckedListInstance
             ' Built on first use, with the same sentinel values as the constructors' defaults,
             ' using String.Empty for strings.
             If _empty Is Nothing Then
-                _empty = New CheckedListInstance
-                With _empty
+                Dim emptyInstance As New CheckedListInstance
+                With emptyInstance
                     .CheckedListInstanceID = Int32.MinValue
                     .ActionItemInstanceID = Int32.MinValue
                     .Title = String.Empty
@@ -410,6 +410,7 @@ Public Class CheckedListInstance
                     .EntityID = Int64.MinValue
                     .Status = 0
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

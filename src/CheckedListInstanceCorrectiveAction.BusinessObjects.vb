@@ -347,8 +347,8 @@ Imports Brinofen.Common
 	Public Shared ReadOnly Property [Empty]() As CheckedListInstanceCorrectiveAction
 		Get
 			If _empty Is Nothing Then
-				_empty = New CheckedListInstanceCorrectiveAction
-				With _empty
+				Dim emptyInstance As New CheckedListInstanceCorrectiveAction
+				With emptyInstance
 					.CheckedListInstanceCorrectiveActionID = Integer.MinValue
 					.CheckedListInstanceID = Integer.MinValue
 					.Title = String.Empty
@@ -363,6 +363,7 @@ Imports Brinofen.Common
 					.CanAssignUser = 0
 					.AssignedTaskUserID = Nothing
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

@@ -263,8 +263,8 @@ End Class
 	Public Shared ReadOnly Property Empty() As ApplicationEntity
 		Get
 			If _empty Is Nothing Then
-				_empty = New ApplicationEntity
-				With _empty
+				Dim emptyInstance As New ApplicationEntity
+				With emptyInstance
                        .ApplicationEntityId = Integer.MinValue
                        .ApplicationId = String.Empty
 					.EntityId = Long.MinValue
@@ -273,6 +273,7 @@ End Class
 					.Created = MxConstants.DATETIME_NULL
 					.Updated = MxConstants.DATETIME_NULL
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get
@@ -526,8 +527,8 @@ End Class
        Public Shared ReadOnly Property Empty() As ApplicationInstallation
            Get
                If _empty Is Nothing Then
-                   _empty = New ApplicationInstallation
-                   With _empty
+                   Dim emptyInstance As New ApplicationInstallation
+                   With emptyInstance
                        .ApplicationInstallationId = Guid.Empty
                        .ApplicationId = String.Empty
                        .EntityId = Long.MinValue
@@ -536,6 +537,7 @@ End Class
                        .InstallDate = MxConstants.DATETIME_NULL
                        .Synced = False
                    End With
+                   _empty = emptyInstance
                End If
                Return _empty
            End Get

@@ -180,14 +180,15 @@ Public Class ClientVersion
     Public Shared ReadOnly Property Empty() As ClientVersion
         Get
             If _empty Is Nothing Then
-                _empty = New ClientVersion()
-                With _empty
+                Dim emptyInstance As New ClientVersion()
+                With emptyInstance
                     .ClientName = String.Empty
                     .ClientVersionNumber = String.Empty
                     .LastUpdatedDate = RENVATEC.Utilities.MxConstants.DATETIME_NULL
                     .ClientVersionHash = String.Empty
                     .DownloadURL = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

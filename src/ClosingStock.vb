@@ -175,15 +175,16 @@ Public Class ClosingStock
     Public Shared ReadOnly Property Empty() As ClosingStock
         Get
             If _empty Is Nothing Then
-                _empty = New ClosingStock
+                Dim emptyInstance As New ClosingStock
 
-                With _empty
+                With emptyInstance
                     .EntityID = Int64.MinValue
                     .ItemID = Int64.MinValue
                     .CalendarDay = MxConstants.DATETIME_NULL
                     .ClosingStockQty = Double.MinValue
                     .ClosingStockValue = Decimal.MinValue
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

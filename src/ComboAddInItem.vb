@@ -160,14 +160,15 @@ Public Class ComboAddInItem
     Public Shared ReadOnly Property Empty() As ComboAddInItem
         Get
             If _empty Is Nothing Then
-                _empty = New ComboAddInItem
+                Dim emptyInstance As New ComboAddInItem
 
-                With _empty
+                With emptyInstance
                     .ComboAddInItemID = Int64.MinValue
                     .AddInItemPLU = Int64.MinValue
                     .Description = String.Empty
                     .PolledDataTranslationID = Int64.MinValue
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

@@ -384,8 +384,8 @@ Public Class ComboItemImport
     Public Shared ReadOnly Property [Empty]() As ComboItemImport
         Get
             If _empty Is Nothing Then
-                _empty = New ComboItemImport()
-                With _empty
+                Dim emptyInstance As New ComboItemImport()
+                With emptyInstance
                     .ItemCode = String.Empty
                     .Quantity = Decimal.MinValue ' Set to Decimal.MinValue in order for the importer to skip validation of missing value
                     .Zone = String.Empty
@@ -394,6 +394,7 @@ Public Class ComboItemImport
                     .ZoneID = Nothing
                     .ServiceTypeID = Nothing
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

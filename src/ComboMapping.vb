@@ -142,13 +142,14 @@ Public Class ComboMapping
     Public Shared ReadOnly Property Empty() As ComboMapping
         Get
             If _empty Is Nothing Then
-                _empty = New ComboMapping
+                Dim emptyInstance As New ComboMapping
 
-                With _empty
+                With emptyInstance
                     .ComboMappingID = Int64.MinValue
                     .Description = String.Empty
                     .PolledDataTranslationID = Int64.MinValue
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

@@ -177,15 +177,16 @@ Public Class ComboRecognition
     Public Shared ReadOnly Property Empty() As ComboRecognition
         Get
             If _empty Is Nothing Then
-                _empty = New ComboRecognition
+                Dim emptyInstance As New ComboRecognition
 
-                With _empty
+                With emptyInstance
                     .ComboRecognitionID = Int64.MinValue
                     .ComboPartPLU = Int64.MinValue
                     .ComboMappingID = Int64.MinValue
                     .ComboPartDescription = String.Empty
                     .Quantity = Integer.MinValue
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

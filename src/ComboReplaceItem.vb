@@ -160,14 +160,15 @@ Public Class ComboReplaceItem
     Public Shared ReadOnly Property Empty() As ComboReplaceItem
         Get
             If _empty Is Nothing Then
-                _empty = New ComboReplaceItem
+                Dim emptyInstance As New ComboReplaceItem
 
-                With _empty
+                With emptyInstance
                     .ComboReplaceItemID = Int64.MinValue
                     .PLUToReplace = Int64.MinValue
                     .Description = String.Empty
                     .PolledDataTranslationID = Int64.MinValue
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

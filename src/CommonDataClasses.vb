@@ -209,13 +209,14 @@ Public Class SalesItemCosts
             ' seen everywhere Empty is used. Its costs use Decimal.MinValue, the same marker
             ' the loading constructors use for a missing cost.
             If _empty Is Nothing Then
-                _empty = New SalesItemCosts()
-                With _empty
+                Dim emptyInstance As New SalesItemCosts()
+                With emptyInstance
                     .ItemCode = String.Empty
                     .Description = String.Empty
                     .FoodCost = Decimal.MinValue
                     .PaperCost = Decimal.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get
@@ -594,8 +595,8 @@ Public Class XSLTWebService
             ' Every caller gets the same instance, so a change made through its setters is
             ' seen everywhere Empty is used.
             If _empty Is Nothing Then
-                _empty = New XSLTWebService()
-                With _empty
+                Dim emptyInstance As New XSLTWebService()
+                With emptyInstance
                     .TaskXSLTWebServiceID = CType(Nothing, System.Nullable(Of Int32))
                     .WebServiceType = String.Empty
                     .Description = String.Empty
@@ -605,6 +606,7 @@ Public Class XSLTWebService
                     .Username = String.Empty
                     .Password = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

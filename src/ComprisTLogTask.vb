@@ -234,8 +234,8 @@ Public Class ComprisTLogTask
     Public Shared ReadOnly Property Empty() As ComprisTLogTask
         Get
             If (_empty Is Nothing) Then
-                _empty = New ComprisTLogTask()
-                With _empty
+                Dim emptyInstance As New ComprisTLogTask()
+                With emptyInstance
                     .TaskNameId = Integer.MinValue
                     .TaskName = String.Empty
                     .TaskDescription = String.Empty
@@ -247,6 +247,7 @@ Public Class ComprisTLogTask
                     .RunAsync = False
                     .AutoStart = False
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

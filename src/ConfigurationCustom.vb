@@ -220,9 +220,9 @@ Public Class ConfigurationCustom
 			' Every caller gets one shared instance. Changing its properties changes Empty for
 			' everyone.
 			If _empty Is Nothing Then
-				_empty = New ConfigurationCustom
+				Dim emptyInstance As New ConfigurationCustom
 
-				With _empty
+				With emptyInstance
 					.ConfigurationSettingID = Int32.MinValue
 					.Value = String.Empty
 					.Name = String.Empty
@@ -230,6 +230,7 @@ Public Class ConfigurationCustom
 					.Type = Int32.MinValue
 					.ConfigurationEnum = Int32.MinValue
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

@@ -129,12 +129,13 @@ Public Class ConfigurationEntityTemplate
 	Public Shared ReadOnly Property Empty() As ConfigurationEntityTemplate
 		Get
 			If _empty Is Nothing Then
-				_empty = New ConfigurationEntityTemplate()
-						With _empty
+				Dim emptyInstance As New ConfigurationEntityTemplate()
+						With emptyInstance
             .ConfigurationEntityTemplateID = Integer.MinValue
             .EntityID = Long.MinValue
             .ConfigurationTemplateID = Integer.MinValue
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

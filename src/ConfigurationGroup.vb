@@ -88,11 +88,12 @@ Imports Brinofen.Common
     Public Shared ReadOnly Property Empty() As ConfigurationGroup
         Get
             If _empty Is Nothing Then
-                _empty = New ConfigurationGroup
-                With _empty
+                Dim emptyInstance As New ConfigurationGroup
+                With emptyInstance
                     .ConfigurationGroupID = Integer.MinValue
                     .Name = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

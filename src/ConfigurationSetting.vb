@@ -255,8 +255,8 @@ Imports Brinofen.Common.Domain
     Public Shared ReadOnly Property Empty() As ConfigurationSetting
         Get
             If _empty Is Nothing Then
-                _empty = New ConfigurationSetting
-                With _empty
+                Dim emptyInstance As New ConfigurationSetting
+                With emptyInstance
                     .ConfigurationSettingID = Integer.MinValue
                     .ConfigurationSubGroupID = Integer.MinValue
                     .ConfigurationEnum = Integer.MinValue
@@ -267,6 +267,7 @@ Imports Brinofen.Common.Domain
                     .HelpText = String.Empty
                     .AllowChange = False
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

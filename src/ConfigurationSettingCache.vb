@@ -131,12 +131,13 @@ Public Class ConfigurationSettingCache
     Public Shared ReadOnly Property Empty() As ConfigurationSettingCache
         Get
             If _empty Is Nothing Then
-                _empty = New ConfigurationSettingCache
-                With _empty
+                Dim emptyInstance As New ConfigurationSettingCache
+                With emptyInstance
                     .Value = String.Empty
                     .Type = Int32.MinValue
                     .Exceptions = Nothing
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

@@ -123,13 +123,14 @@ Imports Brinofen.Common
     Public Shared ReadOnly Property Empty() As ConfigurationSettingValue
         Get
             If _empty Is Nothing Then
-                _empty = New ConfigurationSettingValue
-                With _empty
+                Dim emptyInstance As New ConfigurationSettingValue
+                With emptyInstance
                     .ConfigurationSettingValueID = Integer.MinValue
                     .ConfigurationSettingID = Integer.MinValue
                     .ConfigurationTemplateID = Integer.MinValue
                     .Value = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

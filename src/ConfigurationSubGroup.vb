@@ -105,12 +105,13 @@ Imports Brinofen.Common
     Public Shared ReadOnly Property Empty() As ConfigurationSubGroup
         Get
             If _empty Is Nothing Then
-                _empty = New ConfigurationSubGroup
-                With _empty
+                Dim emptyInstance As New ConfigurationSubGroup
+                With emptyInstance
                     .ConfigurationSubGroupID = Integer.MinValue
                     .ConfigurationGroupID = Integer.MinValue
                     .Name = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -82,11 +82,12 @@ Imports Brinofen.Common
         Get
             ' Created once and shared. A property set on it is seen by every caller.
             If _empty Is Nothing Then
-                _empty = New ConfigurationTemplate
-                With _empty
+                Dim emptyInstance As New ConfigurationTemplate
+                With emptyInstance
                     .ConfigurationTemplateID = Integer.MinValue
                     .Name = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -136,13 +136,14 @@ Public Class ConfigurationZoneTemplate
       ' The same instance is returned on every call, so changes made through it are seen by every
       ' caller.
       If _empty Is Nothing Then
-        _empty = New ConfigurationZoneTemplate()
-        With _empty
+        Dim emptyInstance As New ConfigurationZoneTemplate()
+        With emptyInstance
           ' Goes through the setters, so change notifications are raised while Empty is built.
           .ConfigurationZoneTemplateID = Integer.MinValue
           .ZoneID = Integer.MinValue
           .ConfigurationTemplateID = Integer.MinValue
         End With
+        _empty = emptyInstance
       End If
       Return _empty
     End Get

@@ -137,11 +137,12 @@ Public Class ContactType
             ' Built once and shared. Its ID is Integer.MinValue, matching the constructors'
             ' fallback.
             If _empty Is Nothing Then
-                _empty = New ContactType
-                With _empty
+                Dim emptyInstance As New ContactType
+                With emptyInstance
                     .ContactTypeID = Integer.MinValue
                     .Description = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -249,8 +249,8 @@ Public Class ControlInfo
     Public Shared ReadOnly Property Empty() As ControlInfo
         Get
             If (_empty Is Nothing) Then
-                _empty = New ControlInfo()
-                With _empty
+                Dim emptyInstance As New ControlInfo()
+                With emptyInstance
                     .ControlInfoID = Int64.MinValue
                     .ControlInfo = String.Empty
                     .ControlInfoSystemCode = String.Empty
@@ -264,6 +264,7 @@ Public Class ControlInfo
                     .ManualControl = Nothing
                     .UseOtherInfo = Nothing
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

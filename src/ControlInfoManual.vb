@@ -118,12 +118,13 @@ Public Class ControlInfoManual
     Public Shared ReadOnly Property Empty() As ControlInfoManual
         Get
             If (_empty Is Nothing) Then
-                _empty = New ControlInfoManual()
-                With _empty
+                Dim emptyInstance As New ControlInfoManual()
+                With emptyInstance
                     .ControlInfoID = Int64.MinValue
                     .ControlInfo = String.Empty
                     .ManualControl = Nothing
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

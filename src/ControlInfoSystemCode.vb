@@ -99,11 +99,12 @@ Public Class ControlInfoSystemCode
             ' Created once and shared. Its setters are public, so a change to it is visible to
             ' every caller of Empty.
             If (_empty Is Nothing) Then
-                _empty = New ControlInfoSystemCode()
-                With _empty
+                Dim emptyInstance As New ControlInfoSystemCode()
+                With emptyInstance
                     .ControlInfoSystemCodeID = Int64.MinValue
                     .ControlInfoSystemCode = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

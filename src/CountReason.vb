@@ -109,13 +109,14 @@ Imports RENVATEC.Utilities
             ' One shared instance for all callers. OrderBy is Int32.MinValue, so sorting by
             ' OrderBy places Empty ahead of any real reason.
             If _empty Is Nothing Then
-                _empty = New CountReason
-                With _empty
+                Dim emptyInstance As New CountReason
+                With emptyInstance
                     .CountReasonID = Int32.MinValue
                     .CountReason = String.Empty
                     .CountGroupID = Int32.MinValue
                     .OrderBy = Int32.MinValue
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

@@ -1199,8 +1199,8 @@ Public Class CreditNoteRVR
             ' Because the instance is shared, setting any property on Empty changes it for every
             ' later caller.
             If _empty Is Nothing Then
-                _empty = New CreditNoteRVR
-                With _empty
+                Dim emptyInstance As New CreditNoteRVR
+                With emptyInstance
                     ' The values go through the setters rather than the fields, so each one meets
                     ' the change test. Strings and numbers differ from their defaults and are
                     ' stored. The dates already equal Date.MinValue and are left as they are. The
@@ -1237,6 +1237,7 @@ Public Class CreditNoteRVR
                     .OverShelf = Double.MinValue
                     .Reason = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

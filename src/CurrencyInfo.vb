@@ -469,8 +469,8 @@ Public Class CurrencyInfo
     Public Shared ReadOnly Property Empty() As CurrencyInfo
         Get
             If _empty Is Nothing Then
-                _empty = New CurrencyInfo()
-                With _empty
+                Dim emptyInstance As New CurrencyInfo()
+                With emptyInstance
                     .CurrencyID = Long.MinValue
                     .CurrencyCode = String.Empty
                     .Title = String.Empty
@@ -485,6 +485,7 @@ Public Class CurrencyInfo
                     .MinorSymbol = String.Empty
                     .MerchantCurrencyCode = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -224,8 +224,8 @@ Public Class CustomIDMappedImportMapSourceSalesItemDepartment
             ' Empty is a single shared, mutable instance created on first use. Assigning any
             ' property on it changes what every later caller of Empty sees.
             If _empty Is Nothing Then
-                _empty = New CustomIDMappedImportMapSourceSalesItemDepartment
-                With _empty
+                Dim emptyInstance As New CustomIDMappedImportMapSourceSalesItemDepartment
+                With emptyInstance
                     ' The sentinels set here match the fallbacks passed by the constructors:
                     ' Long.MinValue for IDs and String.Empty for the code.
                     .ImportMapSourceID = System.Int64.MinValue
@@ -233,6 +233,7 @@ Public Class CustomIDMappedImportMapSourceSalesItemDepartment
                     .SourceDepartmentID = String.Empty
                     .SalesItemDeptID = System.Int64.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get
@@ -498,13 +499,14 @@ Public Class CustomIDMappedImportMapSourceSalesItemGroup
         Get
             ' This is a shared mutable instance, and changing it affects every caller of Empty.
             If _empty Is Nothing Then
-                _empty = New CustomIDMappedImportMapSourceSalesItemGroup
-                With _empty
+                Dim emptyInstance As New CustomIDMappedImportMapSourceSalesItemGroup
+                With emptyInstance
                     .ImportMapSourceID = System.Int64.MinValue
                     .ImportEntityID = System.Int64.MinValue
                     .SourceGroupID = String.Empty
                     .SalesItemGroupID = System.Int64.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -156,13 +156,14 @@ Public Class CustomIDMappedItemSubGroup
             ' One shared instance is handed to all callers, so a change made through it is
             ' seen everywhere.
             If _empty Is Nothing Then
-                _empty = New CustomIDMappedItemSubGroup
-                With _empty
+                Dim emptyInstance As New CustomIDMappedItemSubGroup
+                With emptyInstance
                     .ItemSubGroupID = Long.MinValue
                     .ItemSubGroup = String.Empty
                     .Description = String.Empty
                     .GroupID = Long.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

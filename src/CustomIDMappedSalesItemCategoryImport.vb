@@ -621,8 +621,8 @@ Public Class CustomIDMappedSalesItemCategoryImport
 				' The fields start as Nothing. Because of the Nothing/"" equality in the setters,
 				' the "" assignments below leave the string properties Nothing, while the numeric
 				' sentinels are stored.
-				_empty = New CustomIDMappedSalesItemCategoryImport()
-				With _empty
+				Dim emptyInstance As New CustomIDMappedSalesItemCategoryImport()
+				With emptyInstance
 					.ItemSalesCategoryID = Int64.MinValue
 					.PosDepartmentCode = ""
 					.ItemSalesCategory = ""
@@ -641,6 +641,7 @@ Public Class CustomIDMappedSalesItemCategoryImport
 					.ImportMapSourceID = Int64.MinValue
 					.ImportEntityID = Int64.MinValue
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

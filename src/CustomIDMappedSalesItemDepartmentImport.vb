@@ -575,8 +575,8 @@ Public Class CustomIDMappedSalesItemDepartmentImport
             ' The shared instance is created once and then handed to every caller. Setting a
             ' property on it changes the value seen by all later users of Empty.
             If _empty Is Nothing Then
-                _empty = New CustomIDMappedSalesItemDepartmentImport
-                With _empty
+                Dim emptyInstance As New CustomIDMappedSalesItemDepartmentImport
+                With emptyInstance
                     ' Assigning through the setters raises PropertyChanged on the shared
                     ' instance during its one-time setup.
                     .SalesItemDeptID = Int64.MinValue
@@ -596,6 +596,7 @@ Public Class CustomIDMappedSalesItemDepartmentImport
                     .ImportMapSourceID = Int64.MinValue
                     .ImportEntityID = Int64.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

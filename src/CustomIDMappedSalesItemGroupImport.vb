@@ -376,8 +376,8 @@ Public Class CustomIDMappedSalesItemGroupImport
 		Public Shared ReadOnly Property [Empty]() As CustomIDMappedSalesItemGroupImport
 			Get
 				If _empty Is Nothing Then
-					_empty = New CustomIDMappedSalesItemGroupImport()
-					With _empty
+					Dim emptyInstance As New CustomIDMappedSalesItemGroupImport()
+					With emptyInstance
 						' The MinValue sentinels and empty strings mark "no value".
 						' ExternalLinkID = Integer.MinValue makes Empty fail validation.
 						.SalesItemGroupID = Long.MinValue
@@ -389,6 +389,7 @@ Public Class CustomIDMappedSalesItemGroupImport
 						.ImportMapSourceID = Long.MinValue
 						.ImportEntityID = Long.MinValue
 					End With
+					_empty = emptyInstance
 				End If
 				Return _empty
 			End Get

@@ -85,11 +85,12 @@ Public Class CustomerCard
     Public Shared ReadOnly Property Empty() As CustomerCard
         Get
             If _empty Is Nothing Then
-                _empty = New CustomerCard
-                With _empty
+                Dim emptyInstance As New CustomerCard
+                With emptyInstance
                     .CustomerInformation = Nothing
                     .RewardsCustomerCards = Nothing
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -762,8 +762,8 @@ Public Class CustomerInformationExtended
                 ' Values are assigned through the setters after construction. Each one that
                 ' differs from the fresh defaults raises a change notification on an instance that
                 ' nothing has subscribed to yet.
-                _empty = New CustomerInformationExtended
-                With _empty
+                Dim emptyInstance As New CustomerInformationExtended
+                With emptyInstance
                     .CustomerInformationID = Long.MinValue
                     .EntityID = Long.MinValue
                     .CustomerName = String.Empty
@@ -857,6 +857,7 @@ Public Class CustomerInformationExtended
                     .AgeRange = Nothing
                     .HowHeardAboutID = Nothing
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

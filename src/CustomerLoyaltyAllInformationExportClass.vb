@@ -754,9 +754,9 @@ Public Class CustomerLoyaltyAllInformationExportClass
             ' Every caller gets the same instance. Changing a property on it changes Empty for all
             ' users, and a setter that changes a value also drops its cached Items.
             If _empty Is Nothing Then
-                _empty = New CustomerLoyaltyAllInformationExportClass()
+                Dim emptyInstance As New CustomerLoyaltyAllInformationExportClass()
 
-                With _empty
+                With emptyInstance
                     .CardNumber = Nothing
                     .CustomerSalutation = Nothing
                     .CustomerFirstName = Nothing
@@ -792,6 +792,7 @@ Public Class CustomerLoyaltyAllInformationExportClass
                     .Obletia_ID = Nothing
 
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

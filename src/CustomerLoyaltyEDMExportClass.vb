@@ -177,8 +177,8 @@ Inherits Brinofen.Common.Domain.EntityBase
 		Get
 			' One shared, mutable instance for all callers.
 			If _empty Is Nothing Then
-				_empty = New CustomerLoyaltyEDMExportClass
-				With _empty
+				Dim emptyInstance As New CustomerLoyaltyEDMExportClass
+				With emptyInstance
 					.DateSent = MxConstants.DATETIME_NULL
 					.CustomerFirstName = Nothing
 					.CustomerLastName = Nothing
@@ -186,6 +186,7 @@ Inherits Brinofen.Common.Domain.EntityBase
 					.CustomerEmail = Nothing
 					.Subject = Nothing
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

@@ -369,8 +369,8 @@ Public Class CustomerLoyaltyInactiveExportClass
     Public Shared ReadOnly Property Empty() As CustomerLoyaltyInactiveExportClass
         Get
             If Not _empty Is Nothing Then Return _empty
-            _empty = New CustomerLoyaltyInactiveExportClass
-            With _empty
+            Dim emptyInstance As New CustomerLoyaltyInactiveExportClass
+            With emptyInstance
                 .CardNumber = Nothing
                 .SchemeLevelName = Nothing
                 .CustomerName = Nothing
@@ -387,6 +387,7 @@ Public Class CustomerLoyaltyInactiveExportClass
                 .VouchersOutstanding = 0
                 .Obletia_ID = 0
             End With
+            _empty = emptyInstance
             Return _empty
         End Get
     End Property

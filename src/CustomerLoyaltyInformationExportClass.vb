@@ -495,11 +495,11 @@ Public Overrides ReadOnly Property Items() As System.Collections.Generic.Diction
        Public Shared ReadOnly Property Empty() As CustomerLoyaltyInformationExportClass
            Get
                If _empty Is Nothing Then
-                   _empty = New CustomerLoyaltyInformationExportClass()
+                   Dim emptyInstance As New CustomerLoyaltyInformationExportClass()
                    ' Assigns the same placeholders the reader and dictionary paths use. On the
                    ' fresh instance only values that differ from the type defaults raise events,
                    ' for example TransactionNumber going from 0 to Long.MinValue.
-                   With _empty
+                   With emptyInstance
                        .CardNumber  = Nothing
                        .CustomerStatus  = Nothing
                        .CustomerName  = Nothing
@@ -517,6 +517,7 @@ Public Overrides ReadOnly Property Items() As System.Collections.Generic.Diction
                        .VouchersExpired  = 0
                        .Obletia_ID  = 0
                    End With
+                   _empty = emptyInstance
                End If
                Return _empty
            End Get

@@ -421,8 +421,8 @@ Imports System.Reflection
     Public Overloads Shared ReadOnly Property [Empty]() As CustomerLoyaltySalesItemExportClass
         Get
             If (_empty Is Nothing) Then
-                _empty = New CustomerLoyaltySalesItemExportClass
-                With _empty
+                Dim emptyInstance As New CustomerLoyaltySalesItemExportClass
+                With emptyInstance
                     ' On a fresh instance these Nothing and zero assignments match the current
                     ' values and raise no event. Only ItemCode and Description actually change, to
                     ' String.Empty.
@@ -445,6 +445,7 @@ Imports System.Reflection
                     .PointsEarned = Nothing
                     .Obletia_ID = Nothing
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -1188,9 +1188,9 @@ Public Class CustomerProfile
                ' default, so each raises a change notification on this instance and clears its
                ' _items.
                If _empty Is Nothing Then
-                   _empty = New CustomerProfile
+                   Dim emptyInstance As New CustomerProfile
 
-                   With _empty
+                   With emptyInstance
                        ' These sentinels match the fallbacks of the dictionary constructor field
                        ' for field (MinValue, String.Empty, MxConstants.DATETIME_NULL). A profile
                        ' loaded from a dictionary with none of the keys therefore holds the same
@@ -1236,6 +1236,7 @@ Public Class CustomerProfile
                        .Notes = String.Empty
                        .TaxExemptID = String.Empty
                    End With
+                   _empty = emptyInstance
                End If
                Return _empty
            End Get

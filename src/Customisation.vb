@@ -152,12 +152,13 @@ Public Class Customisation
             ' Created on first use and then shared. Every caller gets this same instance, so a
             ' change made to it is seen by all.
             If _empty Is Nothing Then
-                _empty = New Customisation()
-                With _empty
+                Dim emptyInstance As New Customisation()
+                With emptyInstance
                     .CustomisationId = Int32.MinValue
                     .Description = String.Empty
                     .Category = Int32.MinValue
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

@@ -411,11 +411,11 @@ Imports System.Web
                 ' properties are writable, so a change made through any caller shows up everywhere
                 ' Empty is read.
                 If _empty Is Nothing Then
-                    _empty = New DailyReport()
+                    Dim emptyInstance As New DailyReport()
                     ' Uses the same fallbacks as the loading constructors, except that Cashier is
                     ' String.Empty. Comparing a field with Empty's value tells whether a loader
                     ' fell back for it.
-                    With _empty
+                    With emptyInstance
                         .EntityID = Long.MinValue
                         .Date = MxConstants.DATETIME_NULL
                         .Cashier = String.Empty
@@ -454,6 +454,7 @@ Imports System.Web
                         .TotalDeposit = Double.MinValue
                         .ShowChangeFundDeposit = False
                     End With
+                    _empty = emptyInstance
 
                 End If
                 Return _empty

@@ -469,8 +469,8 @@ Public Class DailyScorecardReport
   Public Shared ReadOnly Property Empty As DailyScorecardReport
     Get
       If (_empty Is Nothing) Then
-        _empty = New DailyScorecardReport
-        With _empty
+        Dim emptyInstance As New DailyScorecardReport
+        With emptyInstance
           ' The markers match the fallbacks used when a column or key is missing. A record read
           ' with nothing present therefore carries the same values as Empty, except Entity when
           ' read from a reader.
@@ -497,6 +497,7 @@ Public Class DailyScorecardReport
           .MissingGap = Decimal.MinValue
           .MissingGapWTD = Decimal.MinValue
         End With
+        _empty = emptyInstance
       End If
       Return _empty
     End Get

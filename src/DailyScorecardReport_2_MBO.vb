@@ -228,8 +228,8 @@ Public Class DailyScorecardReport_2
     Public Shared ReadOnly Property Empty() As DailyScorecardReport_2
         Get
             If _empty Is Nothing Then
-                _empty = New DailyScorecardReport_2
-                With _empty
+                Dim emptyInstance As New DailyScorecardReport_2
+                With emptyInstance
                     .EntityID = Long.MinValue
                     .Entity = String.Empty
                     .Description = String.Empty
@@ -240,6 +240,7 @@ Public Class DailyScorecardReport_2
                     .Missing = Decimal.MinValue
                     .MissingValue = Decimal.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

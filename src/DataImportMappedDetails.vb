@@ -119,9 +119,9 @@ Public Class DataImportMappedDetails
     Public Shared ReadOnly Property [Empty]() As DataImportMappedDetails
         Get
             If _empty Is Nothing Then
-                _empty = New DataImportMappedDetails
+                Dim emptyInstance As New DataImportMappedDetails
 
-                With _empty
+                With emptyInstance
                     .ImportMapSourceSystemID = Long.MinValue
 
                     .ImportEntityID = Long.MinValue
@@ -129,6 +129,7 @@ Public Class DataImportMappedDetails
                     .ImportMapFields = Nothing
 
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -715,8 +715,8 @@ Partial Public Class DataImportTask
             ' Every call after the first returns this same object. A property set on it by one
             ' caller is seen by all later callers.
             If _empty Is Nothing Then
-                _empty = New DataImportTask()
-                With _empty
+                Dim emptyInstance As New DataImportTask()
+                With emptyInstance
                     ' The values are set through the setters on a fresh instance. TaskNameId and
                     ' the String.Empty assignments raise change events, while Byte.MinValue and
                     ' Nothing on Byte or Boolean equal the defaults and raise none.
@@ -752,6 +752,7 @@ Partial Public Class DataImportTask
                     .CSVFileSource = Nothing
                     .Header = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

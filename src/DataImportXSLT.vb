@@ -130,13 +130,14 @@ Public Class DataImportXSLT
     Public Shared ReadOnly Property [Empty] As DataImportXSLT
         Get
             If _empty Is Nothing Then
-                _empty = New DataImportXSLT()
-                With _empty
+                Dim emptyInstance As New DataImportXSLT()
+                With emptyInstance
                     .[TaskDataImportXSLTID] = Integer.MinValue
                     .[TaskNameId] = Integer.MinValue
                     .[PhaseNumber] = Integer.MinValue
                     .[XSLTScript] = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -100,12 +100,13 @@ Imports RENVATEC.Utilities
 	Public Shared ReadOnly Property [Empty] As DataMiningModel
 		Get
 			If _empty Is Nothing Then
-				_empty = New DataMiningModel()
-				With _empty
+				Dim emptyInstance As New DataMiningModel()
+				With emptyInstance
 					.DataMiningModelID = Integer.MinValue
 					.Name = String.Empty
 					.Description = String.Empty
 				End With
+				_empty = emptyInstance
 			End If
 
 			Return _empty

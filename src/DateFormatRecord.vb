@@ -85,11 +85,12 @@ Imports RENVATEC.Utilities
             ' Created on first use and shared. A change to its formats is seen by every later
             ' caller.
             If _empty Is Nothing Then
-                _empty = New DateFormatRecord
-                With _empty
+                Dim emptyInstance As New DateFormatRecord
+                With emptyInstance
                     .LongDateFormat = String.Empty
                     .ShortDateFormat = String.Empty
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

@@ -102,11 +102,12 @@ Imports System.Collections.Generic
                 Return _empty
             End If
 
-            _empty = New DatePair
-            With _empty
+            Dim emptyInstance As New DatePair
+            With emptyInstance
                 .iPeriodBegin_dt = MxConstants.DATETIME_NULL
                 .iPeriodEnd_dt = MxConstants.DATETIME_NULL
             End With
+            _empty = emptyInstance
             Return _empty
         End Get
     End Property

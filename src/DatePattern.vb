@@ -388,8 +388,8 @@ Public Class DatePattern
     Public Overloads Shared ReadOnly Property Empty() As DatePattern
         Get
             If _empty Is Nothing Then
-                _empty = New DatePattern()
-                With _empty
+                Dim emptyInstance As New DatePattern()
+                With emptyInstance
                     .DatePatternID = Long.MinValue
                     .Frequency = FrequencyType.Daily
                     .Interval = Integer.MinValue
@@ -401,6 +401,7 @@ Public Class DatePattern
                     .EndDate = MxConstants.DATETIME_NULL
                     .DaysOfWeek = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -812,8 +812,8 @@ Public Class DayTrack
             ' Created once and shared by every caller. Assigning a property on the returned
             ' instance changes what all later callers see as empty.
             If _empty Is Nothing Then
-                _empty = New DayTrack
-                With _empty
+                Dim emptyInstance As New DayTrack
+                With emptyInstance
                     ' Values are applied through the setters. They match the fallbacks of the
                     ' dictionary constructor, and those of the reader constructor except for
                     ' the string fields.
@@ -844,6 +844,7 @@ Public Class DayTrack
                     .ParamMinimumStaffingHours = String.Empty
                     .EntityClass = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

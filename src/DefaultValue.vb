@@ -171,8 +171,8 @@ Imports System.Collections.Generic
                 Return _empty
             End If
 
-            _empty = New DefaultValue
-            With _empty
+            Dim emptyInstance As New DefaultValue
+            With emptyInstance
                 .DefaultID = Int64.MinValue
                 .ForecastNewProductPercent = Double.MinValue
                 .ForecastAdjustmentPercent = Double.MinValue
@@ -180,6 +180,7 @@ Imports System.Collections.Generic
                 .ForecastLeadTime = Double.MinValue
                 .ForecastMonthToOrderFor = Double.MinValue
             End With
+            _empty = emptyInstance
             Return _empty
         End Get
     End Property

@@ -624,8 +624,8 @@ Public Class DepositsSummary
     Public Shared ReadOnly Property Empty() As DepositsSummary
         Get
             If _empty Is Nothing Then
-                _empty = New DepositsSummary()
-                With _empty
+                Dim emptyInstance As New DepositsSummary()
+                With emptyInstance
                     ' Going through the setters means each string assignment here raises
                     ' OnPropertyChanged, because Nothing becomes String.Empty. The zero and
                     ' False assignments equal the field defaults and raise nothing.
@@ -650,6 +650,7 @@ Public Class DepositsSummary
                     .AchAmount = Decimal.Zero
                     .AchEnabled = False
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

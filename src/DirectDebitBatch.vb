@@ -353,8 +353,8 @@ Public Class DirectDebitBatch
   Public Shared ReadOnly Property Empty() As DirectDebitBatch
     Get
       If _empty Is Nothing Then
-        _empty = New DirectDebitBatch
-        With _empty
+        Dim emptyInstance As New DirectDebitBatch
+        With emptyInstance
           ' MinValue in numeric and date fields and String.Empty in text fields mark the absence
           ' of a value.
           .TransactionDirectDebitTotalID = Long.MinValue
@@ -371,6 +371,7 @@ Public Class DirectDebitBatch
           .BankAccountTitle = String.Empty
           .Title = String.Empty
         End With
+        _empty = emptyInstance
       End If
       Return _empty
     End Get

@@ -360,8 +360,8 @@ Public Class DlpsConfigurationCatalogSummary
 	Public Shared ReadOnly Property Empty() As DlpsConfigurationCatalogSummary
 		Get
 			If _empty Is Nothing Then
-				_empty = New DlpsConfigurationCatalogSummary()
-				With _empty
+				Dim emptyInstance As New DlpsConfigurationCatalogSummary()
+				With emptyInstance
 					' The field is already 0, so this raises no notification. Each
 					' String.Empty assignment below does raise one, because the fields start
 					' as Nothing.
@@ -377,6 +377,7 @@ Public Class DlpsConfigurationCatalogSummary
 					.Routes = String.Empty
 					.RouteMappings = String.Empty
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

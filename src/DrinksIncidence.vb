@@ -336,8 +336,8 @@ Public Class DrinksIncidence
     Public Shared ReadOnly Property Empty() As DrinksIncidence
         Get
             If _empty Is Nothing Then
-                _empty = New DrinksIncidence()
-                With _empty
+                Dim emptyInstance As New DrinksIncidence()
+                With emptyInstance
                     .EntityID = Long.MinValue
                     .FinancialYear = String.Empty
                     .PeriodNum = String.Empty
@@ -350,6 +350,7 @@ Public Class DrinksIncidence
                     .TotalDrinks = Double.MinValue
                     .DrinksOnOwn = Double.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -1422,8 +1422,8 @@ ByVal personId As Long)
             If (_empty Is Nothing) Then
                 ' Values are set through the setters, so each one that differs from its CLR
                 ' default raises OnPropertyChanged on the shared instance during setup.
-                _empty = New Employee
-                With _empty
+                Dim emptyInstance As New Employee
+                With emptyInstance
                     .UserID = Long.MinValue
                     .UserName = String.Empty
                     .UserPassword = String.Empty
@@ -1491,6 +1491,7 @@ ByVal personId As Long)
                     .BadgeNo = String.Empty
                     .PersonId = Long.MinValue
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

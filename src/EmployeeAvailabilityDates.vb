@@ -586,8 +586,8 @@ Public Class EmployeeAvailabilityDates
       ' Created on first access. The setters run on a new object, so each non-default value
       ' raises PropertyChanged once.
       If _empty Is Nothing Then
-        _empty = New EmployeeAvailabilityDates()
-        With _empty
+        Dim emptyInstance As New EmployeeAvailabilityDates()
+        With emptyInstance
           .EntityID = Long.MinValue
           .EmployeeID = Long.MinValue
           .EmployeeName = String.Empty
@@ -612,6 +612,7 @@ Public Class EmployeeAvailabilityDates
           .Date7 = MxConstants.DATETIME_NULL
           .AvailabilityDateTime = Nothing
         End With
+        _empty = emptyInstance
       End If
       Return _empty
     End Get

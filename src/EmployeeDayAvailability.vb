@@ -417,8 +417,8 @@ Public Class EmployeeDayAvailability
             ' Created on first use and then shared. Every caller gets this same instance, so
             ' changes made through its setters are seen by all later callers of Empty.
             If _empty Is Nothing Then
-                _empty = New EmployeeDayAvailability()
-                With _empty
+                Dim emptyInstance As New EmployeeDayAvailability()
+                With emptyInstance
                     ' Set through the properties, so these sentinels replace the field
                     ' defaults of 0 and Nothing. For example, EntityID goes from 0 to
                     ' Long.MinValue.
@@ -436,6 +436,7 @@ Public Class EmployeeDayAvailability
                     .AvailableDay6 = String.Empty
                     .AvailableDay7 = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             ' Always returns the single shared instance, built once with the sentinel values.
             Return _empty

@@ -23,8 +23,8 @@ Partial Public Class EmployeeImport
   Public Shared ReadOnly Property Empty() As EmployeeImport
     Get
       If _empty Is Nothing Then
-        _empty = New EmployeeImport
-        With _empty
+        Dim emptyInstance As New EmployeeImport
+        With emptyInstance
           .EmployeeNumber = String.Empty
           .StoreNumber = String.Empty
           .Title = String.Empty
@@ -82,6 +82,7 @@ Partial Public Class EmployeeImport
           .PersonID = Long.MinValue
           .OperatorId = Long.MinValue
         End With
+        _empty = emptyInstance
       End If
       Return _empty
     End Get

@@ -257,8 +257,8 @@ Public Class EmployeeJob
 	Public Shared ReadOnly Property [Empty] As EmployeeJob
 		Get
 			If _empty Is Nothing Then
-				_empty = New EmployeeJob
-				With _empty
+				Dim emptyInstance As New EmployeeJob
+				With emptyInstance
 					.EmployeeJobID = Long.MinValue
 					.EmployeeID = Long.MinValue
 					.JobID = Long.MinValue
@@ -271,6 +271,7 @@ Public Class EmployeeJob
 					.SchedulePayScaleType = Nothing
 					.SchedulePayScaleTypeID = Long.MinValue
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

@@ -159,14 +159,15 @@ Public Class EmployeePromotionGrade
 	Public Shared ReadOnly Property [Empty] As EmployeePromotionGrade
 		Get
 			If _empty Is Nothing Then
-				_empty = New EmployeePromotionGrade
-				With _empty
+				Dim emptyInstance As New EmployeePromotionGrade
+				With emptyInstance
 					.EmployeePromotionGradeID = Integer.MinValue
 					.GradeCode = String.Empty
 					.Name = String.Empty
 					.Level = Integer.MinValue
 					.TimeHeld = Integer.MinValue
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

@@ -188,13 +188,14 @@ Public Class EmployeePromotionGradeDetail
 	Public Shared ReadOnly Property Empty() As EmployeePromotionGradeDetail
 		Get
 			If _empty Is Nothing Then
-				_empty = New EmployeePromotionGradeDetail()
-				With _empty
+				Dim emptyInstance As New EmployeePromotionGradeDetail()
+				With emptyInstance
 					.EmployeePromotionGradeDetailID = Integer.MinValue
 					.EmployeePromotionGradeID = Integer.MinValue
 					.TrainingQualificationID = Integer.MinValue
 					.Note = String.Empty
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

@@ -249,13 +249,14 @@ Public Class EmployeeSecurityGroupImport
             ' Created on first read and shared by every caller after that, so a change made to
             ' it is seen everywhere.
             If _empty Is Nothing Then
-                _empty = New EmployeeSecurityGroupImport
-                With _empty
+                Dim emptyInstance As New EmployeeSecurityGroupImport
+                With emptyInstance
                     .EmployeeNumber = String.Empty
                     .SecurityGroup = String.Empty
                     .Action = String.Empty
                     .UserId = Long.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -226,8 +226,8 @@ Public Class EmployeeTraining
 	Public Shared ReadOnly Property Empty() As EmployeeTraining
 		Get
 			If _empty Is Nothing Then
-				_empty = New EmployeeTraining()
-				With _empty
+				Dim emptyInstance As New EmployeeTraining()
+				With emptyInstance
 					.EmployeeTrainingID = Integer.MinValue
 					.UserID = Long.MinValue
 					.TrainingQualificationID = Integer.MinValue
@@ -235,6 +235,7 @@ Public Class EmployeeTraining
 					.PercentageComplete = 0
 					.Status = String.Empty
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

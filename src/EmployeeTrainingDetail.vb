@@ -228,8 +228,8 @@ Public Class EmployeeTrainingDetail
 	Public Shared ReadOnly Property Empty() As EmployeeTrainingDetail
 		Get
 			If _empty Is Nothing Then
-				_empty = New EmployeeTrainingDetail()
-				With _empty
+				Dim emptyInstance As New EmployeeTrainingDetail()
+				With emptyInstance
 					.EmployeeTrainingDetailID = Integer.MinValue
 					.EmployeeTrainingID = Integer.MinValue
 					.TrainingCourseID = Integer.MinValue
@@ -237,6 +237,7 @@ Public Class EmployeeTrainingDetail
 					.PercentageComplete = 0
 					.Status = String.Empty
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

@@ -164,8 +164,8 @@ Public Class EmployeeTransfer
     Public Shared ReadOnly Property Empty() As EmployeeTransfer
         Get
             If _empty Is Nothing Then
-                _empty = New EmployeeTransfer
-                With _empty
+                Dim emptyInstance As New EmployeeTransfer
+                With emptyInstance
                     .EmployeeTransferId = Integer.MinValue
                     .EmployeeId = Integer.MinValue
                     .FromStore = Integer.MinValue
@@ -173,6 +173,7 @@ Public Class EmployeeTransfer
                     .StartDate = MxConstants.DATETIME_NULL
                     .EndDate = MxConstants.DATETIME_NULL
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

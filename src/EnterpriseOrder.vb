@@ -224,8 +224,8 @@ Public Class EnterpriseOrder
     Public Shared ReadOnly Property Empty() As EnterpriseOrder
         Get
             If _empty Is Nothing Then
-                _empty = New EnterpriseOrder
-                With _empty
+                Dim emptyInstance As New EnterpriseOrder
+                With emptyInstance
                     .EntityID = Long.MinValue
                     .EntityName = String.Empty
                     .TransactionEnterpriseOrderID = Integer.MinValue
@@ -234,6 +234,7 @@ Public Class EnterpriseOrder
                     .TotalPrice = Decimal.MinValue
                     .Details = Nothing
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

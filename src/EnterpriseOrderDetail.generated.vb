@@ -296,10 +296,10 @@ Public Shared ReadOnly Property [Empty]() As EnterpriseOrderDetail
     Get
 
         If _empty Is Nothing Then
-            _empty = New EnterpriseOrderDetail
+            Dim emptyInstance As New EnterpriseOrderDetail
 
             ' Empty : set the properties here
-            With _empty
+            With emptyInstance
                 ' These match the reader constructor's defaults for the value fields. The strings
                 ' differ, since the reader gives Nothing.
                 .TransactionEnterpriseOrderDetailID = Integer.MinValue
@@ -313,6 +313,7 @@ Public Shared ReadOnly Property [Empty]() As EnterpriseOrderDetail
                 .UnitOfMeasureID = Long.MinValue
                 .UomName = String.Empty
             End With
+            _empty = emptyInstance
 
 
         End If

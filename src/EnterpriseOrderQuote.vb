@@ -300,8 +300,8 @@ Public Class EnterpriseOrderQuote : Inherits MxBusinessObject
             ' Created once and then shared, so every caller gets the same instance. Setting a
             ' property on it changes Empty for all later callers.
             If _empty Is Nothing Then
-                _empty = New EnterpriseOrderQuote()
-                With _empty
+                Dim emptyInstance As New EnterpriseOrderQuote()
+                With emptyInstance
                     .TransactionEnterpriseOrderQuoteID = Integer.MinValue
                     .TransactionEnterpriseOrderID = Integer.MinValue
                     .QuoteReference = String.Empty
@@ -315,6 +315,7 @@ Public Class EnterpriseOrderQuote : Inherits MxBusinessObject
                     .Total = Decimal.MinValue
                     .Valid = 0
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -190,9 +190,9 @@ Partial Public Class Entity
             ' The record is created lazily on first use. All properties are set in the With
             ' block before it is returned.
             If _empty Is Nothing Then
-                _empty = New Entity()
+                Dim emptyInstance As New Entity()
 
-                With _empty
+                With emptyInstance
                     ' The null marker for numeric fields is the MinValue of the field's own
                     ' type: Int64, Integer, Int16, Double or Decimal. The marker must match
                     ' that type, so changing a property's type means changing its marker too.
@@ -363,6 +363,7 @@ Partial Public Class Entity
                     ' Nothing values just above it.
                     .NotificationCultureID = Int64.MinValue
                 End With
+                _empty = emptyInstance
             End If
 
             ' The same instance is returned on every call. If its Items dictionary has already

@@ -274,8 +274,8 @@ Public Class EntityAndStatus
   Public Shared ReadOnly Property Empty() As EntityAndStatus
       Get
           If (_empty Is Nothing) Then
-              _empty = New EntityAndStatus
-              With _empty
+              Dim emptyInstance As New EntityAndStatus
+              With emptyInstance
                   'set starting empty values:
                   .EntityID = Int64.MinValue
                   .Entity = String.Empty
@@ -289,6 +289,7 @@ Public Class EntityAndStatus
                   .CurrentPeriodNo = Int32.MinValue
 
               End With
+              _empty = emptyInstance
           End If
           Return _empty
       End Get

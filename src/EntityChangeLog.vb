@@ -409,8 +409,8 @@ Public Class EntityChangeLog
       ' EntityChangeLog().GrossArea is 0, while Empty.GrossArea is Integer.MinValue
       ' (-2147483648).
       If _empty Is Nothing Then
-        _empty = New EntityChangeLog
-        With _empty
+        Dim emptyInstance As New EntityChangeLog
+        With emptyInstance
           .EntityID = Long.MinValue
           .OpenDate = MxConstants.DATETIME_NULL
           .OpenDateHasChanged = False
@@ -427,6 +427,7 @@ Public Class EntityChangeLog
           .TrafficCounterID = Integer.MinValue
           .TrafficCounterIDHasChanged = False
         End With
+        _empty = emptyInstance
       End If
       Return _empty
     End Get

@@ -216,8 +216,8 @@ Public Class EntityChannelTime
   Public Shared ReadOnly Property Empty() As EntityChannelTime
     Get
       If _empty Is Nothing Then
-        _empty = New EntityChannelTime
-        With _empty
+        Dim emptyInstance As New EntityChannelTime
+        With emptyInstance
           .EntityChannelTimeID = Integer.MinValue
           .EntityID = Long.MinValue
           .DayOfWeek = Integer.MinValue
@@ -226,6 +226,7 @@ Public Class EntityChannelTime
           .OrderChannels = Nothing
           .DeliveryChannels = Nothing
         End With
+        _empty = emptyInstance
       End If
       Return _empty
     End Get

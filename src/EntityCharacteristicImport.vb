@@ -1019,8 +1019,8 @@ Public Class EntityCharacteristicImport
   Public Shared ReadOnly Property [Empty]() As EntityCharacteristicImport
     Get
       If _empty Is Nothing Then
-        _empty = New EntityCharacteristicImport()
-        With _empty
+        Dim emptyInstance As New EntityCharacteristicImport()
+        With emptyInstance
           .StoreNumber = String.Empty
           .EntityID = System.Int64.MinValue
           .HierarchicalLevel1Name = String.Empty
@@ -1048,6 +1048,7 @@ Public Class EntityCharacteristicImport
           .Attribute6Name = String.Empty
           .Attribute6Value = String.Empty
         End With
+        _empty = emptyInstance
       End If
 
       Return _empty

@@ -82,12 +82,13 @@ Imports RENVATEC.Utilities
             ' Built once and shared. Every caller gets the same instance, so a change made
             ' through its setters is seen by all later callers.
             If _empty Is Nothing Then
-                _empty = New EntityCulture
-                With _empty
+                Dim emptyInstance As New EntityCulture
+                With emptyInstance
                     .EntityID = Int64.MinValue
                     .CultureCode = String.Empty
 
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

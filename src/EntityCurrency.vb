@@ -118,13 +118,14 @@ Imports RENVATEC.Utilities
             ' A lazily built instance shared by all callers. Setting a property on it changes
             ' Empty everywhere.
             If _empty Is Nothing Then
-                _empty = New EntityCurrency
-                With _empty
+                Dim emptyInstance As New EntityCurrency
+                With emptyInstance
                     .EntityID = Int64.MinValue
                     .CurrencyCode = String.Empty
                     .Symbol = String.Empty
                     .MinorSymbol = String.Empty
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

@@ -135,12 +135,13 @@ Partial Public Class EntityDeliveryChannel
 	Public Shared ReadOnly Property Empty As EntityDeliveryChannel
 		Get
 			If (_empty Is Nothing) Then
-				_empty = New EntityDeliveryChannel()
-				With _empty
+				Dim emptyInstance As New EntityDeliveryChannel()
+				With emptyInstance
 					.EntityID = System.Int64.MinValue
 					.DeliveryChannelTypeID = System.Int16.MinValue
 					.DeliveryChannel = System.String.Empty
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

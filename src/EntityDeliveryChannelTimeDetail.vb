@@ -185,13 +185,14 @@ Imports RENVATEC.Utilities
   Public Shared ReadOnly Property Empty() As EntityDeliveryChannelTimeDetail
     Get
       If _empty Is Nothing Then
-        _empty = New EntityDeliveryChannelTimeDetail
-        With _empty
+        Dim emptyInstance As New EntityDeliveryChannelTimeDetail
+        With emptyInstance
           .EntityChannelTimeID = Integer.MinValue
           .DeliveryChannelID = Integer.MinValue
           .Name = String.Empty
           .Status = Nothing
         End With
+        _empty = emptyInstance
       End If
       Return _empty
     End Get

@@ -181,13 +181,14 @@ Imports RENVATEC.Utilities
   Public Shared ReadOnly Property Empty() As EntityDeliveryChannelTimeException
     Get
       If _empty Is Nothing Then
-        _empty = New EntityDeliveryChannelTimeException
-        With _empty
+        Dim emptyInstance As New EntityDeliveryChannelTimeException
+        With emptyInstance
           .EntityTimeExceptionID = Integer.MinValue
           .DeliveryChannelID = Integer.MinValue
           .Name = String.Empty
           .Status = Nothing
         End With
+        _empty = emptyInstance
       End If
       Return _empty
     End Get

@@ -632,8 +632,8 @@ Public Class EntityFee
             ' Built on first use through the setters. Fields that already hold the target
             ' default, such as the False flags, raise no change notice.
             If _empty Is Nothing Then
-                _empty = New EntityFee
-                With _empty
+                Dim emptyInstance As New EntityFee
+                With emptyInstance
                     ' Uses the same MinValue and DATETIME_NULL markers as the loaders, so a
                     ' field left at its fallback compares equal to Empty's field.
                     .EntityFeeId = Long.MinValue
@@ -662,6 +662,7 @@ Public Class EntityFee
                     .TaxCode = Short.MinValue
                     .Active = False
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

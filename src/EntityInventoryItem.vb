@@ -1070,11 +1070,11 @@ Public Class EntityInventoryItem
     Public Shared ReadOnly Property Empty() As EntityInventoryItem
         Get
             If _empty Is Nothing Then
-                _empty = New EntityInventoryItem()
+                Dim emptyInstance As New EntityInventoryItem()
                 ' These values go through the setters, so each string changing from Nothing to
                 ' String.Empty raises PropertyChanged on this new instance. Booleans that are
                 ' already False raise nothing.
-                With _empty
+                With emptyInstance
                     .EntityID = Long.MinValue
                     .ItemID = Long.MinValue
                     .InventoryUnitCost = Decimal.MinValue
@@ -1120,6 +1120,7 @@ Public Class EntityInventoryItem
                     .ItemType = String.Empty
                     .UPTDepletionItem = False
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

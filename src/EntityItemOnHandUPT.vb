@@ -166,13 +166,14 @@ Public Class EntityItemUPTAdjustment
 			If Not _empty Is Nothing Then
 				Return _empty
 			End If
-			_empty = New EntityItemUPTAdjustment()
-			With _empty
+			Dim emptyInstance As New EntityItemUPTAdjustment()
+			With emptyInstance
 				' These are the same fallback values the reader and dictionary constructors pass.
 				.EntityId = 0L
 				.ItemId = 0L
 				.AdjustmentQuantity = Double.MinValue
 			End With
+			_empty = emptyInstance
 			Return _empty
 		End Get
 	End Property
@@ -672,8 +673,8 @@ Public Class EntityItemOnHandUPT
 			If Not _empty Is Nothing Then
 				Return _empty
 			End If
-			_empty = New EntityItemOnHandUPT()
-			With _empty
+			Dim emptyInstance As New EntityItemOnHandUPT()
+			With emptyInstance
 				' These are the same fallback values the dictionary constructor passes. The reader
 				' constructor differs only for strings, where it uses Nothing.
 				.ItemID = Long.MinValue
@@ -690,6 +691,7 @@ Public Class EntityItemOnHandUPT
 				.BoxQty = Double.MinValue
 				.BoxUnit = String.Empty
 			End With
+			_empty = emptyInstance
 			Return _empty
 		End Get
 	End Property

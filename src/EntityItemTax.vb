@@ -94,15 +94,16 @@ Imports RENVATEC.Utilities
     Public Shared ReadOnly Property [Empty]() As EntityItemTax
         Get
             If _empty Is Nothing Then
-                _empty = New EntityItemTax()
+                Dim emptyInstance As New EntityItemTax()
 
-                With _empty
+                With emptyInstance
                     .TaxableFlag = 0
                     .TaxCodeID = Short.MinValue
                     .TaxEffectiveFrom = MxConstants.DATETIME_NULL
                     .Tax = Double.MinValue
                     .TaxDiscontinueFrom = MxConstants.DATETIME_NULL
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

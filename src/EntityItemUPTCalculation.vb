@@ -268,8 +268,8 @@ Public Class EntityItemUPTCalculation
     Public Shared ReadOnly Property Empty() As EntityItemUPTCalculation
         Get
             If _empty Is Nothing Then
-                _empty = New EntityItemUPTCalculation
-                With _empty
+                Dim emptyInstance As New EntityItemUPTCalculation
+                With emptyInstance
                     ' Values go through the setters, so each differing field raises
                     ' PropertyChanged on the shared instance. For example, ItemCode goes from
                     ' Nothing to String.Empty and StartCountQty from 0 to Double.MinValue.
@@ -283,6 +283,7 @@ Public Class EntityItemUPTCalculation
                     .Sales = Decimal.MinValue
                     .UPTQty = Double.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

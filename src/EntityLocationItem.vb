@@ -176,12 +176,13 @@ Public Class EntityLocationItem
             ' This is a single shared instance, so setting a property on it changes it for every
             ' caller.
             If _empty Is Nothing Then
-                _empty = New EntityLocationItem
-                With _empty
+                Dim emptyInstance As New EntityLocationItem
+                With emptyInstance
                     .EntityLocationID = System.Int64.MinValue
                     .ItemID = System.Int64.MinValue
                     .TravelPath = System.Int32.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

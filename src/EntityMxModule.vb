@@ -151,12 +151,13 @@ Public Class EntityMxModule
             ' One shared instance for every caller, so changing its properties affects all of
             ' them.
             If _empty Is Nothing Then
-                _empty = New EntityMxModule
-                With _empty
+                Dim emptyInstance As New EntityMxModule
+                With emptyInstance
                     .EntityID = Long.MinValue
                     .MxModuleID = Integer.MinValue
                     .CloseType = Integer.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

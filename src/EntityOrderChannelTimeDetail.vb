@@ -147,13 +147,14 @@ Public Class EntityOrderChannelTimeDetail
   Public Shared ReadOnly Property Empty() As EntityOrderChannelTimeDetail
     Get
       If _empty Is Nothing Then
-        _empty = New EntityOrderChannelTimeDetail
-        With _empty
+        Dim emptyInstance As New EntityOrderChannelTimeDetail
+        With emptyInstance
           .EntityChannelTimeID = Integer.MinValue
           .OrderChannelID = Integer.MinValue
           .Name = String.Empty
           .Status = False
         End With
+        _empty = emptyInstance
       End If
       Return _empty
     End Get

@@ -481,8 +481,8 @@ Private _daysOpen As Integer
     Public Shared ReadOnly Property [Empty]() As EntityRemittance
         Get
             If _empty Is Nothing Then
-                _empty = New EntityRemittance
-                With _empty
+                Dim emptyInstance As New EntityRemittance
+                With emptyInstance
                     .EntityID = Int64.MinValue
                     .Entity = String.Empty
                     .StartDate = DATETIME_NULL
@@ -504,6 +504,7 @@ Private _daysOpen As Integer
                     .InvoiceList = Nothing
                     .PaymentSummaryList = Nothing
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

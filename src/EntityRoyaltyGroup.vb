@@ -169,8 +169,8 @@ Imports RENVATEC.Utilities
             ' by all of them. Its amounts are Double.MinValue, so summing them gives negative
             ' infinity rather than zero.
             If _empty Is Nothing Then
-                _empty = New EntityRoyaltyGroup
-                With _empty
+                Dim emptyInstance As New EntityRoyaltyGroup
+                With emptyInstance
                     .EntityRoyaltyGroupID = Int64.MinValue
                     .EntityID = Int64.MinValue
                     .RoyaltyGroupID = Int64.MinValue
@@ -179,6 +179,7 @@ Imports RENVATEC.Utilities
                     .VariableAdfundAmount = Double.MinValue
                     .VariableServiceFeeAmount = Double.MinValue
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

@@ -676,9 +676,9 @@ Public Class EntitySalesItem
         Get
             ' Built on first use, and then kept for the lifetime of the process.
             If _empty Is Nothing Then
-                _empty = New EntitySalesItem()
+                Dim emptyInstance As New EntitySalesItem()
 
-                With _empty
+                With emptyInstance
                     .EntityID = Long.MinValue
                     .SalesItemID = Long.MinValue
                     .SalesUnitPrice = Decimal.MinValue
@@ -704,6 +704,7 @@ Public Class EntitySalesItem
                     .CanSample = False
 
                 End With
+                _empty = emptyInstance
 
             End If
 

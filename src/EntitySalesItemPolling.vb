@@ -178,13 +178,14 @@ Public Class EntitySalesItemPolling
     Public Shared ReadOnly Property Empty() As EntitySalesItemPolling
         Get
             If _empty Is Nothing Then
-                _empty = New EntitySalesItemPolling
-                With _empty
+                Dim emptyInstance As New EntitySalesItemPolling
+                With emptyInstance
                     .EntityID = Long.MinValue
                     .SalesItemID = Long.MinValue
                     .SalesUnitPrice = Decimal.MinValue
                     .GST = Integer.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -339,11 +339,11 @@ Public Class EntitySalesItemUpdate
             ' One shared instance is returned to every caller. Its setters are public, so
             ' changing a property on it changes it for all of them.
             If _empty Is Nothing Then
-                _empty = New EntitySalesItemUpdate()
+                Dim emptyInstance As New EntitySalesItemUpdate()
                 ' Set through the properties, so each value that differs from the new object's
                 ' defaults raises a change event; the prices are already Nothing, so their
                 ' lines change nothing.
-                With _empty
+                With emptyInstance
                     .EntityID = Long.MinValue
                     .SalesItemID = Long.MinValue
                     .ApplyDate = MxConstants.DATETIME_NULL
@@ -355,6 +355,7 @@ Public Class EntitySalesItemUpdate
                     .Description = String.Empty
                     .ItemCode = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

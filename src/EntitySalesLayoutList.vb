@@ -222,8 +222,8 @@ Public Class EntitySalesLayout
       If _empty Is Nothing Then
         ' The numbers are set to MinValue explicitly because a parameterless New leaves them at
         ' 0, which differs from the load constructors' fallbacks.
-        _empty = New EntitySalesLayout
-        With _empty
+        Dim emptyInstance As New EntitySalesLayout
+        With emptyInstance
           .EntityID = Long.MinValue
           .SalesItemGroupID = Long.MinValue
           .SalesItemGroupName = String.Empty
@@ -231,6 +231,7 @@ Public Class EntitySalesLayout
           .EntitySalesLayoutID = Integer.MinValue
           .HasChanged = False
         End With
+        _empty = emptyInstance
       End If
       Return _empty
     End Get

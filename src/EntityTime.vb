@@ -634,8 +634,8 @@ Public Class EntityTime
     Public Shared ReadOnly Property Empty() As EntityTime
         Get
             If _empty Is Nothing Then
-                _empty = New EntityTime
-                With _empty
+                Dim emptyInstance As New EntityTime
+                With emptyInstance
                     .EntityTimeID = Long.MinValue
                     .EntityID = Long.MinValue
                     .DayOfWeek = Integer.MinValue
@@ -649,6 +649,7 @@ Public Class EntityTime
                     .SalesPeak2EndTime = String.Empty
                     .IsClosed = 0
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

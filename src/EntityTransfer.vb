@@ -379,8 +379,8 @@ Public Class AccountExportTransfer
     Public Shared ReadOnly Property [Empty]() As AccountExportTransfer
         Get
             If _empty Is Nothing Then
-                _empty = New AccountExportTransfer()
-                With _empty
+                Dim emptyInstance As New AccountExportTransfer()
+                With emptyInstance
                     .from_eCompanyNumber = String.Empty
                     .from_eCountryCode = String.Empty
                     .from_eBrandID = String.Empty
@@ -400,6 +400,7 @@ Public Class AccountExportTransfer
                     .receiveDate = MxConstants.DATETIME_NULL
                     .TransferCost = Decimal.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -133,13 +133,14 @@ Public Class EntityTree
     Public Shared ReadOnly Property [Empty] As EntityTree
         Get
             If _empty Is Nothing Then
-                _empty = New EntityTree()
-                With _empty
+                Dim emptyInstance As New EntityTree()
+                With emptyInstance
                     .[NodeKey] = Long.MinValue
                     .[NodeValue] = String.Empty
                     .[NodeType] = Long.MinValue
                     .[ParentNodeKey] = Nothing
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -165,13 +165,14 @@ Public Class EntityUser
 		Get
 			' Built on first use, and every later call returns this same instance.
 			If _empty Is Nothing Then
-				_empty = New EntityUser
-				With _empty
+				Dim emptyInstance As New EntityUser
+				With emptyInstance
 					.EntityID = Long.MinValue
 					.UserID = Long.MinValue
 					.IsDefault = False
 					.IsTemporary = False
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

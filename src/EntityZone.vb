@@ -163,14 +163,15 @@ Public Class EntityZone
 		Get
 
 			If _empty Is Nothing Then
-				_empty = New EntityZone
+				Dim emptyInstance As New EntityZone
 
-				With _empty
+				With emptyInstance
 					.EntityID = Int64.MinValue
 					.Entity = String.Empty
 					.StoreNumber = String.Empty
 					.ZoneID = Int32.MinValue
 				End With
+				_empty = emptyInstance
 
 			End If
 

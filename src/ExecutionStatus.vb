@@ -366,8 +366,8 @@ Public Class ExecutionStatus
     Public Shared ReadOnly Property Empty As ExecutionStatus
         Get
             If _empty Is Nothing Then
-                _empty = New ExecutionStatus()
-                With _empty
+                Dim emptyInstance As New ExecutionStatus()
+                With emptyInstance
                     ' Assigned through the setters rather than the fields, so the Items cache is
                     ' cleared along with each value.
                     .ExecutionCode = ExecutionStatusCode.NoCode
@@ -387,6 +387,7 @@ Public Class ExecutionStatus
                     .BooleanReference = True
                     .ExceptionReference = Nothing
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

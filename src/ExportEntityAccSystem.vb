@@ -138,13 +138,14 @@ Public Class ExportEntityAccSystem
 	Public Shared ReadOnly Property Empty() As ExportEntityAccSystem
 		Get
 			If (_empty Is Nothing) Then
-				_empty = New ExportEntityAccSystem()
-				With _empty
+				Dim emptyInstance As New ExportEntityAccSystem()
+				With emptyInstance
 					.AccSystemID = Long.MinValue
 					.AccSystem = String.Empty
 					.ExportEntityID = Long.MinValue
 					.Entity = String.Empty
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

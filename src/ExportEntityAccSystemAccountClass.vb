@@ -210,15 +210,16 @@ Public Class ExportEntityAccSystemAccountClass
 		Get
 
 			If _empty Is Nothing Then
-				_empty = New ExportEntityAccSystemAccountClass
+				Dim emptyInstance As New ExportEntityAccSystemAccountClass
 
-				With _empty
+				With emptyInstance
 					.ExportEntityID = Int64.MinValue
 					.EntityID = Int64.MinValue
 					.AccSystemID = Int64.MinValue
 					.AccountClassID = Int32.MinValue
 					.AccountCode = String.Empty
 				End With
+				_empty = emptyInstance
 
 			End If
 

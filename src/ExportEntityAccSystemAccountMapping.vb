@@ -237,8 +237,8 @@ Public Class ExportEntityAccSystemAccountMapping
 	Public Shared ReadOnly Property Empty() As ExportEntityAccSystemAccountMapping
 		Get
 			If (_empty Is Nothing) Then
-				_empty = New ExportEntityAccSystemAccountMapping()
-				With _empty
+				Dim emptyInstance As New ExportEntityAccSystemAccountMapping()
+				With emptyInstance
 					.ExportEntityID = Long.MinValue
 					.AccSystemID = Long.MinValue
 					.AccountMappingID = Integer.MinValue
@@ -249,6 +249,7 @@ Public Class ExportEntityAccSystemAccountMapping
 					.AccountKey4 = String.Empty
 					.AccountKey5 = String.Empty
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

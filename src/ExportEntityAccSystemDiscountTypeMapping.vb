@@ -250,8 +250,8 @@ Public Class ExportEntityAccSystemDiscountTypeMapping
     Public Shared ReadOnly Property Empty() As ExportEntityAccSystemDiscountTypeMapping
         Get
             If (_empty Is Nothing) Then
-                _empty = New ExportEntityAccSystemDiscountTypeMapping
-                With _empty
+                Dim emptyInstance As New ExportEntityAccSystemDiscountTypeMapping
+                With emptyInstance
                     .ExportEntityID = Long.MinValue
                     .AccSystemID = Long.MinValue
                     .DiscountTypeID = Long.MinValue
@@ -261,6 +261,7 @@ Public Class ExportEntityAccSystemDiscountTypeMapping
                     .AccountNameAdditional = String.Empty
                     .AccountNumberAdditional = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -256,8 +256,8 @@ Public Class ExportEntityAccSystemInventoryMapping
 	Public Shared ReadOnly Property Empty() As ExportEntityAccSystemInventoryMapping
 		Get
 			If (_empty Is Nothing) Then
-				_empty = New ExportEntityAccSystemInventoryMapping()
-				With _empty
+				Dim emptyInstance As New ExportEntityAccSystemInventoryMapping()
+				With emptyInstance
 					.ExportEntityID = Long.MinValue
 					.AccSystemID = Long.MinValue
 					.InventoryMappingID = Short.MinValue
@@ -269,6 +269,7 @@ Public Class ExportEntityAccSystemInventoryMapping
 					.AccountNameAdditional = String.Empty
 					.AccountNumberAdditional = String.Empty
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

@@ -276,9 +276,9 @@ Public Class ExportEntityAccSystemJobMapping
     Get
 
       If _empty Is Nothing Then
-        _empty = New ExportEntityAccSystemJobMapping
+        Dim emptyInstance As New ExportEntityAccSystemJobMapping
 
-        With _empty
+        With emptyInstance
           .ExportEntityID = Int64.MinValue
           .AccSystemID = Int64.MinValue
           .JobID = Int64.MinValue
@@ -288,6 +288,7 @@ Public Class ExportEntityAccSystemJobMapping
           .AccountNameAdditional = String.Empty
           .AccountNumberAdditional = String.Empty
         End With
+        _empty = emptyInstance
 
       End If
 

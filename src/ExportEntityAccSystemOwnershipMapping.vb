@@ -249,8 +249,8 @@ Public Class ExportEntityAccSystemOwnershipMapping
 			' Created once and shared by all callers. Long.MinValue, -32768 and String.Empty
 			' mark an unset mapping.
 			If _empty Is Nothing Then
-				_empty = New ExportEntityAccSystemOwnershipMapping()
-				With _empty
+				Dim emptyInstance As New ExportEntityAccSystemOwnershipMapping()
+				With emptyInstance
 					.ExportEntityID = Long.MinValue
 					.AccSystemID = Long.MinValue
 					.EntityOwnershipID = CShort(Int16.MinValue)
@@ -260,6 +260,7 @@ Public Class ExportEntityAccSystemOwnershipMapping
 					.AccountNumberAdditional = String.Empty
 					.AccountNameAdditional = String.Empty
 				End With
+				_empty = emptyInstance
 			End If
 
 			Return _empty

@@ -233,8 +233,8 @@ Public Class ExportEntityAccSystemPaymentTypeMapping
   Public Shared ReadOnly Property Empty() As ExportEntityAccSystemPaymentTypeMapping
     Get
       If _empty Is Nothing Then
-        _empty = New ExportEntityAccSystemPaymentTypeMapping
-        With _empty
+        Dim emptyInstance As New ExportEntityAccSystemPaymentTypeMapping
+        With emptyInstance
           .ExportEntityID = Long.MinValue
           .AccSystemID = Long.MinValue
           .PaymentTypeID = Long.MinValue
@@ -244,6 +244,7 @@ Public Class ExportEntityAccSystemPaymentTypeMapping
           .AccountNameAdditional = String.Empty
           .AccountNumberAdditional = String.Empty
         End With
+        _empty = emptyInstance
       End If
       Return _empty
     End Get

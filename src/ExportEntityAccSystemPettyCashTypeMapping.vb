@@ -440,8 +440,8 @@ Private Shared _empty As ExportEntityAccSystemPettyCashTypeMapping
 	Public Shared ReadOnly Property Empty() As ExportEntityAccSystemPettyCashTypeMapping
 		Get
 			If _empty Is Nothing Then
-				_empty = New ExportEntityAccSystemPettyCashTypeMapping()
-				With _empty
+				Dim emptyInstance As New ExportEntityAccSystemPettyCashTypeMapping()
+				With emptyInstance
 					.ExportEntityID = Long.MinValue
 					.AccSystemID = Long.MinValue
 					.PettyCashTypeID = Integer.MinValue
@@ -458,6 +458,7 @@ Private Shared _empty As ExportEntityAccSystemPettyCashTypeMapping
 					.SortOrder = Integer.MinValue
 					.IsHeader = False
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

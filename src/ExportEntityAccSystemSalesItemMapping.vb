@@ -362,8 +362,8 @@ Public Class ExportEntityAccSystemSalesItemMapping
     Public Shared ReadOnly Property Empty() As ExportEntityAccSystemSalesItemMapping
         Get
             If _empty Is Nothing Then
-                _empty = New ExportEntityAccSystemSalesItemMapping()
-                With _empty
+                Dim emptyInstance As New ExportEntityAccSystemSalesItemMapping()
+                With emptyInstance
                     .ExportEntityID = Long.MinValue
                     .AccSystemID = Long.MinValue
                     .SalesItemMappingID = Int16.MinValue
@@ -378,6 +378,7 @@ Public Class ExportEntityAccSystemSalesItemMapping
                     .AccountNumberAdditional = String.Empty
                     .ExportEntityAccSystemSalesItemModifierMappings = Nothing
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

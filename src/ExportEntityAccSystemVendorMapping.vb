@@ -185,8 +185,8 @@ Imports RENVATEC.Utilities
     Public Shared ReadOnly Property Empty() As ExportEntityAccSystemVendorMapping
         Get
             If _empty Is Nothing Then
-                _empty = New ExportEntityAccSystemVendorMapping()
-                With _empty
+                Dim emptyInstance As New ExportEntityAccSystemVendorMapping()
+                With emptyInstance
                     .ExportEntityID = Long.MinValue
                     .AccSystemID = Long.MinValue
                     .VendorID = Long.MinValue
@@ -196,6 +196,7 @@ Imports RENVATEC.Utilities
                     .AccountNameAdditional = String.Empty
                     .AccountNumberAdditional = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

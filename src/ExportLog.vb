@@ -216,8 +216,8 @@ Public Class ExportLog
                ' setters are public, so a change made through it is seen by every later caller of
                ' Empty.
                If _empty Is Nothing Then
-                   _empty = New ExportLog() ' populate to defaults (non-DBNull)
-				With _empty
+                   Dim emptyInstance As New ExportLog() ' populate to defaults (non-DBNull)
+				With emptyInstance
 					.ExportLogID = Int32.MinValue
 					.UserID = Int64.MinValue
 					.FullName = String.Empty
@@ -228,6 +228,7 @@ Public Class ExportLog
 					.CreatedDate = MxConstants.DATETIME_NULL
 					.UpdatedDate = MxConstants.DATETIME_NULL
 				End With
+				_empty = emptyInstance
                End If
                Return _empty
            End Get
@@ -742,8 +743,8 @@ End Class
                ' One shared instance is returned on every call. Assigning to its properties
                ' changes what every later caller sees as Empty.
                If _empty Is Nothing Then
-                   _empty = New FloatCount ' populate to defaults (non-DBNull)
-                   With _empty
+                   Dim emptyInstance As New FloatCount ' populate to defaults (non-DBNull)
+                   With emptyInstance
                        .FloatCountID = Long.MinValue
                        .EntityID = Long.MinValue
                        .FloatDate = MxConstants.DATETIME_NULL
@@ -766,6 +767,7 @@ End Class
                        .Authorised = False
                        .BankingTypeID = Long.MinValue
                    End With
+                   _empty = emptyInstance
                End If
                Return _empty
            End Get

@@ -230,14 +230,15 @@ Public Class ExportSecurity
             ' Created on first use and shared by every caller, so a change made through it is seen
             ' by all later users of Empty.
             If _empty Is Nothing Then
-                _empty = New ExportSecurity()
-                With _empty
+                Dim emptyInstance As New ExportSecurity()
+                With emptyInstance
                     .TaskNameID = Int32.MinValue
                     .Active = Byte.MinValue
                     .GroupName = String.Empty
                     .GroupID = Int64.MinValue
                     .SecurityGroupOverride = False
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

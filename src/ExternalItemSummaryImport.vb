@@ -840,8 +840,8 @@ Public Class ExternalItemSummaryImport
             ' setters stay public, so any change made through it is seen by all later readers of
             ' Empty.
             If _empty Is Nothing Then
-                _empty = New ExternalItemSummaryImport()
-                With _empty
+                Dim emptyInstance As New ExternalItemSummaryImport()
+                With emptyInstance
                     ' These sentinels match the reader and dictionary fallbacks, so a record equal
                     ' to Empty fails the ID and item checks in Validate.
                     .ExternalItemSummaryID = Int32.MinValue
@@ -874,6 +874,7 @@ Public Class ExternalItemSummaryImport
                     .ImportMapSourceID = Int64.MinValue
                     .ImportEntityID = Int64.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

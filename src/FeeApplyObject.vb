@@ -145,12 +145,13 @@ Public Class FeeApplyObject
 			' String.Empty, matching the dictionary constructor and not the reader
 			' constructor.
 			If _empty Is Nothing Then
-				_empty = New FeeApplyObject
-				With _empty
+				Dim emptyInstance As New FeeApplyObject
+				With emptyInstance
 					.FeeApplyObjectID = Integer.MinValue
 					.FeeApplyObjectName = String.Empty
 					.FeeApplyObjectFormula = String.Empty
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

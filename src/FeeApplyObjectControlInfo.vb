@@ -178,14 +178,15 @@ Public Class FeeApplyObjectControlInfo
 			' The first call builds the instance and later calls return the same one. Its
 			' strings are String.Empty, as the dictionary constructor would give.
 			If _empty Is Nothing Then
-				_empty = New FeeApplyObjectControlInfo
-				With _empty
+				Dim emptyInstance As New FeeApplyObjectControlInfo
+				With emptyInstance
 					.FeeApplyObjectID = Integer.MinValue
 					.ControlInfoID = Long.MinValue
 					.SubtractValue = False
 					.FormulaName = String.Empty
 					.Description = String.Empty
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

@@ -505,8 +505,8 @@ Public Class FeeEntity
                 ' comparing against Empty. Numbers hold their type's MinValue and strings hold
                 ' String.Empty. For example, FeeID is -9223372036854775808, SortOrder is
                 ' -2147483648 and TaxCode is -32768.
-                _empty = New FeeEntity()
-                With _empty
+                Dim emptyInstance As New FeeEntity()
+                With emptyInstance
                     .FeeID = long.MinValue
                     .Fee = string.Empty
                     .Description = string.Empty
@@ -525,6 +525,7 @@ Public Class FeeEntity
                     .BankAccount = string.Empty
                     .TaxCode = short.MinValue
                 End With
+                _empty = emptyInstance
             End If
             
             ' Return empty object

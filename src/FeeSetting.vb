@@ -335,10 +335,10 @@ Public Class FeeSetting
     Public Overloads Shared ReadOnly Property Empty() As FeeSetting
         Get
             If _empty Is Nothing Then
-                _empty = New FeeSetting()
+                Dim emptyInstance As New FeeSetting()
                 ' Values go through the property setters, so each one clears the cache. The
                 ' cache is rebuilt on the next read of Items.
-                With _empty
+                With emptyInstance
                     .FeeSettingsID = Integer.MinValue
                     .Description = String.Empty
                     .FeeRemittanceCycle = Short.MinValue
@@ -355,6 +355,7 @@ Public Class FeeSetting
                     .IncludeInvoiceStepInBA = False
                     .DefaultBASelectedZoneID = Nothing
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

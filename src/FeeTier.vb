@@ -219,8 +219,8 @@ Public Class FeeTier
     Public Overloads Shared ReadOnly Property Empty() As FeeTier
         Get
             If _empty Is Nothing Then
-                _empty = New FeeTier
-                With _empty
+                Dim emptyInstance As New FeeTier
+                With emptyInstance
                     .FeeID = Long.MinValue
                     .TierNumber = 0
                     .TierMinimum = Decimal.MinValue
@@ -230,6 +230,7 @@ Public Class FeeTier
                     .FeeApplyObjectID = Integer.MinValue
                     .FeeApplyObjectName = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

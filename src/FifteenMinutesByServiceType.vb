@@ -201,11 +201,11 @@ Public Class FifteenMinutesByServiceType
             ' Created on first use and then shared: every call returns the same instance, so a
             ' change to one of its properties is seen by every later caller.
             If _empty Is Nothing Then
-                _empty = New FifteenMinutesByServiceType
+                Dim emptyInstance As New FifteenMinutesByServiceType
                 ' These assignments go through the properties, so each one that differs from
                 ' the field default raises PropertyChanged. ServiceTypeDetails = Nothing
                 ' raises none because the field is already Nothing.
-                With _empty
+                With emptyInstance
                     .StoreNumber = String.Empty
                     .NetSales = Decimal.MinValue
                     .TransactionCount = Integer.MinValue
@@ -225,6 +225,7 @@ Public Class FifteenMinutesByServiceType
                     .IntervalCumulativeAmount = Decimal.MinValue
                     .ServiceTypeDetails = Nothing
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty
@@ -753,13 +754,14 @@ Public Class ForecastAPIRejected
     Public Shared ReadOnly Property Empty() As ForecastAPIRejected
         Get
             If _empty Is Nothing Then
-                _empty = New ForecastAPIRejected
-                With _empty
+                Dim emptyInstance As New ForecastAPIRejected
+                With emptyInstance
                     .EntityId = Long.MinValue
                     .StoreNumber = String.Empty
                     .ApplyDate = String.Empty
                     .RejectionMessage = String.Empty
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

@@ -1241,12 +1241,12 @@ Public Class FloatCountSettings
         Get
             ' The instance is built on first access only; later calls skip this block.
             If _empty Is Nothing Then
-                _empty = New FloatCountSettings
+                Dim emptyInstance As New FloatCountSettings
                 ' Values go through the setters, not the fields. Each value that differs from
                 ' the New() default raises OnPropertyChanged and clears _items. Values equal
                 ' to the default raise nothing: the False flags, the 0 Bytes and
                 ' ShowFinalMessage's True.
-                With _empty
+                With emptyInstance
                     .FloatCountSettingsID = Int32.MinValue
                     .Description = String.Empty
                     .UseBlindCount = False
@@ -1305,6 +1305,7 @@ Public Class FloatCountSettings
                     .FloatTabOrder = String.Empty
                     .IsSmartSafe = False
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -687,10 +687,10 @@ Public Class FloatMovement
             ' Built once on first access and then shared by every caller. Setting a property
             ' on the returned object changes it for all of them.
             If _empty Is Nothing Then
-                _empty = New FloatMovement()
+                Dim emptyInstance As New FloatMovement()
                 ' Values go through the property setters. They raise PropertyChanged on the
                 ' new instance, which has no handlers yet, and clear its Items cache.
-                With _empty
+                With emptyInstance
                     .FloatMovementID = Integer.MinValue
                     .EntityID = Integer.MinValue
                     .FloatMovementTypeID = Short.MinValue
@@ -722,6 +722,7 @@ Public Class FloatMovement
                     .DeletedByFirstName = String.Empty
                     .DeletedByLastName = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

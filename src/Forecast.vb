@@ -409,9 +409,9 @@ Public Class Forecast
     Public Shared ReadOnly Property Empty() As Forecast
         Get
             If _empty Is Nothing Then
-                _empty = New Forecast()
+                Dim emptyInstance As New Forecast()
 
-                With _empty
+                With emptyInstance
                     .ForecastAdjustedId = Int64.MinValue
                     .ForecastEntryId = Int64.MinValue
                     .SalesItemId = Int64.MinValue
@@ -427,6 +427,7 @@ Public Class Forecast
                     .CountAdjusted = Integer.MinValue
 
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

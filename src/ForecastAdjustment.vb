@@ -271,8 +271,8 @@
     Public Shared ReadOnly Property Empty() As ForecastAdjustment
         Get
             If _empty Is Nothing Then
-                _empty = New ForecastAdjustment()
-                With _empty
+                Dim emptyInstance As New ForecastAdjustment()
+                With emptyInstance
                     ' These sentinels match the loader defaults, so a row with no values loads
                     ' to the same field values as Empty, apart from Name when read from a
                     ' reader.
@@ -288,6 +288,7 @@
                     .CountFixed = 0
                     .ForecastActionItemId = Int32.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -192,9 +192,9 @@ Public Class ForecastAdjustmentType
             ' Created once and shared by every caller, so a property set on Empty changes it
             ' for everyone.
             If _empty Is Nothing Then
-                _empty = New ForecastAdjustmentType
+                Dim emptyInstance As New ForecastAdjustmentType
 
-                With _empty
+                With emptyInstance
                     .ForecastAdjustmentTypeID = Int32.MinValue
                     .Name = String.Empty
                     .Position = 0
@@ -202,6 +202,7 @@ Public Class ForecastAdjustmentType
                     .WholeDayScale = 0
                     .CreateOnDate = MxConstants.DATETIME_NULL
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

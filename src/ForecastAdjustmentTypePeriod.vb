@@ -257,8 +257,8 @@
     Public Shared ReadOnly Property Empty() As ForecastAdjustmentTypePeriod
         Get
             If _empty Is Nothing Then
-                _empty = New ForecastAdjustmentTypePeriod()
-                With _empty
+                Dim emptyInstance As New ForecastAdjustmentTypePeriod()
+                With emptyInstance
                     ' These values match the loader defaults, so a row with no values loads to
                     ' the same field values as Empty.
                     .ForecastAdjustmentTypePeriodID = Int32.MinValue
@@ -270,6 +270,7 @@
                     .CountScale = 1
                     .CountFixed = 0
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

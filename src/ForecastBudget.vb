@@ -146,15 +146,16 @@ Public Class ForecastBudget
             ' One shared instance for all callers; setting a property on it changes it for
             ' everyone.
             If _empty Is Nothing Then
-                _empty = New ForecastBudget()
+                Dim emptyInstance As New ForecastBudget()
 
-                With _empty
+                With emptyInstance
                     .ForecastBudgetId = Long.MinValue
                     .EntityId = Long.MinValue
                     .Date = MxConstants.DATETIME_NULL
                     .Amount = Decimal.Zero
                     .Count = 0
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

@@ -215,8 +215,8 @@ Public Class ForecastEntry
     Public Shared ReadOnly Property Empty() As ForecastEntry
         Get
             If _empty Is Nothing Then
-                _empty = New ForecastEntry()
-                With _empty
+                Dim emptyInstance As New ForecastEntry()
+                With emptyInstance
                     .ForecastEntryId = Long.MinValue
                     .Name = String.Empty
                     .EntityId = Long.MinValue
@@ -226,6 +226,7 @@ Public Class ForecastEntry
                     .ForecastRuleName = String.Empty
                     .CopyEntityName = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -224,8 +224,8 @@ Public Class ForecastFixed
     Public Shared ReadOnly Property Empty() As ForecastFixed
         Get
             If _empty Is Nothing Then
-                _empty = New ForecastFixed()
-                With _empty
+                Dim emptyInstance As New ForecastFixed()
+                With emptyInstance
                     .ForecastFixedId = Long.MinValue
                     .ForecastEntryId = Long.MinValue
                     .Date = MxConstants.DATETIME_NULL
@@ -235,6 +235,7 @@ Public Class ForecastFixed
                     .CountItem = Integer.MinValue
                     .OverrideActionItemInstanceID = Integer.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

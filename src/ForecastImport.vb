@@ -448,8 +448,8 @@ Public Class ForecastImport
       ' One shared instance is built on first use and returned to every caller afterwards, so
       ' changing its properties changes it for all of them.
       If _empty Is Nothing Then
-        _empty = New ForecastImport
-        With _empty
+        Dim emptyInstance As New ForecastImport
+        With emptyInstance
           .GenerationDate = MxConstants.DATETIME_NULL
           .StoreNumber = String.Empty
           .EntityID = Long.MinValue
@@ -460,6 +460,7 @@ Public Class ForecastImport
           .LastYearSales = Double.MinValue
           .[ReadOnly] = CType(Nothing, Nullable(Of Boolean))
         End With
+        _empty = emptyInstance
       End If
       Return _empty
     End Get

@@ -239,9 +239,9 @@ Partial Public Class ForecastImportedFromAPI
             ' One shared instance serves every caller. Writing to any of its properties
             ' changes what every later caller of Empty receives.
             If _empty Is Nothing Then
-                _empty = New ForecastImportedFromAPI
+                Dim emptyInstance As New ForecastImportedFromAPI
 
-                With _empty
+                With emptyInstance
                     ' Assignments go through the setters, so each raises a change event.
                     ' EntityId and StoreNumber always differ from their defaults (0 and
                     ' Nothing).
@@ -249,6 +249,7 @@ Partial Public Class ForecastImportedFromAPI
                     .StoreNumber = String.Empty
                     .ApplyDate = MxConstants.DATETIME_NULL
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

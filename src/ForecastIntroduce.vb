@@ -273,8 +273,8 @@ Public Class ForecastIntroduce
     Public Shared ReadOnly Property Empty As ForecastIntroduce
         Get
             If _empty Is Nothing Then
-                _empty = New ForecastIntroduce()
-                With _empty
+                Dim emptyInstance As New ForecastIntroduce()
+                With emptyInstance
                     .ForecastIntroduceId = Long.MinValue
                     .ForecastEntryId = Long.MinValue
                     .SalesItemId = Long.MinValue
@@ -287,6 +287,7 @@ Public Class ForecastIntroduce
                     .SalesItemCode = String.Empty
                     .CopySalesItemCode = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -192,8 +192,8 @@ Public Class ForecastIntroduceImpact
             ' Every caller gets this one shared instance. Setting a property on it changes it for
             ' all of them.
             If _empty Is Nothing Then
-                _empty = New ForecastIntroduceImpact
-                With _empty
+                Dim emptyInstance As New ForecastIntroduceImpact
+                With emptyInstance
                     .ForecastIntroduceImpactId = Long.MinValue
                     .ForecastIntroduceId = Long.MinValue
                     .SalesItemId = Long.MinValue
@@ -202,6 +202,7 @@ Public Class ForecastIntroduceImpact
                     .Scale = 100
                     .SalesItemCode = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -235,15 +235,16 @@ Partial Public Class ForecastManagerEditOverwritten
             ' A single shared instance. Any write to its properties is seen by every caller of
             ' Empty afterwards.
             If _empty Is Nothing Then
-                _empty = New ForecastManagerEditOverwritten
+                Dim emptyInstance As New ForecastManagerEditOverwritten
 
-                With _empty
+                With emptyInstance
                     ' Runs through the setters, so change events fire. EntityId (0 to
                     ' Long.MinValue) and StoreName (Nothing to String.Empty) always change.
                     .EntityId = Long.MinValue
                     .StoreName = String.Empty
                     .ApplyDate = MxConstants.DATETIME_NULL
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

@@ -122,12 +122,13 @@ Public Class ForecastModule
     Public Shared ReadOnly Property Empty() As ForecastModule
         Get
             If _empty Is Nothing Then
-                _empty = New ForecastModule()
-                With _empty
+                Dim emptyInstance As New ForecastModule()
+                With emptyInstance
                     .ForecastModuleId = Long.MinValue
                     .Name = String.Empty
                     .HasOriginal = Nothing
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -181,8 +181,8 @@ Public Class ForecastRule
     Public Shared ReadOnly Property Empty() As ForecastRule
         Get
             If _empty Is Nothing Then
-                _empty = New ForecastRule()
-                With _empty
+                Dim emptyInstance As New ForecastRule()
+                With emptyInstance
                     .ForecastRuleId = Long.MinValue
                     .Name = String.Empty
                     .Interval = 60
@@ -190,6 +190,7 @@ Public Class ForecastRule
                     .RemoveHighLow = False
                     .UseBudget = False
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -198,8 +198,8 @@ Public Class ForecastSetting
     Public Shared ReadOnly Property Empty() As ForecastSetting
         Get
             If _empty Is Nothing Then
-                _empty = New ForecastSetting()
-                With _empty
+                Dim emptyInstance As New ForecastSetting()
+                With emptyInstance
                     .ForecastSettingId = Long.MinValue
                     .EntityId = Long.MinValue
                     .ForecastModuleId = Long.MinValue
@@ -208,6 +208,7 @@ Public Class ForecastSetting
                     .ForecastEntryName = String.Empty
                     .ForecastModuleName = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -308,14 +308,15 @@ Public Class FormStructureDataImport
     Public Shared ReadOnly Property Empty() As FormStructureDataImport
         Get
             If _empty Is Nothing Then
-                _empty = New FormStructureDataImport()
-                With _empty
+                Dim emptyInstance As New FormStructureDataImport()
+                With emptyInstance
                     .StoreNumber = String.Empty
                     .DateKey = MxConstants.DATETIME_NULL
                     .ExtraKey = String.Empty
                     .XmlData = String.Empty
                     .EntityId = Long.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -147,8 +147,8 @@ Public Class Formula
    Public Shared ReadOnly Property Empty() As [Formula]
      Get
        If (_empty Is Nothing) Then
-           _empty = New [Formula]
-           With _empty
+           Dim emptyInstance As New [Formula]
+           With emptyInstance
                'set starting empty values:
                .FormulaID = Int32.MinValue
                .EntityID = Int32.MinValue
@@ -156,6 +156,7 @@ Public Class Formula
                .kj = String.Empty
                .Type = String.Empty
            End With
+           _empty = emptyInstance
        End If
        Return _empty
      End Get

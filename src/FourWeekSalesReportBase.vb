@@ -373,8 +373,8 @@ Imports System.Collections.Generic
     Public Shared ReadOnly Property Empty() As FourWeekSalesReportBase
         Get
             If _empty Is Nothing Then
-                _empty = New FourWeekSalesReportBase
-                With _empty
+                Dim emptyInstance As New FourWeekSalesReportBase
+                With emptyInstance
                     .NetSales4 = Decimal.MinValue
                     .NetSales3 = Decimal.MinValue
                     .NetSales2 = Decimal.MinValue
@@ -389,6 +389,7 @@ Imports System.Collections.Generic
                     .EntityName = String.Empty
                     .Country = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

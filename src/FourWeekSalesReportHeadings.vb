@@ -256,8 +256,8 @@ Imports System.Collections.Generic
     Public Shared ReadOnly Property Empty() As FourWeekSalesReportHeadings
         Get
             If _empty Is Nothing Then
-                _empty = New FourWeekSalesReportHeadings
-                With _empty
+                Dim emptyInstance As New FourWeekSalesReportHeadings
+                With emptyInstance
                     .Period1 = String.Empty
                     .WkEndDate1 = MxConstants.DATETIME_NULL
                     .Period2 = String.Empty
@@ -267,6 +267,7 @@ Imports System.Collections.Generic
                     .Period4 = String.Empty
                     .WkEndDate4 = MxConstants.DATETIME_NULL
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

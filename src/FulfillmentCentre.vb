@@ -271,8 +271,8 @@ Public Class FulfillmentCentre
         Get
 
             If _empty Is Nothing Then
-                _empty = New FulfillmentCentre
-                With _empty
+                Dim emptyInstance As New FulfillmentCentre
+                With emptyInstance
                     .FulfillmentCentreID = Integer.MinValue
                     .VendorID = Long.MinValue
                     .VendorName = String.Empty
@@ -284,6 +284,7 @@ Public Class FulfillmentCentre
                     .DefaultProductionEntityID = Long.MinValue
                     .OverrideAvailabilityCheckForProductionOrders = False
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

@@ -684,8 +684,8 @@ Public Class FulfillmentOrder
     Public Shared ReadOnly Property Empty() As FulfillmentOrder
         Get
             If (_empty Is Nothing) Then
-                _empty = New FulfillmentOrder
-                With _empty
+                Dim emptyInstance As New FulfillmentOrder
+                With emptyInstance
                     .TransactionFulfillmentOrderID = Int32.MinValue
                     .FulfillmentCentreID = Int32.MinValue
                     .TransactionSupplyOrderID = Int64.MinValue
@@ -718,6 +718,7 @@ Public Class FulfillmentOrder
                     ' Nothing converted to Integer is 0, the same as the field's initial value.
                     .CurrentFulfillmentOrderDetailID = Nothing
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

@@ -228,8 +228,8 @@ Public Class FulfillmentSetting
         Get
 
             If _empty Is Nothing Then
-                _empty = New FulfillmentSetting
-                With _empty
+                Dim emptyInstance As New FulfillmentSetting
+                With emptyInstance
                     .FulfillmentSettingsID = Integer.MinValue
                     .Description = String.Empty
                     .OrderLegend = String.Empty
@@ -239,6 +239,7 @@ Public Class FulfillmentSetting
                     .IncludePick = False
                     .IncludePack = False
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

@@ -1202,8 +1202,8 @@ Public Class FullUser
     Public Shared ReadOnly Property Empty() As FullUser
         Get
             If _empty Is Nothing Then
-                _empty = New FullUser
-                With _empty
+                Dim emptyInstance As New FullUser
+                With emptyInstance
                     .UserID = Long.MinValue
                     .UserName = String.Empty
                     .UserPassword = String.Empty
@@ -1259,6 +1259,7 @@ Public Class FullUser
                     .HasHandHeldAccess = False
                     .POSClockId = String.Empty
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

@@ -126,11 +126,12 @@ Public Class GLAccount
     Public Shared ReadOnly Property Empty() As GLAccount
         Get
             If _empty Is Nothing Then
-                _empty = New GLAccount
-                With _empty
+                Dim emptyInstance As New GLAccount
+                With emptyInstance
                     .GLAccountName = String.Empty
                     .GLAccountNumber = String.Empty
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

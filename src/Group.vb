@@ -649,8 +649,8 @@ Public Class Group
 
                 ' Filled through the setters, so each assignment raises PropertyChanged on an
                 ' object that has no subscribers yet and clears _items.
-                _empty = New Group
-                With _empty
+                Dim emptyInstance As New Group
+                With emptyInstance
                     ' MinValue is the "no value" sentinel throughout this class. Test against
                     ' Int64.MinValue or Int32.MinValue rather than zero.
                     .GroupID = Int64.MinValue
@@ -680,6 +680,7 @@ Public Class Group
                     .ParentGroupID = Int32.MinValue
 
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

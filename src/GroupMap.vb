@@ -340,8 +340,8 @@ Public Class GroupMap
             ' Created on first access and shared by every caller, so changing a property on
             ' Empty changes it for everyone.
             If _empty Is Nothing Then
-                _empty = New GroupMap
-                With _empty
+                Dim emptyInstance As New GroupMap
+                With emptyInstance
                     ' Set through the setters rather than the fields, so each value that
                     ' differs from the type default raises a notification on the new instance
                     ' and clears _items. String.Empty over Nothing counts as a change. WorkBit
@@ -359,6 +359,7 @@ Public Class GroupMap
                     .ProprietaryKey = String.Empty
                     .AccessLevel = Byte.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -214,14 +214,15 @@ Public Class GroupUser
 	Public Shared ReadOnly Property Empty() As GroupUser
 		Get
 			If _empty Is Nothing Then
-				_empty = New GroupUser
-				With _empty
+				Dim emptyInstance As New GroupUser
+				With emptyInstance
 					.GroupUserID = Int64.MinValue
 					.GroupID = Int64.MinValue
 					.UserID = Int64.MinValue
 					.UserFullName = String.Empty
 					.GroupName = String.Empty
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

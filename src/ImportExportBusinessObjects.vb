@@ -319,8 +319,8 @@ Public Class InventoryItemDetailImport
     Public Shared ReadOnly Property Empty() As InventoryItemDetailImport
         Get
             If _empty Is Nothing Then
-                _empty = New InventoryItemDetailImport
-                With _empty
+                Dim emptyInstance As New InventoryItemDetailImport
+                With emptyInstance
                     .ItemCode = String.Empty
                     .ItemId = Long.MinValue
                     .IntervalStart = RENVATEC.Utilities.MxConstants.DATETIME_NULL
@@ -328,6 +328,7 @@ Public Class InventoryItemDetailImport
                     .LastYearCount = Double.MinValue
                     .ServiceType = Integer.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get
@@ -655,8 +656,8 @@ Public Class MetricDetailImport
     Public Shared ReadOnly Property Empty() As MetricDetailImport
         Get
             If _empty Is Nothing Then
-                _empty = New MetricDetailImport
-                With _empty
+                Dim emptyInstance As New MetricDetailImport
+                With emptyInstance
                     .IntervalStart = RENVATEC.Utilities.MxConstants.DATETIME_NULL
                     .Sales = Double.MinValue
                     .TransactionCount = Double.MinValue
@@ -664,6 +665,7 @@ Public Class MetricDetailImport
                     .LastYearSales = Double.MinValue
                     .LastYearTransactionCount = Double.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -169,9 +169,9 @@ Public Class ImportMapSourceEmployees
     Public Shared ReadOnly Property [Empty]() As ImportMapSourceEmployees
         Get
             If _empty Is Nothing Then
-                _empty = New ImportMapSourceEmployees
+                Dim emptyInstance As New ImportMapSourceEmployees
 
-                With _empty
+                With emptyInstance
                     .ImportMapSourceID = Long.MinValue
 
                     .ImportEntityID = Long.MinValue
@@ -181,6 +181,7 @@ Public Class ImportMapSourceEmployees
                     .UserID = Long.MinValue
 
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

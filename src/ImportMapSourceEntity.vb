@@ -169,9 +169,9 @@ Public Class ImportMapSourceEntity
     Public Shared ReadOnly Property [Empty]() As ImportMapSourceEntity
         Get
             If _empty Is Nothing Then
-                _empty = New ImportMapSourceEntity
+                Dim emptyInstance As New ImportMapSourceEntity
 
-                With _empty
+                With emptyInstance
                     .ImportMapSourceID = Long.MinValue
 
                     .ImportEntityID = Long.MinValue
@@ -181,6 +181,7 @@ Public Class ImportMapSourceEntity
                     .EntityID = Long.MinValue
 
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -169,9 +169,9 @@ Public Class ImportMapSourceJobs
     Public Shared ReadOnly Property [Empty]() As ImportMapSourceJobs
         Get
             If _empty Is Nothing Then
-                _empty = New ImportMapSourceJobs
+                Dim emptyInstance As New ImportMapSourceJobs
 
-                With _empty
+                With emptyInstance
                     .ImportMapSourceID = Long.MinValue
 
                     .ImportEntityID = Long.MinValue
@@ -181,6 +181,7 @@ Public Class ImportMapSourceJobs
                     .JobID = Long.MinValue
 
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

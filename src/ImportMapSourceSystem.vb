@@ -122,14 +122,15 @@ Public Class ImportMapSourceSystem
     Public Shared ReadOnly Property [Empty]() As ImportMapSourceSystem
         Get
             If _empty Is Nothing Then
-                _empty = New ImportMapSourceSystem
+                Dim emptyInstance As New ImportMapSourceSystem
 
-                With _empty
+                With emptyInstance
                     .ImportMapSourceID = Long.MinValue
 
                     .SourceSystemName = String.Empty
 
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

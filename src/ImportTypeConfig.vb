@@ -169,14 +169,15 @@ Public Class ImportTypeConfig
     Public Shared ReadOnly Property Empty() As ImportTypeConfig
         Get
             If _empty Is Nothing Then
-                _empty = New ImportTypeConfig
-                With _empty
+                Dim emptyInstance As New ImportTypeConfig
+                With emptyInstance
                     .ImportTypeConfigId = Integer.MinValue
                     .ImportTypeId = Integer.MinValue
                     .ImportTypeDescription = String.Empty
                     ' False is already the field's value, so this setter raises no event.
                     .Enabled = False
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

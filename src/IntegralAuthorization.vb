@@ -171,8 +171,8 @@ Public Class IntegralAuthorization
     Public Shared ReadOnly Property Empty() As IntegralAuthorization
         Get
             If _empty Is Nothing Then
-                _empty = New IntegralAuthorization
-                With _empty
+                Dim emptyInstance As New IntegralAuthorization
+                With emptyInstance
                     .token = Guid.Empty
                     .companyID = String.Empty
                     .divisionID = String.Empty
@@ -180,6 +180,7 @@ Public Class IntegralAuthorization
                     .employeeID = String.Empty
                     .employeePassword = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -120,12 +120,13 @@ Public Class IntegralObject
     Public Shared ReadOnly Property Empty() As IntegralObject
         Get
             If _empty Is Nothing Then
-                _empty = New IntegralObject
-                With _empty
+                Dim emptyInstance As New IntegralObject
+                With emptyInstance
                     .companyID = String.Empty
                     .divisionID = String.Empty
                     .departmentID = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

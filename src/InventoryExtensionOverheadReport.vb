@@ -255,8 +255,8 @@ Public Class InventoryExtensionOverheadReport
     Public Shared ReadOnly Property Empty() As InventoryExtensionOverheadReport
         Get
             If _empty Is Nothing Then
-                _empty = New InventoryExtensionOverheadReport()
-                With _empty
+                Dim emptyInstance As New InventoryExtensionOverheadReport()
+                With emptyInstance
                     .Entity = String.Empty
                     .ApplyDate = DATE_NULL
                     .ItemGroup = String.Empty
@@ -272,6 +272,7 @@ Public Class InventoryExtensionOverheadReport
                     .StocktakeUnit1 = String.Empty
                     .SortOrder = Integer.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -1046,8 +1046,8 @@ Public Class InventoryItemCharacteristicImport
     Public Shared ReadOnly Property Empty() As InventoryItemCharacteristicImport
         Get
             If _empty Is Nothing Then
-                _empty = New InventoryItemCharacteristicImport
-                With _empty
+                Dim emptyInstance As New InventoryItemCharacteristicImport
+                With emptyInstance
                     ' These values are set through the setters. While the shared instance is
                     ' being built, each assignment from Nothing to String.Empty, and ItemID
                     ' from 0 to Long.MinValue, raises a change event and clears its _items.
@@ -1080,6 +1080,7 @@ Public Class InventoryItemCharacteristicImport
                     .Attribute6Value = String.Empty
 
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -201,8 +201,8 @@ Public Class InventoryItemDetails
   Public Overloads Shared ReadOnly Property Empty As InventoryItemDetails
     Get
       If (_empty Is Nothing) Then
-        _empty = New InventoryItemDetails()
-        With _empty
+        Dim emptyInstance As New InventoryItemDetails()
+        With emptyInstance
           .ItemCode = String.Empty
           .IntroductionDate = MxConstants.DATETIME_NULL
           .InventoryUnitCost = 0
@@ -210,6 +210,7 @@ Public Class InventoryItemDetails
           .ClosingCount = -1
           .Extension = -1
         End With
+        _empty = emptyInstance
       End If
       Return _empty
     End Get

@@ -310,13 +310,14 @@ Public Class InventoryItemSubGroupImport
     Public Shared ReadOnly Property Empty() As InventoryItemSubGroupImport
         Get
             If _empty Is Nothing Then
-                _empty = New InventoryItemSubGroupImport()
-                With _empty
+                Dim emptyInstance As New InventoryItemSubGroupImport()
+                With emptyInstance
                     .ItemSubGroupCode = String.Empty
                     .Description = String.Empty
                     .ItemGroupCode = String.Empty
                     .ItemGroupID = Nothing
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -123,12 +123,13 @@ Public Class InventoryItemSummaryDetails
   Public Overloads Shared ReadOnly Property Empty As InventoryItemSummaryDetails
     Get
       If (_empty Is Nothing) Then
-        _empty = New InventoryItemSummaryDetails()
-        With _empty
+        Dim emptyInstance As New InventoryItemSummaryDetails()
+        With emptyInstance
           .StoreNumber = String.Empty
           .InventoryType = String.Empty
           .Extension = -1
         End With
+        _empty = emptyInstance
       End If
       Return _empty
     End Get

@@ -862,8 +862,8 @@ Imports Brinofen.Common.Data
     Public Shared ReadOnly Property [Empty]() As Invoice
         Get
             If _empty Is Nothing Then
-                _empty = New Invoice
-                With _empty
+                Dim emptyInstance As New Invoice
+                With emptyInstance
                     .InvoiceReconciliationID = Long.MinValue
                     .InvoiceDate = MxConstants.DATETIME_NULL
                     .OrderNumber = Long.MinValue
@@ -895,6 +895,7 @@ Imports Brinofen.Common.Data
                     .ParentInvoiceReconciliationID = Long.MinValue
                     .IsParent = False
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -268,8 +268,8 @@ Public Class InvoiceReconciliationDetail
     Public Shared ReadOnly Property Empty() As InvoiceReconciliationDetail
         Get
             If _empty Is Nothing Then
-                _empty = New InvoiceReconciliationDetail
-                With _empty
+                Dim emptyInstance As New InvoiceReconciliationDetail
+                With emptyInstance
                     .InvoiceReconciliationDetailID = Long.MinValue
                     .InvoiceReconciliationID = Long.MinValue
                     .Quantity = Integer.MinValue
@@ -282,6 +282,7 @@ Public Class InvoiceReconciliationDetail
                     .TaxRate = Double.MinValue
                     .Description = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

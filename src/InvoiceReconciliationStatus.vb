@@ -233,8 +233,8 @@ Public Class InvoiceReconciliationStatus : Inherits MxBusinessObject
             ' One shared instance is created on first use and returned to every caller, so setting
             ' its properties changes Empty everywhere.
             If _empty Is Nothing Then
-                _empty = New InvoiceReconciliationStatus
-                With _empty
+                Dim emptyInstance As New InvoiceReconciliationStatus
+                With emptyInstance
                     .InvoiceReconciliationStatusID = Long.MinValue
                     .iTransaction_num = Long.MinValue
                     .InvoiceReconciliationID = Long.MinValue
@@ -242,6 +242,7 @@ Public Class InvoiceReconciliationStatus : Inherits MxBusinessObject
                     .MatchDate = MxConstants.DATETIME_NULL
                     .PaymentApprovalDate = MxConstants.DATETIME_NULL
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

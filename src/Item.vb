@@ -2287,8 +2287,8 @@ Public Class Item
             ' Built on first read and returned as the same shared instance afterwards. A
             ' property changed on it is seen by every later caller of Empty.
             If _empty Is Nothing Then
-                _empty = New Item()
-                With _empty
+                Dim emptyInstance As New Item()
+                With emptyInstance
                     .ItemID = Int64.MinValue
                     .ItemCode = String.Empty
                     .Description = String.Empty
@@ -2370,6 +2370,7 @@ Public Class Item
                     .BOMImportHash = Nothing
                     .NewItemComment = Nothing
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -501,8 +501,8 @@ Imports RENVATEC.Utilities
                 ' Filled through the setters, so a notice fires for each field that differs
                 ' from its default. ItemBOMID goes from 0 to Integer.MinValue and notifies,
                 ' while IsTopping stays False and does not.
-                _empty = New ItemBOM()
-                With _empty
+                Dim emptyInstance As New ItemBOM()
+                With emptyInstance
                     .ItemBOMID = Integer.MinValue
                     .ItemID = Int64.MinValue
                     .InventoryUnit = String.Empty
@@ -525,6 +525,7 @@ Imports RENVATEC.Utilities
                     .ParentInventoryUpdateMethod = String.Empty
                     .IsTopping = False
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

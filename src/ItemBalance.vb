@@ -545,8 +545,8 @@ Public class ItemBalance
             If _empty Is Nothing Then
                 ' Every field is set to its no-value marker. Detect a missing balance by comparing
                 ' against these values, not against zero.
-                _empty = New ItemBalance
-                With _empty
+                Dim emptyInstance As New ItemBalance
+                With emptyInstance
                     .ItemID = Long.MinValue
                     .EntityID = Long.MinValue
                     .FiscalYear = String.Empty
@@ -576,6 +576,7 @@ Public class ItemBalance
                     .InternalUse_amt = Decimal.MinValue
                     .InternalUse_qty = Double.MinValue
                 End With
+                _empty = emptyInstance
             End If
             return _empty
         End Get

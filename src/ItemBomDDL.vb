@@ -112,11 +112,12 @@ Public Class ItemBomDDL
     Public Shared ReadOnly Property Empty() As ItemBomDDL
         Get
             If _empty Is Nothing Then
-                _empty = New ItemBomDDL
-                With _empty
+                Dim emptyInstance As New ItemBomDDL
+                With emptyInstance
                     .ItemID = Long.MinValue
                     .ItemCode = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             return _empty
         End Get

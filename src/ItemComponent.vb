@@ -206,8 +206,8 @@ Imports Brinofen.Common.Domain
     Public Shared ReadOnly Property Empty() As ItemComponent
         Get
             If _empty Is Nothing Then
-                _empty = New ItemComponent()
-                With _empty
+                Dim emptyInstance As New ItemComponent()
+                With emptyInstance
                     ' Goes through the setters, so PropertyChanged fires on the new instance.
                     ' No handler is attached yet at this point.
                     .ItemID = System.Int64.MinValue
@@ -220,6 +220,7 @@ Imports Brinofen.Common.Domain
                     .ServiceTypeId = Nothing
                     .YieldCorrectionFactor = System.Double.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -447,8 +447,8 @@ Public Class ItemDelivery
             ' Built on first use through the setters. Its values match the dictionary
             ' constructor's defaults.
             If _empty Is Nothing Then
-                _empty = New ItemDelivery()
-                With _empty
+                Dim emptyInstance As New ItemDelivery()
+                With emptyInstance
                     .ItemId = Long.MinValue
                     .ItemCode = String.Empty
                     .DeliveryDate = DATETIME_NULL
@@ -463,6 +463,7 @@ Public Class ItemDelivery
                     .Comments = String.Empty
                     .InventoryUnitCost = Decimal.Zero
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -173,14 +173,15 @@ Public Class ItemInfo
             ' One shared instance is created on first use, and every caller gets that same
             ' object, so setting its properties changes Empty for all callers.
             If _empty Is Nothing Then
-                _empty = New ItemInfo()
-                With _empty
+                Dim emptyInstance As New ItemInfo()
+                With emptyInstance
                     ' Integer.MinValue marks a value that was never set.
                     .ItemId = Int32.MinValue
                     .ItemName = String.Empty
                     .QuantitySold = Int32.MinValue
                     .QuantityWasted = Int32.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -247,8 +247,8 @@ Public Class ItemQty
 			If _empty Is Nothing Then
                    ' Filled through the property setters, so each assignment raises
                    ' PropertyChanged and resets Items on the new instance.
-                   _empty = New ItemQty()
-				With _empty
+                   Dim emptyInstance As New ItemQty()
+				With emptyInstance
 					.ItemID = Int64.MinValue
 					.EntityID = Int64.MinValue
 					.iStatus_typ = Int32.MinValue
@@ -275,6 +275,7 @@ Public Class ItemQty
 					.InventoryUnit = String.Empty
 					.PurchaseUnit = String.Empty
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

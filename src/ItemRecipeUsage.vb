@@ -242,8 +242,8 @@ Imports RENVATEC.Utilities
     Public Shared ReadOnly Property Empty As ItemRecipeUsage
         Get
             If _empty Is Nothing Then
-                _empty = New ItemRecipeUsage()
-                With _empty
+                Dim emptyInstance As New ItemRecipeUsage()
+                With emptyInstance
                     .ItemCode = String.Empty
                     .Description = String.Empty
                     .SalesItemId = Long.MinValue
@@ -254,6 +254,7 @@ Imports RENVATEC.Utilities
                     .ReportedInUsage = Decimal.Zero
                     .ReportingUomName = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

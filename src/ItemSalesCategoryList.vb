@@ -321,10 +321,10 @@ Public Class ItemSalesCategory
     Public Shared ReadOnly Property Empty() As ItemSalesCategory
         Get
             If _empty Is Nothing Then
-                _empty = New ItemSalesCategory
+                Dim emptyInstance As New ItemSalesCategory
                 ' Goes through the property setters, so each assignment also clears _items on the
                 ' new instance.
-                With _empty
+                With emptyInstance
                     .ItemSalesCategoryID = Int64.MinValue
                     .PosDepartmentCode = String.Empty
                     .ItemSalesCategory = String.Empty
@@ -338,6 +338,7 @@ Public Class ItemSalesCategory
                     .KPICategoryID = Int64.MinValue
                     .SalesItemDeptID = Int64.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

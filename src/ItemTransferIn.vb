@@ -349,8 +349,8 @@ Public Class ItemTransferIn
     Public Shared ReadOnly Property Empty() As ItemTransferIn
         Get
             If _empty Is Nothing Then
-                _empty = New ItemTransferIn()
-                With _empty
+                Dim emptyInstance As New ItemTransferIn()
+                With emptyInstance
                     .ItemId = Long.MinValue
                     .FromStoreName = String.Empty
                     .TransferDate = DateTime.MinValue
@@ -361,6 +361,7 @@ Public Class ItemTransferIn
                     .Comment = String.Empty
                     .TransferCost = Decimal.Zero
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -237,8 +237,8 @@ Imports RENVATEC.Utilities
     Public Shared ReadOnly Property Empty As ItemTransferOut
         Get
             If _empty Is Nothing Then
-                _empty = New ItemTransferOut()
-                With _empty
+                Dim emptyInstance As New ItemTransferOut()
+                With emptyInstance
                     .ItemId = Long.MinValue
                     .ToStoreName = String.Empty
                     .TransferDate = Date.MinValue
@@ -249,6 +249,7 @@ Imports RENVATEC.Utilities
                     .Comment = String.Empty
                     .TransferCost = Decimal.Zero
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -235,8 +235,8 @@ Public Class ItemWaste : Inherits EntityBase
             ' constructor's fallbacks.
             If _empty Is Nothing Then
 
-                _empty = New ItemWaste
-                With _empty
+                Dim emptyInstance As New ItemWaste
+                With emptyInstance
 
                     .ItemId = Long.MinValue
 
@@ -249,6 +249,7 @@ Public Class ItemWaste : Inherits EntityBase
                     .ReportingUomName = String.Empty
 
                 End With
+                _empty = emptyInstance
 
             End If
             Return _empty

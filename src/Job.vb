@@ -363,8 +363,8 @@ Public Class Job
     Public Shared ReadOnly Property Empty() As Job
         Get
             If _empty Is Nothing Then
-                _empty = New Job
-                With _empty
+                Dim emptyInstance As New Job
+                With emptyInstance
                     .JobID = Long.MinValue
                     .Name = String.Empty
                     .SortOrder = Integer.MinValue
@@ -378,6 +378,7 @@ Public Class Job
                     .LabourTypeCode = String.Empty
                     .OverridePayrate = Nothing
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -158,13 +158,14 @@ Public Class JobTraining
   Public Overloads Shared ReadOnly Property Empty As JobTraining
     Get
       If (_empty Is Nothing) Then
-        _empty = New JobTraining()
-        With _empty
+        Dim emptyInstance As New JobTraining()
+        With emptyInstance
           .JobTrainingID = Integer.MinValue
           .JobID = Int64.MinValue
           .Name = String.Empty
           .TrainingQualificationID = Integer.MinValue
         End With
+        _empty = emptyInstance
       End If
       Return _empty
     End Get

@@ -190,8 +190,8 @@ Public Class LabourCost
 	Public Shared ReadOnly Property Empty As LabourCost
 		Get
 			If (_empty Is Nothing) Then
-				_empty = New LabourCost()
-				With _empty
+				Dim emptyInstance As New LabourCost()
+				With emptyInstance
 					.FiscalYear = String.Empty
 					.FiscalPeriod = String.Empty
 					.FiscalWeekofYear = String.Empty
@@ -199,6 +199,7 @@ Public Class LabourCost
 					.Job = String.Empty
 					.Pay = Decimal.MinValue
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

@@ -207,8 +207,8 @@ Public Class LabourDayShift
 			' are DATETIME_NULL and texts are String.Empty, matching the dictionary
 			' constructor's defaults.
 			If _empty Is Nothing Then
-				_empty = New LabourDayShift
-				With _empty
+				Dim emptyInstance As New LabourDayShift
+				With emptyInstance
 					.DayOpen = MxConstants.DATETIME_NULL
 					.DayClose = MxConstants.DATETIME_NULL
 					.DayDesc = String.Empty
@@ -216,6 +216,7 @@ Public Class LabourDayShift
 					.ShiftClose = MxConstants.DATETIME_NULL
 					.ShiftDesc = String.Empty
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

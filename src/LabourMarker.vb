@@ -198,9 +198,9 @@ Public Class LabourMarker
     Public Shared ReadOnly Property Empty() As LabourMarker
         Get
             If _empty Is Nothing Then
-                _empty = New LabourMarker()
+                Dim emptyInstance As New LabourMarker()
 
-                With _empty
+                With emptyInstance
 
                     .EntityID = Int64.MinValue
                     .POSShiftID = Int64.MinValue
@@ -208,6 +208,7 @@ Public Class LabourMarker
                     .Status = Int32.MinValue
 
                 End With
+                _empty = emptyInstance
 
 
             End If

@@ -199,10 +199,10 @@ Public Overrides ReadOnly Property Items() As Dictionary(Of String, Object)
         Get
 
             If _empty Is Nothing Then
-                _empty = New LastCostUpdateForInUseItemsDetails
+                Dim emptyInstance As New LastCostUpdateForInUseItemsDetails
 
                 ' Empty : set the properties here
-                With _empty
+                With emptyInstance
                     ' These sentinels match the reader constructor's defaults for the value
                     ' fields.
                     .StoreNumber = System.Int64.MinValue
@@ -211,6 +211,7 @@ Public Overrides ReadOnly Property Items() As Dictionary(Of String, Object)
                     .LastPriceChange = MxConstants.DATETIME_NULL
                     .LastCost = Decimal.MinValue
                 End With
+                _empty = emptyInstance
 
 
             End If

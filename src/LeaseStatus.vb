@@ -225,9 +225,9 @@ _status = MxDataUtility.TryGetValueFromDictionary(dictionary, "Status", Brinofen
         Get
             ' A single shared instance; changing its properties changes Empty for every caller.
             If _empty Is Nothing Then
-                _empty = New LeaseStatus()
+                Dim emptyInstance As New LeaseStatus()
 
-                With _empty
+                With emptyInstance
                         ' Empty reports Online, because Online is the zero value.
                         .Status = Brinofen.BusinessObjects.LeaseStatus.SessionStatus.Online
                         .OffLineUntil = MxConstants.DATETIME_NULL
@@ -237,6 +237,7 @@ _status = MxDataUtility.TryGetValueFromDictionary(dictionary, "Status", Brinofen
                         .MessageWaiting = False
                         .MessageQueueNumber = Int32.MinValue
                     End With
+                    _empty = emptyInstance
 
 
             End If

@@ -395,8 +395,8 @@ Public Class LeaveApproval
     Public Shared ReadOnly Property Empty() As LeaveApproval
         Get
             If _empty Is Nothing Then
-                _empty = New LeaveApproval
-                With _empty
+                Dim emptyInstance As New LeaveApproval
+                With emptyInstance
                     .LeaveApprovalID = Int64.MinValue
                     .EntityID = Int64.MinValue
                     .EntityName = String.Empty
@@ -413,6 +413,7 @@ Public Class LeaveApproval
                     .UpdateAuthorise = False
                     .LabourLeaveID = Int32.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -176,8 +176,8 @@ Public Class LiveSync
       ' Created once and shared by every caller. Setting a property on Empty changes it for all of
       ' them.
       If _Empty Is Nothing Then
-        _empty = New LiveSync()
-        With _empty
+        Dim emptyInstance As New LiveSync()
+        With emptyInstance
         .EntityID = Long.MinValue
         .Type = String.Empty
         .HeaderID = Int32.MinValue
@@ -185,6 +185,7 @@ Public Class LiveSync
         .Created = RENVATEC.Utilities.MxConstants.DATETIME_NULL
         .Updated = New System.Nullable(Of DateTime)
         End With
+        _empty = emptyInstance
       End If
       Return _Empty
     End Get

@@ -212,8 +212,8 @@ Public Class Localisation
     Public Shared ReadOnly Property Empty() As Localisation
         Get
             If _empty Is Nothing Then
-                _empty = New Localisation
-                With _empty
+                Dim emptyInstance As New Localisation
+                With emptyInstance
                     .LocalisationID = Int64.MinValue
                     .Custom = 0
                     .Title = String.Empty
@@ -222,6 +222,7 @@ Public Class Localisation
                     .DateAdded = MxConstants.DATETIME_NULL
                     .LocalisationRegion = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

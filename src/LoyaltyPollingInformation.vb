@@ -178,13 +178,14 @@ Public Class LoyaltyPollingInformation
             ' Shared across all callers and still settable, so a change to it is seen
             ' everywhere.
             If _empty Is Nothing Then
-                _empty = New LoyaltyPollingInformation()
-                With _empty
+                Dim emptyInstance As New LoyaltyPollingInformation()
+                With emptyInstance
                     .CardNumber = String.Empty
                     .BenefitNumber = String.Empty
                     .ActionType = LoyaltyActionType.Activation
                     .ProcessingType = LoyaltyProcessingType.Offline
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

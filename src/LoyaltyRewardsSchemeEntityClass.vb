@@ -146,11 +146,12 @@ Imports RENVATEC.Utilities
     Public Shared ReadOnly Property Empty() As LoyaltyRewardsSchemeEntityClass
         Get
             If _empty Is Nothing Then
-                _empty = New LoyaltyRewardsSchemeEntityClass()
-                With _empty
+                Dim emptyInstance As New LoyaltyRewardsSchemeEntityClass()
+                With emptyInstance
                     .RewardsSchemeID = Long.MinValue
                     .EntityID = Long.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -256,8 +256,8 @@ Public Class LoyaltyRewardsSchemeProductClass
             ' One shared instance, created on first use and returned to every caller. Changing its
             ' properties changes it for all callers.
             If _empty Is Nothing Then
-                _empty = New LoyaltyRewardsSchemeProductClass()
-                With _empty
+                Dim emptyInstance As New LoyaltyRewardsSchemeProductClass()
+                With emptyInstance
                     ' MinValue in every field marks the record as empty, so test against these
                     ' values rather than zero.
                     .RewardsSchemeID = Long.MinValue
@@ -267,6 +267,7 @@ Public Class LoyaltyRewardsSchemeProductClass
                     .ProductEarnRate = Double.MinValue
                     .ProductRedeemRate = Double.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -1117,11 +1117,11 @@ Public Class LoyaltySchemeClass
     Public Shared ReadOnly Property Empty() As LoyaltySchemeClass
         Get
             If _empty Is Nothing Then
-                _empty = New LoyaltySchemeClass()
+                Dim emptyInstance As New LoyaltySchemeClass()
                 ' The values are set through the properties, so building Empty raises
                 ' OnPropertyChanged on the new instance for every value that differs from the
                 ' field's initial state.
-                With _empty
+                With emptyInstance
                     .NewLoyaltySchemeID = Long.MinValue
                     .SchemeName = String.Empty
                     .SchemeTypeEnum = CType(0, SchemeType)
@@ -1173,6 +1173,7 @@ Public Class LoyaltySchemeClass
                     .MultiCardUsageEnum = MultiCardUsage.MultipleRegistered
                     .MultiRegistrationBenefits = False
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

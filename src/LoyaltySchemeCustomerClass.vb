@@ -345,8 +345,8 @@ Public Class LoyaltySchemeCustomerClass
 			' A single shared instance, built on first use. Changing its properties changes it for
 			' every caller.
 			If _empty Is Nothing Then
-				_empty = New LoyaltySchemeCustomerClass()
-				With _empty
+				Dim emptyInstance As New LoyaltySchemeCustomerClass()
+				With emptyInstance
 					.CustomerInformationID = Long.MinValue
 					.NewLoyaltySchemeLevelID = Long.MinValue
 					.NewLoyaltySchemeID = Long.MinValue
@@ -358,6 +358,7 @@ Public Class LoyaltySchemeCustomerClass
 					.Active = Nothing
 					.NextReviewDate = MxConstants.DATETIME_NULL
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

@@ -224,8 +224,8 @@ Public Class LoyaltySchemeCustomerForDisplay
     Public Shared ReadOnly Property Empty() As LoyaltySchemeCustomerForDisplay
         Get
             If _empty Is Nothing Then
-                _empty = New LoyaltySchemeCustomerForDisplay
-                With _empty
+                Dim emptyInstance As New LoyaltySchemeCustomerForDisplay
+                With emptyInstance
                     .CustomerInformationID = Int64.MinValue
                     .CustomerName = String.Empty
                     .CustomerCity = String.Empty
@@ -235,6 +235,7 @@ Public Class LoyaltySchemeCustomerForDisplay
                     .SchemeLevelName = String.Empty
                     .RowNum = Int64.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -189,12 +189,13 @@ Public Class LoyaltySchemeExceptionCategoryClass
 		Get
 			' One shared instance for all callers, built on first use.
 			If _empty Is Nothing Then
-				_empty = New LoyaltySchemeExceptionCategoryClass()
-				With _empty
+				Dim emptyInstance As New LoyaltySchemeExceptionCategoryClass()
+				With emptyInstance
 					.NewLoyaltySchemeExceptionID = Long.MinValue
 					.SalesItemGroupID = Long.MinValue
 					.Active = False
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

@@ -166,11 +166,12 @@ Public Class LoyaltySchemeExceptionCategoryDescription
 	Public Shared ReadOnly Property Empty() As LoyaltySchemeExceptionCategoryDescription
 		Get
 			If _empty Is Nothing Then
-				_empty = New LoyaltySchemeExceptionCategoryDescription()
-				With _empty
+				Dim emptyInstance As New LoyaltySchemeExceptionCategoryDescription()
+				With emptyInstance
 					.SalesItemGroupID = Long.MinValue
 					.SalesItemGroup = String.Empty
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

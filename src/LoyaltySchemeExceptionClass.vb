@@ -334,9 +334,9 @@ Public Class LoyaltySchemeExceptionClass
 	Public Shared ReadOnly Property Empty() As LoyaltySchemeExceptionClass
 		Get
 			If (_empty Is Nothing) Then
-				_empty = New LoyaltySchemeExceptionClass
+				Dim emptyInstance As New LoyaltySchemeExceptionClass
 
-				With _empty
+				With emptyInstance
 					.NewLoyaltySchemeExceptionID = Long.MinValue
 					.NewLoyaltySchemeID = Long.MinValue
 					.ExceptionName = String.Empty
@@ -346,6 +346,7 @@ Public Class LoyaltySchemeExceptionClass
 					.PointsMultiplier = Double.MinValue
 					.Active = False
 				End With
+				_empty = emptyInstance
 
 			End If
 

@@ -230,15 +230,16 @@ Public Class LoyaltySchemeFlag
 	Public Shared ReadOnly Property Empty() As LoyaltySchemeFlag
 		Get
 			If (_empty Is Nothing) Then
-				_empty = New LoyaltySchemeFlag
+				Dim emptyInstance As New LoyaltySchemeFlag
 
-				With _empty
+				With emptyInstance
 					.NewLoyaltySchemeFlagID = Long.MinValue
 					.NewLoyaltySchemeID = Long.MinValue
 					.[Global] = False
 					.FlagName = String.Empty
 					.Active = False
 				End With
+				_empty = emptyInstance
 
 			End If
 

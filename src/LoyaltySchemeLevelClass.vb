@@ -449,8 +449,8 @@ Public Class LoyaltySchemeLevelClass
     Public Shared ReadOnly Property Empty As LoyaltySchemeLevelClass
         Get
             If _empty Is Nothing Then
-                _empty = New LoyaltySchemeLevelClass()
-                With _empty
+                Dim emptyInstance As New LoyaltySchemeLevelClass()
+                With emptyInstance
                     .NewLoyaltySchemeLevelID = Long.MinValue
                     .NewLoyaltySchemeID = Long.MinValue
                     .SchemeLevelName = String.Empty
@@ -465,6 +465,7 @@ Public Class LoyaltySchemeLevelClass
                     .ClearPointsBeforeReview = False
                     .AddVisitWhenAddManualPoints = False
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

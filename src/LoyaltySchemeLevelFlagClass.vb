@@ -231,8 +231,8 @@ Imports RENVATEC.Utilities
         Public Shared ReadOnly Property Empty As LoyaltySchemeLevelFlagClass
             Get
                 If _empty Is Nothing Then
-                    _empty = New LoyaltySchemeLevelFlagClass()
-                    With _empty
+                    Dim emptyInstance As New LoyaltySchemeLevelFlagClass()
+                    With emptyInstance
                         .SchemeLevelName = String.Empty
                         .FlagName = String.Empty
                         .NewLoyaltySchemeID = Long.MinValue
@@ -240,6 +240,7 @@ Imports RENVATEC.Utilities
                         .NewLoyaltySchemeFlagID = Long.MinValue
                         .active = False
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -224,8 +224,8 @@ Public Class LoyaltySchemeQuarterClass
   Public Shared ReadOnly Property Empty() As LoyaltySchemeQuarterClass
     Get
       If _empty Is Nothing Then
-        _empty = New LoyaltySchemeQuarterClass
-        With _empty
+        Dim emptyInstance As New LoyaltySchemeQuarterClass
+        With emptyInstance
           ' Int64.MinValue marks "no id" here and in the loading constructors.
           .SchemeQuarterID = Int64.MinValue
           .NewLoyaltySchemeID = Int64.MinValue
@@ -234,6 +234,7 @@ Public Class LoyaltySchemeQuarterClass
           .DateEnd = MxConstants.DATETIME_NULL
           .Active = False
         End With
+        _empty = emptyInstance
       End If
       Return _empty
     End Get

@@ -225,8 +225,8 @@ Public Class LoyaltySchemeValidDaysClass
   Public Shared ReadOnly Property Empty() As LoyaltySchemeValidDaysClass
     Get
       If _empty Is Nothing Then
-        _empty = New LoyaltySchemeValidDaysClass
-        With _empty
+        Dim emptyInstance As New LoyaltySchemeValidDaysClass
+        With emptyInstance
           .SchemeValidDaysID = Int64.MinValue
           .NewLoyaltySchemeID = Int64.MinValue
           .DayOfWeek = String.Empty
@@ -234,6 +234,7 @@ Public Class LoyaltySchemeValidDaysClass
           .EndTime = String.Empty
           .Active = False
         End With
+        _empty = emptyInstance
       End If
       Return _empty
     End Get

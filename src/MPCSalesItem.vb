@@ -277,8 +277,8 @@ Public Class MPCSalesItem
             ' The instance is created on first access and then shared by every caller. Setting
             ' a property on it changes it for all of them.
             If _empty Is Nothing Then
-                _empty = New MPCSalesItem
-                With _empty
+                Dim emptyInstance As New MPCSalesItem
+                With emptyInstance
                     .SalesItemID = Long.MinValue
                     .ItemCode = String.Empty
                     .SalesUnit = String.Empty
@@ -286,6 +286,7 @@ Public Class MPCSalesItem
                     .BinFlag = False
                     .SortOrder = Integer.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

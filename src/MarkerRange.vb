@@ -185,8 +185,8 @@ Public Class MarkerRange
     Public Shared ReadOnly Property Empty() As MarkerRange
         Get
             If _empty Is Nothing Then
-                _empty = New MarkerRange()
-                With _empty
+                Dim emptyInstance As New MarkerRange()
+                With emptyInstance
                     ' Assigned through the setters, so each one also clears _items.
                     .LowerMarker = MxConstants.DATETIME_NULL
                     .MidMarker = MxConstants.DATETIME_NULL
@@ -195,6 +195,7 @@ Public Class MarkerRange
                     .MidPosCalendarDay = MxConstants.DATETIME_NULL
                     .UpperPosCalendarDay = MxConstants.DATETIME_NULL
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

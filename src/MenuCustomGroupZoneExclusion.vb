@@ -143,13 +143,14 @@ Public Class MenuCustomGroupZoneExclusion
 
         Get
             If _empty Is Nothing Then
-                _empty = New MenuCustomGroupZoneExclusion()
+                Dim emptyInstance As New MenuCustomGroupZoneExclusion()
 
-                With _empty
+                With emptyInstance
                     .MenuCustomGroupID = Long.MinValue
                     .ZoneID = Integer.MinValue
 
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

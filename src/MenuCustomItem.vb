@@ -403,8 +403,8 @@ Public Class MenuCustomItem
 	Public Shared ReadOnly Property Empty() As MenuCustomItem
 		Get
 			If (_empty Is Nothing) Then
-				_empty = New MenuCustomItem()
-				With _empty
+				Dim emptyInstance As New MenuCustomItem()
+				With emptyInstance
 					.MenuCustomItemID = System.Int64.MinValue
 					.ParentGroupID = System.Int64.MinValue
 					.ParentItemID = System.Int64.MinValue
@@ -421,6 +421,7 @@ Public Class MenuCustomItem
 					.GroupMapID = Nothing
 					.Visibility = 0
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

@@ -143,13 +143,14 @@ Public Class MenuCustomItemZoneExclusion
 
         Get
             If _empty Is Nothing Then
-                _empty = New MenuCustomItemZoneExclusion()
+                Dim emptyInstance As New MenuCustomItemZoneExclusion()
 
-                With _empty
+                With emptyInstance
                     .MenuCustomItemID = Long.MinValue
                     .ZoneID = Integer.MinValue
 
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

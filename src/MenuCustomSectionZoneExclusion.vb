@@ -143,13 +143,14 @@ Public Class MenuCustomSectionZoneExclusion
 
         Get
             If _empty Is Nothing Then
-                _empty = New MenuCustomSectionZoneExclusion()
+                Dim emptyInstance As New MenuCustomSectionZoneExclusion()
 
-                With _empty
+                With emptyInstance
                     .MenuCustomSectionID = Long.MinValue
                     .ZoneID = Integer.MinValue
 
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

@@ -191,14 +191,15 @@ Public Class MenuGroup
     Public Shared ReadOnly Property Empty() As MenuGroup
         Get
             If _empty Is Nothing Then
-                _empty = New MenuGroup()
-                With _empty
+                Dim emptyInstance As New MenuGroup()
+                With emptyInstance
                     .MenuCustomGroupID = Long.MinValue
                     .ParentSectionID = Long.MinValue
                     .Name = String.Empty
                     .Image = String.Empty
                     .SortOrder = Integer.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -137,14 +137,15 @@ Public Class MenuItem
 	Public Shared ReadOnly Property Empty() As MenuItem
 		Get
 			If (_empty Is Nothing) Then
-				_empty = New MenuItem()
-				With _empty
+				Dim emptyInstance As New MenuItem()
+				With emptyInstance
 					.MenuItemID = System.Int64.MinValue
 					.Name = String.Empty
 					.Path = String.Empty
 					.URL = String.Empty
 					.SSL = System.Int32.MinValue
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

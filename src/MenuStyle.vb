@@ -168,13 +168,14 @@ Public Class MenuStyle : Inherits MxBusinessObject
         Get
             ' A single shared instance, so changing its properties changes Empty for every caller.
             If _empty Is Nothing Then
-                _empty = New MenuStyle
-                With _empty
+                Dim emptyInstance As New MenuStyle
+                With emptyInstance
                     .PropertyName = String.Empty
                     .PropertyValue = String.Empty
                     .PropertyDefaultValue = String.Empty
                     .Description = String.Empty
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

@@ -81,14 +81,15 @@ Public Class MenuZoneExclusion
     Public Shared ReadOnly Property Empty() As MenuZoneExclusion
         Get
             If _empty Is Nothing Then
-                _empty = New MenuZoneExclusion
-                With _empty
+                Dim emptyInstance As New MenuZoneExclusion
+                With emptyInstance
                     .MenuType = Integer.MinValue
                     .MenuID = Long.MinValue
                     .ZoneID = Integer.MinValue
                     .Zone = String.Empty
                     .ZoneType = String.Empty
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

@@ -314,9 +314,9 @@ Partial Public Class MobileEndOfMonth
             ' A single shared instance; writing to its properties affects every later caller
             ' of Empty.
             If _empty Is Nothing Then
-                _empty = New MobileEndOfMonth
+                Dim emptyInstance As New MobileEndOfMonth
 
-                With _empty
+                With emptyInstance
                     ' These assignments run through the setters, so each raises a change
                     ' event, since every default (0 or Nothing) differs.
                     .EntityId = Long.MinValue
@@ -326,6 +326,7 @@ Partial Public Class MobileEndOfMonth
                     .User = String.Empty
                     .Month = String.Empty
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

@@ -343,9 +343,9 @@ Partial Public Class MobileExpenseTransfer
             ' One shared instance for all callers. Assigning any of its properties alters what
             ' every later caller of Empty receives.
             If _empty Is Nothing Then
-                _empty = New MobileExpenseTransfer
+                Dim emptyInstance As New MobileExpenseTransfer
 
-                With _empty
+                With emptyInstance
                     ' Each assignment goes through its setter and raises a change event,
                     ' because the defaults (0 and Nothing) always differ from these values.
                     .ToEntityId = Long.MinValue
@@ -356,6 +356,7 @@ Partial Public Class MobileExpenseTransfer
                     .Comments = String.Empty
                     .Amount = String.Empty
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

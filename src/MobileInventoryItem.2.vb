@@ -578,12 +578,12 @@ Public Class MPCInventoryItem
             ' The instance is created on first access and then shared by every caller. Setting
             ' a property on the returned object changes it for all of them.
             If _empty Is Nothing Then
-                _empty = New MPCInventoryItem
+                Dim emptyInstance As New MPCInventoryItem
                 ' These assignments go through the setters. ItemID, SortOrder and the three
                 ' strings differ from the New() defaults, so they raise OnPropertyChanged.
                 ' BinFlag and ProductionUnitID already hold these values, so they raise
                 ' nothing.
-                With _empty
+                With emptyInstance
                     .ItemID = Long.MinValue
                     .ItemCode = String.Empty
                     .InventoryUnit = String.Empty
@@ -592,6 +592,7 @@ Public Class MPCInventoryItem
                     .SortOrder = Integer.MinValue
                     .ProductionUnitID = Nothing
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -285,11 +285,11 @@ Public Class MobileInventoryItem
     Public Shared ReadOnly Property Empty() As MobileInventoryItem
         Get
             If _empty Is Nothing Then
-                _empty = New MobileInventoryItem
+                Dim emptyInstance As New MobileInventoryItem
                 ' Values go through the setters, so a notice is raised only where a value differs
                 ' from the type default. PerformStockTake = 0, the Nothing units and the False
                 ' flags change nothing.
-                With _empty
+                With emptyInstance
                     .ItemID = Long.MinValue
                     .ItemCode = String.Empty
                     .Description = String.Empty
@@ -317,6 +317,7 @@ Public Class MobileInventoryItem
                     .CountPeriodically = False
                     .OuterBarcode = String.Empty
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

@@ -249,10 +249,10 @@ Public Class MobileSalesItem
     Public Shared ReadOnly Property Empty() As MobileSalesItem
         Get
             If _empty Is Nothing Then
-                _empty = New MobileSalesItem
+                Dim emptyInstance As New MobileSalesItem
                 ' Each value equals the field's initial value (0, Nothing, zero), so none of
                 ' these setters raises PropertyChanged.
-                With _empty
+                With emptyInstance
                     .SalesItemID = 0
                     .ItemCode = Nothing
                     .Description = Nothing
@@ -262,6 +262,7 @@ Public Class MobileSalesItem
                     .SalesUnitPrice2 = Decimal.Zero
                     .Barcode = Nothing
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -738,8 +738,8 @@ Public Class MpcConfig
                 ' Assigned through the setters rather than the fields, so the values go
                 ' through the change test. Flags set to False match the field default and
                 ' raise nothing.
-                _empty = New MpcConfig
-                With _empty
+                Dim emptyInstance As New MpcConfig
+                With emptyInstance
                     .MPCConfigID = Long.MinValue
                     .MPCConfigTypeID = Long.MinValue
                     .ItemID = Long.MinValue
@@ -771,6 +771,7 @@ Public Class MpcConfig
                     ' 0 is ReportDisplayTypeEnum.Full, matching the loader fallback.
                     .ReportDisplayType = CType(0, Byte)
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

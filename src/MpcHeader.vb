@@ -228,9 +228,9 @@ Public Class MpcHeader
     Public Shared ReadOnly Property Empty() As MpcHeader
         Get
             If _empty Is Nothing Then
-                _empty = New MpcHeader()
+                Dim emptyInstance As New MpcHeader()
 
-                With _empty
+                With emptyInstance
 
                     .MpcId = Int64.MinValue
                     .EntityId = Int64.MinValue
@@ -243,6 +243,7 @@ Public Class MpcHeader
                     .PeriodNo = Int32.MinValue
 
                 End With
+                _empty = emptyInstance
 
 
             End If

@@ -204,8 +204,8 @@ Public Class MpcSavedData : Inherits MxBusinessObject
             ' One shared instance, created on first use, so changing its properties changes Empty
             ' for every caller.
             If _empty Is Nothing Then
-                _empty = New MpcSavedData
-                With _empty
+                Dim emptyInstance As New MpcSavedData
+                With emptyInstance
                     .MPCDataID = Long.MinValue
                     .MPCItemDetailID = Long.MinValue
                     .Interval = String.Empty
@@ -213,6 +213,7 @@ Public Class MpcSavedData : Inherits MxBusinessObject
                     .Edited = False
                     .DayOfWeek = Integer.MinValue
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

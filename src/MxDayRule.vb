@@ -430,10 +430,10 @@ Imports Brinofen.Common.Data
   Public Shared ReadOnly Property Empty() As MxDayRule
     Get
       If _empty Is Nothing Then
-        _empty = New MxDayRule()
+        Dim emptyInstance As New MxDayRule()
         ' Goes through the setters, so change events are raised while the shared instance is
         ' being built.
-        With _empty
+        With emptyInstance
           .MXDayRulesID = Long.MinValue
           .EntityID = Long.MinValue
           .Type = CType(0, RuleType)
@@ -450,6 +450,7 @@ Imports Brinofen.Common.Data
           .PriorDaysToFix = CType(0, Short)
           .HoursDelayToPopulate = Short.MinValue
         End With
+        _empty = emptyInstance
       End If
       Return _empty
     End Get

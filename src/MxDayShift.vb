@@ -602,8 +602,8 @@ Public Class MxDayShift
             ' One shared instance is created lazily without locking. Setting a property on it
             ' changes it for every caller that uses Empty.
             If _empty Is Nothing Then
-                _empty = New MxDayShift
-                With _empty
+                Dim emptyInstance As New MxDayShift
+                With emptyInstance
                     ' Properties are used here, not fields, so change events fire and Items is
                     ' reset during setup. The MinValue and DATETIME_NULL markers match the
                     ' loaders' defaults for absent data.
@@ -625,6 +625,7 @@ Public Class MxDayShift
                     .ClerkID = Integer.MinValue
                     .ClerkName = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -356,8 +356,8 @@ Public Class MxDayShiftMarker
             ' The instance is built on first use and then shared. Any change made through its
             ' setters is seen by every later caller of Empty.
             If _empty Is Nothing Then
-                _empty = New MxDayShiftMarker()
-                With _empty
+                Dim emptyInstance As New MxDayShiftMarker()
+                With emptyInstance
                     .MXDayShiftMarkerID = Long.MinValue
                     .MarkerType = CByte(0)
                     .EntityID = Long.MinValue
@@ -368,6 +368,7 @@ Public Class MxDayShiftMarker
                     .RegisterID = Integer.MinValue
                     .DayType = MxDayRule.DayType.TradingDay
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -131,11 +131,12 @@ Public Class MxModule
         Get
             ' One shared instance, so changes to it reach every caller.
             If _empty Is Nothing Then
-                _empty = New MxModule
-                With _empty
+                Dim emptyInstance As New MxModule
+                With emptyInstance
                     .MxModuleID = Integer.MinValue
                     .MxModuleName = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -139,12 +139,13 @@ Public Class MxModuleDependency
 			' Every caller gets one shared instance. Changing its IDs changes Empty for all
 			' callers.
 			If _empty Is Nothing Then
-				_empty = New MxModuleDependency
+				Dim emptyInstance As New MxModuleDependency
 
-				With _empty
+				With emptyInstance
 					.MxModuleID = Int32.MinValue
 					.DependentMxModuleID = Int32.MinValue
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

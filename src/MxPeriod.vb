@@ -202,14 +202,15 @@ Public Class MxPeriod
     Get
       ' One shared instance for all callers, so changing it changes Empty everywhere.
       If _empty Is Nothing Then
-        _empty = New MxPeriod
-        With _empty
+        Dim emptyInstance As New MxPeriod
+        With emptyInstance
           .FiscalYear = String.Empty
           .PeriodNo = Integer.MinValue
           .StartDate = MxConstants.DATETIME_NULL
           .EndDate = MxConstants.DATETIME_NULL
           .PeriodName = String.Empty
         End With
+        _empty = emptyInstance
       End If
       Return _empty
     End Get

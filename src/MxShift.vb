@@ -500,8 +500,8 @@ Public Class MxShift
     Public Shared ReadOnly Property Empty() As MxShift
         Get
             If _empty Is Nothing Then
-                _empty = New MxShift
-                With _empty
+                Dim emptyInstance As New MxShift
+                With emptyInstance
                     ' These values match the fallbacks used by the loading constructors, so a
                     ' loaded row with no data compares field by field with Empty. Strings are the
                     ' exception: the reader constructor leaves them as Nothing, but here they are
@@ -524,6 +524,7 @@ Public Class MxShift
                     .ClerkName = String.Empty
                     .BusinessDay = MxConstants.DATETIME_NULL
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

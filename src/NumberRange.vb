@@ -222,9 +222,9 @@ Public Class NumberRange
             ' MinValue and String.Empty values match the defaults used when a reader column or
             ' dictionary key is missing.
             If _empty Is Nothing Then
-                _empty = New NumberRange
+                Dim emptyInstance As New NumberRange
 
-                With _empty
+                With emptyInstance
                     .NumberRangeID = Integer.MinValue
                     .NumberRangeTypeID = Int16.MinValue
                     .NumberRangeType = String.Empty
@@ -235,6 +235,7 @@ Public Class NumberRange
                     .CurrentValue = Long.MinValue
 
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -289,9 +289,9 @@ Public Class NumberRangeAccountsLink
     Public Shared ReadOnly Property Empty() As NumberRangeAccountsLink
         Get
             If _empty Is Nothing Then
-                _empty = New NumberRangeAccountsLink()
+                Dim emptyInstance As New NumberRangeAccountsLink()
 
-                With _empty
+                With emptyInstance
                     ' MinValue marks an unset number, the same value the reader and dictionary
                     ' constructors pass as their default.
                     .NumberRangeID = Integer.MinValue
@@ -304,6 +304,7 @@ Public Class NumberRangeAccountsLink
                     .FinancialInstitution = String.Empty
                     .BankAccountTitle = String.Empty
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

@@ -168,10 +168,11 @@ Public Class OfflineBankingDepositRecord
             ' The instance is created once and shared by every caller. Assigning Nothing
             ' repeats the default, so Empty holds the same value as a new instance.
             If _empty Is Nothing Then
-                _empty = New OfflineBankingDepositRecord
-                With _empty
+                Dim emptyInstance As New OfflineBankingDepositRecord
+                With emptyInstance
                     .BankingDepositDetail = Nothing
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

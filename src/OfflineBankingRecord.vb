@@ -108,11 +108,12 @@ Imports RENVATEC.Utilities
             ' Both fields are already Nothing on a new object, so the With block leaves them
             ' as they are.
             If _empty Is Nothing Then
-                _empty = New OfflineBankingRecord()
-                With _empty
+                Dim emptyInstance As New OfflineBankingRecord()
+                With emptyInstance
                     .BankingHeader = Nothing
                     .BankingDetail = Nothing
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -133,13 +133,14 @@ Public Class OfflineBankingTransactionRecord
     Public Shared ReadOnly Property Empty() As OfflineBankingTransactionRecord
         Get
             If _empty Is Nothing Then
-                _empty = New OfflineBankingTransactionRecord()
+                Dim emptyInstance As New OfflineBankingTransactionRecord()
 
-                With _empty
+                With emptyInstance
                     ' Both members stay Nothing, exactly as on an instance made with New().
                     .Transaction = Nothing
                     .CashDeposit = Nothing
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

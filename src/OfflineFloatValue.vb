@@ -185,14 +185,15 @@ Inherits MxBusinessObject
 	Public Shared ReadOnly Property Empty() As OfflineFloatValue
 		Get
             If _empty Is Nothing Then
-                _empty = New OfflineFloatValue()
+                Dim emptyInstance As New OfflineFloatValue()
 
-                With _empty
+                With emptyInstance
                     .FloatNumber = String.Empty
                     .FloatValue = Decimal.MinValue
                     .Type = Nothing
                     .TimeStamp = MxConstants.DATETIME_NULL
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

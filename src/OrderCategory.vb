@@ -156,12 +156,13 @@ Public Class OrderCategory
             ' Created on first use and shared by every later caller. SortOrder of
             ' Integer.MinValue puts it first in an ascending sort.
             If _empty Is Nothing Then
-                _empty = New OrderCategory
-                With _empty
+                Dim emptyInstance As New OrderCategory
+                With emptyInstance
                     .OrderCategoryID = Integer.MinValue
                     .OrderCategory = String.Empty
                     .SortOrder = Integer.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -91,11 +91,12 @@ Public Class OrderClass : Inherits MxBusinessObject
 	Public Shared ReadOnly Property Empty() As OrderClass
 		Get
 			If _empty Is Nothing Then
-				_empty = New OrderClass()
-				With _empty
+				Dim emptyInstance As New OrderClass()
+				With emptyInstance
 					.OrderClassId = Integer.MinValue
 					.OrderClass = String.Empty
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

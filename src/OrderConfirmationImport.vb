@@ -397,8 +397,8 @@ Public Class OrderConfirmationImport
     Public Shared ReadOnly Property Empty As OrderConfirmationImport
         Get
             If _empty Is Nothing Then
-                _empty = New OrderConfirmationImport()
-                With _empty
+                Dim emptyInstance As New OrderConfirmationImport()
+                With emptyInstance
                     .EntityID = Long.MinValue
                     .StoreNumber = String.Empty
                     .VendorName = String.Empty
@@ -406,6 +406,7 @@ Public Class OrderConfirmationImport
                     .PurchaseOrderNumber = Long.MinValue
                     .VendorID = Long.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

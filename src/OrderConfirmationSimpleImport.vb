@@ -371,8 +371,8 @@ Public Class OrderConfirmationSimpleImport
     Public Shared ReadOnly Property Empty() As OrderConfirmationSimpleImport
         Get
             If _empty Is Nothing Then
-                _empty = New OrderConfirmationSimpleImport()
-                With _empty
+                Dim emptyInstance As New OrderConfirmationSimpleImport()
+                With emptyInstance
                     .StoreNumber = String.Empty
                     .VendorCode = String.Empty
                     .PurchaseOrderNumber = Long.MinValue
@@ -381,6 +381,7 @@ Public Class OrderConfirmationSimpleImport
                     .VendorID = Long.MinValue
                     .VendorName = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

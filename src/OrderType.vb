@@ -315,9 +315,9 @@ Public Class OrderType
     Public Shared ReadOnly Property Empty() As OrderType
         Get
             If _empty Is Nothing Then
-                _empty = New OrderType()
+                Dim emptyInstance As New OrderType()
 
-                With _empty
+                With emptyInstance
                     .OrderTypeID = Long.MinValue
                     .OrderFunction = String.Empty
                     .Title = String.Empty
@@ -325,6 +325,7 @@ Public Class OrderType
                     .SortOrder = Integer.MinValue
                     .ValidForAutoOrder = Nothing
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

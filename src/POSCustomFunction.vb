@@ -119,13 +119,14 @@ Public Class POSCustomFunction
             ' One shared instance is returned to every caller, so a change made through it is seen
             ' by all later users of Empty.
             If _empty Is Nothing Then
-                _empty = New POSCustomFunction
-                With _empty
+                Dim emptyInstance As New POSCustomFunction
+                With emptyInstance
                     .POSCustomFunctionID = Int64.MinValue
                     .PollPOSID = Int64.MinValue
                     .FunctionType = String.Empty
                     .FunctionName = String.Empty
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

@@ -426,8 +426,8 @@ End Property
             ' Built once and shared, so every caller gets the same instance. A change made
             ' through its setters is seen by all later callers.
             If _Empty Is Nothing Then
-                _Empty = new POSException
-                With _Empty
+                Dim emptyInstance As new POSException
+                With emptyInstance
 	    ' The setters are used here, so PropertyChanged fires for each value that
 	    ' differs from the field default. For example, ExceptionName goes from
 	    ' Nothing to String.Empty. The NotifyHO and NotifyStores False assignments
@@ -450,6 +450,7 @@ End Property
 	    .NotifyHO = False
 	    .NotifyStores = False
                 End With
+                _Empty = emptyInstance
             End If
             Return _Empty
         End get

@@ -729,10 +729,10 @@ Public Class PosStmSalesItem : Inherits MxBusinessObject
     Public Shared ReadOnly Property Empty() As PosStmSalesItem
         Get
             If _empty Is Nothing Then
-                _empty = New PosStmSalesItem()
+                Dim emptyInstance As New PosStmSalesItem()
                 ' Goes through the setters, so _items is cleared on each assignment and Items
                 ' reflects these values.
-                With _empty
+                With emptyInstance
                     .SalesItemID = Int64.MinValue
                     .ProductCode = String.Empty
                     .HOProductCode = String.Empty
@@ -774,6 +774,7 @@ Public Class PosStmSalesItem : Inherits MxBusinessObject
                     .TakeawayTaxExempt = String.Empty
                     .OnPrepScreensDeft = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -1419,8 +1419,8 @@ Public Class PayrollEmployee
         Get
             ' Created on first access only; later calls return the stored instance.
             If _empty Is Nothing Then
-                _empty = New PayrollEmployee()
-                With _empty
+                Dim emptyInstance As New PayrollEmployee()
+                With emptyInstance
                     ' Fields are set through the setters, so each assignment also clears _items.
                     ' Strings use String.Empty, matching the dictionary constructor rather than
                     ' the reader constructor's Nothing.
@@ -1502,6 +1502,7 @@ Public Class PayrollEmployee
                     .EmployementType = String.Empty
                     .SchedulePayrollID = Int64.MinValue
                 End With
+                _empty = emptyInstance
             End If
             ' Callers that need a record they can modify should construct their own rather than
             ' change this shared one.

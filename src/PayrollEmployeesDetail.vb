@@ -1867,8 +1867,8 @@ Public Class PayrollEmployeesDetail
                 ' flags do not differ and raise nothing. YearToDateRegularHours,
                 ' YearToDateOvertimeHours, LastHours and BaseHours already start at MinValue and
                 ' also raise nothing.
-                _empty = New PayrollEmployeesDetail
-                With _empty
+                Dim emptyInstance As New PayrollEmployeesDetail
+                With emptyInstance
                     ' Strings are set to String.Empty here, as in the dictionary constructor. The
                     ' reader constructor falls back to Nothing for strings instead. A record read
                     ' from the database with a missing string therefore does not hold the same
@@ -1963,6 +1963,7 @@ Public Class PayrollEmployeesDetail
                     .WorkPermitExpiry = MxConstants.DATETIME_NULL
                     .BaseHours = Double.MinValue
                 End With
+                _empty = emptyInstance
             End If
             ' Always the same instance once created. Properties changed on it stay changed for
             ' every later caller of Empty.

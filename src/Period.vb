@@ -370,8 +370,8 @@ Imports System.Collections
                ' properties changes it for all of them. Its strings are String.Empty, matching
                ' the dictionary constructor.
                If _empty Is Nothing Then
-                   _empty = New Period
-				With _empty
+                   Dim emptyInstance As New Period
+				With emptyInstance
 					.sFiscalYear = String.Empty
 					.iDetail_num = Double.MinValue
 					.iPeriodBegin_dt = MxConstants.DATETIME_NULL
@@ -389,6 +389,7 @@ Imports System.Collections
 					.iTotalPeriods = Double.MinValue
 					.iFirstMonth = Double.MinValue
 				End With
+				_empty = emptyInstance
                End If
                Return _empty
            End Get

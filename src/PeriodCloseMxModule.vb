@@ -176,13 +176,14 @@ Public Class PeriodCloseMxModule
         Get
             ' Shared by every caller, so no property should be set on the returned instance.
             If _empty Is Nothing Then
-                _empty = New PeriodCloseMxModule
-                With _empty
+                Dim emptyInstance As New PeriodCloseMxModule
+                With emptyInstance
                     .EntityID = Long.MinValue
                     .MxModuleID = Integer.MinValue
                     .CurrentOpenDay = RENVATEC.Utilities.MxConstants.DATETIME_NULL
                     .Status = Integer.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -260,8 +260,8 @@ Public Class PeriodCloseRecord
 	Public Shared ReadOnly Property Empty() As PeriodCloseRecord
 		Get
 			If _empty Is Nothing Then
-				_empty = New PeriodCloseRecord()
-				With _empty
+				Dim emptyInstance As New PeriodCloseRecord()
+				With emptyInstance
 
                        .EntityID = CLng(Long.MinValue)
 
@@ -272,6 +272,7 @@ Public Class PeriodCloseRecord
 					.LockDate = CDate(DATETIME_NULL)
 					.Comments = String.Empty
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

@@ -494,8 +494,8 @@ Public Class PeriodDay
     Public Shared ReadOnly Property Empty() As PeriodDay
         Get
             If (_empty Is Nothing) Then
-                _empty = New PeriodDay
-                With _empty
+                Dim emptyInstance As New PeriodDay
+                With emptyInstance
                     .PeriodDayID = Long.MinValue
                     .sFiscalYear = String.Empty
                     .iDetail_num = Double.MinValue
@@ -515,6 +515,7 @@ Public Class PeriodDay
                     .DayName = String.Empty
                     .CalendarMonth = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -250,8 +250,8 @@ Public Shared ReadOnly Property Empty() As PeriodDetail
         ' Built once and shared by all callers. Its values are the same fallbacks the dictionary
         ' constructor passes.
         If _empty Is Nothing Then
-            _empty = New PeriodDetail
-            With _empty
+            Dim emptyInstance As New PeriodDetail
+            With emptyInstance
                 .sFiscalyear = String.Empty
                 .iPeriodBegin_dt = MxConstants.DATETIME_NULL
                 .iPeriodEnd_dt = MxConstants.DATETIME_NULL
@@ -260,6 +260,7 @@ Public Shared ReadOnly Property Empty() As PeriodDetail
                 .SequenceCode = Int64.MinValue
                 .MonthName = String.Empty
             End With
+            _empty = emptyInstance
         End If
         
         Return _empty

@@ -193,14 +193,15 @@ Public Class PeriodOpenTime
             ' Every caller gets one shared instance. Setting a property on it changes what later
             ' callers of Empty see.
             If _empty Is Nothing Then
-                _empty = New PeriodOpenTime
+                Dim emptyInstance As New PeriodOpenTime
 
-                With _empty
+                With emptyInstance
                     .EntityID = Int64.MinValue
                     .MxModuleId = Int32.MinValue
                     .CurrentOpenDay = MxConstants.DATETIME_NULL
                     .CurrentOpenTime = MxConstants.DATETIME_NULL
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -118,12 +118,13 @@ Public Class PersistedObject
     Get
       ' Created on first use; every caller then gets this same shared instance.
       If _empty Is Nothing Then
-        _empty = New PersistedObject()
-        With _empty
+        Dim emptyInstance As New PersistedObject()
+        With emptyInstance
           .UserId = Long.MinValue
           .Key = String.Empty
           .Value = String.Empty
         End With
+        _empty = emptyInstance
       End If
       Return _empty
     End Get

@@ -260,8 +260,8 @@ Public Class PosCodeTranslation
             ' Created on first use and shared by every caller. Its setters stay public, so a
             ' change made through this instance is seen by all later users of Empty.
             If _empty Is Nothing Then
-                _empty = New PosCodeTranslation()
-                With _empty
+                Dim emptyInstance As New PosCodeTranslation()
+                With emptyInstance
                     ' MinValue and String.Empty mark an unset field, matching the defaults the
                     ' dictionary constructor uses.
                     .PosCodeTranslationID1 = Long.MinValue
@@ -275,6 +275,7 @@ Public Class PosCodeTranslation
                     .ReplacementRecordType = String.Empty
                     .ReplacementRecordSubType = String.Empty
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

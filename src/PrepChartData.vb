@@ -306,8 +306,8 @@ Public Class PrepChartData
     Public Shared ReadOnly Property Empty() As PrepChartData
         Get
             If _empty Is Nothing Then
-                _empty = New PrepChartData
-                With _empty
+                Dim emptyInstance As New PrepChartData
+                With emptyInstance
                     .EntityID = Long.MinValue
                     .ItemID = Long.MinValue
                     .ItemCode = String.Empty
@@ -323,6 +323,7 @@ Public Class PrepChartData
                     .PrepSegmentName = String.Empty
                     .Quantity = Double.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

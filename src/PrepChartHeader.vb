@@ -257,8 +257,8 @@ Public Class PrepChartHeader
     Public Shared ReadOnly Property Empty() As PrepChartHeader
         Get
             If _empty Is Nothing Then
-                _empty = New PrepChartHeader
-                With _empty
+                Dim emptyInstance As New PrepChartHeader
+                With emptyInstance
                     .EntityID = Long.MinValue
                     .ReportDate = RENVATEC.Utilities.MxConstants.DATETIME_NULL
                     .Entity = String.Empty
@@ -271,6 +271,7 @@ Public Class PrepChartHeader
                     .SalesPeak2StartTime = String.Empty
                     .SalesPeak2EndTime = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -68,15 +68,16 @@ Imports System.Collections
 	Public Shared ReadOnly Property Empty() As PrepSegment
 		Get
 			If _empty Is Nothing Then
-				_empty = New PrepSegment
+				Dim emptyInstance As New PrepSegment
 
-				With _empty
+				With emptyInstance
 					.PreparationStartTime = MxConstants.DATETIME_NULL
 					.SegmentStartTime = MxConstants.DATETIME_NULL
 					.SegmentEndTime = MxConstants.DATETIME_NULL
 					.CalculationStartTime = MxConstants.DATETIME_NULL
 
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

@@ -335,8 +335,8 @@ Public Class ProductionOrder
             ' Created on first use and shared by all callers; its setters are public, so
             ' changing it changes Empty everywhere.
             If _empty Is Nothing Then
-                _empty = New ProductionOrder()
-                With _empty
+                Dim emptyInstance As New ProductionOrder()
+                With emptyInstance
                     .TransactionProductionOrderID = Integer.MinValue
                     .CreateDate = MxConstants.DATETIME_NULL
                     ' Reading State on this instance looks up Short.MinValue in
@@ -353,6 +353,7 @@ Public Class ProductionOrder
                     .ProduceDate = MxConstants.DATETIME_NULL
                     .ProduceBy = String.Empty
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

@@ -225,8 +225,8 @@ Public Class ProductionOrderSummary
             ' One shared instance serves every caller, so setting a property on it changes
             ' Empty everywhere. Use the copy constructor to get an editable object.
             If _empty Is Nothing Then
-                _empty = New ProductionOrderSummary()
-                With _empty
+                Dim emptyInstance As New ProductionOrderSummary()
+                With emptyInstance
                     .ItemID = Int64.MinValue
                     .ItemCode = String.Empty
                     .Description = String.Empty
@@ -234,6 +234,7 @@ Public Class ProductionOrderSummary
                     .RequiredDate = MxConstants.DATETIME_NULL
                     .SummaryQty = Double.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -178,13 +178,14 @@ Public Class ProductionSetting
             ' All callers share this one instance, so changing a property here alters Empty
             ' for everyone.
             If _empty Is Nothing Then
-                _empty = New ProductionSetting()
-                With _empty
+                Dim emptyInstance As New ProductionSetting()
+                With emptyInstance
                     .ProductionSettingsID = [Int32].MinValue
                     .Description = [String].Empty
                     .OrderLegend = [String].Empty
                     .DefaultEntityID = [Int64].MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -493,8 +493,8 @@ Public Class ReceiptAdviceDetailImport
             ' result, it fails validation for both a missing vendor item code and a missing
             ' received quantity.
             If _empty Is Nothing Then
-                _empty = New ReceiptAdviceDetailImport()
-                With _empty
+                Dim emptyInstance As New ReceiptAdviceDetailImport()
+                With emptyInstance
                     .VendorItemCode = String.Empty
                     .ReceivedQuantity = Double.MinValue
                     .ItemId = 0
@@ -508,6 +508,7 @@ Public Class ReceiptAdviceDetailImport
                     .IsInImport = False
                     .IsMatchedOrder = False
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

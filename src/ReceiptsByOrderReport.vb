@@ -502,12 +502,12 @@ Public Class ReceiptsByOrderReport
     Public Shared ReadOnly Property Empty() As ReceiptsByOrderReport
         Get
             If _empty Is Nothing Then
-                _empty = New ReceiptsByOrderReport()
+                Dim emptyInstance As New ReceiptsByOrderReport()
                 ' Values are assigned through the properties, and a new object starts at zero
                 ' or Nothing, so each assignment passes the change check and resets the cache.
                 ' Strings use String.Empty, matching the dictionary constructor rather than
                 ' the row and reader ones.
-                With _empty
+                With emptyInstance
                     .OrderID = Integer.MinValue
                     .InventoryItemCode = String.Empty
                     .Description = String.Empty
@@ -528,6 +528,7 @@ Public Class ReceiptsByOrderReport
                     .Group = String.Empty
                     .SubGroup = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

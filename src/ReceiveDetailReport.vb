@@ -768,8 +768,8 @@ Public Class ReceiveDetailReport
 	Public Shared ReadOnly Property Empty() As ReceiveDetailReport
 		Get
 			If _empty Is Nothing Then
-				_empty = New ReceiveDetailReport
-				With _empty
+				Dim emptyInstance As New ReceiveDetailReport
+				With emptyInstance
 					' Unlike the constructors, Empty is filled through the setters. Each one
 					' that changes a default raises a change event during this first build.
 					' For example, EntityID goes from 0 to -2147483648 and raises "EntityID".
@@ -807,6 +807,7 @@ Public Class ReceiveDetailReport
 					.sItem_cd = Nothing
 					.sDescription = String.Empty
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

@@ -100,11 +100,12 @@ Public Class ReferenceData
     Public Shared ReadOnly Property Empty() As ReferenceData
         Get
             If _empty Is Nothing Then
-                _empty = New ReferenceData()
-                With _empty
+                Dim emptyInstance As New ReferenceData()
+                With emptyInstance
                     .Value = Long.MinValue
                     .Name = String.Empty
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

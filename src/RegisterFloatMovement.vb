@@ -366,8 +366,8 @@ Public Class RegisterFloatMovement
             ' reflects these sentinels. A row loaded with every column missing matches Empty field
             ' by field, but it is never the same instance.
             If _empty Is Nothing Then
-                _empty = New RegisterFloatMovement
-                With _empty
+                Dim emptyInstance As New RegisterFloatMovement
+                With emptyInstance
                     .RegisterFloatMovementID = Int32.MinValue
                     .EntityID = Int32.MinValue
                     .RegisterFloatMovementTypeID = Int16.MinValue
@@ -386,6 +386,7 @@ Public Class RegisterFloatMovement
                     .RegisterFloatMovementSummaryID = Int64.MinValue
                     .SyncId = Guid.Empty
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

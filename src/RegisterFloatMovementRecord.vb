@@ -78,11 +78,12 @@ Public Class RegisterFloatMovementRecord
             ' Both lists are Nothing in Empty, matching what the dictionary constructor gives for
             ' missing keys.
             If _empty Is Nothing Then
-                _empty = New RegisterFloatMovementRecord
-                With _empty
+                Dim emptyInstance As New RegisterFloatMovementRecord
+                With emptyInstance
                     .Movements = Nothing
                     .Summary = Nothing
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

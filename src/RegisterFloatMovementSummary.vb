@@ -259,11 +259,11 @@ Public Class RegisterFloatMovementSummary
     Public Shared ReadOnly Property Empty() As RegisterFloatMovementSummary
         Get
             If _empty Is Nothing Then
-                _empty = New RegisterFloatMovementSummary()
+                Dim emptyInstance As New RegisterFloatMovementSummary()
 
                 ' Goes through the setters rather than the fields, so each one also clears
                 ' _items, which is still Nothing at this point.
-                With _empty
+                With emptyInstance
                     .RegisterFloatMovementSummaryID = Long.MinValue
                     .EntityID = Long.MinValue
                     .FloatNumber = Int32.MinValue
@@ -277,6 +277,7 @@ Public Class RegisterFloatMovementSummary
                     .SyncId = Nothing
 
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

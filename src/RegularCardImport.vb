@@ -256,12 +256,13 @@ Public Class RegularCardImport
       ' Built once and shared by every caller; changing its properties changes it for all of
       ' them. Creation is not locked, so two threads can each build one on first use.
       If _empty Is Nothing Then
-        _empty = New RegularCardImport
-        With _empty
+        Dim emptyInstance As New RegularCardImport
+        With emptyInstance
           .CardNumber = String.Empty
           .PINCode = String.Empty
           .CurrencyCode = String.Empty
         End With
+        _empty = emptyInstance
       End If
       Return _empty
     End Get

@@ -101,8 +101,8 @@ Public Class ReportCustom
     Public Shared ReadOnly Property Empty() As ReportCustom
         Get
             If _empty Is Nothing Then
-                _empty = New ReportCustom()
-                With _empty
+                Dim emptyInstance As New ReportCustom()
+                With emptyInstance
                     .ReportCustomID = Long.MinValue
                     .ReportName = String.Empty
                     .CallMethod = String.Empty
@@ -112,6 +112,7 @@ Public Class ReportCustom
                     .DefaultReportFormat = String.Empty
                     .ZoneID = Nothing
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

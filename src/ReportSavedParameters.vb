@@ -136,12 +136,13 @@ Public Class ReportSavedParameters
     Public Shared ReadOnly Property Empty() As ReportSavedParameters
         Get
             If _empty Is Nothing Then
-                _empty = New ReportSavedParameters
-                With _empty
+                Dim emptyInstance As New ReportSavedParameters
+                With emptyInstance
                     .ReportID = Int64.MinValue
                     .UserID = Int64.MinValue
                     .Parameters = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -207,14 +207,15 @@ Public Class ReportSecurity
     Public Shared ReadOnly Property Empty() As ReportSecurity
         Get
             If _empty Is Nothing Then
-                _empty = New ReportSecurity()
-                With _empty
+                Dim emptyInstance As New ReportSecurity()
+                With emptyInstance
                     .ReportID = Int64.MinValue
                     .Active = Int32.MinValue
                     .GroupName = String.Empty
                     .GroupID = Int64.MinValue
                     .SecurityGroupOverride = Int32.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

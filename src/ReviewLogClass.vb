@@ -179,14 +179,15 @@ Imports System.Xml.Serialization
     Public Shared ReadOnly Property Empty() As ReviewLogClass
         Get
             If _empty Is Nothing Then
-                _empty = New ReviewLogClass()
-                With _empty
+                Dim emptyInstance As New ReviewLogClass()
+                With emptyInstance
                     .LastReviewDate = MxConstants.DATETIME_NULL
                     .CustomerInformationID = Long.MinValue
                     .NewLoyaltySchemeID = Long.MinValue
                     .NewLoyaltySchemeLevelID = Long.MinValue
                     .DateJoined = MxConstants.DATETIME_NULL
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

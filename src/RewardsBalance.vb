@@ -187,8 +187,8 @@ Public Class RewardsBalance
     Public Shared ReadOnly Property Empty() As RewardsBalance
         Get
             If _empty Is Nothing Then
-                _empty = New RewardsBalance
-                With _empty
+                Dim emptyInstance As New RewardsBalance
+                With emptyInstance
                     .RewardsCustomerPointsID = Long.MinValue
                     .CustomerInformationID = Long.MinValue
                     .RewardsSchemeID = Long.MinValue
@@ -197,6 +197,7 @@ Public Class RewardsBalance
                     .RedeemQuantity = Double.MinValue
                     .RedeemMonetaryValue = Double.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

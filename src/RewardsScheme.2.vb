@@ -323,12 +323,12 @@ Partial Public Class RewardsScheme
     Public Shared ReadOnly Property Empty() As RewardsScheme
         Get
             If _empty Is Nothing Then
-                _empty = New RewardsScheme()
+                Dim emptyInstance As New RewardsScheme()
                 ' Set through the properties rather than the fields. Each value that differs
                 ' from the New() default raises PropertyChanged on the new instance. For
                 ' example, Long.MinValue differs from 0 and String.Empty differs from Nothing,
                 ' but SchemeActive = 0 raises nothing.
-                With _empty
+                With emptyInstance
                     .RewardsSchemeID = Long.MinValue
                     .RewardType = String.Empty
                     .SchemeActive = 0
@@ -376,6 +376,7 @@ Partial Public Class RewardsScheme
                     .UpsellDays = Integer.MinValue
                     .AllCustomers = False
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -131,12 +131,12 @@ Public Class SalesItemCategory
     Public Shared ReadOnly Property Empty() As SalesItemCategory
         Get
             If _empty Is Nothing Then
-                _empty = New SalesItemCategory()
+                Dim emptyInstance As New SalesItemCategory()
 
                 ' Uses the setters, and every value here differs from a fresh instance's
                 ' defaults (0 or Nothing). Each setter therefore raises its change
                 ' notification once while Empty is first built.
-                With _empty
+                With emptyInstance
                     .ItemSalesCategoryId = Long.MinValue
                     .CategoryName = String.Empty
                     .CategoryDescription = String.Empty
@@ -151,6 +151,7 @@ Public Class SalesItemCategory
 
 
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

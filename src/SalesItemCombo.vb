@@ -325,11 +325,11 @@ Public Class SalesItemCombo
        Public Shared ReadOnly Property Empty() As SalesItemCombo
            Get
                If _empty Is Nothing Then
-                   _empty = New SalesItemCombo
+                   Dim emptyInstance As New SalesItemCombo
 
                    ' Values go through the setters, so each one that differs from the type's
                    ' default raises a change notice on the new instance.
-                   With _empty
+                   With emptyInstance
                        .SalesItemComboID = Int64.MinValue
                        .ComboItemID = Int64.MinValue
                        .SalesItemID = Int64.MinValue
@@ -339,6 +339,7 @@ Public Class SalesItemCombo
                        .ZoneID = Integer.MinValue
                        .ServiceTypeID = Integer.MinValue
                    End With
+                   _empty = emptyInstance
                End If
 
                Return _empty
@@ -966,9 +967,9 @@ Public Class SalesItemRecipe
 	Public Shared ReadOnly Property Empty() As SalesItemRecipe
 		Get
 			If _empty Is Nothing Then
-				_empty = New SalesItemRecipe
+				Dim emptyInstance As New SalesItemRecipe
 
-				With _empty
+				With emptyInstance
 					.SalesItemRecipeID = Int64.MinValue
 					.SalesItemID = Int64.MinValue
 					.Type = String.Empty
@@ -987,6 +988,7 @@ Public Class SalesItemRecipe
 					' notice.
 					.IsTopping = False
 				End With
+				_empty = emptyInstance
 			End If
 
 			Return _empty

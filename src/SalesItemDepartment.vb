@@ -248,8 +248,8 @@ Private _items As System.Collections.Generic.Dictionary(Of String, Object)
 Public Shared ReadOnly Property Empty As SalesItemDepartment
     Get
         If _empty Is Nothing Then
-            _empty = New SalesItemDepartment()
-            With _empty
+            Dim emptyInstance As New SalesItemDepartment()
+            With emptyInstance
                 ' Values go through the property setters, which also clear _items.
                 .SalesItemDeptID = Long.MinValue
                 .SalesItemDept = String.Empty
@@ -263,6 +263,7 @@ Public Shared ReadOnly Property Empty As SalesItemDepartment
                 .KPICategoryID = Long.MinValue
                 .SplitByInOut = Integer.MinValue
             End With
+            _empty = emptyInstance
         End If
         Return _empty
     End Get

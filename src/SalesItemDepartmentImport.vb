@@ -302,14 +302,15 @@ Public Class SalesItemDepartmentImport
     Public Shared ReadOnly Property Empty() As SalesItemDepartmentImport
         Get
             If _empty Is Nothing Then
-                _empty = New SalesItemDepartmentImport()
-                With _empty
+                Dim emptyInstance As New SalesItemDepartmentImport()
+                With emptyInstance
                     .SalesItemDeptCode = String.Empty
                     .Description = String.Empty
                     .SortCode = Integer.MinValue
                     .Status = String.Empty
 
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

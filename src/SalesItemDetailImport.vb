@@ -197,8 +197,8 @@ Public Class SalesItemDetailImport
        Public Shared ReadOnly Property Empty() As SalesItemDetailImport
            Get
                If _empty Is Nothing Then
-                   _empty = New SalesItemDetailImport
-                   With _empty
+                   Dim emptyInstance As New SalesItemDetailImport
+                   With emptyInstance
                     .SalesItemCode = String.empty
                     .ItemId = Long.MinValue
                     .IntervalStart = MxConstants.DATETIME_NULL
@@ -206,6 +206,7 @@ Public Class SalesItemDetailImport
                     .LastYearCount = Double.MinValue
                     .ServiceType = Integer.MinValue
                    End With
+                   _empty = emptyInstance
                End If
                Return _empty
            End Get

@@ -126,12 +126,13 @@ Imports System.Collections.Generic
                 Return _empty
             End If
 
-            _empty = New SalesItemGroup
-            With _empty
+            Dim emptyInstance As New SalesItemGroup
+            With emptyInstance
                 .SalesItemGroupID = Int64.MinValue
                 .ki = String.Empty
                 .Description = String.Empty
             End With
+            _empty = emptyInstance
             Return _empty
         End Get
     End Property

@@ -263,11 +263,12 @@ Public Class SalesItemGroupImport
     Public Shared ReadOnly Property Empty() As SalesItemGroupImport
         Get
             If _empty Is Nothing Then
-                _empty = New SalesItemGroupImport()
-                With _empty
+                Dim emptyInstance As New SalesItemGroupImport()
+                With emptyInstance
                     .SalesItemGroupCode = String.Empty
                     .Description = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -369,10 +369,10 @@ Inherits Brinofen.Common.Domain.EntityBase
 			' Returns one shared instance. Setting a property on it changes what every later
 			' caller of Empty receives.
 			If _empty Is Nothing Then
-				_empty = New SalesItemProductMix
+				Dim emptyInstance As New SalesItemProductMix
                 ' Going through the setters raises change notices on the new instance. Every field
                 ' differs from its type default, so each assignment fires.
-                With _empty
+                With emptyInstance
                     .ItemCode = String.Empty
                     .Description = String.Empty
                     .SalesUnitPrice = Decimal.MinValue
@@ -389,6 +389,7 @@ Inherits Brinofen.Common.Domain.EntityBase
                     .ItemEntryDate = MxConstants.DATETIME_NULL
                     .Brand = String.Empty
                 End With
+                _empty = emptyInstance
 			End If
 			Return _empty
 		End Get

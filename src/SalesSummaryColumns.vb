@@ -218,8 +218,8 @@ Public Class SalesSummaryColumns
     Public Shared ReadOnly Property Empty() As SalesSummaryColumns
         Get
             If _empty Is Nothing Then
-                _empty = New SalesSummaryColumns
-                With _empty
+                Dim emptyInstance As New SalesSummaryColumns
+                With emptyInstance
                     ' Going through the setters also clears _items on this instance.
                     .ItemValue = String.Empty
                     .ItemText = String.Empty
@@ -231,6 +231,7 @@ Public Class SalesSummaryColumns
                     .Position = Integer.MinValue
                     .Usage = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

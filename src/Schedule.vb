@@ -691,8 +691,8 @@ Public Class Schedule
     Public Shared ReadOnly Property Empty() As Schedule
         Get
             If _empty Is Nothing Then
-                _empty = New Schedule
-                With _empty
+                Dim emptyInstance As New Schedule
+                With emptyInstance
                     ' Values go through the setters, so each one that differs from the type
                     ' default raises a change on the new instance. StartDay (Byte.MinValue is 0)
                     ' and the two Boolean flags (Nothing is False) already hold those values, so
@@ -729,6 +729,7 @@ Public Class Schedule
                     .TargetCrewHours = Double.MinValue
                     .Entity = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

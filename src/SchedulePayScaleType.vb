@@ -138,8 +138,8 @@ Public Class SchedulePayScaleType
     Public Shared ReadOnly Property Empty() As SchedulePayScaleType
         Get
             If _empty Is Nothing Then
-                _empty = New SchedulePayScaleType()
-                With _empty
+                Dim emptyInstance As New SchedulePayScaleType()
+                With emptyInstance
                     ' MinValue and String.Empty mark "no value", matching the dictionary load
                     ' defaults.
                     .SchedulePayScaleTypeID = Long.MinValue
@@ -148,6 +148,7 @@ Public Class SchedulePayScaleType
                     .Country = String.Empty
                     .Loading = Double.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

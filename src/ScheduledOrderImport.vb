@@ -666,8 +666,8 @@ Public Class ScheduledOrderImport
             ' One shared instance is returned to every caller. Changing its properties changes
             ' them for everyone using Empty.
             If _empty Is Nothing Then
-                _empty = New ScheduledOrderImport
-                With _empty
+                Dim emptyInstance As New ScheduledOrderImport
+                With emptyInstance
                     ' Initialize the factory or empty singleton with notional values if necessary 
                     .SkipDuplicates = False
                     .Vendor = String.Empty
@@ -686,6 +686,7 @@ Public Class ScheduledOrderImport
                     .ActualCutoffMinutes = Short.MinValue
 
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -126,13 +126,14 @@ Public Class ScheduledOrderTracker
         Get
             ' Shared by all callers, and its OrderItemInstance is Nothing.
             If _empty Is Nothing Then
-                _empty = New ScheduledOrderTracker
-                With _empty
+                Dim emptyInstance As New ScheduledOrderTracker
+                With emptyInstance
                     ' Initialize the factory or empty singleton with notional values if necessary 
                     .OrderItemInstance = Nothing
                     .Status = ScheduledOrderTrackingStatus.NotPlaced
 
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -289,8 +289,8 @@ Public Class ServiceMethodTask
 			' Created once and shared by every caller. Changing a property on the returned
 			' instance changes it for all of them.
 			If _empty Is Nothing Then
-				_empty = New ServiceMethodTask
-				With _empty
+				Dim emptyInstance As New ServiceMethodTask
+				With emptyInstance
 					.NameId = Int32.MinValue
 					.TaskName = System.String.Empty
 					.LogLevel = Int32.MinValue
@@ -304,6 +304,7 @@ Public Class ServiceMethodTask
 					.RetryIntervalSeconds = Int32.MinValue
 					.QueueNumber = Int32.MinValue
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

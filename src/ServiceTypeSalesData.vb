@@ -190,14 +190,15 @@ Public Class ServiceTypeSalesData
     Public Shared ReadOnly Property Empty() As ServiceTypeSalesData
         Get
             If _empty Is Nothing Then
-                _empty = New ServiceTypeSalesData
-                With _empty
+                Dim emptyInstance As New ServiceTypeSalesData
+                With emptyInstance
                     .ServiceType = String.Empty
                     .ServiceTypeNetSales = Decimal.MinValue
                     .ServiceTypeTransactionCount = Integer.MinValue
                     .ServiceTypeCheckAverage = Decimal.MinValue
                     .ServiceTypeCumulativeSales = Decimal.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -158,8 +158,8 @@ Public Class SessionCommand
     Public Shared ReadOnly Property Empty() As SessionCommand
         Get
             If _empty Is Nothing Then
-                _empty = New SessionCommand()
-                With _empty
+                Dim emptyInstance As New SessionCommand()
+                With emptyInstance
                     .SessionCommandID = Integer.MinValue
                     .CommandType = String.Empty
                     .CommandText = String.Empty
@@ -167,6 +167,7 @@ Public Class SessionCommand
                     .MultiCommand = CByte(0)
                     .DateAdded = MxConstants.DATETIME_NULL
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -134,14 +134,15 @@ Public Class SessionStatus
     Public Shared ReadOnly Property Empty() As SessionStatus
         Get
             If _empty Is Nothing Then
-                _empty = New SessionStatus()
-                With _empty
+                Dim emptyInstance As New SessionStatus()
+                With emptyInstance
                     .PollPosId = Long.MinValue
                     .MessageQueueNumber = 1
                     .DefaultPriority = System.Messaging.MessagePriority.Normal
                     .CurrentPriority = System.Messaging.MessagePriority.Normal
                     .MessageWaiting = 0
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

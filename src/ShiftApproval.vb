@@ -499,8 +499,8 @@ Public Class ShiftApproval
             ' The values are assigned through setters, so each one raises OnPropertyChanged on the
             ' shared instance when it is first created.
             If _empty Is Nothing Then
-                _empty = New ShiftApproval
-                With _empty
+                Dim emptyInstance As New ShiftApproval
+                With emptyInstance
                     .ShiftApprovalID = Long.MinValue
                     .EntityID = Long.MinValue
                     .EntityName = String.Empty
@@ -516,6 +516,7 @@ Public Class ShiftApproval
                     .UpdateAuthorise = False
                     .ScheduledShiftID = Integer.MinValue
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

@@ -209,8 +209,8 @@ Public Class ShiftInformation
     Public Shared ReadOnly Property Empty() As ShiftInformation
         Get
             If _empty Is Nothing Then
-                _empty = New ShiftInformation()
-                With _empty
+                Dim emptyInstance As New ShiftInformation()
+                With emptyInstance
                     .Entity = String.Empty
                     .Date = MxConstants.DATETIME_NULL
                     .EmployeeNumber = 0
@@ -219,6 +219,7 @@ Public Class ShiftInformation
                     .JobCode = 0
 
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

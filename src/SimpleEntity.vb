@@ -200,13 +200,14 @@ Public Class SimpleEntity : Inherits MxBusinessObject
 
                 ' One shared instance is returned on every call, so any change to its
                 ' properties is seen by every caller.
-                _empty = New SimpleEntity()
-                With _empty
+                Dim emptyInstance As New SimpleEntity()
+                With emptyInstance
                     .EntityID = Int64.MinValue
                     .Entity = String.Empty
                     .EntityTypeID = Int64.MinValue
                     .OwnerEntityID = Int64.MinValue
                 End With
+                _empty = emptyInstance
 
             End If
 

@@ -149,13 +149,14 @@ Public Class SimpleEntityItem
             ' One instance is shared by every caller, so a change made to it is seen everywhere.
             ' Setting the ids from 0 to Long.MinValue raises change events on it.
             If _empty Is Nothing Then
-                _empty = New SimpleEntityItem
-                With _empty
+                Dim emptyInstance As New SimpleEntityItem
+                With emptyInstance
                     .EntityID = Long.MinValue
                     .ItemID = Long.MinValue
                     .ItemCode = String.Empty
                     .Description = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

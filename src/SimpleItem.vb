@@ -136,13 +136,14 @@ Imports System.Collections.Generic
                 Return _empty
             End If
 
-            _empty = New SimpleItem
-            With _empty
+            Dim emptyInstance As New SimpleItem
+            With emptyInstance
                 .ItemID = Int64.MinValue
                 .ItemCode = String.Empty
                 .Description = String.Empty
                 .InventoryUnit = String.Empty
             End With
+            _empty = emptyInstance
             Return _empty
         End Get
     End Property

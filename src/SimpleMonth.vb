@@ -106,11 +106,12 @@ Imports System.Collections.Generic
                 Return _empty
             End If
 
-            _empty = New SimpleMonth
-            With _empty
+            Dim emptyInstance As New SimpleMonth
+            With emptyInstance
                 .MonthOpen = MxConstants.DATETIME_NULL
                 .MonthClose = MxConstants.DATETIME_NULL
             End With
+            _empty = emptyInstance
             Return _empty
         End Get
     End Property

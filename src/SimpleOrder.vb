@@ -481,24 +481,25 @@ Public Class SimpleOrder
     Public Shared ReadOnly Property Empty() As SimpleOrder
         Get
             If _empty Is Nothing Then
-                _empty = New SimpleOrder()
-                With _empty
-                    _empty.TransactionSupplyOrderId = Int64.MinValue
-                    _empty.Status = String.Empty
-                    _empty.DistributionAuthorised = Int32.MinValue
-                    _empty.LastUser = String.Empty
-                    _empty.BlanketOrderNo = String.Empty
-                    _empty.CustomerReference = String.Empty
-                    _empty.EntityId = Int64.MinValue
-                    _empty.StoreNumber = String.Empty
-                    _empty.OrderDate = MxConstants.DATETIME_NULL
-                    _empty.Comments = String.Empty
-                    _empty.DistributionGoodsReceived = False
-                    _empty.ShipmentNumber = String.Empty
-                    _empty.DeliveryDate = Nothing
-                    _empty.IsMultipleShip = False
+                Dim emptyInstance As New SimpleOrder()
+                With emptyInstance
+                    emptyInstance.TransactionSupplyOrderId = Int64.MinValue
+                    emptyInstance.Status = String.Empty
+                    emptyInstance.DistributionAuthorised = Int32.MinValue
+                    emptyInstance.LastUser = String.Empty
+                    emptyInstance.BlanketOrderNo = String.Empty
+                    emptyInstance.CustomerReference = String.Empty
+                    emptyInstance.EntityId = Int64.MinValue
+                    emptyInstance.StoreNumber = String.Empty
+                    emptyInstance.OrderDate = MxConstants.DATETIME_NULL
+                    emptyInstance.Comments = String.Empty
+                    emptyInstance.DistributionGoodsReceived = False
+                    emptyInstance.ShipmentNumber = String.Empty
+                    emptyInstance.DeliveryDate = Nothing
+                    emptyInstance.IsMultipleShip = False
                     
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

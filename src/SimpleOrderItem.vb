@@ -440,8 +440,8 @@ Public Class SimpleOrderItem
     Public Shared ReadOnly Property Empty() As SimpleOrderItem
         Get
             If _empty Is Nothing Then
-                _empty = New SimpleOrderItem()
-                With _empty
+                Dim emptyInstance As New SimpleOrderItem()
+                With emptyInstance
                     .ItemID = Int64.MinValue
                     .ItemCode = String.Empty
                     .Description = String.Empty
@@ -462,6 +462,7 @@ Public Class SimpleOrderItem
                     .TaxableFlag = Int32.MinValue
                     .StockroomParentItemId = Nothing
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -92,8 +92,8 @@ Public Class SimpleTransactionSummary
     Public Shared ReadOnly Property Empty() As SimpleTransactionSummary
         Get
             If _empty Is Nothing Then
-                _empty = New SimpleTransactionSummary()
-                With _empty
+                Dim emptyInstance As New SimpleTransactionSummary()
+                With emptyInstance
                     .EntityID = Long.MinValue
                     .TradingDate = RENVATEC.Utilities.MxConstants.[DATETIME_NULL]
                     .MinuteStart = [Decimal].MinValue
@@ -101,6 +101,7 @@ Public Class SimpleTransactionSummary
                     .TransactionCount = [Double].MinValue
                     .ServiceType = [Int32].MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

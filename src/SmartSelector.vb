@@ -441,8 +441,8 @@ Imports RENVATEC.Utilities
             ' One instance is shared by every caller. Changing a property on Empty changes it
             ' everywhere that uses Empty.
             If _empty Is Nothing Then
-                _empty = New SmartSelector
-                With _empty
+                Dim emptyInstance As New SmartSelector
+                With emptyInstance
                     ' MinValue marks a field as not set. Compare against these values rather
                     ' than against 0, because 0 can be real data.
                     .SmartSelectorID = Long.MinValue
@@ -463,6 +463,7 @@ Imports RENVATEC.Utilities
                     .ApplyTimeVisible = CByte(Byte.MinValue)
                     .SmartSelectOn = False
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

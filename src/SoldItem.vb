@@ -310,8 +310,8 @@ Public Class SoldItem
     Public Shared ReadOnly Property Empty As SoldItem
         Get
             If _empty Is Nothing Then
-                _empty = New SoldItem
-                With _empty
+                Dim emptyInstance As New SoldItem
+                With emptyInstance
                     .TransactionSummaryID = Int64.MinValue
                     .Entity = String.Empty
                     .TransactionDate = MxConstants.DATETIME_NULL
@@ -321,6 +321,7 @@ Public Class SoldItem
                     .Description = String.Empty
                     .AlternateDescription = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

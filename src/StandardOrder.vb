@@ -141,14 +141,15 @@ Public Class StandardOrder
     Public Shared ReadOnly Property Empty() As StandardOrder
         Get
             If _empty Is Nothing Then
-                _empty = New StandardOrder()
-                With _empty
+                Dim emptyInstance As New StandardOrder()
+                With emptyInstance
                     .VendorEntityStandardOrderID = Long.MinValue
                     .StandardOrder = String.Empty
                     .VendorID = Long.MinValue
                     .EntityID = Long.MinValue
                     .OrderClassID = Integer.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

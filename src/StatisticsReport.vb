@@ -617,8 +617,8 @@ Public Class StatisticsReport
             ' The check and the creation are not synchronized. Two threads arriving together can
             ' each build an instance, and the last assignment wins.
             If (_empty Is Nothing) Then
-                _empty = New StatisticsReport()
-                With _empty
+                Dim emptyInstance As New StatisticsReport()
+                With emptyInstance
                     ' These values mirror the fallbacks of the dictionary constructor. A blank
                     ' TimeBlock here is String.Empty, not Nothing, which is the fallback in the
                     ' row and reader constructors.
@@ -654,6 +654,7 @@ Public Class StatisticsReport
                     .AssignedOrderCount = Integer.MinValue
                     .AverageAssignTime = Decimal.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

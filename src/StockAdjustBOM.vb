@@ -355,8 +355,8 @@ Public Class StockAdjustBOM
             ' Created on first use. The same object is returned from then on, so a property
             ' set on it is seen by every later caller.
             If _empty Is Nothing Then
-                _empty = New StockAdjustBOM()
-                With _empty
+                Dim emptyInstance As New StockAdjustBOM()
+                With emptyInstance
                     ' The MinValue sentinels match the constructor defaults, so a record with
                     ' a missing column compares field-for-field with Empty. UnitCostEnabled
                     ' uses Byte.MinValue, which is 0, so an empty value cannot be told apart
@@ -376,6 +376,7 @@ Public Class StockAdjustBOM
                     .UnitCost = Decimal.MinValue
                     .UnitCostEnabled = Byte.MinValue
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

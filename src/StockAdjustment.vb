@@ -363,10 +363,10 @@ Public Class StockAdjustment
     Public Shared Shadows ReadOnly Property Empty() As StockAdjustment
         Get
             If _empty Is Nothing Then
-                _empty = New StockAdjustment
+                Dim emptyInstance As New StockAdjustment
                 ' The values are set through the setters, so creating this instance raises
                 ' change events. Strings become String.Empty rather than Nothing.
-                With _empty
+                With emptyInstance
                     .EntityID = Long.MinValue
                     .TradingDate = MxConstants.DATETIME_NULL
                     .ApplyDateTime = MxConstants.DATETIME_NULL
@@ -380,6 +380,7 @@ Public Class StockAdjustment
                     .FoodCost = Decimal.MinValue
                     .PaperCost = Decimal.MinValue
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

@@ -210,8 +210,8 @@ Partial Public Class StockCountImport
     Public Shared ReadOnly Property [Empty]() As StockCountImport
         Get
             If _empty Is Nothing Then
-                _empty = New StockCountImport()
-                With _empty
+                Dim emptyInstance As New StockCountImport()
+                With emptyInstance
                     .StoreNumber = String.Empty
                     .StockCountApplyDateTime = MxConstants.DATETIME_NULL
                     .StockCountType = String.Empty
@@ -221,6 +221,7 @@ Partial Public Class StockCountImport
                     .ClerkID = Long.MinValue
                     .StockCountTypeID = Integer.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -357,8 +357,8 @@ Imports System.Xml.Serialization
     Public Shared ReadOnly Property Empty() As StockCountItemImport
         Get
             If _empty Is Nothing Then
-                _empty = New StockCountItemImport()
-                With _empty
+                Dim emptyInstance As New StockCountItemImport()
+                With emptyInstance
                     .ItemCode = String.Empty
                     .BoxQty = 0
                     .InnerQty = 0
@@ -374,6 +374,7 @@ Imports System.Xml.Serialization
                     .ItemID = 0
                     .EntityLocationID = System.Int64.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -536,8 +536,8 @@ Public Class StockValue
             ' Built on first access. The values go through the setters, so each assignment
             ' raises PropertyChanged and clears the cache while the instance is being built.
             If (_empty Is Nothing) Then
-                _empty = New StockValue()
-                With _empty
+                Dim emptyInstance As New StockValue()
+                With emptyInstance
                     .ItemId = Long.MinValue
                     .Description = String.Empty
                     .TotalAdjustedStockValue = Double.MinValue
@@ -561,6 +561,7 @@ Public Class StockValue
                     .BOMUseValue = Double.MinValue
                     .BOMUseAmount = Double.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -374,8 +374,8 @@ Public Class StockVariance
             ' A single shared instance. Any change made through one caller's reference is seen
             ' by every other caller of Empty.
             If _empty Is Nothing Then
-                _empty = New StockVariance
-                With _empty
+                Dim emptyInstance As New StockVariance
+                With emptyInstance
                     ' These go through the setters, so each one raises OnPropertyChanged on
                     ' the new instance. The values are the same fallbacks the reader and
                     ' dictionary constructors use.
@@ -393,6 +393,7 @@ Public Class StockVariance
                     .BOMUseQty = Double.MinValue
 
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -434,8 +434,8 @@ Public Class ThawChartData
             ' The instance is created on first use, and the same object is returned on every later
             ' call. Property changes made through it remain visible to later callers.
             If _empty Is Nothing Then
-                _empty = New ThawChartData()
-                With _empty
+                Dim emptyInstance As New ThawChartData()
+                With emptyInstance
                     .EntityID = Long.MinValue
                     .ItemID = Long.MinValue
                     .ItemCode = String.Empty
@@ -451,6 +451,7 @@ Public Class ThawChartData
                     .RecordDate = RENVATEC.Utilities.MxConstants.DATETIME_NULL
                     .Quantity = Double.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get
@@ -788,8 +789,8 @@ Public Class WeeklyActivityReportBanking
     Public Shared Shadows ReadOnly Property Empty() As WeeklyActivityReportBanking
         Get
             If _empty Is Nothing Then
-                _empty = New WeeklyActivityReportBanking()
-                With _empty
+                Dim emptyInstance As New WeeklyActivityReportBanking()
+                With emptyInstance
                     .BusinessDay = RENVATEC.Utilities.MxConstants.DATETIME_NULL
                     .PettyCash = Decimal.MinValue
                     .NonCashTenders = Double.MinValue
@@ -797,6 +798,7 @@ Public Class WeeklyActivityReportBanking
                     .DepositedCash = Decimal.MinValue
                     .CashOverShort = Double.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

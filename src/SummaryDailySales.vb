@@ -1178,8 +1178,8 @@ Imports System.Xml.Serialization
             ' The instance is filled through the setters, so each assignment also clears the
             ' new instance's _items before any Items read.
             If _empty Is Nothing Then
-                _empty = New SummaryDailySales
-                With _empty
+                Dim emptyInstance As New SummaryDailySales
+                With emptyInstance
                     ' StoreType is String.Empty and SalesDay is DATETIME_NULL, matching the
                     ' fallbacks of the dictionary constructor. Every figure is set to zero.
                     .StoreType = String.Empty
@@ -1241,6 +1241,7 @@ Imports System.Xml.Serialization
                     .BudgetThisYearLikeStoreVIC = Decimal.Zero
                     .StoreCountLikeStoreVIC = Decimal.Zero
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
 

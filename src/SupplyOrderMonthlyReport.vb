@@ -545,8 +545,8 @@ Public Class SupplyOrderMonthlyReport
     Public Shared ReadOnly Property Empty() As SupplyOrderMonthlyReport
         Get
             If _empty Is Nothing Then
-                _empty = New SupplyOrderMonthlyReport()
-                With _empty
+                Dim emptyInstance As New SupplyOrderMonthlyReport()
+                With emptyInstance
                     ' These values match the dictionary constructor's defaults for missing keys.
                     ' The reader constructor differs only in using Nothing for strings.
                     .EntityID = Long.MinValue
@@ -569,6 +569,7 @@ Public Class SupplyOrderMonthlyReport
                     .Received = Integer.MinValue
                     .ReceivedOnTime = False
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

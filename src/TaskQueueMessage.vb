@@ -584,11 +584,11 @@ Public Class TaskQueueMessage
     Public Shared ReadOnly Property Empty() As TaskQueueMessage
         Get
             If _empty Is Nothing Then
-                _empty = New TaskQueueMessage()
+                Dim emptyInstance As New TaskQueueMessage()
                 ' Values are assigned through the properties, so notices are raised while no
                 ' handler can yet be attached. The nullable fields are already Nothing on a
                 ' new instance, so those assignments raise nothing.
-                With _empty
+                With emptyInstance
                     .TaskQueueMessageID = Nothing
                     .TaskNameID = Integer.MinValue
                     .EventID = Integer.MinValue
@@ -612,6 +612,7 @@ Public Class TaskQueueMessage
                     .Comment = String.Empty
                     .CompleteTime = Nothing
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

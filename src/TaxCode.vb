@@ -105,13 +105,14 @@ Public Class TaxCode
             ' Every caller gets the same instance, so a change made through its setters is
             ' seen by all of them.
             If _empty Is Nothing Then
-                _empty = New TaxCode
-                With _empty
+                Dim emptyInstance As New TaxCode
+                With emptyInstance
                     .TaxCodeID = CType(-32768, Int16)
                     .Description = String.Empty
                     .Tax = Double.MinValue
                     .DefaultInItemTaxControl = False
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

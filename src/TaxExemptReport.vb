@@ -408,8 +408,8 @@ Public Class TaxExemptReport
             ' Created on first use and reused afterwards. Every caller gets the same object,
             ' so a property set on it is seen by all users of Empty.
             If _empty Is Nothing Then
-                _empty = New TaxExemptReport
-                With _empty
+                Dim emptyInstance As New TaxExemptReport
+                With emptyInstance
                     ' Sentinels are DATETIME_NULL for the date, MinValue for the numbers and
                     ' String.Empty for text, matching the dictionary constructor's defaults.
                     .TransactionDate = RENVATEC.Utilities.MxConstants.DATETIME_NULL
@@ -426,6 +426,7 @@ Public Class TaxExemptReport
                     .Address = String.Empty
                     .TaxExemptNo = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -78,14 +78,15 @@ Public Class FloatMovementRecord
             ' Created on first use and then shared by every caller, so a property set on Empty
             ' changes it for everyone.
             If _empty Is Nothing Then
-                _empty = New FloatMovementRecord()
+                Dim emptyInstance As New FloatMovementRecord()
 
-                With _empty
+                With emptyInstance
                     ' Both members are already Nothing after the parameterless constructor, so
                     ' Empty has no list and no summary.
                     .Movements = Nothing
                     .Summary = Nothing
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty
@@ -373,9 +374,9 @@ Public Class FloatMovementSummary
     Public Shared ReadOnly Property Empty() As FloatMovementSummary
         Get
             If _empty Is Nothing Then
-                _empty = New FloatMovementSummary()
+                Dim emptyInstance As New FloatMovementSummary()
 
-                With _empty
+                With emptyInstance
                     ' These sentinels must stay the same as the fallbacks in the reader and
                     ' dictionary constructors, or a blank row will no longer look like Empty.
                     .FloatMovementSummaryID = Long.MinValue
@@ -392,6 +393,7 @@ Public Class FloatMovementSummary
                     ' Nothing for a Guid is Guid.Empty, the same fallback the constructors use.
                     .SyncId = Nothing
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

@@ -674,8 +674,8 @@ Public Class TimePunchImport
     Public Shared ReadOnly Property Empty() As TimePunchImport
         Get
             If _empty Is Nothing Then
-                _empty = New TimePunchImport
-                With _empty
+                Dim emptyInstance As New TimePunchImport
+                With emptyInstance
                     .StoreNumber = String.Empty
                     .PunchType = String.Empty
                     .LaborDay = MxConstants.DATETIME_NULL
@@ -697,6 +697,7 @@ Public Class TimePunchImport
                     .LaborJobTypeId = Nothing
                     .LaborRoleId = Nothing
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

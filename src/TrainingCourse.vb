@@ -278,8 +278,8 @@ Imports RENVATEC.Utilities
                 ' Built through the setters on a fresh instance. Name and Description change
                 ' from Nothing to String.Empty and raise events, while PassMark stays 0 and
                 ' raises none. The instance is shared by every caller.
-                _empty = New TrainingCourse
-                With _empty
+                Dim emptyInstance As New TrainingCourse
+                With emptyInstance
                     .TrainingCourseID = Integer.MinValue
                     .CourseID = Integer.MinValue
                     .[Name] = String.Empty
@@ -287,6 +287,7 @@ Imports RENVATEC.Utilities
                     .PassMark = Byte.MinValue
                     .TrainingQualificationID = Integer.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

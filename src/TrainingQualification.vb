@@ -275,8 +275,8 @@ Public Class TrainingQualification
     Public Shared ReadOnly Property Empty() As TrainingQualification
         Get
             If _empty Is Nothing Then
-                _empty = New TrainingQualification
-                With _empty
+                Dim emptyInstance As New TrainingQualification
+                With emptyInstance
                     .TrainingQualificationID = Integer.MinValue
                     .Name = String.Empty
                     .Code = String.Empty
@@ -286,6 +286,7 @@ Public Class TrainingQualification
                     .ValidDuration = Integer.MinValue
                     .EquivalentQualificationID = Integer.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

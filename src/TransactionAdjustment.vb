@@ -334,9 +334,9 @@ Public Class TransactionAdjustment
         Get
             If (_empty Is Nothing) Then
 
-                _empty = New TransactionAdjustment
+                Dim emptyInstance As New TransactionAdjustment
 
-                With _empty
+                With emptyInstance
                     ' Assigned through the setters, so _items is cleared. It is still Nothing at
                     ' this point anyway.
                     .TransactionSummaryID = Long.MinValue
@@ -354,6 +354,7 @@ Public Class TransactionAdjustment
                     .CustomerCount = Integer.MinValue
                     .Discounts = Decimal.MinValue
                 End With
+                _empty = emptyInstance
 
             End If
             Return _empty

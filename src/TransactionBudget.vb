@@ -396,8 +396,8 @@ Public Class TransactionBudget
             ' One shared instance for all callers. A change made through a setter is seen by
             ' everyone who uses Empty.
             If _empty Is Nothing Then
-                _empty = New TransactionBudget
-                With _empty
+                Dim emptyInstance As New TransactionBudget
+                With emptyInstance
                     ' These are the same markers the constructors use for missing values, with
                     ' String.Empty for strings.
                     .PeriodNo = Integer.MinValue
@@ -418,6 +418,7 @@ Public Class TransactionBudget
                     .VarianceCurrent = Decimal.MinValue
                     .VariancePrev1 = Decimal.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

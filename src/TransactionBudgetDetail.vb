@@ -772,8 +772,8 @@ Public Class TransactionBudgetDetail
 			' Built on first use and then shared by every caller. Setting a property on the
 			' returned object changes Empty for all later readers and clears its Items.
 			If _empty Is Nothing Then
-				_empty = New TransactionBudgetDetail()
-				With _empty
+				Dim emptyInstance As New TransactionBudgetDetail()
+				With emptyInstance
 					' These values follow the dictionary constructor's fallbacks: String.Empty
 					' for most strings, Nothing for FiscalYear, and Double.MinValue for Double
 					' amounts. They are set through properties on a fresh object. Only values
@@ -807,6 +807,7 @@ Public Class TransactionBudgetDetail
 					.Quantity = Decimal.Zero
 					.ForecastQty = Decimal.Zero
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
   		End Get

@@ -157,8 +157,8 @@ Public Class TransactionCashAccountability_GroupTotals
 	Public Shared ReadOnly Property Empty() As TransactionCashAccountability_GroupTotals
 		Get
 			If IsNothing(_empty) Then
-				_empty = New TransactionCashAccountability_GroupTotals
-				With _empty
+				Dim emptyInstance As New TransactionCashAccountability_GroupTotals
+				With emptyInstance
 					.CountGroup = String.Empty
 					.Amount = Double.MinValue
 					.CountRule = String.Empty
@@ -166,6 +166,7 @@ Public Class TransactionCashAccountability_GroupTotals
 					.DefaultFloatType = String.Empty
 					.ReportNoteFooter = Integer.MinValue
 				End With
+				_empty = emptyInstance
 			End If
 
 			Return _empty

@@ -300,8 +300,8 @@ Public Class TransactionCheque
 	Public Shared ReadOnly Property Empty() As TransactionCheque
 		Get
 			If IsNothing(_empty) Then
-				_empty = New TransactionCheque
-				With _empty
+				Dim emptyInstance As New TransactionCheque
+				With emptyInstance
 					.TransactionChequeID = Long.MinValue
 					.EntityID = Long.MinValue
 					.EntityTypeID = Long.MinValue
@@ -316,6 +316,7 @@ Public Class TransactionCheque
 					.TotalAmount = Double.MinValue
 					.Comments = String.Empty
 				End With
+				_empty = emptyInstance
 			End If
 
 			Return _empty

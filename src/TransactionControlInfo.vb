@@ -651,11 +651,11 @@ Public Class TransactionControlInfo
     Public Shared ReadOnly Property Empty() As TransactionControlInfo
         Get
             If _empty Is Nothing Then
-                _empty = New TransactionControlInfo()
+                Dim emptyInstance As New TransactionControlInfo()
                 ' Values are assigned through the setters, so each one that differs from the fresh
                 ' default raises OnPropertyChanged on this new instance. BusinessDay = Nothing
                 ' raises nothing, since the field already holds no date.
-                With _empty
+                With emptyInstance
                     .TransactionControlInfoID = Int64.MinValue
                     .ControlInfoID = Int64.MinValue
                     .ControlInfo = String.Empty
@@ -685,6 +685,7 @@ Public Class TransactionControlInfo
                     .ClerkID = Integer.MinValue
                     .Status = Integer.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

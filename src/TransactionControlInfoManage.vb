@@ -272,9 +272,9 @@ Imports Brinofen.Common
     Public Shared Shadows ReadOnly Property Empty() As TransactionControlInfoManage
         Get
             If _empty Is Nothing Then
-                _empty = New TransactionControlInfoManage()
+                Dim emptyInstance As New TransactionControlInfoManage()
 
-                With _empty
+                With emptyInstance
                     ' Assigning through the properties also clears _items on this instance, so
                     ' Items reflects these values.
                     .TransactionControlInfoID = Long.MinValue
@@ -290,6 +290,7 @@ Imports Brinofen.Common
                     .ClerkInfo = String.Empty
                     .UserName = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

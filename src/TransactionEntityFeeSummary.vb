@@ -409,8 +409,8 @@ Public Class TransactionEntityFeeSummary
             ' This is created on first use with no locking. The same instance is returned on every
             ' call, so a property set on it is seen by every later caller.
             If _empty Is Nothing Then
-                _empty = New TransactionEntityFeeSummary()
-                With _empty
+                Dim emptyInstance As New TransactionEntityFeeSummary()
+                With emptyInstance
                     ' Long.MinValue, Double.MinValue, Decimal.MinValue and DATETIME_NULL act as
                     ' "no value" markers, matching the defaults used when loading. The totals are
                     ' 0 instead, so an empty record can be added without changing a sum.
@@ -431,6 +431,7 @@ Public Class TransactionEntityFeeSummary
                     .PayDifferenceReason = String.Empty
                     .TransactionEntityFeeSummaryDetailList = Nothing
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

@@ -330,8 +330,8 @@ Public Class TransactionEntityFeeSummaryDetail
             ' afterwards. Since its properties are settable, a change made through one
             ' reference is seen by all later users of Empty.
             If _empty Is Nothing Then
-                _empty = New TransactionEntityFeeSummaryDetail
-                With _empty
+                Dim emptyInstance As New TransactionEntityFeeSummaryDetail
+                With emptyInstance
                     ' These sentinels match the reader fallbacks, except that FeeString is
                     ' String.Empty here.
                     .EntityFeeID = Long.MinValue
@@ -348,6 +348,7 @@ Public Class TransactionEntityFeeSummaryDetail
                     .FeeTax = 0
                     .FeeTotal = 0
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

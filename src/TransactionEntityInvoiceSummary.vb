@@ -136,14 +136,15 @@ Public Class TransactionEntityInvoiceSummary
             ' setters are public, so a change made through it is seen by all later users of
             ' Empty.
             If _empty Is Nothing Then
-                _empty = New TransactionEntityInvoiceSummary()
-                With _empty
+                Dim emptyInstance As New TransactionEntityInvoiceSummary()
+                With emptyInstance
                     .InvoiceReconciliationID = Long.MinValue
                     .StartDate = MxConstants.DATETIME_NULL
                     .EndDate = MxConstants.DATETIME_NULL
                     .PayAmount = Decimal.MinValue
                     .PayDifferenceReason = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
 

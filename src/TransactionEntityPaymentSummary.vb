@@ -452,8 +452,8 @@ Inherits MxBusinessObject
             ' The instance is built on first use only, through the property setters. It uses the
             ' MinValue and DATETIME_NULL markers that the data constructors also pass.
             If _empty Is Nothing Then
-                _empty = New TransactionEntityPaymentSummary
-                With _empty
+                Dim emptyInstance As New TransactionEntityPaymentSummary
+                With emptyInstance
                     .EntityID = Long.MinValue
                     .StartDate = MxConstants.DATETIME_NULL
                     .EndDate = MxConstants.DATETIME_NULL
@@ -473,6 +473,7 @@ Inherits MxBusinessObject
                     .DirectDebitVoid = False
                     .Entity = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

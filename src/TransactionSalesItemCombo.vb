@@ -189,8 +189,8 @@ Public Class TransactionSalesItemCombo
 	Public Shared ReadOnly Property Empty() As TransactionSalesItemCombo
 		Get
 			If _empty Is Nothing Then
-				_empty = New TransactionSalesItemCombo()
-				With _empty
+				Dim emptyInstance As New TransactionSalesItemCombo()
+				With emptyInstance
 					' A new object holds zeros, so each MinValue differs and passes the setter's
 					' change test.
 					.TransactionSalesItemID = Int64.MinValue
@@ -200,6 +200,7 @@ Public Class TransactionSalesItemCombo
 					.CombinedChildPrice = Decimal.MinValue
 					.ChildPrice = Decimal.MinValue
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

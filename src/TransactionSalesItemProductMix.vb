@@ -393,8 +393,8 @@
     Public Shared ReadOnly Property Empty() As TransactionSalesItemProductMix
       Get
         If _empty Is Nothing Then
-          _empty = New TransactionSalesItemProductMix
-          With _empty
+          Dim emptyInstance As New TransactionSalesItemProductMix
+          With emptyInstance
             ' Set through the properties, so change notifications fire on this instance while it
             ' is being built.
             .SalesItemDept = String.Empty
@@ -412,6 +412,7 @@
             .TransactionCountLY = Decimal.MinValue
             .TotalTransactionCountLY = Decimal.MinValue
           End With
+          _empty = emptyInstance
         End If
         Return _empty
       End Get

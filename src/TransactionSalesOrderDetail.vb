@@ -107,8 +107,8 @@ Public Class TransactionSalesOrderDetail
             If _empty Is Nothing Then
                 ' Because _empty is shared, a change made through any of its public setters is
                 ' seen by every later caller of Empty.
-                _empty = New TransactionSalesOrderDetail
-                With _empty
+                Dim emptyInstance As New TransactionSalesOrderDetail
+                With emptyInstance
                     ' The string members of Empty are String.Empty, while the DataRow and
                     ' reader constructors leave missing strings as Nothing. A comparison
                     ' against Empty's strings does not match a string loaded as Nothing.
@@ -189,6 +189,7 @@ Public Class TransactionSalesOrderDetail
                     .Usage = Double.MinValue
                     .SafetyStock = Double.MinValue
                 End With
+                _empty = emptyInstance
             End If
             ' Returns the cached instance itself; no copy is made, so all callers share one
             ' object.

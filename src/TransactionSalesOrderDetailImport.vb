@@ -457,8 +457,8 @@ Public Class TransactionSalesOrderDetailImport
     Public Shared ReadOnly Property Empty() As TransactionSalesOrderDetailImport
         Get
             If _empty Is Nothing Then
-                _empty = New TransactionSalesOrderDetailImport()
-                With _empty
+                Dim emptyInstance As New TransactionSalesOrderDetailImport()
+                With emptyInstance
                     ' These values match the dictionary constructor's defaults: empty strings,
                     ' 0 for ItemID, False for TaxableFlag and MinValue for the other numbers.
                     ' A record built from an empty dictionary holds the same values as Empty.
@@ -475,6 +475,7 @@ Public Class TransactionSalesOrderDetailImport
                     .InvoiceAmount = Decimal.MinValue
                     .TaxableFlag = Nothing
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -529,8 +529,8 @@ Public Class TransactionSalesOrderImport
             ' Built on first use and then returned to every caller. Changing a property on it
             ' changes Empty everywhere.
             If _empty Is Nothing Then
-                _empty = New TransactionSalesOrderImport()
-                With _empty
+                Dim emptyInstance As New TransactionSalesOrderImport()
+                With emptyInstance
                     ' Uses String.Empty, the same as the dictionary constructor, not Nothing as in
                     ' the reader constructor.
                     .VendorCode = String.Empty
@@ -548,6 +548,7 @@ Public Class TransactionSalesOrderImport
                     .CoverUntilDays = Nothing
                     .SuppressOrderDetails = Nothing
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

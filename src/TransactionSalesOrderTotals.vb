@@ -202,14 +202,15 @@ Public Class TransactionSalesOrderTotals
     Public Shared ReadOnly Property Empty() As TransactionSalesOrderTotals
         Get
             If _empty Is Nothing Then
-                _empty = New TransactionSalesOrderTotals
-                With _empty
+                Dim emptyInstance As New TransactionSalesOrderTotals
+                With emptyInstance
                     .NonTaxableAmount = Decimal.MinValue
                     .TaxableAmount = Decimal.MinValue
                     .TaxAmount = Double.MinValue
                     .ShippedAmt = Double.MinValue
                     .NoOfItems = Double.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -326,8 +326,8 @@ Public Class TransactionStatus
             ' Built once and then shared by every caller. The properties stay writable, so
             ' setting one on Empty changes it for every later reader of Empty.
             If (_empty Is Nothing) Then
-                _empty = New TransactionStatus()
-                With _empty
+                Dim emptyInstance As New TransactionStatus()
+                With emptyInstance
                     ' These go through the setters, so each one also clears _items on the
                     ' shared instance.
                     .TransactionStatusID = Long.MinValue
@@ -345,6 +345,7 @@ Public Class TransactionStatus
                     .InvoiceStatus = Int32.MinValue
                     .SubmitStatus = Int32.MinValue
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

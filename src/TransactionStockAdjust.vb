@@ -761,8 +761,8 @@ Public Class TransactionStockAdjust
                 ' The new instance starts with type defaults. Each assignment below therefore
                 ' differs from the current field, stores the value and raises a change event.
                 ' No one is subscribed yet, because the instance has not been returned.
-                _empty = New TransactionStockAdjust
-                With _empty
+                Dim emptyInstance As New TransactionStockAdjust
+                With emptyInstance
                     .TransactionStockAdjustID = System.Int64.MinValue
                     ' String.Empty is not Nothing, so this counts as a change and stores
                     ' String.Empty rather than leaving Nothing.
@@ -796,6 +796,7 @@ Public Class TransactionStockAdjust
                     .ItemSubGroupId = System.Int64.MinValue
                     .ItemSubGroup = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             ' When the reader constructor's fallbacks are used, Empty matches the result for
             ' numeric and date fields only. The reader gives Nothing for strings where Empty

@@ -265,9 +265,9 @@ Public Class TransactionStockAdjustExport
 
         Get
             If _empty Is Nothing Then
-                _empty = New TransactionStockAdjustExport()
+                Dim emptyInstance As New TransactionStockAdjustExport()
 
-                With _empty
+                With emptyInstance
                     .StoreNumber = String.Empty
                     .ItemCode = String.Empty
                     .Reason = String.Empty
@@ -278,6 +278,7 @@ Public Class TransactionStockAdjustExport
                     .Source = String.Empty
 
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

@@ -1353,8 +1353,8 @@ Public Class TransactionSummary
             ' instance. Setting a property on Empty changes it for all users. Each such change
             ' also raises OnPropertyChanged on that shared object and clears its cached Items.
             If _empty Is Nothing Then
-                _empty = New TransactionSummary()
-                With _empty
+                Dim emptyInstance As New TransactionSummary()
+                With emptyInstance
                     ' Values are assigned through the setters on a new instance. Targets that
                     ' equal the type default, such as the Nothing values below, raise no
                     ' change; the others raise one each. The sentinels match the reader
@@ -1422,6 +1422,7 @@ Public Class TransactionSummary
                     .Entity = String.Empty
                     .IsRefund = Nothing
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

@@ -887,8 +887,8 @@ Public Class TransactionSummaryBulk
     Public Shared ReadOnly Property Empty As TransactionSummaryBulk
         Get
             If (_empty Is Nothing) Then
-                _empty = New TransactionSummaryBulk
-                With _empty
+                Dim emptyInstance As New TransactionSummaryBulk
+                With emptyInstance
                     
                     .TransactionSummaryID = long.MinValue
                     .EntityID = long.MinValue
@@ -942,6 +942,7 @@ Public Class TransactionSummaryBulk
                     .BusinessDay = Nothing
                     .RevenueCentreID = Nothing
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -291,8 +291,8 @@ Partial Public Class TransactionSupplyOrderContainer
 	Public Shared ReadOnly Property Empty As TransactionSupplyOrderContainer
 		Get
 			If (_empty Is Nothing) Then
-				_empty = New TransactionSupplyOrderContainer()
-				With _empty
+				Dim emptyInstance As New TransactionSupplyOrderContainer()
+				With emptyInstance
 					' Set through the properties, so change events fire on the new object.
 					' Shipped_qty, Returned_qty and Remove already hold these values, so those
 					' three setters raise nothing.
@@ -307,6 +307,7 @@ Partial Public Class TransactionSupplyOrderContainer
 					.ItemID = System.Int64.MinValue
 					.Remove = False
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

@@ -735,8 +735,8 @@ Public Class TransactionSupplyOrderCreditNoteDetail
             ' can each build an instance. Compare against Empty by its values rather than by
             ' reference.
             If _empty Is Nothing Then
-                _empty = New TransactionSupplyOrderCreditNoteDetail
-                With _empty
+                Dim emptyInstance As New TransactionSupplyOrderCreditNoteDetail
+                With emptyInstance
                     ' Values are assigned through the setters rather than the fields. Each one
                     ' raises a change event and clears _items, which is harmless here because
                     ' nothing can be subscribed before the instance is returned.
@@ -772,6 +772,7 @@ Public Class TransactionSupplyOrderCreditNoteDetail
                     .ItemCode = String.Empty
                     .Description = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

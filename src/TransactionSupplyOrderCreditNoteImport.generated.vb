@@ -814,9 +814,9 @@ Partial Public Class TransactionSupplyOrderCreditNoteImport
       ' Created once on first access and shared by every later caller. It carries the same
       ' fallbacks as the dictionary constructor.
       If _empty Is Nothing Then
-        _empty = New TransactionSupplyOrderCreditNoteImport()
+        Dim emptyInstance As New TransactionSupplyOrderCreditNoteImport()
 
-        With _empty
+        With emptyInstance
 
           .CreditNoteNumber = String.Empty
 
@@ -871,6 +871,7 @@ Partial Public Class TransactionSupplyOrderCreditNoteImport
 
           .CreditNoteExist = Nothing
         End With
+        _empty = emptyInstance
       End If
 
       Return _empty

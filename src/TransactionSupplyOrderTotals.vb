@@ -201,8 +201,8 @@ Public Class TransactionSupplyOrderTotals
     Public Shared ReadOnly Property Empty() As TransactionSupplyOrderTotals
         Get
             If (_empty Is Nothing) Then
-                _empty = New TransactionSupplyOrderTotals
-                With DirectCast(_empty, TransactionSupplyOrderTotals)
+                Dim emptyInstance As New TransactionSupplyOrderTotals
+                With DirectCast(emptyInstance, TransactionSupplyOrderTotals)
                     .NonTaxableAmount = Decimal.MinValue
                     .TaxableAmount = Decimal.MinValue
                     .TaxAmount = Double.MinValue
@@ -211,6 +211,7 @@ Public Class TransactionSupplyOrderTotals
                     .ShippedAmt = Double.MinValue
                     .DiscountAmount = Decimal.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -186,8 +186,8 @@ Public Class TransactionTrackingData
     Public Shared ReadOnly Property Empty() As TransactionTrackingData
         Get
             If _empty Is Nothing Then
-                _empty = New TransactionTrackingData
-                With _empty
+                Dim emptyInstance As New TransactionTrackingData
+                With emptyInstance
                     .TransactionTrackingDataID = Int32.MinValue
                     .EntityID = Int32.MinValue
                     .TransactionDate = MxConstants.DATETIME_NULL
@@ -195,6 +195,7 @@ Public Class TransactionTrackingData
                     .Amount = Decimal.MinValue
                     .Comments = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -558,8 +558,8 @@ Public Class TransactionTransfer
     Public Shared ReadOnly Property Empty() As TransactionTransfer
         Get
             If _empty Is Nothing Then
-                _empty = New TransactionTransfer
-                With _empty
+                Dim emptyInstance As New TransactionTransfer
+                With emptyInstance
                     .TransactionTransferID = Long.MinValue
                     .TransferFromEntityID = Long.MinValue
                     .TransferToEntityID = Long.MinValue
@@ -581,6 +581,7 @@ Public Class TransactionTransfer
                     .FromStote = String.Empty
                     .ToStore = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -553,8 +553,8 @@ Public Class TransactionTransferDetailImport
       ' validating it fails on ItemID and all three quantities. It is shared by every caller and
       ' built without a lock.
       If _empty Is Nothing Then
-        _empty = New TransactionTransferDetailImport
-        With _empty
+        Dim emptyInstance As New TransactionTransferDetailImport
+        With emptyInstance
           .ItemCode = String.Empty
           .BoxQty = Double.MinValue
           .InnerQty = Double.MinValue
@@ -566,6 +566,7 @@ Public Class TransactionTransferDetailImport
           .TransferUnit2 = String.Empty
           .TransferUnit3 = String.Empty
         End With
+        _empty = emptyInstance
       End If
       Return _empty
     End Get

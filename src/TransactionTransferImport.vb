@@ -428,8 +428,8 @@ Public Class TransactionTransferImport
        Public Shared ReadOnly Property Empty() As TransactionTransferImport
            Get
                If _empty Is Nothing Then
-                   _empty = New TransactionTransferImport
-                   With _empty
+                   Dim emptyInstance As New TransactionTransferImport
+                   With emptyInstance
                        .FromStoreNumber = String.Empty
                        .ToStoreNumber = String.Empty
                        .TransferDate = MxConstants.DATETIME_NULL
@@ -438,6 +438,7 @@ Public Class TransactionTransferImport
                        .FromEntityID = Long.MinValue
                        .ToEntityID = Long.MinValue
                    End With
+                   _empty = emptyInstance
                End If
                Return _empty
            End Get
@@ -698,8 +699,8 @@ Namespace Sales
 		Public Shared ReadOnly Property Empty() As TransactionTaxDetail
 			Get
 				If _empty Is Nothing Then
-					_empty = New TransactionTaxDetail
-					With _empty
+					Dim emptyInstance As New TransactionTaxDetail
+					With emptyInstance
 						.TransactionTaxDetailID = Long.MinValue
 						.TransactionSummaryID = Long.MinValue
 						.TaxDetailTypeID = Short.MinValue
@@ -708,6 +709,7 @@ Namespace Sales
 						.Description = String.Empty
 
 					End With
+					_empty = emptyInstance
 				End If
 				Return _empty
 			End Get

@@ -600,11 +600,11 @@ Public Class TransactionWaste : Inherits EntityBase
     Public Shared ReadOnly Property Empty() As TransactionWaste
         Get
             If _empty Is Nothing Then
-                _empty = New TransactionWaste
+                Dim emptyInstance As New TransactionWaste
                 ' Values go through the setters, starting from type defaults. Every sentinel
                 ' differs from its default, so each assignment here raises a change notice on
                 ' the shared instance, except BusinessDay.
-                With _empty
+                With emptyInstance
                     .TransactionWasteID = Long.MinValue
                     .TradingDate = MxConstants.DATETIME_NULL
                     .EntityID = Long.MinValue
@@ -632,6 +632,7 @@ Public Class TransactionWaste : Inherits EntityBase
                     ' BusinessDay already has no value, so this assignment raises no notice.
                     .BusinessDay = Nothing
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -181,12 +181,13 @@ Public Class UnitOfMeasure
 	Public Shared ReadOnly Property Empty() As UnitOfMeasure
 		Get
 			If _empty Is Nothing Then
-				_empty = New UnitOfMeasure
-				With _empty
+				Dim emptyInstance As New UnitOfMeasure
+				With emptyInstance
 					.UnitOfMeasureID = Int16.MinValue
 					.UomName = String.Empty
 					.UomDescription = String.Empty
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

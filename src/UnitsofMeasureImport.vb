@@ -404,9 +404,9 @@ Public Class UnitsofMeasureImport
                If _empty Is Nothing Then
                    'unfortunately, we cannot make this new object Shared ReadOnly
                    'for now we accept that this property can break the shared member 
-                   _empty = New UnitsofMeasureImport()
+                   Dim emptyInstance As New UnitsofMeasureImport()
 
-                   With _empty
+                   With emptyInstance
                            .FromUnitName = String.Empty
                            .FromUnitDescription = String.Empty
                            .ToUnitName = String.Empty
@@ -414,6 +414,7 @@ Public Class UnitsofMeasureImport
                            ' Same sentinel as a missing rate, so Empty never passes validation.
                            .ConversionRate = Decimal.MinValue
                    End With
+                   _empty = emptyInstance
 
                End If
 

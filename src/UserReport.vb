@@ -283,8 +283,8 @@ Public Class UserReport : Inherits EntityBase
             ' loaders fall back to.
             If _empty Is Nothing Then
 
-                _empty = New UserReport
-                With _empty
+                Dim emptyInstance As New UserReport
+                With emptyInstance
 
                     .ReportUserID = Long.MinValue
 
@@ -301,6 +301,7 @@ Public Class UserReport : Inherits EntityBase
                     .DefaultCheckedState = False
 
                 End With
+                _empty = emptyInstance
 
             End If
             Return _empty

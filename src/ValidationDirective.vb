@@ -161,12 +161,13 @@ Public Class ValidationDirective
     Public Shared ReadOnly Property [Empty]() As ValidationDirective
         Get
             If _empty Is Nothing Then
-                _empty = New ValidationDirective
-                With _empty
+                Dim emptyInstance As New ValidationDirective
+                With emptyInstance
                     .PropertyName = String.Empty
                     .Directive = String.Empty
                     .DirectiveList = Nothing
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -810,8 +810,8 @@ Public Class Vendor
             ' Only the first call builds the instance. Later calls return it as it stands,
             ' including any changes made to it since.
             If _empty Is Nothing Then
-                _empty = New Vendor
-                With _empty
+                Dim emptyInstance As New Vendor
+                With emptyInstance
                     ' Values are set through the properties, so each field that differs from its
                     ' language default raises OnPropertyChanged. Nothing to String.Empty and 0 to
                     ' Long.MinValue count; False to False and no value to no value do not.
@@ -844,6 +844,7 @@ Public Class Vendor
                     .CreateMetricUnit = CType(Nothing, Boolean)
                     .AllowASNAutoCreate = CType(Nothing, Boolean)
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -259,8 +259,8 @@ Public Class VendorDetail
     Public Shared ReadOnly Property Empty() As VendorDetail
         Get
             If _empty Is Nothing Then
-                _empty = New VendorDetail
-                With _empty
+                Dim emptyInstance As New VendorDetail
+                With emptyInstance
                     ' Each number uses its type's MinValue to mark it unset, the same fallback
                     ' the reader and dictionary constructors use.
                     .VendorDetailID = Int64.MinValue
@@ -272,6 +272,7 @@ Public Class VendorDetail
                     .GLN = String.Empty
 
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

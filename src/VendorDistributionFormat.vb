@@ -608,8 +608,8 @@ Public Class VendorDistributionFormat
     Public Shared ReadOnly Property Empty() As VendorDistributionFormat
         Get
             If _empty Is Nothing Then
-                _empty = New VendorDistributionFormat()
-                With _empty
+                Dim emptyInstance As New VendorDistributionFormat()
+                With emptyInstance
                     ' MinValue sentinels and String.Empty match the dictionary constructor's
                     ' fallbacks, and GetPropertyValueAsString renders each of them as "". Byte
                     ' and Boolean members have no sentinel and use 0 and False.
@@ -634,6 +634,7 @@ Public Class VendorDistributionFormat
                     .EdiAcknowledgementRequired = False
                     .EdiIncludePRI = False
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

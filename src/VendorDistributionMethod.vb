@@ -415,8 +415,8 @@ Public Class VendorDistributionMethod
                ' properties can still be set, so a change to Empty is seen by everyone who reads
                ' it later.
                If _empty Is Nothing Then
-                   _empty = New VendorDistributionMethod
-                   With _empty
+                   Dim emptyInstance As New VendorDistributionMethod
+                   With emptyInstance
                        ' Built through the setters, so OnPropertyChanged is called on the shared
                        ' instance for each value that differs from the field default. Active,
                        ' EdiItemTypeCode and the two EDI flags equal their defaults and raise
@@ -436,6 +436,7 @@ Public Class VendorDistributionMethod
                        .EdiAcknowledgementRequired = False
                        .EdiIncludePRI = False
                    End With
+                   _empty = emptyInstance
                End If
 
                Return _empty

@@ -268,8 +268,8 @@ Public Class VendorDistributionType
             ' Empty is created once and the same instance is returned on every call. Setting a
             ' property on it changes the Empty value seen by every later caller.
             If _empty Is Nothing Then
-                _empty = New VendorDistributionType
-                With _empty
+                Dim emptyInstance As New VendorDistributionType
+                With emptyInstance
                     ' These values mirror the fallbacks used when loading from a reader or a
                     ' dictionary. A loaded record with no data can then be compared field by
                     ' field with Empty.
@@ -282,6 +282,7 @@ Public Class VendorDistributionType
                     .HasFileName = Integer.MinValue
                     .TransmissionType = 0
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

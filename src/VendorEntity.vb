@@ -581,8 +581,8 @@ Public Class VendorEntity
             If _empty Is Nothing Then
                 ' Values go through the setters, so each one that differs from the type
                 ' default raises PropertyChanged on this fresh instance.
-                _empty = New VendorEntity
-                With _empty
+                Dim emptyInstance As New VendorEntity
+                With emptyInstance
                     .VendorEntityID = Long.MinValue
                     .VendorID = Long.MinValue
                     .EntityID = Long.MinValue
@@ -614,6 +614,7 @@ Public Class VendorEntity
                     .AutoReceiveDelayMinutes = Nothing
                     .SuppressOrderDetails = False
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -215,8 +215,8 @@ Public Class VendorEntityDetail
             ' One shared instance, built on first use. Its properties stay writable, and any
             ' change made to it is seen by every later caller of Empty.
             If _empty Is Nothing Then
-                _empty = New VendorEntityDetail()
-                With _empty
+                Dim emptyInstance As New VendorEntityDetail()
+                With emptyInstance
                     .VendorEntityDetailID = Long.MinValue
                     .VendorID = Long.MinValue
                     .EntityID = Long.MinValue
@@ -225,6 +225,7 @@ Public Class VendorEntityDetail
                     .DistributionType = Integer.MinValue
                     .Active = False
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -1097,12 +1097,12 @@ Inherits EntityBase
 	Public Shared ReadOnly Property Empty() As VendorEntityItem
 		Get
 			If _empty Is Nothing Then
-				_empty = New VendorEntityItem
+				Dim emptyInstance As New VendorEntityItem
 				' Values go through the setters. Those equal to the defaults (False, Nothing, 0)
 				' raise no event, while the MinValue ones do. The sentinels match the constructor
 				' fallbacks, with strings as String.Empty the way the dictionary constructor sets
 				' them.
-				With _empty
+				With emptyInstance
 					.VendorEntityItemID = Long.MinValue
 					.VendorID = Long.MinValue
 					.EntityID = Long.MinValue
@@ -1156,6 +1156,7 @@ Inherits EntityBase
 					.EditVendor = False
 					.SumRatio = Double.MinValue
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

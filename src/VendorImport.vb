@@ -432,8 +432,8 @@ Public Class VendorImport
             ' made to it is seen everywhere. Its values go through the setters, so every field
             ' holds an empty string rather than null.
             If _empty Is Nothing Then
-                _empty = New VendorImport
-                With _empty
+                Dim emptyInstance As New VendorImport
+                With emptyInstance
                     .VendorCode = String.Empty
                     .VendorName = String.Empty
                     .PhoneNumber = String.Empty
@@ -445,6 +445,7 @@ Public Class VendorImport
                     .Rating = String.Empty
                     .VendorNumber = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -1170,8 +1170,8 @@ Public Class VendorItem
          ' change events for each value that differs from the field's initial value.
          ' IntroductionDate stays Nothing, so IsActive cannot be read on Empty.
          If _empty Is Nothing Then
-            _empty = New VendorItem
-            With _empty
+            Dim emptyInstance As New VendorItem
+            With emptyInstance
 
                ' Numbers use their type's MinValue and strings use String.Empty, which matches
                ' the fallbacks of the dictionary constructor.
@@ -1220,6 +1220,7 @@ Public Class VendorItem
                .UpdateEntityItem_PurchaseUnit = False
                .UpdateEntityItem_StockTakeInner = False
             End With
+            _empty = emptyInstance
          End If
 
          Return _empty

@@ -298,9 +298,9 @@ Public Class VendorItemEntityRule
         Get
             If _empty Is Nothing Then
 
-                _empty = New VendorItemEntityRule
+                Dim emptyInstance As New VendorItemEntityRule
 
-                With _empty
+                With emptyInstance
                     ' Set through the properties, so change notifications fire where a value
                     ' differs from the field default. For example, the ids go from 0 to
                     ' Int64.MinValue and the strings from Nothing to String.Empty. These
@@ -317,6 +317,7 @@ Public Class VendorItemEntityRule
                     .Deleted = False
                     .RuleIdExtRef = Int64.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -612,9 +612,9 @@ Public Class VendorItemRulesImport
             ' Created once and shared. Every caller gets the same instance, so a value assigned
             ' through its setters is seen by all later callers.
             If _empty Is Nothing Then
-                _empty = New VendorItemRulesImport()
+                Dim emptyInstance As New VendorItemRulesImport()
 
-                With _empty
+                With emptyInstance
                     ' Assigned through the setters, which raise change notifications for the
                     ' non-default markers. Text fields use String.Empty, which matches the
                     ' dictionary constructor but not the reader constructor, where they fall back
@@ -633,6 +633,7 @@ Public Class VendorItemRulesImport
                     .EntityId = Long.MinValue
 
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

@@ -332,8 +332,8 @@ Public Class VendorItemZoneRule
     Public Shared ReadOnly Property Empty As VendorItemZoneRule
         Get
             If _empty Is Nothing Then
-                _empty = New VendorItemZoneRule
-                With _empty
+                Dim emptyInstance As New VendorItemZoneRule
+                With emptyInstance
                     ' Values go through the setters, so each one that differs raises a
                     ' notification on the shared instance. For example, the field default 0
                     ' becomes Long.MinValue here.
@@ -351,6 +351,7 @@ Public Class VendorItemZoneRule
                     .RuleIdExtRef = Long.MinValue
 
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

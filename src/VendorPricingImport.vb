@@ -870,9 +870,9 @@ Public Class VendorPricingImport
             ' One shared instance: any property set on it is seen by every caller of Empty. It
             ' is built through the setters, so each assignment raises a property change on it.
             If _empty Is Nothing Then
-                _empty = New VendorPricingImport()
+                Dim emptyInstance As New VendorPricingImport()
 
-                With _empty
+                With emptyInstance
 
                     .VendorCode = String.Empty
                     .ItemCode = String.Empty
@@ -894,6 +894,7 @@ Public Class VendorPricingImport
                     .LogDescription = String.Empty
 
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

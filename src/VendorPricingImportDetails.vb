@@ -383,8 +383,8 @@ Public Class VendorPricingImportDetails
 			' Every caller receives this same instance. Its setters remain public, so a change
 			' made through one caller is seen by every later read of Empty.
 			If _empty Is Nothing Then
-				_empty = New VendorPricingImportDetails()
-				With _empty
+				Dim emptyInstance As New VendorPricingImportDetails()
+				With emptyInstance
 					' MinValue, String.Empty and DATETIME_NULL act as the "no value" markers.
 					' They differ from the defaults of the parameterless constructor, which
 					' are zero and Nothing.
@@ -402,6 +402,7 @@ Public Class VendorPricingImportDetails
 					.ImportDate = RENVATEC.Utilities.MxConstants.DATETIME_NULL
 					.ImportFileName = String.Empty
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

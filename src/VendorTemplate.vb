@@ -222,8 +222,8 @@ Public Class VendorTemplate
     Public Shared ReadOnly Property Empty As VendorTemplate
         Get
             If _empty Is Nothing Then
-                _empty = New VendorTemplate
-                With _empty
+                Dim emptyInstance As New VendorTemplate
+                With emptyInstance
                     .VendorSettingsTemplateId = Integer.MinValue
                     .TemplateName = String.Empty
                     .AutoClearBackOrder = False
@@ -233,6 +233,7 @@ Public Class VendorTemplate
                     .OrderItemCode = String.Empty
 
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -101,11 +101,12 @@ Public Class WasteByAccountInventoryGroup
 	Public shared ReadOnly Property Empty() as WasteByAccountInventoryGroup
 		Get
 			If _empty Is Nothing 
-				_empty = New WasteByAccountInventoryGroup()
-				With _empty
+				Dim emptyInstance As New WasteByAccountInventoryGroup()
+				With emptyInstance
 					.AccountGroupDescription = String.Empty
 					.SumOfWasteAmount = [Decimal].MinValue
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

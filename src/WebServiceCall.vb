@@ -382,8 +382,8 @@ Public Class WebServiceCall
             ' changes it for all of them. The values are set through the properties, so the
             ' new instance raises change events for those assignments.
             If _empty Is Nothing Then
-                _empty = New WebServiceCall
-                With _empty
+                Dim emptyInstance As New WebServiceCall
+                With emptyInstance
                     .WebServiceCallId = Nothing
                     .WebServiceId = 0
                     .UserName = String.Empty
@@ -398,6 +398,7 @@ Public Class WebServiceCall
                     .ParameterOthers = String.Empty
                     .MethodGroup = Nothing
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -151,13 +151,14 @@ End Sub
       ' The instance is built once and then returned on every later call, so all callers share
       ' the same object.
       If _empty Is Nothing Then
-        _empty = New WeeklyActivityReportCogs
-        With _empty
+        Dim emptyInstance As New WeeklyActivityReportCogs
+        With emptyInstance
           .BusinessDay = DATETIME_NULL
           .TheoreticalCogs = Int32.MinValue
           .ActualCogs = Int32.MinValue
           .NetSales = Int32.MinValue
         End With
+        _empty = emptyInstance
       End If
       Return _empty
     End Get

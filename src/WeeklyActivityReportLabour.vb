@@ -405,8 +405,8 @@ Public Class WeeklyActivityReportLabour
             ' Built on the first call and then reused. Because the instance is shared,
             ' changing a property on Empty changes it for every later caller.
             If _empty Is Nothing Then
-                _empty = New WeeklyActivityReportLabour
-                With _empty
+                Dim emptyInstance As New WeeklyActivityReportLabour
+                With emptyInstance
                     ' Set through the properties. A new instance starts with numeric fields at
                     ' zero, so each numeric assignment here differs and raises
                     ' OnPropertyChanged.
@@ -424,6 +424,7 @@ Public Class WeeklyActivityReportLabour
                     .DeliveryTransactionCount = Integer.MinValue
                     .PizzaQuantity = Integer.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -347,8 +347,8 @@ Get
 ' record loaded with every column missing matches Empty, apart from the DaySegment
 ' Nothing case.
 If _empty Is Nothing Then
-	_empty = New WeeklyActivityReportSales
-	With _empty
+	Dim emptyInstance As New WeeklyActivityReportSales
+	With emptyInstance
 		.TradingDate = DATETIME_NULL
 		.DaySegmentTypeID = CType(0, Byte)
 		.DaySegment = String.Empty
@@ -386,6 +386,7 @@ If _empty Is Nothing Then
 		.PizzaCount = CType(-2147483648, Integer)
 		.EagleCar = CType(-2147483648, Integer)
 	End With
+	_empty = emptyInstance
 End If
 Return _empty
 End Get

@@ -859,8 +859,8 @@ Public Class WeeklySellThroughByColour
         ' Created on first access and reused afterwards. Every call returns the same instance, so
         ' a change made through its setters is seen by every later caller of Empty.
         If _empty Is Nothing Then
-          _empty = New WeeklySellThroughByColour
-          With _empty
+          Dim emptyInstance As New WeeklySellThroughByColour
+          With emptyInstance
           ' Strings use String.Empty, which matches the dictionary constructor's fallback but not
           ' the Nothing passed by the row and reader constructors.
           .BrandName = String.Empty
@@ -901,6 +901,7 @@ Public Class WeeklySellThroughByColour
           .UnitsRec1st4Weeks = Double.MinValue
 
           End With
+          _empty = emptyInstance
         End If
         Return _empty
       End Get

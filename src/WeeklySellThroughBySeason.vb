@@ -994,8 +994,8 @@ Public Class WeeklySellThroughBySeason
         ' Built through the property setters rather than the full constructor. Each assignment
         ' below differs from the new instance's defaults, so each raises PropertyChanged and
         ' clears _items.
-        _empty = New WeeklySellThroughBySeason()
-        With _empty
+        Dim emptyInstance As New WeeklySellThroughBySeason()
+        With emptyInstance
           ' Empty strings here match the dictionary constructor, but not the row and reader
           ' constructors, which leave missing strings as Nothing.
           .BrandName = String.Empty
@@ -1034,6 +1034,7 @@ Public Class WeeklySellThroughBySeason
           .UnitsSold1st4Weeks = Double.MinValue
           .UnitsRec1st4Weeks = Double.MinValue
         End With
+        _empty = emptyInstance
       End If
 
       ' The same reference is returned every time after the first call.

@@ -519,8 +519,8 @@ Public Class WorkflowTask
 			' One instance is created on first use and shared by every caller. Setting a
 			' property on it changes it for all of them.
 			If _empty Is Nothing Then
-				_empty = New WorkflowTask
-				With _empty
+				Dim emptyInstance As New WorkflowTask
+				With emptyInstance
 					' Values are assigned through the properties, so the new instance raises
 					' change events for the IDs and strings. The False flags already equal
 					' their defaults and raise nothing.
@@ -547,6 +547,7 @@ Public Class WorkflowTask
 					.ReportInDashboard = False
 					.AutoRollback = False
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

@@ -255,8 +255,8 @@ Public Class WorkflowTaskInstance
             ' Every caller shares this one instance. Setting a property on it changes what all
             ' later callers of Empty get.
             If _empty Is Nothing Then
-                _empty = New WorkflowTaskInstance()
-                With _empty
+                Dim emptyInstance As New WorkflowTaskInstance()
+                With emptyInstance
                     ' These assignments go through the setters. Strings are set to
                     ' String.Empty here, not to Nothing as in the reader constructor.
                     .WorkFlowStatusID = Long.MinValue
@@ -282,6 +282,7 @@ Public Class WorkflowTaskInstance
                     .ConfirmationQuery = String.Empty
 
                 End With
+                _empty = emptyInstance
 
             End If
 

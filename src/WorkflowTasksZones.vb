@@ -132,13 +132,14 @@ Public Class WorkflowTasksZones : Inherits MxBusinessObject
             ' A single shared instance is created on first access. Setting a property on it
             ' changes Empty for every caller.
             If _empty Is Nothing Then
-                _empty = New WorkflowTasksZones()
-                With _empty
+                Dim emptyInstance As New WorkflowTasksZones()
+                With emptyInstance
                     .TaskID = Long.MinValue
                     .ZoneID = Integer.MinValue
                     .Zone = String.Empty
                     .ZoneType = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -76,11 +76,12 @@ Public Class WorkflowTemplate : Inherits MxBusinessObject
     Public Shared ReadOnly Property Empty As WorkflowTemplate
         Get
             If _empty Is Nothing Then
-                _empty = New WorkflowTemplate()
-                With _empty
+                Dim emptyInstance As New WorkflowTemplate()
+                With emptyInstance
                     .TemplateName = String.Empty
                     .TemplateID = Long.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

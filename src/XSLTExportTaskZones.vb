@@ -184,12 +184,13 @@ Public Class XSLTExportTaskZones
     Public Shared ReadOnly Property Empty() As XSLTExportTaskZones
         Get
             If _empty Is Nothing Then
-                _empty = New XSLTExportTaskZones()
-                With _empty
+                Dim emptyInstance As New XSLTExportTaskZones()
+                With emptyInstance
                     .TaskNameId = Integer.MinValue
                     .ZoneId = Integer.MinValue
                     .ZoneTypeId = Integer.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -216,8 +216,8 @@ Public Class XSLTManager
             ' Built on first access through the setters, which raise PropertyChanged on the
             ' new instance.
             If _empty Is Nothing Then
-                _empty = New XSLTManager
-                With _empty
+                Dim emptyInstance As New XSLTManager
+                With emptyInstance
                     .XSLTManagerID = Long.MinValue
                     .Name = String.Empty
                     .Description = String.Empty
@@ -234,6 +234,7 @@ Public Class XSLTManager
                     .HighWatermark = 0
                     .LimitPerFile = 0
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

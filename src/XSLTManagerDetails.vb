@@ -140,14 +140,15 @@ Public Class XSLTManagerDetails
     Public Shared ReadOnly Property Empty() As XSLTManagerDetails
         Get
             If _empty Is Nothing Then
-                _empty = New XSLTManagerDetails
-                With _empty
+                Dim emptyInstance As New XSLTManagerDetails
+                With emptyInstance
                     .XSLTManagerDetailsID = Long.MinValue
                     .XSLTManagerID = Long.MinValue
                     .Name = String.Empty
                     .Type = String.Empty
                     .TestValue = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

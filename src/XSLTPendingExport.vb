@@ -93,11 +93,12 @@ Public Class XSLTPendingExport
     Public Shared ReadOnly Property Empty() As XSLTPendingExport
         Get
             If _empty Is Nothing Then
-                _empty = New XSLTPendingExport
-                With _empty
+                Dim emptyInstance As New XSLTPendingExport
+                With emptyInstance
                     .MXDayID = Long.MinValue
                     .CalendarDay = MxConstants.DATETIME_NULL
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -619,13 +619,13 @@ Public Class XSLTQueueExport
     Public Shared ReadOnly Property Empty() As XSLTQueueExport
         Get
             If _empty Is Nothing Then
-                _empty = New XSLTQueueExport
+                Dim emptyInstance As New XSLTQueueExport
                 ' Values go through the setters, so change notifications fire on the new
                 ' object wherever a value differs from the type default. For example,
                 ' XSLTExportTaskID goes from 0 to Int32.MinValue and StoreNumber from Nothing
                 ' to String.Empty. XSLTQueueExportID and the other Nullable values start as
                 ' Nothing and stay silent.
-                With _empty
+                With emptyInstance
                     .XSLTQueueExportID = Nothing
                     .XSLTExportTaskID = Int32.MinValue
                     .EntityID = Int64.MinValue
@@ -649,6 +649,7 @@ Public Class XSLTQueueExport
                     .EventID = Int32.MinValue
                     .EventName = String.Empty
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

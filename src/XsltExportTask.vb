@@ -1286,8 +1286,8 @@ Public Class XSLTExportTask
                 ' This is built through New() and the setters. The setters raise change
                 ' notifications on this shared instance while it is being filled, before any
                 ' caller can hold a reference to it.
-                _empty = New XSLTExportTask
-                With _empty
+                Dim emptyInstance As New XSLTExportTask
+                With emptyInstance
                     .TaskNameId = Int32.MinValue
                     .TaskName = String.Empty
                     .TaskDescription = String.Empty
@@ -1345,6 +1345,7 @@ Public Class XSLTExportTask
                     .VendorID = Int64.MinValue
                     .PerformValidationBeforeQueueMessageCreated = False
                 End With
+                _empty = emptyInstance
             End If
             ' Later calls return this same object without rebuilding it.
             Return _empty

@@ -102,14 +102,15 @@ Public Class Zone
     Public Shared ReadOnly Property Empty() As Zone
         Get
             If _empty Is Nothing Then
-                _empty = New Zone
-                With _empty
+                Dim emptyInstance As New Zone
+                With emptyInstance
                     .ZoneId = Integer.MinValue
                     .Zone = String.Empty
                     .ZoneType = String.Empty
                     .ZoneTypeId = Integer.MinValue
                     .ZoneExtRef = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -186,14 +186,15 @@ Public Class ZoneTree
             ' Shared by all callers and created on first use. Changing its properties changes
             ' it everywhere.
             If _empty Is Nothing Then
-                _empty = New ZoneTree()
+                Dim emptyInstance As New ZoneTree()
 
-                With _empty
+                With emptyInstance
                     .NodeKey = Long.MinValue
                     .NodeValue = [String].Empty
                     .NodeType = Long.MinValue
                     .ParentNodeKey = Nothing
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

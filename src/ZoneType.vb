@@ -198,8 +198,8 @@ Public Class ZoneType
     Public Shared ReadOnly Property Empty() As ZoneType
         Get
             If _empty Is Nothing Then
-                _empty = New ZoneType
-                With _empty
+                Dim emptyInstance As New ZoneType
+                With emptyInstance
                     .ZoneTypeId = Integer.MinValue
                     .ZoneType = String.Empty
                     .ZoneCategory = String.Empty
@@ -207,6 +207,7 @@ Public Class ZoneType
                     .IsAutoZone = Integer.MinValue
                     .ZoneTypeExtRef = Integer.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

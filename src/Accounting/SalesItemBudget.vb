@@ -628,8 +628,8 @@ Public Class SalesItemBudget
     Public Shared ReadOnly Property Empty() As SalesItemBudget
         Get
             If (_empty Is Nothing) Then
-                _empty = New SalesItemBudget
-                With _empty
+                Dim emptyInstance As New SalesItemBudget
+                With emptyInstance
                     .SalesItemBudgetID = Int64.MinValue
                     .EntityID = Int64.MinValue
                     .Date = MxConstants.DATETIME_NULL
@@ -654,6 +654,7 @@ Public Class SalesItemBudget
                     .DayTotalSalesItemUnitPrice = 0
                     .DayTotalExtendedPrice = 0
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

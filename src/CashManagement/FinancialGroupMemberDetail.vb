@@ -26,8 +26,8 @@ Namespace CashManagement
                     ' Values go through the setters, so OnPropertyChanged runs on the new instance
                     ' for each value that differs from the field default. CalculationOptionEnum
                     ' stays 0 and raises nothing.
-                    _empty = New FinancialGroupMemberDetail
-                    With _empty
+                    Dim emptyInstance As New FinancialGroupMemberDetail
+                    With emptyInstance
                         .FinancialGroupMemberID = Int16.MinValue
                         .FinancialGroupID = Int16.MinValue
                         ' DirectCast(Nothing, Byte) is 0.
@@ -37,6 +37,7 @@ Namespace CashManagement
                         .FinancialGroupMemberCategory = String.Empty
                         .FinancialGroupMemberCategoryID = Long.MinValue
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -552,8 +552,8 @@ Namespace CashManagement
                 ' A single shared instance is created on first access and returned to every
                 ' caller. Setting a property on it changes what every later Empty caller sees.
                 If _empty Is Nothing Then
-                    _empty = New FinancialLinkedGroups()
-                    With _empty
+                    Dim emptyInstance As New FinancialLinkedGroups()
+                    With emptyInstance
                         ' These values go through the setters, so they raise PropertyChanged on
                         ' the new instance. On a new object the ID, OperationEnum, SortOrder,
                         ' Status and ChildFinancialGroupID are already 0, so those assignments
@@ -581,6 +581,7 @@ Namespace CashManagement
                         .Amount = Decimal.MinValue
                         .Quantity = Integer.MinValue
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -157,15 +157,16 @@ Namespace CashManagement
         Public Overloads Shared ReadOnly Property Empty() As FinancialType
             Get
                 If _empty Is Nothing Then
-                    _empty = New FinancialType
+                    Dim emptyInstance As New FinancialType
                     ' Each assignment goes through a setter. On the new instance, FinancialTypeID
                     ' (0 to -32768) and Description (Nothing to empty) raise change events, but
                     ' the enum stays 0 and raises none.
-                    With _empty
+                    With emptyInstance
                         .FinancialTypeID = Short.MinValue
                         .FinancialTypeEnum = CType(0S, FinancialType.Type)
                         .Description = String.Empty
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

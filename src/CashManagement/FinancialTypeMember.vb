@@ -300,12 +300,12 @@ Namespace CashManagement
         Public Overloads Shared ReadOnly Property Empty() As FinancialTypeMember
             Get
                 If _empty Is Nothing Then
-                    _empty = New FinancialTypeMember
+                    Dim emptyInstance As New FinancialTypeMember
                     ' Assignments go through the setters, so building Empty raises change events
                     ' for FinancialTypeMemberID, FinancialGroupID, Description, SortOrder and
                     ' ZoneID. The Byte fields and Active already hold their defaults and raise
                     ' none.
-                    With _empty
+                    With emptyInstance
                         .FinancialTypeMemberID = Short.MinValue
                         .FinancialTypeID = Byte.MinValue
                         .FinancialGroupID = Short.MinValue
@@ -317,6 +317,7 @@ Namespace CashManagement
                         .FunctionEnum = Byte.MinValue
                         .ZoneID = Integer.MinValue
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

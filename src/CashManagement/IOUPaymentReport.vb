@@ -462,8 +462,8 @@ Namespace CashManagement
                 ' Every call returns the same shared instance, so a change made to it through any
                 ' setter is seen by every later caller of Empty.
                 If _empty Is Nothing Then
-                    _empty = New CashVarianceReportLine
-                    With _empty
+                    Dim emptyInstance As New CashVarianceReportLine
+                    With emptyInstance
                         ' These go through the setters rather than the fields. Strings change from
                         ' Nothing to String.Empty and raise PropertyChanged. The decimals are
                         ' already 0, so setting 0 raises no event.
@@ -483,6 +483,7 @@ Namespace CashManagement
                         .CashVarianceYearToDateLastYearVar = 0
 
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

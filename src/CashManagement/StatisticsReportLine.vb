@@ -532,8 +532,8 @@ Namespace CashManagement
                     ' fields are Nothing, each of these five assignments raises PropertyChanged
                     ' and clears the cache. The decimal assignments equal the existing zero and
                     ' raise nothing.
-                    _empty = New StatisticsReportLine()
-                    With _empty
+                    Dim emptyInstance As New StatisticsReportLine()
+                    With emptyInstance
                         .Country = String.Empty
                         .State = String.Empty
                         .Area = String.Empty
@@ -555,6 +555,7 @@ Namespace CashManagement
                         .TransactionsVoidPercYearToDate = Decimal.Zero
                         .TransactionsCancelledPercYearToDate = Decimal.Zero
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -894,8 +894,8 @@ Public Class TransactionPettyCash
                 ' Values go through the property setters, so PropertyChanged fires on this new
                 ' instance for each value that differs from the field default. GST, TotalAmount,
                 ' TotalCount, Taxable and ShiftID already hold 0 or False and raise nothing.
-                _empty = New TransactionPettyCash
-                With _empty
+                Dim emptyInstance As New TransactionPettyCash
+                With emptyInstance
                     .TransactionpettyCashId = Long.MinValue
                     .EntityId = Long.MinValue
                     .EntityTypeId = Long.MinValue
@@ -932,6 +932,7 @@ Public Class TransactionPettyCash
                     .CashierName = String.Empty
                     .PettyCashSubTypeID = Integer.MinValue
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

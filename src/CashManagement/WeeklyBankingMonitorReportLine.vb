@@ -273,8 +273,8 @@ Namespace CashManagement
         ' raise PropertyChanged because they replace Nothing. The decimal assignments raise
         ' nothing, since the fields are already zero.
         If (_empty Is Nothing) Then
-          _empty = New WeeklyBankingMonitorReportLine()
-          With _empty
+          Dim emptyInstance As New WeeklyBankingMonitorReportLine()
+          With emptyInstance
             .Country = String.Empty
             .State = String.Empty
             .Area = String.Empty
@@ -300,6 +300,7 @@ Namespace CashManagement
 			.FinalVariancePeriod5 = Decimal.Zero
 			.FinalVarianceMonthToDate = Decimal.Zero
           End With
+          _empty = emptyInstance
         End If
         Return _empty
       End Get

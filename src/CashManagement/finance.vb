@@ -136,8 +136,8 @@ Namespace CashManagement
 		Public Shared ReadOnly Property Empty() As FinancialGroupHierarchy
 			Get
 				If _empty Is Nothing Then
-					_empty = New FinancialGroupHierarchy
-					With _empty
+					Dim emptyInstance As New FinancialGroupHierarchy
+					With emptyInstance
 						' These go through the setters, so PropertyChanged is raised for each
 						' value that differs from the type default. For example, FinancialGroupID
 						' goes from 0 to -32768, while OperationEnum stays 0 and raises nothing.
@@ -152,6 +152,7 @@ Namespace CashManagement
 						.ParentFinancialGroupID = Short.MinValue
 
 					End With
+					_empty = emptyInstance
 				End If
 				Return _empty
 			End Get

@@ -735,8 +735,8 @@ Namespace DALSAVEX
                 ' Built on first use only. Later calls return the same object without resetting
                 ' it.
                 If _empty Is Nothing Then
-                    _empty = New ArtsInventoryExport
-                    With _empty
+                    Dim emptyInstance As New ArtsInventoryExport
+                    With emptyInstance
                         ' Setters are used here, so each line raises its change event. The
                         ' decimals move from 0 to Decimal.MinValue, so every one of them fires.
                         .ReportItemType = String.Empty
@@ -769,6 +769,7 @@ Namespace DALSAVEX
                         .IdealUsageQty = Decimal.MinValue
                         .IdealUsageValue = Decimal.MinValue
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -954,14 +954,14 @@ Namespace DALSAVEX
                 ' Created on first read and reused afterwards. Because the instance is shared, a
                 ' property changed through one reference is seen by every other holder of Empty.
                 If _empty Is Nothing Then
-                    _empty = New CashierAuditExport()
+                    Dim emptyInstance As New CashierAuditExport()
 
                     ' These assignments go through the setters, so notifications fire only for
                     ' values that differ from the defaults. The strings go from Nothing to
                     ' String.Empty, and BusinessDate is notified whenever DATETIME_NULL differs
                     ' from the default Date. Assigning zero to a numeric property that is already
                     ' zero raises nothing.
-                    With _empty
+                    With emptyInstance
                         ' Unlike the parameterless constructor, the strings of Empty are
                         ' String.Empty rather than Nothing.
                         .StoreNumber = String.Empty
@@ -1009,6 +1009,7 @@ Namespace DALSAVEX
                         .TrainingModeCounts = 0
                         .TrainingModeAmount = Decimal.Zero
                     End With
+                    _empty = emptyInstance
                 End If
 
                 Return _empty

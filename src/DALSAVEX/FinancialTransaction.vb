@@ -341,8 +341,8 @@ Public Class FinancialTransaction
   Public Shared ReadOnly Property Empty() As FinancialTransaction
     Get
       If _empty Is Nothing Then
-        _empty = New FinancialTransaction
-        With _empty
+        Dim emptyInstance As New FinancialTransaction
+        With emptyInstance
           .EntityId = Int64.MinValue
           .Status = String.Empty
           .BeginDateTime = MxConstants.DATETIME_NULL
@@ -359,6 +359,7 @@ Public Class FinancialTransaction
           .TransactionCount = Integer.MinValue
           .TaxExempt = Integer.MinValue
         End With
+        _empty = emptyInstance
       End If
       Return _empty
     End Get

@@ -341,8 +341,8 @@ Namespace DALSAVEX
         Public Shared ReadOnly Property Empty() As LorItem
             Get
                 If _empty Is Nothing Then
-                    _empty = New LorItem
-                    With _empty
+                    Dim emptyInstance As New LorItem
+                    With emptyInstance
                         ' Long.MinValue differs from the new instance's 0, so this setter raises a
                         ' change before any caller could have subscribed.
                         .Quantity = Long.MinValue
@@ -357,6 +357,7 @@ Namespace DALSAVEX
                         .BeginDateTime = RENVATEC.Utilities.MxConstants.DATETIME_NULL
                         .BusinessDay = RENVATEC.Utilities.MxConstants.DATETIME_NULL
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

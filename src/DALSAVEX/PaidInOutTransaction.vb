@@ -213,14 +213,15 @@ Namespace DALSAVEX
         Public Shared ReadOnly Property Empty() As PaidInOutTransaction
             Get
                 If _empty Is Nothing Then
-                    _empty = New PaidInOutTransaction
-                    With _empty
+                    Dim emptyInstance As New PaidInOutTransaction
+                    With emptyInstance
                         .Count = 0
                         .PettyCashTypeID = 0
                         .TotalAmount = 0.0
                         .GLAccountNumber = Nothing
                         .Reason = Nothing
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

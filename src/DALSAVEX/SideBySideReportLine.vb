@@ -3061,11 +3061,11 @@ Namespace DALSAVEX
         Public Shared ReadOnly Property Empty() As SideBySideReportLine
             Get
                 If _empty Is Nothing Then
-                    _empty = New SideBySideReportLine()
+                    Dim emptyInstance As New SideBySideReportLine()
                     ' The values are assigned through the property setters, so each one that
                     ' differs from the field initializer raises PropertyChanged on the new object
                     ' and resets its cache.
-                    With _empty
+                    With emptyInstance
                         ' EntityID is set to Long.MinValue, matching the reading constructors. The
                         ' parameterless constructor on its own would leave it at 0.
                         .EntityID = Long.MinValue
@@ -3173,6 +3173,7 @@ Namespace DALSAVEX
                         ' constructors' default.
                         .Date = MxConstants.DATETIME_NULL
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
 

@@ -433,8 +433,8 @@ Public Class ImportRecordArgs
     Public Shared ReadOnly Property Empty() As ImportRecordArgs
         Get
             If _empty Is Nothing Then
-                _empty = New ImportRecordArgs
-                With _empty
+                Dim emptyInstance As New ImportRecordArgs
+                With emptyInstance
                     .ValidationMode = Nothing
                     .Validator = Nothing
                     .MasterAudit = Nothing
@@ -452,6 +452,7 @@ Public Class ImportRecordArgs
                     .InsertedImportRecordDict = New Dictionary(Of Long?, List(Of IImportable))
                     .UpdatedImportRecordDict = New Dictionary(Of Long?, List(Of IImportable))
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

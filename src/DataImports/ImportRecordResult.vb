@@ -95,11 +95,12 @@ Public Class ImportRecordResult
 			' One instance is shared by every caller. Both values equal the Boolean default, so
 			' these setters raise no change events.
 			If _empty Is Nothing Then
-				_empty = New ImportRecordResult
-				With _empty
+				Dim emptyInstance As New ImportRecordResult
+				With emptyInstance
 					.StopProcessing = False
 					.ImportSuccessfull = False
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

@@ -195,8 +195,8 @@ Namespace DataValidation
         Public Shared ReadOnly Property Empty() As ChecksumValidation
             Get
                 If _empty Is Nothing Then
-                    _empty = New ChecksumValidation
-                    With _empty
+                    Dim emptyInstance As New ChecksumValidation
+                    With emptyInstance
                         .EntityID = CLng(0)
                         .BusinessDay = MxConstants.DATETIME_NULL
                         .TotalCheckSumCount = Double.MinValue
@@ -204,6 +204,7 @@ Namespace DataValidation
                         .ChecksumTranCount = Decimal.MinValue
                         .ChecksumDebitTotal = Decimal.MinValue
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

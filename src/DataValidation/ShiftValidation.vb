@@ -186,8 +186,8 @@ Namespace DataValidation
         Public Shared ReadOnly Property Empty() As ShiftValidation
             Get
                 If _empty Is Nothing Then
-                    _empty = New ShiftValidation
-                    With _empty
+                    Dim emptyInstance As New ShiftValidation
+                    With emptyInstance
                         .TransactionCount = Integer.MinValue
                         .GrossSales = Decimal.MinValue
                         .NetSales = Decimal.MinValue
@@ -195,6 +195,7 @@ Namespace DataValidation
                         .GiftCardSales = Decimal.MinValue
                         .Discount = Decimal.MinValue
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

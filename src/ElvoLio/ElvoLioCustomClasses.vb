@@ -206,8 +206,8 @@ Public Class ReportWeeklyActivityds10
                 ' caller. TradingDate is String.Empty here, whereas the parameterless constructor
                 ' leaves it Nothing. A fresh instance therefore differs from Empty on that field
                 ' under a strict string comparison.
-                _empty = New ReportWeeklyActivityds10
-                With _empty
+                Dim emptyInstance As New ReportWeeklyActivityds10
+                With emptyInstance
                     .LaborPercent = 0
                     .SalesHour = 0
                     .PizzaHour = 0
@@ -215,6 +215,7 @@ Public Class ReportWeeklyActivityds10
                     .EagleCarPercent = 0
                     .TradingDate = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get
@@ -517,8 +518,8 @@ Public Class ReportWeeklyActivityds11
             If _empty Is Nothing Then
                 ' One shared instance, created on first access. Its TradingDate is String.Empty,
                 ' unlike a new instance, where it is Nothing.
-                _empty = New ReportWeeklyActivityds11
-                With _empty
+                Dim emptyInstance As New ReportWeeklyActivityds11
+                With emptyInstance
                     .COGSTheoretical = 0
                     .COGSActual = 0
                     .COGSperNetSales = 0
@@ -528,6 +529,7 @@ Public Class ReportWeeklyActivityds11
                     .COGSVariancePercent = 0
                     .TradingDate = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -213,8 +213,8 @@ Public Class MonthlyActivityBanking
     Public Shared ReadOnly Property Empty() As MonthlyActivityBanking
         Get
             If _empty Is Nothing Then
-                _empty = New MonthlyActivityBanking()
-                With _empty
+                Dim emptyInstance As New MonthlyActivityBanking()
+                With emptyInstance
                     .FiscalWeek = String.Empty
                     .WeekEndingDate = String.Empty
                     .PettyCash = Decimal.MinValue
@@ -223,6 +223,7 @@ Public Class MonthlyActivityBanking
                     .DepositedCash = Decimal.MinValue
                     .CashOverShort = Decimal.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -169,14 +169,15 @@ Public Class MonthlyActivityCogs
             ' A shared instance created on first use. It uses Decimal.MinValue like the loader
             ' fallbacks, and a change made through it is seen by all callers.
             If _empty Is Nothing Then
-                _empty = New MonthlyActivityCogs()
-                With _empty
+                Dim emptyInstance As New MonthlyActivityCogs()
+                With emptyInstance
                     .FiscalWeek = String.Empty
                     .WeekEndingDate = String.Empty
                     .TheoreticalCogs = Decimal.MinValue
                     .ActualCogs = Decimal.MinValue
                     .NetSales = Decimal.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

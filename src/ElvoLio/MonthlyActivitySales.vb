@@ -777,8 +777,8 @@ Namespace ElvoLio
                 ' caller. Setting a property on the object it returns changes Empty for the whole
                 ' process.
                 If (_empty Is Nothing) Then
-                    _empty = New Brinofen.BusinessObjects.ElvoLio.MonthlyActivitySales
-                    With _empty
+                    Dim emptyInstance As New Brinofen.BusinessObjects.ElvoLio.MonthlyActivitySales
+                    With emptyInstance
                         ' Strings in Empty are String.Empty, while the row and reader loaders fall
                         ' back to Nothing for a missing string. A loaded record can therefore
                         ' differ from Empty in its strings even when every column was missing.
@@ -821,6 +821,7 @@ Namespace ElvoLio
                         .PizzaCount = Integer.MinValue
                         .EagleCar = Integer.MinValue
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -865,8 +865,8 @@ Namespace ElvoLio
                 ' The instance is built on first use only. Later calls return the stored one
                 ' without resetting its values.
                 If _empty Is Nothing Then
-                    _empty = New MonthlyActivitySalesGross()
-                    With _empty
+                    Dim emptyInstance As New MonthlyActivitySalesGross()
+                    With emptyInstance
                         ' These go through the setters, not the fields. Each differs from the
                         ' fresh object's Nothing or 0, so each raises OnPropertyChanged and clears
                         ' the cache on the shared instance.
@@ -903,6 +903,7 @@ Namespace ElvoLio
                         .PizzaCount = Integer.MinValue
                         .EagleCar = Integer.MinValue
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -427,8 +427,8 @@ Public Class ReportStatistic
     Public Shared ReadOnly Property [Empty]() As ReportStatistic
         Get
             If (_empty Is Nothing) Then
-                _empty = New ReportStatistic()
-                With _empty
+                Dim emptyInstance As New ReportStatistic()
+                With emptyInstance
                     ' The setters are used here, so the strings end up as String.Empty rather than
                     ' Nothing, matching the dictionary constructor.
                     .GrossSales = Decimal.Zero
@@ -450,6 +450,7 @@ Public Class ReportStatistic
                     .AvgAssign = String.Empty
                     .TimeInterval = String.Empty
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

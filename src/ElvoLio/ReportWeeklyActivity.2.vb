@@ -231,11 +231,11 @@ Public Class ReportWeeklyActivityds9
     Public Shared ReadOnly Property Empty() As ReportWeeklyActivityds9
         Get
             If _empty Is Nothing Then
-                _empty = New ReportWeeklyActivityds9()
+                Dim emptyInstance As New ReportWeeklyActivityds9()
 
                 ' Going through the setters leaves TradingDate as String.Empty instead of the
                 ' Nothing left by the parameterless constructor.
-                With _empty
+                With emptyInstance
                     .Management = Decimal.Zero
                     .Kitchen = Decimal.Zero
                     .Driver = Decimal.Zero
@@ -245,6 +245,7 @@ Public Class ReportWeeklyActivityds9
                     .AverageHourlyRate = Decimal.Zero
                     .TradingDate = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -361,8 +361,8 @@ Namespace ElvoLio
         ' later caller of Empty sees. The null check has no lock, so two threads arriving first
         ' can each build an instance.
         If _empty Is Nothing Then
-          _empty = New ReportWeeklyActivityds7()
-          With _empty
+          Dim emptyInstance As New ReportWeeklyActivityds7()
+          With emptyInstance
             .CounterCount = 0
             .PizzaCount = 0
             .TotalOnlinePickupCount = 0
@@ -380,6 +380,7 @@ Namespace ElvoLio
             .OfflineATV = Decimal.Zero
             .TradingDate = String.Empty
           End With
+          _empty = emptyInstance
         End If
         Return _empty
       End Get
@@ -598,13 +599,14 @@ Namespace ElvoLio
         ' This shared instance is returned to every caller, so changes made to it are seen by all
         ' of them.
         If _empty Is Nothing Then
-          _empty = New ReportWeeklyActivityds8()
-          With _empty
+          Dim emptyInstance As New ReportWeeklyActivityds8()
+          With emptyInstance
             .GrossATV = Decimal.Zero
             .NetATV = Decimal.Zero
             .OnlineATV = Decimal.Zero
             .OfflineATV = Decimal.Zero
           End With
+          _empty = emptyInstance
         End If
         Return _empty
       End Get

@@ -137,13 +137,14 @@ Public Class ReportWeeklyActivityLunchDinnerMix
     Public Shared ReadOnly Property Empty() As ReportWeeklyActivityLunchDinnerMix
         Get
             If _empty Is Nothing Then
-                _empty = New ReportWeeklyActivityLunchDinnerMix()
+                Dim emptyInstance As New ReportWeeklyActivityLunchDinnerMix()
 
-                With _empty
+                With emptyInstance
                     .LunchSalesMix = Decimal.Zero
                     .DinnerSalesMix = Decimal.Zero
                     .TradingDate = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

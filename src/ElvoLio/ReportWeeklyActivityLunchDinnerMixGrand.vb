@@ -112,12 +112,13 @@ Public Class ReportWeeklyActivityLunchDinnerMixGrand
     Public Shared ReadOnly Property Empty() As ReportWeeklyActivityLunchDinnerMixGrand
         Get
             If _empty Is Nothing Then
-                _empty = New ReportWeeklyActivityLunchDinnerMixGrand()
+                Dim emptyInstance As New ReportWeeklyActivityLunchDinnerMixGrand()
 
-                With _empty
+                With emptyInstance
                     .LunchSalesMix = Decimal.Zero
                     .DinnerSalesMix = Decimal.Zero
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

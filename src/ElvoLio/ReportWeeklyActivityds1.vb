@@ -284,8 +284,8 @@ Namespace ElvoLio
         Public Shared ReadOnly Property [Empty] As ReportWeeklyActivityds1
             Get
                 If _empty Is Nothing Then
-                    _empty = New ReportWeeklyActivityds1()
-                    With _empty
+                    Dim emptyInstance As New ReportWeeklyActivityds1()
+                    With emptyInstance
                         .CounterCount = 0
                         .SalesItemQuantity = 0
                         .TotalOnlinePickupCount = 0
@@ -297,6 +297,7 @@ Namespace ElvoLio
                         .LunchSalesTotal = 0
                         .TradingDate = String.Empty
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -281,8 +281,8 @@ Namespace ElvoLio
         Public Shared ReadOnly Property [Empty] As ReportWeeklyActivityds2
             Get
                 If _empty Is Nothing Then
-                    _empty = New ReportWeeklyActivityds2()
-                    With _empty
+                    Dim emptyInstance As New ReportWeeklyActivityds2()
+                    With emptyInstance
                         .CounterCount = 0
                         .SalesItemQuantity = 0
                         .TotalOnlinePickupCount = 0
@@ -294,6 +294,7 @@ Namespace ElvoLio
                         .Other = 0
                         .TradingDate = String.Empty
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -329,8 +329,8 @@ Namespace ElvoLio
                 ' Created once, and the same instance is returned on every call. Because it has
                 ' public setters, a change made to it is seen by every later caller of Empty.
                 If _empty Is Nothing Then
-                    _empty = New ReportWeeklyActivityds3()
-                    With _empty
+                    Dim emptyInstance As New ReportWeeklyActivityds3()
+                    With emptyInstance
                         ' Set through the setters, which also clear its Items cache. TradingDate
                         ' becomes String.Empty here rather than Nothing.
                         .GrossSales = 0
@@ -339,6 +339,7 @@ Namespace ElvoLio
                         .TaxableSales = 0
                         .TradingDate = String.Empty
                     End With
+                    _empty = emptyInstance
                 End If
 
                 Return _empty

@@ -299,8 +299,8 @@ Namespace ElvoLio
                 ' A single shared instance is created once and returned every time. Its setters
                 ' are public, so changing it alters what every later caller of Empty sees.
                 If _empty Is Nothing Then
-                    _empty = New ReportWeeklyActivityds4()
-                    With _empty
+                    Dim emptyInstance As New ReportWeeklyActivityds4()
+                    With emptyInstance
                         ' Assigned through the setters, which clear its Items cache. TradingDate
                         ' is String.Empty here, not Nothing.
                         .Bank = 0
@@ -308,6 +308,7 @@ Namespace ElvoLio
                         .Cash = 0
                         .TradingDate = String.Empty
                     End With
+                    _empty = emptyInstance
                 End If
 
                 Return _empty

@@ -448,10 +448,10 @@ Namespace ElvoLio
 			    ' see.
 			    If _empty Is Nothing Then
 			    	' Instantiate an object that contains default values.
-			    	_empty = new ReportWeeklyActivityds6()
+			    	Dim emptyInstance As new ReportWeeklyActivityds6()
 			    	
 			    	' Set default values for the object.
-					With _empty
+					With emptyInstance
 										
 						' These assignments go through the setters, and each one clears _items.
 						' Every numeric value equals the field default already, so only
@@ -496,6 +496,7 @@ Namespace ElvoLio
 						.TradingDate = String.Empty
 						
 					End With
+					_empty = emptyInstance
 	            End If
 	            
 	            Return _empty

@@ -280,8 +280,8 @@ Public Class AccountExportTaxMapping
 	Public Shared ReadOnly Property Empty() As AccountExportTaxMapping
 		Get
 			If _empty Is Nothing Then
-				_empty = New AccountExportTaxMapping
-				With _empty
+				Dim emptyInstance As New AccountExportTaxMapping
+				With emptyInstance
 					.ExportEntityID = Long.MinValue
 					.AccSystemID = Long.MinValue
 					.ItemMappingLevel = String.Empty
@@ -294,6 +294,7 @@ Public Class AccountExportTaxMapping
 					.TaxRate = Decimal.MinValue
 					.TaxMappingTypeID = Integer.MinValue
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

@@ -366,8 +366,8 @@ Public Class ExportQueueParameter
     Public Shared ReadOnly Property Empty() As ExportQueueParameter
         Get
             If _empty Is Nothing Then
-                _empty = New ExportQueueParameter()
-                With _empty
+                Dim emptyInstance As New ExportQueueParameter()
+                With emptyInstance
                     .VendorId = Long.MinValue
                     .EntityId = Long.MinValue
                     .BusinessDay = MxConstants.DATETIME_NULL
@@ -382,6 +382,7 @@ Public Class ExportQueueParameter
                     .LongKey = Nothing
                     .StringKey = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

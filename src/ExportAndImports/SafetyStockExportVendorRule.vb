@@ -117,11 +117,12 @@ Namespace ExportAndImports
         Public Shared ReadOnly Property Empty() As SafetyStockExportVendorRule
             Get
                 If (m_empty Is Nothing) Then
-                    m_empty = New SafetyStockExportVendorRule()
-                    With m_empty
+                    Dim emptyInstance As New SafetyStockExportVendorRule()
+                    With emptyInstance
                         .VendorId = Integer.MinValue
                         .VendorName = String.Empty
                     End With
+                    m_empty = emptyInstance
                 End If
                 Return m_empty
             End Get

@@ -109,13 +109,14 @@ Namespace ExportAndImports
             Get
                 ' Built once on first use, then every call returns this same instance.
                 If _empty Is Nothing Then
-                    _empty = New TaxZoneMappingType
-                    With _empty
+                    Dim emptyInstance As New TaxZoneMappingType
+                    With emptyInstance
                         ' Going through the setters also clears _items, which is still Nothing at
                         ' this point.
                         .MappingID = Int32.MinValue
                         .MappingName = String.Empty
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get
@@ -359,8 +360,8 @@ Namespace ExportAndImports
             Get
                 ' Built once on first use, then every call returns this same instance.
                 If _empty Is Nothing Then
-                    _empty = New TaxZone
-                    With _empty
+                    Dim emptyInstance As New TaxZone
+                    With emptyInstance
                         .TaxZoneID = String.Empty
                         .TaxZoneDesc = String.Empty
                         .ItemMappingLevel = String.Empty
@@ -368,6 +369,7 @@ Namespace ExportAndImports
                         .TaxType = Int32.MinValue
                         .Rate = Decimal.MinValue
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

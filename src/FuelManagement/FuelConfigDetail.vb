@@ -385,8 +385,8 @@ Public Class FuelConfigDetail
             ' Empty is created on first use and then shared by every caller. Setting a property on
             ' it changes it for all of them.
             If _empty Is Nothing Then
-                _empty = New FuelConfigDetail()
-                With _empty
+                Dim emptyInstance As New FuelConfigDetail()
+                With emptyInstance
 
                     ' On a new instance every assignment equals the current default: Nothing for
                     ' strings and 0 for numbers. So none of these setters raise a change
@@ -413,6 +413,7 @@ Public Class FuelConfigDetail
 
                     .[EntityTankID] = 0
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -436,8 +436,8 @@ Namespace FuelManagement
         Public Shared ReadOnly Property Empty() As FuelPumpReconDetail
             Get
                 If _empty Is Nothing Then
-                    _empty = New FuelPumpReconDetail
-                    With _empty
+                    Dim emptyInstance As New FuelPumpReconDetail
+                    With emptyInstance
                         .NodeKey = Nothing
                         .ParentNodeKey = Nothing
                         .NodeType = Nothing
@@ -454,6 +454,7 @@ Namespace FuelManagement
                         .ManualReading = Nothing
                         .VarianceToManual = Nothing
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

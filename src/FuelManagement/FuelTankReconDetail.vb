@@ -391,8 +391,8 @@ Namespace FuelManagement
         Public Shared ReadOnly Property Empty() As FuelTankReconDetail
             Get
                 If _empty Is Nothing Then
-                    _empty = New FuelTankReconDetail
-                    With _empty
+                    Dim emptyInstance As New FuelTankReconDetail
+                    With emptyInstance
                         .NodeKey = Nothing
                         .ParentNodeKey = Nothing
                         .NodeType = Nothing
@@ -407,6 +407,7 @@ Namespace FuelManagement
                         .Variance = Nothing
                         .VarianceMTD = Nothing
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -501,8 +501,8 @@ Public Class DLPSDebugItem
       ' The instance is created on first use. Its values are set through the setters, which raise
       ' notices on an object nobody has subscribed to yet.
       If _empty Is Nothing Then
-        _empty = new DLPSDebugItem
-        with _empty
+        Dim emptyInstance As new DLPSDebugItem
+        with emptyInstance
         ' The values are chosen to match the defaults in the dictionary constructor. A record read
         ' from a dictionary with none of the keys therefore matches Empty field by field, but not
         ' by reference.
@@ -530,6 +530,7 @@ Public Class DLPSDebugItem
         .PanCounts = new InventoryItemPanCountList
         .ForecastedQuantities = new ForecastedQuantityList
         End With
+        _empty = emptyInstance
       End If
       Return _empty
     End Get

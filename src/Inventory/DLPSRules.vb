@@ -211,8 +211,8 @@ public Class DLPSRules
 			' One shared instance is created on first use and returned to every caller, so changes
 			' made to it are seen by all later users of Empty.
 			If _empty Is Nothing Then
-				_empty = New DLPSRules
-				With _empty
+				Dim emptyInstance As New DLPSRules
+				With emptyInstance
 					.ProductValueRules = New InventoryItemProductValuesRuleList
 					.ProductItemMappings = New ProductItemMappingRuleList
 					.MealPeriodRules = New MealPeriodRuleList
@@ -221,6 +221,7 @@ public Class DLPSRules
 					.BatchCounts = New InventoryItemPanCountList
 					.PreAssemblyValues = New InventoryItemPanCountList
 				End With
+				_empty = emptyInstance
 			End If
 
 			Return _empty

@@ -629,8 +629,8 @@ Namespace Inventory
         Public Shared ReadOnly Property Empty() As ExportVendorItem
             Get
                 If _empty Is Nothing Then
-                    _empty = New ExportVendorItem()
-                    With _empty
+                    Dim emptyInstance As New ExportVendorItem()
+                    With emptyInstance
                         ' The assignments go through the setters, so change notifications are
                         ' raised for each value that differs from the type default.
                         .VendorItemID = Int64.MinValue
@@ -660,6 +660,7 @@ Namespace Inventory
                         .InnerUnitID = Int16.MinValue
                         .ItemDescription = String.Empty
                     End With
+                    _empty = emptyInstance
 
                 End If
                 Return _empty

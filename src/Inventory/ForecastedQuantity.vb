@@ -92,11 +92,12 @@ public Class ForecastedQuantity
 	Public Shared ReadOnly Property Empty() As ForecastedQuantity
 		Get
 			If _empty Is Nothing Then
-				_empty = New ForecastedQuantity
-				With _empty
+				Dim emptyInstance As New ForecastedQuantity
+				With emptyInstance
 					.Interval = Integer.MinValue
 					.Quantity = 0
 				End With
+				_empty = emptyInstance
 			End If
 
 			Return _empty

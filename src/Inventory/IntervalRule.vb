@@ -186,8 +186,8 @@ Namespace Inventory
         Public Shared ReadOnly Property Empty() As IntervalRule
             Get
                 If _empty Is Nothing Then
-                    _empty = New IntervalRule
-                    With _empty
+                    Dim emptyInstance As New IntervalRule
+                    With emptyInstance
                         .Id = Integer.MinValue
                         .ProductRuleId = Integer.MinValue
                         .IntervalStart = Double.MinValue
@@ -195,6 +195,7 @@ Namespace Inventory
                         .End = Double.MinValue
                         .SecondsPriorToDisplay = Int16.MinValue
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -69,8 +69,8 @@ Namespace Inventory
     Public Shared ReadOnly Property Empty() As InventoryItemProductValuesRule
         Get
             If _empty Is Nothing Then
-                _empty = New InventoryItemProductValuesRule
-                With _empty
+                Dim emptyInstance As New InventoryItemProductValuesRule
+                With emptyInstance
                     .InventoryItemProductRuleId = Integer.MinValue
                     .ItemId = Long.MinValue
                     .ConversionRate = Double.MinValue
@@ -84,6 +84,7 @@ Namespace Inventory
                     .BulkPrepItem = False
                     .GeneralComments = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -93,10 +93,11 @@ Public Class InventoryItemProductValuesRuleGroup
             If _Empty Is Nothing Then
                 ' Every caller gets this one instance and its one list, so changes to either are
                 ' shared.
-                _Empty = New InventoryItemProductValuesRuleGroup
-                With _Empty
+                Dim emptyInstance As New InventoryItemProductValuesRuleGroup
+                With emptyInstance
                     .ProductValueRules = New InventoryItemProductValuesRuleList
                 End With
+                _Empty = emptyInstance
             End If
 
             Return _Empty

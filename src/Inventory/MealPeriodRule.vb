@@ -145,13 +145,14 @@ Namespace Inventory
 				' Created on first read and then shared by every caller, so changes made through
 				' it are seen everywhere.
 				If _empty Is Nothing Then
-					_empty = New MealPeriodDetail
-					With _empty
+					Dim emptyInstance As New MealPeriodDetail
+					With emptyInstance
 						.Id = Integer.MinValue
 						.DayOfWeek = CType(0, DayOfWeek)
 						.StartTime = Double.MinValue
 						.EndTime = Double.MinValue
 					End With
+					_empty = emptyInstance
 				End If
 				Return _empty
 			End Get
@@ -329,12 +330,13 @@ Namespace Inventory
 		Public Shared ReadOnly Property Empty() As MealPeriodRule
 			Get
 				If _empty Is Nothing Then
-					_empty = New MealPeriodRule
-					With _empty
+					Dim emptyInstance As New MealPeriodRule
+					With emptyInstance
 						.Id = Integer.MinValue
 						.MealPeriodName = String.Empty
 						.MealPeriodDetails = New MealPeriodDetailList
 					End With
+					_empty = emptyInstance
 				End If
 				Return _empty
 			End Get

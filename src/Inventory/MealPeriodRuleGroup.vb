@@ -93,10 +93,11 @@ Public Class MealPeriodRuleGroup
             If _Empty Is Nothing Then
                 ' This instance is shared, and so is its list. Rules added to
                 ' Empty.MealPeriodRules appear for every caller.
-                _Empty = New MealPeriodRuleGroup
-                With _Empty
+                Dim emptyInstance As New MealPeriodRuleGroup
+                With emptyInstance
                     .MealPeriodRules = New MealPeriodRuleList
                 End With
+                _Empty = emptyInstance
             End If
 
             Return _Empty

@@ -88,10 +88,11 @@ Namespace Inventory
 				' Created on first read and then shared by every caller, so changes made through
 				' it are seen everywhere.
 				If _empty Is Nothing Then
-					_empty = New ProductBatchTextRuleGroup
-					With _empty
+					Dim emptyInstance As New ProductBatchTextRuleGroup
+					With emptyInstance
 						.BatchCounts = New InventoryItemPanCountList
 					End With
+					_empty = emptyInstance
 				End If
 				Return _empty
 			End Get

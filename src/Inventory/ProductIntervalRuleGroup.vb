@@ -89,10 +89,11 @@ Namespace Inventory
 				' Created on first read and then the same instance is returned to every caller, so
 				' changes made through it are seen by all.
 				If _empty Is Nothing Then
-					_empty = New ProductIntervalRuleGroup
-					With _empty
+					Dim emptyInstance As New ProductIntervalRuleGroup
+					With emptyInstance
 						.IntervalRules = New IntervalRuleList
 					End With
+					_empty = emptyInstance
 				End If
 				Return _empty
 			End Get

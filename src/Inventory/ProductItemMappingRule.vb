@@ -44,12 +44,13 @@ Namespace Inventory
     Public Shared ReadOnly Property Empty() As ProductItemMappingRule
         Get
             If _empty Is Nothing Then
-                _empty = New ProductItemMappingRule
-                With _empty
+                Dim emptyInstance As New ProductItemMappingRule
+                With emptyInstance
                     .RuleId = Integer.MinValue
                     .SalesItemId = Long.MinValue
                     .ProductItemId = Integer.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -103,11 +103,12 @@ Namespace Inventory
 				If _empty Is Nothing Then
 					' Created on first read and then shared by every caller, so changes made
 					' through it are seen everywhere.
-					_empty = New ProductMealPeriod
-					With _empty
+					Dim emptyInstance As New ProductMealPeriod
+					With emptyInstance
 						.ProductRuleId = Integer.MinValue
 						.MealPeriodId = Integer.MinValue
 					End With
+					_empty = emptyInstance
 				End If
 				Return _empty
 			End Get
@@ -242,10 +243,11 @@ Namespace Inventory
 		Public Shared ReadOnly Property Empty() As ProductMealPeriodRuleGroup
 			Get
 				If _empty Is Nothing Then
-					_empty = New ProductMealPeriodRuleGroup
-					With _empty
+					Dim emptyInstance As New ProductMealPeriodRuleGroup
+					With emptyInstance
 						.ProductMealPeriods = New ProductMealPeriodList
 					End With
+					_empty = emptyInstance
 				End If
 				Return _empty
 			End Get

@@ -179,11 +179,12 @@ Public Class RouteMappingRule
             ' Created once and shared by every caller. Changing a property on it changes it for
             ' all of them.
             If _empty Is Nothing Then
-                _empty = New RouteMappingRule()
-                With _empty
+                Dim emptyInstance As New RouteMappingRule()
+                With emptyInstance
                     .RouteRuleId = Int32.MinValue
                     .ProductItemId = Int32.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -135,12 +135,13 @@ Public Class RouteRule
     Public Shared ReadOnly Property Empty() As RouteRule
         Get
             If _Empty Is Nothing Then
-                _Empty = New RouteRule
-                With _Empty
+                Dim emptyInstance As New RouteRule
+                With emptyInstance
                     ' The field starts at 0, so this assignment raises a change notification.
                     .RouteRuleId = Integer.MinValue
                     .RouteName = String.Empty
                 End With
+                _Empty = emptyInstance
             End If
 
             Return _Empty

@@ -284,14 +284,15 @@ Public Class SafetyStockRule
             ' Shared instance created on first use, with every field at its unset value. Its Value
             ' and Text properties return Nothing or the zero member.
             If _empty Is Nothing Then
-                _empty = New SafetyStockRule()
-                With _empty
+                Dim emptyInstance As New SafetyStockRule()
+                With emptyInstance
                     .SafetyStockRuleId = Int32.MinValue
                     .UPTCondition = String.Empty
                     .UPTQuantity = Single.MinValue
                     .SafetyStockNumber = Double.MinValue
                     .SafetyStockUnit = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -586,8 +586,8 @@ Namespace Inventory
         ' Nothing guards this against concurrent first reads, so two threads starting at once may
         ' each build an instance.
         If _empty Is Nothing Then
-          _empty = New StockVarianceReportLine
-          With _empty
+          Dim emptyInstance As New StockVarianceReportLine
+          With emptyInstance
             ' Assigning through the properties fires change events on the new instance. For
             ' example, Country going from Nothing to String.Empty raises "Country".
             .Country = String.Empty
@@ -619,6 +619,7 @@ Namespace Inventory
             .LastYearToDate = Decimal.Zero
             .LastYearVar = Decimal.Zero
           End With
+          _empty = emptyInstance
         End If
         Return _empty
       End Get

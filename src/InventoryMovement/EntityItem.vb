@@ -160,14 +160,15 @@ Public Class EntityItem
 	Public Shared ReadOnly Property Empty() As EntityItem
 		Get
 			If _empty Is Nothing
-				_empty = New EntityItem()
-				With _empty
+				Dim emptyInstance As New EntityItem()
+				With emptyInstance
 					.ItemID = Long.MinValue
 					.EntityID = Long.MinValue
 					.InventoryUnitCost = [Decimal].MinValue
 					.ItemState = Global.Brinofen.BusinessObjects.EntityItem.EntityItemState.NotInitialized
 					.YieldCorrectionFactor = Double.MinValue
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

@@ -196,8 +196,8 @@ Public Class Item
 	Public Shared ReadOnly Property Empty() As Item
 		Get
 			If _empty Is Nothing
-				_empty = New Item()
-				With _empty
+				Dim emptyInstance As New Item()
+				With emptyInstance
 					.ItemID = Long.MinValue
 					.ItemType = String.Empty
 					.InventoryUnit = Nothing
@@ -206,6 +206,7 @@ Public Class Item
 					.BOMQty = 1.0
 					.IngredientTypeID = Integer.MinValue
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

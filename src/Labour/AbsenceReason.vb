@@ -292,8 +292,8 @@ Namespace Labour
 		Public Shared ReadOnly Property Empty() As AbsenceReason
 			Get
 				If _empty Is Nothing Then
-					_empty = New AbsenceReason()
-					With _empty
+					Dim emptyInstance As New AbsenceReason()
+					With emptyInstance
 						.AbsenceReasonID = Integer.MinValue
 						.AbsenceReason = String.Empty
 						.ExportCode = String.Empty
@@ -302,6 +302,7 @@ Namespace Labour
 						.AbsenceReasonType = Nothing
 						.LaborVersionType = Integer.MinValue
 					End With
+					_empty = emptyInstance
 				End If
 				Return _empty
 			End Get

@@ -196,8 +196,8 @@ Namespace Labour
             ' Built once on first read and then shared. Every caller gets this same instance, so
             ' setting a property on it changes it for all callers.
             If _empty Is Nothing Then
-               _empty = New AttendanceChecksum
-               With _empty
+               Dim emptyInstance As New AttendanceChecksum
+               With emptyInstance
                   .StoreName = String.Empty
                   .StoreNumber = String.Empty
                   .EntityID = Long.MinValue
@@ -206,6 +206,7 @@ Namespace Labour
                   .AttendanceHours = Double.MinValue
                   .ProcessedHours = Double.MinValue
                End With
+               _empty = emptyInstance
             End If
 
             Return _empty

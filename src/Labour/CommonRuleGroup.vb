@@ -328,8 +328,8 @@ Namespace Labour
             ' Built once and shared, so every caller gets this same object. Its values equal the
             ' field defaults, so these setters find no change and raise no events.
             If _empty Is Nothing Then
-               _empty = New CommonRuleGroup
-               With _empty
+               Dim emptyInstance As New CommonRuleGroup
+               With emptyInstance
                   .PayRoundingInterval = Nothing
                   .PayRoundingLimit = Nothing
                   .TradingDayLinking = TradingDayLinkMethod.UseThreshold
@@ -337,6 +337,7 @@ Namespace Labour
                   .MaxLeaveHoursPerDay = 8D
                   .ReportingShowScheduledShiftsInAttendanceReport = False
                End With
+               _empty = emptyInstance
             End If
 
             Return _empty

@@ -331,9 +331,9 @@ Public Class DALSAVEXPunch
     Public Shared ReadOnly Property Empty() As DALSAVEXPunch
         Get
             If _empty Is Nothing Then
-                _empty = New DALSAVEXPunch
+                Dim emptyInstance As New DALSAVEXPunch
 
-                With _empty
+                With emptyInstance
                     .EmployeeID = Long.MinValue
                     .StoreNumber = String.Empty
                     .ClockID = String.Empty
@@ -347,6 +347,7 @@ Public Class DALSAVEXPunch
                     .OnClockTime = Double.MinValue
                     .MealPeriodTime = Double.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

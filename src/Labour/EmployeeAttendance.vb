@@ -112,11 +112,12 @@ Public Class EmployeeAttendance
             ' One shared instance is returned to every caller, so setting Shifts or Breaks on it
             ' changes what all of them see.
             If _empty Is Nothing Then
-                _empty = New EmployeeAttendance()
-                With _empty
+                Dim emptyInstance As New EmployeeAttendance()
+                With emptyInstance
                     .Shifts = Nothing
                     .Breaks = Nothing
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

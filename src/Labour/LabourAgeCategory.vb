@@ -232,8 +232,8 @@ Namespace Labour
         Public Shared ReadOnly Property [Empty]() As LabourAgeCategory
             Get
                 If _empty Is Nothing Then
-                    _empty = New LabourAgeCategory()
-                    With _empty
+                    Dim emptyInstance As New LabourAgeCategory()
+                    With emptyInstance
                         .LabourAgeCategoryID = Int32.MinValue
                         .Category = String.Empty
                         .FromAge = Int32.MinValue
@@ -241,6 +241,7 @@ Namespace Labour
                         .ForegroundColour = String.Empty
                         .BackgroundColour = String.Empty
                     End With
+                    _empty = emptyInstance
                 End If
 
                 Return _empty

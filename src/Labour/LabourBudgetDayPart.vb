@@ -268,9 +268,9 @@ Public Class LabourBudgetDayPart
     Public Shared ReadOnly Property Empty() As LabourBudgetDayPart
         Get
             If _empty Is Nothing Then
-                _empty = New LabourBudgetDayPart
+                Dim emptyInstance As New LabourBudgetDayPart
 
-                With _empty
+                With emptyInstance
                     .DaySegmentID = Short.MinValue
                     .DayPartName = String.Empty
                     .Sun = 0.0
@@ -281,6 +281,7 @@ Public Class LabourBudgetDayPart
                     .Fri = 0.0
                     .Sat = 0.0
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

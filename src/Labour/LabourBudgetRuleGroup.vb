@@ -201,11 +201,12 @@ Namespace Labour
         ' Setting FixedValue to Double.MinValue differs from the field's 0.0, so the shared
         ' instance raises one change event when it is created.
         If _empty Is Nothing Then
-          _empty = New LabourBudgetRuleGroup
-          With _empty
+          Dim emptyInstance As New LabourBudgetRuleGroup
+          With emptyInstance
             .Fixed = False
             .FixedValue = Double.MinValue
           End With
+          _empty = emptyInstance
         End If
         Return _empty
       End Get

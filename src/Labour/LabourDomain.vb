@@ -204,14 +204,15 @@ Namespace Labour
         Public Shared ReadOnly Property Empty() As UserEvent
             Get
                 If _empty Is Nothing Then
-                    _empty = New UserEvent()
-                    With _empty
+                    Dim emptyInstance As New UserEvent()
+                    With emptyInstance
                         .UserEventID = 0
                         .UserID = CType(0, Long)
                         .EventDateTime = MxConstants.DATETIME_NULL
                         .EventEnum = CType(0, Short)
                         .ByUserFullName = Nothing
                     End With
+                    _empty = emptyInstance
                 End If
 
                 Return _empty
@@ -462,14 +463,15 @@ Namespace Labour
         Public Shared ReadOnly Property Empty() As LabourPayAllocationStatus
             Get
                 If _empty Is Nothing Then
-                    _empty = New LabourPayAllocationStatus()
-                    With _empty
+                    Dim emptyInstance As New LabourPayAllocationStatus()
+                    With emptyInstance
                         .LabourPayAllocationStatusId = CType(Long.MinValue, Long)
                         .EntityId = CType(Long.MinValue, Long)
                         .PayAllocationStatus = CType(Integer.MinValue, Integer)
                         .JobID = CType(Integer.MinValue, Integer)
                         .ProcessTime = MxConstants.DATETIME_NULL
                     End With
+                    _empty = emptyInstance
                 End If
 
                 Return _empty
@@ -803,11 +805,12 @@ Namespace Labour
         Public Shared ReadOnly Property Empty() As UserLogonAttempts
             Get
                 If _empty Is Nothing Then
-                    _empty = New UserLogonAttempts()
-                    With _empty
+                    Dim emptyInstance As New UserLogonAttempts()
+                    With emptyInstance
                         .FailedLogonAttempts = CType(0, Byte)
                         .LogonDisabled = CType(False, Boolean)
                     End With
+                    _empty = emptyInstance
                 End If
 
                 Return _empty

@@ -97,12 +97,13 @@ Namespace Labour
     Public Shared ReadOnly Property Empty() As LabourPayDeleteInfo
         Get
             If _empty Is Nothing Then
-                _empty = New LabourPayDeleteInfo
-                With _empty
+                Dim emptyInstance As New LabourPayDeleteInfo
+                With emptyInstance
                     .EntityID = Long.MinValue
                     .EmployeeID = Nothing
                     .PayCycles = Nothing
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

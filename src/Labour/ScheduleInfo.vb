@@ -565,8 +565,8 @@ Namespace Labour
         Public Shared ReadOnly Property Empty() As ScheduleInfo
             Get
                 If _empty Is Nothing Then
-                    _empty = New ScheduleInfo()
-                    With _empty
+                    Dim emptyInstance As New ScheduleInfo()
+                    With emptyInstance
                         .ScheduleTimeBarID = Long.MinValue
                         .SchedulePositionID = Long.MinValue
                         .EmployeeID = Long.MinValue
@@ -592,6 +592,7 @@ Namespace Labour
                         .LateClockOut = Integer.MinValue
                         .LabourAgeCategoryId = Integer.MinValue
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -284,8 +284,8 @@ Namespace Labour
             ' Built once on first read and shared, so every caller gets this same object. Values
             ' are applied through the setters.
             If _empty Is Nothing Then
-               _empty = New SchedulingSettingsRuleGroup
-               With _empty
+               Dim emptyInstance As New SchedulingSettingsRuleGroup
+               With emptyInstance
 
                   .ScheduleTimeframe = ScheduleTimeframeOption.UsePayCycle
                   .ScheduleDeadlineDays = 0
@@ -295,6 +295,7 @@ Namespace Labour
                   .MinShiftSizeMinutes = 0
                   .MaxGapSizeMinutes = Short.MinValue
                End With
+               _empty = emptyInstance
             End If
 
             Return _empty

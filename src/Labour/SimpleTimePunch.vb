@@ -363,9 +363,9 @@ Public Class SimpleTimePunch
         Get
             If (_empty Is Nothing) Then
 
-                _empty = New SimpleTimePunch
+                Dim emptyInstance As New SimpleTimePunch
 
-                With _empty
+                With emptyInstance
 
                     ' Long.MinValue, Integer.MinValue and DATETIME_NULL stand for "not set". They
                     ' match the defaults used by the dictionary constructor.
@@ -380,6 +380,7 @@ Public Class SimpleTimePunch
                     .labourDay = MxConstants.DATETIME_NULL
 
                 End With
+                _empty = emptyInstance
 
             End If
 

@@ -237,8 +237,8 @@ Public Class TimeAndAttendanceException
 	Public Shared ReadOnly Property Empty() As TimeAndAttendanceException
 		Get
 			If _empty Is Nothing Then
-				_empty = New TimeAndAttendanceException()
-				With _empty
+				Dim emptyInstance As New TimeAndAttendanceException()
+				With emptyInstance
 					.Entity = String.Empty
 					.EntityID = Long.MinValue
 					.EmployeeName = String.Empty
@@ -248,6 +248,7 @@ Public Class TimeAndAttendanceException
 					.Reason = String.Empty
 					.Details = String.Empty
 				End With
+				_empty = emptyInstance
 			End If
 
 			Return _empty

@@ -149,11 +149,12 @@ Namespace Labour
       Get
         ' This is one shared instance, so a change made through any caller is seen by all of them.
         If _empty Is Nothing Then
-          _empty = New TimeAndAttendanceRuleGroup
-          With _empty
+          Dim emptyInstance As New TimeAndAttendanceRuleGroup
+          With emptyInstance
             .UseVicinity = False
             .VicinityMinutes = 90
           End With
+          _empty = emptyInstance
         End If
         Return _empty
       End Get

@@ -260,9 +260,9 @@ Public Class TimePunchOverrideResult
         Get
             If (_empty Is Nothing) Then
 
-                _empty = New TimePunchOverrideResult
+                Dim emptyInstance As New TimePunchOverrideResult
 
-                With _empty
+                With emptyInstance
 
                     .Type = SimpleTimePunchType.StartShift
                     .ErrorType = TimePunchOverrideErrorType.None
@@ -274,6 +274,7 @@ Public Class TimePunchOverrideResult
 
 
                 End With
+                _empty = emptyInstance
 
             End If
 

@@ -109,12 +109,13 @@ Public Class TimePunchValidationResult
     Public Shared ReadOnly Property Empty() As TimePunchValidationResult
         Get
             If _empty Is Nothing Then
-                _empty = New TimePunchValidationResult()
-                With _empty
+                Dim emptyInstance As New TimePunchValidationResult()
+                With emptyInstance
                     .ErrorType = TimePunchValidationErrorType.None
                     .ErrorMessage = String.Empty
                     .ManagerCanOverride = False
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

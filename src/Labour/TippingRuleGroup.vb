@@ -338,8 +338,8 @@ Namespace Labour
         ' Every caller gets this one shared instance, so a change made through one caller is seen
         ' by all of them.
         If _empty Is Nothing Then
-          _empty = New TippingRuleGroup
-          With _empty
+          Dim emptyInstance As New TippingRuleGroup
+          With emptyInstance
             ' On a fresh instance these Nothing assignments match the current values, so they
             ' raise no events.
             .MinimumHourlyWageForTippedEmployees = Nothing
@@ -349,6 +349,7 @@ Namespace Labour
             .MaximumTipCreditAllowed = Nothing
             .TipCreditUnit = Labour.TipCreditUnit.Amount
           End With
+          _empty = emptyInstance
         End If
         Return _empty
       End Get

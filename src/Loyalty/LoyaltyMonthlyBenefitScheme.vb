@@ -308,9 +308,9 @@ Public Class LoyaltyMonthlyBenefitScheme
     Public Shared ReadOnly Property [Empty]() As LoyaltyMonthlyBenefitScheme
         Get
             If _empty Is Nothing Then
-                _empty = New LoyaltyMonthlyBenefitScheme()
+                Dim emptyInstance As New LoyaltyMonthlyBenefitScheme()
 
-                With _empty
+                With emptyInstance
                     .SchemeLevel = String.Empty
                     .RewardTop = String.Empty
                     .Reward = String.Empty
@@ -320,6 +320,7 @@ Public Class LoyaltyMonthlyBenefitScheme
                     .RewardsExpired = Long.MinValue
                     .RewardsRedeemed = Long.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

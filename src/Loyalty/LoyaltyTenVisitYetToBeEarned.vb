@@ -148,12 +148,13 @@ Public Class LoyaltyTenVisitYetToBeEarned
     Public Shared ReadOnly Property Empty() As LoyaltyTenVisitYetToBeEarned
         Get
             If _empty Is Nothing Then
-                _empty = New LoyaltyTenVisitYetToBeEarned
-                With _empty
+                Dim emptyInstance As New LoyaltyTenVisitYetToBeEarned
+                With emptyInstance
                     .PendingCounter = Int64.MinValue
                     .PendingCounterCount = Int64.MinValue
                     .iPeriodEnd_dt = MxConstants.DATETIME_NULL
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -210,8 +210,8 @@ Namespace Mobile
                 ' Created lazily and shared by every caller. Changing a property on it changes it
                 ' for all later users of Empty.
                 If _empty Is Nothing Then
-                    _empty = New MobileAdjustmentHeader()
-                    With _empty
+                    Dim emptyInstance As New MobileAdjustmentHeader()
+                    With emptyInstance
                         ' A new instance has UserId 0, so this notifies. FromAPI is already False
                         ' and does not notify. AdjustmentType notifies only if Adjustment is not
                         ' the enum's zero value.
@@ -223,6 +223,7 @@ Namespace Mobile
                         .FromAPI = False
                         .AdjustmentType = Enums.InventoryAdjustmentStockAdjustType.Adjustment
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

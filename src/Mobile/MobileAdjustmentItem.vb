@@ -177,8 +177,8 @@ Namespace Mobile
                 ' Created lazily and shared by every caller. Changing a property on it changes it
                 ' for all later users of Empty.
                 If _empty Is Nothing Then
-                    _empty = New MobileAdjustmentItem()
-                    With _empty
+                    Dim emptyInstance As New MobileAdjustmentItem()
+                    With emptyInstance
                         ' A new instance has Id 0, so this raises PropertyChanged. IsRaw is
                         ' already False, so that line raises nothing.
                         .Id = Int64.MinValue
@@ -187,6 +187,7 @@ Namespace Mobile
                         .TotalUnits = Double.MinValue
                         .Reason = String.Empty
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -99,13 +99,14 @@ Namespace Mobile
         Public Shared ReadOnly Property Empty() As MobileAlertClient
             Get
                 If _empty Is Nothing Then
-                    _empty = New MobileAlertClient()
-                    With _empty
+                    Dim emptyInstance As New MobileAlertClient()
+                    With emptyInstance
                         ' These fields are already Nothing on a new instance, so these lines only
                         ' clear Items.
                         .UserDetails = Nothing
                         .AlertDetails = Nothing
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -117,14 +117,15 @@ Namespace Mobile
         Public Shared ReadOnly Property Empty() As MobileCheckedList
             Get
                 If _empty Is Nothing Then
-                    _empty = New MobileCheckedList()
-                    With _empty
+                    Dim emptyInstance As New MobileCheckedList()
+                    With emptyInstance
                         ' These fields are already Nothing on a new instance, so these lines only
                         ' clear the Items cache.
                         .List = Nothing
                         .Detail = Nothing
                         .CorrectiveActions = Nothing
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -130,12 +130,13 @@ Namespace Mobile
         Public Shared ReadOnly Property Empty() As MobileCheckedListActionItem
             Get
                 If _empty Is Nothing Then
-                    _empty = New MobileCheckedListActionItem()
-                    With _empty
+                    Dim emptyInstance As New MobileCheckedListActionItem()
+                    With emptyInstance
                         .CheckedListID = Int32.MinValue
                         .ActionItemID = Int32.MinValue
                         .ActionDate = MxConstants.DATETIME_NULL
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -116,14 +116,15 @@ Namespace Mobile
         Public Shared ReadOnly Property Empty() As MobileCheckedListClient
             Get
                 If _empty Is Nothing Then
-                    _empty = New MobileCheckedListClient()
-                    With _empty
+                    Dim emptyInstance As New MobileCheckedListClient()
+                    With emptyInstance
                         ' These fields are already Nothing on a new instance, so these lines only
                         ' clear Items.
                         .Instance = Nothing
                         .InstanceDetail = Nothing
                         .CorrectiveActions = Nothing
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

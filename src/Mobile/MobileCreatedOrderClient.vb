@@ -270,8 +270,8 @@ Namespace Mobile
                 ' wherever Empty is used. Details = Nothing raises no event because the field
                 ' already starts as Nothing.
                 If (_empty Is Nothing) Then
-                    _empty = New MobileCreatedOrderClient()
-                    With _empty
+                    Dim emptyInstance As New MobileCreatedOrderClient()
+                    With emptyInstance
                         .MobileCreatedOrderID = Int32.MinValue
                         .Details = Nothing
                         .VendorID = Int64.MinValue
@@ -280,6 +280,7 @@ Namespace Mobile
                         .OrderTime = MxConstants.DATETIME_NULL
                         .EntityID = Int64.MinValue
                     End With
+                    _empty = emptyInstance
                 End If
 
                 Return _empty

@@ -244,8 +244,8 @@ Namespace Mobile
                 ' On a fresh instance the fields already hold 0, 0L, zero and Nothing. So only
                 ' MobileCreatedOrderID (0 to Int32.MinValue) raises a change event.
                 If (_empty Is Nothing) Then
-                    _empty = New MobileCreatedOrderDetailClient()
-                    With _empty
+                    Dim emptyInstance As New MobileCreatedOrderDetailClient()
+                    With emptyInstance
                         .MobileCreatedOrderDetailsID = 0
                         .MobileCreatedOrderID = Int32.MinValue
                         .ItemID = 0L
@@ -253,6 +253,7 @@ Namespace Mobile
                         .ItemCode = Nothing
                         .Description = Nothing
                     End With
+                    _empty = emptyInstance
                 End If
 
                 Return _empty

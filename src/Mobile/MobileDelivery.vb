@@ -78,8 +78,8 @@ Public Class MobileDelivery
     Public Shared ReadOnly Property Empty() As MobileDelivery
         Get
             If _empty Is Nothing Then
-                _empty = New MobileDelivery
-                With _empty
+                Dim emptyInstance As New MobileDelivery
+                With emptyInstance
                     .Id = Long.MinValue
                     .InvoiceNumber = String.Empty
                     .ApplyTime = RENVATEC.Utilities.MxConstants.DATETIME_NULL
@@ -88,6 +88,7 @@ Public Class MobileDelivery
                     .IsAdjustment = False
                     .Details = Nothing
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

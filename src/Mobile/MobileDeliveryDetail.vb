@@ -122,13 +122,14 @@ Public Class MobileDeliveryDetail
     Public Shared ReadOnly Property Empty() As MobileDeliveryDetail
         Get
             If _empty Is Nothing Then
-                _empty = New MobileDeliveryDetail()
-                With _empty
+                Dim emptyInstance As New MobileDeliveryDetail()
+                With emptyInstance
                     .Id = Long.MinValue
                     .Price = Decimal.MinValue
                     .ReceivedQuantity = Decimal.MinValue
                     .ReturnedQuantity = Decimal.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

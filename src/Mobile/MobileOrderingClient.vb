@@ -83,11 +83,12 @@ Namespace Mobile
                 If _empty Is Nothing Then
                     ' Setting Nothing on a fresh instance raises no change, so Empty matches a
                     ' default-constructed instance. It is shared by every caller.
-                    _empty = New MobileOrderingClient
-                    With _empty
+                    Dim emptyInstance As New MobileOrderingClient
+                    With emptyInstance
                      .Order = Nothing
                      .OrderDetail = Nothing
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

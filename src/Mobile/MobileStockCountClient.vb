@@ -113,11 +113,12 @@ Namespace Mobile
 				' One shared instance serves every caller. Changing its properties changes what
 				' Empty returns everywhere.
 				If (_empty Is Nothing) Then
-					_empty = New MobileStockCountClient()
-					With _empty
+					Dim emptyInstance As New MobileStockCountClient()
+					With emptyInstance
 						.Location = Nothing
 						.LocationDetail = Nothing
 					End With
+					_empty = emptyInstance
 				End If
 
 				Return _empty

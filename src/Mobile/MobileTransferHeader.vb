@@ -295,8 +295,8 @@ Public Class MobileTransferHeader
     Public Shared ReadOnly Property Empty() As MobileTransferHeader
         Get
             If _empty Is Nothing Then
-                _empty = New MobileTransferHeader()
-                With _empty
+                Dim emptyInstance As New MobileTransferHeader()
+                With emptyInstance
                     .Id = Long.MinValue
                     .FromEntityId = Long.MinValue
                     .ToEntityId = Long.MinValue
@@ -310,6 +310,7 @@ Public Class MobileTransferHeader
                     .TransferStatus = String.Empty
                     .CreateDate = MxConstants.DATETIME_NULL
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

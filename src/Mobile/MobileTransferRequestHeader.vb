@@ -142,14 +142,15 @@ Public Class MobileTransferRequestHeader
     Public Shared ReadOnly Property Empty() As MobileTransferRequestHeader
         Get
             If _empty Is Nothing Then
-                _empty = New MobileTransferRequestHeader()
-                With _empty
+                Dim emptyInstance As New MobileTransferRequestHeader()
+                With emptyInstance
                     .Id = Long.MinValue
                     .FromEntityId = Long.MinValue
                     .ToEntityId = Long.MinValue
                     .ApplyDate = MxConstants.DATETIME_NULL
                     .TransferDirection = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -390,8 +390,8 @@ Namespace Mobile
         Public Shared ReadOnly Property Empty() As MobileUser
             Get
                 If _empty Is Nothing Then
-                    _empty = New MobileUser
-                    With _empty
+                    Dim emptyInstance As New MobileUser
+                    With emptyInstance
                      .UserID = Long.MinValue
                      .UserName = String.empty
                      .UserPassword = String.empty
@@ -409,6 +409,7 @@ Namespace Mobile
                      .HasHandHeldAccess = False
                      .HasManagerAccess = False
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -72,14 +72,15 @@ Public Class MobileVendorItemRuleHeader
     Public Shared ReadOnly Property Empty() As MobileVendorItemRuleHeader
         Get
             If _empty Is Nothing Then
-                _empty = New MobileVendorItemRuleHeader
-                With _empty
+                Dim emptyInstance As New MobileVendorItemRuleHeader
+                With emptyInstance
                     .Id = Long.MinValue
                     .VendorCodes = Nothing
                     .CurrentlyInZoneIds = Nothing
                     .RemovedFromZoneIds = Nothing
                     .ApplyDate = RENVATEC.Utilities.MxConstants.DATETIME_NULL
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

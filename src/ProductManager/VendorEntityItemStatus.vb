@@ -401,8 +401,8 @@ Namespace ProductManager
                 ' Created on first access and then shared by every caller. Setting a property on
                 ' the returned object changes it for all later users of Empty.
                 If _empty Is Nothing Then
-                    _empty = New VendorEntityItemStatus()
-                    With _empty
+                    Dim emptyInstance As New VendorEntityItemStatus()
+                    With emptyInstance
                         ' These go through the setters, so each assignment that differs from the
                         ' field's default raises a property-change event on the shared instance
                         ' while it is being built.
@@ -423,6 +423,7 @@ Namespace ProductManager
                         .DiscontinueDateOverrideEnabled = Nothing
                         .DiscontinueDateOverridden = Int16.MinValue
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -151,13 +151,14 @@ Namespace Projections
         Public Shared ReadOnly Property Empty() As ComboSalesItemRelationship
             Get
                 If _empty Is Nothing Then
-                    _empty = New ComboSalesItemRelationship()
-                    With _empty
+                    Dim emptyInstance As New ComboSalesItemRelationship()
+                    With emptyInstance
                         .ComboID = Long.MinValue
                         .SalesItemID = Long.MinValue
                         .SalesUnitQty = Double.MinValue
                         .SalesUnit = String.Empty
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -741,8 +741,8 @@ Namespace Projections
                 ' Sets every property explicitly, so Empty holds empty strings where a plain new
                 ' instance would hold Nothing.
                 If _empty Is Nothing Then
-                    _empty = New ForecastAdjustmentImport
-                    With _empty
+                    Dim emptyInstance As New ForecastAdjustmentImport
+                    With emptyInstance
                         .AdjustmentName = String.Empty
                         .AdjustmentType = String.Empty
                         .Zone = String.Empty
@@ -768,6 +768,7 @@ Namespace Projections
                         .ActualMirrorEndDate = Nothing
                         .ActualAdjustmentPercentage = Nothing
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

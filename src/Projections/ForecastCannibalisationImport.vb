@@ -406,8 +406,8 @@ Namespace Projections
             Get
                 If _empty Is Nothing Then
 
-                    _empty = New ForecastCannibalisationImport
-                    With _empty
+                    Dim emptyInstance As New ForecastCannibalisationImport
+                    With emptyInstance
                         .PromotionName = String.Empty
                         .CannibalisedSalesItem = String.Empty
                         .AdjustmentPercentage = String.Empty
@@ -419,6 +419,7 @@ Namespace Projections
                         .ActualMirrorStartDate = Nothing
                         .ActualAdjustmentPercentage = Nothing
                     End With
+                    _empty = emptyInstance
 
                 End If
                 Return _empty

@@ -383,8 +383,8 @@ Namespace Projections
         Public Shared Shadows ReadOnly Property Empty() As ForecastExport
             Get
                 If _empty Is Nothing Then
-                    _empty = New ForecastExport
-                    With _empty
+                    Dim emptyInstance As New ForecastExport
+                    With emptyInstance
                         .StoreName = String.Empty
                         .StoreNumber = String.Empty
                         .CalendarDate = MxConstants.DATETIME_NULL
@@ -401,6 +401,7 @@ Namespace Projections
                         .AdjustedForecastAmount = Decimal.MinValue
                         .AdjustedForecastTransaction = Double.MinValue
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -579,8 +579,8 @@ Public Class ForecastingAdjustmentScale
         Get
             ' Created on first access and never rebuilt afterwards.
             If _empty Is Nothing Then
-                _empty = New ForecastingAdjustmentScale()
-                With _empty
+                Dim emptyInstance As New ForecastingAdjustmentScale()
+                With emptyInstance
                     .ForecastingAdjustmentScaleID = Long.MinValue
                     .ForecastingAdjustmentSalesItemScaleID = Long.MinValue
                     .ForecastingAdjustmentItemScaleID = Long.MinValue
@@ -605,6 +605,7 @@ Public Class ForecastingAdjustmentScale
                     .EndTradingDate = MxConstants.DATETIME_NULL
                     .EntityName = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

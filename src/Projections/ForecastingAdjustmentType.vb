@@ -332,8 +332,8 @@ Namespace Projections
         Public Shared ReadOnly Property Empty() As ForecastingAdjustmentType
             Get
                 If _empty Is Nothing Then
-                    _empty = New ForecastingAdjustmentType
-                    With _empty
+                    Dim emptyInstance As New ForecastingAdjustmentType
+                    With emptyInstance
                         ' MinValue marks an unset number and DATETIME_NULL an unset date. These
                         ' are the same defaults the dictionary constructor uses for missing keys.
                         .ForecastAdjustmentTypeID = System.Int32.MinValue
@@ -350,6 +350,7 @@ Namespace Projections
                         .OriginalForecastQuantity = Double.MinValue
                         .ApplyToDate = MxConstants.DATETIME_NULL
                     End With
+                    _empty = emptyInstance
                 End If
 
                 Return _empty

@@ -189,9 +189,9 @@ Public Class ForecastingAdjustmentTypePeriod
 			' dictionary constructors give for missing data. Changing its properties changes it
 			' for every caller.
 			If _empty Is Nothing Then
-				_empty = New ForecastingAdjustmentTypePeriod()
+				Dim emptyInstance As New ForecastingAdjustmentTypePeriod()
 
-				With _empty
+				With emptyInstance
 					.ForecastingAdjustmentTypePeriodID = Long.MinValue
 
 					.ForecastAdjustmentTypeID = Integer.MinValue
@@ -203,6 +203,7 @@ Public Class ForecastingAdjustmentTypePeriod
 					.Scale = Double.MinValue
 
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 

@@ -486,10 +486,10 @@ Namespace Projections
     Public Shared ReadOnly Property Empty() As ForecastingCache
         Get
             If _empty Is Nothing Then
-                _empty = New ForecastingCache()
+                Dim emptyInstance As New ForecastingCache()
                 ' Set through the setters. Values equal to the field defaults, such as the zero
                 ' amounts and the -1 fields, raise no event.
-                With _empty
+                With emptyInstance
                     .EntityID = Int64.MinValue
                     .SalesItemID = Int64.MinValue
                     .ItemID = Int64.MinValue
@@ -507,6 +507,7 @@ Namespace Projections
                     .MirrorSalesItemID = -1
                     .MirrorDate = MxConstants.DATETIME_NULL
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -421,8 +421,8 @@ Namespace Projections
             Get
                 If _empty Is Nothing Then
 
-                    _empty = New ForecastingIntroduceItemImpact
-                    With _empty
+                    Dim emptyInstance As New ForecastingIntroduceItemImpact
+                    With emptyInstance
 
                         ' Long.MinValue, Double.MinValue and DATETIME_NULL are the same fallbacks
                         ' the loading constructors use for absent values. With SalesItemID at
@@ -444,6 +444,7 @@ Namespace Projections
                         .UpdateLinkedStores = False
 
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

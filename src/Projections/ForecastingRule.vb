@@ -317,9 +317,9 @@ Namespace Projections
             Get
 
                 If _empty Is Nothing Then
-                    _empty = New ForecastingRule()
+                    Dim emptyInstance As New ForecastingRule()
 
-                    With _empty
+                    With emptyInstance
                         ' These go through the setters, so change events fire for each value that
                         ' differs from the type default. For example, ID 0 to Int16.MinValue
                         ' fires, while RemoveHighLow = False does not.
@@ -334,6 +334,7 @@ Namespace Projections
                         .LastYearWeighting = Double.MinValue
 
                     End With
+                    _empty = emptyInstance
 
                 End If
 
@@ -588,9 +589,9 @@ Namespace Projections
             Get
 
                 If _empty Is Nothing Then
-                    _empty = New ForecastParams()
+                    Dim emptyInstance As New ForecastParams()
 
-                    With _empty
+                    With emptyInstance
                         ' A new list is never the same reference as the initial one. This raises
                         ' SalesItemIds and ItemIds changes even though the contents match.
                         .SalesItemIds = New List(Of Long)(New Long() {-1})
@@ -603,6 +604,7 @@ Namespace Projections
 
 
                     End With
+                    _empty = emptyInstance
 
                 End If
 

@@ -424,8 +424,8 @@ Namespace Projections
                 ' Lazily built on first use. The With block sets values through the setters, so
                 ' the instance raises its change events once during this build.
                 If _empty Is Nothing Then
-                    _empty = New ForecastingRuleEntity
-                    With _empty
+                    Dim emptyInstance As New ForecastingRuleEntity
+                    With emptyInstance
                         .ForecastingRuleEntityID = Int32.MinValue
                         .Name = String.Empty
                         .EntityID = Int64.MinValue
@@ -440,6 +440,7 @@ Namespace Projections
                         .Weeks = Int32.MinValue
                         .LastYearWeighting = Double.MinValue
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -340,9 +340,9 @@ Public Class ItemSalesItemRelationship
 			' One shared instance built through the setters, with String.Empty strings and
 			' MinValue numbers. Changing its properties changes it for every caller.
 			If _empty Is Nothing Then
-				_empty = New ItemSalesItemRelationship()
+				Dim emptyInstance As New ItemSalesItemRelationship()
 
-				With _empty
+				With emptyInstance
 					.SalesItemType = String.Empty
 
 					.SalesItemID = Long.MinValue
@@ -360,6 +360,7 @@ Public Class ItemSalesItemRelationship
 					.InventoryUnit = String.Empty
 
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 

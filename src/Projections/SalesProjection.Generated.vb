@@ -983,8 +983,8 @@ Namespace Projections
                 ' same mutable object, so changing its properties changes Empty for all later
                 ' callers.
                 If (_empty Is Nothing) Then
-                    _empty = New SalesProjection
-                    With _empty
+                    Dim emptyInstance As New SalesProjection
+                    With emptyInstance
                         .CoverType = CType(0, ProjectionCoverType)
                         .ContentType = CType(0, ProjectionContentType)
                         ' Empty marks missing fields with sentinels: Long.MinValue for EntityID,
@@ -1021,6 +1021,7 @@ Namespace Projections
                         .IntervalNumber = 0
                         .TimeFormat = "HH:mm"
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -187,14 +187,15 @@ Namespace Projections
         Public Shared ReadOnly Property Empty() As TransposedForecastExport
             Get
                 If _empty Is Nothing Then
-                    _empty = New TransposedForecastExport()
-                    With _empty
+                    Dim emptyInstance As New TransposedForecastExport()
+                    With emptyInstance
                         .StoreName = String.Empty
                         .StoreNumber = String.Empty
                         .CalendarDate = MxConstants.DATETIME_NULL
                         .TradingDate = MxConstants.DATETIME_NULL
                         .AdjustedForecastTransactions = String.Empty
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

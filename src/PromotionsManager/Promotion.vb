@@ -319,8 +319,8 @@ Namespace PromotionsManager
                 ' properties changes Empty for all. Use the copy constructor for an editable
                 ' object.
                 If _empty Is Nothing Then
-                    _empty = New Promotion()
-                    With _empty
+                    Dim emptyInstance As New Promotion()
+                    With emptyInstance
                         .PromotionID = Int64.MinValue
                         .PromotionGroup = String.Empty
                         .PromotionTitle = String.Empty
@@ -334,6 +334,7 @@ Namespace PromotionsManager
                         .RecommentDuration = String.Empty
                         .ImageURL = String.Empty
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

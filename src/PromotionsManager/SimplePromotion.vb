@@ -92,8 +92,8 @@ Namespace PromotionsManager
 				' After the first call, the same shared instance is returned every time. A change
 				' made to it through the setters is seen by every later caller of Empty.
 				If _empty Is Nothing Then
-					_empty = New SimplePromotion()
-					With _empty
+					Dim emptyInstance As New SimplePromotion()
+					With emptyInstance
             ' MinValue marks "no value" here and in the reader and dictionary constructors.
             ' DisplayName tests for it.
             .PromotionID = Long.MinValue
@@ -101,6 +101,7 @@ Namespace PromotionsManager
             .PromotionTitle = String.Empty
             .PromotionNumber = Integer.MinValue
 					End With
+					_empty = emptyInstance
 				End If 
 				Return _empty
 			End Get

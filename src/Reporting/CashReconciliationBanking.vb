@@ -360,8 +360,8 @@ Public Class CashReconciliationBanking
             ' One shared instance, made on first use and never rebuilt. Any property changed on it
             ' is seen by every later caller of Empty.
             If _Empty Is Nothing Then
-                _Empty = New CashReconciliationBanking
-                With _Empty
+                Dim emptyInstance As New CashReconciliationBanking
+                With emptyInstance
                     .Entity = Nothing
                     .SumActualAmount = Decimal.Zero
                     ' Set through the property, so this is the one field where Empty differs from
@@ -379,6 +379,7 @@ Public Class CashReconciliationBanking
                     .WitnessUserName = Nothing
                     .WitnessName = Nothing
                 End With
+                _Empty = emptyInstance
             End If
             Return _Empty
         End Get

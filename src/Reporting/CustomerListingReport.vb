@@ -408,8 +408,8 @@ Namespace Reporting
 				' The setters run on a fresh instance with no listeners attached. Going from
 				' Nothing to String.Empty counts as a change, so each setter clears _items.
 				If _empty Is Nothing Then
-					_empty = New CustomerListingReport()
-					With _empty
+					Dim emptyInstance As New CustomerListingReport()
+					With emptyInstance
 						.CustomerName = String.Empty
 						.CustomerPhone = String.Empty
 						.CustomerEmail = String.Empty
@@ -428,6 +428,7 @@ Namespace Reporting
 						.CustomerStatus = Integer.MinValue
 						.LastTransactionDate = MxConstants.DATETIME_NULL
 					End With
+					_empty = emptyInstance
 				End If
 				Return _empty
 			End Get

@@ -328,8 +328,8 @@ Public Class CustomerSalesReport
     Public Shared ReadOnly Property Empty() As CustomerSalesReport
         Get
             If _empty Is Nothing Then
-                _empty = New CustomerSalesReport
-                With _empty
+                Dim emptyInstance As New CustomerSalesReport
+                With emptyInstance
                     .CustomerName = String.Empty
                     .PaymentDate = MxConstants.DATETIME_NULL
                     .Amount = Decimal.MinValue
@@ -343,6 +343,7 @@ Public Class CustomerSalesReport
                     .Uncollectable = Decimal.MinValue
                     .BalanceDue = Decimal.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -335,8 +335,8 @@ Namespace Reporting
 		Public Shared ReadOnly Property Empty() as DailyFinancial
 			Get
 				if _empty Is Nothing Then
-					_empty = new DailyFinancial()
-					With _empty
+					Dim emptyInstance As new DailyFinancial()
+					With emptyInstance
 						.Quantity = Decimal.Zero
 						.Amount = 0
 						.Description = String.Empty
@@ -349,6 +349,7 @@ Namespace Reporting
 						.Surcharge = Decimal.Zero
 						.Ord = Decimal.Zero
 					End With
+					_empty = emptyInstance
 				End If
 				Return _empty
 			End Get

@@ -263,8 +263,8 @@ Public Class DailyReconciliationRS_Banking
 			' The numeric assignments of Nothing store 0, which equals the initial 0. Only the
 			' string setters raise change events here.
 			If _empty Is Nothing Then
-				_empty = New DailyReconciliationRS_Banking
-				With _empty
+				Dim emptyInstance As New DailyReconciliationRS_Banking
+				With emptyInstance
 					.BEDEnvelopeNumber = String.Empty
 					.PreparedByName = String.Empty
 					.VerifiedByName = String.Empty
@@ -274,6 +274,7 @@ Public Class DailyReconciliationRS_Banking
 					.Float = Nothing
 					.PettyCash = Nothing
 				End With
+				_empty = emptyInstance
 
 			End If
 			Return _empty

@@ -296,9 +296,9 @@ Namespace Reporting
 				' Created on first use and shared, so every caller receives the same instance.
 				If (_empty Is Nothing) Then
 					
-					_empty = New DailyReconciliationRS_Cashier()
+					Dim emptyInstance As New DailyReconciliationRS_Cashier()
 					
-					With _empty
+					With emptyInstance
 						' Set through the properties, so changed values raise notices. Entity and
 						' OperatorName become String.Empty rather than the Nothing that a default
 						' instance holds.
@@ -309,6 +309,7 @@ Namespace Reporting
 						.NetSales = 0
 						.CashOver = 0
 					End With
+					_empty = emptyInstance
 					
 				End If
 				

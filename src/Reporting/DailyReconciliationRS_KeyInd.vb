@@ -265,9 +265,9 @@ Namespace Reporting
 				If (_empty Is Nothing) Then
 					
 					' Created on first use and shared, so every caller receives the same instance.
-					_empty = New DailyReconciliationRS_KeyInd()
+					Dim emptyInstance As New DailyReconciliationRS_KeyInd()
 					
-					With _empty
+					With emptyInstance
 						' Moving from the default 0 to Int32.MinValue raises a notice, and so does
 						' changing Title from Nothing to String.Empty. EntityID, Amount and
 						' SalesGST already hold 0 and raise none.
@@ -277,6 +277,7 @@ Namespace Reporting
 						.Amount = 0
 						.SalesGST = 0
 					End With
+					_empty = emptyInstance
 					
 				End If
 				

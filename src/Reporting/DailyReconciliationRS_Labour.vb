@@ -349,8 +349,8 @@ Namespace Reporting
         Public Shared ReadOnly Property Empty() As DailyReconciliationRS_Labour
             Get
                 If _empty Is Nothing Then
-                    _empty = New DailyReconciliationRS_Labour
-                    With _empty
+                    Dim emptyInstance As New DailyReconciliationRS_Labour
+                    With emptyInstance
                         .EntityID = Long.MinValue
                         .Entity = String.Empty
                         .Date = MxConstants.DATETIME_NULL
@@ -362,6 +362,7 @@ Namespace Reporting
                         .ActualSPH = 0
                         .PercentSales = 0
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -1139,11 +1139,11 @@ Namespace Reporting
       Public Shared ReadOnly Property Empty() As DailyReconciliationRS_Recon
         Get
           If _empty Is Nothing Then
-            _empty = New DailyReconciliationRS_Recon
+            Dim emptyInstance As New DailyReconciliationRS_Recon
             ' These assignments go through the normal setters. Setting a number to zero raises
             ' nothing, since the field already holds zero, but setting a sign from Nothing to
             ' String.Empty is a change and raises PropertyChanged.
-            With _empty
+            With emptyInstance
                 .EntityID = 0
                 .Date = RENVATEC.Utilities.MxConstants.DATETIME_NULL
                 .RegisterSalesSign = String.Empty
@@ -1191,6 +1191,7 @@ Namespace Reporting
                 .CashShortOver = Decimal.Zero
                 .WTDCashShortOver = Decimal.Zero
             End With   
+            _empty = emptyInstance
           End If   
           Return _empty
         End Get   

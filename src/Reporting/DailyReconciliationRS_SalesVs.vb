@@ -203,14 +203,15 @@ Namespace Reporting
 				
 				If (_empty Is Nothing) Then
 					
-					_empty = New DailyReconciliationRS_SalesVs()
+					Dim emptyInstance As New DailyReconciliationRS_SalesVs()
 					
-					With _empty
+					With emptyInstance
 						' All three fields already hold 0, so these setters raise no notice.
 						.SalesTotal = 0
 						.SalesTotal_LY = 0
 						.TGP = 0
 					End With
+					_empty = emptyInstance
 					
 				End If
 				

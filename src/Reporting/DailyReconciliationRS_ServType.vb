@@ -170,13 +170,14 @@ Public Class DailyReconciliationRS_ServType
 			' numeric Nothing assignments store 0, equal to the initial values, so only Title
 			' raises an event.
 			If _empty Is Nothing Then
-				_empty = New DailyReconciliationRS_ServType
-				With _empty
+				Dim emptyInstance As New DailyReconciliationRS_ServType
+				With emptyInstance
 					.InOutDel = Nothing
 					.Title = String.Empty
 					.SalesValue = Nothing
 					.TransactionCount = Nothing
 				End With
+				_empty = emptyInstance
 
 			End If
 			Return _empty

@@ -176,13 +176,14 @@ Namespace Reporting
 				
 				If (_empty Is Nothing) Then
 					
-					_empty = New DailyReconciliationRS_Trans()
+					Dim emptyInstance As New DailyReconciliationRS_Trans()
 					
 					' Both fields already hold 0, so these setters raise no notice.
-					With _empty
+					With emptyInstance
 						.Sales = 0
 						.TransactionCount = 0
 					End With
+					_empty = emptyInstance
 					
 				End If
 				

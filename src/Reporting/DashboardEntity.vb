@@ -139,12 +139,13 @@ Namespace Reporting
             Get
                 ' One shared instance is built on first use and returned on every later call.
                 If _empty Is Nothing Then
-                    _empty = New DashboardEntity
-                    With _empty
+                    Dim emptyInstance As New DashboardEntity
+                    With emptyInstance
                         .DashboardID = Long.MinValue
                         .EntityID = Long.MinValue
                         .LastReset = MxConstants.DATETIME_NULL
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -149,11 +149,12 @@ Namespace Reporting
     Public Shared ReadOnly Property Empty() As DashboardInfo
       Get
         If _empty Is Nothing Then
-          _empty = New DashboardInfo()
-          With _empty
+          Dim emptyInstance As New DashboardInfo()
+          With emptyInstance
             .Id = Int32.MinValue
             .Description = String.Empty
           End With
+          _empty = emptyInstance
         End If
 
         Return _empty
@@ -270,11 +271,12 @@ Namespace Reporting
     Public Shared ReadOnly Property Empty() As SerialisedReportProvider
       Get
         If _empty Is Nothing Then
-          _empty = New SerialisedReportProvider()
-          With _empty
+          Dim emptyInstance As New SerialisedReportProvider()
+          With emptyInstance
             .[Class] = String.Empty
             .SerialisedData = String.Empty
           End With
+          _empty = emptyInstance
         End If
 
         Return _empty
@@ -445,13 +447,14 @@ Namespace Reporting
     Public Shared ReadOnly Property Empty() As SpeedOfService
       Get
         If _empty Is Nothing Then
-          _empty = New SpeedOfService()
-          With _empty
+          Dim emptyInstance As New SpeedOfService()
+          With emptyInstance
             .ControlInfo = String.Empty
             .ControlInfoSystemCode = String.Empty
             .TransactionDate = RENVATEC.Utilities.MxConstants.DATETIME_NULL
             .ControlInfoAmount = Decimal.MinValue
           End With
+          _empty = emptyInstance
         End If
 
         Return _empty
@@ -817,8 +820,8 @@ Namespace Reporting
     Public Shared ReadOnly Property Empty As CashierAdjustmentSummaryReport
       Get
         If _empty Is Nothing Then
-          _empty = New CashierAdjustmentSummaryReport()
-          With _empty
+          Dim emptyInstance As New CashierAdjustmentSummaryReport()
+          With emptyInstance
             .CashDepositDate = RENVATEC.Utilities.MxConstants.DATETIME_NULL
             .CashierName = String.Empty
             .AuditField = String.Empty
@@ -828,6 +831,7 @@ Namespace Reporting
             .AuditDetails = String.Empty
             .EventEntityLocalDateTime = RENVATEC.Utilities.MxConstants.DATETIME_NULL
           End With
+          _empty = emptyInstance
         End If
 
         Return _empty

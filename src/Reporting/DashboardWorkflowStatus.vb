@@ -92,8 +92,8 @@ Namespace Reporting
         Public Shared ReadOnly Property Empty() As DashboardWorkflowTask
             Get
                 If _empty Is Nothing Then
-                    _empty = New DashboardWorkflowTask()
-                    With _empty
+                    Dim emptyInstance As New DashboardWorkflowTask()
+                    With emptyInstance
                         .TaskID = Long.MinValue
                         .Description = String.Empty
                         .StatusID = Integer.MinValue
@@ -102,6 +102,7 @@ Namespace Reporting
                         .HolderStartTime = RENVATEC.Utilities.MxConstants.DATETIME_NULL
                         .HolderEndTime = RENVATEC.Utilities.MxConstants.DATETIME_NULL
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -74,13 +74,14 @@ Namespace Reporting
         Public Shared ReadOnly Property Empty() As DashboardWorkflowTaskStatus
             Get
                 If _empty Is Nothing Then
-                    _empty = New DashboardWorkflowTaskStatus()
-                    With _empty
+                    Dim emptyInstance As New DashboardWorkflowTaskStatus()
+                    With emptyInstance
                         .Task = String.Empty
                         .ScheduledStart = RENVATEC.Utilities.MxConstants.DATETIME_NULL
                         .AMStyle = String.Empty
                         .PMStyle = String.Empty
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -112,11 +112,12 @@ Namespace Reporting
         Public Shared ReadOnly Property Empty() As MessageTimeRange
             Get
                 If _empty Is Nothing Then
-                    _empty = New MessageTimeRange
-                    With _empty
+                    Dim emptyInstance As New MessageTimeRange
+                    With emptyInstance
                         .Id = String.Empty
                         .TimeRange = Nothing
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

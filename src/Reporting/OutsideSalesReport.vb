@@ -246,8 +246,8 @@ Namespace Reporting
         Public Shared ReadOnly Property Empty() As OutsideSalesReport
             Get
                 If _empty Is Nothing Then
-                    _empty = New OutsideSalesReport
-                    With _empty
+                    Dim emptyInstance As New OutsideSalesReport
+                    With emptyInstance
                         .CustomerName = String.Empty
                         .SaleAmount = Decimal.MinValue
                         .SaleDate = MxConstants.DATETIME_NULL
@@ -256,6 +256,7 @@ Namespace Reporting
                         .TenderType = String.Empty
                         .POSTransactionID = Long.MinValue
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -566,13 +566,13 @@ Namespace Reporting
                 ' A single shared instance is created on first use and returned to every caller.
                 ' Setting a property on it changes it for all later users of Empty.
                 If (_empty Is Nothing) Then
-                    _empty = New PettyCashData()
+                    Dim emptyInstance As New PettyCashData()
 
 
                     ' These assignments go through the setters, so each one that differs from the
                     ' field default raises a change event. The False assignments match the
                     ' defaults and raise nothing.
-                    With _empty
+                    With emptyInstance
                         ' Changing from the default 0 to Integer.MinValue raises a change event;
                         ' ShiftNumber and the two dates behave the same way.
                         .PettyCashTypeID = Integer.MinValue
@@ -599,6 +599,7 @@ Namespace Reporting
                         .ShowShiftNumber = False
                         .TradingDate = MxConstants.DATETIME_NULL
                     End With
+                    _empty = emptyInstance
 
                 End If
 

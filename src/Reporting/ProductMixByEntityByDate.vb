@@ -211,8 +211,8 @@ Namespace Reporting
         Public Shared ReadOnly Property Empty() As ProductMixByEntityByDate
             Get
                 If _empty Is Nothing Then
-                    _empty = New ProductMixByEntityByDate
-                    With _empty
+                    Dim emptyInstance As New ProductMixByEntityByDate
+                    With emptyInstance
                         .EntityName = String.Empty
                         .Department = String.Empty
                         .Category = String.Empty
@@ -222,6 +222,7 @@ Namespace Reporting
                         .PercCategorySales = Double.MinValue
                         .PercTotalSales = Double.MinValue
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -129,13 +129,14 @@ Public Class ReportCommonData
     Public Shared ReadOnly Property Empty() As ReportCommonData
         Get
             If _empty Is Nothing Then
-                _empty = New ReportCommonData
-                With _empty
+                Dim emptyInstance As New ReportCommonData
+                With emptyInstance
                     .EntityName = String.Empty
                     .StoreTime = MxConstants.DATETIME_NULL
                     .OpenTime = MxConstants.DATETIME_NULL
                     .CloseTime = MxConstants.DATETIME_NULL
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -485,8 +485,9 @@ Namespace Reporting
 					' raises PropertyChanged and clears _items on the shared instance. Strings are
 					' String.Empty here, matching the dictionary constructor rather than the
 					' reader constructor.
-					_empty = New CashierSettlement() : With _empty : .OrderBy = Int32.MinValue : .Entity = String.Empty : .TeamMember = String.Empty : .TeamMemberID = Int64.MinValue : .TeamMemberFirstName = String.Empty : .TeamMemberLastName = String.Empty : .CashDepositDate = MxConstants.DATETIME_NULL : .Manager = String.Empty : .ManagerID = Int64.MinValue : .ManagerFirstName = String.Empty : .ManagerLastName = String.Empty : .ExplainVariance = String.Empty : .RegisterNumber = Int32.MinValue : .NormalBalance = String.Empty : .TotalDescription = String.Empty : .OriginalDesc = _
+					Dim emptyInstance As New CashierSettlement() : With emptyInstance : .OrderBy = Int32.MinValue : .Entity = String.Empty : .TeamMember = String.Empty : .TeamMemberID = Int64.MinValue : .TeamMemberFirstName = String.Empty : .TeamMemberLastName = String.Empty : .CashDepositDate = MxConstants.DATETIME_NULL : .Manager = String.Empty : .ManagerID = Int64.MinValue : .ManagerFirstName = String.Empty : .ManagerLastName = String.Empty : .ExplainVariance = String.Empty : .RegisterNumber = Int32.MinValue : .NormalBalance = String.Empty : .TotalDescription = String.Empty : .OriginalDesc = _
 					String.Empty : .Amount = Decimal.MinValue : .AmountToCalculate = Decimal.MinValue : .CultureCode = String.Empty : .OpenTime = MxConstants.DATETIME_NULL : .CloseTime = MxConstants.DATETIME_NULL : .NetSales = Decimal.MinValue : .Tax = Decimal.MinValue : End With
+					_empty = emptyInstance
 				End If
 				Return _empty
 			End Get

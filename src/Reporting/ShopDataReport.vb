@@ -639,8 +639,8 @@ Public Shared ReadOnly Property [Empty]() As ShopDataReport
     If _empty Is Nothing Then
       ' Values are set through the setters, and each one clears _items. The dictionary is built
       ' only when Items is first read.
-      _empty = New ShopDataReport
-      With _empty
+      Dim emptyInstance As New ShopDataReport
+      With emptyInstance
         ' EntityName and the two time strings become String.Empty here. A plain New() leaves them
         ' Nothing.
         .EntityName = String.Empty
@@ -674,6 +674,7 @@ Public Shared ReadOnly Property [Empty]() As ShopDataReport
         .PickupService = CDbl(0)
         .DeliveryService = CDbl(0)
       End With
+      _empty = emptyInstance
     End If
     Return _empty
   End Get

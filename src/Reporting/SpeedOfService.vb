@@ -116,12 +116,13 @@ Public Class SpeedOfService2
     Public Shared ReadOnly Property Empty() As SpeedOfService2
         Get
             If _empty Is Nothing Then
-                _empty = New SpeedOfService2
-                With _empty
+                Dim emptyInstance As New SpeedOfService2
+                With emptyInstance
                     .EntityID = Long.MinValue
                     .AverageOrderTime = Double.MinValue
                     .AverageServiceTime = Double.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -67,13 +67,14 @@ Namespace Reporting
         Public Shared ReadOnly Property Empty() As StarEmployee
             Get
                 If _empty Is Nothing Then
-                    _empty = New StarEmployee()
-                    With _empty
+                    Dim emptyInstance As New StarEmployee()
+                    With emptyInstance
                         .Id = String.Empty
                         .ImagePath = String.Empty
                         .TopText = String.Empty
                         .BottomText = String.Empty
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

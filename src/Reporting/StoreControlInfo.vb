@@ -199,8 +199,8 @@ Public Class StoreControlInfo
             ' ControlInfo to "" raises the only event, since the other values already equal the
             ' defaults.
             If _Empty Is Nothing Then
-                _Empty = New StoreControlInfo
-                With _Empty
+                Dim emptyInstance As New StoreControlInfo
+                With emptyInstance
                     .OrderBy = 0
                     .CtrlAmount = Decimal.Zero
                     .CtrlCount = 0.0R
@@ -208,6 +208,7 @@ Public Class StoreControlInfo
                     .Entity = Nothing
                     .EntityID = 0L
                 End With
+                _Empty = emptyInstance
             End If
             Return _Empty
         End Get

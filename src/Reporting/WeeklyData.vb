@@ -367,8 +367,8 @@ Namespace Reporting
         Public Shared ReadOnly Property Empty() As WeeklyData
             Get
                 If _empty Is Nothing Then
-                    _empty = New WeeklyData
-                    With _empty
+                    Dim emptyInstance As New WeeklyData
+                    With emptyInstance
                         .EntityID = 0
                         .PeriodNo = 0
                         .FiscalYear = Nothing
@@ -384,6 +384,7 @@ Namespace Reporting
                         .RoyaltySales = 0
                         .NetSales = 0
                     End With
+                    _empty = emptyInstance
                 End If
                 Return WeeklyData._empty
             End Get

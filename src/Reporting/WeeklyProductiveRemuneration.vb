@@ -1069,8 +1069,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 		Public Shared ReadOnly Property Empty As WeeklyProductiveRemuneration
 			Get
 				If _empty Is Nothing Then
-					_empty = New WeeklyProductiveRemuneration()
-					With _empty
+					Dim emptyInstance As New WeeklyProductiveRemuneration()
+					With emptyInstance
 						' On the fresh instance the strings start as Nothing and the numbers start
 						' as zero. Each assignment here is therefore a real change and raises its
 						' notification once.
@@ -1119,6 +1119,7 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 						.TotalRemBudgetPercMonthToDate = Double.MinValue
 						.TotalBudgetPercVarMonthToDate = Double.MinValue
 					End With
+					_empty = emptyInstance
 				End If
 				Return _empty
 			End Get

@@ -213,8 +213,8 @@ Public Class WeeklySales
             ' This check and the build that follows are not locked. If two threads arrive before
             ' _empty is set, each may create its own instance, and the last one assigned is kept.
             If _empty Is Nothing Then
-                _empty = New WeeklySales
-                With _empty
+                Dim emptyInstance As New WeeklySales
+                With emptyInstance
                     .EntityID = 0
                     .GroupID = 0
                     .Order = 0
@@ -252,6 +252,7 @@ Public Class WeeklySales
                     .TotalTips = 0
                     .DayDescription = Nothing
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

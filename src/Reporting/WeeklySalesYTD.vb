@@ -785,8 +785,8 @@ Namespace Reporting
             ' One shared instance serves every caller. Its properties stay settable, so a change
             ' made through Empty is seen by everyone who reads it afterwards.
             If _empty Is Nothing Then
-                _empty = New WeeklySalesYTD
-                With _empty
+                Dim emptyInstance As New WeeklySalesYTD
+                With emptyInstance
                     ' Assigning Nothing gives each value type its default: zero for numbers and
                     ' DateTime.MinValue for EndDate. These already equal the fields of a fresh
                     ' instance, and the strings are already Nothing. So the setters see no change
@@ -820,6 +820,7 @@ Namespace Reporting
                     .PreviousYearRoyaltySales = Nothing
                     .WeekNumber = Nothing
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

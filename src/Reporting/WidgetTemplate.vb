@@ -142,8 +142,8 @@ Namespace Reporting
     Public Shared ReadOnly Property Empty() As WidgetTemplate
         Get
             If _empty Is Nothing Then
-                _empty = New WidgetTemplate
-                With _empty
+                Dim emptyInstance As New WidgetTemplate
+                With emptyInstance
                     .Id = Integer.MinValue
                     .Description = String.Empty
                     .DefaultZoneId = String.Empty
@@ -151,6 +151,7 @@ Namespace Reporting
                     .FixedToZoneId = String.Empty
 
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

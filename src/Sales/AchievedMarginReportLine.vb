@@ -709,8 +709,8 @@ Namespace Sales
 					' Built with the parameterless constructor and then filled through the
 					' property setters, so its notifications go to whatever handlers exist at that
 					' point.
-					_empty = New AchievedMarginReportLine()
-					With _empty
+					Dim emptyInstance As New AchievedMarginReportLine()
+					With emptyInstance
 						' The text properties go from Nothing to String.Empty here, so each one
 						' counts as a change and raises a notification. This is what makes Empty
 						' differ from a line made with New().
@@ -747,6 +747,7 @@ Namespace Sales
 						.SalesYearToDateLastYear_LikeTotal = 0
 						.MarginYearToDateLastYear_LikeTotal = 0
 					End With
+					_empty = emptyInstance
 				End If
 				Return _empty
 			End Get

@@ -680,9 +680,9 @@ Public Class AvailableMarginReportLine
             ' The instance is created and filled only on the first read. Later reads return it as
             ' it currently stands.
             If _empty Is Nothing Then
-                _empty = New AvailableMarginReportLine()
+                Dim emptyInstance As New AvailableMarginReportLine()
 
-                With _empty
+                With emptyInstance
                     ' The text setters go from Nothing to String.Empty here, so these raise change
                     ' events, though no listener can be attached yet. Empty therefore has blank
                     ' text rather than Nothing, unlike a default-constructed line.
@@ -718,6 +718,7 @@ Public Class AvailableMarginReportLine
                     .SalesYearToDateLastYear_LikeTotal = 0
                     .MarginYearToDateLastYear_LikeTotal = 0
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -204,8 +204,8 @@ Public Class FoodOpportunity
 		Get
 			' After the first call, every call returns this same shared instance.
 			If _empty Is Nothing Then
-				_empty = New FoodOpportunity
-				With _empty
+				Dim emptyInstance As New FoodOpportunity
+				With emptyInstance
 					' The fields already start at zero, so only ProductName changes here, from
 					' Nothing to String.Empty.
 					.ProductName = String.Empty
@@ -216,6 +216,7 @@ Public Class FoodOpportunity
 					.MarkoutUnits = 0
 					.MarkoutDays = 0
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

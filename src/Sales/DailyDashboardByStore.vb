@@ -1351,11 +1351,11 @@ Namespace Sales
                 ' properties are set. Going through the setters raises change events for values
                 ' that differ from the field defaults, such as EntityName and PeriodNo.
                 If _empty Is Nothing Then
-                    _empty = New DailyDashboardByStore()
+                    Dim emptyInstance As New DailyDashboardByStore()
                     ' Each value is set through its property rather than its field. This fires
                     ' OnPropertyChanged for every value that differs from the field's declared
                     ' default.
-                    With _empty
+                    With emptyInstance
                         .EntityName = String.Empty
                         ' MxConstants.DATETIME_NULL is the "no date" marker, matching the loading
                         ' constructors. The parameterless constructor leaves DateTime's default
@@ -1400,6 +1400,7 @@ Namespace Sales
                         .PeriodNo = Int32.MinValue
                         .ReportDate = MxConstants.DATETIME_NULL
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -164,8 +164,8 @@ Namespace Sales
                     ' seen by every later user of Empty. It is filled through the setters, so
                     ' RowHeading and StoreName become String.Empty, unlike a plain new instance
                     ' where they stay Nothing.
-                    _empty = New DailyDashboardSales()
-                    With _empty
+                    Dim emptyInstance As New DailyDashboardSales()
+                    With emptyInstance
                         .RowHeading = String.Empty
                         .GrossSales = Decimal.Zero
                         .NetSales = Decimal.Zero
@@ -183,6 +183,7 @@ Namespace Sales
                         .PeriodNo = 0
                         .ReportDate = MxConstants.DATETIME_NULL
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -342,9 +342,9 @@ Namespace Sales
         Public Shared ReadOnly Property Empty() As DailyHalfHourSales
             Get
                 If (_empty Is Nothing) Then
-                    _empty = New DailyHalfHourSales
+                    Dim emptyInstance As New DailyHalfHourSales
 
-                    With _empty
+                    With emptyInstance
                         ' These go through the setters, so each real change raises a notification
                         ' on the shared instance while it is being built.
                         .DeliveryType = String.Empty
@@ -362,6 +362,7 @@ Namespace Sales
                         .CalendarDay = MxConstants.DATETIME_NULL
                         .Count = 0
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

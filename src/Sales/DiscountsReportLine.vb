@@ -204,8 +204,8 @@ Public Class DiscountsReportLine
     Public Shared ReadOnly Property Empty() As DiscountsReportLine
         Get
             If _empty Is Nothing Then
-                _empty = New DiscountsReportLine()
-                With _empty
+                Dim emptyInstance As New DiscountsReportLine()
+                With emptyInstance
                     ' The string fields start as Nothing, so setting them to String.Empty counts
                     ' as a change and raises PropertyChanged. The Decimal assignments match the
                     ' existing zero and raise nothing.
@@ -233,6 +233,7 @@ Public Class DiscountsReportLine
                     .SalesYearToDate = Decimal.Zero
                     .SalesPercYearToDate = Decimal.Zero
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -92,14 +92,15 @@ Namespace Sales
         Public Shared ReadOnly Property Empty() As DriveThruSpeedOfServiceReportLine
             Get
                 If _empty Is Nothing Then
-                    _empty = New DriveThruSpeedOfServiceReportLine
-                    With _empty
+                    Dim emptyInstance As New DriveThruSpeedOfServiceReportLine
+                    With emptyInstance
                         .DaySegment = String.Empty
                         .DaySegmentID = Integer.MinValue
                         .FirstTitle = String.Empty
                         .SecondTitle = String.Empty
                         .Value = Nothing
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

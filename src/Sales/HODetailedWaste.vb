@@ -502,8 +502,8 @@ Namespace Sales
                 ' public, changing a property on this instance changes what every later read of
                 ' Empty returns.
                 If (_empty Is Nothing) Then
-                    _empty = New HODetailedWaste
-                    With _empty
+                    Dim emptyInstance As New HODetailedWaste
+                    With emptyInstance
                         .Country = String.Empty
                         .State = String.Empty
                         .Area = String.Empty
@@ -532,6 +532,7 @@ Namespace Sales
                         .RawWasteMonthToDate = Decimal.MinValue
                         .FinishedWasteMonthToDate = Decimal.MinValue
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

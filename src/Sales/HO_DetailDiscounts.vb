@@ -510,8 +510,8 @@ Namespace Sales
         Public Shared ReadOnly Property Empty() As HO_DetailDiscounts
             Get
                 If _empty Is Nothing Then
-                    _empty = New HO_DetailDiscounts
-                    With _empty
+                    Dim emptyInstance As New HO_DetailDiscounts
+                    With emptyInstance
                         ' Location strings are set to String.Empty here, whereas a record from the
                         ' parameterless constructor keeps Nothing.
                         .Country = String.Empty
@@ -542,6 +542,7 @@ Namespace Sales
                         .ManagersMealDiscountValue = Decimal.Zero
 
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -168,14 +168,15 @@ Public Class MarkoutWaste
     Public Shared ReadOnly Property Empty() As MarkoutWaste
         Get
             If _empty Is Nothing Then
-                _empty = New MarkoutWaste()
-                With _empty
+                Dim emptyInstance As New MarkoutWaste()
+                With emptyInstance
                     .ControlInfo = String.Empty
                     .CalendarDay = MxConstants.DATETIME_NULL
                     .ItemCode = String.Empty
                     .SalesUnitCost = Decimal.MinValue
                     .TransactionCount = Double.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

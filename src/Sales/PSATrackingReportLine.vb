@@ -1466,8 +1466,8 @@ Namespace Sales
                 ' Setting values through the properties raises PropertyChanged on the new
                 ' instance. That happens before the instance is returned, so no caller of Empty
                 ' has a handler attached at that point.
-                _empty = New PSATrackingReportLine
-                With _empty
+                Dim emptyInstance As New PSATrackingReportLine
+                With emptyInstance
                     ' Each string changes from Nothing to String.Empty, which counts as a change,
                     ' so each raises an event and clears _items.
                     .Country = String.Empty
@@ -1532,6 +1532,7 @@ Namespace Sales
                     .PSAPeriod6LYVar = 0
                     .PSAPeriod6LYVar_LikeStore = 0
                 End With
+                _empty = emptyInstance
             End If
 
             ' Return member

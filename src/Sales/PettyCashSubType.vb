@@ -101,8 +101,8 @@ Namespace Sales
         Public Shared ReadOnly Property Empty() As PettyCashSubType
             Get
                 If _empty Is Nothing Then
-                    _empty = New PettyCashSubType
-                    With _empty
+                    Dim emptyInstance As New PettyCashSubType
+                    With emptyInstance
                         .PettyCashSubTypeID = Integer.MinValue
                         .PettyCashTypeID = Integer.MinValue
                         .PollPOSID = Long.MinValue
@@ -110,6 +110,7 @@ Namespace Sales
                         .Description = String.Empty
                         .DateAdded = MxConstants.DATETIME_NULL
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

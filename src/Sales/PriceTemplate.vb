@@ -393,8 +393,8 @@ Public Class PriceTemplate
             ' One shared instance, built on first use. Its public setters change it for every
             ' caller.
             If _empty Is Nothing Then
-                _empty = New PriceTemplate()
-                With _empty
+                Dim emptyInstance As New PriceTemplate()
+                With emptyInstance
                     .PriceTemplateID = Integer.MinValue
 
                     .Title = String.Empty
@@ -422,6 +422,7 @@ Public Class PriceTemplate
                     .IsDeal = False
 
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -152,13 +152,14 @@ Public Class PriceTemplateDeliveryChannelType
 		Get
 			' Shared single instance: changes made to it are seen by every caller.
 			If _empty Is Nothing Then
-				_empty = New PriceTemplateDeliveryChannelType
+				Dim emptyInstance As New PriceTemplateDeliveryChannelType
 
-				With _empty
+				With emptyInstance
 					.DeliveryChannelTypeID = Int16.MinValue
 					.Name = String.Empty
 					.Description = String.Empty
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

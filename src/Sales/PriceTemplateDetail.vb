@@ -295,8 +295,8 @@ Namespace Sales
 	Public Shared ReadOnly Property Empty() As PriceTemplateDetail
 		Get
 			If _empty Is Nothing Then
-				_empty = New PriceTemplateDetail()
-				With _empty
+				Dim emptyInstance As New PriceTemplateDetail()
+				With emptyInstance
 					.PriceTemplateID = System.Int32.MinValue
 					.SalesItemID = System.Int64.MinValue
 					.DeliveryChannelTypeID = System.Int16.MinValue
@@ -308,6 +308,7 @@ Namespace Sales
 					.Title = String.Empty
 					.PriceByChannel = Nothing
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

@@ -477,8 +477,8 @@ Namespace Sales
         Public Shared ReadOnly Property Empty() As PriceTemplateEntity
             Get
                 If _empty Is Nothing Then
-                    _empty = New PriceTemplateEntity()
-                    With _empty
+                    Dim emptyInstance As New PriceTemplateEntity()
+                    With emptyInstance
                         .PriceTemplateEntityID = Int32.MinValue
                         .PriceTemplateID = Int32.MinValue
                         .Title = String.Empty
@@ -491,6 +491,7 @@ Namespace Sales
                         .IsPromotionActive = False
                         .LinkedPriceTemplate = Nothing
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

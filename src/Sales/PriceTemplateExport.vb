@@ -224,9 +224,9 @@ Public Class PriceTemplateExport
 			' Shared single instance seen by every caller. SalesItemPrices is Nothing here, so
 			' callers must check it before iterating.
 			If _empty Is Nothing Then
-				_empty = New PriceTemplateExport
+				Dim emptyInstance As New PriceTemplateExport
 
-				With _empty
+				With emptyInstance
 					.EntityID = Long.MinValue
 					.StoreNumber = String.Empty
 					.DeliveryChannel = String.Empty
@@ -234,6 +234,7 @@ Public Class PriceTemplateExport
 					.EndDateTime = MxConstants.DATETIME_NULL
 					.SalesItemPrices = Nothing
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

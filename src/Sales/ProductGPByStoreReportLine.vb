@@ -251,9 +251,9 @@ Public Class ProductGPByStoreReportLine
 			' changes Empty for everyone. Strings are String.Empty here, while New() leaves them
 			' Nothing.
 			If _empty Is Nothing Then
-				_empty = New ProductGPByStoreReportLine
+				Dim emptyInstance As New ProductGPByStoreReportLine
 
-				With _empty
+				With emptyInstance
 					.Entity = String.Empty
 					.State = String.Empty
 					.Sales = 0D
@@ -263,6 +263,7 @@ Public Class ProductGPByStoreReportLine
 					.GrossProfit = 0D
 					.GPPercentage = 0D
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

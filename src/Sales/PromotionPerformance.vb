@@ -145,13 +145,14 @@ Namespace Sales
 				' Created once and shared: every caller gets the same instance, so changing its
 				' properties changes it for all of them.
 				If _empty Is Nothing Then
-					_empty = New PromotionPerformance()
-					With _empty
+					Dim emptyInstance As New PromotionPerformance()
+					With emptyInstance
 						.RowHeading = String.Empty
 						.PromotionTitle = String.Empty
 						.USDPromo = Decimal.MinValue
 						.UPTPromo = Decimal.MinValue
 					End With
+					_empty = emptyInstance
 				End If
 				Return _empty
 			End Get

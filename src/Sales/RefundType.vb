@@ -200,14 +200,15 @@ Public Class RefundType
             ' Built once on first access and shared by every caller, so changing its properties
             ' changes them for all callers. The setters fire PropertyChanged while it is built.
             If _empty Is Nothing Then
-                _empty = New RefundType()
-                With _empty
+                Dim emptyInstance As New RefundType()
+                With emptyInstance
                     .RefundTypeID = [Int16].MinValue
                     .PollPOSID = Long.MinValue
                     .Code = String.Empty
                     .Description = String.Empty
                     .DateAdded = MxConstants.DATETIME_NULL
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -171,8 +171,8 @@ Namespace Sales
                 ' Created once and shared by all callers, so changing its properties changes it
                 ' for everyone.
                 If _empty Is Nothing Then
-                    _empty = New RevenueCentreInfo()
-                    With _empty
+                    Dim emptyInstance As New RevenueCentreInfo()
+                    With emptyInstance
                         ' Nothing assigned to a Byte is 0, so Empty's ID equals the default given
                         ' for a missing ID column.
                         .RevenueCentreID = Nothing
@@ -180,6 +180,7 @@ Namespace Sales
                         .IsDefault = False
                         .ExcludeFromTransactionCount = False
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -446,8 +446,8 @@ Namespace Sales
         Public Shared ReadOnly Property Empty() As RollingThreeDayFood
             Get
                 If _empty Is Nothing Then
-                    _empty = New RollingThreeDayFood
-                    With _empty
+                    Dim emptyInstance As New RollingThreeDayFood
+                    With emptyInstance
                         ' Because these go through the setters, only values that differ from the
                         ' constructor's defaults raise PropertyChanged. The zero numerics raise
                         ' nothing. The text fields (Nothing to String.Empty) and PeriodNo (0 to
@@ -472,6 +472,7 @@ Namespace Sales
                         .Markout = CDec(0)
                         .GrossItemSales = CDec(0)
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

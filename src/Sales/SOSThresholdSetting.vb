@@ -252,8 +252,8 @@ Namespace Sales
         Public Shared ReadOnly Property Empty() As SOSThresholdSetting
             Get
                 If _empty Is Nothing Then
-                    _empty = New SOSThresholdSetting()
-                    With _empty
+                    Dim emptyInstance As New SOSThresholdSetting()
+                    With emptyInstance
                         .SOSThresholdSettingID = String.Empty
                         .TransactionType = String.Empty
                         .ServiceEvent = String.Empty
@@ -263,6 +263,7 @@ Namespace Sales
                         .TargetPercent = Decimal.MinValue
                         .TargetAverage = Decimal.MinValue
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

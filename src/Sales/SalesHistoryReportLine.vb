@@ -69,12 +69,13 @@ Namespace Sales
         Public Shared ReadOnly Property Empty() As SalesHistoryReportLine
             Get
                 If _empty Is Nothing Then
-                    _empty = New SalesHistoryReportLine
-                    With _empty
+                    Dim emptyInstance As New SalesHistoryReportLine
+                    With emptyInstance
                         .EntityName = String.Empty
                         .TradingDate = MxConstants.DATETIME_NULL
                         .NetSales = Decimal.MinValue
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

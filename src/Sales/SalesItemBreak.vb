@@ -278,8 +278,8 @@ Namespace Sales
 	Public Shared ReadOnly Property Empty() As SalesItemBreak
 		Get
 			If _empty Is Nothing Then
-				_empty = New SalesItemBreak
-				With _empty
+				Dim emptyInstance As New SalesItemBreak
+				With emptyInstance
 					.SalesItemBreakTypeID = Int32.MinValue
 					.SalesItemID = Int64.MinValue
 					.Description = String.Empty
@@ -294,6 +294,7 @@ Namespace Sales
 					.Quantity9 = Double.MinValue
 					.Quantity10 = Double.MinValue
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

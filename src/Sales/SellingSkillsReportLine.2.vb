@@ -1405,8 +1405,8 @@ Namespace Sales
          Get
             If _empty Is Nothing Then
                ' The instance is stored in _empty before the With block fills it in.
-               _empty = New SellingSkillsReportLine()
-               With _empty
+               Dim emptyInstance As New SellingSkillsReportLine()
+               With emptyInstance
                   ' These five go through the setters. Since the fields start as Nothing, each
                   ' assignment of String.Empty counts as a change and raises OnPropertyChanged.
                   .Country = String.Empty
@@ -1480,6 +1480,7 @@ Namespace Sales
                   .ExtrasPeriod5Perc = 0
                   .ExtrasPeriod6Perc = 0
                End With
+               _empty = emptyInstance
             End If
             ' Later calls skip the block above and return the same object with whatever values it
             ' holds now.

@@ -1703,8 +1703,8 @@ Namespace Sales
                 If _empty Is Nothing Then
                     ' It is built through the parameterless constructor and then the setters, so
                     ' each assignment below goes through the change test.
-                    _empty = New SpeedOfServicePercReportLine()
-                    With _empty
+                    Dim emptyInstance As New SpeedOfServicePercReportLine()
+                    With emptyInstance
                         ' Moving the strings from Nothing to String.Empty counts as a change, so
                         ' each of these five assignments calls OnPropertyChanged and drops the
                         ' still-unbuilt cache.
@@ -1771,6 +1771,7 @@ Namespace Sales
                         .SOSDinnerUnderLimitPeriod6 = decimal.Zero
                         .SOSDinnerPeriod6 = decimal.Zero
                     End With
+                    _empty = emptyInstance
                 End If
                 ' The same instance is returned on every call, never a copy.
                 Return _empty

@@ -1392,8 +1392,8 @@ Namespace Sales
 				' Built on first read and then shared. Every caller gets this same instance, so
 				' assigning a property on Empty changes it for all later readers.
 				If _empty Is Nothing Then
-					_empty = New SpeedOfServiceReportLine
-					With _empty
+					Dim emptyInstance As New SpeedOfServiceReportLine
+					With emptyInstance
 						' Going through the setters rather than the fields moves the five strings
 						' from Nothing to String.Empty, and each raises PropertyChanged. The
 						' Decimal assignments below find 0 already stored, so they do nothing.
@@ -1457,6 +1457,7 @@ Namespace Sales
 						.SOSDinnerTotalSecondsPeriod6 = 0
 						.SOSDinnerPeriod6 = 0
 					End With
+					_empty = emptyInstance
 				End If
 				Return _empty
 			End Get

@@ -231,8 +231,8 @@ Public Class TaxDetailType
             ' Empty changes it for all of them. The setters run here, so PropertyChanged fires
             ' while it is built.
             If _empty Is Nothing Then
-                _empty = New TaxDetailType()
-                With _empty
+                Dim emptyInstance As New TaxDetailType()
+                With emptyInstance
                     .TransactionTaxDetailID = Long.MinValue
                     .TransactionSummaryID = Long.MinValue
                     .TaxDetailTypeID = [Int16].MinValue
@@ -240,6 +240,7 @@ Public Class TaxDetailType
                     .Code = String.Empty
                     .Description = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -408,8 +408,8 @@ Namespace Sales
 		Public Shared ReadOnly Property Empty() As TransactionDiscount
 			Get
 				If _empty Is Nothing Then
-					_empty = New TransactionDiscount()
-					With _empty
+					Dim emptyInstance As New TransactionDiscount()
+					With emptyInstance
 						' Setting through the properties raises notifications on the new instance.
 						' Int64.MinValue and the other MinValue markers identify an empty value,
 						' not zero.
@@ -427,6 +427,7 @@ Namespace Sales
 						.AuthoriserID = Nothing
 						.AuthoriserName = String.Empty
 					End With
+					_empty = emptyInstance
 				End If
 				Return _empty
 			End Get

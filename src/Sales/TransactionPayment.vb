@@ -300,8 +300,8 @@ Namespace Sales
 		Public Shared ReadOnly Property Empty() As TransactionPayment
 			Get
 				If _empty Is Nothing Then
-					_empty = New TransactionPayment()
-					With _empty
+					Dim emptyInstance As New TransactionPayment()
+					With emptyInstance
 						' Int64.MinValue and the other MinValue markers identify an empty value,
 						' not zero.
 						.TransactionPaymentID = Int64.MinValue
@@ -314,6 +314,7 @@ Namespace Sales
 						.Description = String.Empty
 						.CardNumber = String.Empty
 					End With
+					_empty = emptyInstance
 				End If
 				Return _empty
 			End Get

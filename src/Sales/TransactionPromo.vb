@@ -290,10 +290,10 @@ Namespace Sales
     Public Shared ReadOnly Property Empty() As TransactionPromo
         Get
             If _empty Is Nothing Then
-                _empty = New TransactionPromo()
+                Dim emptyInstance As New TransactionPromo()
                 ' Goes through the setters, so change notifications fire on the shared instance
                 ' while it is built.
-                With _empty
+                With emptyInstance
                     .TransactionPromoID = Long.MinValue
                     .TransactionSummaryID = Long.MinValue
                     .PromoTypeID = Short.MinValue
@@ -306,6 +306,7 @@ Namespace Sales
                     .AuthoriserID = Nothing
                     .AuthoriserName = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

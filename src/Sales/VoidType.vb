@@ -193,14 +193,15 @@ Namespace Sales
         Public Shared ReadOnly Property Empty() As VoidType
             Get
                 If _empty Is Nothing Then
-                    _empty = New VoidType()
-                    With _empty
+                    Dim emptyInstance As New VoidType()
+                    With emptyInstance
                         .VoidTypeID = Short.MinValue
                         .PollPOSID = Long.MinValue
                         .Code = String.Empty
                         .Description = String.Empty
                         .DateAdded = MxConstants.DATETIME_NULL
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -220,8 +220,8 @@ Public Class WeeklyDashboardProductPerformance
     Public Shared ReadOnly Property Empty() As WeeklyDashboardProductPerformance
         Get
             If (_Empty Is Nothing) Then
-                _Empty = New WeeklyDashboardProductPerformance
-                With _Empty
+                Dim emptyInstance As New WeeklyDashboardProductPerformance
+                With emptyInstance
                     .AccountingPeriod = String.Empty
                     .SalesItemCategory = String.Empty
                     .SalesItemQuantity = New Decimal
@@ -233,6 +233,7 @@ Public Class WeeklyDashboardProductPerformance
                     .QTDQuantity = New Double
 
                 End With
+                _Empty = emptyInstance
             End If
             Return _Empty
         End Get

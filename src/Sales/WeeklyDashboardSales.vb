@@ -729,8 +729,8 @@ Namespace Sales
         Public Shared ReadOnly Property Empty() As WeeklyDashboardSales
             Get
                 If _empty Is Nothing Then
-                    _empty = New WeeklyDashboardSales()
-                    With _empty
+                    Dim emptyInstance As New WeeklyDashboardSales()
+                    With emptyInstance
                         ' On a new instance the numeric fields are already 0, so those assignments
                         ' find no change and raise nothing. Only assignments that differ from the
                         ' field's starting value raise PropertyChanged, such as String.Empty
@@ -757,6 +757,7 @@ Namespace Sales
                         .StoreName = String.Empty
                         .WeekEndingDate = MxConstants.DATETIME_NULL
                     End With
+                    _empty = emptyInstance
 
                 End If
                 Return _empty

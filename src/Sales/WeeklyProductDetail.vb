@@ -129,8 +129,8 @@ Namespace Sales
         Public Shared ReadOnly Property Empty() As WeeklyProductDetail
             Get
                 If _empty Is Nothing Then
-                    _empty = New WeeklyProductDetail()
-                    With _empty
+                    Dim emptyInstance As New WeeklyProductDetail()
+                    With emptyInstance
                         .WeekEnding = MxConstants.DATETIME_NULL
                         .NetItemSales = 0
                         .GrossItemSales = 0
@@ -144,6 +144,7 @@ Namespace Sales
                         .SalesMixPercentage = 0
                         .WeekEndDate = MxConstants.DATETIME_NULL
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -141,8 +141,8 @@ Namespace Sales
         Public Shared ReadOnly Property Empty() As WeeklySalesDrillDown
             Get
                 If _empty Is Nothing Then
-                    _empty = New WeeklySalesDrillDown()
-                    With _empty
+                    Dim emptyInstance As New WeeklySalesDrillDown()
+                    With emptyInstance
                         .TradingDate = MxConstants.DATETIME_NULL
                         .DayOfWeek = String.Empty
                         .Sales = Decimal.Zero
@@ -157,6 +157,7 @@ Namespace Sales
                         .StoreName = String.Empty
                         .WeekEndingDate = MxConstants.DATETIME_NULL
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -195,8 +195,8 @@ Namespace Sales
 	Public Shared ReadOnly Property Empty() As WeeklySalesTrend
 		Get
 			If _empty Is Nothing Then
-				_empty = New WeeklySalesTrend
-				With _empty
+				Dim emptyInstance As New WeeklySalesTrend
+				With emptyInstance
 					.WeekEnding = RENVATEC.Utilities.MxConstants.DATETIME_NULL
 					.Sales = Decimal.Zero
 					.TransactionCount = 0
@@ -205,6 +205,7 @@ Namespace Sales
 					.TransLY = Decimal.Zero
 					.TicketLY = Decimal.Zero
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

@@ -124,11 +124,12 @@ Namespace Sales
     Public Shared ReadOnly Property Empty As SalesItemDescription
       Get
         If _empty Is Nothing Then
-          _empty = New SalesItemDescription()
-          With _empty
+          Dim emptyInstance As New SalesItemDescription()
+          With emptyInstance
             .SalesItemID = Long.MinValue
             .ItemCode = String.Empty
           End With
+          _empty = emptyInstance
         End If
         Return _empty
       End Get
@@ -380,14 +381,15 @@ Namespace Sales
     Public Shared ReadOnly Property Empty As PromoType
       Get
         If _empty Is Nothing Then
-          _empty = New PromoType()
-          With _empty
+          Dim emptyInstance As New PromoType()
+          With emptyInstance
             .PromoTypeID = Int16.MinValue
             .PollPOSID = Long.MinValue
             .Code = String.Empty
             .Description = String.Empty
             .DateAdded = RENVATEC.Utilities.MxConstants.DATETIME_NULL
           End With
+          _empty = emptyInstance
         End If
         Return _empty
       End Get
@@ -614,14 +616,15 @@ Namespace Sales
     Public Shared ReadOnly Property Empty As DiscountType
       Get
         If _empty Is Nothing Then
-          _empty = New DiscountType()
-          With _empty
+          Dim emptyInstance As New DiscountType()
+          With emptyInstance
             .DiscountTypeID = Int16.MinValue
             .PollPOSID = Long.MinValue
             .Code = String.Empty
             .Description = String.Empty
             .DateAdded = RENVATEC.Utilities.MxConstants.DATETIME_NULL
           End With
+          _empty = emptyInstance
         End If
         Return _empty
       End Get
@@ -847,14 +850,15 @@ Namespace Sales
     Public Shared ReadOnly Property Empty As PaymentType
       Get
         If _empty Is Nothing Then
-          _empty = New PaymentType()
-          With _empty
+          Dim emptyInstance As New PaymentType()
+          With emptyInstance
             .PaymentTypeID = Int16.MinValue
             .PollPOSID = Long.MinValue
             .Code = String.Empty
             .Description = String.Empty
             .DateAdded = RENVATEC.Utilities.MxConstants.DATETIME_NULL
           End With
+          _empty = emptyInstance
         End If
         Return _empty
       End Get

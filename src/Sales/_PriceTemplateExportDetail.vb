@@ -240,8 +240,8 @@ Namespace Sales
 				' Built on first use and then shared by all callers. Its values match the
 				' fallbacks of the dictionary constructor.
 				If (_empty Is Nothing) Then
-					_empty = New PriceTemplateExportDetail()
-					With _empty
+					Dim emptyInstance As New PriceTemplateExportDetail()
+					With emptyInstance
 						.SalesItemID = Long.MinValue
 						.PosKey = Integer.MinValue
 						.Price = Decimal.MinValue
@@ -250,6 +250,7 @@ Namespace Sales
 						.FootNote = String.Empty
 						.IsDeal = False
 					End With
+					_empty = emptyInstance
 
 				End If
 				Return _empty

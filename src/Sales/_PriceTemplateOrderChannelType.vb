@@ -143,12 +143,13 @@ Namespace Sales
 			Get
 				' Created once and shared by every caller.
 				If (_empty Is Nothing) Then
-					_empty = New PriceTemplateOrderChannelType()
-					With _empty
+					Dim emptyInstance As New PriceTemplateOrderChannelType()
+					With emptyInstance
 						.OrderChannelTypeID = Int16.MinValue
 						.Name = String.Empty
 						.Description = String.Empty
 					End With
+					_empty = emptyInstance
 
 				End If
 				Return _empty

@@ -76,12 +76,13 @@ Public Class ComparableStoreAnalysisChart
         Get
             ' One shared instance is built on first access and returned to every caller.
             If _empty Is Nothing Then
-                _empty = New ComparableStoreAnalysisChart
-                With _empty
+                Dim emptyInstance As New ComparableStoreAnalysisChart
+                With emptyInstance
                     .ChartCategoryX = String.Empty
                     .ChartCategoryY = String.Empty
                     .ChartValue = Double.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

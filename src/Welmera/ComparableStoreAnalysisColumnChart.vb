@@ -91,8 +91,8 @@ Public Class ComparableStoreAnalysisColumnChart
         Get
             ' Built once on first access and returned to every caller as the same instance.
             If _empty Is Nothing Then
-                _empty = New ComparableStoreAnalysisColumnChart
-                With _empty
+                Dim emptyInstance As New ComparableStoreAnalysisColumnChart
+                With emptyInstance
                     .ChartCategoryX = String.Empty
                     .CompTick = Decimal.MinValue
                     .CompTrans = Decimal.MinValue
@@ -100,6 +100,7 @@ Public Class ComparableStoreAnalysisColumnChart
                     .PYCompTick = Decimal.MinValue
                     .PYCompTrans = Decimal.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

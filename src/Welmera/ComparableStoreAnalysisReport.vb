@@ -608,8 +608,8 @@ Public Class ComparableStoreAnalysisReport
 			' returned instance changes it for all users of Empty. Values go through the setters,
 			' so each assignment raises PropertyChanged on the new instance.
 			If _empty Is Nothing Then
-				_empty = New ComparableStoreAnalysisReport
-				With _empty
+				Dim emptyInstance As New ComparableStoreAnalysisReport
+				With emptyInstance
 					' Sequence starts at 0, so this is a real change. Integer.MinValue matches the
 					' fallback both loading constructors use for a missing Sequence.
 					.Sequence = Integer.MinValue
@@ -639,6 +639,7 @@ Public Class ComparableStoreAnalysisReport
 					.Last01 = String.Empty
 					.Current = String.Empty
 				End With
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

@@ -354,8 +354,8 @@ Public Class CostingExport
     Public Shared ReadOnly Property [Empty]() As CostingExport
         Get
             If _Empty Is Nothing Then
-                _Empty = New CostingExport()
-                With _Empty
+                Dim emptyInstance As New CostingExport()
+                With emptyInstance
                     ' Goes through the setters, so each field that differs from the constructor
                     ' default raises a change event on the new object.
                     .FiscalPeriod = String.Empty
@@ -374,6 +374,7 @@ Public Class CostingExport
                     .MonthNo = Integer.MinValue
                     .IsInventory = False
                 End With
+                _Empty = emptyInstance
             End If
             Return _Empty
         End Get

@@ -142,14 +142,15 @@ Public Class CustomerCardExport
     Public Shared ReadOnly Property Empty() As CustomerCardExport
         Get
             If _empty Is Nothing Then
-                _empty = New CustomerCardExport()
-                With _empty
+                Dim emptyInstance As New CustomerCardExport()
+                With emptyInstance
                     ' Going through the setters raises OnPropertyChanged, since 0 to Long.MinValue
                     ' and Nothing to "" are changes.
                     .CustomerInformationID = Long.MinValue
                     .CardNumber = String.Empty
                     .CardStatus = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

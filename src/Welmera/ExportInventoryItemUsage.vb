@@ -519,8 +519,8 @@ Public Class ExportInventoryItemUsage
             ' constructor, String.Empty, not the row constructor's Nothing. Its numbers use
             ' MinValue markers, whereas New() leaves them at 0.
             If _empty Is Nothing Then
-                _empty = New ExportInventoryItemUsage
-                With _empty
+                Dim emptyInstance As New ExportInventoryItemUsage
+                With emptyInstance
                     .StartDate = MxConstants.DATETIME_NULL
                     .EndDate = MxConstants.DATETIME_NULL
                     .Ownership = String.Empty
@@ -538,6 +538,7 @@ Public Class ExportInventoryItemUsage
                     .AccountName = String.Empty
                     .AccountCode = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -540,8 +540,8 @@ Namespace Welmera
     Public Shared ReadOnly Property Empty() As InventoryIMReport
       Get
         If _empty Is Nothing Then
-          _empty = New InventoryIMReport()
-          With _empty
+          Dim emptyInstance As New InventoryIMReport()
+          With emptyInstance
             .ReportLevel = String.Empty
             .ReportLevelName = String.Empty
             .EntityId = Int64.MinValue
@@ -568,6 +568,7 @@ Namespace Welmera
             .StartDate = MxConstants.DATETIME_NULL
             .EndDate = MxConstants.DATETIME_NULL
           End With
+          _empty = emptyInstance
         End If
         Return _empty
       End Get

@@ -1107,13 +1107,13 @@ Public Class InventoryMovementExport
             If _empty Is Nothing Then
                 ' This runs the parameterless constructor, so the shared instance starts from type
                 ' defaults before the markers below are applied.
-                _empty = New InventoryMovementExport()
+                Dim emptyInstance As New InventoryMovementExport()
                 ' Values go through the properties, not the fields, so each one raises a change
                 ' event and clears the cache. None is skipped, because every value differs from
                 ' the 0 or Nothing the new instance starts with. These are the same MinValue
                 ' numbers the reader and dictionary constructors fall back to, with String.Empty
                 ' for text.
-                With _empty
+                With emptyInstance
                     .EntityId = Int64.MinValue
                     .Entity = String.Empty
                     .StoreNumber = String.Empty
@@ -1160,6 +1160,7 @@ Public Class InventoryMovementExport
                     .GroupId = Int64.MinValue
                     .ItemGroup = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

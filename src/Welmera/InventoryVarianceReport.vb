@@ -2608,12 +2608,12 @@ Namespace Welmera
                 ' Every caller gets this one shared instance. A property set on it through Empty
                 ' is seen by all later callers for the life of the process.
                 If _empty Is Nothing Then
-                    _empty = New InventoryVarianceReport()
+                    Dim emptyInstance As New InventoryVarianceReport()
                     ' The values go in through the properties, not the fields. Each one that
                     ' differs from the field's starting value goes through the change check and
                     ' calls OnPropertyChanged. The zero amounts equal the field initializers, so
                     ' those setters change nothing.
-                    With _empty
+                    With emptyInstance
                         .ReportLevel = String.Empty
                         .ReportLevelName = String.Empty
                         .Corporate = String.Empty
@@ -2703,6 +2703,7 @@ Namespace Welmera
                         .WastageSUPPLIES = 0
                         .SoldSUPPLIES = 0
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -101,11 +101,12 @@ Namespace Welmera
                 ' Created on first use and shared by every caller. Changes made through its
                 ' setters reach every later caller of Empty.
                 If _empty Is Nothing Then
-                    _empty = New LatestTransactionData()
-                    With _empty
+                    Dim emptyInstance As New LatestTransactionData()
+                    With emptyInstance
                         .StoreNumber = String.Empty
                         .LatestTransaction = MxConstants.DATETIME_NULL
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -565,8 +565,8 @@ Public Class OracleLedgerExport
             ' caller. It is filled through the setters, so each string field raises a change event
             ' as it moves from Nothing to String.Empty.
             If _empty Is Nothing Then
-                _empty = New OracleLedgerExport()
-                With _empty
+                Dim emptyInstance As New OracleLedgerExport()
+                With emptyInstance
                     .MdExtractDate = MxConstants.DATETIME_NULL
                     .MdGroupCount = Long.MinValue
                     .MdGroupID = String.Empty
@@ -591,6 +591,7 @@ Public Class OracleLedgerExport
                     .ResponsibilityCenter = String.Empty
                     .AutoBalance = False
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

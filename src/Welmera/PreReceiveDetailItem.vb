@@ -783,12 +783,12 @@ Public Class PreReceiveDetailItem
     Public Shared ReadOnly Property Empty() As PreReceiveDetailItem
         Get
             If _empty Is Nothing Then
-                _empty = New PreReceiveDetailItem()
+                Dim emptyInstance As New PreReceiveDetailItem()
                 ' Values go through the setters rather than the fields. Building Empty therefore
                 ' calls OnPropertyChanged for every value that differs from the type default, for
                 ' example EntityId going from 0 to Int32.MinValue (-2147483648) and each string
                 ' going from Nothing to "".
-                With _empty
+                With emptyInstance
                     .FiscalPeriod = String.Empty
                     .EntityId = Int32.MinValue
                     .StoreNumber = String.Empty
@@ -821,6 +821,7 @@ Public Class PreReceiveDetailItem
                     .VATUnitPrice = Decimal.MinValue
                     .BillingVendorID = Int32.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -237,10 +237,10 @@ Namespace Welmera
     Public Shared ReadOnly Property [Empty]() As TransactionExport
         Get
             If _empty Is Nothing Then
-                _empty = New TransactionExport
+                Dim emptyInstance As New TransactionExport
                 ' Going through the setters raises a change event for each property as it moves
                 ' from its default, for example Amount moving from 0 to Decimal.MinValue.
-                With _empty
+                With emptyInstance
                     .StoreNumber = String.Empty
                     .PaymentType = String.Empty
                     .DiscountType = String.Empty
@@ -250,6 +250,7 @@ Namespace Welmera
                     .Amount = Decimal.MinValue
                     .TransactionCount = Long.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -212,8 +212,8 @@ Public Class TransactionExportColumn
             ' This one shared instance goes to every caller, so changing a property on it changes
             ' Empty for all.
             If _empty Is Nothing Then
-                _empty = New TransactionExportColumn
-                With _empty
+                Dim emptyInstance As New TransactionExportColumn
+                With emptyInstance
                     .ColumnName = String.Empty
                     .ExportColumnName = String.Empty
                     .ExportType = String.Empty
@@ -221,6 +221,7 @@ Public Class TransactionExportColumn
                     ' AccountType at 0.
                     .AccountType = Integer.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

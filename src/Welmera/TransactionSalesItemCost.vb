@@ -136,8 +136,8 @@ Public Class TransactionSalesItemCost
         Get
             ' Built once on first access and returned to every caller as the same instance.
             If _empty Is Nothing Then
-                _empty = New TransactionSalesItemCost
-                With _empty
+                Dim emptyInstance As New TransactionSalesItemCost
+                With emptyInstance
                     .SalesItemId = Nothing
                     .Description = String.Empty
                     .ItemCode = String.Empty
@@ -148,6 +148,7 @@ Public Class TransactionSalesItemCost
                     .MarkoutSalesCost = Double.MinValue
                     .SalesItemGroupSales = Double.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -319,8 +319,8 @@ Namespace Welmera
     Public Shared ReadOnly Property [Empty]() As Vendor
         Get
             If _empty Is Nothing Then
-                _empty = New Vendor
-                With _empty
+                Dim emptyInstance As New Vendor
+                With emptyInstance
                     ' The setters run here, so each assignment raises a change event, for example
                     ' VendorID moving from 0 to Long.MinValue.
                     .VendorID = Long.MinValue
@@ -336,6 +336,7 @@ Namespace Welmera
                     .state = String.Empty
                     .zipCode = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -580,10 +580,10 @@ Namespace Welmera
         Public Shared ReadOnly Property Empty As VoucherItem
             Get
                 If _empty Is Nothing Then
-                    _empty = New VoucherItem()
+                    Dim emptyInstance As New VoucherItem()
                     ' Assigned through the setters, so each field that differs from its default
                     ' raises PropertyChanged once.
-                    With _empty
+                    With emptyInstance
                         .FiscalPeriod = String.Empty
                         .StoreNumber = String.Empty
                         .EntityId = Integer.MinValue
@@ -606,6 +606,7 @@ Namespace Welmera
                         .RecordType = Nothing
                         .StoreCode = String.Empty
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -1294,8 +1294,8 @@ Public Class WeeklyDashboardDMReportData
     Public Shared ReadOnly Property Empty() As WeeklyDashboardDMReportData
         Get
             If _empty Is Nothing Then
-                _empty = New WeeklyDashboardDMReportData()
-                With _empty
+                Dim emptyInstance As New WeeklyDashboardDMReportData()
+                With emptyInstance
                     ' These assignments go through the setters. The numeric properties already
                     ' hold 0, so their setters raise nothing. The strings move from Nothing to
                     ' String.Empty, and each raises a notification on the new instance. Empty
@@ -1354,6 +1354,7 @@ Public Class WeeklyDashboardDMReportData
                     .CompQTDSales  = 0 
                     .CompQTDSalesGross  = 0 
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

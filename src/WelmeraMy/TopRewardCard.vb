@@ -252,8 +252,8 @@ Namespace WelmeraMy
         Public Shared ReadOnly Property Empty() As TopRewardCard
             Get
                 If (_empty Is Nothing) Then
-                    _empty = New TopRewardCard()
-                    With _empty
+                    Dim emptyInstance As New TopRewardCard()
+                    With emptyInstance
                         .Rank = Int64.MinValue
                         .CardNumber = String.Empty
                         .CustomerName = String.Empty
@@ -263,6 +263,7 @@ Namespace WelmeraMy
                         .ReloadedAmount = Decimal.MinValue
                         .RedeemedAmount = Decimal.MinValue
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -161,13 +161,14 @@ Public Class BarcodeDepositSlipReport
   Public Shared ReadOnly Property Empty() As BarcodeDepositSlipReport
     Get
       If _empty Is Nothing Then
-        _empty = New BarcodeDepositSlipReport
-        With _empty
+        Dim emptyInstance As New BarcodeDepositSlipReport
+        With emptyInstance
           .StoreNumber = String.Empty
           .DepositAmount = Double.MinValue
           .DepositAmountDollarText = String.Empty
           .DepositAmountCentText = String.Empty
         End With
+        _empty = emptyInstance
       End If
       Return _empty
     End Get

@@ -276,8 +276,8 @@ Namespace WelmeraTL
         Public Shared ReadOnly Property Empty() As HalfHourlySalesReport
             Get
                 If (_empty Is Nothing) Then
-                    _empty = New HalfHourlySalesReport()
-                    With _empty
+                    Dim emptyInstance As New HalfHourlySalesReport()
+                    With emptyInstance
                         .TimeBlock = String.Empty
                         .CustomerCount = Int32.MinValue
                         .CumulativeCustomerCount = Int32.MinValue
@@ -288,6 +288,7 @@ Namespace WelmeraTL
                         .StartTime = MxConstants.DATETIME_NULL
                         .EndTime = MxConstants.DATETIME_NULL
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

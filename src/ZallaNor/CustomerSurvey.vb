@@ -539,8 +539,8 @@ Namespace ZallaNor
         Public Shared ReadOnly Property Empty() As CustomerSurvey
             Get
                 If _empty Is Nothing Then
-                    _empty = New CustomerSurvey()
-                    With _empty
+                    Dim emptyInstance As New CustomerSurvey()
+                    With emptyInstance
                         .SurveyID = Int64.MinValue
                         .EntityID = Int64.MinValue
                         .StoreVisitTime = DateTime.MinValue
@@ -558,6 +558,7 @@ Namespace ZallaNor
                         .PhoneNumber = String.Empty
                         .EmailAddress = String.Empty
                     End With
+                    _empty = emptyInstance
                 End If
 
                 Return _empty

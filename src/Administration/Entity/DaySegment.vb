@@ -158,12 +158,13 @@ Public Class DaySegment
 	Public Shared ReadOnly Property Empty() As DaySegment
 		Get
 			If _empty Is Nothing Then
-				_empty = New DaySegment
-				With _empty
+				Dim emptyInstance As New DaySegment
+				With emptyInstance
 					.DaySegmentID = Int32.MinValue
 					.StartTime = MxConstants.DATETIME_NULL
 					.EndTime = MxConstants.DATETIME_NULL
 				End With
+				_empty = emptyInstance
 			End If
 
 			Return _empty

@@ -124,13 +124,14 @@ Namespace BaseSystem.AutoNotification
     Public Shared ReadOnly Property Empty() As AlertUser
       Get
         If _empty Is Nothing Then
-          _empty = New AlertUser
-          With _empty
+          Dim emptyInstance As New AlertUser
+          With emptyInstance
             .AlertID = Integer.MinValue
             .ForUser = Long.MinValue
             .AcknowledgedOn = Nothing
             .PostponedTil = Nothing
           End With
+          _empty = emptyInstance
         End If
         Return _empty
       End Get

@@ -237,8 +237,8 @@ Namespace BaseSystem.Characteristics
         Public Shared ReadOnly Property Empty() As Characteristic
             Get
                 If _empty Is Nothing Then
-                    _empty = New Characteristic()
-                    With _empty
+                    Dim emptyInstance As New Characteristic()
+                    With emptyInstance
                         .CharacteristicID = Int32.MinValue
                         .CharacteristicTypeID = Int32.MinValue
                         .Name = String.Empty
@@ -247,6 +247,7 @@ Namespace BaseSystem.Characteristics
                         .IsDefining = False
                         .SortOrder = Int32.MinValue
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

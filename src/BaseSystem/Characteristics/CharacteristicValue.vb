@@ -143,13 +143,14 @@ Namespace BaseSystem.Characteristics
         ' One shared instance created on first use. Setting a property on it changes Empty for
         ' every caller.
         If _empty Is Nothing Then
-          _empty = New CharacteristicValue
-          With _empty
+          Dim emptyInstance As New CharacteristicValue
+          With emptyInstance
             .CharacteristicValueID = Integer.MinValue
             .CharacteristicID = Integer.MinValue
             .Value = String.Empty
             .PosProductKey = Integer.MinValue
           End With
+          _empty = emptyInstance
         End If
         Return _empty
       End Get

@@ -115,12 +115,13 @@ Namespace BaseSystem.Characteristics
         Public Shared ReadOnly Property Empty() As CharacteristicValueDetail
             Get
                 If _empty Is Nothing Then
-                    _empty = New CharacteristicValueDetail()
-                    With _empty
+                    Dim emptyInstance As New CharacteristicValueDetail()
+                    With emptyInstance
                         .Attribute = String.Empty
                         .Value = String.Empty
                         .IsCustomisable = False
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -290,8 +290,8 @@ Namespace BaseSystem.Characteristics
                 ' A single shared, mutable instance for all callers. Setters act only on values
                 ' that differ from the defaults, so the False flags here raise no events.
                 If _empty Is Nothing Then
-                    _empty = New CharacteristicValueProperty()
-                    With _empty
+                    Dim emptyInstance As New CharacteristicValueProperty()
+                    With emptyInstance
                         ' Define properties here.
                         .CharacteristicValueId = Int32.MinValue
                         .PropertyType = Int32.MinValue
@@ -301,6 +301,7 @@ Namespace BaseSystem.Characteristics
                         .MaxTotal = Int32.MinValue
                         .IsAutoZone = False
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -172,12 +172,13 @@ Namespace BaseSystem.Characteristics
                 ' One shared instance is handed to all callers. Its setters are public, so a
                 ' change reaches every user.
                 If _empty Is Nothing Then
-                    _empty = New CharacteristicValuePropertyValue()
-                    With _empty
+                    Dim emptyInstance As New CharacteristicValuePropertyValue()
+                    With emptyInstance
                         ' Define properties here.
                         .PropertyID = Int32.MinValue
                         .ValueID = Int32.MinValue
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

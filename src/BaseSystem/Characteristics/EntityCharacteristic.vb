@@ -137,12 +137,13 @@ Namespace BaseSystem.Characteristics
                 ' The same instance goes to every caller and is mutable through its public
                 ' setters.
                 If _empty Is Nothing Then
-                    _empty = New EntityCharacteristic()
-                    With _empty
+                    Dim emptyInstance As New EntityCharacteristic()
+                    With emptyInstance
                         ' Define properties here.
                         .EntityID = Int64.MinValue
                         .CharacteristicValueID = Int32.MinValue
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -214,8 +214,8 @@ Namespace BaseSystem.Characteristics
         Public Shared ReadOnly Property Empty() As SalesItemCharacteristic
             Get
                 If _empty Is Nothing Then
-                    _empty = New SalesItemCharacteristic()
-                    With _empty
+                    Dim emptyInstance As New SalesItemCharacteristic()
+                    With emptyInstance
                         .SalesItemID = Long.MinValue
                         .CharacteristicValueID = Int32.MinValue
                         .CharacteristicID = Int32.MinValue
@@ -223,6 +223,7 @@ Namespace BaseSystem.Characteristics
                         .PosProductKey = Int32.MinValue
                         .Value = String.Empty
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -205,14 +205,15 @@ Public Class Form
             ' One shared instance, created on first access. Every caller gets the same object, so
             ' changing its properties changes Empty for all of them.
             If _empty Is Nothing = True Then
-                _empty = New Form
-                With _empty
+                Dim emptyInstance As New Form
+                With emptyInstance
                     .FormID = Integer.MinValue
                     .Name = String.Empty
                     .Version = Integer.MinValue
                     .Contents = String.Empty
                     .ZoomFactor = Double.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -130,11 +130,12 @@ Namespace BaseSystem.Forms
     Public Shared ReadOnly Property Empty() As ItemFormStructuredData
         Get
             If _empty Is Nothing Then
-                _empty = New ItemFormStructuredData()
-                With _empty
+                Dim emptyInstance As New ItemFormStructuredData()
+                With emptyInstance
                     .ItemID = Int64.MinValue
                     .ExtraKey = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get
@@ -302,12 +303,13 @@ End Class
     Public Shared ReadOnly Property Empty() As EntityDateFormStructuredData
         Get
             If _empty Is Nothing Then
-                _empty = New EntityDateFormStructuredData()
-                With _empty
+                Dim emptyInstance As New EntityDateFormStructuredData()
+                With emptyInstance
                     .EntityID = Int64.MinValue
                     .DateKey = MxConstants.DATETIME_NULL
                     .ExtraKey = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get
@@ -518,12 +520,13 @@ End Class
     Public Shared ReadOnly Property Empty() As EntityDateFormScalarData
         Get
             If _empty Is Nothing Then
-                _empty = New EntityDateFormScalarData()
-                With _empty
+                Dim emptyInstance As New EntityDateFormScalarData()
+                With emptyInstance
                     .EntityID = Int64.MinValue
                     .DateKey = MxConstants.DATETIME_NULL
                     .ExtraKey = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -113,11 +113,12 @@ Namespace BaseSystem.LiveLink
         Public Shared ReadOnly Property Empty As EnhancedPingResponse
             Get
                 If _empty Is Nothing Then
-                    _empty = New EnhancedPingResponse
-                    With _empty
+                    Dim emptyInstance As New EnhancedPingResponse
+                    With emptyInstance
                         .PingStatus = False
                         .QueueSizeExceeded = 0
                     End With
+                    _empty = emptyInstance
 
                 End If
 

@@ -214,9 +214,9 @@ Partial Public Class LiveData
 
         Get
             If LiveData._empty Is Nothing Then
-                _empty = New LiveData()
+                Dim emptyInstance As New LiveData()
 
-                With _empty
+                With emptyInstance
                     .LiveSyncID = Integer.MinValue
                     .EntityID = Long.MinValue
                     .Type = String.Empty
@@ -225,6 +225,7 @@ Partial Public Class LiveData
                     .Created = RENVATEC.Utilities.MxConstants.DATETIME_NULL
                     .CommandResponse = Nothing
                 End With
+                _empty = emptyInstance
             End If
 
             Return LiveData._empty

@@ -158,14 +158,15 @@ Namespace BaseSystem.Polling
         Public Shared ReadOnly Property Empty As PosUpdateSetting
             Get
                 If _empty Is Nothing Then
-                    _empty = New PosUpdateSetting()
-                    With _empty
+                    Dim emptyInstance As New PosUpdateSetting()
+                    With emptyInstance
                         .PosUpdateSettingID = Int32.MinValue
                         .AutoUpdate = False
                         .AutoUpdateStorePrice = False
                         .AutoUpdatePosPrice = False
                         .AutoSendToPos = False
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -405,8 +405,8 @@ Public Class EmployeePromotionHistory
             ' One shared instance is created on first use and then returned to every caller, so
             ' changing its properties changes it for all of them.
             If (_empty Is Nothing) Then
-                _empty = New EmployeePromotionHistory()
-                With _empty
+                Dim emptyInstance As New EmployeePromotionHistory()
+                With emptyInstance
 					.EmployeePromotionHistoryID = Int32.MinValue
 					.SystemEmployeeID = Int64.MinValue
 					.EffectiveDate = MxConstants.DATETIME_NULL
@@ -418,6 +418,7 @@ Public Class EmployeePromotionHistory
 					.AuthorisedBy = Int32.MinValue
 					.AuthorisedByName = String.Empty
 				End With
+				_empty = emptyInstance
             End If
             Return _empty
         End Get

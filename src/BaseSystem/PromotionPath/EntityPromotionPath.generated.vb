@@ -174,11 +174,12 @@ Public Class EntityPromotionPath
             ' The same shared instance is returned to every caller once created, so changing it
             ' changes it for all of them.
             If (_empty Is Nothing) Then
-                _empty = New EntityPromotionPath()
-                With _empty
+                Dim emptyInstance As New EntityPromotionPath()
+                With emptyInstance
 					.PromotionPathID = Int64.MinValue
 					.EntityID = Int64.MinValue
 				End With
+				_empty = emptyInstance
             End If
             Return _empty
         End Get

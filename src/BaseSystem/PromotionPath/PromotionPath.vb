@@ -178,11 +178,12 @@ Public Class PromotionPath
             ' One shared instance is returned to every caller, so changing it affects every user
             ' of Empty.
             If (_empty Is Nothing) Then
-                _empty = New PromotionPath()
-                With _empty
+                Dim emptyInstance As New PromotionPath()
+                With emptyInstance
                     .PromotionPathID = Int64.MinValue
                     .PromotionPathName = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

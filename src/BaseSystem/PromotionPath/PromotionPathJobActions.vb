@@ -191,13 +191,14 @@ Namespace BaseSystem.PromotionPath
                 Public Shared ReadOnly Property Empty As PromotionPathJobActions
                         Get
                                 If _empty Is Nothing Then
-                                        _empty = New PromotionPathJobActions
-                                        With _empty
+                                        Dim emptyInstance As New PromotionPathJobActions
+                                        With emptyInstance
 					                            .PromotionPathJobActionId = Long.MinValue
 					                            .PromotionPathJobID = Long.MinValue
 					                            .ToJobID = Integer.MinValue
 					                            .JobAction = Int16.MinValue
                                         End With
+                                        _empty = emptyInstance
 
                                 End If
 			

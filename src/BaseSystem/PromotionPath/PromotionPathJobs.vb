@@ -174,13 +174,14 @@ Public Class PromotionPathJobs
         Get
             ' One shared instance is returned to every caller, so changing it affects all of them.
             If (_empty Is Nothing) Then
-                _empty = New PromotionPathJobs()
-                With _empty
+                Dim emptyInstance As New PromotionPathJobs()
+                With emptyInstance
                     .PromotionPathJobID = Int64.MinValue
                     .PromotionPathID = Int64.MinValue
                     .JobID = Int32.MinValue
                     .Name = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

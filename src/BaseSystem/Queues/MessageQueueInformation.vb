@@ -179,10 +179,11 @@ Namespace BaseSystem.Queues
         Public Shared ReadOnly Property Empty As MessageQueueInformation
             Get
                 If _empty Is Nothing Then
-                    _empty = New MessageQueueInformation()
-                    With _empty
+                    Dim emptyInstance As New MessageQueueInformation()
+                    With emptyInstance
                         .QueueName = String.Empty
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

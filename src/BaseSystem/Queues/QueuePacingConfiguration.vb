@@ -171,8 +171,8 @@ Namespace BaseSystem.Queues
         Public Shared ReadOnly Property Empty As QueuePacingConfiguration
             Get
                 If _empty Is Nothing Then
-                    _empty = New QueuePacingConfiguration()
-                    With _empty
+                    Dim emptyInstance As New QueuePacingConfiguration()
+                    With emptyInstance
                         .QueueProcessingConfigurationId = Int32.MinValue
                         .QueueName = String.Empty
                         ' Assigning Nothing stores TimeSpan.Zero.
@@ -180,6 +180,7 @@ Namespace BaseSystem.Queues
                         .PacingThreshold = Int32.MinValue
                         .PollingDelay = Int32.MinValue
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -172,8 +172,8 @@ Namespace BaseSystem.Rules
         Public Shared ReadOnly Property Empty As Threshold
             Get
                 If _empty Is Nothing Then
-                    _empty = New Threshold
-                    With _empty
+                    Dim emptyInstance As New Threshold
+                    With emptyInstance
                         ' Going through the setters raises PropertyChanged for the four strings,
                         ' which change from Nothing. Unit and Value already hold these defaults
                         ' and raise nothing.
@@ -184,6 +184,7 @@ Namespace BaseSystem.Rules
                         .Unit = ThresholdUnit.Absolute
                         .Value = 0
                     End With
+                    _empty = emptyInstance
                 End If
 
                 Return _empty

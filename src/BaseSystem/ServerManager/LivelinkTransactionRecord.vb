@@ -122,8 +122,8 @@ Namespace BaseSystem.ServerManager
     Public Shared ReadOnly Property [Empty]() As LivelinkTransactionRecord
       Get
         If _empty Is Nothing Then
-          _empty = New LivelinkTransactionRecord
-          With _empty
+          Dim emptyInstance As New LivelinkTransactionRecord
+          With emptyInstance
             .RecordType = String.Empty
             .LivelinkDataRow = Nothing
             .PollItem = String.Empty
@@ -143,6 +143,7 @@ Namespace BaseSystem.ServerManager
             .ServiceTransactionDate = MxConstants.DATETIME_NULL
             .ServiceCategory = String.Empty
           End With
+          _empty = emptyInstance
         End If
         Return _empty
       End Get

@@ -272,8 +272,8 @@ Namespace BusinessIntelligence.BasketAnalysis
         Public Shared ReadOnly Property Empty As BasketAnalysisFilter
             Get
                 If _empty Is Nothing Then
-                    _empty = New BasketAnalysisFilter
-                    With _empty
+                    Dim emptyInstance As New BasketAnalysisFilter
+                    With emptyInstance
                         .BasketAnalysisFilterId = Integer.MinValue
                         .Name = String.Empty
                         .Entity = Integer.MinValue
@@ -284,6 +284,7 @@ Namespace BusinessIntelligence.BasketAnalysis
                         .FromDate = MxConstants.DATETIME_NULL
                         .ToDate = MxConstants.DATETIME_NULL
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

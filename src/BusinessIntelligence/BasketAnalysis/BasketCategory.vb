@@ -139,12 +139,13 @@ Public Class BasketCategory
     Public Shared ReadOnly Property Empty() As BasketCategory
         Get
             If _empty Is Nothing Then
-                _empty = New BasketCategory
-                With _empty
+                Dim emptyInstance As New BasketCategory
+                With emptyInstance
                     .BasketCategoryId = Int32.MinValue
                     .Type = Int32.MinValue
                     .Parent = Int32.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get
@@ -319,14 +320,15 @@ Public Class BasketCategoryValues
     Public Shared ReadOnly Property Empty() As BasketCategoryValues
         Get
             If _empty Is Nothing Then
-                _empty = New BasketCategoryValues
-                With _empty
+                Dim emptyInstance As New BasketCategoryValues
+                With emptyInstance
                     .BasketCategoryValuesId = Int32.MinValue
                     .BasketCategoryId = Int32.MinValue
                     .Parent = Int32.MinValue
                     .Name = String.Empty
                     .childCount = Int32.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

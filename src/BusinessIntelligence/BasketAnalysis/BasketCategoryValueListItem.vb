@@ -264,8 +264,8 @@ Namespace BusinessIntelligence.BasketAnalysis
         Public Shared ReadOnly Property Empty As BasketCategoryValueListItem
             Get
                 If _empty Is Nothing Then
-                    _empty = New BasketCategoryValueListItem
-                    With _empty
+                    Dim emptyInstance As New BasketCategoryValueListItem
+                    With emptyInstance
                         .Key = Integer.MinValue
                         .Name = String.Empty
                         .BasketCategoryValuesId1 = Integer.MinValue
@@ -277,6 +277,7 @@ Namespace BusinessIntelligence.BasketAnalysis
                         .BasketCategoryValuesId4 = Integer.MinValue
                         .Name4 = String.Empty
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -247,8 +247,8 @@ Namespace BusinessIntelligence.Filter
                 ' Built once and shared by every caller, so a property changed on the returned
                 ' instance changes it for all of them.
                 If _empty Is Nothing Then
-                    _empty = New FilterCondition
-                    With _empty
+                    Dim emptyInstance As New FilterCondition
+                    With emptyInstance
                         .FilterConditionId = Integer.MinValue
                         .FilterGroupId = Integer.MinValue
                         .FieldName = String.Empty
@@ -257,6 +257,7 @@ Namespace BusinessIntelligence.Filter
                         .Value = String.Empty
                         .Order = Integer.MinValue
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

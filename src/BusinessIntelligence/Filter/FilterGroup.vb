@@ -169,13 +169,14 @@ Namespace BusinessIntelligence.Filter
             Get
                 ' A single shared instance, so a change to its properties is seen by every caller.
                 If _empty Is Nothing Then
-                    _empty = New FilterGroup
-                    With _empty
+                    Dim emptyInstance As New FilterGroup
+                    With emptyInstance
                         .FilterGroupId = Integer.MinValue
                         .ParentId = Integer.MinValue
                         .JoinType = CType(0, FilterGroupJoinType)
                         .Order = Integer.MinValue
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -405,8 +405,8 @@ Public Class ClosingCount
             ' Lazy creation on first use. The setters below raise PropertyChanged on the new
             ' instance before anyone can have subscribed.
             If _empty Is Nothing Then
-                _empty = New ClosingCount()
-                With _empty
+                Dim emptyInstance As New ClosingCount()
+                With emptyInstance
 
                     ' Going through the setters rather than the fields also clears _items. Each
                     ' Decimal setter sees a change from the initial zero to MinValue.
@@ -441,6 +441,7 @@ Public Class ClosingCount
                     .TimeStamp = MxConstants.DATETIME_NULL
 
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

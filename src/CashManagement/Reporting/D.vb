@@ -371,8 +371,8 @@ Namespace CashManagement.Reporting
                 ' is seen by every later call to Empty. The values go through the property
                 ' setters, so PropertyChanged fires for each one they change while it is built.
                 If _empty Is Nothing Then
-                    _empty = New DailyTotal()
-                    With _empty
+                    Dim emptyInstance As New DailyTotal()
+                    With emptyInstance
                         .Entity = String.Empty
                         .Deposit = Decimal.MinValue
                         .ExpectedDeposit = Decimal.MinValue
@@ -386,6 +386,7 @@ Namespace CashManagement.Reporting
                         .Manager2 = String.Empty
                         .Witness2 = String.Empty
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get
@@ -875,8 +876,8 @@ Namespace CashManagement.Reporting
                 ' changes what all later callers get. Building it through the setters raises
                 ' PropertyChanged for the values that change.
                 If _empty Is Nothing Then
-                    _empty = New FloatMovementInfo()
-                    With _empty
+                    Dim emptyInstance As New FloatMovementInfo()
+                    With emptyInstance
                         .FloatNumber = String.Empty
                         .CashOverShort = Decimal.MinValue
                         .LastClosingCount = Decimal.MinValue
@@ -890,6 +891,7 @@ Namespace CashManagement.Reporting
                         .ShiftRunner = String.Empty
                         .Witness = String.Empty
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

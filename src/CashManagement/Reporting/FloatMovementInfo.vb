@@ -397,11 +397,11 @@ Namespace CashManagement.Reporting
         Public Shared ReadOnly Property Empty() As OpeningCount
             Get
                 If _empty Is Nothing Then
-                    _empty = New OpeningCount()
+                    Dim emptyInstance As New OpeningCount()
                     ' Assigns through the properties. Numeric fields start at 0 and strings at
                     ' Nothing, so each of these assignments counts as a change and raises the
                     ' event.
-                    With _empty
+                    With emptyInstance
                         .OrderBy = Int32.MinValue
                         .EntityID = Int64.MinValue
                         .NormalBalance = String.Empty
@@ -416,6 +416,7 @@ Namespace CashManagement.Reporting
                         .DontRepeat = Int32.MinValue
                         .ShowOpenCashierMsg = Int32.MinValue
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

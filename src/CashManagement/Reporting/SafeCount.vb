@@ -332,8 +332,8 @@ Namespace CashManagement.Reporting
 		Public Shared ReadOnly Property Empty() As SafeCount
 			Get
 				If _empty Is Nothing Then
-					_empty = New SafeCount
-					With _empty
+					Dim emptyInstance As New SafeCount
+					With emptyInstance
 						' Set through the setters, so each field that moves from its default
 						' raises PropertyChanged. For example, CashOverShort goes from 0 to
 						' Decimal.MinValue.
@@ -350,6 +350,7 @@ Namespace CashManagement.Reporting
 						.ShiftRunner = String.Empty
 						.Witness = String.Empty
 					End With
+					_empty = emptyInstance
 				End If
 				Return _empty
 			End Get

@@ -146,13 +146,14 @@ Namespace DataValidation.Validate
         Public Shared ReadOnly Property Empty() As ValidateAmount
             Get
                 If _empty Is Nothing Then
-                    _empty = New ValidateAmount
-                    With _empty
+                    Dim emptyInstance As New ValidateAmount
+                    With emptyInstance
                         .EntityID = CLng(0)
                         .BusinessDay = MxConstants.DATETIME_NULL
                         .Amount = New Nullable(Of Decimal)
                         .Quantity = New Nullable(Of Double)
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

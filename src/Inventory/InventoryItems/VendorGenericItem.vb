@@ -205,8 +205,8 @@ public Class VendorGenericItem
 	Public Shared ReadOnly Property Empty() As VendorGenericItem
 		Get
 			If _empty Is Nothing Then
-				_empty = New VendorGenericItem
-				With _empty
+				Dim emptyInstance As New VendorGenericItem
+				With emptyInstance
 					.VendorItemId = Long.MinValue
 					.VendorCode = String.Empty
 					.VendorDescription = String.Empty
@@ -214,6 +214,7 @@ public Class VendorGenericItem
 					.GenericVendorCode = String.Empty
 					.GenericVendorDescription = String.Empty
 				End With
+				_empty = emptyInstance
 			End If
 
 			Return _empty

@@ -221,10 +221,10 @@ Public Class PurchaseOrderGuide
     Public Shared ReadOnly Property Empty() As PurchaseOrderGuide
         Get
             If _Empty Is Nothing Then
-                _Empty = New PurchaseOrderGuide
+                Dim emptyInstance As New PurchaseOrderGuide
                 ' Values go through the setters, so each one raises a change notification on the
                 ' new instance.
-                With _Empty
+                With emptyInstance
                     .Entity = String.Empty
                     .HeaderTitle = String.Empty
                     .ItemCode = String.Empty
@@ -233,6 +233,7 @@ Public Class PurchaseOrderGuide
                     .StandardOrderQty = Double.MinValue
                     .SortField = String.Empty
                 End With
+                _Empty = emptyInstance
             End If
 
             Return _Empty

@@ -264,9 +264,9 @@ Public Class PurchaseOrderGuideNonStandard
     Public Shared ReadOnly Property Empty() As PurchaseOrderGuideNonStandard
         Get
             If _Empty Is Nothing Then
-                _Empty = New PurchaseOrderGuideNonStandard
+                Dim emptyInstance As New PurchaseOrderGuideNonStandard
                 ' Each assignment goes through a setter and raises a change notification.
-                With _Empty
+                With emptyInstance
                     .Entity = String.Empty
                     .HeaderTitle = String.Empty
                     .ItemCode = String.Empty
@@ -277,6 +277,7 @@ Public Class PurchaseOrderGuideNonStandard
                     .LocationSortOrder = Integer.MinValue
                     .TravelPath = Integer.MinValue
                 End With
+                _Empty = emptyInstance
             End If
 
             Return _Empty

@@ -755,8 +755,8 @@ Namespace Inventory.Ordering
         Public Shared ReadOnly Property Empty() As PurchaseOrderGuideNonStandardWithAmounts
             Get
                 If _empty Is Nothing Then
-                    _empty = New PurchaseOrderGuideNonStandardWithAmounts()
-                    With _empty
+                    Dim emptyInstance As New PurchaseOrderGuideNonStandardWithAmounts()
+                    With emptyInstance
                         ' The assignments go through the public setters. On the new object they
                         ' raise PropertyChanged and clear _items, before anyone can have
                         ' subscribed. Text is String.Empty, as in the dictionary constructor, not
@@ -796,6 +796,7 @@ Namespace Inventory.Ordering
                         .ShowSafetyStock = Nothing
                         .ShowUPTQuantity = Nothing
                     End With
+                    _empty = emptyInstance
                 End If
 
                 Return _empty

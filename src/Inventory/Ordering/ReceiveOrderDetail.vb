@@ -1045,8 +1045,8 @@ Namespace Inventory.Ordering
         Public Shared ReadOnly Property Empty As ReceiveOrderDetail
             Get
                 If _empty Is Nothing Then
-                    _empty = New ReceiveOrderDetail()
-                    With _empty
+                    Dim emptyInstance As New ReceiveOrderDetail()
+                    With emptyInstance
                         .TransactionSupplyOrderDetailID = Long.MinValue
                         .iTransaction_num = Integer.MinValue
                         .VendorID = Long.MinValue
@@ -1096,6 +1096,7 @@ Namespace Inventory.Ordering
                         .SubGroup = String.Empty
                         .VendorItemSortOrder = Long.MinValue
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -392,8 +392,8 @@ Namespace Inventory.Ordering
         Public Shared ReadOnly Property Empty() As ScheduledOrder
             Get
                 If _empty Is Nothing Then
-                    _empty = New ScheduledOrder()
-                    With _empty
+                    Dim emptyInstance As New ScheduledOrder()
+                    With emptyInstance
                         .VendorID = Long.MinValue
                         .Vendor = String.Empty
                         .EntityID = Long.MinValue
@@ -407,6 +407,7 @@ Namespace Inventory.Ordering
                         .DeliveryDate = MxConstants.DATETIME_NULL
                         .DeliveryCutoff = MxConstants.DATETIME_NULL
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -133,11 +133,12 @@ Namespace Inventory.Ordering
                 ' The shared instance is created on first use and can be changed, so a change is
                 ' seen by every later caller.
                 If _empty Is Nothing Then
-                    _empty = New SortOrderRuleGroup()
-                    With _empty
+                    Dim emptyInstance As New SortOrderRuleGroup()
+                    With emptyInstance
                         .SortOrderCollection = New VendorSortOrderCollection
                         .DefaultSort = New SortOrderList
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -318,8 +318,8 @@ Namespace Inventory.Ordering
         Public Shared ReadOnly Property Empty() As SupplyOrderResult
             Get
                 If _empty Is Nothing Then
-                    _empty = New SupplyOrderResult()
-                    With _empty
+                    Dim emptyInstance As New SupplyOrderResult()
+                    With emptyInstance
                         ' Because the setters are used, events fire on this new instance for each
                         ' field that differs from its default. That covers the Long.MinValue IDs
                         ' and the two empty strings, but not the False flags.
@@ -334,6 +334,7 @@ Namespace Inventory.Ordering
                         .FailureNotificationMessage = String.Empty
                         .AutoReceive = False
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

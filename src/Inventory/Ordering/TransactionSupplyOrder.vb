@@ -1466,8 +1466,8 @@ Namespace Inventory.Ordering
 					' Built through New() and then the setters, so each assignment that differs
 					' from the CLR default raises PropertyChanged and clears _items. No outside
 					' handler can be attached yet while this With block runs.
-					_empty = New TransactionSupplyOrder()
-					With _empty
+					Dim emptyInstance As New TransactionSupplyOrder()
+					With emptyInstance
 						.TransactionSupplyOrderDetailID = Int64.MinValue
 						.iTransaction_typ = Int32.MinValue
 						.iTransaction_num = Int32.MinValue
@@ -1535,6 +1535,7 @@ Namespace Inventory.Ordering
 						.CapturedReceiveQty = Double.MinValue
 						.CapturedReturnQty = Double.MinValue
 					End With
+					_empty = emptyInstance
 				End If
 				Return _empty
 			End Get

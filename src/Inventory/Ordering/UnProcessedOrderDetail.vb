@@ -1188,11 +1188,11 @@ Namespace Inventory.Ordering
                 ' Created once and then reused. A property set on the returned object is seen by
                 ' every later caller of Empty.
                 If _empty Is Nothing Then
-                    _empty = New UnProcessedOrderDetail
+                    Dim emptyInstance As New UnProcessedOrderDetail
                     ' Goes through the setters rather than the fields, so each assignment that
                     ' differs from the field's initial value raises a change notice and clears the
                     ' Items cache.
-                    With _empty
+                    With emptyInstance
                         .SubHeading = Integer.MinValue
                         ' String.Empty, matching the dictionary constructor. A record loaded from
                         ' a row or reader holds Nothing for a missing string, so it will not
@@ -1249,6 +1249,7 @@ Namespace Inventory.Ordering
                         .SubGroup = String.Empty
                         .VendorItemSortOrder = Long.MinValue
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -313,10 +313,10 @@ Namespace Inventory.Ordering
                 ' Created lazily on first use with no locking, so concurrent first calls may each
                 ' build one instance.
                 If _empty Is Nothing Then
-                    _empty = New VendorEntityStandardOrderDetail
+                    Dim emptyInstance As New VendorEntityStandardOrderDetail
                     ' Set through the properties rather than the fields, so each assignment raises
                     ' PropertyChanged on the shared instance.
-                    With _empty
+                    With emptyInstance
                         .VendorEntityStandardOrderDetailID = Long.MinValue
                         .VendorEntityStandardOrderID = Long.MinValue
                         .VendorID = Long.MinValue
@@ -328,6 +328,7 @@ Namespace Inventory.Ordering
                         .Description = String.Empty
                         .PurchaseUnit = String.Empty
                     End With
+                    _empty = emptyInstance
                 End If
                 ' Every caller gets this same instance, so setting a property on it changes Empty
                 ' for all callers.

@@ -72,11 +72,12 @@ Namespace Inventory.Ordering
                 ' The shared instance is created on first use and can be changed, so a change
                 ' affects every later caller.
                 If _empty Is Nothing Then
-                    _empty = New VendorSortOrder()
-                    With _empty
+                    Dim emptyInstance As New VendorSortOrder()
+                    With emptyInstance
                         .VendorId = String.Empty
                         .SortRule = New SortOrderList
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -429,8 +429,8 @@ Namespace Inventory.Reporting
         Public Shared ReadOnly Property Empty() As BOMRecipeDetail
             Get
                 If _empty Is Nothing Then
-                    _empty = New BOMRecipeDetail()
-                    With _empty
+                    Dim emptyInstance As New BOMRecipeDetail()
+                    With emptyInstance
                         ' Assigned through the setters, so each value that differs from the field
                         ' default raises a change notification on the new instance.
                         .HeaderItemID = Long.MinValue
@@ -450,6 +450,7 @@ Namespace Inventory.Reporting
                         .ChildServiceTypeID = Integer.MinValue
                         .ChildClassification = String.Empty
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

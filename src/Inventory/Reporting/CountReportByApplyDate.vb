@@ -177,8 +177,8 @@ Namespace Inventory.Reporting
                 ' Created on first read and then shared. Every caller gets the same instance, so a
                 ' change made through its setters is seen by all later callers.
                 If _empty Is Nothing Then
-                    _empty = New CountReportByApplyDate
-                    With _empty
+                    Dim emptyInstance As New CountReportByApplyDate
+                    With emptyInstance
                         ' Each field takes the marker the loaders use for absent data. Strings use
                         ' String.Empty, as the dictionary constructor does, rather than the
                         ' Nothing the row and reader constructors give.
@@ -201,6 +201,7 @@ Namespace Inventory.Reporting
                         .ReportingUnit = String.Empty
                         .InvUnitCost = Decimal.MinValue
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

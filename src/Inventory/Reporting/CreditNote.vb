@@ -597,8 +597,8 @@ Public Class CreditNote
     Public Shared ReadOnly Property Empty() As CreditNote
         Get
             If _empty Is Nothing Then
-                _empty = New CreditNote()
-                With _empty
+                Dim emptyInstance As New CreditNote()
+                With emptyInstance
                     .VendorName = Nothing
                     .EntityAccountCode = Nothing
                     .VendorCode = Nothing
@@ -624,6 +624,7 @@ Public Class CreditNote
                     .ItemSubGroup = Nothing
                     .sYourReference = Nothing
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -129,11 +129,12 @@ Namespace Inventory.Reporting
         Public Shared ReadOnly Property Empty() As GiveawaySummary
             Get
                 If _empty Is Nothing Then
-                    _empty = New GiveawaySummary
-                    With _empty
+                    Dim emptyInstance As New GiveawaySummary
+                    With emptyInstance
                         .BusinessDay = MxConstants.DATETIME_NULL
                         .Quantity = Double.MinValue
                     End With
+                    _empty = emptyInstance
                 End If
 
                 Return _empty

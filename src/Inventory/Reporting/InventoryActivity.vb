@@ -1086,8 +1086,8 @@ Namespace Inventory.Reporting
                 ' MinValue for IDs, UnitCost, the three costs, Sold, Waste, sortOrder and
                 ' NetSales, String.Empty for strings, and zero or False for the rest.
                 If _empty Is Nothing Then
-                    _empty = New InventoryActivity
-                    With _empty
+                    Dim emptyInstance As New InventoryActivity
+                    With emptyInstance
                         .EntityID = System.Int64.MinValue
                         .Entity = String.Empty
                         .ItemID = System.Int64.MinValue
@@ -1122,6 +1122,7 @@ Namespace Inventory.Reporting
                         .IncludedInClosingStockCount = Nothing
                         .SubGroup = String.Empty
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -159,8 +159,8 @@ Namespace Inventory.Reporting
         Public Shared ReadOnly Property Empty() As InventoryOnHand
             Get
                 If (_empty Is Nothing) Then
-                    _empty = New InventoryOnHand()
-                    With _empty
+                    Dim emptyInstance As New InventoryOnHand()
+                    With emptyInstance
                         .ItemID = Long.MinValue
                         .Entity = String.Empty
                         .StockTakeGroup = String.Empty
@@ -175,6 +175,7 @@ Namespace Inventory.Reporting
                         .ApplyDate = MxConstants.DATETIME_NULL
 
                     End With
+                    _empty = emptyInstance
                 End If
 
                 Return _empty

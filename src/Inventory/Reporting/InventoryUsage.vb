@@ -506,8 +506,8 @@ Namespace Inventory.Reporting
         Public Shared ReadOnly Property Empty() As InventoryUsage
             Get
                 If _empty Is Nothing Then
-                    _empty = New InventoryUsage
-                    With _empty
+                    Dim emptyInstance As New InventoryUsage
+                    With emptyInstance
                         .EntityID = Nothing
                         .Entity = [String].Empty
                         .ItemID = Nothing
@@ -524,6 +524,7 @@ Namespace Inventory.Reporting
                         .Sold = Nothing
                         .Waste = Nothing
                     End With
+                    _empty = emptyInstance
 
                 End If
                 Return _empty

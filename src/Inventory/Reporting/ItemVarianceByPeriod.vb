@@ -835,8 +835,8 @@ Namespace Inventory.Reporting
                     ' Built through the setters rather than the field-assigning constructor. Each
                     ' assignment therefore raises PropertyChanged on an object nobody is observing
                     ' yet.
-                    _empty = New ItemVarianceByPeriod()
-                    With _empty
+                    Dim emptyInstance As New ItemVarianceByPeriod()
+                    With emptyInstance
                         ' Int32.MinValue differs from the constructor default of 0, so the setter
                         ' test sees a change and assigns it.
                         .ItemID = Int32.MinValue
@@ -871,6 +871,7 @@ Namespace Inventory.Reporting
                         .StockTakeUnit1ID = Int16.MinValue
                         .ReportingUnitID = Int16.MinValue
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -660,9 +660,9 @@ Namespace Inventory.Reporting
     Public Shared ReadOnly Property Empty As ProductMixByDateReport
         Get
             If _empty Is Nothing Then
-                _empty = New ProductMixByDateReport
+                Dim emptyInstance As New ProductMixByDateReport
 
-                With _empty
+                With emptyInstance
                     ' Set through the properties, so each assignment raises OnPropertyChanged and
                     ' clears the cache. Entity going from Nothing to "" counts as a change under
                     ' the setter rule.
@@ -689,6 +689,7 @@ Namespace Inventory.Reporting
                     .Week_Sales = 0
 
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

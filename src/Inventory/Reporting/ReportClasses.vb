@@ -207,8 +207,8 @@ Namespace Inventory.Reporting
         Public Shared ReadOnly Property Empty() As Giveaway
             Get
                 If _empty Is Nothing Then
-                    _empty = New Giveaway
-                    With _empty
+                    Dim emptyInstance As New Giveaway
+                    With emptyInstance
                         .SalesItemDescription = String.Empty
                         .SalesItemCode = String.Empty
                         ' For a Double, Nothing is 0, which equals the default, so no notice is
@@ -219,6 +219,7 @@ Namespace Inventory.Reporting
                         .PromoPaperCost = Nothing
 
                     End With
+                    _empty = emptyInstance
                 End If
 
                 Return _empty
@@ -502,13 +503,14 @@ Namespace Inventory.Reporting
                 ' Every value assigned here equals its field default. Empty therefore holds the
                 ' same figures as New Discounts and raises no change notices while it is built.
                 If _empty Is Nothing Then
-                    _empty = New Discounts
-                    With _empty
+                    Dim emptyInstance As New Discounts
+                    With emptyInstance
                         .GrossTotal = 0
                         .EmployeeMeals = 0
                         .PaperCostPercentOfNet = 0
                         .FoodCostPercentOfNet = 0
                     End With
+                    _empty = emptyInstance
                 End If
 
                 Return _empty
@@ -812,8 +814,8 @@ Namespace Inventory.Reporting
         Public Shared ReadOnly Property Empty() As InventoryActivitySummary
             Get
                 If _empty Is Nothing Then
-                    _empty = New InventoryActivitySummary
-                    With _empty
+                    Dim emptyInstance As New InventoryActivitySummary
+                    With emptyInstance
                         .EntityID = Nothing
                         .ItemGroup = String.Empty
                         .ItemSubGroup = String.Empty
@@ -826,6 +828,7 @@ Namespace Inventory.Reporting
                         .TransferOutCost = Double.MinValue
                         .ClosingStockValue = Double.MinValue
                     End With
+                    _empty = emptyInstance
                 End If
 
                 Return _empty

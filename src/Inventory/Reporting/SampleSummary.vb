@@ -344,8 +344,8 @@ Public Class SampleSummary
             ' The same shared instance is returned on every call after the first. Corporate costs
             ' are set to -1 to match the missing-value default of the loaders.
             If _empty Is Nothing Then
-                _empty = New SampleSummary
-                With _empty
+                Dim emptyInstance As New SampleSummary
+                With emptyInstance
                     .Description = String.Empty
                     .Category = String.Empty
                     .RegisterCount = 0
@@ -357,6 +357,7 @@ Public Class SampleSummary
                     .ItemCode = String.Empty
                     .NetSales = 0
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -895,11 +895,11 @@ Public Class StockCountBatchWorksheet
             ' The shared instance is built once and then returned to every caller. A property set
             ' on Empty changes it for all later users of Empty.
             If _empty Is Nothing Then
-                _empty = New StockCountBatchWorksheet
+                Dim emptyInstance As New StockCountBatchWorksheet
                 ' A new instance already holds 0, Nothing and False in every field. Each
                 ' assignment below therefore hits the setter's equality check and raises no
                 ' PropertyChanged event.
-                With _empty
+                With emptyInstance
                     .EntityLocationSortOrder = 0
                     .StockTakeGroupSortOrder = 0
                     .StockTakeGroup = Nothing
@@ -939,6 +939,7 @@ Public Class StockCountBatchWorksheet
                     .DisableCountStkInvUnit = False
                     .DisableCountStkUnit4 = False
                 End With
+                _empty = emptyInstance
             End If
 
             ' Returns the same instance on every call once it is built.

@@ -640,11 +640,11 @@ Namespace Inventory.Reporting
         Public Shared ReadOnly Property Empty() As StockCountHistoryByApplyDate
             Get
                 If _empty Is Nothing Then
-                    _empty = New StockCountHistoryByApplyDate()
+                    Dim emptyInstance As New StockCountHistoryByApplyDate()
                     ' Values go through the setters, so PropertyChanged fires once per field while
                     ' the object is built. No handler can be attached yet, because the instance
                     ' has not been returned.
-                    With _empty
+                    With emptyInstance
                         .ItemID = Int64.MinValue
                         .WithinPeriod = String.Empty
                         .Entity = String.Empty
@@ -671,6 +671,7 @@ Namespace Inventory.Reporting
                         .BaseUnits = String.Empty
                         .Units = Decimal.MinValue
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -620,8 +620,8 @@ Public Class TransferRequestSummaryReport
             ' it changes it for all of them. The assignments below go through the setters. Those
             ' that match the new instance's defaults, such as 0 or Nothing, raise no notification.
             If _empty Is Nothing Then
-                _empty = New TransferRequestSummaryReport()
-                With _empty
+                Dim emptyInstance As New TransferRequestSummaryReport()
+                With emptyInstance
                     .TransferType = String.Empty
                     .TransactionTransferID = Long.MinValue
                     .Entity = String.Empty
@@ -652,6 +652,7 @@ Public Class TransferRequestSummaryReport
                     .EntityName = String.Empty
                     .TransferUnit2 = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

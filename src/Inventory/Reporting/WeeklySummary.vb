@@ -1041,9 +1041,9 @@ End Sub
 			' any change made through it is seen by every later caller of Empty.
 			If _empty Is Nothing Then
 
-				_empty = New WeeklySummary
+				Dim emptyInstance As New WeeklySummary
 
-				With _empty
+				With emptyInstance
 					' Assigning Nothing gives each type its default: 0 for numbers,
 					' DateTime.MinValue for dates, Nothing for strings. These equal the field
 					' defaults of a new instance, so no setter in this block finds a change and no
@@ -1083,6 +1083,7 @@ End Sub
 					.TheoreticalUsage = Nothing
 					.TheoreticalEIAmount = Nothing
 				End With
+				_empty = emptyInstance
 
 			End If
 			Return _empty

@@ -986,11 +986,11 @@ Namespace Inventory.StockCount
         Public Shared ReadOnly Property Empty() As StockCountLocationItem
             Get
                 If _empty Is Nothing Then
-                    _empty = New StockCountLocationItem()
+                    Dim emptyInstance As New StockCountLocationItem()
                     ' The new instance starts with 0, False and Nothing, so every assignment that
                     ' differs goes through OnPropertyChanged. _empty is returned only after this
                     ' block ends.
-                    With _empty
+                    With emptyInstance
                         .SameAS = String.Empty
                         .TransactionStockCountLocationDetailID = Long.MinValue
                         .StockTakeGroup = String.Empty
@@ -1029,6 +1029,7 @@ Namespace Inventory.StockCount
                         .ReportingUnit = String.Empty
                         .VendorNumber = String.Empty
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

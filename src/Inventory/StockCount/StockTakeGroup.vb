@@ -60,13 +60,14 @@ Namespace Inventory.StockCount
     Public Shared ReadOnly Property [Empty]() As StockTakeGroup
         Get
             If _empty Is Nothing Then
-                _empty = New StockTakeGroup
-                With _empty
+                Dim emptyInstance As New StockTakeGroup
+                With emptyInstance
                     .StocktakeGroupID = Long.MinValue
                     .StocktakeGroup = String.Empty
                     .SortOrder = Integer.MinValue
                     .StocktakeValueUsed = Integer.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

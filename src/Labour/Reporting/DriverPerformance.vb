@@ -440,8 +440,8 @@ Namespace Labour.Reporting
                 ' its values match the loader defaults of String.Empty names and Int64.MinValue
                 ' EmployeeID.
                 If _empty Is Nothing Then
-                    _empty = New DriverPerformance()
-                    With _empty
+                    Dim emptyInstance As New DriverPerformance()
+                    With emptyInstance
                         .EntityID = 0
                         .EntityName = String.Empty
                         .FirstName = String.Empty
@@ -457,6 +457,7 @@ Namespace Labour.Reporting
                         .CashTips = Decimal.Zero
                         .DMR = Decimal.Zero
                     End With
+                    _empty = emptyInstance
                 End If
                 Return DriverPerformance._empty
             End Get

@@ -525,8 +525,8 @@ Namespace Reporting.Exports
     Public Shared ReadOnly Property Empty() As ArtsPosSalesItem
         Get
             If _empty Is Nothing Then
-                _empty = New ArtsPosSalesItem()
-                With _empty
+                Dim emptyInstance As New ArtsPosSalesItem()
+                With emptyInstance
                     .TransactionSalesItemID = Long.MinValue
                     .EntityID = Long.MinValue
                     .SalesItemID = Long.MinValue
@@ -550,6 +550,7 @@ Namespace Reporting.Exports
                     .ModifierId = Nothing
                     .ExtendedSalesUnitCost = Decimal.MinValue
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

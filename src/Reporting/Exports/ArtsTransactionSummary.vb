@@ -778,8 +778,8 @@ Public Class ArtsTransactionSummary
             ' ClerkIDName goes from Nothing to String.Empty. The Nullable assignments to Nothing
             ' equal the default and raise nothing.
             If _empty Is Nothing Then
-                _empty = New ArtsTransactionSummary()
-                With _empty
+                Dim emptyInstance As New ArtsTransactionSummary()
+                With emptyInstance
                     ' These are the same sentinels the loaders use: MinValue for numbers,
                     ' DATETIME_NULL for dates, String.Empty for text and Nothing for Nullable
                     ' fields.
@@ -818,6 +818,7 @@ Public Class ArtsTransactionSummary
                     .AuthoriserName = String.Empty
                     .NonSales = CType(Nothing, Nullable(Of Decimal))
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -284,8 +284,8 @@ Namespace Sales.Reporting
 			Get
 
 				If _empty Is Nothing Then
-					_empty = New SOSByAreaByDay()
-					With _empty
+					Dim emptyInstance As New SOSByAreaByDay()
+					With emptyInstance
 						' A new instance holds 0 in these fields, so each MinValue assignment
 						' counts as a change and raises PropertyChanged.
 						.ServiceEvents = Long.MinValue
@@ -295,6 +295,7 @@ Namespace Sales.Reporting
 						.TradingDate = MxConstants.DATETIME_NULL
 						.TradingDayOfWeek = String.Empty
 					End With
+					_empty = emptyInstance
 				End If
 
 				Return _empty

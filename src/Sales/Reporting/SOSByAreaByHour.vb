@@ -276,8 +276,8 @@ Public Class SOSByAreaByHour
             ' One shared instance, built on first use. Its setters are public, so a change made
             ' through Empty is seen by every later caller.
             If _empty Is Nothing Then
-                _empty = New SOSByAreaByHour()
-                With _empty
+                Dim emptyInstance As New SOSByAreaByHour()
+                With emptyInstance
                     .ServiceEvents = Long.MinValue
                     .ServiceTime = Long.MinValue
                     ' String.Empty here, not the Nothing given by the row and reader constructors.
@@ -286,6 +286,7 @@ Public Class SOSByAreaByHour
                     .DaySegment = String.Empty
                     .HourPart = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -246,8 +246,8 @@ Public Class SOSByAreaByTimeAndRegister
             ' Shared by all callers and created on first read. Setting a property on it changes it
             ' for everyone.
             If _empty Is Nothing Then
-                _empty = New SOSByAreaByTimeAndRegister()
-                With _empty
+                Dim emptyInstance As New SOSByAreaByTimeAndRegister()
+                With emptyInstance
                     .ServiceEvents = Long.MinValue
                     .ServiceTime = Long.MinValue
                     ' Integer.MinValue for RegisterID, so the register's no-value marker matches
@@ -256,6 +256,7 @@ Public Class SOSByAreaByTimeAndRegister
                     .Entity = String.Empty
                     .TradingDate = MxConstants.DATETIME_NULL
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

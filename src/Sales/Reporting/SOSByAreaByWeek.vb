@@ -245,8 +245,8 @@ Public Class SOSByAreaByWeek
         Get
             ' One instance shared by all callers. Writing to it changes Empty everywhere.
             If _empty Is Nothing Then
-                _empty = New SOSByAreaByWeek()
-                With _empty
+                Dim emptyInstance As New SOSByAreaByWeek()
+                With emptyInstance
                     .ServiceEvents = Long.MinValue
                     .ServiceTime = Long.MinValue
                     .RegisterID = Integer.MinValue
@@ -255,6 +255,7 @@ Public Class SOSByAreaByWeek
                     ' which gives Nothing.
                     .FiscalWeekOfYear = String.Empty
                 End With
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -274,8 +274,8 @@ Namespace Sales.Reporting
         ' for every caller. Values go through the setters, so PropertyChanged is raised for each
         ' one.
         If _empty Is Nothing Then
-          _empty = New SOSByStoreByDay
-          With _empty
+          Dim emptyInstance As New SOSByStoreByDay
+          With emptyInstance
             .ServiceEvents = Int64.MinValue
             .ServiceTime = Int64.MinValue
             .Entity = String.Empty
@@ -285,6 +285,7 @@ Namespace Sales.Reporting
             .DaySegment = String.Empty
             .TradingDayOfWeek = String.Empty
           End With
+          _empty = emptyInstance
         End If
         Return _empty
       End Get

@@ -237,8 +237,8 @@ Namespace Sales.Reporting
         Public Shared ReadOnly Property [Empty]() As SOSByStoreByWeek
             Get
                 If _empty Is Nothing Then
-                    _empty = New SOSByStoreByWeek
-                    With _empty
+                    Dim emptyInstance As New SOSByStoreByWeek
+                    With emptyInstance
                         .ServiceEvents = Long.MinValue
                         .ServiceTime = Long.MinValue
                         .Entity = String.Empty
@@ -246,6 +246,7 @@ Namespace Sales.Reporting
                         .CashierName = String.Empty
                         .FiscalWeekOfYear = String.Empty
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -320,8 +320,8 @@ Namespace Sales.Reporting
         ' every later caller. The values are applied through the setters, raising PropertyChanged
         ' for each.
         If _empty Is Nothing Then
-          _empty = New SOSByStoreByHour
-          With _empty
+          Dim emptyInstance As New SOSByStoreByHour
+          With emptyInstance
             .ServiceEvents = Int64.MinValue
             .ServiceTime = Int64.MinValue
             .Entity = String.Empty
@@ -333,6 +333,7 @@ Namespace Sales.Reporting
             .DaySegment = String.Empty
             .HourPart = String.Empty
           End With
+          _empty = emptyInstance
         End If
         Return _empty
       End Get

@@ -419,8 +419,8 @@ Namespace Sales.Reporting
 			Get
 
 				If _empty Is Nothing Then
-					_empty = New SalesBudget()
-					With _empty
+					Dim emptyInstance As New SalesBudget()
+					With emptyInstance
 						' A new instance starts with Entity and FiscalYear as Nothing. These
 						' become String.Empty here and raise PropertyChanged; the numeric setters
 						' find 0 already there and raise nothing.
@@ -436,6 +436,7 @@ Namespace Sales.Reporting
 						.Sales_prev1 = 0
 						.VarianceBudget = 0
 					End With
+					_empty = emptyInstance
 				End If
 
 				Return _empty

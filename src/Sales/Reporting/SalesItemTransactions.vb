@@ -383,8 +383,8 @@ Namespace Sales.Reporting
   Public Shared ReadOnly Property Empty() As SalesItemTransactions
    Get
     If _empty Is Nothing Then
-     _empty = New SalesItemTransactions()
-     With _empty
+     Dim emptyInstance As New SalesItemTransactions()
+     With emptyInstance
       .SortOrder = Int32.MinValue
       .ReportType = String.Empty
       .Entity = String.Empty
@@ -400,6 +400,7 @@ Namespace Sales.Reporting
       .ShowDiscount = Int32.MinValue
       .TotalSales = 0
      End With
+     _empty = emptyInstance
     End If
     Return _empty
    End Get

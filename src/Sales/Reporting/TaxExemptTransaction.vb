@@ -227,8 +227,8 @@ Namespace Sales.Reporting
         Public Shared ReadOnly Property [Empty]() As TaxExemptTransaction
             Get
                 If _empty Is Nothing Then
-                    _empty = New TaxExemptTransaction
-                    With _empty
+                    Dim emptyInstance As New TaxExemptTransaction
+                    With emptyInstance
                         .EntityID = 0
                         .TransactionDate = RENVATEC.Utilities.MxConstants.DATETIME_NULL
                         .CustomerName = String.Empty
@@ -236,6 +236,7 @@ Namespace Sales.Reporting
                         .Amount = 0
                         .InOutDel = 0
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

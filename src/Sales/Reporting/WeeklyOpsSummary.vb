@@ -376,8 +376,8 @@ Namespace Sales.Reporting
                 ' Created on first use and then shared. Every caller gets the same instance, so
                 ' changes made through its setters are seen by all later callers.
                 If _empty Is Nothing Then
-                    _empty = New WeeklyOpsSummary()
-                    With _empty
+                    Dim emptyInstance As New WeeklyOpsSummary()
+                    With emptyInstance
                         .EntityID = 0
                         .TradingDay = MxConstants.DATETIME_NULL
                         .Budget = Decimal.Zero
@@ -392,6 +392,7 @@ Namespace Sales.Reporting
                         .RegisterType = String.Empty
                         .CashOverShort = 0
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -281,10 +281,10 @@ Namespace Sales.Reporting
         Public Shared Shadows ReadOnly Property Empty() As WeeklyOpsSummaryGP
             Get
                 If (_empty Is Nothing) Then
-                    _empty = New WeeklyOpsSummaryGP()
+                    Dim emptyInstance As New WeeklyOpsSummaryGP()
                     ' The fields already default to 0, so none of these setters sees a change, and
                     ' no PropertyChanged is raised here.
-                    With _empty
+                    With emptyInstance
                         .EntityID = 0
                         .OpeningStock = 0
                         .Purchases = 0
@@ -296,6 +296,7 @@ Namespace Sales.Reporting
                         .SalesCost = 0
                         .SalesExclGST = 0
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -338,8 +338,8 @@ Public Class PeriodSummaryReport_1
                 '
                 ' Call other constructor, the parameterless one.
                 '
-                _empty = New PeriodSummaryReport_1()
-                With _empty
+                Dim emptyInstance As New PeriodSummaryReport_1()
+                With emptyInstance
                     .Period = Nothing
                     .SurveyCount = 0
                     .AverageScore = 0.0
@@ -351,6 +351,7 @@ Public Class PeriodSummaryReport_1
                     .P = 0.0
                     .S = 0.0
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

@@ -359,12 +359,12 @@ Namespace ClientSpecific.ZallaNor.Reporting
 				' Every call returns the same instance, so a property set on it is seen by all
 				' later callers of Empty.
 				If _empty Is Nothing Then
-					_empty = New PeriodSummaryReport_3a()
+					Dim emptyInstance As New PeriodSummaryReport_3a()
 
 					' On a fresh instance, only the DestinationType assignment is a change
 					' (Nothing to String.Empty) and raises PropertyChanged. The numeric fields
 					' already hold 0, so those assignments raise nothing.
-					With _empty
+					With emptyInstance
 						.DestinationType = String.Empty
 						.StoreCount = 0
 						.AverageScore = 0.0
@@ -376,6 +376,7 @@ Namespace ClientSpecific.ZallaNor.Reporting
 						.P = 0.0
 						.S = 0.0
 					End With
+					_empty = emptyInstance
 				End If
 
 				Return _empty
@@ -751,9 +752,9 @@ Namespace ClientSpecific.ZallaNor.Reporting
 				' Shared and built on first use, so changes made to it are seen by every later
 				' caller.
 				If _empty Is Nothing Then
-					_empty = New PeriodSummaryReport_3c()
+					Dim emptyInstance As New PeriodSummaryReport_3c()
 
-					With _empty
+					With emptyInstance
 						' DayOfTheWeek is already Nothing and the numbers already 0 on a new
 						' instance, so none of these assignments raises PropertyChanged.
 						.DayOfTheWeek = Nothing
@@ -767,6 +768,7 @@ Namespace ClientSpecific.ZallaNor.Reporting
 						.P = 0.0
 						.S = 0.0
 					End With
+					_empty = emptyInstance
 				End If
 
 				Return _empty

@@ -409,8 +409,8 @@ Public Class PeriodSummaryReport_2
                 '
                 ' Call other constructor, the parameterless one.
                 '
-                _empty = New PeriodSummaryReport_2()
-                With _empty
+                Dim emptyInstance As New PeriodSummaryReport_2()
+                With emptyInstance
                     .StoreNumber = Nothing
                     .SurveyID = 0
                     .DayPart = Nothing
@@ -425,6 +425,7 @@ Public Class PeriodSummaryReport_2
                     .P = 0.0
                     .S = 0.0
                 End With
+                _empty = emptyInstance
             End If
 
             Return _empty

@@ -292,8 +292,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
     Public Shared ReadOnly Property Empty() As PeriodSummaryReport_3b
       Get
         If _empty Is Nothing Then
-          _empty = New PeriodSummaryReport_3b()
-          With _empty
+          Dim emptyInstance As New PeriodSummaryReport_3b()
+          With emptyInstance
             ' DayPart goes from Nothing to String.Empty here, so this is the only assignment in
             ' the block that raises a change event. The numeric ones equal their defaults.
             .DayPart = String.Empty
@@ -307,6 +307,7 @@ Namespace ClientSpecific.ZallaNor.Reporting
             .P = 0.0!
             .S = 0.0!
           End With
+          _empty = emptyInstance
         End If
         Return _empty
       End Get

@@ -328,8 +328,8 @@ Public Class PeriodSummaryReport_3d
         Public Shared ReadOnly Property Empty() As PeriodSummaryReport_3d
             Get
                 If (_empty Is Nothing) Then
-                    _empty = New PeriodSummaryReport_3d()
-                    With _empty
+                    Dim emptyInstance As New PeriodSummaryReport_3d()
+                    With emptyInstance
                         ' These lines go through the setters. RecordKey moves from Nothing to
                         ' String.Empty and raises a change. The numeric lines equal the current 0
                         ' and raise nothing.
@@ -344,6 +344,7 @@ Public Class PeriodSummaryReport_3d
                         .P = 0
                         .S = 0
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

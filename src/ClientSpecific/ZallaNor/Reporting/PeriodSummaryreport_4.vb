@@ -278,8 +278,8 @@ Public Class PeriodSummaryreport_4
         Public Shared ReadOnly Property Empty() As PeriodSummaryreport_4
             Get
                 If (_empty Is Nothing) Then
-                    _empty = New PeriodSummaryreport_4()
-                    With _empty
+                    Dim emptyInstance As New PeriodSummaryreport_4()
+                    With emptyInstance
                         ' StoreNumber, comments, SurveyID, AverageScore and OrderDate already hold
                         ' these values, so they raise no event. DayPart, DestinationType and
                         ' recommended move from Nothing to String.Empty and do raise changes.
@@ -292,6 +292,7 @@ Public Class PeriodSummaryreport_4
                         .recommended = String.Empty
                         .comments = Nothing
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -310,10 +310,10 @@ Namespace ClientSpecific.ZallaNor.Reporting
     Public Shared ReadOnly Property Empty() As WeeklyActivitySection1
       Get
         If _empty Is Nothing Then
-          _empty = New WeeklyActivitySection1()
+          Dim emptyInstance As New WeeklyActivitySection1()
           ' Every value assigned here equals the field default, so no event fires and the result
           ' matches a plain New().
-          With _empty
+          With emptyInstance
             .SurveyCount = 0.0!
             .AverageScore = Decimal.Zero
             .Recommended = Decimal.Zero
@@ -326,6 +326,7 @@ Namespace ClientSpecific.ZallaNor.Reporting
             .WeekStart = DateTime.MinValue
             .WeekEnd = DateTime.MinValue
           End With
+          _empty = emptyInstance
         End If
         Return _empty
       End Get

@@ -396,8 +396,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
                 ' default raises PropertyChanged on the new instance. Recommended stays Nothing,
                 ' while the other text fields become String.Empty.
                 If _empty Is Nothing Then
-                    _empty = New WeeklyActivitySection2
-                    With _empty
+                    Dim emptyInstance As New WeeklyActivitySection2
+                    With emptyInstance
                         .StoreNumber = String.Empty
                         .SurveyID = 0
                         .DayPart = String.Empty
@@ -412,6 +412,7 @@ Namespace ClientSpecific.ZallaNor.Reporting
                         .P = 0
                         .S = 0
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -283,8 +283,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
                 ' Assigned through the setters, so PropertyChanged fires on the new shared
                 ' instance for each text field moved from Nothing to String.Empty.
                 If _empty Is Nothing Then
-                    _empty = New WeeklyActivitySection3
-                    With _empty
+                    Dim emptyInstance As New WeeklyActivitySection3
+                    With emptyInstance
                         .StoreNumber = String.Empty
                         .SurveyID = 0
                         .DestinationType = String.Empty
@@ -294,6 +294,7 @@ Namespace ClientSpecific.ZallaNor.Reporting
                         .Recommended = String.Empty
                         .Comments = String.Empty
                     End With
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get
