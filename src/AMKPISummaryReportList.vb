@@ -26,14 +26,17 @@ Public Class AMKPISummaryReportList
     ''' only the list decides whether to close it once the rows run out.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        Do While reader.Read()
-            Me.Add(New AMKPISummaryReport(reader, False))
-        Loop
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read()
+                Me.Add(New AMKPISummaryReport(reader, False))
+            Loop
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     Public Sub New(ByVal table As DataTable)

@@ -48,14 +48,16 @@ Public Class AccountExportColumnsList
         ' Each row is built with closeAfterRead False so the list alone decides when the
         ' reader closes. Passing True per row could close the reader after the first element.
         ' An empty result set gives an empty list.
-        While (reader.Read)
-            MyBase.Add(New AccountExportColumns(reader, False))
-        End While
-
-        ' see if it should be closed.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While (reader.Read)
+                MyBase.Add(New AccountExportColumns(reader, False))
+            End While
+        Finally
+            ' see if it should be closed.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
 #End Region

@@ -117,14 +117,17 @@ Public Class ActionItemInstanceList
     ''' closed here only if requested and still open.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read()
-            Me.Add(New ActionItemInstance(reader, False))
-        End While
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read()
+                Me.Add(New ActionItemInstance(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     Public Function ToBaseList() As List(Of EntityBase)

@@ -19,11 +19,14 @@ Imports Brinofen.Common.Domain
 
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         MyBase.New()
-        Do While reader.Read()
-            MyBase.Add(New ActionItem(reader, False))
-        Loop
-        ' The reader is left open when closeAfterRead is False, so the caller must close it.
-        If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+        Try
+            Do While reader.Read()
+                MyBase.Add(New ActionItem(reader, False))
+            Loop
+        Finally
+            ' The reader is left open when closeAfterRead is False, so the caller must close it.
+            If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+        End Try
     End Sub
 
     Public Function ToBaseList() As List(Of EntityBase)

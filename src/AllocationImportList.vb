@@ -32,14 +32,16 @@ Public Class AllocationImportList
     ''' next row. No rows gives an empty list.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While (reader.Read())
-            Me.Add(New AllocationImport(reader, False))
-        End While
-
-        ' The reader is closed only when asked and only if it is still open.
-        If reader.IsClosed = False Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While (reader.Read())
+                Me.Add(New AllocationImport(reader, False))
+            End While
+        Finally
+            ' The reader is closed only when asked and only if it is still open.
+            If reader.IsClosed = False Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
     Public Function ToBaseList() As List(Of EntityBase)

@@ -25,13 +25,15 @@ Public Class AuditDataImportList
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As [Boolean])
         ' Each row builds one item with closeAfterRead False, which leaves the reader open for
         ' the next Read.
-        While reader.Read()
-            Add(New AuditDataImport(reader, False))
-        End While
-
-        ' Close is skipped when the reader is already closed or when the caller asked to keep
-        ' it open.
-        If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+        Try
+            While reader.Read()
+                Add(New AuditDataImport(reader, False))
+            End While
+        Finally
+            ' Close is skipped when the reader is already closed or when the caller asked to keep
+            ' it open.
+            If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+        End Try
     End Sub
 
 #End Region

@@ -308,12 +308,15 @@ Public Class AuditItemCashDepositList
     ''' empty list.
     ''' </summary>
     Public Sub New(ByVal reader As System.Data.IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read
-            Me.Add(New AuditItemCashDeposit(reader, False))
-        End While
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read
+                Me.Add(New AuditItemCashDeposit(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 #End Region
 

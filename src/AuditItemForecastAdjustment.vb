@@ -272,12 +272,15 @@ Public Class AuditItemForecastAdjustmentList
     ''' if requested and still open. No rows gives an empty list.
     ''' </summary>
     Public Sub New(ByVal reader As System.Data.IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read
-            Me.Add(New AuditItemForecastAdjustment(reader, False))
-        End While
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read
+                Me.Add(New AuditItemForecastAdjustment(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 #End Region
 

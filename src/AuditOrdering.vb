@@ -346,15 +346,17 @@ Public Class AuditOrderingList
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
 
-        Do While (reader.Read())
-            Me.Add(New AuditOrdering(reader, False))
-        Loop
-
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While (reader.Read())
+                Me.Add(New AuditOrdering(reader, False))
+            Loop
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''' <summary>

@@ -23,12 +23,15 @@ Public Class BOMItemImportList
 		' Each row is built with closeAfterRead False so the reader stays open between rows.
 		' Closing happens once, after the last row, and only if requested and the reader is
 		' still open.
-		While reader.Read
-			MyBase.Add(New BOMItemImport(reader, False))
-		End While
-		If Not reader.IsClosed Then
-			If closeAfterRead Then reader.Close()
-		End If
+		Try
+			While reader.Read
+				MyBase.Add(New BOMItemImport(reader, False))
+			End While
+		Finally
+			If Not reader.IsClosed Then
+				If closeAfterRead Then reader.Close()
+			End If
+		End Try
 	End Sub
 
 	Public Function ToBaseList() As List(Of EntityBase)

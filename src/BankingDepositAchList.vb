@@ -44,16 +44,18 @@ Imports RENVATEC.Utilities
    ''' <param name="closeAfterRead">Whether to close the IDataReader after loading the list.</param>
    ''' <remarks>Created from XSLT template</remarks>
    Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-      While (reader.Read)
-         ' False is required here, because BankingDepositAch closes the reader when
-         ' closeAfterRead is True. That would end the loop after one row.
-         MyBase.Add(New BankingDepositAch(reader, False))
-      End While
-
-      ' see if it should be closed.
-      If Not reader.IsClosed Then
-         If closeAfterRead Then reader.Close()
-      End If
+      Try
+         While (reader.Read)
+            ' False is required here, because BankingDepositAch closes the reader when
+            ' closeAfterRead is True. That would end the loop after one row.
+            MyBase.Add(New BankingDepositAch(reader, False))
+         End While
+      Finally
+         ' see if it should be closed.
+         If Not reader.IsClosed Then
+            If closeAfterRead Then reader.Close()
+         End If
+      End Try
    End Sub
 
 #End Region

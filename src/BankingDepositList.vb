@@ -21,14 +21,17 @@ Imports Brinofen.Common.Domain
     End Sub
 
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read
-            Me.Add(New BankingDeposit(reader, False))
-        End While
-        ' Closes only when the reader is still open and closeAfterRead is True; an empty reader
-        ' still gets closed.
-        If reader.IsClosed = False Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read
+                Me.Add(New BankingDeposit(reader, False))
+            End While
+        Finally
+            ' Closes only when the reader is still open and closeAfterRead is True; an empty reader
+            ' still gets closed.
+            If reader.IsClosed = False Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
         ' no op or autoclose (but can be used to add to list from several sources)
     End Sub
     ' Creates a generic list of the base entity type

@@ -27,16 +27,19 @@ Public Class BankingDepositSettingsList
     ''' is built with closeAfterRead False so the shared reader stays open for the next row.
     ''' </summary>
     Public Sub New(reader As IDataReader, closeAfterRead As Boolean)
-        While reader.Read()
-            Call MyBase.Add(New BankingDepositSettings(reader, False)) 'Mark this as false so we can keep reading till we hit the last record.
-        End While
-        ' The reader is closed only when the caller asked for it, so passing False leaves the
-        ' caller responsible for closing it.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                Call reader.Close()
+        Try
+            While reader.Read()
+                Call MyBase.Add(New BankingDepositSettings(reader, False)) 'Mark this as false so we can keep reading till we hit the last record.
+            End While
+        Finally
+            ' The reader is closed only when the caller asked for it, so passing False leaves the
+            ' caller responsible for closing it.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    Call reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''' <summary>

@@ -18,13 +18,15 @@ Public Class BankingPettyCashReconList
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
         MyBase.New()
 
-        While reader.Read()
-            Add(New BankingPettyCashRecon(reader, False))
-        End While
-
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read()
+                Add(New BankingPettyCashRecon(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
     ''' <summary> Convert to a list of the base record type, can be used

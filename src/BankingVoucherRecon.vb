@@ -455,18 +455,21 @@ Public Class BankingVoucherReconList
    End Sub
    Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
 
-       While reader.Read
-           ' False is passed so each record leaves the reader open for the next Read. The list
-           ' decides whether to close it once all rows are consumed.
-           Me.Add(New BankingVoucherRecon(reader, False))
-       End While
-       ' The reader is closed only if it is still open and the caller asked for it. An empty
-       ' result set adds no records and still follows this rule.
-       If Not reader.IsClosed Then
-           If closeAfterRead Then
-               reader.Close()
+       Try
+           While reader.Read
+               ' False is passed so each record leaves the reader open for the next Read. The list
+               ' decides whether to close it once all rows are consumed.
+               Me.Add(New BankingVoucherRecon(reader, False))
+           End While
+       Finally
+           ' The reader is closed only if it is still open and the caller asked for it. An empty
+           ' result set adds no records and still follows this rule.
+           If Not reader.IsClosed Then
+               If closeAfterRead Then
+                   reader.Close()
+               End If
            End If
-       End If
+       End Try
    End Sub
 
    ''' <summary>

@@ -31,13 +31,15 @@ Public Class BankingVoucherReconTotalList
     ''' the reader is closed. No rows gives an empty list.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While (reader.Read())
-            Me.Add(New BankingVoucherReconTotal(reader, False))
-        End While
-
-        If reader.IsClosed = False Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While (reader.Read())
+                Me.Add(New BankingVoucherReconTotal(reader, False))
+            End While
+        Finally
+            If reader.IsClosed = False Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
     Public Function ToBaseList() As List(Of EntityBase)

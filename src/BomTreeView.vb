@@ -565,12 +565,15 @@ Inherits System.Collections.Generic.List(Of BomTreeView)
 	''' is closed only if requested and still open.
 	''' </summary>
 	Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-		   Do While reader.Read()
-			   Me.Add(New BomTreeView(reader, False))
-		   Loop
-		   If reader.IsClosed = False Then
-			   If closeAfterRead Then reader.Close()
-		   End If
+		   Try
+			   Do While reader.Read()
+				   Me.Add(New BomTreeView(reader, False))
+			   Loop
+		   Finally
+			   If reader.IsClosed = False Then
+				   If closeAfterRead Then reader.Close()
+			   End If
+		   End Try
 	End Sub
 
     ''' <summary>

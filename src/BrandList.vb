@@ -14,12 +14,15 @@ Public Class BrandList
 	Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
 		' Reads every remaining row, and each Brand is built with closeAfterRead False. The
 		' reader is closed only after the loop, when asked and not already closed.
-		While reader.Read
-			MyBase.Add(New Brand(reader, False))
-		End While
-		If Not reader.IsClosed Then
-			If closeAfterRead Then reader.Close()
-		End If
+		Try
+			While reader.Read
+				MyBase.Add(New Brand(reader, False))
+			End While
+		Finally
+			If Not reader.IsClosed Then
+				If closeAfterRead Then reader.Close()
+			End If
+		End Try
 	End Sub
 
 	Public Function ToBaseList() As List(Of EntityBase)

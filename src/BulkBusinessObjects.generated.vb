@@ -24,14 +24,17 @@ Public Class TransactionSalesItemBulkList
 	''' True and it is still open, so callers passing False keep it open.
 	''' </summary>
 	Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-		While reader.Read()
-			Me.Add(New TransactionSalesItemBulk(reader, False))
-		End While
-		If Not reader.IsClosed Then
-			If closeAfterRead = True Then
-				reader.Close()
+		Try
+			While reader.Read()
+				Me.Add(New TransactionSalesItemBulk(reader, False))
+			End While
+		Finally
+			If Not reader.IsClosed Then
+				If closeAfterRead = True Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 
 	End Sub
 

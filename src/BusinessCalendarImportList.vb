@@ -22,12 +22,15 @@ Public Class BusinessCalendarImportList
   ''' row, if asked.
   ''' </summary>
   Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-    Do While reader.Read
-      Me.Add(New BusinessCalendarImport(reader, False))
-    Loop
-    If Not reader.IsClosed Then
-      If closeAfterRead Then reader.Close()
-    End If
+    Try
+      Do While reader.Read
+        Me.Add(New BusinessCalendarImport(reader, False))
+      Loop
+    Finally
+      If Not reader.IsClosed Then
+        If closeAfterRead Then reader.Close()
+      End If
+    End Try
   End Sub
 
   ''' <summary>

@@ -618,18 +618,20 @@ Public Class LiveLinkDataList
     ''' Read call. A reader with no rows gives an empty list.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-        While reader.Read()
-            MyBase.Add(New LiveLinkData(reader, False))
-        End While
-
-        ' IsClosed is checked first so a reader already closed during reading is not closed
-        ' again. With closeAfterRead = False the caller keeps ownership and must close the
-        ' reader.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read()
+                MyBase.Add(New LiveLinkData(reader, False))
+            End While
+        Finally
+            ' IsClosed is checked first so a reader already closed during reading is not closed
+            ' again. With closeAfterRead = False the caller keeps ownership and must close the
+            ' reader.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''' <summary>

@@ -472,16 +472,19 @@ Public Class MultiTaskList
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         ' Each item is built with closeAfterRead False so the reader stays open across rows,
         ' and it is closed at most once at the end. A reader with no rows gives an empty list.
-        While reader.Read()
-            MyBase.Add(New MultiTask(reader, False))
-        End While
-        ' The reader is closed only when the caller asked for it and it is still open, so a
-        ' reader already closed elsewhere is not closed again.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read()
+                MyBase.Add(New MultiTask(reader, False))
+            End While
+        Finally
+            ' The reader is closed only when the caller asked for it and it is still open, so a
+            ' reader already closed elsewhere is not closed again.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 #End Region

@@ -36,16 +36,19 @@ Public Class BusinessUserList
     Me.New(reader, True)
   End Sub
   Public Sub New(ByVal reader As System.Data.IDataReader, ByVal closeAfterRead As Boolean)
-    While reader.Read()
-      ' False keeps the reader open so the loop can advance to the next row.
-      Me.Add(New BusinessUser(reader, False))
-    End While
-    ' Closes only when still open and asked to. An empty result still reaches this check.
-    If (Not reader.IsClosed) Then
-      If (closeAfterRead) Then
-        reader.Close()
+    Try
+      While reader.Read()
+        ' False keeps the reader open so the loop can advance to the next row.
+        Me.Add(New BusinessUser(reader, False))
+      End While
+    Finally
+      ' Closes only when still open and asked to. An empty result still reaches this check.
+      If (Not reader.IsClosed) Then
+        If (closeAfterRead) Then
+          reader.Close()
+        End If
       End If
-    End If
+    End Try
   End Sub
 
   Public Sub New(ByVal table As DataTable)

@@ -27,15 +27,18 @@ Public Class CachedReportList
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         'Get the resultSet and convert it into a list
-        While reader.Read
-            Me.Add(New CachedReport(reader, False))
-        End While
-        'close the reader if necessary
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read
+                Me.Add(New CachedReport(reader, False))
+            End While
+        Finally
+            'close the reader if necessary
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 #End Region

@@ -290,17 +290,20 @@ Public Class CheckedListCorrectiveActionList
 
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
         MyBase.New()
-        While (reader.Read())
-            ' Rows are read with closeAfterRead False so the loop can continue. The reader is
-            ' closed at the end only when closeAfterRead is True; otherwise it is left open
-            ' for the caller.
-            MyBase.Add(New CheckedListCorrectiveAction(reader, False))
-        End While
-        If reader.IsClosed = False Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While (reader.Read())
+                ' Rows are read with closeAfterRead False so the loop can continue. The reader is
+                ' closed at the end only when closeAfterRead is True; otherwise it is left open
+                ' for the caller.
+                MyBase.Add(New CheckedListCorrectiveAction(reader, False))
+            End While
+        Finally
+            If reader.IsClosed = False Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''' <summary>
@@ -349,17 +352,20 @@ Public Class CheckedListCorrectiveActionCollection
 
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
         MyBase.New()
-        While (reader.Read())
-            ' MyBase.Add throws ArgumentException when the key is already present. Duplicate
-            ' IDs in the rows stop the load, including several rows whose ID comes back as the
-            ' Integer.MinValue fallback.
-            MyBase.Add(New CheckedListCorrectiveAction(reader, False))
-        End While
-        If reader.IsClosed = False Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While (reader.Read())
+                ' MyBase.Add throws ArgumentException when the key is already present. Duplicate
+                ' IDs in the rows stop the load, including several rows whose ID comes back as the
+                ' Integer.MinValue fallback.
+                MyBase.Add(New CheckedListCorrectiveAction(reader, False))
+            End While
+        Finally
+            If reader.IsClosed = False Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''' <summary>

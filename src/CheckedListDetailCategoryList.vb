@@ -23,11 +23,14 @@ Public Class CheckedListDetailCategoryList
 	Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
 		' Each row is built with closeAfterRead False, so the element constructor does not close
 		' the reader partway through the loop.
-		While reader.Read()
-			Me.Add(New CheckedListDetailCategory(reader, False))
-		End While
-		' The IsClosed check skips a second Close. A reader with no rows yields an empty list.
-		If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+		Try
+			While reader.Read()
+				Me.Add(New CheckedListDetailCategory(reader, False))
+			End While
+		Finally
+			' The IsClosed check skips a second Close. A reader with no rows yields an empty list.
+			If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+		End Try
 	End Sub
 
 #End Region

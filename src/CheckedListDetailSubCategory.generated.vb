@@ -206,16 +206,19 @@ Public Class CheckedListDetailSubCategoryList
 
         ' An empty result set yields an empty list. Each entity gets False so it does not close
         ' the reader partway through the loop.
-        While reader.Read()
-            Add(New CheckedListDetailSubCategory(reader, False))
-        End While
-        ' Closes only if the reader is still open and closeAfterRead is True. With False, the
-        ' caller keeps ownership of the reader.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read()
+                Add(New CheckedListDetailSubCategory(reader, False))
+            End While
+        Finally
+            ' Closes only if the reader is still open and closeAfterRead is True. With False, the
+            ' caller keeps ownership of the reader.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''' <summary>

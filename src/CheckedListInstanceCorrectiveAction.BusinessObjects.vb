@@ -446,12 +446,15 @@ Public Class CheckedListInstanceCorrectiveActionList
        ''' loop, and only when closeAfterRead is True.
        ''' </summary>
        Public Sub New(reader As IDataReader, Optional closeAfterRead As Boolean = True)
-           While reader.Read()
-               Add(New CheckedListInstanceCorrectiveAction(reader, False))
-           End While
-           If not reader.IsClosed Then
-               If closeAfterRead Then reader.Close()
-           End If
+           Try
+               While reader.Read()
+                   Add(New CheckedListInstanceCorrectiveAction(reader, False))
+               End While
+           Finally
+               If not reader.IsClosed Then
+                   If closeAfterRead Then reader.Close()
+               End If
+           End Try
        End Sub
 
 #End Region
@@ -501,12 +504,15 @@ Public Class CheckedListInstanceCorrectiveActionCollection
        ''' loop before the reader is closed.
        ''' </summary>
        Public Sub New(reader As IDataReader, Optional closeAfterRead As Boolean = True)
-		While reader.Read()
-               Add(New CheckedListInstanceCorrectiveAction(reader, False))
-		End While
-		If Not reader.IsClosed Then
-			If closeAfterRead Then reader.Close()
-		End If
+		Try
+			While reader.Read()
+	               Add(New CheckedListInstanceCorrectiveAction(reader, False))
+			End While
+		Finally
+			If Not reader.IsClosed Then
+				If closeAfterRead Then reader.Close()
+			End If
+		End Try
 	End Sub
 
 #End Region

@@ -20,15 +20,18 @@ Public Class CheckedListInstanceList
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
         'Get the resultSet and convert it into a list
-        While reader.Read
-            Me.Add(New BusinessObjects.CheckedListInstance(reader, False))
-        End While
-        'close the reader if necessary
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read
+                Me.Add(New BusinessObjects.CheckedListInstance(reader, False))
+            End While
+        Finally
+            'close the reader if necessary
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''' <summary>

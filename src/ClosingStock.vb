@@ -242,19 +242,21 @@ Public Class ClosingStockList
 
         MyBase.New()
 
-        While reader.Read
+        Try
+            While reader.Read
 
-            Me.Add(New ClosingStock(reader, False))
+                Me.Add(New ClosingStock(reader, False))
 
-        End While
-
-        ' The reader is closed only when asked and not already closed. Pass False to keep the
-        ' reader open for use after the list is built.
-        If reader.IsClosed = False Then
-            If closeAfterRead Then
-                reader.Close()
+            End While
+        Finally
+            ' The reader is closed only when asked and not already closed. Pass False to keep the
+            ' reader open for use after the list is built.
+            If reader.IsClosed = False Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
 
     End Sub
     ''' <summary>

@@ -14,12 +14,15 @@ Public Class ComboItemImportList
 	Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
 		' Loops to the end of the reader, building each row with closeAfterRead False. An
 		' empty reader yields an empty list and is still closed when requested.
-		While reader.Read
-			MyBase.Add(New ComboItemImport(reader, False))
-		End While
-		If Not reader.IsClosed Then
-			If closeAfterRead Then reader.Close()
-		End If
+		Try
+			While reader.Read
+				MyBase.Add(New ComboItemImport(reader, False))
+			End While
+		Finally
+			If Not reader.IsClosed Then
+				If closeAfterRead Then reader.Close()
+			End If
+		End Try
 	End Sub
 
 	Public Function ToBaseList() As List(Of EntityBase)

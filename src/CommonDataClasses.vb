@@ -279,14 +279,17 @@ Public Class SalesItemCostsList
     ''' empty list.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read()
-            Me.Add(New SalesItemCosts(reader, False))
-        End While
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read()
+                Me.Add(New SalesItemCosts(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''' <summary>
@@ -671,14 +674,17 @@ Public Class XSLTWebServiceList
     ''' empty list.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read()
-            Me.Add(New XSLTWebService(reader, False))
-        End While
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read()
+                Me.Add(New XSLTWebService(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 #End Region

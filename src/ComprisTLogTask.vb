@@ -298,15 +298,17 @@ Public Class ComprisTLogTaskList
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
         ' One reader serves every row, so each item is built with closeAfterRead False. An empty
         ' result gives an empty list.
-        Do While reader.Read
-            MyBase.Add(New ComprisTLogTask(reader, False))
-        Loop
-
-        ' When the caller passes False the reader stays open, and closing it is then up to the
-        ' caller.
-        If Not reader.IsClosed AndAlso closeAfterRead Then
-            reader.Close()
-        End If
+        Try
+            Do While reader.Read
+                MyBase.Add(New ComprisTLogTask(reader, False))
+            Loop
+        Finally
+            ' When the caller passes False the reader stays open, and closing it is then up to the
+            ' caller.
+            If Not reader.IsClosed AndAlso closeAfterRead Then
+                reader.Close()
+            End If
+        End Try
     End Sub
 
     ''' <summary>

@@ -23,12 +23,15 @@ Public Class ConfigurationCustomList
 	Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
 		' Rows are built with closeAfterRead False so the element constructor does not close the
 		' reader between rows.
-		While reader.Read()
-			Me.Add(New ConfigurationCustom(reader, False))
-		End While
-		' Skips Close when the reader is already closed. A reader with no rows yields an empty
-		' list.
-		If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+		Try
+			While reader.Read()
+				Me.Add(New ConfigurationCustom(reader, False))
+			End While
+		Finally
+			' Skips Close when the reader is already closed. A reader with no rows yields an empty
+			' list.
+			If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+		End Try
 	End Sub
 
 #End Region

@@ -180,12 +180,15 @@ End Class
 	''' closed at the end only if requested and still open.
 	''' </summary>
 	Public Sub New(ByVal reader As IDataReader,Optional ByVal closeAfterRead As Boolean = True)
-		   Do While reader.Read()
-			   Me.Add(New ConfigurationEntityTemplate(reader,False))
-		   Loop
-		   If reader.IsClosed = False Then
-			   If closeAfterRead Then reader.Close()
-		   End If
+		   Try
+			   Do While reader.Read()
+				   Me.Add(New ConfigurationEntityTemplate(reader,False))
+			   Loop
+		   Finally
+			   If reader.IsClosed = False Then
+				   If closeAfterRead Then reader.Close()
+			   End If
+		   End Try
 	End Sub
 
     ''' <summary>

@@ -129,12 +129,15 @@ End Class
     ''' list.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-        Do While reader.Read() = True
-            MyBase.Add(New ConfigurationGroup(reader, False))
-        Loop
-        If reader.IsClosed = False Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            Do While reader.Read() = True
+                MyBase.Add(New ConfigurationGroup(reader, False))
+            Loop
+        Finally
+            If reader.IsClosed = False Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
     Public Function ToBusinessObjectList() As List(Of MxBusinessObject)

@@ -316,12 +316,15 @@ End Class
     ''' only if asked for and only if it is still open.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        Do While reader.Read() = True
-            MyBase.Add(New ConfigurationSetting(reader, False))
-        Loop
-        If reader.IsClosed = False Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            Do While reader.Read() = True
+                MyBase.Add(New ConfigurationSetting(reader, False))
+            Loop
+        Finally
+            If reader.IsClosed = False Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
     Public Function ToBaseList() As List(Of EntityBase)

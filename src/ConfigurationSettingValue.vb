@@ -167,12 +167,15 @@ End Class
     ''' close happens only when requested and only if the reader is still open.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-        Do While reader.Read() = True
-            MyBase.Add(New ConfigurationSettingValue(reader, False))
-        Loop
-        If reader.IsClosed = False Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            Do While reader.Read() = True
+                MyBase.Add(New ConfigurationSettingValue(reader, False))
+            Loop
+        Finally
+            If reader.IsClosed = False Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
     Public Function ToBusinessObjectList() As List(Of MxBusinessObject)

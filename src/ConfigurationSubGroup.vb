@@ -146,12 +146,15 @@ End Class
     ''' gives an empty list, and the reader is still closed if requested.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-        Do While reader.Read() = True
-            MyBase.Add(New ConfigurationSubGroup(reader, False))
-        Loop
-        If reader.IsClosed = False Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            Do While reader.Read() = True
+                MyBase.Add(New ConfigurationSubGroup(reader, False))
+            Loop
+        Finally
+            If reader.IsClosed = False Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
     Public Function ToBusinessObjectList() As List(Of MxBusinessObject)

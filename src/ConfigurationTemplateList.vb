@@ -22,11 +22,14 @@ Public Class ConfigurationTemplateList
 	Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
 		' Rows are built with closeAfterRead False so the reader stays open until every row has
 		' been read.
-		While reader.Read()
-			Me.Add(New ConfigurationTemplate(reader, False))
-		End While
-		' Skips Close when the reader is already closed. No rows gives an empty list.
-		If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+		Try
+			While reader.Read()
+				Me.Add(New ConfigurationTemplate(reader, False))
+			End While
+		Finally
+			' Skips Close when the reader is already closed. No rows gives an empty list.
+			If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+		End Try
 	End Sub
 
 #End Region

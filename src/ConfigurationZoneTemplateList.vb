@@ -27,12 +27,15 @@ Inherits List(Of ConfigurationZoneTemplate)
 	''' closes it once at the end, if asked.
 	''' </summary>
 	Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-    Do While reader.Read
-      Me.Add(New ConfigurationZoneTemplate(reader,False))
-    Loop
-    If Not reader.IsClosed Then
-      If closeAfterRead Then reader.Close()
-    End If
+    Try
+      Do While reader.Read
+        Me.Add(New ConfigurationZoneTemplate(reader,False))
+      Loop
+    Finally
+      If Not reader.IsClosed Then
+        If closeAfterRead Then reader.Close()
+      End If
+    End Try
 	End Sub
 
 	''' <summary>

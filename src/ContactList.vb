@@ -19,13 +19,15 @@ Public Class ContactList
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         MyBase.New()
 
-        Do While reader.Read
-            MyBase.Add(New Contact(reader, False))
-        Loop
-
-        If Not reader.IsClosed AndAlso closeAfterRead Then
-            reader.Close()
-        End If
+        Try
+            Do While reader.Read
+                MyBase.Add(New Contact(reader, False))
+            Loop
+        Finally
+            If Not reader.IsClosed AndAlso closeAfterRead Then
+                reader.Close()
+            End If
+        End Try
     End Sub
 
     ''' <summary>

@@ -26,17 +26,19 @@ Public Class ContactTypeList
     ''' empty result set leaves the list empty.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read()
-            Add(New ContactType(reader, False))
-        End While
-
-        ' The reader is closed only on request. With closeAfterRead False, the caller still
-        ' owns it and must close it.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read()
+                Add(New ContactType(reader, False))
+            End While
+        Finally
+            ' The reader is closed only on request. With closeAfterRead False, the caller still
+            ' owns it and must close it.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 

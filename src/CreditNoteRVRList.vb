@@ -27,15 +27,17 @@ Public Class CreditNoteRVRList
 	''' </summary>
 	Public Sub New(reader As IDataReader, closeAfterRead as Boolean)
 
-		While reader.Read()
-			Me.Add(New CreditNoteRVR (reader, False))
-		End While
-
-		If Not reader.IsClosed
-			If closeAfterRead
-				reader.Close()
+		Try
+			While reader.Read()
+				Me.Add(New CreditNoteRVR (reader, False))
+			End While
+		Finally
+			If Not reader.IsClosed
+				If closeAfterRead
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 	
 	Public Sub New(table As DataTable)

@@ -25,16 +25,18 @@ Public Class CustomIDMappedItemGroupImportList
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
         ' Reads every remaining row into a new element, so an exhausted reader yields an empty
         ' list. Passing False keeps the reader open between rows.
-        While reader.Read()
-            Add(New CustomIDMappedItemGroupImport(reader, False))
-        End While
-
-        ' Close the reader.
-        If Not reader.IsClosed AndAlso closeAfterRead Then
-            ' Closed only when closeAfterRead is True and the reader is still open. Pass False to
-            ' keep using the reader after the list is built.
-            reader.Close()
-        End If
+        Try
+            While reader.Read()
+                Add(New CustomIDMappedItemGroupImport(reader, False))
+            End While
+        Finally
+            ' Close the reader.
+            If Not reader.IsClosed AndAlso closeAfterRead Then
+                ' Closed only when closeAfterRead is True and the reader is still open. Pass False to
+                ' keep using the reader after the list is built.
+                reader.Close()
+            End If
+        End Try
     End Sub
 
 #End Region

@@ -23,16 +23,18 @@ Public Class CustomIDMappedItemImportList
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
         ' Consumes all remaining rows, so an exhausted reader gives an empty list. Elements get
         ' closeAfterRead False so the reader survives until the loop ends.
-        While reader.Read()
-            Add(New CustomIDMappedItemImport(reader, False))
-        End While
-
-        ' Close the reader.
-        If Not reader.IsClosed AndAlso closeAfterRead Then
-            ' The reader is left open when closeAfterRead is False, so the caller can keep reading
-            ' from it.
-            reader.Close()
-        End If
+        Try
+            While reader.Read()
+                Add(New CustomIDMappedItemImport(reader, False))
+            End While
+        Finally
+            ' Close the reader.
+            If Not reader.IsClosed AndAlso closeAfterRead Then
+                ' The reader is left open when closeAfterRead is False, so the caller can keep reading
+                ' from it.
+                reader.Close()
+            End If
+        End Try
     End Sub
 
 #End Region

@@ -25,16 +25,18 @@ Public Class CustomIDMappedItemSubGroupImportList
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
         ' Reads every remaining row, and an exhausted reader yields an empty list. Passing False
         ' keeps the reader open between rows.
-        While reader.Read()
-            Add(New CustomIDMappedItemSubGroupImport(reader, False))
-        End While
-
-        ' Close the reader.
-        If Not reader.IsClosed AndAlso closeAfterRead Then
-            ' Closed only when closeAfterRead is True and the reader is still open. Pass False to
-            ' keep reading further result sets.
-            reader.Close()
-        End If
+        Try
+            While reader.Read()
+                Add(New CustomIDMappedItemSubGroupImport(reader, False))
+            End While
+        Finally
+            ' Close the reader.
+            If Not reader.IsClosed AndAlso closeAfterRead Then
+                ' Closed only when closeAfterRead is True and the reader is still open. Pass False to
+                ' keep reading further result sets.
+                reader.Close()
+            End If
+        End Try
     End Sub
 
 #End Region

@@ -28,12 +28,15 @@ Imports RENVATEC.Utilities
   ''' stays empty.
   ''' </summary>
   Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-    While reader.Read
-      Me.Add(New CustomerInformationExtended(reader, False))
-    End While
-    If Not reader.IsClosed Then
-      If closeAfterRead Then reader.Close()
-    End If
+    Try
+      While reader.Read
+        Me.Add(New CustomerInformationExtended(reader, False))
+      End While
+    Finally
+      If Not reader.IsClosed Then
+        If closeAfterRead Then reader.Close()
+      End If
+    End Try
   End Sub
 
   Public Sub New(ByVal table As DataTable)

@@ -21,10 +21,13 @@ Public Class CustomerLoyaltyAllInformationExportClassList
            MyBase.New()
            ' Each row is built with closeAfterRead False, so the reader stays open for the next
            ' Read. It is closed once after the loop.
-           While reader.Read
-               Me.Add(New CustomerLoyaltyAllInformationExportClass(reader, False))
-           End While
-           If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+           Try
+               While reader.Read
+                   Me.Add(New CustomerLoyaltyAllInformationExportClass(reader, False))
+               End While
+           Finally
+               If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+           End Try
 	End Sub
 
        Public Function ToBaseList() As List(Of EntityBase)

@@ -41,16 +41,19 @@ Public Class CustomerLoyaltyEDMExportClassList
         With reader
             ' An empty reader adds nothing and leaves an empty list, but it is still closed when
             ' asked.
-            While .Read()
-                Me.Add(New CustomerLoyaltyEDMExportClass(reader, False))
-            End While
-            ' Close is skipped if the reader is already closed, so closing twice never happens
-            ' here.
-            If Not .IsClosed Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                While .Read()
+                    Me.Add(New CustomerLoyaltyEDMExportClass(reader, False))
+                End While
+            Finally
+                ' Close is skipped if the reader is already closed, so closing twice never happens
+                ' here.
+                If Not .IsClosed Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End With
     End Sub
 #End Region

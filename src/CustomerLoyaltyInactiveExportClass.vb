@@ -450,15 +450,18 @@ Public Class CustomerLoyaltyInactiveExportClassList
     ''' True.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        Do While reader.Read
-            ' Passes False so that no single record closes the reader the loop is still
-            ' reading.
-            MyBase.Add(New CustomerLoyaltyInactiveExportClass(reader, False))
-        Loop
-        ' Skips Close when the reader is already closed.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            Do While reader.Read
+                ' Passes False so that no single record closes the reader the loop is still
+                ' reading.
+                MyBase.Add(New CustomerLoyaltyInactiveExportClass(reader, False))
+            Loop
+        Finally
+            ' Skips Close when the reader is already closed.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
     Public Function ToBaseList() As System.Collections.Generic.List(Of EntityBase)

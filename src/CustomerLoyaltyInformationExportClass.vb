@@ -590,10 +590,13 @@ Public Class CustomerLoyaltyInformationExportClassList
 	''' </summary>
 	Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
            MyBase.New()
-           While reader.Read
-               Me.Add(New CustomerLoyaltyInformationExportClass(reader, False))
-           End While
-           If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+           Try
+               While reader.Read
+                   Me.Add(New CustomerLoyaltyInformationExportClass(reader, False))
+               End While
+           Finally
+               If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+           End Try
 	End Sub
 
        ''' <summary>

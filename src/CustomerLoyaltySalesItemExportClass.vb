@@ -514,14 +514,17 @@ Public Class CustomerLoyaltySalesItemExportClassList
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         ' Passing False keeps the reader open between rows. An empty result set leaves the list
         ' empty.
-        Do While (reader.Read())
-            Me.Add(New CustomerLoyaltySalesItemExportClass(reader, False))
-        Loop
-        ' The reader is closed once, after the last row, and only when closeAfterRead is True. The
-        ' IsClosed check avoids a second Close.
-        If (Not reader.IsClosed AndAlso closeAfterRead)
-            reader.Close()
-        End If
+        Try
+            Do While (reader.Read())
+                Me.Add(New CustomerLoyaltySalesItemExportClass(reader, False))
+            Loop
+        Finally
+            ' The reader is closed once, after the last row, and only when closeAfterRead is True. The
+            ' IsClosed check avoids a second Close.
+            If (Not reader.IsClosed AndAlso closeAfterRead)
+                reader.Close()
+            End If
+        End Try
     End Sub
 
 

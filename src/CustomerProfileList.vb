@@ -25,13 +25,16 @@ Public Class CustomerProfileList
 	''' open for the next row. An empty reader gives an empty list.
 	''' </summary>
 	Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-		While reader.Read()
-			Me.Add(New CustomerProfile(reader, closeAfterRead:=False))
-		End While
-		' A reader that is already closed is left as it is.
-		If Not reader.IsClosed Then
-			If closeAfterRead Then reader.Close()
-		End If
+		Try
+			While reader.Read()
+				Me.Add(New CustomerProfile(reader, closeAfterRead:=False))
+			End While
+		Finally
+			' A reader that is already closed is left as it is.
+			If Not reader.IsClosed Then
+				If closeAfterRead Then reader.Close()
+			End If
+		End Try
 	End Sub
 
 

@@ -16,12 +16,15 @@ Public Class CustomerSchemeHeaderList
     End Sub
 
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        Do While reader.Read()
-            MyBase.Add(New CustomerSchemeHeader(reader, False))
-        Loop
-        If reader.IsClosed = False Then
-            If closeAfterRead = True Then reader.Close()
-        End If
+        Try
+            Do While reader.Read()
+                MyBase.Add(New CustomerSchemeHeader(reader, False))
+            Loop
+        Finally
+            If reader.IsClosed = False Then
+                If closeAfterRead = True Then reader.Close()
+            End If
+        End Try
     End Sub
 
 #End Region

@@ -36,15 +36,17 @@ Public Class CustomerTransactionList
     ''' <param name="closeAfterRead">Whether or not the reader should be closed before this function exits.</param>
     Public Sub New(ByVal reader As System.Data.IDataReader, ByVal closeAfterRead As Boolean)
 
-        Do While reader.Read()
-            Me.Add(New CustomerTransaction(reader, False))
-        Loop
-
-        ' With closeAfterRead False, the reader is left open after its last row and the caller
-        ' must close it.
-        If Not reader.IsClosed AndAlso closeAfterRead Then
-            reader.Close()
-        End If
+        Try
+            Do While reader.Read()
+                Me.Add(New CustomerTransaction(reader, False))
+            Loop
+        Finally
+            ' With closeAfterRead False, the reader is left open after its last row and the caller
+            ' must close it.
+            If Not reader.IsClosed AndAlso closeAfterRead Then
+                reader.Close()
+            End If
+        End Try
     End Sub
 
     ''' <summary>

@@ -23,15 +23,18 @@ End Sub
 ''' The reader is closed only here, and only when closeAfterRead is True.
 ''' </summary>
 Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-Do While reader.Read()
- MyBase.Add(New DataImportTask(reader, False))
-Loop
-'close the reader here
-If reader.IsClosed = False Then
- If closeAfterRead Then
-	 reader.Close()
+Try
+ Do While reader.Read()
+  MyBase.Add(New DataImportTask(reader, False))
+ Loop
+Finally
+ 'close the reader here
+ If reader.IsClosed = False Then
+  If closeAfterRead Then
+ 	 reader.Close()
+  End If
  End If
-End If
+End Try
 End Sub
 
     Public Function ToBaseList() As List(Of Brinofen.Common.Domain.EntityBase)

@@ -178,14 +178,16 @@ Public Class DataImportXSLTList
         MyBase.New()
 
         ' Passing False keeps the reader open so the loop can reach every row.
-        Do While reader.Read
-            Me.Add(New DataImportXSLT(reader, False))
-        Loop
-
-        ' The reader is closed only when closeAfterRead is set and it is not already closed.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            Do While reader.Read
+                Me.Add(New DataImportXSLT(reader, False))
+            Loop
+        Finally
+            ' The reader is closed only when closeAfterRead is set and it is not already closed.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
     Public Function ToBusinessObjectList() As List(Of MxBusinessObject)

@@ -22,15 +22,18 @@ Public Class DefaultStoreItemSettingsList
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
 
-        Do While reader.Read()
-            MyBase.Add(New DefaultStoreItemSettings(reader, False))
-        Loop
-        'close the reader here
-        If reader.IsClosed = False Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read()
+                MyBase.Add(New DefaultStoreItemSettings(reader, False))
+            Loop
+        Finally
+            'close the reader here
+            If reader.IsClosed = False Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
     Public Function ToBaseList() As List(Of Brinofen.Common.Domain.EntityBase)
 

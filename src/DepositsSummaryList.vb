@@ -37,14 +37,17 @@ Public Class DepositsSummaryList
     ''' <param name="reader">IDataReader to create a new collection from</param>
     ''' <param name="closeAfterRead">Whether to close the reader after reading</param>
     Public Sub New(ByVal reader As System.Data.IDataReader, ByVal closeAfterRead As Boolean)
-        Do While reader.Read()
-            ' Items get closeAfterRead False so the loop can keep calling Read on the same
-            ' reader.
-            Me.Add(New DepositsSummary(reader, False))
-        Loop
-        If (Not reader.IsClosed) Then
-            If (closeAfterRead) Then reader.Close()
-        End If
+        Try
+            Do While reader.Read()
+                ' Items get closeAfterRead False so the loop can keep calling Read on the same
+                ' reader.
+                Me.Add(New DepositsSummary(reader, False))
+            Loop
+        Finally
+            If (Not reader.IsClosed) Then
+                If (closeAfterRead) Then reader.Close()
+            End If
+        End Try
     End Sub
 #End Region
 

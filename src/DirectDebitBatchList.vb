@@ -14,14 +14,17 @@ Public Class DirectDebitBatchList
 	''' closed only when closeAfterRead is True.
 	''' </summary>
 	Public Sub New(reader As IDataReader, Optional closeAfterRead As Boolean = True)
-		While (reader.Read())
-			Add(New DirectDebitBatch(reader, False))
-		End While
-		If Not (reader.IsClosed) Then
-			If (closeAfterRead) Then
-				reader.Close()
+		Try
+			While (reader.Read())
+				Add(New DirectDebitBatch(reader, False))
+			End While
+		Finally
+			If Not (reader.IsClosed) Then
+				If (closeAfterRead) Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 
 #Region "ToBusinessObjectList"

@@ -33,15 +33,18 @@ Public Class DlpsConfigurationCatalogSummaryList
 	)
 		' Each record is built with False, so the reader stays open for the next row. A reader
 		' with no rows yields an empty list.
-		While reader.Read()
-			MyBase.Add(New DlpsConfigurationCatalogSummary(reader, False))
-		End While
-		' Close runs only when it is requested and the reader is still open.
-		If Not reader.IsClosed Then
-			If closeAfterRead Then
-				reader.Close()
+		Try
+			While reader.Read()
+				MyBase.Add(New DlpsConfigurationCatalogSummary(reader, False))
+			End While
+		Finally
+			' Close runs only when it is requested and the reader is still open.
+			If Not reader.IsClosed Then
+				If closeAfterRead Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 #End Region
 

@@ -688,14 +688,16 @@ Public Class EmployeeAvailabilityDatesList
     Me.New()
     ' Each row is built with closeAfterRead False so the reader stays open across rows. A reader
     ' with no rows yields an empty list.
-    While reader.Read()
-      Me.Add(New EmployeeAvailabilityDates(reader, False))
-    End While
-
-    ' Close is called only on a reader that is still open, and only when closeAfterRead is True.
-    If reader.IsClosed = False Then
-      If closeAfterRead Then reader.Close()
-    End If
+    Try
+      While reader.Read()
+        Me.Add(New EmployeeAvailabilityDates(reader, False))
+      End While
+    Finally
+      ' Close is called only on a reader that is still open, and only when closeAfterRead is True.
+      If reader.IsClosed = False Then
+        If closeAfterRead Then reader.Close()
+      End If
+    End Try
 
   End Sub
 

@@ -503,18 +503,21 @@ Public Class EmployeeDayAvailabilityList
 
     ' Overload Constructor.
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read
-            ' Passing False keeps the reader open while it moves on to the next row. The
-            ' single-argument constructor would close it after the first record.
-            MyBase.Add(New EmployeeDayAvailability(reader, False))
-        End While
-        ' The reader is closed only if it is still open, and only when the caller asked for
-        ' it.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read
+                ' Passing False keeps the reader open while it moves on to the next row. The
+                ' single-argument constructor would close it after the first record.
+                MyBase.Add(New EmployeeDayAvailability(reader, False))
+            End While
+        Finally
+            ' The reader is closed only if it is still open, and only when the caller asked for
+            ' it.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     Public Function ToBaseList() As List(Of EntityBase)

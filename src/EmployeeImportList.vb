@@ -22,14 +22,17 @@ Public Class EmployeeImportList
 		Me.New(reader, True)
 	End Sub
 	Public Sub New(reader As IDataReader, closeAfterRead As Boolean)
-		While reader.Read()
-			Me.Add(New EmployeeImport(reader, False))
-		End While
-		If Not reader.IsClosed Then
-			If closeAfterRead Then
-				reader.Close()
+		Try
+			While reader.Read()
+				Me.Add(New EmployeeImport(reader, False))
+			End While
+		Finally
+			If Not reader.IsClosed Then
+				If closeAfterRead Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 
 	Public Function ToBaseList() As List(Of EntityBase)

@@ -19,14 +19,17 @@ Public Class EmployeePromotionGradeList
 	''' closeAfterRead is True. An empty reader gives an empty list.
 	''' </summary>
 	Public Sub New(reader As IDataReader, closeAfterRead As Boolean)
-		While reader.Read()
-			Me.Add(New EmployeePromotionGrade(reader, False))
-		End While
-		If Not reader.IsClosed Then
-			If closeAfterRead Then
-				reader.Close()
+		Try
+			While reader.Read()
+				Me.Add(New EmployeePromotionGrade(reader, False))
+			End While
+		Finally
+			If Not reader.IsClosed Then
+				If closeAfterRead Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 
 #Region "ToBaseList"

@@ -27,14 +27,17 @@ Public Class EmployeeSecurityGroupImportList
     ''' reader is closed here only if it is still open and closeAfterRead is True.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        Do While reader.Read
-            Me.Add(New EmployeeSecurityGroupImport(reader, False))
-        Loop
-        If Not (reader.IsClosed) Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read
+                Me.Add(New EmployeeSecurityGroupImport(reader, False))
+            Loop
+        Finally
+            If Not (reader.IsClosed) Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub 'New
 
     Function ToBaseList() As List(Of EntityBase)

@@ -28,15 +28,17 @@ Public Class EmployeeTrainingDetailList
 	''' </summary>
 	Public Sub New(reader As System.Data.IDataReader, closeAfterRead As Boolean)
 
-		While reader.Read()
-			MyBase.Add(New EmployeeTrainingDetail(reader, False))
-		End While
-
-		If Not reader.IsClosed Then
-			If closeAfterRead Then
-				reader.Close()
+		Try
+			While reader.Read()
+				MyBase.Add(New EmployeeTrainingDetail(reader, False))
+			End While
+		Finally
+			If Not reader.IsClosed Then
+				If closeAfterRead Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 
 	End Sub
 

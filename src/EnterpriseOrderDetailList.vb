@@ -26,15 +26,17 @@ Imports RENVATEC.Utilities
     ''' Each row becomes one detail. Only the list closes the reader, and only after the last row.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read
+        Try
+            While reader.Read
 
-            Me.Add(New EnterpriseOrderDetail(reader, False))
+                Me.Add(New EnterpriseOrderDetail(reader, False))
 
-        End While
-
-        If Not reader.IsClosed AndAlso closeAfterRead Then
-            reader.Close()
-        End If
+            End While
+        Finally
+            If Not reader.IsClosed AndAlso closeAfterRead Then
+                reader.Close()
+            End If
+        End Try
 
     End Sub
 

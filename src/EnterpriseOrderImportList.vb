@@ -31,18 +31,20 @@ Public Class EnterpriseOrderImportList
 
         ' Each child is built with closeAfterRead False so it does not close the shared reader
         ' before the later rows are read. A result with no rows gives an empty list.
-        Do While reader.Read
-            childReader = New EnterpriseOrderImport(reader, False)
-            Add(childReader)
-        Loop
-
-        ' The reader is closed only when the caller asks and it is still open. Pass False to
-        ' keep using the reader afterwards.
-        If Not reader.IsClosed Then
-            If closeAfterRead = True Then
-                reader.Close()
+        Try
+            Do While reader.Read
+                childReader = New EnterpriseOrderImport(reader, False)
+                Add(childReader)
+            Loop
+        Finally
+            ' The reader is closed only when the caller asks and it is still open. Pass False to
+            ' keep using the reader afterwards.
+            If Not reader.IsClosed Then
+                If closeAfterRead = True Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''' <summary>

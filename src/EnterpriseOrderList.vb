@@ -33,15 +33,17 @@ Public Class EnterpriseOrderList
 	''' </summary>
 	Public Sub New(reader As System.Data.IDataReader, closeAfterRead As Boolean)
 
-		While reader.Read()
-			MyBase.Add(New EnterpriseOrder(reader, False))
-		End While
-
-		If Not reader.IsClosed Then
-			If closeAfterRead Then
-				reader.Close()
+		Try
+			While reader.Read()
+				MyBase.Add(New EnterpriseOrder(reader, False))
+			End While
+		Finally
+			If Not reader.IsClosed Then
+				If closeAfterRead Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 
 	End Sub
 

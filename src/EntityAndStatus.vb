@@ -357,12 +357,15 @@ Public Class EntityAndStatusList
   ''' closeAfterRead is False, the caller keeps the open reader and must close it.
   ''' </summary>
   Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-    While reader.Read
-      Add(New EntityAndStatus(reader, False))
-    End While
-    If Not reader.IsClosed Then
-      If closeAfterRead Then reader.Close()
-    End If
+    Try
+      While reader.Read
+        Add(New EntityAndStatus(reader, False))
+      End While
+    Finally
+      If Not reader.IsClosed Then
+        If closeAfterRead Then reader.Close()
+      End If
+    End Try
   End Sub
 
   ''' <summary>

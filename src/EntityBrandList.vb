@@ -13,17 +13,19 @@ Public Class EntityBrandList
 
     Public Sub New(ByVal reader As System.Data.IDataReader, Optional ByVal closeAfterRead As Boolean = True)
 
-        While reader.Read
-            ' Each row is built with closeAfterRead False, because closing inside the loop would
-            ' end reading after the first row.
-            MyBase.Add(New EntityBrand(reader, False))
-        End While
-
-        ' Closes only when asked and only if the reader is still open. Passing False leaves the
-        ' reader open for the caller.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read
+                ' Each row is built with closeAfterRead False, because closing inside the loop would
+                ' end reading after the first row.
+                MyBase.Add(New EntityBrand(reader, False))
+            End While
+        Finally
+            ' Closes only when asked and only if the reader is still open. Passing False leaves the
+            ' reader open for the caller.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
 
     End Sub
 

@@ -493,13 +493,16 @@ Public Class EntityChangeLogList
   Public Sub New(reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
     ' An empty reader yields an empty list. Each row is read with closeAfterRead False so the
     ' reader stays open for the next Read.
-    Do While reader.Read
-      Me.Add(New EntityChangeLog(reader, False))
-    Loop
-    ' When closeAfterRead is False, the reader is left open and the caller must close it.
-    If Not reader.IsClosed Then
-      If closeAfterRead Then reader.Close()
-    End If
+    Try
+      Do While reader.Read
+        Me.Add(New EntityChangeLog(reader, False))
+      Loop
+    Finally
+      ' When closeAfterRead is False, the reader is left open and the caller must close it.
+      If Not reader.IsClosed Then
+        If closeAfterRead Then reader.Close()
+      End If
+    End Try
   End Sub
 
   ''' <summary>

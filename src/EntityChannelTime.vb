@@ -284,14 +284,17 @@ Public Class EntityChannelTimeList
   Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
     ' Each row is built with closeAfterRead False so the reader stays open across rows. Closing,
     ' when asked for, happens once after the last row.
-    While reader.Read()
-      Me.Add(New EntityChannelTime(reader, False))
-    End While
-    If Not reader.IsClosed Then
-      If closeAfterRead Then
-        reader.Close()
+    Try
+      While reader.Read()
+        Me.Add(New EntityChannelTime(reader, False))
+      End While
+    Finally
+      If Not reader.IsClosed Then
+        If closeAfterRead Then
+          reader.Close()
+        End If
       End If
-    End If
+    End Try
   End Sub
 
   ''' <summary>

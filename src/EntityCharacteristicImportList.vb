@@ -17,14 +17,17 @@ Public Class EntityCharacteristicImportList
     ''' </summary>
     Public Sub New(ByVal reader As System.Data.IDataReader, ByVal closeAfterRead As Boolean)
         MyBase.New()
-        Do While reader.Read()
-            Me.Add(New EntityCharacteristicImport(reader, False))
-        Loop
-        If Not reader.IsClosed Then
-            If closeAfterRead = True Then
-                reader.Close()
+        Try
+            Do While reader.Read()
+                Me.Add(New EntityCharacteristicImport(reader, False))
+            Loop
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead = True Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 #End Region

@@ -16,13 +16,15 @@ Public Class EntityDeliveryChannelList
 
 	Public Sub New(reader As IDataReader, closeAfterRead As Boolean)
 
-		Do While (reader.Read())
-			Me.Add(New EntityDeliveryChannel(reader, False))
-		Loop
-
-		If (reader.IsClosed = False) Then
-			If (closeAfterRead = True) Then reader.Close()
-		End If
+		Try
+			Do While (reader.Read())
+				Me.Add(New EntityDeliveryChannel(reader, False))
+			Loop
+		Finally
+			If (reader.IsClosed = False) Then
+				If (closeAfterRead = True) Then reader.Close()
+			End If
+		End Try
 	End Sub
 
 	''' <summary>

@@ -23,12 +23,15 @@ Imports RENVATEC.Utilities
   ''' list.
   ''' </summary>
   Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-    While reader.Read
-      Me.Add(New EntityDeliveryChannelTimeDetail(reader, False))
-    End While
-    If Not reader.IsClosed Then
-      If closeAfterRead Then reader.Close()
-    End If
+    Try
+      While reader.Read
+        Me.Add(New EntityDeliveryChannelTimeDetail(reader, False))
+      End While
+    Finally
+      If Not reader.IsClosed Then
+        If closeAfterRead Then reader.Close()
+      End If
+    End Try
   End Sub
 
 #End Region

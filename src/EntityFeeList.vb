@@ -23,14 +23,17 @@ Public Class EntityFeeList
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         MyBase.New()
-        Do While reader.Read()
-            MyBase.Add(New EntityFee(reader, False))
-        Loop
-        If reader.IsClosed = False Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read()
+                MyBase.Add(New EntityFee(reader, False))
+            Loop
+        Finally
+            If reader.IsClosed = False Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     Public Function ToBaseList() As List(Of EntityBase)

@@ -32,13 +32,16 @@ Public Class EntityImportList
   ''' Creates a new instance of the EntityImportList class.
   ''' </summary>
   Public Sub New(reader As IDataReader, closeAfterRead As Boolean)
-    Do While reader.Read
-      ' False keeps the reader open between rows; closing happens at most once, below.
-      Me.Add(New EntityImport(reader, False))
-    Loop
-    If Not reader.IsClosed Then
-      If closeAfterRead Then reader.Close()
-    End If
+    Try
+      Do While reader.Read
+        ' False keeps the reader open between rows; closing happens at most once, below.
+        Me.Add(New EntityImport(reader, False))
+      Loop
+    Finally
+      If Not reader.IsClosed Then
+        If closeAfterRead Then reader.Close()
+      End If
+    End Try
   End Sub
 
 

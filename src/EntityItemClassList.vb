@@ -19,14 +19,17 @@ Public Class EntityItemClassList
     ''' only when it is still open and closeAfterRead is True.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read()
-            Me.Add(New EntityItemClass(reader, False))
-        End While
-        If Not (reader.IsClosed) Then
-            If (closeAfterRead = True) Then
-                reader.Close()
+        Try
+            While reader.Read()
+                Me.Add(New EntityItemClass(reader, False))
+            End While
+        Finally
+            If Not (reader.IsClosed) Then
+                If (closeAfterRead = True) Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 

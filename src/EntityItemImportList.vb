@@ -26,14 +26,17 @@ Imports Brinofen.Common.Domain
     End Sub
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         ' False keeps the entity from closing the reader, so every remaining row is read here.
-        Do While reader.Read()
-            Me.Add(New EntityItemImport(reader, False))
-        Loop
-        If Not (reader.IsClosed) Then
-            If (closeAfterRead = True) Then
-                reader.Close()
+        Try
+            Do While reader.Read()
+                Me.Add(New EntityItemImport(reader, False))
+            Loop
+        Finally
+            If Not (reader.IsClosed) Then
+                If (closeAfterRead = True) Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
     Public Function ToBaseList() As List(Of EntityBase)
         Return New List(Of EntityBase)(Me.ToArray)

@@ -27,12 +27,15 @@ Public Class EntityItemList
   ''' closed at the end only if requested; otherwise the caller must close it.
   ''' </summary>
   Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-    While reader.Read
-      Add(New EntityItem(reader, False))
-    End While
-    If Not reader.IsClosed Then
-      If closeAfterRead Then reader.Close()
-    End If
+    Try
+      While reader.Read
+        Add(New EntityItem(reader, False))
+      End While
+    Finally
+      If Not reader.IsClosed Then
+        If closeAfterRead Then reader.Close()
+      End If
+    End Try
   End Sub
 
   ''' <summary>

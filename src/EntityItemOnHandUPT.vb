@@ -234,15 +234,18 @@ Public Class EntityItemUPTAdjustmentList
 	Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
 		' Each row is loaded with closeAfterRead False so the loop can keep calling Read on the
 		' same reader.
-		While (reader.Read())
-			Me.Add(New EntityItemUPTAdjustment(reader, False))
-		End While
-		' When closeAfterRead is False the caller keeps the reader and must close it.
-		If Not reader.IsClosed Then
-			If closeAfterRead Then
-				reader.Close()
+		Try
+			While (reader.Read())
+				Me.Add(New EntityItemUPTAdjustment(reader, False))
+			End While
+		Finally
+			' When closeAfterRead is False the caller keeps the reader and must close it.
+			If Not reader.IsClosed Then
+				If closeAfterRead Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 
 	''' Creates a list to ToBaseList[T].
@@ -761,15 +764,18 @@ Public Class EntityItemOnHandUPTList
 	Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
 		' Each row is loaded with closeAfterRead False so the loop can keep calling Read on the
 		' same reader.
-		While (reader.Read())
-			Me.Add(New EntityItemOnHandUPT(reader, False))
-		End While
-		' When closeAfterRead is False the caller keeps the reader and must close it.
-		If Not reader.IsClosed Then
-			If closeAfterRead Then
-				reader.Close()
+		Try
+			While (reader.Read())
+				Me.Add(New EntityItemOnHandUPT(reader, False))
+			End While
+		Finally
+			' When closeAfterRead is False the caller keeps the reader and must close it.
+			If Not reader.IsClosed Then
+				If closeAfterRead Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 
 	''' Creates a list to ToBaseList[T].

@@ -38,14 +38,17 @@ Public Class EntityItemTaxList
 	Public Sub New(reader As IDataReader, closeAfterRead As Boolean)
 		' Builds one entity per remaining row. With no rows the list stays empty, and
 		' closeAfterRead False keeps the reader open across iterations.
-		Do While reader.Read()
-			Add(New EntityItemTax(reader, False))
-		Loop
-		If Not reader.IsClosed Then
-			If closeAfterRead Then
-				reader.Close()
+		Try
+			Do While reader.Read()
+				Add(New EntityItemTax(reader, False))
+			Loop
+		Finally
+			If Not reader.IsClosed Then
+				If closeAfterRead Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 
 	''' <summary>

@@ -345,14 +345,17 @@ Public Class EntityItemUPTCalculationList
     ''' False. It is closed only if it is still open and the caller asked for it.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        Do While reader.Read
-            Me.Add(New EntityItemUPTCalculation(reader, False))
-        Loop
-        If Not (reader.IsClosed) Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read
+                Me.Add(New EntityItemUPTCalculation(reader, False))
+            Loop
+        Finally
+            If Not (reader.IsClosed) Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub 'New
 
     ''' <summary>

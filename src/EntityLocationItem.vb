@@ -255,16 +255,18 @@ Public Class EntityLocationItemList
         ' Reads from the reader's current position to the end, so a reader with no remaining rows
         ' gives an empty list. Elements are built with closeAfterRead False, which keeps the
         ' reader open between rows.
-        While reader.Read()
-            Add(New EntityLocationItem(reader, False))
-        End While
-
-        ' Close the reader.
-        If Not reader.IsClosed AndAlso closeAfterRead Then
-            ' The reader is closed only after the loop, and only when requested. Pass False to
-            ' keep using it, for example to move to a next result set.
-            reader.Close()
-        End If
+        Try
+            While reader.Read()
+                Add(New EntityLocationItem(reader, False))
+            End While
+        Finally
+            ' Close the reader.
+            If Not reader.IsClosed AndAlso closeAfterRead Then
+                ' The reader is closed only after the loop, and only when requested. Pass False to
+                ' keep using it, for example to move to a next result set.
+                reader.Close()
+            End If
+        End Try
     End Sub
 
 #End Region

@@ -21,11 +21,14 @@ Public Class EntityMxModuleList
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
         ' Each row is built with closeAfterRead False, keeping the reader open for the next Read.
-        While reader.Read()
-            Me.Add(New EntityMxModule(reader, False))
-        End While
-        ' Close is skipped when the reader is already closed. No rows gives an empty list.
-        If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+        Try
+            While reader.Read()
+                Me.Add(New EntityMxModule(reader, False))
+            End While
+        Finally
+            ' Close is skipped when the reader is already closed. No rows gives an empty list.
+            If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+        End Try
     End Sub
 
 #End Region

@@ -198,14 +198,17 @@ Public Class EntityOrderChannelTimeDetailList
   ''' last row, if asked to.
   ''' </summary>
   Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-    While reader.Read()
-      Me.Add(New EntityOrderChannelTimeDetail(reader, False))
-    End While
-    If Not reader.IsClosed Then
-      If closeAfterRead Then
-        reader.Close()
+    Try
+      While reader.Read()
+        Me.Add(New EntityOrderChannelTimeDetail(reader, False))
+      End While
+    Finally
+      If Not reader.IsClosed Then
+        If closeAfterRead Then
+          reader.Close()
+        End If
       End If
-    End If
+    End Try
   End Sub
 
   Public Function ToBaseList() As List(Of EntityBase)

@@ -268,18 +268,20 @@ Public Class EntityOrderChannelTimeExceptionList
 		MyBase.New()
 
 		' Fill the list here for the time being...
-		While reader.Read()
-			' Passing False keeps the reader open so the loop can move on to the next row.
-			Me.Add(New EntityOrderChannelTimeException(reader, False))
-		End While
-
-		' Closes only if the reader is still open and the caller asked for it. A reader with zero
-		' rows gives an empty list.
-		If reader.IsClosed = False Then
-			If closeAfterRead Then
-				reader.Close()
+		Try
+			While reader.Read()
+				' Passing False keeps the reader open so the loop can move on to the next row.
+				Me.Add(New EntityOrderChannelTimeException(reader, False))
+			End While
+		Finally
+			' Closes only if the reader is still open and the caller asked for it. A reader with zero
+			' rows gives an empty list.
+			If reader.IsClosed = False Then
+				If closeAfterRead Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 
 #End Region

@@ -30,15 +30,17 @@ Public Class EntityRemittanceCollection
 	''' partway through loading. The reader is closed only when closeAfterRead is True.
 	''' </summary>
 	Public Sub New(ByVal reader As System.Data.IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-		While (reader.Read())
-			Add(New EntityRemittance(reader, False))
-		End While
-
-		If Not reader.IsClosed Then
-			If closeAfterRead Then
-				reader.Close()
+		Try
+			While (reader.Read())
+				Add(New EntityRemittance(reader, False))
+			End While
+		Finally
+			If Not reader.IsClosed Then
+				If closeAfterRead Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 
 	' Create a new DataReader for this list

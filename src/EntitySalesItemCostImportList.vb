@@ -21,14 +21,17 @@ Public Class EntitySalesItemCostImportList
     Public Sub New(ByVal reader As System.Data.IDataReader, ByVal closeAfterRead As Boolean)
         ' One item per remaining row, in reader order. False is passed for each row because
         ' the reader must stay open until Read returns False.
-        While reader.Read
-            MyBase.Add(New EntitySalesItemCostImport(reader, False))
-        End While
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read
+                MyBase.Add(New EntitySalesItemCostImport(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     Public Function ToBaseList() As System.Collections.Generic.List(Of Brinofen.Common.Domain.EntityBase)

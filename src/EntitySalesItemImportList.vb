@@ -15,14 +15,17 @@ Imports Brinofen.Common.Domain
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
         ' Entities get False so the reader survives until every row is read. With closeAfterRead
         ' False the caller must close it.
-        Do While reader.Read()
-            Me.Add(New EntitySalesItemImport(reader, False))
-        Loop
-        If Not (reader.IsClosed) Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read()
+                Me.Add(New EntitySalesItemImport(reader, False))
+            Loop
+        Finally
+            If Not (reader.IsClosed) Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
     Public Function ToBaseList() As List(Of EntityBase)
         Return New List(Of EntityBase)(Me.ToArray)

@@ -43,15 +43,17 @@ Public Class EntitySalesItemList
      '   start of stream.
      '
      Dim i As EntitySalesItem
-     While reader.Read
-       i = New EntitySalesItem(reader, False)
+     Try
+       While reader.Read
+         i = New EntitySalesItem(reader, False)
 
-       MyBase.Add(i)
-     End While
-
-     If Not reader.IsClosed Then
-       If closeAfterRead Then reader.Close()
-     End If
+         MyBase.Add(i)
+       End While
+     Finally
+       If Not reader.IsClosed Then
+         If closeAfterRead Then reader.Close()
+       End If
+     End Try
    End Sub
 
 #End Region

@@ -25,17 +25,20 @@ Public Class EntitySalesItemPollingInfoCollection
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         ' Each row is built without closing the reader, so the loop can go on. A second row with
         ' the same key makes Add throw an ArgumentException.
-        Do While reader.Read()
-            MyBase.Add(New EntitySalesItemPollingInfo(reader, False))
-        Loop
-        'Do not read in pages - keep loading the entire collection
-        'regardless if it's a pagingIDataReader or not, as the whole
-        'point of the paging data reader is to load one page at a time.
-        'Causes hundreds (seemingly) duplicate database call to load something which
-        'should have been reading from memory
-        If reader.IsClosed = False Then
-            If closeAfterRead = True Then reader.Close()
-        End If
+        Try
+            Do While reader.Read()
+                MyBase.Add(New EntitySalesItemPollingInfo(reader, False))
+            Loop
+        Finally
+            'Do not read in pages - keep loading the entire collection
+            'regardless if it's a pagingIDataReader or not, as the whole
+            'point of the paging data reader is to load one page at a time.
+            'Causes hundreds (seemingly) duplicate database call to load something which
+            'should have been reading from memory
+            If reader.IsClosed = False Then
+                If closeAfterRead = True Then reader.Close()
+            End If
+        End Try
     End Sub
 
     Public Function CreateReader() As Renvatec.Utilities.MxBusinessObjectDataReader(Of EntitySalesItemPollingInfo)

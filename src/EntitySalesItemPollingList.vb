@@ -32,18 +32,20 @@ Public Class EntitySalesItemPollingList
 
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         MyBase.New()
-        While reader.Read()
-            ' closeAfterRead False keeps the reader open across rows. Closing happens at most
-            ' once, after the loop, and only when closeAfterRead is True.
-            Add(New EntitySalesItemPolling(reader, False))
-        End While
-
-        '### Only close the reader if it has not already been closed.                
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read()
+                ' closeAfterRead False keeps the reader open across rows. Closing happens at most
+                ' once, after the loop, and only when closeAfterRead is True.
+                Add(New EntitySalesItemPolling(reader, False))
+            End While
+        Finally
+            '### Only close the reader if it has not already been closed.                
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 #End Region

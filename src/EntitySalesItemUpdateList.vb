@@ -25,18 +25,19 @@ Public Class EntitySalesItemUpdateList
 	Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
 		MyBase.New()
 
-        While reader.Read()
-            ' Passing False keeps the reader open for the next row; closing happens once, after
-            ' the loop.
-            Me.Add(New EntitySalesItemUpdate(reader, False))
-        End While
-
-        If (reader.IsClosed = False) Then
-
-            If (closeAfterRead) Then
-                reader.Close()
+        Try
+            While reader.Read()
+                ' Passing False keeps the reader open for the next row; closing happens once, after
+                ' the loop.
+                Me.Add(New EntitySalesItemUpdate(reader, False))
+            End While
+        Finally
+            If (reader.IsClosed = False) Then
+                If (closeAfterRead) Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
 
     End Sub
 

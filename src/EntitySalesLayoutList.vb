@@ -289,12 +289,15 @@ Public Class EntitySalesLayoutList
   Public Sub New(reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
     ' Each row is read with closeAfterRead False so the reader stays open, and an empty reader
     ' gives an empty list. With closeAfterRead False, the caller still has to close the reader.
-    Do While reader.Read
-      Me.Add(New EntitySalesLayout(reader, False))
-    Loop
-    If Not reader.IsClosed Then
-      If closeAfterRead Then reader.Close()
-    End If
+    Try
+      Do While reader.Read
+        Me.Add(New EntitySalesLayout(reader, False))
+      Loop
+    Finally
+      If Not reader.IsClosed Then
+        If closeAfterRead Then reader.Close()
+      End If
+    End Try
   End Sub
 
   ''' <summary>

@@ -36,17 +36,19 @@ Public Class EntityTimeExceptionList
         MyBase.New()
 
         ' Fill the list here for the time being...
-        While reader.Read()
-            ' Passing False keeps the reader open so the loop can continue. Channel lists are not
-            ' filled for these entities.
-            Me.Add(New EntityTimeException(reader, False))
-        End While
-
-        If reader.IsClosed = False Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read()
+                ' Passing False keeps the reader open so the loop can continue. Channel lists are not
+                ' filled for these entities.
+                Me.Add(New EntityTimeException(reader, False))
+            End While
+        Finally
+            If reader.IsClosed = False Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 #End Region

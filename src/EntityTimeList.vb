@@ -43,15 +43,17 @@ Public Class EntityTimeList
      '   start of stream.
      '
      Dim i As EntityTime
-     While reader.Read
-       i = New EntityTime(reader, False)
+     Try
+       While reader.Read
+         i = New EntityTime(reader, False)
 
-       MyBase.Add(i)
-     End While
-
-     If Not reader.IsClosed Then
-       If closeAfterRead Then reader.Close()
-     End If
+         MyBase.Add(i)
+       End While
+     Finally
+       If Not reader.IsClosed Then
+         If closeAfterRead Then reader.Close()
+       End If
+     End Try
    End Sub
 
 #End Region

@@ -193,15 +193,17 @@ Public Class EntityTreeList
 
         ' Each record reads the current row without closing the reader, so the loop can advance
         ' through all rows.
-        Do While reader.Read
-            Me.Add(New EntityTree(reader, False))
-        Loop
-
-        ' After the loop, Read has returned False. The reader is closed only when asked and only
-        ' if it is not already closed.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            Do While reader.Read
+                Me.Add(New EntityTree(reader, False))
+            Loop
+        Finally
+            ' After the loop, Read has returned False. The reader is closed only when asked and only
+            ' if it is not already closed.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
     Public Sub New(table As DataTable)
         MyBase.New()

@@ -322,14 +322,17 @@ Public Class ExportEntityAccSystemDiscountTypeMappingList
     ''' True.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read()
-            Me.Add(New ExportEntityAccSystemDiscountTypeMapping(reader, False))
-        End While
-        If Not (reader.IsClosed) Then
-            If (closeAfterRead = True) Then
-                reader.Close()
+        Try
+            While reader.Read()
+                Me.Add(New ExportEntityAccSystemDiscountTypeMapping(reader, False))
+            End While
+        Finally
+            If Not (reader.IsClosed) Then
+                If (closeAfterRead = True) Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 #End Region
 

@@ -20,17 +20,19 @@ Public Class ExportEntityAccSystemPaymentTypeMappingList
     ''' remain. The reader is closed once at the end, and only if it is still open.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read
-            Me.Add( _
-                New ExportEntityAccSystemPaymentTypeMapping(reader, False))
+        Try
+            While reader.Read
+                Me.Add( _
+                    New ExportEntityAccSystemPaymentTypeMapping(reader, False))
 
-        End While
-
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 #End Region

@@ -18,15 +18,17 @@ Public Class ExportEntityAccSystemPettyCashTypeMappingList
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         MyBase.New()
         ' load the Reader
-        While reader.Read()
-            Me.Add(New ExportEntityAccSystemPettyCashTypeMapping(reader, False))
-        End While
-
-        If reader.IsClosed = False Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read()
+                Me.Add(New ExportEntityAccSystemPettyCashTypeMapping(reader, False))
+            End While
+        Finally
+            If reader.IsClosed = False Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     Public Function ToBaseList() As List(Of Brinofen.Common.Domain.EntityBase)

@@ -32,17 +32,19 @@ Public Class ExportEntityAccSystemRoleMappingList
 	Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
 		' Loop through the data using the data reader and add the data 
 		' to the collection within this class
-		Do While reader.Read
-			' closeAfterRead False keeps the reader open between rows. Each mapping reads only
-			' the current row.
-			Me.Add(New ExportEntityAccSystemRoleMapping(reader, False))
-		Loop
-
-		' Closed only when requested and not already closed. Otherwise the caller still owns
-		' the reader.
-		If Not reader.IsClosed Then
-			If closeAfterRead Then reader.Close()
-		End If
+		Try
+			Do While reader.Read
+				' closeAfterRead False keeps the reader open between rows. Each mapping reads only
+				' the current row.
+				Me.Add(New ExportEntityAccSystemRoleMapping(reader, False))
+			Loop
+		Finally
+			' Closed only when requested and not already closed. Otherwise the caller still owns
+			' the reader.
+			If Not reader.IsClosed Then
+				If closeAfterRead Then reader.Close()
+			End If
+		End Try
 	End Sub
 
 	''' <summary>

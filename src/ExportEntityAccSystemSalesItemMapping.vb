@@ -447,15 +447,18 @@ Public Class ExportEntityAccSystemSalesItemMappingList
     ''' Reads every remaining row; with no rows the list stays empty.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read
-            ' False keeps the reader open across rows; otherwise the per-row constructor would
-            ' close it after the first row.
-            Add(New ExportEntityAccSystemSalesItemMapping(reader, False))
-        End While
-        ' Closes the reader only when asked to and only if it is still open.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read
+                ' False keeps the reader open across rows; otherwise the per-row constructor would
+                ' close it after the first row.
+                Add(New ExportEntityAccSystemSalesItemMapping(reader, False))
+            End While
+        Finally
+            ' Closes the reader only when asked to and only if it is still open.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
     ''' <summary>
     ''' The new list holds the same item objects, not copies.

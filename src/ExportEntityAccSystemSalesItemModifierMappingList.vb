@@ -19,15 +19,18 @@ Public Class ExportEntityAccSystemSalesItemModifierMappingList
     ''' Builds from the reader's current position, so rows already read are not included.
     ''' </summary>
     Public Sub New(ByVal reader As System.Data.IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read
-            MyBase.Add(New ExportEntityAccSystemSalesItemModifierMapping(reader, False))
-        End While
-        ' With closeAfterRead False the caller still owns the reader and must close it.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read
+                MyBase.Add(New ExportEntityAccSystemSalesItemModifierMapping(reader, False))
+            End While
+        Finally
+            ' With closeAfterRead False the caller still owns the reader and must close it.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''' <summary>

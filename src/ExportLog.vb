@@ -288,19 +288,22 @@ End Class
        Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
            MyBase.New()
            Dim ID As FeeEntity
-           While reader.Read
-               ' Passing False stops each Fee from closing the shared reader while rows remain.
-               ' Without it, the loop would end after the first row.
-               ID = New FeeEntity(reader, False)
-               MyBase.Add(ID)
-           End While
-           ' After the loop the reader is exhausted. It is closed only if it is still open and
-           ' the caller asked for closing, so an empty result gives an empty list.
-           If reader.IsClosed = False Then
-               If closeAfterRead = True Then
-                   reader.Close()
+           Try
+               While reader.Read
+                   ' Passing False stops each Fee from closing the shared reader while rows remain.
+                   ' Without it, the loop would end after the first row.
+                   ID = New FeeEntity(reader, False)
+                   MyBase.Add(ID)
+               End While
+           Finally
+               ' After the loop the reader is exhausted. It is closed only if it is still open and
+               ' the caller asked for closing, so an empty result gives an empty list.
+               If reader.IsClosed = False Then
+                   If closeAfterRead = True Then
+                       reader.Close()
+                   End If
                End If
-           End If
+           End Try
        End Sub
 
        Public Function ToBaseList() As System.Collections.Generic.List(Of Brinofen.Common.Domain.EntityBase)

@@ -303,15 +303,18 @@ Public Class ExportSecurityList
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         ' Each row is built with closeAfterRead False, so the reader stays open for the next Read.
         ' An empty result gives an empty list.
-        While reader.Read
-            Me.Add(New ExportSecurity(reader, False))
-        End While
-        ' Closes the reader only when asked to and only if it is still open.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read
+                Me.Add(New ExportSecurity(reader, False))
+            End While
+        Finally
+            ' Closes the reader only when asked to and only if it is still open.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 #End Region

@@ -24,16 +24,18 @@ Public Class ExternalItemSummaryImportList
         ' Reads every remaining row into a new element, so an exhausted reader gives an empty
         ' list. Elements are built with closeAfterRead False, keeping the reader open until the
         ' loop ends.
-        While reader.Read()
-            Add(New ExternalItemSummaryImport(reader, False))
-        End While
-
-        ' Close the reader.
-        If Not reader.IsClosed AndAlso closeAfterRead Then
-            ' Closed only when requested and not already closed. Callers can pass False to keep
-            ' reading further result sets.
-            reader.Close()
-        End If
+        Try
+            While reader.Read()
+                Add(New ExternalItemSummaryImport(reader, False))
+            End While
+        Finally
+            ' Close the reader.
+            If Not reader.IsClosed AndAlso closeAfterRead Then
+                ' Closed only when requested and not already closed. Callers can pass False to keep
+                ' reading further result sets.
+                reader.Close()
+            End If
+        End Try
     End Sub
 
 #End Region

@@ -21,16 +21,18 @@ Public Class FeeSettingList
 	''' </summary>
 	Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
 		Dim item As FeeSetting
-		While (reader.Read())
-			item = New FeeSetting(reader, False)
-			Add(item)
-		End While
-
-		If Not reader.IsClosed Then
-			If closeAfterRead Then
-				reader.Close()
+		Try
+			While (reader.Read())
+				item = New FeeSetting(reader, False)
+				Add(item)
+			End While
+		Finally
+			If Not reader.IsClosed Then
+				If closeAfterRead Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 
 	''' <summary>

@@ -614,16 +614,19 @@ Public Class FifteenMinutesByServiceTypeList
         ' Each row is built with closeAfterRead False. Passing True would close the reader
         ' after the first row, and the next Read call would then fail. A result with no rows
         ' leaves the list empty.
-        While reader.Read
-            Me.Add(New FifteenMinutesByServiceType(reader, False))
-        End While
-        ' The reader is closed only when closeAfterRead is True and it is still open. With
-        ' False, the caller keeps ownership of the reader and must close it.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read
+                Me.Add(New FifteenMinutesByServiceType(reader, False))
+            End While
+        Finally
+            ' The reader is closed only when closeAfterRead is True and it is still open. With
+            ' False, the caller keeps ownership of the reader and must close it.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 #End Region
 
@@ -893,14 +896,17 @@ Public Class ForecastAPIRejectedList
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
 
-        While reader.Read
-            Me.Add(New ForecastAPIRejected(reader, False))
-        End While
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read
+                Me.Add(New ForecastAPIRejected(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 #End Region
 

@@ -868,16 +868,18 @@ Public Class FifteenMinutesSalesExportDataList
 
         ' Each pass moves to the next row before copying it. Rows the caller already read
         ' before this constructor are not included.
-        While reader.Read
-            ' False keeps the reader open between rows. True would close it after the first
-            ' row and end this loop.
-            MyBase.Add(New FifteenMinutesSalesExportData(reader, False))
-        End While
-
-        ' The reader is closed only when asked and only if still open. With an empty result
-        ' the loop body never runs and the list stays empty, but the reader is still closed
-        ' when closeAfterRead is True.
-        If Not (reader.IsClosed) Then If (closeAfterRead) Then reader.Close()
+        Try
+            While reader.Read
+                ' False keeps the reader open between rows. True would close it after the first
+                ' row and end this loop.
+                MyBase.Add(New FifteenMinutesSalesExportData(reader, False))
+            End While
+        Finally
+            ' The reader is closed only when asked and only if still open. With an empty result
+            ' the loop body never runs and the list stays empty, but the reader is still closed
+            ' when closeAfterRead is True.
+            If Not (reader.IsClosed) Then If (closeAfterRead) Then reader.Close()
+        End Try
     End Sub
 
     Public Function ToBaseList() As List(Of EntityBase)

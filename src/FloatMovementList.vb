@@ -31,14 +31,17 @@ Public Class FloatMovementList
         ' Each item is built with closeAfterRead False so it cannot close the reader before
         ' the remaining rows are read. An empty reader gives an empty list, and the reader is
         ' still closed when asked.
-        Do While reader.Read
-            Me.Add(New FloatMovement(reader, False))
-        Loop
-        If reader.IsClosed = False Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read
+                Me.Add(New FloatMovement(reader, False))
+            Loop
+        Finally
+            If reader.IsClosed = False Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 #End Region
 

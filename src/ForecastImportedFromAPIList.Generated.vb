@@ -69,15 +69,17 @@ Partial Public Class ForecastImportedFromAPIList
     ''' </remarks>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
 
-        While reader.Read
-            ' Items are created with False so the reader stays open between Read calls. No
-            ' records gives an empty list.
-            Me.Add(New ForecastImportedFromAPI(reader, False))
-        End While
-
-        ' Skips Close when the reader is already closed. With False, the caller must close the
-        ' reader.
-        If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+        Try
+            While reader.Read
+                ' Items are created with False so the reader stays open between Read calls. No
+                ' records gives an empty list.
+                Me.Add(New ForecastImportedFromAPI(reader, False))
+            End While
+        Finally
+            ' Skips Close when the reader is already closed. With False, the caller must close the
+            ' reader.
+            If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+        End Try
 
     End Sub
 

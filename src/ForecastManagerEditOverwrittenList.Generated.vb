@@ -69,15 +69,17 @@ Partial Public Class ForecastManagerEditOverwrittenList
     ''' </remarks>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
 
-        While reader.Read
-            ' Each item is built with False so the reader stays open for the next Read. An
-            ' empty result set yields an empty list.
-            Me.Add(New ForecastManagerEditOverwritten(reader, False))
-        End While
-
-        ' The IsClosed check avoids a second Close. With closeAfterRead False, the caller
-        ' remains responsible for closing the reader.
-        If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+        Try
+            While reader.Read
+                ' Each item is built with False so the reader stays open for the next Read. An
+                ' empty result set yields an empty list.
+                Me.Add(New ForecastManagerEditOverwritten(reader, False))
+            End While
+        Finally
+            ' The IsClosed check avoids a second Close. With closeAfterRead False, the caller
+            ' remains responsible for closing the reader.
+            If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+        End Try
 
     End Sub
 

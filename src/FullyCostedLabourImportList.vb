@@ -13,17 +13,20 @@
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
             'Loops through every record to add each FullyCostedLabourImport into the list
-            While reader.Read
-                Dim item As New FullyCostedLabourImport(reader, False)
-                Me.Add(item)
-            End While
-            ' Closing happens once, after the last row, and is skipped when the reader is already
-            ' closed.
-            If Not reader.IsClosed Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                While reader.Read
+                    Dim item As New FullyCostedLabourImport(reader, False)
+                    Me.Add(item)
+                End While
+            Finally
+                ' Closing happens once, after the last row, and is skipped when the reader is already
+                ' closed.
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
 

@@ -29,13 +29,16 @@ Public Class GLAccountList
     ''' the loop. With closeAfterRead False, the caller keeps ownership and must close it.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read()
-            Me.Add(New GLAccount(reader, False))
-        End While
-        ' Skips Close on a reader already closed. An empty result just produces an empty list.
-        If reader.IsClosed = False Then
-            If closeAfterRead = True Then reader.Close()
-        End If
+        Try
+            While reader.Read()
+                Me.Add(New GLAccount(reader, False))
+            End While
+        Finally
+            ' Skips Close on a reader already closed. An empty result just produces an empty list.
+            If reader.IsClosed = False Then
+                If closeAfterRead = True Then reader.Close()
+            End If
+        End Try
     End Sub
 
     Public Function ToBaseList() As System.Collections.Generic.List(Of Brinofen.Common.Domain.EntityBase)

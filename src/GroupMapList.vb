@@ -34,17 +34,19 @@ Public Class GroupMapList
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         MyBase.New()
         ' Read() advances before each row, so a reader with no rows gives an empty list.
-        While reader.Read()
-            Add(New GroupMap(reader, False))
-        End While
-
-        '### Only close the reader if it has not already been closed.                
-        If Not reader.IsClosed Then
-            ' With closeAfterRead False the reader stays open and the caller must close it.
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read()
+                Add(New GroupMap(reader, False))
+            End While
+        Finally
+            '### Only close the reader if it has not already been closed.                
+            If Not reader.IsClosed Then
+                ' With closeAfterRead False the reader stays open and the caller must close it.
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 #End Region

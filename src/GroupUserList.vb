@@ -40,18 +40,21 @@ Public Class GroupUserList
 	''' <param name="reader">IDataReader containing the data to load for the GroupUserList.</param>
 	''' <param name="closeAfterRead">If True, the DataReader will be Closed after the read; if False, the DataReader will be advanced to the Next row after the read.</param>
 	Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-		Do While reader.Read()
-			' Each GroupUser reads one row without closing, leaving the reader open for the
-			' next Read. An empty result gives an empty list.
-			Me.Add(New GroupUser(reader, False))
-		Loop
-		' On exit the reader is exhausted. With closeAfterRead False it stays open for the
-		' caller.
-		If Not reader.IsClosed Then
-			If closeAfterRead Then
-				reader.Close()
+		Try
+			Do While reader.Read()
+				' Each GroupUser reads one row without closing, leaving the reader open for the
+				' next Read. An empty result gives an empty list.
+				Me.Add(New GroupUser(reader, False))
+			Loop
+		Finally
+			' On exit the reader is exhausted. With closeAfterRead False it stays open for the
+			' caller.
+			If Not reader.IsClosed Then
+				If closeAfterRead Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 
 	Public Function ToBaseList() As List(Of EntityBase)

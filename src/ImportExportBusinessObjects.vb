@@ -34,10 +34,13 @@ Public Class SalesItemDetailImportList
     ''' If building an item throws, the Close is never reached and the reader stays open.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        Do While reader.Read
-            MyBase.Add(New SalesItemDetailImport(reader, False))
-        Loop
-        If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+        Try
+            Do While reader.Read
+                MyBase.Add(New SalesItemDetailImport(reader, False))
+            Loop
+        Finally
+            If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+        End Try
     End Sub
 
 #End Region
@@ -392,10 +395,13 @@ Public Class InventoryItemDetailImportList
     ''' the reader is closed once at the end, only if asked.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        Do While reader.Read
-            MyBase.Add(New InventoryItemDetailImport(reader, False))
-        Loop
-        If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+        Try
+            Do While reader.Read
+                MyBase.Add(New InventoryItemDetailImport(reader, False))
+            Loop
+        Finally
+            If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+        End Try
     End Sub
 
 #End Region
@@ -724,10 +730,13 @@ Public Class MetricDetailImportList
     ''' if asked. If a row throws, the reader stays open.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        Do While reader.Read
-            MyBase.Add(New MetricDetailImport(reader, False))
-        Loop
-        If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+        Try
+            Do While reader.Read
+                MyBase.Add(New MetricDetailImport(reader, False))
+            Loop
+        Finally
+            If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+        End Try
     End Sub
 
 #End Region

@@ -224,14 +224,17 @@ Public Class ImportTypeConfigList
     End Sub 'New
 
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        Do While reader.Read
-            Me.Add(New ImportTypeConfig(reader, False))
-        Loop
-        If Not (reader.IsClosed) Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read
+                Me.Add(New ImportTypeConfig(reader, False))
+            Loop
+        Finally
+            If Not (reader.IsClosed) Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub 'New
 
     Function ToBaseList() As List(Of EntityBase)

@@ -55,17 +55,19 @@ Public Class InventoryActivityList
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         ' Each row becomes one InventoryActivity, and no rows gives an empty list. Items are
         ' built with False so that none of them closes the reader while rows remain.
-        Do While reader.Read()
-            Me.Add(New InventoryActivity(reader, False))
-        Loop
-
-        ' When closeAfterRead is False, the reader stays open and the caller remains
-        ' responsible for closing it.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read()
+                Me.Add(New InventoryActivity(reader, False))
+            Loop
+        Finally
+            ' When closeAfterRead is False, the reader stays open and the caller remains
+            ' responsible for closing it.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 #End Region
 

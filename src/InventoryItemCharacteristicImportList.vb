@@ -32,15 +32,17 @@ Public Class InventoryItemCharacteristicImportList
 
         ' Items are created with closeAfterRead False so the reader stays open for the rows
         ' that follow.
-        Do While reader.Read()
-            Me.Add(New InventoryItemCharacteristicImport(reader, False))
-        Loop
-
-        ' A reader that is already closed is left alone. With closeAfterRead False, the caller
-        ' keeps the reader and must close it.
-        If Not reader.IsClosed AndAlso closeAfterRead Then
-            reader.Close()
-        End If
+        Try
+            Do While reader.Read()
+                Me.Add(New InventoryItemCharacteristicImport(reader, False))
+            Loop
+        Finally
+            ' A reader that is already closed is left alone. With closeAfterRead False, the caller
+            ' keeps the reader and must close it.
+            If Not reader.IsClosed AndAlso closeAfterRead Then
+                reader.Close()
+            End If
+        End Try
     End Sub
 
 #End Region

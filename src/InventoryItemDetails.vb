@@ -270,14 +270,17 @@ Public Class InventoryItemDetailsList
   ''' </summary>
   Public Sub New(reader As IDataReader, closeAfterRead As Boolean)
     MyBase.New()
-    While reader.Read()
-      Add(New InventoryItemDetails(reader, False))
-    End While
-    If Not reader.IsClosed Then
-      If closeAfterRead Then
-        reader.Close()
+    Try
+      While reader.Read()
+        Add(New InventoryItemDetails(reader, False))
+      End While
+    Finally
+      If Not reader.IsClosed Then
+        If closeAfterRead Then
+          reader.Close()
+        End If
       End If
-    End If
+    End Try
   End Sub
 
   Public Function ToBaseList() As List(Of EntityBase)

@@ -27,14 +27,17 @@ Imports Brinofen.Common.Domain
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         ' Passing False keeps each entity from closing the shared reader. With no rows the list
         ' stays empty.
-        Do While reader.Read()
-            Me.Add(New InventoryItemMasterImport(reader, False))
-        Loop
-        If Not (reader.IsClosed) Then
-            If (closeAfterRead = True) Then
-                reader.Close()
+        Try
+            Do While reader.Read()
+                Me.Add(New InventoryItemMasterImport(reader, False))
+            Loop
+        Finally
+            If Not (reader.IsClosed) Then
+                If (closeAfterRead = True) Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
     Public Function ToBaseList() As List(Of EntityBase)
         Return New List(Of EntityBase)(Me.ToArray)

@@ -25,14 +25,17 @@ Public Class InvoiceList
 
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         MyBase.New()
-        Do While reader.Read
-            MyBase.Add(New Invoice(reader, False))
-        Loop
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read
+                MyBase.Add(New Invoice(reader, False))
+            Loop
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''' <summary>

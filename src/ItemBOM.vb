@@ -617,17 +617,20 @@ Public Class ItemBOMList
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         MyBase.New()
-        Do While reader.Read()
-            Me.Add(New ItemBOM(reader, False))
-        Loop
-        'Clean up
-        If Not (reader.IsClosed) Then
-            ' Closed only when asked. With False the caller still owns the reader and must
-            ' close it.
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read()
+                Me.Add(New ItemBOM(reader, False))
+            Loop
+        Finally
+            'Clean up
+            If Not (reader.IsClosed) Then
+                ' Closed only when asked. With False the caller still owns the reader and must
+                ' close it.
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     '--------------------------------------------------

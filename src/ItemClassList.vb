@@ -24,18 +24,20 @@ Public Class ItemClassList
     Public Sub New( ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         MyBase.New()
 
-        While reader.Read()
-            ' False keeps each ItemClass from closing the shared reader partway through the loop.
-            MyBase.Add(New ItemClass(reader, false))
-        End While
-
-        If reader.IsClosed = False Then
-            ' When closeAfterRead is False the caller keeps ownership of the open reader and must
-            ' close it.
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read()
+                ' False keeps each ItemClass from closing the shared reader partway through the loop.
+                MyBase.Add(New ItemClass(reader, false))
+            End While
+        Finally
+            If reader.IsClosed = False Then
+                ' When closeAfterRead is False the caller keeps ownership of the open reader and must
+                ' close it.
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     Public Sub New(ByVal table As DataTable)

@@ -42,19 +42,21 @@ Public Class ItemDeliveryList
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
 
         ' Reads every remaining row. An empty result set leaves the list empty.
-        Do While (reader.Read())
-            ' Each row is read with closeAfterRead False. Closing here would end the loop
-            ' after the first row.
-            Me.Add(New ItemDelivery(reader, False))
-        Loop
-
-        ' The reader is closed at most once, after the last row, and only when asked and not
-        ' already closed.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While (reader.Read())
+                ' Each row is read with closeAfterRead False. Closing here would end the loop
+                ' after the first row.
+                Me.Add(New ItemDelivery(reader, False))
+            Loop
+        Finally
+            ' The reader is closed at most once, after the last row, and only when asked and not
+            ' already closed.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
 
     End Sub
 

@@ -24,17 +24,19 @@ Public Class ItemGroupList
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         MyBase.New()
 
-        While reader.Read()
-            ' False stops each ItemGroup from closing the reader that the loop is still reading.
-            MyBase.Add(New ItemGroup(reader, false))
-        End While
-
-        If reader.IsClosed = False Then
-            ' With closeAfterRead False, closing the reader is left to the caller.
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read()
+                ' False stops each ItemGroup from closing the reader that the loop is still reading.
+                MyBase.Add(New ItemGroup(reader, false))
+            End While
+        Finally
+            If reader.IsClosed = False Then
+                ' With closeAfterRead False, closing the reader is left to the caller.
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 #End Region

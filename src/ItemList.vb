@@ -33,12 +33,15 @@ Public Class ItemList
     ''' True. Otherwise the caller must close it.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read
-            Add(New Item(reader, False))
-        End While
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read
+                Add(New Item(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
     Public Sub New(ByVal table As DataTable)

@@ -19,15 +19,17 @@ Public Class ItemQtyList
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         MyBase.New()
 
-        While reader.Read()
-            Add(New ItemQty(reader, False))
-        End While
-
-        If Not reader.IsClosed Then
-            ' An already closed reader is left alone. With closeAfterRead False the reader
-            ' stays open for the caller.
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read()
+                Add(New ItemQty(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                ' An already closed reader is left alone. With closeAfterRead False the reader
+                ' stays open for the caller.
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
     ''' <summary> Convert to a list of the base record type, can be used

@@ -301,14 +301,17 @@ End Class
     ''' result yields an empty list. The reader is only closed if it is still open.
     ''' </summary>
     Sub New(reader As IDataReader, closeAfterRead As Boolean)
-        While reader.Read()
-            Add(New ItemRecipeUsage(reader, False))
-        End While
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read()
+                Add(New ItemRecipeUsage(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''' <summary>

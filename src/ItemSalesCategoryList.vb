@@ -399,15 +399,18 @@ Public Class ItemSalesCategoryList
     ''' </summary>
     Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
         'Loops through every record to add each itemSalesCategory into the list
-        While reader.Read
-            Dim itemSalesCategory As New ItemSalesCategory(reader, False)
-            Me.Add(itemSalesCategory)
-        End While
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read
+                Dim itemSalesCategory As New ItemSalesCategory(reader, False)
+                Me.Add(itemSalesCategory)
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''' <summary>

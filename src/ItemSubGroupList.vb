@@ -25,15 +25,17 @@ Public Class ItemSubGroupList
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
         ' Consumes all remaining rows, and an exhausted reader gives an empty list. Elements are
         ' built with closeAfterRead False so reading can continue row by row.
-        While reader.Read()
-            Add(New ItemSubGroup(reader, False))
-        End While
-
-        ' Close the reader.
-        If Not reader.IsClosed AndAlso closeAfterRead Then
-            ' Closes the reader only when asked and only if it is still open.
-            reader.Close()
-        End If
+        Try
+            While reader.Read()
+                Add(New ItemSubGroup(reader, False))
+            End While
+        Finally
+            ' Close the reader.
+            If Not reader.IsClosed AndAlso closeAfterRead Then
+                ' Closes the reader only when asked and only if it is still open.
+                reader.Close()
+            End If
+        End Try
     End Sub
 
 #End Region

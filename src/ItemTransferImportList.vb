@@ -25,15 +25,17 @@ Public Class ItemTransferImportList
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
         ' Consumes all remaining rows, and an exhausted reader gives an empty list. Elements get
         ' closeAfterRead False so the reader stays open until the loop ends.
-        While reader.Read()
-            Add(New ItemTransferImport(reader, False))
-        End While
-
-        ' Close the reader.
-        If Not reader.IsClosed AndAlso closeAfterRead Then
-            ' Left open when closeAfterRead is False, so the caller can keep using the reader.
-            reader.Close()
-        End If
+        Try
+            While reader.Read()
+                Add(New ItemTransferImport(reader, False))
+            End While
+        Finally
+            ' Close the reader.
+            If Not reader.IsClosed AndAlso closeAfterRead Then
+                ' Left open when closeAfterRead is False, so the caller can keep using the reader.
+                reader.Close()
+            End If
+        End Try
     End Sub
 
 #End Region

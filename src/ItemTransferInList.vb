@@ -42,17 +42,19 @@ Public Class ItemTransferInList
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         ' Each row becomes one item, and no rows gives an empty list. Items are built with
         ' False so that none of them closes the shared reader mid-loop.
-        Do While reader.Read()
-            Me.Add(New ItemTransferIn(reader, False))
-        Loop
-
-        ' When closeAfterRead is False, the reader stays open and remains the caller's to
-        ' close.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read()
+                Me.Add(New ItemTransferIn(reader, False))
+            Loop
+        Finally
+            ' When closeAfterRead is False, the reader stays open and remains the caller's to
+            ' close.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 #End Region
 

@@ -304,14 +304,17 @@ End Class
     ''' loop. No rows gives an empty list. Close is only called on a reader that is still open.
     ''' </summary>
     Sub New(reader As IDataReader, closeAfterRead As Boolean)
-        While reader.Read()
-            Add(New ItemTransferOut(reader, False))
-        End While
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read()
+                Add(New ItemTransferOut(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''' <summary>

@@ -45,16 +45,18 @@ Public Class ItemWasteList
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         ' Each row becomes one ItemWaste, and no rows gives an empty list. False stops each
         ' item from closing the reader while rows remain.
-        Do While reader.Read()
-            Me.Add(New ItemWaste(reader, False))
-        Loop
-
-        ' When closeAfterRead is False, the reader is left open and the caller must close it.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read()
+                Me.Add(New ItemWaste(reader, False))
+            Loop
+        Finally
+            ' When closeAfterRead is False, the reader is left open and the caller must close it.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 #End Region
 

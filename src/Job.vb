@@ -441,14 +441,16 @@ Public Class JobList
     ''' next.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read()
-            Me.Add(New Job(reader, False))
-        End While
-
-        ' With closeAfterRead False the reader is left open, and the caller must close it.
-        If reader.IsClosed = False Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read()
+                Me.Add(New Job(reader, False))
+            End While
+        Finally
+            ' With closeAfterRead False the reader is left open, and the caller must close it.
+            If reader.IsClosed = False Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
     Public Function ToBaseList() As List(Of EntityBase)

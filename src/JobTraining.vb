@@ -222,14 +222,17 @@ Public Class JobTrainingList
   ''' </summary>
   Public Sub New(reader As IDataReader, closeAfterRead As Boolean)
     MyBase.New()
-    While reader.Read()
-      Me.Add(New JobTraining(reader, False))
-    End While
-    If Not reader.IsClosed Then
-      If closeAfterRead Then
-        reader.Close()
+    Try
+      While reader.Read()
+        Me.Add(New JobTraining(reader, False))
+      End While
+    Finally
+      If Not reader.IsClosed Then
+        If closeAfterRead Then
+          reader.Close()
+        End If
       End If
-    End If
+    End Try
   End Sub
 
 #End Region

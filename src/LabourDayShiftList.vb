@@ -39,17 +39,19 @@ Public Class LabourDayShiftList
 
            ' Children get closeAfterRead False so only this constructor decides when the reader
            ' closes. No rows gives an empty list.
-           Do While reader.Read
-               childReader = New LabourDayShift(reader, False)
-               MyBase.Add(childReader)
-           Loop
-
-           ' Closes only if the caller asks and the reader is still open.
-           If Not reader.IsClosed Then
-               If closeAfterRead = True Then
-                   reader.Close()
+           Try
+               Do While reader.Read
+                   childReader = New LabourDayShift(reader, False)
+                   MyBase.Add(childReader)
+               Loop
+           Finally
+               ' Closes only if the caller asks and the reader is still open.
+               If Not reader.IsClosed Then
+                   If closeAfterRead = True Then
+                       reader.Close()
+                   End If
                End If
-           End If
+           End Try
        End Sub
 
 	''' <summary>

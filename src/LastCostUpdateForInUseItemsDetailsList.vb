@@ -30,16 +30,18 @@ Public Class LastCostUpdateForInUseItemsDetailsList
     ''' all rows are read. An empty result gives an empty list.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read
+        Try
+            While reader.Read
 
-            Me.Add(New LastCostUpdateForInUseItemsDetails(reader, False))
+                Me.Add(New LastCostUpdateForInUseItemsDetails(reader, False))
 
-        End While
-
-        ' Skipped if the reader is already closed.
-        If Not reader.IsClosed AndAlso closeAfterRead Then
-            reader.Close()
-        End If
+            End While
+        Finally
+            ' Skipped if the reader is already closed.
+            If Not reader.IsClosed AndAlso closeAfterRead Then
+                reader.Close()
+            End If
+        End Try
     End Sub
 
 #End Region

@@ -19,15 +19,17 @@ Public Class LeaveApprovalList
     ''' closing happens once at the end, only when requested and the reader is still open.
     ''' </summary>
     Public Sub New(reader As IDataReader, closeAfterRead As Boolean)
-        While reader.Read()
-            MyBase.Add(New LeaveApproval(reader, False))
-        End While
-
-        If reader.IsClosed = False Then
-            If closeAfterRead = True Then
-                reader.Close()
+        Try
+            While reader.Read()
+                MyBase.Add(New LeaveApproval(reader, False))
+            End While
+        Finally
+            If reader.IsClosed = False Then
+                If closeAfterRead = True Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     Public Function ToBaseList() As List(Of EntityBase)

@@ -17,15 +17,17 @@ Imports RENVATEC.Utilities
 	''' only if closeAfterRead is True and it is not already closed.
 	''' </summary>
 	Public Sub New(reader As IDataReader, Optional closeAfterRead As Boolean = True)
-		While (reader.Read)
-			Me.Add(New LoyaltySchemeExceptionCategoryClass(reader, False))
-		End While
-
-		If reader.IsClosed = False Then
-			If closeAfterRead Then
-				reader.Close()
+		Try
+			While (reader.Read)
+				Me.Add(New LoyaltySchemeExceptionCategoryClass(reader, False))
+			End While
+		Finally
+			If reader.IsClosed = False Then
+				If closeAfterRead Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 
 	''' <summary>
@@ -76,16 +78,18 @@ End Class
 	End Function
 
 	Public Sub New(reader As IDataReader, Optional closeAfterRead As Boolean = True)
-		While (reader.Read)
-			' A repeated key makes Add throw ArgumentException partway through the rows.
-			Me.Add(New LoyaltySchemeExceptionCategoryClass(reader, False))
-		End While
-
-		If reader.IsClosed = False Then
-			If closeAfterRead Then
-				reader.Close()
+		Try
+			While (reader.Read)
+				' A repeated key makes Add throw ArgumentException partway through the rows.
+				Me.Add(New LoyaltySchemeExceptionCategoryClass(reader, False))
+			End While
+		Finally
+			If reader.IsClosed = False Then
+				If closeAfterRead Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 
 	Public Function CreateReader() As MxBusinessObjectDataReader(Of Brinofen.BusinessObjects.LoyaltySchemeExceptionCategoryClass)

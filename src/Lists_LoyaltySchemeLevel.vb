@@ -28,15 +28,17 @@ Imports RENVATEC.Utilities
 	End Sub
 
 	Public Sub New(reader As IDataReader, closeAfterRead As Boolean)
-		While (reader.Read)
-			Me.Add(New LoyaltySchemeLevelClass(reader, False))
-		End While
-
-		If reader.IsClosed = False Then
-			If closeAfterRead Then
-				reader.Close()
+		Try
+			While (reader.Read)
+				Me.Add(New LoyaltySchemeLevelClass(reader, False))
+			End While
+		Finally
+			If reader.IsClosed = False Then
+				If closeAfterRead Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 
 	''' <summary>
@@ -85,16 +87,18 @@ End Class
 	End Sub
 
 	Public Sub New(reader As IDataReader, closeAfterRead As Boolean)
-		While (reader.Read)
-			' Add throws ArgumentException on a repeated key from the reader.
-			Me.Add(New LoyaltySchemeLevelClass(reader, False))
-		End While
-
-		If reader.IsClosed = False Then
-			If closeAfterRead Then
-				reader.Close()
+		Try
+			While (reader.Read)
+				' Add throws ArgumentException on a repeated key from the reader.
+				Me.Add(New LoyaltySchemeLevelClass(reader, False))
+			End While
+		Finally
+			If reader.IsClosed = False Then
+				If closeAfterRead Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 
 	Public Function CreateReader() As MxBusinessObjectDataReader(Of Brinofen.BusinessObjects.LoyaltySchemeLevelClass)

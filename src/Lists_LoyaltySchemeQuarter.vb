@@ -19,15 +19,17 @@ Imports RENVATEC.Utilities
 	''' close, so the caller must close the reader then.
 	''' </summary>
 	Public Sub New(reader As IDataReader, Optional closeAfterRead As Boolean = True)
-		While (reader.Read)
-			Me.Add(New LoyaltySchemeQuarterClass(reader, False))
-		End While
-
-		If reader.IsClosed = False Then
-			If closeAfterRead Then
-				reader.Close()
+		Try
+			While (reader.Read)
+				Me.Add(New LoyaltySchemeQuarterClass(reader, False))
+			End While
+		Finally
+			If reader.IsClosed = False Then
+				If closeAfterRead Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 
 	''' <summary>
@@ -81,15 +83,17 @@ End Class
 	''' Add throws ArgumentException on a repeated key, so the load stops at that row.
 	''' </summary>
 	Public Sub New(reader As IDataReader, Optional closeAfterRead As Boolean = True)
-		While (reader.Read)
-			Me.Add(New LoyaltySchemeQuarterClass(reader, False))
-		End While
-
-		If reader.IsClosed = False Then
-			If closeAfterRead Then
-				reader.Close()
+		Try
+			While (reader.Read)
+				Me.Add(New LoyaltySchemeQuarterClass(reader, False))
+			End While
+		Finally
+			If reader.IsClosed = False Then
+				If closeAfterRead Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 
 	Public Function CreateReader() As MxBusinessObjectDataReader(Of Brinofen.BusinessObjects.LoyaltySchemeQuarterClass)

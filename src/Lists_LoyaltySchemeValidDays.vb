@@ -18,15 +18,17 @@ Imports RENVATEC.Utilities
 	''' leaves it open.
 	''' </summary>
 	Public Sub New(reader As IDataReader, Optional closeAfterRead As Boolean = True)
-		While (reader.Read)
-			Me.Add(New LoyaltySchemeValidDaysClass(reader, False))
-		End While
-
-		If reader.IsClosed = False Then
-			If closeAfterRead Then
-				reader.Close()
+		Try
+			While (reader.Read)
+				Me.Add(New LoyaltySchemeValidDaysClass(reader, False))
+			End While
+		Finally
+			If reader.IsClosed = False Then
+				If closeAfterRead Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 
 	''' <summary>
@@ -74,16 +76,18 @@ End Class
 	End Function
 
 	Public Sub New(reader As IDataReader, Optional closeAfterRead As Boolean = True)
-		While (reader.Read)
-			' A key repeated by the reader makes Add throw ArgumentException.
-			Me.Add(New LoyaltySchemeValidDaysClass(reader, False))
-		End While
-
-		If reader.IsClosed = False Then
-			If closeAfterRead Then
-				reader.Close()
+		Try
+			While (reader.Read)
+				' A key repeated by the reader makes Add throw ArgumentException.
+				Me.Add(New LoyaltySchemeValidDaysClass(reader, False))
+			End While
+		Finally
+			If reader.IsClosed = False Then
+				If closeAfterRead Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 
 	Public Function CreateReader() As MxBusinessObjectDataReader(Of Brinofen.BusinessObjects.LoyaltySchemeValidDaysClass)

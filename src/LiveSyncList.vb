@@ -16,16 +16,18 @@
     ''' </summary>
     <System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Design", "CA1026:DefaultParametersShouldNotBeUsed")> _
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-      While (reader.Read())
-        Me.Add(New LiveSync(reader, False))
-      End While
-
-      ' The reader is closed only when it is still open and closeAfterRead is True.
-      If Not reader.IsClosed Then
-        If closeAfterRead Then
-          reader.Close()
+      Try
+        While (reader.Read())
+          Me.Add(New LiveSync(reader, False))
+        End While
+      Finally
+        ' The reader is closed only when it is still open and closeAfterRead is True.
+        If Not reader.IsClosed Then
+          If closeAfterRead Then
+            reader.Close()
+          End If
         End If
-      End If
+      End Try
     End Sub
 
 #Region " Methods "

@@ -10,15 +10,18 @@ Public Class LocalisationList
     Public Sub New(reader As Data.IDataReader, Optional closeAfterRead As Boolean = True)
         ' Each item is built with closeAfterRead False so the loop can keep reading. No rows gives
         ' an empty list.
-        Do While reader.Read
-            Me.Add(New Localisation(reader, False))
-        Loop
-        ' Closed once, after the last row, and only when asked.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read
+                Me.Add(New Localisation(reader, False))
+            Loop
+        Finally
+            ' Closed once, after the last row, and only when asked.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
     Public Function ToBusinessObjectList() As List(Of MxBusinessObject)
         Return New List(Of MxBusinessObject)(Me.ToArray)

@@ -24,17 +24,19 @@ Public Class LoyaltyEmployeeImportList
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         ' Rows are built with closeAfterRead False so the reader stays open for the next Read.
         ' An empty result set leaves the list empty.
-        While reader.Read()
-            Add(New LoyaltyEmployeeImport(reader, False))
-        End While
-
-        ' The reader is closed only on request. With closeAfterRead False, the caller still
-        ' owns it and must close it.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read()
+                Add(New LoyaltyEmployeeImport(reader, False))
+            End While
+        Finally
+            ' The reader is closed only on request. With closeAfterRead False, the caller still
+            ' owns it and must close it.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''' <summary>

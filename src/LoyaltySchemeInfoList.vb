@@ -23,16 +23,18 @@ Public Class LoyaltySchemeInfoList
     ''' False.
     ''' </summary>
     Public Sub New(ByVal reader As System.Data.IDataReader, ByVal closeAfterRead As Boolean)
-        While (reader.Read())
-            MyBase.Add(New LoyaltySchemeInfo(reader, False))
-        End While
-
-        ' Checking IsClosed first avoids a second Close on a reader that is already closed.
-        If (reader.IsClosed = False) Then
-            If (closeAfterRead) Then
-                reader.Close()
+        Try
+            While (reader.Read())
+                MyBase.Add(New LoyaltySchemeInfo(reader, False))
+            End While
+        Finally
+            ' Checking IsClosed first avoids a second Close on a reader that is already closed.
+            If (reader.IsClosed = False) Then
+                If (closeAfterRead) Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''' <summary>

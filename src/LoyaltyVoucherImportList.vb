@@ -20,15 +20,18 @@ Public Class LoyaltyVoucherImportList
     End Sub
 
     Public Sub New(ByVal reader As System.Data.IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read
-            MyBase.Add(New LoyaltyVoucherImport(reader, False))
-        End While
-        ' Close runs even when no rows were read.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read
+                MyBase.Add(New LoyaltyVoucherImport(reader, False))
+            End While
+        Finally
+            ' Close runs even when no rows were read.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     Public Function ToBaseList() As System.Collections.Generic.List(Of Brinofen.Common.Domain.EntityBase)

@@ -360,15 +360,18 @@ Public Class MPCSalesItemList
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
         ' Items get False so that the reader stays open for the whole loop. closeAfterRead
         ' defaults to True.
-        Do While reader.Read
-            MyBase.Add(New MPCSalesItem(reader, False))
-        Loop
-        ' The reader is closed only when asked and only while it is still open.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read
+                MyBase.Add(New MPCSalesItem(reader, False))
+            Loop
+        Finally
+            ' The reader is closed only when asked and only while it is still open.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 #End Region

@@ -68,15 +68,17 @@ Partial Public Class MobileEndOfMonthList
     ''' </remarks>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
 
-        While reader.Read
-            ' False keeps the reader open between rows. An empty result set produces an empty
-            ' list.
-            Me.Add(New MobileEndOfMonth(reader, False))
-        End While
-
-        ' Closes only when it is still open and closing was requested. Otherwise the caller
-        ' owns the reader.
-        If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+        Try
+            While reader.Read
+                ' False keeps the reader open between rows. An empty result set produces an empty
+                ' list.
+                Me.Add(New MobileEndOfMonth(reader, False))
+            End While
+        Finally
+            ' Closes only when it is still open and closing was requested. Otherwise the caller
+            ' owns the reader.
+            If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+        End Try
 
     End Sub
 

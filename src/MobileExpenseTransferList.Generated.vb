@@ -68,14 +68,16 @@ Partial Public Class MobileExpenseTransferList
     ''' </remarks>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
 
-        While reader.Read
-            ' Items are built with False so the reader stays open for the next Read. No rows
-            ' yields an empty list.
-            Me.Add(New MobileExpenseTransfer(reader, False))
-        End While
-
-        ' Avoids closing an already closed reader. With False, closing is left to the caller.
-        If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+        Try
+            While reader.Read
+                ' Items are built with False so the reader stays open for the next Read. No rows
+                ' yields an empty list.
+                Me.Add(New MobileExpenseTransfer(reader, False))
+            End While
+        Finally
+            ' Avoids closing an already closed reader. With False, closing is left to the caller.
+            If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+        End Try
 
     End Sub
 

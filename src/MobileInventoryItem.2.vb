@@ -77,16 +77,19 @@ Public Class MobileInventoryItemList
         ' Each Read advances one row, and the item constructor reads only that row. Each item
         ' gets False so that no item closes the reader mid-loop, which would end the loop
         ' after the first row.
-        Do While reader.Read
-            MyBase.Add(New MobileInventoryItem(reader, False))
-        Loop
-        ' The reader is closed only when closeAfterRead is True and only if it is still open.
-        ' With False the caller keeps the reader and can call NextResult or Close itself.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read
+                MyBase.Add(New MobileInventoryItem(reader, False))
+            Loop
+        Finally
+            ' The reader is closed only when closeAfterRead is True and only if it is still open.
+            ' With False the caller keeps the reader and can call NextResult or Close itself.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 #End Region
@@ -189,16 +192,19 @@ Public Class MpcConfigList
     ''*************************************************************************************************
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         ' Items get False so that the reader stays open for the rest of the loop.
-        Do While reader.Read
-            MyBase.Add(New MpcConfig(reader, False))
-        Loop
-        ' The reader is closed only when asked and only while it is still open. With False the
-        ' caller owns the reader.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read
+                MyBase.Add(New MpcConfig(reader, False))
+            Loop
+        Finally
+            ' The reader is closed only when asked and only while it is still open. With False the
+            ' caller owns the reader.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''*************************************************************************************************
@@ -682,15 +688,18 @@ Public Class MPCInventoryItemList
     ''*************************************************************************************************
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         ' Items get False so that the loop can keep reading.
-        Do While reader.Read
-            MyBase.Add(New MPCInventoryItem(reader, False))
-        Loop
-        ' The reader is closed only when asked and only while it is still open.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read
+                MyBase.Add(New MPCInventoryItem(reader, False))
+            Loop
+        Finally
+            ' The reader is closed only when asked and only while it is still open.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 #End Region

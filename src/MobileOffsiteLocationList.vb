@@ -29,14 +29,17 @@ Public Class MobileOffsiteLocationList
     ''' empty result gives an empty list. Close is skipped if the reader is already closed.
     ''' </summary>
     Public Sub New(ByVal reader As System.Data.IDataReader, ByVal closeAfterRead As Boolean)
-        Do While reader.Read
-            Me.Add(New MobileOffsiteLocation(reader, False))
-        Loop
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read
+                Me.Add(New MobileOffsiteLocation(reader, False))
+            Loop
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 #End Region

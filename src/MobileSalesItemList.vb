@@ -19,17 +19,19 @@ Public Class MobileSalesItemList
     ''' reader gives an empty list.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read
-            Me.Add( _
-                New MobileSalesItem(reader, False))
-        End While
-
-        ' The reader is closed only when requested and not already closed.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read
+                Me.Add( _
+                    New MobileSalesItem(reader, False))
+            End While
+        Finally
+            ' The reader is closed only when requested and not already closed.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 #End Region

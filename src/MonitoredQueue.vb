@@ -89,13 +89,16 @@ Public Class MonitoredQueueList
 	''' to.
 	''' </summary>
 	Public Sub New(ByVal reader As Data.IDataReader, ByVal closeAfterRead As Boolean)
-		Do While reader.Read
-			Me.Add(New MonitoredQueue(reader))
-		Loop
-		' Checking IsClosed first means a reader the caller already closed is not closed a
-		' second time.
-		If Not (reader.IsClosed) Then
-			If closeAfterRead Then reader.Close()
-		End If
+		Try
+			Do While reader.Read
+				Me.Add(New MonitoredQueue(reader))
+			Loop
+		Finally
+			' Checking IsClosed first means a reader the caller already closed is not closed a
+			' second time.
+			If Not (reader.IsClosed) Then
+				If closeAfterRead Then reader.Close()
+			End If
+		End Try
 	End Sub
 End Class

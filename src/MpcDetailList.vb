@@ -25,15 +25,17 @@ Public Class MpcDetailList
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         MyBase.New()
 
-        While reader.Read()
-            ' Rows are built with closeAfterRead False so the reader stays open across the
-            ' loop.
-            Add(New MpcDetail(reader, False))
-        End While
-
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read()
+                ' Rows are built with closeAfterRead False so the reader stays open across the
+                ' loop.
+                Add(New MpcDetail(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
     ''' <summary> Convert to a list of the base record type, can be used

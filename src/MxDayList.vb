@@ -35,17 +35,19 @@ Public Class MxDayList
 	''' is still open, so pass False to keep using the reader afterwards.
 	''' </summary>
 	Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-		While reader.Read()
-			' False is passed for each row, and the decision to close is left to this list
-			' after the loop.
-			Me.Add(New MxDay(reader, False))
-		End While
-
-		If reader.IsClosed = False Then
-			If (closeAfterRead) Then
-				reader.Close()
+		Try
+			While reader.Read()
+				' False is passed for each row, and the decision to close is left to this list
+				' after the loop.
+				Me.Add(New MxDay(reader, False))
+			End While
+		Finally
+			If reader.IsClosed = False Then
+				If (closeAfterRead) Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 
 	Public Sub New(ByVal table As DataTable)

@@ -25,12 +25,15 @@ Public Class MxDayRuleList : Inherits List(Of MxDayRule)
     ''' afterwards only if closeAfterRead is True.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While (reader.Read())
-            Me.Add(New MxDayRule(reader, False))
-        End While
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While (reader.Read())
+                Me.Add(New MxDayRule(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
     ''' <summary>

@@ -39,17 +39,19 @@ Public Class MxDayShiftDetailList
 
            ' Children are created with closeAfterRead False so the shared reader stays open
            ' between rows. A reader with no rows gives an empty list.
-           Do While reader.Read
-               childReader = New MxDayShiftDetail(reader, False)
-               MyBase.Add(childReader)
-           Loop
-
-           ' Closes only when requested and only if the reader is not already closed.
-           If Not reader.IsClosed Then
-               If closeAfterRead = True Then
-                   reader.Close()
+           Try
+               Do While reader.Read
+                   childReader = New MxDayShiftDetail(reader, False)
+                   MyBase.Add(childReader)
+               Loop
+           Finally
+               ' Closes only when requested and only if the reader is not already closed.
+               If Not reader.IsClosed Then
+                   If closeAfterRead = True Then
+                       reader.Close()
+                   End If
                End If
-           End If
+           End Try
        End Sub
 
 	''' <summary>

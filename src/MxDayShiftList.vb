@@ -56,15 +56,18 @@ Public Class MxDayShiftList
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         ' Reads from the reader's current position to the end. Rows already consumed before
         ' the call are not included.
-        While reader.Read
-            ' False keeps each shift from closing the reader, which would end the loop after
-            ' the first row.
-            Me.Add(New MxDayShift(reader, False))
-        End While
-        ' Skips closing a reader that is already closed.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read
+                ' False keeps each shift from closing the reader, which would end the loop after
+                ' the first row.
+                Me.Add(New MxDayShift(reader, False))
+            End While
+        Finally
+            ' Skips closing a reader that is already closed.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
     ''' <summary>

@@ -453,17 +453,19 @@ Public Class MxDayShiftMarkerList
     End Sub
     ''' <summary>Creates a new instance of MxDayShiftMarkerList from a data reader.</summary>
     Public Sub New(ByVal reader As System.Data.IDataReader, ByVal closeAfterRead As Boolean)
-        Do While (reader.Read)
-            ' False keeps the reader open for the next Read. The loop stops when Read returns
-            ' False, and the reader is closed afterwards only if requested and still open.
-            Me.Add(New MxDayShiftMarker(reader, False))
-        Loop
-
-        If Not (reader.IsClosed) Then
-            If (closeAfterRead) Then
-                reader.Close()
+        Try
+            Do While (reader.Read)
+                ' False keeps the reader open for the next Read. The loop stops when Read returns
+                ' False, and the reader is closed afterwards only if requested and still open.
+                Me.Add(New MxDayShiftMarker(reader, False))
+            Loop
+        Finally
+            If Not (reader.IsClosed) Then
+                If (closeAfterRead) Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
     ''' <summary>Creates a new instance of MxDayShiftMarkerList from a datatable.</summary>
     Public Sub New(ByVal table As System.Data.DataTable)

@@ -22,11 +22,14 @@ Public Class MxModuleDependencyList
 	Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
 		' Rows are built with closeAfterRead False; otherwise the first element would close the
 		' reader and end the loop.
-		While reader.Read()
-			Me.Add(New MxModuleDependency(reader, False))
-		End While
-		' Close is skipped when the reader is already closed. No rows gives an empty list.
-		If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+		Try
+			While reader.Read()
+				Me.Add(New MxModuleDependency(reader, False))
+			End While
+		Finally
+			' Close is skipped when the reader is already closed. No rows gives an empty list.
+			If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+		End Try
 	End Sub
 
 #End Region

@@ -21,11 +21,14 @@ Public Class MxModuleList
 	''' </summary>
 	Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
 		' closeAfterRead False keeps the reader open so the loop can go on to the next row.
-		While reader.Read()
-			Me.Add(New MxModule(reader, False))
-		End While
-		' Skips Close on an already closed reader. An empty result gives an empty list.
-		If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+		Try
+			While reader.Read()
+				Me.Add(New MxModule(reader, False))
+			End While
+		Finally
+			' Skips Close on an already closed reader. An empty result gives an empty list.
+			If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+		End Try
 	End Sub
 
 #End Region

@@ -24,12 +24,15 @@ Public Class OfflineValuesList : Inherits List(Of OfflineValues)
     ''' closed at the end only when closeAfterRead is True.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While (reader.Read())
-            Me.Add(New OfflineValues(reader, False))
-        End While
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While (reader.Read())
+                Me.Add(New OfflineValues(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 #End Region
 

@@ -19,16 +19,18 @@ Public Class OrderCategoryList
 	''' </summary>
 	Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
 		Dim item As OrderCategory
-		While (reader.Read())
-			item = New OrderCategory(reader, False)
-			Add(item)
-		End While
-
-		If Not reader.IsClosed Then
-			If closeAfterRead Then
-				reader.Close()
+		Try
+			While (reader.Read())
+				item = New OrderCategory(reader, False)
+				Add(item)
+			End While
+		Finally
+			If Not reader.IsClosed Then
+				If closeAfterRead Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 
 	''' <summary>

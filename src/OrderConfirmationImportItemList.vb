@@ -59,16 +59,19 @@ Public Class OrderConfirmationImportItemList
     ''*************************************************************************************************
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         ' Items get False so that no item closes the reader mid-loop.
-        Do While reader.Read
-            MyBase.Add(New OrderConfirmationImportItem(reader, False))
-        Loop
-        ' The reader is closed only when asked and only while it is still open. With False the
-        ' caller owns the reader and can call NextResult.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read
+                MyBase.Add(New OrderConfirmationImportItem(reader, False))
+            Loop
+        Finally
+            ' The reader is closed only when asked and only while it is still open. With False the
+            ' caller owns the reader and can call NextResult.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''*************************************************************************************************

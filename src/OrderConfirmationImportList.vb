@@ -45,16 +45,19 @@ Public Class OrderConfirmationImportList
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
         ' Items get False so that the reader stays open for the loop. closeAfterRead defaults
         ' to True.
-        Do While reader.Read
-            MyBase.Add(New OrderConfirmationImport(reader, False))
-        Loop
-        ' The reader is closed only when asked and only while it is still open. With False the
-        ' caller can move to the next result set.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read
+                MyBase.Add(New OrderConfirmationImport(reader, False))
+            Loop
+        Finally
+            ' The reader is closed only when asked and only while it is still open. With False the
+            ' caller can move to the next result set.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''*************************************************************************************************

@@ -33,18 +33,20 @@ Public Class OrderConfirmationSimpleImportList
 
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         MyBase.New()
-        While reader.Read()
-            ' Each row is built with closeAfterRead False so the loop can keep calling Read().
-            ' A reader with no rows yields an empty list.
-            Add(New OrderConfirmationSimpleImport(reader, False))
-        End While
-
-        '### Only close the reader if it has not already been closed.                
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read()
+                ' Each row is built with closeAfterRead False so the loop can keep calling Read().
+                ' A reader with no rows yields an empty list.
+                Add(New OrderConfirmationSimpleImport(reader, False))
+            End While
+        Finally
+            '### Only close the reader if it has not already been closed.                
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     Public Sub New(table As DataTable)

@@ -18,12 +18,15 @@ Public Class OrderTypeList : Inherits List(Of OrderType)
 	''' when closeAfterRead is True.
 	''' </summary>
 	Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-		While (reader.Read())
-			Me.Add(New OrderType(reader, False))
-		End While
-		If Not reader.IsClosed Then
-			If closeAfterRead Then reader.Close()
-		End If
+		Try
+			While (reader.Read())
+				Me.Add(New OrderType(reader, False))
+			End While
+		Finally
+			If Not reader.IsClosed Then
+				If closeAfterRead Then reader.Close()
+			End If
+		End Try
 	End Sub
 #End Region
 

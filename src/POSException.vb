@@ -527,13 +527,16 @@ Public Class POSExceptionList
     ''' </summary>
     ''' <remarks>The Read() method Is called until it returns False.  </remarks>
     Public Sub New(reader As IDataReader, closeAfterRead As Boolean)
-        Do While reader.Read()
-            ' Each row is read with closeAfterRead False. Closing inside the loop would end
-            ' the reader before the next Read call.
-            Add(New POSException(reader, False))
-        Loop
-        ' IsClosed is checked first so that a reader closed elsewhere is not closed twice.
-        If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+        Try
+            Do While reader.Read()
+                ' Each row is read with closeAfterRead False. Closing inside the loop would end
+                ' the reader before the next Read call.
+                Add(New POSException(reader, False))
+            Loop
+        Finally
+            ' IsClosed is checked first so that a reader closed elsewhere is not closed twice.
+            If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+        End Try
     End Sub
 #End Region
 
@@ -582,12 +585,15 @@ Public Class POSExceptionCollection
     ''' </summary>
     ''' <remarks>The Read() method Is called until it returns False.  </remarks>
     Public Sub New(reader As IDataReader, closeAfterRead As Boolean)
-        Do While reader.Read()
-            ' Add throws ArgumentException when two rows share an ExceptionCode, so the key
-            ' column must be unique in the result set.
-            Add(New POSException(reader, False))
-        Loop
-        If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+        Try
+            Do While reader.Read()
+                ' Add throws ArgumentException when two rows share an ExceptionCode, so the key
+                ' column must be unique in the result set.
+                Add(New POSException(reader, False))
+            Loop
+        Finally
+            If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+        End Try
     End Sub
 #End Region
 

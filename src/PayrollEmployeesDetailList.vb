@@ -43,16 +43,19 @@ Public Class PayrollEmployeesDetailList
     ''' </summary>
     ''' <remarks></remarks>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        Do While reader.Read()
-            Me.Add(New PayrollEmployeesDetail(reader, False))
-        Loop
-        ' With closeAfterRead False the exhausted reader stays open, so the caller can still
-        ' use it, for example for a next result set, and must close it.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read()
+                Me.Add(New PayrollEmployeesDetail(reader, False))
+            Loop
+        Finally
+            ' With closeAfterRead False the exhausted reader stays open, so the caller can still
+            ' use it, for example for a next result set, and must close it.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''' <summary>

@@ -22,12 +22,15 @@ Public Class PeriodCloseMxModuleList
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
         ' closeAfterRead False stops each element from closing the reader before the remaining
         ' rows are read.
-        While reader.Read()
-            Me.Add(New PeriodCloseMxModule(reader, False))
-        End While
-        ' Skips Close when the reader is already closed. A reader with no rows yields an empty
-        ' list.
-        If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+        Try
+            While reader.Read()
+                Me.Add(New PeriodCloseMxModule(reader, False))
+            End While
+        Finally
+            ' Skips Close when the reader is already closed. A reader with no rows yields an empty
+            ' list.
+            If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+        End Try
     End Sub
 
 #End Region

@@ -44,15 +44,17 @@ Public Class PeriodCloseRecordList
     ' Each record is built with closeAfterRead False so the reader stays open across rows. It is
     ' closed once at the end, and only when still open.
     MyBase.New()
-    Do While reader.Read()
-      Me.Add(New PeriodCloseRecord(reader, False))
-    Loop
-
-    If Not reader.IsClosed Then
-      If closeAfterRead Then
-        reader.Close()
+    Try
+      Do While reader.Read()
+        Me.Add(New PeriodCloseRecord(reader, False))
+      Loop
+    Finally
+      If Not reader.IsClosed Then
+        If closeAfterRead Then
+          reader.Close()
+        End If
       End If
-    End If
+    End Try
   End Sub
 
 #End Region

@@ -584,13 +584,16 @@ Public Class PeriodDayList
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
         ' Each row is read with closeAfterRead False so the reader stays open for the next Read.
         ' An empty result adds nothing to the list and still reaches the close step.
-        While reader.Read
-            Me.Add(New PeriodDay(reader, False))
-        End While
-        ' The reader is closed only when the caller asked for it and it is still open.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read
+                Me.Add(New PeriodDay(reader, False))
+            End While
+        Finally
+            ' The reader is closed only when the caller asked for it and it is still open.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
     '''<summary>

@@ -22,11 +22,14 @@ Public Class PeriodOpenTimeList
 	''' </summary>
 	Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
 		' Rows are built with closeAfterRead False so the reader stays open across the loop.
-		While reader.Read()
-			Me.Add(New PeriodOpenTime(reader, False))
-		End While
-		' Close is skipped when the reader is already closed. No rows gives an empty list.
-		If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+		Try
+			While reader.Read()
+				Me.Add(New PeriodOpenTime(reader, False))
+			End While
+		Finally
+			' Close is skipped when the reader is already closed. No rows gives an empty list.
+			If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+		End Try
 	End Sub
 
 #End Region

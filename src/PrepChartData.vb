@@ -420,16 +420,18 @@ Public Class PrepChartDataList
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
         MyBase.New()
 
-        Do While reader.Read
-            Me.Add(New PrepChartData(reader, False))
-        Loop
-
-        ' Closes only when asked and only if the reader is still open.
-        If reader.IsClosed = False Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read
+                Me.Add(New PrepChartData(reader, False))
+            Loop
+        Finally
+            ' Closes only when asked and only if the reader is still open.
+            If reader.IsClosed = False Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
 
     End Sub
 

@@ -19,12 +19,15 @@ Public Class PrepSegmentList
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
         ' Each row is read with closeAfterRead False so the reader stays open between rows, and it
         ' is closed at the end only when asked and still open.
-        While reader.Read
-            Me.Add(New PrepSegment(reader, False))
-        End While
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read
+                Me.Add(New PrepSegment(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
     Public Function ToBusinessObjectList() As List(Of MxBusinessObject)

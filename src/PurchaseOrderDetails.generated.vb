@@ -479,15 +479,18 @@ Public Class PurchaseOrderDetailsList
 	Public Sub New(reader As IDataReader, closeAfterRead As Boolean)
 		MyBase.New()
 		' Each row is read into its own object. An empty reader yields an empty list.
-		Do While reader.Read
-			' False keeps the reader open; closing it here would end the loop after the first
-			' row.
-			Me.Add(New PurchaseOrderDetails(reader, False))
-		Loop
-		' The check avoids closing a reader that the data source has already closed.
-		If Not reader.IsClosed Then
-			If closeAfterRead Then reader.Close()
-		End If
+		Try
+			Do While reader.Read
+				' False keeps the reader open; closing it here would end the loop after the first
+				' row.
+				Me.Add(New PurchaseOrderDetails(reader, False))
+			Loop
+		Finally
+			' The check avoids closing a reader that the data source has already closed.
+			If Not reader.IsClosed Then
+				If closeAfterRead Then reader.Close()
+			End If
+		End Try
 	End Sub
 
 	''' <summary>

@@ -21,17 +21,19 @@ Public Class PurchaseOrderList
     Public Sub New(ByVal reader As IDataReader, closeAfterRead As Boolean)
         MyBase.New()
 
-        While reader.Read()
-            ' False keeps each PurchaseOrder from closing the reader that this loop still reads.
-            MyBase.Add(New PurchaseOrder(reader, False))
-        End While
-
-        If reader.IsClosed = False Then
-            ' When closeAfterRead is False, the caller owns the open reader and must close it.
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read()
+                ' False keeps each PurchaseOrder from closing the reader that this loop still reads.
+                MyBase.Add(New PurchaseOrder(reader, False))
+            End While
+        Finally
+            If reader.IsClosed = False Then
+                ' When closeAfterRead is False, the caller owns the open reader and must close it.
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     Public Sub New(table As DataTable)

@@ -32,14 +32,16 @@ Public Class ReceiptAdviceDetailImportList
     ''' between rows. A reader with no rows gives an empty list.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While (reader.Read())
-            Me.Add(New ReceiptAdviceDetailImport(reader, False))
-        End While
-
-        ' Close runs only when it is asked for and the reader is still open.
-        If reader.IsClosed = False Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While (reader.Read())
+                Me.Add(New ReceiptAdviceDetailImport(reader, False))
+            End While
+        Finally
+            ' Close runs only when it is asked for and the reader is still open.
+            If reader.IsClosed = False Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
     ''' <summary>
@@ -96,13 +98,15 @@ Public Class ReceiptAdviceImportList
     ''' shared reader.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While (reader.Read())
-            Me.Add(New ReceiptAdviceImport(reader, False))
-        End While
-
-        If reader.IsClosed = False Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While (reader.Read())
+                Me.Add(New ReceiptAdviceImport(reader, False))
+            End While
+        Finally
+            If reader.IsClosed = False Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
     Public Sub New(ByVal table As DataTable)

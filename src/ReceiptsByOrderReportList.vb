@@ -20,15 +20,18 @@ Public Class ReceiptsByOrderReportList
     ''' gives an empty list.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read
-            MyBase.Add(New ReceiptsByOrderReport(reader, False))
-        End While
-        ' The reader is closed only when requested and not already closed.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read
+                MyBase.Add(New ReceiptsByOrderReport(reader, False))
+            End While
+        Finally
+            ' The reader is closed only when requested and not already closed.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     Public Sub New(ByVal table As DataTable)

@@ -36,13 +36,16 @@ Public Class ReceiveDetailReportList
     ''' <param name="closeAfterRead">Whether to close the reader after reading</param>
     Public Sub New(ByVal reader As System.Data.IDataReader, ByVal closeAfterRead As Boolean)
         ' Passing False keeps each item from closing the reader while rows remain.
-        Do While reader.Read()
-            Me.Add(New ReceiveDetailReport(reader, False))
-        Loop
-        ' With closeAfterRead False the reader stays open, and the caller must close it.
-        If (Not reader.IsClosed) Then
-            If (closeAfterRead) Then reader.Close()
-        End If
+        Try
+            Do While reader.Read()
+                Me.Add(New ReceiveDetailReport(reader, False))
+            Loop
+        Finally
+            ' With closeAfterRead False the reader stays open, and the caller must close it.
+            If (Not reader.IsClosed) Then
+                If (closeAfterRead) Then reader.Close()
+            End If
+        End Try
     End Sub
 #End Region
 

@@ -36,15 +36,17 @@ Public Class ReferenceDataList
         Me.New(reader, True)
     End Sub
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read()
-            ' False keeps the reader open for the next row; closing is left to the check
-            ' below.
-            MyBase.Add(New ReferenceData(reader, False))
-        End While
-
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read()
+                ' False keeps the reader open for the next row; closing is left to the check
+                ' below.
+                MyBase.Add(New ReferenceData(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
 

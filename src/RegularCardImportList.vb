@@ -36,15 +36,17 @@ Imports RENVATEC.Utilities
     ''' an empty list. The reader is closed once at the end when still open and requested.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read
-            MyBase.Add(New RegularCardImport(reader, False))
-        End While
-
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read
+                MyBase.Add(New RegularCardImport(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 #End Region

@@ -19,18 +19,20 @@ Public Class ReportSavedParametersList
     ''' gives an empty list.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read
-            Me.Add( _
-                New ReportSavedParameters(reader, False))
+        Try
+            While reader.Read
+                Me.Add( _
+                    New ReportSavedParameters(reader, False))
 
-        End While
-
-        ' The reader is closed only if requested and still open.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+            End While
+        Finally
+            ' The reader is closed only if requested and still open.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 #End Region

@@ -268,15 +268,18 @@ Public Class ReportSecurityList
         Dim item As ReportSecurity
         ' A reader with no rows leaves the list empty. Each row is read with closeAfterRead False
         ' so the loop can call Read again.
-        While reader.Read()
-            item = New ReportSecurity(reader, False)
-            MyBase.Add(item)
-        End While
-        ' The reader is closed only when the caller asked for it, and a reader that is already
-        ' closed is left alone.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read()
+                item = New ReportSecurity(reader, False)
+                MyBase.Add(item)
+            End While
+        Finally
+            ' The reader is closed only when the caller asked for it, and a reader that is already
+            ' closed is left alone.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
     ''' <summary>

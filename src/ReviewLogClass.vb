@@ -244,19 +244,21 @@ Public Class ReviewLogClassList
     ''' list.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-        While reader.Read
-            ' False keeps the reader open for the next Read.
-            Me.Add(New ReviewLogClass(reader, False))
-        End While
-
-        ' make sure we close the reader
-        If Not reader.IsClosed Then
-            ' The reader is closed only when asked and only if still open. With closeAfterRead
-            ' False the caller keeps ownership of it.
-            If (closeAfterRead) Then
-                reader.Close()
+        Try
+            While reader.Read
+                ' False keeps the reader open for the next Read.
+                Me.Add(New ReviewLogClass(reader, False))
+            End While
+        Finally
+            ' make sure we close the reader
+            If Not reader.IsClosed Then
+                ' The reader is closed only when asked and only if still open. With closeAfterRead
+                ' False the caller keeps ownership of it.
+                If (closeAfterRead) Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 #End Region
@@ -312,16 +314,18 @@ Public Class LoyaltySchemeExceptionCategoryDescriptionList
     End Sub
 
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-        While reader.Read
-            Me.Add(New LoyaltySchemeExceptionCategoryDescription(reader, False))
-        End While
-
-        ' make sure we close the reader
-        If Not reader.IsClosed Then
-            If (closeAfterRead) Then
-                reader.Close()
+        Try
+            While reader.Read
+                Me.Add(New LoyaltySchemeExceptionCategoryDescription(reader, False))
+            End While
+        Finally
+            ' make sure we close the reader
+            If Not reader.IsClosed Then
+                If (closeAfterRead) Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 #End Region
@@ -373,18 +377,20 @@ Public Class LoyaltySchemeExceptionCategoryDescriptionCollection
     End Sub
 
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-        While reader.Read
-            ' Add throws ArgumentException when two rows give the same key. The close below is
-            ' then never reached and the collection keeps the rows added so far.
-            Me.Add(New LoyaltySchemeExceptionCategoryDescription(reader, False))
-        End While
-
-        ' make sure we close the reader
-        If Not reader.IsClosed Then
-            If (closeAfterRead) Then
-                reader.Close()
+        Try
+            While reader.Read
+                ' Add throws ArgumentException when two rows give the same key. The close below is
+                ' then never reached and the collection keeps the rows added so far.
+                Me.Add(New LoyaltySchemeExceptionCategoryDescription(reader, False))
+            End While
+        Finally
+            ' make sure we close the reader
+            If Not reader.IsClosed Then
+                If (closeAfterRead) Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 #End Region
@@ -473,16 +479,18 @@ Public Class LoyaltySchemeFlagList
     End Sub
 
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-        While reader.Read
-            Me.Add(New LoyaltySchemeFlag(reader, False))
-        End While
-
-        ' make sure we close the reader
-        If Not reader.IsClosed Then
-            If (closeAfterRead) Then
-                reader.Close()
+        Try
+            While reader.Read
+                Me.Add(New LoyaltySchemeFlag(reader, False))
+            End While
+        Finally
+            ' make sure we close the reader
+            If Not reader.IsClosed Then
+                If (closeAfterRead) Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 #End Region
@@ -519,16 +527,18 @@ Public Class LoyaltySchemeLevelFlagClassList
     End Sub
 
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-        While reader.Read
-            Me.Add(New LoyaltySchemeLevelFlagClass(reader, False))
-        End While
-
-        ' make sure we close the reader
-        If Not reader.IsClosed Then
-            If (closeAfterRead) Then
-                reader.Close()
+        Try
+            While reader.Read
+                Me.Add(New LoyaltySchemeLevelFlagClass(reader, False))
+            End While
+        Finally
+            ' make sure we close the reader
+            If Not reader.IsClosed Then
+                If (closeAfterRead) Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 #End Region
@@ -565,16 +575,18 @@ Public Class LoyaltyRewardsSchemeEntityClassList
     End Sub
 
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-        While reader.Read
-            Me.Add(New LoyaltyRewardsSchemeEntityClass(reader, False))
-        End While
-
-        ' make sure we close the reader
-        If Not reader.IsClosed Then
-            If (closeAfterRead) Then
-                reader.Close()
+        Try
+            While reader.Read
+                Me.Add(New LoyaltyRewardsSchemeEntityClass(reader, False))
+            End While
+        Finally
+            ' make sure we close the reader
+            If Not reader.IsClosed Then
+                If (closeAfterRead) Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 #End Region
@@ -622,17 +634,19 @@ Public Class LoyaltyRewardsSchemeEntityClassCollection
     End Sub
 
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-        While reader.Read
-            ' Add throws ArgumentException on a repeated key, and the reader is then left open.
-            Me.Add(New LoyaltyRewardsSchemeEntityClass(reader, False))
-        End While
-
-        ' make sure we close the reader
-        If Not reader.IsClosed Then
-            If (closeAfterRead) Then
-                reader.Close()
+        Try
+            While reader.Read
+                ' Add throws ArgumentException on a repeated key, and the reader is then left open.
+                Me.Add(New LoyaltyRewardsSchemeEntityClass(reader, False))
+            End While
+        Finally
+            ' make sure we close the reader
+            If Not reader.IsClosed Then
+                If (closeAfterRead) Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 #End Region
@@ -713,16 +727,18 @@ Public Class LoyaltyRewardsSchemeProductGroupClassList
     End Sub
 
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-        While reader.Read
-            Me.Add(New LoyaltyRewardsSchemeProductGroupClass(reader, False))
-        End While
-
-        ' make sure we close the reader
-        If Not reader.IsClosed Then
-            If (closeAfterRead) Then
-                reader.Close()
+        Try
+            While reader.Read
+                Me.Add(New LoyaltyRewardsSchemeProductGroupClass(reader, False))
+            End While
+        Finally
+            ' make sure we close the reader
+            If Not reader.IsClosed Then
+                If (closeAfterRead) Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 #End Region
@@ -769,17 +785,19 @@ Public Class LoyaltyRewardsSchemeProductGroupClassCollection
     End Sub
 
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-        While reader.Read
-            ' Add throws ArgumentException on a repeated key, and the reader is then left open.
-            Me.Add(New LoyaltyRewardsSchemeProductGroupClass(reader, False))
-        End While
-
-        ' make sure we close the reader
-        If Not reader.IsClosed Then
-            If (closeAfterRead) Then
-                reader.Close()
+        Try
+            While reader.Read
+                ' Add throws ArgumentException on a repeated key, and the reader is then left open.
+                Me.Add(New LoyaltyRewardsSchemeProductGroupClass(reader, False))
+            End While
+        Finally
+            ' make sure we close the reader
+            If Not reader.IsClosed Then
+                If (closeAfterRead) Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 #End Region
@@ -859,16 +877,18 @@ Public Class LoyaltyRewardsSchemeProductClassList
     End Sub
 
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-        While reader.Read
-            Me.Add(New LoyaltyRewardsSchemeProductClass(reader, False))
-        End While
-
-        ' make sure we close the reader
-        If Not reader.IsClosed Then
-            If (closeAfterRead) Then
-                reader.Close()
+        Try
+            While reader.Read
+                Me.Add(New LoyaltyRewardsSchemeProductClass(reader, False))
+            End While
+        Finally
+            ' make sure we close the reader
+            If Not reader.IsClosed Then
+                If (closeAfterRead) Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 #End Region
@@ -915,17 +935,19 @@ Public Class LoyaltyRewardsSchemeProductClassCollection
     End Sub
 
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-        While reader.Read
-            ' Add throws ArgumentException on a repeated key, and the reader is then left open.
-            Me.Add(New LoyaltyRewardsSchemeProductClass(reader, False))
-        End While
-
-        ' make sure we close the reader
-        If Not reader.IsClosed Then
-            If (closeAfterRead) Then
-                reader.Close()
+        Try
+            While reader.Read
+                ' Add throws ArgumentException on a repeated key, and the reader is then left open.
+                Me.Add(New LoyaltyRewardsSchemeProductClass(reader, False))
+            End While
+        Finally
+            ' make sure we close the reader
+            If Not reader.IsClosed Then
+                If (closeAfterRead) Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 #End Region

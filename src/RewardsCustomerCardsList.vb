@@ -33,17 +33,17 @@ Imports Brinofen.Common.Data
        ''' </summary>
        Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
 
-           While reader.Read
+           Try
+               While reader.Read
 
-               Add(New RewardsCustomerCards(reader, False))
+                   Add(New RewardsCustomerCards(reader, False))
 
-           End While
-
-           If reader.IsClosed = False Then
-
-               If closeAfterRead = True Then reader.Close()
-
-           End If
+               End While
+           Finally
+               If reader.IsClosed = False Then
+                   If closeAfterRead = True Then reader.Close()
+               End If
+           End Try
 
        End Sub
 

@@ -24,13 +24,15 @@ Public Class SalesItemList : Inherits System.Collections.Generic.List(Of Brinofe
     ''' Pass False when the caller still needs the reader after the rows are consumed.
     ''' </summary>
     Public Sub New(ByVal reader As System.Data.IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read()
-            Me.Add(New Brinofen.BusinessObjects.SalesItem(reader, False))
-        End While
-
-        If reader.IsClosed = False Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read()
+                Me.Add(New Brinofen.BusinessObjects.SalesItem(reader, False))
+            End While
+        Finally
+            If reader.IsClosed = False Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
     Public Function ToBaseList() As System.Collections.Generic.List(Of Brinofen.Common.Domain.EntityBase)
@@ -65,13 +67,15 @@ Public Class SalesItemCollection : Inherits KeyedCollection(Of Int64, Brinofen.B
     ''' rows read before that one, and the reader is not closed.
     ''' </summary>
     Public Sub New(ByVal reader As System.Data.IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read()
-            Me.Add(New SalesItem(reader, False))
-        End While
-
-        If reader.IsClosed = False Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read()
+                Me.Add(New SalesItem(reader, False))
+            End While
+        Finally
+            If reader.IsClosed = False Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
     Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of Brinofen.BusinessObjects.SalesItem)

@@ -401,13 +401,16 @@ Public Class SalesItemCategoryList
     ''' partway through the loop.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read() = True
-            Me.Add(New SalesItemCategory(reader, False))
-        End While
-        ' Closes only when asked to and only if the reader is still open.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read() = True
+                Me.Add(New SalesItemCategory(reader, False))
+            End While
+        Finally
+            ' Closes only when asked to and only if the reader is still open.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
 #End Region

@@ -12,14 +12,17 @@ Public Class SalesItemCharacteristicImportList
     ''' closeAfterRead is True and it is still open.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read()
-            MyBase.Add(New SalesItemCharacteristicImport(reader, False))
-        End While
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read()
+                MyBase.Add(New SalesItemCharacteristicImport(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
     ''' <summary>
     ''' Returns a new list holding the same element references, so adding to or removing from it

@@ -437,17 +437,19 @@ Public Class SalesItemComboList
 
 		' Each row is read with closeAfterRead False. Passing True would close the reader
 		' after the first row.
-		While (reader.Read())
-			Me.Add(New SalesItemCombo(reader, False))
-		End While
-
-		' With no rows the list stays empty. The reader is closed only when it is still open
-		' and closeAfterRead is True.
-		If (reader.IsClosed = False) Then
-			If (closeAfterRead = True) Then
-				reader.Close()
+		Try
+			While (reader.Read())
+				Me.Add(New SalesItemCombo(reader, False))
+			End While
+		Finally
+			' With no rows the list stays empty. The reader is closed only when it is still open
+			' and closeAfterRead is True.
+			If (reader.IsClosed = False) Then
+				If (closeAfterRead = True) Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 
 	End Sub
 
@@ -1095,17 +1097,19 @@ Public Class SalesItemRecipeList
 
 		' Each row is read with closeAfterRead False so the reader stays open for the next
 		' Read.
-		While (reader.Read())
-			Me.Add(New SalesItemRecipe(reader, False))
-		End While
-
-		' With no rows the list stays empty. The reader is closed only when it is still open
-		' and closeAfterRead is True.
-		If (reader.IsClosed = False) Then
-			If (closeAfterRead = True) Then
-				reader.Close()
+		Try
+			While (reader.Read())
+				Me.Add(New SalesItemRecipe(reader, False))
+			End While
+		Finally
+			' With no rows the list stays empty. The reader is closed only when it is still open
+			' and closeAfterRead is True.
+			If (reader.IsClosed = False) Then
+				If (closeAfterRead = True) Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 
 	End Sub
 

@@ -22,12 +22,15 @@ Imports RENVATEC.Utilities
   ''' afterwards only when closeAfterRead is True. An empty reader gives an empty list.
   ''' </summary>
   Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-    While reader.Read
-      Me.Add(New SalesItemDepartmentImport(reader, False))
-    End While
-    If Not reader.IsClosed Then
-      If closeAfterRead Then reader.Close()
-    End If
+    Try
+      While reader.Read
+        Me.Add(New SalesItemDepartmentImport(reader, False))
+      End While
+    Finally
+      If Not reader.IsClosed Then
+        If closeAfterRead Then reader.Close()
+      End If
+    End Try
   End Sub
 
 #End Region

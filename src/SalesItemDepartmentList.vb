@@ -13,14 +13,17 @@ End Sub
 
 Public Sub New(reader As IDataReader, Optional ByVal closeAfterRead As Boolean = true)
 ' Load the list from the reader
-   While reader.Read
-      ' Passing False keeps the reader open between rows.
-      Me.Add(new SalesItemDepartment(reader, false))
-   End While
-   ' The reader is closed only if it is still open and closeAfterRead is True.
-   If Not reader.IsClosed Then
-      If closeAfterRead Then reader.Close
-   End If
+   Try
+      While reader.Read
+         ' Passing False keeps the reader open between rows.
+         Me.Add(new SalesItemDepartment(reader, false))
+      End While
+   Finally
+      ' The reader is closed only if it is still open and closeAfterRead is True.
+      If Not reader.IsClosed Then
+         If closeAfterRead Then reader.Close
+      End If
+   End Try
 End Sub
 
 Public Function ToBusinessObjectList() As List(Of MxBusinessObject)

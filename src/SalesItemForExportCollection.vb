@@ -39,15 +39,17 @@ Public Class SalesItemForExportCollection
     ''' <param name="closeAfterRead">Whether or not the reader should be closed before this function exits.</param>
     Public Sub New(ByVal reader As System.Data.IDataReader, ByVal closeAfterRead As Boolean)
 
-        Do While reader.Read()
-            ' Add throws ArgumentException if two rows give the same Key. AddRange, by
-            ' contrast, skips duplicates.
-            Me.Add(New SalesItemForExport(reader, False))
-        Loop
-
-        If Not reader.IsClosed AndAlso closeAfterRead Then
-            reader.Close()
-        End If
+        Try
+            Do While reader.Read()
+                ' Add throws ArgumentException if two rows give the same Key. AddRange, by
+                ' contrast, skips duplicates.
+                Me.Add(New SalesItemForExport(reader, False))
+            Loop
+        Finally
+            If Not reader.IsClosed AndAlso closeAfterRead Then
+                reader.Close()
+            End If
+        End Try
     End Sub
 
 #End Region

@@ -452,16 +452,19 @@ Inherits List(Of SalesItemProductMix)
 	Public Sub New (ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
 		' One entry per remaining record, in reader order; a reader with no records gives an empty
 		' list. Each record is built with False so it does not close the reader mid-loop.
-		While reader.Read
-			Me.Add(New SalesItemProductMix(reader, False))
-		End While
-		' Skips Close when the reader is already closed, and leaves it open when the caller asked
-		' to keep it.
-		If reader.IsClosed = False Then
-			If closeAfterRead Then
-				reader.Close()
+		Try
+			While reader.Read
+				Me.Add(New SalesItemProductMix(reader, False))
+			End While
+		Finally
+			' Skips Close when the reader is already closed, and leaves it open when the caller asked
+			' to keep it.
+			If reader.IsClosed = False Then
+				If closeAfterRead Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 	''' <summary>
 	''' One entry per row in table order; an empty table gives an empty list.

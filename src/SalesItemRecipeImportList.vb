@@ -17,14 +17,17 @@ Imports Brinofen.Common.Domain
     ''' afterwards only if asked and still open.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-        Do While reader.Read()
-            Me.Add(New SalesItemRecipeImport(reader, False))
-        Loop
-        If Not (reader.IsClosed) Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read()
+                Me.Add(New SalesItemRecipeImport(reader, False))
+            Loop
+        Finally
+            If Not (reader.IsClosed) Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
     Public Function ToBaseList() As List(Of EntityBase)
         Return New List(Of EntityBase)(Me.ToArray)

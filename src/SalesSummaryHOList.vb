@@ -32,16 +32,19 @@ Public Class SalesSummaryHOList
 	Public Sub New(ByVal reader As System.Data.IDataReader, ByVal closeAfterRead As Boolean)
 		MyBase.New()
 		' Reading continues until Read returns False, so an empty result gives an empty list.
-		Do While reader.Read
-			Me.Add(New SalesSummaryHO(reader, False))
-		Loop
-		' When closeAfterRead is False the caller keeps ownership and must close the reader. An
-		' already closed reader is left alone.
-		If Not reader.IsClosed Then
-			If closeAfterRead Then
-				reader.Close()
+		Try
+			Do While reader.Read
+				Me.Add(New SalesSummaryHO(reader, False))
+			Loop
+		Finally
+			' When closeAfterRead is False the caller keeps ownership and must close the reader. An
+			' already closed reader is left alone.
+			If Not reader.IsClosed Then
+				If closeAfterRead Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 
 

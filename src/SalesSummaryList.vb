@@ -13,14 +13,17 @@ Imports RENVATEC.Utilities
     End Sub
 
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read
-            ' False keeps the reader open so the loop can keep reading.
-            MyBase.Add(New SalesSummary(reader, False))
-        End While
-        ' With closeAfterRead False, the reader stays open after the last row is read.
-        If Not reader.IsClosed AndAlso closeAfterRead Then
-            reader.Close()
-        End If
+        Try
+            While reader.Read
+                ' False keeps the reader open so the loop can keep reading.
+                MyBase.Add(New SalesSummary(reader, False))
+            End While
+        Finally
+            ' With closeAfterRead False, the reader stays open after the last row is read.
+            If Not reader.IsClosed AndAlso closeAfterRead Then
+                reader.Close()
+            End If
+        End Try
     End Sub
 
     Public Sub New(ByVal table As DataTable)

@@ -25,14 +25,17 @@ Public Class ScheduleList
     ''' here only when closeAfterRead is True and it is still open.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        Do While reader.Read
-            MyBase.Add(New Schedule(reader, False))
-        Loop
-        If Not (reader.IsClosed) Then
-            If (closeAfterRead) Then
-                reader.Close()
+        Try
+            Do While reader.Read
+                MyBase.Add(New Schedule(reader, False))
+            Loop
+        Finally
+            If Not (reader.IsClosed) Then
+                If (closeAfterRead) Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     Public Function ToBaseList() As List(Of EntityBase)

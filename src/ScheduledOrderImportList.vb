@@ -26,14 +26,17 @@ Imports Brinofen.Common.Domain
     ''' closeAfterRead False the caller must close it.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read()
-            MyBase.Add(New ScheduledOrderImport(reader, False))
-        End While
-        If reader.IsClosed = False Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read()
+                MyBase.Add(New ScheduledOrderImport(reader, False))
+            End While
+        Finally
+            If reader.IsClosed = False Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 #End Region
 

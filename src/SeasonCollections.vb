@@ -24,12 +24,15 @@ Public Class SeasonList
   ''' Rows are read until the reader is exhausted; an empty result gives an empty list.
   ''' </summary>
   Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-    Do While reader.Read
-      Me.Add(New Season(reader, False))
-    Loop
-    If Not reader.IsClosed Then
-      If closeAfterRead Then reader.Close()
-    End If
+    Try
+      Do While reader.Read
+        Me.Add(New Season(reader, False))
+      Loop
+    Finally
+      If Not reader.IsClosed Then
+        If closeAfterRead Then reader.Close()
+      End If
+    End Try
   End Sub
 
   Public Function ToBaseList() As List(Of EntityBase)
@@ -63,12 +66,15 @@ Public Class SeasonCollection
   End Sub
 
   Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-    Do While reader.Read
-      Me.Add(New Season(reader, False))
-    Loop
-    If Not reader.IsClosed Then
-      If closeAfterRead Then reader.Close()
-    End If
+    Try
+      Do While reader.Read
+        Me.Add(New Season(reader, False))
+      Loop
+    Finally
+      If Not reader.IsClosed Then
+        If closeAfterRead Then reader.Close()
+      End If
+    End Try
   End Sub
 
   Public Function CreateReader() As MxBusinessObjectDataReader(Of Season)

@@ -355,16 +355,19 @@ Public Class ServiceMethodTaskList
 	Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
 		' Each row is loaded with closeAfterRead False so the reader stays open for the next Read.
 		' An empty result set gives an empty list.
-		While reader.Read = True
-			Me.Add(New ServiceMethodTask(reader, False))
-		End While
-		' A reader that is already closed is left alone. Otherwise it is closed only when
-		' closeAfterRead is True.
-		If reader.IsClosed = False Then
-			If closeAfterRead = True Then
-				reader.Close()
+		Try
+			While reader.Read = True
+				Me.Add(New ServiceMethodTask(reader, False))
+			End While
+		Finally
+			' A reader that is already closed is left alone. Otherwise it is closed only when
+			' closeAfterRead is True.
+			If reader.IsClosed = False Then
+				If closeAfterRead = True Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 
 	End Sub
 	Public Function ToBaseList() As List(Of EntityBase)

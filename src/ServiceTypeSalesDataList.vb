@@ -29,14 +29,17 @@ Public Class ServiceTypeSalesDataList
     ''' only this constructor decides whether it is closed.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        Do While reader.Read
-            Me.Add(New ServiceTypeSalesData(reader, False))
-        Loop
-        If Not (reader.IsClosed) Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read
+                Me.Add(New ServiceTypeSalesData(reader, False))
+            Loop
+        Finally
+            If Not (reader.IsClosed) Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub 'New
 
     Function ToBaseList() As List(Of EntityBase)

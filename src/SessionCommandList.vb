@@ -14,12 +14,15 @@ Public Class SessionCommandList
     ''' closeAfterRead, which defaults to True.
     ''' </summary>
     Public Sub New(ByVal reader As System.Data.IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-        Do While reader.Read
-            MyBase.Add(New SessionCommand(reader, False))
-        Loop
-        If Not reader.IsClosed Then
-            If (closeAfterRead) Then reader.Close()
-        End If
+        Try
+            Do While reader.Read
+                MyBase.Add(New SessionCommand(reader, False))
+            Loop
+        Finally
+            If Not reader.IsClosed Then
+                If (closeAfterRead) Then reader.Close()
+            End If
+        End Try
     End Sub
 
     Public Function ToBusinessObjectList() As System.Collections.Generic.List(Of MxBusinessObject)

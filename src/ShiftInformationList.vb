@@ -32,14 +32,17 @@ Public Class ShiftInformationList
     Public Sub New(ByVal reader As System.Data.IDataReader, ByVal closeAfterRead As Boolean)
         ' Each row is built with closeAfterRead False, so no item closes the reader while the
         ' loop still calls Read.
-        Do While reader.Read()
-            Me.Add(New ShiftInformation(reader, False))
-        Loop
-        ' Closing is skipped when the reader is already closed. With closeAfterRead False, the
-        ' caller keeps ownership of the reader.
-        If (Not reader.IsClosed) Then
-            If (closeAfterRead) Then reader.Close()
-        End If
+        Try
+            Do While reader.Read()
+                Me.Add(New ShiftInformation(reader, False))
+            Loop
+        Finally
+            ' Closing is skipped when the reader is already closed. With closeAfterRead False, the
+            ' caller keeps ownership of the reader.
+            If (Not reader.IsClosed) Then
+                If (closeAfterRead) Then reader.Close()
+            End If
+        End Try
     End Sub
 #End Region
 

@@ -18,12 +18,15 @@ Public Class SimpleEntityCollection
     End Function
 
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-        Do While reader.Read
-            MyBase.Add(New SimpleEntity(reader, False))
-        Loop
-        If Not reader.IsClosed Then
-            If (closeAfterRead) Then reader.Close()
-        End If
+        Try
+            Do While reader.Read
+                MyBase.Add(New SimpleEntity(reader, False))
+            Loop
+        Finally
+            If Not reader.IsClosed Then
+                If (closeAfterRead) Then reader.Close()
+            End If
+        End Try
     End Sub
 
     ''' <summary>

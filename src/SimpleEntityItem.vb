@@ -201,12 +201,15 @@ Public Class SimpleEntityItemList
     End Sub
 
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-        While reader.Read()
-            Me.Add(New SimpleEntityItem(reader, closeAfterRead:=False))
-        End While
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read()
+                Me.Add(New SimpleEntityItem(reader, closeAfterRead:=False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
     Public Sub New(ByVal table As DataTable)

@@ -525,14 +525,17 @@ Public Class SimpleOrderItemList
         Dim item As SimpleOrderItem
         ' A reader with no rows leaves the list empty. Rows are read with closeAfterRead False so
         ' the reader stays open for the next Read.
-        While reader.Read()
-            item = New SimpleOrderItem(reader, False)
-            MyBase.Add(item)
-        End While
-        ' Closed only on request, and only if still open.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read()
+                item = New SimpleOrderItem(reader, False)
+                MyBase.Add(item)
+            End While
+        Finally
+            ' Closed only on request, and only if still open.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
     ''' <summary>

@@ -8,12 +8,15 @@ Public Class SimpleOrderList
     End Sub
 
     Public Sub New(ByVal reader As System.Data.IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-        Do While reader.Read
-            MyBase.Add(New SimpleOrder(reader, False))
-        Loop
-        If Not reader.IsClosed Then
-            If (closeAfterRead) Then reader.Close()
-        End If
+        Try
+            Do While reader.Read
+                MyBase.Add(New SimpleOrder(reader, False))
+            Loop
+        Finally
+            If Not reader.IsClosed Then
+                If (closeAfterRead) Then reader.Close()
+            End If
+        End Try
     End Sub
 
     ''' <summary>

@@ -18,14 +18,17 @@ Public Class SimpleTransactionSummaryList
     ''' afterwards only when closeAfterRead is True and it is still open.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read()
-            MyBase.Add(New SimpleTransactionSummary(reader, False))
-        End While
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read()
+                MyBase.Add(New SimpleTransactionSummary(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
     Public Function ToBaseList() As List(Of Common.Domain.EntityBase)
         Return New List(Of Common.Domain.EntityBase)(Me.ToArray())

@@ -28,16 +28,18 @@ Imports Brinofen.Common.Functions
            ByVal reader As IDataReader, _
            Optional ByVal closeAfterRead As Boolean = True)
 
-           While reader.Read
-               ' Passes False so the item does not close the reader. A close at this point would
-               ' break the next call to Read.
-               Add(New SmartSelector(reader, False))
-           End While
-
-           ' Checking IsClosed avoids calling Close on a reader that has already been closed.
-           If reader.IsClosed = False Then
-               If closeAfterRead = True Then reader.Close()
-           End If
+           Try
+               While reader.Read
+                   ' Passes False so the item does not close the reader. A close at this point would
+                   ' break the next call to Read.
+                   Add(New SmartSelector(reader, False))
+               End While
+           Finally
+               ' Checking IsClosed avoids calling Close on a reader that has already been closed.
+               If reader.IsClosed = False Then
+                   If closeAfterRead = True Then reader.Close()
+               End If
+           End Try
 
        End Sub
 

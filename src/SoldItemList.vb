@@ -21,14 +21,17 @@ Imports Brinofen.Common.Domain
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         ' Entities get False so they never close the reader mid-loop. An empty result gives an
         ' empty list.
-        Do While reader.Read()
-            Me.Add(New SoldItem(reader, False))
-        Loop
-        If Not (reader.IsClosed) Then
-            If (closeAfterRead = True) Then
-                reader.Close()
+        Try
+            Do While reader.Read()
+                Me.Add(New SoldItem(reader, False))
+            Loop
+        Finally
+            If Not (reader.IsClosed) Then
+                If (closeAfterRead = True) Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
     Public Function ToBaseList() As List(Of EntityBase)
         Return New List(Of EntityBase)(Me.ToArray)

@@ -15,14 +15,17 @@ Imports Brinofen.Common.Domain
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
         ' Each entity gets False so the reader stays open across rows. It is closed afterwards
         ' only when closeAfterRead is True.
-        Do While reader.Read()
-            Me.Add(New StandardLinkedClassImport(reader, False))
-        Loop
-        If Not (reader.IsClosed) Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read()
+                Me.Add(New StandardLinkedClassImport(reader, False))
+            Loop
+        Finally
+            If Not (reader.IsClosed) Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
     Public Function ToBaseList() As List(Of EntityBase)
         Return New List(Of EntityBase)(Me.ToArray)

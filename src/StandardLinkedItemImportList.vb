@@ -21,15 +21,18 @@ Imports Brinofen.Common.Domain
     ''' closeAfterRead False so the reader stays open for the next Read.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-        Do While reader.Read()
-            Me.Add(New StandardLinkedItemImport(reader, False))
-        Loop
-        ' The reader is closed only when closeAfterRead is set and it is not already closed.
-        If Not reader.IsClosed Then
-            If (closeAfterRead) Then
-                reader.Close()
+        Try
+            Do While reader.Read()
+                Me.Add(New StandardLinkedItemImport(reader, False))
+            Loop
+        Finally
+            ' The reader is closed only when closeAfterRead is set and it is not already closed.
+            If Not reader.IsClosed Then
+                If (closeAfterRead) Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''' <summary>

@@ -17,14 +17,17 @@ Public Class StandardOrderList
     ''' when closeAfterRead is True and it is still open.
     ''' </summary>
     Public Sub New(ByVal reader As System.Data.IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-        Do While (reader.Read)
-            MyBase.Add(New StandardOrder(reader, False))
-        Loop
-        If (Not (reader.IsClosed)) Then
-            If (closeAfterRead) Then
-                reader.Close()
+        Try
+            Do While (reader.Read)
+                MyBase.Add(New StandardOrder(reader, False))
+            Loop
+        Finally
+            If (Not (reader.IsClosed)) Then
+                If (closeAfterRead) Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub ' end sub new
 
 #End Region

@@ -6,17 +6,19 @@
     End Sub
 
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-        Do While reader.Read
-            Me.Add(New StatisticsReport(reader, False))
-        Loop
-
-        ' The reader is closed only when closeAfterRead is True; pass False to keep it open,
-        ' for example to read further result sets.
-        If reader.IsClosed = False Then
-            If closeAfterRead = True Then
-                reader.Close()
+        Try
+            Do While reader.Read
+                Me.Add(New StatisticsReport(reader, False))
+            Loop
+        Finally
+            ' The reader is closed only when closeAfterRead is True; pass False to keep it open,
+            ' for example to read further result sets.
+            If reader.IsClosed = False Then
+                If closeAfterRead = True Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     Public Sub New(ByVal table As DataTable)

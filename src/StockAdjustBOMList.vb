@@ -24,12 +24,14 @@ Public Class StockAdjustBOMList
     Public Sub New(reader As IDataReader, Optional closeAfterRead As Boolean = True)
         ' Each row is built with closeAfterRead False, so the record constructor does not
         ' close the reader and end this loop after the first row.
-        While reader.Read()
-            Add(New StockAdjustBOM(reader, False))
-        End While
-
-        ' IsClosed is checked first so a reader already closed is not closed again.
-        If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+        Try
+            While reader.Read()
+                Add(New StockAdjustBOM(reader, False))
+            End While
+        Finally
+            ' IsClosed is checked first so a reader already closed is not closed again.
+            If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+        End Try
     End Sub
 #End Region
 

@@ -460,17 +460,19 @@ Public Class StockAdjustmentList
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         MyBase.New()
-        While reader.Read
-            Add(New StockAdjustment(reader, False))
-        End While
-
-        ' Read may have closed the reader already, so it is only closed here if it is still
-        ' open.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read
+                Add(New StockAdjustment(reader, False))
+            End While
+        Finally
+            ' Read may have closed the reader already, so it is only closed here if it is still
+            ' open.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''' <summary>

@@ -17,13 +17,16 @@ Public Class StockCountImportList
     ''' last row.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-        While reader.Read()
-            ' False here keeps the item constructor from closing the reader mid-loop.
-            Me.Add(New StockCountImport(reader, closeAfterRead:=False))
-        End While
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read()
+                ' False here keeps the item constructor from closing the reader mid-loop.
+                Me.Add(New StockCountImport(reader, closeAfterRead:=False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
 

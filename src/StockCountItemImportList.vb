@@ -27,13 +27,16 @@ Public Class StockCountItemImportList
     ''' next Read. Closing happens once, after the last row.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read()
-            Me.Add(New StockCountItemImport(reader, closeAfterRead:=False))
-        End While
-        ' A reader that is already closed is not closed a second time.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read()
+                Me.Add(New StockCountItemImport(reader, closeAfterRead:=False))
+            End While
+        Finally
+            ' A reader that is already closed is not closed a second time.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
 

@@ -652,17 +652,20 @@ Public Class StockValueList
     ''' only when closeAfterRead is True.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        Do While (reader.Read())
-            ' False keeps the reader open for the next Read. Each row creates its own
-            ' StockValue.
-            Me.Add(New StockValue(reader, False))
-        Loop
-        ' Close is skipped when the reader is already closed.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While (reader.Read())
+                ' False keeps the reader open for the next Read. Each row creates its own
+                ' StockValue.
+                Me.Add(New StockValue(reader, False))
+            Loop
+        Finally
+            ' Close is skipped when the reader is already closed.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 ''' <summary>
@@ -714,14 +717,17 @@ Public Class StockValueCollection
     ''' not reached, and rows read before the repeat are lost along with the collection.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        Do While (reader.Read())
-            Me.Add(New StockValue(reader, False))
-        Loop
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While (reader.Read())
+                Me.Add(New StockValue(reader, False))
+            Loop
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     Public Function CreateReader() As MxBusinessObjectDataReader(Of StockValue)

@@ -17,14 +17,17 @@ Public Class StockVarianceCollection
     ''' Add throws on a duplicate Key, so a reader that returns the same Key twice fails here.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read()
-            MyBase.Add(New StockVariance(reader, False))
-        End While
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read()
+                MyBase.Add(New StockVariance(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
     Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of StockVariance)
         Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of StockVariance)(Me, StockVariance.ReaderPropertyInformation())

@@ -12,14 +12,17 @@ Public Class StockVarianceList
     ''' for the caller to close.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read()
-            MyBase.Add(New StockVariance(reader, False))
-        End While
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read()
+                MyBase.Add(New StockVariance(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
     Public Function ToBaseList() As List(Of Common.Domain.EntityBase)
         Return New List(Of Common.Domain.EntityBase)(Me.ToArray())

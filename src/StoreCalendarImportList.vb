@@ -21,12 +21,15 @@ Public Class StoreCalendarImportList
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         ' Each record is built with closeAfterRead False so the loop keeps the reader open.
         ' The IsClosed check skips Close on a reader that is already closed.
-        Do While reader.Read
-            MyBase.Add(New StoreCalendarImport(reader, False))
-        Loop
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            Do While reader.Read
+                MyBase.Add(New StoreCalendarImport(reader, False))
+            Loop
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
     Public Function ToBaseList() As System.Collections.Generic.List(Of EntityBase)

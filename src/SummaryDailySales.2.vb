@@ -26,16 +26,18 @@ Public Class SummaryDailySalesList
     ''' result gives an empty list, and the reader is still closed if closeAfterRead is True.
     ''' </summary>
     Public Sub New(ByVal reader As System.Data.IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-        While (reader.Read = True)
-            MyBase.Add(New SummaryDailySales(reader, False))
-        End While
-
-        ' The IsClosed check means an already closed reader is never closed a second time.
-        If (reader.IsClosed = False) Then
-            If (closeAfterRead = True) Then
-                reader.Close()
+        Try
+            While (reader.Read = True)
+                MyBase.Add(New SummaryDailySales(reader, False))
+            End While
+        Finally
+            ' The IsClosed check means an already closed reader is never closed a second time.
+            If (reader.IsClosed = False) Then
+                If (closeAfterRead = True) Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
 
     End Sub
 
@@ -526,15 +528,17 @@ Public Class ThawChartDataList
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
         MyBase.New()
 
-        While (reader.Read = True)
-            MyBase.Add(New ThawChartData(reader, False))
-        End While
-
-        If (reader.IsClosed = False) Then
-            If (closeAfterRead = True) Then
-                reader.Close()
+        Try
+            While (reader.Read = True)
+                MyBase.Add(New ThawChartData(reader, False))
+            End While
+        Finally
+            If (reader.IsClosed = False) Then
+                If (closeAfterRead = True) Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
 
     End Sub
 
@@ -850,15 +854,17 @@ Public Class WeeklyActivityReportBankingList
     Public Sub New(ByVal reader As System.Data.IDataReader, Optional ByVal closeAfterRead As Boolean = True)
         MyBase.New()
 
-        While (reader.Read = True)
-            MyBase.Add(New WeeklyActivityReportBanking(reader, False))
-        End While
-
-        If (reader.IsClosed = False) Then
-            If (closeAfterRead = True) Then
-                reader.Close()
+        Try
+            While (reader.Read = True)
+                MyBase.Add(New WeeklyActivityReportBanking(reader, False))
+            End While
+        Finally
+            If (reader.IsClosed = False) Then
+                If (closeAfterRead = True) Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''' <summary>

@@ -30,15 +30,18 @@ Public Class TaskQueueMessageList
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         Dim domainObject As TaskQueueMessage
-        While (reader.Read())
-            domainObject = New TaskQueueMessage(reader, False)
-            MyBase.Add(domainObject)
-        End While
-        If (reader.IsClosed = False) Then
-            If (closeAfterRead) Then
-                reader.Close()
+        Try
+            While (reader.Read())
+                domainObject = New TaskQueueMessage(reader, False)
+                MyBase.Add(domainObject)
+            End While
+        Finally
+            If (reader.IsClosed = False) Then
+                If (closeAfterRead) Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     Public Function ToBaseList() As List(Of EntityBase)

@@ -21,17 +21,20 @@ Public Class TaxCodeList
     'Run through the entire collection rather 
     'than going 1+ top levels in each object
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While (reader.Read())
-            ' False keeps the reader open so the loop can go on to the next row.
-            Me.Add(New TaxCode(reader, False))
-        End While
-        ' Closing happens once, after the last row, and only if asked and the reader is still
-        ' open.
-        If reader.IsClosed = False Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While (reader.Read())
+                ' False keeps the reader open so the loop can go on to the next row.
+                Me.Add(New TaxCode(reader, False))
+            End While
+        Finally
+            ' Closing happens once, after the last row, and only if asked and the reader is still
+            ' open.
+            If reader.IsClosed = False Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     Public Sub New(ByVal table As DataTable)

@@ -505,14 +505,17 @@ Public Class TaxExemptReportList
     ''' <param name="reader">IDataReader to create a new collection from</param>
     ''' <param name="closeAfterRead">Whether to close the reader after reading</param>
     Public Sub New(ByVal reader As System.Data.IDataReader, ByVal closeAfterRead As Boolean)
-        Do While reader.Read()
-            ' False keeps the per-row constructor from closing the reader, which it does by
-            ' default.
-            Me.Add(New TaxExemptReport(reader, False))
-        Loop
-        If (Not reader.IsClosed) Then
-            If (closeAfterRead) Then reader.Close()
-        End If
+        Try
+            Do While reader.Read()
+                ' False keeps the per-row constructor from closing the reader, which it does by
+                ' default.
+                Me.Add(New TaxExemptReport(reader, False))
+            Loop
+        Finally
+            If (Not reader.IsClosed) Then
+                If (closeAfterRead) Then reader.Close()
+            End If
+        End Try
     End Sub
 #End Region
 

@@ -27,16 +27,19 @@ Public Class TimeAttendanceAuditItemList
     ''' True there closes the reader after the first row.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read
-            MyBase.Add(New TimeAttendanceAuditItem(reader, False))
-        End While
-        ' Closes only when asked and still open. With False the caller keeps ownership of the
-        ' reader.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read
+                MyBase.Add(New TimeAttendanceAuditItem(reader, False))
+            End While
+        Finally
+            ' Closes only when asked and still open. With False the caller keeps ownership of the
+            ' reader.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     Public Function ToBaseList() As List(Of EntityBase)

@@ -30,17 +30,19 @@ Inherits System.Collections.Generic.List(Of TimePunchImport)
 	Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
 		' Loop through the data using the data reader and add the data 
 		' to the collection within this class
-		Do While reader.Read
-			' Each item is built with closeAfterRead False so the reader stays open for the
-			' next row. Reading starts at the reader's current position, and an empty result
-			' gives an empty list.
-			Me.Add(New TimePunchImport(reader, False))
-		Loop
-
-		'close the reader
-		If Not reader.IsClosed Then
-			If closeAfterRead Then reader.Close()
-		End If
+		Try
+			Do While reader.Read
+				' Each item is built with closeAfterRead False so the reader stays open for the
+				' next row. Reading starts at the reader's current position, and an empty result
+				' gives an empty list.
+				Me.Add(New TimePunchImport(reader, False))
+			Loop
+		Finally
+			'close the reader
+			If Not reader.IsClosed Then
+				If closeAfterRead Then reader.Close()
+			End If
+		End Try
 	End Sub
 
 	''' <summary>

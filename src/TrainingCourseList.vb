@@ -29,15 +29,17 @@ Imports Brinofen.Common.Data
     ''' </summary>
     Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
 
-        While reader.Read
-            ' Passing False keeps the item constructor from closing the reader before the next
-            ' call to Read.
-            Add(New TrainingCourse(reader, False))
-        End While
-
-        If reader.IsClosed = False Then
-            If closeAfterRead = True Then reader.Close()
-        End If
+        Try
+            While reader.Read
+                ' Passing False keeps the item constructor from closing the reader before the next
+                ' call to Read.
+                Add(New TrainingCourse(reader, False))
+            End While
+        Finally
+            If reader.IsClosed = False Then
+                If closeAfterRead = True Then reader.Close()
+            End If
+        End Try
 
     End Sub
 

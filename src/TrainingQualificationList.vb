@@ -21,13 +21,16 @@ Public Class TrainingQualificationList
     ''' mid-loop. An empty result set gives an empty list.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read
-            Me.Add(New TrainingQualification(reader, False))
-        End While
-        ' Close is skipped when the reader is already closed.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read
+                Me.Add(New TrainingQualification(reader, False))
+            End While
+        Finally
+            ' Close is skipped when the reader is already closed.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
     Public Function ToBaseList() As Generic.List(Of EntityBase)

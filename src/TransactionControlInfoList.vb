@@ -24,13 +24,15 @@ Public Class TransactionControlInfoList
 	''' </summary>
 	Public Sub New(reader As IDataReader, closeAfterRead As Boolean)
 
-		Do While (reader.Read())
-			Me.Add(New TransactionControlInfo(reader, False))
-		Loop
-
-		If (reader.IsClosed = False) Then
-			If (closeAfterRead = True) Then reader.Close()
-		End If
+		Try
+			Do While (reader.Read())
+				Me.Add(New TransactionControlInfo(reader, False))
+			Loop
+		Finally
+			If (reader.IsClosed = False) Then
+				If (closeAfterRead = True) Then reader.Close()
+			End If
+		End Try
 	End Sub
 
 	Public Function ToBaseList() As List(Of EntityBase)

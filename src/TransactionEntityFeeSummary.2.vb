@@ -19,14 +19,17 @@ Imports Brinofen.Common
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
         MyBase.New()
-        Do While reader.Read
-            MyBase.Add(New TransactionEntityFeeSummary(reader, False))
-        Loop
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read
+                MyBase.Add(New TransactionEntityFeeSummary(reader, False))
+            Loop
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
     Public Function ToBusinessObjectList() As List(Of MxBusinessObject)
         Return New List(Of MxBusinessObject)(MyBase.ToArray)
@@ -69,14 +72,17 @@ End Class
 
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
         MyBase.New()
-        Do While reader.Read
-            MyBase.Add(New TransactionEntityFeeSummary(reader, False))
-        Loop
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read
+                MyBase.Add(New TransactionEntityFeeSummary(reader, False))
+            Loop
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     Public Function CreateReader() As MxBusinessObjectDataReader(Of TransactionEntityFeeSummary)

@@ -19,14 +19,17 @@ Public Class TransactionNonSalesList
 	''' closed afterwards only if closeAfterRead is True.
 	''' </summary>
 	Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-		While reader.Read()
-			MyBase.Add(New TransactionNonSales(reader, False))
-		End While
-		If Not reader.IsClosed Then
-			If closeAfterRead Then
-				reader.Close()
+		Try
+			While reader.Read()
+				MyBase.Add(New TransactionNonSales(reader, False))
+			End While
+		Finally
+			If Not reader.IsClosed Then
+				If closeAfterRead Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 	''' <summary>
 	''' Adds one item per row, in table order.

@@ -12,15 +12,17 @@
 
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
       'load reader to list
-      While reader.Read
-        ' False keeps each entity from closing the reader after its first row, so the loop can
-        ' continue.
-        Add(New TransactionSalesItemProductMix(reader, False))
-      End While
-
-      If Not reader.IsClosed Then
-        If closeAfterRead Then reader.Close()
-      End If
+      Try
+        While reader.Read
+          ' False keeps each entity from closing the reader after its first row, so the loop can
+          ' continue.
+          Add(New TransactionSalesItemProductMix(reader, False))
+        End While
+      Finally
+        If Not reader.IsClosed Then
+          If closeAfterRead Then reader.Close()
+        End If
+      End Try
     End Sub
 
     Public Sub New(ByVal table As DataTable)

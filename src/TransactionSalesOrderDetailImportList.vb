@@ -25,15 +25,17 @@ Public Class TransactionSalesOrderDetailImportList
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
 
-        Do While reader.Read()
-            Me.Add(New TransactionSalesOrderDetailImport(reader, False))
-        Loop
-
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read()
+                Me.Add(New TransactionSalesOrderDetailImport(reader, False))
+            Loop
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
 
     End Sub
 

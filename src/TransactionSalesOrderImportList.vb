@@ -25,13 +25,16 @@ Public Class TransactionSalesOrderImportList
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         MyBase.New()
         Dim item As TransactionSalesOrderImport
-        While reader.Read()
-            item = New TransactionSalesOrderImport(reader, False)
-            MyBase.Add(item)
-        End While
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read()
+                item = New TransactionSalesOrderImport(reader, False)
+                MyBase.Add(item)
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
     Public Function ToBaseList() As List(Of EntityBase)

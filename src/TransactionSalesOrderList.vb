@@ -24,17 +24,19 @@ Public Class TransactionSalesOrderList
   End Sub
 
   Public Sub New(reader As IDataReader, closeAfterRead As Boolean)
-    While reader.Read
-      Me.Add(New TransactionSalesOrder(reader, False))
-    End While
-
-    ' The reader is always read to its end, but closed only when asked, so with False the caller
-    ' must close it.
-    If Not reader.IsClosed Then
-      If closeAfterRead Then
-        reader.Close()
+    Try
+      While reader.Read
+        Me.Add(New TransactionSalesOrder(reader, False))
+      End While
+    Finally
+      ' The reader is always read to its end, but closed only when asked, so with False the caller
+      ' must close it.
+      If Not reader.IsClosed Then
+        If closeAfterRead Then
+          reader.Close()
+        End If
       End If
-    End If
+    End Try
   End Sub
 
   Public Sub New(table As Datatable)

@@ -29,12 +29,15 @@ Public Class TransactionStockAdjustList : Inherits List(Of TransactionStockAdjus
     ''' Read. No rows gives an empty list.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read()
-            MyBase.Add(New TransactionStockAdjust(reader, False))
-        End While
-        If reader.IsClosed = False Then
-            If closeAfterRead = True Then reader.Close()
-        End If
+        Try
+            While reader.Read()
+                MyBase.Add(New TransactionStockAdjust(reader, False))
+            End While
+        Finally
+            If reader.IsClosed = False Then
+                If closeAfterRead = True Then reader.Close()
+            End If
+        End Try
     End Sub
 
     ''' <summary>

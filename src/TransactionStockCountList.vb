@@ -27,16 +27,18 @@ Imports System.Collections
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
 
         ' Reads until the reader is exhausted, so an empty result gives an empty list.
-        While (reader.Read())
-            Me.Add(New TransactionStockCount(reader, False))
-        End While
-
-        ' Closed only when closeAfterRead is True; otherwise the caller still owns the reader.
-        If Not reader.IsClosed Then
-            If (closeAfterRead) Then
-                reader.Close()
+        Try
+            While (reader.Read())
+                Me.Add(New TransactionStockCount(reader, False))
+            End While
+        Finally
+            ' Closed only when closeAfterRead is True; otherwise the caller still owns the reader.
+            If Not reader.IsClosed Then
+                If (closeAfterRead) Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
 
     End Sub
 

@@ -42,17 +42,19 @@ Public Class TransactionStockCountLocationDetailList
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         ' Reads until Read returns False, so the reader ends up past its last row. A reader with
         ' no rows gives an empty list.
-        While reader.Read()
-            Me.Add(New TransactionStockCountLocationDetail(reader, False))
-        End While
-
-        ' The reader is closed only when it is still open and closeAfterRead is True. With False
-        ' the caller keeps ownership and must close it.
-        If (Not reader.IsClosed) Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read()
+                Me.Add(New TransactionStockCountLocationDetail(reader, False))
+            End While
+        Finally
+            ' The reader is closed only when it is still open and closeAfterRead is True. With False
+            ' the caller keeps ownership and must close it.
+            If (Not reader.IsClosed) Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 

@@ -25,12 +25,14 @@ Public Class TransactionStockCountLocationList
 	''' is consumed, and none gives an empty list.
 	''' </summary>
 	Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-		While reader.Read
-			Me.Add(New TransactionStockCountLocation(reader, False))
-		End While
-
-		' Close only at the end, and only if the caller asked and the reader is still open.
-		If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+		Try
+			While reader.Read
+				Me.Add(New TransactionStockCountLocation(reader, False))
+			End While
+		Finally
+			' Close only at the end, and only if the caller asked and the reader is still open.
+			If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+		End Try
 	End Sub
 
 	''' <summary>

@@ -20,13 +20,15 @@ Public Class TransactionSupplyOrderContainerList
 	''' </summary>
 	Public Sub New(reader As IDataReader, closeAfterRead As Boolean)
 
-		Do While (reader.Read())
-			Me.Add(New TransactionSupplyOrderContainer(reader, False))
-		Loop
-
-		If (reader.IsClosed = False) Then
-			If (closeAfterRead = True) Then reader.Close()
-		End If
+		Try
+			Do While (reader.Read())
+				Me.Add(New TransactionSupplyOrderContainer(reader, False))
+			Loop
+		Finally
+			If (reader.IsClosed = False) Then
+				If (closeAfterRead = True) Then reader.Close()
+			End If
+		End Try
 	End Sub
 
 	''' <summary>

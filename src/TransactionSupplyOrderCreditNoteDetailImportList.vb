@@ -20,16 +20,19 @@ Public Class TransactionSupplyOrderCreditNoteDetailImportList
     ''' the current position are loaded.
     ''' </summary>
     Public Sub New(ByVal reader As System.Data.IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read
-            MyBase.Add(New TransactionSupplyOrderCreditNoteDetailImport(reader, False))
-        End While
-        ' Only closes when closeAfterRead is True. False leaves it open for the caller, for
-        ' example to call NextResult.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read
+                MyBase.Add(New TransactionSupplyOrderCreditNoteDetailImport(reader, False))
+            End While
+        Finally
+            ' Only closes when closeAfterRead is True. False leaves it open for the caller, for
+            ' example to call NextResult.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     Public Function ToBaseList() As System.Collections.Generic.List(Of Brinofen.Common.Domain.EntityBase)

@@ -23,14 +23,17 @@ Public Class TransactionSupplyOrderCreditNoteImportList
     ''' empty, but the reader is still closed when requested.
     ''' </summary>
     Public Sub New(ByVal reader As System.Data.IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read
-            MyBase.Add(New TransactionSupplyOrderCreditNoteImport(reader, False))
-        End While
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read
+                MyBase.Add(New TransactionSupplyOrderCreditNoteImport(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''' <summary>

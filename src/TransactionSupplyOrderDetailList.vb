@@ -29,10 +29,13 @@ Public Class TransactionSupplyOrderDetailList
 	''' next Read. The close at the end happens only when the flag is True.
 	''' </summary>
 	Public Sub New(ByVal reader As System.Data.IDataReader, ByVal closeAfterRead As Boolean)
-		While reader.Read
-			Me.Add(New TransactionSupplyOrderDetail(reader, False))
-		End While
-		If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+		Try
+			While reader.Read
+				Me.Add(New TransactionSupplyOrderDetail(reader, False))
+			End While
+		Finally
+			If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+		End Try
 	End Sub
 
 

@@ -31,10 +31,13 @@ Public Class TransactionSupplyOrderImportList
 	''' passes True.
 	''' </summary>
 	Public Sub New(ByVal reader As System.Data.IDataReader, ByVal closeAfterRead As Boolean)
-		While reader.Read
-			Me.Add(New TransactionSupplyOrderImport(reader, False))
-		End While
-		If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+		Try
+			While reader.Read
+				Me.Add(New TransactionSupplyOrderImport(reader, False))
+			End While
+		Finally
+			If Not reader.IsClosed AndAlso closeAfterRead Then reader.Close()
+		End Try
 	End Sub
 
 #End Region

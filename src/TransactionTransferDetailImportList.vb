@@ -30,16 +30,18 @@ Public Class TransactionTransferDetailImportList
    Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
      ' Loop through the data using the data reader and add the data 
      ' to the collection within this class
-     Do While reader.Read
-       ' Passing False keeps the reader open between rows, so each detail reads just the current
-       ' row. An empty result set yields an empty list.
-       Me.Add(New TransactionTransferDetailImport(reader, False))
-     Loop
-
-     'close the reader
-     If Not reader.IsClosed Then
-       If closeAfterRead Then reader.Close()
-     End If
+     Try
+       Do While reader.Read
+         ' Passing False keeps the reader open between rows, so each detail reads just the current
+         ' row. An empty result set yields an empty list.
+         Me.Add(New TransactionTransferDetailImport(reader, False))
+       Loop
+     Finally
+       'close the reader
+       If Not reader.IsClosed Then
+         If closeAfterRead Then reader.Close()
+       End If
+     End Try
    End Sub
 
    ''' <summary>

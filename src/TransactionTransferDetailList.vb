@@ -47,16 +47,19 @@ Public Class TransactionTransferDetailList
 		' Each item is built with closeAfterRead False, so it reads only the current row and
 		' leaves the shared reader open for the next Read. An empty result set gives an empty
 		' list.
-		Do While reader.Read()
-			Me.Add(New TransactionTransferDetail(reader, False))
-		Loop
-		' The loop ends only when Read returns False, so the reader is past its last row here.
-		' With closeAfterRead False it stays open for the caller to close.
-		If Not reader.IsClosed Then
-			If closeAfterRead Then
-				reader.Close()
+		Try
+			Do While reader.Read()
+				Me.Add(New TransactionTransferDetail(reader, False))
+			Loop
+		Finally
+			' The loop ends only when Read returns False, so the reader is past its last row here.
+			' With closeAfterRead False it stays open for the caller to close.
+			If Not reader.IsClosed Then
+				If closeAfterRead Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 
 #End Region

@@ -30,16 +30,18 @@ Public Class TransactionTransferImportList
    Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
      ' Loop through the data using the data reader and add the data 
      ' to the collection within this class
-     Do While reader.Read
-       ' False keeps the reader open so the loop can move on to the next row. Reading begins at
-       ' the reader's current position.
-       Me.Add(New TransactionTransferImport(reader, False))
-     Loop
-
-     'close the reader
-     If Not reader.IsClosed Then
-       If closeAfterRead Then reader.Close()
-     End If
+     Try
+       Do While reader.Read
+         ' False keeps the reader open so the loop can move on to the next row. Reading begins at
+         ' the reader's current position.
+         Me.Add(New TransactionTransferImport(reader, False))
+       Loop
+     Finally
+       'close the reader
+       If Not reader.IsClosed Then
+         If closeAfterRead Then reader.Close()
+       End If
+     End Try
    End Sub
 
    ''' <summary>

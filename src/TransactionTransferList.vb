@@ -17,17 +17,19 @@ Public Class TransactionTransferList
     End Sub
 
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        Do While reader.Read
-            Me.Add(New TransactionTransfer(reader, False))
-        Loop
-
-        ' Closes only when asked and still open; otherwise the reader stays open, positioned after
-        ' the last row, for the caller to handle.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read
+                Me.Add(New TransactionTransfer(reader, False))
+            Loop
+        Finally
+            ' Closes only when asked and still open; otherwise the reader stays open, positioned after
+            ' the last row, for the caller to handle.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     Public Function ToBaseList() As List(Of EntityBase)

@@ -26,15 +26,17 @@ Public Class TransactionWasteList
 	''' the reader is closed once, after the last row, only when requested and still open.
 	''' </summary>
 	Public Sub New(reader As IDataReader, closeAfterRead As Boolean)
-		While reader.Read()
-			MyBase.Add(New TransactionWaste(reader, False))
-		End While
-
-		If reader.IsClosed = False Then
-			If closeAfterRead = True Then
-				reader.Close()
+		Try
+			While reader.Read()
+				MyBase.Add(New TransactionWaste(reader, False))
+			End While
+		Finally
+			If reader.IsClosed = False Then
+				If closeAfterRead = True Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 
 	Public Function ToBaseList() As List(Of EntityBase)

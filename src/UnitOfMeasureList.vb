@@ -40,16 +40,19 @@ Public Class UnitOfMeasureList
 	''' <param name="reader">IDataReader containing the data to load for the UnitOfMeasureList.</param>
 	''' <param name="closeAfterRead">If True, the DataReader will be Closed after the read; if False, the DataReader will be advanced to the Next row after the read.</param>
 	Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-		Do While reader.Read()
-			' Each item reads the current row without closing, so the loop can continue.
-			' closeAfterRead only decides whether the reader is closed once it is exhausted.
-			Me.Add(New UnitOfMeasure(reader, False))
-		Loop
-		If Not reader.IsClosed Then
-			If closeAfterRead Then
-				reader.Close()
+		Try
+			Do While reader.Read()
+				' Each item reads the current row without closing, so the loop can continue.
+				' closeAfterRead only decides whether the reader is closed once it is exhausted.
+				Me.Add(New UnitOfMeasure(reader, False))
+			Loop
+		Finally
+			If Not reader.IsClosed Then
+				If closeAfterRead Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 
 	Public Sub New(ByVal table As DataTable)

@@ -17,14 +17,17 @@ Public Class UnitsofMeasureImportList
   ''' </summary>
   Public Sub New(ByVal reader As System.Data.IDataReader, Optional ByVal closeAfterRead As Boolean = True)
     MyBase.New()
-    While reader.Read()
-      Me.Add(New UnitsofMeasureImport(reader, False))
-    End While
-    If reader.IsClosed = False Then
-      If closeAfterRead = True Then
-        reader.Close()
+    Try
+      While reader.Read()
+        Me.Add(New UnitsofMeasureImport(reader, False))
+      End While
+    Finally
+      If reader.IsClosed = False Then
+        If closeAfterRead = True Then
+          reader.Close()
+        End If
       End If
-    End If
+    End Try
   End Sub
 
   Public Function ToBaseList() As System.Collections.Generic.List(Of EntityBase)

@@ -43,16 +43,18 @@ Public Class UserReportList
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         ' Each row becomes one UserReport, and no rows gives an empty list. Passing False
         ' keeps the reader open for the next row.
-        Do While reader.Read()
-            Me.Add(New UserReport(reader, False))
-        Loop
-
-        ' When closeAfterRead is False, the reader is left open for the caller to close.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read()
+                Me.Add(New UserReport(reader, False))
+            Loop
+        Finally
+            ' When closeAfterRead is False, the reader is left open for the caller to close.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 #End Region
 

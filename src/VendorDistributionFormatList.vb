@@ -43,15 +43,17 @@ Public Class VendorDistributionFormatList
                    ByVal closeAfterRead As Boolean)
         ' Rows are built with closeAfterRead False. The reader is closed once, after the loop,
         ' and only when closeAfterRead is True and the reader is still open.
-        While reader.Read()
-            MyBase.Add(New VendorDistributionFormat(reader, False))
-        End While
-
-        If reader.IsClosed = False Then
-            If closeAfterRead = True Then
-                reader.Close()
+        Try
+            While reader.Read()
+                MyBase.Add(New VendorDistributionFormat(reader, False))
+            End While
+        Finally
+            If reader.IsClosed = False Then
+                If closeAfterRead = True Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 #End Region
     ''' <summary>

@@ -523,17 +523,19 @@ End Class
        ''' <param name="closeAfterRead"></param>
        Public Sub New(ByVal reader As System.Data.IDataReader, _
                       ByVal closeAfterRead As Boolean)
-           While reader.Read()
-               ' Rows are built with closeAfterRead False. The reader is closed once, after the
-               ' loop, and only when closeAfterRead is True and it is still open.
-               MyBase.Add(New VendorDistributionMethod(reader, False))
-           End While
-
-           If reader.IsClosed = False Then
-               If closeAfterRead = True Then
-                   reader.Close()
+           Try
+               While reader.Read()
+                   ' Rows are built with closeAfterRead False. The reader is closed once, after the
+                   ' loop, and only when closeAfterRead is True and it is still open.
+                   MyBase.Add(New VendorDistributionMethod(reader, False))
+               End While
+           Finally
+               If reader.IsClosed = False Then
+                   If closeAfterRead = True Then
+                       reader.Close()
+                   End If
                End If
-           End If
+           End Try
        End Sub
 #End Region
        ''' <summary>

@@ -19,15 +19,17 @@
 
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
       'load reader to list
-      While reader.Read
-        ' False leaves the reader open for the next iteration. Closing is decided once, after the
-        ' loop.
-        Add(New VendorEntityItemImport(reader, False))
-      End While
-
-      If Not reader.IsClosed Then
-        If closeAfterRead Then reader.Close()
-      End If
+      Try
+        While reader.Read
+          ' False leaves the reader open for the next iteration. Closing is decided once, after the
+          ' loop.
+          Add(New VendorEntityItemImport(reader, False))
+        End While
+      Finally
+        If Not reader.IsClosed Then
+          If closeAfterRead Then reader.Close()
+        End If
+      End Try
     End Sub
 
     Public Function ToBaseList() As Generic.List(Of Common.Domain.EntityBase)

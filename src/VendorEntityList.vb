@@ -27,16 +27,19 @@ Public Class VendorEntityList
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         MyBase.New()
-        While reader.Read()
-            ' Passing False keeps the reader open for the next row.
-            MyBase.Add(New VendorEntity(reader, False))
-        End While
-        ' Closes only when the reader is still open and closing was asked for.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read()
+                ' Passing False keeps the reader open for the next row.
+                MyBase.Add(New VendorEntity(reader, False))
+            End While
+        Finally
+            ' Closes only when the reader is still open and closing was asked for.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 #End Region

@@ -24,15 +24,17 @@ Public Class VendorItemEntityRuleList
     ''' </summary>
     Public Sub New(ByVal reader As System.Data.IDataReader, ByVal closeAfterRead As Boolean)
 
-        Do While reader.Read()
-            Me.Add(New VendorItemEntityRule(reader, False))
-        Loop
-
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read()
+                Me.Add(New VendorItemEntityRule(reader, False))
+            Loop
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
 
     End Sub
 

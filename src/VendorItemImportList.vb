@@ -17,14 +17,16 @@
 
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
       'load reader to list
-      While reader.Read
-        ' Each entity must leave the reader open, or the next Read would fail on a closed reader.
-        Add(New VendorItemImport(reader, False))
-      End While
-
-      If Not reader.IsClosed Then
-        If closeAfterRead Then reader.Close()
-      End If
+      Try
+        While reader.Read
+          ' Each entity must leave the reader open, or the next Read would fail on a closed reader.
+          Add(New VendorItemImport(reader, False))
+        End While
+      Finally
+        If Not reader.IsClosed Then
+          If closeAfterRead Then reader.Close()
+        End If
+      End Try
     End Sub
 
     Public Function ToBaseList() As Generic.List(Of Common.Domain.EntityBase)

@@ -28,16 +28,19 @@ Public Class VendorItemList
     End Sub
 
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        Do While reader.Read()
-            ' False stops each item from closing the reader mid-loop. With closeAfterRead
-            ' False, the caller must close it.
-            MyBase.Add(New VendorItem(reader, False))
-        Loop
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read()
+                ' False stops each item from closing the reader mid-loop. With closeAfterRead
+                ' False, the caller must close it.
+                MyBase.Add(New VendorItem(reader, False))
+            Loop
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 #End Region

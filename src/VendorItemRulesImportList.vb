@@ -27,15 +27,18 @@ End Sub
 Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
 	' Rows are built with closeAfterRead False so the per-row constructor leaves the reader
 	' open for the next Read.
-	While (reader.Read())
-		Me.Add(New VendorItemRulesImport(reader, False))
-	End While
-	' When closeAfterRead is False the caller keeps the reader and must close it.
-	If Not reader.IsClosed Then
-		If closeAfterRead Then
-			reader.Close()
+	Try
+		While (reader.Read())
+			Me.Add(New VendorItemRulesImport(reader, False))
+		End While
+	Finally
+		' When closeAfterRead is False the caller keeps the reader and must close it.
+		If Not reader.IsClosed Then
+			If closeAfterRead Then
+				reader.Close()
+			End If
 		End If
-	End If
+	End Try
 End Sub
 
 ''' Bases the list.

@@ -23,18 +23,21 @@ Imports Brinofen.Common.Domain
     ''' closeAfterRead False, which leaves closing the reader to this constructor alone.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read()
-            Me.Add(New VendorItemSelector(reader, False))
-        End While
-        ' An already closed reader is left alone. With closeAfterRead False the caller stays
-        ' responsible for closing.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
-            Else
-                'We will leave it open for the caller to handle.
+        Try
+            While reader.Read()
+                Me.Add(New VendorItemSelector(reader, False))
+            End While
+        Finally
+            ' An already closed reader is left alone. With closeAfterRead False the caller stays
+            ' responsible for closing.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                Else
+                    'We will leave it open for the caller to handle.
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     Public Function ToBaseList() As List(Of EntityBase)

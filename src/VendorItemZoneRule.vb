@@ -416,14 +416,16 @@ Public Class VendorItemZoneRuleList
     ''' with closeAfterRead False so the reader is not closed partway through the loop.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read()
-            MyBase.Add(New VendorItemZoneRule(reader, False))
-        End While
-
-        ' The reader is closed once, at the end, and only when asked and not already closed.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read()
+                MyBase.Add(New VendorItemZoneRule(reader, False))
+            End While
+        Finally
+            ' The reader is closed once, at the end, and only when asked and not already closed.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
     ''' <summary>

@@ -45,15 +45,17 @@ Public Class VendorList
                    ByVal closeAfterRead As Boolean)
         ' Each row is built with closeAfterRead False so the reader stays open for the next
         ' Read. Closing is decided once, after the loop.
-        While reader.Read()
-            MyBase.Add(New Vendor(reader, False))
-        End While
-
-        If reader.IsClosed = False Then
-            If closeAfterRead = True Then
-                reader.Close()
+        Try
+            While reader.Read()
+                MyBase.Add(New Vendor(reader, False))
+            End While
+        Finally
+            If reader.IsClosed = False Then
+                If closeAfterRead = True Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 #End Region
     ''' <summary>

@@ -486,15 +486,18 @@ Public Class VendorPricingImportDetailsList
 	Public Sub New(reader As IDataReader, closeAfterRead As Boolean)
 		' An empty result leaves the list empty. Each entity is built with closeAfterRead
 		' False so the loop can keep calling Read.
-		Do While reader.Read()
-			Add(New VendorPricingImportDetails(reader, False))
-		Loop
-		' IsClosed is checked first so an already closed reader is not closed again.
-		If Not reader.IsClosed Then
-			If closeAfterRead Then
-				reader.Close()
+		Try
+			Do While reader.Read()
+				Add(New VendorPricingImportDetails(reader, False))
+			Loop
+		Finally
+			' IsClosed is checked first so an already closed reader is not closed again.
+			If Not reader.IsClosed Then
+				If closeAfterRead Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 	#End Region
 

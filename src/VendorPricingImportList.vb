@@ -20,16 +20,19 @@ Imports Brinofen.Common.Domain
     ''' the loop ends.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read()
-            Me.Add(New VendorPricingImport(reader, False))
-        End While
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
-            Else
-                'We will leave it open for the caller to handle.
+        Try
+            While reader.Read()
+                Me.Add(New VendorPricingImport(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                Else
+                    'We will leave it open for the caller to handle.
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''' <summary>

@@ -187,14 +187,17 @@ Public Class VendorSplitList
     ''' </summary>
     Public Sub New(reader As IDataReader, Optional closeAfterRead As Boolean = True)
         MyBase.New()
-        While (reader.Read())
-            Me.Add(New VendorSplit(reader, False))
-        End While
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While (reader.Read())
+                Me.Add(New VendorSplit(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 #End Region

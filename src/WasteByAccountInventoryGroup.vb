@@ -145,15 +145,17 @@ Public Class WasteByAccountInventoryGroupList
 	''' open and closing was requested.
 	''' </summary>
 	Public Sub New(reader as IDataReader, closeAfterRead as Boolean)
-		While reader.Read()
-			Me.Add(New WasteByAccountInventoryGroup(reader, False))
-		End While
-
-		If Not reader.IsClosed
-			If closeAfterRead
-				reader.Close()
+		Try
+			While reader.Read()
+				Me.Add(New WasteByAccountInventoryGroup(reader, False))
+			End While
+		Finally
+			If Not reader.IsClosed
+				If closeAfterRead
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 
 	Public Function ToBaseList() as List(Of EntityBase)

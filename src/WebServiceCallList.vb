@@ -29,14 +29,17 @@ Public Class WebServiceCallList
 	''' argument.
 	''' </summary>
 	Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-		While reader.Read()
-			Me.Add(New WebServiceCall(reader, False))
-		End While
-		' This constructor closes the reader only if it is still open and closeAfterRead is True.
-		' With False the caller must close it.
-		If reader.IsClosed = False Then
-			If closeAfterRead = True Then reader.Close()
-		End If
+		Try
+			While reader.Read()
+				Me.Add(New WebServiceCall(reader, False))
+			End While
+		Finally
+			' This constructor closes the reader only if it is still open and closeAfterRead is True.
+			' With False the caller must close it.
+			If reader.IsClosed = False Then
+				If closeAfterRead = True Then reader.Close()
+			End If
+		End Try
 	End Sub
 
 	Public Function ToBaseList() As System.Collections.Generic.List(Of Brinofen.Common.Domain.EntityBase)

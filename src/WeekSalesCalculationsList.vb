@@ -51,19 +51,21 @@ Public Class WeekSalesCalculationsList
 	''' <remarks>
 	''' </remarks>
 	Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-		While reader.Read()
-			' Each row is built with False so it never closes the shared reader. The list
-			' closes it once, after the last row.
-			Me.Add(New WeekSalesCalculations(reader, False))
-		End While
-
-		' Closing is skipped when the reader is already closed, or when the caller keeps
-		' ownership by passing False.
-		If Not (reader.IsClosed()) Then
-			If (closeAfterRead) Then
-				reader.Close()
+		Try
+			While reader.Read()
+				' Each row is built with False so it never closes the shared reader. The list
+				' closes it once, after the last row.
+				Me.Add(New WeekSalesCalculations(reader, False))
+			End While
+		Finally
+			' Closing is skipped when the reader is already closed, or when the caller keeps
+			' ownership by passing False.
+			If Not (reader.IsClosed()) Then
+				If (closeAfterRead) Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 
 	''' <summary>

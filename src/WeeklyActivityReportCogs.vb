@@ -202,16 +202,19 @@ Public Class WeeklyActivityReportCogsList
     End Sub
 
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-        Do While reader.Read
-            ' False keeps the reader open so the loop can go on to the next row.
-            Me.Add(New WeeklyActivityReportCogs(reader, False))
-        Loop
-        ' The reader is closed only when closeAfterRead is True and it is still open.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read
+                ' False keeps the reader open so the loop can go on to the next row.
+                Me.Add(New WeeklyActivityReportCogs(reader, False))
+            Loop
+        Finally
+            ' The reader is closed only when closeAfterRead is True and it is still open.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     Public Sub New(ByVal table As DataTable)

@@ -29,17 +29,19 @@ Public Class WeeklyActivityReportLabourList
     ''' <param name="closeAfterRead">Whether or not the reader should be closed before this function exits.</param>
     Public Sub New(ByVal reader As System.Data.IDataReader, ByVal closeAfterRead As Boolean)
 
-        Do While reader.Read()
-            ' Passes False because the item constructor closes the reader when told to, which
-            ' would end this loop after one row.
-            Me.Add(New WeeklyActivityReportLabour(reader, False))
-        Loop
-
-        ' With closeAfterRead False, the reader is left open after its last row and the caller
-        ' must close it.
-        If Not reader.IsClosed AndAlso closeAfterRead Then
-            reader.Close()
-        End If
+        Try
+            Do While reader.Read()
+                ' Passes False because the item constructor closes the reader when told to, which
+                ' would end this loop after one row.
+                Me.Add(New WeeklyActivityReportLabour(reader, False))
+            Loop
+        Finally
+            ' With closeAfterRead False, the reader is left open after its last row and the caller
+            ' must close it.
+            If Not reader.IsClosed AndAlso closeAfterRead Then
+                reader.Close()
+            End If
+        End Try
     End Sub
 
     ''' <summary>

@@ -24,14 +24,17 @@ Public Class WeeklyActivityReportSalesList
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
         MyBase.New()
-        While reader.Read()
-            Me.Add(New WeeklyActivityReportSales(reader, False))
-        End While
-        ' Closes only when the reader is still open and the caller asked for it. Pass False to
-        ' keep using the reader.
-        If reader.IsClosed = False Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read()
+                Me.Add(New WeeklyActivityReportSales(reader, False))
+            End While
+        Finally
+            ' Closes only when the reader is still open and the caller asked for it. Pass False to
+            ' keep using the reader.
+            If reader.IsClosed = False Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
     Public Sub New(ByVal table As DataTable)

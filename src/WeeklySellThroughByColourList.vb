@@ -13,14 +13,17 @@ Public Class WeeklySellThroughByColourList
     ''' empty list.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read()
-            MyBase.Add(New WeeklySellThroughByColour(reader, False))
-        End While
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read()
+                MyBase.Add(New WeeklySellThroughByColour(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
     Public Sub New(ByVal table As System.Data.DataTable)
         For Each row As System.Data.DataRow In table.Rows()

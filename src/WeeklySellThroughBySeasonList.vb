@@ -22,13 +22,15 @@ Public Class WeeklySellThroughBySeasonList
     ''' reader is closed once, at the end, if requested and still open.
     ''' </summary>
     Public Sub New(ByVal reader As System.Data.IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read
-            Me.Add(New WeeklySellThroughBySeason(reader, False))
-        End While
-
-        If Not reader.IsClosed AndAlso closeAfterRead Then
-            reader.Close()
-        End If
+        Try
+            While reader.Read
+                Me.Add(New WeeklySellThroughBySeason(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed AndAlso closeAfterRead Then
+                reader.Close()
+            End If
+        End Try
     End Sub
 
     ''' <summary>

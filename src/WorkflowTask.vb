@@ -637,13 +637,15 @@ Public Class WorkflowTaskList
 	''' and the reader is not already closed.
 	''' </summary>
 	Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-		While reader.Read
-			Me.Add(New WorkflowTask(reader, False))
-		End While
-
-		If Not reader.IsClosed Then
-			If closeAfterRead Then reader.Close()
-		End If
+		Try
+			While reader.Read
+				Me.Add(New WorkflowTask(reader, False))
+			End While
+		Finally
+			If Not reader.IsClosed Then
+				If closeAfterRead Then reader.Close()
+			End If
+		End Try
 	End Sub
 
 	''' <summary>

@@ -853,18 +853,20 @@ Public Class WorkflowTaskInstanceList
 
         ' Starts from the reader's current position and reads every remaining row. An empty
         ' result gives an empty list.
-        While reader.Read()
-            ' Passing False keeps the reader open. Closing it after the first row would stop
-            ' the remaining rows from being read.
-            MyBase.Add(New WorkflowTaskInstance(reader, False))
-        End While
-
-        ' When closeAfterRead is False, the caller still owns the reader and must close it.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read()
+                ' Passing False keeps the reader open. Closing it after the first row would stop
+                ' the remaining rows from being read.
+                MyBase.Add(New WorkflowTaskInstance(reader, False))
+            End While
+        Finally
+            ' When closeAfterRead is False, the caller still owns the reader and must close it.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
 
     End Sub
 

@@ -177,12 +177,15 @@ Public Class WorkflowTasksZonesList : Inherits List(Of WorkflowTasksZones)
     ''' True.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-        While reader.Read()
-            MyBase.Add(New WorkflowTasksZones(reader, False))
-        End While
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read()
+                MyBase.Add(New WorkflowTasksZones(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
     ''' <summary>

@@ -32,12 +32,15 @@ Public Class XSLTExportTaskList
     ''' reader.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read()
-            Add(New XSLTExportTask(reader, False))
-        End While
-        If Not (reader.IsClosed) Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read()
+                Add(New XSLTExportTask(reader, False))
+            End While
+        Finally
+            If Not (reader.IsClosed) Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
     ''' <summary>

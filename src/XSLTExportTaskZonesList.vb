@@ -26,15 +26,18 @@ Public Class XSLTExportTaskZonesList
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         Dim domainObject As XSLTExportTaskZones
-        While (reader.Read())
-            domainObject = New XSLTExportTaskZones(reader, False)
-            MyBase.Add(domainObject)
-        End While
-        If (reader.IsClosed = False) Then
-            If (closeAfterRead) Then
-                reader.Close()
+        Try
+            While (reader.Read())
+                domainObject = New XSLTExportTaskZones(reader, False)
+                MyBase.Add(domainObject)
+            End While
+        Finally
+            If (reader.IsClosed = False) Then
+                If (closeAfterRead) Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''' <summary>

@@ -25,12 +25,15 @@ Public Class ZoneList
 	''' here, the caller must close it.
 	''' </summary>
 	Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-		While reader.Read()
-			Add(New Zone(reader, False))
-		End While
-		If Not (reader.IsClosed) Then
-			If closeAfterRead Then reader.Close()
-		End If
+		Try
+			While reader.Read()
+				Add(New Zone(reader, False))
+			End While
+		Finally
+			If Not (reader.IsClosed) Then
+				If closeAfterRead Then reader.Close()
+			End If
+		End Try
 	End Sub
 	
 	''' <summary>

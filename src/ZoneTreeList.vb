@@ -26,15 +26,17 @@ Imports RENVATEC.Utilities
     ''' closed once, at the end, if requested and still open.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read
+        Try
+            While reader.Read
 
-            Me.Add(New ZoneTree(reader, False))
+                Me.Add(New ZoneTree(reader, False))
 
-        End While
-
-        If Not reader.IsClosed AndAlso closeAfterRead Then
-            reader.Close()
-        End If
+            End While
+        Finally
+            If Not reader.IsClosed AndAlso closeAfterRead Then
+                reader.Close()
+            End If
+        End Try
     End Sub
 
     ''' <summary>

@@ -28,12 +28,15 @@ Public Class ZoneTypeList
     ''' Passing False leaves closing to the caller.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read()
-            Add(New ZoneType(reader, False))
-        End While
-        If Not (reader.IsClosed) Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read()
+                Add(New ZoneType(reader, False))
+            End While
+        Finally
+            If Not (reader.IsClosed) Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
     ''' <summary>

@@ -31,15 +31,17 @@ Public Class LoyaltySchemeClassList
   ''' </summary>
   <System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Design", "CA1026:DefaultParametersShouldNotBeUsed")> _
   Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-    While (reader.Read())
-      Me.Add(new LoyaltySchemeClass(reader, false))
-    End While
-
-    ' Close is called only on an open reader and only if asked. Otherwise the caller keeps
-    ' ownership.
-    If Not reader.IsClosed Then
-      If closeAfterRead Then reader.Close()
-    End If
+    Try
+      While (reader.Read())
+        Me.Add(new LoyaltySchemeClass(reader, false))
+      End While
+    Finally
+      ' Close is called only on an open reader and only if asked. Otherwise the caller keeps
+      ' ownership.
+      If Not reader.IsClosed Then
+        If closeAfterRead Then reader.Close()
+      End If
+    End Try
   End Sub
 
 #End Region
@@ -114,13 +116,15 @@ Public Class LoyaltySchemeClassCollection
   <System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Design", "CA1026:DefaultParametersShouldNotBeUsed")> _
   Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
 
-    while (reader.Read())
-      Me.Add(new LoyaltySchemeClass(reader, false))
-    End while
-
-    If Not reader.IsClosed Then
-      If closeAfterRead Then reader.Close()
-    End If
+    Try
+      while (reader.Read())
+        Me.Add(new LoyaltySchemeClass(reader, false))
+      End while
+    Finally
+      If Not reader.IsClosed Then
+        If closeAfterRead Then reader.Close()
+      End If
+    End Try
 
   End Sub
 

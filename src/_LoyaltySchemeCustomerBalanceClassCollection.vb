@@ -33,15 +33,17 @@ Public Class LoyaltySchemeCustomerBalanceClassList
   ''' </summary>
   <System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Design", "CA1026:DefaultParametersShouldNotBeUsed")> _
   Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-    While (reader.Read())
-      Me.Add(new LoyaltySchemeCustomerBalanceClass(reader, false))
-    End While
-
-    ' Close is skipped on a reader that is already closed. With closeAfterRead False the caller
-    ' still owns the reader and must close it.
-    If Not reader.IsClosed Then
-      If closeAfterRead Then reader.Close()
-    End If
+    Try
+      While (reader.Read())
+        Me.Add(new LoyaltySchemeCustomerBalanceClass(reader, false))
+      End While
+    Finally
+      ' Close is skipped on a reader that is already closed. With closeAfterRead False the caller
+      ' still owns the reader and must close it.
+      If Not reader.IsClosed Then
+        If closeAfterRead Then reader.Close()
+      End If
+    End Try
   End Sub
 
 #End Region
@@ -120,13 +122,15 @@ Public Class LoyaltySchemeCustomerBalanceClassCollection
   <System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Design", "CA1026:DefaultParametersShouldNotBeUsed")> _
   Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
 
-    while (reader.Read())
-      Me.Add(new LoyaltySchemeCustomerBalanceClass(reader, false))
-    End while
-
-    If Not reader.IsClosed Then
-      If closeAfterRead Then reader.Close()
-    End If
+    Try
+      while (reader.Read())
+        Me.Add(new LoyaltySchemeCustomerBalanceClass(reader, false))
+      End while
+    Finally
+      If Not reader.IsClosed Then
+        If closeAfterRead Then reader.Close()
+      End If
+    End Try
 
   End Sub
 

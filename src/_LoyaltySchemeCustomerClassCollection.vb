@@ -31,15 +31,17 @@ Public Class LoyaltySchemeCustomerClassList
   ''' </summary>
   <System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Design", "CA1026:DefaultParametersShouldNotBeUsed")> _
   Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-    While (reader.Read())
-      Me.Add(new LoyaltySchemeCustomerClass(reader, false))
-    End While
-
-    ' Close runs only on an open reader and only when closeAfterRead is True. Otherwise closing
-    ' is left to the caller.
-    If Not reader.IsClosed Then
-      If closeAfterRead Then reader.Close()
-    End If
+    Try
+      While (reader.Read())
+        Me.Add(new LoyaltySchemeCustomerClass(reader, false))
+      End While
+    Finally
+      ' Close runs only on an open reader and only when closeAfterRead is True. Otherwise closing
+      ' is left to the caller.
+      If Not reader.IsClosed Then
+        If closeAfterRead Then reader.Close()
+      End If
+    End Try
   End Sub
 
 #End Region
@@ -116,13 +118,15 @@ Public Class LoyaltySchemeCustomerClassCollection
   <System.Diagnostics.CodeAnalysis.SuppressMessage("Microsoft.Design", "CA1026:DefaultParametersShouldNotBeUsed")> _
   Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
 
-    while (reader.Read())
-      Me.Add(new LoyaltySchemeCustomerClass(reader, false))
-    End while
-
-    If Not reader.IsClosed Then
-      If closeAfterRead Then reader.Close()
-    End If
+    Try
+      while (reader.Read())
+        Me.Add(new LoyaltySchemeCustomerClass(reader, false))
+      End while
+    Finally
+      If Not reader.IsClosed Then
+        If closeAfterRead Then reader.Close()
+      End If
+    End Try
 
   End Sub
 

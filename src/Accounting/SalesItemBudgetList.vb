@@ -13,16 +13,19 @@ Namespace Accounting
         ''' Reads every remaining row, so the reader ends past its last record.
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-            While reader.Read()
-                Me.Add(New SalesItemBudget(reader, False))
-            End While
-            ' The reader is closed only when closeAfterRead is True; otherwise the caller still
-            ' owns it and must close it.
-            If Not reader.IsClosed Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                While reader.Read()
+                    Me.Add(New SalesItemBudget(reader, False))
+                End While
+            Finally
+                ' The reader is closed only when closeAfterRead is True; otherwise the caller still
+                ' owns it and must close it.
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
         Public Function ToBusinessObjectList() As List(Of MxBusinessObject)

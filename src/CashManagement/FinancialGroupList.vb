@@ -30,14 +30,17 @@ Namespace CashManagement
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
             ' Reads every remaining row. An empty result leaves the list empty, but the reader is
             ' still closed if requested.
-            While reader.Read() = True
-                Me.Add(New FinancialGroup(reader, False))
-            End While
-            ' Closes only when asked and still open. An exception inside the loop skips this step,
-            ' leaving the reader open.
-            If reader.IsClosed = False AndAlso closeAfterRead = True Then
-                reader.Close()
-            End If
+            Try
+                While reader.Read() = True
+                    Me.Add(New FinancialGroup(reader, False))
+                End While
+            Finally
+                ' Closes only when asked and still open. An exception inside the loop skips this step,
+                ' leaving the reader open.
+                If reader.IsClosed = False AndAlso closeAfterRead = True Then
+                    reader.Close()
+                End If
+            End Try
         End Sub
 
 #End Region

@@ -22,14 +22,17 @@ Namespace CashManagement
         ''' reader gives an empty list.
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-            While reader.Read()
-                MyBase.Add(New FinancialGroupMemberDetail(reader, False))
-            End While
-            If Not reader.IsClosed Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                While reader.Read()
+                    MyBase.Add(New FinancialGroupMemberDetail(reader, False))
+                End While
+            Finally
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 #End Region
 

@@ -25,12 +25,15 @@ Namespace CashManagement
         ''' requested and still open.
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-            While reader.Read
-                Me.Add(New FinancialTypeMember(reader, False))
-            End While
-            If Not reader.IsClosed Then
-                If closeAfterRead Then reader.Close()
-            End If
+            Try
+                While reader.Read
+                    Me.Add(New FinancialTypeMember(reader, False))
+                End While
+            Finally
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then reader.Close()
+                End If
+            End Try
         End Sub
 #End Region
 

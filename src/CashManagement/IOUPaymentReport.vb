@@ -41,13 +41,16 @@ Namespace CashManagement
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
             ' An empty reader gives an empty list. If Read or an item constructor throws, the loop
             ' stops and the reader is left open.
-            While reader.Read()
-                Me.Add(New TransactionPettyCash(reader, False))
-            End While
-            ' The reader is closed only when closeAfterRead is True and it is still open. Passing
-            ' False leaves the caller responsible for the reader, for example to call NextResult
-            ' for a further result set.
-            If (Not reader.IsClosed) Then If closeAfterRead Then reader.Close()
+            Try
+                While reader.Read()
+                    Me.Add(New TransactionPettyCash(reader, False))
+                End While
+            Finally
+                ' The reader is closed only when closeAfterRead is True and it is still open. Passing
+                ' False leaves the caller responsible for the reader, for example to call NextResult
+                ' for a further result set.
+                If (Not reader.IsClosed) Then If closeAfterRead Then reader.Close()
+            End Try
         End Sub 'New
 
         Public Function ToBaseList() As List(Of EntityBase)

@@ -354,13 +354,16 @@ Public Class FinancialGroupHierarchyList
 	''' closeAfterRead False, so the reader stays open until the loop ends.
 	''' </summary>
 	Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-		While reader.Read()
-			Me.Add(New FinancialGroupHierarchy(reader, False))
-		End While
-		' Closes only when the reader is still open and the caller asked for it.
-		If Not reader.IsClosed AndAlso closeAfterRead Then
-			reader.Close()
-		End If
+		Try
+			While reader.Read()
+				Me.Add(New FinancialGroupHierarchy(reader, False))
+			End While
+		Finally
+			' Closes only when the reader is still open and the caller asked for it.
+			If Not reader.IsClosed AndAlso closeAfterRead Then
+				reader.Close()
+			End If
+		End Try
 	End Sub
 	''' <summary>
 	''' Returns a new list holding the same entity references. Adding or removing there leaves this

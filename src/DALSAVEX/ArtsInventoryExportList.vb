@@ -48,19 +48,21 @@ Namespace DALSAVEX
         ''' <param name="closeAfterRead">closed after read indicator</param>
         ''' <remarks></remarks>
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-            While (reader.Read)
-                ' Each row is built with closeAfterRead False so the item does not close the
-                ' reader while the loop still needs it.
-                MyBase.Add(New ArtsInventoryExport(reader, False))
-            End While
-
-            ' On an empty result the list stays empty, and the reader is still closed when
-            ' closeAfterRead is True.
-            If (Not reader.IsClosed) Then
-                If (closeAfterRead) Then
-                    reader.Close()
+            Try
+                While (reader.Read)
+                    ' Each row is built with closeAfterRead False so the item does not close the
+                    ' reader while the loop still needs it.
+                    MyBase.Add(New ArtsInventoryExport(reader, False))
+                End While
+            Finally
+                ' On an empty result the list stays empty, and the reader is still closed when
+                ' closeAfterRead is True.
+                If (Not reader.IsClosed) Then
+                    If (closeAfterRead) Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
 #End Region

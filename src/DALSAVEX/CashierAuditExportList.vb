@@ -26,15 +26,17 @@ Public Class CashierAuditExportList
     ''' Read. The reader is closed once at the end, only when asked and not already closed.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While (reader.Read())
-            Add(New CashierAuditExport(reader, False))
-        End While
-
-        If Not reader.IsClosed Then
-            If (closeAfterRead) Then
-                reader.Close()
+        Try
+            While (reader.Read())
+                Add(New CashierAuditExport(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If (closeAfterRead) Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     Public Function ToBaseList() As List(Of EntityBase)

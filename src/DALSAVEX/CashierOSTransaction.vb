@@ -125,15 +125,17 @@ Imports Brinofen.Common.Domain
         End Sub
 
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-            While (reader.Read())
-                Add(New CashierOSTransaction(reader, False))
-            End While
-
-            If Not reader.IsClosed Then
-                If (closeAfterRead) Then
-                    reader.Close()
+            Try
+                While (reader.Read())
+                    Add(New CashierOSTransaction(reader, False))
+                End While
+            Finally
+                If Not reader.IsClosed Then
+                    If (closeAfterRead) Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
         Public Function ToBaseList() As List(Of EntityBase)

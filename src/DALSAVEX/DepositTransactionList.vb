@@ -39,19 +39,21 @@ Namespace DALSAVEX
         ''' <param name="closeAfterRead">Boolean</param>
         ''' <remarks></remarks>
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-            While (reader.Read)
-                ' closeAfterRead is False for each item so the reader stays open for the next
-                ' Read; the list decides about closing once the loop ends.
-                Me.Add(New DepositTransaction(reader, False))
-            End While
-
-            ' The IsClosed check avoids closing twice. With closeAfterRead False, the caller keeps
-            ' ownership of the open reader.
-            If (Not reader.IsClosed) Then
-                If (closeAfterRead) Then
-                    reader.Close()
+            Try
+                While (reader.Read)
+                    ' closeAfterRead is False for each item so the reader stays open for the next
+                    ' Read; the list decides about closing once the loop ends.
+                    Me.Add(New DepositTransaction(reader, False))
+                End While
+            Finally
+                ' The IsClosed check avoids closing twice. With closeAfterRead False, the caller keeps
+                ' ownership of the open reader.
+                If (Not reader.IsClosed) Then
+                    If (closeAfterRead) Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 #End Region
 

@@ -26,15 +26,18 @@ Public Class FinancialTransactionList
   ''' empty result gives an empty list.
   ''' </summary>
   Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-    While reader.Read
-      Add(New FinancialTransaction(reader, False))
-    End While
-    ' Checking IsClosed avoids closing a reader that is already closed.
-    If Not reader.IsClosed Then
-      If closeAfterRead Then
-        reader.Close()
+    Try
+      While reader.Read
+        Add(New FinancialTransaction(reader, False))
+      End While
+    Finally
+      ' Checking IsClosed avoids closing a reader that is already closed.
+      If Not reader.IsClosed Then
+        If closeAfterRead Then
+          reader.Close()
+        End If
       End If
-    End If
+    End Try
   End Sub
   #End Region
 

@@ -49,18 +49,20 @@ Namespace DALSAVEX
         ''' <param name="closeAfterRead">closed after read indicator</param>
         ''' <remarks></remarks>
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-            While (reader.Read)
-                ' Items are built with closeAfterRead False so the loop can keep calling Read.
-                MyBase.Add(New InventoryInvoiceTransaction(reader, False))
-            End While
-
-            ' The reader is closed once, after the last row, and only if it is still open and
-            ' closeAfterRead is True.
-            If (Not reader.IsClosed) Then
-                If (closeAfterRead) Then
-                    reader.Close()
+            Try
+                While (reader.Read)
+                    ' Items are built with closeAfterRead False so the loop can keep calling Read.
+                    MyBase.Add(New InventoryInvoiceTransaction(reader, False))
+                End While
+            Finally
+                ' The reader is closed once, after the last row, and only if it is still open and
+                ' closeAfterRead is True.
+                If (Not reader.IsClosed) Then
+                    If (closeAfterRead) Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
 #End Region

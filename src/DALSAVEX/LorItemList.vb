@@ -16,12 +16,15 @@ Namespace DALSAVEX
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
             Me.New()
-            While reader.Read
-                Me.Add(New LorItem(reader, False))
-            End While
-            If reader.IsClosed = False AndAlso closeAfterRead Then
-                reader.Close()
-            End If
+            Try
+                While reader.Read
+                    Me.Add(New LorItem(reader, False))
+                End While
+            Finally
+                If reader.IsClosed = False AndAlso closeAfterRead Then
+                    reader.Close()
+                End If
+            End Try
         End Sub
 
         ''' <summary>

@@ -46,19 +46,21 @@ Namespace DALSAVEX
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
             ' Reading starts from the reader's current position, so rows the caller has already
             ' consumed are not included.
-            While (reader.Read)
-                ' Each line is built with closeAfterRead False; closing here would stop the loop
-                ' from reading the next row.
-                MyBase.Add(New SideBySideReportLine(reader, False))
-            End While
-
-            ' The reader is closed once, after all rows, and only when it is still open and
-            ' closeAfterRead is True.
-            If (Not reader.IsClosed) Then
-                If (closeAfterRead) Then
-                    reader.Close()
+            Try
+                While (reader.Read)
+                    ' Each line is built with closeAfterRead False; closing here would stop the loop
+                    ' from reading the next row.
+                    MyBase.Add(New SideBySideReportLine(reader, False))
+                End While
+            Finally
+                ' The reader is closed once, after all rows, and only when it is still open and
+                ' closeAfterRead is True.
+                If (Not reader.IsClosed) Then
+                    If (closeAfterRead) Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
         ''' <summary>

@@ -261,12 +261,15 @@ Namespace DataValidation
         ''' and the caller asked for it.
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-            While reader.Read
-                MyBase.Add(New ChecksumValidation(reader, False))
-            End While
-            If Not reader.IsClosed Then
-                If closeAfterRead Then reader.Close()
-            End If
+            Try
+                While reader.Read
+                    MyBase.Add(New ChecksumValidation(reader, False))
+                End While
+            Finally
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then reader.Close()
+                End If
+            End Try
         End Sub
 
         ''' <summary>

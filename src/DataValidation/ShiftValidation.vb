@@ -242,12 +242,15 @@ Namespace DataValidation
         ''' reader only if it is still open and closeAfterRead is True. No rows gives an empty list.
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-            While reader.Read
-                MyBase.Add(New ShiftValidation(reader, False))
-            End While
-            If Not reader.IsClosed Then
-                If closeAfterRead Then reader.Close()
-            End If
+            Try
+                While reader.Read
+                    MyBase.Add(New ShiftValidation(reader, False))
+                End While
+            Finally
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then reader.Close()
+                End If
+            End Try
         End Sub
 
         ''' <summary>

@@ -26,12 +26,15 @@ Namespace DataValidation
         ''' is still open and closeAfterRead is True.
         ''' </summary>
         Public Sub New(ByVal reader As System.Data.IDataReader, ByVal closeAfterRead As Boolean)
-            While reader.Read
-                MyBase.Add(New Validation(reader, False))
-            End While
-            If Not reader.IsClosed Then
-                If closeAfterRead Then reader.Close()
-            End If
+            Try
+                While reader.Read
+                    MyBase.Add(New Validation(reader, False))
+                End While
+            Finally
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then reader.Close()
+                End If
+            End Try
         End Sub
 
         Public Function ToBaseList() As List(Of Brinofen.Common.Domain.EntityBase)

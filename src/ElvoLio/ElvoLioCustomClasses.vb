@@ -268,16 +268,19 @@ End Class
         MyBase.New()
         ' Each record is built with closeAfterRead False so the loop can move on to the next
         ' record. The reader is closed at most once, after the last record.
-        While reader.Read
-            Me.Add(New ReportWeeklyActivityds10(reader, False))
-        End While
-        ' Only an open reader is closed, and only when asked. With closeAfterRead False the reader
-        ' stays open and the caller remains responsible for closing it.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read
+                Me.Add(New ReportWeeklyActivityds10(reader, False))
+            End While
+        Finally
+            ' Only an open reader is closed, and only when asked. With closeAfterRead False the reader
+            ' stays open and the caller remains responsible for closing it.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''' <Summary>Creates a new instance and populates it with data from the table specified.</Summary>
@@ -580,16 +583,19 @@ End Class
     ''' <Summary>Creates a new instance and populates it with data from the reader specified.</Summary>
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
         MyBase.New()
-        While reader.Read
-            Me.Add(New ReportWeeklyActivityds11(reader, False))
-        End While
-        ' Only an open reader is closed, and only when closeAfterRead is True. Otherwise the
-        ' caller keeps ownership of the reader.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read
+                Me.Add(New ReportWeeklyActivityds11(reader, False))
+            End While
+        Finally
+            ' Only an open reader is closed, and only when closeAfterRead is True. Otherwise the
+            ' caller keeps ownership of the reader.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''' <Summary>Creates a new instance and populates it with data from the table specified.</Summary>

@@ -270,14 +270,17 @@ Public Class MonthlyActivityBankingList
 
         ' An empty result set gives an empty list. Passing False keeps each entity from closing
         ' the reader mid-loop.
-        While reader.Read()
-            Add(New MonthlyActivityBanking(reader, False))
-        End While
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read()
+                Add(New MonthlyActivityBanking(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''' <summary>

@@ -222,14 +222,17 @@ Public Class MonthlyActivityCogsList
 
         ' An empty result set yields an empty list. Each entity gets False so the loop's reader
         ' stays open.
-        While reader.Read()
-            Add(New MonthlyActivityCogs(reader, False))
-        End While
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read()
+                Add(New MonthlyActivityCogs(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''' <summary>

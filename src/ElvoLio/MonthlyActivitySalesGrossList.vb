@@ -19,15 +19,18 @@ Public Class MonthlyActivitySalesGrossList
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         'Loops through every record to add each item into the list
-        While reader.Read
-            Dim item As New MonthlyActivitySalesGross(reader, False)
-            Me.Add(item)
-        End While
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read
+                Dim item As New MonthlyActivitySalesGross(reader, False)
+                Me.Add(item)
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     Public Sub New(ByVal table As DataTable)

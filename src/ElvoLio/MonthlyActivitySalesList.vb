@@ -27,17 +27,20 @@ Public Class MonthlyActivitySalesList
     ''' Constructor creates a collection from the data in any open IDataReader
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-        While (reader.Read())
-            ' False is passed so that this constructor alone decides when the shared reader is
-            ' closed, after the last row.
-            Me.Add(New MonthlyActivitySales(reader, False))
-        End While
-        ' When closeAfterRead is False, the caller still owns the reader and must close it.
-        If (Not (reader.IsClosed)) Then
-            If (closeAfterRead) Then
-                reader.Close()
+        Try
+            While (reader.Read())
+                ' False is passed so that this constructor alone decides when the shared reader is
+                ' closed, after the last row.
+                Me.Add(New MonthlyActivitySales(reader, False))
+            End While
+        Finally
+            ' When closeAfterRead is False, the caller still owns the reader and must close it.
+            If (Not (reader.IsClosed)) Then
+                If (closeAfterRead) Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''' <summary>

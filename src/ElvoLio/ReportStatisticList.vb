@@ -27,17 +27,20 @@ Public Class ReportStatisticList
 	''' Constructor creates a collection from the data in any open IDataReader
 	''' </summary>
 	Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-		While (reader.Read())
-			' False stops each ReportStatistic from closing the shared reader after its own row,
-			' which would break the next Read.
-			Me.Add(New ReportStatistic(reader, False))
-		End While
-		' When closeAfterRead is False, the reader stays open and the caller must close it.
-		If (Not (reader.IsClosed)) Then
-			If (closeAfterRead) Then
-				reader.Close()
+		Try
+			While (reader.Read())
+				' False stops each ReportStatistic from closing the shared reader after its own row,
+				' which would break the next Read.
+				Me.Add(New ReportStatistic(reader, False))
+			End While
+		Finally
+			' When closeAfterRead is False, the reader stays open and the caller must close it.
+			If (Not (reader.IsClosed)) Then
+				If (closeAfterRead) Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 
 	''' <summary>

@@ -310,15 +310,18 @@ Public Class ReportWeeklyActivityds9List
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
         ' Each record is built with closeAfterRead False so the reader stays open for the next
         ' Read. A reader with no rows gives an empty list.
-        While reader.Read()
-            Me.Add(New ReportWeeklyActivityds9(reader, False))
-        End While
-        ' The IsClosed check avoids closing a reader that is already closed.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read()
+                Me.Add(New ReportWeeklyActivityds9(reader, False))
+            End While
+        Finally
+            ' The IsClosed check avoids closing a reader that is already closed.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''' <summary>Creates a list filled with the values read from the passed DataTable.</summary>

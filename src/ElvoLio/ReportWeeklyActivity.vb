@@ -431,17 +431,19 @@ Namespace ElvoLio
       MyBase.New()
     End Sub
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-      While reader.Read()
-        ' False keeps the reader open so the loop can move on to the next row. With True, the
-        ' first record would close the reader and the next Read would fail.
-        Me.Add(New ReportWeeklyActivityds7(reader, False))
-      End While
-
-      ' Close is called only if the reader is still open and the caller asked for it. With
-      ' closeAfterRead False the caller keeps ownership of the reader.
-      If Not reader.IsClosed Then
-        If closeAfterRead Then reader.Close()
-      End If
+      Try
+        While reader.Read()
+          ' False keeps the reader open so the loop can move on to the next row. With True, the
+          ' first record would close the reader and the next Read would fail.
+          Me.Add(New ReportWeeklyActivityds7(reader, False))
+        End While
+      Finally
+        ' Close is called only if the reader is still open and the caller asked for it. With
+        ' closeAfterRead False the caller keeps ownership of the reader.
+        If Not reader.IsClosed Then
+          If closeAfterRead Then reader.Close()
+        End If
+      End Try
     End Sub
 
     ''' <summary>
@@ -637,14 +639,16 @@ Namespace ElvoLio
       MyBase.New()
     End Sub
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-      While reader.Read()
-        ' False keeps the reader open for the next Read, as in the ds7 list.
-        Me.Add(New ReportWeeklyActivityds8(reader, False))
-      End While
-
-      If Not reader.IsClosed Then
-        If closeAfterRead Then reader.Close()
-      End If
+      Try
+        While reader.Read()
+          ' False keeps the reader open for the next Read, as in the ds7 list.
+          Me.Add(New ReportWeeklyActivityds8(reader, False))
+        End While
+      Finally
+        If Not reader.IsClosed Then
+          If closeAfterRead Then reader.Close()
+        End If
+      End Try
     End Sub
 
     Public Sub New(ByVal table As DataTable)

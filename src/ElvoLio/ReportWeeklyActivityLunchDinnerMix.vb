@@ -193,15 +193,18 @@ Public Class ReportWeeklyActivityLunchDinnerMixList
 
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
         ' False keeps the reader open between rows. A reader with no rows gives an empty list.
-        While reader.Read()
-            Me.Add(New ReportWeeklyActivityLunchDinnerMix(reader, False))
-        End While
-        ' This avoids closing a reader that was already closed.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read()
+                Me.Add(New ReportWeeklyActivityLunchDinnerMix(reader, False))
+            End While
+        Finally
+            ' This avoids closing a reader that was already closed.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     Public Sub New(ByVal table As DataTable)

@@ -347,19 +347,21 @@ Namespace ElvoLio
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
             Me.New()
-            While reader.Read
-                ' Each record is built with closeAfterRead False. Closing inside the loop would
-                ' stop the enumeration after the first row.
-                Me.Add(New ReportWeeklyActivityds1(reader, False))
-            End While
-
-            ' The reader is closed here only when it is still open and closeAfterRead is True.
-            ' With False the caller keeps ownership and must close it.
-            If Not reader.IsClosed Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                While reader.Read
+                    ' Each record is built with closeAfterRead False. Closing inside the loop would
+                    ' stop the enumeration after the first row.
+                    Me.Add(New ReportWeeklyActivityds1(reader, False))
+                End While
+            Finally
+                ' The reader is closed here only when it is still open and closeAfterRead is True.
+                ' With False the caller keeps ownership and must close it.
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
         Public Sub New(ByVal table As DataTable)

@@ -21,15 +21,17 @@ Namespace ElvoLio
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, Optional closeAfterRead As Boolean = True)
             MyBase.New()
-            While reader.Read
-                Me.Add(New ReportWeeklyActivityds2(reader, False))
-            End While
-
-            If Not reader.IsClosed Then
-                If closeAfterRead Then
-                    reader.close()
+            Try
+                While reader.Read
+                    Me.Add(New ReportWeeklyActivityds2(reader, False))
+                End While
+            Finally
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then
+                        reader.close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
         Public Sub New(ByVal table As DataTable)

@@ -574,18 +574,20 @@ Namespace ElvoLio
 	    Public Sub New(reader As IDataReader, Optional closeAfterRead As Boolean = True)
 	    	' The loop adds one object per record in reader order. Read returning False ends it,
 	    	' leaving the reader past its last record.
-	    	Do While reader.Read()
-	        	' False keeps the reader open between records. With True, the first record would
-	        	' close it and the next Read could not proceed.
-	        	MyBase.Add(New ReportWeeklyActivityds6(reader, false))
-	    	Loop
-
-			' If the loop reads no rows, the list stays empty, yet the reader is still closed when
-			' closeAfterRead is True. The IsClosed check skips Close on a reader that is already
-			' closed.
-			If Not reader.IsClosed Then
-				If closeAfterRead Then reader.Close()
-			End If
+	    	Try
+		    	Do While reader.Read()
+		        	' False keeps the reader open between records. With True, the first record would
+		        	' close it and the next Read could not proceed.
+		        	MyBase.Add(New ReportWeeklyActivityds6(reader, false))
+		    	Loop
+	    	Finally
+				' If the loop reads no rows, the list stays empty, yet the reader is still closed when
+				' closeAfterRead is True. The IsClosed check skips Close on a reader that is already
+				' closed.
+				If Not reader.IsClosed Then
+					If closeAfterRead Then reader.Close()
+				End If
+	    	End Try
 		End Sub
 
 		''' <summary>

@@ -15,14 +15,17 @@ Public Class AccountExportTaxMappingList
 	''' </summary>
 	Public Sub New(reader As IDataReader,Optional closeAfterRead As Boolean = True)
 
-		While reader.Read()
-			Me.Add(New AccountExportTaxMapping(reader,False))
-		End While
-		If Not reader.IsClosed Then
-			If closeAfterRead Then
-				reader.Close()
+		Try
+			While reader.Read()
+				Me.Add(New AccountExportTaxMapping(reader,False))
+			End While
+		Finally
+			If Not reader.IsClosed Then
+				If closeAfterRead Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 
 	Public Function ToBusinessObjectList() As List(Of MxBusinessObject)

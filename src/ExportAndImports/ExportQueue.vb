@@ -452,14 +452,17 @@ Public Class ExportQueueParameterList
     ''' requested, unless it is already closed.
     ''' </summary>
     Public Sub New(reader As IDataReader, closeAfterRead As Boolean)
-        While reader.Read()
-            Me.Add(New ExportQueueParameter(reader,False))
-        End While
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read()
+                Me.Add(New ExportQueueParameter(reader,False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''' <summary>

@@ -163,17 +163,20 @@ Namespace ExportAndImports
         Public Sub New(ByVal reader As System.Data.IDataReader, _
             Optional ByVal closeAfterRead As Boolean = True)
             With reader
-                Do While .Read
-                    ' False keeps the item constructor from closing the reader partway through the
-                    ' loop.
-                    MyBase.Add(New TaxZoneMappingType(reader, False))
-                Loop
-                ' Closes only when asked. A reader that is already closed is left alone.
-                If Not .IsClosed Then
-                    If closeAfterRead Then
-                        .Close()
+                Try
+                    Do While .Read
+                        ' False keeps the item constructor from closing the reader partway through the
+                        ' loop.
+                        MyBase.Add(New TaxZoneMappingType(reader, False))
+                    Loop
+                Finally
+                    ' Closes only when asked. A reader that is already closed is left alone.
+                    If Not .IsClosed Then
+                        If closeAfterRead Then
+                            .Close()
+                        End If
                     End If
-                End If
+                End Try
             End With
         End Sub
 
@@ -416,17 +419,20 @@ Namespace ExportAndImports
         Public Sub New(ByVal reader As System.Data.IDataReader, _
             Optional ByVal closeAfterRead As Boolean = True)
             With reader
-                Do While .Read
-                    ' False keeps the item constructor from closing the reader partway through the
-                    ' loop.
-                    MyBase.Add(New TaxZone(reader, False))
-                Loop
-                ' Closes only when asked. A reader that is already closed is left alone.
-                If Not .IsClosed Then
-                    If closeAfterRead Then
-                        .Close()
+                Try
+                    Do While .Read
+                        ' False keeps the item constructor from closing the reader partway through the
+                        ' loop.
+                        MyBase.Add(New TaxZone(reader, False))
+                    Loop
+                Finally
+                    ' Closes only when asked. A reader that is already closed is left alone.
+                    If Not .IsClosed Then
+                        If closeAfterRead Then
+                            .Close()
+                        End If
                     End If
-                End If
+                End Try
             End With
         End Sub
 

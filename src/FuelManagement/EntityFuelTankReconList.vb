@@ -33,17 +33,18 @@ Namespace FuelManagement
         ''' leaves the list empty.
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-            While reader.Read()
-                Me.Add(New EntityFuelTankRecon(reader, False))
-            End While
-            ' Skips Close when the reader is already closed.
-            If reader.IsClosed Then
-                Return
-            Else
-                If closeAfterRead = True Then
-                    reader.Close()
+            Try
+                While reader.Read()
+                    Me.Add(New EntityFuelTankRecon(reader, False))
+                End While
+            Finally
+                ' Skips Close when the reader is already closed.
+                If Not reader.IsClosed Then
+                    If closeAfterRead = True Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
 #End Region

@@ -483,16 +483,19 @@ Public Class FuelConfigDetailList
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         ' Rows are built with closeAfterRead False so the shared reader survives the whole loop.
         ' An empty result gives an empty list.
-        While reader.Read
-            Me.Add(New FuelConfigDetail(reader, False))
-        End While
-        ' The reader is closed only when closeAfterRead is True and it is still open. Otherwise
-        ' the caller keeps ownership.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read
+                Me.Add(New FuelConfigDetail(reader, False))
+            End While
+        Finally
+            ' The reader is closed only when closeAfterRead is True and it is still open. Otherwise
+            ' the caller keeps ownership.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 #End Region
 

@@ -516,15 +516,18 @@ Namespace FuelManagement
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
             MyBase.New()
-            While reader.Read
+            Try
+                While reader.Read
 
-                Me.Add(New FuelPumpReconDetail(reader, False))
-            End While
-            ' Skips Close when the reader is already closed. With closeAfterRead False, an open
-            ' reader is left to the caller.
-            If reader.IsClosed = False Then
-                If closeAfterRead Then reader.Close()
-            End If
+                    Me.Add(New FuelPumpReconDetail(reader, False))
+                End While
+            Finally
+                ' Skips Close when the reader is already closed. With closeAfterRead False, an open
+                ' reader is left to the caller.
+                If reader.IsClosed = False Then
+                    If closeAfterRead Then reader.Close()
+                End If
+            End Try
         End Sub
 
         ''' <summary>

@@ -41,16 +41,19 @@ Public Class FuelTankReconDetailList
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         ' Each row is built with closeAfterRead False, so the row constructor leaves the reader
         ' open for the next Read. An empty result adds nothing and leaves the list empty.
-        While reader.Read
-            Me.Add(New FuelTankReconDetail(reader, False))
-        End While
-        ' A reader that is already closed is left alone. With closeAfterRead False the caller
-        ' keeps ownership and must close it.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read
+                Me.Add(New FuelTankReconDetail(reader, False))
+            End While
+        Finally
+            ' A reader that is already closed is left alone. With closeAfterRead False the caller
+            ' keeps ownership and must close it.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 #End Region
 

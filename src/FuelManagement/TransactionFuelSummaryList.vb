@@ -35,16 +35,18 @@ Namespace FuelManagement
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
 
             ' create a new entity for each row
-            While reader.Read
-                ' False is passed so each row's constructor leaves the reader open. Closing it
-                ' here would stop the loop from reading the remaining rows.
-                Me.Add(New TransactionFuelSummary(reader, False))
-            End While
-
-            ' clean up the datareader
-            If Not reader.IsClosed AndAlso closeAfterRead Then
-                reader.Close()
-            End If
+            Try
+                While reader.Read
+                    ' False is passed so each row's constructor leaves the reader open. Closing it
+                    ' here would stop the loop from reading the remaining rows.
+                    Me.Add(New TransactionFuelSummary(reader, False))
+                End While
+            Finally
+                ' clean up the datareader
+                If Not reader.IsClosed AndAlso closeAfterRead Then
+                    reader.Close()
+                End If
+            End Try
 
         End Sub
 

@@ -24,17 +24,19 @@ Public Class CustomerGiftCardList
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         MyBase.New()
 
-        While reader.Read
-            ' False keeps the reader open for the next Read.
-            MyBase.Add(New CustomerGiftCard(reader, False))
-        End While
-
-        ' Closes only when asked to and when the reader is still open.
-        If reader.IsClosed = False Then
-            If closeAfterRead = True Then
-                reader.Close()
+        Try
+            While reader.Read
+                ' False keeps the reader open for the next Read.
+                MyBase.Add(New CustomerGiftCard(reader, False))
+            End While
+        Finally
+            ' Closes only when asked to and when the reader is still open.
+            If reader.IsClosed = False Then
+                If closeAfterRead = True Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
 
     End Sub
 

@@ -18,14 +18,17 @@ Public Class GiftCardSchemeList
     ''' </summary>
     Public Sub New(ByVal reader As System.Data.IDataReader, ByVal closeAfterRead As Boolean)
         MyBase.New()
-        Do While reader.Read()
-            Me.Add(New GiftCardScheme(reader, False))
-        Loop
-        If Not reader.IsClosed Then
-            If closeAfterRead = True Then
-                reader.Close()
+        Try
+            Do While reader.Read()
+                Me.Add(New GiftCardScheme(reader, False))
+            Loop
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead = True Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 #End Region

@@ -40,19 +40,21 @@ Public Class GiftCardTransactionList
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         ' Collections are not cloneable... not that big of a deal...
 
-        Do While reader.Read()
-            ' One reader is shared by all rows, so each item gets closeAfterRead False and closing
-            ' is decided once, below, after the last row.
-            Me.Add(New GiftCardTransaction(reader, False))
-        Loop
-
-        ' An empty reader gives an empty list and is still closed when asked. The IsClosed check
-        ' skips Close on a reader that is already closed.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read()
+                ' One reader is shared by all rows, so each item gets closeAfterRead False and closing
+                ' is decided once, below, after the last row.
+                Me.Add(New GiftCardTransaction(reader, False))
+            Loop
+        Finally
+            ' An empty reader gives an empty list and is still closed when asked. The IsClosed check
+            ' skips Close on a reader that is already closed.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 #End Region

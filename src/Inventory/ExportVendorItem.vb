@@ -759,15 +759,18 @@ Namespace Inventory
         ''' empty list.
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-            While reader.Read()
-                ' False keeps each item from closing the reader, which would end the loop after
-                ' the first row.
-                MyBase.Add(New ExportVendorItem(reader, False))
-            End While
-            ' The reader is closed only when the caller asked for it and it is not already closed.
-            If reader.IsClosed = False AndAlso closeAfterRead Then
-                reader.Close()
-            End If
+            Try
+                While reader.Read()
+                    ' False keeps each item from closing the reader, which would end the loop after
+                    ' the first row.
+                    MyBase.Add(New ExportVendorItem(reader, False))
+                End While
+            Finally
+                ' The reader is closed only when the caller asked for it and it is not already closed.
+                If reader.IsClosed = False AndAlso closeAfterRead Then
+                    reader.Close()
+                End If
+            End Try
         End Sub
 
         ''' <summary>

@@ -211,15 +211,17 @@ Public Class EntityItemList
 	End Sub
 	Public Sub New(reader As IDataReader, closeAfterRead as Boolean)
 
-		While reader.Read()
-			Me.Add(New EntityItem (reader, False))
-		End While
-
-		If Not reader.IsClosed
-			If closeAfterRead
-				reader.Close()
+		Try
+			While reader.Read()
+				Me.Add(New EntityItem (reader, False))
+			End While
+		Finally
+			If Not reader.IsClosed
+				If closeAfterRead
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 	
 	Public Function ToBaseList() As List(Of EntityBase)

@@ -253,15 +253,17 @@ Public Class ItemList
 	''' </summary>
 	Public Sub New(reader As IDataReader, closeAfterRead as Boolean)
 
-		While reader.Read()
-			Me.Add(New Item (reader, False))
-		End While
-
-		If Not reader.IsClosed
-			If closeAfterRead
-				reader.Close()
+		Try
+			While reader.Read()
+				Me.Add(New Item (reader, False))
+			End While
+		Finally
+			If Not reader.IsClosed
+				If closeAfterRead
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 	
 	Public Function ToBaseList() As List(Of EntityBase)

@@ -399,14 +399,16 @@ Public Class DALSAVEXPunchList
     End Sub
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
 
-        Do While reader.Read
-            ' False keeps the reader open for the following Read.
-            MyBase.Add(New DALSAVEXPunch(reader, False))
-        Loop
-
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            Do While reader.Read
+                ' False keeps the reader open for the following Read.
+                MyBase.Add(New DALSAVEXPunch(reader, False))
+            Loop
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
 
     End Sub
 

@@ -17,13 +17,15 @@ Public Class EmployeeAbsenceList
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
 
-        Do While reader.Read
-            [Add](New EmployeeAbsence(reader, False))
-        Loop
-
-        If Not reader.IsClosed AndAlso closeAfterRead Then
-            reader.Close()
-        End If
+        Try
+            Do While reader.Read
+                [Add](New EmployeeAbsence(reader, False))
+            Loop
+        Finally
+            If Not reader.IsClosed AndAlso closeAfterRead Then
+                reader.Close()
+            End If
+        End Try
 
     End Sub
 

@@ -345,14 +345,16 @@ Public Class LabourBudgetDayPartCollection
 
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
 
-        Do While reader.Read
-            ' False keeps the reader open for the next Read, and the reader is closed once below.
-            MyBase.Add(New LabourBudgetDayPart(reader, False))
-        Loop
-
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            Do While reader.Read
+                ' False keeps the reader open for the next Read, and the reader is closed once below.
+                MyBase.Add(New LabourBudgetDayPart(reader, False))
+            Loop
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
     Public Function CreateReader() As MxBusinessObjectDataReader(Of LabourBudgetDayPart)

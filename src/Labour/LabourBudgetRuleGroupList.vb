@@ -51,18 +51,20 @@ Namespace Labour
       MyBase.New()
 
       ' Initialize collection(s).
-      While (reader.Read())
-        ' Each row is read with closeAfterRead False so the loop's reader stays open. A result set
-        ' with no rows gives an empty list.
-        MyBase.Add(New LabourBudgetRuleGroup(reader, False))
-      End While
-
-      ' Close reading stream if requested.
-      If (Not reader.IsClosed) Then
-        If (closeAfterRead) Then
-          reader.Close()
+      Try
+        While (reader.Read())
+          ' Each row is read with closeAfterRead False so the loop's reader stays open. A result set
+          ' with no rows gives an empty list.
+          MyBase.Add(New LabourBudgetRuleGroup(reader, False))
+        End While
+      Finally
+        ' Close reading stream if requested.
+        If (Not reader.IsClosed) Then
+          If (closeAfterRead) Then
+            reader.Close()
+          End If
         End If
-      End If
+      End Try
     End Sub
 
 #End Region

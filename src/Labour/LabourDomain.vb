@@ -266,15 +266,17 @@ Namespace Labour
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
             ' Each row is built with closeAfterRead False so the reader stays open until every row
             ' is read. The IsClosed check avoids closing a reader that is already closed.
-            While reader.Read()
-                MyBase.Add(New UserEvent(reader, False))
-            End While
-
-            If reader.IsClosed = False Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                While reader.Read()
+                    MyBase.Add(New UserEvent(reader, False))
+                End While
+            Finally
+                If reader.IsClosed = False Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
         Public Function ToBaseList() As List(Of EntityBase)
@@ -530,15 +532,17 @@ Namespace Labour
         ''' before it stay in the collection. Use AddRange when duplicates should be skipped.
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-            While reader.Read()
-                MyBase.Add(New LabourPayAllocationStatus(reader, False))
-            End While
-
-            If reader.IsClosed = False Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                While reader.Read()
+                    MyBase.Add(New LabourPayAllocationStatus(reader, False))
+                End While
+            Finally
+                If reader.IsClosed = False Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
         Public Function CreateReader() As MxBusinessObjectDataReader(Of LabourPayAllocationStatus)
@@ -849,15 +853,17 @@ Namespace Labour
         End Sub
 
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-            While reader.Read()
-                MyBase.Add(New UserLogonAttempts(reader, False))
-            End While
-
-            If reader.IsClosed = False Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                While reader.Read()
+                    MyBase.Add(New UserLogonAttempts(reader, False))
+                End While
+            Finally
+                If reader.IsClosed = False Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
         Public Function ToBaseList() As List(Of EntityBase)
@@ -917,15 +923,17 @@ Namespace Labour
         ''' Duplicate keys among the rows make MyBase.Add throw ArgumentException.
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-            While reader.Read()
-                MyBase.Add(New AbsenceReason(reader, False))
-            End While
-
-            If reader.IsClosed = False Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                While reader.Read()
+                    MyBase.Add(New AbsenceReason(reader, False))
+                End While
+            Finally
+                If reader.IsClosed = False Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
         Public Function CreateReader() As MxBusinessObjectDataReader(Of AbsenceReason)

@@ -23,16 +23,18 @@ Namespace Labour
 
 			' Each row is built with closeAfterRead False so the item does not close the reader
 			' before the loop reaches the next row. An empty reader gives an empty list.
-			While reader.Read()
-				Me.Add(New LabourHoursImport(reader, False))
-			End While
-
-			' The reader is closed once, after the last row, and only if it is still open.
-			If Not reader.IsClosed Then
-				If closeAfterRead Then
-					reader.Close()
+			Try
+				While reader.Read()
+					Me.Add(New LabourHoursImport(reader, False))
+				End While
+			Finally
+				' The reader is closed once, after the last row, and only if it is still open.
+				If Not reader.IsClosed Then
+					If closeAfterRead Then
+						reader.Close()
+					End If
 				End If
-			End If
+			End Try
 		End Sub
 
 		Public Function ToBaseList() As List(Of EntityBase)

@@ -44,13 +44,15 @@ Public Class ScheduleInfoCollection
     ''' reader is still open.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-        While (reader.Read)
-            Add(New ScheduleInfo(reader, False))
-        End While
-
-        If (Not (reader.IsClosed) AndAlso closeAfterRead) Then
-            reader.Close()
-        End If
+        Try
+            While (reader.Read)
+                Add(New ScheduleInfo(reader, False))
+            End While
+        Finally
+            If (Not (reader.IsClosed) AndAlso closeAfterRead) Then
+                reader.Close()
+            End If
+        End Try
     End Sub
 
 #End Region

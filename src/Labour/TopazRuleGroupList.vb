@@ -28,15 +28,17 @@ Namespace Labour
 
 			' Items get False so none of them closes the shared reader. Closing happens once,
 			' after the last row.
-			While reader.Read()
-				Me.Add(New TopazRuleGroup(reader, False))
-			End While
-
-			If Not reader.IsClosed Then
-				If closeAfterRead Then
-					reader.Close()
+			Try
+				While reader.Read()
+					Me.Add(New TopazRuleGroup(reader, False))
+				End While
+			Finally
+				If Not reader.IsClosed Then
+					If closeAfterRead Then
+						reader.Close()
+					End If
 				End If
-			End If
+			End Try
 		End Sub
 
 		Public Function ToBaseList() As List(Of EntityBase)

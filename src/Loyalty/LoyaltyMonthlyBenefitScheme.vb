@@ -370,11 +370,14 @@ Public Class LoyaltyMonthlyBenefitSchemeList
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         ' Each row builds a new item without closing the reader. An empty reader gives an empty
         ' list.
-        While reader.Read()
-            MyBase.Add(New LoyaltyMonthlyBenefitScheme(reader, False))
-        End While
-        ' The IsClosed check avoids closing a reader that is already closed.
-        If reader.IsClosed = False AndAlso closeAfterRead Then reader.Close()
+        Try
+            While reader.Read()
+                MyBase.Add(New LoyaltyMonthlyBenefitScheme(reader, False))
+            End While
+        Finally
+            ' The IsClosed check avoids closing a reader that is already closed.
+            If reader.IsClosed = False AndAlso closeAfterRead Then reader.Close()
+        End Try
     End Sub
 
     Public Sub New(ByVal table As DataTable)

@@ -441,15 +441,17 @@ Namespace Loyalty
         ''' closeAfterRead is True.
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-            While reader.Read()
-                Me.Add(New LoyaltyMonthlyTracking(reader, False))
-            End While
-
-            If reader.IsClosed = False Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                While reader.Read()
+                    Me.Add(New LoyaltyMonthlyTracking(reader, False))
+                End While
+            Finally
+                If reader.IsClosed = False Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
         ''' <summary>
         ''' One item per row, using the DataRow defaults. There is no reader to close.

@@ -20,15 +20,17 @@ Public Class LoyaltyTenVisitYetToBeEarnedList
     ''' closed once at the end, only when requested and still open.
     ''' </summary>
     Public Sub New(reader As IDataReader, closeAfterRead As Boolean)
-        While reader.Read()
-            MyBase.Add(New LoyaltyTenVisitYetToBeEarned(reader, False))
-        End While
-
-        If reader.IsClosed = False Then
-            If closeAfterRead = True Then
-                reader.Close()
+        Try
+            While reader.Read()
+                MyBase.Add(New LoyaltyTenVisitYetToBeEarned(reader, False))
+            End While
+        Finally
+            If reader.IsClosed = False Then
+                If closeAfterRead = True Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''' <summary>

@@ -189,14 +189,17 @@ Namespace Mobile
         Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
             ' Each row is read with closeAfterRead False so the loop can keep calling Read. A
             ' reader with no rows leaves the list empty.
-            Do While reader.Read()
-                Me.Add(New MobileCheckedListActionItem(reader, False))
-            Loop
-            ' Close runs once here, and is skipped if the reader is already closed. With
-            ' closeAfterRead False, the caller keeps ownership of the reader.
-            If Not reader.IsClosed Then
-                If closeAfterRead Then reader.Close()
-            End If
+            Try
+                Do While reader.Read()
+                    Me.Add(New MobileCheckedListActionItem(reader, False))
+                Loop
+            Finally
+                ' Close runs once here, and is skipped if the reader is already closed. With
+                ' closeAfterRead False, the caller keeps ownership of the reader.
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then reader.Close()
+                End If
+            End Try
         End Sub
 
         ''' <summary>

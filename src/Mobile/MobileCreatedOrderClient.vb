@@ -353,15 +353,17 @@ Namespace Mobile
                MyBase.New()
                ' Each row becomes one order, and False keeps the reader open for the next Read. A
                ' reader with no rows gives an empty list.
-               While (reader.Read())
-                   Me.Add(New MobileCreatedOrderClient(reader, False))
-               End While
-
-               ' Checking IsClosed first means a reader that is already closed is not closed
-               ' again.
-               If (reader.IsClosed = False AndAlso closeAfterRead) Then
-                   reader.Close()
-               End If
+               Try
+                   While (reader.Read())
+                       Me.Add(New MobileCreatedOrderClient(reader, False))
+                   End While
+               Finally
+                   ' Checking IsClosed first means a reader that is already closed is not closed
+                   ' again.
+                   If (reader.IsClosed = False AndAlso closeAfterRead) Then
+                       reader.Close()
+                   End If
+               End Try
            End Sub
 
 #End Region

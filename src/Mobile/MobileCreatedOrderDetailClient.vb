@@ -325,14 +325,16 @@ Namespace Mobile
             MyBase.New()
             ' Each row becomes one detail, and False keeps the reader open for the next Read. A
             ' reader with no rows gives an empty list.
-            While (reader.Read())
-                Me.Add(New MobileCreatedOrderDetailClient(reader, False))
-            End While
-
-            ' Checking IsClosed first means a reader that is already closed is not closed again.
-            If (reader.IsClosed = False AndAlso closeAfterRead) Then
-                reader.Close()
-            End If
+            Try
+                While (reader.Read())
+                    Me.Add(New MobileCreatedOrderDetailClient(reader, False))
+                End While
+            Finally
+                ' Checking IsClosed first means a reader that is already closed is not closed again.
+                If (reader.IsClosed = False AndAlso closeAfterRead) Then
+                    reader.Close()
+                End If
+            End Try
         End Sub
 
 #End Region

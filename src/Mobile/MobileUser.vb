@@ -475,13 +475,16 @@ Namespace Mobile
 		''' </summary>
 		Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
 		    Dim item As MobileUser
-		    While reader.Read()
-				item = New MobileUser(reader, False)
-				Me.Add(item)
-			End While
-			If Not reader.IsClosed Then
-				If closeAfterRead Then reader.Close()
-			End If
+		    Try
+			    While reader.Read()
+					item = New MobileUser(reader, False)
+					Me.Add(item)
+				End While
+		    Finally
+				If Not reader.IsClosed Then
+					If closeAfterRead Then reader.Close()
+				End If
+		    End Try
 		End Sub
 		
 		''' <summary>

@@ -243,18 +243,20 @@ Namespace ProductManager
         Public Sub New(reader As IDataReader, closeAfterRead As Boolean)
             ' Only the current result set is read. Any further result sets on the reader are left
             ' unread, and with closeAfterRead set to True they are lost when the reader closes.
-            While reader.Read()
-                Me.Add(New MasterProduct(reader, False))
-            End While
-
-            ' The reader is closed only when the caller asked for it. With closeAfterRead set to
-            ' False, the caller keeps ownership and must close the reader itself. An empty result
-            ' set gives an empty list and follows the same rule.
-            If Not reader.IsClosed Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                While reader.Read()
+                    Me.Add(New MasterProduct(reader, False))
+                End While
+            Finally
+                ' The reader is closed only when the caller asked for it. With closeAfterRead set to
+                ' False, the caller keeps ownership and must close the reader itself. An empty result
+                ' set gives an empty list and follows the same rule.
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
 
@@ -310,17 +312,19 @@ Namespace ProductManager
         Public Sub New(reader As IDataReader, closeAfterRead As Boolean)
             ' Only the current result set is read. Any further result sets are left unread, and
             ' they are lost if the reader is then closed.
-            While reader.Read()
-                Me.Add(New ProductTemplate(reader, False))
-            End While
-
-            ' The reader is closed only when closeAfterRead is True. Otherwise the caller keeps
-            ' ownership of the reader.
-            If Not reader.IsClosed Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                While reader.Read()
+                    Me.Add(New ProductTemplate(reader, False))
+                End While
+            Finally
+                ' The reader is closed only when closeAfterRead is True. Otherwise the caller keeps
+                ' ownership of the reader.
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
         Public Function ToBaseList() As List(Of EntityBase)
             ' ToArray takes a snapshot, so the two lists change independently while sharing the

@@ -25,13 +25,15 @@ Namespace ProductManager
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
             MyBase.New()
 
-            While reader.Read()
-                Me.Add(New ProductProperty(reader, False))
-            End While
-
-            If Not reader.IsClosed Then
-                If (closeAfterRead) Then reader.Close()
-            End If
+            Try
+                While reader.Read()
+                    Me.Add(New ProductProperty(reader, False))
+                End While
+            Finally
+                If Not reader.IsClosed Then
+                    If (closeAfterRead) Then reader.Close()
+                End If
+            End Try
         End Sub
 
         Public Sub New(ByVal table As DataTable)

@@ -31,18 +31,20 @@ Namespace ProductManager
         End Sub
 
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-            While (reader.Read())
-                Me.Add(New ProductPropertyTemplate_ProductProperty(reader, False))
-            End While
-
-            ' The reader is closed only when the caller asks for it, and only after every row has
-            ' been read. A reader that is already closed is left alone. An empty reader gives an
-            ' empty list.
-            If (Not reader.IsClosed) Then
-                If (closeAfterRead) Then
-                    reader.Close()
+            Try
+                While (reader.Read())
+                    Me.Add(New ProductPropertyTemplate_ProductProperty(reader, False))
+                End While
+            Finally
+                ' The reader is closed only when the caller asks for it, and only after every row has
+                ' been read. A reader that is already closed is left alone. An empty reader gives an
+                ' empty list.
+                If (Not reader.IsClosed) Then
+                    If (closeAfterRead) Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
         Public Sub New(ByVal table As DataTable)

@@ -32,14 +32,17 @@ Namespace ProductManager
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
             MyBase.New
-            Do While reader.Read = True
-                Me.Add(New ProductTemplate_ProductProperty(reader, False))
-            Loop
-            If Not reader.IsClosed Then
-                If closeAfterRead Then
-                    reader.Close
+            Try
+                Do While reader.Read = True
+                    Me.Add(New ProductTemplate_ProductProperty(reader, False))
+                Loop
+            Finally
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then
+                        reader.Close
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
         ''' <summary>

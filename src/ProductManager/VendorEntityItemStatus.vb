@@ -498,17 +498,20 @@ Namespace ProductManager
         End Sub
 
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-            While reader.Read()
-                ' Passes False so the record constructor leaves the reader open and the loop can
-                ' move to the next row. The list decides about closing once the loop ends.
-                Me.Add(New VendorEntityItemStatus(reader, False))
-            End While
-            ' Closes only when asked to and only if the reader is still open. With closeAfterRead
-            ' False the caller still owns the reader. An empty result set gives an empty list and
-            ' is closed in the same way.
-            If Not reader.IsClosed Then
-                If closeAfterRead Then reader.Close()
-            End If
+            Try
+                While reader.Read()
+                    ' Passes False so the record constructor leaves the reader open and the loop can
+                    ' move to the next row. The list decides about closing once the loop ends.
+                    Me.Add(New VendorEntityItemStatus(reader, False))
+                End While
+            Finally
+                ' Closes only when asked to and only if the reader is still open. With closeAfterRead
+                ' False the caller still owns the reader. An empty result set gives an empty list and
+                ' is closed in the same way.
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then reader.Close()
+                End If
+            End Try
         End Sub
 
         Public Sub New(ByVal table As DataTable)

@@ -198,15 +198,17 @@ Namespace Projections
 
         Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
             MyBase.New()
-            While reader.Read()
-                ' False keeps the reader open for the next row. The list closes it once at the
-                ' end, only when closeAfterRead is True.
-                Me.Add(New ComboSalesItemRelationship(reader, False))
-            End While
-
-            If Not reader.IsClosed AndAlso closeAfterRead Then
-                reader.Close()
-            End If
+            Try
+                While reader.Read()
+                    ' False keeps the reader open for the next row. The list closes it once at the
+                    ' end, only when closeAfterRead is True.
+                    Me.Add(New ComboSalesItemRelationship(reader, False))
+                End While
+            Finally
+                If Not reader.IsClosed AndAlso closeAfterRead Then
+                    reader.Close()
+                End If
+            End Try
         End Sub
 
 #End Region

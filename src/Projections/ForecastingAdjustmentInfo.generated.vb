@@ -42,13 +42,16 @@ Namespace Projections
 	Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
 		' Each row is built with closeAfterRead False so the shared reader stays open for the next
 		' Read. No rows gives an empty list.
-		While reader.Read
-			Me.Add(New ForecastingAdjustmentInfo(reader, False))
-		End While
-		' When closeAfterRead is False the reader is left open and the caller must close it.
-		If Not reader.IsClosed Then
-			If closeAfterRead Then reader.Close()
-		End If
+		Try
+			While reader.Read
+				Me.Add(New ForecastingAdjustmentInfo(reader, False))
+			End While
+		Finally
+			' When closeAfterRead is False the reader is left open and the caller must close it.
+			If Not reader.IsClosed Then
+				If closeAfterRead Then reader.Close()
+			End If
+		End Try
 	End Sub
 	
 	Public Function ToBaseList() As List(Of EntityBase)

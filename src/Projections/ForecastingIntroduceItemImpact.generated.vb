@@ -20,16 +20,18 @@ Public Class ForecastingIntroduceItemImpactList
 
 		' Rows are read with closeAfterRead False so one reader serves every row; with no rows the
 		' list stays empty.
-		While reader.Read
-			Me.Add(New ForecastingIntroduceItemImpact(reader, False))
-		End While
-
-		' Passing False leaves the still-open reader with the caller, who must close it.
-		If Not reader.IsClosed Then
-			If closeAfterRead Then
-				reader.Close()
+		Try
+			While reader.Read
+				Me.Add(New ForecastingIntroduceItemImpact(reader, False))
+			End While
+		Finally
+			' Passing False leaves the still-open reader with the caller, who must close it.
+			If Not reader.IsClosed Then
+				If closeAfterRead Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 
 	End Sub
 

@@ -27,12 +27,15 @@ Namespace Projections
 	''' </summary>
 	Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
 		MyBase.New()
-		Do While reader.Read
-			Me.Add(New ForecastingRuleEntity(reader, False))
-		Loop
-		If Not reader.IsClosed AndAlso closeAfterRead Then
-			reader.Close()
-		End If
+		Try
+			Do While reader.Read
+				Me.Add(New ForecastingRuleEntity(reader, False))
+			Loop
+		Finally
+			If Not reader.IsClosed AndAlso closeAfterRead Then
+				reader.Close()
+			End If
+		End Try
 	End Sub
 	''' <summary>
 	''' The items are shared with this list, not copied.

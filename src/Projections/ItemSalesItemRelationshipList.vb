@@ -41,16 +41,18 @@ Public Class ItemSalesItemRelationshipList
 
 		' Each row is built with closeAfterRead False; closing per row would end the reader before
 		' the next Read. An empty result gives an empty list.
-		While reader.Read
-			Me.Add(New ItemSalesItemRelationship(reader, False))
-		End While
-
-		' With closeAfterRead False the caller keeps the open reader and must close it.
-		If Not reader.IsClosed Then
-			If closeAfterRead Then
-				reader.Close()
+		Try
+			While reader.Read
+				Me.Add(New ItemSalesItemRelationship(reader, False))
+			End While
+		Finally
+			' With closeAfterRead False the caller keeps the open reader and must close it.
+			If Not reader.IsClosed Then
+				If closeAfterRead Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 
 	End Sub
 

@@ -478,13 +478,15 @@ Namespace Projections
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
             MyBase.New()
-            While reader.Read()
-                Me.Add(New SalesProjection(reader, False))
-            End While
-
-            If Not reader.IsClosed AndAlso closeAfterRead Then
-                reader.Close()
-            End If
+            Try
+                While reader.Read()
+                    Me.Add(New SalesProjection(reader, False))
+                End While
+            Finally
+                If Not reader.IsClosed AndAlso closeAfterRead Then
+                    reader.Close()
+                End If
+            End Try
         End Sub
 
         Public Sub New(ByVal table As DataTable)

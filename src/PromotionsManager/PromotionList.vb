@@ -26,16 +26,19 @@ Namespace PromotionsManager
         ''' <remarks></remarks>
         Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
             ' Each row gets False so the item leaves the reader open for the next Read.
-            Do While reader.Read()
-                Me.Add(New Promotion(reader, False))
-            Loop
-            ' When closeAfterRead is False, the exhausted reader is handed back open for the
-            ' caller to use and close.
-            If Not reader.IsClosed Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                Do While reader.Read()
+                    Me.Add(New Promotion(reader, False))
+                Loop
+            Finally
+                ' When closeAfterRead is False, the exhausted reader is handed back open for the
+                ' caller to use and close.
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
         ''' <summary>

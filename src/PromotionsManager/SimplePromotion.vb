@@ -264,14 +264,17 @@ Namespace PromotionsManager
     ''' </summary>
     ''' <param name="closeAfterRead">if true then the reader will be closed upon consumption</param>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-      While reader.Read()
-        ' Reads one row per item. Each item must not close the shared reader.
-        Me.Add(New SimplePromotion(reader, False))
-      End While
-      ' Close is skipped when the reader is already closed.
-      If Not (reader.IsClosed) Then
-        If closeAfterRead Then reader.Close()
-      End If
+      Try
+        While reader.Read()
+          ' Reads one row per item. Each item must not close the shared reader.
+          Me.Add(New SimplePromotion(reader, False))
+        End While
+      Finally
+        ' Close is skipped when the reader is already closed.
+        If Not (reader.IsClosed) Then
+          If closeAfterRead Then reader.Close()
+        End If
+      End Try
     End Sub
 
     Public Function ToBaseList() As List(Of EntityBase)

@@ -445,15 +445,18 @@ Public Class CashReconciliationBankingList
         MyBase.New()
         ' Each row is read with CloseAfterRead False so the reader stays open for the next Read.
         ' An empty result gives an empty list.
-        While reader.Read
-            MyBase.Add(New CashReconciliationBanking(reader, False))
-        End While
-        'Close the reader
-        If Not reader.IsClosed Then
-            ' Closes only when asked; the IsClosed check above skips a reader that is already
-            ' closed.
-            If CloseAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read
+                MyBase.Add(New CashReconciliationBanking(reader, False))
+            End While
+        Finally
+            'Close the reader
+            If Not reader.IsClosed Then
+                ' Closes only when asked; the IsClosed check above skips a reader that is already
+                ' closed.
+                If CloseAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
 

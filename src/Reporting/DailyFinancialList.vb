@@ -22,13 +22,15 @@ Namespace Reporting
         ''' the end. That happens only when closeAfterRead is True and the reader is still open.
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, closeAfterRead As Boolean)
-            Do While reader.Read
-                Add(New DailyFinancial(reader, False))
-            Loop
-
-            If Not reader.IsClosed Then
-                If closeAfterRead Then reader.Close()
-            End If
+            Try
+                Do While reader.Read
+                    Add(New DailyFinancial(reader, False))
+                Loop
+            Finally
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then reader.Close()
+                End If
+            End Try
         End Sub
 
 

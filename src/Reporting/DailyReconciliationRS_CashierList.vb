@@ -40,18 +40,21 @@ Namespace Reporting
 		''' </summary>
 		''' <param name="reader"></param>
 		Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-			Do While (reader.Read())
-				' False keeps the reader open between rows. Each entity reads only the current
-				' row.
-				Me.Add(New DailyReconciliationRS_Cashier(reader, False))
-			Loop
-			' Close is skipped when the reader is already closed. A reader with no rows gives an
-			' empty list.
-			If (reader.IsClosed = False) Then
-				If (closeAfterRead) Then
-					reader.Close()
+			Try
+				Do While (reader.Read())
+					' False keeps the reader open between rows. Each entity reads only the current
+					' row.
+					Me.Add(New DailyReconciliationRS_Cashier(reader, False))
+				Loop
+			Finally
+				' Close is skipped when the reader is already closed. A reader with no rows gives an
+				' empty list.
+				If (reader.IsClosed = False) Then
+					If (closeAfterRead) Then
+						reader.Close()
+					End If
 				End If
-			End If
+			End Try
 		End Sub
 		
 		''' <summary>

@@ -24,16 +24,19 @@ Public Class DailyReconciliationRS_ServTypeList
 	''' </summary>
 	Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
 		' loop thru the reader and create objects from each entry
-		Do While reader.Read
-			Me.Add(New DailyReconciliationRS_ServType(reader, False))
-		Loop
-		' if the DataReader is not closed and we should close after read, close it.
-		' if the DataReader is already closed it was closed in the iterator so no need to close again.
-		If Not reader.IsClosed Then
-			If closeAfterRead Then
-				reader.Close()
+		Try
+			Do While reader.Read
+				Me.Add(New DailyReconciliationRS_ServType(reader, False))
+			Loop
+		Finally
+			' if the DataReader is not closed and we should close after read, close it.
+			' if the DataReader is already closed it was closed in the iterator so no need to close again.
+			If Not reader.IsClosed Then
+				If closeAfterRead Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 
 

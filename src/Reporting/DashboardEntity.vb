@@ -235,18 +235,20 @@ Namespace Reporting
         ''' New Instance of a DashboardEntityCollection from a DataReader.
         ''' </Summary>
         Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-            While reader.Read
-                ' The reader is passed with closeAfterRead False so that it stays open for the
-                ' next Read. A second row with an EntityID already added makes Add throw.
-                Add(New DashboardEntity(reader, False))
-            End While
-
-            ' The reader is closed only if it is still open and closeAfterRead is True.
-            If reader.IsClosed = False Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                While reader.Read
+                    ' The reader is passed with closeAfterRead False so that it stays open for the
+                    ' next Read. A second row with an EntityID already added makes Add throw.
+                    Add(New DashboardEntity(reader, False))
+                End While
+            Finally
+                ' The reader is closed only if it is still open and closeAfterRead is True.
+                If reader.IsClosed = False Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
 
         End Sub
 

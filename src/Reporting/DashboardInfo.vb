@@ -16,13 +16,15 @@ Namespace Reporting
     ''' from being called on a reader that is already shut.
     ''' </summary>
     Public Sub New(ByVal reader As System.Data.IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-      While reader.Read()
-        Me.Add(New WidgetTemplate(reader, False))
-      End While
-
-      If Not reader.IsClosed Then
-        If closeAfterRead Then reader.Close()
-      End If
+      Try
+        While reader.Read()
+          Me.Add(New WidgetTemplate(reader, False))
+        End While
+      Finally
+        If Not reader.IsClosed Then
+          If closeAfterRead Then reader.Close()
+        End If
+      End Try
     End Sub
 
     ''' <summary>
@@ -490,13 +492,15 @@ Namespace Reporting
     ''' closed at the end only when closeAfterRead is True and it is still open.
     ''' </summary>
     Public Sub New(ByVal reader As System.Data.IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-      While reader.Read()
-        Me.Add(New SpeedOfService(reader, False))
-      End While
-
-      If Not reader.IsClosed Then
-        If closeAfterRead Then reader.Close()
-      End If
+      Try
+        While reader.Read()
+          Me.Add(New SpeedOfService(reader, False))
+        End While
+      Finally
+        If Not reader.IsClosed Then
+          If closeAfterRead Then reader.Close()
+        End If
+      End Try
     End Sub
 
     ''' <summary>

@@ -53,15 +53,18 @@ Namespace Reporting
 
         Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
             MyBase.New()
-            Do While reader.Read
-                ' False keeps the shared reader open for the next row. Each row becomes one
-                ' message keyed by its Id, and a repeated Id throws on Add.
-                Me.Add(New DashboardMessage(reader, False))
-            Loop
-            ' The reader is closed once, after all rows, and only if the caller asked for it.
-            If Not reader.IsClosed AndAlso closeAfterRead Then
-                reader.Close()
-            End If
+            Try
+                Do While reader.Read
+                    ' False keeps the shared reader open for the next row. Each row becomes one
+                    ' message keyed by its Id, and a repeated Id throws on Add.
+                    Me.Add(New DashboardMessage(reader, False))
+                Loop
+            Finally
+                ' The reader is closed once, after all rows, and only if the caller asked for it.
+                If Not reader.IsClosed AndAlso closeAfterRead Then
+                    reader.Close()
+                End If
+            End Try
         End Sub
 
         Public Function CreateReader() As MxBusinessObjectDataReader(Of DashboardMessage)

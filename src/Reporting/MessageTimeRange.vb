@@ -180,15 +180,17 @@ Namespace Reporting
         End Sub
 
         Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-            Do While reader.Read()
-                Me.Add(New MessageTimeRange(reader, False))
-            Loop
-
-            If Not reader.IsClosed Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                Do While reader.Read()
+                    Me.Add(New MessageTimeRange(reader, False))
+                Loop
+            Finally
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
 #End Region

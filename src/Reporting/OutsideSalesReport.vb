@@ -325,12 +325,15 @@ Namespace Reporting
         ''' alone.
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-            Do While reader.Read
-                Me.Add(New OutsideSalesReport(reader, False))
-            Loop
-            If Not reader.IsClosed AndAlso closeAfterRead Then
-                reader.Close()
-            End If
+            Try
+                Do While reader.Read
+                    Me.Add(New OutsideSalesReport(reader, False))
+                Loop
+            Finally
+                If Not reader.IsClosed AndAlso closeAfterRead Then
+                    reader.Close()
+                End If
+            End Try
         End Sub
 
 #End Region

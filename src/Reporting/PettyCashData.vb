@@ -678,18 +678,21 @@ Namespace Reporting
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
             ' Rows are taken from the reader's current position onward. An empty result leaves the
             ' list empty, and the reader is still closed when asked.
-            While (reader.Read())
-                ' Each row is built with closeAfterRead False. Passing True would close the reader
-                ' after the first row and end the loop.
-                Me.Add(New PettyCashData(reader, False))
-            End While
-            ' The record constructor was told not to close the reader, so it is closed once here,
-            ' and only if it is still open.
-            If (reader.IsClosed = False) Then
-                If (closeAfterRead) Then
-                    reader.Close()
+            Try
+                While (reader.Read())
+                    ' Each row is built with closeAfterRead False. Passing True would close the reader
+                    ' after the first row and end the loop.
+                    Me.Add(New PettyCashData(reader, False))
+                End While
+            Finally
+                ' The record constructor was told not to close the reader, so it is closed once here,
+                ' and only if it is still open.
+                If (reader.IsClosed = False) Then
+                    If (closeAfterRead) Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
         ''' <summary>

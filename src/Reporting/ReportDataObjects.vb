@@ -565,17 +565,19 @@ Namespace Reporting
 		''' an empty list, and the reader is still closed when closeAfterRead is True.
 		''' </summary>
 		Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-			While reader.Read()
-				' Passes False so the item constructor does not close the reader between rows.
-				' Closing it there would end the loop after the first record.
-				Me.Add(New CashierSettlement(reader, False))
-			End While
-
-			' The IsClosed check skips Close when the reader is already closed, and closeAfterRead
-			' False leaves it open for further result sets.
-			If Not reader.IsClosed AndAlso closeAfterRead Then
-				reader.Close()
-			End If
+			Try
+				While reader.Read()
+					' Passes False so the item constructor does not close the reader between rows.
+					' Closing it there would end the loop after the first record.
+					Me.Add(New CashierSettlement(reader, False))
+				End While
+			Finally
+				' The IsClosed check skips Close when the reader is already closed, and closeAfterRead
+				' False leaves it open for further result sets.
+				If Not reader.IsClosed AndAlso closeAfterRead Then
+					reader.Close()
+				End If
+			End Try
 		End Sub
 
 		''' <summary>
@@ -623,14 +625,16 @@ Namespace Reporting
 		''' closeAfterRead is True and it is still open.
 		''' </summary>
 		Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-			While reader.Read()
-				' Passes False so the item constructor does not close the reader between rows.
-				Me.Add(New CashierAdjustmentSummaryReport(reader, False))
-			End While
-
-			If Not reader.IsClosed AndAlso closeAfterRead Then
-				reader.Close()
-			End If
+			Try
+				While reader.Read()
+					' Passes False so the item constructor does not close the reader between rows.
+					Me.Add(New CashierAdjustmentSummaryReport(reader, False))
+				End While
+			Finally
+				If Not reader.IsClosed AndAlso closeAfterRead Then
+					reader.Close()
+				End If
+			End Try
 		End Sub
 
 		''' <summary>
@@ -675,14 +679,16 @@ Namespace Reporting
 		''' closeAfterRead is True and it is still open.
 		''' </summary>
 		Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-			While reader.Read()
-				' Passes False so the item constructor does not close the reader between rows.
-				Me.Add(New CustomerListingReport(reader, False))
-			End While
-
-			If Not reader.IsClosed AndAlso closeAfterRead Then
-				reader.Close()
-			End If
+			Try
+				While reader.Read()
+					' Passes False so the item constructor does not close the reader between rows.
+					Me.Add(New CustomerListingReport(reader, False))
+				End While
+			Finally
+				If Not reader.IsClosed AndAlso closeAfterRead Then
+					reader.Close()
+				End If
+			End Try
 		End Sub
 
 		''' <summary>

@@ -161,14 +161,17 @@ Public Class SpeedOfService2List
     ''' empty list.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, Optional closeAfterRead As Boolean = True)
-        While reader.Read
-            MyBase.Add(New SpeedOfService2(reader, False))
-        End While
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read
+                MyBase.Add(New SpeedOfService2(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''' <summary>

@@ -259,13 +259,16 @@ Public Class StoreControlInfoList
         MyBase.New()
         ' Each row is read with CloseAfterRead False so the reader remains open for the next Read.
         ' No rows gives an empty list.
-        While reader.Read
-            MyBase.Add(New StoreControlInfo(reader, False))
-        End While
-        'Close the reader
-        If Not reader.IsClosed Then
-            If CloseAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read
+                MyBase.Add(New StoreControlInfo(reader, False))
+            End While
+        Finally
+            'Close the reader
+            If Not reader.IsClosed Then
+                If CloseAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
 #End Region 'Constructors

@@ -451,15 +451,18 @@ Namespace Reporting
         ''' read with closeAfterRead False so the reader stays open for the next Read.
         ''' </summary>
         Public Sub New(ByVal reader As System.Data.IDataReader, closeAfterRead As Boolean)
-            Do While reader.Read()
-                MyBase.Add(New WeeklyData(reader, False))
-            Loop
-            ' Guards the Close call for a reader that is already closed once Read returns False.
-            If Not reader.IsClosed Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                Do While reader.Read()
+                    MyBase.Add(New WeeklyData(reader, False))
+                Loop
+            Finally
+                ' Guards the Close call for a reader that is already closed once Read returns False.
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 #End Region
 

@@ -22,13 +22,15 @@ Namespace Reporting
         ''' loop. The list closes it afterwards, and only when asked to and it is still open.
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, closeAfterRead As Boolean)
-            Do While reader.Read
-                Add(New WeeklyProductiveRemuneration(reader, False))
-            Loop
-
-            If Not reader.IsClosed Then
-                If closeAfterRead Then reader.Close()
-            End If
+            Try
+                Do While reader.Read
+                    Add(New WeeklyProductiveRemuneration(reader, False))
+                Loop
+            Finally
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then reader.Close()
+                End If
+            End Try
         End Sub
 
 		Public Sub New( ByVal table as DataTable )

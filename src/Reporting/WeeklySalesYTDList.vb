@@ -18,13 +18,15 @@ Namespace Reporting
     ''' The reader is closed once, at the end, and only when closeAfterRead is True.
     ''' </summary>
     Public Sub New(ByVal reader As System.Data.IDataReader, ByVal closeAfterRead As Boolean)
-      While reader.Read()
-        Add(New WeeklySalesYTD(reader, False))
-      End While
-
-      If Not reader.IsClosed Then
-        If closeAfterRead Then reader.Close()
-      End If
+      Try
+        While reader.Read()
+          Add(New WeeklySalesYTD(reader, False))
+        End While
+      Finally
+        If Not reader.IsClosed Then
+          If closeAfterRead Then reader.Close()
+        End If
+      End Try
     End Sub
     ''' <summary>
     ''' Returns a new list. Adding to or removing from it leaves this one unchanged.

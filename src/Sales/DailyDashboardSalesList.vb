@@ -25,14 +25,17 @@ Namespace Sales
     ''' list closes it, and only when closeAfterRead is True; otherwise the caller keeps it open.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-      Do While reader.Read()
-        Me.Add(New DailyDashboardSales(reader, False))
-      Loop
-      If Not reader.IsClosed Then
-        If closeAfterRead Then
-          reader.Close()
+      Try
+        Do While reader.Read()
+          Me.Add(New DailyDashboardSales(reader, False))
+        Loop
+      Finally
+        If Not reader.IsClosed Then
+          If closeAfterRead Then
+            reader.Close()
+          End If
         End If
-      End If
+      End Try
     End Sub
 
     Public Sub New(ByVal table As DataTable)

@@ -226,14 +226,16 @@ Public Class MarkoutWasteList
     ''' and end the loop.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-        Do While reader.Read()
-            Add(New MarkoutWaste(reader, False))
-        Loop
-
-        ' only close the reader if specified
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            Do While reader.Read()
+                Add(New MarkoutWaste(reader, False))
+            Loop
+        Finally
+            ' only close the reader if specified
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
     Public Sub New(ByVal table As DataTable)

@@ -31,12 +31,15 @@ Public Class PriceTemplateDeliveryChannelTypeList
 	''' reader is closed once at the end, and only when asked and still open.
 	''' </summary>
 	Public Sub New(reader As IDataReader, closeAfterRead As Boolean)
-		While reader.Read()
-			Me.Add(New PriceTemplateDeliveryChannelType(reader, False))
-		End While
-		If Not reader.IsClosed Then
-			If closeAfterRead Then reader.Close()
-		End If
+		Try
+			While reader.Read()
+				Me.Add(New PriceTemplateDeliveryChannelType(reader, False))
+			End While
+		Finally
+			If Not reader.IsClosed Then
+				If closeAfterRead Then reader.Close()
+			End If
+		End Try
 	End Sub
 
 #End Region

@@ -23,14 +23,17 @@ Namespace Sales
         ''' and it is still open.
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-            While (reader.Read())
-                Me.Add(New PriceTemplateDetail(reader, False))
-            End While
-            If (Not reader.IsClosed) Then
-                If (closeAfterRead) Then
-                    reader.Close()
+            Try
+                While (reader.Read())
+                    Me.Add(New PriceTemplateDetail(reader, False))
+                End While
+            Finally
+                If (Not reader.IsClosed) Then
+                    If (closeAfterRead) Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
         ''' <summary>

@@ -600,17 +600,19 @@ Namespace Sales
 
             ' Each entity is built with closeAfterRead False so the reader stays open for the next
             ' Read.
-            Do While reader.Read
-                MyBase.Add(New PriceTemplateEntity(reader, False))
-            Loop
-
-            ' Read returning False does not close the reader, so it is closed here only when
-            ' asked. The IsClosed check keeps an already closed reader from being closed again.
-            If Not reader.IsClosed Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                Do While reader.Read
+                    MyBase.Add(New PriceTemplateEntity(reader, False))
+                Loop
+            Finally
+                ' Read returning False does not close the reader, so it is closed here only when
+                ' asked. The IsClosed check keeps an already closed reader from being closed again.
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
 #End Region

@@ -276,13 +276,16 @@ Public Class RefundTypeList
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         ' Rows are read with closeAfterRead False so the reader stays open between rows. A result
         ' with no rows gives an empty list.
-        While reader.Read()
-            MyBase.Add(New RefundType(reader, False))
-        End While
-        ' The IsClosed check skips Close on a reader that is already closed.
-        If Not reader.IsClosed AndAlso closeAfterRead Then
-            reader.Close()
-        End If
+        Try
+            While reader.Read()
+                MyBase.Add(New RefundType(reader, False))
+            End While
+        Finally
+            ' The IsClosed check skips Close on a reader that is already closed.
+            If Not reader.IsClosed AndAlso closeAfterRead Then
+                reader.Close()
+            End If
+        End Try
     End Sub
 
     ''' <summary>

@@ -19,14 +19,17 @@ Namespace Sales
 		''' </summary>
 		Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
 
-			While (reader.Read())
-				Me.Add(New RevenueCentreInfo(reader, False))
-			End While
-			If (Not reader.IsClosed) Then
-				If (closeAfterRead) Then
-					reader.Close()
+			Try
+				While (reader.Read())
+					Me.Add(New RevenueCentreInfo(reader, False))
+				End While
+			Finally
+				If (Not reader.IsClosed) Then
+					If (closeAfterRead) Then
+						reader.Close()
+					End If
 				End If
-			End If
+			End Try
 		End Sub
 		Public Sub New(ByVal table As DataTable)
 			For Each row As DataRow In table.Rows

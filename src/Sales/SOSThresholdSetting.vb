@@ -363,13 +363,16 @@ Namespace Sales
         ''' repeated SOSThresholdSettingID makes Add throw and leaves the collection partly filled.
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-            While reader.Read()
-                MyBase.Add(New SOSThresholdSetting(reader, False))
-            End While
-            ' Closing is skipped when the reader is already closed.
-            If Not reader.IsClosed Then
-                If closeAfterRead Then reader.Close()
-            End If
+            Try
+                While reader.Read()
+                    MyBase.Add(New SOSThresholdSetting(reader, False))
+                End While
+            Finally
+                ' Closing is skipped when the reader is already closed.
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then reader.Close()
+                End If
+            End Try
         End Sub
 
 #End Region

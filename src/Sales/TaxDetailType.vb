@@ -311,13 +311,16 @@ Public Class TaxDetailTypeList
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         ' Each row is read with closeAfterRead False so the reader stays open for the next Read. A
         ' result with no rows gives an empty list.
-        While reader.Read()
-            MyBase.Add(New TaxDetailType(reader, False))
-        End While
-        ' The IsClosed check skips Close on a reader that is already closed.
-        If Not reader.IsClosed AndAlso closeAfterRead Then
-            reader.Close()
-        End If
+        Try
+            While reader.Read()
+                MyBase.Add(New TaxDetailType(reader, False))
+            End While
+        Finally
+            ' The IsClosed check skips Close on a reader that is already closed.
+            If Not reader.IsClosed AndAlso closeAfterRead Then
+                reader.Close()
+            End If
+        End Try
     End Sub
 
     ''' <summary>
@@ -382,12 +385,15 @@ Public Class TransactionTaxDetailList
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         ' Uses the same loading rule as TaxDetailTypeList. Rows are read without closing, then the
         ' reader is closed once if asked and still open.
-        While reader.Read()
-            MyBase.Add(New TransactionTaxDetail(reader, False))
-        End While
-        If Not reader.IsClosed AndAlso closeAfterRead Then
-            reader.Close()
-        End If
+        Try
+            While reader.Read()
+                MyBase.Add(New TransactionTaxDetail(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed AndAlso closeAfterRead Then
+                reader.Close()
+            End If
+        End Try
     End Sub
 
     ''' <summary>

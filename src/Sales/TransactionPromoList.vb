@@ -24,14 +24,17 @@ Namespace Sales
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
             MyBase.New()
-            While reader.Read
-                MyBase.Add(New TransactionPromo(reader, False))
-            End While
-            If reader.IsClosed = False Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                While reader.Read
+                    MyBase.Add(New TransactionPromo(reader, False))
+                End While
+            Finally
+                If reader.IsClosed = False Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
         ''' <summary>

@@ -251,14 +251,17 @@ Namespace Sales
         ''' reader gives an empty list.
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-            While reader.Read()
-                Me.Add(New VoidType(reader, False))
-            End While
-            If reader.IsClosed = False Then
-                If closeAfterRead = True Then
-                    reader.Close()
+            Try
+                While reader.Read()
+                    Me.Add(New VoidType(reader, False))
+                End While
+            Finally
+                If reader.IsClosed = False Then
+                    If closeAfterRead = True Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 #End Region
 

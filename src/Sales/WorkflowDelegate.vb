@@ -183,12 +183,15 @@ Namespace Sales
     ''' closeAfterRead is True.
     ''' </summary>
     Public Sub New(reader As IDataReader, Optional closeAfterRead As Boolean = True)
-      Do While reader.Read()
-        Me.Add(New SalesItemDescription(reader, False))
-      Loop
-      If Not reader.IsClosed Then
-        If closeAfterRead Then reader.Close()
-      End If
+      Try
+        Do While reader.Read()
+          Me.Add(New SalesItemDescription(reader, False))
+        Loop
+      Finally
+        If Not reader.IsClosed Then
+          If closeAfterRead Then reader.Close()
+        End If
+      End Try
     End Sub
 
     ''' <summary>
@@ -441,12 +444,15 @@ Namespace Sales
     ''' reader is closed once at the end, only when closeAfterRead is True.
     ''' </summary>
     Public Sub New(reader As IDataReader, Optional closeAfterRead As Boolean = True)
-      Do While reader.Read()
-        Me.Add(New PromoType(reader, False))
-      Loop
-      If Not reader.IsClosed Then
-        If closeAfterRead Then reader.Close()
-      End If
+      Try
+        Do While reader.Read()
+          Me.Add(New PromoType(reader, False))
+        Loop
+      Finally
+        If Not reader.IsClosed Then
+          If closeAfterRead Then reader.Close()
+        End If
+      End Try
     End Sub
 
     ''' <summary>
@@ -675,12 +681,15 @@ Namespace Sales
     ''' when closeAfterRead is True.
     ''' </summary>
     Public Sub New(reader As IDataReader, Optional closeAfterRead As Boolean = True)
-      Do While reader.Read()
-        Me.Add(New DiscountType(reader, False))
-      Loop
-      If Not reader.IsClosed Then
-        If closeAfterRead Then reader.Close()
-      End If
+      Try
+        Do While reader.Read()
+          Me.Add(New DiscountType(reader, False))
+        Loop
+      Finally
+        If Not reader.IsClosed Then
+          If closeAfterRead Then reader.Close()
+        End If
+      End Try
     End Sub
 
     ''' <summary>
@@ -909,12 +918,15 @@ Namespace Sales
     ''' when closeAfterRead is True.
     ''' </summary>
     Public Sub New(reader As IDataReader, Optional closeAfterRead As Boolean = True)
-      Do While reader.Read()
-        Me.Add(New PaymentType(reader, False))
-      Loop
-      If Not reader.IsClosed Then
-        If closeAfterRead Then reader.Close()
-      End If
+      Try
+        Do While reader.Read()
+          Me.Add(New PaymentType(reader, False))
+        Loop
+      Finally
+        If Not reader.IsClosed Then
+          If closeAfterRead Then reader.Close()
+        End If
+      End Try
     End Sub
 
     ''' <summary>

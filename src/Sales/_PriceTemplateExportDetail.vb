@@ -304,14 +304,16 @@ Namespace Sales
 
 			' An empty result set gives an empty list. Each row is built with closeAfterRead
 			' False, so the reader stays open past the first row.
-			While reader.Read
-				MyBase.Add(New PriceTemplateExportDetail(reader, False))
-			End While
-
-			' Close is called only on a reader that is still open.
-			If Not reader.IsClosed Then
-				If closeAfterRead Then reader.Close()
-			End If
+			Try
+				While reader.Read
+					MyBase.Add(New PriceTemplateExportDetail(reader, False))
+				End While
+			Finally
+				' Close is called only on a reader that is still open.
+				If Not reader.IsClosed Then
+					If closeAfterRead Then reader.Close()
+				End If
+			End Try
 
 		End Sub
 

@@ -198,13 +198,15 @@ Namespace Sales
 
 			' An empty result set yields an empty list. Each row is read with closeAfterRead
 			' False, so the loop can continue.
-			While reader.Read
-				MyBase.Add(New PriceTemplateOrderChannelType(reader, False))
-			End While
-
-			If Not reader.IsClosed Then
-				If closeAfterRead Then reader.Close()
-			End If
+			Try
+				While reader.Read
+					MyBase.Add(New PriceTemplateOrderChannelType(reader, False))
+				End While
+			Finally
+				If Not reader.IsClosed Then
+					If closeAfterRead Then reader.Close()
+				End If
+			End Try
 
 		End Sub
 

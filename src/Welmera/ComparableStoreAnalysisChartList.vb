@@ -26,14 +26,17 @@ Public Class ComparableStoreAnalysisChartList
     ''' closed once at the end, only if asked and only if still open.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        While reader.Read
-            Me.Add(New ComparableStoreAnalysisChart(reader, False))
-        End While
-        If (reader.IsClosed = False) Then
-            If closeAfterRead = True Then
-                reader.Close()
+        Try
+            While reader.Read
+                Me.Add(New ComparableStoreAnalysisChart(reader, False))
+            End While
+        Finally
+            If (reader.IsClosed = False) Then
+                If closeAfterRead = True Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 #End Region
 

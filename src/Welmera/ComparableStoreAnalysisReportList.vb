@@ -33,17 +33,19 @@ Public Class ComparableStoreAnalysisReportList
     ''' <param name="closeAfterRead">Close the IDataReader after the read.</param>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         Dim entity As ComparableStoreAnalysisReport
-        While reader.Read
-            ' False leaves closing to this constructor. The same reader supplies every row.
-            entity = New ComparableStoreAnalysisReport(reader, False)
-            MyBase.Add(entity)
-        End While
-
-        ' The IsClosed check avoids closing a reader that is already closed. When closeAfterRead
-        ' is False, the caller must close it. A reader with no rows gives an empty list.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read
+                ' False leaves closing to this constructor. The same reader supplies every row.
+                entity = New ComparableStoreAnalysisReport(reader, False)
+                MyBase.Add(entity)
+            End While
+        Finally
+            ' The IsClosed check avoids closing a reader that is already closed. When closeAfterRead
+            ' is False, the caller must close it. A reader with no rows gives an empty list.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
     ''' <summary>

@@ -320,16 +320,19 @@ Namespace Welmera
 
     Public Sub New(ByVal reader As System.Data.IDataReader, ByVal closeAfterRead As Boolean)
       ' Items are built with closeAfterRead False so the reader stays open across rows.
-      While reader.Read
-        Me.Add(New ControlInformationData(reader, False))
-      End While
-      ' Skips Close when the reader is already closed, and leaves it open when closeAfterRead is
-      ' False.
-      If Not reader.IsClosed Then
-        If closeAfterRead Then
-          reader.Close()
+      Try
+        While reader.Read
+          Me.Add(New ControlInformationData(reader, False))
+        End While
+      Finally
+        ' Skips Close when the reader is already closed, and leaves it open when closeAfterRead is
+        ' False.
+        If Not reader.IsClosed Then
+          If closeAfterRead Then
+            reader.Close()
+          End If
         End If
-      End If
+      End Try
 
     End Sub
 

@@ -34,18 +34,20 @@ Public Class CustomerCardExportList
     ''' <param name="closeAfterRead">Close the IDataReader after the read.</param>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         Dim entity As CustomerCardExport
-        While reader.Read
-            ' False is required. With True the entity constructor closes the reader after the
-            ' first row.
-            entity = New CustomerCardExport(reader, False)
-            MyBase.Add(entity)
-        End While
-
-        ' The IsClosed check avoids closing twice. When closeAfterRead is False, the caller must
-        ' close the reader. No rows gives an empty list.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read
+                ' False is required. With True the entity constructor closes the reader after the
+                ' first row.
+                entity = New CustomerCardExport(reader, False)
+                MyBase.Add(entity)
+            End While
+        Finally
+            ' The IsClosed check avoids closing twice. When closeAfterRead is False, the caller must
+            ' close the reader. No rows gives an empty list.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
     ''' <summary>

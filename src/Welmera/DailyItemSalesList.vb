@@ -25,14 +25,17 @@ Namespace Welmera
         ''' stays open during the loop. The final Close is skipped if the reader is already closed.
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-            While reader.Read
-                Me.Add(New DailyItemSales(reader, False))
-            End While
-            If Not reader.IsClosed Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                While reader.Read
+                    Me.Add(New DailyItemSales(reader, False))
+                End While
+            Finally
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
         Public Sub New(ByVal table As DataTable)
             For Each row As DataRow In table.Rows

@@ -32,14 +32,17 @@ Namespace Welmera
             MyBase.New()
       ' Each element is built with closeAfterRead False so the reader stays open for the next
       ' Read. A reader with no rows gives an empty list.
-      Do While reader.Read()
-        Me.Add(New InventoryMovementExport(reader, False))
-      Loop
-      If Not reader.IsClosed Then
-        If closeAfterRead Then
-          reader.Close()
+      Try
+        Do While reader.Read()
+          Me.Add(New InventoryMovementExport(reader, False))
+        Loop
+      Finally
+        If Not reader.IsClosed Then
+          If closeAfterRead Then
+            reader.Close()
+          End If
         End If
-      End If
+      End Try
 
         End Sub 'New
 

@@ -28,14 +28,17 @@ Public Class InventoryVoucherReportList
 	''' when closeAfterRead is true. A caller passing False keeps ownership and must close it.
 	''' </summary>
 	Public Sub New(reader As IDataReader, closeAfterRead As Boolean)
-		While reader.Read
-			Me.Add(New InventoryVoucherReport(reader, False))
-		End While
-		If Not reader.IsClosed
-			If closeAfterRead
-				reader.Close
+		Try
+			While reader.Read
+				Me.Add(New InventoryVoucherReport(reader, False))
+			End While
+		Finally
+			If Not reader.IsClosed
+				If closeAfterRead
+					reader.Close
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 	
 	Public Sub New(table As DataTable)

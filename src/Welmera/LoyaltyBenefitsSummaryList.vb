@@ -30,14 +30,17 @@ Namespace Welmera
 
             ' Elements are built with closeAfterRead False so the reader survives the loop. A
             ' reader with no rows gives an empty list.
-            Do While reader.Read()
-                Me.Add(New LoyaltyBenefitsSummary(reader, False))
-            Loop
-            If Not reader.IsClosed Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                Do While reader.Read()
+                    Me.Add(New LoyaltyBenefitsSummary(reader, False))
+                Loop
+            Finally
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
 
         End Sub 'New
 

@@ -27,14 +27,17 @@ Public Class OracleLedgerExportList
 	''' only when closeAfterRead is true, which leaves a caller passing False to close it.
 	''' </summary>
 	Public Sub New(reader As IDataReader, closeAfterRead As Boolean)
-		While reader.Read
-			Me.Add(New OracleLedgerExport(reader, False))
-		End While
-		If Not reader.IsClosed
-			If closeAfterRead
-				reader.Close
+		Try
+			While reader.Read
+				Me.Add(New OracleLedgerExport(reader, False))
+			End While
+		Finally
+			If Not reader.IsClosed
+				If closeAfterRead
+					reader.Close
+				End If
 			End If
-		End If
+		End Try
 	End Sub
 	
 	Public Sub New(table As DataTable)

@@ -25,13 +25,15 @@ Public Class PreReceiveDetailItemList
     Public Sub New(ByVal reader As System.Data.IDataReader, ByVal closeAfterRead As Boolean)
        MyBase.New()
        
-        While reader.Read()
-          Add(New PreReceiveDetailItem(reader, False))
-        End While
-        
-        If Not reader.IsClosed AndAlso closeAfterRead Then
-          reader.Close()
-        End If
+        Try
+          While reader.Read()
+            Add(New PreReceiveDetailItem(reader, False))
+          End While
+        Finally
+          If Not reader.IsClosed AndAlso closeAfterRead Then
+            reader.Close()
+          End If
+        End Try
     End Sub
     
     Public Sub New(ByVal table As System.Data.DataTable)

@@ -281,16 +281,19 @@ Namespace Welmera
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
       ' Each item is built with closeAfterRead False so the reader stays open for the next Read.
       ' Closing it inside the loop would end the loop after the first row.
-      While reader.Read
-        Me.Add(New SalesItem(reader, False))
-      End While
-      ' Closes at most once, and only when the caller asked for it. An empty result still closes
-      ' the reader when closeAfterRead is True.
-      If Not reader.IsClosed Then
-        If closeAfterRead Then
-          reader.Close()
+      Try
+        While reader.Read
+          Me.Add(New SalesItem(reader, False))
+        End While
+      Finally
+        ' Closes at most once, and only when the caller asked for it. An empty result still closes
+        ' the reader when closeAfterRead is True.
+        If Not reader.IsClosed Then
+          If closeAfterRead Then
+            reader.Close()
+          End If
         End If
-      End If
+      End Try
 
     End Sub
 

@@ -297,16 +297,19 @@ Public Class TransactionExportColumnList
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         ' Each row is built with closeAfterRead set to False, because closing inside the loop
         ' would end it after the first row. A reader with no rows gives an empty list.
-        While reader.Read()
-            Me.Add(New TransactionExportColumn(reader, False))
-        End While
-        ' Close is skipped when the reader is already closed. With closeAfterRead False the reader
-        ' is left open, and closing it is up to the caller.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read()
+                Me.Add(New TransactionExportColumn(reader, False))
+            End While
+        Finally
+            ' Close is skipped when the reader is already closed. With closeAfterRead False the reader
+            ' is left open, and closing it is up to the caller.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
     
     ''' <summary>

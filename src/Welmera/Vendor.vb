@@ -396,18 +396,21 @@ End Class
     ''' This reads every remaining record, and a reader with no records gives an empty list.
     ''' </summary>
     Public Sub New(reader As IDataReader, Optional closeAfterRead As Boolean = True)
-        Do While reader.Read()
-            ' False keeps the reader open for the next Read. The default of True would close it
-            ' after the first vendor.
-            Me.Add(New Vendor(reader, False))
-        Loop
-        ' Closing is skipped when the reader is already closed. With closeAfterRead set to False
-        ' the reader stays open and the caller must close it.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read()
+                ' False keeps the reader open for the next Read. The default of True would close it
+                ' after the first vendor.
+                Me.Add(New Vendor(reader, False))
+            Loop
+        Finally
+            ' Closing is skipped when the reader is already closed. With closeAfterRead set to False
+            ' the reader stays open and the caller must close it.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
     
     Public Sub New(table As DataTable)

@@ -20,14 +20,17 @@ Namespace Welmera
         ''' stays open through the loop. An empty reader gives an empty list.
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-            While reader.Read
-                Me.Add(New VoucherItem(reader, False))
-            End While
-            If Not reader.IsClosed Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                While reader.Read
+                    Me.Add(New VoucherItem(reader, False))
+                End While
+            Finally
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
         Public Sub New(ByVal table As DataTable)
             For Each row As DataRow In table.Rows

@@ -316,14 +316,17 @@ Namespace WelmeraMy
         ''' requested and still open. A result with no rows leaves the list empty.
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-            While (reader.Read())
-                MyBase.Add(New TopRewardCard(reader, False))
-            End While
-            If (reader.IsClosed = False) Then
-                If (closeAfterRead) Then
-                    reader.Close()
+            Try
+                While (reader.Read())
+                    MyBase.Add(New TopRewardCard(reader, False))
+                End While
+            Finally
+                If (reader.IsClosed = False) Then
+                    If (closeAfterRead) Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
         Public Sub New(ByVal table As DataTable)
             For Each row As DataRow In table.Rows

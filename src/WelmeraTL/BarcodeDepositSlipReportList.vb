@@ -26,14 +26,17 @@ Public Class BarcodeDepositSlipReportList
   ''' empty result gives an empty list, and the IsClosed check avoids closing a reader twice.
   ''' </summary>
   Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-    While reader.Read
-      Add(New BarcodeDepositSlipReport(reader, False))
-    End While
-    If Not reader.IsClosed Then
-      If closeAfterRead Then
-        reader.Close()
+    Try
+      While reader.Read
+        Add(New BarcodeDepositSlipReport(reader, False))
+      End While
+    Finally
+      If Not reader.IsClosed Then
+        If closeAfterRead Then
+          reader.Close()
+        End If
       End If
-    End If
+    End Try
   End Sub
   #End Region
 

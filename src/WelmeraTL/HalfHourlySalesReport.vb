@@ -346,14 +346,17 @@ Namespace WelmeraTL
         ''' open. An empty result gives an empty list.
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-            While (reader.Read())
-                MyBase.Add(New HalfHourlySalesReport(reader, False))
-            End While
-            If (reader.IsClosed = False) Then
-                If (closeAfterRead) Then
-                    reader.Close()
+            Try
+                While (reader.Read())
+                    MyBase.Add(New HalfHourlySalesReport(reader, False))
+                End While
+            Finally
+                If (reader.IsClosed = False) Then
+                    If (closeAfterRead) Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
         Public Sub New(ByVal table As DataTable)
             For Each row As DataRow In table.Rows

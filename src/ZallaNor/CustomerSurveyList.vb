@@ -26,15 +26,17 @@ Namespace ZallaNor
             MyBase.New()
             ' Each record is built with closeAfterRead False so the reader stays open for the next
             ' row. A result with no rows gives an empty list.
-            While reader.Read
-                Dim newCustomerSurvey As New CustomerSurvey(reader, False)
-                Add(newCustomerSurvey)
-            End While
-
-            ' The reader is closed only when asked and only if it is not already closed.
-            If Not reader.IsClosed Then
-                If closeAfterRead Then reader.Close()
-            End If
+            Try
+                While reader.Read
+                    Dim newCustomerSurvey As New CustomerSurvey(reader, False)
+                    Add(newCustomerSurvey)
+                End While
+            Finally
+                ' The reader is closed only when asked and only if it is not already closed.
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then reader.Close()
+                End If
+            End Try
         End Sub
 
         Public Function ToBaseList() As List(Of EntityBase)

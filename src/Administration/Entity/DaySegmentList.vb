@@ -30,14 +30,17 @@ Public Class DaySegmentList
 	''' reader stays open until the loop ends.
 	''' </summary>
 	Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-		While reader.Read()
-			Me.Add(New DaySegment(reader, False))
-		End While
-		' Closes only a reader that is still open, and only when asked. With False the caller owns
-		' closing it.
-		If reader.IsClosed = False Then
-			If closeAfterRead = True Then reader.Close()
-		End If
+		Try
+			While reader.Read()
+				Me.Add(New DaySegment(reader, False))
+			End While
+		Finally
+			' Closes only a reader that is still open, and only when asked. With False the caller owns
+			' closing it.
+			If reader.IsClosed = False Then
+				If closeAfterRead = True Then reader.Close()
+			End If
+		End Try
 	End Sub
 
 	Public Sub New(ByVal table As DataTable)

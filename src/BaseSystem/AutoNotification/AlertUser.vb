@@ -165,13 +165,13 @@ Namespace BaseSystem.AutoNotification
     ''' reader only if it is still open and closeAfterRead is True.
     ''' </summary>
     Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-      While (reader.Read())
-        Add(New AlertUser(reader, False))
-      End While
-      If (reader.IsClosed) Then
-        Return
-      End If
-      If (closeAfterRead) Then reader.Close()
+      Try
+        While (reader.Read())
+          Add(New AlertUser(reader, False))
+        End While
+      Finally
+        If (Not reader.IsClosed AndAlso closeAfterRead) Then reader.Close()
+      End Try
     End Sub
 
     Public Function ToBusinessObjectList() As List(Of MxBusinessObject)

@@ -348,14 +348,17 @@ Namespace BaseSystem.Characteristics
         ''' still open. Otherwise the caller keeps it, positioned after the last row.
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-            While reader.Read
-                Me.Add(New SalesItemCharacteristic(reader, False))
-            End While
-            If Not reader.IsClosed Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                While reader.Read
+                    Me.Add(New SalesItemCharacteristic(reader, False))
+                End While
+            Finally
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
         ''' <summary>
@@ -395,14 +398,17 @@ Namespace BaseSystem.Characteristics
         ''' False, and the reader is closed at the end only when requested.
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-            While reader.Read
-                Me.Add(New Characteristic(reader, False))
-            End While
-            If Not reader.IsClosed Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                While reader.Read
+                    Me.Add(New Characteristic(reader, False))
+                End While
+            Finally
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
         Public Function ToBusinessObjectList() As List(Of MxBusinessObject)

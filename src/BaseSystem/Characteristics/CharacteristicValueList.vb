@@ -14,14 +14,17 @@ Namespace BaseSystem.Characteristics
         ''' closed only if requested and still open.
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-            While reader.Read
-                Me.Add(New CharacteristicValue(reader, False))
-            End While
-            If Not reader.IsClosed Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                While reader.Read
+                    Me.Add(New CharacteristicValue(reader, False))
+                End While
+            Finally
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
         Public Function ToBusinessObjectList() As List(Of MxBusinessObject)

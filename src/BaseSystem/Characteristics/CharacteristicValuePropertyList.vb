@@ -32,17 +32,19 @@ Namespace BaseSystem.Characteristics
 
             ' Each element reads the row just advanced to. closeAfterRead is False so the reader
             ' stays open for the next Read. An empty result gives an empty list.
-            While reader.Read()
-                Me.Add(New CharacteristicValueProperty(reader, False))
-            End While
-
-            ' Close is skipped when the reader is already closed, and also when closeAfterRead is
-            ' False so the caller keeps it.
-            If Not reader.IsClosed Then
-                If (closeAfterRead) Then
-                    reader.Close()
+            Try
+                While reader.Read()
+                    Me.Add(New CharacteristicValueProperty(reader, False))
+                End While
+            Finally
+                ' Close is skipped when the reader is already closed, and also when closeAfterRead is
+                ' False so the caller keeps it.
+                If Not reader.IsClosed Then
+                    If (closeAfterRead) Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
         ''' <summary>

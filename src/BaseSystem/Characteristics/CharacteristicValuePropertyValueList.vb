@@ -35,17 +35,19 @@ Namespace BaseSystem.Characteristics
 
             ' Each element reads the current row with closeAfterRead False, leaving the reader
             ' open for the next Read. No rows gives an empty list.
-            While (reader.Read())
-                Me.Add(New CharacteristicValuePropertyValue(reader, False))
-            End While
-
-            ' Close is skipped when the reader is already closed, and also when closeAfterRead is
-            ' False so the caller keeps it.
-            If Not reader.IsClosed Then
-                If (closeAfterRead) Then
-                    reader.Close()
+            Try
+                While (reader.Read())
+                    Me.Add(New CharacteristicValuePropertyValue(reader, False))
+                End While
+            Finally
+                ' Close is skipped when the reader is already closed, and also when closeAfterRead is
+                ' False so the caller keeps it.
+                If Not reader.IsClosed Then
+                    If (closeAfterRead) Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
         ''' <summary>

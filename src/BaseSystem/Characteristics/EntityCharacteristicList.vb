@@ -25,16 +25,18 @@ Namespace BaseSystem.Characteristics
 
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
             ' Rows are read with closeAfterRead False so the reader stays open across Read calls.
-            While reader.Read
-                Me.Add(New EntityCharacteristic(reader, False))
-            End While
-
-            ' Closes only when asked and when the reader is not already closed.
-            If Not reader.IsClosed Then
-                If (closeAfterRead) Then
-                    reader.Close()
+            Try
+                While reader.Read
+                    Me.Add(New EntityCharacteristic(reader, False))
+                End While
+            Finally
+                ' Closes only when asked and when the reader is not already closed.
+                If Not reader.IsClosed Then
+                    If (closeAfterRead) Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
         Public Function ToBaseList() As System.Collections.Generic.List(Of Brinofen.Common.Domain.EntityBase)

@@ -36,14 +36,17 @@ Namespace BaseSystem.Customer
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
             ' Children are built with closeAfterRead False so the reader survives to the next row.
             ' An empty result gives an empty list.
-            While (reader.Read())
-                Me.Add(New CustomerChild(reader, False))
-            End While
-            If Not reader.IsClosed Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                While (reader.Read())
+                    Me.Add(New CustomerChild(reader, False))
+                End While
+            Finally
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
 #End Region

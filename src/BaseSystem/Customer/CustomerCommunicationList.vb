@@ -37,14 +37,17 @@ Namespace BaseSystem.Customer
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
             ' Each item is read with closeAfterRead False so the reader stays open for the
             ' following row. No rows means an empty list.
-            While (reader.Read())
-                Me.Add(New CustomerCommunication(reader, False))
-            End While
-            If Not reader.IsClosed Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                While (reader.Read())
+                    Me.Add(New CustomerCommunication(reader, False))
+                End While
+            Finally
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
 #End Region

@@ -30,14 +30,17 @@ Namespace BaseSystem.Forms
         MyBase.New()
         ' The reader must stay open across rows, so each element is built with closeAfterRead
         ' False. An empty result set gives an empty list.
-        While reader.Read
-            Me.Add(New EntityDateFormScalarData(reader, False))
-        End While
-        ' The IsClosed check avoids a second close. With closeAfterRead False, the caller still
-        ' owns the open reader.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read
+                Me.Add(New EntityDateFormScalarData(reader, False))
+            End While
+        Finally
+            ' The IsClosed check avoids a second close. With closeAfterRead False, the caller still
+            ' owns the open reader.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
 #End Region 'Constructors
@@ -104,15 +107,18 @@ End Class
     ''' <param name="closeAfterRead">Does the reader passed needs to be closed after creating the collection</param>
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
         MyBase.New()
-        While reader.Read
-            ' Built with closeAfterRead False so the loop can keep reading rows.
-            Me.Add(New EntityDateFormInstance(reader, False))
-        End While
-        ' Closes only when asked and the reader is still open. Otherwise the caller keeps
-        ' ownership.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read
+                ' Built with closeAfterRead False so the loop can keep reading rows.
+                Me.Add(New EntityDateFormInstance(reader, False))
+            End While
+        Finally
+            ' Closes only when asked and the reader is still open. Otherwise the caller keeps
+            ' ownership.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
 #End Region 'Constructors
@@ -175,13 +181,16 @@ End Class
     ''' <param name="closeAfterRead">Does the reader passed needs to be closed after creating the collection</param>
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
         MyBase.New()
-        While reader.Read
-            ' Built with closeAfterRead False so the loop can keep reading rows.
-            Me.Add(New ItemFormStructuredData(reader, False))
-        End While
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read
+                ' Built with closeAfterRead False so the loop can keep reading rows.
+                Me.Add(New ItemFormStructuredData(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
 #End Region 'Constructors
@@ -246,13 +255,16 @@ End Class
     ''' <param name="closeAfterRead">Does the reader passed needs to be closed after creating the collection</param>
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
         MyBase.New()
-        While reader.Read
-            ' Built with closeAfterRead False so the loop can keep reading rows.
-            Me.Add(New EntityDateFormStructuredData(reader, False))
-        End While
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read
+                ' Built with closeAfterRead False so the loop can keep reading rows.
+                Me.Add(New EntityDateFormStructuredData(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
 #End Region 'Constructors

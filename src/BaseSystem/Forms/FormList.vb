@@ -24,14 +24,17 @@ Public Class FormList
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
         ' Each Form is built with closeAfterRead False, so the reader stays open for the next row.
         ' A reader with no rows gives an empty list.
-        While (reader.Read())
-            Me.Add(New Form(reader, False))
-        End While
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While (reader.Read())
+                Me.Add(New Form(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
 #End Region

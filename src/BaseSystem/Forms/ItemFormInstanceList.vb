@@ -24,12 +24,15 @@ Namespace BaseSystem.Forms
         ' Each row is built with closeAfterRead False so the reader stays open for the next Read.
         ' An empty reader gives an empty list. The reader is closed afterwards only when asked and
         ' only if it is not already closed.
-        While reader.Read
-            Me.Add(New ItemFormInstance(reader, False))
-        End While
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read
+                Me.Add(New ItemFormInstance(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
 #End Region 'Constructors

@@ -18,16 +18,18 @@ Namespace BaseSystem.Polling
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
             MyBase.New()
-            While reader.Read()
-                Me.Add(New LiveData(reader, False))
-            End While
-
-            ' The reader is closed once, after the last row, and only when closeAfterRead is True.
-            If Not reader.IsClosed Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                While reader.Read()
+                    Me.Add(New LiveData(reader, False))
+                End While
+            Finally
+                ' The reader is closed once, after the last row, and only when closeAfterRead is True.
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
         Public Function ToBusinessObjectList() As List(Of MxBusinessObject)

@@ -25,18 +25,20 @@ Namespace BaseSystem.Polling
         End Sub
 
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-            While reader.Read()
-                ' Each row is built with closeAfterRead False, so the per-row constructor does not
-                ' close the reader partway through the loop.
-                Me.Add(New PosMenuPackageStatus(reader, False))
-            End While
-			
-            ' Close is called once after the last row, and only if the reader is still open.
-            If Not reader.IsClosed Then
-				If closeAfterRead Then
-					reader.Close()
-				End If
-			End If
+            Try
+                While reader.Read()
+                    ' Each row is built with closeAfterRead False, so the per-row constructor does not
+                    ' close the reader partway through the loop.
+                    Me.Add(New PosMenuPackageStatus(reader, False))
+                End While
+            Finally
+                ' Close is called once after the last row, and only if the reader is still open.
+                If Not reader.IsClosed Then
+    				If closeAfterRead Then
+    					reader.Close()
+    				End If
+    			End If
+            End Try
         End Sub
 		
 		Public Function ToBaseList() As List(Of EntityBase)

@@ -56,12 +56,15 @@ Public Class EmployeePromotionHistoryList
         MyBase.New()
         ' Each row is mapped with closeAfterRead False so the reader stays open for the next Read.
         ' An empty result gives an empty list.
-        While reader.Read()
-            Add(New EmployeePromotionHistory(reader, False))
-        End While
-        ' The reader is closed once, after the last row, and only when asked and not already
-        ' closed.
-        If (Not reader.IsClosed AndAlso closeAfterRead) Then reader.Close()
+        Try
+            While reader.Read()
+                Add(New EmployeePromotionHistory(reader, False))
+            End While
+        Finally
+            ' The reader is closed once, after the last row, and only when asked and not already
+            ' closed.
+            If (Not reader.IsClosed AndAlso closeAfterRead) Then reader.Close()
+        End Try
     End Sub ' New
 
 #End Region

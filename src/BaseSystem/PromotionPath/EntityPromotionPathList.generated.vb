@@ -56,11 +56,14 @@ Public Class EntityPromotionPathList
         MyBase.New()
         ' Rows are mapped with closeAfterRead False so the reader stays open between Read calls.
         ' No rows gives an empty list.
-        While reader.Read()
-            Add(New EntityPromotionPath(reader, False))
-        End While
-        ' The reader is closed once, at the end, only when asked and not already closed.
-        If (Not reader.IsClosed AndAlso closeAfterRead) Then reader.Close()
+        Try
+            While reader.Read()
+                Add(New EntityPromotionPath(reader, False))
+            End While
+        Finally
+            ' The reader is closed once, at the end, only when asked and not already closed.
+            If (Not reader.IsClosed AndAlso closeAfterRead) Then reader.Close()
+        End Try
     End Sub ' New
 
 #End Region

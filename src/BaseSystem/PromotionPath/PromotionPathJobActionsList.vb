@@ -29,12 +29,15 @@ Namespace BaseSystem.PromotionPath
             ''' is closed once after the loop, only when asked and only if it is still open.
             ''' </summary>
             Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-                    Do While reader.Read
-                            Add(New PromotionPathJobActions(reader, False))
-                    Loop
-                    If Not reader.IsClosed AndAlso closeAfterRead Then
-                            reader.Close()
-                    End If
+                    Try
+                            Do While reader.Read
+                                    Add(New PromotionPathJobActions(reader, False))
+                            Loop
+                    Finally
+                            If Not reader.IsClosed AndAlso closeAfterRead Then
+                                    reader.Close()
+                            End If
+                    End Try
             End Sub
 
 #End Region

@@ -29,12 +29,15 @@ Namespace BaseSystem.PromotionPath
             ''' once at the end, only when closeAfterRead is set and only if still open.
             ''' </summary>
             Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-                    Do While reader.Read
-                            Add(New PromotionPathJobs(reader, False))
-                    Loop
-                    If Not reader.IsClosed AndAlso closeAfterRead Then
-                            reader.Close()
-                    End If
+                    Try
+                            Do While reader.Read
+                                    Add(New PromotionPathJobs(reader, False))
+                            Loop
+                    Finally
+                            If Not reader.IsClosed AndAlso closeAfterRead Then
+                                    reader.Close()
+                            End If
+                    End Try
             End Sub
 
 #End Region

@@ -30,12 +30,15 @@ Namespace BaseSystem.PromotionPath
             ''' empty list.
             ''' </summary>
             Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-                    Do While reader.Read
-                            Add(New PromotionPath(reader, False))
-                    Loop
-                    If Not reader.IsClosed AndAlso closeAfterRead Then
-                            reader.Close()
-                    End If
+                    Try
+                            Do While reader.Read
+                                    Add(New PromotionPath(reader, False))
+                            Loop
+                    Finally
+                            If Not reader.IsClosed AndAlso closeAfterRead Then
+                                    reader.Close()
+                            End If
+                    End Try
             End Sub
 
 #End Region

@@ -33,15 +33,17 @@ Namespace BaseSystem.Queues
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
             MyBase.New()
-            While reader.Read()
-                Me.Add(New QueuePacingConfiguration(reader, False))
-            End While
-
-            If Not reader.IsClosed Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                While reader.Read()
+                    Me.Add(New QueuePacingConfiguration(reader, False))
+                End While
+            Finally
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
         Public Function ToBaseList() As List(Of EntityBase)

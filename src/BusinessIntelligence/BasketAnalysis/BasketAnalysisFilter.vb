@@ -342,16 +342,19 @@ Namespace BusinessIntelligence.BasketAnalysis
         ''' keep calling Read. A reader with no rows yields an empty list.
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-            While reader.Read
-                MyBase.Add(New BasketAnalysisFilter(reader, False))
-            End While
-            ' Close is skipped when the reader is already closed by the time the loop ends.
-            If reader.IsClosed Then
-            Else
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                While reader.Read
+                    MyBase.Add(New BasketAnalysisFilter(reader, False))
+                End While
+            Finally
+                ' Close is skipped when the reader is already closed by the time the loop ends.
+                If reader.IsClosed Then
+                Else
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 #End Region
 

@@ -375,14 +375,17 @@ Public Class BasketCategoryValuesList
     ''' Nothing.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-        While reader.Read
-            Me.Add(New BasketCategoryValues(reader, False))
-        End While
-        If Not reader.IsClosed Then
-            If (closeAfterRead) Then
-                reader.Close()
+        Try
+            While reader.Read
+                Me.Add(New BasketCategoryValues(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If (closeAfterRead) Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''' <summary>
@@ -427,14 +430,17 @@ Public Class BasketCategoryList
     ''' closed once at the end.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-        While reader.Read
-            Me.Add(New BasketCategory(reader, False))
-        End While
-        If Not reader.IsClosed Then
-            If (closeAfterRead) Then
-                reader.Close()
+        Try
+            While reader.Read
+                Me.Add(New BasketCategory(reader, False))
+            End While
+        Finally
+            If Not reader.IsClosed Then
+                If (closeAfterRead) Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     Public Function ToBusinessObjectList() As List(Of MxBusinessObject)

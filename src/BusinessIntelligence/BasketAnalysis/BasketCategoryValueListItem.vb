@@ -332,16 +332,19 @@ Namespace BusinessIntelligence.BasketAnalysis
         ''' gives an empty list.
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
-            While reader.Read
-                MyBase.Add(New BasketCategoryValueListItem(reader, False))
-            End While
-            ' The reader is closed only if it is still open and closeAfterRead is True.
-            If reader.IsClosed Then
-            Else
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                While reader.Read
+                    MyBase.Add(New BasketCategoryValueListItem(reader, False))
+                End While
+            Finally
+                ' The reader is closed only if it is still open and closeAfterRead is True.
+                If reader.IsClosed Then
+                Else
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 #End Region
 

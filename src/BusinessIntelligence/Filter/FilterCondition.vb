@@ -312,16 +312,19 @@ Namespace BusinessIntelligence.Filter
         ''' </summary>
         Public Sub New(ByVal reader As System.Data.IDataReader, Optional ByVal closeAfterRead As Boolean = True)
             ' Each row builds one condition, and False keeps the reader open for the next Read.
-            While reader.Read
-                Me.Add(New FilterCondition(reader, False))
-            End While
-            ' Closes the reader only when asked and not already closed. With closeAfterRead False,
-            ' the caller keeps ownership of the reader.
-            If reader.IsClosed = False Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                While reader.Read
+                    Me.Add(New FilterCondition(reader, False))
+                End While
+            Finally
+                ' Closes the reader only when asked and not already closed. With closeAfterRead False,
+                ' the caller keeps ownership of the reader.
+                If reader.IsClosed = False Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
         Public Function ToBusinessObjectList() As System.Collections.Generic.List(Of MxBusinessObject)

@@ -289,14 +289,17 @@ Namespace BusinessIntelligence.Filter
         ''' </summary>
         Public Sub New(ByVal reader As System.Data.IDataReader, Optional ByVal closeAfterRead As Boolean = True)
             ' One group per row, and False keeps the reader open for the next Read.
-            While reader.Read
-                Me.Add(New FilterGroup(reader, False))
-            End While
-            If reader.IsClosed = False Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                While reader.Read
+                    Me.Add(New FilterGroup(reader, False))
+                End While
+            Finally
+                If reader.IsClosed = False Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
         Public Function ToBusinessObjectList() As System.Collections.Generic.List(Of MxBusinessObject)

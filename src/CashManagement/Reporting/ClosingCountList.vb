@@ -24,15 +24,18 @@ Public Class ClosingCountList
     ''' closeAfterRead False so the reader survives until the loop ends.
     ''' </summary>
     Public Sub New(ByVal reader As System.Data.IDataReader, ByVal closeAfterRead As Boolean)
-        Do While reader.Read
-            Me.Add(New ClosingCount(reader, False))
-        Loop
-        ' Skips Close when the reader is already closed.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            Do While reader.Read
+                Me.Add(New ClosingCount(reader, False))
+            Loop
+        Finally
+            ' Skips Close when the reader is already closed.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     Public Function ToBaseList() As System.Collections.Generic.List(Of Brinofen.Common.Domain.EntityBase)

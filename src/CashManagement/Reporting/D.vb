@@ -447,16 +447,19 @@ Namespace CashManagement.Reporting
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
             ' Each Read moves to the next row before a DailyTotal is built from it. An empty
             ' result leaves the list empty and the loop body never runs.
-            While reader.Read()    'create, populate and add objects until no more data
-                Me.Add(New DailyTotal(reader, False))    'Don't want to close reader, since within a loop.
-            End While
-            ' A reader that is already closed needs no Close call. When closeAfterRead is False
-            ' the caller keeps the reader and must close it.
-            If (Not reader.IsClosed) Then   'if reader is already closed then it is handled.
-                If (closeAfterRead) Then    'Check if we want to close it.
-                    reader.Close()  'Close is as convenience to caller.
+            Try
+                While reader.Read()    'create, populate and add objects until no more data
+                    Me.Add(New DailyTotal(reader, False))    'Don't want to close reader, since within a loop.
+                End While
+            Finally
+                ' A reader that is already closed needs no Close call. When closeAfterRead is False
+                ' the caller keeps the reader and must close it.
+                If (Not reader.IsClosed) Then   'if reader is already closed then it is handled.
+                    If (closeAfterRead) Then    'Check if we want to close it.
+                        reader.Close()  'Close is as convenience to caller.
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
         ''' <summary>Copies the collection to an entity base list.</summary>
@@ -495,16 +498,19 @@ Namespace CashManagement.Reporting
         ''' <summary>Loads data from a reader in constructor.</summary>
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
             ' Read advances before each FloatMovementInfo is built. No rows leaves the list empty.
-            While reader.Read()    'create, populate and add objects until no more data
-                Me.Add(New FloatMovementInfo(reader, False))    'Don't want to close reader, since within a loop.
-            End While
-            ' An already-closed reader is left alone. With closeAfterRead False the caller keeps
-            ' ownership and closes it.
-            If (Not reader.IsClosed) Then   'if reader is already closed then it is handled.
-                If (closeAfterRead) Then    'Check if we want to close it.
-                    reader.Close()  'Close is as convenience to caller.
+            Try
+                While reader.Read()    'create, populate and add objects until no more data
+                    Me.Add(New FloatMovementInfo(reader, False))    'Don't want to close reader, since within a loop.
+                End While
+            Finally
+                ' An already-closed reader is left alone. With closeAfterRead False the caller keeps
+                ' ownership and closes it.
+                If (Not reader.IsClosed) Then   'if reader is already closed then it is handled.
+                    If (closeAfterRead) Then    'Check if we want to close it.
+                        reader.Close()  'Close is as convenience to caller.
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
         ''' <summary>Copies the collection to an entity base list.</summary>

@@ -26,12 +26,15 @@ Namespace CashManagement.Reporting
 		''' still open and closeAfterRead is True.
 		''' </summary>
 		Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-			While reader.Read()
-				Me.Add(New OpeningCount(reader, False))
-			End While
-			If Not reader.IsClosed AndAlso closeAfterRead Then
-				reader.Close()
-			End If
+			Try
+				While reader.Read()
+					Me.Add(New OpeningCount(reader, False))
+				End While
+			Finally
+				If Not reader.IsClosed AndAlso closeAfterRead Then
+					reader.Close()
+				End If
+			End Try
 		End Sub
 
 		Public Function ToBaseList() As List (Of EntityBase)

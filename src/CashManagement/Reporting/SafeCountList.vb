@@ -21,12 +21,15 @@ Namespace CashManagement.Reporting
 		''' the loop. It is closed once at the end, only if still open and requested.
 		''' </summary>
 		Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-			While reader.Read()
-				Me.Add(New SafeCount(reader, False))
-			End While
-			If Not reader.IsClosed AndAlso closeAfterRead Then
-				reader.Close()
-			End If
+			Try
+				While reader.Read()
+					Me.Add(New SafeCount(reader, False))
+				End While
+			Finally
+				If Not reader.IsClosed AndAlso closeAfterRead Then
+					reader.Close()
+				End If
+			End Try
 		End Sub
 
 		Public Function ToBaseList() As List (Of EntityBase)

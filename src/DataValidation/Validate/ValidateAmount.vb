@@ -199,12 +199,15 @@ Namespace DataValidation.Validate
         ''' still open and closeAfterRead is True. No rows gives an empty list.
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-            While reader.Read
-                MyBase.Add(New ValidateAmount(reader, False))
-            End While
-            If Not reader.IsClosed Then
-                If closeAfterRead Then reader.Close()
-            End If
+            Try
+                While reader.Read
+                    MyBase.Add(New ValidateAmount(reader, False))
+                End While
+            Finally
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then reader.Close()
+                End If
+            End Try
         End Sub
 
         Public Function ToBaseList() As List(Of Brinofen.Common.Domain.EntityBase)

@@ -20,11 +20,14 @@ public Class VendorGenericItemList
   )
 		' Each row is built with closeAfterRead False so the item does not close the reader before
 		' the next row.
-		Do While reader.Read()
-			Me.Add(New VendorGenericItem(reader, False))
-		Loop
-		' An empty result still gives an empty list.
-		If Not reader.IsClosed Then If closeAfterRead Then reader.Close()
+		Try
+			Do While reader.Read()
+				Me.Add(New VendorGenericItem(reader, False))
+			Loop
+		Finally
+			' An empty result still gives an empty list.
+			If Not reader.IsClosed Then If closeAfterRead Then reader.Close()
+		End Try
 	End Sub
 
 #End Region

@@ -38,19 +38,22 @@ Namespace Inventory.Ordering
             Dim currentItem As PurchaseOrderGuideNonStandardWithAmounts
 
             ' Add records and then close the reader if requested
-            While reader.Read
-                ' False keeps the reader open for the next Read in this loop.
-                currentItem = New PurchaseOrderGuideNonStandardWithAmounts(reader, False)
+            Try
+                While reader.Read
+                    ' False keeps the reader open for the next Read in this loop.
+                    currentItem = New PurchaseOrderGuideNonStandardWithAmounts(reader, False)
 
-                Me.Add(currentItem)
-            End While
-            ' Closing only an open reader avoids a second Close when the caller has already closed
-            ' it. With closeAfterRead False, the reader stays with the caller.
-            If (Not reader.IsClosed) Then
-                If (closeAfterRead) Then
-                    reader.Close()
+                    Me.Add(currentItem)
+                End While
+            Finally
+                ' Closing only an open reader avoids a second Close when the caller has already closed
+                ' it. With closeAfterRead False, the reader stays with the caller.
+                If (Not reader.IsClosed) Then
+                    If (closeAfterRead) Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
 #End Region

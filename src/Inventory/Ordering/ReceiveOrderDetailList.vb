@@ -44,17 +44,19 @@ Namespace Inventory.Ordering
             ' * Overload constructor
             ' *
 
-            Do While reader.Read
-                Me.Add(New ReceiveOrderDetail(reader, False))
-            Loop
-
-            ' An already closed reader is left alone, and a caller that passes False keeps the
-            ' reader open for further use.
-            If Not reader.IsClosed Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                Do While reader.Read
+                    Me.Add(New ReceiveOrderDetail(reader, False))
+                Loop
+            Finally
+                ' An already closed reader is left alone, and a caller that passes False keeps the
+                ' reader open for further use.
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
         Public Sub New(ByVal table As DataTable)

@@ -482,12 +482,15 @@ Namespace Inventory.Ordering
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
             MyBase.New()
-            While reader.Read
-                Me.Add(New ScheduledOrder(reader, False))
-            End While
-            If Not reader.IsClosed Then
-                If closeAfterRead Then reader.Close()
-            End If
+            Try
+                While reader.Read
+                    Me.Add(New ScheduledOrder(reader, False))
+                End While
+            Finally
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then reader.Close()
+                End If
+            End Try
         End Sub
 
         ''' <summary>

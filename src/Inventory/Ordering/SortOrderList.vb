@@ -29,15 +29,17 @@ Namespace Inventory.Ordering
         End Sub
 
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-            While reader.Read
-                Me.Add(New SortOrder(reader, False))
-            End While
-
-            If Not reader.IsClosed Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                While reader.Read
+                    Me.Add(New SortOrder(reader, False))
+                End While
+            Finally
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 #End Region
 

@@ -48,17 +48,19 @@ Namespace Inventory.Ordering
             ' * Overload constructor
             ' *
 
-            Do While reader.Read
-                Me.Add(New TransactionSupplyOrder(reader, False))
-            Loop
-
-            ' A closed reader is not closed again. Passing False leaves the reader open for the
-            ' caller.
-            If Not reader.IsClosed Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                Do While reader.Read
+                    Me.Add(New TransactionSupplyOrder(reader, False))
+                Loop
+            Finally
+                ' A closed reader is not closed again. Passing False leaves the reader open for the
+                ' caller.
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
         Public Sub New(ByVal table As DataTable)

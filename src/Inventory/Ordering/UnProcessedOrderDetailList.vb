@@ -44,17 +44,19 @@ Namespace Inventory.Ordering
             ' * Overload constructor
             ' *
 
-            Do While reader.Read
-                Me.Add(New UnProcessedOrderDetail(reader, False))
-            Loop
-
-            ' A reader that is already closed is skipped, and passing False keeps it open for the
-            ' caller.
-            If Not reader.IsClosed Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                Do While reader.Read
+                    Me.Add(New UnProcessedOrderDetail(reader, False))
+                Loop
+            Finally
+                ' A reader that is already closed is skipped, and passing False keeps it open for the
+                ' caller.
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
         Public Sub New(ByVal table As DataTable)

@@ -33,18 +33,21 @@ Namespace Inventory.Ordering
             Dim currentItem As VendorEntityStandardOrderDetail
 
             ' Add records and then close the reader if requested
-            While reader.Read
-                ' Pass False so the row constructor does not close the reader while rows remain.
-                currentItem = New VendorEntityStandardOrderDetail(reader, False)
-                Me.Add(currentItem)
-            End While
-            ' An empty result still gets here and closes the reader. With closeAfterRead False,
-            ' the caller must close it.
-            If (Not reader.IsClosed) Then
-                If (closeAfterRead) Then
-                    reader.Close()
+            Try
+                While reader.Read
+                    ' Pass False so the row constructor does not close the reader while rows remain.
+                    currentItem = New VendorEntityStandardOrderDetail(reader, False)
+                    Me.Add(currentItem)
+                End While
+            Finally
+                ' An empty result still gets here and closes the reader. With closeAfterRead False,
+                ' the caller must close it.
+                If (Not reader.IsClosed) Then
+                    If (closeAfterRead) Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
 #End Region

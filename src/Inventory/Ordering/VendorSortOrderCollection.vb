@@ -36,16 +36,18 @@ Namespace Inventory.Ordering
             ' * Overload constructor
             ' *
 
-            Do While reader.Read
-                ' Add throws if two rows carry the same VendorId.
-                Me.Add(New VendorSortOrder(reader, False))
-            Loop
-
-            If Not reader.IsClosed Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                Do While reader.Read
+                    ' Add throws if two rows carry the same VendorId.
+                    Me.Add(New VendorSortOrder(reader, False))
+                Loop
+            Finally
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
 #End Region

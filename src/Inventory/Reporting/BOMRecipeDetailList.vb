@@ -21,15 +21,18 @@ Namespace Inventory.Reporting
         ''' stays open for the whole loop. An empty result gives an empty list.
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-            While reader.Read()
-                Me.Add(New BOMRecipeDetail(reader, False))
-            End While
-            ' Closes the reader only when asked and only if it is not already closed.
-            If reader.IsClosed = False Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                While reader.Read()
+                    Me.Add(New BOMRecipeDetail(reader, False))
+                End While
+            Finally
+                ' Closes the reader only when asked and only if it is not already closed.
+                If reader.IsClosed = False Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
         Public Sub New(ByVal table As DataTable)

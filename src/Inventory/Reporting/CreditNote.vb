@@ -704,14 +704,17 @@ Public Class CreditNoteList
 	Public Sub new(ByVal reader As IDataReader, ByVal closeAfterRead as boolean)
 		' Each record is built with False so the reader stays open between rows. An empty result
 		' leaves the list empty.
-		While reader.Read
-            Add(new CreditNote(reader, False))
-		End while
-		' The check keeps a reader that is already closed from being closed again. With
-		' closeAfterRead False the reader is left open for the caller.
-		If Not reader.IsClosed then
-            If closeAfterRead then reader.Close()
-		End if
+		Try
+			While reader.Read
+	            Add(new CreditNote(reader, False))
+			End while
+		Finally
+			' The check keeps a reader that is already closed from being closed again. With
+			' closeAfterRead False the reader is left open for the caller.
+			If Not reader.IsClosed then
+	            If closeAfterRead then reader.Close()
+			End if
+		End Try
 	End Sub
 
     ''' <summary>

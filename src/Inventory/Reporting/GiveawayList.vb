@@ -25,15 +25,18 @@ Namespace Inventory.Reporting
         ''' until the loop ends.
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-            While reader.Read()
-                Me.Add(New Giveaway(reader, False))
-            End While
-            ' Closes the reader at the end only when requested and if it is still open.
-            If reader.IsClosed = False Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                While reader.Read()
+                    Me.Add(New Giveaway(reader, False))
+                End While
+            Finally
+                ' Closes the reader at the end only when requested and if it is still open.
+                If reader.IsClosed = False Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
         ''' <summary>

@@ -30,15 +30,17 @@ Namespace Inventory.Reporting
 
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
 
-            While reader.Read
-                ' False stops each summary from closing the shared reader while rows remain.
-                Me.Add(New GiveawaySummary(reader, False))
-            End While
-
-            ' Closes only when still open and asked to; an empty result still gets closed.
-            If reader.IsClosed = False AndAlso closeAfterRead Then
-                reader.Close()
-            End If
+            Try
+                While reader.Read
+                    ' False stops each summary from closing the shared reader while rows remain.
+                    Me.Add(New GiveawaySummary(reader, False))
+                End While
+            Finally
+                ' Closes only when still open and asked to; an empty result still gets closed.
+                If reader.IsClosed = False AndAlso closeAfterRead Then
+                    reader.Close()
+                End If
+            End Try
 
         End Sub
 

@@ -23,15 +23,18 @@ Namespace Inventory.Reporting
 		''' reader stays open for the next row.
 		''' </summary>
 		Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-			While reader.Read()
-				Me.Add(New InventoryActivity(reader, False))
-			End While
-			' Closes the reader only when requested and still open.
-			If reader.IsClosed = False Then
-				If closeAfterRead Then
-					reader.Close()
+			Try
+				While reader.Read()
+					Me.Add(New InventoryActivity(reader, False))
+				End While
+			Finally
+				' Closes the reader only when requested and still open.
+				If reader.IsClosed = False Then
+					If closeAfterRead Then
+						reader.Close()
+					End If
 				End If
-			End If
+			End Try
 		End Sub
 
 		''' <summary>

@@ -26,15 +26,18 @@ Namespace Inventory.Reporting
 		''' built with closeAfterRead False.
 		''' </summary>
 		Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-			While reader.Read()
-				Me.Add(New ItemVarianceByPeriod(reader, False))
-			End While
-			' The reader is closed only when requested and if it is not already closed.
-			If reader.IsClosed = False Then
-				If closeAfterRead Then
-					reader.Close()
+			Try
+				While reader.Read()
+					Me.Add(New ItemVarianceByPeriod(reader, False))
+				End While
+			Finally
+				' The reader is closed only when requested and if it is not already closed.
+				If reader.IsClosed = False Then
+					If closeAfterRead Then
+						reader.Close()
+					End If
 				End If
-			End If
+			End Try
 		End Sub
 
 		''' <summary>

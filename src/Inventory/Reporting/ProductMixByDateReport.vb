@@ -775,14 +775,16 @@ Public Class ProductMixByDateReportList : Inherits List(Of ProductMixByDateRepor
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
 
-        While reader.Read()
-            MyBase.Add(New ProductMixByDateReport(reader, False))
-        End While
-
-        ' The IsClosed check keeps Close from running on a reader that is already closed.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            While reader.Read()
+                MyBase.Add(New ProductMixByDateReport(reader, False))
+            End While
+        Finally
+            ' The IsClosed check keeps Close from running on a reader that is already closed.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
 
     End Sub
 

@@ -762,15 +762,18 @@ Namespace Inventory.Reporting
         ''' empty result gives an empty list, and the reader is still closed when asked.
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-            While reader.Read()
-                MyBase.Add(New StockCountHistoryByApplyDate(reader, False))
-            End While
-            ' The IsClosed check skips Close on a reader that is already closed.
-            If Not reader.IsClosed Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                While reader.Read()
+                    MyBase.Add(New StockCountHistoryByApplyDate(reader, False))
+                End While
+            Finally
+                ' The IsClosed check skips Close on a reader that is already closed.
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
 #End Region

@@ -24,14 +24,17 @@ Namespace Inventory.Reporting
 			ByVal closeAfterRead As Boolean _
 		)
 			MyBase.New()
-			While reader.Read
-				Me.Add(New StocktakeInventoryMovement(reader, False))
-			End While
-			If Not reader.IsClosed Then
-				If closeAfterRead Then
-					reader.Close()
+			Try
+				While reader.Read
+					Me.Add(New StocktakeInventoryMovement(reader, False))
+				End While
+			Finally
+				If Not reader.IsClosed Then
+					If closeAfterRead Then
+						reader.Close()
+					End If
 				End If
-			End If
+			End Try
 		End Sub
 #End Region
 

@@ -737,15 +737,17 @@ Public Class TransferRequestSummaryReportList
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         MyBase.New()
 
-        Do While reader.Read()
-            Me.Add(New TransferRequestSummaryReport(reader, False))
-        Loop
-
-        ' Read returning False does not close the reader. This check avoids calling Close on a
-        ' reader that is already closed.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then reader.Close()
-        End If
+        Try
+            Do While reader.Read()
+                Me.Add(New TransferRequestSummaryReport(reader, False))
+            Loop
+        Finally
+            ' Read returning False does not close the reader. This check avoids calling Close on a
+            ' reader that is already closed.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then reader.Close()
+            End If
+        End Try
     End Sub
 
     ''' <summary>

@@ -320,10 +320,13 @@ Public Class StockCountLocationItemList
     ByVal reader As IDataReader, _
     ByVal closeAfterRead As Boolean _
   )
-        Do While reader.Read()
-            Me.Add(New StockCountLocationItem(reader, False))
-        Loop
-        If Not reader.IsClosed Then If closeAfterRead Then reader.Close()
+        Try
+            Do While reader.Read()
+                Me.Add(New StockCountLocationItem(reader, False))
+            Loop
+        Finally
+            If Not reader.IsClosed Then If closeAfterRead Then reader.Close()
+        End Try
     End Sub
 
 #End Region

@@ -18,14 +18,17 @@ Namespace Inventory.StockCount
     ''' result gives an empty list.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, Optional closeAfterRead As Boolean = True)
-        While reader.Read()
-            Add(New StockTakeGroup(reader, False))
-        End While
-        ' The IsClosed check skips Close when the reader is already closed. Callers pass False to
-        ' keep the reader open for further use.
-        If reader.IsClosed = False AndAlso closeAfterRead = True Then
-            reader.Close()
-        End If
+        Try
+            While reader.Read()
+                Add(New StockTakeGroup(reader, False))
+            End While
+        Finally
+            ' The IsClosed check skips Close when the reader is already closed. Callers pass False to
+            ' keep the reader open for further use.
+            If reader.IsClosed = False AndAlso closeAfterRead = True Then
+                reader.Close()
+            End If
+        End Try
     End Sub
     Public Function ToBusinessObjectList() As List(Of MxBusinessObject)
         Return New List(Of MxBusinessObject)(ToArray)

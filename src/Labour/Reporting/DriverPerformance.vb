@@ -517,13 +517,16 @@ Namespace Labour.Reporting
         End Sub
 
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-            While reader.Read
-                ' Each record is built with closeAfterRead False, so the reader stays open for the
-                ' next Read. Passing True here would end the loop after the first row.
-                Me.Add(New DriverPerformance(reader, False))
-            End While
-            ' The reader is closed only when the caller asked for it and it is not already closed.
-            If reader.IsClosed = False AndAlso closeAfterRead Then reader.Close()
+            Try
+                While reader.Read
+                    ' Each record is built with closeAfterRead False, so the reader stays open for the
+                    ' next Read. Passing True here would end the loop after the first row.
+                    Me.Add(New DriverPerformance(reader, False))
+                End While
+            Finally
+                ' The reader is closed only when the caller asked for it and it is not already closed.
+                If reader.IsClosed = False AndAlso closeAfterRead Then reader.Close()
+            End Try
         End Sub
 
         Public Sub New(ByVal table As DataTable)

@@ -47,11 +47,13 @@ Namespace Reporting.Exports
 	Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
 		MyBase.New()
 
-		Do While reader.Read()
-			Me.Add(New ArtsTransactionSummary(reader, False))
-		Loop
-
-		If reader.IsClosed = False AndAlso closeAfterRead Then reader.Close()
+		Try
+			Do While reader.Read()
+				Me.Add(New ArtsTransactionSummary(reader, False))
+			Loop
+		Finally
+			If reader.IsClosed = False AndAlso closeAfterRead Then reader.Close()
+		End Try
 	End Sub
 
 	''' <summary>

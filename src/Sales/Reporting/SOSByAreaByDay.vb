@@ -372,17 +372,19 @@ Namespace Sales.Reporting
 				
 				' Rows are built with closeAfterRead False so the loop can keep reading. An empty
 				' result gives an empty list.
-				While reader.Read
-					Me.Add(New SOSByAreaByDay(reader, False))
-				End While
-				
-				' With closeAfterRead False, the caller keeps ownership of the reader and must
-				' close it.
-				If Not reader.IsClosed Then
-					If closeAfterRead Then
-						reader.Close()
+				Try
+					While reader.Read
+						Me.Add(New SOSByAreaByDay(reader, False))
+					End While
+				Finally
+					' With closeAfterRead False, the caller keeps ownership of the reader and must
+					' close it.
+					If Not reader.IsClosed Then
+						If closeAfterRead Then
+							reader.Close()
+						End If
 					End If
-				End If
+				End Try
 			
 			End Sub
 

@@ -330,15 +330,18 @@ Public Class SOSByAreaByTimeAndRegisterList
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
         MyBase.New()
         ' False keeps the reader open between rows. No rows gives an empty list.
-        While reader.Read
-            Me.Add(New SOSByAreaByTimeAndRegister(reader, False))
-        End While
-        ' Closed here only when closeAfterRead is True and the reader is still open.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-              reader.Close()
+        Try
+            While reader.Read
+                Me.Add(New SOSByAreaByTimeAndRegister(reader, False))
+            End While
+        Finally
+            ' Closed here only when closeAfterRead is True and the reader is still open.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                  reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''' <summary>

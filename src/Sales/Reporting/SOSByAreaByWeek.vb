@@ -330,15 +330,18 @@ Public Class SOSByAreaByWeekList
         MyBase.New()
         ' closeAfterRead False keeps the reader open for each next Read. No rows gives an empty
         ' list.
-        While reader.Read
-            Me.Add(New SOSByAreaByWeek(reader, False))
-        End While
-        ' The caller owns the reader when closeAfterRead is False.
-        If Not reader.IsClosed Then
-            If closeAfterRead Then
-              reader.Close()
+        Try
+            While reader.Read
+                Me.Add(New SOSByAreaByWeek(reader, False))
+            End While
+        Finally
+            ' The caller owns the reader when closeAfterRead is False.
+            If Not reader.IsClosed Then
+                If closeAfterRead Then
+                  reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     ''' <summary>

@@ -344,16 +344,19 @@ Namespace Sales.Reporting
     ''' An empty result set yields an empty list.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-      While reader.Read
-        Me.Add(New SOSByStoreByDay(reader, False))
-      End While
-      ' The reader is closed only when asked and only if still open. With closeAfterRead False the
-      ' caller keeps ownership of it.
-      If Not reader.IsClosed Then
-        If closeAfterRead Then
-          reader.Close()
+      Try
+        While reader.Read
+          Me.Add(New SOSByStoreByDay(reader, False))
+        End While
+      Finally
+        ' The reader is closed only when asked and only if still open. With closeAfterRead False the
+        ' caller keeps ownership of it.
+        If Not reader.IsClosed Then
+          If closeAfterRead Then
+            reader.Close()
+          End If
         End If
-      End If
+      End Try
     End Sub
 
     Public Sub New(ByVal table As DataTable)

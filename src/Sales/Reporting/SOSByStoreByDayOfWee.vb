@@ -312,15 +312,18 @@ Namespace Sales.Reporting
 
             ' Each row is built with closeAfterRead False so the reader stays open for the next
             ' Read. An empty result gives an empty list.
-            Do While reader.Read
-                MyBase.Add(New Brinofen.BusinessObjects.Sales.Reporting.SOSByStoreByWeek(reader, False))
-            Loop
-            ' Close is skipped when the reader is already closed.
-            If Not reader.IsClosed Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                Do While reader.Read
+                    MyBase.Add(New Brinofen.BusinessObjects.Sales.Reporting.SOSByStoreByWeek(reader, False))
+                Loop
+            Finally
+                ' Close is skipped when the reader is already closed.
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
         Public Sub New(ByVal table As DataTable)

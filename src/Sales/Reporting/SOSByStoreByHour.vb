@@ -393,16 +393,19 @@ Namespace Sales.Reporting
     ''' give an empty list.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-      While reader.Read
-        Me.Add(New SOSByStoreByHour(reader, False))
-      End While
-      ' Close is skipped when the reader is already closed, or when the caller wants to keep it
-      ' open.
-      If Not reader.IsClosed Then
-        If closeAfterRead Then
-          reader.Close()
+      Try
+        While reader.Read
+          Me.Add(New SOSByStoreByHour(reader, False))
+        End While
+      Finally
+        ' Close is skipped when the reader is already closed, or when the caller wants to keep it
+        ' open.
+        If Not reader.IsClosed Then
+          If closeAfterRead Then
+            reader.Close()
+          End If
         End If
-      End If
+      End Try
     End Sub
 
     Public Sub New(ByVal table As DataTable)

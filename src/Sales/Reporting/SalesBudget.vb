@@ -522,17 +522,19 @@ Namespace Sales.Reporting
 
 			' Each row is built with closeAfterRead False so the reader stays open for the next
 			' Read. An empty result gives an empty list.
-			While reader.Read
-				Me.Add(New SalesBudget(reader, False))
-			End While
-
-			' When closeAfterRead is False, the caller keeps ownership of the reader and must
-			' close it.
-			If Not reader.IsClosed Then
-				If closeAfterRead Then
-					reader.Close()
+			Try
+				While reader.Read
+					Me.Add(New SalesBudget(reader, False))
+				End While
+			Finally
+				' When closeAfterRead is False, the caller keeps ownership of the reader and must
+				' close it.
+				If Not reader.IsClosed Then
+					If closeAfterRead Then
+						reader.Close()
+					End If
 				End If
-			End If
+			End Try
 
 		End Sub
 

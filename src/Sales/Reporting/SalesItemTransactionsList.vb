@@ -27,14 +27,17 @@ Namespace Sales.Reporting
   ''' closed once at the end, and only when asked. A reader with no rows gives an empty list.
   ''' </summary>
   Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-   While (reader.Read())
-    MyBase.Add(New SalesItemTransactions(reader, False))
-   End While
-   If (reader.IsClosed = False) Then
-    If (closeAfterRead = True) Then
-     reader.Close()
+   Try
+    While (reader.Read())
+     MyBase.Add(New SalesItemTransactions(reader, False))
+    End While
+   Finally
+    If (reader.IsClosed = False) Then
+     If (closeAfterRead = True) Then
+      reader.Close()
+     End If
     End If
-   End If
+   End Try
   End Sub
 
   Public Sub New(ByVal table As DataTable)

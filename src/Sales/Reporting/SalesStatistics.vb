@@ -455,21 +455,21 @@ Namespace Sales.Reporting
         ''' Each row becomes one item in reader order, and an empty result gives an empty list.
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-            Do While (reader.Read)
-                ' False is passed so that building an item does not close the reader in the middle
-                ' of the loop.
-                Me.Add(New SalesStatistics(reader, False))
+            Try
+                Do While (reader.Read)
+                    ' False is passed so that building an item does not close the reader in the middle
+                    ' of the loop.
+                    Me.Add(New SalesStatistics(reader, False))
 
-            Loop
-
-            ' Close is skipped when the reader is already closed.
-            If Not reader.IsClosed Then
-                If closeAfterRead Then
-                    reader.Close()
-
+                Loop
+            Finally
+                ' Close is skipped when the reader is already closed.
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-
-            End If
+            End Try
         End Sub
 
         ''' <summary>

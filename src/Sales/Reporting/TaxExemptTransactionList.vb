@@ -39,14 +39,17 @@ Public Class TaxExemptTransactionList
  ''' closeAfterRead is True and the reader is still open.
  ''' </summary>
  Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-  While (reader.Read())
-   MyBase.Add(New TaxExemptTransaction(reader, False))
-  End While
-  If (reader.IsClosed = False) Then
-   If (closeAfterRead = True) Then
-    reader.Close()
+  Try
+   While (reader.Read())
+    MyBase.Add(New TaxExemptTransaction(reader, False))
+   End While
+  Finally
+   If (reader.IsClosed = False) Then
+    If (closeAfterRead = True) Then
+     reader.Close()
+    End If
    End If
-  End If
+  End Try
  End Sub
 
  Public Sub New(ByVal table As DataTable)

@@ -475,13 +475,16 @@ Namespace Sales.Reporting
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
             ' Rows already read are consumed, so the reader must be positioned before its first
             ' unread row.
-            Do While reader.Read
-                Me.Add(New WeeklyOpsSummary(reader, False))
-            Loop
-            ' Skips Close when the reader is already closed.
-            If Not reader.IsClosed AndAlso closeAfterRead Then
-                reader.Close()
-            End If
+            Try
+                Do While reader.Read
+                    Me.Add(New WeeklyOpsSummary(reader, False))
+                Loop
+            Finally
+                ' Skips Close when the reader is already closed.
+                If Not reader.IsClosed AndAlso closeAfterRead Then
+                    reader.Close()
+                End If
+            End Try
         End Sub
         Public Sub New(ByVal table As DataTable)
             For Each row As DataRow In table.Rows
@@ -540,12 +543,15 @@ Namespace Sales.Reporting
         ''' then left open whatever closeAfterRead says.
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-            Do While reader.Read
-                Me.Add(New WeeklyOpsSummary(reader, False))
-            Loop
-            If Not reader.IsClosed AndAlso closeAfterRead Then
-                reader.Close()
-            End If
+            Try
+                Do While reader.Read
+                    Me.Add(New WeeklyOpsSummary(reader, False))
+                Loop
+            Finally
+                If Not reader.IsClosed AndAlso closeAfterRead Then
+                    reader.Close()
+                End If
+            End Try
         End Sub
         Public Sub New(ByVal table As DataTable)
             For Each row As DataRow In table.Rows

@@ -65,19 +65,21 @@ Public Class ProductList
 	''' -----------------------------------------------------------------------------
 	Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
 
-		While reader.Read()
-			' False stops each Product from closing the shared reader mid-loop; the list decides
-			' about closing once all rows are read.
-			Me.Add(New Product(reader, False))
-		End While
-
-		' An already closed reader is left alone, and with closeAfterRead False the caller keeps
-		' ownership of the reader.
-		If Not reader.IsClosed Then
-			If closeAfterRead Then
-				reader.Close()
+		Try
+			While reader.Read()
+				' False stops each Product from closing the shared reader mid-loop; the list decides
+				' about closing once all rows are read.
+				Me.Add(New Product(reader, False))
+			End While
+		Finally
+			' An already closed reader is left alone, and with closeAfterRead False the caller keeps
+			' ownership of the reader.
+			If Not reader.IsClosed Then
+				If closeAfterRead Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 
 	End Sub
 

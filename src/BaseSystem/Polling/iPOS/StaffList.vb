@@ -51,15 +51,17 @@ Namespace BaseSystem.Polling.iPOS
         ''' </summary>
         Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
             MyBase.New()
-            While reader.Read()
-                Me.Add(New Staff(reader, False))
-            End While
-
-            If Not reader.IsClosed Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                While reader.Read()
+                    Me.Add(New Staff(reader, False))
+                End While
+            Finally
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
         Public Function ToBusinessObjectList() As List(Of MxBusinessObject)

@@ -423,19 +423,22 @@ Public Class PeriodSummaryReport_1List
         ' Read rows until end.
         '
         Dim item As PeriodSummaryReport_1
-        While reader.Read()
-            '
-            ' Construct a new object and add it to the list.
-            '
-            item = New PeriodSummaryReport_1(reader, False)
-            MyBase.Add(item)
-        End While
-        ' The IsClosed test skips Close when the reader has already been closed.
-        If Not (reader.IsClosed) Then
-            If closeAfterRead Then
-                reader.Close()
+        Try
+            While reader.Read()
+                '
+                ' Construct a new object and add it to the list.
+                '
+                item = New PeriodSummaryReport_1(reader, False)
+                MyBase.Add(item)
+            End While
+        Finally
+            ' The IsClosed test skips Close when the reader has already been closed.
+            If Not (reader.IsClosed) Then
+                If closeAfterRead Then
+                    reader.Close()
+                End If
             End If
-        End If
+        End Try
     End Sub
 
     Public Sub New(ByVal reader As IDataReader)

@@ -29,18 +29,19 @@ Public Class PeriodSummaryReport_3aList
 	Public Sub New(ByVal reader as IDataReader, ByVal closeAfterRead as Boolean)
 
 		' Adds one entity per remaining row; a result with no rows gives an empty list.
-		While reader.Read()
-			' False keeps the reader open so Read can be called again.
-			Me.Add(new PeriodSummaryReport_3a(reader, False))
-		End While
-
-		' Closes only when asked to and only if it is still open.
-		If reader.IsClosed = False Then
-            If closeAfterRead Then
-
-				reader.Close()
+		Try
+			While reader.Read()
+				' False keeps the reader open so Read can be called again.
+				Me.Add(new PeriodSummaryReport_3a(reader, False))
+			End While
+		Finally
+			' Closes only when asked to and only if it is still open.
+			If reader.IsClosed = False Then
+	            If closeAfterRead Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 
 	End Sub
 
@@ -85,17 +86,18 @@ Public Class PeriodSummaryReport_3cList
 
 	Public Sub New(ByVal reader as IDataReader, ByVal closeAfterRead as Boolean)
 
-		While reader.Read()
-			' False keeps the reader open for the next Read; zero rows give an empty list.
-			Me.Add(new PeriodSummaryReport_3c(reader, False))
-		End While
-
-		If reader.IsClosed = False Then
-            If closeAfterRead Then
-
-				reader.Close()
+		Try
+			While reader.Read()
+				' False keeps the reader open for the next Read; zero rows give an empty list.
+				Me.Add(new PeriodSummaryReport_3c(reader, False))
+			End While
+		Finally
+			If reader.IsClosed = False Then
+	            If closeAfterRead Then
+					reader.Close()
+				End If
 			End If
-		End If
+		End Try
 
 	End Sub
 

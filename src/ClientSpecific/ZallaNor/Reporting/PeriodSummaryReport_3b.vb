@@ -370,14 +370,17 @@ Namespace ClientSpecific.ZallaNor.Reporting
     ''' is already closed.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-      While reader.Read()
-        Add(New PeriodSummaryReport_3b(reader, False))
-      End While
-      If Not reader.IsClosed Then
-        If closeAfterRead Then
-          reader.Close()
+      Try
+        While reader.Read()
+          Add(New PeriodSummaryReport_3b(reader, False))
+        End While
+      Finally
+        If Not reader.IsClosed Then
+          If closeAfterRead Then
+            reader.Close()
+          End If
         End If
-      End If
+      End Try
     End Sub
 
 #End Region

@@ -412,16 +412,18 @@ Public Class PeriodSummaryReport_3dList
 
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
             ' Each row is built with False so the reader stays open for the next Read.
-            While reader.Read
-                MyBase.Add(New PeriodSummaryReport_3d(reader, False))
-            End While
-
-            'NOTE: should only close if the reader is open
-            If (Not reader.IsClosed) Then
-                ' When closeAfterRead is True, the reader closes after the last row, and also when
-                ' there were no rows.
-                If (closeAfterRead) Then reader.Close()
-            End If
+            Try
+                While reader.Read
+                    MyBase.Add(New PeriodSummaryReport_3d(reader, False))
+                End While
+            Finally
+                'NOTE: should only close if the reader is open
+                If (Not reader.IsClosed) Then
+                    ' When closeAfterRead is True, the reader closes after the last row, and also when
+                    ' there were no rows.
+                    If (closeAfterRead) Then reader.Close()
+                End If
+            End Try
         End Sub
 
 #End Region

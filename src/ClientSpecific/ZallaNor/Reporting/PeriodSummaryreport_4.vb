@@ -353,17 +353,19 @@ Public Class PeriodSummaryreport_4List
         End Sub
 
         Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-            While reader.Read
-                ' Built with False so the reader stays open for the next Read.
-                MyBase.Add(New PeriodSummaryreport_4(reader, False))
-            End While
-
-            'NOTE: should only close if the reader is open
-            If (Not reader.IsClosed) Then
-                ' When closeAfterRead is True, the reader closes after the last row, even when
-                ' there were no rows.
-                If (closeAfterRead) Then reader.Close()
-            End If
+            Try
+                While reader.Read
+                    ' Built with False so the reader stays open for the next Read.
+                    MyBase.Add(New PeriodSummaryreport_4(reader, False))
+                End While
+            Finally
+                'NOTE: should only close if the reader is open
+                If (Not reader.IsClosed) Then
+                    ' When closeAfterRead is True, the reader closes after the last row, even when
+                    ' there were no rows.
+                    If (closeAfterRead) Then reader.Close()
+                End If
+            End Try
         End Sub
 
 #End Region

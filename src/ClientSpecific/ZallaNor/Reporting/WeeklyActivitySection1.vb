@@ -389,14 +389,17 @@ Namespace ClientSpecific.ZallaNor.Reporting
     ''' result set gives an empty list. A reader that is already closed is not closed again.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-      While reader.Read()
-        Add(New WeeklyActivitySection1(reader, False))
-      End While
-      If Not reader.IsClosed Then
-        If closeAfterRead Then
-          reader.Close()
+      Try
+        While reader.Read()
+          Add(New WeeklyActivitySection1(reader, False))
+        End While
+      Finally
+        If Not reader.IsClosed Then
+          If closeAfterRead Then
+            reader.Close()
+          End If
         End If
-      End If
+      End Try
     End Sub
 
 #End Region

@@ -488,17 +488,19 @@ Namespace ClientSpecific.ZallaNor.Reporting
 
             ' Reads until the reader is exhausted, so an empty result leaves the list empty. Each
             ' row is built with closeAfterRead False so the reader stays open between rows.
-            Do While reader.Read()
-                MyBase.Add(New WeeklyActivitySection2(reader, False))
-            Loop
-
-            ' Closes only when asked and only if the reader is still open. With False, the caller
-            ' keeps the reader and must close it.
-            If Not reader.IsClosed Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                Do While reader.Read()
+                    MyBase.Add(New WeeklyActivitySection2(reader, False))
+                Loop
+            Finally
+                ' Closes only when asked and only if the reader is still open. With False, the caller
+                ' keeps the reader and must close it.
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
         Public Function ToBaseList() As List(Of EntityBase)

@@ -363,17 +363,19 @@ Namespace ClientSpecific.ZallaNor.Reporting
 
             ' Each row is read with closeAfterRead False, so the reader stays open for the next
             ' Read. No rows gives an empty list.
-            Do While reader.Read()
-                MyBase.Add(New WeeklyActivitySection3(reader, False))
-            Loop
-
-            ' Closes only if requested and still open. Otherwise the reader remains the caller's
-            ' to close.
-            If Not reader.IsClosed Then
-                If closeAfterRead Then
-                    reader.Close()
+            Try
+                Do While reader.Read()
+                    MyBase.Add(New WeeklyActivitySection3(reader, False))
+                Loop
+            Finally
+                ' Closes only if requested and still open. Otherwise the reader remains the caller's
+                ' to close.
+                If Not reader.IsClosed Then
+                    If closeAfterRead Then
+                        reader.Close()
+                    End If
                 End If
-            End If
+            End Try
         End Sub
 
         Public Function ToBaseList() As List(Of EntityBase)
