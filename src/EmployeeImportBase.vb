@@ -695,6 +695,7 @@ Partial Public Class EmployeeImport
             If (Not Me._globalPayRate.HasValue AndAlso value.HasValue) OrElse (Me._globalPayRate.HasValue AndAlso Not Me._globalPayRate.Value.Equals(value)) Then
                 Me._globalPayRate = value
                 OnPropertyChanged("GlobalPayRate")
+                Me._items = Nothing
             End If
         End Set
     End Property
@@ -708,6 +709,7 @@ Partial Public Class EmployeeImport
             If (Not Me._annualSalary.HasValue AndAlso value.HasValue) OrElse (Me._annualSalary.HasValue AndAlso Not Me._annualSalary.Value.Equals(value)) Then
                 Me._annualSalary = value
                 OnPropertyChanged("AnnualSalary")
+                Me._items = Nothing
             End If
         End Set
     End Property

@@ -198,9 +198,8 @@ Partial Public Class Entity
             ' Nothing to Nothing does not.
             If (Not _calendarID.HasValue AndAlso value.HasValue) OrElse (_calendarID.HasValue AndAlso Not _calendarID.Value.Equals(value)) Then
                 _calendarID = value
-                ' Nullable setters raise the event but leave _items as it is, unlike the
-                ' non-nullable setters above.
                 OnPropertyChanged("CalendarID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -367,6 +366,7 @@ Partial Public Class Entity
             If (Not _equipmentTypeID.HasValue AndAlso value.HasValue) OrElse (_equipmentTypeID.HasValue AndAlso Not _equipmentTypeID.Value.Equals(value)) Then
                 _equipmentTypeID = value
                 OnPropertyChanged("EquipmentTypeID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -381,6 +381,7 @@ Partial Public Class Entity
             If (Not _outdoorArea.HasValue AndAlso value.HasValue) OrElse (_outdoorArea.HasValue AndAlso Not _outdoorArea.Value.Equals(value)) Then
                 _outdoorArea = value
                 OnPropertyChanged("OutdoorArea")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -395,6 +396,7 @@ Partial Public Class Entity
             If (Not _outdoorSeats.HasValue AndAlso value.HasValue) OrElse (_outdoorSeats.HasValue AndAlso Not _outdoorSeats.Value.Equals(value)) Then
                 _outdoorSeats = value
                 OnPropertyChanged("OutdoorSeats")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -409,6 +411,7 @@ Partial Public Class Entity
             If (Not _indoorArea.HasValue AndAlso value.HasValue) OrElse (_indoorArea.HasValue AndAlso Not _indoorArea.Value.Equals(value)) Then
                 _indoorArea = value
                 OnPropertyChanged("IndoorArea")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -423,6 +426,7 @@ Partial Public Class Entity
             If (Not _indoorSeats.HasValue AndAlso value.HasValue) OrElse (_indoorSeats.HasValue AndAlso Not _indoorSeats.Value.Equals(value)) Then
                 _indoorSeats = value
                 OnPropertyChanged("IndoorSeats")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -437,6 +441,7 @@ Partial Public Class Entity
             If (Not _meetingTables.HasValue AndAlso value.HasValue) OrElse (_meetingTables.HasValue AndAlso Not _meetingTables.Value.Equals(value)) Then
                 _meetingTables = value
                 OnPropertyChanged("MeetingTables")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -451,6 +456,7 @@ Partial Public Class Entity
             If (Not _geographicCityID.HasValue AndAlso value.HasValue) OrElse (_geographicCityID.HasValue AndAlso Not _geographicCityID.Value.Equals(value)) Then
                 _geographicCityID = value
                 OnPropertyChanged("GeographicCityID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -465,6 +471,7 @@ Partial Public Class Entity
             If (Not _preferredDistributionCenterID.HasValue AndAlso value.HasValue) OrElse (_preferredDistributionCenterID.HasValue AndAlso Not _preferredDistributionCenterID.Value.Equals(value)) Then
                 _preferredDistributionCenterID = value
                 OnPropertyChanged("PreferredDistributionCenterID")
+                _items = Nothing
             End If
         End Set
     End Property

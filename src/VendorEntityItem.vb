@@ -95,6 +95,7 @@ Inherits EntityBase
 			If (Not Me._discontinueDate.HasValue AndAlso value.HasValue) OrElse (Me._discontinueDate.HasValue AndAlso (Me._discontinueDate.Value <> value OrElse Not value.HasValue)) Then
 				Me._discontinueDate = value
 				OnPropertyChanged("DiscontinueDate")
+				Me._items = Nothing
 			End If
 		End Set
 	End Property
@@ -370,6 +371,7 @@ Inherits EntityBase
 			If (Not Me._introductionDate.HasValue AndAlso value.HasValue) OrElse (Me._introductionDate.HasValue AndAlso Not Me._introductionDate.Value.Equals(value)) Then
 				Me._introductionDate = value
 				OnPropertyChanged("IntroductionDate")
+				Me._items = Nothing
 			End If
 		End Set
 	End Property
@@ -382,6 +384,7 @@ Inherits EntityBase
 			If (Not Me._discontinueDate.HasValue AndAlso value.HasValue) OrElse (Me._discontinueDate.HasValue AndAlso Not Me._discontinueDate.Value.Equals(value)) Then
 				Me._discontinueDate = value
 				OnPropertyChanged("DiscontinueDate")
+				Me._items = Nothing
 			End If
 		End Set
 	End Property
@@ -394,6 +397,7 @@ Inherits EntityBase
 			If (Not Me._lastPurchaseDate.HasValue AndAlso value.HasValue) OrElse (Me._lastPurchaseDate.HasValue AndAlso Not Me._lastPurchaseDate.Value.Equals(value)) Then
 				Me._lastPurchaseDate = value
 				OnPropertyChanged("LastPurchaseDate")
+				Me._items = Nothing
 			End If
 		End Set
 	End Property
@@ -408,6 +412,7 @@ Inherits EntityBase
 			If (Not Me._billingVendorID.HasValue AndAlso value.HasValue) OrElse (Me._billingVendorID.HasValue AndAlso Not Me._billingVendorID.Value.Equals(value)) Then
 				Me._billingVendorID = value
 				OnPropertyChanged("BillingVendorID")
+				Me._items = Nothing
 			End If
 		End Set
 	End Property

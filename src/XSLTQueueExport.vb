@@ -87,6 +87,7 @@ Public Class XSLTQueueExport
                 _xSLTQueueExportID.HasValue AndAlso Not _xSLTQueueExportID.Value.Equals(Value) Then
                 _xSLTQueueExportID = Value
                 OnPropertyChanged("XSLTQueueExportID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -155,6 +156,7 @@ Public Class XSLTQueueExport
                 _startDate.HasValue AndAlso Not _startDate.Value.Equals(Value) Then
                 _startDate = Value
                 OnPropertyChanged("StartDate")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -171,6 +173,7 @@ Public Class XSLTQueueExport
                 _endDate.HasValue AndAlso Not _endDate.Value.Equals(Value) Then
                 _endDate = Value
                 OnPropertyChanged("EndDate")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -208,6 +211,7 @@ Public Class XSLTQueueExport
                 _entityLocalTime.HasValue AndAlso Not _entityLocalTime.Value.Equals(Value) Then
                 _entityLocalTime = Value
                 OnPropertyChanged("EntityLocalTime")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -224,6 +228,7 @@ Public Class XSLTQueueExport
                 _timeToExport.HasValue AndAlso Not _timeToExport.Value.Equals(Value) Then
                 _timeToExport = Value
                 OnPropertyChanged("TimeToExport")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -354,6 +359,7 @@ Public Class XSLTQueueExport
                 _integerKey.HasValue AndAlso Not _integerKey.Value.Equals(Value) Then
                 _integerKey = Value
                 OnPropertyChanged("IntegerKey")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -370,6 +376,7 @@ Public Class XSLTQueueExport
                 _longKey.HasValue AndAlso Not _longKey.Value.Equals(Value) Then
                 _longKey = Value
                 OnPropertyChanged("LongKey")
+                _items = Nothing
             End If
         End Set
     End Property

@@ -768,6 +768,7 @@ Public Class XSLTExportTask
             If (Not _runningOnQueueNumber.Equals(value)) Then
                 _runningOnQueueNumber = value
                 OnPropertyChanged("RunningOnQueueNumber")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -1190,7 +1191,7 @@ Public Class XSLTExportTask
 #Region "Factory Methods"
     ''' <summary>
     ''' A Nothing value means the cache must be rebuilt on the next read of Items. Every setter
-    ''' except RunningOnQueueNumber's resets it to Nothing.
+    ''' resets it to Nothing.
     ''' </summary>
     Private _items As Dictionary(Of String, Object)
 

@@ -1860,6 +1860,7 @@ Namespace DALSAVEX
                     (_itemVarianceValue IsNot Nothing AndAlso Not _itemVarianceValue.Equals(value)) Then
                     _itemVarianceValue = value
                     OnPropertyChanged("ItemVarianceValue")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -1897,6 +1898,7 @@ Namespace DALSAVEX
                     (_sales IsNot Nothing AndAlso Not _sales.Equals(value)) Then
                     _sales = value
                     OnPropertyChanged("Sales")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -1913,6 +1915,7 @@ Namespace DALSAVEX
                     (_wTDSales IsNot Nothing AndAlso Not _wTDSales.Equals(value)) Then
                     _wTDSales = value
                     OnPropertyChanged("WTDSales")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -1929,6 +1932,7 @@ Namespace DALSAVEX
                     (_pTDSales IsNot Nothing AndAlso Not _pTDSales.Equals(value)) Then
                     _pTDSales = value
                     OnPropertyChanged("PTDSales")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -1945,6 +1949,7 @@ Namespace DALSAVEX
                     (_salesLY IsNot Nothing AndAlso Not _salesLY.Equals(value)) Then
                     _salesLY = value
                     OnPropertyChanged("SalesLY")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -1961,6 +1966,7 @@ Namespace DALSAVEX
                     (_sSSSales IsNot Nothing AndAlso Not _sSSSales.Equals(value)) Then
                     _sSSSales = value
                     OnPropertyChanged("SSSSales")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -1977,6 +1983,7 @@ Namespace DALSAVEX
                     (_sSSSalesLY IsNot Nothing AndAlso Not _sSSSalesLY.Equals(value)) Then
                     _sSSSalesLY = value
                     OnPropertyChanged("SSSSalesLY")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -1995,6 +2002,7 @@ Namespace DALSAVEX
                     (_transactionCount IsNot Nothing AndAlso Not _transactionCount.Equals(value)) Then
                     _transactionCount = value
                     OnPropertyChanged("TransactionCount")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2011,6 +2019,7 @@ Namespace DALSAVEX
                     (_transactionCountLY IsNot Nothing AndAlso Not _transactionCountLY.Equals(value)) Then
                     _transactionCountLY = value
                     OnPropertyChanged("TransactionCountLY")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2027,6 +2036,7 @@ Namespace DALSAVEX
                     (_sSSTransactionCount IsNot Nothing AndAlso Not _sSSTransactionCount.Equals(value)) Then
                     _sSSTransactionCount = value
                     OnPropertyChanged("SSSTransactionCount")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2043,6 +2053,7 @@ Namespace DALSAVEX
                     (_sSSTransactionCountLY IsNot Nothing AndAlso Not _sSSTransactionCountLY.Equals(value)) Then
                     _sSSTransactionCountLY = value
                     OnPropertyChanged("SSSTransactionCountLY")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2061,6 +2072,7 @@ Namespace DALSAVEX
                     (_customerCount IsNot Nothing AndAlso Not _customerCount.Equals(value)) Then
                     _customerCount = value
                     OnPropertyChanged("CustomerCount")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2077,6 +2089,7 @@ Namespace DALSAVEX
                     (_customerCountLY IsNot Nothing AndAlso Not _customerCountLY.Equals(value)) Then
                     _customerCountLY = value
                     OnPropertyChanged("CustomerCountLY")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2093,6 +2106,7 @@ Namespace DALSAVEX
                     (_salesMorning IsNot Nothing AndAlso Not _salesMorning.Equals(value)) Then
                     _salesMorning = value
                     OnPropertyChanged("SalesMorning")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2109,6 +2123,7 @@ Namespace DALSAVEX
                     (_salesMorningLY IsNot Nothing AndAlso Not _salesMorningLY.Equals(value)) Then
                     _salesMorningLY = value
                     OnPropertyChanged("SalesMorningLY")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2125,6 +2140,7 @@ Namespace DALSAVEX
                     (_salesLunch IsNot Nothing AndAlso Not _salesLunch.Equals(value)) Then
                     _salesLunch = value
                     OnPropertyChanged("SalesLunch")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2141,6 +2157,7 @@ Namespace DALSAVEX
                     (_salesLunchLY IsNot Nothing AndAlso Not _salesLunchLY.Equals(value)) Then
                     _salesLunchLY = value
                     OnPropertyChanged("SalesLunchLY")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2157,6 +2174,7 @@ Namespace DALSAVEX
                     (_salesAfternoon IsNot Nothing AndAlso Not _salesAfternoon.Equals(value)) Then
                     _salesAfternoon = value
                     OnPropertyChanged("SalesAfternoon")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2173,6 +2191,7 @@ Namespace DALSAVEX
                     (_salesAfternoonLY IsNot Nothing AndAlso Not _salesAfternoonLY.Equals(value)) Then
                     _salesAfternoonLY = value
                     OnPropertyChanged("SalesAfternoonLY")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2189,6 +2208,7 @@ Namespace DALSAVEX
                     (_salesDinner IsNot Nothing AndAlso Not _salesDinner.Equals(value)) Then
                     _salesDinner = value
                     OnPropertyChanged("SalesDinner")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2205,6 +2225,7 @@ Namespace DALSAVEX
                     (_salesDinnerLY IsNot Nothing AndAlso Not _salesDinnerLY.Equals(value)) Then
                     _salesDinnerLY = value
                     OnPropertyChanged("SalesDinnerLY")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2221,6 +2242,7 @@ Namespace DALSAVEX
                     (_salesNight IsNot Nothing AndAlso Not _salesNight.Equals(value)) Then
                     _salesNight = value
                     OnPropertyChanged("SalesNight")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2237,6 +2259,7 @@ Namespace DALSAVEX
                     (_salesNightLY IsNot Nothing AndAlso Not _salesNightLY.Equals(value)) Then
                     _salesNightLY = value
                     OnPropertyChanged("SalesNightLY")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2253,6 +2276,7 @@ Namespace DALSAVEX
                     (_perPersonExpendPRA IsNot Nothing AndAlso Not _perPersonExpendPRA.Equals(value)) Then
                     _perPersonExpendPRA = value
                     OnPropertyChanged("PerPersonExpendPRA")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2269,6 +2293,7 @@ Namespace DALSAVEX
                     (_perPersonExpendPRALY IsNot Nothing AndAlso Not _perPersonExpendPRALY.Equals(value)) Then
                     _perPersonExpendPRALY = value
                     OnPropertyChanged("PerPersonExpendPRALY")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2285,6 +2310,7 @@ Namespace DALSAVEX
                     (_salesVarianceAreaAvg IsNot Nothing AndAlso Not _salesVarianceAreaAvg.Equals(value)) Then
                     _salesVarianceAreaAvg = value
                     OnPropertyChanged("SalesVarianceAreaAvg")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2301,6 +2327,7 @@ Namespace DALSAVEX
                     (_sSSSalesVarianceAreaAvg IsNot Nothing AndAlso Not _sSSSalesVarianceAreaAvg.Equals(value)) Then
                     _sSSSalesVarianceAreaAvg = value
                     OnPropertyChanged("SSSSalesVarianceAreaAvg")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2317,6 +2344,7 @@ Namespace DALSAVEX
                     (_transactionCountVarianceAreaAvg IsNot Nothing AndAlso Not _transactionCountVarianceAreaAvg.Equals(value)) Then
                     _transactionCountVarianceAreaAvg = value
                     OnPropertyChanged("TransactionCountVarianceAreaAvg")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2333,6 +2361,7 @@ Namespace DALSAVEX
                     (_sSSTransactionCountVarianceAreaAvg IsNot Nothing AndAlso Not _sSSTransactionCountVarianceAreaAvg.Equals(value)) Then
                     _sSSTransactionCountVarianceAreaAvg = value
                     OnPropertyChanged("SSSTransactionCountVarianceAreaAvg")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2406,6 +2435,7 @@ Namespace DALSAVEX
                     (_paidOuts IsNot Nothing AndAlso Not _paidOuts.Equals(value)) Then
                     _paidOuts = value
                     OnPropertyChanged("PaidOuts")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2422,6 +2452,7 @@ Namespace DALSAVEX
                     (_managerVoids IsNot Nothing AndAlso Not _managerVoids.Equals(value)) Then
                     _managerVoids = value
                     OnPropertyChanged("ManagerVoids")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2438,6 +2469,7 @@ Namespace DALSAVEX
                     (_clerkVoids IsNot Nothing AndAlso Not _clerkVoids.Equals(value)) Then
                     _clerkVoids = value
                     OnPropertyChanged("ClerkVoids")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2454,6 +2486,7 @@ Namespace DALSAVEX
                     (_cashUpOver IsNot Nothing AndAlso Not _cashUpOver.Equals(value)) Then
                     _cashUpOver = value
                     OnPropertyChanged("CashUpOver")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2470,6 +2503,7 @@ Namespace DALSAVEX
                     (_cashUpCards IsNot Nothing AndAlso Not _cashUpCards.Equals(value)) Then
                     _cashUpCards = value
                     OnPropertyChanged("CashUpCards")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2486,6 +2520,7 @@ Namespace DALSAVEX
                     (_cashUpDeposit IsNot Nothing AndAlso Not _cashUpDeposit.Equals(value)) Then
                     _cashUpDeposit = value
                     OnPropertyChanged("CashUpDeposit")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2502,6 +2537,7 @@ Namespace DALSAVEX
                     (_forecastSales IsNot Nothing AndAlso Not _forecastSales.Equals(value)) Then
                     _forecastSales = value
                     OnPropertyChanged("ForecastSales")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2518,6 +2554,7 @@ Namespace DALSAVEX
                     (_planSales IsNot Nothing AndAlso Not _planSales.Equals(value)) Then
                     _planSales = value
                     OnPropertyChanged("PlanSales")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2534,6 +2571,7 @@ Namespace DALSAVEX
                     (_coupons IsNot Nothing AndAlso Not _coupons.Equals(value)) Then
                     _coupons = value
                     OnPropertyChanged("Coupons")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2550,6 +2588,7 @@ Namespace DALSAVEX
                     (_discounts IsNot Nothing AndAlso Not _discounts.Equals(value)) Then
                     _discounts = value
                     OnPropertyChanged("Discounts")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2568,6 +2607,7 @@ Namespace DALSAVEX
                     (_grossSales IsNot Nothing AndAlso Not _grossSales.Equals(value)) Then
                     _grossSales = value
                     OnPropertyChanged("GrossSales")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2604,6 +2644,7 @@ Namespace DALSAVEX
                     (_addOnSalesItemQty IsNot Nothing AndAlso Not _addOnSalesItemQty.Equals(value)) Then
                     _addOnSalesItemQty = value
                     OnPropertyChanged("AddOnSalesItemQty")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2620,6 +2661,7 @@ Namespace DALSAVEX
                     (_drinkIncidenceItemQty IsNot Nothing AndAlso Not _drinkIncidenceItemQty.Equals(value)) Then
                     _drinkIncidenceItemQty = value
                     OnPropertyChanged("DrinkIncidenceItemQty")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2636,6 +2678,7 @@ Namespace DALSAVEX
                     (_laborActualCost IsNot Nothing AndAlso Not _laborActualCost.Equals(value)) Then
                     _laborActualCost = value
                     OnPropertyChanged("LaborActualCost")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2652,6 +2695,7 @@ Namespace DALSAVEX
                     (_laborActualHour IsNot Nothing AndAlso Not _laborActualHour.Equals(value)) Then
                     _laborActualHour = value
                     OnPropertyChanged("LaborActualHour")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2668,6 +2712,7 @@ Namespace DALSAVEX
                     (_laborTeamPercent IsNot Nothing AndAlso Not _laborTeamPercent.Equals(value)) Then
                     _laborTeamPercent = value
                     OnPropertyChanged("LaborTeamPercent")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2684,6 +2729,7 @@ Namespace DALSAVEX
                     (_laborMgmtActualHour IsNot Nothing AndAlso Not _laborMgmtActualHour.Equals(value)) Then
                     _laborMgmtActualHour = value
                     OnPropertyChanged("LaborMgmtActualHour")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2700,6 +2746,7 @@ Namespace DALSAVEX
                     (_laborLunchActualHour IsNot Nothing AndAlso Not _laborLunchActualHour.Equals(value)) Then
                     _laborLunchActualHour = value
                     OnPropertyChanged("LaborLunchActualHour")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2716,6 +2763,7 @@ Namespace DALSAVEX
                     (_laborDinnerActualHour IsNot Nothing AndAlso Not _laborDinnerActualHour.Equals(value)) Then
                     _laborDinnerActualHour = value
                     OnPropertyChanged("LaborDinnerActualHour")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2732,6 +2780,7 @@ Namespace DALSAVEX
                     (_laborAverageHourlyRate IsNot Nothing AndAlso Not _laborAverageHourlyRate.Equals(value)) Then
                     _laborAverageHourlyRate = value
                     OnPropertyChanged("LaborAverageHourlyRate")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2748,6 +2797,7 @@ Namespace DALSAVEX
                     (_laborOvertimeHour IsNot Nothing AndAlso Not _laborOvertimeHour.Equals(value)) Then
                     _laborOvertimeHour = value
                     OnPropertyChanged("LaborOvertimeHour")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2764,6 +2814,7 @@ Namespace DALSAVEX
                     (_laborOvertimeAverageHourlyRate IsNot Nothing AndAlso Not _laborOvertimeAverageHourlyRate.Equals(value)) Then
                     _laborOvertimeAverageHourlyRate = value
                     OnPropertyChanged("LaborOvertimeAverageHourlyRate")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2780,6 +2831,7 @@ Namespace DALSAVEX
                     (_laborOvertimePremium IsNot Nothing AndAlso Not _laborOvertimePremium.Equals(value)) Then
                     _laborOvertimePremium = value
                     OnPropertyChanged("LaborOvertimePremium")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2796,6 +2848,7 @@ Namespace DALSAVEX
                     (_laborHourlyMgmtOvertimeHour IsNot Nothing AndAlso Not _laborHourlyMgmtOvertimeHour.Equals(value)) Then
                     _laborHourlyMgmtOvertimeHour = value
                     OnPropertyChanged("LaborHourlyMgmtOvertimeHour")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2812,6 +2865,7 @@ Namespace DALSAVEX
                     (_laborUnrecordedMealBreaks IsNot Nothing AndAlso Not _laborUnrecordedMealBreaks.Equals(value)) Then
                     _laborUnrecordedMealBreaks = value
                     OnPropertyChanged("LaborUnrecordedMealBreaks")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -2904,6 +2958,7 @@ Namespace DALSAVEX
                     (_salesForItemVariance IsNot Nothing AndAlso Not _salesForItemVariance.Equals(value)) Then
                     _salesForItemVariance = value
                     OnPropertyChanged("SalesForItemVariance")
+                    _items = Nothing
                 End If
             End Set
         End Property

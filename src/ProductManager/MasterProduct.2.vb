@@ -8,8 +8,8 @@ Namespace ProductManager
         ''' Every setter in this class stores and announces a value only when it differs from the
         ''' one already stored, so assigning the current value again raises no event and leaves
         ''' _items alone. The field is written before OnPropertyChanged, so a handler that reads the
-        ''' property back sees the new value. The nullable-typed properties, this one included,
-        ''' never clear _items. Every other setter clears it after the event.
+        ''' property back sees the new value. Every setter, the nullable-typed ones included,
+        ''' clears _items after the event.
         ''' </summary>
         Public Overridable Property NI_Fat() As Double?
             Get
@@ -24,9 +24,8 @@ Namespace ProductManager
                 ' = operator, so NaN set over NaN is not a change.
                 If (Not _nI_Fat.HasValue AndAlso value.HasValue) OrElse (_nI_Fat.HasValue AndAlso Not _nI_Fat.Value.Equals(value)) Then
                     _nI_Fat = value
-                    ' This setter stops after the event, so a list cached in _items before this
-                    ' change stays in place.
                     OnPropertyChanged("NI_Fat")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -43,6 +42,7 @@ Namespace ProductManager
                 If (Not _nI_SaturatedFat.HasValue AndAlso value.HasValue) OrElse (_nI_SaturatedFat.HasValue AndAlso Not _nI_SaturatedFat.Value.Equals(value)) Then
                     _nI_SaturatedFat = value
                     OnPropertyChanged("NI_SaturatedFat")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -55,6 +55,7 @@ Namespace ProductManager
                 If (Not _nI_DietryFibre.HasValue AndAlso value.HasValue) OrElse (_nI_DietryFibre.HasValue AndAlso Not _nI_DietryFibre.Value.Equals(value)) Then
                     _nI_DietryFibre = value
                     OnPropertyChanged("NI_DietryFibre")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -67,6 +68,7 @@ Namespace ProductManager
                 If (Not _nI_Sodium.HasValue AndAlso value.HasValue) OrElse (_nI_Sodium.HasValue AndAlso Not _nI_Sodium.Value.Equals(value)) Then
                     _nI_Sodium = value
                     OnPropertyChanged("NI_Sodium")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -79,6 +81,7 @@ Namespace ProductManager
                 If (Not _nI_Sugar.HasValue AndAlso value.HasValue) OrElse (_nI_Sugar.HasValue AndAlso Not _nI_Sugar.Value.Equals(value)) Then
                     _nI_Sugar = value
                     OnPropertyChanged("NI_Sugar")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -91,6 +94,7 @@ Namespace ProductManager
                 If (Not _nI_Cholesterol.HasValue AndAlso value.HasValue) OrElse (_nI_Cholesterol.HasValue AndAlso Not _nI_Cholesterol.Value.Equals(value)) Then
                     _nI_Cholesterol = value
                     OnPropertyChanged("NI_Cholesterol")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -399,7 +403,7 @@ Namespace ProductManager
         End Property
 
         ''' <summary>
-        ''' This has the same nullable change test as NI_Fat and clears no cache, unlike the Int32
+        ''' This has the same nullable change test as NI_Fat and clears the cache, like the Int32
         ''' and Int64 properties around it.
         ''' </summary>
         Public Overridable Property SalesItemTypeID() As System.Nullable(Of Int32)
@@ -412,12 +416,13 @@ Namespace ProductManager
                 If (Not _salesItemTypeID.HasValue AndAlso value.HasValue) OrElse (_salesItemTypeID.HasValue AndAlso Not _salesItemTypeID.Value.Equals(value)) Then
                     _salesItemTypeID = value
                     OnPropertyChanged("SalesItemTypeID")
+                    _items = Nothing
                 End If
             End Set
         End Property
 
         ''' <summary>
-        ''' This is nullable like SalesItemTypeID, and a change here leaves _items as it was.
+        ''' This is nullable like SalesItemTypeID, and a change here also clears _items.
         ''' </summary>
         Public Overridable Property SalesItemStyleID() As System.Nullable(Of Int32)
             Get
@@ -427,6 +432,7 @@ Namespace ProductManager
                 If (Not _salesItemStyleID.HasValue AndAlso value.HasValue) OrElse (_salesItemStyleID.HasValue AndAlso Not _salesItemStyleID.Value.Equals(value)) Then
                     _salesItemStyleID = value
                     OnPropertyChanged("SalesItemStyleID")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -478,7 +484,7 @@ Namespace ProductManager
         End Property
 
         ''' <summary>
-        ''' This is nullable, so a change here is announced but does not reset _items.
+        ''' This is nullable, and a change here is announced and resets _items.
         ''' </summary>
         Public Overridable Property BrandID() As System.Nullable(Of Int32)
             Get
@@ -488,12 +494,13 @@ Namespace ProductManager
                 If (Not _brandID.HasValue AndAlso value.HasValue) OrElse (_brandID.HasValue AndAlso Not _brandID.Value.Equals(value)) Then
                     _brandID = value
                     OnPropertyChanged("BrandID")
+                    _items = Nothing
                 End If
             End Set
         End Property
 
         ''' <summary>
-        ''' This is nullable, with the same test and no _items reset as BrandID.
+        ''' This is nullable, with the same test and _items reset as BrandID.
         ''' </summary>
         Public Overridable Property BasketCategoryValueId() As System.Nullable(Of Int32)
             Get
@@ -503,6 +510,7 @@ Namespace ProductManager
                 If (Not _basketCategoryValueId.HasValue AndAlso value.HasValue) OrElse (_basketCategoryValueId.HasValue AndAlso Not _basketCategoryValueId.Value.Equals(value)) Then
                     _basketCategoryValueId = value
                     OnPropertyChanged("BasketCategoryValueId")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -519,6 +527,7 @@ Namespace ProductManager
                 If (Not _validForSaleFrom.HasValue AndAlso value.HasValue) OrElse (_validForSaleFrom.HasValue AndAlso Not _validForSaleFrom.Value.Equals(value)) Then
                     _validForSaleFrom = value
                     OnPropertyChanged("ValidForSaleFrom")
+                    _items = Nothing
                 End If
             End Set
         End Property
@@ -535,6 +544,7 @@ Namespace ProductManager
                 If (Not _validForSaleTo.HasValue AndAlso value.HasValue) OrElse (_validForSaleTo.HasValue AndAlso Not _validForSaleTo.Value.Equals(value)) Then
                     _validForSaleTo = value
                     OnPropertyChanged("ValidForSaleTo")
+                    _items = Nothing
                 End If
             End Set
         End Property

@@ -309,9 +309,8 @@ Partial Public Class MasterProduct
 			' as unchanged.
 			If (Not _introductionDate.HasValue AndAlso value.HasValue) OrElse (_introductionDate.HasValue AndAlso Not _introductionDate.Value.Equals(CObj(value))) Then
 				_introductionDate = value
-				' This setter does not clear _items, so cached item data stays in place across
-				' date changes.
 				OnPropertyChanged("IntroductionDate")
+				_items = Nothing
 			End If
 		End Set
 	End Property
@@ -326,6 +325,7 @@ Partial Public Class MasterProduct
 			If (Not _discontinueDate.HasValue AndAlso value.HasValue) OrElse (_discontinueDate.HasValue AndAlso Not _discontinueDate.Value.Equals(CObj(value))) Then
 				_discontinueDate = value
 				OnPropertyChanged("DiscontinueDate")
+				_items = Nothing
 			End If
 		End Set
 	End Property
@@ -339,8 +339,8 @@ Partial Public Class MasterProduct
 			' from 5 to 5 does not.
 			If (Not _billingVendorID.HasValue AndAlso value.HasValue) OrElse (_billingVendorID.HasValue AndAlso Not _billingVendorID.Value.Equals(CObj(value))) Then
 				_billingVendorID = value
-				' Like the date setters, this leaves _items untouched.
 				OnPropertyChanged("BillingVendorID")
+				_items = Nothing
 			End If
 		End Set
 	End Property

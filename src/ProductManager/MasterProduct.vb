@@ -209,8 +209,8 @@ Partial Public Class MasterProduct
 #End Region
 #Region " Private Fields "
     ''' <summary>
-    ''' Every non-nullable setter resets this to Nothing after a real change, so nothing kept here
-    ''' outlives an edit to those properties. The Nullable properties leave it alone. The field
+    ''' Every setter resets this to Nothing after a real change, so nothing kept here
+    ''' outlives an edit to those properties. The field
     ''' starts as Nothing.
     ''' </summary>
     Private _items As Dictionary(Of String, Object)
@@ -381,11 +381,12 @@ Partial Public Class MasterProduct
         Set(ByVal Value As Nullable(Of Long))
             ' A change is either no value becoming a value, or a held value being compared with
             ' the boxed new one. For example, 5 to 5 does nothing, and 5 to Nothing or 5 to 7
-            ' raises the event. Nothing to Nothing does nothing. Unlike the non-nullable setters,
-            ' this one does not clear _items.
+            ' raises the event. Nothing to Nothing does nothing. Like the non-nullable setters,
+            ' this one clears _items.
             If Not Me._itemClassID.HasValue AndAlso Value.HasValue OrElse Me._itemClassID.HasValue AndAlso Not Me._itemClassID.Value.Equals(CObj(Value)) Then
                 Me._itemClassID = Value
                 OnPropertyChanged("ItemClassID")
+                Me._items = Nothing
             End If
         End Set
     End Property
@@ -472,10 +473,11 @@ Partial Public Class MasterProduct
         End Get
         Set(ByVal Value As Nullable(Of Long))
             ' SalesItemPackSizeID uses the Nullable rule, so clearing it to Nothing fires the
-            ' event but keeps _items.
+            ' event and clears _items.
             If Not Me._salesItemPackSizeID.HasValue AndAlso Value.HasValue OrElse Me._salesItemPackSizeID.HasValue AndAlso Not Me._salesItemPackSizeID.Value.Equals(CObj(Value)) Then
                 Me._salesItemPackSizeID = Value
                 OnPropertyChanged("SalesItemPackSizeID")
+                Me._items = Nothing
             End If
         End Set
     End Property
@@ -569,11 +571,12 @@ Partial Public Class MasterProduct
             Return Me._displayImage
         End Get
         Set(ByVal Value As Nullable(Of Integer))
-            ' DisplayImage is Nullable(Of Integer) and follows the Nullable rule, so _items is not
+            ' DisplayImage is Nullable(Of Integer) and follows the Nullable rule, and _items is
             ' cleared when it changes.
             If Not Me._displayImage.HasValue AndAlso Value.HasValue OrElse Me._displayImage.HasValue AndAlso Not Me._displayImage.Value.Equals(CObj(Value)) Then
                 Me._displayImage = Value
                 OnPropertyChanged("DisplayImage")
+                Me._items = Nothing
             End If
         End Set
     End Property
@@ -586,6 +589,7 @@ Partial Public Class MasterProduct
             If Not Me._nI_HeartTick.HasValue AndAlso Value.HasValue OrElse Me._nI_HeartTick.HasValue AndAlso Not Me._nI_HeartTick.Value.Equals(CObj(Value)) Then
                 Me._nI_HeartTick = Value
                 OnPropertyChanged("NI_HeartTick")
+                Me._items = Nothing
             End If
         End Set
     End Property
@@ -600,6 +604,7 @@ Partial Public Class MasterProduct
             If Not Me._nI_Calories.HasValue AndAlso Value.HasValue OrElse Me._nI_Calories.HasValue AndAlso Not Me._nI_Calories.Value.Equals(CObj(Value)) Then
                 Me._nI_Calories = Value
                 OnPropertyChanged("NI_Calories")
+                Me._items = Nothing
             End If
         End Set
     End Property
@@ -612,6 +617,7 @@ Partial Public Class MasterProduct
             If Not Me._nI_Protein.HasValue AndAlso Value.HasValue OrElse Me._nI_Protein.HasValue AndAlso Not Me._nI_Protein.Value.Equals(CObj(Value)) Then
                 Me._nI_Protein = Value
                 OnPropertyChanged("NI_Protein")
+                Me._items = Nothing
             End If
         End Set
     End Property
@@ -624,6 +630,7 @@ Partial Public Class MasterProduct
             If Not Me._nI_Carbohydrates.HasValue AndAlso Value.HasValue OrElse Me._nI_Carbohydrates.HasValue AndAlso Not Me._nI_Carbohydrates.Value.Equals(CObj(Value)) Then
                 Me._nI_Carbohydrates = Value
                 OnPropertyChanged("NI_Carbohydrates")
+                Me._items = Nothing
             End If
         End Set
     End Property
@@ -636,6 +643,7 @@ Partial Public Class MasterProduct
             If Not Me._nI_Energy.HasValue AndAlso Value.HasValue OrElse Me._nI_Energy.HasValue AndAlso Not Me._nI_Energy.Value.Equals(CObj(Value)) Then
                 Me._nI_Energy = Value
                 OnPropertyChanged("NI_Energy")
+                Me._items = Nothing
             End If
         End Set
     End Property
