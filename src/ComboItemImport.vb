@@ -240,9 +240,9 @@ Public Class ComboItemImport
     End Property
     Public Overridable Property SalesItemID As Nullable(Of Long)
         Set(ByVal value As Nullable(Of Long))
-            ' The HasValue test catches Nothing to a value. The lifted = yields Nothing when
-            ' either side is Nothing, and If treats that as False.
-            If (Not _salesItemID.HasValue AndAlso value.HasValue) OrElse Not (_salesItemID = value) Then
+            ' The HasValue test catches Nothing to a value. Nullable.Equals catches a different
+            ' value and a value cleared to Nothing; Nothing to Nothing is no change.
+            If (Not _salesItemID.HasValue AndAlso value.HasValue) OrElse Not _salesItemID.Equals(value) Then
                 _salesItemID = value
                 OnPropertyChanged("SalesItemID")
             End If
@@ -255,7 +255,7 @@ Public Class ComboItemImport
     End Property
     Public Overridable Property ZoneID As Nullable(Of Integer)
         Set(ByVal value As Nullable(Of Integer))
-            If (Not _zoneID.HasValue AndAlso value.HasValue) OrElse Not (_zoneID = value) Then
+            If (Not _zoneID.HasValue AndAlso value.HasValue) OrElse Not _zoneID.Equals(value) Then
                 _zoneID = value
                 OnPropertyChanged("ZoneID")
             End If
@@ -268,7 +268,7 @@ Public Class ComboItemImport
     End Property
     Public Overridable Property ServiceTypeID As Nullable(Of Integer)
         Set(ByVal value As Nullable(Of Integer))
-            If (Not _serviceTypeID.HasValue AndAlso value.HasValue) OrElse Not (_serviceTypeID = value) Then
+            If (Not _serviceTypeID.HasValue AndAlso value.HasValue) OrElse Not _serviceTypeID.Equals(value) Then
                 _serviceTypeID = value
                 OnPropertyChanged("ServiceTypeID")
             End If
