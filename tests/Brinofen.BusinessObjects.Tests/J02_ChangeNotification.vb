@@ -23,4 +23,13 @@ Public Class J02_ChangeNotification
         Assert.Equal({"Zone", "ZoneExtRef"}, raised)
     End Sub
 
+    <Fact>
+    Public Sub J02_Clearing_a_nullable_ID_to_Nothing_is_a_change_and_refreshes_Items()
+        Dim scheme As New GiftCard.GiftCardScheme(1, 5, "Gold", 12)
+        Assert.Equal(5, scheme.Items("BrandID"))
+        scheme.BrandID = Nothing
+        Assert.Null(scheme.BrandID)
+        Assert.Null(scheme.Items("BrandID"))
+    End Sub
+
 End Class

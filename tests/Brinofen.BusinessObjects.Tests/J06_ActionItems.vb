@@ -61,4 +61,15 @@ Public Class J06_ActionItems
         Assert.Equal({5, 1, 2}, trackers.SortedList().Select(Function(t) t.OrderClassID))
     End Sub
 
+    <Fact>
+    Public Sub J06_An_instance_flag_set_to_False_is_cleared()
+        Dim instance As New ActionItemInstance() With {.Flags = 0}
+        instance.VendorNotifiedPlaced = True
+        instance.EntityNotifiedOverdueOrder = False
+        Assert.False(instance.EntityNotifiedOverdueOrder)
+        instance.VendorNotifiedPlaced = False
+        Assert.False(instance.VendorNotifiedPlaced)
+        Assert.Equal(0, instance.Flags)
+    End Sub
+
 End Class

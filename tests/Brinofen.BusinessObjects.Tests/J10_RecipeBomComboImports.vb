@@ -56,4 +56,37 @@ Public Class J10_RecipeBomComboImports
         Assert.False(sales.IsValid)
     End Sub
 
+    <Fact>
+    Public Sub J10_A_BOM_line_without_a_quantity_is_invalid()
+        Dim line As New BOMItemImport(New Hashtable From {{"ItemCode", "FLOUR"}, {"ItemID", 4L}, {"RecipeUOM", "KG"}, {"RecipeUOMID", 2}, {"ServiceTypeID", 1}})
+        Assert.False(line.IsValid)
+        Assert.Equal("Import Record #0 : Missing quantity for BOM Item 'FLOUR'", line.ValidationErrors.Single().Text)
+    End Sub
+
+    <Fact>
+    Public Sub J10_A_combo_validated_before_its_lines_are_given_is_validated_again_after()
+        Dim meal As New ComboImport(New Hashtable From {{"Combo", "Meal"}})
+        Assert.False(meal.IsValid)
+        meal.ComboItems = New ComboItemImportList()
+        meal.ComboItems.Add(Line("BURG", "1"))
+        Assert.True(meal.IsValid)
+        Assert.Empty(meal.ValidationErrors)
+    End Sub
+
+    <Fact>
+    Public Sub J10_A_sales_item_recipe_given_its_lists_after_a_first_check_is_validated_again()
+        Dim sales As New SalesItemRecipeImport(New Hashtable From {{"SalesItemRecipe", "BURGER"}})
+        Assert.False(sales.IsValid)
+        sales.RecipeItems = New RecipeItemImportList()
+        Assert.True(sales.IsValid)
+        Assert.Empty(sales.ValidationErrors)
+    End Sub
+
+    <Fact>
+    Public Sub J10_A_recipe_row_without_a_known_record_type_is_refused()
+        Dim untyped As New RecipeImport(New Hashtable From {{"ItemCode", "BUN"}, {"ItemID", 3L}})
+        Assert.False(untyped.IsValid)
+        Assert.Single(untyped.ValidationErrors)
+    End Sub
+
 End Class

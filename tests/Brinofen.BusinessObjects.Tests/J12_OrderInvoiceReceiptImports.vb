@@ -41,4 +41,40 @@ Public Class J12_OrderInvoiceReceiptImports
         Assert.Equal("Import Record #3, Line Item #0: Unrecognised Vendor Item Code X-9 ", documents(2).ValidationErrors.First().Text)
     End Sub
 
+    <Fact>
+    Public Sub J12_EnterpriseOrderImport_without_vendor_or_quantities_reports_both()
+        Dim order As New EnterpriseOrderImport(New Hashtable From {{"OrderDate", #3/1/2024#}, {"DeliveryDate", #3/2/2024#},
+            {"StoreNumber", New List(Of String) From {"12"}}, {"ItemCode", New List(Of String) From {"A1"}}})
+        Assert.False(order.IsValid)
+        Assert.Equal({"Import Record #0: Missing Vendor Number", "Import Record #0: Missing quantities"}, order.ValidationErrors.Select(Function(e) e.Text))
+        Assert.Equal("", order.RecordIdentifier)
+    End Sub
+
+    <Fact>
+    Public Sub J12_A_receipt_advice_without_an_order_number_is_refused()
+        Dim advice As New ReceiptAdviceImport(New Hashtable From {{"ReceiptIssueDate", New Date(2024, 3, 1)}, {"DeliveryDate", New Date(2024, 3, 1, 9, 30, 0)}}) With {.LineItems = New ReceiptAdviceDetailImportList()}
+        Assert.False(advice.IsValid)
+        Assert.Contains("Import Record #0: Missing Order Number", advice.ValidationErrors.Select(Function(e) e.Text))
+    End Sub
+
+    <Fact>
+    Public Sub J12_An_invoice_without_its_tax_amount_is_checked_without_overflow()
+        Dim table As New DataTable()
+        For Each name In {"InvoiceType", "InvoiceNumber", "EntityID", "VendorCode", "VendorID", "InvoiceDate", "PurchaseOrderDate", "TotalAmount", "EntityTaxRate"}
+            table.Columns.Add(name)
+        Next
+        table.Rows.Add("Invoice", "INV-1", 101, "SYS", 4, "2024-03-01", "2024-02-27", "115", "0.15")
+        Dim documents As New TransactionSupplyOrderImportList(table.CreateDataReader())
+        Assert.True(documents(0).IsValid)
+    End Sub
+
+    <Fact>
+    Public Sub J12_A_credit_note_missing_its_total_or_its_tax_reports_instead_of_overflowing()
+        Dim noTotal As New TransactionSupplyOrderCreditNoteImport(New Hashtable From {{"TaxAmount", 5D}})
+        Assert.False(noTotal.IsValid)
+        Assert.Contains("Import Record #0: Missing Invoice Total", noTotal.ValidationErrors.Select(Function(e) e.Text))
+        Dim noTax As New TransactionSupplyOrderCreditNoteImport(New Hashtable From {{"TotalAmount", 55D}})
+        Assert.False(noTax.IsValid)
+    End Sub
+
 End Class

@@ -52,4 +52,21 @@ Public Class J13_StockMovementImports
         Assert.Equal("Import Record #0: Item code [MILK] is not wastable for store '101'", notWastable.ValidationErrors.Single().Text)
     End Sub
 
+    <Fact>
+    Public Sub J13_A_copy_of_a_validated_transfer_keeps_its_business_day_at_noon()
+        Dim source As New ItemTransferImport With {.BusinessDay = #3/13/2024#}
+        Dim sourceValid = source.IsValid
+        Dim copy As New ItemTransferImport(source)
+        Dim copyValid = copy.IsValid
+        Assert.Equal(#3/13/2024 12:00:00 PM#, copy.BusinessDay)
+    End Sub
+
+    <Fact>
+    Public Sub J13_A_count_line_without_a_box_quantity_needs_no_box_unit()
+        Dim line As New StockCountItemImport(5, 4, "EA") With {.BoxQty = Double.MinValue}
+        Dim count As New StockCountImport("101", #3/1/2024#, "Weekly", "Ann", New List(Of StockCountItemImport) From {line}, 1, 7, 1)
+        Assert.True(count.IsValid)
+        Assert.Empty(count.ValidationErrors)
+    End Sub
+
 End Class

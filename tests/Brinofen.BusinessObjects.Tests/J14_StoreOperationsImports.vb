@@ -45,4 +45,17 @@ Public Class J14_StoreOperationsImports
         Assert.StartsWith("Import Record #0: Missing Item Code", bad.ValidationErrors(1).Text)
     End Sub
 
+    <Fact>
+    Public Sub J14_EntityItemImport_copy_keeps_the_UPT_quantity()
+        Dim source As New EntityItemImport() With {.UptQuantity = 2.5}
+        Assert.Equal(2.5, New EntityItemImport(source).UptQuantity)
+    End Sub
+
+    <Fact>
+    Public Sub J14_A_traffic_row_without_a_count_fails()
+        Dim row As New TrafficDataImport(New Hashtable From {{"EntityID", 1L}, {"StoreNumber", "101"}, {"BusinessDay", #3/1/2024#}, {"ReadingMinutes", 60}})
+        Assert.False(row.IsValid)
+        Assert.Equal("Import Record #0: Missing Traffic Count", row.ValidationErrors.Single().Text)
+    End Sub
+
 End Class

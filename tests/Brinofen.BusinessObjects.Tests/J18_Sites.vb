@@ -104,4 +104,12 @@ Public Class J18_Sites
         Assert.Equal("Ownership - East", New Zone(1, "East", types(1).ZoneType, types(1).ZoneTypeId, Nothing).ZoneFullName)
     End Sub
 
+    <Fact>
+    Public Sub J18_Merge_keeps_the_location_when_the_incoming_one_is_unset()
+        Dim target As New Entity() With {.Latitude = -33.86D, .Longitude = 151.2D}
+        target.Merge(New Entity())
+        Assert.Equal(-33.86D, target.Latitude)
+        Assert.Equal(151.2D, target.Longitude)
+    End Sub
+
 End Class

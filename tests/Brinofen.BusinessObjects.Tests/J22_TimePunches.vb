@@ -104,4 +104,12 @@ Public Class J22_TimePunches
         Assert.Null(New EmployeeAttendance().FindActiveBreak())
     End Sub
 
+    <Fact>
+    Public Sub J22_A_validator_built_without_a_roster_reports_not_rostered()
+        Dim validator As New TimePunchValidator(Ruleset(), Nothing, 1)
+        Dim p = Punch(9, SimpleTimePunchType.StartShift)
+        Assert.False(validator.Validate(p))
+        Assert.Equal({TimePunchValidationErrorType.NotRostered}, ErrorsOf(p))
+    End Sub
+
 End Class

@@ -151,4 +151,30 @@ Public Class J24_ForecastAdjustments
         Assert.Equal(values.Skip(5), {impact.ScaleTotalSales, impact.OriginalForecastQuantity, impact.UpdateLinkedStores})
     End Sub
 
+    <Fact>
+    Public Sub J24_Merging_a_count_override_into_info_copies_the_count_and_keeps_the_amount()
+        Dim info As ForecastingAdjustmentInfo = Summary()
+        info.FixedOverrides.Add(New ForecastingAdjustmentFixedOverride With {.ForecastingAdjustmentID = 7, .SalesItemID = 42, .CountOverride = 5, .AmountOverride = 300D})
+        Dim update As New ForecastingAdjustmentFixedOverride With {.ForecastingAdjustmentID = 7, .SalesItemID = 42, .CountOverride = 8, .AmountOverride = Decimal.MinValue}
+        update.AddToAdjustmentInfo(info)
+        Assert.Equal(8.0, info.FixedOverrides.Single().CountOverride)
+        Assert.Equal(300D, info.FixedOverrides.Single().AmountOverride)
+    End Sub
+
+    <Fact>
+    Public Sub J24_Two_unsaved_introduce_items_both_stay_in_the_info()
+        Dim info As ForecastingAdjustmentInfo = Summary()
+        Dim first As New ForecastingIntroduceItem With {.ForecastingIntroduceItemID = Int64.MinValue, .SalesItemID = 1}
+        Dim second As New ForecastingIntroduceItem With {.ForecastingIntroduceItemID = Int64.MinValue, .SalesItemID = 2}
+        first.AddToAdjustmentInfo(info)
+        second.AddToAdjustmentInfo(info)
+        Assert.Equal({1L, 2L}, info.IntroduceItems.Select(Function(i) i.SalesItemID))
+    End Sub
+
+    <Fact>
+    Public Sub J24_Final_percentage_of_a_pool_is_one()
+        Dim pool As New ForecastingAdjustmentInfo() With {.SelectionType = ForecastingAdjustmentInfo.AdjustmentInfoType.Pool}
+        Assert.Equal(1.0, pool.CalculateFinalPercentage(-1, D, False, False))
+    End Sub
+
 End Class

@@ -93,4 +93,17 @@ Public Class J27_ComparisonsAndBudgets
         Assert.Equal(11D, monday.CurrentTransactionAverage)
     End Sub
 
+    <Fact>
+    Public Sub J27_Add_onto_missing_fixed_figures_and_plan_takes_the_incoming_values()
+        Dim c As New ForecastComparison(1, D, 0, 0D, 0D, Decimal.MinValue, 0D, 0, 0, Integer.MinValue, 0, Decimal.MinValue, 0D, 0D, 0D, False)
+        c.Add(New ForecastComparison(2, D, 0, 0D, 0D, 3D, 0D, 0, 0, 4, 0, 50D, 0D, 0D, 0D, False))
+        Assert.Equal({3D, 50D}, {c.AmountFixed, c.Plan})
+        Assert.Equal(4, c.CountFixed)
+    End Sub
+
+    <Fact>
+    Public Sub J27_MPC_rounding_rounds_up_an_exact_tenth()
+        Assert.Equal(13.0, New ForecastComparison With {.AmountActual = 1210D}.GetAmountActualRoundedForMpc(100))
+    End Sub
+
 End Class

@@ -60,4 +60,16 @@ Public Class J29_InventoryFigures
         Assert.Equal({2.5D, 0D}, giveaways.Select(Function(g) g.FoodCostPerItem))
     End Sub
 
+    <Fact>
+    Public Sub J29_Stocktake_actual_cost_is_sold_quantity_times_unit_cost()
+        Dim movement As New Inventory.Reporting.StocktakeInventoryMovement With {.Sold = 10, .UnitCost = 2D, .SoldValue = 20D}
+        Assert.Equal(20D, movement.ActualCost)
+    End Sub
+
+    <Fact>
+    Public Sub J29_Movement_without_figures_has_no_variance_ratio()
+        Dim movement As New Global.Brinofen.BusinessObjects.Welmera.InventoryMovement(New Hashtable From {{"ItemCode", "MILK"}})
+        Assert.Equal(0.0, movement.VariancePercentage)
+    End Sub
+
 End Class

@@ -42,4 +42,11 @@ Public Class J33_ComparableStores
         Assert.Equal("", report.Last19)
     End Sub
 
+    <Fact>
+    Public Sub J33_A_period_row_with_no_matching_period_gets_an_empty_label()
+        Dim rows As New ComparableStoreAnalysisList(SalesRows.Table("PeriodNo,CompSales", {"2020-04", 5000.0}))
+        Dim periods As New MxPeriodList From {New MxPeriod("2020", 3, New Date(2020, 3, 1), New Date(2020, 3, 28), "March")}
+        Assert.Equal("", rows(0).DayOrWeekCategory(periods))
+    End Sub
+
 End Class

@@ -36,4 +36,12 @@ Public Class J34_SpeedOfService
         Assert.True(group.Equals(New SOSThresholdRuleGroup(New SOSThresholdSettingCollection())))
     End Sub
 
+    <Fact>
+    Public Sub J34_A_store_loaded_without_targets_gets_a_variance_and_colour_instead_of_an_overflow()
+        Dim noTarget As New EntitySpeedofService(New Hashtable From {{"OrderActual", 100S}, {"PickupActual", 90S}})
+        Assert.True(noTarget(SpeedOfServiceType.Order).Value < 0)
+        Assert.True(noTarget(SpeedOfServiceType.Pickup).Value < 0)
+        Assert.Equal(noTarget.PickupColour, noTarget.OrderColour)
+    End Sub
+
 End Class

@@ -105,4 +105,11 @@ Public Class J36_Dashboards
         Assert.Equal("New", found.Text)
     End Sub
 
+    <Fact>
+    Public Sub J36_A_message_loaded_without_an_expiry_unit_counts_as_expired()
+        Dim message As New DashboardMessage(New Hashtable From {{"Id", "m5"}, {"Created", DateTime.Now.AddHours(-1)}})
+        Assert.Equal(0, message.GetExpiryIntervalByMinute())
+        Assert.True(message.IsExpired)
+    End Sub
+
 End Class

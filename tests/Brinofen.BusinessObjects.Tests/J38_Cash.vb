@@ -131,4 +131,14 @@ Public Class J38_Cash
         Assert.Equal(120D, exempt.Amount)
     End Sub
 
+    <Fact>
+    Public Sub J38_Clearing_the_non_polled_or_adjustment_flag_keeps_the_transaction_id()
+        Dim summary As New SalesSummary(New Hashtable From {{"POSTransactionID", 42L}})
+        summary.IsNonPolled = False
+        summary.IsAdustment = False
+        Assert.Equal(42L, summary.POSTransactionID)
+        summary.IsNonPolled = True
+        Assert.Equal(-2L, summary.POSTransactionID)
+    End Sub
+
 End Class

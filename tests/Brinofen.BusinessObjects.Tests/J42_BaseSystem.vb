@@ -38,4 +38,14 @@ Public Class J42_BaseSystem
         Assert.Equal({"Ann Lee", "Bob Ray"}, alerts.Select(Function(a) a.CreatingUser.DisplayName))
     End Sub
 
+    <Fact>
+    Public Sub J42_A_copied_form_instance_keeps_its_form_fields()
+        Dim source As New ItemFormInstance(1, 7L, 3, 2, "<form/>", "Count", 1.5)
+        Dim copy As New ItemFormInstance(source)
+        Assert.Equal({3, 2}, {copy.FormID, copy.Version})
+        Assert.Equal("<form/>", copy.Contents)
+        Dim dated As New EntityDateFormInstance(1, 9L, #3/1/2026#, 3, 2, "<form/>", "Count", 1.5)
+        Assert.Equal("Count", New EntityDateFormInstance(dated).FormName)
+    End Sub
+
 End Class
