@@ -74,8 +74,9 @@ Public Class AdjustLogCheck
     Public Shared ReadOnly Property Empty As AdjustLogCheck
         Get
             If _empty Is Nothing Then
-                _empty = New AdjustLogCheck
-                _empty.TotalLog = Integer.MinValue
+                Dim emptyInstance As New AdjustLogCheck
+                emptyInstance.TotalLog = Integer.MinValue
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

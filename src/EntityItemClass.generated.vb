@@ -154,10 +154,11 @@ Imports RENVATEC.Utilities
     Public Shared ReadOnly Property [Empty]() As EntityItemClass
         Get
             If _empty Is Nothing Then
-                _empty = New EntityItemClass
-                _empty.ItemClassID = Long.MinValue
-                _empty.EntityID = Long.MinValue
-                _empty.InventoryUnitCost = Decimal.MinValue
+                Dim emptyInstance As New EntityItemClass
+                emptyInstance.ItemClassID = Long.MinValue
+                emptyInstance.EntityID = Long.MinValue
+                emptyInstance.InventoryUnitCost = Decimal.MinValue
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -165,12 +165,13 @@ Public Class EntityOrderChannel
         Get
             ' Lazy-load our empty object instance.
             If _empty Is Nothing Then
-                _empty = New EntityOrderChannel()
+                Dim emptyInstance As New EntityOrderChannel()
 
                 ' Set the default properties to be null on the empty instance
-                _empty.EntityID = Int64.MinValue
-                _empty.OrderChannelTypeID = Int16.MinValue
-                _empty.OrderChannel = String.Empty
+                emptyInstance.EntityID = Int64.MinValue
+                emptyInstance.OrderChannelTypeID = Int16.MinValue
+                emptyInstance.OrderChannel = String.Empty
+                _empty = emptyInstance
             End If
 
             ' Return the instance

@@ -192,14 +192,15 @@ Public Class EntityOrderChannelTimeException
 		Get
 			' Lazy-load our empty object instance.
 			If _empty Is Nothing Then
-				_empty = New EntityOrderChannelTimeException()
+				Dim emptyInstance As New EntityOrderChannelTimeException()
 
 				' Set the default properties to be null on the empty instance
-				_empty.EntityTimeExceptionID = Int32.MinValue
-				_empty.OrderChannelID = Int32.MinValue
-				_empty.Name = String.Empty
+				emptyInstance.EntityTimeExceptionID = Int32.MinValue
+				emptyInstance.OrderChannelID = Int32.MinValue
+				emptyInstance.Name = String.Empty
 				' Status is already False on a new instance, so this line raises no change notice.
-				_empty.Status = False
+				emptyInstance.Status = False
+				_empty = emptyInstance
 			End If
 
 			' Return the instance

@@ -297,20 +297,21 @@ Public Class EntityTimeException
 		Get
 			' Lazy-load our empty object instance.
 			If _empty Is Nothing Then
-				_empty = New EntityTimeException()
+				Dim emptyInstance As New EntityTimeException()
 
 				' Set the default properties to be null on the empty instance
-                _empty.EntityTimeExceptionID = Int32.MinValue
-                _empty.EntityID = Int64.MinValue
-                _empty.CalendarDay = MxConstants.DATETIME_NULL
-                _empty.OpenTime = String.Empty
-                _empty.CloseTime = String.Empty
-                _empty.Comment = String.Empty
+                emptyInstance.EntityTimeExceptionID = Int32.MinValue
+                emptyInstance.EntityID = Int64.MinValue
+                emptyInstance.CalendarDay = MxConstants.DATETIME_NULL
+                emptyInstance.OpenTime = String.Empty
+                emptyInstance.CloseTime = String.Empty
+                emptyInstance.Comment = String.Empty
                 ' These two lines and IsClosed = 0 match a new instance's values, so they raise no
                 ' change notice.
-                _empty.OrderChannels = Nothing
-                _empty.DeliveryChannels = Nothing
-                _empty.IsClosed = 0
+                emptyInstance.OrderChannels = Nothing
+                emptyInstance.DeliveryChannels = Nothing
+                emptyInstance.IsClosed = 0
+				_empty = emptyInstance
             End If
 
 			' Return the instance

@@ -739,8 +739,8 @@ Public Class FifteenMinutesSalesExportData
             ' Built on first use and then reused. Every caller gets this same instance, so a
             ' setter called on it changes Empty for all later callers.
             If _empty Is Nothing Then
-                _empty = New FifteenMinutesSalesExportData()
-                Dim emptyObject As FifteenMinutesSalesExportData = _empty
+                Dim emptyInstance As New FifteenMinutesSalesExportData()
+                Dim emptyObject As FifteenMinutesSalesExportData = emptyInstance
 
                 ' Filled through the setters rather than the fields. Each assignment that
                 ' differs from the field's initial value raises a change notification on the
@@ -769,6 +769,7 @@ Public Class FifteenMinutesSalesExportData
                 emptyObject.IntervalCount = Integer.MinValue
                 emptyObject.IntervalAvg = Decimal.MinValue
                 emptyObject.IntervalCumulativeAmount = Decimal.MinValue
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -659,29 +659,30 @@ Public Class InventoryActivity
     Public Shared ReadOnly Property Empty() As InventoryActivity
         Get
             If _empty Is Nothing Then
-                _empty = New InventoryActivity()
+                Dim emptyInstance As New InventoryActivity()
                 ' Long.MinValue and Short.MinValue match the defaults used for absent IDs when
                 ' loading, so a missing ID compares equal to the ID here.
-                _empty.EntityID = Long.MinValue
-                _empty.Entity = String.Empty
-                _empty.ItemID = Long.MinValue
-                _empty.ItemCode = String.Empty
-                _empty.InventoryUnit = String.Empty
-                _empty.PurchaseUnit = String.Empty
-                _empty.Description = String.Empty
-                _empty.OpeningStock = 0
-                _empty.Purchase = 0
-                _empty.TransferIn = 0
-                _empty.TransferOut = 0
-                _empty.ClosingStock = 0
-                _empty.Used = 0
-                _empty.Sold = 0
-                _empty.Waste = 0
-                _empty.SortOrder = 0
-                _empty.StocktakeUnit1ID = Short.MinValue
-                _empty.ReportingUnitID = Short.MinValue
-                _empty.PurchaseReturnsValue = 0
-                _empty.PurchaseReturnsCount = 0
+                emptyInstance.EntityID = Long.MinValue
+                emptyInstance.Entity = String.Empty
+                emptyInstance.ItemID = Long.MinValue
+                emptyInstance.ItemCode = String.Empty
+                emptyInstance.InventoryUnit = String.Empty
+                emptyInstance.PurchaseUnit = String.Empty
+                emptyInstance.Description = String.Empty
+                emptyInstance.OpeningStock = 0
+                emptyInstance.Purchase = 0
+                emptyInstance.TransferIn = 0
+                emptyInstance.TransferOut = 0
+                emptyInstance.ClosingStock = 0
+                emptyInstance.Used = 0
+                emptyInstance.Sold = 0
+                emptyInstance.Waste = 0
+                emptyInstance.SortOrder = 0
+                emptyInstance.StocktakeUnit1ID = Short.MinValue
+                emptyInstance.ReportingUnitID = Short.MinValue
+                emptyInstance.PurchaseReturnsValue = 0
+                emptyInstance.PurchaseReturnsCount = 0
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

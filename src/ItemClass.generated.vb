@@ -400,21 +400,22 @@ Imports RENVATEC.Utilities
     Public Shared ReadOnly Property [Empty]() As ItemClass
         Get
             If _empty Is Nothing Then
-                _empty = New ItemClass
-                _empty.ItemClassID = Long.MinValue
-                _empty.ItemClass = String.Empty
-                _empty.Description = String.Empty
-                _empty.SalesUnit = String.Empty
-                _empty.ItemSalesUnit = String.Empty
-                _empty.InventoryUnit = String.Empty
-                _empty.ConversionRate = Double.MinValue
-                _empty.InventoryUnitCost = Decimal.MinValue
-                _empty.SalesUnitSymbol = String.Empty
-                _empty.InventoryUnitSymbol = String.Empty
-                _empty.ApplyGST = Integer.MinValue
-                _empty.StockTakeValueUsed = Integer.MinValue
-                _empty.KPIItemClassID = Long.MinValue
-                _empty.ItemID = Long.MinValue
+                Dim emptyInstance As New ItemClass
+                emptyInstance.ItemClassID = Long.MinValue
+                emptyInstance.ItemClass = String.Empty
+                emptyInstance.Description = String.Empty
+                emptyInstance.SalesUnit = String.Empty
+                emptyInstance.ItemSalesUnit = String.Empty
+                emptyInstance.InventoryUnit = String.Empty
+                emptyInstance.ConversionRate = Double.MinValue
+                emptyInstance.InventoryUnitCost = Decimal.MinValue
+                emptyInstance.SalesUnitSymbol = String.Empty
+                emptyInstance.InventoryUnitSymbol = String.Empty
+                emptyInstance.ApplyGST = Integer.MinValue
+                emptyInstance.StockTakeValueUsed = Integer.MinValue
+                emptyInstance.KPIItemClassID = Long.MinValue
+                emptyInstance.ItemID = Long.MinValue
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

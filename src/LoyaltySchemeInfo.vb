@@ -543,44 +543,45 @@ Public Class LoyaltySchemeInfo
     Public Shared ReadOnly Property Empty() As LoyaltySchemeInfo
         Get
             If (_empty Is Nothing) Then
-                _empty = New LoyaltySchemeInfo()
+                Dim emptyInstance As New LoyaltySchemeInfo()
 
-                _empty.CustomerInformationID = Long.MinValue
+                emptyInstance.CustomerInformationID = Long.MinValue
 
-                _empty.NewLoyaltySchemeLevelID = Long.MinValue
+                emptyInstance.NewLoyaltySchemeLevelID = Long.MinValue
 
-                _empty.NewLoyaltySchemeID = Long.MinValue
+                emptyInstance.NewLoyaltySchemeID = Long.MinValue
 
-                _empty.QuantityBalance = 0
+                emptyInstance.QuantityBalance = 0
 
-                _empty.MonetaryValueBalance = 0
+                emptyInstance.MonetaryValueBalance = 0
 
-                _empty.DateJoined = MxConstants.DATETIME_NULL
+                emptyInstance.DateJoined = MxConstants.DATETIME_NULL
 
-                _empty.DateLeft = MxConstants.DATETIME_NULL
+                emptyInstance.DateLeft = MxConstants.DATETIME_NULL
 
-                _empty.Active = False
+                emptyInstance.Active = False
 
-                _empty.SchemeLevelName = String.Empty
+                emptyInstance.SchemeLevelName = String.Empty
 
-                _empty.AlternateSchemeLevelName = String.Empty
+                emptyInstance.AlternateSchemeLevelName = String.Empty
 
-                _empty.PointsToUpgrade = Double.MinValue
+                emptyInstance.PointsToUpgrade = Double.MinValue
 
-                _empty.TotalSales = Decimal.Zero
+                emptyInstance.TotalSales = Decimal.Zero
 
-                _empty.TotalPoints = Double.MinValue
+                emptyInstance.TotalPoints = Double.MinValue
 
-                _empty.TotalVisits = 0S
+                emptyInstance.TotalVisits = 0S
 
-                _empty.InternalLastVisit = New Date(1900, 1, 1)
+                emptyInstance.InternalLastVisit = New Date(1900, 1, 1)
 
-                _empty.ExternalLastVisit = New Date(1900, 1, 1)
+                emptyInstance.ExternalLastVisit = New Date(1900, 1, 1)
 
-                _empty.RedeemConversionRate = 0
+                emptyInstance.RedeemConversionRate = 0
 
-                _empty.FirstPointsExpire = MxConstants.DATETIME_NULL
+                emptyInstance.FirstPointsExpire = MxConstants.DATETIME_NULL
 
+                _empty = emptyInstance
             End If
 
             Return _empty

@@ -614,33 +614,34 @@ Public Class PurchaseOrder
 			' reader constructors use Nothing instead, so a record loaded from the database
 			' does not compare equal field by field with Empty.
 			If _empty Is Nothing Then
-				_empty = New PurchaseOrder()
-				_empty.Type = String.Empty
+				Dim emptyInstance As New PurchaseOrder()
+				emptyInstance.Type = String.Empty
 				' Date uses MxConstants.DATETIME_NULL as its sentinel but ApprovedDate uses
 				' DateTime.MinValue, matching the defaults in the data constructors.
-				_empty.Date = MxConstants.DATETIME_NULL
-				_empty.VendorID = Long.MinValue
-				_empty.VendorName = String.Empty
-				_empty.EntityID = Long.MinValue
-				_empty.EntityName = String.Empty
-				_empty.OrderNumber = Long.MinValue
-				_empty.InvoiceNumber = String.Empty
-				_empty.ConsolidatedInvoiceNumber = String.Empty
-				_empty.ExpectedAmount = Decimal.MinValue
-				_empty.InvoiceAmount = Decimal.MinValue
-				_empty.InvoiceTaxAmount = Decimal.MinValue
-				_empty.Variance = Double.MinValue
-				_empty.Comment = String.Empty
-				_empty.TaxAmount = Decimal.MinValue
-				_empty.ApprovedForPayment = Integer.MinValue
-				_empty.IsParent = False
-				_empty.InvoiceReconciliationID = Long.MinValue
-				_empty.ParentInvoiceReconciliationID = Long.MinValue
-				_empty.ReconInvoiceAmount = Decimal.MinValue
-				_empty.ReconInvoiceTaxAmount = Decimal.MinValue
-				_empty.ExpectedAmountGross = Decimal.MinValue
-				_empty.ExpectedAmountTax = Decimal.MinValue
-				_empty.ApprovedDate = DateTime.MinValue
+				emptyInstance.Date = MxConstants.DATETIME_NULL
+				emptyInstance.VendorID = Long.MinValue
+				emptyInstance.VendorName = String.Empty
+				emptyInstance.EntityID = Long.MinValue
+				emptyInstance.EntityName = String.Empty
+				emptyInstance.OrderNumber = Long.MinValue
+				emptyInstance.InvoiceNumber = String.Empty
+				emptyInstance.ConsolidatedInvoiceNumber = String.Empty
+				emptyInstance.ExpectedAmount = Decimal.MinValue
+				emptyInstance.InvoiceAmount = Decimal.MinValue
+				emptyInstance.InvoiceTaxAmount = Decimal.MinValue
+				emptyInstance.Variance = Double.MinValue
+				emptyInstance.Comment = String.Empty
+				emptyInstance.TaxAmount = Decimal.MinValue
+				emptyInstance.ApprovedForPayment = Integer.MinValue
+				emptyInstance.IsParent = False
+				emptyInstance.InvoiceReconciliationID = Long.MinValue
+				emptyInstance.ParentInvoiceReconciliationID = Long.MinValue
+				emptyInstance.ReconInvoiceAmount = Decimal.MinValue
+				emptyInstance.ReconInvoiceTaxAmount = Decimal.MinValue
+				emptyInstance.ExpectedAmountGross = Decimal.MinValue
+				emptyInstance.ExpectedAmountTax = Decimal.MinValue
+				emptyInstance.ApprovedDate = DateTime.MinValue
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

@@ -393,21 +393,22 @@ Public Class PurchaseOrderDetails
 			' differs from the type default raises a change notification on this new object.
 			' Item going from Nothing to String.Empty is one such change.
 			If _empty Is Nothing Then
-				_empty = New PurchaseOrderDetails
-				_empty.OrderNumber = Long.MinValue
-				_empty.Item = String.Empty
-				_empty.ItemCode = String.Empty
-				_empty.PurchaseUnit = String.Empty
-				_empty.OrderQty = Double.MinValue
-				_empty.ReceiveQty = Double.MinValue
-				_empty.CreditQty = Double.MinValue
-				_empty.InvoiceQty = Double.MinValue
-				_empty.ExpectedAmount = decimal.MinValue
-				_empty.ExtendedAmount = decimal.MinValue
-				_empty.ExpectedTaxAmount = decimal.MinValue
-				_empty.InvoiceAmount = decimal.MinValue
-				_empty.UnitPrice = decimal.MinValue
-				_empty.SortOrder = Integer.MinValue
+				Dim emptyInstance As New PurchaseOrderDetails
+				emptyInstance.OrderNumber = Long.MinValue
+				emptyInstance.Item = String.Empty
+				emptyInstance.ItemCode = String.Empty
+				emptyInstance.PurchaseUnit = String.Empty
+				emptyInstance.OrderQty = Double.MinValue
+				emptyInstance.ReceiveQty = Double.MinValue
+				emptyInstance.CreditQty = Double.MinValue
+				emptyInstance.InvoiceQty = Double.MinValue
+				emptyInstance.ExpectedAmount = decimal.MinValue
+				emptyInstance.ExtendedAmount = decimal.MinValue
+				emptyInstance.ExpectedTaxAmount = decimal.MinValue
+				emptyInstance.InvoiceAmount = decimal.MinValue
+				emptyInstance.UnitPrice = decimal.MinValue
+				emptyInstance.SortOrder = Integer.MinValue
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

@@ -653,27 +653,28 @@ Public Class SalesAdjustmentImport
     Public Shared ReadOnly Property [Empty]() As SalesAdjustmentImport
         Get
             If _empty Is Nothing Then
-                _empty = New SalesAdjustmentImport
-                _empty.StoreNumber = String.Empty
-                _empty.EntityID = Int64.MinValue
-                _empty.StoreName = String.Empty
-                _empty.BusinessDay = MxConstants.DATETIME_NULL
-                _empty.AdjustmentDateTime = MxConstants.DATETIME_NULL
-                _empty.GrossSales = Decimal.MinValue
-                _empty.Tax = Decimal.MinValue
-                _empty.Discounts = 0
-                _empty.TransactionCount = Int32.MinValue
-                _empty.DaySegment = String.Empty
-                _empty.ServiceType = String.Empty
-                _empty.ServiceTypeID = Int32.MinValue
-                _empty.AdjustmentReason = String.Empty
-                _empty.AdjustmentReasonID = Int32.MinValue
-                _empty.UserName = String.Empty
-                _empty.FiscalYear = String.Empty
-                _empty.PeriodNo = Int32.MinValue
-                _empty.StartDate = MxConstants.DATETIME_NULL
-                _empty.EndDate = MxConstants.DATETIME_NULL
-                _empty.TransactionSummaryID = Int64.MinValue
+                Dim emptyInstance As New SalesAdjustmentImport
+                emptyInstance.StoreNumber = String.Empty
+                emptyInstance.EntityID = Int64.MinValue
+                emptyInstance.StoreName = String.Empty
+                emptyInstance.BusinessDay = MxConstants.DATETIME_NULL
+                emptyInstance.AdjustmentDateTime = MxConstants.DATETIME_NULL
+                emptyInstance.GrossSales = Decimal.MinValue
+                emptyInstance.Tax = Decimal.MinValue
+                emptyInstance.Discounts = 0
+                emptyInstance.TransactionCount = Int32.MinValue
+                emptyInstance.DaySegment = String.Empty
+                emptyInstance.ServiceType = String.Empty
+                emptyInstance.ServiceTypeID = Int32.MinValue
+                emptyInstance.AdjustmentReason = String.Empty
+                emptyInstance.AdjustmentReasonID = Int32.MinValue
+                emptyInstance.UserName = String.Empty
+                emptyInstance.FiscalYear = String.Empty
+                emptyInstance.PeriodNo = Int32.MinValue
+                emptyInstance.StartDate = MxConstants.DATETIME_NULL
+                emptyInstance.EndDate = MxConstants.DATETIME_NULL
+                emptyInstance.TransactionSummaryID = Int64.MinValue
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

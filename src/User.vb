@@ -94,9 +94,10 @@ Public Class User
 	Public Shared ReadOnly Property Empty() As User
 		Get
 			If _empty Is Nothing Then
-				_empty = New User
-				_empty.Name = String.Empty
-				_empty.ClerkName = String.Empty
+				Dim emptyInstance As New User
+				emptyInstance.Name = String.Empty
+				emptyInstance.ClerkName = String.Empty
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

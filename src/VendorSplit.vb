@@ -87,10 +87,11 @@ Public Class VendorSplit
     Public Shared ReadOnly Property [Empty] As VendorSplit
         Get
             If _empty Is Nothing Then
-                _empty = New VendorSplit
-                _empty.VendorName = String.Empty
-                _empty.VendorID = Long.MinValue
-                _empty.Split = Double.MinValue
+                Dim emptyInstance As New VendorSplit
+                emptyInstance.VendorName = String.Empty
+                emptyInstance.VendorID = Long.MinValue
+                emptyInstance.Split = Double.MinValue
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

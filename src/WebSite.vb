@@ -94,11 +94,12 @@ Public Class WebSite
     Public Shared ReadOnly Property [Empty] As WebSite
         Get
             If _empty Is Nothing Then
-                _empty = New WebSite
-                _empty.WebSiteId = Integer.MinValue
-                _empty.IsDefault = False
-                _empty.WebSiteName = String.Empty
-                _empty.Description = String.Empty
+                Dim emptyInstance As New WebSite
+                emptyInstance.WebSiteId = Integer.MinValue
+                emptyInstance.IsDefault = False
+                emptyInstance.WebSiteName = String.Empty
+                emptyInstance.Description = String.Empty
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

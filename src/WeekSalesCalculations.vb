@@ -524,26 +524,27 @@ Public Class WeekSalesCalculations
 	Public Shared ReadOnly Property Empty() As WeekSalesCalculations
 		Get
 			If _empty is Nothing Then
-				_empty = New WeekSalesCalculations
-				_empty.Principal = String.Empty
-				_empty.Territory = String.Empty
-				_empty.FiscalWeek = String.Empty
-				_empty.NetSales = Double.MinValue
-				_empty.SalesVsTarget = Decimal.MinValue
-				_empty.SalesGrowth = Double.MinValue
-				_empty.Comp = Double.MinValue
-				_empty.SalesWTD = Double.MinValue
-				_empty.SalesVsTargetWTD = Double.MinValue
-				_empty.SalesGrowthWTD = Decimal.MinValue
-				_empty.CompWTD = Decimal.MinValue
-				_empty.SalesLY = Decimal.MinValue
-				_empty.NetSalesComp = Decimal.MinValue
-				_empty.CompSalesLY = Decimal.MinValue
-				_empty.SalesWTD_LY = Decimal.MinValue
-				_empty.CompSalesWTD = Decimal.MinValue
-				_empty.CompSalesWTDLY = Decimal.MinValue
-				_empty.LastTradingDate = MxConstants.DATETIME_NULL
-				_empty.LastFiscalWeek = String.Empty
+				Dim emptyInstance As New WeekSalesCalculations
+				emptyInstance.Principal = String.Empty
+				emptyInstance.Territory = String.Empty
+				emptyInstance.FiscalWeek = String.Empty
+				emptyInstance.NetSales = Double.MinValue
+				emptyInstance.SalesVsTarget = Decimal.MinValue
+				emptyInstance.SalesGrowth = Double.MinValue
+				emptyInstance.Comp = Double.MinValue
+				emptyInstance.SalesWTD = Double.MinValue
+				emptyInstance.SalesVsTargetWTD = Double.MinValue
+				emptyInstance.SalesGrowthWTD = Decimal.MinValue
+				emptyInstance.CompWTD = Decimal.MinValue
+				emptyInstance.SalesLY = Decimal.MinValue
+				emptyInstance.NetSalesComp = Decimal.MinValue
+				emptyInstance.CompSalesLY = Decimal.MinValue
+				emptyInstance.SalesWTD_LY = Decimal.MinValue
+				emptyInstance.CompSalesWTD = Decimal.MinValue
+				emptyInstance.CompSalesWTDLY = Decimal.MinValue
+				emptyInstance.LastTradingDate = MxConstants.DATETIME_NULL
+				emptyInstance.LastFiscalWeek = String.Empty
+				_empty = emptyInstance
 			End If
 			Return _empty
 		End Get

@@ -267,21 +267,22 @@ Public Class WorkflowState
     Public Shared ReadOnly Property [Empty] As WorkflowState
         Get
             If _empty Is Nothing Then
-                _empty = New WorkflowState
-                _empty.InstanceID = Long.MinValue
-                _empty.TemplateID = Long.MinValue
+                Dim emptyInstance As New WorkflowState
+                emptyInstance.InstanceID = Long.MinValue
+                emptyInstance.TemplateID = Long.MinValue
                 ' The same date marker is the dictionary constructor's fallback. An entry missing
                 ' from a dictionary therefore compares equal to Empty's BusinessDate.
-                _empty.BusinessDate = MxConstants.DATETIME_NULL
-                _empty.EntityID = Long.MinValue
-                _empty.Entity = String.Empty
-                _empty.Description = String.Empty
-                _empty.PreviousInstanceStatus = Integer.MinValue
-                _empty.Data = String.Empty
-                _empty.RefreshRequired = True
-                _empty.CheckPendingTasks = False
-                _empty.ErrorMessage = String.Empty
-                _empty.IsCompleted = False
+                emptyInstance.BusinessDate = MxConstants.DATETIME_NULL
+                emptyInstance.EntityID = Long.MinValue
+                emptyInstance.Entity = String.Empty
+                emptyInstance.Description = String.Empty
+                emptyInstance.PreviousInstanceStatus = Integer.MinValue
+                emptyInstance.Data = String.Empty
+                emptyInstance.RefreshRequired = True
+                emptyInstance.CheckPendingTasks = False
+                emptyInstance.ErrorMessage = String.Empty
+                emptyInstance.IsCompleted = False
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

@@ -89,8 +89,9 @@ Imports Brinofen.Common.Domain
         Public Shared ReadOnly Property Empty() As CashierOSTransaction
             Get
                 If _empty Is Nothing Then
-                    _empty = New CashierOSTransaction()
-                    _empty.CashOver = Double.MinValue
+                    Dim emptyInstance As New CashierOSTransaction()
+                    emptyInstance.CashOver = Double.MinValue
+                    _empty = emptyInstance
                 End If
 
                 Return _empty

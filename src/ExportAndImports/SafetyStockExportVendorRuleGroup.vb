@@ -211,8 +211,9 @@ Namespace ExportAndImports
         Public Shared ReadOnly Property Empty() As SafetyStockExportVendorRuleGroup
             Get
                 If (m_empty Is Nothing) Then
-                    m_empty = New SafetyStockExportVendorRuleGroup()
-                    m_empty.SafetyStockExportVendorRules = New SafetyStockExportVendorRuleList()
+                    Dim emptyInstance As New SafetyStockExportVendorRuleGroup()
+                    emptyInstance.SafetyStockExportVendorRules = New SafetyStockExportVendorRuleList()
+                    m_empty = emptyInstance
                 End If
                 Return m_empty
             End Get

@@ -138,10 +138,11 @@ Namespace Inventory
 				' This shared instance is created on first use. Its values go through the setters,
 				' so it raises change notifications like any other instance.
 				if (_empty is Nothing) Then
-					_empty = New DLPSDisplay
-					_empty.EntityId = Long.MinValue
-                    _empty.BusinessDate = MxConstants.DATETIME_NULL
-                    _empty.Version = Short.MinValue
+					Dim emptyInstance As New DLPSDisplay
+					emptyInstance.EntityId = Long.MinValue
+                    emptyInstance.BusinessDate = MxConstants.DATETIME_NULL
+                    emptyInstance.Version = Short.MinValue
+					_empty = emptyInstance
 				End If
 				Return _empty
 			End Get

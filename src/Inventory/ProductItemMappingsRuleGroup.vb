@@ -46,8 +46,9 @@ Namespace Inventory
     Public Shared ReadOnly Property Empty() As ProductItemMappingsRuleGroup
         Get
             If _empty Is Nothing Then
-                _empty = New ProductItemMappingsRuleGroup
-                _empty.ProductItemMappings = New ProductItemMappingRuleList()
+                Dim emptyInstance As New ProductItemMappingsRuleGroup
+                emptyInstance.ProductItemMappings = New ProductItemMappingRuleList()
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

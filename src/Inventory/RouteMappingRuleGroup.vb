@@ -97,8 +97,9 @@ Namespace Inventory
 				' This instance is created on first use and shared by all callers. Setting
 				' RouteMappings on it raises a change notification.
 				If (_empty Is Nothing) Then
-					_empty = New RouteMappingRuleGroup
-					_empty.RouteMappings = New RouteMappingRuleList()
+					Dim emptyInstance As New RouteMappingRuleGroup
+					emptyInstance.RouteMappings = New RouteMappingRuleList()
+					_empty = emptyInstance
 				End If
 				Return _empty
 			End Get

@@ -117,8 +117,9 @@ Namespace Inventory
 				' The same instance is returned to every caller, so any change made to it is seen
 				' everywhere.
 				If (_empty Is Nothing) Then
-					_empty = New SafetyStockRuleGroup
-					_empty.SafetyStockRules = New SafetyStockRuleList()
+					Dim emptyInstance As New SafetyStockRuleGroup
+					emptyInstance.SafetyStockRules = New SafetyStockRuleList()
+					_empty = emptyInstance
 				End If
 				Return _empty
 			End Get

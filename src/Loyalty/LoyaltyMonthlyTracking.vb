@@ -359,18 +359,19 @@ Namespace Loyalty
         Public Shared ReadOnly Property [Empty]() As LoyaltyMonthlyTracking
             Get
                 If _empty Is Nothing Then
-                    _empty = New LoyaltyMonthlyTracking
-                    _empty.FiscalYear = String.Empty
-                    _empty.FiscalQuarter = String.Empty
-                    _empty.FiscalYPWD = String.Empty
-                    _empty.AsOfDate = MxConstants.DATETIME_NULL
-                    _empty.LoyaltyRewardsEarned = Long.MinValue
-                    _empty.LoyaltyRewardsExpired = Long.MinValue
-                    _empty.LoyaltyRewardsRedeemed = Long.MinValue
-                    _empty.TotalGoldVisits = Long.MinValue
-                    _empty.TotalGreenVisits = Long.MinValue
-                    _empty.TotalBlackVisits = Long.MinValue
-                    _empty.RewardYetToEarn = CType(0, Long)
+                    Dim emptyInstance As New LoyaltyMonthlyTracking
+                    emptyInstance.FiscalYear = String.Empty
+                    emptyInstance.FiscalQuarter = String.Empty
+                    emptyInstance.FiscalYPWD = String.Empty
+                    emptyInstance.AsOfDate = MxConstants.DATETIME_NULL
+                    emptyInstance.LoyaltyRewardsEarned = Long.MinValue
+                    emptyInstance.LoyaltyRewardsExpired = Long.MinValue
+                    emptyInstance.LoyaltyRewardsRedeemed = Long.MinValue
+                    emptyInstance.TotalGoldVisits = Long.MinValue
+                    emptyInstance.TotalGreenVisits = Long.MinValue
+                    emptyInstance.TotalBlackVisits = Long.MinValue
+                    emptyInstance.RewardYetToEarn = CType(0, Long)
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -56,8 +56,9 @@ Public Class MobileTransferItem
     Public Shared ReadOnly Property Empty() As MobileTransferItem
         Get
             If _empty Is Nothing Then
-                _empty = New MobileTransferItem()
-                _empty.Id = Long.MinValue
+                Dim emptyInstance As New MobileTransferItem()
+                emptyInstance.Id = Long.MinValue
+                _empty = emptyInstance
             End If
             Return _empty
         End Get

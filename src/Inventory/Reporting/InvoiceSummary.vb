@@ -272,17 +272,18 @@ Namespace Inventory.Reporting
         Public Shared ReadOnly Property Empty() As InvoiceSummary
             Get
                 If _empty Is Nothing Then
-                    _empty = New InvoiceSummary
-                    _empty.ItemGroup = String.Empty
-                    _empty.Description = String.Empty
-                    _empty.AppliedDeliveryDate = MxConstants.DATETIME_NULL
-                    _empty.InvoiceNumber = String.Empty
-                    _empty.Status = String.Empty
-                    _empty.VendorNumber = String.Empty
-                    _empty.VendorName = String.Empty
-                    _empty.Price = Decimal.MinValue
-                    _empty.Entity = String.Empty
-                    _empty.EntityiD = 0
+                    Dim emptyInstance As New InvoiceSummary
+                    emptyInstance.ItemGroup = String.Empty
+                    emptyInstance.Description = String.Empty
+                    emptyInstance.AppliedDeliveryDate = MxConstants.DATETIME_NULL
+                    emptyInstance.InvoiceNumber = String.Empty
+                    emptyInstance.Status = String.Empty
+                    emptyInstance.VendorNumber = String.Empty
+                    emptyInstance.VendorName = String.Empty
+                    emptyInstance.Price = Decimal.MinValue
+                    emptyInstance.Entity = String.Empty
+                    emptyInstance.EntityiD = 0
+                    _empty = emptyInstance
                 End If
                 Return _empty
             End Get

@@ -361,24 +361,25 @@ Namespace Inventory.Reporting
 		Public Shared ReadOnly Property Empty() As WeeklyUsageByMonth
 			Get
 				If _empty Is Nothing Then
-					_empty = New WeeklyUsageByMonth()
+					Dim emptyInstance As New WeeklyUsageByMonth()
 
 					' Goes through the setters so each sentinel raises PropertyChanged on the new
 					' instance. The number sentinels match the reader constructor's defaults; the
 					' strings match the dictionary constructor.
-					_empty.EntityID = Long.MinValue
-					_empty.Entity = String.Empty
-					_empty.PeriodNo = Integer.MinValue
-					_empty.PeriodEnd = MxConstants.DATETIME_NULL
-					_empty.Sales = Integer.MinValue
-					_empty.ItemGroup = String.Empty
-					_empty.GroupSortOrder = Integer.MinValue
-					_empty.LocationSortOrder = Integer.MinValue
-					_empty.TravelPath = Integer.MinValue
-					_empty.Description = String.Empty
-					_empty.InventoryUnit = String.Empty
-					_empty.Used = Double.MinValue
+					emptyInstance.EntityID = Long.MinValue
+					emptyInstance.Entity = String.Empty
+					emptyInstance.PeriodNo = Integer.MinValue
+					emptyInstance.PeriodEnd = MxConstants.DATETIME_NULL
+					emptyInstance.Sales = Integer.MinValue
+					emptyInstance.ItemGroup = String.Empty
+					emptyInstance.GroupSortOrder = Integer.MinValue
+					emptyInstance.LocationSortOrder = Integer.MinValue
+					emptyInstance.TravelPath = Integer.MinValue
+					emptyInstance.Description = String.Empty
+					emptyInstance.InventoryUnit = String.Empty
+					emptyInstance.Used = Double.MinValue
 
+					_empty = emptyInstance
 				End If
 				Return _empty
 			End Get
