@@ -176,8 +176,7 @@ Public Class EntitySalesItemCostImport
 #Region " Private Members "
 
 	''' <summary>
-	''' Cache for Items. The text, date and cost setters set it to Nothing when their value
-	''' changes.
+	''' Cache for Items. The setters set it to Nothing when their value changes.
 	''' </summary>
 	Private _items As Dictionary(Of String, Object)
 
@@ -297,7 +296,7 @@ Public Class EntitySalesItemCostImport
 			If (Not _entityID.HasValue AndAlso Value.HasValue) OrElse (_entityID.HasValue AndAlso Not _entityID.Value.Equals(CObj(Value))) Then
 				_entityID = Value
 				OnPropertyChanged("EntityID")
-
+				_items = Nothing
 			End If
 		End Set
 	End Property
@@ -310,7 +309,7 @@ Public Class EntitySalesItemCostImport
 			If (Not _zoneID.HasValue AndAlso Value.HasValue) OrElse (_zoneID.HasValue AndAlso Not _zoneID.Value.Equals(CObj(Value))) Then
 				_zoneID = Value
 				OnPropertyChanged("ZoneID")
-
+				_items = Nothing
 			End If
 		End Set
 	End Property
@@ -323,7 +322,7 @@ Public Class EntitySalesItemCostImport
 			If (Not _salesItemID.HasValue AndAlso Value.HasValue) OrElse (_salesItemID.HasValue AndAlso Not _salesItemID.Value.Equals(CObj(Value))) Then
 				_salesItemID = Value
 				OnPropertyChanged("SalesItemID")
-
+				_items = Nothing
 			End If
 		End Set
 	End Property
@@ -336,7 +335,7 @@ Public Class EntitySalesItemCostImport
 			If (Not _costTypeEnum.HasValue AndAlso Value.HasValue) OrElse (_costTypeEnum.HasValue AndAlso Not _costTypeEnum.Value.Equals(CObj(Value))) Then
 				_costTypeEnum = Value
 				OnPropertyChanged("CostTypeEnum")
-
+				_items = Nothing
 			End If
 		End Set
 	End Property

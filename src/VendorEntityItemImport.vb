@@ -674,11 +674,11 @@ Public Class VendorEntityItemImport
         Set(ByVal value As Long?)
             ' Covers the nullable cases: Nothing to a value assigns, a value to a different
             ' value or to Nothing assigns, and Nothing to Nothing is a no-op. Equals on the
-            ' boxed Long? is false for Nothing, so clearing an ID is seen as a change. Unlike
-            ' the code properties, the ID setters leave the cached Items dictionary in place.
+            ' boxed Long? is false for Nothing, so clearing an ID is seen as a change.
             If Not _vendorID.HasValue AndAlso value.HasValue OrElse _vendorID.HasValue AndAlso Not _vendorID.Value.Equals(value) Then
                 _vendorID = value
                 OnPropertyChanged("VendorID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -691,6 +691,7 @@ Public Class VendorEntityItemImport
             If Not _entityID.HasValue AndAlso value.HasValue OrElse _entityID.HasValue AndAlso Not _entityID.Value.Equals(value) Then
                 _entityID = value
                 OnPropertyChanged("EntityID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -703,6 +704,7 @@ Public Class VendorEntityItemImport
             If Not _zoneID.HasValue AndAlso value.HasValue OrElse _zoneID.HasValue AndAlso Not _zoneID.Value.Equals(value) Then
                 _zoneID = value
                 OnPropertyChanged("ZoneID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -715,6 +717,7 @@ Public Class VendorEntityItemImport
             If Not _itemID.HasValue AndAlso value.HasValue OrElse _itemID.HasValue AndAlso Not _itemID.Value.Equals(value) Then
                 _itemID = value
                 OnPropertyChanged("ItemID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -727,6 +730,7 @@ Public Class VendorEntityItemImport
             If Not _purchaseUnitID.HasValue AndAlso value.HasValue OrElse _purchaseUnitID.HasValue AndAlso Not _purchaseUnitID.Value.Equals(value) Then
                 _purchaseUnitID = value
                 OnPropertyChanged("PurchaseUnitID")
+                _items = Nothing
             End If
         End Set
     End Property
@@ -739,13 +743,13 @@ Public Class VendorEntityItemImport
             If Not _stockTakeInnerID.HasValue AndAlso value.HasValue OrElse _stockTakeInnerID.HasValue AndAlso Not _stockTakeInnerID.Value.Equals(value) Then
                 _stockTakeInnerID = value
                 OnPropertyChanged("StockTakeInnerID")
+                _items = Nothing
             End If
         End Set
     End Property
 
     ''' <summary>
-    ''' Although listed among the derived values, InventoryUnit uses the string-setter rule and
-    ''' clears the Items cache.
+    ''' Although listed among the derived values, InventoryUnit uses the string-setter rule.
     ''' </summary>
     Public Overridable Property InventoryUnit() As String
         Get
@@ -1008,9 +1012,9 @@ Public Class VendorEntityItemImport
     <System.Xml.Serialization.XmlIgnore()> _
     Public Overrides ReadOnly Property Items() As System.Collections.Generic.Dictionary(Of String, Object)
         Get
-            ' The dictionary is built on first read and reused until a code-property setter
-            ' sets _items to Nothing. Direct field writes, such as the "N" defaults in
-            ' Validate and the ID setters, do not rebuild it.
+            ' The dictionary is built on first read and reused until a setter sets _items to
+            ' Nothing. Direct field writes, such as the "N" defaults in Validate, do not
+            ' rebuild it.
             If _items Is Nothing Then
                 _items = New Dictionary(Of String, Object)
                 _items.Add("VendorCode", Me._vendorCode)
