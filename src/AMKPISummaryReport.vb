@@ -74,9 +74,9 @@ Imports RENVATEC.Utilities
         ' value-type setters follow the same rule.
         If CObj(_entityID) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse Not CObj(value) Is Nothing AndAlso Not _entityID.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_entityID) Is Nothing Then
           _entityID = value
-          OnPropertyChanged("EntityID")
           'Assigning value clears Items dictionary
           _items = Nothing
+          OnPropertyChanged("EntityID")
         End If
 			End Set
     End Property
@@ -92,9 +92,9 @@ Imports RENVATEC.Utilities
         ' Nothing field.
         If _entity Is Nothing AndAlso Not value Is Nothing OrElse Not value Is Nothing AndAlso Not _entity.Equals(value) OrElse value Is Nothing AndAlso Not _entity Is Nothing Then
           _entity = value
-          OnPropertyChanged("Entity")
           'Assigning value clears Items dictionary
           _items = Nothing
+          OnPropertyChanged("Entity")
         End If
 			End Set
     End Property
@@ -109,9 +109,9 @@ Imports RENVATEC.Utilities
         ' trailing zeros keeps the old scale.
         If CObj(_netSales) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse Not CObj(value) Is Nothing AndAlso Not _netSales.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_netSales) Is Nothing Then
           _netSales = value
-          OnPropertyChanged("NetSales")
           'Assigning value clears Items dictionary
           _items = Nothing
+          OnPropertyChanged("NetSales")
         End If
 			End Set
     End Property
@@ -123,9 +123,9 @@ Imports RENVATEC.Utilities
 		Set(ByVal value As Decimal)
         If CObj(_netSalesAvg) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse Not CObj(value) Is Nothing AndAlso Not _netSalesAvg.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_netSalesAvg) Is Nothing Then
           _netSalesAvg = value
-          OnPropertyChanged("NetSalesAvg")
           'Assigning value clears Items dictionary
           _items = Nothing
+          OnPropertyChanged("NetSalesAvg")
         End If
 			End Set
     End Property
@@ -137,9 +137,9 @@ Imports RENVATEC.Utilities
 		Set(ByVal value As Decimal)
         If CObj(_salesWTDLY) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse Not CObj(value) Is Nothing AndAlso Not _salesWTDLY.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_salesWTDLY) Is Nothing Then
           _salesWTDLY = value
-          OnPropertyChanged("SalesWTDLY")
           'Assigning value clears Items dictionary
           _items = Nothing
+          OnPropertyChanged("SalesWTDLY")
         End If
 			End Set
     End Property
@@ -153,9 +153,9 @@ Imports RENVATEC.Utilities
         ' and -0.0 also compare equal, so swapping one for the other is not a change.
         If CObj(_priorYear) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse Not CObj(value) Is Nothing AndAlso Not _priorYear.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_priorYear) Is Nothing Then
           _priorYear = value
-          OnPropertyChanged("PriorYear")
           'Assigning value clears Items dictionary
           _items = Nothing
+          OnPropertyChanged("PriorYear")
         End If
 			End Set
     End Property
@@ -167,9 +167,9 @@ Imports RENVATEC.Utilities
 		Set(ByVal value As Integer )
         If CObj(_customers) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse Not CObj(value) Is Nothing AndAlso Not _customers.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_customers) Is Nothing Then
           _customers = value
-          OnPropertyChanged("Customers")
           'Assigning value clears Items dictionary
           _items = Nothing
+          OnPropertyChanged("Customers")
         End If
 			End Set
     End Property
@@ -181,9 +181,9 @@ Imports RENVATEC.Utilities
 		Set(ByVal value As Integer )
         If CObj(_customersWTDLY) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse Not CObj(value) Is Nothing AndAlso Not _customersWTDLY.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_customersWTDLY) Is Nothing Then
           _customersWTDLY = value
-          OnPropertyChanged("CustomersWTDLY")
           'Assigning value clears Items dictionary
           _items = Nothing
+          OnPropertyChanged("CustomersWTDLY")
         End If
 			End Set
     End Property
@@ -195,9 +195,9 @@ Imports RENVATEC.Utilities
 		Set(ByVal value As Double )
         If CObj(_customersPriorYear) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse Not CObj(value) Is Nothing AndAlso Not _customersPriorYear.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_customersPriorYear) Is Nothing Then
           _customersPriorYear = value
-          OnPropertyChanged("CustomersPriorYear")
           'Assigning value clears Items dictionary
           _items = Nothing
+          OnPropertyChanged("CustomersPriorYear")
         End If
 			End Set
     End Property
@@ -209,9 +209,9 @@ Imports RENVATEC.Utilities
 		Set(ByVal value As Double )
         If CObj(_ticketAverage) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse Not CObj(value) Is Nothing AndAlso Not _ticketAverage.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_ticketAverage) Is Nothing Then
           _ticketAverage = value
-          OnPropertyChanged("TicketAverage")
           'Assigning value clears Items dictionary
           _items = Nothing
+          OnPropertyChanged("TicketAverage")
         End If
 			End Set
     End Property
@@ -223,9 +223,9 @@ Imports RENVATEC.Utilities
 		Set(ByVal value As Double )
         If CObj(_cash) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse Not CObj(value) Is Nothing AndAlso Not _cash.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_cash) Is Nothing Then
           _cash = value
-          OnPropertyChanged("Cash")
           'Assigning value clears Items dictionary
           _items = Nothing
+          OnPropertyChanged("Cash")
         End If
 			End Set
     End Property
@@ -237,9 +237,9 @@ Imports RENVATEC.Utilities
 		Set(ByVal value As Double )
         If CObj(_void) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse Not CObj(value) Is Nothing AndAlso Not _void.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_void) Is Nothing Then
           _void = value
-          OnPropertyChanged("Void")
           'Assigning value clears Items dictionary
           _items = Nothing
+          OnPropertyChanged("Void")
         End If
 			End Set
     End Property
@@ -251,9 +251,9 @@ Imports RENVATEC.Utilities
 		Set(ByVal value As Double )
         If CObj(_deletions) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse Not CObj(value) Is Nothing AndAlso Not _deletions.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_deletions) Is Nothing Then
           _deletions = value
-          OnPropertyChanged("Deletions")
           'Assigning value clears Items dictionary
           _items = Nothing
+          OnPropertyChanged("Deletions")
         End If
 			End Set
     End Property
@@ -265,9 +265,9 @@ Imports RENVATEC.Utilities
 		Set(ByVal value As Decimal)
         If CObj(_kPISales) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse Not CObj(value) Is Nothing AndAlso Not _kPISales.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_kPISales) Is Nothing Then
           _kPISales = value
-          OnPropertyChanged("KPISales")
           'Assigning value clears Items dictionary
           _items = Nothing
+          OnPropertyChanged("KPISales")
         End If
 			End Set
     End Property
@@ -279,9 +279,9 @@ Imports RENVATEC.Utilities
 		Set(ByVal value As Double )
         If CObj(_teamHours) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse Not CObj(value) Is Nothing AndAlso Not _teamHours.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_teamHours) Is Nothing Then
           _teamHours = value
-          OnPropertyChanged("TeamHours")
           'Assigning value clears Items dictionary
           _items = Nothing
+          OnPropertyChanged("TeamHours")
         End If
 			End Set
     End Property
@@ -293,9 +293,9 @@ Imports RENVATEC.Utilities
 		Set(ByVal value As Double )
         If CObj(_teamCost) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse Not CObj(value) Is Nothing AndAlso Not _teamCost.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_teamCost) Is Nothing Then
           _teamCost = value
-          OnPropertyChanged("TeamCost")
           'Assigning value clears Items dictionary
           _items = Nothing
+          OnPropertyChanged("TeamCost")
         End If
 			End Set
     End Property
@@ -307,9 +307,9 @@ Imports RENVATEC.Utilities
 		Set(ByVal value As Double )
         If CObj(_actualSPH) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse Not CObj(value) Is Nothing AndAlso Not _actualSPH.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_actualSPH) Is Nothing Then
           _actualSPH = value
-          OnPropertyChanged("ActualSPH")
           'Assigning value clears Items dictionary
           _items = Nothing
+          OnPropertyChanged("ActualSPH")
         End If
 			End Set
     End Property
@@ -321,9 +321,9 @@ Imports RENVATEC.Utilities
 		Set(ByVal value As Double )
         If CObj(_avePH) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse Not CObj(value) Is Nothing AndAlso Not _avePH.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_avePH) Is Nothing Then
           _avePH = value
-          OnPropertyChanged("AvePH")
           'Assigning value clears Items dictionary
           _items = Nothing
+          OnPropertyChanged("AvePH")
         End If
 			End Set
     End Property
@@ -335,9 +335,9 @@ Imports RENVATEC.Utilities
 		Set(ByVal value As String)
         If _itemCode Is Nothing AndAlso Not value Is Nothing OrElse Not value Is Nothing AndAlso Not _itemCode.Equals(value) OrElse value Is Nothing AndAlso Not _itemCode Is Nothing Then
           _itemCode = value
-          OnPropertyChanged("ItemCode")
           'Assigning value clears Items dictionary
           _items = Nothing
+          OnPropertyChanged("ItemCode")
         End If
 			End Set
     End Property
@@ -349,9 +349,9 @@ Imports RENVATEC.Utilities
 		Set(ByVal value As String)
         If _itemDescription Is Nothing AndAlso Not value Is Nothing OrElse Not value Is Nothing AndAlso Not _itemDescription.Equals(value) OrElse value Is Nothing AndAlso Not _itemDescription Is Nothing Then
           _itemDescription = value
-          OnPropertyChanged("ItemDescription")
           'Assigning value clears Items dictionary
           _items = Nothing
+          OnPropertyChanged("ItemDescription")
         End If
 			End Set
     End Property
@@ -363,9 +363,9 @@ Imports RENVATEC.Utilities
 		Set(ByVal value As Decimal)
         If CObj(_itemVarianceQty) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse Not CObj(value) Is Nothing AndAlso Not _itemVarianceQty.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_itemVarianceQty) Is Nothing Then
           _itemVarianceQty = value
-          OnPropertyChanged("ItemVarianceQty")
           'Assigning value clears Items dictionary
           _items = Nothing
+          OnPropertyChanged("ItemVarianceQty")
         End If
 			End Set
     End Property
@@ -377,9 +377,9 @@ Imports RENVATEC.Utilities
 		Set(ByVal value As Decimal)
         If CObj(_itemSoldQty) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse Not CObj(value) Is Nothing AndAlso Not _itemSoldQty.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_itemSoldQty) Is Nothing Then
           _itemSoldQty = value
-          OnPropertyChanged("ItemSoldQty")
           'Assigning value clears Items dictionary
           _items = Nothing
+          OnPropertyChanged("ItemSoldQty")
         End If
 			End Set
     End Property
@@ -391,9 +391,9 @@ Imports RENVATEC.Utilities
 		Set(ByVal value As Decimal)
         If CObj(_itemWasteValue) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse Not CObj(value) Is Nothing AndAlso Not _itemWasteValue.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_itemWasteValue) Is Nothing Then
           _itemWasteValue = value
-          OnPropertyChanged("ItemWasteValue")
           'Assigning value clears Items dictionary
           _items = Nothing
+          OnPropertyChanged("ItemWasteValue")
         End If
 			End Set
     End Property
@@ -405,9 +405,9 @@ Imports RENVATEC.Utilities
 		Set(ByVal value As String)
         If _itemVarianceType Is Nothing AndAlso Not value Is Nothing OrElse Not value Is Nothing AndAlso Not _itemVarianceType.Equals(value) OrElse value Is Nothing AndAlso Not _itemVarianceType Is Nothing Then
           _itemVarianceType = value
-          OnPropertyChanged("ItemVarianceType")
           'Assigning value clears Items dictionary
           _items = Nothing
+          OnPropertyChanged("ItemVarianceType")
         End If
 			End Set
     End Property
@@ -419,9 +419,9 @@ Imports RENVATEC.Utilities
 		Set(ByVal value As String)
         If _itemSortCode Is Nothing AndAlso Not value Is Nothing OrElse Not value Is Nothing AndAlso Not _itemSortCode.Equals(value) OrElse value Is Nothing AndAlso Not _itemSortCode Is Nothing Then
           _itemSortCode = value
-          OnPropertyChanged("ItemSortCode")
           'Assigning value clears Items dictionary
           _items = Nothing
+          OnPropertyChanged("ItemSortCode")
         End If
 			End Set
     End Property
@@ -433,9 +433,9 @@ Imports RENVATEC.Utilities
 		Set(ByVal value As String)
         If _areaManager Is Nothing AndAlso Not value Is Nothing OrElse Not value Is Nothing AndAlso Not _areaManager.Equals(value) OrElse value Is Nothing AndAlso Not _areaManager Is Nothing Then
           _areaManager = value
-          OnPropertyChanged("AreaManager")
           'Assigning value clears Items dictionary
           _items = Nothing
+          OnPropertyChanged("AreaManager")
         End If
 			End Set
     End Property
@@ -447,9 +447,9 @@ Imports RENVATEC.Utilities
 		Set(ByVal value As String)
         If _state Is Nothing AndAlso Not value Is Nothing OrElse Not value Is Nothing AndAlso Not _state.Equals(value) OrElse value Is Nothing AndAlso Not _state Is Nothing Then
           _state = value
-          OnPropertyChanged("State")
           'Assigning value clears Items dictionary
           _items = Nothing
+          OnPropertyChanged("State")
         End If
 			End Set
     End Property
@@ -461,9 +461,9 @@ Imports RENVATEC.Utilities
 		Set(ByVal value As String)
         If _type Is Nothing AndAlso Not value Is Nothing OrElse Not value Is Nothing AndAlso Not _type.Equals(value) OrElse value Is Nothing AndAlso Not _type Is Nothing Then
           _type = value
-          OnPropertyChanged("Type")
           'Assigning value clears Items dictionary
           _items = Nothing
+          OnPropertyChanged("Type")
         End If
 			End Set
     End Property
@@ -475,9 +475,9 @@ Imports RENVATEC.Utilities
 		Set(ByVal value As String)
         If _periodName Is Nothing AndAlso Not value Is Nothing OrElse Not value Is Nothing AndAlso Not _periodName.Equals(value) OrElse value Is Nothing AndAlso Not _periodName Is Nothing Then
           _periodName = value
-          OnPropertyChanged("PeriodName")
           'Assigning value clears Items dictionary
           _items = Nothing
+          OnPropertyChanged("PeriodName")
         End If
 			End Set
     End Property
@@ -489,9 +489,9 @@ Imports RENVATEC.Utilities
 		Set(ByVal value As Boolean )
         If CObj(_visible) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse Not CObj(value) Is Nothing AndAlso Not _visible.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_visible) Is Nothing Then
           _visible = value
-          OnPropertyChanged("Visible")
           'Assigning value clears Items dictionary
           _items = Nothing
+          OnPropertyChanged("Visible")
         End If
 			End Set
     End Property
@@ -504,9 +504,9 @@ Imports RENVATEC.Utilities
         ' No range check is made: 0 or a negative count is stored as given.
         If CObj(_storeCount) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse Not CObj(value) Is Nothing AndAlso Not _storeCount.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_storeCount) Is Nothing Then
           _storeCount = value
-          OnPropertyChanged("StoreCount")
           'Assigning value clears Items dictionary
           _items = Nothing
+          OnPropertyChanged("StoreCount")
         End If
 			End Set
     End Property

@@ -110,13 +110,12 @@ Public Class AccountExportColumns
             If (CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse _
                  (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
-                ' The cache is cleared after OnPropertyChanged has run. Any handler that reads
-                ' Items during the notification still gets the dictionary built before this
-                ' change. Only reads after the setter returns see a fresh snapshot. Keep this
+                ' The cache is cleared before OnPropertyChanged runs, so any handler that reads
+                ' Items during the notification gets a fresh snapshot. Keep this
                 ' order in mind before moving the reset, because handlers may depend on either
                 ' behaviour.
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -141,8 +140,8 @@ Public Class AccountExportColumns
             If (_eCompanyNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _eCompanyNumber.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _eCompanyNumber IsNot Nothing) Then
                 _eCompanyNumber = value
-                OnPropertyChanged("eCompanyNumber")
                 _items = Nothing
+                OnPropertyChanged("eCompanyNumber")
             End If
         End Set
     End Property
@@ -155,8 +154,8 @@ Public Class AccountExportColumns
             If (_eCountryCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _eCountryCode.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _eCountryCode IsNot Nothing) Then
                 _eCountryCode = value
-                OnPropertyChanged("eCountryCode")
                 _items = Nothing
+                OnPropertyChanged("eCountryCode")
             End If
         End Set
     End Property
@@ -169,8 +168,8 @@ Public Class AccountExportColumns
             If (_eBrandID Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _eBrandID.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _eBrandID IsNot Nothing) Then
                 _eBrandID = value
-                OnPropertyChanged("eBrandID")
                 _items = Nothing
+                OnPropertyChanged("eBrandID")
             End If
         End Set
     End Property
@@ -183,8 +182,8 @@ Public Class AccountExportColumns
             If (_eCostCenter Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _eCostCenter.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _eCostCenter IsNot Nothing) Then
                 _eCostCenter = value
-                OnPropertyChanged("eCostCenter")
                 _items = Nothing
+                OnPropertyChanged("eCostCenter")
             End If
         End Set
     End Property
@@ -197,8 +196,8 @@ Public Class AccountExportColumns
             If (_eStateCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _eStateCode.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _eStateCode IsNot Nothing) Then
                 _eStateCode = value
-                OnPropertyChanged("eStateCode")
                 _items = Nothing
+                OnPropertyChanged("eStateCode")
             End If
         End Set
     End Property
@@ -211,8 +210,8 @@ Public Class AccountExportColumns
             If (_eClassCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _eClassCode.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _eClassCode IsNot Nothing) Then
                 _eClassCode = value
-                OnPropertyChanged("eClassCode")
                 _items = Nothing
+                OnPropertyChanged("eClassCode")
             End If
         End Set
     End Property
@@ -229,8 +228,8 @@ Public Class AccountExportColumns
             If (_glSalesDefaultAccountName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glSalesDefaultAccountName.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glSalesDefaultAccountName IsNot Nothing) Then
                 _glSalesDefaultAccountName = value
-                OnPropertyChanged("glSalesDefaultAccountName")
                 _items = Nothing
+                OnPropertyChanged("glSalesDefaultAccountName")
             End If
         End Set
     End Property
@@ -243,8 +242,8 @@ Public Class AccountExportColumns
             If (_glCashClearingAccountName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glCashClearingAccountName.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glCashClearingAccountName IsNot Nothing) Then
                 _glCashClearingAccountName = value
-                OnPropertyChanged("glCashClearingAccountName")
                 _items = Nothing
+                OnPropertyChanged("glCashClearingAccountName")
             End If
         End Set
     End Property
@@ -257,8 +256,8 @@ Public Class AccountExportColumns
             If (_glRoundingAccountName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glRoundingAccountName.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glRoundingAccountName IsNot Nothing) Then
                 _glRoundingAccountName = value
-                OnPropertyChanged("glRoundingAccountName")
                 _items = Nothing
+                OnPropertyChanged("glRoundingAccountName")
             End If
         End Set
     End Property
@@ -271,8 +270,8 @@ Public Class AccountExportColumns
             If (_glDiscountAccountName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glDiscountAccountName.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glDiscountAccountName IsNot Nothing) Then
                 _glDiscountAccountName = value
-                OnPropertyChanged("glDiscountAccountName")
                 _items = Nothing
+                OnPropertyChanged("glDiscountAccountName")
             End If
         End Set
     End Property
@@ -285,8 +284,8 @@ Public Class AccountExportColumns
             If (_glCardClearingAccountName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glCardClearingAccountName.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glCardClearingAccountName IsNot Nothing) Then
                 _glCardClearingAccountName = value
-                OnPropertyChanged("glCardClearingAccountName")
                 _items = Nothing
+                OnPropertyChanged("glCardClearingAccountName")
             End If
         End Set
     End Property
@@ -299,8 +298,8 @@ Public Class AccountExportColumns
             If (_glSalesVoucherAccountName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glSalesVoucherAccountName.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glSalesVoucherAccountName IsNot Nothing) Then
                 _glSalesVoucherAccountName = value
-                OnPropertyChanged("glSalesVoucherAccountName")
                 _items = Nothing
+                OnPropertyChanged("glSalesVoucherAccountName")
             End If
         End Set
     End Property
@@ -313,8 +312,8 @@ Public Class AccountExportColumns
             If (_glGSTAccountName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glGSTAccountName.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glGSTAccountName IsNot Nothing) Then
                 _glGSTAccountName = value
-                OnPropertyChanged("glGSTAccountName")
                 _items = Nothing
+                OnPropertyChanged("glGSTAccountName")
             End If
         End Set
     End Property
@@ -327,8 +326,8 @@ Public Class AccountExportColumns
             If (_glSalesCateringAccountName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glSalesCateringAccountName.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glSalesCateringAccountName IsNot Nothing) Then
                 _glSalesCateringAccountName = value
-                OnPropertyChanged("glSalesCateringAccountName")
                 _items = Nothing
+                OnPropertyChanged("glSalesCateringAccountName")
             End If
         End Set
     End Property
@@ -345,8 +344,8 @@ Public Class AccountExportColumns
             If (_glUnredeemedVoucherAccountName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glUnredeemedVoucherAccountName.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glUnredeemedVoucherAccountName IsNot Nothing) Then
                 _glUnredeemedVoucherAccountName = value
-                OnPropertyChanged("glUnredeemedVoucherAccountName")
                 _items = Nothing
+                OnPropertyChanged("glUnredeemedVoucherAccountName")
             End If
         End Set
     End Property
@@ -359,8 +358,8 @@ Public Class AccountExportColumns
             If (_glDebtorClearingAccountName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glDebtorClearingAccountName.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glDebtorClearingAccountName IsNot Nothing) Then
                 _glDebtorClearingAccountName = value
-                OnPropertyChanged("glDebtorClearingAccountName")
                 _items = Nothing
+                OnPropertyChanged("glDebtorClearingAccountName")
             End If
         End Set
     End Property
@@ -377,8 +376,8 @@ Public Class AccountExportColumns
             If (_glSalesDefaultAccountNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glSalesDefaultAccountNumber.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glSalesDefaultAccountNumber IsNot Nothing) Then
                 _glSalesDefaultAccountNumber = value
-                OnPropertyChanged("glSalesDefaultAccountNumber")
                 _items = Nothing
+                OnPropertyChanged("glSalesDefaultAccountNumber")
             End If
         End Set
     End Property
@@ -391,8 +390,8 @@ Public Class AccountExportColumns
             If (_glCashClearingAccountNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glCashClearingAccountNumber.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glCashClearingAccountNumber IsNot Nothing) Then
                 _glCashClearingAccountNumber = value
-                OnPropertyChanged("glCashClearingAccountNumber")
                 _items = Nothing
+                OnPropertyChanged("glCashClearingAccountNumber")
             End If
         End Set
     End Property
@@ -405,8 +404,8 @@ Public Class AccountExportColumns
             If (_glRoundingAccountNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glRoundingAccountNumber.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glRoundingAccountNumber IsNot Nothing) Then
                 _glRoundingAccountNumber = value
-                OnPropertyChanged("glRoundingAccountNumber")
                 _items = Nothing
+                OnPropertyChanged("glRoundingAccountNumber")
             End If
         End Set
     End Property
@@ -419,8 +418,8 @@ Public Class AccountExportColumns
             If (_glDiscountAccountNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glDiscountAccountNumber.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glDiscountAccountNumber IsNot Nothing) Then
                 _glDiscountAccountNumber = value
-                OnPropertyChanged("glDiscountAccountNumber")
                 _items = Nothing
+                OnPropertyChanged("glDiscountAccountNumber")
             End If
         End Set
     End Property
@@ -433,8 +432,8 @@ Public Class AccountExportColumns
             If (_glCardClearingAccountNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glCardClearingAccountNumber.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glCardClearingAccountNumber IsNot Nothing) Then
                 _glCardClearingAccountNumber = value
-                OnPropertyChanged("glCardClearingAccountNumber")
                 _items = Nothing
+                OnPropertyChanged("glCardClearingAccountNumber")
             End If
         End Set
     End Property
@@ -447,8 +446,8 @@ Public Class AccountExportColumns
             If (_glSalesVoucherAccountNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glSalesVoucherAccountNumber.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glSalesVoucherAccountNumber IsNot Nothing) Then
                 _glSalesVoucherAccountNumber = value
-                OnPropertyChanged("glSalesVoucherAccountNumber")
                 _items = Nothing
+                OnPropertyChanged("glSalesVoucherAccountNumber")
             End If
         End Set
     End Property
@@ -461,8 +460,8 @@ Public Class AccountExportColumns
             If (_glGSTAccountNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glGSTAccountNumber.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glGSTAccountNumber IsNot Nothing) Then
                 _glGSTAccountNumber = value
-                OnPropertyChanged("glGSTAccountNumber")
                 _items = Nothing
+                OnPropertyChanged("glGSTAccountNumber")
             End If
         End Set
     End Property
@@ -475,8 +474,8 @@ Public Class AccountExportColumns
             If (_glSalesCateringAccountNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glSalesCateringAccountNumber.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glSalesCateringAccountNumber IsNot Nothing) Then
                 _glSalesCateringAccountNumber = value
-                OnPropertyChanged("glSalesCateringAccountNumber")
                 _items = Nothing
+                OnPropertyChanged("glSalesCateringAccountNumber")
             End If
         End Set
     End Property
@@ -494,8 +493,8 @@ Public Class AccountExportColumns
             If (_glUnRedeemedVoucherAccountNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glUnRedeemedVoucherAccountNumber.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glUnRedeemedVoucherAccountNumber IsNot Nothing) Then
                 _glUnRedeemedVoucherAccountNumber = value
-                OnPropertyChanged("glUnRedeemedVoucherAccountNumber")
                 _items = Nothing
+                OnPropertyChanged("glUnRedeemedVoucherAccountNumber")
             End If
         End Set
     End Property
@@ -508,8 +507,8 @@ Public Class AccountExportColumns
             If (_glDebtorClearingAccountNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glDebtorClearingAccountNumber.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glDebtorClearingAccountNumber IsNot Nothing) Then
                 _glDebtorClearingAccountNumber = value
-                OnPropertyChanged("glDebtorClearingAccountNumber")
                 _items = Nothing
+                OnPropertyChanged("glDebtorClearingAccountNumber")
             End If
         End Set
     End Property
@@ -522,8 +521,8 @@ Public Class AccountExportColumns
             If (_glPettyCashClearingAccountName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glPettyCashClearingAccountName.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glPettyCashClearingAccountName IsNot Nothing) Then
                 _glPettyCashClearingAccountName = value
-                OnPropertyChanged("glPettyCashClearingAccountName")
                 _items = Nothing
+                OnPropertyChanged("glPettyCashClearingAccountName")
             End If
         End Set
     End Property
@@ -536,8 +535,8 @@ Public Class AccountExportColumns
             If (_glPettyCashClearingAccountNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glPettyCashClearingAccountNumber.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glPettyCashClearingAccountNumber IsNot Nothing) Then
                 _glPettyCashClearingAccountNumber = value
-                OnPropertyChanged("glPettyCashClearingAccountNumber")
                 _items = Nothing
+                OnPropertyChanged("glPettyCashClearingAccountNumber")
             End If
         End Set
     End Property
@@ -550,8 +549,8 @@ Public Class AccountExportColumns
             If (_glPettyCashGSTAccountName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glPettyCashGSTAccountName.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glPettyCashGSTAccountName IsNot Nothing) Then
                 _glPettyCashGSTAccountName = value
-                OnPropertyChanged("glPettyCashGSTAccountName")
                 _items = Nothing
+                OnPropertyChanged("glPettyCashGSTAccountName")
             End If
         End Set
     End Property
@@ -564,8 +563,8 @@ Public Class AccountExportColumns
             If (_glPettyCashGSTAccountNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glPettyCashGSTAccountNumber.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glPettyCashGSTAccountNumber IsNot Nothing) Then
                 _glPettyCashGSTAccountNumber = value
-                OnPropertyChanged("glPettyCashGSTAccountNumber")
                 _items = Nothing
+                OnPropertyChanged("glPettyCashGSTAccountNumber")
             End If
         End Set
     End Property
@@ -578,8 +577,8 @@ Public Class AccountExportColumns
             If (_glCompanyTransferAccountName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glCompanyTransferAccountName.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glCompanyTransferAccountName IsNot Nothing) Then
                 _glCompanyTransferAccountName = value
-                OnPropertyChanged("glCompanyTransferAccountName")
                 _items = Nothing
+                OnPropertyChanged("glCompanyTransferAccountName")
             End If
         End Set
     End Property
@@ -592,8 +591,8 @@ Public Class AccountExportColumns
             If (_glCompanyTransferAccountNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glCompanyTransferAccountNumber.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glCompanyTransferAccountNumber IsNot Nothing) Then
                 _glCompanyTransferAccountNumber = value
-                OnPropertyChanged("glCompanyTransferAccountNumber")
                 _items = Nothing
+                OnPropertyChanged("glCompanyTransferAccountNumber")
             End If
         End Set
     End Property
@@ -606,8 +605,8 @@ Public Class AccountExportColumns
             If (_glFranchiseeTransferTaxAccountName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glFranchiseeTransferTaxAccountName.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glFranchiseeTransferTaxAccountName IsNot Nothing) Then
                 _glFranchiseeTransferTaxAccountName = value
-                OnPropertyChanged("glFranchiseeTransferTaxAccountName")
                 _items = Nothing
+                OnPropertyChanged("glFranchiseeTransferTaxAccountName")
             End If
         End Set
     End Property
@@ -620,8 +619,8 @@ Public Class AccountExportColumns
             If (_glFranchiseeTransferTaxAccountNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glFranchiseeTransferTaxAccountNumber.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glFranchiseeTransferTaxAccountNumber IsNot Nothing) Then
                 _glFranchiseeTransferTaxAccountNumber = value
-                OnPropertyChanged("glFranchiseeTransferTaxAccountNumber")
                 _items = Nothing
+                OnPropertyChanged("glFranchiseeTransferTaxAccountNumber")
             End If
         End Set
     End Property
@@ -634,8 +633,8 @@ Public Class AccountExportColumns
             If (_glFranchiseeTransferDrAccountName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glFranchiseeTransferDrAccountName.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glFranchiseeTransferDrAccountName IsNot Nothing) Then
                 _glFranchiseeTransferDrAccountName = value
-                OnPropertyChanged("glFranchiseeTransferDrAccountName")
                 _items = Nothing
+                OnPropertyChanged("glFranchiseeTransferDrAccountName")
             End If
         End Set
     End Property
@@ -648,8 +647,8 @@ Public Class AccountExportColumns
             If (_glFranchiseeTransferDrAccountNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glFranchiseeTransferDrAccountNumber.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glFranchiseeTransferDrAccountNumber IsNot Nothing) Then
                 _glFranchiseeTransferDrAccountNumber = value
-                OnPropertyChanged("glFranchiseeTransferDrAccountNumber")
                 _items = Nothing
+                OnPropertyChanged("glFranchiseeTransferDrAccountNumber")
             End If
         End Set
     End Property
@@ -662,8 +661,8 @@ Public Class AccountExportColumns
             If (_glFranchiseeTransferCrAccountName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glFranchiseeTransferCrAccountName.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glFranchiseeTransferCrAccountName IsNot Nothing) Then
                 _glFranchiseeTransferCrAccountName = value
-                OnPropertyChanged("glFranchiseeTransferCrAccountName")
                 _items = Nothing
+                OnPropertyChanged("glFranchiseeTransferCrAccountName")
             End If
         End Set
     End Property
@@ -676,8 +675,8 @@ Public Class AccountExportColumns
             If (_glFranchiseeTransferCrAccountNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glFranchiseeTransferCrAccountNumber.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glFranchiseeTransferCrAccountNumber IsNot Nothing) Then
                 _glFranchiseeTransferCrAccountNumber = value
-                OnPropertyChanged("glFranchiseeTransferCrAccountNumber")
                 _items = Nothing
+                OnPropertyChanged("glFranchiseeTransferCrAccountNumber")
             End If
         End Set
     End Property
@@ -690,8 +689,8 @@ Public Class AccountExportColumns
             If (_glRegisterErrorsAccountName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glRegisterErrorsAccountName.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glRegisterErrorsAccountName IsNot Nothing) Then
                 _glRegisterErrorsAccountName = value
-                OnPropertyChanged("glRegisterErrorsAccountName")
                 _items = Nothing
+                OnPropertyChanged("glRegisterErrorsAccountName")
             End If
         End Set
     End Property
@@ -704,8 +703,8 @@ Public Class AccountExportColumns
             If (_glRegisterErrorsAccountNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glRegisterErrorsAccountNumber.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glRegisterErrorsAccountNumber IsNot Nothing) Then
                 _glRegisterErrorsAccountNumber = value
-                OnPropertyChanged("glRegisterErrorsAccountNumber")
                 _items = Nothing
+                OnPropertyChanged("glRegisterErrorsAccountNumber")
             End If
         End Set
     End Property
@@ -718,8 +717,8 @@ Public Class AccountExportColumns
             If (_glStockMovementAccountName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glStockMovementAccountName.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glStockMovementAccountName IsNot Nothing) Then
                 _glStockMovementAccountName = value
-                OnPropertyChanged("glStockMovementAccountName")
                 _items = Nothing
+                OnPropertyChanged("glStockMovementAccountName")
             End If
         End Set
     End Property
@@ -732,8 +731,8 @@ Public Class AccountExportColumns
             If (_glStockMovementAccountNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glStockMovementAccountNumber.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glStockMovementAccountNumber IsNot Nothing) Then
                 _glStockMovementAccountNumber = value
-                OnPropertyChanged("glStockMovementAccountNumber")
                 _items = Nothing
+                OnPropertyChanged("glStockMovementAccountNumber")
             End If
         End Set
     End Property
@@ -746,8 +745,8 @@ Public Class AccountExportColumns
             If (_glInventoryAccountName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glInventoryAccountName.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glInventoryAccountName IsNot Nothing) Then
                 _glInventoryAccountName = value
-                OnPropertyChanged("glInventoryAccountName")
                 _items = Nothing
+                OnPropertyChanged("glInventoryAccountName")
             End If
         End Set
     End Property
@@ -760,8 +759,8 @@ Public Class AccountExportColumns
             If (_glInventoryAccountNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glInventoryAccountNumber.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glInventoryAccountNumber IsNot Nothing) Then
                 _glInventoryAccountNumber = value
-                OnPropertyChanged("glInventoryAccountNumber")
                 _items = Nothing
+                OnPropertyChanged("glInventoryAccountNumber")
             End If
         End Set
     End Property
@@ -774,8 +773,8 @@ Public Class AccountExportColumns
             If (_glSalesGSTFreeAccountName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glSalesGSTFreeAccountName.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glSalesGSTFreeAccountName IsNot Nothing) Then
                 _glSalesGSTFreeAccountName = value
-                OnPropertyChanged("glSalesGSTFreeAccountName")
                 _items = Nothing
+                OnPropertyChanged("glSalesGSTFreeAccountName")
             End If
         End Set
     End Property
@@ -788,8 +787,8 @@ Public Class AccountExportColumns
             If (_glSalesGSTFreeAccountNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glSalesGSTFreeAccountNumber.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glSalesGSTFreeAccountNumber IsNot Nothing) Then
                 _glSalesGSTFreeAccountNumber = value
-                OnPropertyChanged("glSalesGSTFreeAccountNumber")
                 _items = Nothing
+                OnPropertyChanged("glSalesGSTFreeAccountNumber")
             End If
         End Set
     End Property
@@ -802,8 +801,8 @@ Public Class AccountExportColumns
             If (_glBankVarianceAccountName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glBankVarianceAccountName.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glBankVarianceAccountName IsNot Nothing) Then
                 _glBankVarianceAccountName = value
-                OnPropertyChanged("glBankVarianceAccountName")
                 _items = Nothing
+                OnPropertyChanged("glBankVarianceAccountName")
             End If
         End Set
     End Property
@@ -816,8 +815,8 @@ Public Class AccountExportColumns
             If (_glBankVarianceAccountNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glBankVarianceAccountNumber.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glBankVarianceAccountNumber IsNot Nothing) Then
                 _glBankVarianceAccountNumber = value
-                OnPropertyChanged("glBankVarianceAccountNumber")
                 _items = Nothing
+                OnPropertyChanged("glBankVarianceAccountNumber")
             End If
         End Set
     End Property
@@ -830,8 +829,8 @@ Public Class AccountExportColumns
             If (_glDiscountCreditAccountName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glDiscountCreditAccountName.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glDiscountCreditAccountName IsNot Nothing) Then
                 _glDiscountCreditAccountName = value
-                OnPropertyChanged("glDiscountCreditAccountName")
                 _items = Nothing
+                OnPropertyChanged("glDiscountCreditAccountName")
             End If
         End Set
     End Property
@@ -844,8 +843,8 @@ Public Class AccountExportColumns
             If (_glDiscountCreditAccountNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glDiscountCreditAccountNumber.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glDiscountCreditAccountNumber IsNot Nothing) Then
                 _glDiscountCreditAccountNumber = value
-                OnPropertyChanged("glDiscountCreditAccountNumber")
                 _items = Nothing
+                OnPropertyChanged("glDiscountCreditAccountNumber")
             End If
         End Set
     End Property
@@ -858,8 +857,8 @@ Public Class AccountExportColumns
             If (_glSpecialDepositsClearingAccountName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glSpecialDepositsClearingAccountName.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glSpecialDepositsClearingAccountName IsNot Nothing) Then
                 _glSpecialDepositsClearingAccountName = value
-                OnPropertyChanged("glSpecialDepositsClearingAccountName")
                 _items = Nothing
+                OnPropertyChanged("glSpecialDepositsClearingAccountName")
             End If
         End Set
     End Property
@@ -872,8 +871,8 @@ Public Class AccountExportColumns
             If (_glSpecialDepositsClearingAccountNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glSpecialDepositsClearingAccountNumber.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glSpecialDepositsClearingAccountNumber IsNot Nothing) Then
                 _glSpecialDepositsClearingAccountNumber = value
-                OnPropertyChanged("glSpecialDepositsClearingAccountNumber")
                 _items = Nothing
+                OnPropertyChanged("glSpecialDepositsClearingAccountNumber")
             End If
         End Set
     End Property
@@ -886,8 +885,8 @@ Public Class AccountExportColumns
             If (_glSpecialDepositsGSTAccountName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glSpecialDepositsGSTAccountName.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glSpecialDepositsGSTAccountName IsNot Nothing) Then
                 _glSpecialDepositsGSTAccountName = value
-                OnPropertyChanged("glSpecialDepositsGSTAccountName")
                 _items = Nothing
+                OnPropertyChanged("glSpecialDepositsGSTAccountName")
             End If
         End Set
     End Property
@@ -900,8 +899,8 @@ Public Class AccountExportColumns
             If (_glSpecialDepositsGSTAccountNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glSpecialDepositsGSTAccountNumber.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glSpecialDepositsGSTAccountNumber IsNot Nothing) Then
                 _glSpecialDepositsGSTAccountNumber = value
-                OnPropertyChanged("glSpecialDepositsGSTAccountNumber")
                 _items = Nothing
+                OnPropertyChanged("glSpecialDepositsGSTAccountNumber")
             End If
         End Set
     End Property
@@ -914,8 +913,8 @@ Public Class AccountExportColumns
             If (_glRebankDebitAccountName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glRebankDebitAccountName.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glRebankDebitAccountName IsNot Nothing) Then
                 _glRebankDebitAccountName = value
-                OnPropertyChanged("glRebankDebitAccountName")
                 _items = Nothing
+                OnPropertyChanged("glRebankDebitAccountName")
             End If
         End Set
     End Property
@@ -928,8 +927,8 @@ Public Class AccountExportColumns
             If (_glRebankDebitAccountNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glRebankDebitAccountNumber.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glRebankDebitAccountNumber IsNot Nothing) Then
                 _glRebankDebitAccountNumber = value
-                OnPropertyChanged("glRebankDebitAccountNumber")
                 _items = Nothing
+                OnPropertyChanged("glRebankDebitAccountNumber")
             End If
         End Set
     End Property
@@ -942,8 +941,8 @@ Public Class AccountExportColumns
             If (_glRebankCreditAccountName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glRebankCreditAccountName.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glRebankCreditAccountName IsNot Nothing) Then
                 _glRebankCreditAccountName = value
-                OnPropertyChanged("glRebankCreditAccountName")
                 _items = Nothing
+                OnPropertyChanged("glRebankCreditAccountName")
             End If
         End Set
     End Property
@@ -956,8 +955,8 @@ Public Class AccountExportColumns
             If (_glRebankCreditAccountNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glRebankCreditAccountNumber.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glRebankCreditAccountNumber IsNot Nothing) Then
                 _glRebankCreditAccountNumber = value
-                OnPropertyChanged("glRebankCreditAccountNumber")
                 _items = Nothing
+                OnPropertyChanged("glRebankCreditAccountNumber")
             End If
         End Set
     End Property
@@ -970,8 +969,8 @@ Public Class AccountExportColumns
             If (_glBankClearingAccountName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glBankClearingAccountName.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glBankClearingAccountName IsNot Nothing) Then
                 _glBankClearingAccountName = value
-                OnPropertyChanged("glBankClearingAccountName")
                 _items = Nothing
+                OnPropertyChanged("glBankClearingAccountName")
             End If
         End Set
     End Property
@@ -984,8 +983,8 @@ Public Class AccountExportColumns
             If (_glBankClearingAccountNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _glBankClearingAccountNumber.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _glBankClearingAccountNumber IsNot Nothing) Then
                 _glBankClearingAccountNumber = value
-                OnPropertyChanged("glBankClearingAccountNumber")
                 _items = Nothing
+                OnPropertyChanged("glBankClearingAccountNumber")
             End If
         End Set
     End Property

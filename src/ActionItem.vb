@@ -33,11 +33,11 @@ Public Class ActionItem
             If _actionItemID = Nothing AndAlso value <> Nothing OrElse (value <> Nothing AndAlso _
                     Not _actionItemID.Equals(value)) OrElse value = Nothing AndAlso _actionItemID <> Nothing Then
                 _actionItemID = value
-                OnPropertyChanged("ActionItemID")
                 ' Every setter drops the cached Items dictionary so that the next read
                 ' rebuilds it from the fields. A new property must do the same, or Items keeps
                 ' reporting the old value.
                 _items = Nothing
+                OnPropertyChanged("ActionItemID")
             End If
         End Set
     End Property
@@ -52,8 +52,8 @@ Public Class ActionItem
             If _actionTypeID = Nothing AndAlso value <> Nothing OrElse (value <> Nothing AndAlso _
                     Not _actionTypeID.Equals(value)) OrElse value = Nothing AndAlso _actionTypeID <> Nothing Then
                 _actionTypeID = value
-                OnPropertyChanged("ActionTypeID")
                 _items = Nothing
+                OnPropertyChanged("ActionTypeID")
             End If
         End Set
     End Property
@@ -68,8 +68,8 @@ Public Class ActionItem
             If _entityID = Nothing AndAlso value <> Nothing OrElse (value <> Nothing AndAlso _
                     Not _entityID.Equals(value)) OrElse value = Nothing AndAlso _entityID <> Nothing Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -84,8 +84,8 @@ Public Class ActionItem
             If _zoneID = Nothing AndAlso value <> Nothing OrElse (value <> Nothing AndAlso _
                     Not _zoneID.Equals(value)) OrElse value = Nothing AndAlso _zoneID <> Nothing Then
                 _zoneID = value
-                OnPropertyChanged("ZoneID")
                 _items = Nothing
+                OnPropertyChanged("ZoneID")
             End If
         End Set
     End Property
@@ -103,8 +103,8 @@ Public Class ActionItem
             If _title Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso _
                     Not _title.Equals(value)) OrElse value Is Nothing AndAlso _title IsNot Nothing Then
                 _title = value
-                OnPropertyChanged("Title")
                 _items = Nothing
+                OnPropertyChanged("Title")
             End If
         End Set
     End Property
@@ -119,8 +119,8 @@ Public Class ActionItem
             If _description Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso _
                     Not _description.Equals(value)) OrElse value Is Nothing AndAlso _description IsNot Nothing Then
                 _description = value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -140,8 +140,8 @@ Public Class ActionItem
                     Not _datePatternID.Equals(value)) OrElse value = Nothing AndAlso _
                         _datePatternID <> Nothing Then
                 _datePatternID = value
-                OnPropertyChanged("DatePatternID")
                 _items = Nothing
+                OnPropertyChanged("DatePatternID")
             End If
         End Set
     End Property
@@ -156,8 +156,8 @@ Public Class ActionItem
             If _status = Nothing AndAlso value <> Nothing OrElse (value <> Nothing AndAlso _
                     Not _status.Equals(value)) OrElse value = Nothing AndAlso _status <> Nothing Then
                 _status = value
-                OnPropertyChanged("Status")
                 _items = Nothing
+                OnPropertyChanged("Status")
             End If
         End Set
     End Property
@@ -174,8 +174,8 @@ Public Class ActionItem
             If _isActive = Nothing AndAlso value <> Nothing OrElse (value <> Nothing AndAlso _
                     Not _isActive.Equals(value)) OrElse value = Nothing AndAlso _isActive <> Nothing Then
                 _isActive = value
-                OnPropertyChanged("IsActive")
                 _items = Nothing
+                OnPropertyChanged("IsActive")
             End If
         End Set
     End Property
@@ -190,8 +190,8 @@ Public Class ActionItem
             If _injectWorkFlow = Nothing AndAlso value <> Nothing OrElse (value <> Nothing AndAlso _
                     Not _injectWorkFlow.Equals(value)) OrElse value = Nothing AndAlso _injectWorkFlow <> Nothing Then
                 _injectWorkFlow = value
-                OnPropertyChanged("InjectWorkFlow")
                 _items = Nothing
+                OnPropertyChanged("InjectWorkFlow")
             End If
         End Set
     End Property
@@ -206,8 +206,8 @@ Public Class ActionItem
             If _reminderInMinutes = Nothing AndAlso value <> Nothing OrElse (value <> Nothing AndAlso _
                     Not _reminderInMinutes.Equals(value)) OrElse value = Nothing AndAlso _reminderInMinutes <> Nothing Then
                 _reminderInMinutes = value
-                OnPropertyChanged("ReminderInMinutes")
                 _items = Nothing
+                OnPropertyChanged("ReminderInMinutes")
             End If
         End Set
     End Property
@@ -223,8 +223,8 @@ Public Class ActionItem
                     Not _actionItemIDParent.Equals(value)) OrElse value = Nothing AndAlso _
                         _actionItemIDParent <> Nothing Then
                 _actionItemIDParent = value
-                OnPropertyChanged("ActionItemIDParent")
                 _items = Nothing
+                OnPropertyChanged("ActionItemIDParent")
             End If
         End Set
     End Property
@@ -239,8 +239,8 @@ Public Class ActionItem
             If _orderTypeID = Nothing AndAlso value <> Nothing OrElse (value <> Nothing AndAlso _
                     Not _orderTypeID.Equals(value)) OrElse value = Nothing AndAlso _orderTypeID <> Nothing Then
                 _orderTypeID = value
-                OnPropertyChanged("OrderTypeID")
                 _items = Nothing
+                OnPropertyChanged("OrderTypeID")
             End If
         End Set
     End Property
@@ -255,8 +255,8 @@ Public Class ActionItem
             If _vendorID = Nothing AndAlso value <> Nothing OrElse (value <> Nothing AndAlso _
                     Not _vendorID.Equals(value)) OrElse value = Nothing AndAlso _vendorID <> Nothing Then
                 _vendorID = value
-                OnPropertyChanged("VendorID")
                 _items = Nothing
+                OnPropertyChanged("VendorID")
             End If
         End Set
     End Property
@@ -271,8 +271,8 @@ Public Class ActionItem
             If _orderClassID = Nothing AndAlso value <> Nothing OrElse (value <> Nothing AndAlso _
                     Not _orderClassID.Equals(value)) OrElse value = Nothing AndAlso _orderClassID <> Nothing Then
                 _orderClassID = value
-                OnPropertyChanged("OrderClassID")
                 _items = Nothing
+                OnPropertyChanged("OrderClassID")
             End If
         End Set
     End Property
@@ -287,8 +287,8 @@ Public Class ActionItem
             If _orderFrequency = Nothing AndAlso value <> Nothing OrElse (value <> Nothing AndAlso _
                     Not _orderFrequency.Equals(value)) OrElse value = Nothing AndAlso _orderFrequency <> Nothing Then
                 _orderFrequency = value
-                OnPropertyChanged("OrderFrequency")
                 _items = Nothing
+                OnPropertyChanged("OrderFrequency")
             End If
         End Set
     End Property
@@ -304,8 +304,8 @@ Public Class ActionItem
                     Not _orderRequiredOffset.Equals(value)) OrElse value = Nothing AndAlso _
                         _orderRequiredOffset <> Nothing Then
                 _orderRequiredOffset = value
-                OnPropertyChanged("OrderRequiredOffset")
                 _items = Nothing
+                OnPropertyChanged("OrderRequiredOffset")
             End If
         End Set
     End Property
@@ -324,8 +324,8 @@ Public Class ActionItem
                     Not _orderPriorDaysToShow.Equals(value)) OrElse value = Nothing AndAlso
                 _orderPriorDaysToShow <> Nothing Then
                 _orderPriorDaysToShow = value
-                OnPropertyChanged("OrderPriorDaysToShow")
                 _items = Nothing
+                OnPropertyChanged("OrderPriorDaysToShow")
             End If
         End Set
     End Property
@@ -341,8 +341,8 @@ Public Class ActionItem
                     Not _deliveryAcceptCutOffHours.Equals(value)) OrElse value = Nothing AndAlso _
                         _deliveryAcceptCutOffHours <> Nothing Then
                 _deliveryAcceptCutOffHours = value
-                OnPropertyChanged("DeliveryAcceptCutOffHours")
                 _items = Nothing
+                OnPropertyChanged("DeliveryAcceptCutOffHours")
             End If
         End Set
     End Property
@@ -358,8 +358,8 @@ Public Class ActionItem
                     Not _vendorEntityStandardOrderID.Equals(value)) OrElse value = Nothing AndAlso _
                         _vendorEntityStandardOrderID <> Nothing Then
                 _vendorEntityStandardOrderID = value
-                OnPropertyChanged("VendorEntityStandardOrderID")
                 _items = Nothing
+                OnPropertyChanged("VendorEntityStandardOrderID")
             End If
         End Set
     End Property
@@ -374,8 +374,8 @@ Public Class ActionItem
             If _autoSubmit = Nothing AndAlso value <> Nothing OrElse (value <> Nothing AndAlso _
                     Not _autoSubmit.Equals(value)) OrElse value = Nothing AndAlso _autoSubmit <> Nothing Then
                 _autoSubmit = value
-                OnPropertyChanged("AutoSubmit")
                 _items = Nothing
+                OnPropertyChanged("AutoSubmit")
             End If
         End Set
     End Property
@@ -391,8 +391,8 @@ Public Class ActionItem
                     Not _orderCutoffMinutes.Equals(value)) OrElse value = Nothing AndAlso _
                         _orderCutoffMinutes <> Nothing Then
                 _orderCutoffMinutes = value
-                OnPropertyChanged("OrderCutoffMinutes")
                 _items = Nothing
+                OnPropertyChanged("OrderCutoffMinutes")
             End If
         End Set
     End Property
@@ -407,8 +407,8 @@ Public Class ActionItem
             If _checkedListID = Nothing AndAlso value <> Nothing OrElse (value <> Nothing AndAlso _
                     Not _checkedListID.Equals(value)) OrElse value = Nothing AndAlso _checkedListID <> Nothing Then
                 _checkedListID = value
-                OnPropertyChanged("CheckedListID")
                 _items = Nothing
+                OnPropertyChanged("CheckedListID")
             End If
         End Set
     End Property
@@ -423,8 +423,8 @@ Public Class ActionItem
             If _reportID = Nothing AndAlso value <> Nothing OrElse (value <> Nothing AndAlso _
                     Not _reportID.Equals(value)) OrElse value = Nothing AndAlso _reportID <> Nothing Then
                 _reportID = value
-                OnPropertyChanged("ReportID")
                 _items = Nothing
+                OnPropertyChanged("ReportID")
             End If
         End Set
     End Property
@@ -440,8 +440,8 @@ Public Class ActionItem
                     Not _reportTimingID.Equals(value)) OrElse value = Nothing AndAlso _
                         _reportTimingID <> Nothing Then
                 _reportTimingID = value
-                OnPropertyChanged("ReportTimingID")
                 _items = Nothing
+                OnPropertyChanged("ReportTimingID")
             End If
         End Set
     End Property
@@ -457,8 +457,8 @@ Public Class ActionItem
                 (value IsNot Nothing AndAlso Not _reportParameters.Equals(value)) OrElse value Is Nothing AndAlso _
                     _reportParameters IsNot Nothing Then
                 _reportParameters = value
-                OnPropertyChanged("ReportParameters")
                 _items = Nothing
+                OnPropertyChanged("ReportParameters")
             End If
         End Set
     End Property
@@ -474,8 +474,8 @@ Public Class ActionItem
                     Not _forecastAdjustmentTypeID.Equals(value)) OrElse value = Nothing AndAlso _
                         _forecastAdjustmentTypeID <> Nothing Then
                 _forecastAdjustmentTypeID = value
-                OnPropertyChanged("ForecastAdjustmentTypeID")
                 _items = Nothing
+                OnPropertyChanged("ForecastAdjustmentTypeID")
             End If
         End Set
     End Property
@@ -491,8 +491,8 @@ Public Class ActionItem
                     Not _forecastAdjustmentTypeAboveStore.Equals(value)) OrElse value = Nothing AndAlso _
                         _forecastAdjustmentTypeAboveStore <> Nothing Then
                 _forecastAdjustmentTypeAboveStore = value
-                OnPropertyChanged("ForecastAdjustmentTypeAboveStore")
                 _items = Nothing
+                OnPropertyChanged("ForecastAdjustmentTypeAboveStore")
             End If
         End Set
     End Property
@@ -508,8 +508,8 @@ Public Class ActionItem
                     Not _priceUpdateVendorCode.Equals(value)) OrElse value Is Nothing AndAlso _
                         _priceUpdateVendorCode IsNot Nothing Then
                 _priceUpdateVendorCode = value
-                OnPropertyChanged("PriceUpdateVendorCode")
                 _items = Nothing
+                OnPropertyChanged("PriceUpdateVendorCode")
             End If
         End Set
     End Property
@@ -525,8 +525,8 @@ Public Class ActionItem
                     Not _priceUpdateItemCode.Equals(value)) OrElse value Is Nothing AndAlso _
                         _priceUpdateItemCode IsNot Nothing Then
                 _priceUpdateItemCode = value
-                OnPropertyChanged("PriceUpdateItemCode")
                 _items = Nothing
+                OnPropertyChanged("PriceUpdateItemCode")
             End If
         End Set
     End Property
@@ -542,8 +542,8 @@ Public Class ActionItem
                 (value IsNot Nothing AndAlso Not _priceUpdateVendorItemCode.Equals(value)) OrElse value Is Nothing AndAlso
                 _priceUpdateVendorItemCode IsNot Nothing Then
                 _priceUpdateVendorItemCode = value
-                OnPropertyChanged("PriceUpdateVendorItemCode")
                 _items = Nothing
+                OnPropertyChanged("PriceUpdateVendorItemCode")
             End If
         End Set
     End Property
@@ -558,8 +558,8 @@ Public Class ActionItem
             If _priceUpdateZone Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso _
                     Not _priceUpdateZone.Equals(value)) OrElse value Is Nothing AndAlso _priceUpdateZone IsNot Nothing Then
                 _priceUpdateZone = value
-                OnPropertyChanged("PriceUpdateZone")
                 _items = Nothing
+                OnPropertyChanged("PriceUpdateZone")
             End If
         End Set
     End Property
@@ -575,8 +575,8 @@ Public Class ActionItem
                     Not _priceUpdateDescription.Equals(value)) OrElse value Is Nothing AndAlso _
                         _priceUpdateDescription IsNot Nothing Then
                 _priceUpdateDescription = value
-                OnPropertyChanged("PriceUpdateDescription")
                 _items = Nothing
+                OnPropertyChanged("PriceUpdateDescription")
             End If
         End Set
     End Property
@@ -593,8 +593,8 @@ Public Class ActionItem
             If _priceUpdatePrice = Nothing AndAlso value <> Nothing OrElse (value <> Nothing AndAlso _
                     Not _priceUpdatePrice.Equals(value)) OrElse value = Nothing AndAlso _priceUpdatePrice <> Nothing Then
                 _priceUpdatePrice = value
-                OnPropertyChanged("PriceUpdatePrice")
                 _items = Nothing
+                OnPropertyChanged("PriceUpdatePrice")
             End If
         End Set
     End Property
@@ -610,8 +610,8 @@ Public Class ActionItem
                     Not _priceUpdatePurchaseUOM.Equals(value)) OrElse value Is Nothing AndAlso _
                         _priceUpdatePurchaseUOM IsNot Nothing Then
                 _priceUpdatePurchaseUOM = value
-                OnPropertyChanged("PriceUpdatePurchaseUOM")
                 _items = Nothing
+                OnPropertyChanged("PriceUpdatePurchaseUOM")
             End If
         End Set
     End Property
@@ -627,8 +627,8 @@ Public Class ActionItem
                     Not _priceUpdateInventoryUOM.Equals(value)) OrElse value Is Nothing AndAlso _
                         _priceUpdateInventoryUOM IsNot Nothing Then
                 _priceUpdateInventoryUOM = value
-                OnPropertyChanged("PriceUpdateInventoryUOM")
                 _items = Nothing
+                OnPropertyChanged("PriceUpdateInventoryUOM")
             End If
         End Set
     End Property
@@ -647,8 +647,8 @@ Public Class ActionItem
                     Not _priceUpdateConversionFactor.Equals(value)) OrElse value = Nothing AndAlso _
                         _priceUpdateConversionFactor <> Nothing Then
                 _priceUpdateConversionFactor = value
-                OnPropertyChanged("PriceUpdateConversionFactor")
                 _items = Nothing
+                OnPropertyChanged("PriceUpdateConversionFactor")
             End If
         End Set
     End Property
@@ -667,8 +667,8 @@ Public Class ActionItem
                     OrElse _priceUpdateEffectiveTo.HasValue AndAlso Not _
                     _priceUpdateEffectiveTo.Value.Equals(value)) Then
                 _priceUpdateEffectiveTo = value
-                Me.OnPropertyChanged("PriceUpdateEffectiveTo")
                 _items = Nothing
+                Me.OnPropertyChanged("PriceUpdateEffectiveTo")
             End If
         End Set
     End Property
@@ -684,8 +684,8 @@ Public Class ActionItem
                     Not _priceUpdateImportReference.Equals(value)) OrElse value Is Nothing AndAlso _
                         _priceUpdateImportReference IsNot Nothing Then
                 _priceUpdateImportReference = value
-                OnPropertyChanged("PriceUpdateImportReference")
                 _items = Nothing
+                OnPropertyChanged("PriceUpdateImportReference")
             End If
         End Set
     End Property
@@ -701,8 +701,8 @@ Public Class ActionItem
                     Not _priceUpdateStoreNumber.Equals(value)) OrElse value Is Nothing AndAlso _
                         _priceUpdateStoreNumber IsNot Nothing Then
                 _priceUpdateStoreNumber = value
-                OnPropertyChanged("PriceUpdateStoreNumber")
                 _items = Nothing
+                OnPropertyChanged("PriceUpdateStoreNumber")
             End If
         End Set
     End Property
@@ -717,8 +717,8 @@ Public Class ActionItem
             If _priceUpdateStatus = Nothing AndAlso value <> Nothing OrElse (value <> Nothing AndAlso _
                     Not _priceUpdateStatus.Equals(value)) OrElse value = Nothing AndAlso _priceUpdateStatus <> Nothing Then
                 _priceUpdateStatus = value
-                OnPropertyChanged("PriceUpdateStatus")
                 _items = Nothing
+                OnPropertyChanged("PriceUpdateStatus")
             End If
         End Set
     End Property
@@ -734,8 +734,8 @@ Public Class ActionItem
                     Not _workRestrictionApplies.Equals(value)) OrElse value = Nothing AndAlso _
                         _workRestrictionApplies <> Nothing Then
                 _workRestrictionApplies = value
-                OnPropertyChanged("WorkRestrictionApplies")
                 _items = Nothing
+                OnPropertyChanged("WorkRestrictionApplies")
             End If
         End Set
     End Property
@@ -751,8 +751,8 @@ Public Class ActionItem
                     Not _payAdjustmentApplies.Equals(value)) OrElse value = Nothing AndAlso _
                         _payAdjustmentApplies <> Nothing Then
                 _payAdjustmentApplies = value
-                OnPropertyChanged("PayAdjustmentApplies")
                 _items = Nothing
+                OnPropertyChanged("PayAdjustmentApplies")
             End If
         End Set
     End Property
@@ -767,8 +767,8 @@ Public Class ActionItem
             If _holidayType = Nothing AndAlso value <> Nothing OrElse (value <> Nothing AndAlso _
                     Not _holidayType.Equals(value)) OrElse value = Nothing AndAlso _holidayType <> Nothing Then
                 _holidayType = value
-                OnPropertyChanged("HolidayType")
                 _items = Nothing
+                OnPropertyChanged("HolidayType")
             End If
         End Set
     End Property

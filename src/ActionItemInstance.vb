@@ -418,8 +418,8 @@ Public Class ActionItemInstance
             If CObj(Me._actionItemInstanceID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                 (CObj(value) IsNot Nothing AndAlso Not Me._actionItemInstanceID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._actionItemInstanceID) IsNot Nothing) Then
                 Me._actionItemInstanceID = value
-                OnPropertyChanged("ActionItemInstanceID")
                 _items = Nothing
+                OnPropertyChanged("ActionItemInstanceID")
             End If
         End Set
     End Property
@@ -432,8 +432,8 @@ Public Class ActionItemInstance
             If CObj(Me._actionItemID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                 (CObj(value) IsNot Nothing AndAlso Not Me._actionItemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._actionItemID) IsNot Nothing) Then
                 Me._actionItemID = value
-                OnPropertyChanged("ActionItemID")
                 _items = Nothing
+                OnPropertyChanged("ActionItemID")
             End If
         End Set
     End Property
@@ -446,8 +446,8 @@ Public Class ActionItemInstance
             If CObj(Me._entityID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                 (CObj(value) IsNot Nothing AndAlso Not Me._entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._entityID) IsNot Nothing) Then
                 Me._entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -460,8 +460,8 @@ Public Class ActionItemInstance
             If CObj(Me._actionItemDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                 (CObj(value) IsNot Nothing AndAlso Not Me._actionItemDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._actionItemDate) IsNot Nothing) Then
                 Me._actionItemDate = value
-                OnPropertyChanged("ActionItemDate")
                 _items = Nothing
+                OnPropertyChanged("ActionItemDate")
             End If
         End Set
     End Property
@@ -474,8 +474,8 @@ Public Class ActionItemInstance
             If CObj(Me._status) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                 (CObj(value) IsNot Nothing AndAlso Not Me._status.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._status) IsNot Nothing) Then
                 Me._status = value
-                OnPropertyChanged("Status")
                 _items = Nothing
+                OnPropertyChanged("Status")
             End If
         End Set
     End Property
@@ -488,8 +488,8 @@ Public Class ActionItemInstance
             If CObj(Me._connectedStatus) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                 (CObj(value) IsNot Nothing AndAlso Not Me._connectedStatus.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._connectedStatus) IsNot Nothing) Then
                 Me._connectedStatus = value
-                OnPropertyChanged("ConnectedStatus")
                 _items = Nothing
+                OnPropertyChanged("ConnectedStatus")
             End If
         End Set
     End Property
@@ -504,8 +504,8 @@ Public Class ActionItemInstance
             If Me._title Is Nothing AndAlso value IsNot Nothing OrElse _
                 (value IsNot Nothing AndAlso Not Me._title.Equals(value)) OrElse (value Is Nothing AndAlso Me._title IsNot Nothing) Then
                 Me._title = value
-                OnPropertyChanged("Title")
                 _items = Nothing
+                OnPropertyChanged("Title")
             End If
         End Set
     End Property
@@ -518,8 +518,8 @@ Public Class ActionItemInstance
             If Me._description Is Nothing AndAlso value IsNot Nothing OrElse _
                 (value IsNot Nothing AndAlso Not Me._description.Equals(value)) OrElse (value Is Nothing AndAlso Me._description IsNot Nothing) Then
                 Me._description = value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -532,8 +532,8 @@ Public Class ActionItemInstance
             If Me._notes Is Nothing AndAlso value IsNot Nothing OrElse _
                 (value IsNot Nothing AndAlso Not Me._notes.Equals(value)) OrElse (value Is Nothing AndAlso Me._notes IsNot Nothing) Then
                 Me._notes = value
-                OnPropertyChanged("Notes")
                 _items = Nothing
+                OnPropertyChanged("Notes")
             End If
         End Set
     End Property
@@ -546,8 +546,8 @@ Public Class ActionItemInstance
             If CObj(Me._originalDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                 (CObj(value) IsNot Nothing AndAlso Not Me._originalDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._originalDate) IsNot Nothing) Then
                 Me._originalDate = value
-                OnPropertyChanged("OriginalDate")
                 _items = Nothing
+                OnPropertyChanged("OriginalDate")
             End If
         End Set
     End Property
@@ -560,8 +560,8 @@ Public Class ActionItemInstance
             If CObj(Me._isDerived) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                 (CObj(value) IsNot Nothing AndAlso Not Me._isDerived.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._isDerived) IsNot Nothing) Then
                 Me._isDerived = value
-                OnPropertyChanged("IsDerived")
                 _items = Nothing
+                OnPropertyChanged("IsDerived")
             End If
         End Set
     End Property
@@ -574,8 +574,8 @@ Public Class ActionItemInstance
             If CObj(Me._derivedItemOffset) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                 (CObj(value) IsNot Nothing AndAlso Not Me._derivedItemOffset.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._derivedItemOffset) IsNot Nothing) Then
                 Me._derivedItemOffset = value
-                OnPropertyChanged("DerivedItemOffset")
                 _items = Nothing
+                OnPropertyChanged("DerivedItemOffset")
             End If
         End Set
     End Property
@@ -588,8 +588,8 @@ Public Class ActionItemInstance
             If CObj(Me._transactionSupplyOrderID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                 (CObj(value) IsNot Nothing AndAlso Not Me._transactionSupplyOrderID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._transactionSupplyOrderID) IsNot Nothing) Then
                 Me._transactionSupplyOrderID = value
-                OnPropertyChanged("TransactionSupplyOrderID")
                 _items = Nothing
+                OnPropertyChanged("TransactionSupplyOrderID")
             End If
         End Set
     End Property
@@ -602,8 +602,8 @@ Public Class ActionItemInstance
             If CObj(Me._transactionSalesOrderID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                 (CObj(value) IsNot Nothing AndAlso Not Me._transactionSalesOrderID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._transactionSalesOrderID) IsNot Nothing) Then
                 Me._transactionSalesOrderID = value
-                OnPropertyChanged("TransactionSalesOrderID")
                 _items = Nothing
+                OnPropertyChanged("TransactionSalesOrderID")
             End If
         End Set
     End Property
@@ -616,8 +616,8 @@ Public Class ActionItemInstance
             If CObj(Me._flags) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                 (CObj(value) IsNot Nothing AndAlso Not Me._flags.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._flags) IsNot Nothing) Then
                 Me._flags = value
-                OnPropertyChanged("Flags")
                 _items = Nothing
+                OnPropertyChanged("Flags")
             End If
         End Set
     End Property
@@ -630,8 +630,8 @@ Public Class ActionItemInstance
             If Me._transactionSupplyOrderStatus Is Nothing AndAlso value IsNot Nothing OrElse _
                 (value IsNot Nothing AndAlso Not Me._transactionSupplyOrderStatus.Equals(value)) OrElse (value Is Nothing AndAlso Me._transactionSupplyOrderStatus IsNot Nothing) Then
                 Me._transactionSupplyOrderStatus = value
-                OnPropertyChanged("TransactionSupplyOrderStatus")
                 _items = Nothing
+                OnPropertyChanged("TransactionSupplyOrderStatus")
             End If
         End Set
     End Property
@@ -644,8 +644,8 @@ Public Class ActionItemInstance
             If CObj(Me._autoSubmit) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                 (CObj(value) IsNot Nothing AndAlso Not Me._autoSubmit.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._autoSubmit) IsNot Nothing) Then
                 Me._autoSubmit = value
-                OnPropertyChanged("AutoSubmit")
                 _items = Nothing
+                OnPropertyChanged("AutoSubmit")
             End If
         End Set
     End Property

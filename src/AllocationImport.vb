@@ -193,7 +193,7 @@ Property Translations() As Generic.Dictionary(Of String, String) Implements IImp
       ' then drops the Items snapshot so the next read rebuilds it.
       If _storeNumber Is Nothing AndAlso value IsNot Nothing OrElse _
          (Not value Is Nothing AndAlso Not _storeNumber.Equals(value)) OrElse _
-         (value Is Nothing AndAlso _storeNumber IsNot Nothing) Then _storeNumber = value : OnPropertyChanged("StoreNumber") : _items = Nothing
+         (value Is Nothing AndAlso _storeNumber IsNot Nothing) Then _storeNumber = value : _items = Nothing : OnPropertyChanged("StoreNumber")
     End Set
   End Property
 
@@ -206,7 +206,7 @@ Property Translations() As Generic.Dictionary(Of String, String) Implements IImp
     Set(ByVal value As String)
       If _vendorItemCode Is Nothing AndAlso value IsNot Nothing OrElse _
          (Not value Is Nothing AndAlso Not _vendorItemCode.Equals(value)) OrElse _
-         (value Is Nothing AndAlso _vendorItemCode IsNot Nothing) Then _vendorItemCode = value : OnPropertyChanged("VendorItemCode") : _items = Nothing
+         (value Is Nothing AndAlso _vendorItemCode IsNot Nothing) Then _vendorItemCode = value : _items = Nothing : OnPropertyChanged("VendorItemCode")
     End Set
   End Property
 
@@ -221,7 +221,7 @@ Property Translations() As Generic.Dictionary(Of String, String) Implements IImp
       ' the other value-type setters below.
       If CObj(_allocationQuantity) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
          (Not CObj(value) Is Nothing AndAlso Not _allocationQuantity.Equals(value)) OrElse _
-         (CObj(value) Is Nothing AndAlso CObj(_allocationQuantity) IsNot Nothing) Then _allocationQuantity = value : OnPropertyChanged("AllocationQuantity") : _items = Nothing
+         (CObj(value) Is Nothing AndAlso CObj(_allocationQuantity) IsNot Nothing) Then _allocationQuantity = value : _items = Nothing : OnPropertyChanged("AllocationQuantity")
     End Set
   End Property
 
@@ -234,7 +234,7 @@ Property Translations() As Generic.Dictionary(Of String, String) Implements IImp
     Set(ByVal value As Int32)
       If CObj(_allocationFrequency) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
          (Not CObj(value) Is Nothing AndAlso Not _allocationFrequency.Equals(value)) OrElse _
-         (CObj(value) Is Nothing AndAlso CObj(_allocationFrequency) IsNot Nothing) Then _allocationFrequency = value : OnPropertyChanged("AllocationFrequency") : _items = Nothing
+         (CObj(value) Is Nothing AndAlso CObj(_allocationFrequency) IsNot Nothing) Then _allocationFrequency = value : _items = Nothing : OnPropertyChanged("AllocationFrequency")
     End Set
   End Property
 
@@ -247,7 +247,7 @@ Property Translations() As Generic.Dictionary(Of String, String) Implements IImp
     Set(ByVal value As DateTime)
       If CObj(_allocationStart) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
          (Not CObj(value) Is Nothing AndAlso Not _allocationStart.Equals(value)) OrElse _
-         (CObj(value) Is Nothing AndAlso CObj(_allocationStart) IsNot Nothing) Then _allocationStart = value : OnPropertyChanged("AllocationStart") : _items = Nothing
+         (CObj(value) Is Nothing AndAlso CObj(_allocationStart) IsNot Nothing) Then _allocationStart = value : _items = Nothing : OnPropertyChanged("AllocationStart")
     End Set
   End Property
 
@@ -260,7 +260,7 @@ Property Translations() As Generic.Dictionary(Of String, String) Implements IImp
     Set(ByVal value As DateTime)
       If CObj(_allocationEnd) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
          (Not CObj(value) Is Nothing AndAlso Not _allocationEnd.Equals(value)) OrElse _
-         (CObj(value) Is Nothing AndAlso CObj(_allocationEnd) IsNot Nothing) Then _allocationEnd = value : OnPropertyChanged("AllocationEnd") : _items = Nothing
+         (CObj(value) Is Nothing AndAlso CObj(_allocationEnd) IsNot Nothing) Then _allocationEnd = value : _items = Nothing : OnPropertyChanged("AllocationEnd")
     End Set
   End Property
 
@@ -273,7 +273,7 @@ Property Translations() As Generic.Dictionary(Of String, String) Implements IImp
     Set(ByVal value As Long)
       If CObj(_entityId) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
          (Not CObj(value) Is Nothing AndAlso Not _entityId.Equals(value)) OrElse _
-         (CObj(value) Is Nothing AndAlso CObj(_entityId) IsNot Nothing) Then _entityId = value : OnPropertyChanged("EntityId") : _items = Nothing
+         (CObj(value) Is Nothing AndAlso CObj(_entityId) IsNot Nothing) Then _entityId = value : _items = Nothing : OnPropertyChanged("EntityId")
     End Set
   End Property
 

@@ -33,10 +33,10 @@ Imports RENVATEC.Utilities
          ' counts as a change.
          If (_settingName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _settingName.Equals(value)) OrElse (value Is Nothing AndAlso _settingName IsNot Nothing) Then
             _settingName = value
-            OnPropertyChanged("SettingName")
             ' Clearing the cache makes Items rebuild from the current fields on its next read.
             ' Without this, Items would keep returning the old value.
             _items = Nothing
+            OnPropertyChanged("SettingName")
          End If
       End Set
    End Property
@@ -48,8 +48,8 @@ Imports RENVATEC.Utilities
       Set(ByVal value As String)
          If (_settingKey Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _settingKey.Equals(value)) OrElse (value Is Nothing AndAlso _settingKey IsNot Nothing) Then
             _settingKey = value
-            OnPropertyChanged("SettingKey")
             _items = Nothing
+            OnPropertyChanged("SettingKey")
          End If
       End Set
    End Property
@@ -61,8 +61,8 @@ Imports RENVATEC.Utilities
       Set(ByVal value As String)
          If (_settingValue Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _settingValue.Equals(value)) OrElse (value Is Nothing AndAlso _settingValue IsNot Nothing) Then
             _settingValue = value
-            OnPropertyChanged("SettingValue")
             _items = Nothing
+            OnPropertyChanged("SettingValue")
          End If
       End Set
    End Property
@@ -74,8 +74,8 @@ Imports RENVATEC.Utilities
       Set(ByVal value As String)
          If (_settingDescription Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _settingDescription.Equals(value)) OrElse (value Is Nothing AndAlso _settingDescription IsNot Nothing) Then
             _settingDescription = value
-            OnPropertyChanged("SettingDescription")
             _items = Nothing
+            OnPropertyChanged("SettingDescription")
          End If
       End Set
    End Property

@@ -51,10 +51,10 @@ Public Class AuditExport
                 _auditID <> Nothing Then
 
                 _auditID = value
-                OnPropertyChanged("AuditID")
                 ' Clearing the cache makes the next Items read rebuild from the fields.
                 ' Without it, Items would keep reporting the old value.
                 _items = Nothing
+                OnPropertyChanged("AuditID")
 
             End If
         End Set
@@ -73,8 +73,8 @@ Public Class AuditExport
                 _startDate <> Nothing Then
 
                 _startDate = value
-                OnPropertyChanged("StartDate")
                 _items = Nothing
+                OnPropertyChanged("StartDate")
 
             End If
         End Set
@@ -93,8 +93,8 @@ Public Class AuditExport
                 _endDate <> Nothing Then
 
                 _endDate = value
-                OnPropertyChanged("EndDate")
                 _items = Nothing
+                OnPropertyChanged("EndDate")
 
             End If
         End Set
@@ -113,8 +113,8 @@ Public Class AuditExport
                 _currentDay <> Nothing Then
 
                 _currentDay = value
-                OnPropertyChanged("CurrentDay")
                 _items = Nothing
+                OnPropertyChanged("CurrentDay")
 
             End If
         End Set
@@ -133,8 +133,8 @@ Public Class AuditExport
                 _xSLTManagerId <> Nothing Then
 
                 _xSLTManagerId = value
-                OnPropertyChanged("XSLTManagerId")
                 _items = Nothing
+                OnPropertyChanged("XSLTManagerId")
 
             End If
         End Set
@@ -154,8 +154,8 @@ Public Class AuditExport
                 _status <> Nothing Then
 
                 _status = value
-                OnPropertyChanged("Status")
                 _items = Nothing
+                OnPropertyChanged("Status")
 
             End If
         End Set

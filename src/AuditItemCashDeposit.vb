@@ -105,8 +105,8 @@ Public Class AuditItemCashDeposit
         Set(ByVal value As Int64)
             If Not _auditCashDepositID.Equals(value) Then
                 _auditCashDepositID = value
-                OnPropertyChanged("AuditCashDepositID")
                 _items = Nothing
+                OnPropertyChanged("AuditCashDepositID")
             End If
         End Set
     End Property
@@ -118,8 +118,8 @@ Public Class AuditItemCashDeposit
         Set(ByVal value As Int64)
             If Not _auditID.Equals(value) Then
                 _auditID = value
-                OnPropertyChanged("AuditID")
                 _items = Nothing
+                OnPropertyChanged("AuditID")
             End If
         End Set
     End Property
@@ -135,8 +135,8 @@ Public Class AuditItemCashDeposit
             ' Nothing to Nothing is not.
             If (_auditDetails Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _auditDetails.Equals(value)) OrElse (value Is Nothing AndAlso _auditDetails IsNot Nothing) Then
                 _auditDetails = value
-                OnPropertyChanged("AuditDetails")
                 _items = Nothing
+                OnPropertyChanged("AuditDetails")
             End If
         End Set
     End Property
@@ -148,8 +148,8 @@ Public Class AuditItemCashDeposit
         Set(ByVal value As String)
             If (_auditField Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _auditField.Equals(value)) OrElse (value Is Nothing AndAlso _auditField IsNot Nothing) Then
                 _auditField = value
-                OnPropertyChanged("AuditField")
                 _items = Nothing
+                OnPropertyChanged("AuditField")
             End If
         End Set
     End Property
@@ -161,8 +161,8 @@ Public Class AuditItemCashDeposit
         Set(ByVal value As String)
             If (_oldValue Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _oldValue.Equals(value)) OrElse (value Is Nothing AndAlso _oldValue IsNot Nothing) Then
                 _oldValue = value
-                OnPropertyChanged("OldValue")
                 _items = Nothing
+                OnPropertyChanged("OldValue")
             End If
         End Set
     End Property
@@ -174,8 +174,8 @@ Public Class AuditItemCashDeposit
         Set(ByVal value As String)
             If (_newValue Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _newValue.Equals(value)) OrElse (value Is Nothing AndAlso _newValue IsNot Nothing) Then
                 _newValue = value
-                OnPropertyChanged("NewValue")
                 _items = Nothing
+                OnPropertyChanged("NewValue")
             End If
         End Set
     End Property
@@ -187,8 +187,8 @@ Public Class AuditItemCashDeposit
         Set(ByVal value As Int64)
             If Not _transactionCashDepositID.Equals(value) Then
                 _transactionCashDepositID = value
-                OnPropertyChanged("TransactionCashDepositID")
                 _items = Nothing
+                OnPropertyChanged("TransactionCashDepositID")
             End If
         End Set
     End Property

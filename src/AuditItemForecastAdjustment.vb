@@ -92,8 +92,8 @@ Public Class AuditItemForecastAdjustment
         Set(ByVal value As Int64)
             If Not _auditID.Equals(value) Then
                 _auditID = value
-                OnPropertyChanged("AuditID")
                 _items = Nothing
+                OnPropertyChanged("AuditID")
             End If
         End Set
     End Property
@@ -107,8 +107,8 @@ Public Class AuditItemForecastAdjustment
             ' Kind is not stored and raises nothing.
             If Not _startDate.Equals(value) Then
                 _startDate = value
-                OnPropertyChanged("StartDate")
                 _items = Nothing
+                OnPropertyChanged("StartDate")
             End If
         End Set
     End Property
@@ -120,8 +120,8 @@ Public Class AuditItemForecastAdjustment
         Set(ByVal value As DateTime)
             If Not _endDate.Equals(value) Then
                 _endDate = value
-                OnPropertyChanged("EndDate")
                 _items = Nothing
+                OnPropertyChanged("EndDate")
             End If
         End Set
     End Property
@@ -133,8 +133,8 @@ Public Class AuditItemForecastAdjustment
         Set(ByVal value As AdjustmentCategoryType)
             If Not _adjustmentType.Equals(value) Then
                 _adjustmentType = value
-                OnPropertyChanged("AdjustmentType")
                 _items = Nothing
+                OnPropertyChanged("AdjustmentType")
             End If
         End Set
     End Property
@@ -148,8 +148,8 @@ Public Class AuditItemForecastAdjustment
             ' over NaN, or -0.0 over 0.0, keeps the old value and raises nothing.
             If Not _adjustmentValue.Equals(value) Then
                 _adjustmentValue = value
-                OnPropertyChanged("AdjustmentValue")
                 _items = Nothing
+                OnPropertyChanged("AdjustmentValue")
             End If
         End Set
     End Property
@@ -163,8 +163,8 @@ Public Class AuditItemForecastAdjustment
             ' to "" counts as a change.
             If (_reason Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _reason.Equals(value)) OrElse (value Is Nothing AndAlso _reason IsNot Nothing) Then
                 _reason = value
-                OnPropertyChanged("Reason")
                 _items = Nothing
+                OnPropertyChanged("Reason")
             End If
         End Set
     End Property

@@ -47,8 +47,8 @@ Public Class AuditOrdering
             ' Nothing or 5 to 5 does nothing.
             If _auditID.HasValue <> value.HasValue OrElse _auditID <> value Then
                 _auditID = value
-                OnPropertyChanged("AuditID")
                 _items = Nothing
+                OnPropertyChanged("AuditID")
 
             End If
         End Set
@@ -69,8 +69,8 @@ Public Class AuditOrdering
                 _auditDetails IsNot Nothing Then
 
                 _auditDetails = value
-                OnPropertyChanged("AuditDetails")
                 _items = Nothing
+                OnPropertyChanged("AuditDetails")
 
             End If
         End Set
@@ -89,8 +89,8 @@ Public Class AuditOrdering
                 _auditField IsNot Nothing Then
 
                 _auditField = value
-                OnPropertyChanged("AuditField")
                 _items = Nothing
+                OnPropertyChanged("AuditField")
 
             End If
         End Set
@@ -109,8 +109,8 @@ Public Class AuditOrdering
                 _oldValue IsNot Nothing Then
 
                 _oldValue = value
-                OnPropertyChanged("OldValue")
                 _items = Nothing
+                OnPropertyChanged("OldValue")
 
             End If
         End Set
@@ -129,8 +129,8 @@ Public Class AuditOrdering
                 _newValue IsNot Nothing Then
 
                 _newValue = value
-                OnPropertyChanged("NewValue")
                 _items = Nothing
+                OnPropertyChanged("NewValue")
 
             End If
         End Set
@@ -143,8 +143,8 @@ Public Class AuditOrdering
         Set(ByVal value As Long?)
             If _orderNumber.HasValue <> value.HasValue OrElse _orderNumber <> value Then
                 _orderNumber = value
-                OnPropertyChanged("OrderNumber")
                 _items = Nothing
+                OnPropertyChanged("OrderNumber")
 
             End If
         End Set
@@ -157,8 +157,8 @@ Public Class AuditOrdering
         Set(ByVal value As Long?)
             If _orderDetailID.HasValue <> value.HasValue OrElse _orderDetailID <> value Then
                 _orderDetailID = value
-                OnPropertyChanged("OrderDetailID")
                 _items = Nothing
+                OnPropertyChanged("OrderDetailID")
 
             End If
         End Set

@@ -398,11 +398,10 @@ Public Class AutoNotification
             If CObj(_autoNotificationID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _autoNotificationID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_autoNotificationID) IsNot Nothing) Then
                 _autoNotificationID = value
                 ' The field is written before OnPropertyChanged, so a handler sees the new
-                ' value. _items is only cleared after the call, so a handler that reads Items
-                ' during the event gets the dictionary built before this change, if one had
-                ' been built.
-                OnPropertyChanged("AutoNotificationID")
+                ' value. _items is cleared before the call too, so a handler that reads Items
+                ' during the event also sees the new value.
                 _items = Nothing
+                OnPropertyChanged("AutoNotificationID")
             End If
         End Set
     End Property
@@ -419,8 +418,8 @@ Public Class AutoNotification
             ' changing only the letter case also raises the event.
             If _notice Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _notice.Equals(value) OrElse value Is Nothing AndAlso _notice IsNot Nothing) Then
                 _notice = value
-                OnPropertyChanged("Notice")
                 _items = Nothing
+                OnPropertyChanged("Notice")
             End If
         End Set
     End Property
@@ -432,8 +431,8 @@ Public Class AutoNotification
         Set(value As String)
             If _noticeType Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _noticeType.Equals(value) OrElse value Is Nothing AndAlso _noticeType IsNot Nothing) Then
                 _noticeType = value
-                OnPropertyChanged("NoticeType")
                 _items = Nothing
+                OnPropertyChanged("NoticeType")
             End If
         End Set
     End Property
@@ -445,8 +444,8 @@ Public Class AutoNotification
         Set(value As Integer)
             If CObj(_noticeActive) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _noticeActive.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_noticeActive) IsNot Nothing) Then
                 _noticeActive = value
-                OnPropertyChanged("NoticeActive")
                 _items = Nothing
+                OnPropertyChanged("NoticeActive")
             End If
         End Set
     End Property
@@ -458,8 +457,8 @@ Public Class AutoNotification
         Set(value As Integer)
             If CObj(_logAuditEntry) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _logAuditEntry.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_logAuditEntry) IsNot Nothing) Then
                 _logAuditEntry = value
-                OnPropertyChanged("LogAuditEntry")
                 _items = Nothing
+                OnPropertyChanged("LogAuditEntry")
             End If
         End Set
     End Property
@@ -471,8 +470,8 @@ Public Class AutoNotification
         Set(value As String)
             If _notifyWho Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _notifyWho.Equals(value) OrElse value Is Nothing AndAlso _notifyWho IsNot Nothing) Then
                 _notifyWho = value
-                OnPropertyChanged("NotifyWho")
                 _items = Nothing
+                OnPropertyChanged("NotifyWho")
             End If
         End Set
     End Property
@@ -484,8 +483,8 @@ Public Class AutoNotification
         Set(value As String)
             If _notifyWhoEmail Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _notifyWhoEmail.Equals(value) OrElse value Is Nothing AndAlso _notifyWhoEmail IsNot Nothing) Then
                 _notifyWhoEmail = value
-                OnPropertyChanged("NotifyWhoEmail")
                 _items = Nothing
+                OnPropertyChanged("NotifyWhoEmail")
             End If
         End Set
     End Property
@@ -497,8 +496,8 @@ Public Class AutoNotification
         Set(value As String)
             If _notifyWhoCC Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _notifyWhoCC.Equals(value) OrElse value Is Nothing AndAlso _notifyWhoCC IsNot Nothing) Then
                 _notifyWhoCC = value
-                OnPropertyChanged("NotifyWhoCC")
                 _items = Nothing
+                OnPropertyChanged("NotifyWhoCC")
             End If
         End Set
     End Property
@@ -510,8 +509,8 @@ Public Class AutoNotification
         Set(value As String)
             If _notifyWhoBCC Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _notifyWhoBCC.Equals(value) OrElse value Is Nothing AndAlso _notifyWhoBCC IsNot Nothing) Then
                 _notifyWhoBCC = value
-                OnPropertyChanged("NotifyWhoBCC")
                 _items = Nothing
+                OnPropertyChanged("NotifyWhoBCC")
             End If
         End Set
     End Property
@@ -523,8 +522,8 @@ Public Class AutoNotification
         Set(value As Integer)
             If CObj(_copyToSender) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _copyToSender.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_copyToSender) IsNot Nothing) Then
                 _copyToSender = value
-                OnPropertyChanged("CopyToSender")
                 _items = Nothing
+                OnPropertyChanged("CopyToSender")
             End If
         End Set
     End Property
@@ -536,8 +535,8 @@ Public Class AutoNotification
         Set(value As Integer)
             If CObj(_copyToMaster) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _copyToMaster.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_copyToMaster) IsNot Nothing) Then
                 _copyToMaster = value
-                OnPropertyChanged("CopyToMaster")
                 _items = Nothing
+                OnPropertyChanged("CopyToMaster")
             End If
         End Set
     End Property
@@ -549,8 +548,8 @@ Public Class AutoNotification
         Set(value As String)
             If _notifyReplyTo Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _notifyReplyTo.Equals(value) OrElse value Is Nothing AndAlso _notifyReplyTo IsNot Nothing) Then
                 _notifyReplyTo = value
-                OnPropertyChanged("NotifyReplyTo")
                 _items = Nothing
+                OnPropertyChanged("NotifyReplyTo")
             End If
         End Set
     End Property
@@ -562,8 +561,8 @@ Public Class AutoNotification
         Set(value As String)
             If _notifyReplyToEmail Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _notifyReplyToEmail.Equals(value) OrElse value Is Nothing AndAlso _notifyReplyToEmail IsNot Nothing) Then
                 _notifyReplyToEmail = value
-                OnPropertyChanged("NotifyReplyToEmail")
                 _items = Nothing
+                OnPropertyChanged("NotifyReplyToEmail")
             End If
         End Set
     End Property
@@ -575,8 +574,8 @@ Public Class AutoNotification
         Set(value As String)
             If _notifyWhen Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _notifyWhen.Equals(value) OrElse value Is Nothing AndAlso _notifyWhen IsNot Nothing) Then
                 _notifyWhen = value
-                OnPropertyChanged("NotifyWhen")
                 _items = Nothing
+                OnPropertyChanged("NotifyWhen")
             End If
         End Set
     End Property
@@ -588,8 +587,8 @@ Public Class AutoNotification
         Set(value As String)
             If _notifySchedule Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _notifySchedule.Equals(value) OrElse value Is Nothing AndAlso _notifySchedule IsNot Nothing) Then
                 _notifySchedule = value
-                OnPropertyChanged("NotifySchedule")
                 _items = Nothing
+                OnPropertyChanged("NotifySchedule")
             End If
         End Set
     End Property
@@ -601,8 +600,8 @@ Public Class AutoNotification
         Set(value As String)
             If _scheduleEach Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _scheduleEach.Equals(value) OrElse value Is Nothing AndAlso _scheduleEach IsNot Nothing) Then
                 _scheduleEach = value
-                OnPropertyChanged("ScheduleEach")
                 _items = Nothing
+                OnPropertyChanged("ScheduleEach")
             End If
         End Set
     End Property
@@ -614,8 +613,8 @@ Public Class AutoNotification
         Set(value As String)
             If _scheduleDOM Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _scheduleDOM.Equals(value) OrElse value Is Nothing AndAlso _scheduleDOM IsNot Nothing) Then
                 _scheduleDOM = value
-                OnPropertyChanged("ScheduleDOM")
                 _items = Nothing
+                OnPropertyChanged("ScheduleDOM")
             End If
         End Set
     End Property
@@ -627,8 +626,8 @@ Public Class AutoNotification
         Set(value As String)
             If _scheduleDOW Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _scheduleDOW.Equals(value) OrElse value Is Nothing AndAlso _scheduleDOW IsNot Nothing) Then
                 _scheduleDOW = value
-                OnPropertyChanged("ScheduleDOW")
                 _items = Nothing
+                OnPropertyChanged("ScheduleDOW")
             End If
         End Set
     End Property
@@ -640,8 +639,8 @@ Public Class AutoNotification
         Set(value As String)
             If _subject Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _subject.Equals(value) OrElse value Is Nothing AndAlso _subject IsNot Nothing) Then
                 _subject = value
-                OnPropertyChanged("Subject")
                 _items = Nothing
+                OnPropertyChanged("Subject")
             End If
         End Set
     End Property
@@ -653,8 +652,8 @@ Public Class AutoNotification
         Set(value As String)
             If _subjectSpecify Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _subjectSpecify.Equals(value) OrElse value Is Nothing AndAlso _subjectSpecify IsNot Nothing) Then
                 _subjectSpecify = value
-                OnPropertyChanged("SubjectSpecify")
                 _items = Nothing
+                OnPropertyChanged("SubjectSpecify")
             End If
         End Set
     End Property
@@ -666,8 +665,8 @@ Public Class AutoNotification
         Set(value As String)
             If _message Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _message.Equals(value) OrElse value Is Nothing AndAlso _message IsNot Nothing) Then
                 _message = value
-                OnPropertyChanged("Message")
                 _items = Nothing
+                OnPropertyChanged("Message")
             End If
         End Set
     End Property
@@ -679,8 +678,8 @@ Public Class AutoNotification
         Set(value As String)
             If _messageSpecify Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _messageSpecify.Equals(value) OrElse value Is Nothing AndAlso _messageSpecify IsNot Nothing) Then
                 _messageSpecify = value
-                OnPropertyChanged("MessageSpecify")
                 _items = Nothing
+                OnPropertyChanged("MessageSpecify")
             End If
         End Set
     End Property
@@ -694,8 +693,8 @@ Public Class AutoNotification
             ' the same instant is not treated as a change.
             If CObj(_lastTriggerDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _lastTriggerDate.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_lastTriggerDate) IsNot Nothing) Then
                 _lastTriggerDate = value
-                OnPropertyChanged("LastTriggerDate")
                 _items = Nothing
+                OnPropertyChanged("LastTriggerDate")
             End If
         End Set
     End Property
@@ -707,8 +706,8 @@ Public Class AutoNotification
         Set(value As Date)
             If CObj(_nextTriggerDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _nextTriggerDate.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_nextTriggerDate) IsNot Nothing) Then
                 _nextTriggerDate = value
-                OnPropertyChanged("NextTriggerDate")
                 _items = Nothing
+                OnPropertyChanged("NextTriggerDate")
             End If
         End Set
     End Property
@@ -720,8 +719,8 @@ Public Class AutoNotification
         Set(value As Integer)
             If CObj(_authorisationRequired) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _authorisationRequired.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_authorisationRequired) IsNot Nothing) Then
                 _authorisationRequired = value
-                OnPropertyChanged("AuthorisationRequired")
                 _items = Nothing
+                OnPropertyChanged("AuthorisationRequired")
             End If
         End Set
     End Property
@@ -733,8 +732,8 @@ Public Class AutoNotification
         Set(value As Integer)
             If CObj(_authorised) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _authorised.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_authorised) IsNot Nothing) Then
                 _authorised = value
-                OnPropertyChanged("Authorised")
                 _items = Nothing
+                OnPropertyChanged("Authorised")
             End If
         End Set
     End Property
@@ -746,8 +745,8 @@ Public Class AutoNotification
         Set(value As Long)
             If CObj(_vendorID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _vendorID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_vendorID) IsNot Nothing) Then
                 _vendorID = value
-                OnPropertyChanged("VendorID")
                 _items = Nothing
+                OnPropertyChanged("VendorID")
             End If
         End Set
     End Property
@@ -759,8 +758,8 @@ Public Class AutoNotification
         Set(value As String)
             If _noticeGroup Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _noticeGroup.Equals(value) OrElse value Is Nothing AndAlso _noticeGroup IsNot Nothing) Then
                 _noticeGroup = value
-                OnPropertyChanged("NoticeGroup")
                 _items = Nothing
+                OnPropertyChanged("NoticeGroup")
             End If
         End Set
     End Property
@@ -772,8 +771,8 @@ Public Class AutoNotification
         Set(value As Integer)
             If CObj(_taskNameID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _taskNameID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_taskNameID) IsNot Nothing) Then
                 _taskNameID = value
-                OnPropertyChanged("TaskNameID")
                 _items = Nothing
+                OnPropertyChanged("TaskNameID")
             End If
         End Set
     End Property
@@ -785,8 +784,8 @@ Public Class AutoNotification
         Set(value As Integer)
             If CObj(_contactTypeID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _contactTypeID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_contactTypeID) IsNot Nothing) Then
                 _contactTypeID = value
-                OnPropertyChanged("ContactTypeID")
                 _items = Nothing
+                OnPropertyChanged("ContactTypeID")
             End If
         End Set
     End Property
@@ -798,8 +797,8 @@ Public Class AutoNotification
         Set(value As Boolean)
             If CObj(_sendSMS) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _sendSMS.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_sendSMS) IsNot Nothing) Then
                 _sendSMS = value
-                OnPropertyChanged("SendSMS")
                 _items = Nothing
+                OnPropertyChanged("SendSMS")
             End If
         End Set
     End Property
@@ -811,8 +810,8 @@ Public Class AutoNotification
         Set(value As Boolean)
             If CObj(_popupAlert) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _popupAlert.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_popupAlert) IsNot Nothing) Then
                 _popupAlert = value
-                OnPropertyChanged("PopupAlert")
                 _items = Nothing
+                OnPropertyChanged("PopupAlert")
             End If
         End Set
     End Property
@@ -824,8 +823,8 @@ Public Class AutoNotification
         Set(value As Boolean)
             If CObj(_sendEmail) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _sendEmail.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_sendEmail) IsNot Nothing) Then
                 _sendEmail = value
-                OnPropertyChanged("SendEmail")
                 _items = Nothing
+                OnPropertyChanged("SendEmail")
             End If
         End Set
     End Property
@@ -837,8 +836,8 @@ Public Class AutoNotification
         Set(value As String)
             If _notifyWhoMobile Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _notifyWhoMobile.Equals(value) OrElse value Is Nothing AndAlso _notifyWhoMobile IsNot Nothing) Then
                 _notifyWhoMobile = value
-                OnPropertyChanged("NotifyWhoMobile")
                 _items = Nothing
+                OnPropertyChanged("NotifyWhoMobile")
             End If
         End Set
     End Property
@@ -850,8 +849,8 @@ Public Class AutoNotification
         Set(value As Boolean)
             If CObj(_dashboardMessage) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _dashboardMessage.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_dashboardMessage) IsNot Nothing) Then
                 _dashboardMessage = value
-                OnPropertyChanged("DashboardMessage")
                 _items = Nothing
+                OnPropertyChanged("DashboardMessage")
             End If
         End Set
     End Property
@@ -863,8 +862,8 @@ Public Class AutoNotification
         Set(value As Boolean)
             If CObj(_isAllStores) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _isAllStores.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_isAllStores) IsNot Nothing) Then
                 _isAllStores = value
-                OnPropertyChanged("IsAllStores")
                 _items = Nothing
+                OnPropertyChanged("IsAllStores")
             End If
         End Set
     End Property
@@ -876,8 +875,8 @@ Public Class AutoNotification
         Set(value As Boolean)
             If CObj(_userOverride) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _userOverride.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_userOverride) IsNot Nothing) Then
                 _userOverride = value
-                OnPropertyChanged("UserOverride")
                 _items = Nothing
+                OnPropertyChanged("UserOverride")
             End If
         End Set
     End Property
@@ -889,8 +888,8 @@ Public Class AutoNotification
         Set(value As Short)
             If CObj(_alertType) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _alertType.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_alertType) IsNot Nothing) Then
                 _alertType = value
-                OnPropertyChanged("AlertType")
                 _items = Nothing
+                OnPropertyChanged("AlertType")
             End If
         End Set
     End Property
@@ -902,8 +901,8 @@ Public Class AutoNotification
         Set(value As Boolean)
             If CObj(_attachFailedRecordsToEmail) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _attachFailedRecordsToEmail.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_attachFailedRecordsToEmail) IsNot Nothing) Then
                 _attachFailedRecordsToEmail = value
-                OnPropertyChanged("AttachFailedRecordsToEmail")
                 _items = Nothing
+                OnPropertyChanged("AttachFailedRecordsToEmail")
             End If
         End Set
     End Property
@@ -915,8 +914,8 @@ Public Class AutoNotification
         Set(value As Boolean)
             If CObj(_isEmailHTML) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _isEmailHTML.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_isEmailHTML) IsNot Nothing) Then
                 _isEmailHTML = value
-                OnPropertyChanged("IsEmailHTML")
                 _items = Nothing
+                OnPropertyChanged("IsEmailHTML")
             End If
         End Set
     End Property
@@ -928,8 +927,8 @@ Public Class AutoNotification
         Set(value As String)
             If _xsltTransform Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _xsltTransform.Equals(value) OrElse value Is Nothing AndAlso _xsltTransform IsNot Nothing) Then
                 _xsltTransform = value
-                OnPropertyChanged("XsltTransform")
                 _items = Nothing
+                OnPropertyChanged("XsltTransform")
             End If
         End Set
     End Property
@@ -941,8 +940,8 @@ Public Class AutoNotification
         Set(value As Boolean)
             If CObj(_isSmartNotification) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _isSmartNotification.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_isSmartNotification) IsNot Nothing) Then
                 _isSmartNotification = value
-                OnPropertyChanged("IsSmartNotification")
                 _items = Nothing
+                OnPropertyChanged("IsSmartNotification")
             End If
         End Set
     End Property
@@ -957,8 +956,8 @@ Public Class AutoNotification
             ' and a value counts as a change; Nothing to Nothing does not.
             If CObj(_cultureId) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _cultureId.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_cultureId) IsNot Nothing) Then
                 _cultureId = value
-                OnPropertyChanged("CultureId")
                 _items = Nothing
+                OnPropertyChanged("CultureId")
             End If
         End Set
     End Property
@@ -970,8 +969,8 @@ Public Class AutoNotification
         Set(value As Short)
             If CObj(_smartNotificationBatchTime) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _smartNotificationBatchTime.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_smartNotificationBatchTime) IsNot Nothing) Then
                 _smartNotificationBatchTime = value
-                OnPropertyChanged("SmartNotificationBatchTime")
                 _items = Nothing
+                OnPropertyChanged("SmartNotificationBatchTime")
             End If
         End Set
     End Property

@@ -211,8 +211,8 @@ Public Class BOMImport
             ' PropertyChanged and drops the Items cache.
             If _bOM Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _bOM.Equals(value)) OrElse (value Is Nothing AndAlso Not _bOM Is Nothing) Then
                 _bOM = value
-                OnPropertyChanged("BOM")
                 _items = Nothing
+                OnPropertyChanged("BOM")
             End If
         End Set
         Get
@@ -223,8 +223,8 @@ Public Class BOMImport
         Set(ByVal value As String)
             If _bOMType Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _bOMType.Equals(value)) OrElse (value Is Nothing AndAlso Not _bOMType Is Nothing) Then
                 _bOMType = value
-                OnPropertyChanged("BOMType")
                 _items = Nothing
+                OnPropertyChanged("BOMType")
             End If
         End Set
         Get
@@ -235,8 +235,8 @@ Public Class BOMImport
         Set(ByVal value As String)
             If _parentBOMType Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _parentBOMType.Equals(value)) OrElse (value Is Nothing AndAlso Not _parentBOMType Is Nothing) Then
                 _parentBOMType = value
-                OnPropertyChanged("ParentBOMType")
                 _items = Nothing
+                OnPropertyChanged("ParentBOMType")
             End If
         End Set
         Get
@@ -249,8 +249,8 @@ Public Class BOMImport
             ' changes only when the new value differs.
             If CObj(_bOMTypeMatch) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _bOMTypeMatch.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_bOMTypeMatch) Is Nothing) Then
                 _bOMTypeMatch = value
-                OnPropertyChanged("BOMTypeMatch")
                 _items = Nothing
+                OnPropertyChanged("BOMTypeMatch")
             End If
         End Set
         Get

@@ -286,9 +286,9 @@ Set(ByVal value As String)
 If Not _itemCode Is Nothing OrElse Not value Is Nothing Then
 If _itemCode Is Nothing OrElse Not _itemCode.Equals(value) OrElse Not value Is Nothing AndAlso Not value.Equals(_itemCode) Then
 _itemCode = value
-OnPropertyChanged("ItemCode")
 ' Drops the cached Items dictionary so its next read picks up the new value.
 _items = Nothing
+OnPropertyChanged("ItemCode")
 End If
 End If
 End Set
@@ -302,8 +302,8 @@ Set(ByVal value As String)
 If Not _recipeUOM Is Nothing OrElse Not value Is Nothing Then
 If _recipeUOM Is Nothing OrElse Not _recipeUOM.Equals(value) OrElse Not value Is Nothing AndAlso Not value.Equals(_recipeUOM) Then
 _recipeUOM = value
-OnPropertyChanged("RecipeUOM")
 _items = Nothing
+OnPropertyChanged("RecipeUOM")
 End If
 End If
 End Set
@@ -319,8 +319,8 @@ End Get
 Set(ByVal value As Decimal)
 If _quantity <> value Then
 _quantity = value
-OnPropertyChanged("Quantity")
 _items = Nothing
+OnPropertyChanged("Quantity")
 End If
 End Set
 End Property
@@ -333,8 +333,8 @@ Set(ByVal value As String)
 If Not _zone Is Nothing OrElse Not value Is Nothing Then
 If _zone Is Nothing OrElse Not _zone.Equals(value) OrElse Not value Is Nothing AndAlso Not value.Equals(_zone) Then
 _zone = value
-OnPropertyChanged("Zone")
 _items = Nothing
+OnPropertyChanged("Zone")
 End If
 End If
 End Set
@@ -348,8 +348,8 @@ Set(ByVal value As String)
 If Not _serviceType Is Nothing OrElse Not value Is Nothing Then
 If _serviceType Is Nothing OrElse Not _serviceType.Equals(value) OrElse Not value Is Nothing AndAlso Not value.Equals(_serviceType) Then
 _serviceType = value
-OnPropertyChanged("ServiceType")
 _items = Nothing
+OnPropertyChanged("ServiceType")
 End If
 End If
 End Set
@@ -363,8 +363,8 @@ Set(ByVal value As String)
 If Not _classification Is Nothing OrElse Not value Is Nothing Then
 If _classification Is Nothing OrElse Not _classification.Equals(value) OrElse Not value Is Nothing AndAlso Not value.Equals(_classification) Then
 _classification = value
-OnPropertyChanged("Classification")
 _items = Nothing
+OnPropertyChanged("Classification")
 End If
 End If
 End Set
@@ -377,8 +377,8 @@ End Get
 Set(ByVal value As Decimal)
 If _wastePercentage <> value Then
 _wastePercentage = value
-OnPropertyChanged("WastePercentage")
 _items = Nothing
+OnPropertyChanged("WastePercentage")
 End If
 End Set
 End Property
@@ -392,8 +392,8 @@ Set(ByVal value As System.Nullable(Of Integer))
 ' empty new value as different, so clearing an id also counts as a change.
 If (Not _recipeUOMID.HasValue AndAlso value.HasValue) OrElse (_recipeUOMID.HasValue AndAlso Not _recipeUOMID.Value.Equals(value)) Then
 _recipeUOMID = value
-OnPropertyChanged("RecipeUOMID")
 _items = Nothing
+OnPropertyChanged("RecipeUOMID")
 End If
 End Set
 End Property
@@ -405,8 +405,8 @@ End Get
 Set(ByVal value As System.Nullable(Of Long))
 If (Not _itemID.HasValue AndAlso value.HasValue) OrElse (_itemID.HasValue AndAlso Not _itemID.Value.Equals(value)) Then
 _itemID = value
-OnPropertyChanged("ItemID")
 _items = Nothing
+OnPropertyChanged("ItemID")
 End If
 End Set
 End Property
@@ -418,8 +418,8 @@ End Get
 Set(ByVal value As System.Nullable(Of Integer))
 If (Not _zoneID.HasValue AndAlso value.HasValue) OrElse (_zoneID.HasValue AndAlso Not _zoneID.Value.Equals(value)) Then
 _zoneID = value
-OnPropertyChanged("ZoneID")
 _items = Nothing
+OnPropertyChanged("ZoneID")
 End If
 End Set
 End Property
@@ -431,8 +431,8 @@ End Get
 Set(ByVal value As System.Nullable(Of Integer))
 If (Not _serviceTypeID.HasValue AndAlso value.HasValue) OrElse (_serviceTypeID.HasValue AndAlso Not _serviceTypeID.Value.Equals(value)) Then
 _serviceTypeID = value
-OnPropertyChanged("ServiceTypeID")
 _items = Nothing
+OnPropertyChanged("ServiceTypeID")
 End If
 End Set
 End Property
@@ -448,8 +448,8 @@ Set(ByVal value As String)
 If Not _inventoryUnit Is Nothing OrElse Not value Is Nothing Then
 If _inventoryUnit Is Nothing OrElse Not _inventoryUnit.Equals(value) OrElse Not value Is Nothing AndAlso Not value.Equals(_inventoryUnit) Then
 _inventoryUnit = value
-OnPropertyChanged("InventoryUnit")
 _items = Nothing
+OnPropertyChanged("InventoryUnit")
 End If
 End If
 End Set

@@ -97,11 +97,10 @@ Public Class BankingDeposit
             ' Items. Every value-type setter below follows this same pattern.
             If CObj(_bankingDepositID) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _bankingDepositID.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_bankingDepositID) Is Nothing) Then
                 _bankingDepositID = value
-                ' The event is raised before _items is cleared. While a handler runs, Items can
-                ' still return the snapshot taken before this change; swapping these two lines
-                ' would make it return the new values.
-                Me.OnPropertyChanged("BankingDepositID")
+                ' _items is cleared before the event is raised, so while a handler runs, Items
+                ' returns the new values.
                 _items = Nothing
+                Me.OnPropertyChanged("BankingDepositID")
             End If
         End Set
     End Property
@@ -118,8 +117,8 @@ Public Class BankingDeposit
         Set(ByVal value As Long)
             If CObj(_bankingID) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _bankingID.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_bankingID) Is Nothing) Then
                 _bankingID = value
-                Me.OnPropertyChanged("BankingID")
                 _items = Nothing
+                Me.OnPropertyChanged("BankingID")
             End If
         End Set
     End Property
@@ -131,8 +130,8 @@ Public Class BankingDeposit
         Set(ByVal value As Boolean)
             If CObj(_collected) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _collected.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_collected) Is Nothing) Then
                 _collected = value
-                Me.OnPropertyChanged("Collected")
                 _items = Nothing
+                Me.OnPropertyChanged("Collected")
             End If
         End Set
     End Property
@@ -146,8 +145,8 @@ Public Class BankingDeposit
             ' counts as no change, so 5.0 is kept and no event is raised.
             If CObj(_amountCollected) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _amountCollected.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_amountCollected) Is Nothing) Then
                 _amountCollected = value
-                Me.OnPropertyChanged("AmountCollected")
                 _items = Nothing
+                Me.OnPropertyChanged("AmountCollected")
             End If
         End Set
     End Property
@@ -161,8 +160,8 @@ Public Class BankingDeposit
             ' collected or deposited amounts.
             If CObj(_variance) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _variance.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_variance) Is Nothing) Then
                 _variance = value
-                Me.OnPropertyChanged("Variance")
                 _items = Nothing
+                Me.OnPropertyChanged("Variance")
             End If
         End Set
     End Property
@@ -174,8 +173,8 @@ Public Class BankingDeposit
         Set(ByVal value As Decimal)
             If CObj(_amountDeposit) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _amountDeposit.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_amountDeposit) Is Nothing) Then
                 _amountDeposit = value
-                Me.OnPropertyChanged("AmountDeposit")
                 _items = Nothing
+                Me.OnPropertyChanged("AmountDeposit")
             End If
         End Set
     End Property
@@ -187,8 +186,8 @@ Public Class BankingDeposit
         Set(ByVal value As Decimal)
             If CObj(_autoBillAmount) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _autoBillAmount.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_autoBillAmount) Is Nothing) Then
                 _autoBillAmount = value
-                Me.OnPropertyChanged("AutoBillAmount")
                 _items = Nothing
+                Me.OnPropertyChanged("AutoBillAmount")
             End If
         End Set
     End Property
@@ -200,8 +199,8 @@ Public Class BankingDeposit
         Set(ByVal value As Decimal)
             If CObj(_manualCashAmount) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _manualCashAmount.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_manualCashAmount) Is Nothing) Then
                 _manualCashAmount = value
-                Me.OnPropertyChanged("ManualCashAmount")
                 _items = Nothing
+                Me.OnPropertyChanged("ManualCashAmount")
             End If
         End Set
     End Property
@@ -213,8 +212,8 @@ Public Class BankingDeposit
         Set(ByVal value As Decimal)
             If CObj(_manualCheckAmount) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _manualCheckAmount.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_manualCheckAmount) Is Nothing) Then
                 _manualCheckAmount = value
-                Me.OnPropertyChanged("ManualCheckAmount")
                 _items = Nothing
+                Me.OnPropertyChanged("ManualCheckAmount")
             End If
         End Set
     End Property
@@ -226,8 +225,8 @@ Public Class BankingDeposit
         Set(ByVal value As Decimal)
             If CObj(_amountExpected) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _amountExpected.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_amountExpected) Is Nothing) Then
                 _amountExpected = value
-                Me.OnPropertyChanged("AmountExpected")
                 _items = Nothing
+                Me.OnPropertyChanged("AmountExpected")
             End If
         End Set
     End Property
@@ -241,8 +240,8 @@ Public Class BankingDeposit
             ' treated as unchanged and is not stored.
             If CObj(_transactionDate) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _transactionDate.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_transactionDate) Is Nothing) Then
                 _transactionDate = value
-                Me.OnPropertyChanged("TransactionDate")
                 _items = Nothing
+                Me.OnPropertyChanged("TransactionDate")
             End If
         End Set
     End Property
@@ -259,8 +258,8 @@ Public Class BankingDeposit
         Set(ByVal value As Long)
             If CObj(_hOConfirmedByUserID) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _hOConfirmedByUserID.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_hOConfirmedByUserID) Is Nothing) Then
                 _hOConfirmedByUserID = value
-                Me.OnPropertyChanged("HOConfirmedByUserID")
                 _items = Nothing
+                Me.OnPropertyChanged("HOConfirmedByUserID")
             End If
         End Set
     End Property
@@ -277,8 +276,8 @@ Public Class BankingDeposit
         Set(ByVal value As Long)
             If CObj(_entityID) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _entityID.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_entityID) Is Nothing) Then
                 _entityID = value
-                Me.OnPropertyChanged("EntityID")
                 _items = Nothing
+                Me.OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -292,8 +291,8 @@ Public Class BankingDeposit
             ' to "AB" raises a change, and so does Nothing to String.Empty or the reverse.
             If _bagNo Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _bagNo.Equals(value) OrElse value Is Nothing AndAlso Not _bagNo Is Nothing) Then
                 _bagNo = value
-                Me.OnPropertyChanged("BagNo")
                 _items = Nothing
+                Me.OnPropertyChanged("BagNo")
             End If
         End Set
     End Property
@@ -305,8 +304,8 @@ Public Class BankingDeposit
         Set(ByVal value As Boolean)
             If CObj(_lost) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _lost.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_lost) Is Nothing) Then
                 _lost = value
-                Me.OnPropertyChanged("Lost")
                 _items = Nothing
+                Me.OnPropertyChanged("Lost")
             End If
         End Set
     End Property
@@ -318,8 +317,8 @@ Public Class BankingDeposit
         Set(ByVal value As String)
             If _receiptNo Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _receiptNo.Equals(value) OrElse value Is Nothing AndAlso Not _receiptNo Is Nothing) Then
                 _receiptNo = value
-                Me.OnPropertyChanged("ReceiptNo")
                 _items = Nothing
+                Me.OnPropertyChanged("ReceiptNo")
             End If
         End Set
     End Property
@@ -331,8 +330,8 @@ Public Class BankingDeposit
         Set(ByVal value As Date)
             If CObj(_dateAuthorised) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _dateAuthorised.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_dateAuthorised) Is Nothing) Then
                 _dateAuthorised = value
-                Me.OnPropertyChanged("DateAuthorised")
                 _items = Nothing
+                Me.OnPropertyChanged("DateAuthorised")
             End If
         End Set
     End Property
@@ -344,8 +343,8 @@ Public Class BankingDeposit
         Set(ByVal value As Boolean)
             If CObj(_excludeFromBanking) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _excludeFromBanking.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_excludeFromBanking) Is Nothing) Then
                 _excludeFromBanking = value
-                Me.OnPropertyChanged("ExcludeFromBanking")
                 _items = Nothing
+                Me.OnPropertyChanged("ExcludeFromBanking")
             End If
         End Set
     End Property
@@ -362,8 +361,8 @@ Public Class BankingDeposit
         Set(ByVal value As Long)
             If CObj(_hOWitnessedByUserID) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _hOWitnessedByUserID.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_hOWitnessedByUserID) Is Nothing) Then
                 _hOWitnessedByUserID = value
-                Me.OnPropertyChanged("HOWitnessedByUserID")
                 _items = Nothing
+                Me.OnPropertyChanged("HOWitnessedByUserID")
             End If
         End Set
     End Property
@@ -380,8 +379,8 @@ Public Class BankingDeposit
         Set(ByVal value As Long)
             If CObj(_depositManagerID) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _depositManagerID.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_depositManagerID) Is Nothing) Then
                 _depositManagerID = value
-                Me.OnPropertyChanged("DepositManagerID")
                 _items = Nothing
+                Me.OnPropertyChanged("DepositManagerID")
             End If
         End Set
     End Property
@@ -398,8 +397,8 @@ Public Class BankingDeposit
         Set(ByVal value As Long)
             If CObj(_depositWitnessID) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _depositWitnessID.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_depositWitnessID) Is Nothing) Then
                 _depositWitnessID = value
-                Me.OnPropertyChanged("DepositWitnessID")
                 _items = Nothing
+                Me.OnPropertyChanged("DepositWitnessID")
             End If
         End Set
     End Property
@@ -411,8 +410,8 @@ Public Class BankingDeposit
         Set(ByVal value As String)
             If _depositManager Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _depositManager.Equals(value) OrElse value Is Nothing AndAlso Not _depositManager Is Nothing) Then
                 _depositManager = value
-                Me.OnPropertyChanged("DepositManager")
                 _items = Nothing
+                Me.OnPropertyChanged("DepositManager")
             End If
         End Set
     End Property
@@ -424,8 +423,8 @@ Public Class BankingDeposit
         Set(ByVal value As String)
             If _depositWitnessName Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _depositWitnessName.Equals(value) OrElse value Is Nothing AndAlso Not _depositWitnessName Is Nothing) Then
                 _depositWitnessName = value
-                Me.OnPropertyChanged("DepositWitnessName")
                 _items = Nothing
+                Me.OnPropertyChanged("DepositWitnessName")
             End If
         End Set
     End Property
@@ -437,8 +436,8 @@ Public Class BankingDeposit
         Set(ByVal value As Boolean)
             If CObj(_dispatched) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _dispatched.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_dispatched) Is Nothing) Then
                 _dispatched = value
-                Me.OnPropertyChanged("Dispatched")
                 _items = Nothing
+                Me.OnPropertyChanged("Dispatched")
             End If
         End Set
     End Property
@@ -450,8 +449,8 @@ Public Class BankingDeposit
         Set(ByVal value As Boolean)
             If CObj(_dispatchLost) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _dispatchLost.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_dispatchLost) Is Nothing) Then
                 _dispatchLost = value
-                Me.OnPropertyChanged("DispatchLost")
                 _items = Nothing
+                Me.OnPropertyChanged("DispatchLost")
             End If
         End Set
     End Property
@@ -463,8 +462,8 @@ Public Class BankingDeposit
         Set(ByVal value As Date)
             If CObj(_createDate) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _createDate.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_createDate) Is Nothing) Then
                 _createDate = value
-                Me.OnPropertyChanged("CreateDate")
                 _items = Nothing
+                Me.OnPropertyChanged("CreateDate")
             End If
         End Set
     End Property
@@ -476,8 +475,8 @@ Public Class BankingDeposit
         Set(ByVal value As String)
             If _alternateBagNo Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _alternateBagNo.Equals(value) OrElse value Is Nothing AndAlso Not _alternateBagNo Is Nothing) Then
                 _alternateBagNo = value
-                Me.OnPropertyChanged("AlternateBagNo")
                 _items = Nothing
+                Me.OnPropertyChanged("AlternateBagNo")
             End If
         End Set
     End Property
@@ -489,8 +488,8 @@ Public Class BankingDeposit
         Set(ByVal value As Decimal)
             If CObj(_achAmount) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _achAmount.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_achAmount) Is Nothing) Then
                 _achAmount = value
-                Me.OnPropertyChanged("AchAmount")
                 _items = Nothing
+                Me.OnPropertyChanged("AchAmount")
             End If
         End Set
     End Property

@@ -30,8 +30,8 @@ Imports RENVATEC.Utilities
          ' number raises no PropertyChanged and keeps the cache.
          If (CObj(_bankingId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _bankingId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_bankingId) IsNot Nothing) Then
             _bankingId = value
-            OnPropertyChanged("BankingId")
             _items = Nothing
+            OnPropertyChanged("BankingId")
          End If
       End Set
    End Property
@@ -43,8 +43,8 @@ Imports RENVATEC.Utilities
       Set(ByVal value As String)
          If (_vendorDescription Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _vendorDescription.Equals(value)) OrElse (value Is Nothing AndAlso _vendorDescription IsNot Nothing) Then
             _vendorDescription = value
-            OnPropertyChanged("VendorDescription")
             _items = Nothing
+            OnPropertyChanged("VendorDescription")
          End If
       End Set
    End Property
@@ -59,8 +59,8 @@ Imports RENVATEC.Utilities
          ' raised.
          If (CObj(_vendorAmount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _vendorAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_vendorAmount) IsNot Nothing) Then
             _vendorAmount = value
-            OnPropertyChanged("VendorAmount")
             _items = Nothing
+            OnPropertyChanged("VendorAmount")
          End If
       End Set
    End Property

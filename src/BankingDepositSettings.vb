@@ -134,11 +134,11 @@ Public Class BankingDepositSettings
             ' Only update if we really changed the value
             If (CObj(Me._entityID) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not Me._entityID.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._entityID) IsNot Nothing)) Then
                 Me._entityID = Value
-                Me.OnPropertyChanged("EntityID")
                 ' Clearing the cache makes the next read of Items rebuild its snapshot. Every
                 ' setter does this after a real change. A setter that skipped it would leave Items
                 ' returning the old value while the property returns the new one.
                 Me._items = Nothing
+                Me.OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -151,8 +151,8 @@ Public Class BankingDepositSettings
             ' Only update if we really changed the value
             If (CObj(Me._bankingDepositSettingsID) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not Me._bankingDepositSettingsID.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._bankingDepositSettingsID) IsNot Nothing)) Then
                 Me._bankingDepositSettingsID = Value
-                Me.OnPropertyChanged("BankingDepositSettingsID")
                 Me._items = Nothing
+                Me.OnPropertyChanged("BankingDepositSettingsID")
             End If
         End Set
     End Property
@@ -165,8 +165,8 @@ Public Class BankingDepositSettings
             ' Only update if we really changed the value
             If (CObj(Me._showCollectionAmount) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not Me._showCollectionAmount.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showCollectionAmount) IsNot Nothing)) Then
                 Me._showCollectionAmount = Value
-                Me.OnPropertyChanged("ShowCollectionAmount")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ShowCollectionAmount")
             End If
         End Set
     End Property
@@ -179,8 +179,8 @@ Public Class BankingDepositSettings
             ' Only update if we really changed the value
             If (CObj(Me._showVariance) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not Me._showVariance.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showVariance) IsNot Nothing)) Then
                 Me._showVariance = Value
-                Me.OnPropertyChanged("ShowVariance")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ShowVariance")
             End If
         End Set
     End Property
@@ -193,8 +193,8 @@ Public Class BankingDepositSettings
             ' Only update if we really changed the value
             If (CObj(Me._showReceiptNo) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not Me._showReceiptNo.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showReceiptNo) IsNot Nothing)) Then
                 Me._showReceiptNo = Value
-                Me.OnPropertyChanged("ShowReceiptNo")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ShowReceiptNo")
             End If
         End Set
     End Property
@@ -207,8 +207,8 @@ Public Class BankingDepositSettings
             ' Only update if we really changed the value
             If (CObj(Me._showDisclaimers) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not Me._showDisclaimers.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showDisclaimers) IsNot Nothing)) Then
                 Me._showDisclaimers = Value
-                Me.OnPropertyChanged("ShowDisclaimers")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ShowDisclaimers")
             End If
         End Set
     End Property
@@ -221,8 +221,8 @@ Public Class BankingDepositSettings
             ' Only update if we really changed the value
             If (CObj(Me._showWitness) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not Me._showWitness.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showWitness) IsNot Nothing)) Then
                 Me._showWitness = Value
-                Me.OnPropertyChanged("ShowWitness")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ShowWitness")
             End If
         End Set
     End Property
@@ -235,8 +235,8 @@ Public Class BankingDepositSettings
             ' Only update if we really changed the value
             If (CObj(Me._allowLostOption) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not Me._allowLostOption.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._allowLostOption) IsNot Nothing)) Then
                 Me._allowLostOption = Value
-                Me.OnPropertyChanged("AllowLostOption")
                 Me._items = Nothing
+                Me.OnPropertyChanged("AllowLostOption")
             End If
         End Set
     End Property
@@ -249,8 +249,8 @@ Public Class BankingDepositSettings
             ' Only update if we really changed the value
             If (CObj(Me._allowSave) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not Me._allowSave.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._allowSave) IsNot Nothing)) Then
                 Me._allowSave = Value
-                Me.OnPropertyChanged("AllowSave")
                 Me._items = Nothing
+                Me.OnPropertyChanged("AllowSave")
             End If
         End Set
     End Property
@@ -263,8 +263,8 @@ Public Class BankingDepositSettings
             ' Only update if we really changed the value
             If (CObj(Me._showEFTPOS) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not Me._showEFTPOS.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showEFTPOS) IsNot Nothing)) Then
                 Me._showEFTPOS = Value
-                Me.OnPropertyChanged("ShowEFTPOS")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ShowEFTPOS")
             End If
         End Set
     End Property
@@ -277,8 +277,8 @@ Public Class BankingDepositSettings
             ' Only update if we really changed the value
             If (CObj(Me._showReport) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not Me._showReport.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showReport) IsNot Nothing)) Then
                 Me._showReport = Value
-                Me.OnPropertyChanged("ShowReport")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ShowReport")
             End If
         End Set
     End Property
@@ -291,8 +291,8 @@ Public Class BankingDepositSettings
             ' Only update if we really changed the value
             If (CObj(Me._showImport) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not Me._showImport.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showImport) IsNot Nothing)) Then
                 Me._showImport = Value
-                Me.OnPropertyChanged("ShowImport")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ShowImport")
             End If
         End Set
     End Property
@@ -305,8 +305,8 @@ Public Class BankingDepositSettings
             ' Only update if we really changed the value
             If (CObj(Me._showAllUnconfirmed) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not Me._showAllUnconfirmed.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showAllUnconfirmed) IsNot Nothing)) Then
                 Me._showAllUnconfirmed = Value
-                Me.OnPropertyChanged("ShowAllUnconfirmed")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ShowAllUnconfirmed")
             End If
         End Set
     End Property
@@ -319,8 +319,8 @@ Public Class BankingDepositSettings
             ' Only update if we really changed the value
             If (CObj(Me._authorisationCheck) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not Me._authorisationCheck.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._authorisationCheck) IsNot Nothing)) Then
                 Me._authorisationCheck = Value
-                Me.OnPropertyChanged("AuthorisationCheck")
                 Me._items = Nothing
+                Me.OnPropertyChanged("AuthorisationCheck")
             End If
         End Set
     End Property
@@ -333,8 +333,8 @@ Public Class BankingDepositSettings
             ' Only update if we really changed the value
             If (CObj(Me._showSumRecords) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not Me._showSumRecords.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showSumRecords) IsNot Nothing)) Then
                 Me._showSumRecords = Value
-                Me.OnPropertyChanged("ShowSumRecords")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ShowSumRecords")
             End If
         End Set
     End Property
@@ -347,8 +347,8 @@ Public Class BankingDepositSettings
             ' Only update if we really changed the value
             If (CObj(Me._showExpectedAmt) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not Me._showExpectedAmt.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showExpectedAmt) IsNot Nothing)) Then
                 Me._showExpectedAmt = Value
-                Me.OnPropertyChanged("ShowExpectedAmt")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ShowExpectedAmt")
             End If
         End Set
     End Property
@@ -361,8 +361,8 @@ Public Class BankingDepositSettings
             ' Only update if we really changed the value
             If (CObj(Me._syncOffline) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not Me._syncOffline.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._syncOffline) IsNot Nothing)) Then
                 Me._syncOffline = Value
-                Me.OnPropertyChanged("SyncOffline")
                 Me._items = Nothing
+                Me.OnPropertyChanged("SyncOffline")
             End If
         End Set
     End Property
@@ -375,8 +375,8 @@ Public Class BankingDepositSettings
             ' Only update if we really changed the value
             If (CObj(Me._autoFillChubbAmount) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not Me._autoFillChubbAmount.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._autoFillChubbAmount) IsNot Nothing)) Then
                 Me._autoFillChubbAmount = Value
-                Me.OnPropertyChanged("AutoFillChubbAmount")
                 Me._items = Nothing
+                Me.OnPropertyChanged("AutoFillChubbAmount")
             End If
         End Set
     End Property
@@ -389,8 +389,8 @@ Public Class BankingDepositSettings
             ' Only update if we really changed the value
             If (CObj(Me._autoFillEftposAmount) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not Me._autoFillEftposAmount.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._autoFillEftposAmount) IsNot Nothing)) Then
                 Me._autoFillEftposAmount = Value
-                Me.OnPropertyChanged("AutoFillEftposAmount")
                 Me._items = Nothing
+                Me.OnPropertyChanged("AutoFillEftposAmount")
             End If
         End Set
     End Property
@@ -403,8 +403,8 @@ Public Class BankingDepositSettings
             ' Only update if we really changed the value
             If (CObj(Me._singleAuthorisationButton) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not Me._singleAuthorisationButton.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._singleAuthorisationButton) IsNot Nothing)) Then
                 Me._singleAuthorisationButton = Value
-                Me.OnPropertyChanged("SingleAuthorisationButton")
                 Me._items = Nothing
+                Me.OnPropertyChanged("SingleAuthorisationButton")
             End If
         End Set
     End Property
@@ -417,8 +417,8 @@ Public Class BankingDepositSettings
             ' Only update if we really changed the value
             If (CObj(Me._showChequeRecon) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not Me._showChequeRecon.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showChequeRecon) IsNot Nothing)) Then
                 Me._showChequeRecon = Value
-                Me.OnPropertyChanged("ShowChequeRecon")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ShowChequeRecon")
             End If
         End Set
     End Property
@@ -431,8 +431,8 @@ Public Class BankingDepositSettings
             ' Only update if we really changed the value
             If (CObj(Me._showPettyCashRecon) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not Me._showPettyCashRecon.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showPettyCashRecon) IsNot Nothing)) Then
                 Me._showPettyCashRecon = Value
-                Me.OnPropertyChanged("ShowPettyCashRecon")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ShowPettyCashRecon")
             End If
         End Set
     End Property
@@ -445,8 +445,8 @@ Public Class BankingDepositSettings
             ' Only update if we really changed the value
             If (CObj(Me._showHeaderCheckboxes) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not Me._showHeaderCheckboxes.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showHeaderCheckboxes) IsNot Nothing)) Then
                 Me._showHeaderCheckboxes = Value
-                Me.OnPropertyChanged("ShowHeaderCheckboxes")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ShowHeaderCheckboxes")
             End If
         End Set
     End Property
@@ -459,8 +459,8 @@ Public Class BankingDepositSettings
             ' Only update if we really changed the value
             If (CObj(Me._showAlternateBagNo) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not Me._showAlternateBagNo.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showAlternateBagNo) IsNot Nothing)) Then
                 Me._showAlternateBagNo = Value
-                Me.OnPropertyChanged("ShowAlternateBagNo")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ShowAlternateBagNo")
             End If
         End Set
     End Property
@@ -473,8 +473,8 @@ Public Class BankingDepositSettings
             ' Only update if we really changed the value
             If (CObj(Me._showBagDetailButton) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not Me._showBagDetailButton.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showBagDetailButton) IsNot Nothing)) Then
                 Me._showBagDetailButton = Value
-                Me.OnPropertyChanged("ShowBagDetailButton")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ShowBagDetailButton")
             End If
         End Set
     End Property
@@ -487,8 +487,8 @@ Public Class BankingDepositSettings
             ' Only update if we really changed the value
             If (CObj(Me._showCashInvestigationForm) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not Me._showCashInvestigationForm.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showCashInvestigationForm) IsNot Nothing)) Then
                 Me._showCashInvestigationForm = Value
-                Me.OnPropertyChanged("ShowCashInvestigationForm")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ShowCashInvestigationForm")
             End If
         End Set
     End Property
@@ -504,8 +504,8 @@ Public Class BankingDepositSettings
             ' Only update if we really changed the value
             If (Me._printOnVarianceFilePath Is Nothing AndAlso Value IsNot Nothing) OrElse ((Value IsNot Nothing AndAlso Not Me._printOnVarianceFilePath.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._printOnVarianceFilePath IsNot Nothing)) Then
                 Me._printOnVarianceFilePath = Value
-                Me.OnPropertyChanged("PrintOnVarianceFilePath")
                 Me._items = Nothing
+                Me.OnPropertyChanged("PrintOnVarianceFilePath")
             End If
         End Set
     End Property
@@ -518,8 +518,8 @@ Public Class BankingDepositSettings
             ' Only update if we really changed the value
             If (CObj(Me._showVoucherRecon) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not Me._showVoucherRecon.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showVoucherRecon) IsNot Nothing)) Then
                 Me._showVoucherRecon = Value
-                Me.OnPropertyChanged("ShowVoucherRecon")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ShowVoucherRecon")
             End If
         End Set
     End Property
@@ -532,8 +532,8 @@ Public Class BankingDepositSettings
             ' Only update if we really changed the value
             If (CObj(Me._autoFillVoucherAmount) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not Me._autoFillVoucherAmount.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._autoFillVoucherAmount) IsNot Nothing)) Then
                 Me._autoFillVoucherAmount = Value
-                Me.OnPropertyChanged("AutoFillVoucherAmount")
                 Me._items = Nothing
+                Me.OnPropertyChanged("AutoFillVoucherAmount")
             End If
         End Set
     End Property

@@ -39,10 +39,10 @@ Public Class BankingTransaction
             ' Assigning an equal string raises no change and keeps the cached Items.
             If ((Me._clerkName Is Nothing) AndAlso (Not (value) Is Nothing)) OrElse ((Not (value) Is Nothing) AndAlso (Not (Me._clerkName.Equals(value))) OrElse (value Is Nothing) AndAlso (Not (Me._clerkName) Is Nothing)) Then
                 Me._clerkName = value
-                Me.OnPropertyChanged("ClerkName")
                 ' Dropping the cached snapshot makes the next Items read rebuild it with the
                 ' new value. Every setter does this after a real change.
                 _items = Nothing
+                Me.OnPropertyChanged("ClerkName")
             End If
         End Set
     End Property
@@ -61,8 +61,8 @@ Public Class BankingTransaction
             ' Boolean and DateTime setter below.
             If ((CObj(Me._bankingTransactionID) Is Nothing) AndAlso (Not CObj(value) Is Nothing)) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._bankingTransactionID.Equals(value))) OrElse (CObj(value) Is Nothing) AndAlso (Not CObj(Me._bankingTransactionID) Is Nothing)) Then
                 Me._bankingTransactionID = value
-                Me.OnPropertyChanged("BankingTransactionID")
                 _items = Nothing
+                Me.OnPropertyChanged("BankingTransactionID")
             End If
         End Set
     End Property
@@ -77,8 +77,8 @@ Public Class BankingTransaction
         Set(ByVal value As Int64)
             If ((CObj(Me._bankingID) Is Nothing) AndAlso (Not CObj(value) Is Nothing)) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._bankingID.Equals(value))) OrElse (CObj(value) Is Nothing) AndAlso (Not CObj(Me._bankingID) Is Nothing)) Then
                 Me._bankingID = value
-                Me.OnPropertyChanged("BankingID")
                 _items = Nothing
+                Me.OnPropertyChanged("BankingID")
             End If
         End Set
     End Property
@@ -95,8 +95,8 @@ Public Class BankingTransaction
             ' different Kind is treated as no change and the old Kind stays.
             If ((CObj(Me._transactionDate) Is Nothing) AndAlso (Not CObj(value) Is Nothing)) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._transactionDate.Equals(value))) OrElse (CObj(value) Is Nothing) AndAlso (Not CObj(Me._transactionDate) Is Nothing)) Then
                 Me._transactionDate = value
-                Me.OnPropertyChanged("TransactionDate")
                 _items = Nothing
+                Me.OnPropertyChanged("TransactionDate")
             End If
         End Set
     End Property
@@ -113,8 +113,8 @@ Public Class BankingTransaction
             ' Int64 one used by the IDs.
             If ((CObj(Me._periodNo) Is Nothing) AndAlso (Not CObj(value) Is Nothing)) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._periodNo.Equals(value))) OrElse (CObj(value) Is Nothing) AndAlso (Not CObj(Me._periodNo) Is Nothing)) Then
                 Me._periodNo = value
-                Me.OnPropertyChanged("PeriodNo")
                 _items = Nothing
+                Me.OnPropertyChanged("PeriodNo")
             End If
         End Set
     End Property
@@ -131,8 +131,8 @@ Public Class BankingTransaction
             ' change.
             If ((Me._fiscalYear Is Nothing) AndAlso (Not (value) Is Nothing)) OrElse ((Not (value) Is Nothing) AndAlso (Not (Me._fiscalYear.Equals(value))) OrElse (value Is Nothing) AndAlso (Not (Me._fiscalYear) Is Nothing)) Then
                 Me._fiscalYear = value
-                Me.OnPropertyChanged("FiscalYear")
                 _items = Nothing
+                Me.OnPropertyChanged("FiscalYear")
             End If
         End Set
     End Property
@@ -147,8 +147,8 @@ Public Class BankingTransaction
         Set(ByVal value As String)
             If ((Me._receiptNo Is Nothing) AndAlso (Not (value) Is Nothing)) OrElse ((Not (value) Is Nothing) AndAlso (Not (Me._receiptNo.Equals(value))) OrElse (value Is Nothing) AndAlso (Not (Me._receiptNo) Is Nothing)) Then
                 Me._receiptNo = value
-                Me.OnPropertyChanged("ReceiptNo")
                 _items = Nothing
+                Me.OnPropertyChanged("ReceiptNo")
             End If
         End Set
     End Property
@@ -163,8 +163,8 @@ Public Class BankingTransaction
         Set(ByVal value As String)
             If ((Me._managerName Is Nothing) AndAlso (Not (value) Is Nothing)) OrElse ((Not (value) Is Nothing) AndAlso (Not (Me._managerName.Equals(value))) OrElse (value Is Nothing) AndAlso (Not (Me._managerName) Is Nothing)) Then
                 Me._managerName = value
-                Me.OnPropertyChanged("ManagerName")
                 _items = Nothing
+                Me.OnPropertyChanged("ManagerName")
             End If
         End Set
     End Property
@@ -179,8 +179,8 @@ Public Class BankingTransaction
         Set(ByVal value As String)
             If ((Me._confirmedByName Is Nothing) AndAlso (Not (value) Is Nothing)) OrElse ((Not (value) Is Nothing) AndAlso (Not (Me._confirmedByName.Equals(value))) OrElse (value Is Nothing) AndAlso (Not (Me._confirmedByName) Is Nothing)) Then
                 Me._confirmedByName = value
-                Me.OnPropertyChanged("ConfirmedByName")
                 _items = Nothing
+                Me.OnPropertyChanged("ConfirmedByName")
             End If
         End Set
     End Property
@@ -195,8 +195,8 @@ Public Class BankingTransaction
         Set(ByVal value As Int64)
             If ((CObj(Me._confirmedByUserID) Is Nothing) AndAlso (Not CObj(value) Is Nothing)) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._confirmedByUserID.Equals(value))) OrElse (CObj(value) Is Nothing) AndAlso (Not CObj(Me._confirmedByUserID) Is Nothing)) Then
                 Me._confirmedByUserID = value
-                Me.OnPropertyChanged("ConfirmedByUserID")
                 _items = Nothing
+                Me.OnPropertyChanged("ConfirmedByUserID")
             End If
         End Set
     End Property
@@ -213,8 +213,8 @@ Public Class BankingTransaction
             ' as no change and the stored value keeps the old scale.
             If ((CObj(Me._expectedDeposit) Is Nothing) AndAlso (Not CObj(value) Is Nothing)) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._expectedDeposit.Equals(value))) OrElse (CObj(value) Is Nothing) AndAlso (Not CObj(Me._expectedDeposit) Is Nothing)) Then
                 Me._expectedDeposit = value
-                Me.OnPropertyChanged("ExpectedDeposit")
                 _items = Nothing
+                Me.OnPropertyChanged("ExpectedDeposit")
             End If
         End Set
     End Property
@@ -233,8 +233,8 @@ Public Class BankingTransaction
         Set(ByVal value As Boolean)
             If ((CObj(Me._amountConfirmed) Is Nothing) AndAlso (Not CObj(value) Is Nothing)) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._amountConfirmed.Equals(value))) OrElse (CObj(value) Is Nothing) AndAlso (Not CObj(Me._amountConfirmed) Is Nothing)) Then
                 Me._amountConfirmed = value
-                Me.OnPropertyChanged("AmountConfirmed")
                 _items = Nothing
+                Me.OnPropertyChanged("AmountConfirmed")
             End If
         End Set
     End Property
@@ -256,8 +256,8 @@ Public Class BankingTransaction
             ' only one change.
             If ((CObj(Me._actualDeposit) Is Nothing) AndAlso (Not CObj(value) Is Nothing)) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._actualDeposit.Equals(value))) OrElse (CObj(value) Is Nothing) AndAlso (Not CObj(Me._actualDeposit) Is Nothing)) Then
                 Me._actualDeposit = value
-                Me.OnPropertyChanged("ActualDeposit")
                 _items = Nothing
+                Me.OnPropertyChanged("ActualDeposit")
             End If
         End Set
     End Property
@@ -272,8 +272,8 @@ Public Class BankingTransaction
         Set(ByVal value As String)
             If ((Me._comment Is Nothing) AndAlso (Not (value) Is Nothing)) OrElse ((Not (value) Is Nothing) AndAlso (Not (Me._comment.Equals(value))) OrElse (value Is Nothing) AndAlso (Not (Me._comment) Is Nothing)) Then
                 Me._comment = value
-                Me.OnPropertyChanged("Comment")
                 _items = Nothing
+                Me.OnPropertyChanged("Comment")
             End If
         End Set
     End Property
@@ -288,8 +288,8 @@ Public Class BankingTransaction
         Set(ByVal value As Boolean)
             If ((CObj(Me._emailSent) Is Nothing) AndAlso (Not CObj(value) Is Nothing)) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._emailSent.Equals(value))) OrElse (CObj(value) Is Nothing) AndAlso (Not CObj(Me._emailSent) Is Nothing)) Then
                 Me._emailSent = value
-                Me.OnPropertyChanged("EmailSent")
                 _items = Nothing
+                Me.OnPropertyChanged("EmailSent")
             End If
         End Set
     End Property
@@ -304,8 +304,8 @@ Public Class BankingTransaction
         Set(ByVal value As Int64)
             If ((CObj(Me._transactionControlInfoID) Is Nothing) AndAlso (Not CObj(value) Is Nothing)) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._transactionControlInfoID.Equals(value))) OrElse (CObj(value) Is Nothing) AndAlso (Not CObj(Me._transactionControlInfoID) Is Nothing)) Then
                 Me._transactionControlInfoID = value
-                Me.OnPropertyChanged("TransactionControlInfoID")
                 _items = Nothing
+                Me.OnPropertyChanged("TransactionControlInfoID")
             End If
         End Set
     End Property
@@ -320,8 +320,8 @@ Public Class BankingTransaction
         Set(ByVal value As Int64)
             If ((CObj(Me._transactionCashDepositID) Is Nothing) AndAlso (Not CObj(value) Is Nothing)) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._transactionCashDepositID.Equals(value))) OrElse (CObj(value) Is Nothing) AndAlso (Not CObj(Me._transactionCashDepositID) Is Nothing)) Then
                 Me._transactionCashDepositID = value
-                Me.OnPropertyChanged("TransactionCashDepositID")
                 _items = Nothing
+                Me.OnPropertyChanged("TransactionCashDepositID")
             End If
         End Set
     End Property
@@ -336,8 +336,8 @@ Public Class BankingTransaction
         Set(ByVal value As Int64)
             If ((CObj(Me._entityID) Is Nothing) AndAlso (Not CObj(value) Is Nothing)) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._entityID.Equals(value))) OrElse (CObj(value) Is Nothing) AndAlso (Not CObj(Me._entityID) Is Nothing)) Then
                 Me._entityID = value
-                Me.OnPropertyChanged("EntityID")
                 _items = Nothing
+                Me.OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -356,8 +356,8 @@ Public Class BankingTransaction
         Set(ByVal value As String)
             If ((Me._type Is Nothing) AndAlso (Not (value) Is Nothing)) OrElse ((Not (value) Is Nothing) AndAlso (Not (Me._type.Equals(value))) OrElse (value Is Nothing) AndAlso (Not (Me._type) Is Nothing)) Then
                 Me._type = value
-                Me.OnPropertyChanged("Type")
                 _items = Nothing
+                Me.OnPropertyChanged("Type")
             End If
         End Set
     End Property
@@ -375,8 +375,8 @@ Public Class BankingTransaction
         Set(ByVal value As String)
             If ((Me._clerkNameSort Is Nothing) AndAlso (Not (value) Is Nothing)) OrElse ((Not (value) Is Nothing) AndAlso (Not (Me._clerkNameSort.Equals(value))) OrElse (value Is Nothing) AndAlso (Not (Me._clerkNameSort) Is Nothing)) Then
                 Me._clerkNameSort = value
-                Me.OnPropertyChanged("ClerkNameSort")
                 _items = Nothing
+                Me.OnPropertyChanged("ClerkNameSort")
             End If
         End Set
     End Property
@@ -391,8 +391,8 @@ Public Class BankingTransaction
         Set(ByVal value As Boolean)
             If ((CObj(Me._collected) Is Nothing) AndAlso (Not CObj(value) Is Nothing)) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._collected.Equals(value))) OrElse (CObj(value) Is Nothing) AndAlso (Not CObj(Me._collected) Is Nothing)) Then
                 Me._collected = value
-                Me.OnPropertyChanged("Collected")
                 _items = Nothing
+                Me.OnPropertyChanged("Collected")
             End If
         End Set
     End Property
@@ -407,8 +407,8 @@ Public Class BankingTransaction
         Set(ByVal value As Decimal)
             If ((CObj(Me._amountCollected) Is Nothing) AndAlso (Not CObj(value) Is Nothing)) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._amountCollected.Equals(value))) OrElse (CObj(value) Is Nothing) AndAlso (Not CObj(Me._amountCollected) Is Nothing)) Then
                 Me._amountCollected = value
-                Me.OnPropertyChanged("AmountCollected")
                 _items = Nothing
+                Me.OnPropertyChanged("AmountCollected")
             End If
         End Set
     End Property
@@ -427,8 +427,8 @@ Public Class BankingTransaction
         Set(ByVal value As Decimal)
             If ((CObj(Me._variance) Is Nothing) AndAlso (Not CObj(value) Is Nothing)) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._variance.Equals(value))) OrElse (CObj(value) Is Nothing) AndAlso (Not CObj(Me._variance) Is Nothing)) Then
                 Me._variance = value
-                Me.OnPropertyChanged("Variance")
                 _items = Nothing
+                Me.OnPropertyChanged("Variance")
             End If
         End Set
     End Property
@@ -443,8 +443,8 @@ Public Class BankingTransaction
         Set(ByVal value As Int64)
             If ((CObj(Me._hOConfirmedByUserID) Is Nothing) AndAlso (Not CObj(value) Is Nothing)) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._hOConfirmedByUserID.Equals(value))) OrElse (CObj(value) Is Nothing) AndAlso (Not CObj(Me._hOConfirmedByUserID) Is Nothing)) Then
                 Me._hOConfirmedByUserID = value
-                Me.OnPropertyChanged("HOConfirmedByUserID")
                 _items = Nothing
+                Me.OnPropertyChanged("HOConfirmedByUserID")
             End If
         End Set
     End Property
@@ -459,8 +459,8 @@ Public Class BankingTransaction
         Set(ByVal value As Int64)
             If ((CObj(Me._transactionPettyCashID) Is Nothing) AndAlso (Not CObj(value) Is Nothing)) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._transactionPettyCashID.Equals(value))) OrElse (CObj(value) Is Nothing) AndAlso (Not CObj(Me._transactionPettyCashID) Is Nothing)) Then
                 Me._transactionPettyCashID = value
-                Me.OnPropertyChanged("TransactionPettyCashID")
                 _items = Nothing
+                Me.OnPropertyChanged("TransactionPettyCashID")
             End If
         End Set
     End Property
@@ -475,8 +475,8 @@ Public Class BankingTransaction
         Set(ByVal value As Int64)
             If ((CObj(Me._bankingFloatCountID) Is Nothing) AndAlso (Not CObj(value) Is Nothing)) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._bankingFloatCountID.Equals(value))) OrElse (CObj(value) Is Nothing) AndAlso (Not CObj(Me._bankingFloatCountID) Is Nothing)) Then
                 Me._bankingFloatCountID = value
-                Me.OnPropertyChanged("BankingFloatCountID")
                 _items = Nothing
+                Me.OnPropertyChanged("BankingFloatCountID")
             End If
         End Set
     End Property
@@ -491,8 +491,8 @@ Public Class BankingTransaction
         Set(ByVal value As String)
             If ((Me._bankingType Is Nothing) AndAlso (Not (value) Is Nothing)) OrElse ((Not (value) Is Nothing) AndAlso (Not (Me._bankingType.Equals(value))) OrElse (value Is Nothing) AndAlso (Not (Me._bankingType) Is Nothing)) Then
                 Me._bankingType = value
-                Me.OnPropertyChanged("BankingType")
                 _items = Nothing
+                Me.OnPropertyChanged("BankingType")
             End If
         End Set
     End Property
@@ -510,8 +510,8 @@ Public Class BankingTransaction
         Set(ByVal value As String)
             If ((Me._transactionTime Is Nothing) AndAlso (Not (value) Is Nothing)) OrElse ((Not (value) Is Nothing) AndAlso (Not (Me._transactionTime.Equals(value))) OrElse (value Is Nothing) AndAlso (Not (Me._transactionTime) Is Nothing)) Then
                 Me._transactionTime = value
-                Me.OnPropertyChanged("TransactionTime")
                 _items = Nothing
+                Me.OnPropertyChanged("TransactionTime")
             End If
         End Set
     End Property
@@ -529,8 +529,8 @@ Public Class BankingTransaction
         Set(ByVal value As DateTime)
             If ((CObj(Me._businessDay) Is Nothing) AndAlso (Not CObj(value) Is Nothing)) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._businessDay.Equals(value))) OrElse (CObj(value) Is Nothing) AndAlso (Not CObj(Me._businessDay) Is Nothing)) Then
                 Me._businessDay = value
-                Me.OnPropertyChanged("BusinessDay")
                 _items = Nothing
+                Me.OnPropertyChanged("BusinessDay")
             End If
         End Set
     End Property

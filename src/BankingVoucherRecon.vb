@@ -146,10 +146,10 @@ Public Class BankingVoucherRecon
 			' date setter.
 			If IsNothing(_bankingVoucherReconID) AndAlso Not IsNothing(Value) OrElse (Not IsNothing(Value) AndAlso Not _bankingVoucherReconID.Equals(Value)) OrElse (IsNothing(Value) AndAlso Not IsNothing(_bankingVoucherReconID)) Then
 				_bankingVoucherReconID = Value
-				OnPropertyChanged("BankingVoucherReconID")
 				' Clearing the cached map makes the next Items read rebuild it with the new
 				' value. Any new setter must do the same or Items will go stale.
 				_items = Nothing
+				OnPropertyChanged("BankingVoucherReconID")
 			End If
 		End Set
 	End Property
@@ -161,8 +161,8 @@ Public Class BankingVoucherRecon
 		Set(ByVal Value As Long)
 			If IsNothing(_bankingCloseID) AndAlso Not IsNothing(Value) OrElse (Not IsNothing(Value) AndAlso Not _bankingCloseID.Equals(Value)) OrElse (IsNothing(Value) AndAlso Not IsNothing(_bankingCloseID)) Then
 				_bankingCloseID = Value
-				OnPropertyChanged("BankingCloseID")
 				_items = Nothing
+				OnPropertyChanged("BankingCloseID")
 			End If
 		End Set
 	End Property
@@ -177,8 +177,8 @@ Public Class BankingVoucherRecon
 			' branch calls Equals, and it runs only when Value is not Nothing.
 			If IsNothing(_batchNo) AndAlso Not IsNothing(Value) OrElse (Not IsNothing(Value) AndAlso Not _batchNo.Equals(Value)) OrElse (IsNothing(Value) AndAlso Not IsNothing(_batchNo)) Then
 				_batchNo = Value
-				OnPropertyChanged("BatchNo")
 				_items = Nothing
+				OnPropertyChanged("BatchNo")
 			End If
 		End Set
 	End Property
@@ -190,8 +190,8 @@ Public Class BankingVoucherRecon
 		Set(ByVal Value As String)
 			If IsNothing(_voucherType) AndAlso Not IsNothing(Value) OrElse (Not IsNothing(Value) AndAlso Not _voucherType.Equals(Value)) OrElse (IsNothing(Value) AndAlso Not IsNothing(_voucherType)) Then
 				_voucherType = Value
-				OnPropertyChanged("VoucherType")
 				_items = Nothing
+				OnPropertyChanged("VoucherType")
 			End If
 		End Set
 	End Property
@@ -203,8 +203,8 @@ Public Class BankingVoucherRecon
 		Set(ByVal Value As Boolean)
 			If IsNothing(_collected) AndAlso Not IsNothing(Value) OrElse (Not IsNothing(Value) AndAlso Not _collected.Equals(Value)) OrElse (IsNothing(Value) AndAlso Not IsNothing(_collected)) Then
 				_collected = Value
-				OnPropertyChanged("Collected")
 				_items = Nothing
+				OnPropertyChanged("Collected")
 			End If
 		End Set
 	End Property
@@ -216,8 +216,8 @@ Public Class BankingVoucherRecon
 		Set(ByVal Value As Decimal)
 			If IsNothing(_amountCollected) AndAlso Not IsNothing(Value) OrElse (Not IsNothing(Value) AndAlso Not _amountCollected.Equals(Value)) OrElse (IsNothing(Value) AndAlso Not IsNothing(_amountCollected)) Then
 				_amountCollected = Value
-				OnPropertyChanged("AmountCollected")
 				_items = Nothing
+				OnPropertyChanged("AmountCollected")
 			End If
 		End Set
 	End Property
@@ -229,8 +229,8 @@ Public Class BankingVoucherRecon
 		Set(ByVal Value As Decimal)
 			If IsNothing(_variance) AndAlso Not IsNothing(Value) OrElse (Not IsNothing(Value) AndAlso Not _variance.Equals(Value)) OrElse (IsNothing(Value) AndAlso Not IsNothing(_variance)) Then
 				_variance = Value
-				OnPropertyChanged("Variance")
 				_items = Nothing
+				OnPropertyChanged("Variance")
 			End If
 		End Set
 	End Property
@@ -242,8 +242,8 @@ Public Class BankingVoucherRecon
 		Set(ByVal Value As Decimal)
 			If IsNothing(_amount) AndAlso Not IsNothing(Value) OrElse (Not IsNothing(Value) AndAlso Not _amount.Equals(Value)) OrElse (IsNothing(Value) AndAlso Not IsNothing(_amount)) Then
 				_amount = Value
-				OnPropertyChanged("Amount")
 				_items = Nothing
+				OnPropertyChanged("Amount")
 			End If
 		End Set
 	End Property
@@ -255,8 +255,8 @@ Public Class BankingVoucherRecon
 		Set(ByVal Value As Decimal)
 			If IsNothing(_amountExpected) AndAlso Not IsNothing(Value) OrElse (Not IsNothing(Value) AndAlso Not _amountExpected.Equals(Value)) OrElse (IsNothing(Value) AndAlso Not IsNothing(_amountExpected)) Then
 				_amountExpected = Value
-				OnPropertyChanged("AmountExpected")
 				_items = Nothing
+				OnPropertyChanged("AmountExpected")
 			End If
 		End Set
 	End Property
@@ -268,8 +268,8 @@ Public Class BankingVoucherRecon
 		Set(ByVal Value As DateTime)
 			If IsNothing(_transactionDate) AndAlso Not IsNothing(Value) OrElse (Not IsNothing(Value) AndAlso Not _transactionDate.Equals(Value)) OrElse (IsNothing(Value) AndAlso Not IsNothing(_transactionDate)) Then
 				_transactionDate = Value
-				OnPropertyChanged("TransactionDate")
 				_items = Nothing
+				OnPropertyChanged("TransactionDate")
 			End If
 		End Set
 	End Property
@@ -281,8 +281,8 @@ Public Class BankingVoucherRecon
 		Set(ByVal Value As Long)
 			If IsNothing(_hOConfirmedByUserID) AndAlso Not IsNothing(Value) OrElse (Not IsNothing(Value) AndAlso Not _hOConfirmedByUserID.Equals(Value)) OrElse (IsNothing(Value) AndAlso Not IsNothing(_hOConfirmedByUserID)) Then
 				_hOConfirmedByUserID = Value
-				OnPropertyChanged("HOConfirmedByUserID")
 				_items = Nothing
+				OnPropertyChanged("HOConfirmedByUserID")
 			End If
 		End Set
 	End Property
@@ -294,8 +294,8 @@ Public Class BankingVoucherRecon
 		Set(ByVal Value As Long)
 			If IsNothing(_entityID) AndAlso Not IsNothing(Value) OrElse (Not IsNothing(Value) AndAlso Not _entityID.Equals(Value)) OrElse (IsNothing(Value) AndAlso Not IsNothing(_entityID)) Then
 				_entityID = Value
-				OnPropertyChanged("EntityID")
 				_items = Nothing
+				OnPropertyChanged("EntityID")
 			End If
 		End Set
 	End Property

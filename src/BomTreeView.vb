@@ -50,10 +50,10 @@ Public Class BomTreeView
             ' current one.
             If (CObj(_uniqueID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _uniqueID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_uniqueID) IsNot Nothing) Then
                 _uniqueID = value
-                OnPropertyChanged("UniqueID")
                 ' Clearing the cached snapshot makes the next read of Items rebuild it from the
                 ' current field values.
                 _items = Nothing
+                OnPropertyChanged("UniqueID")
             End If
         End Set
     End Property
@@ -65,8 +65,8 @@ Public Class BomTreeView
         Set(ByVal value As Integer)
             If (CObj(_uniqueParentID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _uniqueParentID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_uniqueParentID) IsNot Nothing) Then
                 _uniqueParentID = value
-                OnPropertyChanged("UniqueParentID")
                 _items = Nothing
+                OnPropertyChanged("UniqueParentID")
             End If
         End Set
     End Property
@@ -78,8 +78,8 @@ Public Class BomTreeView
         Set(ByVal value As Long)
             If (CObj(_itemID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _itemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_itemID) IsNot Nothing) Then
                 _itemID = value
-                OnPropertyChanged("ItemID")
                 _items = Nothing
+                OnPropertyChanged("ItemID")
             End If
         End Set
     End Property
@@ -94,8 +94,8 @@ Public Class BomTreeView
             ' and case-sensitive, so changing "abc" to "ABC" counts as a change.
             If (_itemCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso _itemCode IsNot Nothing) Then
                 _itemCode = value
-                OnPropertyChanged("ItemCode")
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -107,8 +107,8 @@ Public Class BomTreeView
         Set(ByVal value As String)
             If (_itemDesc Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _itemDesc.Equals(value)) OrElse (value Is Nothing AndAlso _itemDesc IsNot Nothing) Then
                 _itemDesc = value
-                OnPropertyChanged("ItemDesc")
                 _items = Nothing
+                OnPropertyChanged("ItemDesc")
             End If
         End Set
     End Property
@@ -120,8 +120,8 @@ Public Class BomTreeView
         Set(ByVal value As String)
             If (_itemType Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _itemType.Equals(value)) OrElse (value Is Nothing AndAlso _itemType IsNot Nothing) Then
                 _itemType = value
-                OnPropertyChanged("ItemType")
                 _items = Nothing
+                OnPropertyChanged("ItemType")
             End If
         End Set
     End Property
@@ -133,8 +133,8 @@ Public Class BomTreeView
         Set(ByVal value As Integer)
             If (CObj(_itemParentID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _itemParentID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_itemParentID) IsNot Nothing) Then
                 _itemParentID = value
-                OnPropertyChanged("ItemParentID")
                 _items = Nothing
+                OnPropertyChanged("ItemParentID")
             End If
         End Set
     End Property
@@ -146,8 +146,8 @@ Public Class BomTreeView
         Set(ByVal value As Integer)
             If (CObj(_itemBg) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _itemBg.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_itemBg) IsNot Nothing) Then
                 _itemBg = value
-                OnPropertyChanged("ItemBg")
                 _items = Nothing
+                OnPropertyChanged("ItemBg")
             End If
         End Set
     End Property
@@ -159,8 +159,8 @@ Public Class BomTreeView
         Set(ByVal value As String)
             If (_salesUnit Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _salesUnit.Equals(value)) OrElse (value Is Nothing AndAlso _salesUnit IsNot Nothing) Then
                 _salesUnit = value
-                OnPropertyChanged("SalesUnit")
                 _items = Nothing
+                OnPropertyChanged("SalesUnit")
             End If
         End Set
     End Property
@@ -174,8 +174,8 @@ Public Class BomTreeView
             ' event, while 0.0 to -0.0 also counts as equal.
             If (CObj(_salesQuantity) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _salesQuantity.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesQuantity) IsNot Nothing) Then
                 _salesQuantity = value
-                OnPropertyChanged("SalesQuantity")
                 _items = Nothing
+                OnPropertyChanged("SalesQuantity")
             End If
         End Set
     End Property
@@ -187,8 +187,8 @@ Public Class BomTreeView
         Set(ByVal value As Integer)
             If (CObj(_itemLevel) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _itemLevel.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_itemLevel) IsNot Nothing) Then
                 _itemLevel = value
-                OnPropertyChanged("ItemLevel")
                 _items = Nothing
+                OnPropertyChanged("ItemLevel")
             End If
         End Set
     End Property
@@ -200,8 +200,8 @@ Public Class BomTreeView
         Set(ByVal value As Integer)
             If (CObj(_serviceTypeID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _serviceTypeID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_serviceTypeID) IsNot Nothing) Then
                 _serviceTypeID = value
-                OnPropertyChanged("ServiceTypeID")
                 _items = Nothing
+                OnPropertyChanged("ServiceTypeID")
             End If
         End Set
     End Property
@@ -213,8 +213,8 @@ Public Class BomTreeView
         Set(ByVal value As String)
             If (_classification Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _classification.Equals(value)) OrElse (value Is Nothing AndAlso _classification IsNot Nothing) Then
                 _classification = value
-                OnPropertyChanged("Classification")
                 _items = Nothing
+                OnPropertyChanged("Classification")
             End If
         End Set
     End Property
@@ -226,8 +226,8 @@ Public Class BomTreeView
         Set(ByVal value As Double)
             If (CObj(_cost) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _cost.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_cost) IsNot Nothing) Then
                 _cost = value
-                OnPropertyChanged("Cost")
                 _items = Nothing
+                OnPropertyChanged("Cost")
             End If
         End Set
     End Property
@@ -239,8 +239,8 @@ Public Class BomTreeView
         Set(ByVal value As Double)
             If (CObj(_price) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _price.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_price) IsNot Nothing) Then
                 _price = value
-                OnPropertyChanged("Price")
                 _items = Nothing
+                OnPropertyChanged("Price")
             End If
         End Set
     End Property
@@ -252,8 +252,8 @@ Public Class BomTreeView
         Set(ByVal value As Integer)
             If (CObj(_zoneID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _zoneID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_zoneID) IsNot Nothing) Then
                 _zoneID = value
-                OnPropertyChanged("ZoneID")
                 _items = Nothing
+                OnPropertyChanged("ZoneID")
             End If
         End Set
     End Property
@@ -265,8 +265,8 @@ Public Class BomTreeView
         Set(ByVal value As String)
             If (_zone Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _zone.Equals(value)) OrElse (value Is Nothing AndAlso _zone IsNot Nothing) Then
                 _zone = value
-                OnPropertyChanged("Zone")
                 _items = Nothing
+                OnPropertyChanged("Zone")
             End If
         End Set
     End Property
@@ -278,8 +278,8 @@ Public Class BomTreeView
         Set(ByVal value As String)
             If (_yieldUnit Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _yieldUnit.Equals(value)) OrElse (value Is Nothing AndAlso _yieldUnit IsNot Nothing) Then
                 _yieldUnit = value
-                OnPropertyChanged("YieldUnit")
                 _items = Nothing
+                OnPropertyChanged("YieldUnit")
             End If
         End Set
     End Property
@@ -291,8 +291,8 @@ Public Class BomTreeView
         Set(ByVal value As Double)
             If (CObj(_yieldQty) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _yieldQty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_yieldQty) IsNot Nothing) Then
                 _yieldQty = value
-                OnPropertyChanged("YieldQty")
                 _items = Nothing
+                OnPropertyChanged("YieldQty")
             End If
         End Set
     End Property

@@ -28,11 +28,11 @@ Partial Public Class SimpleOrderReceive
             ' value raises no event and keeps the cached Items.
             If (CObj(_transactionSupplyOrderID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing AndAlso Not _transactionSupplyOrderID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_transactionSupplyOrderID) Is Nothing)) Then
                 _transactionSupplyOrderID = value
-                OnPropertyChanged("TransactionSupplyOrderID")
                 ' Clearing the cache makes the next Items read rebuild from the current fields.
                 ' Any code that writes a backing field directly must also clear _items, or Items
                 ' keeps reporting the old value.
                 _items = Nothing
+                OnPropertyChanged("TransactionSupplyOrderID")
             End If
         End Set
     End Property
@@ -44,8 +44,8 @@ Partial Public Class SimpleOrderReceive
         Set(ByVal value As Long)
             If (CObj(_transactionSupplyOrderDetailID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing AndAlso Not _transactionSupplyOrderDetailID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_transactionSupplyOrderDetailID) Is Nothing)) Then
                 _transactionSupplyOrderDetailID = value
-                OnPropertyChanged("TransactionSupplyOrderDetailID")
                 _items = Nothing
+                OnPropertyChanged("TransactionSupplyOrderDetailID")
             End If
         End Set
     End Property
@@ -61,8 +61,8 @@ Partial Public Class SimpleOrderReceive
         Set(ByVal value As Integer)
             If (CObj(_iTransaction_num) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing AndAlso Not _iTransaction_num.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_iTransaction_num) Is Nothing)) Then
                 _iTransaction_num = value
-                OnPropertyChanged("iTransaction_num")
                 _items = Nothing
+                OnPropertyChanged("iTransaction_num")
             End If
         End Set
     End Property
@@ -74,8 +74,8 @@ Partial Public Class SimpleOrderReceive
         Set(ByVal value As Long)
             If (CObj(_itemID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing AndAlso Not _itemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_itemID) Is Nothing)) Then
                 _itemID = value
-                OnPropertyChanged("ItemID")
                 _items = Nothing
+                OnPropertyChanged("ItemID")
             End If
         End Set
     End Property
@@ -95,8 +95,8 @@ Partial Public Class SimpleOrderReceive
             ' Nothing to Nothing does not, but String.Empty to Nothing does.
             If (_sItem_cd Is Nothing AndAlso Not value Is Nothing) OrElse ((Not value Is Nothing AndAlso Not _sItem_cd.Equals(value)) OrElse (value Is Nothing AndAlso Not _sItem_cd Is Nothing)) Then
                 _sItem_cd = value
-                OnPropertyChanged("sItem_cd")
                 _items = Nothing
+                OnPropertyChanged("sItem_cd")
             End If
         End Set
     End Property
@@ -112,8 +112,8 @@ Partial Public Class SimpleOrderReceive
         Set(ByVal value As String)
             If (_sDescription Is Nothing AndAlso Not value Is Nothing) OrElse ((Not value Is Nothing AndAlso Not _sDescription.Equals(value)) OrElse (value Is Nothing AndAlso Not _sDescription Is Nothing)) Then
                 _sDescription = value
-                OnPropertyChanged("sDescription")
                 _items = Nothing
+                OnPropertyChanged("sDescription")
             End If
         End Set
     End Property
@@ -125,8 +125,8 @@ Partial Public Class SimpleOrderReceive
         Set(ByVal value As String)
             If (_sUnit_cd Is Nothing AndAlso Not value Is Nothing) OrElse ((Not value Is Nothing AndAlso Not _sUnit_cd.Equals(value)) OrElse (value Is Nothing AndAlso Not _sUnit_cd Is Nothing)) Then
                 _sUnit_cd = value
-                OnPropertyChanged("sUnit_cd")
                 _items = Nothing
+                OnPropertyChanged("sUnit_cd")
             End If
         End Set
     End Property
@@ -140,8 +140,8 @@ Partial Public Class SimpleOrderReceive
             ' again, or flipping the sign of zero, therefore raises no event.
             If (CObj(_fOrdered_qty) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing AndAlso Not _fOrdered_qty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_fOrdered_qty) Is Nothing)) Then
                 _fOrdered_qty = value
-                OnPropertyChanged("fOrdered_qty")
                 _items = Nothing
+                OnPropertyChanged("fOrdered_qty")
             End If
         End Set
     End Property
@@ -155,8 +155,8 @@ Partial Public Class SimpleOrderReceive
                 _fBackOrder_qty = value
                 ' Received is computed from this and the adjustments below, yet only this name is
                 ' raised. Listeners bound to Received get no notice.
-                OnPropertyChanged("fBackOrder_qty")
                 _items = Nothing
+                OnPropertyChanged("fBackOrder_qty")
             End If
         End Set
     End Property
@@ -171,8 +171,8 @@ Partial Public Class SimpleOrderReceive
         Set(ByVal value As Double)
             If (CObj(_vendorShippedQty) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing AndAlso Not _vendorShippedQty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_vendorShippedQty) Is Nothing)) Then
                 _vendorShippedQty = value
-                OnPropertyChanged("VendorShippedQty")
                 _items = Nothing
+                OnPropertyChanged("VendorShippedQty")
             End If
         End Set
     End Property
@@ -187,8 +187,8 @@ Partial Public Class SimpleOrderReceive
         Set(ByVal value As Double)
             If (CObj(_authorisedOrderQty) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing AndAlso Not _authorisedOrderQty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_authorisedOrderQty) Is Nothing)) Then
                 _authorisedOrderQty = value
-                OnPropertyChanged("AuthorisedOrderQty")
                 _items = Nothing
+                OnPropertyChanged("AuthorisedOrderQty")
             End If
         End Set
     End Property
@@ -203,8 +203,8 @@ Partial Public Class SimpleOrderReceive
         Set(ByVal value As Double)
             If (CObj(_overReceive) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing AndAlso Not _overReceive.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_overReceive) Is Nothing)) Then
                 _overReceive = value
-                OnPropertyChanged("OverReceive")
                 _items = Nothing
+                OnPropertyChanged("OverReceive")
             End If
         End Set
     End Property
@@ -220,8 +220,8 @@ Partial Public Class SimpleOrderReceive
         Set(ByVal value As Double)
             If (CObj(_short) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing AndAlso Not _short.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_short) Is Nothing)) Then
                 _short = value
-                OnPropertyChanged("Short")
                 _items = Nothing
+                OnPropertyChanged("Short")
             End If
         End Set
     End Property
@@ -233,8 +233,8 @@ Partial Public Class SimpleOrderReceive
         Set(ByVal value As Double)
             If (CObj(_damaged) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing AndAlso Not _damaged.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_damaged) Is Nothing)) Then
                 _damaged = value
-                OnPropertyChanged("Damaged")
                 _items = Nothing
+                OnPropertyChanged("Damaged")
             End If
         End Set
     End Property
@@ -246,8 +246,8 @@ Partial Public Class SimpleOrderReceive
         Set(ByVal value As Double)
             If (CObj(_lowQuality) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing AndAlso Not _lowQuality.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_lowQuality) Is Nothing)) Then
                 _lowQuality = value
-                OnPropertyChanged("LowQuality")
                 _items = Nothing
+                OnPropertyChanged("LowQuality")
             End If
         End Set
     End Property
@@ -259,8 +259,8 @@ Partial Public Class SimpleOrderReceive
         Set(ByVal value As Double)
             If (CObj(_overShelf) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing AndAlso Not _overShelf.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_overShelf) Is Nothing)) Then
                 _overShelf = value
-                OnPropertyChanged("OverShelf")
                 _items = Nothing
+                OnPropertyChanged("OverShelf")
             End If
         End Set
     End Property
@@ -272,8 +272,8 @@ Partial Public Class SimpleOrderReceive
         Set(ByVal value As String)
             If (_comments Is Nothing AndAlso Not value Is Nothing) OrElse ((Not value Is Nothing AndAlso Not _comments.Equals(value)) OrElse (value Is Nothing AndAlso Not _comments Is Nothing)) Then
                 _comments = value
-                OnPropertyChanged("Comments")
                 _items = Nothing
+                OnPropertyChanged("Comments")
             End If
         End Set
     End Property
@@ -285,8 +285,8 @@ Partial Public Class SimpleOrderReceive
         Set(ByVal value As String)
             If (_authorisedBy Is Nothing AndAlso Not value Is Nothing) OrElse ((Not value Is Nothing AndAlso Not _authorisedBy.Equals(value)) OrElse (value Is Nothing AndAlso Not _authorisedBy Is Nothing)) Then
                 _authorisedBy = value
-                OnPropertyChanged("AuthorisedBy")
                 _items = Nothing
+                OnPropertyChanged("AuthorisedBy")
             End If
         End Set
     End Property
@@ -298,8 +298,8 @@ Partial Public Class SimpleOrderReceive
         Set(ByVal value As String)
             If (_invoiceNumber Is Nothing AndAlso Not value Is Nothing) OrElse ((Not value Is Nothing AndAlso Not _invoiceNumber.Equals(value)) OrElse (value Is Nothing AndAlso Not _invoiceNumber Is Nothing)) Then
                 _invoiceNumber = value
-                OnPropertyChanged("InvoiceNumber")
                 _items = Nothing
+                OnPropertyChanged("InvoiceNumber")
             End If
         End Set
     End Property
@@ -315,8 +315,8 @@ Partial Public Class SimpleOrderReceive
         Set(ByVal value As Date)
             If (CObj(_applyDate) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing AndAlso Not _applyDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_applyDate) Is Nothing)) Then
                 _applyDate = value
-                OnPropertyChanged("ApplyDate")
                 _items = Nothing
+                OnPropertyChanged("ApplyDate")
             End If
         End Set
     End Property
@@ -335,8 +335,8 @@ Partial Public Class SimpleOrderReceive
             ' compares ticks only, so changing just the Kind raises no event.
             If ( Not _originalApplyDate.HasValue AndAlso value.HasValue ) OrElse ( _originalApplyDate.HasValue AndAlso Not _originalApplyDate.Value.Equals(CObj(value)) ) Then
                 _originalApplyDate = value
-                OnPropertyChanged("OriginalApplyDate")
                 _items = Nothing
+                OnPropertyChanged("OriginalApplyDate")
             End If
         End Set
     End Property
@@ -348,8 +348,8 @@ Partial Public Class SimpleOrderReceive
         Set(ByVal value As Long)
             If (CObj(_vendorID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing AndAlso Not _vendorID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_vendorID) Is Nothing)) Then
                 _vendorID = value
-                OnPropertyChanged("VendorID")
                 _items = Nothing
+                OnPropertyChanged("VendorID")
             End If
         End Set
     End Property
@@ -365,8 +365,8 @@ Partial Public Class SimpleOrderReceive
         Set(ByVal value As Boolean)
             If (CObj(_processCreditNote) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing AndAlso Not _processCreditNote.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_processCreditNote) Is Nothing)) Then
                 _processCreditNote = value
-                OnPropertyChanged("ProcessCreditNote")
                 _items = Nothing
+                OnPropertyChanged("ProcessCreditNote")
             End If
         End Set
     End Property
@@ -382,8 +382,8 @@ Partial Public Class SimpleOrderReceive
         Set(ByVal value As Long)
             If (CObj(_creditNoteID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing AndAlso Not _creditNoteID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_creditNoteID) Is Nothing)) Then
                 _creditNoteID = value
-                OnPropertyChanged("CreditNoteID")
                 _items = Nothing
+                OnPropertyChanged("CreditNoteID")
             End If
         End Set
     End Property
@@ -398,8 +398,8 @@ Partial Public Class SimpleOrderReceive
         Set(ByVal value As Boolean)
             If (CObj(_checkBackOrder) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing AndAlso Not _checkBackOrder.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_checkBackOrder) Is Nothing)) Then
                 _checkBackOrder = value
-                OnPropertyChanged("CheckBackOrder")
                 _items = Nothing
+                OnPropertyChanged("CheckBackOrder")
             End If
         End Set
     End Property
@@ -415,8 +415,8 @@ Partial Public Class SimpleOrderReceive
         Set(ByVal value As Double)
             If (CObj(_receivedQuantity) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing AndAlso Not _receivedQuantity.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_receivedQuantity) Is Nothing)) Then
                 _receivedQuantity = value
-                OnPropertyChanged("ReceivedQuantity")
                 _items = Nothing
+                OnPropertyChanged("ReceivedQuantity")
             End If
         End Set
     End Property
@@ -430,8 +430,8 @@ Partial Public Class SimpleOrderReceive
             ' no event and leaves the old scale in the field.
             If (CObj(_receivedValue) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing AndAlso Not _receivedValue.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_receivedValue) Is Nothing)) Then
                 _receivedValue = value
-                OnPropertyChanged("ReceivedValue")
                 _items = Nothing
+                OnPropertyChanged("ReceivedValue")
             End If
         End Set
     End Property
@@ -446,8 +446,8 @@ Partial Public Class SimpleOrderReceive
         Set(ByVal value As Boolean)
             If (CObj(_receiveOnTime) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing AndAlso Not _receiveOnTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_receiveOnTime) Is Nothing)) Then
                 _receiveOnTime = value
-                OnPropertyChanged("ReceiveOnTime")
                 _items = Nothing
+                OnPropertyChanged("ReceiveOnTime")
             End If
         End Set
     End Property
@@ -459,8 +459,8 @@ Partial Public Class SimpleOrderReceive
         Set(ByVal value As String)
             If (_itemCode Is Nothing AndAlso Not value Is Nothing) OrElse ((Not value Is Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso Not _itemCode Is Nothing)) Then
                 _itemCode = value
-                OnPropertyChanged("ItemCode")
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -472,8 +472,8 @@ Partial Public Class SimpleOrderReceive
         Set(ByVal value As String)
             If (_description Is Nothing AndAlso Not value Is Nothing) OrElse ((Not value Is Nothing AndAlso Not _description.Equals(value)) OrElse (value Is Nothing AndAlso Not _description Is Nothing)) Then
                 _description = value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -489,8 +489,8 @@ Partial Public Class SimpleOrderReceive
         Set(ByVal value As Long)
             If (CObj(_locationSortOrder) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing AndAlso Not _locationSortOrder.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_locationSortOrder) Is Nothing)) Then
                 _locationSortOrder = value
-                OnPropertyChanged("LocationSortOrder")
                 _items = Nothing
+                OnPropertyChanged("LocationSortOrder")
             End If
         End Set
     End Property
@@ -506,8 +506,8 @@ Partial Public Class SimpleOrderReceive
         Set(ByVal value As Long)
             If (CObj(_travelPath) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing AndAlso Not _travelPath.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_travelPath) Is Nothing)) Then
                 _travelPath = value
-                OnPropertyChanged("TravelPath")
                 _items = Nothing
+                OnPropertyChanged("TravelPath")
             End If
         End Set
     End Property
@@ -523,8 +523,8 @@ Partial Public Class SimpleOrderReceive
         Set(ByVal value As String)
             If (_group Is Nothing AndAlso Not value Is Nothing) OrElse ((Not value Is Nothing AndAlso Not _group.Equals(value)) OrElse (value Is Nothing AndAlso Not _group Is Nothing)) Then
                 _group = value
-                OnPropertyChanged("Group")
                 _items = Nothing
+                OnPropertyChanged("Group")
             End If
         End Set
     End Property
@@ -536,8 +536,8 @@ Partial Public Class SimpleOrderReceive
         Set(ByVal value As String)
             If (_subGroup Is Nothing AndAlso Not value Is Nothing) OrElse ((Not value Is Nothing AndAlso Not _subGroup.Equals(value)) OrElse (value Is Nothing AndAlso Not _subGroup Is Nothing)) Then
                 _subGroup = value
-                OnPropertyChanged("SubGroup")
                 _items = Nothing
+                OnPropertyChanged("SubGroup")
             End If
         End Set
     End Property

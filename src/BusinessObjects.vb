@@ -143,11 +143,11 @@ Imports Brinofen.XsltExports.BusinessObjects
         Set(ByVal value As Integer)
             If _taskNameId <> value Then
                 _taskNameId = value
-                OnPropertyChanged("TaskNameId")
                 ' Every setter clears the cached Items dictionary after a real change so that
                 ' it is rebuilt from the fields on the next read. A new property must do the
                 ' same or Items will go stale.
                 _items = Nothing
+                OnPropertyChanged("TaskNameId")
             End If
         End Set
     End Property
@@ -167,8 +167,8 @@ Imports Brinofen.XsltExports.BusinessObjects
             ' so "A" to "a" raises a change.
             If (_taskName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _taskName.Equals(value)) OrElse (value Is Nothing AndAlso _taskName IsNot Nothing) Then
                 _taskName = value
-                OnPropertyChanged("TaskName")
                 _items = Nothing
+                OnPropertyChanged("TaskName")
             End If
         End Set
     End Property
@@ -184,8 +184,8 @@ Imports Brinofen.XsltExports.BusinessObjects
         Set(ByVal value As String)
             If (_taskDescription Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _taskDescription.Equals(value)) OrElse (value Is Nothing AndAlso _taskDescription IsNot Nothing) Then
                 _taskDescription = value
-                OnPropertyChanged("TaskDescription")
                 _items = Nothing
+                OnPropertyChanged("TaskDescription")
             End If
         End Set
     End Property
@@ -206,8 +206,8 @@ Imports Brinofen.XsltExports.BusinessObjects
         Set(ByVal value As Short)
             If _instanceNo <> value Then
                 _instanceNo = value
-                OnPropertyChanged("InstanceNo")
                 _items = Nothing
+                OnPropertyChanged("InstanceNo")
             End If
         End Set
     End Property
@@ -222,8 +222,8 @@ Imports Brinofen.XsltExports.BusinessObjects
         Set(ByVal value As Integer)
             If _childTaskNameId <> value Then
                 _childTaskNameId = value
-                OnPropertyChanged("ChildTaskNameId")
                 _items = Nothing
+                OnPropertyChanged("ChildTaskNameId")
             End If
         End Set
     End Property
@@ -239,8 +239,8 @@ Imports Brinofen.XsltExports.BusinessObjects
         Set(ByVal value As String)
             If (_childTaskName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _childTaskName.Equals(value)) OrElse (value Is Nothing AndAlso _childTaskName IsNot Nothing) Then
                 _childTaskName = value
-                OnPropertyChanged("ChildTaskName")
                 _items = Nothing
+                OnPropertyChanged("ChildTaskName")
             End If
         End Set
     End Property
@@ -256,8 +256,8 @@ Imports Brinofen.XsltExports.BusinessObjects
         Set(ByVal value As String)
             If (_childTaskDescription Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _childTaskDescription.Equals(value)) OrElse (value Is Nothing AndAlso _childTaskDescription IsNot Nothing) Then
                 _childTaskDescription = value
-                OnPropertyChanged("ChildTaskDescription")
                 _items = Nothing
+                OnPropertyChanged("ChildTaskDescription")
             End If
         End Set
     End Property
@@ -273,8 +273,8 @@ Imports Brinofen.XsltExports.BusinessObjects
         Set(ByVal value As Integer)
             If _sequence <> value Then
                 _sequence = value
-                OnPropertyChanged("Sequence")
                 _items = Nothing
+                OnPropertyChanged("Sequence")
             End If
         End Set
     End Property
@@ -293,8 +293,8 @@ Imports Brinofen.XsltExports.BusinessObjects
             ' same list.
             If (_steps Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _steps.Equals(value)) OrElse (value Is Nothing AndAlso _steps IsNot Nothing) Then
                 _steps = value
-                OnPropertyChanged("Steps")
                 _items = Nothing
+                OnPropertyChanged("Steps")
             End If
         End Set
     End Property
@@ -309,8 +309,8 @@ Imports Brinofen.XsltExports.BusinessObjects
         Set(ByVal value As Boolean)
             If _autoStart <> value Then
                 _autoStart = value
-                OnPropertyChanged("AutoStart")
                 _items = Nothing
+                OnPropertyChanged("AutoStart")
             End If
         End Set
     End Property
@@ -572,8 +572,8 @@ End Class
         Set(ByVal value As Integer)
             If _id <> value Then
                 _id = value
-                OnPropertyChanged("Id")
                 _items = Nothing
+                OnPropertyChanged("Id")
             End If
         End Set
     End Property
@@ -589,8 +589,8 @@ End Class
         Set(ByVal value As String)
             If (_timeZone Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _timeZone.Equals(value)) OrElse (value Is Nothing AndAlso _timeZone IsNot Nothing) Then
                 _timeZone = value
-                OnPropertyChanged("TimeZone")
                 _items = Nothing
+                OnPropertyChanged("TimeZone")
             End If
         End Set
     End Property
@@ -608,8 +608,8 @@ End Class
             ' also count as equal here.
             If Not _timeZoneOffset.Equals(value) Then
                 _timeZoneOffset = value
-                OnPropertyChanged("TimeZoneOffset")
                 _items = Nothing
+                OnPropertyChanged("TimeZoneOffset")
             End If
         End Set
     End Property

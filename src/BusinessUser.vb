@@ -198,8 +198,8 @@ Public Class BusinessUser
       ' does nothing.
       If Not _userID.Equals(value) Then
         _userID = value
-        OnPropertyChanged("UserID")
         _items = Nothing
+        OnPropertyChanged("UserID")
       End If
     End Set
   End Property
@@ -214,8 +214,8 @@ Public Class BusinessUser
       ' so "ann" to "Ann" counts as a change.
       If (_userName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _userName.Equals(value)) OrElse (value Is Nothing AndAlso _userName IsNot Nothing)) Then
         _userName = value
-        OnPropertyChanged("UserName")
         _items = Nothing
+        OnPropertyChanged("UserName")
       End If
     End Set
   End Property
@@ -227,8 +227,8 @@ Public Class BusinessUser
     Set(ByVal value As Long)
       If Not _entityID.Equals(value) Then
         _entityID = value
-        OnPropertyChanged("EntityID")
         _items = Nothing
+        OnPropertyChanged("EntityID")
       End If
     End Set
   End Property
@@ -240,8 +240,8 @@ Public Class BusinessUser
     Set(ByVal value As Long)
       If Not _entityTypeID.Equals(value) Then
         _entityTypeID = value
-        OnPropertyChanged("EntityTypeID")
         _items = Nothing
+        OnPropertyChanged("EntityTypeID")
       End If
     End Set
   End Property
@@ -253,8 +253,8 @@ Public Class BusinessUser
     Set(ByVal value As String)
       If (_firstName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _firstName.Equals(value)) OrElse (value Is Nothing AndAlso _firstName IsNot Nothing)) Then
         _firstName = value
-        OnPropertyChanged("FirstName")
         _items = Nothing
+        OnPropertyChanged("FirstName")
       End If
     End Set
   End Property
@@ -266,8 +266,8 @@ Public Class BusinessUser
     Set(ByVal value As String)
       If (_lastName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _lastName.Equals(value)) OrElse (value Is Nothing AndAlso _lastName IsNot Nothing)) Then
         _lastName = value
-        OnPropertyChanged("LastName")
         _items = Nothing
+        OnPropertyChanged("LastName")
       End If
     End Set
   End Property
@@ -279,8 +279,8 @@ Public Class BusinessUser
     Set(ByVal value As Long)
       If Not _employeeID.Equals(value) Then
         _employeeID = value
-        OnPropertyChanged("EmployeeID")
         _items = Nothing
+        OnPropertyChanged("EmployeeID")
       End If
     End Set
   End Property
@@ -292,8 +292,8 @@ Public Class BusinessUser
     Set(ByVal value As String)
       If (_employeeNumber Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _employeeNumber.Equals(value)) OrElse (value Is Nothing AndAlso _employeeNumber IsNot Nothing)) Then
         _employeeNumber = value
-        OnPropertyChanged("EmployeeNumber")
         _items = Nothing
+        OnPropertyChanged("EmployeeNumber")
       End If
     End Set
   End Property
@@ -305,8 +305,8 @@ Public Class BusinessUser
     Set(ByVal value As String)
       If (_ipAddress Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _ipAddress.Equals(value)) OrElse (value Is Nothing AndAlso _ipAddress IsNot Nothing)) Then
         _ipAddress = value
-        OnPropertyChanged("IpAddress")
         _items = Nothing
+        OnPropertyChanged("IpAddress")
       End If
     End Set
   End Property
@@ -318,8 +318,8 @@ Public Class BusinessUser
     Set(ByVal value As DateTime)
       If Not _passwordLastChanged.Equals(value) Then
         _passwordLastChanged = value
-        OnPropertyChanged("PasswordLastChanged")
         _items = Nothing
+        OnPropertyChanged("PasswordLastChanged")
       End If
     End Set
   End Property
@@ -332,8 +332,8 @@ Public Class BusinessUser
       ' Nullable comparison. Nothing to Nothing is no change, and Nothing to 0 is a change.
       If (_passwordVersion Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _passwordVersion.Equals(value)) OrElse (value Is Nothing AndAlso _passwordVersion IsNot Nothing)) Then
         _passwordVersion = value
-        OnPropertyChanged("PasswordVersion")
         _items = Nothing
+        OnPropertyChanged("PasswordVersion")
       End If
     End Set
   End Property
@@ -345,8 +345,8 @@ Public Class BusinessUser
     Set(ByVal value As String)
       If (_userPassword Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _userPassword.Equals(value)) OrElse (value Is Nothing AndAlso _userPassword IsNot Nothing)) Then
         _userPassword = value
-        OnPropertyChanged("UserPassword")
         _items = Nothing
+        OnPropertyChanged("UserPassword")
       End If
     End Set
   End Property
@@ -358,8 +358,8 @@ Public Class BusinessUser
     Set(ByVal value As String)
       If (_pinSalt Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _pinSalt.Equals(value)) OrElse (value Is Nothing AndAlso _pinSalt IsNot Nothing)) Then
         _pinSalt = value
-        OnPropertyChanged("PinSalt")
         _items = Nothing
+        OnPropertyChanged("PinSalt")
       End If
     End Set
   End Property
@@ -371,8 +371,8 @@ Public Class BusinessUser
     Set(ByVal value As Integer)
       If Not _logonsSinceExpiry.Equals(value) Then
         _logonsSinceExpiry = value
-        OnPropertyChanged("LogonsSinceExpiry")
         _items = Nothing
+        OnPropertyChanged("LogonsSinceExpiry")
       End If
     End Set
   End Property
@@ -384,8 +384,8 @@ Public Class BusinessUser
     Set(ByVal value As Boolean)
       If Not _passwordPolicyExempt.Equals(value) Then
         _passwordPolicyExempt = value
-        OnPropertyChanged("PasswordPolicyExempt")
         _items = Nothing
+        OnPropertyChanged("PasswordPolicyExempt")
       End If
     End Set
   End Property
@@ -397,8 +397,8 @@ Public Class BusinessUser
     Set(ByVal value As String)
       If (_user_Email Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _user_Email.Equals(value)) OrElse (value Is Nothing AndAlso _user_Email IsNot Nothing)) Then
         _user_Email = value
-        OnPropertyChanged("User_Email")
         _items = Nothing
+        OnPropertyChanged("User_Email")
       End If
     End Set
   End Property

@@ -323,10 +323,10 @@ Public Class CachedReport
                 ' Exception does not override Equals, so this compares references. A different
                 ' exception object with the same message still counts as a change.
                 Me._reportErrorMessage = value
-                Me.OnPropertyChanged("ReportErrorMessage")
                 ' Clearing the cache makes Items rebuild from the current fields on its next read.
                 ' The same step follows every setter in this class.
                 Me._items = Nothing
+                Me.OnPropertyChanged("ReportErrorMessage")
             End If
         End Set
     End Property
@@ -346,8 +346,8 @@ Public Class CachedReport
                ((Not CObj(value) Is Nothing) AndAlso (Not Me._cachedReportID.Equals(value))) OrElse _
                ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._cachedReportID) Is Nothing)) Then
                 Me._cachedReportID = value
-                Me.OnPropertyChanged("CachedReportID")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CachedReportID")
             End If
         End Set
     End Property
@@ -365,8 +365,8 @@ Public Class CachedReport
                ((Not value Is Nothing) AndAlso (Not Me._reportFile.Equals(value))) OrElse _
                ((value Is Nothing) AndAlso (Not Me._reportFile Is Nothing)) Then
                 Me._reportFile = value
-                Me.OnPropertyChanged("ReportFile")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ReportFile")
             End If
         End Set
     End Property
@@ -382,8 +382,8 @@ Public Class CachedReport
                ((Not value Is Nothing) AndAlso (Not Me._parameters.Equals(value))) OrElse _
                ((value Is Nothing) AndAlso (Not Me._parameters Is Nothing)) Then
                 Me._parameters = value
-                Me.OnPropertyChanged("Parameters")
                 Me._items = Nothing
+                Me.OnPropertyChanged("Parameters")
             End If
         End Set
     End Property
@@ -399,8 +399,8 @@ Public Class CachedReport
                ((Not CObj(value) Is Nothing) AndAlso (Not Me._parameterHash.Equals(value))) OrElse _
                ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._parameterHash) Is Nothing)) Then
                 Me._parameterHash = value
-                Me.OnPropertyChanged("ParameterHash")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ParameterHash")
             End If
         End Set
     End Property
@@ -416,8 +416,8 @@ Public Class CachedReport
                ((Not value Is Nothing) AndAlso (Not Me._outputFile.Equals(value))) OrElse _
                ((value Is Nothing) AndAlso (Not Me._outputFile Is Nothing)) Then
                 Me._outputFile = value
-                Me.OnPropertyChanged("OutputFile")
                 Me._items = Nothing
+                Me.OnPropertyChanged("OutputFile")
             End If
         End Set
     End Property
@@ -433,8 +433,8 @@ Public Class CachedReport
                ((Not CObj(value) Is Nothing) AndAlso (Not Me._generatedOn.Equals(value))) OrElse _
                ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._generatedOn) Is Nothing)) Then
                 Me._generatedOn = value
-                Me.OnPropertyChanged("GeneratedOn")
                 Me._items = Nothing
+                Me.OnPropertyChanged("GeneratedOn")
             End If
         End Set
     End Property
@@ -450,8 +450,8 @@ Public Class CachedReport
                ((Not CObj(value) Is Nothing) AndAlso (Not Me._countUsed.Equals(value))) OrElse _
                ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._countUsed) Is Nothing)) Then
                 Me._countUsed = value
-                Me.OnPropertyChanged("CountUsed")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CountUsed")
             End If
         End Set
     End Property
@@ -467,8 +467,8 @@ Public Class CachedReport
                ((Not value Is Nothing) AndAlso (Not Me._title.Equals(value))) OrElse _
                ((value Is Nothing) AndAlso (Not Me._title Is Nothing)) Then
                 Me._title = value
-                Me.OnPropertyChanged("Title")
                 Me._items = Nothing
+                Me.OnPropertyChanged("Title")
             End If
         End Set
     End Property
@@ -484,8 +484,8 @@ Public Class CachedReport
                ((Not CObj(value) Is Nothing) AndAlso (Not Me._reportType.Equals(value))) OrElse _
                ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._reportType) Is Nothing)) Then
                 Me._reportType = value
-                Me.OnPropertyChanged("ReportType")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ReportType")
             End If
         End Set
     End Property
@@ -501,8 +501,8 @@ Public Class CachedReport
                ((Not CObj(value) Is Nothing) AndAlso (Not Me._userID.Equals(value))) OrElse _
                ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._userID) Is Nothing)) Then
                 Me._userID = value
-                Me.OnPropertyChanged("UserID")
                 Me._items = Nothing
+                Me.OnPropertyChanged("UserID")
             End If
         End Set
     End Property
@@ -518,8 +518,8 @@ Public Class CachedReport
                ((Not value Is Nothing) AndAlso (Not Me._userName.Equals(value))) OrElse _
                ((value Is Nothing) AndAlso (Not Me._userName Is Nothing)) Then
                 Me._userName = value
-                Me.OnPropertyChanged("UserName")
                 Me._items = Nothing
+                Me.OnPropertyChanged("UserName")
             End If
         End Set
     End Property
@@ -535,8 +535,8 @@ Public Class CachedReport
                ((Not CObj(value) Is Nothing) AndAlso (Not Me._reportStatus.Equals(value))) OrElse _
                ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._reportStatus) Is Nothing)) Then
                 Me._reportStatus = value
-                Me.OnPropertyChanged("ReportStatus")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ReportStatus")
             End If
         End Set
     End Property
@@ -552,8 +552,8 @@ Public Class CachedReport
                ((Not CObj(value) Is Nothing) AndAlso (Not Me._lastDownloadUserID.Equals(value))) OrElse _
                ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._lastDownloadUserID) Is Nothing)) Then
                 Me._lastDownloadUserID = value
-                Me.OnPropertyChanged("LastDownloadUserID")
                 Me._items = Nothing
+                Me.OnPropertyChanged("LastDownloadUserID")
             End If
         End Set
     End Property
@@ -569,8 +569,8 @@ Public Class CachedReport
                ((Not value Is Nothing) AndAlso (Not Me._lastDownloadUserName.Equals(value))) OrElse _
                ((value Is Nothing) AndAlso (Not Me._lastDownloadUserName Is Nothing)) Then
                 Me._lastDownloadUserName = value
-                Me.OnPropertyChanged("LastDownloadUserName")
                 Me._items = Nothing
+                Me.OnPropertyChanged("LastDownloadUserName")
             End If
         End Set
     End Property
@@ -586,8 +586,8 @@ Public Class CachedReport
                ((Not CObj(value) Is Nothing) AndAlso (Not Me._lastDownloadDate.Equals(value))) OrElse _
                ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._lastDownloadDate) Is Nothing)) Then
                 Me._lastDownloadDate = value
-                Me.OnPropertyChanged("LastDownloadDate")
                 Me._items = Nothing
+                Me.OnPropertyChanged("LastDownloadDate")
             End If
         End Set
     End Property
@@ -603,8 +603,8 @@ Public Class CachedReport
                ((Not CObj(value) Is Nothing) AndAlso (Not Me._processID.Equals(value))) OrElse _
                ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._processID) Is Nothing)) Then
                 Me._processID = value
-                Me.OnPropertyChanged("ProcessID")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ProcessID")
             End If
         End Set
     End Property
@@ -620,8 +620,8 @@ Public Class CachedReport
                ((Not CObj(value) Is Nothing) AndAlso (Not Me._stableDate.Equals(value))) OrElse _
                ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._stableDate) Is Nothing)) Then
                 Me._stableDate = value
-                Me.OnPropertyChanged("StableDate")
                 Me._items = Nothing
+                Me.OnPropertyChanged("StableDate")
             End If
         End Set
     End Property
@@ -637,8 +637,8 @@ Public Class CachedReport
                ((Not value Is Nothing) AndAlso (Not Me._downloadFileName.Equals(value))) OrElse _
                ((value Is Nothing) AndAlso (Not Me._downloadFileName Is Nothing)) Then
                 Me._downloadFileName = value
-                Me.OnPropertyChanged("DownloadFileName")
                 Me._items = Nothing
+                Me.OnPropertyChanged("DownloadFileName")
             End If
         End Set
     End Property
@@ -656,8 +656,8 @@ Public Class CachedReport
             If (Not Me._xsltQueueExportId.HasValue AndAlso value.HasValue) OrElse _
                (Me._xsltQueueExportId.HasValue AndAlso Not Me._xsltQueueExportId.Value.Equals(value)) Then
                 Me._xsltQueueExportId = value
-                Me.OnPropertyChanged("XsltQueueExportId")
                 Me._items = Nothing
+                Me.OnPropertyChanged("XsltQueueExportId")
             End If
         End Set
     End Property
@@ -672,8 +672,8 @@ Public Class CachedReport
             If (Not Me._xsltManagerId.HasValue AndAlso value.HasValue) OrElse _
                (Me._xsltManagerId.HasValue AndAlso Not Me._xsltManagerId.Value.Equals(value)) Then
                 Me._xsltManagerId = value
-                Me.OnPropertyChanged("XsltManagerId")
                 Me._items = Nothing
+                Me.OnPropertyChanged("XsltManagerId")
             End If
         End Set
     End Property
@@ -688,8 +688,8 @@ Public Class CachedReport
             If (Not Me._providerType.HasValue AndAlso value.HasValue) OrElse _
                (Me._providerType.HasValue AndAlso Not Me._providerType.Value.Equals(value)) Then
                 Me._providerType = value
-                Me.OnPropertyChanged("ProviderType")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ProviderType")
             End If
         End Set
     End Property

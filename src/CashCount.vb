@@ -120,10 +120,10 @@ Public Class CashCount
                 ' property see the new value. Assigning an equal value changes nothing and
                 ' raises no event.
                 _transactionCashCountID = value
-                OnPropertyChanged("TransactionCashCountID")
                 ' Items holds boxed copies of the field values. Any change must drop the cache,
                 ' or Items would keep reporting the old value.
                 _items = Nothing
+                OnPropertyChanged("TransactionCashCountID")
             End If
         End Set
         Get
@@ -137,8 +137,8 @@ Public Class CashCount
                (CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value) _
                OrElse CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
         Get
@@ -155,8 +155,8 @@ Public Class CashCount
                (CObj(value) IsNot Nothing AndAlso Not _total.Equals(value) _
                OrElse CObj(value) Is Nothing AndAlso CObj(_total) IsNot Nothing) Then
                 _total = value
-                OnPropertyChanged("Total")
                 _items = Nothing
+                OnPropertyChanged("Total")
             End If
         End Set
         Get
@@ -170,8 +170,8 @@ Public Class CashCount
                (CObj(value) IsNot Nothing AndAlso Not _amountToCompare.Equals(value) _
                OrElse CObj(value) Is Nothing AndAlso CObj(_amountToCompare) IsNot Nothing) Then
                 _amountToCompare = value
-                OnPropertyChanged("AmountToCompare")
                 _items = Nothing
+                OnPropertyChanged("AmountToCompare")
             End If
         End Set
         Get
@@ -185,8 +185,8 @@ Public Class CashCount
                (CObj(value) IsNot Nothing AndAlso Not _variance.Equals(value) _
                OrElse CObj(value) Is Nothing AndAlso CObj(_variance) IsNot Nothing) Then
                 _variance = value
-                OnPropertyChanged("Variance")
                 _items = Nothing
+                OnPropertyChanged("Variance")
             End If
         End Set
         Get
@@ -200,8 +200,8 @@ Public Class CashCount
                (CObj(value) IsNot Nothing AndAlso Not _registers.Equals(value) _
                OrElse CObj(value) Is Nothing AndAlso CObj(_registers) IsNot Nothing) Then
                 _registers = value
-                OnPropertyChanged("Registers")
                 _items = Nothing
+                OnPropertyChanged("Registers")
             End If
         End Set
         Get
@@ -215,8 +215,8 @@ Public Class CashCount
                (CObj(value) IsNot Nothing AndAlso Not _custom1.Equals(value) _
                OrElse CObj(value) Is Nothing AndAlso CObj(_custom1) IsNot Nothing) Then
                 _custom1 = value
-                OnPropertyChanged("Custom1")
                 _items = Nothing
+                OnPropertyChanged("Custom1")
             End If
         End Set
         Get
@@ -230,8 +230,8 @@ Public Class CashCount
                (CObj(value) IsNot Nothing AndAlso Not _custom2.Equals(value) _
                OrElse CObj(value) Is Nothing AndAlso CObj(_custom2) IsNot Nothing) Then
                 _custom2 = value
-                OnPropertyChanged("Custom2")
                 _items = Nothing
+                OnPropertyChanged("Custom2")
             End If
         End Set
         Get
@@ -248,8 +248,8 @@ Public Class CashCount
                (CObj(value) IsNot Nothing AndAlso Not _custom3.Equals(value) _
                OrElse CObj(value) Is Nothing AndAlso CObj(_custom3) IsNot Nothing) Then
                 _custom3 = value
-                OnPropertyChanged("Custom3")
                 _items = Nothing
+                OnPropertyChanged("Custom3")
             End If
         End Set
         Get
@@ -263,8 +263,8 @@ Public Class CashCount
                (CObj(value) IsNot Nothing AndAlso Not _custom4.Equals(value) _
                OrElse CObj(value) Is Nothing AndAlso CObj(_custom4) IsNot Nothing) Then
                 _custom4 = value
-                OnPropertyChanged("Custom4")
                 _items = Nothing
+                OnPropertyChanged("Custom4")
             End If
         End Set
         Get
@@ -278,8 +278,8 @@ Public Class CashCount
                (CObj(value) IsNot Nothing AndAlso Not _custom5.Equals(value) _
                OrElse CObj(value) Is Nothing AndAlso CObj(_custom5) IsNot Nothing) Then
                 _custom5 = value
-                OnPropertyChanged("Custom5")
                 _items = Nothing
+                OnPropertyChanged("Custom5")
             End If
         End Set
         Get
@@ -293,8 +293,8 @@ Public Class CashCount
                (CObj(value) IsNot Nothing AndAlso Not _custom6.Equals(value) _
                OrElse CObj(value) Is Nothing AndAlso CObj(_custom6) IsNot Nothing) Then
                 _custom6 = value
-                OnPropertyChanged("Custom6")
                 _items = Nothing
+                OnPropertyChanged("Custom6")
             End If
         End Set
         Get
@@ -308,8 +308,8 @@ Public Class CashCount
                (CObj(value) IsNot Nothing AndAlso Not _custom7.Equals(value) _
                OrElse CObj(value) Is Nothing AndAlso CObj(_custom7) IsNot Nothing) Then
                 _custom7 = value
-                OnPropertyChanged("Custom7")
                 _items = Nothing
+                OnPropertyChanged("Custom7")
             End If
         End Set
         Get
@@ -326,8 +326,8 @@ Public Class CashCount
                (CObj(value) IsNot Nothing AndAlso Not _timeStamp.Equals(value) _
                OrElse CObj(value) Is Nothing AndAlso CObj(_timeStamp) IsNot Nothing) Then
                 _timeStamp = value
-                OnPropertyChanged("TimeStamp")
                 _items = Nothing
+                OnPropertyChanged("TimeStamp")
             End If
         End Set
         Get
@@ -345,8 +345,8 @@ Public Class CashCount
                (value IsNot Nothing AndAlso Not _clerkName.Equals(value) _
                OrElse value Is Nothing AndAlso _clerkName IsNot Nothing) Then
                 _clerkName = value
-                OnPropertyChanged("ClerkName")
                 _items = Nothing
+                OnPropertyChanged("ClerkName")
             End If
         End Set
         Get
@@ -360,8 +360,8 @@ Public Class CashCount
                (CObj(value) IsNot Nothing AndAlso Not _used.Equals(value) _
                OrElse CObj(value) Is Nothing AndAlso CObj(_used) IsNot Nothing) Then
                 _used = value
-                OnPropertyChanged("Used")
                 _items = Nothing
+                OnPropertyChanged("Used")
             End If
         End Set
         Get
@@ -375,8 +375,8 @@ Public Class CashCount
                (CObj(value) IsNot Nothing AndAlso Not _userID.Equals(value) _
                OrElse CObj(value) Is Nothing AndAlso CObj(_userID) IsNot Nothing) Then
                 _userID = value
-                OnPropertyChanged("UserID")
                 _items = Nothing
+                OnPropertyChanged("UserID")
             End If
         End Set
         Get
@@ -390,8 +390,8 @@ Public Class CashCount
                (CObj(value) IsNot Nothing AndAlso Not _managerID.Equals(value) _
                OrElse CObj(value) Is Nothing AndAlso CObj(_managerID) IsNot Nothing) Then
                 _managerID = value
-                OnPropertyChanged("ManagerID")
                 _items = Nothing
+                OnPropertyChanged("ManagerID")
             End If
         End Set
         Get
@@ -405,8 +405,8 @@ Public Class CashCount
                (value IsNot Nothing AndAlso Not _displayName.Equals(value) _
                OrElse value Is Nothing AndAlso _displayName IsNot Nothing) Then
                 _displayName = value
-                OnPropertyChanged("DisplayName")
                 _items = Nothing
+                OnPropertyChanged("DisplayName")
             End If
         End Set
         Get
@@ -420,8 +420,8 @@ Public Class CashCount
                (value IsNot Nothing AndAlso Not _varianceReason.Equals(value) _
                OrElse value Is Nothing AndAlso _varianceReason IsNot Nothing) Then
                 _varianceReason = value
-                OnPropertyChanged("VarianceReason")
                 _items = Nothing
+                OnPropertyChanged("VarianceReason")
             End If
         End Set
         Get
@@ -435,8 +435,8 @@ Public Class CashCount
                (CObj(value) IsNot Nothing AndAlso Not _managerAuthorisationOverride.Equals(value) _
                OrElse CObj(value) Is Nothing AndAlso CObj(_managerAuthorisationOverride) IsNot Nothing) Then
                 _managerAuthorisationOverride = value
-                OnPropertyChanged("ManagerAuthorisationOverride")
                 _items = Nothing
+                OnPropertyChanged("ManagerAuthorisationOverride")
             End If
         End Set
         Get
@@ -450,8 +450,8 @@ Public Class CashCount
                (CObj(value) IsNot Nothing AndAlso Not _custom8.Equals(value) _
                OrElse CObj(value) Is Nothing AndAlso CObj(_custom8) IsNot Nothing) Then
                 _custom8 = value
-                OnPropertyChanged("Custom8")
                 _items = Nothing
+                OnPropertyChanged("Custom8")
             End If
         End Set
         Get
@@ -465,8 +465,8 @@ Public Class CashCount
                (CObj(value) IsNot Nothing AndAlso Not _excludeTotalCustom1.Equals(value) _
                OrElse CObj(value) Is Nothing AndAlso CObj(_excludeTotalCustom1) IsNot Nothing) Then
                 _excludeTotalCustom1 = value
-                OnPropertyChanged("ExcludeTotalCustom1")
                 _items = Nothing
+                OnPropertyChanged("ExcludeTotalCustom1")
             End If
         End Set
         Get
@@ -480,8 +480,8 @@ Public Class CashCount
                (CObj(value) IsNot Nothing AndAlso Not _compareAmountDetail1.Equals(value) _
                OrElse CObj(value) Is Nothing AndAlso CObj(_compareAmountDetail1) IsNot Nothing) Then
                 _compareAmountDetail1 = value
-                OnPropertyChanged("CompareAmountDetail1")
                 _items = Nothing
+                OnPropertyChanged("CompareAmountDetail1")
             End If
         End Set
         Get
@@ -495,8 +495,8 @@ Public Class CashCount
                (CObj(value) IsNot Nothing AndAlso Not _compareAmountDetail2.Equals(value) _
                OrElse CObj(value) Is Nothing AndAlso CObj(_compareAmountDetail2) IsNot Nothing) Then
                 _compareAmountDetail2 = value
-                OnPropertyChanged("CompareAmountDetail2")
                 _items = Nothing
+                OnPropertyChanged("CompareAmountDetail2")
             End If
         End Set
         Get
@@ -510,8 +510,8 @@ Public Class CashCount
                (CObj(value) IsNot Nothing AndAlso Not _compareAmountDetail3.Equals(value) _
                OrElse CObj(value) Is Nothing AndAlso CObj(_compareAmountDetail3) IsNot Nothing) Then
                 _compareAmountDetail3 = value
-                OnPropertyChanged("CompareAmountDetail3")
                 _items = Nothing
+                OnPropertyChanged("CompareAmountDetail3")
             End If
         End Set
         Get
@@ -525,8 +525,8 @@ Public Class CashCount
                (CObj(value) IsNot Nothing AndAlso Not _businessDay.Equals(value) _
                OrElse CObj(value) Is Nothing AndAlso CObj(_businessDay) IsNot Nothing) Then
                 _businessDay = value
-                OnPropertyChanged("BusinessDay")
                 _items = Nothing
+                OnPropertyChanged("BusinessDay")
             End If
         End Set
         Get

@@ -30,8 +30,8 @@ Public Class CashCountDetail
         Set(ByVal value As String)
             If Not String.Equals(_denominationCode, value) Then
                 _denominationCode = value
-                OnPropertyChanged("DenominationCode")
                 _items = Nothing
+                OnPropertyChanged("DenominationCode")
             End If
         End Set
     End Property
@@ -43,8 +43,8 @@ Public Class CashCountDetail
         Set(ByVal value As Integer)
             If _quantity <> value Then
                 _quantity = value
-                OnPropertyChanged("Quantity")
                 _items = Nothing
+                OnPropertyChanged("Quantity")
             End If
         End Set
     End Property
@@ -56,8 +56,8 @@ Public Class CashCountDetail
         Set(ByVal value As Decimal)
             If _amount <> value Then
                 _amount = value
-                OnPropertyChanged("Amount")
                 _items = Nothing
+                OnPropertyChanged("Amount")
             End If
         End Set
     End Property

@@ -93,8 +93,8 @@ Public Class ClientVersion
             ' "" counts as a change, Nothing to Nothing does not.
             If (_clientName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _clientName.Equals(value)) OrElse (value Is Nothing AndAlso _clientName IsNot Nothing) Then
                 _clientName = value
-                OnPropertyChanged("ClientName")
                 _items = Nothing
+                OnPropertyChanged("ClientName")
             End If
         End Set
     End Property
@@ -106,8 +106,8 @@ Public Class ClientVersion
         Set(ByVal value As String)
             If (_clientVersionNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _clientVersionNumber.Equals(value)) OrElse (value Is Nothing AndAlso _clientVersionNumber IsNot Nothing) Then
                 _clientVersionNumber = value
-                OnPropertyChanged("ClientVersionNumber")
                 _items = Nothing
+                OnPropertyChanged("ClientVersionNumber")
             End If
         End Set
     End Property
@@ -120,8 +120,8 @@ Public Class ClientVersion
             ' DateTime.Equals compares ticks only, so changing just the Kind is not stored.
             If Not _lastUpdatedDate.Equals(value) Then
                 _lastUpdatedDate = value
-                OnPropertyChanged("LastUpdatedDate")
                 _items = Nothing
+                OnPropertyChanged("LastUpdatedDate")
             End If
         End Set
     End Property
@@ -133,8 +133,8 @@ Public Class ClientVersion
         Set(ByVal value As String)
             If (_clientVersionHash Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _clientVersionHash.Equals(value)) OrElse (value Is Nothing AndAlso _clientVersionHash IsNot Nothing) Then
                 _clientVersionHash = value
-                OnPropertyChanged("ClientVersionHash")
                 _items = Nothing
+                OnPropertyChanged("ClientVersionHash")
             End If
         End Set
     End Property
@@ -146,8 +146,8 @@ Public Class ClientVersion
         Set(ByVal value As String)
             If (_downloadURL Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _downloadURL.Equals(value)) OrElse (value Is Nothing AndAlso _downloadURL IsNot Nothing) Then
                 _downloadURL = value
-                OnPropertyChanged("DownloadURL")
                 _items = Nothing
+                OnPropertyChanged("DownloadURL")
             End If
         End Set
     End Property

@@ -50,8 +50,8 @@ Public Class SalesItemCosts
                 (Not value Is Nothing AndAlso Not _itemCode.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not _itemCode Is Nothing) Then
                 _itemCode = value
-                OnPropertyChanged("ItemCode")
                 Me._items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -65,8 +65,8 @@ Public Class SalesItemCosts
                 (Not value Is Nothing AndAlso Not _description.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not _description Is Nothing) Then
                 _description = value
-                OnPropertyChanged("Description")
                 Me._items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -83,8 +83,8 @@ Public Class SalesItemCosts
                 (Not CObj(value) Is Nothing AndAlso Not _foodCost.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso Not CObj(_foodCost) Is Nothing) Then
                 _foodCost = value
-                OnPropertyChanged("FoodCost")
                 Me._items = Nothing
+                OnPropertyChanged("FoodCost")
             End If
         End Set
     End Property
@@ -98,8 +98,8 @@ Public Class SalesItemCosts
                 (Not CObj(value) Is Nothing AndAlso Not _paperCost.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso Not CObj(_paperCost) Is Nothing) Then
                 _paperCost = value
-                OnPropertyChanged("PaperCost")
                 Me._items = Nothing
+                OnPropertyChanged("PaperCost")
             End If
         End Set
     End Property
@@ -372,8 +372,8 @@ Public Class XSLTWebService
             If Not _taskXSLTWebServiceID.HasValue AndAlso value.HasValue OrElse _
                 _taskXSLTWebServiceID.HasValue AndAlso Not _taskXSLTWebServiceID.Value.Equals(CObj(value)) Then
                 _taskXSLTWebServiceID = value
-                OnPropertyChanged("TaskXSLTWebServiceID")
                 Me._items = Nothing
+                OnPropertyChanged("TaskXSLTWebServiceID")
             End If
         End Set
     End Property
@@ -387,8 +387,8 @@ Public Class XSLTWebService
                 (Not value Is Nothing AndAlso Not _webServiceType.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not _webServiceType Is Nothing) Then
                 _webServiceType = value
-                OnPropertyChanged("WebServiceType")
                 Me._items = Nothing
+                OnPropertyChanged("WebServiceType")
             End If
         End Set
     End Property
@@ -402,8 +402,8 @@ Public Class XSLTWebService
                 (Not value Is Nothing AndAlso Not _description.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not _description Is Nothing) Then
                 _description = value
-                OnPropertyChanged("Description")
                 Me._items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -417,8 +417,8 @@ Public Class XSLTWebService
                 (Not value Is Nothing AndAlso Not _clientCertificate.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not _clientCertificate Is Nothing) Then
                 _clientCertificate = value
-                OnPropertyChanged("ClientCertificate")
                 Me._items = Nothing
+                OnPropertyChanged("ClientCertificate")
             End If
         End Set
     End Property
@@ -432,8 +432,8 @@ Public Class XSLTWebService
                 (Not value Is Nothing AndAlso Not _endpointAddress.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not _endpointAddress Is Nothing) Then
                 _endpointAddress = value
-                OnPropertyChanged("EndpointAddress")
                 Me._items = Nothing
+                OnPropertyChanged("EndpointAddress")
             End If
         End Set
     End Property
@@ -447,8 +447,8 @@ Public Class XSLTWebService
                 (Not value Is Nothing AndAlso Not _partnerId.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not _partnerId Is Nothing) Then
                 _partnerId = value
-                OnPropertyChanged("PartnerId")
                 Me._items = Nothing
+                OnPropertyChanged("PartnerId")
             End If
         End Set
     End Property
@@ -462,8 +462,8 @@ Public Class XSLTWebService
                 (Not value Is Nothing AndAlso Not _username.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not _username Is Nothing) Then
                 _username = value
-                OnPropertyChanged("Username")
                 Me._items = Nothing
+                OnPropertyChanged("Username")
             End If
         End Set
     End Property
@@ -477,8 +477,8 @@ Public Class XSLTWebService
                 (Not value Is Nothing AndAlso Not _password.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not _password Is Nothing) Then
                 _password = value
-                OnPropertyChanged("Password")
                 Me._items = Nothing
+                OnPropertyChanged("Password")
             End If
         End Set
     End Property

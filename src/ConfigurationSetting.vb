@@ -46,8 +46,8 @@ Imports Brinofen.Common.Domain
                 ' The field is written before OnPropertyChanged so that handlers reading the
                 ' property see the new value.
                 _configurationSettingID = value
-                OnPropertyChanged("ConfigurationSettingID")
                 _items = Nothing
+                OnPropertyChanged("ConfigurationSettingID")
             End If
         End Set
     End Property
@@ -59,8 +59,8 @@ Imports Brinofen.Common.Domain
         Set(ByVal value As Integer)
             If (CObj(_configurationSubGroupID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _configurationSubGroupID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_configurationSubGroupID) IsNot Nothing)) Then
                 _configurationSubGroupID = value
-                OnPropertyChanged("ConfigurationSubGroupID")
                 _items = Nothing
+                OnPropertyChanged("ConfigurationSubGroupID")
             End If
         End Set
     End Property
@@ -72,8 +72,8 @@ Imports Brinofen.Common.Domain
         Set(ByVal value As Integer)
             If (CObj(_configurationEnum) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _configurationEnum.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_configurationEnum) IsNot Nothing)) Then
                 _configurationEnum = value
-                OnPropertyChanged("ConfigurationEnum")
                 _items = Nothing
+                OnPropertyChanged("ConfigurationEnum")
             End If
         End Set
     End Property
@@ -85,8 +85,8 @@ Imports Brinofen.Common.Domain
         Set(ByVal value As Integer)
             If (CObj(_type) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _type.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_type) IsNot Nothing)) Then
                 _type = value
-                OnPropertyChanged("Type")
                 _items = Nothing
+                OnPropertyChanged("Type")
             End If
         End Set
     End Property
@@ -102,8 +102,8 @@ Imports Brinofen.Common.Domain
             ' counts as a change, and Nothing to Nothing does not.
             If (_value Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _value.Equals(value)) OrElse (value Is Nothing AndAlso _value IsNot Nothing)) Then
                 _value = value
-                OnPropertyChanged("Value")
                 _items = Nothing
+                OnPropertyChanged("Value")
             End If
         End Set
     End Property
@@ -115,8 +115,8 @@ Imports Brinofen.Common.Domain
         Set(ByVal value As String)
             If (_allowedValues Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _allowedValues.Equals(value)) OrElse (value Is Nothing AndAlso _allowedValues IsNot Nothing)) Then
                 _allowedValues = value
-                OnPropertyChanged("AllowedValues")
                 _items = Nothing
+                OnPropertyChanged("AllowedValues")
             End If
         End Set
     End Property
@@ -130,8 +130,8 @@ Imports Brinofen.Common.Domain
             ' alone still raises the event.
             If (_name Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _name.Equals(value)) OrElse (value Is Nothing AndAlso _name IsNot Nothing)) Then
                 _name = value
-                OnPropertyChanged("Name")
                 _items = Nothing
+                OnPropertyChanged("Name")
             End If
         End Set
     End Property
@@ -143,8 +143,8 @@ Imports Brinofen.Common.Domain
         Set(ByVal value As String)
             If (_helpText Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _helpText.Equals(value)) OrElse (value Is Nothing AndAlso _helpText IsNot Nothing)) Then
                 _helpText = value
-                OnPropertyChanged("HelpText")
                 _items = Nothing
+                OnPropertyChanged("HelpText")
             End If
         End Set
     End Property
@@ -158,8 +158,8 @@ Imports Brinofen.Common.Domain
             ' True and False raises the event.
             If (CObj(_allowChange) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _allowChange.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_allowChange) IsNot Nothing)) Then
                 _allowChange = value
-                OnPropertyChanged("AllowChange")
                 _items = Nothing
+                OnPropertyChanged("AllowChange")
             End If
         End Set
     End Property

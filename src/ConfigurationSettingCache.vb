@@ -37,9 +37,9 @@ Public Class ConfigurationSettingCache
             ' first clause short-circuits, so Equals is never called on it.
             If _value Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _value.Equals(value)) OrElse (value Is Nothing AndAlso Not _value Is Nothing) Then
                 _value = value
-                OnPropertyChanged("Value")
                 ' Drops the cached Items snapshot so the next read reflects the new value.
                 _items = Nothing
+                OnPropertyChanged("Value")
             End If
         End Set
     End Property
@@ -52,8 +52,8 @@ Public Class ConfigurationSettingCache
             ' raises nothing.
             If CObj(_type) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _type.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_type) Is Nothing) Then
                 _type = value
-                OnPropertyChanged("Type")
                 _items = Nothing
+                OnPropertyChanged("Type")
             End If
         End Set
     End Property
@@ -67,8 +67,8 @@ Public Class ConfigurationSettingCache
             ' again raises no change.
             If _exceptions Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _exceptions.Equals(value)) OrElse (value Is Nothing AndAlso Not _exceptions Is Nothing) Then
                 _exceptions = value
-                OnPropertyChanged("Exceptions")
                 _items = Nothing
+                OnPropertyChanged("Exceptions")
             End If
         End Set
     End Property

@@ -37,9 +37,9 @@ Public Class ConfigurationZoneTemplate
       ' fires only when the value actually differs.
       If CObj(Me._configurationZoneTemplateID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not Me._configurationZoneTemplateID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._configurationZoneTemplateID) IsNot Nothing) Then
         Me._configurationZoneTemplateID = Value
-        OnPropertyChanged("ConfigurationZoneTemplateID")
         ' Drops the cached Items dictionary so the next read rebuilds it with the new value.
         Me._items = Nothing
+        OnPropertyChanged("ConfigurationZoneTemplateID")
       End If
     End Set
   End Property
@@ -50,8 +50,8 @@ Public Class ConfigurationZoneTemplate
     Set(ByVal value As Integer)
       If CObj(Me._zoneID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not Me._zoneID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._zoneID) IsNot Nothing) Then
         Me._zoneID = Value
-        OnPropertyChanged("ZoneID")
         Me._items = Nothing
+        OnPropertyChanged("ZoneID")
       End If
     End Set
   End Property
@@ -62,8 +62,8 @@ Public Class ConfigurationZoneTemplate
     Set(ByVal value As Integer)
       If CObj(Me._configurationTemplateID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not Me._configurationTemplateID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._configurationTemplateID) IsNot Nothing) Then
         Me._configurationTemplateID = Value
-        OnPropertyChanged("ConfigurationTemplateID")
         Me._items = Nothing
+        OnPropertyChanged("ConfigurationTemplateID")
       End If
     End Set
   End Property

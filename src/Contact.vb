@@ -19,8 +19,8 @@ Public Class Contact
         Set(ByVal value As Long)
             If Not _contactID.Equals(value) Then
                 _contactID = value
-                OnPropertyChanged("ContactID")
                 _items = Nothing
+                OnPropertyChanged("ContactID")
             End If
         End Set
     End Property

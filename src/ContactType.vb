@@ -33,8 +33,8 @@ Public Class ContactType
                  (Not CObj(Value) Is Nothing AndAlso Not _contactTypeID.Equals(Value)) OrElse _
                  (CObj(Value) Is Nothing AndAlso Not CObj(_contactTypeID) Is Nothing) Then
                 _contactTypeID = Value
-                Me.OnPropertyChanged("ContactTypeID")
                 _items = Nothing
+                Me.OnPropertyChanged("ContactTypeID")
             End If
         End Set
     End Property
@@ -50,8 +50,8 @@ Public Class ContactType
                  (Not Value Is Nothing AndAlso Not _description.Equals(Value)) OrElse _
                  (Value Is Nothing AndAlso Not _description Is Nothing) Then
                 _description = Value
-                Me.OnPropertyChanged("Description")
                 _items = Nothing
+                Me.OnPropertyChanged("Description")
             End If
         End Set
     End Property

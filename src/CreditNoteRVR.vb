@@ -77,10 +77,10 @@ Public Class CreditNoteRVR
                 _storeNumber = value
                 ' The field is written before the event, so handlers that read the property see
                 ' the new value.
-                OnPropertyChanged("StoreNumber")
                 ' Dropping the cached snapshot makes the next read of Items rebuild it from the
                 ' current fields. Every setter does this.
                 _items = Nothing
+                OnPropertyChanged("StoreNumber")
             End If
         End Set
     End Property
@@ -108,8 +108,8 @@ Public Class CreditNoteRVR
         Set(ByVal value As String)
             If Not _orderNumber Is Nothing AndAlso Not _orderNumber.Equals(value) OrElse (_orderNumber Is Nothing AndAlso Not value Is Nothing) Then
                 _orderNumber = value
-                OnPropertyChanged("OrderNumber")
                 _items = Nothing
+                OnPropertyChanged("OrderNumber")
             End If
         End Set
     End Property
@@ -137,8 +137,8 @@ Public Class CreditNoteRVR
         Set(ByVal value As String)
             If Not _shipmentNumber Is Nothing AndAlso Not _shipmentNumber.Equals(value) OrElse (_shipmentNumber Is Nothing AndAlso Not value Is Nothing) Then
                 _shipmentNumber = value
-                OnPropertyChanged("ShipmentNumber")
                 _items = Nothing
+                OnPropertyChanged("ShipmentNumber")
             End If
         End Set
     End Property
@@ -166,8 +166,8 @@ Public Class CreditNoteRVR
         Set(ByVal value As String)
             If Not _itemCode Is Nothing AndAlso Not _itemCode.Equals(value) OrElse (_itemCode Is Nothing AndAlso Not value Is Nothing) Then
                 _itemCode = value
-                OnPropertyChanged("ItemCode")
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -195,8 +195,8 @@ Public Class CreditNoteRVR
         Set(ByVal value As String)
             If Not _description Is Nothing AndAlso Not _description.Equals(value) OrElse (_description Is Nothing AndAlso Not value Is Nothing) Then
                 _description = value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -224,8 +224,8 @@ Public Class CreditNoteRVR
         Set(ByVal value As String)
             If Not _sellUnit Is Nothing AndAlso Not _sellUnit.Equals(value) OrElse (_sellUnit Is Nothing AndAlso Not value Is Nothing) Then
                 _sellUnit = value
-                OnPropertyChanged("SellUnit")
                 _items = Nothing
+                OnPropertyChanged("SellUnit")
             End If
         End Set
     End Property
@@ -257,8 +257,8 @@ Public Class CreditNoteRVR
             ' instance stores it and raises the event.
             If Not _iTransaction_num = Nothing AndAlso Not _iTransaction_num.Equals(value) OrElse (_iTransaction_num = Nothing AndAlso Not value = Nothing) Then
                 _iTransaction_num = value
-                OnPropertyChanged("iTransaction_num")
                 _items = Nothing
+                OnPropertyChanged("iTransaction_num")
             End If
         End Set
     End Property
@@ -286,8 +286,8 @@ Public Class CreditNoteRVR
         Set(ByVal value As String)
             If Not _invoiceNum Is Nothing AndAlso Not _invoiceNum.Equals(value) OrElse (_invoiceNum Is Nothing AndAlso Not value Is Nothing) Then
                 _invoiceNum = value
-                OnPropertyChanged("InvoiceNum")
                 _items = Nothing
+                OnPropertyChanged("InvoiceNum")
             End If
         End Set
     End Property
@@ -315,8 +315,8 @@ Public Class CreditNoteRVR
         Set(ByVal value As String)
             If Not _vendorCode Is Nothing AndAlso Not _vendorCode.Equals(value) OrElse (_vendorCode Is Nothing AndAlso Not value Is Nothing) Then
                 _vendorCode = value
-                OnPropertyChanged("VendorCode")
                 _items = Nothing
+                OnPropertyChanged("VendorCode")
             End If
         End Set
     End Property
@@ -344,8 +344,8 @@ Public Class CreditNoteRVR
         Set(ByVal value As String)
             If Not _vendorName Is Nothing AndAlso Not _vendorName.Equals(value) OrElse (_vendorName Is Nothing AndAlso Not value Is Nothing) Then
                 _vendorName = value
-                OnPropertyChanged("VendorName")
                 _items = Nothing
+                OnPropertyChanged("VendorName")
             End If
         End Set
     End Property
@@ -375,8 +375,8 @@ Public Class CreditNoteRVR
             ' as equal to NaN, so storing NaN over NaN raises nothing.
             If Not _orderQty = Nothing AndAlso Not _orderQty.Equals(value) OrElse (_orderQty = Nothing AndAlso Not value = Nothing) Then
                 _orderQty = value
-                OnPropertyChanged("OrderQty")
                 _items = Nothing
+                OnPropertyChanged("OrderQty")
             End If
         End Set
     End Property
@@ -404,8 +404,8 @@ Public Class CreditNoteRVR
         Set(ByVal value As Double)
             If Not _shippedQty = Nothing AndAlso Not _shippedQty.Equals(value) OrElse (_shippedQty = Nothing AndAlso Not value = Nothing) Then
                 _shippedQty = value
-                OnPropertyChanged("ShippedQty")
                 _items = Nothing
+                OnPropertyChanged("ShippedQty")
             End If
         End Set
     End Property
@@ -433,8 +433,8 @@ Public Class CreditNoteRVR
         Set(ByVal value As Double)
             If Not _receiveQty = Nothing AndAlso Not _receiveQty.Equals(value) OrElse (_receiveQty = Nothing AndAlso Not value = Nothing) Then
                 _receiveQty = value
-                OnPropertyChanged("ReceiveQty")
                 _items = Nothing
+                OnPropertyChanged("ReceiveQty")
             End If
         End Set
     End Property
@@ -462,8 +462,8 @@ Public Class CreditNoteRVR
         Set(ByVal value As Double)
             If Not _returnedQty = Nothing AndAlso Not _returnedQty.Equals(value) OrElse (_returnedQty = Nothing AndAlso Not value = Nothing) Then
                 _returnedQty = value
-                OnPropertyChanged("ReturnedQty")
                 _items = Nothing
+                OnPropertyChanged("ReturnedQty")
             End If
         End Set
     End Property
@@ -491,8 +491,8 @@ Public Class CreditNoteRVR
         Set(ByVal value As Double)
             If Not _creditedQty = Nothing AndAlso Not _creditedQty.Equals(value) OrElse (_creditedQty = Nothing AndAlso Not value = Nothing) Then
                 _creditedQty = value
-                OnPropertyChanged("CreditedQty")
                 _items = Nothing
+                OnPropertyChanged("CreditedQty")
             End If
         End Set
     End Property
@@ -520,8 +520,8 @@ Public Class CreditNoteRVR
         Set(ByVal value As Double)
             If Not _invoiceQty = Nothing AndAlso Not _invoiceQty.Equals(value) OrElse (_invoiceQty = Nothing AndAlso Not value = Nothing) Then
                 _invoiceQty = value
-                OnPropertyChanged("InvoiceQty")
                 _items = Nothing
+                OnPropertyChanged("InvoiceQty")
             End If
         End Set
     End Property
@@ -551,8 +551,8 @@ Public Class CreditNoteRVR
             ' Going from 1.0D to 1.00D is no change and raises nothing.
             If Not _sellUnitPrice = Nothing AndAlso Not _sellUnitPrice.Equals(value) OrElse (_sellUnitPrice = Nothing AndAlso Not value = Nothing) Then
                 _sellUnitPrice = value
-                OnPropertyChanged("SellUnitPrice")
                 _items = Nothing
+                OnPropertyChanged("SellUnitPrice")
             End If
         End Set
     End Property
@@ -580,8 +580,8 @@ Public Class CreditNoteRVR
         Set(ByVal value As Decimal)
             If Not _unitPrice = Nothing AndAlso Not _unitPrice.Equals(value) OrElse (_unitPrice = Nothing AndAlso Not value = Nothing) Then
                 _unitPrice = value
-                OnPropertyChanged("UnitPrice")
                 _items = Nothing
+                OnPropertyChanged("UnitPrice")
             End If
         End Set
     End Property
@@ -609,8 +609,8 @@ Public Class CreditNoteRVR
         Set(ByVal value As Decimal)
             If Not _costAmt = Nothing AndAlso Not _costAmt.Equals(value) OrElse (_costAmt = Nothing AndAlso Not value = Nothing) Then
                 _costAmt = value
-                OnPropertyChanged("CostAmt")
                 _items = Nothing
+                OnPropertyChanged("CostAmt")
             End If
         End Set
     End Property
@@ -641,8 +641,8 @@ Public Class CreditNoteRVR
             ' and raises no event.
             If Not _entryDate = Nothing AndAlso Not _entryDate.Equals(value) OrElse (_entryDate = Nothing AndAlso Not value = Nothing) Then
                 _entryDate = value
-                OnPropertyChanged("EntryDate")
                 _items = Nothing
+                OnPropertyChanged("EntryDate")
             End If
         End Set
     End Property
@@ -670,8 +670,8 @@ Public Class CreditNoteRVR
         Set(ByVal value As Date)
             If Not _applyDate = Nothing AndAlso Not _applyDate.Equals(value) OrElse (_applyDate = Nothing AndAlso Not value = Nothing) Then
                 _applyDate = value
-                OnPropertyChanged("ApplyDate")
                 _items = Nothing
+                OnPropertyChanged("ApplyDate")
             End If
         End Set
     End Property
@@ -699,8 +699,8 @@ Public Class CreditNoteRVR
         Set(ByVal value As Date)
             If Not _receiveDate = Nothing AndAlso Not _receiveDate.Equals(value) OrElse (_receiveDate = Nothing AndAlso Not value = Nothing) Then
                 _receiveDate = value
-                OnPropertyChanged("ReceiveDate")
                 _items = Nothing
+                OnPropertyChanged("ReceiveDate")
             End If
         End Set
     End Property
@@ -728,8 +728,8 @@ Public Class CreditNoteRVR
         Set(ByVal value As Date)
             If Not _creditDate = Nothing AndAlso Not _creditDate.Equals(value) OrElse (_creditDate = Nothing AndAlso Not value = Nothing) Then
                 _creditDate = value
-                OnPropertyChanged("CreditDate")
                 _items = Nothing
+                OnPropertyChanged("CreditDate")
             End If
         End Set
     End Property
@@ -757,8 +757,8 @@ Public Class CreditNoteRVR
         Set(ByVal value As Double)
             If Not _overReceive = Nothing AndAlso Not _overReceive.Equals(value) OrElse (_overReceive = Nothing AndAlso Not value = Nothing) Then
                 _overReceive = value
-                OnPropertyChanged("OverReceive")
                 _items = Nothing
+                OnPropertyChanged("OverReceive")
             End If
         End Set
     End Property
@@ -788,8 +788,8 @@ Public Class CreditNoteRVR
                 _short = value
                 ' The brackets on [Short] only escape the keyword. The property is named Short at
                 ' runtime, which matches this string.
-                OnPropertyChanged("Short")
                 _items = Nothing
+                OnPropertyChanged("Short")
             End If
         End Set
     End Property
@@ -817,8 +817,8 @@ Public Class CreditNoteRVR
         Set(ByVal value As Double)
             If Not _damaged = Nothing AndAlso Not _damaged.Equals(value) OrElse (_damaged = Nothing AndAlso Not value = Nothing) Then
                 _damaged = value
-                OnPropertyChanged("Damaged")
                 _items = Nothing
+                OnPropertyChanged("Damaged")
             End If
         End Set
     End Property
@@ -846,8 +846,8 @@ Public Class CreditNoteRVR
         Set(ByVal value As Double)
             If Not _lowQuality = Nothing AndAlso Not _lowQuality.Equals(value) OrElse (_lowQuality = Nothing AndAlso Not value = Nothing) Then
                 _lowQuality = value
-                OnPropertyChanged("LowQuality")
                 _items = Nothing
+                OnPropertyChanged("LowQuality")
             End If
         End Set
     End Property
@@ -875,8 +875,8 @@ Public Class CreditNoteRVR
         Set(ByVal value As Double)
             If Not _overShelf = Nothing AndAlso Not _overShelf.Equals(value) OrElse (_overShelf = Nothing AndAlso Not value = Nothing) Then
                 _overShelf = value
-                OnPropertyChanged("OverShelf")
                 _items = Nothing
+                OnPropertyChanged("OverShelf")
             End If
         End Set
     End Property
@@ -904,8 +904,8 @@ Public Class CreditNoteRVR
         Set(ByVal value As String)
             If Not _reason Is Nothing AndAlso Not _reason.Equals(value) OrElse (_reason Is Nothing AndAlso Not value Is Nothing) Then
                 _reason = value
-                OnPropertyChanged("Reason")
                 _items = Nothing
+                OnPropertyChanged("Reason")
             End If
         End Set
     End Property

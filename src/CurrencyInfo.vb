@@ -188,8 +188,8 @@ Public Class CurrencyInfo
             ' current value raises no event and keeps the cache.
             If (CObj(_currencyID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _currencyID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_currencyID) IsNot Nothing) Then
                 _currencyID = value
-                OnPropertyChanged("CurrencyID")
                 _items = Nothing
+                OnPropertyChanged("CurrencyID")
             End If
         End Set
     End Property
@@ -203,8 +203,8 @@ Public Class CurrencyInfo
             ' alone counts as a change. It raises OnPropertyChanged and drops the Items cache.
             If (_currencyCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _currencyCode.Equals(value)) OrElse (value Is Nothing AndAlso _currencyCode IsNot Nothing) Then
                 _currencyCode = value
-                OnPropertyChanged("CurrencyCode")
                 _items = Nothing
+                OnPropertyChanged("CurrencyCode")
             End If
         End Set
     End Property
@@ -216,8 +216,8 @@ Public Class CurrencyInfo
         Set(ByVal value As String)
             If (_title Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _title.Equals(value)) OrElse (value Is Nothing AndAlso _title IsNot Nothing) Then
                 _title = value
-                OnPropertyChanged("Title")
                 _items = Nothing
+                OnPropertyChanged("Title")
             End If
         End Set
     End Property
@@ -231,8 +231,8 @@ Public Class CurrencyInfo
             ' event only once.
             If (CObj(_conversionRate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _conversionRate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_conversionRate) IsNot Nothing) Then
                 _conversionRate = value
-                OnPropertyChanged("ConversionRate")
                 _items = Nothing
+                OnPropertyChanged("ConversionRate")
             End If
         End Set
     End Property
@@ -244,8 +244,8 @@ Public Class CurrencyInfo
         Set(ByVal value As Double)
             If (CObj(_reportingRate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _reportingRate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_reportingRate) IsNot Nothing) Then
                 _reportingRate = value
-                OnPropertyChanged("ReportingRate")
                 _items = Nothing
+                OnPropertyChanged("ReportingRate")
             End If
         End Set
     End Property
@@ -257,8 +257,8 @@ Public Class CurrencyInfo
         Set(ByVal value As String)
             If (_symbol Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _symbol.Equals(value)) OrElse (value Is Nothing AndAlso _symbol IsNot Nothing) Then
                 _symbol = value
-                OnPropertyChanged("Symbol")
                 _items = Nothing
+                OnPropertyChanged("Symbol")
             End If
         End Set
     End Property
@@ -270,8 +270,8 @@ Public Class CurrencyInfo
         Set(ByVal value As String)
             If (_denominatonCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _denominatonCode.Equals(value)) OrElse (value Is Nothing AndAlso _denominatonCode IsNot Nothing) Then
                 _denominatonCode = value
-                OnPropertyChanged("DenominatonCode")
                 _items = Nothing
+                OnPropertyChanged("DenominatonCode")
             End If
         End Set
     End Property
@@ -283,8 +283,8 @@ Public Class CurrencyInfo
         Set(ByVal value As String)
             If (_format Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _format.Equals(value)) OrElse (value Is Nothing AndAlso _format IsNot Nothing) Then
                 _format = value
-                OnPropertyChanged("Format")
                 _items = Nothing
+                OnPropertyChanged("Format")
             End If
         End Set
     End Property
@@ -296,8 +296,8 @@ Public Class CurrencyInfo
         Set(ByVal value As String)
             If (_decimalSep Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _decimalSep.Equals(value)) OrElse (value Is Nothing AndAlso _decimalSep IsNot Nothing) Then
                 _decimalSep = value
-                OnPropertyChanged("DecimalSep")
                 _items = Nothing
+                OnPropertyChanged("DecimalSep")
             End If
         End Set
     End Property
@@ -309,8 +309,8 @@ Public Class CurrencyInfo
         Set(ByVal value As String)
             If (_thousandsSep Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _thousandsSep.Equals(value)) OrElse (value Is Nothing AndAlso _thousandsSep IsNot Nothing) Then
                 _thousandsSep = value
-                OnPropertyChanged("ThousandsSep")
                 _items = Nothing
+                OnPropertyChanged("ThousandsSep")
             End If
         End Set
     End Property
@@ -322,8 +322,8 @@ Public Class CurrencyInfo
         Set(ByVal value As String)
             If (_denominationSet Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _denominationSet.Equals(value)) OrElse (value Is Nothing AndAlso _denominationSet IsNot Nothing) Then
                 _denominationSet = value
-                OnPropertyChanged("DenominationSet")
                 _items = Nothing
+                OnPropertyChanged("DenominationSet")
             End If
         End Set
     End Property
@@ -335,8 +335,8 @@ Public Class CurrencyInfo
         Set(ByVal value As String)
             If (_minorSymbol Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _minorSymbol.Equals(value)) OrElse (value Is Nothing AndAlso _minorSymbol IsNot Nothing) Then
                 _minorSymbol = value
-                OnPropertyChanged("MinorSymbol")
                 _items = Nothing
+                OnPropertyChanged("MinorSymbol")
             End If
         End Set
     End Property
@@ -348,8 +348,8 @@ Public Class CurrencyInfo
         Set(ByVal value As String)
             If (_merchantCurrencyCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _merchantCurrencyCode.Equals(value)) OrElse (value Is Nothing AndAlso _merchantCurrencyCode IsNot Nothing) Then
                 _merchantCurrencyCode = value
-                OnPropertyChanged("MerchantCurrencyCode")
                 _items = Nothing
+                OnPropertyChanged("MerchantCurrencyCode")
             End If
         End Set
     End Property

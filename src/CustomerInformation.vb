@@ -136,10 +136,10 @@ Public Class CustomerInformation
             ' number counts as a change.
             If (Not Object.Equals(Me._customerInformationID, value)) Then
                 Me._customerInformationID = value
-                Me.OnPropertyChanged("CustomerInformationID")
                 ' Clearing _items makes the next Items read rebuild from the fields. Keeping it
                 ' would hand out the value from before this assignment.
                 Me._items = Nothing
+                Me.OnPropertyChanged("CustomerInformationID")
             End If
         End Set
     End Property
@@ -150,8 +150,8 @@ Public Class CustomerInformation
         Set(ByVal value As Long)
             If (Not Object.Equals(Me._entityID, value)) Then
                 Me._entityID = value
-                Me.OnPropertyChanged("EntityID")
                 Me._items = Nothing
+                Me.OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -165,8 +165,8 @@ Public Class CustomerInformation
             ' event.
             If (Not Object.Equals(Me._customerName, value)) Then
                 Me._customerName = value
-                Me.OnPropertyChanged("CustomerName")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CustomerName")
             End If
         End Set
     End Property
@@ -177,8 +177,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._customerAddress1, value)) Then
                 Me._customerAddress1 = value
-                Me.OnPropertyChanged("CustomerAddress1")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CustomerAddress1")
             End If
         End Set
     End Property
@@ -189,8 +189,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._customerAddress2, value)) Then
                 Me._customerAddress2 = value
-                Me.OnPropertyChanged("CustomerAddress2")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CustomerAddress2")
             End If
         End Set
     End Property
@@ -201,8 +201,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._customerAddress3, value)) Then
                 Me._customerAddress3 = value
-                Me.OnPropertyChanged("CustomerAddress3")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CustomerAddress3")
             End If
         End Set
     End Property
@@ -213,8 +213,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._customerCity, value)) Then
                 Me._customerCity = value
-                Me.OnPropertyChanged("CustomerCity")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CustomerCity")
             End If
         End Set
     End Property
@@ -225,8 +225,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._customerState, value)) Then
                 Me._customerState = value
-                Me.OnPropertyChanged("CustomerState")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CustomerState")
             End If
         End Set
     End Property
@@ -237,8 +237,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._customerZip, value)) Then
                 Me._customerZip = value
-                Me.OnPropertyChanged("CustomerZip")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CustomerZip")
             End If
         End Set
     End Property
@@ -249,8 +249,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._customerCountry, value)) Then
                 Me._customerCountry = value
-                Me.OnPropertyChanged("CustomerCountry")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CustomerCountry")
             End If
         End Set
     End Property
@@ -261,8 +261,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._customerPhone, value)) Then
                 Me._customerPhone = value
-                Me.OnPropertyChanged("CustomerPhone")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CustomerPhone")
             End If
         End Set
     End Property
@@ -273,8 +273,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._customerCell, value)) Then
                 Me._customerCell = value
-                Me.OnPropertyChanged("CustomerCell")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CustomerCell")
             End If
         End Set
     End Property
@@ -285,8 +285,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._customerFax, value)) Then
                 Me._customerFax = value
-                Me.OnPropertyChanged("CustomerFax")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CustomerFax")
             End If
         End Set
     End Property
@@ -297,8 +297,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._customerEmail, value)) Then
                 Me._customerEmail = value
-                Me.OnPropertyChanged("CustomerEmail")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CustomerEmail")
             End If
         End Set
     End Property
@@ -309,8 +309,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._customerFirstName, value)) Then
                 Me._customerFirstName = value
-                Me.OnPropertyChanged("CustomerFirstName")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CustomerFirstName")
             End If
         End Set
     End Property
@@ -321,8 +321,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._customerMiddleName, value)) Then
                 Me._customerMiddleName = value
-                Me.OnPropertyChanged("CustomerMiddleName")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CustomerMiddleName")
             End If
         End Set
     End Property
@@ -333,8 +333,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._customerLastName, value)) Then
                 Me._customerLastName = value
-                Me.OnPropertyChanged("CustomerLastName")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CustomerLastName")
             End If
         End Set
     End Property
@@ -345,8 +345,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._accountStatus, value)) Then
                 Me._accountStatus = value
-                Me.OnPropertyChanged("AccountStatus")
                 Me._items = Nothing
+                Me.OnPropertyChanged("AccountStatus")
             End If
         End Set
     End Property
@@ -357,8 +357,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._taxIDNo, value)) Then
                 Me._taxIDNo = value
-                Me.OnPropertyChanged("TaxIDNo")
                 Me._items = Nothing
+                Me.OnPropertyChanged("TaxIDNo")
             End If
         End Set
     End Property
@@ -369,8 +369,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._taxExemptAccountName, value)) Then
                 Me._taxExemptAccountName = value
-                Me.OnPropertyChanged("TaxExemptAccountName")
                 Me._items = Nothing
+                Me.OnPropertyChanged("TaxExemptAccountName")
             End If
         End Set
     End Property
@@ -381,8 +381,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._employeeID, value)) Then
                 Me._employeeID = value
-                Me.OnPropertyChanged("EmployeeID")
                 Me._items = Nothing
+                Me.OnPropertyChanged("EmployeeID")
             End If
         End Set
     End Property
@@ -393,8 +393,8 @@ Public Class CustomerInformation
         Set(ByVal value As Long)
             If (Not Object.Equals(Me._userID, value)) Then
                 Me._userID = value
-                Me.OnPropertyChanged("UserID")
                 Me._items = Nothing
+                Me.OnPropertyChanged("UserID")
             End If
         End Set
     End Property
@@ -405,8 +405,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._customerSalutation, value)) Then
                 Me._customerSalutation = value
-                Me.OnPropertyChanged("CustomerSalutation")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CustomerSalutation")
             End If
         End Set
     End Property
@@ -419,8 +419,8 @@ Public Class CustomerInformation
             ' different Kind is not treated as a change.
             If (Not Object.Equals(Me._customerSince, value)) Then
                 Me._customerSince = value
-                Me.OnPropertyChanged("CustomerSince")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CustomerSince")
             End If
         End Set
     End Property
@@ -431,8 +431,8 @@ Public Class CustomerInformation
         Set(ByVal value As Int32)
             If (Not Object.Equals(Me._customerOptOut, value)) Then
                 Me._customerOptOut = value
-                Me.OnPropertyChanged("CustomerOptOut")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CustomerOptOut")
             End If
         End Set
     End Property
@@ -443,8 +443,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._gender, value)) Then
                 Me._gender = value
-                Me.OnPropertyChanged("Gender")
                 Me._items = Nothing
+                Me.OnPropertyChanged("Gender")
             End If
         End Set
     End Property
@@ -455,8 +455,8 @@ Public Class CustomerInformation
         Set(ByVal value As Int32)
             If (Not Object.Equals(Me._customerType, value)) Then
                 Me._customerType = value
-                Me.OnPropertyChanged("CustomerType")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CustomerType")
             End If
         End Set
     End Property
@@ -467,8 +467,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._rewardsType, value)) Then
                 Me._rewardsType = value
-                Me.OnPropertyChanged("RewardsType")
                 Me._items = Nothing
+                Me.OnPropertyChanged("RewardsType")
             End If
         End Set
     End Property
@@ -479,8 +479,8 @@ Public Class CustomerInformation
         Set(ByVal value As Date)
             If (Not Object.Equals(Me._birthday, value)) Then
                 Me._birthday = value
-                Me.OnPropertyChanged("Birthday")
                 Me._items = Nothing
+                Me.OnPropertyChanged("Birthday")
             End If
         End Set
     End Property
@@ -491,8 +491,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._customerMailAddress1, value)) Then
                 Me._customerMailAddress1 = value
-                Me.OnPropertyChanged("CustomerMailAddress1")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CustomerMailAddress1")
             End If
         End Set
     End Property
@@ -503,8 +503,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._customerMailAddress2, value)) Then
                 Me._customerMailAddress2 = value
-                Me.OnPropertyChanged("CustomerMailAddress2")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CustomerMailAddress2")
             End If
         End Set
     End Property
@@ -515,8 +515,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._customerMailAddress3, value)) Then
                 Me._customerMailAddress3 = value
-                Me.OnPropertyChanged("CustomerMailAddress3")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CustomerMailAddress3")
             End If
         End Set
     End Property
@@ -527,8 +527,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._customerMailCity, value)) Then
                 Me._customerMailCity = value
-                Me.OnPropertyChanged("CustomerMailCity")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CustomerMailCity")
             End If
         End Set
     End Property
@@ -539,8 +539,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._customerMailState, value)) Then
                 Me._customerMailState = value
-                Me.OnPropertyChanged("CustomerMailState")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CustomerMailState")
             End If
         End Set
     End Property
@@ -551,8 +551,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._customerMailZip, value)) Then
                 Me._customerMailZip = value
-                Me.OnPropertyChanged("CustomerMailZip")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CustomerMailZip")
             End If
         End Set
     End Property
@@ -563,8 +563,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._customerMailCountry, value)) Then
                 Me._customerMailCountry = value
-                Me.OnPropertyChanged("CustomerMailCountry")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CustomerMailCountry")
             End If
         End Set
     End Property
@@ -575,8 +575,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._customerPassword, value)) Then
                 Me._customerPassword = value
-                Me.OnPropertyChanged("CustomerPassword")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CustomerPassword")
             End If
         End Set
     End Property
@@ -587,8 +587,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._cardNumber, value)) Then
                 Me._cardNumber = value
-                Me.OnPropertyChanged("CardNumber")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CardNumber")
             End If
         End Set
     End Property
@@ -599,8 +599,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._preferences, value)) Then
                 Me._preferences = value
-                Me.OnPropertyChanged("Preferences")
                 Me._items = Nothing
+                Me.OnPropertyChanged("Preferences")
             End If
         End Set
     End Property
@@ -611,8 +611,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._favouriteProduct, value)) Then
                 Me._favouriteProduct = value
-                Me.OnPropertyChanged("FavouriteProduct")
                 Me._items = Nothing
+                Me.OnPropertyChanged("FavouriteProduct")
             End If
         End Set
     End Property
@@ -623,8 +623,8 @@ Public Class CustomerInformation
         Set(ByVal value As Int32)
             If (Not Object.Equals(Me._numberOfVisits, value)) Then
                 Me._numberOfVisits = value
-                Me.OnPropertyChanged("NumberOfVisits")
                 Me._items = Nothing
+                Me.OnPropertyChanged("NumberOfVisits")
             End If
         End Set
     End Property
@@ -635,8 +635,8 @@ Public Class CustomerInformation
         Set(ByVal value As Long)
             If (Not Object.Equals(Me._cultureID, value)) Then
                 Me._cultureID = value
-                Me.OnPropertyChanged("CultureID")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CultureID")
             End If
         End Set
     End Property
@@ -647,8 +647,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._customerLogin, value)) Then
                 Me._customerLogin = value
-                Me.OnPropertyChanged("CustomerLogin")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CustomerLogin")
             End If
         End Set
     End Property
@@ -659,8 +659,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._customerWorkPhone, value)) Then
                 Me._customerWorkPhone = value
-                Me.OnPropertyChanged("CustomerWorkPhone")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CustomerWorkPhone")
             End If
         End Set
     End Property
@@ -671,8 +671,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._organizationName, value)) Then
                 Me._organizationName = value
-                Me.OnPropertyChanged("OrganizationName")
                 Me._items = Nothing
+                Me.OnPropertyChanged("OrganizationName")
             End If
         End Set
     End Property
@@ -683,8 +683,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._notes, value)) Then
                 Me._notes = value
-                Me.OnPropertyChanged("Notes")
                 Me._items = Nothing
+                Me.OnPropertyChanged("Notes")
             End If
         End Set
     End Property
@@ -695,8 +695,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._taxExemptID, value)) Then
                 Me._taxExemptID = value
-                Me.OnPropertyChanged("TaxExemptID")
                 Me._items = Nothing
+                Me.OnPropertyChanged("TaxExemptID")
             End If
         End Set
     End Property
@@ -707,8 +707,8 @@ Public Class CustomerInformation
         Set(ByVal value As Int32)
             If (Not Object.Equals(Me._customerStatus, value)) Then
                 Me._customerStatus = value
-                Me.OnPropertyChanged("CustomerStatus")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CustomerStatus")
             End If
         End Set
     End Property
@@ -719,8 +719,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._customerMailFirstName, value)) Then
                 Me._customerMailFirstName = value
-                Me.OnPropertyChanged("CustomerMailFirstName")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CustomerMailFirstName")
             End If
         End Set
     End Property
@@ -731,8 +731,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._customerMailLastName, value)) Then
                 Me._customerMailLastName = value
-                Me.OnPropertyChanged("CustomerMailLastName")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CustomerMailLastName")
             End If
         End Set
     End Property
@@ -743,8 +743,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._loyaltyLevel, value)) Then
                 Me._loyaltyLevel = value
-                Me.OnPropertyChanged("LoyaltyLevel")
                 Me._items = Nothing
+                Me.OnPropertyChanged("LoyaltyLevel")
             End If
         End Set
     End Property
@@ -755,8 +755,8 @@ Public Class CustomerInformation
         Set(ByVal value As Int32)
             If (Not Object.Equals(Me._loyaltyPoints, value)) Then
                 Me._loyaltyPoints = value
-                Me.OnPropertyChanged("LoyaltyPoints")
                 Me._items = Nothing
+                Me.OnPropertyChanged("LoyaltyPoints")
             End If
         End Set
     End Property
@@ -767,8 +767,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._languageID, value)) Then
                 Me._languageID = value
-                Me.OnPropertyChanged("LanguageID")
                 Me._items = Nothing
+                Me.OnPropertyChanged("LanguageID")
             End If
         End Set
     End Property
@@ -782,8 +782,8 @@ Public Class CustomerInformation
             ' is silent. Changes made inside the list raise nothing here.
             If (Not Object.Equals(Me._children, value)) Then
                 Me._children = value
-                Me.OnPropertyChanged("Children")
                 Me._items = Nothing
+                Me.OnPropertyChanged("Children")
             End If
         End Set
     End Property
@@ -795,8 +795,8 @@ Public Class CustomerInformation
         Set(ByVal value As Int32)
             If (Not Object.Equals(Me._externalEntityID, value)) Then
                 Me._externalEntityID = value
-                Me.OnPropertyChanged("ExternalEntityID")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ExternalEntityID")
             End If
         End Set
     End Property
@@ -811,8 +811,8 @@ Public Class CustomerInformation
             If ((Not Me._nationalityId.HasValue AndAlso value.HasValue) OrElse
                 (Me._nationalityId.HasValue AndAlso Not Me._nationalityId.Value.Equals(value))) Then
                 Me._nationalityId = value
-                Me.OnPropertyChanged("NationalityId")
                 Me._items = Nothing
+                Me.OnPropertyChanged("NationalityId")
             End If
         End Set
     End Property
@@ -823,8 +823,8 @@ Public Class CustomerInformation
         Set(ByVal value As DateTime)
             If (Not Object.Equals(Me._lastUpdatedDate, value)) Then
                 Me._lastUpdatedDate = value
-                Me.OnPropertyChanged("LastUpdatedDate")
                 Me._items = Nothing
+                Me.OnPropertyChanged("LastUpdatedDate")
             End If
         End Set
     End Property
@@ -835,8 +835,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._alternateFirstName, value)) Then
                 Me._alternateFirstName = value
-                Me.OnPropertyChanged("AlternateFirstName")
                 Me._items = Nothing
+                Me.OnPropertyChanged("AlternateFirstName")
             End If
         End Set
     End Property
@@ -847,8 +847,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._alternateLastName, value)) Then
                 Me._alternateLastName = value
-                Me.OnPropertyChanged("AlternateLastName")
                 Me._items = Nothing
+                Me.OnPropertyChanged("AlternateLastName")
             End If
         End Set
     End Property
@@ -859,8 +859,8 @@ Public Class CustomerInformation
         Set(ByVal value As Int16)
             If (Not Object.Equals(Me._birthdayFlag, value)) Then
                 Me._birthdayFlag = value
-                Me.OnPropertyChanged("BirthdayFlag")
                 Me._items = Nothing
+                Me.OnPropertyChanged("BirthdayFlag")
             End If
         End Set
     End Property
@@ -871,8 +871,8 @@ Public Class CustomerInformation
         Set(ByVal value As String)
             If (Not Object.Equals(Me._ageRange, value)) Then
                 Me._ageRange = value
-                Me.OnPropertyChanged("AgeRange")
                 Me._items = Nothing
+                Me.OnPropertyChanged("AgeRange")
             End If
         End Set
     End Property
@@ -883,8 +883,8 @@ Public Class CustomerInformation
         Set(ByVal value As Int32)
             If (Not Object.Equals(Me._howHeardAboutID, value)) Then
                 Me._howHeardAboutID = value
-                Me.OnPropertyChanged("HowHeardAboutID")
                 Me._items = Nothing
+                Me.OnPropertyChanged("HowHeardAboutID")
             End If
         End Set
     End Property

@@ -11,7 +11,7 @@ Imports Brinofen.Common.Data.DataHelper
 
 ''' <summary>
 ''' Customer record. Every property setter raises a change notification only when the new value
-''' differs from the stored one, and then drops the Items cache. Values can come from a full
+''' differs from the stored one, and first drops the Items cache. Values can come from a full
 ''' argument list, a DataRow, an IDataReader, an IDictionary or another instance, and each source
 ''' uses its own fallbacks for absent values.
 ''' </summary>
@@ -1060,9 +1060,9 @@ Public Class CustomerInformationExtended
     #Region " Properties "
     ''' <summary>
     ''' Value-type setters compare with &lt;&gt;. Assigning an equal value does nothing: no event is
-    ''' raised and the cache is kept. On a change the field is set first, then the event is raised,
-    ''' then _items is cleared. A handler that reads Items during the event therefore still gets the
-    ''' snapshot from before the change.
+    ''' raised and the cache is kept. On a change the field is set first, then _items is cleared,
+    ''' then the event is raised. A handler that reads Items during the event therefore gets the
+    ''' new value.
     ''' </summary>
     Public Overridable Property CustomerInformationID As Long
         Get
@@ -1071,8 +1071,8 @@ Public Class CustomerInformationExtended
         Set
                 If _customerInformationID <> value Then
                     _customerInformationID = value
-                    OnPropertyChanged("CustomerInformationID")
                     _items = Nothing
+                    OnPropertyChanged("CustomerInformationID")
                 End If
         End Set
     End Property
@@ -1084,8 +1084,8 @@ Public Class CustomerInformationExtended
         Set
                 If _entityID <> value Then
                     _entityID = value
-                    OnPropertyChanged("EntityID")
                     _items = Nothing
+                    OnPropertyChanged("EntityID")
                 End If
         End Set
     End Property
@@ -1102,8 +1102,8 @@ Public Class CustomerInformationExtended
                 ' Nothing count as different values.
                 If (_customerName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerName.Equals(value)) OrElse (value Is Nothing AndAlso _customerName IsNot Nothing) Then
                     _customerName = value
-                    OnPropertyChanged("CustomerName")
                     _items = Nothing
+                    OnPropertyChanged("CustomerName")
                 End If
         End Set
     End Property
@@ -1115,8 +1115,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_customerAddress1 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerAddress1.Equals(value)) OrElse (value Is Nothing AndAlso _customerAddress1 IsNot Nothing) Then
                     _customerAddress1 = value
-                    OnPropertyChanged("CustomerAddress1")
                     _items = Nothing
+                    OnPropertyChanged("CustomerAddress1")
                 End If
         End Set
     End Property
@@ -1128,8 +1128,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_customerAddress2 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerAddress2.Equals(value)) OrElse (value Is Nothing AndAlso _customerAddress2 IsNot Nothing) Then
                     _customerAddress2 = value
-                    OnPropertyChanged("CustomerAddress2")
                     _items = Nothing
+                    OnPropertyChanged("CustomerAddress2")
                 End If
         End Set
     End Property
@@ -1141,8 +1141,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_customerAddress3 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerAddress3.Equals(value)) OrElse (value Is Nothing AndAlso _customerAddress3 IsNot Nothing) Then
                     _customerAddress3 = value
-                    OnPropertyChanged("CustomerAddress3")
                     _items = Nothing
+                    OnPropertyChanged("CustomerAddress3")
                 End If
         End Set
     End Property
@@ -1154,8 +1154,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_customerCity Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerCity.Equals(value)) OrElse (value Is Nothing AndAlso _customerCity IsNot Nothing) Then
                     _customerCity = value
-                    OnPropertyChanged("CustomerCity")
                     _items = Nothing
+                    OnPropertyChanged("CustomerCity")
                 End If
         End Set
     End Property
@@ -1167,8 +1167,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_customerState Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerState.Equals(value)) OrElse (value Is Nothing AndAlso _customerState IsNot Nothing) Then
                     _customerState = value
-                    OnPropertyChanged("CustomerState")
                     _items = Nothing
+                    OnPropertyChanged("CustomerState")
                 End If
         End Set
     End Property
@@ -1180,8 +1180,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_customerZip Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerZip.Equals(value)) OrElse (value Is Nothing AndAlso _customerZip IsNot Nothing) Then
                     _customerZip = value
-                    OnPropertyChanged("CustomerZip")
                     _items = Nothing
+                    OnPropertyChanged("CustomerZip")
                 End If
         End Set
     End Property
@@ -1193,8 +1193,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_customerCountry Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerCountry.Equals(value)) OrElse (value Is Nothing AndAlso _customerCountry IsNot Nothing) Then
                     _customerCountry = value
-                    OnPropertyChanged("CustomerCountry")
                     _items = Nothing
+                    OnPropertyChanged("CustomerCountry")
                 End If
         End Set
     End Property
@@ -1206,8 +1206,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_customerPhone Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerPhone.Equals(value)) OrElse (value Is Nothing AndAlso _customerPhone IsNot Nothing) Then
                     _customerPhone = value
-                    OnPropertyChanged("CustomerPhone")
                     _items = Nothing
+                    OnPropertyChanged("CustomerPhone")
                 End If
         End Set
     End Property
@@ -1219,8 +1219,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_customerCell Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerCell.Equals(value)) OrElse (value Is Nothing AndAlso _customerCell IsNot Nothing) Then
                     _customerCell = value
-                    OnPropertyChanged("CustomerCell")
                     _items = Nothing
+                    OnPropertyChanged("CustomerCell")
                 End If
         End Set
     End Property
@@ -1232,8 +1232,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_customerFax Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerFax.Equals(value)) OrElse (value Is Nothing AndAlso _customerFax IsNot Nothing) Then
                     _customerFax = value
-                    OnPropertyChanged("CustomerFax")
                     _items = Nothing
+                    OnPropertyChanged("CustomerFax")
                 End If
         End Set
     End Property
@@ -1245,8 +1245,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_customerEmail Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerEmail.Equals(value)) OrElse (value Is Nothing AndAlso _customerEmail IsNot Nothing) Then
                     _customerEmail = value
-                    OnPropertyChanged("CustomerEmail")
                     _items = Nothing
+                    OnPropertyChanged("CustomerEmail")
                 End If
         End Set
     End Property
@@ -1258,8 +1258,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_customerFirstName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerFirstName.Equals(value)) OrElse (value Is Nothing AndAlso _customerFirstName IsNot Nothing) Then
                     _customerFirstName = value
-                    OnPropertyChanged("CustomerFirstName")
                     _items = Nothing
+                    OnPropertyChanged("CustomerFirstName")
                 End If
         End Set
     End Property
@@ -1271,8 +1271,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_customerMiddleName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerMiddleName.Equals(value)) OrElse (value Is Nothing AndAlso _customerMiddleName IsNot Nothing) Then
                     _customerMiddleName = value
-                    OnPropertyChanged("CustomerMiddleName")
                     _items = Nothing
+                    OnPropertyChanged("CustomerMiddleName")
                 End If
         End Set
     End Property
@@ -1284,8 +1284,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_customerLastName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerLastName.Equals(value)) OrElse (value Is Nothing AndAlso _customerLastName IsNot Nothing) Then
                     _customerLastName = value
-                    OnPropertyChanged("CustomerLastName")
                     _items = Nothing
+                    OnPropertyChanged("CustomerLastName")
                 End If
         End Set
     End Property
@@ -1297,8 +1297,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_accountStatus Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _accountStatus.Equals(value)) OrElse (value Is Nothing AndAlso _accountStatus IsNot Nothing) Then
                     _accountStatus = value
-                    OnPropertyChanged("AccountStatus")
                     _items = Nothing
+                    OnPropertyChanged("AccountStatus")
                 End If
         End Set
     End Property
@@ -1310,8 +1310,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_taxIDNo Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _taxIDNo.Equals(value)) OrElse (value Is Nothing AndAlso _taxIDNo IsNot Nothing) Then
                     _taxIDNo = value
-                    OnPropertyChanged("TaxIDNo")
                     _items = Nothing
+                    OnPropertyChanged("TaxIDNo")
                 End If
         End Set
     End Property
@@ -1323,8 +1323,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_employeeID Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _employeeID.Equals(value)) OrElse (value Is Nothing AndAlso _employeeID IsNot Nothing) Then
                     _employeeID = value
-                    OnPropertyChanged("EmployeeID")
                     _items = Nothing
+                    OnPropertyChanged("EmployeeID")
                 End If
         End Set
     End Property
@@ -1339,8 +1339,8 @@ Public Class CustomerInformationExtended
         Set
                 If _userID <> value Then
                     _userID = value
-                    OnPropertyChanged("UserID")
                     _items = Nothing
+                    OnPropertyChanged("UserID")
                 End If
         End Set
     End Property
@@ -1352,8 +1352,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_customerSalutation Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerSalutation.Equals(value)) OrElse (value Is Nothing AndAlso _customerSalutation IsNot Nothing) Then
                     _customerSalutation = value
-                    OnPropertyChanged("CustomerSalutation")
                     _items = Nothing
+                    OnPropertyChanged("CustomerSalutation")
                 End If
         End Set
     End Property
@@ -1369,8 +1369,8 @@ Public Class CustomerInformationExtended
         Set
                 If _customerSince <> value Then
                     _customerSince = value
-                    OnPropertyChanged("CustomerSince")
                     _items = Nothing
+                    OnPropertyChanged("CustomerSince")
                 End If
         End Set
     End Property
@@ -1386,8 +1386,8 @@ Public Class CustomerInformationExtended
         Set
                 If _customerOptOut <> value Then
                     _customerOptOut = value
-                    OnPropertyChanged("CustomerOptOut")
                     _items = Nothing
+                    OnPropertyChanged("CustomerOptOut")
                 End If
         End Set
     End Property
@@ -1399,8 +1399,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_gender Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _gender.Equals(value)) OrElse (value Is Nothing AndAlso _gender IsNot Nothing) Then
                     _gender = value
-                    OnPropertyChanged("Gender")
                     _items = Nothing
+                    OnPropertyChanged("Gender")
                 End If
         End Set
     End Property
@@ -1415,8 +1415,8 @@ Public Class CustomerInformationExtended
         Set
                 If _customerType <> value Then
                     _customerType = value
-                    OnPropertyChanged("CustomerType")
                     _items = Nothing
+                    OnPropertyChanged("CustomerType")
                 End If
         End Set
     End Property
@@ -1428,8 +1428,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_rewardsType Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _rewardsType.Equals(value)) OrElse (value Is Nothing AndAlso _rewardsType IsNot Nothing) Then
                     _rewardsType = value
-                    OnPropertyChanged("RewardsType")
                     _items = Nothing
+                    OnPropertyChanged("RewardsType")
                 End If
         End Set
     End Property
@@ -1445,8 +1445,8 @@ Public Class CustomerInformationExtended
         Set
                 If _birthday <> value Then
                     _birthday = value
-                    OnPropertyChanged("Birthday")
                     _items = Nothing
+                    OnPropertyChanged("Birthday")
                 End If
         End Set
     End Property
@@ -1458,8 +1458,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_customerPassword Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerPassword.Equals(value)) OrElse (value Is Nothing AndAlso _customerPassword IsNot Nothing) Then
                     _customerPassword = value
-                    OnPropertyChanged("CustomerPassword")
                     _items = Nothing
+                    OnPropertyChanged("CustomerPassword")
                 End If
         End Set
     End Property
@@ -1471,8 +1471,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_cardNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _cardNumber.Equals(value)) OrElse (value Is Nothing AndAlso _cardNumber IsNot Nothing) Then
                     _cardNumber = value
-                    OnPropertyChanged("CardNumber")
                     _items = Nothing
+                    OnPropertyChanged("CardNumber")
                 End If
         End Set
     End Property
@@ -1484,8 +1484,8 @@ Public Class CustomerInformationExtended
         Set
                 If _customerProfileID <> value Then
                     _customerProfileID = value
-                    OnPropertyChanged("CustomerProfileID")
                     _items = Nothing
+                    OnPropertyChanged("CustomerProfileID")
                 End If
         End Set
     End Property
@@ -1497,8 +1497,8 @@ Public Class CustomerInformationExtended
         Set
                 If _loyaltyLevelID <> value Then
                     _loyaltyLevelID = value
-                    OnPropertyChanged("LoyaltyLevelID")
                     _items = Nothing
+                    OnPropertyChanged("LoyaltyLevelID")
                 End If
         End Set
     End Property
@@ -1514,8 +1514,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_type Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _type.Equals(value)) OrElse (value Is Nothing AndAlso _type IsNot Nothing) Then
                     _type = value
-                    OnPropertyChanged("Type")
                     _items = Nothing
+                    OnPropertyChanged("Type")
                 End If
         End Set
     End Property
@@ -1531,8 +1531,8 @@ Public Class CustomerInformationExtended
         Set
                 If _status <> value Then
                     _status = value
-                    OnPropertyChanged("Status")
                     _items = Nothing
+                    OnPropertyChanged("Status")
                 End If
         End Set
     End Property
@@ -1544,8 +1544,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_religion Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _religion.Equals(value)) OrElse (value Is Nothing AndAlso _religion IsNot Nothing) Then
                     _religion = value
-                    OnPropertyChanged("Religion")
                     _items = Nothing
+                    OnPropertyChanged("Religion")
                 End If
         End Set
     End Property
@@ -1557,8 +1557,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_maritalStatus Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _maritalStatus.Equals(value)) OrElse (value Is Nothing AndAlso _maritalStatus IsNot Nothing) Then
                     _maritalStatus = value
-                    OnPropertyChanged("MaritalStatus")
                     _items = Nothing
+                    OnPropertyChanged("MaritalStatus")
                 End If
         End Set
     End Property
@@ -1570,8 +1570,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_kids Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _kids.Equals(value)) OrElse (value Is Nothing AndAlso _kids IsNot Nothing) Then
                     _kids = value
-                    OnPropertyChanged("Kids")
                     _items = Nothing
+                    OnPropertyChanged("Kids")
                 End If
         End Set
     End Property
@@ -1583,8 +1583,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_dwelling Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _dwelling.Equals(value)) OrElse (value Is Nothing AndAlso _dwelling IsNot Nothing) Then
                     _dwelling = value
-                    OnPropertyChanged("Dwelling")
                     _items = Nothing
+                    OnPropertyChanged("Dwelling")
                 End If
         End Set
     End Property
@@ -1596,8 +1596,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_vehicle Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _vehicle.Equals(value)) OrElse (value Is Nothing AndAlso _vehicle IsNot Nothing) Then
                     _vehicle = value
-                    OnPropertyChanged("Vehicle")
                     _items = Nothing
+                    OnPropertyChanged("Vehicle")
                 End If
         End Set
     End Property
@@ -1609,8 +1609,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_boat Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _boat.Equals(value)) OrElse (value Is Nothing AndAlso _boat IsNot Nothing) Then
                     _boat = value
-                    OnPropertyChanged("Boat")
                     _items = Nothing
+                    OnPropertyChanged("Boat")
                 End If
         End Set
     End Property
@@ -1622,8 +1622,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_hobbies Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _hobbies.Equals(value)) OrElse (value Is Nothing AndAlso _hobbies IsNot Nothing) Then
                     _hobbies = value
-                    OnPropertyChanged("Hobbies")
                     _items = Nothing
+                    OnPropertyChanged("Hobbies")
                 End If
         End Set
     End Property
@@ -1635,8 +1635,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_educationLevel Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _educationLevel.Equals(value)) OrElse (value Is Nothing AndAlso _educationLevel IsNot Nothing) Then
                     _educationLevel = value
-                    OnPropertyChanged("EducationLevel")
                     _items = Nothing
+                    OnPropertyChanged("EducationLevel")
                 End If
         End Set
     End Property
@@ -1648,8 +1648,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_usualProduct Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _usualProduct.Equals(value)) OrElse (value Is Nothing AndAlso _usualProduct IsNot Nothing) Then
                     _usualProduct = value
-                    OnPropertyChanged("UsualProduct")
                     _items = Nothing
+                    OnPropertyChanged("UsualProduct")
                 End If
         End Set
     End Property
@@ -1661,8 +1661,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_favouriteProduct Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _favouriteProduct.Equals(value)) OrElse (value Is Nothing AndAlso _favouriteProduct IsNot Nothing) Then
                     _favouriteProduct = value
-                    OnPropertyChanged("FavouriteProduct")
                     _items = Nothing
+                    OnPropertyChanged("FavouriteProduct")
                 End If
         End Set
     End Property
@@ -1674,8 +1674,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_preferences Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _preferences.Equals(value)) OrElse (value Is Nothing AndAlso _preferences IsNot Nothing) Then
                     _preferences = value
-                    OnPropertyChanged("Preferences")
                     _items = Nothing
+                    OnPropertyChanged("Preferences")
                 End If
         End Set
     End Property
@@ -1687,8 +1687,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_dislikes Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _dislikes.Equals(value)) OrElse (value Is Nothing AndAlso _dislikes IsNot Nothing) Then
                     _dislikes = value
-                    OnPropertyChanged("Dislikes")
                     _items = Nothing
+                    OnPropertyChanged("Dislikes")
                 End If
         End Set
     End Property
@@ -1700,8 +1700,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_services Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _services.Equals(value)) OrElse (value Is Nothing AndAlso _services IsNot Nothing) Then
                     _services = value
-                    OnPropertyChanged("Services")
                     _items = Nothing
+                    OnPropertyChanged("Services")
                 End If
         End Set
     End Property
@@ -1713,8 +1713,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_deitary Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _deitary.Equals(value)) OrElse (value Is Nothing AndAlso _deitary IsNot Nothing) Then
                     _deitary = value
-                    OnPropertyChanged("Deitary")
                     _items = Nothing
+                    OnPropertyChanged("Deitary")
                 End If
         End Set
     End Property
@@ -1726,8 +1726,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_allergies Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _allergies.Equals(value)) OrElse (value Is Nothing AndAlso _allergies IsNot Nothing) Then
                     _allergies = value
-                    OnPropertyChanged("Allergies")
                     _items = Nothing
+                    OnPropertyChanged("Allergies")
                 End If
         End Set
     End Property
@@ -1739,8 +1739,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_occupation Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _occupation.Equals(value)) OrElse (value Is Nothing AndAlso _occupation IsNot Nothing) Then
                     _occupation = value
-                    OnPropertyChanged("Occupation")
                     _items = Nothing
+                    OnPropertyChanged("Occupation")
                 End If
         End Set
     End Property
@@ -1752,8 +1752,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_specialNotes Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _specialNotes.Equals(value)) OrElse (value Is Nothing AndAlso _specialNotes IsNot Nothing) Then
                     _specialNotes = value
-                    OnPropertyChanged("SpecialNotes")
                     _items = Nothing
+                    OnPropertyChanged("SpecialNotes")
                 End If
         End Set
     End Property
@@ -1768,8 +1768,8 @@ Public Class CustomerInformationExtended
         Set
                 If _numberOfVisits <> value Then
                     _numberOfVisits = value
-                    OnPropertyChanged("NumberOfVisits")
                     _items = Nothing
+                    OnPropertyChanged("NumberOfVisits")
                 End If
         End Set
     End Property
@@ -1785,8 +1785,8 @@ Public Class CustomerInformationExtended
         Set
                 If _averagePurchase <> value Then
                     _averagePurchase = value
-                    OnPropertyChanged("AveragePurchase")
                     _items = Nothing
+                    OnPropertyChanged("AveragePurchase")
                 End If
         End Set
     End Property
@@ -1803,8 +1803,8 @@ Public Class CustomerInformationExtended
         Set
                 If _totalPurcahse <> value Then
                     _totalPurcahse = value
-                    OnPropertyChanged("TotalPurcahse")
                     _items = Nothing
+                    OnPropertyChanged("TotalPurcahse")
                 End If
         End Set
     End Property
@@ -1819,8 +1819,8 @@ Public Class CustomerInformationExtended
         Set
                 If _accountingLiability <> value Then
                     _accountingLiability = value
-                    OnPropertyChanged("AccountingLiability")
                     _items = Nothing
+                    OnPropertyChanged("AccountingLiability")
                 End If
         End Set
     End Property
@@ -1835,8 +1835,8 @@ Public Class CustomerInformationExtended
         Set
                 If _firstVisit <> value Then
                     _firstVisit = value
-                    OnPropertyChanged("FirstVisit")
                     _items = Nothing
+                    OnPropertyChanged("FirstVisit")
                 End If
         End Set
     End Property
@@ -1851,8 +1851,8 @@ Public Class CustomerInformationExtended
         Set
                 If _lastVisit <> value Then
                     _lastVisit = value
-                    OnPropertyChanged("LastVisit")
                     _items = Nothing
+                    OnPropertyChanged("LastVisit")
                 End If
         End Set
     End Property
@@ -1864,8 +1864,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_customerMailAddress1 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerMailAddress1.Equals(value)) OrElse (value Is Nothing AndAlso _customerMailAddress1 IsNot Nothing) Then
                     _customerMailAddress1 = value
-                    OnPropertyChanged("CustomerMailAddress1")
                     _items = Nothing
+                    OnPropertyChanged("CustomerMailAddress1")
                 End If
         End Set
     End Property
@@ -1877,8 +1877,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_customerMailAddress2 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerMailAddress2.Equals(value)) OrElse (value Is Nothing AndAlso _customerMailAddress2 IsNot Nothing) Then
                     _customerMailAddress2 = value
-                    OnPropertyChanged("CustomerMailAddress2")
                     _items = Nothing
+                    OnPropertyChanged("CustomerMailAddress2")
                 End If
         End Set
     End Property
@@ -1890,8 +1890,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_customerMailAddress3 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerMailAddress3.Equals(value)) OrElse (value Is Nothing AndAlso _customerMailAddress3 IsNot Nothing) Then
                     _customerMailAddress3 = value
-                    OnPropertyChanged("CustomerMailAddress3")
                     _items = Nothing
+                    OnPropertyChanged("CustomerMailAddress3")
                 End If
         End Set
     End Property
@@ -1903,8 +1903,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_customerMailCity Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerMailCity.Equals(value)) OrElse (value Is Nothing AndAlso _customerMailCity IsNot Nothing) Then
                     _customerMailCity = value
-                    OnPropertyChanged("CustomerMailCity")
                     _items = Nothing
+                    OnPropertyChanged("CustomerMailCity")
                 End If
         End Set
     End Property
@@ -1916,8 +1916,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_customerMailState Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerMailState.Equals(value)) OrElse (value Is Nothing AndAlso _customerMailState IsNot Nothing) Then
                     _customerMailState = value
-                    OnPropertyChanged("CustomerMailState")
                     _items = Nothing
+                    OnPropertyChanged("CustomerMailState")
                 End If
         End Set
     End Property
@@ -1929,8 +1929,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_customerMailZip Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerMailZip.Equals(value)) OrElse (value Is Nothing AndAlso _customerMailZip IsNot Nothing) Then
                     _customerMailZip = value
-                    OnPropertyChanged("CustomerMailZip")
                     _items = Nothing
+                    OnPropertyChanged("CustomerMailZip")
                 End If
         End Set
     End Property
@@ -1942,8 +1942,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_customerMailCountry Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerMailCountry.Equals(value)) OrElse (value Is Nothing AndAlso _customerMailCountry IsNot Nothing) Then
                     _customerMailCountry = value
-                    OnPropertyChanged("CustomerMailCountry")
                     _items = Nothing
+                    OnPropertyChanged("CustomerMailCountry")
                 End If
         End Set
     End Property
@@ -1958,8 +1958,8 @@ Public Class CustomerInformationExtended
         Set
                 If _cultureID <> value Then
                     _cultureID = value
-                    OnPropertyChanged("CultureID")
                     _items = Nothing
+                    OnPropertyChanged("CultureID")
                 End If
         End Set
     End Property
@@ -1971,8 +1971,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_customerLogin Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerLogin.Equals(value)) OrElse (value Is Nothing AndAlso _customerLogin IsNot Nothing) Then
                     _customerLogin = value
-                    OnPropertyChanged("CustomerLogin")
                     _items = Nothing
+                    OnPropertyChanged("CustomerLogin")
                 End If
         End Set
     End Property
@@ -1984,8 +1984,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_customerWorkPhone Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerWorkPhone.Equals(value)) OrElse (value Is Nothing AndAlso _customerWorkPhone IsNot Nothing) Then
                     _customerWorkPhone = value
-                    OnPropertyChanged("CustomerWorkPhone")
                     _items = Nothing
+                    OnPropertyChanged("CustomerWorkPhone")
                 End If
         End Set
     End Property
@@ -1997,8 +1997,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_organizationName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _organizationName.Equals(value)) OrElse (value Is Nothing AndAlso _organizationName IsNot Nothing) Then
                     _organizationName = value
-                    OnPropertyChanged("OrganizationName")
                     _items = Nothing
+                    OnPropertyChanged("OrganizationName")
                 End If
         End Set
     End Property
@@ -2010,8 +2010,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_notes Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _notes.Equals(value)) OrElse (value Is Nothing AndAlso _notes IsNot Nothing) Then
                     _notes = value
-                    OnPropertyChanged("Notes")
                     _items = Nothing
+                    OnPropertyChanged("Notes")
                 End If
         End Set
     End Property
@@ -2023,8 +2023,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_taxExemptID Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _taxExemptID.Equals(value)) OrElse (value Is Nothing AndAlso _taxExemptID IsNot Nothing) Then
                     _taxExemptID = value
-                    OnPropertyChanged("TaxExemptID")
                     _items = Nothing
+                    OnPropertyChanged("TaxExemptID")
                 End If
         End Set
     End Property
@@ -2039,8 +2039,8 @@ Public Class CustomerInformationExtended
         Set
             If _customerStatus <> value Then
                 _customerStatus = value
-                OnPropertyChanged("CustomerStatus")
                 _items = Nothing
+                OnPropertyChanged("CustomerStatus")
             End If
         End Set
     End Property
@@ -2055,8 +2055,8 @@ Public Class CustomerInformationExtended
             ' so it raises no event and leaves the Items cache as it is.
             If (_children Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _children.Equals(value)) OrElse (value Is Nothing AndAlso _children IsNot Nothing) Then
                 _children = value
-                OnPropertyChanged("Children")
                 _items = Nothing
+                OnPropertyChanged("Children")
             End If
         End Set
     End Property
@@ -2071,8 +2071,8 @@ Public Class CustomerInformationExtended
         Set(value As Integer)
             If _tenantID <> value Then
                 _tenantID = value
-                OnPropertyChanged("TenantID")
                 _items = Nothing
+                OnPropertyChanged("TenantID")
             End If
         End Set
     End Property
@@ -2087,8 +2087,8 @@ Public Class CustomerInformationExtended
         Set(value As Long)
             If _newLoyaltySchemeID <> value Then
                 _newLoyaltySchemeID = value
-                OnPropertyChanged("NewLoyaltySchemeID")
                 _items = Nothing
+                OnPropertyChanged("NewLoyaltySchemeID")
             End If
         End Set
     End Property
@@ -2109,8 +2109,8 @@ Public Class CustomerInformationExtended
                         OrElse ((_nationalityId.HasValue = True)  _
                         AndAlso (_nationalityId.Value.Equals(Value) = False)) Then
                 _nationalityId = Value
-                OnPropertyChanged("NationalityId")
                 _items = Nothing
+                OnPropertyChanged("NationalityId")
             End If
         End Set
     End Property
@@ -2122,8 +2122,8 @@ Public Class CustomerInformationExtended
         Set
                 If (_nationality Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _nationality.Equals(value)) OrElse (value Is Nothing AndAlso _nationality IsNot Nothing) Then
                     _nationality = value
-                    OnPropertyChanged("Nationality")
                     _items = Nothing
+                    OnPropertyChanged("Nationality")
                 End If
         End Set
     End Property
@@ -2139,8 +2139,8 @@ Public Class CustomerInformationExtended
         Set(ByVal value As DateTime)
             If _lastUpdatedDate <> value Then
                 _lastUpdatedDate = value
-                OnPropertyChanged("LastUpdatedDate")
                 _items = Nothing
+                OnPropertyChanged("LastUpdatedDate")
             End If
         End Set
     End Property
@@ -2155,8 +2155,8 @@ Public Class CustomerInformationExtended
             ' freshly loaded record raises an event.
             If (_alternateFirstName Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _alternateFirstName.Equals(Value)) OrElse (Value Is Nothing AndAlso _alternateFirstName IsNot Nothing) Then
                 _alternateFirstName = Value
-                OnPropertyChanged("AlternateFirstName")
                 _items = Nothing
+                OnPropertyChanged("AlternateFirstName")
             End If
         End Set
     End Property
@@ -2168,8 +2168,8 @@ Public Class CustomerInformationExtended
         Set(ByVal Value As String)
             If (_alternateLastName Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _alternateLastName.Equals(Value)) OrElse (Value Is Nothing AndAlso _alternateLastName IsNot Nothing) Then
                 _alternateLastName = Value
-                OnPropertyChanged("AlternateLastName")
                 _items = Nothing
+                OnPropertyChanged("AlternateLastName")
             End If
         End Set
     End Property
@@ -2183,8 +2183,8 @@ Public Class CustomerInformationExtended
             ' assigning 7 to any of these raises no event.
             If _birthdayFlag <> value Then
                 _birthdayFlag = value
-                OnPropertyChanged("BirthdayFlag")
                 _items = Nothing
+                OnPropertyChanged("BirthdayFlag")
             End If
         End Set
     End Property
@@ -2198,8 +2198,8 @@ Public Class CustomerInformationExtended
             ' and in the dictionary loader, unlike most other strings.
             If (_ageRange Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _ageRange.Equals(Value)) OrElse (Value Is Nothing AndAlso _ageRange IsNot Nothing) Then
                 _ageRange = Value
-                OnPropertyChanged("AgeRange")
                 _items = Nothing
+                OnPropertyChanged("AgeRange")
             End If
         End Set
     End Property
@@ -2218,8 +2218,8 @@ Public Class CustomerInformationExtended
                         OrElse ((_howHeardAboutID.HasValue = True)  _
                         AndAlso (_howHeardAboutID.Value.Equals(Value) = False)) Then
                 _howHeardAboutID = Value
-                OnPropertyChanged("HowHeardAboutID")
                 _items = Nothing
+                OnPropertyChanged("HowHeardAboutID")
             End If
         End Set
     End Property

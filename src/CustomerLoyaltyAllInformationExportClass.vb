@@ -92,12 +92,12 @@ Public Class CustomerLoyaltyAllInformationExportClass
             If _cardNumber Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _cardNumber.Equals(value)) OrElse (value Is Nothing AndAlso _cardNumber IsNot Nothing) Then
                 _cardNumber = value
 
-                ' Any handler that reads Items while OnPropertyChanged runs, before the next line,
-                ' sees the dictionary built before this change.
-                OnPropertyChanged("CardNumber")
+                ' The cache is dropped before OnPropertyChanged, so a handler that reads Items
+                ' sees the new value.
                 ' Dropping the cache only after a real change keeps Items in step with the fields
                 ' without rebuilding on no-op assignments.
                 _items = Nothing
+                OnPropertyChanged("CardNumber")
             End If
         End Set
     End Property
@@ -113,8 +113,8 @@ Public Class CustomerLoyaltyAllInformationExportClass
             If _customerSalutation Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _customerSalutation.Equals(value)) OrElse (value Is Nothing AndAlso _customerSalutation IsNot Nothing) Then
                 _customerSalutation = value
 
-                OnPropertyChanged("CustomerSalutation")
                 _items = Nothing
+                OnPropertyChanged("CustomerSalutation")
             End If
         End Set
     End Property
@@ -130,8 +130,8 @@ Public Class CustomerLoyaltyAllInformationExportClass
             If _customerFirstName Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _customerFirstName.Equals(value)) OrElse (value Is Nothing AndAlso _customerFirstName IsNot Nothing) Then
                 _customerFirstName = value
 
-                OnPropertyChanged("CustomerFirstName")
                 _items = Nothing
+                OnPropertyChanged("CustomerFirstName")
             End If
         End Set
     End Property
@@ -147,8 +147,8 @@ Public Class CustomerLoyaltyAllInformationExportClass
             If _customerLastName Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _customerLastName.Equals(value)) OrElse (value Is Nothing AndAlso _customerLastName IsNot Nothing) Then
                 _customerLastName = value
 
-                OnPropertyChanged("CustomerLastName")
                 _items = Nothing
+                OnPropertyChanged("CustomerLastName")
             End If
         End Set
     End Property
@@ -164,8 +164,8 @@ Public Class CustomerLoyaltyAllInformationExportClass
             If _gender Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _gender.Equals(value)) OrElse (value Is Nothing AndAlso _gender IsNot Nothing) Then
                 _gender = value
 
-                OnPropertyChanged("Gender")
                 _items = Nothing
+                OnPropertyChanged("Gender")
             End If
         End Set
     End Property
@@ -184,8 +184,8 @@ Public Class CustomerLoyaltyAllInformationExportClass
             If CObj(_currentPoints) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _currentPoints.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_currentPoints) IsNot Nothing) Then
                 _currentPoints = value
 
-                OnPropertyChanged("CurrentPoints")
                 _items = Nothing
+                OnPropertyChanged("CurrentPoints")
             End If
         End Set
     End Property
@@ -201,8 +201,8 @@ Public Class CustomerLoyaltyAllInformationExportClass
             If _customerStatus Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _customerStatus.Equals(value)) OrElse (value Is Nothing AndAlso _customerStatus IsNot Nothing) Then
                 _customerStatus = value
 
-                OnPropertyChanged("CustomerStatus")
                 _items = Nothing
+                OnPropertyChanged("CustomerStatus")
             End If
         End Set
     End Property
@@ -221,8 +221,8 @@ Public Class CustomerLoyaltyAllInformationExportClass
             If CObj(_dateJoined) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _dateJoined.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_dateJoined) IsNot Nothing) Then
                 _dateJoined = value
 
-                OnPropertyChanged("DateJoined")
                 _items = Nothing
+                OnPropertyChanged("DateJoined")
             End If
         End Set
     End Property
@@ -238,8 +238,8 @@ Public Class CustomerLoyaltyAllInformationExportClass
             If _customeraddress1 Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _customeraddress1.Equals(value)) OrElse (value Is Nothing AndAlso _customeraddress1 IsNot Nothing) Then
                 _customeraddress1 = value
 
-                OnPropertyChanged("Customeraddress1")
                 _items = Nothing
+                OnPropertyChanged("Customeraddress1")
             End If
         End Set
     End Property
@@ -255,8 +255,8 @@ Public Class CustomerLoyaltyAllInformationExportClass
             If _customeraddress2 Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _customeraddress2.Equals(value)) OrElse (value Is Nothing AndAlso _customeraddress2 IsNot Nothing) Then
                 _customeraddress2 = value
 
-                OnPropertyChanged("Customeraddress2")
                 _items = Nothing
+                OnPropertyChanged("Customeraddress2")
             End If
         End Set
     End Property
@@ -272,8 +272,8 @@ Public Class CustomerLoyaltyAllInformationExportClass
             If _customeraddress3 Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _customeraddress3.Equals(value)) OrElse (value Is Nothing AndAlso _customeraddress3 IsNot Nothing) Then
                 _customeraddress3 = value
 
-                OnPropertyChanged("Customeraddress3")
                 _items = Nothing
+                OnPropertyChanged("Customeraddress3")
             End If
         End Set
     End Property
@@ -289,8 +289,8 @@ Public Class CustomerLoyaltyAllInformationExportClass
             If _customerCity Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _customerCity.Equals(value)) OrElse (value Is Nothing AndAlso _customerCity IsNot Nothing) Then
                 _customerCity = value
 
-                OnPropertyChanged("CustomerCity")
                 _items = Nothing
+                OnPropertyChanged("CustomerCity")
             End If
         End Set
     End Property
@@ -306,8 +306,8 @@ Public Class CustomerLoyaltyAllInformationExportClass
             If _customerState Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _customerState.Equals(value)) OrElse (value Is Nothing AndAlso _customerState IsNot Nothing) Then
                 _customerState = value
 
-                OnPropertyChanged("CustomerState")
                 _items = Nothing
+                OnPropertyChanged("CustomerState")
             End If
         End Set
     End Property
@@ -323,8 +323,8 @@ Public Class CustomerLoyaltyAllInformationExportClass
             If _customerZip Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _customerZip.Equals(value)) OrElse (value Is Nothing AndAlso _customerZip IsNot Nothing) Then
                 _customerZip = value
 
-                OnPropertyChanged("CustomerZip")
                 _items = Nothing
+                OnPropertyChanged("CustomerZip")
             End If
         End Set
     End Property
@@ -340,8 +340,8 @@ Public Class CustomerLoyaltyAllInformationExportClass
             If _customerEmail Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _customerEmail.Equals(value)) OrElse (value Is Nothing AndAlso _customerEmail IsNot Nothing) Then
                 _customerEmail = value
 
-                OnPropertyChanged("CustomerEmail")
                 _items = Nothing
+                OnPropertyChanged("CustomerEmail")
             End If
         End Set
     End Property
@@ -357,8 +357,8 @@ Public Class CustomerLoyaltyAllInformationExportClass
             If _customerPhone Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _customerPhone.Equals(value)) OrElse (value Is Nothing AndAlso _customerPhone IsNot Nothing) Then
                 _customerPhone = value
 
-                OnPropertyChanged("CustomerPhone")
                 _items = Nothing
+                OnPropertyChanged("CustomerPhone")
             End If
         End Set
     End Property
@@ -374,8 +374,8 @@ Public Class CustomerLoyaltyAllInformationExportClass
             If _customerWorkPhone Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _customerWorkPhone.Equals(value)) OrElse (value Is Nothing AndAlso _customerWorkPhone IsNot Nothing) Then
                 _customerWorkPhone = value
 
-                OnPropertyChanged("CustomerWorkPhone")
                 _items = Nothing
+                OnPropertyChanged("CustomerWorkPhone")
             End If
         End Set
     End Property
@@ -391,8 +391,8 @@ Public Class CustomerLoyaltyAllInformationExportClass
             If _customerCell Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _customerCell.Equals(value)) OrElse (value Is Nothing AndAlso _customerCell IsNot Nothing) Then
                 _customerCell = value
 
-                OnPropertyChanged("CustomerCell")
                 _items = Nothing
+                OnPropertyChanged("CustomerCell")
             End If
         End Set
     End Property
@@ -409,8 +409,8 @@ Public Class CustomerLoyaltyAllInformationExportClass
             If CObj(_birthday) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _birthday.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_birthday) IsNot Nothing) Then
                 _birthday = value
 
-                OnPropertyChanged("Birthday")
                 _items = Nothing
+                OnPropertyChanged("Birthday")
             End If
         End Set
     End Property
@@ -426,8 +426,8 @@ Public Class CustomerLoyaltyAllInformationExportClass
             If CObj(_voucherRedeemed) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _voucherRedeemed.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_voucherRedeemed) IsNot Nothing) Then
                 _voucherRedeemed = value
 
-                OnPropertyChanged("VoucherRedeemed")
                 _items = Nothing
+                OnPropertyChanged("VoucherRedeemed")
             End If
         End Set
     End Property
@@ -443,8 +443,8 @@ Public Class CustomerLoyaltyAllInformationExportClass
             If CObj(_vouchersOutstanding) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _vouchersOutstanding.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_vouchersOutstanding) IsNot Nothing) Then
                 _vouchersOutstanding = value
 
-                OnPropertyChanged("VouchersOutstanding")
                 _items = Nothing
+                OnPropertyChanged("VouchersOutstanding")
             End If
         End Set
     End Property
@@ -460,8 +460,8 @@ Public Class CustomerLoyaltyAllInformationExportClass
             If CObj(_vouchersExpired) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _vouchersExpired.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_vouchersExpired) IsNot Nothing) Then
                 _vouchersExpired = value
 
-                OnPropertyChanged("VouchersExpired")
                 _items = Nothing
+                OnPropertyChanged("VouchersExpired")
             End If
         End Set
     End Property
@@ -477,8 +477,8 @@ Public Class CustomerLoyaltyAllInformationExportClass
             If CObj(_soonestVoucherExpiry) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _soonestVoucherExpiry.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_soonestVoucherExpiry) IsNot Nothing) Then
                 _soonestVoucherExpiry = value
 
-                OnPropertyChanged("SoonestVoucherExpiry")
                 _items = Nothing
+                OnPropertyChanged("SoonestVoucherExpiry")
             End If
         End Set
     End Property
@@ -494,8 +494,8 @@ Public Class CustomerLoyaltyAllInformationExportClass
             If _signUpStoreName Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _signUpStoreName.Equals(value)) OrElse (value Is Nothing AndAlso _signUpStoreName IsNot Nothing) Then
                 _signUpStoreName = value
 
-                OnPropertyChanged("SignUpStoreName")
                 _items = Nothing
+                OnPropertyChanged("SignUpStoreName")
             End If
         End Set
     End Property
@@ -512,8 +512,8 @@ Public Class CustomerLoyaltyAllInformationExportClass
             If CObj(_obletia_ID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _obletia_ID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_obletia_ID) IsNot Nothing) Then
                 _obletia_ID = value
 
-                OnPropertyChanged("Obletia_ID")
                 _items = Nothing
+                OnPropertyChanged("Obletia_ID")
             End If
         End Set
     End Property

@@ -20,8 +20,8 @@ Inherits Brinofen.Common.Domain.EntityBase
 			' notice fires.
 			If ((CObj(_dateSent) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _dateSent.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_dateSent) Is Nothing)) Then
 				_dateSent = value
-				OnPropertyChanged("DateSent")
 				_items = Nothing
+				OnPropertyChanged("DateSent")
 			End If
 		End Set
 	End Property
@@ -34,8 +34,8 @@ Inherits Brinofen.Common.Domain.EntityBase
 		Set (ByVal value As String)
 			If ((_customerFirstName Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _customerFirstName.Equals(value)) OrElse (value Is Nothing AndAlso Not _customerFirstName Is Nothing)) Then
 				_customerFirstName = value
-				OnPropertyChanged("CustomerFirstName")
 				_items = Nothing
+				OnPropertyChanged("CustomerFirstName")
 			End If
 		End Set
 	End Property
@@ -48,8 +48,8 @@ Inherits Brinofen.Common.Domain.EntityBase
 		Set (ByVal value As String)
 			If ((_customerLastName Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _customerLastName.Equals(value)) OrElse (value Is Nothing AndAlso Not _customerLastName Is Nothing)) Then
 				_customerLastName = value
-				OnPropertyChanged("CustomerLastName")
 				_items = Nothing
+				OnPropertyChanged("CustomerLastName")
 			End If
 		End Set
 	End Property
@@ -62,8 +62,8 @@ Inherits Brinofen.Common.Domain.EntityBase
 		Set (ByVal value As String)
 			If ((_cardNumber Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _cardNumber.Equals(value)) OrElse (value Is Nothing AndAlso Not _cardNumber Is Nothing)) Then
 				_cardNumber = value
-				OnPropertyChanged("CardNumber")
 				_items = Nothing
+				OnPropertyChanged("CardNumber")
 			End If
 		End Set
 	End Property
@@ -76,8 +76,8 @@ Inherits Brinofen.Common.Domain.EntityBase
 		Set (ByVal value As String)
 			If ((_customerEmail Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _customerEmail.Equals(value)) OrElse (value Is Nothing AndAlso Not _customerEmail Is Nothing)) Then
 				_customerEmail = value
-				OnPropertyChanged("CustomerEmail")
 				_items = Nothing
+				OnPropertyChanged("CustomerEmail")
 			End If
 		End Set
 	End Property
@@ -90,8 +90,8 @@ Inherits Brinofen.Common.Domain.EntityBase
 		Set (ByVal value As String)
 			If ((_subject Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _subject.Equals(value)) OrElse (value Is Nothing AndAlso Not _subject Is Nothing)) Then
 				_subject = value
-				OnPropertyChanged("Subject")
 				_items = Nothing
+				OnPropertyChanged("Subject")
 			End If
 		End Set
 	End Property

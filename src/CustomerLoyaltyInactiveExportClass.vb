@@ -165,9 +165,9 @@ Public Class CustomerLoyaltyInactiveExportClass
             ' value raises no event and keeps the Items cache.
             If _cardNumber Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _cardNumber.Equals(value) OrElse value Is Nothing AndAlso _cardNumber IsNot Nothing) Then
                 _cardNumber = value
-                OnPropertyChanged("CardNumber")
                 ' Forces the next read of Items to rebuild with the new value.
                 _items = Nothing
+                OnPropertyChanged("CardNumber")
             End If
         End Set
     End Property
@@ -179,8 +179,8 @@ Public Class CustomerLoyaltyInactiveExportClass
         Set(ByVal value As String)
             If _schemeLevelName Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _schemeLevelName.Equals(value) OrElse value Is Nothing AndAlso _schemeLevelName IsNot Nothing) Then
                 _schemeLevelName = value
-                OnPropertyChanged("SchemeLevelName")
                 _items = Nothing
+                OnPropertyChanged("SchemeLevelName")
             End If
         End Set
     End Property
@@ -192,8 +192,8 @@ Public Class CustomerLoyaltyInactiveExportClass
         Set(ByVal value As String)
             If _customerName Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _customerName.Equals(value) OrElse value Is Nothing AndAlso _customerName IsNot Nothing) Then
                 _customerName = value
-                OnPropertyChanged("CustomerName")
                 _items = Nothing
+                OnPropertyChanged("CustomerName")
             End If
         End Set
     End Property
@@ -208,8 +208,8 @@ Public Class CustomerLoyaltyInactiveExportClass
             ' counts as unchanged and is not stored.
             If CObj(_lastTransaction) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _lastTransaction.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_lastTransaction) IsNot Nothing) Then
                 _lastTransaction = value
-                OnPropertyChanged("LastTransaction")
                 _items = Nothing
+                OnPropertyChanged("LastTransaction")
             End If
         End Set
     End Property
@@ -221,8 +221,8 @@ Public Class CustomerLoyaltyInactiveExportClass
         Set(ByVal value As String)
             If _dateJoined Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _dateJoined.Equals(value) OrElse value Is Nothing AndAlso _dateJoined IsNot Nothing) Then
                 _dateJoined = value
-                OnPropertyChanged("DateJoined")
                 _items = Nothing
+                OnPropertyChanged("DateJoined")
             End If
         End Set
     End Property
@@ -234,8 +234,8 @@ Public Class CustomerLoyaltyInactiveExportClass
         Set(ByVal value As String)
             If _gender Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _gender.Equals(value) OrElse value Is Nothing AndAlso _gender IsNot Nothing) Then
                 _gender = value
-                OnPropertyChanged("Gender")
                 _items = Nothing
+                OnPropertyChanged("Gender")
             End If
         End Set
     End Property
@@ -247,8 +247,8 @@ Public Class CustomerLoyaltyInactiveExportClass
         Set(ByVal value As String)
             If _customerZip Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _customerZip.Equals(value) OrElse value Is Nothing AndAlso _customerZip IsNot Nothing) Then
                 _customerZip = value
-                OnPropertyChanged("CustomerZip")
                 _items = Nothing
+                OnPropertyChanged("CustomerZip")
             End If
         End Set
     End Property
@@ -260,8 +260,8 @@ Public Class CustomerLoyaltyInactiveExportClass
         Set(ByVal value As String)
             If _customerEmail Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _customerEmail.Equals(value) OrElse value Is Nothing AndAlso _customerEmail IsNot Nothing) Then
                 _customerEmail = value
-                OnPropertyChanged("CustomerEmail")
                 _items = Nothing
+                OnPropertyChanged("CustomerEmail")
             End If
         End Set
     End Property
@@ -275,8 +275,8 @@ Public Class CustomerLoyaltyInactiveExportClass
             ' -0, so those assignments are dropped without notification.
             If CObj(_quantityBalance) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _quantityBalance.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_quantityBalance) IsNot Nothing) Then
                 _quantityBalance = value
-                OnPropertyChanged("QuantityBalance")
                 _items = Nothing
+                OnPropertyChanged("QuantityBalance")
             End If
         End Set
     End Property
@@ -288,8 +288,8 @@ Public Class CustomerLoyaltyInactiveExportClass
         Set(ByVal value As Double)
             If CObj(_voucherRedeemed) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _voucherRedeemed.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_voucherRedeemed) IsNot Nothing) Then
                 _voucherRedeemed = value
-                OnPropertyChanged("VoucherRedeemed")
                 _items = Nothing
+                OnPropertyChanged("VoucherRedeemed")
             End If
         End Set
     End Property
@@ -301,8 +301,8 @@ Public Class CustomerLoyaltyInactiveExportClass
         Set(ByVal value As Double)
             If CObj(_vouchersExpired) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _vouchersExpired.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_vouchersExpired) IsNot Nothing) Then
                 _vouchersExpired = value
-                OnPropertyChanged("VouchersExpired")
                 _items = Nothing
+                OnPropertyChanged("VouchersExpired")
             End If
         End Set
     End Property
@@ -314,8 +314,8 @@ Public Class CustomerLoyaltyInactiveExportClass
         Set(ByVal value As Double)
             If CObj(_vouchersOutstanding) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _vouchersOutstanding.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_vouchersOutstanding) IsNot Nothing) Then
                 _vouchersOutstanding = value
-                OnPropertyChanged("VouchersOutstanding")
                 _items = Nothing
+                OnPropertyChanged("VouchersOutstanding")
             End If
         End Set
     End Property
@@ -327,8 +327,8 @@ Public Class CustomerLoyaltyInactiveExportClass
         Set(ByVal value As Long)
             If CObj(_obletia_ID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _obletia_ID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_obletia_ID) IsNot Nothing) Then
                 _obletia_ID = value
-                OnPropertyChanged("Obletia_ID")
                 _items = Nothing
+                OnPropertyChanged("Obletia_ID")
             End If
         End Set
     End Property

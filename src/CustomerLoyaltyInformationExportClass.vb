@@ -65,10 +65,10 @@ Public Class CustomerLoyaltyInformationExportClass
                    value IsNot Nothing AndAlso Not _cardNumber.Equals(value) OrElse _
                    value Is Nothing AndAlso _cardNumber IsNot Nothing Then
                    _cardNumber = value
-                   OnPropertyChanged("CardNumber")
-                   ' The cache is cleared only after OnPropertyChanged returns, so a handler that
-                   ' reads Items during the event still gets the old snapshot.
+                   ' The cache is cleared before OnPropertyChanged runs, so a handler that
+                   ' reads Items during the event gets the new value.
                    _items = Nothing
+                   OnPropertyChanged("CardNumber")
                End If
 		End Set
 	End Property
@@ -82,8 +82,8 @@ Public Class CustomerLoyaltyInformationExportClass
                    value IsNot Nothing AndAlso Not _customerStatus.Equals(value) OrElse _
                    value Is Nothing AndAlso _customerStatus IsNot Nothing Then
                    _customerStatus = value
-                   OnPropertyChanged("CustomerStatus")
                    _items = Nothing
+                   OnPropertyChanged("CustomerStatus")
                End If
 		End Set
 	End Property
@@ -97,8 +97,8 @@ Public Class CustomerLoyaltyInformationExportClass
                    value IsNot Nothing AndAlso Not _customerName.Equals(value) OrElse _
                    value Is Nothing AndAlso _customerName IsNot Nothing Then
                    _customerName = value
-                   OnPropertyChanged("CustomerName")
                    _items = Nothing
+                   OnPropertyChanged("CustomerName")
                End If
 		End Set
 	End Property
@@ -112,8 +112,8 @@ Public Class CustomerLoyaltyInformationExportClass
                    value IsNot Nothing AndAlso Not _dateJoined.Equals(value) OrElse _
                    value Is Nothing AndAlso _dateJoined IsNot Nothing Then
                    _dateJoined = value
-                   OnPropertyChanged("DateJoined")
                    _items = Nothing
+                   OnPropertyChanged("DateJoined")
                End If
 		End Set
 	End Property
@@ -127,8 +127,8 @@ Public Class CustomerLoyaltyInformationExportClass
                    value IsNot Nothing AndAlso Not _gender.Equals(value) OrElse _
                    value Is Nothing AndAlso _gender IsNot Nothing Then
                    _gender = value
-                   OnPropertyChanged("Gender")
                    _items = Nothing
+                   OnPropertyChanged("Gender")
                End If
 		End Set
 	End Property
@@ -142,8 +142,8 @@ Public Class CustomerLoyaltyInformationExportClass
                    value IsNot Nothing AndAlso Not _customerEmail.Equals(value) OrElse _
                    value Is Nothing AndAlso _customerEmail IsNot Nothing Then
                    _customerEmail = value
-                   OnPropertyChanged("CustomerEmail")
                    _items = Nothing
+                   OnPropertyChanged("CustomerEmail")
                End If
 		End Set
 	End Property
@@ -157,8 +157,8 @@ Public Class CustomerLoyaltyInformationExportClass
                    value IsNot Nothing AndAlso Not _customerZip.Equals(value) OrElse _
                    value Is Nothing AndAlso _customerZip IsNot Nothing Then
                    _customerZip = value
-                   OnPropertyChanged("CustomerZip")
                    _items = Nothing
+                   OnPropertyChanged("CustomerZip")
                End If
 		End Set
 	End Property
@@ -174,8 +174,8 @@ Public Class CustomerLoyaltyInformationExportClass
                    CObj(value) IsNot Nothing AndAlso Not _transactionDate.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_transactionDate) IsNot Nothing Then
                    _transactionDate = value
-                   OnPropertyChanged("TransactionDate")
                    _items = Nothing
+                   OnPropertyChanged("TransactionDate")
                End If
 		End Set
 	End Property
@@ -189,8 +189,8 @@ Public Class CustomerLoyaltyInformationExportClass
                    CObj(value) IsNot Nothing AndAlso Not _transactionNumber.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_transactionNumber) IsNot Nothing Then
                    _transactionNumber = value
-                   OnPropertyChanged("TransactionNumber")
                    _items = Nothing
+                   OnPropertyChanged("TransactionNumber")
                End If
 		End Set
 	End Property
@@ -204,8 +204,8 @@ Public Class CustomerLoyaltyInformationExportClass
                    value IsNot Nothing AndAlso Not _storeName.Equals(value) OrElse _
                    value Is Nothing AndAlso _storeName IsNot Nothing Then
                    _storeName = value
-                   OnPropertyChanged("StoreName")
                    _items = Nothing
+                   OnPropertyChanged("StoreName")
                End If
 		End Set
 	End Property
@@ -221,8 +221,8 @@ Public Class CustomerLoyaltyInformationExportClass
                    CObj(value) IsNot Nothing AndAlso Not _sales_Incl_GST_EXCL.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_sales_Incl_GST_EXCL) IsNot Nothing Then
                    _sales_Incl_GST_EXCL = value
-                   OnPropertyChanged("Sales_Incl_GST_EXCL")
                    _items = Nothing
+                   OnPropertyChanged("Sales_Incl_GST_EXCL")
                End If
 		End Set
 	End Property
@@ -238,8 +238,8 @@ Public Class CustomerLoyaltyInformationExportClass
                    CObj(value) IsNot Nothing AndAlso Not _pointsEarned.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_pointsEarned) IsNot Nothing Then
                    _pointsEarned = value
-                   OnPropertyChanged("PointsEarned")
                    _items = Nothing
+                   OnPropertyChanged("PointsEarned")
                End If
 		End Set
 	End Property
@@ -253,8 +253,8 @@ Public Class CustomerLoyaltyInformationExportClass
                    CObj(value) IsNot Nothing AndAlso Not _voucherRedeemed.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_voucherRedeemed) IsNot Nothing Then
                    _voucherRedeemed = value
-                   OnPropertyChanged("VoucherRedeemed")
                    _items = Nothing
+                   OnPropertyChanged("VoucherRedeemed")
                End If
 		End Set
 	End Property
@@ -268,8 +268,8 @@ Public Class CustomerLoyaltyInformationExportClass
                    CObj(value) IsNot Nothing AndAlso Not _vouchersOutstanding.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_vouchersOutstanding) IsNot Nothing Then
                    _vouchersOutstanding = value
-                   OnPropertyChanged("VouchersOutstanding")
                    _items = Nothing
+                   OnPropertyChanged("VouchersOutstanding")
                End If
 		End Set
 	End Property
@@ -283,8 +283,8 @@ Public Class CustomerLoyaltyInformationExportClass
                    CObj(value) IsNot Nothing AndAlso Not _vouchersExpired.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_vouchersExpired) IsNot Nothing Then
                    _vouchersExpired = value
-                   OnPropertyChanged("VouchersExpired")
                    _items = Nothing
+                   OnPropertyChanged("VouchersExpired")
                End If
 		End Set
 	End Property
@@ -298,8 +298,8 @@ Public Class CustomerLoyaltyInformationExportClass
                    CObj(value) IsNot Nothing AndAlso Not _obletia_ID.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_obletia_ID) IsNot Nothing Then
                    _obletia_ID = value
-                   OnPropertyChanged("Obletia_ID")
                    _items = Nothing
+                   OnPropertyChanged("Obletia_ID")
                End If
 		End Set
 	End Property

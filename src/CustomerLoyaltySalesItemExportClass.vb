@@ -50,8 +50,8 @@ Imports System.Reflection
             ' ordinal and case-sensitive, so a change of case alone counts as a change.
             If (_cardNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso (Not _cardNumber.Equals(value))) OrElse (value Is Nothing AndAlso _cardNumber IsNot Nothing) Then
                 _cardNumber = value
-                OnPropertyChanged("CardNumber")
-            _items = Nothing
+                _items = Nothing
+            OnPropertyChanged("CardNumber")
             End If
         End Set
     End Property
@@ -62,8 +62,8 @@ Imports System.Reflection
         Set(ByVal value As [String])
             If (_customerStatus Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso (Not _customerStatus.Equals(value))) OrElse (value Is Nothing AndAlso _customerStatus IsNot Nothing) Then
                 _customerStatus = value
-                OnPropertyChanged("CustomerStatus")
-            _items = Nothing
+                _items = Nothing
+            OnPropertyChanged("CustomerStatus")
             End If
         End Set
     End Property
@@ -74,8 +74,8 @@ Imports System.Reflection
         Set(ByVal value As [String])
             If (_customerName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso (Not _customerName.Equals(value))) OrElse (value Is Nothing AndAlso _customerName IsNot Nothing) Then
                 _customerName = value
-                OnPropertyChanged("CustomerName")
-            _items = Nothing
+                _items = Nothing
+            OnPropertyChanged("CustomerName")
             End If
         End Set
     End Property
@@ -86,8 +86,8 @@ Imports System.Reflection
         Set(ByVal value As [String])
             If (_dateJoined Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso (Not _dateJoined.Equals(value))) OrElse (value Is Nothing AndAlso _dateJoined IsNot Nothing) Then
                 _dateJoined = value
-                OnPropertyChanged("DateJoined")
-            _items = Nothing
+                _items = Nothing
+            OnPropertyChanged("DateJoined")
             End If
         End Set
     End Property
@@ -98,8 +98,8 @@ Imports System.Reflection
         Set(ByVal value As [String])
             If (_gender Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso (Not _gender.Equals(value))) OrElse (value Is Nothing AndAlso _gender IsNot Nothing) Then
                 _gender = value
-                OnPropertyChanged("Gender")
-            _items = Nothing
+                _items = Nothing
+            OnPropertyChanged("Gender")
             End If
         End Set
     End Property
@@ -110,8 +110,8 @@ Imports System.Reflection
         Set(ByVal value As [String])
             If (_customerEmail Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso (Not _customerEmail.Equals(value))) OrElse (value Is Nothing AndAlso _customerEmail IsNot Nothing) Then
                 _customerEmail = value
-                OnPropertyChanged("CustomerEmail")
-            _items = Nothing
+                _items = Nothing
+            OnPropertyChanged("CustomerEmail")
             End If
         End Set
     End Property
@@ -122,8 +122,8 @@ Imports System.Reflection
         Set(ByVal value As [String])
             If (_customerZip Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso (Not _customerZip.Equals(value))) OrElse (value Is Nothing AndAlso _customerZip IsNot Nothing) Then
                 _customerZip = value
-                OnPropertyChanged("CustomerZip")
-            _items = Nothing
+                _items = Nothing
+            OnPropertyChanged("CustomerZip")
             End If
         End Set
     End Property
@@ -137,8 +137,8 @@ Imports System.Reflection
             ' NaN raises nothing.
             If (CObj(_transactionDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso (Not _transactionDate.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionDate) IsNot Nothing) Then
                 _transactionDate = value
-                OnPropertyChanged("TransactionDate")
-            _items = Nothing
+                _items = Nothing
+            OnPropertyChanged("TransactionDate")
             End If
         End Set
     End Property
@@ -149,8 +149,8 @@ Imports System.Reflection
         Set(ByVal value As Long)
             If (CObj(_transactionNumber) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso (Not _transactionNumber.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionNumber) IsNot Nothing) Then
                 _transactionNumber = value
-                OnPropertyChanged("TransactionNumber")
-            _items = Nothing
+                _items = Nothing
+            OnPropertyChanged("TransactionNumber")
             End If
         End Set
     End Property
@@ -161,8 +161,8 @@ Imports System.Reflection
         Set(ByVal value As [String])
             If (_storeName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso (Not _storeName.Equals(value))) OrElse (value Is Nothing AndAlso _storeName IsNot Nothing) Then
                 _storeName = value
-                OnPropertyChanged("StoreName")
-            _items = Nothing
+                _items = Nothing
+            OnPropertyChanged("StoreName")
             End If
         End Set
     End Property
@@ -173,8 +173,8 @@ Imports System.Reflection
         Set(ByVal value As [String])
             If (_itemCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso (Not _itemCode.Equals(value))) OrElse (value Is Nothing AndAlso _itemCode IsNot Nothing) Then
                 _itemCode = value
-                OnPropertyChanged("ItemCode")
-            _items = Nothing
+                _items = Nothing
+            OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -185,8 +185,8 @@ Imports System.Reflection
         Set(ByVal value As [String])
             If (_description Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso (Not _description.Equals(value))) OrElse (value Is Nothing AndAlso _description IsNot Nothing) Then
                 _description = value
-                OnPropertyChanged("Description")
-            _items = Nothing
+                _items = Nothing
+            OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -197,8 +197,8 @@ Imports System.Reflection
         Set(ByVal value As Double)
             If (CObj(_totalQuantitySold) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso (Not _totalQuantitySold.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_totalQuantitySold) IsNot Nothing) Then
                 _totalQuantitySold = value
-                OnPropertyChanged("TotalQuantitySold")
-            _items = Nothing
+                _items = Nothing
+            OnPropertyChanged("TotalQuantitySold")
             End If
         End Set
     End Property
@@ -209,8 +209,8 @@ Imports System.Reflection
         Set(ByVal value As Decimal)
             If (CObj(_totalSalesIncGST) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso (Not _totalSalesIncGST.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_totalSalesIncGST) IsNot Nothing) Then
                 _totalSalesIncGST = value
-                OnPropertyChanged("TotalSalesIncGST")
-            _items = Nothing
+                _items = Nothing
+            OnPropertyChanged("TotalSalesIncGST")
             End If
         End Set
     End Property
@@ -221,8 +221,8 @@ Imports System.Reflection
         Set(ByVal value As Double)
             If (CObj(_pointsEarned) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso (Not _pointsEarned.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_pointsEarned) IsNot Nothing) Then
                 _pointsEarned = value
-                OnPropertyChanged("PointsEarned")
-            _items = Nothing
+                _items = Nothing
+            OnPropertyChanged("PointsEarned")
             End If
         End Set
     End Property
@@ -233,8 +233,8 @@ Imports System.Reflection
         Set(ByVal value As Long)
             If (CObj(_obletia_ID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso (Not _obletia_ID.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_obletia_ID) IsNot Nothing) Then
                 _obletia_ID = value
-                OnPropertyChanged("Obletia_ID")
-            _items = Nothing
+                _items = Nothing
+            OnPropertyChanged("Obletia_ID")
             End If
         End Set
     End Property

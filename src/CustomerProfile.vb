@@ -131,15 +131,14 @@ Public Class CustomerProfile
 			   Not value = Nothing AndAlso Not _customerProfileID.Equals(value) OrElse _
 			   value = Nothing AndAlso Not _customerProfileID = Nothing Then
                    _customerProfileID = value
-                   ' OnPropertyChanged runs before _items is cleared, so a handler that reads
-                   ' Items during this notification still gets the snapshot built before the
-                   ' change. Every setter uses this order, so moving the clear above the call
-                   ' changes what handlers see.
-                   OnPropertyChanged("CustomerProfileID")
+                   ' _items is cleared before OnPropertyChanged runs, so a handler that reads
+                   ' Items during this notification gets the new value. Every setter uses this
+                   ' order, so moving the clear below the call changes what handlers see.
                    ' Drops the snapshot built by Items so the next read rebuilds it with the new
                    ' value. A dictionary a caller already holds keeps the old value. Every setter
                    ' does this, and a new property needs the same line or Items will go stale.
                    _items = Nothing
+                   OnPropertyChanged("CustomerProfileID")
                End If
            End Set
        End Property
@@ -156,8 +155,8 @@ Public Class CustomerProfile
 			   Not value = Nothing AndAlso Not _loyaltyLevelID.Equals(value) OrElse _
 			   value = Nothing AndAlso Not _loyaltyLevelID = Nothing Then
                    _loyaltyLevelID = value
-                   OnPropertyChanged("LoyaltyLevelID")
                    _items = Nothing
+                   OnPropertyChanged("LoyaltyLevelID")
                End If
            End Set
        End Property
@@ -176,8 +175,8 @@ Public Class CustomerProfile
 			   Not value Is Nothing AndAlso Not _type.Equals(value) OrElse _
 			   value Is Nothing AndAlso Not _type Is Nothing Then
                    _type = value
-                   OnPropertyChanged("Type")
                    _items = Nothing
+                   OnPropertyChanged("Type")
                End If
            End Set
        End Property
@@ -194,8 +193,8 @@ Public Class CustomerProfile
 			   Not value = Nothing AndAlso Not _status.Equals(value) OrElse _
 			   value = Nothing AndAlso Not _status = Nothing Then
                    _status = value
-                   OnPropertyChanged("Status")
                    _items = Nothing
+                   OnPropertyChanged("Status")
                End If
            End Set
        End Property
@@ -212,8 +211,8 @@ Public Class CustomerProfile
 			   Not value = Nothing AndAlso Not _birthday.Equals(value) OrElse _
 			   value = Nothing AndAlso Not _birthday = Nothing Then
                    _birthday = value
-                   OnPropertyChanged("Birthday")
                    _items = Nothing
+                   OnPropertyChanged("Birthday")
                End If
            End Set
        End Property
@@ -228,8 +227,8 @@ Public Class CustomerProfile
 			   Not value Is Nothing AndAlso Not _gender.Equals(value) OrElse _
 			   value Is Nothing AndAlso Not _gender Is Nothing Then
                    _gender = value
-                   OnPropertyChanged("Gender")
                    _items = Nothing
+                   OnPropertyChanged("Gender")
                End If
            End Set
        End Property
@@ -244,8 +243,8 @@ Public Class CustomerProfile
 			   Not value Is Nothing AndAlso Not _religion.Equals(value) OrElse _
 			   value Is Nothing AndAlso Not _religion Is Nothing Then
                    _religion = value
-                   OnPropertyChanged("Religion")
                    _items = Nothing
+                   OnPropertyChanged("Religion")
                End If
            End Set
        End Property
@@ -260,8 +259,8 @@ Public Class CustomerProfile
 			   Not value Is Nothing AndAlso Not _maritalStatus.Equals(value) OrElse _
 			   value Is Nothing AndAlso Not _maritalStatus Is Nothing Then
                    _maritalStatus = value
-                   OnPropertyChanged("MaritalStatus")
                    _items = Nothing
+                   OnPropertyChanged("MaritalStatus")
                End If
            End Set
        End Property
@@ -276,8 +275,8 @@ Public Class CustomerProfile
 			   Not value Is Nothing AndAlso Not _kids.Equals(value) OrElse _
 			   value Is Nothing AndAlso Not _kids Is Nothing Then
                    _kids = value
-                   OnPropertyChanged("Kids")
                    _items = Nothing
+                   OnPropertyChanged("Kids")
                End If
            End Set
        End Property
@@ -292,8 +291,8 @@ Public Class CustomerProfile
 			   Not value Is Nothing AndAlso Not _dwelling.Equals(value) OrElse _
 			   value Is Nothing AndAlso Not _dwelling Is Nothing Then
                    _dwelling = value
-                   OnPropertyChanged("Dwelling")
                    _items = Nothing
+                   OnPropertyChanged("Dwelling")
                End If
            End Set
        End Property
@@ -308,8 +307,8 @@ Public Class CustomerProfile
 			   Not value Is Nothing AndAlso Not _vehicle.Equals(value) OrElse _
 			   value Is Nothing AndAlso Not _vehicle Is Nothing Then
                    _vehicle = value
-                   OnPropertyChanged("Vehicle")
                    _items = Nothing
+                   OnPropertyChanged("Vehicle")
                End If
            End Set
        End Property
@@ -324,8 +323,8 @@ Public Class CustomerProfile
 			   Not value Is Nothing AndAlso Not _boat.Equals(value) OrElse _
 			   value Is Nothing AndAlso Not _boat Is Nothing Then
                    _boat = value
-                   OnPropertyChanged("Boat")
                    _items = Nothing
+                   OnPropertyChanged("Boat")
                End If
            End Set
        End Property
@@ -340,8 +339,8 @@ Public Class CustomerProfile
 			   Not value Is Nothing AndAlso Not _hobbies.Equals(value) OrElse _
 			   value Is Nothing AndAlso Not _hobbies Is Nothing Then
                    _hobbies = value
-                   OnPropertyChanged("Hobbies")
                    _items = Nothing
+                   OnPropertyChanged("Hobbies")
                End If
            End Set
        End Property
@@ -356,8 +355,8 @@ Public Class CustomerProfile
 			   Not value Is Nothing AndAlso Not _educationLevel.Equals(value) OrElse _
 			   value Is Nothing AndAlso Not _educationLevel Is Nothing Then
                    _educationLevel = value
-                   OnPropertyChanged("EducationLevel")
                    _items = Nothing
+                   OnPropertyChanged("EducationLevel")
                End If
            End Set
        End Property
@@ -372,8 +371,8 @@ Public Class CustomerProfile
 			   Not value Is Nothing AndAlso Not _usualProduct.Equals(value) OrElse _
 			   value Is Nothing AndAlso Not _usualProduct Is Nothing Then
                    _usualProduct = value
-                   OnPropertyChanged("UsualProduct")
                    _items = Nothing
+                   OnPropertyChanged("UsualProduct")
                End If
            End Set
        End Property
@@ -388,8 +387,8 @@ Public Class CustomerProfile
 			   Not value Is Nothing AndAlso Not _favouriteProduct.Equals(value) OrElse _
 			   value Is Nothing AndAlso Not _favouriteProduct Is Nothing Then
                    _favouriteProduct = value
-                   OnPropertyChanged("FavouriteProduct")
                    _items = Nothing
+                   OnPropertyChanged("FavouriteProduct")
                End If
            End Set
        End Property
@@ -404,8 +403,8 @@ Public Class CustomerProfile
 			   Not value Is Nothing AndAlso Not _preferences.Equals(value) OrElse _
 			   value Is Nothing AndAlso Not _preferences Is Nothing Then
                    _preferences = value
-                   OnPropertyChanged("Preferences")
                    _items = Nothing
+                   OnPropertyChanged("Preferences")
                End If
            End Set
        End Property
@@ -420,8 +419,8 @@ Public Class CustomerProfile
 			   Not value Is Nothing AndAlso Not _dislikes.Equals(value) OrElse _
 			   value Is Nothing AndAlso Not _dislikes Is Nothing Then
                    _dislikes = value
-                   OnPropertyChanged("Dislikes")
                    _items = Nothing
+                   OnPropertyChanged("Dislikes")
                End If
            End Set
        End Property
@@ -436,8 +435,8 @@ Public Class CustomerProfile
 			   Not value Is Nothing AndAlso Not _services.Equals(value) OrElse _
 			   value Is Nothing AndAlso Not _services Is Nothing Then
                    _services = value
-                   OnPropertyChanged("Services")
                    _items = Nothing
+                   OnPropertyChanged("Services")
                End If
            End Set
        End Property
@@ -457,8 +456,8 @@ Public Class CustomerProfile
 			   Not value Is Nothing AndAlso Not _deitary.Equals(value) OrElse _
 			   value Is Nothing AndAlso Not _deitary Is Nothing Then
                    _deitary = value
-                   OnPropertyChanged("Deitary")
                    _items = Nothing
+                   OnPropertyChanged("Deitary")
                End If
            End Set
        End Property
@@ -473,8 +472,8 @@ Public Class CustomerProfile
 			   Not value Is Nothing AndAlso Not _allergies.Equals(value) OrElse _
 			   value Is Nothing AndAlso Not _allergies Is Nothing Then
                    _allergies = value
-                   OnPropertyChanged("Allergies")
                    _items = Nothing
+                   OnPropertyChanged("Allergies")
                End If
            End Set
        End Property
@@ -489,8 +488,8 @@ Public Class CustomerProfile
 			   Not value Is Nothing AndAlso Not _occupation.Equals(value) OrElse _
 			   value Is Nothing AndAlso Not _occupation Is Nothing Then
                    _occupation = value
-                   OnPropertyChanged("Occupation")
                    _items = Nothing
+                   OnPropertyChanged("Occupation")
                End If
            End Set
        End Property
@@ -505,8 +504,8 @@ Public Class CustomerProfile
 			   Not value Is Nothing AndAlso Not _specialNotes.Equals(value) OrElse _
 			   value Is Nothing AndAlso Not _specialNotes Is Nothing Then
                    _specialNotes = value
-                   OnPropertyChanged("SpecialNotes")
                    _items = Nothing
+                   OnPropertyChanged("SpecialNotes")
                End If
            End Set
        End Property
@@ -525,8 +524,8 @@ Public Class CustomerProfile
 			   Not value = Nothing AndAlso Not _numberOfVisits.Equals(value) OrElse _
 			   value = Nothing AndAlso Not _numberOfVisits = Nothing Then
                    _numberOfVisits = value
-                   OnPropertyChanged("NumberOfVisits")
                    _items = Nothing
+                   OnPropertyChanged("NumberOfVisits")
                End If
            End Set
        End Property
@@ -543,8 +542,8 @@ Public Class CustomerProfile
 			   Not value = Nothing AndAlso Not _averagePurchase.Equals(value) OrElse _
 			   value = Nothing AndAlso Not _averagePurchase = Nothing Then
                    _averagePurchase = value
-                   OnPropertyChanged("AveragePurchase")
                    _items = Nothing
+                   OnPropertyChanged("AveragePurchase")
                End If
            End Set
        End Property
@@ -564,8 +563,8 @@ Public Class CustomerProfile
 			   Not value = Nothing AndAlso Not _totalPurcahse.Equals(value) OrElse _
 			   value = Nothing AndAlso Not _totalPurcahse = Nothing Then
                    _totalPurcahse = value
-                   OnPropertyChanged("TotalPurcahse")
                    _items = Nothing
+                   OnPropertyChanged("TotalPurcahse")
                End If
            End Set
        End Property
@@ -580,8 +579,8 @@ Public Class CustomerProfile
 			   Not value = Nothing AndAlso Not _accountingLiability.Equals(value) OrElse _
 			   value = Nothing AndAlso Not _accountingLiability = Nothing Then
                    _accountingLiability = value
-                   OnPropertyChanged("AccountingLiability")
                    _items = Nothing
+                   OnPropertyChanged("AccountingLiability")
                End If
            End Set
        End Property
@@ -596,8 +595,8 @@ Public Class CustomerProfile
 			   Not value = Nothing AndAlso Not _firstVisit.Equals(value) OrElse _
 			   value = Nothing AndAlso Not _firstVisit = Nothing Then
                    _firstVisit = value
-                   OnPropertyChanged("FirstVisit")
                    _items = Nothing
+                   OnPropertyChanged("FirstVisit")
                End If
            End Set
        End Property
@@ -612,8 +611,8 @@ Public Class CustomerProfile
 			   Not value = Nothing AndAlso Not _lastVisit.Equals(value) OrElse _
 			   value = Nothing AndAlso Not _lastVisit = Nothing Then
                    _lastVisit = value
-                   OnPropertyChanged("LastVisit")
                    _items = Nothing
+                   OnPropertyChanged("LastVisit")
                End If
            End Set
        End Property
@@ -628,8 +627,8 @@ Public Class CustomerProfile
 			   Not value Is Nothing AndAlso Not _customerMailAddress1.Equals(value) OrElse _
 			   value Is Nothing AndAlso Not _customerMailAddress1 Is Nothing Then
                    _customerMailAddress1 = value
-                   OnPropertyChanged("CustomerMailAddress1")
                    _items = Nothing
+                   OnPropertyChanged("CustomerMailAddress1")
                End If
            End Set
        End Property
@@ -644,8 +643,8 @@ Public Class CustomerProfile
 			   Not value Is Nothing AndAlso Not _customerMailAddress2.Equals(value) OrElse _
 			   value Is Nothing AndAlso Not _customerMailAddress2 Is Nothing Then
                    _customerMailAddress2 = value
-                   OnPropertyChanged("CustomerMailAddress2")
                    _items = Nothing
+                   OnPropertyChanged("CustomerMailAddress2")
                End If
            End Set
        End Property
@@ -660,8 +659,8 @@ Public Class CustomerProfile
 			   Not value Is Nothing AndAlso Not _customerMailAddress3.Equals(value) OrElse _
 			   value Is Nothing AndAlso Not _customerMailAddress3 Is Nothing Then
                    _customerMailAddress3 = value
-                   OnPropertyChanged("CustomerMailAddress3")
                    _items = Nothing
+                   OnPropertyChanged("CustomerMailAddress3")
                End If
            End Set
        End Property
@@ -676,8 +675,8 @@ Public Class CustomerProfile
 			   Not value Is Nothing AndAlso Not _customerMailCity.Equals(value) OrElse _
 			   value Is Nothing AndAlso Not _customerMailCity Is Nothing Then
                    _customerMailCity = value
-                   OnPropertyChanged("CustomerMailCity")
                    _items = Nothing
+                   OnPropertyChanged("CustomerMailCity")
                End If
            End Set
        End Property
@@ -692,8 +691,8 @@ Public Class CustomerProfile
 			   Not value Is Nothing AndAlso Not _customerMailState.Equals(value) OrElse _
 			   value Is Nothing AndAlso Not _customerMailState Is Nothing Then
                    _customerMailState = value
-                   OnPropertyChanged("CustomerMailState")
                    _items = Nothing
+                   OnPropertyChanged("CustomerMailState")
                End If
            End Set
        End Property
@@ -708,8 +707,8 @@ Public Class CustomerProfile
 			   Not value Is Nothing AndAlso Not _customerMailZip.Equals(value) OrElse _
 			   value Is Nothing AndAlso Not _customerMailZip Is Nothing Then
                    _customerMailZip = value
-                   OnPropertyChanged("CustomerMailZip")
                    _items = Nothing
+                   OnPropertyChanged("CustomerMailZip")
                End If
            End Set
        End Property
@@ -724,8 +723,8 @@ Public Class CustomerProfile
 			   Not value Is Nothing AndAlso Not _customerMailCountry.Equals(value) OrElse _
 			   value Is Nothing AndAlso Not _customerMailCountry Is Nothing Then
                    _customerMailCountry = value
-                   OnPropertyChanged("CustomerMailCountry")
                    _items = Nothing
+                   OnPropertyChanged("CustomerMailCountry")
                End If
            End Set
        End Property
@@ -740,8 +739,8 @@ Public Class CustomerProfile
 			   Not value = Nothing AndAlso Not _cultureID.Equals(value) OrElse _
 			   value = Nothing AndAlso Not _cultureID = Nothing Then
                    _cultureID = value
-                   OnPropertyChanged("CultureID")
                    _items = Nothing
+                   OnPropertyChanged("CultureID")
                End If
            End Set
        End Property
@@ -756,8 +755,8 @@ Public Class CustomerProfile
 			   Not value Is Nothing AndAlso Not _organizationName.Equals(value) OrElse _
 			   value Is Nothing AndAlso Not _organizationName Is Nothing Then
                    _organizationName = value
-                   OnPropertyChanged("OrganizationName")
                    _items = Nothing
+                   OnPropertyChanged("OrganizationName")
                End If
            End Set
        End Property
@@ -772,8 +771,8 @@ Public Class CustomerProfile
 			   Not value Is Nothing AndAlso Not _notes.Equals(value) OrElse _
 			   value Is Nothing AndAlso Not _notes Is Nothing Then
                    _notes = value
-                   OnPropertyChanged("Notes")
                    _items = Nothing
+                   OnPropertyChanged("Notes")
                End If
            End Set
        End Property
@@ -788,8 +787,8 @@ Public Class CustomerProfile
 			   Not value Is Nothing AndAlso Not _taxExemptID.Equals(value) OrElse _
 			   value Is Nothing AndAlso Not _taxExemptID Is Nothing Then
                    _taxExemptID = value
-                   OnPropertyChanged("TaxExemptID")
                    _items = Nothing
+                   OnPropertyChanged("TaxExemptID")
                End If
            End Set
        End Property

@@ -90,8 +90,8 @@ Public Class CustomerSchemeHeader
             ' fields on the next read.
             If Me._customerInformationID <> value Then
                 Me._customerInformationID = value
-                Me.OnPropertyChanged("CustomerInformationID")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CustomerInformationID")
             End If
         End Set
     End Property
@@ -104,8 +104,8 @@ Public Class CustomerSchemeHeader
         Set(ByVal value As Long)
             If Me._newLoyaltySchemeID <> value Then
                 Me._newLoyaltySchemeID = value
-                Me.OnPropertyChanged("NewLoyaltySchemeID")
                 Me._items = Nothing
+                Me.OnPropertyChanged("NewLoyaltySchemeID")
             End If
         End Set
     End Property
@@ -121,8 +121,8 @@ Public Class CustomerSchemeHeader
             ' ordinally, so a change in case counts as a change.
             If (Me._schemeName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._schemeName.Equals(value)) OrElse (value Is Nothing AndAlso Me._schemeName IsNot Nothing) Then
                 Me._schemeName = value
-                Me.OnPropertyChanged("SchemeName")
                 Me._items = Nothing
+                Me.OnPropertyChanged("SchemeName")
             End If
         End Set
     End Property
@@ -135,8 +135,8 @@ Public Class CustomerSchemeHeader
         Set(ByVal value As String)
             If (Me._schemeLevelName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._schemeLevelName.Equals(value)) OrElse (value Is Nothing AndAlso Me._schemeLevelName IsNot Nothing) Then
                 Me._schemeLevelName = value
-                Me.OnPropertyChanged("SchemeLevelName")
                 Me._items = Nothing
+                Me.OnPropertyChanged("SchemeLevelName")
             End If
         End Set
     End Property
@@ -151,8 +151,8 @@ Public Class CustomerSchemeHeader
             ' change.
             If Not Me._quantityBalance.Equals(value) Then
                 Me._quantityBalance = value
-                Me.OnPropertyChanged("QuantityBalance")
                 Me._items = Nothing
+                Me.OnPropertyChanged("QuantityBalance")
             End If
         End Set
     End Property

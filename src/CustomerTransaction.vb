@@ -50,8 +50,8 @@ Public Class CustomerTransaction
                 (_transactionSummaryID.HasValue AndAlso (Not _transactionSummaryID.Value.Equals(value)))
                 ) Then
                 _transactionSummaryID = value
-                OnPropertyChanged("TransactionSummaryID")
                 _items = Nothing
+                OnPropertyChanged("TransactionSummaryID")
             End If
         End Set
     End Property
@@ -67,11 +67,11 @@ Public Class CustomerTransaction
             ' event and keeps the Items cache.
             If ((CObj(_newLoyaltySchemebalanceID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso (Not _newLoyaltySchemebalanceID.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_newLoyaltySchemebalanceID) IsNot Nothing)) Then
                 _newLoyaltySchemebalanceID = value
-                OnPropertyChanged("NewLoyaltySchemebalanceID")
                 ' Drops the cached Items dictionary so the next read rebuilds it from the
                 ' fields. Every setter that clears this must also feed a field listed in
                 ' Items.
                 _items = Nothing
+                OnPropertyChanged("NewLoyaltySchemebalanceID")
 
             End If
         End Set
@@ -88,8 +88,8 @@ Public Class CustomerTransaction
             ' was.
             If ((CObj(_salesItemCount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso (Not _salesItemCount.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesItemCount) IsNot Nothing)) Then
                 _salesItemCount = value
-                OnPropertyChanged("SalesItemCount")
                 _items = Nothing
+                OnPropertyChanged("SalesItemCount")
 
             End If
         End Set
@@ -103,8 +103,8 @@ Public Class CustomerTransaction
         Set(ByVal value As Double)
             If ((CObj(_quantity) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso (Not _quantity.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_quantity) IsNot Nothing)) Then
                 _quantity = value
-                OnPropertyChanged("Quantity")
                 _items = Nothing
+                OnPropertyChanged("Quantity")
 
             End If
         End Set
@@ -118,8 +118,8 @@ Public Class CustomerTransaction
         Set(ByVal value As Double)
             If ((CObj(_monetaryValue) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso (Not _monetaryValue.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_monetaryValue) IsNot Nothing)) Then
                 _monetaryValue = value
-                OnPropertyChanged("MonetaryValue")
                 _items = Nothing
+                OnPropertyChanged("MonetaryValue")
 
             End If
         End Set
@@ -135,8 +135,8 @@ Public Class CustomerTransaction
             ' one only in Kind raises no event and is not stored.
             If ((CObj(_transactionDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso (Not _transactionDate.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionDate) IsNot Nothing)) Then
                 _transactionDate = value
-                OnPropertyChanged("TransactionDate")
                 _items = Nothing
+                OnPropertyChanged("TransactionDate")
 
             End If
         End Set
@@ -152,8 +152,8 @@ Public Class CustomerTransaction
             ' no event, and 1.0 stays stored, which shows if the value is later formatted.
             If ((CObj(_sales_Incl_GST_INCL) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso (Not _sales_Incl_GST_INCL.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_sales_Incl_GST_INCL) IsNot Nothing)) Then
                 _sales_Incl_GST_INCL = value
-                OnPropertyChanged("Sales_Incl_GST_INCL")
                 _items = Nothing
+                OnPropertyChanged("Sales_Incl_GST_INCL")
 
             End If
         End Set
@@ -167,8 +167,8 @@ Public Class CustomerTransaction
         Set(ByVal value As Decimal)
             If ((CObj(_sales_Incl_GST_EXCL) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso (Not _sales_Incl_GST_EXCL.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_sales_Incl_GST_EXCL) IsNot Nothing)) Then
                 _sales_Incl_GST_EXCL = value
-                OnPropertyChanged("Sales_Incl_GST_EXCL")
                 _items = Nothing
+                OnPropertyChanged("Sales_Incl_GST_EXCL")
 
             End If
         End Set
@@ -182,8 +182,8 @@ Public Class CustomerTransaction
         Set(ByVal value As Decimal)
             If ((CObj(_sales_Excl_GST_INCL) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso (Not _sales_Excl_GST_INCL.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_sales_Excl_GST_INCL) IsNot Nothing)) Then
                 _sales_Excl_GST_INCL = value
-                OnPropertyChanged("Sales_Excl_GST_INCL")
                 _items = Nothing
+                OnPropertyChanged("Sales_Excl_GST_INCL")
 
             End If
         End Set
@@ -197,8 +197,8 @@ Public Class CustomerTransaction
         Set(ByVal value As Decimal)
             If ((CObj(_sales_Excl_GST_EXCL) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso (Not _sales_Excl_GST_EXCL.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_sales_Excl_GST_EXCL) IsNot Nothing)) Then
                 _sales_Excl_GST_EXCL = value
-                OnPropertyChanged("Sales_Excl_GST_EXCL")
                 _items = Nothing
+                OnPropertyChanged("Sales_Excl_GST_EXCL")
 
             End If
         End Set
@@ -215,8 +215,8 @@ Public Class CustomerTransaction
             ' raises none.
             If ((_entity Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso (Not _entity.Equals(value))) OrElse (value Is Nothing AndAlso _entity IsNot Nothing)) Then
                 _entity = value
-                OnPropertyChanged("Entity")
                 _items = Nothing
+                OnPropertyChanged("Entity")
 
             End If
         End Set
@@ -230,8 +230,8 @@ Public Class CustomerTransaction
         Set(ByVal value As String)
             If ((_schemeName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso (Not _schemeName.Equals(value))) OrElse (value Is Nothing AndAlso _schemeName IsNot Nothing)) Then
                 _schemeName = value
-                OnPropertyChanged("SchemeName")
                 _items = Nothing
+                OnPropertyChanged("SchemeName")
 
             End If
         End Set
@@ -249,8 +249,8 @@ Public Class CustomerTransaction
         Set(ByVal value As Int64)
             If ((CObj(_rewardsCustomerPointsID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso (Not _rewardsCustomerPointsID.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_rewardsCustomerPointsID) IsNot Nothing)) Then
                 _rewardsCustomerPointsID = value
-                OnPropertyChanged("RewardsCustomerPointsID")
                 _items = Nothing
+                OnPropertyChanged("RewardsCustomerPointsID")
 
             End If
         End Set
@@ -264,8 +264,8 @@ Public Class CustomerTransaction
         Set(ByVal value As Decimal)
             If ((CObj(_discount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso (Not _discount.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_discount) IsNot Nothing)) Then
                 _discount = value
-                OnPropertyChanged("Discount")
                 _items = Nothing
+                OnPropertyChanged("Discount")
 
             End If
         End Set
@@ -279,8 +279,8 @@ Public Class CustomerTransaction
         Set(ByVal value As String)
             If ((_reason Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso (Not _reason.Equals(value))) OrElse (value Is Nothing AndAlso _reason IsNot Nothing)) Then
                 _reason = value
-                OnPropertyChanged("Reason")
                 _items = Nothing
+                OnPropertyChanged("Reason")
 
             End If
         End Set
@@ -294,8 +294,8 @@ Public Class CustomerTransaction
         Set(ByVal value As String)
             If ((_clerkIDName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso (Not _clerkIDName.Equals(value))) OrElse (value Is Nothing AndAlso _clerkIDName IsNot Nothing)) Then
                 _clerkIDName = value
-                OnPropertyChanged("ClerkIDName")
                 _items = Nothing
+                OnPropertyChanged("ClerkIDName")
 
             End If
         End Set
@@ -312,8 +312,8 @@ Public Class CustomerTransaction
                 (_externalTransactionSummaryID.HasValue AndAlso (Not _externalTransactionSummaryID.Value.Equals(value)))
                 ) Then
                 _externalTransactionSummaryID = value
-                OnPropertyChanged("ExternalTransactionSummaryID")
                 _items = Nothing
+                OnPropertyChanged("ExternalTransactionSummaryID")
             End If
         End Set
     End Property
@@ -328,8 +328,8 @@ Public Class CustomerTransaction
             ' one without.
             If ((_receiptNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso (Not _receiptNumber.Equals(value))) OrElse (value Is Nothing AndAlso _receiptNumber IsNot Nothing)) Then
                 _receiptNumber = value
-                OnPropertyChanged("ReceiptNumber")
                 _items = Nothing
+                OnPropertyChanged("ReceiptNumber")
 
             End If
         End Set
@@ -343,8 +343,8 @@ Public Class CustomerTransaction
         Set(ByVal value As Decimal)
             If ((CObj(_tax) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso (Not _tax.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_tax) IsNot Nothing)) Then
                 _tax = value
-                OnPropertyChanged("Tax")
                 _items = Nothing
+                OnPropertyChanged("Tax")
 
             End If
         End Set
@@ -360,8 +360,8 @@ Public Class CustomerTransaction
             ' constructors and Empty.
             If ((CObj(_registerNumber) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso (Not _registerNumber.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_registerNumber) IsNot Nothing)) Then
                 _registerNumber = value
-                OnPropertyChanged("RegisterNumber")
                 _items = Nothing
+                OnPropertyChanged("RegisterNumber")
 
             End If
         End Set
@@ -375,8 +375,8 @@ Public Class CustomerTransaction
         Set(ByVal value As Int64)
             If ((CObj(_customerInformationID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso (Not _customerInformationID.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_customerInformationID) IsNot Nothing)) Then
                 _customerInformationID = value
-                OnPropertyChanged("CustomerInformationID")
                 _items = Nothing
+                OnPropertyChanged("CustomerInformationID")
 
             End If
         End Set
@@ -390,8 +390,8 @@ Public Class CustomerTransaction
         Set(ByVal value As String)
             If ((_currencyCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso (Not _currencyCode.Equals(value))) OrElse (value Is Nothing AndAlso _currencyCode IsNot Nothing)) Then
                 _currencyCode = value
-                OnPropertyChanged("CurrencyCode")
                 _items = Nothing
+                OnPropertyChanged("CurrencyCode")
 
             End If
         End Set
@@ -405,8 +405,8 @@ Public Class CustomerTransaction
         Set(ByVal value As Date)
             If ((CObj(_businessDay) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso (Not _businessDay.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_businessDay) IsNot Nothing)) Then
                 _businessDay = value
-                OnPropertyChanged("BusinessDay")
                 _items = Nothing
+                OnPropertyChanged("BusinessDay")
 
             End If
         End Set
@@ -420,8 +420,8 @@ Public Class CustomerTransaction
         Set(ByVal value As Int64)
             If ((CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso (Not _entityID.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing)) Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
 
             End If
         End Set
@@ -436,8 +436,8 @@ Public Class CustomerTransaction
         Set(ByVal value As Double)
             If ((CObj(_benefitPointsAdded) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso (Not _benefitPointsAdded.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_benefitPointsAdded) IsNot Nothing)) Then
                 _benefitPointsAdded = value
-                OnPropertyChanged("BenefitPointsAdded")
                 _items = Nothing
+                OnPropertyChanged("BenefitPointsAdded")
 
             End If
         End Set

@@ -139,11 +139,11 @@ Partial Public Class DailyReport
       ' held neither calls OnPropertyChanged nor clears the Items cache.
       If (CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing)) Then
         _entityID = value
-        ' OnPropertyChanged runs before _items is cleared. A listener that reads Items during
-        ' this call still gets the snapshot taken before the change.
-        OnPropertyChanged("EntityID")
+        ' _items is cleared before OnPropertyChanged runs. A listener that reads Items during
+        ' this call gets the new value.
         ' Clearing the cache makes the next read of Items rebuild it from the current fields.
         _items = Nothing
+        OnPropertyChanged("EntityID")
       End If
     End Set
   End Property
@@ -157,8 +157,8 @@ Partial Public Class DailyReport
       ' counts as no change and keeps the old Kind.
       If (CObj(_date) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _date.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_date) IsNot Nothing)) Then
         _date = value
-        OnPropertyChanged("Date")
         _items = Nothing
+        OnPropertyChanged("Date")
       End If
     End Set
   End Property
@@ -173,8 +173,8 @@ Partial Public Class DailyReport
       ' also counts as a change.
       If (_cashier Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _cashier.Equals(value)) OrElse (value Is Nothing AndAlso _cashier IsNot Nothing)) Then
         _cashier = value
-        OnPropertyChanged("Cashier")
         _items = Nothing
+        OnPropertyChanged("Cashier")
       End If
     End Set
   End Property
@@ -188,8 +188,8 @@ Partial Public Class DailyReport
       ' real register number here, not a missing one.
       If (CObj(_registerNumber) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _registerNumber.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_registerNumber) IsNot Nothing)) Then
         _registerNumber = value
-        OnPropertyChanged("RegisterNumber")
         _items = Nothing
+        OnPropertyChanged("RegisterNumber")
       End If
     End Set
   End Property
@@ -203,8 +203,8 @@ Partial Public Class DailyReport
       ' value keeps its old scale.
       If (CObj(_resetRegRdngs) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _resetRegRdngs.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_resetRegRdngs) IsNot Nothing)) Then
         _resetRegRdngs = value
-        OnPropertyChanged("ResetRegRdngs")
         _items = Nothing
+        OnPropertyChanged("ResetRegRdngs")
       End If
     End Set
   End Property
@@ -216,8 +216,8 @@ Partial Public Class DailyReport
     Set(ByVal value As Decimal)
       If (CObj(_overrings) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _overrings.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_overrings) IsNot Nothing)) Then
         _overrings = value
-        OnPropertyChanged("Overrings")
         _items = Nothing
+        OnPropertyChanged("Overrings")
       End If
     End Set
   End Property
@@ -229,8 +229,8 @@ Partial Public Class DailyReport
     Set(ByVal value As Decimal)
       If (CObj(_discounts) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _discounts.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_discounts) IsNot Nothing)) Then
         _discounts = value
-        OnPropertyChanged("Discounts")
         _items = Nothing
+        OnPropertyChanged("Discounts")
       End If
     End Set
   End Property
@@ -242,8 +242,8 @@ Partial Public Class DailyReport
     Set(ByVal value As Decimal)
       If (CObj(_quareBexCardSold) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _quareBexCardSold.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_quareBexCardSold) IsNot Nothing)) Then
         _quareBexCardSold = value
-        OnPropertyChanged("QUAREBEXCardSold")
         _items = Nothing
+        OnPropertyChanged("QUAREBEXCardSold")
       End If
     End Set
   End Property
@@ -255,8 +255,8 @@ Partial Public Class DailyReport
     Set(ByVal value As Decimal)
       If (CObj(_grossSales) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _grossSales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_grossSales) IsNot Nothing)) Then
         _grossSales = value
-        OnPropertyChanged("GrossSales")
         _items = Nothing
+        OnPropertyChanged("GrossSales")
       End If
     End Set
   End Property
@@ -270,8 +270,8 @@ Partial Public Class DailyReport
       ' those over its twin is no change and raises nothing.
       If (CObj(_cashPayouts) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _cashPayouts.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_cashPayouts) IsNot Nothing)) Then
         _cashPayouts = value
-        OnPropertyChanged("CashPayouts")
         _items = Nothing
+        OnPropertyChanged("CashPayouts")
       End If
     End Set
   End Property
@@ -283,8 +283,8 @@ Partial Public Class DailyReport
     Set(ByVal value As Decimal)
       If (CObj(_tBCSale) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _tBCSale.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_tBCSale) IsNot Nothing)) Then
         _tBCSale = value
-        OnPropertyChanged("TBCSale")
         _items = Nothing
+        OnPropertyChanged("TBCSale")
       End If
     End Set
   End Property
@@ -296,8 +296,8 @@ Partial Public Class DailyReport
     Set(ByVal value As Decimal)
       If (CObj(_card) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _card.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_card) IsNot Nothing)) Then
         _card = value
-        OnPropertyChanged("Card")
         _items = Nothing
+        OnPropertyChanged("Card")
       End If
     End Set
   End Property
@@ -309,8 +309,8 @@ Partial Public Class DailyReport
     Set(ByVal value As Decimal)
       If (CObj(_giftCrtRdm) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _giftCrtRdm.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_giftCrtRdm) IsNot Nothing)) Then
         _giftCrtRdm = value
-        OnPropertyChanged("GiftCrtRdm")
         _items = Nothing
+        OnPropertyChanged("GiftCrtRdm")
       End If
     End Set
   End Property
@@ -322,8 +322,8 @@ Partial Public Class DailyReport
     Set(ByVal value As Decimal)
       If (CObj(_quareBexCrdRdm) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _quareBexCrdRdm.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_quareBexCrdRdm) IsNot Nothing)) Then
         _quareBexCrdRdm = value
-        OnPropertyChanged("QUAREBEXCrdRdm")
         _items = Nothing
+        OnPropertyChanged("QUAREBEXCrdRdm")
       End If
     End Set
   End Property
@@ -335,8 +335,8 @@ Partial Public Class DailyReport
     Set(ByVal value As Double)
       If (CObj(_cashInDrawer) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _cashInDrawer.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_cashInDrawer) IsNot Nothing)) Then
         _cashInDrawer = value
-        OnPropertyChanged("CashInDrawer")
         _items = Nothing
+        OnPropertyChanged("CashInDrawer")
       End If
     End Set
   End Property
@@ -348,8 +348,8 @@ Partial Public Class DailyReport
     Set(ByVal value As Double)
       If (CObj(_otherCashRcv) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _otherCashRcv.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_otherCashRcv) IsNot Nothing)) Then
         _otherCashRcv = value
-        OnPropertyChanged("OtherCashRcv")
         _items = Nothing
+        OnPropertyChanged("OtherCashRcv")
       End If
     End Set
   End Property
@@ -361,8 +361,8 @@ Partial Public Class DailyReport
     Set(ByVal value As Double)
       If (CObj(_clctdSales) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _clctdSales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_clctdSales) IsNot Nothing)) Then
         _clctdSales = value
-        OnPropertyChanged("ClctdSales")
         _items = Nothing
+        OnPropertyChanged("ClctdSales")
       End If
     End Set
   End Property
@@ -374,8 +374,8 @@ Partial Public Class DailyReport
     Set(ByVal value As Double)
       If (CObj(_cashOver) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _cashOver.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_cashOver) IsNot Nothing)) Then
         _cashOver = value
-        OnPropertyChanged("CashOver")
         _items = Nothing
+        OnPropertyChanged("CashOver")
       End If
     End Set
   End Property
@@ -387,8 +387,8 @@ Partial Public Class DailyReport
     Set(ByVal value As Double)
       If (CObj(_cashShort) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _cashShort.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_cashShort) IsNot Nothing)) Then
         _cashShort = value
-        OnPropertyChanged("CashShort")
         _items = Nothing
+        OnPropertyChanged("CashShort")
       End If
     End Set
   End Property
@@ -400,8 +400,8 @@ Partial Public Class DailyReport
     Set(ByVal value As Decimal)
       If (CObj(_netSales) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _netSales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_netSales) IsNot Nothing)) Then
         _netSales = value
-        OnPropertyChanged("NetSales")
         _items = Nothing
+        OnPropertyChanged("NetSales")
       End If
     End Set
   End Property
@@ -413,8 +413,8 @@ Partial Public Class DailyReport
     Set(ByVal value As Decimal)
       If (CObj(_netOutSales) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _netOutSales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_netOutSales) IsNot Nothing)) Then
         _netOutSales = value
-        OnPropertyChanged("NetOutSales")
         _items = Nothing
+        OnPropertyChanged("NetOutSales")
       End If
     End Set
   End Property
@@ -426,8 +426,8 @@ Partial Public Class DailyReport
     Set(ByVal value As Decimal)
       If (CObj(_netInSales) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _netInSales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_netInSales) IsNot Nothing)) Then
         _netInSales = value
-        OnPropertyChanged("NetInSales")
         _items = Nothing
+        OnPropertyChanged("NetInSales")
       End If
     End Set
   End Property
@@ -443,8 +443,8 @@ Partial Public Class DailyReport
     Set(ByVal value As Double)
       If (CObj(_transCount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _transCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transCount) IsNot Nothing)) Then
         _transCount = value
-        OnPropertyChanged("TransCount")
         _items = Nothing
+        OnPropertyChanged("TransCount")
       End If
     End Set
   End Property
@@ -456,8 +456,8 @@ Partial Public Class DailyReport
     Set(ByVal value As Decimal)
       If (CObj(_checkAvg) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _checkAvg.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_checkAvg) IsNot Nothing)) Then
         _checkAvg = value
-        OnPropertyChanged("CheckAvg")
         _items = Nothing
+        OnPropertyChanged("CheckAvg")
       End If
     End Set
   End Property
@@ -469,8 +469,8 @@ Partial Public Class DailyReport
     Set(ByVal value As Decimal)
       If (CObj(_dGNotRung) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _dGNotRung.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_dGNotRung) IsNot Nothing)) Then
         _dGNotRung = value
-        OnPropertyChanged("DGNotRung")
         _items = Nothing
+        OnPropertyChanged("DGNotRung")
       End If
     End Set
   End Property
@@ -482,8 +482,8 @@ Partial Public Class DailyReport
     Set(ByVal value As Decimal)
       If (CObj(_dGWnoCoup) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _dGWnoCoup.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_dGWnoCoup) IsNot Nothing)) Then
         _dGWnoCoup = value
-        OnPropertyChanged("DGWnoCoup")
         _items = Nothing
+        OnPropertyChanged("DGWnoCoup")
       End If
     End Set
   End Property
@@ -495,8 +495,8 @@ Partial Public Class DailyReport
     Set(ByVal value As Double)
       If (CObj(_dltBfTotalCnt) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _dltBfTotalCnt.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_dltBfTotalCnt) IsNot Nothing)) Then
         _dltBfTotalCnt = value
-        OnPropertyChanged("DltBfTotalCnt")
         _items = Nothing
+        OnPropertyChanged("DltBfTotalCnt")
       End If
     End Set
   End Property
@@ -508,8 +508,8 @@ Partial Public Class DailyReport
     Set(ByVal value As Decimal)
       If (CObj(_dltBfTotal) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _dltBfTotal.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_dltBfTotal) IsNot Nothing)) Then
         _dltBfTotal = value
-        OnPropertyChanged("DltBfTotal")
         _items = Nothing
+        OnPropertyChanged("DltBfTotal")
       End If
     End Set
   End Property
@@ -521,8 +521,8 @@ Partial Public Class DailyReport
     Set(ByVal value As Double)
       If (CObj(_dltAfTotalCnt) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _dltAfTotalCnt.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_dltAfTotalCnt) IsNot Nothing)) Then
         _dltAfTotalCnt = value
-        OnPropertyChanged("DltAfTotalCnt")
         _items = Nothing
+        OnPropertyChanged("DltAfTotalCnt")
       End If
     End Set
   End Property
@@ -534,8 +534,8 @@ Partial Public Class DailyReport
     Set(ByVal value As Decimal)
       If (CObj(_dltAfTotal) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _dltAfTotal.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_dltAfTotal) IsNot Nothing)) Then
         _dltAfTotal = value
-        OnPropertyChanged("DltAfTotal")
         _items = Nothing
+        OnPropertyChanged("DltAfTotal")
       End If
     End Set
   End Property
@@ -547,8 +547,8 @@ Partial Public Class DailyReport
     Set(ByVal value As Double)
       If (CObj(_ordersClearedCnt) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _ordersClearedCnt.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_ordersClearedCnt) IsNot Nothing)) Then
         _ordersClearedCnt = value
-        OnPropertyChanged("OrdersClearedCnt")
         _items = Nothing
+        OnPropertyChanged("OrdersClearedCnt")
       End If
     End Set
   End Property
@@ -560,8 +560,8 @@ Partial Public Class DailyReport
     Set(ByVal value As Decimal)
       If (CObj(_ordersCleared) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _ordersCleared.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_ordersCleared) IsNot Nothing)) Then
         _ordersCleared = value
-        OnPropertyChanged("OrdersCleared")
         _items = Nothing
+        OnPropertyChanged("OrdersCleared")
       End If
     End Set
   End Property
@@ -573,8 +573,8 @@ Partial Public Class DailyReport
     Set(ByVal value As Double)
       If (CObj(_premiumsCnt) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _premiumsCnt.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_premiumsCnt) IsNot Nothing)) Then
         _premiumsCnt = value
-        OnPropertyChanged("PremiumsCnt")
         _items = Nothing
+        OnPropertyChanged("PremiumsCnt")
       End If
     End Set
   End Property
@@ -586,8 +586,8 @@ Partial Public Class DailyReport
     Set(ByVal value As Decimal)
       If (CObj(_premiums) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _premiums.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_premiums) IsNot Nothing)) Then
         _premiums = value
-        OnPropertyChanged("Premiums")
         _items = Nothing
+        OnPropertyChanged("Premiums")
       End If
     End Set
   End Property
@@ -599,8 +599,8 @@ Partial Public Class DailyReport
     Set(ByVal value As Double)
       If (CObj(_changeFundRebank) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _changeFundRebank.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_changeFundRebank) IsNot Nothing)) Then
         _changeFundRebank = value
-        OnPropertyChanged("ChangeFundRebank")
         _items = Nothing
+        OnPropertyChanged("ChangeFundRebank")
       End If
     End Set
   End Property
@@ -614,8 +614,8 @@ Partial Public Class DailyReport
       ' Arithmetic that mixes them comes out as Double, as it does in NetCash.
       If (CObj(_totalDeposit) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _totalDeposit.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_totalDeposit) IsNot Nothing)) Then
         _totalDeposit = value
-        OnPropertyChanged("TotalDeposit")
         _items = Nothing
+        OnPropertyChanged("TotalDeposit")
       End If
     End Set
   End Property
@@ -630,8 +630,8 @@ Partial Public Class DailyReport
       ' nothing.
       If (CObj(_showChangeFundDeposit) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _showChangeFundDeposit.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_showChangeFundDeposit) IsNot Nothing)) Then
         _showChangeFundDeposit = value
-        OnPropertyChanged("ShowChangeFundDeposit")
         _items = Nothing
+        OnPropertyChanged("ShowChangeFundDeposit")
       End If
     End Set
   End Property

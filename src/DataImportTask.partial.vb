@@ -75,12 +75,12 @@ Partial Public Class DataImportTask
             ' raises nothing, and setting 6 over 5 raises one event.
             If (CObj(_taskNameId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _taskNameId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_taskNameId) IsNot Nothing) Then
                 _taskNameId = value
-                ' The event is raised before the cache is cleared. A handler that reads Items
-                ' while this event runs gets the snapshot built before the change, if one exists.
-                OnPropertyChanged("TaskNameId")
+                ' The cache is cleared before the event is raised. A handler that reads Items
+                ' while this event runs gets the new value.
                 ' Clearing the cache makes the next Items read rebuild from the current fields.
                 ' Without it, Items would keep returning the value from before this change.
                 _items = Nothing
+                OnPropertyChanged("TaskNameId")
             End If
         End Set
     End Property
@@ -98,8 +98,8 @@ Partial Public Class DataImportTask
                 ' String.Equals compares ordinally and is case-sensitive. "Daily" over "daily"
                 ' raises a change, and so does String.Empty over Nothing. Nothing over Nothing
                 ' raises none.
-                OnPropertyChanged("TaskName")
                 _items = Nothing
+                OnPropertyChanged("TaskName")
             End If
         End Set
     End Property
@@ -111,8 +111,8 @@ Partial Public Class DataImportTask
         Set(ByVal value As String)
             If (_taskDescription Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _taskDescription.Equals(value)) OrElse (value Is Nothing AndAlso _taskDescription IsNot Nothing) Then
                 _taskDescription = value
-                OnPropertyChanged("TaskDescription")
                 _items = Nothing
+                OnPropertyChanged("TaskDescription")
             End If
         End Set
     End Property
@@ -128,8 +128,8 @@ Partial Public Class DataImportTask
         Set(ByVal value As Byte)
             If (CObj(_importType) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _importType.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_importType) IsNot Nothing) Then
                 _importType = value
-                OnPropertyChanged("ImportType")
                 _items = Nothing
+                OnPropertyChanged("ImportType")
             End If
         End Set
     End Property
@@ -141,8 +141,8 @@ Partial Public Class DataImportTask
         Set(ByVal value As Byte)
             If (CObj(_importSourceType) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _importSourceType.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_importSourceType) IsNot Nothing) Then
                 _importSourceType = value
-                OnPropertyChanged("ImportSourceType")
                 _items = Nothing
+                OnPropertyChanged("ImportSourceType")
             End If
         End Set
     End Property
@@ -154,8 +154,8 @@ Partial Public Class DataImportTask
         Set(ByVal value As String)
             If (_sourceFolder Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _sourceFolder.Equals(value)) OrElse (value Is Nothing AndAlso _sourceFolder IsNot Nothing) Then
                 _sourceFolder = value
-                OnPropertyChanged("SourceFolder")
                 _items = Nothing
+                OnPropertyChanged("SourceFolder")
             End If
         End Set
     End Property
@@ -167,8 +167,8 @@ Partial Public Class DataImportTask
         Set(ByVal value As String)
             If (_sourceFileName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _sourceFileName.Equals(value)) OrElse (value Is Nothing AndAlso _sourceFileName IsNot Nothing) Then
                 _sourceFileName = value
-                OnPropertyChanged("SourceFileName")
                 _items = Nothing
+                OnPropertyChanged("SourceFileName")
             End If
         End Set
     End Property
@@ -180,8 +180,8 @@ Partial Public Class DataImportTask
         Set(ByVal value As String)
             If (_auditLogFolder Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _auditLogFolder.Equals(value)) OrElse (value Is Nothing AndAlso _auditLogFolder IsNot Nothing) Then
                 _auditLogFolder = value
-                OnPropertyChanged("AuditLogFolder")
                 _items = Nothing
+                OnPropertyChanged("AuditLogFolder")
             End If
         End Set
     End Property
@@ -193,8 +193,8 @@ Partial Public Class DataImportTask
         Set(ByVal value As String)
             If (_auditLogFileName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _auditLogFileName.Equals(value)) OrElse (value Is Nothing AndAlso _auditLogFileName IsNot Nothing) Then
                 _auditLogFileName = value
-                OnPropertyChanged("AuditLogFileName")
                 _items = Nothing
+                OnPropertyChanged("AuditLogFileName")
             End If
         End Set
     End Property
@@ -206,8 +206,8 @@ Partial Public Class DataImportTask
         Set(ByVal value As Byte)
             If (CObj(_auditLogLevel) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _auditLogLevel.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_auditLogLevel) IsNot Nothing) Then
                 _auditLogLevel = value
-                OnPropertyChanged("AuditLogLevel")
                 _items = Nothing
+                OnPropertyChanged("AuditLogLevel")
             End If
         End Set
     End Property
@@ -219,8 +219,8 @@ Partial Public Class DataImportTask
         Set(ByVal value As Boolean)
             If (CObj(_autoStart) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _autoStart.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_autoStart) IsNot Nothing) Then
                 _autoStart = value
-                OnPropertyChanged("AutoStart")
                 _items = Nothing
+                OnPropertyChanged("AutoStart")
             End If
         End Set
     End Property
@@ -232,8 +232,8 @@ Partial Public Class DataImportTask
         Set(ByVal value As Boolean)
             If (CObj(_delimitedIncludesHeader) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _delimitedIncludesHeader.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_delimitedIncludesHeader) IsNot Nothing) Then
                 _delimitedIncludesHeader = value
-                OnPropertyChanged("DelimitedIncludesHeader")
                 _items = Nothing
+                OnPropertyChanged("DelimitedIncludesHeader")
             End If
         End Set
     End Property
@@ -249,8 +249,8 @@ Partial Public Class DataImportTask
         Set(ByVal value As String)
             If (_delimitedDelimiter Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _delimitedDelimiter.Equals(value)) OrElse (value Is Nothing AndAlso _delimitedDelimiter IsNot Nothing) Then
                 _delimitedDelimiter = value
-                OnPropertyChanged("DelimitedDelimiter")
                 _items = Nothing
+                OnPropertyChanged("DelimitedDelimiter")
             End If
         End Set
     End Property
@@ -262,8 +262,8 @@ Partial Public Class DataImportTask
         Set(ByVal value As Byte)
             If (CObj(_ediMapping) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _ediMapping.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_ediMapping) IsNot Nothing) Then
                 _ediMapping = value
-                OnPropertyChanged("EdiMapping")
                 _items = Nothing
+                OnPropertyChanged("EdiMapping")
             End If
         End Set
     End Property
@@ -279,8 +279,8 @@ Partial Public Class DataImportTask
         Set(ByVal value As Long)
             If (CObj(_importMapSourceSystemID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _importMapSourceSystemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_importMapSourceSystemID) IsNot Nothing) Then
                 _importMapSourceSystemID = value
-                OnPropertyChanged("ImportMapSourceSystemID")
                 _items = Nothing
+                OnPropertyChanged("ImportMapSourceSystemID")
             End If
         End Set
     End Property
@@ -292,8 +292,8 @@ Partial Public Class DataImportTask
         Set(ByVal value As Long)
             If (CObj(_importEntityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _importEntityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_importEntityID) IsNot Nothing) Then
                 _importEntityID = value
-                OnPropertyChanged("ImportEntityID")
                 _items = Nothing
+                OnPropertyChanged("ImportEntityID")
             End If
         End Set
     End Property
@@ -305,8 +305,8 @@ Partial Public Class DataImportTask
         Set(ByVal value As Boolean)
             If (CObj(_importMapEntity) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _importMapEntity.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_importMapEntity) IsNot Nothing) Then
                 _importMapEntity = value
-                OnPropertyChanged("ImportMapEntity")
                 _items = Nothing
+                OnPropertyChanged("ImportMapEntity")
             End If
         End Set
     End Property
@@ -318,8 +318,8 @@ Partial Public Class DataImportTask
         Set(ByVal value As Boolean)
             If (CObj(_importMapEmployee) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _importMapEmployee.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_importMapEmployee) IsNot Nothing) Then
                 _importMapEmployee = value
-                OnPropertyChanged("ImportMapEmployee")
                 _items = Nothing
+                OnPropertyChanged("ImportMapEmployee")
             End If
         End Set
     End Property
@@ -331,8 +331,8 @@ Partial Public Class DataImportTask
         Set(ByVal value As Boolean)
             If (CObj(_importMapJob) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _importMapJob.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_importMapJob) IsNot Nothing) Then
                 _importMapJob = value
-                OnPropertyChanged("ImportMapJob")
                 _items = Nothing
+                OnPropertyChanged("ImportMapJob")
             End If
         End Set
     End Property
@@ -344,8 +344,8 @@ Partial Public Class DataImportTask
         Set(ByVal value As Boolean)
             If (CObj(_importMapSalesItem) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _importMapSalesItem.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_importMapSalesItem) IsNot Nothing) Then
                 _importMapSalesItem = value
-                OnPropertyChanged("ImportMapSalesItem")
                 _items = Nothing
+                OnPropertyChanged("ImportMapSalesItem")
             End If
         End Set
     End Property
@@ -357,8 +357,8 @@ Partial Public Class DataImportTask
         Set(ByVal value As Boolean)
             If (CObj(_importMapSalesItemGroup) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _importMapSalesItemGroup.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_importMapSalesItemGroup) IsNot Nothing) Then
                 _importMapSalesItemGroup = value
-                OnPropertyChanged("ImportMapSalesItemGroup")
                 _items = Nothing
+                OnPropertyChanged("ImportMapSalesItemGroup")
             End If
         End Set
     End Property
@@ -370,8 +370,8 @@ Partial Public Class DataImportTask
         Set(ByVal value As Boolean)
             If (CObj(_importMapSalesItemDepartment) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _importMapSalesItemDepartment.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_importMapSalesItemDepartment) IsNot Nothing) Then
                 _importMapSalesItemDepartment = value
-                OnPropertyChanged("ImportMapSalesItemDepartment")
                 _items = Nothing
+                OnPropertyChanged("ImportMapSalesItemDepartment")
             End If
         End Set
     End Property
@@ -383,8 +383,8 @@ Partial Public Class DataImportTask
         Set(ByVal value As Boolean)
             If (CObj(_importMapSalesItemCategory) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _importMapSalesItemCategory.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_importMapSalesItemCategory) IsNot Nothing) Then
                 _importMapSalesItemCategory = value
-                OnPropertyChanged("ImportMapSalesItemCategory")
                 _items = Nothing
+                OnPropertyChanged("ImportMapSalesItemCategory")
             End If
         End Set
     End Property
@@ -396,8 +396,8 @@ Partial Public Class DataImportTask
         Set(ByVal value As Boolean)
             If (CObj(_importMapItem) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _importMapItem.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_importMapItem) IsNot Nothing) Then
                 _importMapItem = value
-                OnPropertyChanged("ImportMapItem")
                 _items = Nothing
+                OnPropertyChanged("ImportMapItem")
             End If
         End Set
     End Property
@@ -409,8 +409,8 @@ Partial Public Class DataImportTask
         Set(ByVal value As Boolean)
             If (CObj(_importMapItemGroup) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _importMapItemGroup.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_importMapItemGroup) IsNot Nothing) Then
                 _importMapItemGroup = value
-                OnPropertyChanged("ImportMapItemGroup")
                 _items = Nothing
+                OnPropertyChanged("ImportMapItemGroup")
             End If
         End Set
     End Property
@@ -422,8 +422,8 @@ Partial Public Class DataImportTask
         Set(ByVal value As Boolean)
             If (CObj(_importMapItemSubGroup) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _importMapItemSubGroup.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_importMapItemSubGroup) IsNot Nothing) Then
                 _importMapItemSubGroup = value
-                OnPropertyChanged("ImportMapItemSubGroup")
                 _items = Nothing
+                OnPropertyChanged("ImportMapItemSubGroup")
             End If
         End Set
     End Property
@@ -435,8 +435,8 @@ Partial Public Class DataImportTask
         Set(ByVal value As Boolean)
             If (CObj(_validationMode) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _validationMode.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_validationMode) IsNot Nothing) Then
                 _validationMode = value
-                OnPropertyChanged("ValidationMode")
                 _items = Nothing
+                OnPropertyChanged("ValidationMode")
             End If
         End Set
     End Property
@@ -448,8 +448,8 @@ Partial Public Class DataImportTask
         Set(ByVal value As Boolean)
             If (CObj(_preprocessWithXSLT) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _preprocessWithXSLT.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_preprocessWithXSLT) IsNot Nothing) Then
                 _preprocessWithXSLT = value
-                OnPropertyChanged("PreprocessWithXSLT")
                 _items = Nothing
+                OnPropertyChanged("PreprocessWithXSLT")
             End If
         End Set
     End Property
@@ -461,8 +461,8 @@ Partial Public Class DataImportTask
         Set(ByVal value As Boolean)
             If (CObj(_cSVFileSource) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _cSVFileSource.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_cSVFileSource) IsNot Nothing) Then
                 _cSVFileSource = value
-                OnPropertyChanged("CSVFileSource")
                 _items = Nothing
+                OnPropertyChanged("CSVFileSource")
             End If
         End Set
     End Property
@@ -474,8 +474,8 @@ Partial Public Class DataImportTask
         Set(ByVal value As String)
             If (_header Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _header.Equals(value)) OrElse (value Is Nothing AndAlso _header IsNot Nothing) Then
                 _header = value
-                OnPropertyChanged("Header")
                 _items = Nothing
+                OnPropertyChanged("Header")
             End If
         End Set
     End Property

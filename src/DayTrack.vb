@@ -207,10 +207,10 @@ Public Class DayTrack
             ' equals the current one.
             If (CObj(_tradingDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _tradingDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_tradingDate) IsNot Nothing)) Then
                 _tradingDate = value
-                OnPropertyChanged("TradingDate")
                 ' Clearing the cache makes Items rebuild from the current fields on its next
                 ' read. A setter that skips this line leaves Items reporting the old value.
                 _items = Nothing
+                OnPropertyChanged("TradingDate")
             End If
         End Set
     End Property
@@ -225,8 +225,8 @@ Public Class DayTrack
             ' case-sensitive, so "Mon" to "MON" counts as a change.
             If (_dayOfWeek Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _dayOfWeek.Equals(value)) OrElse (value Is Nothing AndAlso _dayOfWeek IsNot Nothing)) Then
                 _dayOfWeek = value
-                OnPropertyChanged("DayOfWeek")
                 _items = Nothing
+                OnPropertyChanged("DayOfWeek")
             End If
         End Set
     End Property
@@ -238,8 +238,8 @@ Public Class DayTrack
         Set(ByVal value As DateTime)
             If (CObj(_tradingDateLastYear) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _tradingDateLastYear.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_tradingDateLastYear) IsNot Nothing)) Then
                 _tradingDateLastYear = value
-                OnPropertyChanged("TradingDateLastYear")
                 _items = Nothing
+                OnPropertyChanged("TradingDateLastYear")
             End If
         End Set
     End Property
@@ -251,8 +251,8 @@ Public Class DayTrack
         Set(ByVal value As String)
             If (_weekNumber Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _weekNumber.Equals(value)) OrElse (value Is Nothing AndAlso _weekNumber IsNot Nothing)) Then
                 _weekNumber = value
-                OnPropertyChanged("WeekNumber")
                 _items = Nothing
+                OnPropertyChanged("WeekNumber")
             End If
         End Set
     End Property
@@ -266,8 +266,8 @@ Public Class DayTrack
             ' notification.
             If (CObj(_salesThisYear) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _salesThisYear.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesThisYear) IsNot Nothing)) Then
                 _salesThisYear = value
-                OnPropertyChanged("SalesThisYear")
                 _items = Nothing
+                OnPropertyChanged("SalesThisYear")
             End If
         End Set
     End Property
@@ -279,8 +279,8 @@ Public Class DayTrack
         Set(ByVal value As Decimal)
             If (CObj(_salesLastYear) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _salesLastYear.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesLastYear) IsNot Nothing)) Then
                 _salesLastYear = value
-                OnPropertyChanged("SalesLastYear")
                 _items = Nothing
+                OnPropertyChanged("SalesLastYear")
             End If
         End Set
     End Property
@@ -292,8 +292,8 @@ Public Class DayTrack
         Set(ByVal value As Decimal)
             If (CObj(_salesDollarChangeVsLastYear) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _salesDollarChangeVsLastYear.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesDollarChangeVsLastYear) IsNot Nothing)) Then
                 _salesDollarChangeVsLastYear = value
-                OnPropertyChanged("SalesDollarChangeVsLastYear")
                 _items = Nothing
+                OnPropertyChanged("SalesDollarChangeVsLastYear")
             End If
         End Set
     End Property
@@ -307,8 +307,8 @@ Public Class DayTrack
             ' no notification.
             If (CObj(_salesPercentChangeVsLastYear) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _salesPercentChangeVsLastYear.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesPercentChangeVsLastYear) IsNot Nothing)) Then
                 _salesPercentChangeVsLastYear = value
-                OnPropertyChanged("SalesPercentChangeVsLastYear")
                 _items = Nothing
+                OnPropertyChanged("SalesPercentChangeVsLastYear")
             End If
         End Set
     End Property
@@ -320,8 +320,8 @@ Public Class DayTrack
         Set(ByVal value As Decimal)
             If (CObj(_salesBudgetThisYear) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _salesBudgetThisYear.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesBudgetThisYear) IsNot Nothing)) Then
                 _salesBudgetThisYear = value
-                OnPropertyChanged("SalesBudgetThisYear")
                 _items = Nothing
+                OnPropertyChanged("SalesBudgetThisYear")
             End If
         End Set
     End Property
@@ -333,8 +333,8 @@ Public Class DayTrack
         Set(ByVal value As Decimal)
             If (CObj(_salesDollarVsBudget) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _salesDollarVsBudget.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesDollarVsBudget) IsNot Nothing)) Then
                 _salesDollarVsBudget = value
-                OnPropertyChanged("SalesDollarVsBudget")
                 _items = Nothing
+                OnPropertyChanged("SalesDollarVsBudget")
             End If
         End Set
     End Property
@@ -346,8 +346,8 @@ Public Class DayTrack
         Set(ByVal value As Double)
             If (CObj(_salesPercentVsBudget) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _salesPercentVsBudget.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesPercentVsBudget) IsNot Nothing)) Then
                 _salesPercentVsBudget = value
-                OnPropertyChanged("SalesPercentVsBudget")
                 _items = Nothing
+                OnPropertyChanged("SalesPercentVsBudget")
             End If
         End Set
     End Property
@@ -359,8 +359,8 @@ Public Class DayTrack
         Set(ByVal value As Decimal)
             If (CObj(_salesForecastThisYear) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _salesForecastThisYear.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesForecastThisYear) IsNot Nothing)) Then
                 _salesForecastThisYear = value
-                OnPropertyChanged("SalesForecastThisYear")
                 _items = Nothing
+                OnPropertyChanged("SalesForecastThisYear")
             End If
         End Set
     End Property
@@ -372,8 +372,8 @@ Public Class DayTrack
         Set(ByVal value As Long)
             If (CObj(_transactionsThisYear) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _transactionsThisYear.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionsThisYear) IsNot Nothing)) Then
                 _transactionsThisYear = value
-                OnPropertyChanged("TransactionsThisYear")
                 _items = Nothing
+                OnPropertyChanged("TransactionsThisYear")
             End If
         End Set
     End Property
@@ -385,8 +385,8 @@ Public Class DayTrack
         Set(ByVal value As Long)
             If (CObj(_transactionsLastYear) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _transactionsLastYear.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionsLastYear) IsNot Nothing)) Then
                 _transactionsLastYear = value
-                OnPropertyChanged("TransactionsLastYear")
                 _items = Nothing
+                OnPropertyChanged("TransactionsLastYear")
             End If
         End Set
     End Property
@@ -398,8 +398,8 @@ Public Class DayTrack
         Set(ByVal value As Long)
             If (CObj(_transactionsChangeVsLastYear) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _transactionsChangeVsLastYear.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionsChangeVsLastYear) IsNot Nothing)) Then
                 _transactionsChangeVsLastYear = value
-                OnPropertyChanged("TransactionsChangeVsLastYear")
                 _items = Nothing
+                OnPropertyChanged("TransactionsChangeVsLastYear")
             End If
         End Set
     End Property
@@ -411,8 +411,8 @@ Public Class DayTrack
         Set(ByVal value As Double)
             If (CObj(_transactionsPercentChangeVsLastYear) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _transactionsPercentChangeVsLastYear.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionsPercentChangeVsLastYear) IsNot Nothing)) Then
                 _transactionsPercentChangeVsLastYear = value
-                OnPropertyChanged("TransactionsPercentChangeVsLastYear")
                 _items = Nothing
+                OnPropertyChanged("TransactionsPercentChangeVsLastYear")
             End If
         End Set
     End Property
@@ -424,8 +424,8 @@ Public Class DayTrack
         Set(ByVal value As Double)
             If (CObj(_laborHoursUsed) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _laborHoursUsed.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_laborHoursUsed) IsNot Nothing)) Then
                 _laborHoursUsed = value
-                OnPropertyChanged("LaborHoursUsed")
                 _items = Nothing
+                OnPropertyChanged("LaborHoursUsed")
             End If
         End Set
     End Property
@@ -437,8 +437,8 @@ Public Class DayTrack
         Set(ByVal value As Double)
             If (CObj(_laborCost) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _laborCost.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_laborCost) IsNot Nothing)) Then
                 _laborCost = value
-                OnPropertyChanged("LaborCost")
                 _items = Nothing
+                OnPropertyChanged("LaborCost")
             End If
         End Set
     End Property
@@ -450,8 +450,8 @@ Public Class DayTrack
         Set(ByVal value As Double)
             If (CObj(_laborTargetHours) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _laborTargetHours.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_laborTargetHours) IsNot Nothing)) Then
                 _laborTargetHours = value
-                OnPropertyChanged("LaborTargetHours")
                 _items = Nothing
+                OnPropertyChanged("LaborTargetHours")
             End If
         End Set
     End Property
@@ -463,8 +463,8 @@ Public Class DayTrack
         Set(ByVal value As Decimal)
             If (CObj(_laborWeightedWageRate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _laborWeightedWageRate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_laborWeightedWageRate) IsNot Nothing)) Then
                 _laborWeightedWageRate = value
-                OnPropertyChanged("LaborWeightedWageRate")
                 _items = Nothing
+                OnPropertyChanged("LaborWeightedWageRate")
             End If
         End Set
     End Property
@@ -476,8 +476,8 @@ Public Class DayTrack
         Set(ByVal value As Boolean)
             If (CObj(_laborCostServiceSuccessful) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _laborCostServiceSuccessful.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_laborCostServiceSuccessful) IsNot Nothing)) Then
                 _laborCostServiceSuccessful = value
-                OnPropertyChanged("LaborCostServiceSuccessful")
                 _items = Nothing
+                OnPropertyChanged("LaborCostServiceSuccessful")
             End If
         End Set
     End Property
@@ -489,8 +489,8 @@ Public Class DayTrack
         Set(ByVal value As DateTime)
             If (CObj(_entityDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _entityDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityDate) IsNot Nothing)) Then
                 _entityDate = value
-                OnPropertyChanged("EntityDate")
                 _items = Nothing
+                OnPropertyChanged("EntityDate")
             End If
         End Set
     End Property
@@ -502,8 +502,8 @@ Public Class DayTrack
         Set(ByVal value As Decimal)
             If (CObj(_paramBPRAboveMinimum) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _paramBPRAboveMinimum.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_paramBPRAboveMinimum) IsNot Nothing)) Then
                 _paramBPRAboveMinimum = value
-                OnPropertyChanged("ParamBPRAboveMinimum")
                 _items = Nothing
+                OnPropertyChanged("ParamBPRAboveMinimum")
             End If
         End Set
     End Property
@@ -515,8 +515,8 @@ Public Class DayTrack
         Set(ByVal value As Double)
             If (CObj(_paramDailySalesBreakpoint) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _paramDailySalesBreakpoint.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_paramDailySalesBreakpoint) IsNot Nothing)) Then
                 _paramDailySalesBreakpoint = value
-                OnPropertyChanged("ParamDailySalesBreakpoint")
                 _items = Nothing
+                OnPropertyChanged("ParamDailySalesBreakpoint")
             End If
         End Set
     End Property
@@ -528,8 +528,8 @@ Public Class DayTrack
         Set(ByVal value As String)
             If (_paramMinimumStaffingHours Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _paramMinimumStaffingHours.Equals(value)) OrElse (value Is Nothing AndAlso _paramMinimumStaffingHours IsNot Nothing)) Then
                 _paramMinimumStaffingHours = value
-                OnPropertyChanged("ParamMinimumStaffingHours")
                 _items = Nothing
+                OnPropertyChanged("ParamMinimumStaffingHours")
             End If
         End Set
     End Property
@@ -541,8 +541,8 @@ Public Class DayTrack
         Set(ByVal value As String)
             If (_entityClass Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _entityClass.Equals(value)) OrElse (value Is Nothing AndAlso _entityClass IsNot Nothing)) Then
                 _entityClass = value
-                OnPropertyChanged("EntityClass")
                 _items = Nothing
+                OnPropertyChanged("EntityClass")
             End If
         End Set
     End Property

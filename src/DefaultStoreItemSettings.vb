@@ -134,8 +134,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Long)
             If (CObj(_itemID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _itemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_itemID) IsNot Nothing) Then
                 _itemID = value
-                OnPropertyChanged("ItemID")
                 _items = Nothing
+                OnPropertyChanged("ItemID")
             End If
         End Set
     End Property
@@ -150,8 +150,8 @@ Imports System.Xml.Serialization
             ' scale.
             If (CObj(_inventoryUnitCost) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _inventoryUnitCost.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_inventoryUnitCost) IsNot Nothing) Then
                 _inventoryUnitCost = value
-                OnPropertyChanged("InventoryUnitCost")
                 _items = Nothing
+                OnPropertyChanged("InventoryUnitCost")
             End If
         End Set
     End Property
@@ -167,8 +167,8 @@ Imports System.Xml.Serialization
             ' counts as a change and raises the event.
             If (_purchaseUnit Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _purchaseUnit.Equals(value)) OrElse (value Is Nothing AndAlso _purchaseUnit IsNot Nothing) Then
                 _purchaseUnit = value
-                OnPropertyChanged("PurchaseUnit")
                 _items = Nothing
+                OnPropertyChanged("PurchaseUnit")
             End If
         End Set
     End Property
@@ -180,8 +180,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Boolean)
             If (CObj(_easyOrderFlag) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _easyOrderFlag.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_easyOrderFlag) IsNot Nothing) Then
                 _easyOrderFlag = value
-                OnPropertyChanged("EasyOrderFlag")
                 _items = Nothing
+                OnPropertyChanged("EasyOrderFlag")
             End If
         End Set
     End Property
@@ -193,8 +193,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_stocktakeUnit1 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _stocktakeUnit1.Equals(value)) OrElse (value Is Nothing AndAlso _stocktakeUnit1 IsNot Nothing) Then
                 _stocktakeUnit1 = value
-                OnPropertyChanged("StocktakeUnit1")
                 _items = Nothing
+                OnPropertyChanged("StocktakeUnit1")
             End If
         End Set
     End Property
@@ -206,8 +206,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_stocktakeUnit2 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _stocktakeUnit2.Equals(value)) OrElse (value Is Nothing AndAlso _stocktakeUnit2 IsNot Nothing) Then
                 _stocktakeUnit2 = value
-                OnPropertyChanged("StocktakeUnit2")
                 _items = Nothing
+                OnPropertyChanged("StocktakeUnit2")
             End If
         End Set
     End Property
@@ -219,8 +219,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_stocktakeUnit4 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _stocktakeUnit4.Equals(value)) OrElse (value Is Nothing AndAlso _stocktakeUnit4 IsNot Nothing) Then
                 _stocktakeUnit4 = value
-                OnPropertyChanged("StocktakeUnit4")
                 _items = Nothing
+                OnPropertyChanged("StocktakeUnit4")
             End If
         End Set
     End Property
@@ -232,8 +232,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Boolean)
             If (CObj(_inUse) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _inUse.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_inUse) IsNot Nothing) Then
                 _inUse = value
-                OnPropertyChanged("InUse")
                 _items = Nothing
+                OnPropertyChanged("InUse")
             End If
         End Set
     End Property
@@ -245,8 +245,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Integer)
             If (CObj(_performStockCount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _performStockCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_performStockCount) IsNot Nothing) Then
                 _performStockCount = value
-                OnPropertyChanged("PerformStockCount")
                 _items = Nothing
+                OnPropertyChanged("PerformStockCount")
             End If
         End Set
     End Property
@@ -258,8 +258,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Long)
             If (CObj(_countType) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _countType.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_countType) IsNot Nothing) Then
                 _countType = value
-                OnPropertyChanged("CountType")
                 _items = Nothing
+                OnPropertyChanged("CountType")
             End If
         End Set
     End Property
@@ -271,8 +271,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Boolean)
             If (CObj(_waste) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _waste.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_waste) IsNot Nothing) Then
                 _waste = value
-                OnPropertyChanged("Waste")
                 _items = Nothing
+                OnPropertyChanged("Waste")
             End If
         End Set
     End Property
@@ -284,8 +284,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Short)
             If (CObj(_reportingUnitID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _reportingUnitID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_reportingUnitID) IsNot Nothing) Then
                 _reportingUnitID = value
-                OnPropertyChanged("ReportingUnitID")
                 _items = Nothing
+                OnPropertyChanged("ReportingUnitID")
             End If
         End Set
     End Property
@@ -297,8 +297,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Short)
             If (CObj(_taxableFlag) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _taxableFlag.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_taxableFlag) IsNot Nothing) Then
                 _taxableFlag = value
-                OnPropertyChanged("TaxableFlag")
                 _items = Nothing
+                OnPropertyChanged("TaxableFlag")
             End If
         End Set
     End Property
@@ -310,8 +310,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Boolean)
             If (CObj(_updateEntityItem) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _updateEntityItem.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_updateEntityItem) IsNot Nothing) Then
                 _updateEntityItem = value
-                OnPropertyChanged("UpdateEntityItem")
                 _items = Nothing
+                OnPropertyChanged("UpdateEntityItem")
             End If
         End Set
     End Property
@@ -323,8 +323,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Boolean)
             If (CObj(_transferable) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _transferable.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transferable) IsNot Nothing) Then
                 _transferable = value
-                OnPropertyChanged("Transferable")
                 _items = Nothing
+                OnPropertyChanged("Transferable")
             End If
         End Set
     End Property
@@ -336,8 +336,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Integer)
             If (CObj(_orderCategoryID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _orderCategoryID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_orderCategoryID) IsNot Nothing) Then
                 _orderCategoryID = value
-                OnPropertyChanged("OrderCategoryID")
                 _items = Nothing
+                OnPropertyChanged("OrderCategoryID")
             End If
         End Set
     End Property
@@ -349,8 +349,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Boolean)
             If (CObj(_autoStockCount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _autoStockCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_autoStockCount) IsNot Nothing) Then
                 _autoStockCount = value
-                OnPropertyChanged("AutoStockCount")
                 _items = Nothing
+                OnPropertyChanged("AutoStockCount")
             End If
         End Set
     End Property
@@ -362,8 +362,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Boolean)
             If (CObj(_zeroLineOnDeliveryFlag) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _zeroLineOnDeliveryFlag.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_zeroLineOnDeliveryFlag) IsNot Nothing) Then
                 _zeroLineOnDeliveryFlag = value
-                OnPropertyChanged("ZeroLineOnDeliveryFlag")
                 _items = Nothing
+                OnPropertyChanged("ZeroLineOnDeliveryFlag")
             End If
         End Set
     End Property
@@ -375,8 +375,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Short)
             If (CObj(_receiveUnitID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _receiveUnitID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_receiveUnitID) IsNot Nothing) Then
                 _receiveUnitID = value
-                OnPropertyChanged("ReceiveUnitID")
                 _items = Nothing
+                OnPropertyChanged("ReceiveUnitID")
             End If
         End Set
     End Property
@@ -388,8 +388,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Boolean)
             If (CObj(_locked) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _locked.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_locked) IsNot Nothing) Then
                 _locked = value
-                OnPropertyChanged("Locked")
                 _items = Nothing
+                OnPropertyChanged("Locked")
             End If
         End Set
     End Property
@@ -401,8 +401,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Short)
             If (CObj(_taxCodeID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _taxCodeID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_taxCodeID) IsNot Nothing) Then
                 _taxCodeID = value
-                OnPropertyChanged("TaxCodeID")
                 _items = Nothing
+                OnPropertyChanged("TaxCodeID")
             End If
         End Set
     End Property
@@ -417,8 +417,8 @@ Imports System.Xml.Serialization
             ' Kind is kept.
             If (CObj(_taxEffectiveFrom) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _taxEffectiveFrom.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_taxEffectiveFrom) IsNot Nothing) Then
                 _taxEffectiveFrom = value
-                OnPropertyChanged("TaxEffectiveFrom")
                 _items = Nothing
+                OnPropertyChanged("TaxEffectiveFrom")
             End If
         End Set
     End Property
@@ -430,8 +430,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As DateTime)
             If (CObj(_taxDiscontinueFrom) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _taxDiscontinueFrom.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_taxDiscontinueFrom) IsNot Nothing) Then
                 _taxDiscontinueFrom = value
-                OnPropertyChanged("TaxDiscontinueFrom")
                 _items = Nothing
+                OnPropertyChanged("TaxDiscontinueFrom")
             End If
         End Set
     End Property
@@ -443,8 +443,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Boolean)
             If (CObj(_zeroCostItem) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _zeroCostItem.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_zeroCostItem) IsNot Nothing) Then
                 _zeroCostItem = value
-                OnPropertyChanged("ZeroCostItem")
                 _items = Nothing
+                OnPropertyChanged("ZeroCostItem")
             End If
         End Set
     End Property
@@ -460,8 +460,8 @@ Imports System.Xml.Serialization
             ' raises nothing. The other nullable flags use the same test.
             If (Not _disableCountStkUnit1.HasValue AndAlso value.HasValue) OrElse (_disableCountStkUnit1.HasValue AndAlso Not _disableCountStkUnit1.Value.Equals(value)) Then
                 _disableCountStkUnit1 = value
-                OnPropertyChanged("DisableCountStkUnit1")
                 _items = Nothing
+                OnPropertyChanged("DisableCountStkUnit1")
             End If
         End Set
     End Property
@@ -473,8 +473,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Boolean?)
             If (Not _disableCountStkUnit2.HasValue AndAlso value.HasValue) OrElse (_disableCountStkUnit2.HasValue AndAlso Not _disableCountStkUnit2.Value.Equals(value)) Then
                 _disableCountStkUnit2 = value
-                OnPropertyChanged("DisableCountStkUnit2")
                 _items = Nothing
+                OnPropertyChanged("DisableCountStkUnit2")
             End If
         End Set
     End Property
@@ -486,8 +486,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Boolean?)
             If (Not _disableCountStkInvUnit.HasValue AndAlso value.HasValue) OrElse (_disableCountStkInvUnit.HasValue AndAlso Not _disableCountStkInvUnit.Value.Equals(value)) Then
                 _disableCountStkInvUnit = value
-                OnPropertyChanged("DisableCountStkInvUnit")
                 _items = Nothing
+                OnPropertyChanged("DisableCountStkInvUnit")
             End If
         End Set
     End Property
@@ -499,8 +499,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Boolean?)
             If (Not _disableCountStkUnit4.HasValue AndAlso value.HasValue) OrElse (_disableCountStkUnit4.HasValue AndAlso Not _disableCountStkUnit4.Value.Equals(value)) Then
                 _disableCountStkUnit4 = value
-                OnPropertyChanged("DisableCountStkUnit4")
                 _items = Nothing
+                OnPropertyChanged("DisableCountStkUnit4")
             End If
         End Set
     End Property
@@ -512,8 +512,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Boolean?)
             If (Not _canSample.HasValue AndAlso value.HasValue) OrElse (_canSample.HasValue AndAlso Not _canSample.Value.Equals(value)) Then
                 _canSample = value
-                OnPropertyChanged("CanSample")
                 _items = Nothing
+                OnPropertyChanged("CanSample")
             End If
         End Set
     End Property
@@ -525,8 +525,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Boolean?)
             If (Not _uPTAutoCalc.HasValue AndAlso value.HasValue) OrElse (_uPTAutoCalc.HasValue AndAlso Not _uPTAutoCalc.Value.Equals(value)) Then
                 _uPTAutoCalc = value
-                OnPropertyChanged("UPTAutoCalc")
                 _items = Nothing
+                OnPropertyChanged("UPTAutoCalc")
             End If
         End Set
     End Property
@@ -538,8 +538,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Boolean?)
             If (Not _safetyStockAutoCalc.HasValue AndAlso value.HasValue) OrElse (_safetyStockAutoCalc.HasValue AndAlso Not _safetyStockAutoCalc.Value.Equals(value)) Then
                 _safetyStockAutoCalc = value
-                OnPropertyChanged("SafetyStockAutoCalc")
                 _items = Nothing
+                OnPropertyChanged("SafetyStockAutoCalc")
             End If
         End Set
     End Property
@@ -551,8 +551,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Boolean)
             If (CObj(_isSuggestedItem) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _isSuggestedItem.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_isSuggestedItem) IsNot Nothing) Then
                 _isSuggestedItem = value
-                OnPropertyChanged("IsSuggestedItem")
                 _items = Nothing
+                OnPropertyChanged("IsSuggestedItem")
             End If
         End Set
     End Property
@@ -564,8 +564,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Boolean)
             If (CObj(_isKeyItem) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _isKeyItem.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_isKeyItem) IsNot Nothing) Then
                 _isKeyItem = value
-                OnPropertyChanged("IsKeyItem")
                 _items = Nothing
+                OnPropertyChanged("IsKeyItem")
             End If
         End Set
     End Property
@@ -577,8 +577,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Byte)
             If (CObj(_processingTime) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _processingTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_processingTime) IsNot Nothing) Then
                 _processingTime = value
-                OnPropertyChanged("ProcessingTime")
                 _items = Nothing
+                OnPropertyChanged("ProcessingTime")
             End If
         End Set
     End Property
@@ -590,8 +590,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Boolean)
             If (CObj(_useProcessingTime) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _useProcessingTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_useProcessingTime) IsNot Nothing) Then
                 _useProcessingTime = value
-                OnPropertyChanged("UseProcessingTime")
                 _items = Nothing
+                OnPropertyChanged("UseProcessingTime")
             End If
         End Set
     End Property

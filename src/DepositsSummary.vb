@@ -8,8 +8,8 @@ Imports System.Collections.Generic
 
 ''' <summary>
 ''' One day's deposit for one location. Every settable property follows the same pattern: it
-''' assigns only on a real change, then raises OnPropertyChanged, then drops the cached Items
-''' dictionary.
+''' assigns only on a real change, then drops the cached Items dictionary, then raises
+''' OnPropertyChanged.
 ''' </summary>
 <Serializable()> _
 Public Class DepositsSummary
@@ -312,9 +312,9 @@ Public Class DepositsSummary
             If (_entity Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _entity.Equals(value)) OrElse (value Is Nothing AndAlso _entity IsNot Nothing)) Then
                 ' The field is set before the event so that handlers read the new value.
                 _entity = value
-                OnPropertyChanged("Entity")
                 ' Dropping the cache here means Items reflects the new value on its next read.
                 _items = Nothing
+                OnPropertyChanged("Entity")
             End If
         End Set
     End Property
@@ -329,8 +329,8 @@ Public Class DepositsSummary
             ' no event and keeps the cache.
             If (CObj(_bankingDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _bankingDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_bankingDate) IsNot Nothing)) Then
                 _bankingDate = value
-                OnPropertyChanged("BankingDate")
                 _items = Nothing
+                OnPropertyChanged("BankingDate")
             End If
         End Set
     End Property
@@ -342,8 +342,8 @@ Public Class DepositsSummary
         Set(ByVal value As DateTime)
             If (CObj(_depositDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _depositDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_depositDate) IsNot Nothing)) Then
                 _depositDate = value
-                OnPropertyChanged("DepositDate")
                 _items = Nothing
+                OnPropertyChanged("DepositDate")
             End If
         End Set
     End Property
@@ -357,8 +357,8 @@ Public Class DepositsSummary
             ' cannot call Equals on Nothing.
             If (_bagNo Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _bagNo.Equals(value)) OrElse (value Is Nothing AndAlso _bagNo IsNot Nothing)) Then
                 _bagNo = value
-                OnPropertyChanged("BagNo")
                 _items = Nothing
+                OnPropertyChanged("BagNo")
             End If
         End Set
     End Property
@@ -370,8 +370,8 @@ Public Class DepositsSummary
         Set(ByVal value As Decimal)
             If (CObj(_amount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _amount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_amount) IsNot Nothing)) Then
                 _amount = value
-                OnPropertyChanged("Amount")
                 _items = Nothing
+                OnPropertyChanged("Amount")
             End If
         End Set
     End Property
@@ -383,8 +383,8 @@ Public Class DepositsSummary
         Set(ByVal value As Decimal)
             If (CObj(_autoBillAmount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _autoBillAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_autoBillAmount) IsNot Nothing)) Then
                 _autoBillAmount = value
-                OnPropertyChanged("AutoBillAmount")
                 _items = Nothing
+                OnPropertyChanged("AutoBillAmount")
             End If
         End Set
     End Property
@@ -396,8 +396,8 @@ Public Class DepositsSummary
         Set(ByVal value As Decimal)
             If (CObj(_manualCashAmount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _manualCashAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_manualCashAmount) IsNot Nothing)) Then
                 _manualCashAmount = value
-                OnPropertyChanged("ManualCashAmount")
                 _items = Nothing
+                OnPropertyChanged("ManualCashAmount")
             End If
         End Set
     End Property
@@ -409,8 +409,8 @@ Public Class DepositsSummary
         Set(ByVal value As Decimal)
             If (CObj(_manualCheckAmount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _manualCheckAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_manualCheckAmount) IsNot Nothing)) Then
                 _manualCheckAmount = value
-                OnPropertyChanged("ManualCheckAmount")
                 _items = Nothing
+                OnPropertyChanged("ManualCheckAmount")
             End If
         End Set
     End Property
@@ -422,8 +422,8 @@ Public Class DepositsSummary
         Set(ByVal value As Decimal)
             If (CObj(_moniesReceived) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _moniesReceived.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_moniesReceived) IsNot Nothing)) Then
                 _moniesReceived = value
-                OnPropertyChanged("MoniesReceived")
                 _items = Nothing
+                OnPropertyChanged("MoniesReceived")
             End If
         End Set
     End Property
@@ -435,8 +435,8 @@ Public Class DepositsSummary
         Set(ByVal value As Decimal)
             If (CObj(_changeFundDeposits) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _changeFundDeposits.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_changeFundDeposits) IsNot Nothing)) Then
                 _changeFundDeposits = value
-                OnPropertyChanged("ChangeFundDeposits")
                 _items = Nothing
+                OnPropertyChanged("ChangeFundDeposits")
             End If
         End Set
     End Property
@@ -448,8 +448,8 @@ Public Class DepositsSummary
         Set(ByVal value As Decimal)
             If (CObj(_endingChangeFundDeposits) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _endingChangeFundDeposits.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_endingChangeFundDeposits) IsNot Nothing)) Then
                 _endingChangeFundDeposits = value
-                OnPropertyChanged("EndingChangeFundDeposits")
                 _items = Nothing
+                OnPropertyChanged("EndingChangeFundDeposits")
             End If
         End Set
     End Property
@@ -461,8 +461,8 @@ Public Class DepositsSummary
         Set(ByVal value As String)
             If (_managerFirstName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _managerFirstName.Equals(value)) OrElse (value Is Nothing AndAlso _managerFirstName IsNot Nothing)) Then
                 _managerFirstName = value
-                OnPropertyChanged("ManagerFirstName")
                 _items = Nothing
+                OnPropertyChanged("ManagerFirstName")
             End If
         End Set
     End Property
@@ -474,8 +474,8 @@ Public Class DepositsSummary
         Set(ByVal value As String)
             If (_managerLastName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _managerLastName.Equals(value)) OrElse (value Is Nothing AndAlso _managerLastName IsNot Nothing)) Then
                 _managerLastName = value
-                OnPropertyChanged("ManagerLastName")
                 _items = Nothing
+                OnPropertyChanged("ManagerLastName")
             End If
         End Set
     End Property
@@ -487,8 +487,8 @@ Public Class DepositsSummary
         Set(ByVal value As String)
             If (_managerUserName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _managerUserName.Equals(value)) OrElse (value Is Nothing AndAlso _managerUserName IsNot Nothing)) Then
                 _managerUserName = value
-                OnPropertyChanged("ManagerUserName")
                 _items = Nothing
+                OnPropertyChanged("ManagerUserName")
             End If
         End Set
     End Property
@@ -500,8 +500,8 @@ Public Class DepositsSummary
         Set(ByVal value As String)
             If (_witnessFirstName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _witnessFirstName.Equals(value)) OrElse (value Is Nothing AndAlso _witnessFirstName IsNot Nothing)) Then
                 _witnessFirstName = value
-                OnPropertyChanged("WitnessFirstName")
                 _items = Nothing
+                OnPropertyChanged("WitnessFirstName")
             End If
         End Set
     End Property
@@ -513,8 +513,8 @@ Public Class DepositsSummary
         Set(ByVal value As String)
             If (_witnessLastName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _witnessLastName.Equals(value)) OrElse (value Is Nothing AndAlso _witnessLastName IsNot Nothing)) Then
                 _witnessLastName = value
-                OnPropertyChanged("WitnessLastName")
                 _items = Nothing
+                OnPropertyChanged("WitnessLastName")
             End If
         End Set
     End Property
@@ -526,8 +526,8 @@ Public Class DepositsSummary
         Set(ByVal value As String)
             If (_witnessUserName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _witnessUserName.Equals(value)) OrElse (value Is Nothing AndAlso _witnessUserName IsNot Nothing)) Then
                 _witnessUserName = value
-                OnPropertyChanged("WitnessUserName")
                 _items = Nothing
+                OnPropertyChanged("WitnessUserName")
             End If
         End Set
     End Property
@@ -540,8 +540,8 @@ Public Class DepositsSummary
             ' A Boolean only ever flips here, so every accepted assignment is a real toggle.
             If (CObj(_showWitnessColumn) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _showWitnessColumn.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_showWitnessColumn) IsNot Nothing)) Then
                 _showWitnessColumn = value
-                OnPropertyChanged("ShowWitnessColumn")
                 _items = Nothing
+                OnPropertyChanged("ShowWitnessColumn")
             End If
         End Set
     End Property
@@ -553,8 +553,8 @@ Public Class DepositsSummary
         Set(ByVal value As Decimal)
             If (CObj(_achAmount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _achAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_achAmount) IsNot Nothing)) Then
                 _achAmount = value
-                OnPropertyChanged("AchAmount")
                 _items = Nothing
+                OnPropertyChanged("AchAmount")
             End If
         End Set
     End Property
@@ -566,8 +566,8 @@ Public Class DepositsSummary
         Set(ByVal value As Boolean)
             If (CObj(_achEnabled) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _achEnabled.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_achEnabled) IsNot Nothing)) Then
                 _achEnabled = value
-                OnPropertyChanged("AchEnabled")
                 _items = Nothing
+                OnPropertyChanged("AchEnabled")
             End If
         End Set
     End Property

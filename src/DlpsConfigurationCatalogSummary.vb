@@ -59,8 +59,8 @@ Public Class DlpsConfigurationCatalogSummary
                        CObj(value) Is Nothing AndAlso CObj(_entityId) IsNot Nothing _
 			Then
 				_entityId = value
-				OnPropertyChanged("EntityId")
 				_items = Nothing
+				OnPropertyChanged("EntityId")
 			End If
 		End Set
 	End Property
@@ -80,8 +80,8 @@ Public Class DlpsConfigurationCatalogSummary
 				' The field is assigned before the notification, so handlers read the new
 				' value from the property.
 				_restaurant = value
-				OnPropertyChanged("Restaurant")
 				_items = Nothing
+				OnPropertyChanged("Restaurant")
 			End If
 		End Set
 	End Property
@@ -96,8 +96,8 @@ Public Class DlpsConfigurationCatalogSummary
                        value Is Nothing AndAlso _inventoryItemMappings IsNot Nothing _
 			Then
 				_inventoryItemMappings = value
-				OnPropertyChanged("InventoryItemMappings")
 				_items = Nothing
+				OnPropertyChanged("InventoryItemMappings")
 			End If
 		End Set
 	End Property
@@ -112,8 +112,8 @@ Public Class DlpsConfigurationCatalogSummary
                        value Is Nothing AndAlso _productionItemMappings IsNot Nothing _
 			Then
 				_productionItemMappings = value
-				OnPropertyChanged("ProductionItemMappings")
 				_items = Nothing
+				OnPropertyChanged("ProductionItemMappings")
 			End If
 		End Set
 	End Property
@@ -128,8 +128,8 @@ Public Class DlpsConfigurationCatalogSummary
                        value Is Nothing AndAlso _batchSizeTextMatrix IsNot Nothing _
 			Then
 				_batchSizeTextMatrix = value
-				OnPropertyChanged("BatchSizeTextMatrix")
 				_items = Nothing
+				OnPropertyChanged("BatchSizeTextMatrix")
 			End If
 		End Set
 	End Property
@@ -144,8 +144,8 @@ Public Class DlpsConfigurationCatalogSummary
                        value Is Nothing AndAlso _mealPeriods IsNot Nothing _
 			Then
 				_mealPeriods = value
-				OnPropertyChanged("MealPeriods")
 				_items = Nothing
+				OnPropertyChanged("MealPeriods")
 			End If
 		End Set
 	End Property
@@ -160,8 +160,8 @@ Public Class DlpsConfigurationCatalogSummary
                        value Is Nothing AndAlso _productionMealPeriods IsNot Nothing _
 			Then
 				_productionMealPeriods = value
-				OnPropertyChanged("ProductionMealPeriods")
 				_items = Nothing
+				OnPropertyChanged("ProductionMealPeriods")
 			End If
 		End Set
 	End Property
@@ -176,8 +176,8 @@ Public Class DlpsConfigurationCatalogSummary
                        value Is Nothing AndAlso _intervals IsNot Nothing _
 			Then
 				_intervals = value
-				OnPropertyChanged("Intervals")
 				_items = Nothing
+				OnPropertyChanged("Intervals")
 			End If
 		End Set
 	End Property
@@ -192,8 +192,8 @@ Public Class DlpsConfigurationCatalogSummary
                        value Is Nothing AndAlso _maxInChutes IsNot Nothing _
 			Then
 				_maxInChutes = value
-				OnPropertyChanged("MaxInChutes")
 				_items = Nothing
+				OnPropertyChanged("MaxInChutes")
 			End If
 		End Set
 	End Property
@@ -208,8 +208,8 @@ Public Class DlpsConfigurationCatalogSummary
                        value Is Nothing AndAlso _routes IsNot Nothing _
 			Then
 				_routes = value
-				OnPropertyChanged("Routes")
 				_items = Nothing
+				OnPropertyChanged("Routes")
 			End If
 		End Set
 	End Property
@@ -224,8 +224,8 @@ Public Class DlpsConfigurationCatalogSummary
                        value Is Nothing AndAlso _routeMappings IsNot Nothing _
 			Then
 				_routeMappings = value
-				OnPropertyChanged("RouteMappings")
 				_items = Nothing
+				OnPropertyChanged("RouteMappings")
 			End If
 		End Set
 	End Property

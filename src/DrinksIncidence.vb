@@ -42,8 +42,8 @@ Public Class DrinksIncidence
             ' next Items read rebuilds from the fields; setting the same value again does neither.
             If CObj(_entityID) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse Not CObj(Value) Is Nothing AndAlso Not _entityID.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_entityID) Is Nothing Then
                 _entityID = Value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -57,8 +57,8 @@ Public Class DrinksIncidence
             ' case-sensitive, so changing "p1" to "P1" is a change and notifies.
             If _financialYear Is Nothing AndAlso Not Value Is Nothing OrElse Not Value Is Nothing AndAlso Not _financialYear.Equals(Value) OrElse Value Is Nothing AndAlso Not _financialYear Is Nothing Then
                 _financialYear = Value
-                OnPropertyChanged("FinancialYear")
                 _items = Nothing
+                OnPropertyChanged("FinancialYear")
             End If
         End Set
     End Property
@@ -70,8 +70,8 @@ Public Class DrinksIncidence
         Set(ByVal Value As String)
             If _periodNum Is Nothing AndAlso Not Value Is Nothing OrElse Not Value Is Nothing AndAlso Not _periodNum.Equals(Value) OrElse Value Is Nothing AndAlso Not _periodNum Is Nothing Then
                 _periodNum = Value
-                OnPropertyChanged("PeriodNum")
                 _items = Nothing
+                OnPropertyChanged("PeriodNum")
             End If
         End Set
     End Property
@@ -83,8 +83,8 @@ Public Class DrinksIncidence
         Set(ByVal Value As String)
             If _entityName Is Nothing AndAlso Not Value Is Nothing OrElse Not Value Is Nothing AndAlso Not _entityName.Equals(Value) OrElse Value Is Nothing AndAlso Not _entityName Is Nothing Then
                 _entityName = Value
-                OnPropertyChanged("EntityName")
                 _items = Nothing
+                OnPropertyChanged("EntityName")
             End If
         End Set
     End Property
@@ -96,8 +96,8 @@ Public Class DrinksIncidence
         Set(ByVal Value As String)
             If _pOSName Is Nothing AndAlso Not Value Is Nothing OrElse Not Value Is Nothing AndAlso Not _pOSName.Equals(Value) OrElse Value Is Nothing AndAlso Not _pOSName Is Nothing Then
                 _pOSName = Value
-                OnPropertyChanged("POSName")
                 _items = Nothing
+                OnPropertyChanged("POSName")
             End If
         End Set
     End Property
@@ -111,8 +111,8 @@ Public Class DrinksIncidence
             ' and -0.0 compare equal, so switching between them is ignored.
             If CObj(_salesItemQuantity) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse Not CObj(Value) Is Nothing AndAlso Not _salesItemQuantity.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_salesItemQuantity) Is Nothing Then
                 _salesItemQuantity = Value
-                OnPropertyChanged("SalesItemQuantity")
                 _items = Nothing
+                OnPropertyChanged("SalesItemQuantity")
             End If
         End Set
     End Property
@@ -124,8 +124,8 @@ Public Class DrinksIncidence
         Set(ByVal Value As Double)
             If CObj(_appliedQuantity) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse Not CObj(Value) Is Nothing AndAlso Not _appliedQuantity.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_appliedQuantity) Is Nothing Then
                 _appliedQuantity = Value
-                OnPropertyChanged("AppliedQuantity")
                 _items = Nothing
+                OnPropertyChanged("AppliedQuantity")
             End If
         End Set
     End Property
@@ -137,8 +137,8 @@ Public Class DrinksIncidence
         Set(ByVal Value As Double)
             If CObj(_totalFoods) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse Not CObj(Value) Is Nothing AndAlso Not _totalFoods.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_totalFoods) Is Nothing Then
                 _totalFoods = Value
-                OnPropertyChanged("TotalFoods")
                 _items = Nothing
+                OnPropertyChanged("TotalFoods")
             End If
         End Set
     End Property
@@ -150,8 +150,8 @@ Public Class DrinksIncidence
         Set(ByVal Value As Double)
             If CObj(_totalCombos) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse Not CObj(Value) Is Nothing AndAlso Not _totalCombos.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_totalCombos) Is Nothing Then
                 _totalCombos = Value
-                OnPropertyChanged("TotalCombos")
                 _items = Nothing
+                OnPropertyChanged("TotalCombos")
             End If
         End Set
     End Property
@@ -163,8 +163,8 @@ Public Class DrinksIncidence
         Set(ByVal Value As Double)
             If CObj(_totalDrinks) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse Not CObj(Value) Is Nothing AndAlso Not _totalDrinks.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_totalDrinks) Is Nothing Then
                 _totalDrinks = Value
-                OnPropertyChanged("TotalDrinks")
                 _items = Nothing
+                OnPropertyChanged("TotalDrinks")
             End If
         End Set
     End Property
@@ -176,8 +176,8 @@ Public Class DrinksIncidence
         Set(ByVal Value As Double)
             If CObj(_drinksOnOwn) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse Not CObj(Value) Is Nothing AndAlso Not _drinksOnOwn.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_drinksOnOwn) Is Nothing Then
                 _drinksOnOwn = Value
-                OnPropertyChanged("DrinksOnOwn")
                 _items = Nothing
+                OnPropertyChanged("DrinksOnOwn")
             End If
         End Set
     End Property

@@ -162,8 +162,8 @@ Imports System.Xml.Serialization
             ' Date setter in this class.
             If (CObj(_userID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _userID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_userID) IsNot Nothing) Then
                 _userID = value
-                OnPropertyChanged("UserID")
                 _items = Nothing
+                OnPropertyChanged("UserID")
             End If
         End Set
     End Property
@@ -180,8 +180,8 @@ Imports System.Xml.Serialization
             ' this class follows this pattern.
             If (_userName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _userName.Equals(value)) OrElse (value Is Nothing AndAlso _userName IsNot Nothing) Then
                 _userName = value
-                OnPropertyChanged("UserName")
                 _items = Nothing
+                OnPropertyChanged("UserName")
             End If
         End Set
     End Property
@@ -193,8 +193,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_userPassword Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _userPassword.Equals(value)) OrElse (value Is Nothing AndAlso _userPassword IsNot Nothing) Then
                 _userPassword = value
-                OnPropertyChanged("UserPassword")
                 _items = Nothing
+                OnPropertyChanged("UserPassword")
             End If
         End Set
     End Property
@@ -206,8 +206,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Long)
             If (CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -219,8 +219,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Long)
             If (CObj(_entityTypeID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _entityTypeID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityTypeID) IsNot Nothing) Then
                 _entityTypeID = value
-                OnPropertyChanged("EntityTypeID")
                 _items = Nothing
+                OnPropertyChanged("EntityTypeID")
             End If
         End Set
     End Property
@@ -232,8 +232,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_title Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _title.Equals(value)) OrElse (value Is Nothing AndAlso _title IsNot Nothing) Then
                 _title = value
-                OnPropertyChanged("Title")
                 _items = Nothing
+                OnPropertyChanged("Title")
             End If
         End Set
     End Property
@@ -245,8 +245,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_firstName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _firstName.Equals(value)) OrElse (value Is Nothing AndAlso _firstName IsNot Nothing) Then
                 _firstName = value
-                OnPropertyChanged("FirstName")
                 _items = Nothing
+                OnPropertyChanged("FirstName")
             End If
         End Set
     End Property
@@ -258,8 +258,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_middleName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _middleName.Equals(value)) OrElse (value Is Nothing AndAlso _middleName IsNot Nothing) Then
                 _middleName = value
-                OnPropertyChanged("MiddleName")
                 _items = Nothing
+                OnPropertyChanged("MiddleName")
             End If
         End Set
     End Property
@@ -271,8 +271,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_lastName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _lastName.Equals(value)) OrElse (value Is Nothing AndAlso _lastName IsNot Nothing) Then
                 _lastName = value
-                OnPropertyChanged("LastName")
                 _items = Nothing
+                OnPropertyChanged("LastName")
             End If
         End Set
     End Property
@@ -284,8 +284,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_address1 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _address1.Equals(value)) OrElse (value Is Nothing AndAlso _address1 IsNot Nothing) Then
                 _address1 = value
-                OnPropertyChanged("Address1")
                 _items = Nothing
+                OnPropertyChanged("Address1")
             End If
         End Set
     End Property
@@ -297,8 +297,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_address2 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _address2.Equals(value)) OrElse (value Is Nothing AndAlso _address2 IsNot Nothing) Then
                 _address2 = value
-                OnPropertyChanged("Address2")
                 _items = Nothing
+                OnPropertyChanged("Address2")
             End If
         End Set
     End Property
@@ -310,8 +310,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_city Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _city.Equals(value)) OrElse (value Is Nothing AndAlso _city IsNot Nothing) Then
                 _city = value
-                OnPropertyChanged("City")
                 _items = Nothing
+                OnPropertyChanged("City")
             End If
         End Set
     End Property
@@ -323,8 +323,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_state Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _state.Equals(value)) OrElse (value Is Nothing AndAlso _state IsNot Nothing) Then
                 _state = value
-                OnPropertyChanged("State")
                 _items = Nothing
+                OnPropertyChanged("State")
             End If
         End Set
     End Property
@@ -336,8 +336,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_postCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _postCode.Equals(value)) OrElse (value Is Nothing AndAlso _postCode IsNot Nothing) Then
                 _postCode = value
-                OnPropertyChanged("PostCode")
                 _items = Nothing
+                OnPropertyChanged("PostCode")
             End If
         End Set
     End Property
@@ -349,8 +349,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_country Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _country.Equals(value)) OrElse (value Is Nothing AndAlso _country IsNot Nothing) Then
                 _country = value
-                OnPropertyChanged("Country")
                 _items = Nothing
+                OnPropertyChanged("Country")
             End If
         End Set
     End Property
@@ -362,8 +362,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_telephone Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _telephone.Equals(value)) OrElse (value Is Nothing AndAlso _telephone IsNot Nothing) Then
                 _telephone = value
-                OnPropertyChanged("Telephone")
                 _items = Nothing
+                OnPropertyChanged("Telephone")
             End If
         End Set
     End Property
@@ -375,8 +375,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_fax Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _fax.Equals(value)) OrElse (value Is Nothing AndAlso _fax IsNot Nothing) Then
                 _fax = value
-                OnPropertyChanged("Fax")
                 _items = Nothing
+                OnPropertyChanged("Fax")
             End If
         End Set
     End Property
@@ -388,8 +388,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_mailAddress1 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _mailAddress1.Equals(value)) OrElse (value Is Nothing AndAlso _mailAddress1 IsNot Nothing) Then
                 _mailAddress1 = value
-                OnPropertyChanged("MailAddress1")
                 _items = Nothing
+                OnPropertyChanged("MailAddress1")
             End If
         End Set
     End Property
@@ -401,8 +401,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_mailAddress2 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _mailAddress2.Equals(value)) OrElse (value Is Nothing AndAlso _mailAddress2 IsNot Nothing) Then
                 _mailAddress2 = value
-                OnPropertyChanged("MailAddress2")
                 _items = Nothing
+                OnPropertyChanged("MailAddress2")
             End If
         End Set
     End Property
@@ -414,8 +414,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_mailCity Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _mailCity.Equals(value)) OrElse (value Is Nothing AndAlso _mailCity IsNot Nothing) Then
                 _mailCity = value
-                OnPropertyChanged("MailCity")
                 _items = Nothing
+                OnPropertyChanged("MailCity")
             End If
         End Set
     End Property
@@ -427,8 +427,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_mailState Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _mailState.Equals(value)) OrElse (value Is Nothing AndAlso _mailState IsNot Nothing) Then
                 _mailState = value
-                OnPropertyChanged("MailState")
                 _items = Nothing
+                OnPropertyChanged("MailState")
             End If
         End Set
     End Property
@@ -440,8 +440,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_mailPostCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _mailPostCode.Equals(value)) OrElse (value Is Nothing AndAlso _mailPostCode IsNot Nothing) Then
                 _mailPostCode = value
-                OnPropertyChanged("MailPostCode")
                 _items = Nothing
+                OnPropertyChanged("MailPostCode")
             End If
         End Set
     End Property
@@ -453,8 +453,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_mailCountry Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _mailCountry.Equals(value)) OrElse (value Is Nothing AndAlso _mailCountry IsNot Nothing) Then
                 _mailCountry = value
-                OnPropertyChanged("MailCountry")
                 _items = Nothing
+                OnPropertyChanged("MailCountry")
             End If
         End Set
     End Property
@@ -466,8 +466,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Long)
             If (CObj(_jobTitle) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _jobTitle.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_jobTitle) IsNot Nothing) Then
                 _jobTitle = value
-                OnPropertyChanged("JobTitle")
                 _items = Nothing
+                OnPropertyChanged("JobTitle")
             End If
         End Set
     End Property
@@ -479,8 +479,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_rank Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _rank.Equals(value)) OrElse (value Is Nothing AndAlso _rank IsNot Nothing) Then
                 _rank = value
-                OnPropertyChanged("Rank")
                 _items = Nothing
+                OnPropertyChanged("Rank")
             End If
         End Set
     End Property
@@ -492,8 +492,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_status Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _status.Equals(value)) OrElse (value Is Nothing AndAlso _status IsNot Nothing) Then
                 _status = value
-                OnPropertyChanged("Status")
                 _items = Nothing
+                OnPropertyChanged("Status")
             End If
         End Set
     End Property
@@ -505,8 +505,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_user_Email Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _user_Email.Equals(value)) OrElse (value Is Nothing AndAlso _user_Email IsNot Nothing) Then
                 _user_Email = value
-                OnPropertyChanged("User_Email")
                 _items = Nothing
+                OnPropertyChanged("User_Email")
             End If
         End Set
     End Property
@@ -518,8 +518,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_mobile Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _mobile.Equals(value)) OrElse (value Is Nothing AndAlso _mobile IsNot Nothing) Then
                 _mobile = value
-                OnPropertyChanged("Mobile")
                 _items = Nothing
+                OnPropertyChanged("Mobile")
             End If
         End Set
     End Property
@@ -534,8 +534,8 @@ Imports System.Xml.Serialization
             ' stored, and no event is raised.
             If (CObj(_dateOfBirth) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _dateOfBirth.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_dateOfBirth) IsNot Nothing) Then
                 _dateOfBirth = value
-                OnPropertyChanged("DateOfBirth")
                 _items = Nothing
+                OnPropertyChanged("DateOfBirth")
             End If
         End Set
     End Property
@@ -547,8 +547,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_iDNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _iDNumber.Equals(value)) OrElse (value Is Nothing AndAlso _iDNumber IsNot Nothing) Then
                 _iDNumber = value
-                OnPropertyChanged("IDNumber")
                 _items = Nothing
+                OnPropertyChanged("IDNumber")
             End If
         End Set
     End Property
@@ -560,8 +560,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Long)
             If (CObj(_employeeID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _employeeID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_employeeID) IsNot Nothing) Then
                 _employeeID = value
-                OnPropertyChanged("EmployeeID")
                 _items = Nothing
+                OnPropertyChanged("EmployeeID")
             End If
         End Set
     End Property
@@ -573,8 +573,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_pOSIDName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _pOSIDName.Equals(value)) OrElse (value Is Nothing AndAlso _pOSIDName IsNot Nothing) Then
                 _pOSIDName = value
-                OnPropertyChanged("POSIDName")
                 _items = Nothing
+                OnPropertyChanged("POSIDName")
             End If
         End Set
     End Property
@@ -586,8 +586,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Boolean)
             If (CObj(_isSplashHidden) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _isSplashHidden.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_isSplashHidden) IsNot Nothing) Then
                 _isSplashHidden = value
-                OnPropertyChanged("IsSplashHidden")
                 _items = Nothing
+                OnPropertyChanged("IsSplashHidden")
             End If
         End Set
     End Property
@@ -599,8 +599,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_pOSPswd Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _pOSPswd.Equals(value)) OrElse (value Is Nothing AndAlso _pOSPswd IsNot Nothing) Then
                 _pOSPswd = value
-                OnPropertyChanged("POSPswd")
                 _items = Nothing
+                OnPropertyChanged("POSPswd")
             End If
         End Set
     End Property
@@ -612,8 +612,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Date)
             If (CObj(_since) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _since.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_since) IsNot Nothing) Then
                 _since = value
-                OnPropertyChanged("Since")
                 _items = Nothing
+                OnPropertyChanged("Since")
             End If
         End Set
     End Property
@@ -625,8 +625,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_type Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _type.Equals(value)) OrElse (value Is Nothing AndAlso _type IsNot Nothing) Then
                 _type = value
-                OnPropertyChanged("Type")
                 _items = Nothing
+                OnPropertyChanged("Type")
             End If
         End Set
     End Property
@@ -638,8 +638,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Long)
             If (CObj(_divisionID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _divisionID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_divisionID) IsNot Nothing) Then
                 _divisionID = value
-                OnPropertyChanged("DivisionID")
                 _items = Nothing
+                OnPropertyChanged("DivisionID")
             End If
         End Set
     End Property
@@ -651,8 +651,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Long)
             If (CObj(_departmentID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _departmentID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_departmentID) IsNot Nothing) Then
                 _departmentID = value
-                OnPropertyChanged("DepartmentID")
                 _items = Nothing
+                OnPropertyChanged("DepartmentID")
             End If
         End Set
     End Property
@@ -664,8 +664,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Long)
             If (CObj(_jobTitleID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _jobTitleID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_jobTitleID) IsNot Nothing) Then
                 _jobTitleID = value
-                OnPropertyChanged("JobTitleID")
                 _items = Nothing
+                OnPropertyChanged("JobTitleID")
             End If
         End Set
     End Property
@@ -677,8 +677,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Long)
             If (CObj(_teamID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _teamID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_teamID) IsNot Nothing) Then
                 _teamID = value
-                OnPropertyChanged("TeamID")
                 _items = Nothing
+                OnPropertyChanged("TeamID")
             End If
         End Set
     End Property
@@ -690,8 +690,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_employeeNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _employeeNumber.Equals(value)) OrElse (value Is Nothing AndAlso _employeeNumber IsNot Nothing) Then
                 _employeeNumber = value
-                OnPropertyChanged("EmployeeNumber")
                 _items = Nothing
+                OnPropertyChanged("EmployeeNumber")
             End If
         End Set
     End Property
@@ -703,8 +703,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Integer)
             If (CObj(_languageId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _languageId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_languageId) IsNot Nothing) Then
                 _languageId = value
-                OnPropertyChanged("LanguageId")
                 _items = Nothing
+                OnPropertyChanged("LanguageId")
             End If
         End Set
     End Property
@@ -716,8 +716,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_longDateFormat Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _longDateFormat.Equals(value)) OrElse (value Is Nothing AndAlso _longDateFormat IsNot Nothing) Then
                 _longDateFormat = value
-                OnPropertyChanged("LongDateFormat")
                 _items = Nothing
+                OnPropertyChanged("LongDateFormat")
             End If
         End Set
     End Property
@@ -729,8 +729,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_shortDateFormat Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _shortDateFormat.Equals(value)) OrElse (value Is Nothing AndAlso _shortDateFormat IsNot Nothing) Then
                 _shortDateFormat = value
-                OnPropertyChanged("ShortDateFormat")
                 _items = Nothing
+                OnPropertyChanged("ShortDateFormat")
             End If
         End Set
     End Property
@@ -742,8 +742,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Integer)
             If (CObj(_timeZoneOffsetHours) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _timeZoneOffsetHours.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_timeZoneOffsetHours) IsNot Nothing) Then
                 _timeZoneOffsetHours = value
-                OnPropertyChanged("TimeZoneOffsetHours")
                 _items = Nothing
+                OnPropertyChanged("TimeZoneOffsetHours")
             End If
         End Set
     End Property
@@ -755,8 +755,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_emergencyContact Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _emergencyContact.Equals(value)) OrElse (value Is Nothing AndAlso _emergencyContact IsNot Nothing) Then
                 _emergencyContact = value
-                OnPropertyChanged("EmergencyContact")
                 _items = Nothing
+                OnPropertyChanged("EmergencyContact")
             End If
         End Set
     End Property
@@ -768,8 +768,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_emergencyRelationship Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _emergencyRelationship.Equals(value)) OrElse (value Is Nothing AndAlso _emergencyRelationship IsNot Nothing) Then
                 _emergencyRelationship = value
-                OnPropertyChanged("EmergencyRelationship")
                 _items = Nothing
+                OnPropertyChanged("EmergencyRelationship")
             End If
         End Set
     End Property
@@ -781,8 +781,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_emergencyPhone Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _emergencyPhone.Equals(value)) OrElse (value Is Nothing AndAlso _emergencyPhone IsNot Nothing) Then
                 _emergencyPhone = value
-                OnPropertyChanged("EmergencyPhone")
                 _items = Nothing
+                OnPropertyChanged("EmergencyPhone")
             End If
         End Set
     End Property
@@ -794,8 +794,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_emergencyMobile Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _emergencyMobile.Equals(value)) OrElse (value Is Nothing AndAlso _emergencyMobile IsNot Nothing) Then
                 _emergencyMobile = value
-                OnPropertyChanged("EmergencyMobile")
                 _items = Nothing
+                OnPropertyChanged("EmergencyMobile")
             End If
         End Set
     End Property
@@ -807,8 +807,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Long)
             If (CObj(_cultureID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _cultureID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_cultureID) IsNot Nothing) Then
                 _cultureID = value
-                OnPropertyChanged("CultureID")
                 _items = Nothing
+                OnPropertyChanged("CultureID")
             End If
         End Set
     End Property
@@ -820,8 +820,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Integer)
             If (CObj(_webSiteID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _webSiteID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_webSiteID) IsNot Nothing) Then
                 _webSiteID = value
-                OnPropertyChanged("WebSiteID")
                 _items = Nothing
+                OnPropertyChanged("WebSiteID")
             End If
         End Set
     End Property
@@ -833,8 +833,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Short)
             If (CObj(_skinId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _skinId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_skinId) IsNot Nothing) Then
                 _skinId = value
-                OnPropertyChanged("SkinId")
                 _items = Nothing
+                OnPropertyChanged("SkinId")
             End If
         End Set
     End Property
@@ -846,8 +846,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Integer)
             If (CObj(_labourAgeCategoryId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _labourAgeCategoryId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_labourAgeCategoryId) IsNot Nothing) Then
                 _labourAgeCategoryId = value
-                OnPropertyChanged("LabourAgeCategoryId")
                 _items = Nothing
+                OnPropertyChanged("LabourAgeCategoryId")
             End If
         End Set
     End Property
@@ -859,8 +859,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Boolean)
             If (CObj(_payAllBreaks) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _payAllBreaks.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_payAllBreaks) IsNot Nothing) Then
                 _payAllBreaks = value
-                OnPropertyChanged("PayAllBreaks")
                 _items = Nothing
+                OnPropertyChanged("PayAllBreaks")
             End If
         End Set
     End Property
@@ -874,8 +874,8 @@ Imports System.Xml.Serialization
             ' what counts as a change here.
             If (_entityUserList Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _entityUserList.Equals(value)) OrElse (value Is Nothing AndAlso _entityUserList IsNot Nothing) Then
                 _entityUserList = value
-                OnPropertyChanged("EntityUserList")
                 _items = Nothing
+                OnPropertyChanged("EntityUserList")
             End If
         End Set
     End Property
@@ -887,8 +887,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_pOSClockId Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _pOSClockId.Equals(value)) OrElse (value Is Nothing AndAlso _pOSClockId IsNot Nothing) Then
                 _pOSClockId = value
-                OnPropertyChanged("POSClockId")
                 _items = Nothing
+                OnPropertyChanged("POSClockId")
             End If
         End Set
     End Property
@@ -900,8 +900,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_ownerEmployeeNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _ownerEmployeeNumber.Equals(value)) OrElse (value Is Nothing AndAlso _ownerEmployeeNumber IsNot Nothing) Then
                 _ownerEmployeeNumber = value
-                OnPropertyChanged("OwnerEmployeeNumber")
                 _items = Nothing
+                OnPropertyChanged("OwnerEmployeeNumber")
             End If
         End Set
     End Property
@@ -913,8 +913,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Short)
             If (CObj(_passwordVersion) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _passwordVersion.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_passwordVersion) IsNot Nothing) Then
                 _passwordVersion = value
-                OnPropertyChanged("PasswordVersion")
                 _items = Nothing
+                OnPropertyChanged("PasswordVersion")
             End If
         End Set
     End Property
@@ -926,8 +926,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Boolean)
             If (CObj(_logonDisabled) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _logonDisabled.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_logonDisabled) IsNot Nothing) Then
                 _logonDisabled = value
-                OnPropertyChanged("LogonDisabled")
                 _items = Nothing
+                OnPropertyChanged("LogonDisabled")
             End If
         End Set
     End Property
@@ -939,8 +939,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If (_badgeNo Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _badgeNo.Equals(value)) OrElse (value Is Nothing AndAlso _badgeNo IsNot Nothing) Then
                 _badgeNo = value
-                OnPropertyChanged("BadgeNo")
                 _items = Nothing
+                OnPropertyChanged("BadgeNo")
             End If
         End Set
     End Property
@@ -952,8 +952,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Long)
             If (CObj(_personId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _personId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_personId) IsNot Nothing) Then
                 _personId = value
-                OnPropertyChanged("PersonId")
                 _items = Nothing
+                OnPropertyChanged("PersonId")
             End If
         End Set
     End Property

@@ -6,7 +6,7 @@ Imports RENVATEC.Utilities
 ''' <summary>
 ''' Holds one employee's availability record: start and end day and time, seven per-day strings
 ''' paired with seven dates, and a date-to-string map. Every setter raises PropertyChanged only
-''' when the value changes, and it then drops the cached Items snapshot.
+''' when the value changes, and it first drops the cached Items snapshot.
 ''' </summary>
 <Serializable()> _
 Public Class EmployeeAvailabilityDates
@@ -70,11 +70,11 @@ Public Class EmployeeAvailabilityDates
       ' already differ. The check behaves as a plain inequality.
       If _entityID <> value OrElse _entityID = Nothing AndAlso value <> Nothing OrElse _entityID <> Nothing AndAlso value = Nothing Then
         _entityID = value
-        Me.OnPropertyChanged("EntityID")
         ' Clearing the cache makes the next read of Items rebuild it from the fields. It happens
-        ' after the event is raised, so a PropertyChanged handler that reads Items still sees
-        ' the old values.
+        ' before the event is raised, so a PropertyChanged handler that reads Items sees
+        ' the new values.
         _items = Nothing
+        Me.OnPropertyChanged("EntityID")
       End If
     End Set
   End Property
@@ -86,8 +86,8 @@ Public Class EmployeeAvailabilityDates
     Set(ByVal value As Int64)
       If _employeeID <> value OrElse _employeeID = Nothing AndAlso value <> Nothing OrElse _employeeID <> Nothing AndAlso value = Nothing Then
         _employeeID = value
-        Me.OnPropertyChanged("EmployeeID")
         _items = Nothing
+        Me.OnPropertyChanged("EmployeeID")
       End If
     End Set
   End Property
@@ -102,8 +102,8 @@ Public Class EmployeeAvailabilityDates
       ' drop the cache.
       If _employeeName <> value OrElse _employeeName Is Nothing AndAlso Not value Is Nothing OrElse Not _employeeName Is Nothing AndAlso value Is Nothing Then
         _employeeName = value
-        Me.OnPropertyChanged("EmployeeName")
         _items = Nothing
+        Me.OnPropertyChanged("EmployeeName")
       End If
     End Set
   End Property
@@ -115,8 +115,8 @@ Public Class EmployeeAvailabilityDates
     Set(ByVal value As String)
       If _storeName <> value OrElse _storeName Is Nothing AndAlso Not value Is Nothing OrElse Not _storeName Is Nothing AndAlso value Is Nothing Then
         _storeName = value
-        Me.OnPropertyChanged("StoreName")
         _items = Nothing
+        Me.OnPropertyChanged("StoreName")
       End If
     End Set
   End Property
@@ -128,8 +128,8 @@ Public Class EmployeeAvailabilityDates
     Set(ByVal value As Int16)
       If _availabilityStartDay <> value OrElse _availabilityStartDay = Nothing AndAlso value <> Nothing OrElse _availabilityStartDay <> Nothing AndAlso value = Nothing Then
         _availabilityStartDay = value
-        Me.OnPropertyChanged("AvailabilityStartDay")
         _items = Nothing
+        Me.OnPropertyChanged("AvailabilityStartDay")
       End If
     End Set
   End Property
@@ -141,8 +141,8 @@ Public Class EmployeeAvailabilityDates
     Set(ByVal value As Int16)
       If _availabilityEndDay <> value OrElse _availabilityEndDay = Nothing AndAlso value <> Nothing OrElse _availabilityEndDay <> Nothing AndAlso value = Nothing Then
         _availabilityEndDay = value
-        Me.OnPropertyChanged("AvailabilityEndDay")
         _items = Nothing
+        Me.OnPropertyChanged("AvailabilityEndDay")
       End If
     End Set
   End Property
@@ -154,8 +154,8 @@ Public Class EmployeeAvailabilityDates
     Set(ByVal value As Int16)
       If _availabilityStartTime <> value OrElse _availabilityStartTime = Nothing AndAlso value <> Nothing OrElse _availabilityStartTime <> Nothing AndAlso value = Nothing Then
         _availabilityStartTime = value
-        Me.OnPropertyChanged("AvailabilityStartTime")
         _items = Nothing
+        Me.OnPropertyChanged("AvailabilityStartTime")
       End If
     End Set
   End Property
@@ -167,8 +167,8 @@ Public Class EmployeeAvailabilityDates
     Set(ByVal value As Int16)
       If _availabilityEndTime <> value OrElse _availabilityEndTime = Nothing AndAlso value <> Nothing OrElse _availabilityEndTime <> Nothing AndAlso value = Nothing Then
         _availabilityEndTime = value
-        Me.OnPropertyChanged("AvailabilityEndTime")
         _items = Nothing
+        Me.OnPropertyChanged("AvailabilityEndTime")
       End If
     End Set
   End Property
@@ -180,8 +180,8 @@ Public Class EmployeeAvailabilityDates
     Set(ByVal value As String)
       If _availableDay1 <> value OrElse _availableDay1 Is Nothing AndAlso Not value Is Nothing OrElse Not _availableDay1 Is Nothing AndAlso value Is Nothing Then
         _availableDay1 = value
-        Me.OnPropertyChanged("AvailableDay1")
         _items = Nothing
+        Me.OnPropertyChanged("AvailableDay1")
       End If
     End Set
   End Property
@@ -193,8 +193,8 @@ Public Class EmployeeAvailabilityDates
     Set(ByVal value As String)
       If _availableDay2 <> value OrElse _availableDay2 Is Nothing AndAlso Not value Is Nothing OrElse Not _availableDay2 Is Nothing AndAlso value Is Nothing Then
         _availableDay2 = value
-        Me.OnPropertyChanged("AvailableDay2")
         _items = Nothing
+        Me.OnPropertyChanged("AvailableDay2")
       End If
     End Set
   End Property
@@ -206,8 +206,8 @@ Public Class EmployeeAvailabilityDates
     Set(ByVal value As String)
       If _availableDay3 <> value OrElse _availableDay3 Is Nothing AndAlso Not value Is Nothing OrElse Not _availableDay3 Is Nothing AndAlso value Is Nothing Then
         _availableDay3 = value
-        Me.OnPropertyChanged("AvailableDay3")
         _items = Nothing
+        Me.OnPropertyChanged("AvailableDay3")
       End If
     End Set
   End Property
@@ -219,8 +219,8 @@ Public Class EmployeeAvailabilityDates
     Set(ByVal value As String)
       If _availableDay4 <> value OrElse _availableDay4 Is Nothing AndAlso Not value Is Nothing OrElse Not _availableDay4 Is Nothing AndAlso value Is Nothing Then
         _availableDay4 = value
-        Me.OnPropertyChanged("AvailableDay4")
         _items = Nothing
+        Me.OnPropertyChanged("AvailableDay4")
       End If
     End Set
   End Property
@@ -232,8 +232,8 @@ Public Class EmployeeAvailabilityDates
     Set(ByVal value As String)
       If _availableDay5 <> value OrElse _availableDay5 Is Nothing AndAlso Not value Is Nothing OrElse Not _availableDay5 Is Nothing AndAlso value Is Nothing Then
         _availableDay5 = value
-        Me.OnPropertyChanged("AvailableDay5")
         _items = Nothing
+        Me.OnPropertyChanged("AvailableDay5")
       End If
     End Set
   End Property
@@ -245,8 +245,8 @@ Public Class EmployeeAvailabilityDates
     Set(ByVal value As String)
       If _availableDay6 <> value OrElse _availableDay6 Is Nothing AndAlso Not value Is Nothing OrElse Not _availableDay6 Is Nothing AndAlso value Is Nothing Then
         _availableDay6 = value
-        Me.OnPropertyChanged("AvailableDay6")
         _items = Nothing
+        Me.OnPropertyChanged("AvailableDay6")
       End If
     End Set
   End Property
@@ -258,8 +258,8 @@ Public Class EmployeeAvailabilityDates
     Set(ByVal value As String)
       If _availableDay7 <> value OrElse _availableDay7 Is Nothing AndAlso Not value Is Nothing OrElse Not _availableDay7 Is Nothing AndAlso value Is Nothing Then
         _availableDay7 = value
-        Me.OnPropertyChanged("AvailableDay7")
         _items = Nothing
+        Me.OnPropertyChanged("AvailableDay7")
       End If
     End Set
   End Property
@@ -273,8 +273,8 @@ Public Class EmployeeAvailabilityDates
       ' the extra clauses add nothing beyond the inequality.
       If _date1 <> value OrElse _date1 = Nothing AndAlso value <> Nothing OrElse _date1 <> Nothing AndAlso value = Nothing Then
         _date1 = value
-        Me.OnPropertyChanged("Date1")
         _items = Nothing
+        Me.OnPropertyChanged("Date1")
       End If
     End Set
   End Property
@@ -286,8 +286,8 @@ Public Class EmployeeAvailabilityDates
     Set(ByVal value As DateTime)
       If _date2 <> value OrElse _date2 = Nothing AndAlso value <> Nothing OrElse _date2 <> Nothing AndAlso value = Nothing Then
         _date2 = value
-        Me.OnPropertyChanged("Date2")
         _items = Nothing
+        Me.OnPropertyChanged("Date2")
       End If
     End Set
   End Property
@@ -299,8 +299,8 @@ Public Class EmployeeAvailabilityDates
     Set(ByVal value As DateTime)
       If _date3 <> value OrElse _date3 = Nothing AndAlso value <> Nothing OrElse _date3 <> Nothing AndAlso value = Nothing Then
         _date3 = value
-        Me.OnPropertyChanged("Date3")
         _items = Nothing
+        Me.OnPropertyChanged("Date3")
       End If
     End Set
   End Property
@@ -312,8 +312,8 @@ Public Class EmployeeAvailabilityDates
     Set(ByVal value As DateTime)
       If _date4 <> value OrElse _date4 = Nothing AndAlso value <> Nothing OrElse _date4 <> Nothing AndAlso value = Nothing Then
         _date4 = value
-        Me.OnPropertyChanged("Date4")
         _items = Nothing
+        Me.OnPropertyChanged("Date4")
       End If
     End Set
   End Property
@@ -325,8 +325,8 @@ Public Class EmployeeAvailabilityDates
     Set(ByVal value As DateTime)
       If _date5 <> value OrElse _date5 = Nothing AndAlso value <> Nothing OrElse _date5 <> Nothing AndAlso value = Nothing Then
         _date5 = value
-        Me.OnPropertyChanged("Date5")
         _items = Nothing
+        Me.OnPropertyChanged("Date5")
       End If
     End Set
   End Property
@@ -338,8 +338,8 @@ Public Class EmployeeAvailabilityDates
     Set(ByVal value As DateTime)
       If _date6 <> value OrElse _date6 = Nothing AndAlso value <> Nothing OrElse _date6 <> Nothing AndAlso value = Nothing Then
         _date6 = value
-        Me.OnPropertyChanged("Date6")
         _items = Nothing
+        Me.OnPropertyChanged("Date6")
       End If
     End Set
   End Property
@@ -351,8 +351,8 @@ Public Class EmployeeAvailabilityDates
     Set(ByVal value As DateTime)
       If _date7 <> value OrElse _date7 = Nothing AndAlso value <> Nothing OrElse _date7 <> Nothing AndAlso value = Nothing Then
         _date7 = value
-        Me.OnPropertyChanged("Date7")
         _items = Nothing
+        Me.OnPropertyChanged("Date7")
       End If
     End Set
   End Property
@@ -367,8 +367,8 @@ Public Class EmployeeAvailabilityDates
       ' Items, which holds that same instance.
       If _availabilityDateTime IsNot value OrElse _availabilityDateTime Is Nothing AndAlso Not value Is Nothing OrElse Not _availabilityDateTime Is Nothing AndAlso value Is Nothing Then
         _availabilityDateTime = value
-        Me.OnPropertyChanged("AvailabilityDateTime")
         _items = Nothing
+        Me.OnPropertyChanged("AvailabilityDateTime")
       End If
     End Set
   End Property

@@ -173,9 +173,9 @@ Public Class EmployeeDayAvailability
                 ' Clearing _items after any change makes the next read of Items rebuild its
                 ' snapshot. Without this, Items would keep returning the values from before
                 ' the change.
-                OnPropertyChanged("EntityID")
                 ' set the items to null in the event the propety and item do not match.
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -194,9 +194,9 @@ Public Class EmployeeDayAvailability
             ' setters.
             If (_storeName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _storeName.Equals(value) OrElse value Is Nothing AndAlso _storeName IsNot Nothing) Then
                 _storeName = value
-                OnPropertyChanged("StoreName")
                 ' set the items to null in the event the propety and item do not match.
                 _items = Nothing
+                OnPropertyChanged("StoreName")
             End If
         End Set
     End Property
@@ -211,9 +211,9 @@ Public Class EmployeeDayAvailability
             ' different time counts as a change.
             If _startDate <> value Then
                 _startDate = value
-                OnPropertyChanged("StartDate")
                 ' set the items to null in the event the propety and item do not match.
                 _items = Nothing
+                OnPropertyChanged("StartDate")
             End If
         End Set
     End Property
@@ -226,9 +226,9 @@ Public Class EmployeeDayAvailability
         Set(ByVal value As DateTime)
             If _endDate <> value Then
                 _endDate = value
-                OnPropertyChanged("EndDate")
                 ' set the items to null in the event the propety and item do not match.
                 _items = Nothing
+                OnPropertyChanged("EndDate")
             End If
         End Set
     End Property
@@ -241,9 +241,9 @@ Public Class EmployeeDayAvailability
         Set(ByVal value As Integer)
             If _employeeID <> value Then
                 _employeeID = value
-                OnPropertyChanged("EmployeeID")
                 ' set the items to null in the event the propety and item do not match.
                 _items = Nothing
+                OnPropertyChanged("EmployeeID")
             End If
         End Set
     End Property
@@ -256,9 +256,9 @@ Public Class EmployeeDayAvailability
         Set(ByVal value As String)
             If (_employeeName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _employeeName.Equals(value) OrElse value Is Nothing AndAlso _employeeName IsNot Nothing) Then
                 _employeeName = value
-                OnPropertyChanged("EmployeeName")
                 ' set the items to null in the event the propety and item do not match.
                 _items = Nothing
+                OnPropertyChanged("EmployeeName")
             End If
         End Set
     End Property
@@ -271,9 +271,9 @@ Public Class EmployeeDayAvailability
         Set(ByVal value As String)
             If (_availableDay1 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _availableDay1.Equals(value) OrElse value Is Nothing AndAlso _availableDay1 IsNot Nothing) Then
                 _availableDay1 = value
-                OnPropertyChanged("AvailableDay1")
                 ' set the items to null in the event the propety and item do not match.
                 _items = Nothing
+                OnPropertyChanged("AvailableDay1")
             End If
         End Set
     End Property
@@ -286,9 +286,9 @@ Public Class EmployeeDayAvailability
         Set(ByVal value As String)
             If (_availableDay2 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _availableDay2.Equals(value) OrElse value Is Nothing AndAlso _availableDay2 IsNot Nothing) Then
                 _availableDay2 = value
-                OnPropertyChanged("AvailableDay2")
                 ' set the items to null in the event the propety and item do not match.
                 _items = Nothing
+                OnPropertyChanged("AvailableDay2")
             End If
         End Set
     End Property
@@ -301,9 +301,9 @@ Public Class EmployeeDayAvailability
         Set(ByVal value As String)
             If (_availableDay3 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _availableDay3.Equals(value) OrElse value Is Nothing AndAlso _availableDay3 IsNot Nothing) Then
                 _availableDay3 = value
-                OnPropertyChanged("AvailableDay3")
                 ' set the items to null in the event the propety and item do not match.
                 _items = Nothing
+                OnPropertyChanged("AvailableDay3")
             End If
         End Set
     End Property
@@ -316,9 +316,9 @@ Public Class EmployeeDayAvailability
         Set(ByVal value As String)
             If (_availableDay4 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _availableDay4.Equals(value) OrElse value Is Nothing AndAlso _availableDay4 IsNot Nothing) Then
                 _availableDay4 = value
-                OnPropertyChanged("AvailableDay4")
                 ' set the items to null in the event the propety and item do not match.
                 _items = Nothing
+                OnPropertyChanged("AvailableDay4")
             End If
         End Set
     End Property
@@ -331,9 +331,9 @@ Public Class EmployeeDayAvailability
         Set(ByVal value As String)
             If (_availableDay5 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _availableDay5.Equals(value) OrElse value Is Nothing AndAlso _availableDay5 IsNot Nothing) Then
                 _availableDay5 = value
-                OnPropertyChanged("AvailableDay5")
                 ' set the items to null in the event the propety and item do not match.
                 _items = Nothing
+                OnPropertyChanged("AvailableDay5")
             End If
         End Set
     End Property
@@ -346,9 +346,9 @@ Public Class EmployeeDayAvailability
         Set(ByVal value As String)
             If (_availableDay6 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _availableDay6.Equals(value) OrElse value Is Nothing AndAlso _availableDay6 IsNot Nothing) Then
                 _availableDay6 = value
-                OnPropertyChanged("AvailableDay6")
                 ' set the items to null in the event the propety and item do not match.
                 _items = Nothing
+                OnPropertyChanged("AvailableDay6")
             End If
         End Set
     End Property
@@ -361,9 +361,9 @@ Public Class EmployeeDayAvailability
         Set(ByVal value As String)
             If (_availableDay7 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _availableDay7.Equals(value) OrElse value Is Nothing AndAlso _availableDay7 IsNot Nothing) Then
                 _availableDay7 = value
-                OnPropertyChanged("AvailableDay7")
                 ' set the items to null in the event the propety and item do not match.
                 _items = Nothing
+                OnPropertyChanged("AvailableDay7")
             End If
         End Set
     End Property

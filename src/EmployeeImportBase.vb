@@ -83,10 +83,10 @@ Partial Public Class EmployeeImport
             ' second clause would throw.
             If (Me._employeeNumber Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._employeeNumber.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._employeeNumber Is Nothing) Then
                 Me._employeeNumber = value
-                OnPropertyChanged("EmployeeNumber")
                 ' Clearing _items makes the next Items read rebuild the snapshot from the
                 ' current fields.
                 Me._items = Nothing
+                OnPropertyChanged("EmployeeNumber")
             End If
         End Set
     End Property
@@ -99,8 +99,8 @@ Partial Public Class EmployeeImport
             ' by EntityID, so both have to be set together.
             If (Me._storeNumber Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._storeNumber.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._storeNumber Is Nothing) Then
                 Me._storeNumber = value
-                OnPropertyChanged("StoreNumber")
                 Me._items = Nothing
+                OnPropertyChanged("StoreNumber")
             End If
         End Set
     End Property
@@ -113,8 +113,8 @@ Partial Public Class EmployeeImport
             ' except "D".
             If (Me._title Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._title.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._title Is Nothing) Then
                 Me._title = value
-                OnPropertyChanged("Title")
                 Me._items = Nothing
+                OnPropertyChanged("Title")
             End If
         End Set
     End Property
@@ -125,8 +125,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As String)
             If (Me._firstName Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._firstName.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._firstName Is Nothing) Then
                 Me._firstName = value
-                OnPropertyChanged("FirstName")
                 Me._items = Nothing
+                OnPropertyChanged("FirstName")
             End If
         End Set
     End Property
@@ -137,8 +137,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As String)
             If (Me._middleName Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._middleName.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._middleName Is Nothing) Then
                 Me._middleName = value
-                OnPropertyChanged("MiddleName")
                 Me._items = Nothing
+                OnPropertyChanged("MiddleName")
             End If
         End Set
     End Property
@@ -149,8 +149,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As String)
             If (Me._lastName Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._lastName.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._lastName Is Nothing) Then
                 Me._lastName = value
-                OnPropertyChanged("LastName")
                 Me._items = Nothing
+                OnPropertyChanged("LastName")
             End If
         End Set
     End Property
@@ -164,8 +164,8 @@ Partial Public Class EmployeeImport
             ' raises a change like any other value.
             If (CObj(Me._dateOfBirth) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._dateOfBirth.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._dateOfBirth) Is Nothing) Then
                 Me._dateOfBirth = value
-                OnPropertyChanged("DateOfBirth")
                 Me._items = Nothing
+                OnPropertyChanged("DateOfBirth")
             End If
         End Set
     End Property
@@ -176,8 +176,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As Date)
             If (CObj(Me._dateHired) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._dateHired.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._dateHired) Is Nothing) Then
                 Me._dateHired = value
-                OnPropertyChanged("DateHired")
                 Me._items = Nothing
+                OnPropertyChanged("DateHired")
             End If
         End Set
     End Property
@@ -188,8 +188,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As String)
             If (Me._address1 Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._address1.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._address1 Is Nothing) Then
                 Me._address1 = value
-                OnPropertyChanged("Address1")
                 Me._items = Nothing
+                OnPropertyChanged("Address1")
             End If
         End Set
     End Property
@@ -200,8 +200,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As String)
             If (Me._address2 Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._address2.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._address2 Is Nothing) Then
                 Me._address2 = value
-                OnPropertyChanged("Address2")
                 Me._items = Nothing
+                OnPropertyChanged("Address2")
             End If
         End Set
     End Property
@@ -212,8 +212,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As String)
             If (Me._city Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._city.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._city Is Nothing) Then
                 Me._city = value
-                OnPropertyChanged("City")
                 Me._items = Nothing
+                OnPropertyChanged("City")
             End If
         End Set
     End Property
@@ -224,8 +224,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As String)
             If (Me._state Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._state.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._state Is Nothing) Then
                 Me._state = value
-                OnPropertyChanged("State")
                 Me._items = Nothing
+                OnPropertyChanged("State")
             End If
         End Set
     End Property
@@ -236,8 +236,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As String)
             If (Me._postcode Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._postcode.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._postcode Is Nothing) Then
                 Me._postcode = value
-                OnPropertyChanged("Postcode")
                 Me._items = Nothing
+                OnPropertyChanged("Postcode")
             End If
         End Set
     End Property
@@ -248,8 +248,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As String)
             If (Me._country Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._country.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._country Is Nothing) Then
                 Me._country = value
-                OnPropertyChanged("Country")
                 Me._items = Nothing
+                OnPropertyChanged("Country")
             End If
         End Set
     End Property
@@ -264,8 +264,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As String)
             If (Me._primaryJob Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._primaryJob.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._primaryJob Is Nothing) Then
                 Me._primaryJob = value
-                OnPropertyChanged("PrimaryJob")
                 Me._items = Nothing
+                OnPropertyChanged("PrimaryJob")
             End If
         End Set
     End Property
@@ -279,8 +279,8 @@ Partial Public Class EmployeeImport
             ' and Validate compares extra job rates with this value.
             If (CObj(Me._primaryPayRate) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._primaryPayRate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._primaryPayRate) Is Nothing) Then
                 Me._primaryPayRate = value
-                OnPropertyChanged("PrimaryPayRate")
                 Me._items = Nothing
+                OnPropertyChanged("PrimaryPayRate")
             End If
         End Set
     End Property
@@ -293,8 +293,8 @@ Partial Public Class EmployeeImport
             ' except "D".
             If (Me._employeeType Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._employeeType.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._employeeType Is Nothing) Then
                 Me._employeeType = value
-                OnPropertyChanged("EmployeeType")
                 Me._items = Nothing
+                OnPropertyChanged("EmployeeType")
             End If
         End Set
     End Property
@@ -307,8 +307,8 @@ Partial Public Class EmployeeImport
             ' text as missing.
             If (Me._status Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._status.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._status Is Nothing) Then
                 Me._status = value
-                OnPropertyChanged("Status")
                 Me._items = Nothing
+                OnPropertyChanged("Status")
             End If
         End Set
     End Property
@@ -319,8 +319,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As String)
             If (Me._posID Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._posID.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._posID Is Nothing) Then
                 Me._posID = value
-                OnPropertyChanged("PosID")
                 Me._items = Nothing
+                OnPropertyChanged("PosID")
             End If
         End Set
     End Property
@@ -333,8 +333,8 @@ Partial Public Class EmployeeImport
             ' reports that as an unrecognised store.
             If (CObj(Me._entityID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._entityID) Is Nothing) Then
                 Me._entityID = value
-                OnPropertyChanged("EntityID")
                 Me._items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -345,8 +345,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As Long)
             If (CObj(Me._entityTypeID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._entityTypeID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._entityTypeID) Is Nothing) Then
                 Me._entityTypeID = value
-                OnPropertyChanged("EntityTypeID")
                 Me._items = Nothing
+                OnPropertyChanged("EntityTypeID")
             End If
         End Set
     End Property
@@ -357,8 +357,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As Long)
             If (CObj(Me._employeeID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._employeeID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._employeeID) Is Nothing) Then
                 Me._employeeID = value
-                OnPropertyChanged("EmployeeID")
                 Me._items = Nothing
+                OnPropertyChanged("EmployeeID")
             End If
         End Set
     End Property
@@ -369,8 +369,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As Long)
             If (CObj(Me._userID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._userID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._userID) Is Nothing) Then
                 Me._userID = value
-                OnPropertyChanged("UserID")
                 Me._items = Nothing
+                OnPropertyChanged("UserID")
             End If
         End Set
     End Property
@@ -381,8 +381,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As Long)
             If (CObj(Me._userEntityID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._userEntityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._userEntityID) Is Nothing) Then
                 Me._userEntityID = value
-                OnPropertyChanged("UserEntityID")
                 Me._items = Nothing
+                OnPropertyChanged("UserEntityID")
             End If
         End Set
     End Property
@@ -393,8 +393,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As String)
             If (Me._userName Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._userName.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._userName Is Nothing) Then
                 Me._userName = value
-                OnPropertyChanged("UserName")
                 Me._items = Nothing
+                OnPropertyChanged("UserName")
             End If
         End Set
     End Property
@@ -407,8 +407,8 @@ Partial Public Class EmployeeImport
             ' primary job, and it keeps extra jobs from being matched against the primary job.
             If (CObj(Me._primaryJobID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._primaryJobID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._primaryJobID) Is Nothing) Then
                 Me._primaryJobID = value
-                OnPropertyChanged("PrimaryJobID")
                 Me._items = Nothing
+                OnPropertyChanged("PrimaryJobID")
             End If
         End Set
     End Property
@@ -421,8 +421,8 @@ Partial Public Class EmployeeImport
             ' unrecognised country.
             If (Me._countryID Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._countryID.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._countryID Is Nothing) Then
                 Me._countryID = value
-                OnPropertyChanged("CountryID")
                 Me._items = Nothing
+                OnPropertyChanged("CountryID")
             End If
         End Set
     End Property
@@ -433,8 +433,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As String)
             If (Me._telephone Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._telephone.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._telephone Is Nothing) Then
                 Me._telephone = value
-                OnPropertyChanged("Telephone")
                 Me._items = Nothing
+                OnPropertyChanged("Telephone")
             End If
         End Set
     End Property
@@ -445,8 +445,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As String)
             If (Me._mobile Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._mobile.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._mobile Is Nothing) Then
                 Me._mobile = value
-                OnPropertyChanged("Mobile")
                 Me._items = Nothing
+                OnPropertyChanged("Mobile")
             End If
         End Set
     End Property
@@ -457,8 +457,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As String)
             If (Me._userEmail Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._userEmail.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._userEmail Is Nothing) Then
                 Me._userEmail = value
-                OnPropertyChanged("UserEmail")
                 Me._items = Nothing
+                OnPropertyChanged("UserEmail")
             End If
         End Set
     End Property
@@ -469,8 +469,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As String)
             If (Me._posPswd Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._posPswd.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._posPswd Is Nothing) Then
                 Me._posPswd = value
-                OnPropertyChanged("PosPswd")
                 Me._items = Nothing
+                OnPropertyChanged("PosPswd")
             End If
         End Set
     End Property
@@ -482,8 +482,8 @@ Partial Public Class EmployeeImport
             ' When not empty, Validate requires exactly 8 characters, each Y or N.
             If (Me._iposPosSecurity Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._iposPosSecurity.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._iposPosSecurity Is Nothing) Then
                 Me._iposPosSecurity = value
-                OnPropertyChanged("IposPosSecurity")
                 Me._items = Nothing
+                OnPropertyChanged("IposPosSecurity")
             End If
         End Set
     End Property
@@ -494,8 +494,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As Boolean)
             If (CObj(Me._iposAdministrator) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._iposAdministrator.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._iposAdministrator) Is Nothing) Then
                 Me._iposAdministrator = value
-                OnPropertyChanged("IposAdministrator")
                 Me._items = Nothing
+                OnPropertyChanged("IposAdministrator")
             End If
         End Set
     End Property
@@ -506,8 +506,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As Boolean)
             If (CObj(Me._iposEagleDriver) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._iposEagleDriver.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._iposEagleDriver) Is Nothing) Then
                 Me._iposEagleDriver = value
-                OnPropertyChanged("IposEagleDriver")
                 Me._items = Nothing
+                OnPropertyChanged("IposEagleDriver")
             End If
         End Set
     End Property
@@ -520,8 +520,8 @@ Partial Public Class EmployeeImport
             ' store.
             If (Me._operation Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._operation.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._operation Is Nothing) Then
                 Me._operation = value
-                OnPropertyChanged("Operation")
                 Me._items = Nothing
+                OnPropertyChanged("Operation")
             End If
         End Set
     End Property
@@ -532,8 +532,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As Boolean)
             If (CObj(Me._isSalaried) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._isSalaried.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._isSalaried) Is Nothing) Then
                 Me._isSalaried = value
-                OnPropertyChanged("IsSalaried")
                 Me._items = Nothing
+                OnPropertyChanged("IsSalaried")
             End If
         End Set
     End Property
@@ -546,8 +546,8 @@ Partial Public Class EmployeeImport
             ' change. Double.MinValue is the constructors' fallback when no hours are given.
             If (CObj(Me._baseHours) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._baseHours.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._baseHours) Is Nothing) Then
                 Me._baseHours = value
-                OnPropertyChanged("BaseHours")
                 Me._items = Nothing
+                OnPropertyChanged("BaseHours")
             End If
         End Set
     End Property
@@ -558,8 +558,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As String)
             If (Me._socialSecurityNumber Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._socialSecurityNumber.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._socialSecurityNumber Is Nothing) Then
                 Me._socialSecurityNumber = value
-                OnPropertyChanged("SocialSecurityNumber")
                 Me._items = Nothing
+                OnPropertyChanged("SocialSecurityNumber")
             End If
         End Set
     End Property
@@ -570,8 +570,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As String)
             If (Me._pOSClockId Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._pOSClockId.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._pOSClockId Is Nothing) Then
                 Me._pOSClockId = value
-                OnPropertyChanged("POSClockId")
                 Me._items = Nothing
+                OnPropertyChanged("POSClockId")
             End If
         End Set
     End Property
@@ -583,8 +583,8 @@ Partial Public Class EmployeeImport
             ' When True, Validate accepts an empty employee number.
             If (CObj(Me._useSystemEmployeeIdAsEmployeeNumber) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._useSystemEmployeeIdAsEmployeeNumber.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._useSystemEmployeeIdAsEmployeeNumber) Is Nothing) Then
                 Me._useSystemEmployeeIdAsEmployeeNumber = value
-                OnPropertyChanged("UseSystemEmployeeIdAsEmployeeNumber")
                 Me._items = Nothing
+                OnPropertyChanged("UseSystemEmployeeIdAsEmployeeNumber")
             End If
         End Set
     End Property
@@ -595,8 +595,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As String)
             If (Me._gender Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._gender.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._gender Is Nothing) Then
                 Me._gender = value
-                OnPropertyChanged("Gender")
                 Me._items = Nothing
+                OnPropertyChanged("Gender")
             End If
         End Set
     End Property
@@ -607,8 +607,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As String)
             If (Me._emergencyContact Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._emergencyContact.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._emergencyContact Is Nothing) Then
                 Me._emergencyContact = value
-                OnPropertyChanged("EmergencyContact")
                 Me._items = Nothing
+                OnPropertyChanged("EmergencyContact")
             End If
         End Set
     End Property
@@ -619,8 +619,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As String)
             If (Me._emergencyRelationship Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._emergencyRelationship.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._emergencyRelationship Is Nothing) Then
                 Me._emergencyRelationship = value
-                OnPropertyChanged("EmergencyRelationship")
                 Me._items = Nothing
+                OnPropertyChanged("EmergencyRelationship")
             End If
         End Set
     End Property
@@ -631,8 +631,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As String)
             If (Me._emergencyPhone Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._emergencyPhone.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._emergencyPhone Is Nothing) Then
                 Me._emergencyPhone = value
-                OnPropertyChanged("EmergencyPhone")
                 Me._items = Nothing
+                OnPropertyChanged("EmergencyPhone")
             End If
         End Set
     End Property
@@ -643,8 +643,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As String)
             If (Me._emergencyMobile Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._emergencyMobile.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._emergencyMobile Is Nothing) Then
                 Me._emergencyMobile = value
-                OnPropertyChanged("EmergencyMobile")
                 Me._items = Nothing
+                OnPropertyChanged("EmergencyMobile")
             End If
         End Set
     End Property
@@ -655,8 +655,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As String)
             If (Me._primarySchedulePayScaleType Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._primarySchedulePayScaleType.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._primarySchedulePayScaleType Is Nothing) Then
                 Me._primarySchedulePayScaleType = value
-                OnPropertyChanged("PrimarySchedulePayScaleType")
                 Me._items = Nothing
+                OnPropertyChanged("PrimarySchedulePayScaleType")
             End If
         End Set
     End Property
@@ -667,8 +667,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As Long)
             If (CObj(Me._primarySchedulePayScaleTypeID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._primarySchedulePayScaleTypeID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._primarySchedulePayScaleTypeID) Is Nothing) Then
                 Me._primarySchedulePayScaleTypeID = value
-                OnPropertyChanged("PrimarySchedulePayScaleTypeID")
                 Me._items = Nothing
+                OnPropertyChanged("PrimarySchedulePayScaleTypeID")
             End If
         End Set
     End Property
@@ -679,8 +679,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As String)
             If (Me._password Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._password.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._password Is Nothing) Then
                 Me._password = value
-                OnPropertyChanged("Password")
                 Me._items = Nothing
+                OnPropertyChanged("Password")
             End If
         End Set
     End Property
@@ -694,8 +694,8 @@ Partial Public Class EmployeeImport
             ' so 5.0 to 5.00 is no change.
             If (Not Me._globalPayRate.HasValue AndAlso value.HasValue) OrElse (Me._globalPayRate.HasValue AndAlso Not Me._globalPayRate.Value.Equals(value)) Then
                 Me._globalPayRate = value
-                OnPropertyChanged("GlobalPayRate")
                 Me._items = Nothing
+                OnPropertyChanged("GlobalPayRate")
             End If
         End Set
     End Property
@@ -708,8 +708,8 @@ Partial Public Class EmployeeImport
             ' 5.00 is no change.
             If (Not Me._annualSalary.HasValue AndAlso value.HasValue) OrElse (Me._annualSalary.HasValue AndAlso Not Me._annualSalary.Value.Equals(value)) Then
                 Me._annualSalary = value
-                OnPropertyChanged("AnnualSalary")
                 Me._items = Nothing
+                OnPropertyChanged("AnnualSalary")
             End If
         End Set
     End Property
@@ -720,8 +720,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As Boolean)
             If (CObj(Me._allowBlankPassword) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._allowBlankPassword.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._allowBlankPassword) Is Nothing) Then
                 Me._allowBlankPassword = value
-                OnPropertyChanged("AllowBlankPassword")
                 Me._items = Nothing
+                OnPropertyChanged("AllowBlankPassword")
             End If
         End Set
     End Property
@@ -732,8 +732,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As Boolean)
             If (CObj(Me._removeUnassignedEntities) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._removeUnassignedEntities.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._removeUnassignedEntities) Is Nothing) Then
                 Me._removeUnassignedEntities = value
-                OnPropertyChanged("RemoveUnassignedEntities")
                 Me._items = Nothing
+                OnPropertyChanged("RemoveUnassignedEntities")
             End If
         End Set
     End Property
@@ -744,8 +744,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As Boolean)
             If (CObj(Me._employeeIsOperator) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._employeeIsOperator.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._employeeIsOperator) Is Nothing) Then
                 Me._employeeIsOperator = value
-                OnPropertyChanged("EmployeeIsOperator")
                 Me._items = Nothing
+                OnPropertyChanged("EmployeeIsOperator")
             End If
         End Set
     End Property
@@ -756,8 +756,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As Boolean)
             If (CObj(Me._isDFLStoreEmployee) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._isDFLStoreEmployee.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._isDFLStoreEmployee) Is Nothing) Then
                 Me._isDFLStoreEmployee = value
-                OnPropertyChanged("IsDFLStoreEmployee")
                 Me._items = Nothing
+                OnPropertyChanged("IsDFLStoreEmployee")
             End If
         End Set
     End Property
@@ -769,8 +769,8 @@ Partial Public Class EmployeeImport
             ' Long.MinValue here fails validation for every operation except "D".
             If (CObj(Me._personID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._personID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._personID) Is Nothing) Then
                 Me._personID = value
-                OnPropertyChanged("PersonID")
                 Me._items = Nothing
+                OnPropertyChanged("PersonID")
             End If
         End Set
     End Property
@@ -781,8 +781,8 @@ Partial Public Class EmployeeImport
         Set(ByVal value As Long)
             If (CObj(Me._operatorId) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._operatorId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._operatorId) Is Nothing) Then
                 Me._operatorId = value
-                OnPropertyChanged("OperatorId")
                 Me._items = Nothing
+                OnPropertyChanged("OperatorId")
             End If
         End Set
     End Property

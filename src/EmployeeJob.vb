@@ -6,7 +6,7 @@ Imports Brinofen.Common.Data
 
 ''' <summary>
 ''' Job assignment for one employee, with its pay rate. Setters act only on a real change: they
-''' raise OnPropertyChanged and then drop the cached Items.
+''' drop the cached Items and then raise OnPropertyChanged.
 ''' </summary>
 <Serializable()> _
 Public Class EmployeeJob
@@ -42,8 +42,8 @@ Public Class EmployeeJob
 			' is kept.
 			If _employeeJobID <> value Then
 				_employeeJobID = value
-				OnPropertyChanged("EmployeeJobID")
 				_items = Nothing
+				OnPropertyChanged("EmployeeJobID")
 			End If
 		End Set
 	End Property : Private _employeeJobID As Long
@@ -55,8 +55,8 @@ Public Class EmployeeJob
 		Set(ByVal value As Long)
 			If _employeeID <> value Then
 				_employeeID = value
-				OnPropertyChanged("EmployeeID")
 				_items = Nothing
+				OnPropertyChanged("EmployeeID")
 			End If
 		End Set
 	End Property : Private _employeeID As Long
@@ -68,8 +68,8 @@ Public Class EmployeeJob
 		Set(ByVal value As Long)
 			If _jobID <> value Then
 				_jobID = value
-				OnPropertyChanged("JobID")
 				_items = Nothing
+				OnPropertyChanged("JobID")
 			End If
 		End Set
 	End Property : Private _jobID As Long
@@ -84,8 +84,8 @@ Public Class EmployeeJob
 			' The third covers a value to Nothing.
 			If (_job Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _job.Equals(value)) OrElse (value Is Nothing AndAlso _job IsNot Nothing) Then
 				_job = value
-				OnPropertyChanged("Job")
 				_items = Nothing
+				OnPropertyChanged("Job")
 			End If
 		End Set
 	End Property : Private _job As String
@@ -97,8 +97,8 @@ Public Class EmployeeJob
 		Set(ByVal value As Decimal)
 			If _payRate <> value Then
 				_payRate = value
-				OnPropertyChanged("PayRate")
 				_items = Nothing
+				OnPropertyChanged("PayRate")
 			End If
 		End Set
 	End Property : Private _payRate As Decimal
@@ -110,8 +110,8 @@ Public Class EmployeeJob
 		Set(ByVal value As Boolean)
 			If _isPrimary <> value Then
 				_isPrimary = value
-				OnPropertyChanged("IsPrimary")
 				_items = Nothing
+				OnPropertyChanged("IsPrimary")
 			End If
 		End Set
 	End Property : Private _isPrimary As Boolean
@@ -123,8 +123,8 @@ Public Class EmployeeJob
 		Set(ByVal value As Integer)
 			If _priority <> value Then
 				_priority = value
-				OnPropertyChanged("Priority")
 				_items = Nothing
+				OnPropertyChanged("Priority")
 			End If
 		End Set
 	End Property : Private _priority As Integer
@@ -136,8 +136,8 @@ Public Class EmployeeJob
 		Set(ByVal value As Integer)
 			If _age <> value Then
 				_age = value
-				OnPropertyChanged("Age")
 				_items = Nothing
+				OnPropertyChanged("Age")
 			End If
 		End Set
 	End Property : Private _age As Integer
@@ -149,8 +149,8 @@ Public Class EmployeeJob
 		Set(ByVal value As Integer)
 			If _frequency <> value Then
 				_frequency = value
-				OnPropertyChanged("Frequency")
 				_items = Nothing
+				OnPropertyChanged("Frequency")
 			End If
 		End Set
 	End Property : Private _frequency As Integer
@@ -164,8 +164,8 @@ Public Class EmployeeJob
 			' not Nothing.
 			If (_schedulePayScaleType Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _schedulePayScaleType.Equals(value)) OrElse (value Is Nothing AndAlso _schedulePayScaleType IsNot Nothing) Then
 				_schedulePayScaleType = value
-				OnPropertyChanged("SchedulePayScaleType")
 				_items = Nothing
+				OnPropertyChanged("SchedulePayScaleType")
 			End If
 		End Set
 	End Property : Private _schedulePayScaleType As String
@@ -177,8 +177,8 @@ Public Class EmployeeJob
 		Set(ByVal value As Long)
 			If _schedulePayScaleTypeID <> value Then
 				_schedulePayScaleTypeID = value
-				OnPropertyChanged("SchedulePayScaleTypeID")
 				_items = Nothing
+				OnPropertyChanged("SchedulePayScaleTypeID")
 			End If
 		End Set
 	End Property : Private _schedulePayScaleTypeID As Long

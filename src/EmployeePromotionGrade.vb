@@ -31,8 +31,8 @@ Public Class EmployeePromotionGrade
 		Set(ByVal value As Integer)
 			If _employeePromotionGradeID <> value Then
 				_employeePromotionGradeID = value
-				OnPropertyChanged("EmployeePromotionGradeID")
 				_items = Nothing
+				OnPropertyChanged("EmployeePromotionGradeID")
 			End If
 		End Set
 	End Property : Private _employeePromotionGradeID As Integer
@@ -46,8 +46,8 @@ Public Class EmployeePromotionGrade
 			' because OrElse and AndAlso stop early.
 			If (_gradeCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _gradeCode.Equals(value)) OrElse (value Is Nothing AndAlso _gradeCode IsNot Nothing) Then
 				_gradeCode = value
-				OnPropertyChanged("GradeCode")
 				_items = Nothing
+				OnPropertyChanged("GradeCode")
 			End If
 		End Set
 	End Property : Private _gradeCode As String
@@ -59,8 +59,8 @@ Public Class EmployeePromotionGrade
 		Set(ByVal value As String)
 			If (_name Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _name.Equals(value)) OrElse (value Is Nothing AndAlso _name IsNot Nothing) Then
 				_name = value
-				OnPropertyChanged("Name")
 				_items = Nothing
+				OnPropertyChanged("Name")
 			End If
 		End Set
 	End Property : Private _name As String
@@ -72,8 +72,8 @@ Public Class EmployeePromotionGrade
 		Set(ByVal value As Integer)
 			If _level <> value Then
 				_level = value
-				OnPropertyChanged("Level")
 				_items = Nothing
+				OnPropertyChanged("Level")
 			End If
 		End Set
 	End Property : Private _level As Integer
@@ -85,8 +85,8 @@ Public Class EmployeePromotionGrade
 		Set(ByVal value As Integer)
 			If _timeHeld <> value Then
 				_timeHeld = value
-				OnPropertyChanged("TimeHeld")
 				_items = Nothing
+				OnPropertyChanged("TimeHeld")
 			End If
 		End Set
 	End Property : Private _timeHeld As Integer

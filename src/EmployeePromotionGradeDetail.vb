@@ -104,10 +104,10 @@ Public Class EmployeePromotionGradeDetail
 			' nothing.
 			If _employeePromotionGradeDetailID = Nothing AndAlso value <> Nothing OrElse (value <> Nothing AndAlso Not _employeePromotionGradeDetailID.Equals(value)) OrElse (value = Nothing AndAlso _employeePromotionGradeDetailID <> Nothing) Then
 				_employeePromotionGradeDetailID = value
-				OnPropertyChanged("EmployeePromotionGradeDetailID")
 				' Drops the cached Items dictionary so the next read rebuilds it from the
 				' current fields.
 				_items = Nothing
+				OnPropertyChanged("EmployeePromotionGradeDetailID")
 			End If
 		End Set
 	End Property
@@ -120,8 +120,8 @@ Public Class EmployeePromotionGradeDetail
 		Set(value As Integer)
 			If _employeePromotionGradeID = Nothing AndAlso value <> Nothing OrElse (value <> Nothing AndAlso Not _employeePromotionGradeID.Equals(value)) OrElse (value = Nothing AndAlso _employeePromotionGradeID <> Nothing) Then
 				_employeePromotionGradeID = value
-				OnPropertyChanged("EmployeePromotionGradeID")
 				_items = Nothing
+				OnPropertyChanged("EmployeePromotionGradeID")
 			End If
 		End Set
 	End Property
@@ -134,8 +134,8 @@ Public Class EmployeePromotionGradeDetail
 		Set(value As Integer)
 			If _trainingQualificationID = Nothing AndAlso value <> Nothing OrElse (value <> Nothing AndAlso Not _trainingQualificationID.Equals(value)) OrElse (value = Nothing AndAlso _trainingQualificationID <> Nothing) Then
 				_trainingQualificationID = value
-				OnPropertyChanged("TrainingQualificationID")
 				_items = Nothing
+				OnPropertyChanged("TrainingQualificationID")
 			End If
 		End Set
 	End Property
@@ -150,8 +150,8 @@ Public Class EmployeePromotionGradeDetail
 			' change. Equals runs only when both are non-null and compares case-sensitively.
 			If _note Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _note.Equals(value)) OrElse (value Is Nothing AndAlso _note IsNot Nothing) Then
 				_note = value
-				OnPropertyChanged("Note")
 				_items = Nothing
+				OnPropertyChanged("Note")
 			End If
 		End Set
 	End Property

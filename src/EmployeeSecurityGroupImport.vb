@@ -134,8 +134,8 @@ Public Class EmployeeSecurityGroupImport
             ' comparison is case-sensitive, and null to null does nothing.
             If _employeeNumber Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso Not _employeeNumber.Equals(value) OrElse value Is Nothing AndAlso _employeeNumber IsNot Nothing Then
                 _employeeNumber = value
-                OnPropertyChanged("EmployeeNumber")
                 _items = Nothing
+                OnPropertyChanged("EmployeeNumber")
             End If
         End Set
     End Property
@@ -146,8 +146,8 @@ Public Class EmployeeSecurityGroupImport
         Set(ByVal value As String)
             If _securityGroup Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso Not _securityGroup.Equals(value) OrElse value Is Nothing AndAlso _securityGroup IsNot Nothing Then
                 _securityGroup = value
-                OnPropertyChanged("SecurityGroup")
                 _items = Nothing
+                OnPropertyChanged("SecurityGroup")
             End If
         End Set
     End Property
@@ -158,8 +158,8 @@ Public Class EmployeeSecurityGroupImport
         Set(ByVal value As String)
             If _action Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso Not _action.Equals(value) OrElse value Is Nothing AndAlso _action IsNot Nothing Then
                 _action = value
-                OnPropertyChanged("Action")
                 _items = Nothing
+                OnPropertyChanged("Action")
             End If
         End Set
     End Property
@@ -171,8 +171,8 @@ Public Class EmployeeSecurityGroupImport
             ' Assigning the current value does nothing, so no PropertyChanged is raised.
             If _userId <> value OrElse _userId = Nothing AndAlso value <> Nothing OrElse value = Nothing AndAlso _userId <> Nothing Then
                 _userId = value
-                OnPropertyChanged("UserId")
                 _items = Nothing
+                OnPropertyChanged("UserId")
             End If
         End Set
     End Property

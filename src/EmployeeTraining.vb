@@ -111,9 +111,9 @@ Public Class EmployeeTraining
 			' -> 0 each pass, while 5 -> 5 does nothing.
 			If _employeeTrainingID = Nothing AndAlso value <> Nothing OrElse (value <> Nothing AndAlso Not _employeeTrainingID.Equals(value)) OrElse (value = Nothing AndAlso _employeeTrainingID <> Nothing) Then
 				_employeeTrainingID = value
-				OnPropertyChanged("EmployeeTrainingID")
 				' Clears the Items cache so it is rebuilt with the new value.
 				_items = Nothing
+				OnPropertyChanged("EmployeeTrainingID")
 			End If
 		End Set
 	End Property
@@ -126,8 +126,8 @@ Public Class EmployeeTraining
 		Set(value As Long)
 			If _userID = Nothing AndAlso value <> Nothing OrElse (value <> Nothing AndAlso Not _userID.Equals(value)) OrElse (value = Nothing AndAlso _userID <> Nothing) Then
 				_userID = value
-				OnPropertyChanged("UserID")
 				_items = Nothing
+				OnPropertyChanged("UserID")
 			End If
 		End Set
 	End Property
@@ -140,8 +140,8 @@ Public Class EmployeeTraining
 		Set(value As Integer)
 			If _trainingQualificationID = Nothing AndAlso value <> Nothing OrElse (value <> Nothing AndAlso Not _trainingQualificationID.Equals(value)) OrElse (value = Nothing AndAlso _trainingQualificationID <> Nothing) Then
 				_trainingQualificationID = value
-				OnPropertyChanged("TrainingQualificationID")
 				_items = Nothing
+				OnPropertyChanged("TrainingQualificationID")
 			End If
 		End Set
 	End Property
@@ -156,8 +156,8 @@ Public Class EmployeeTraining
 			' with that as the default.
 			If _targetDate = Nothing AndAlso value <> Nothing OrElse (value <> Nothing AndAlso Not _targetDate.Equals(value)) OrElse (value = Nothing AndAlso _targetDate <> Nothing) Then
 				_targetDate = value
-				OnPropertyChanged("TargetDate")
 				_items = Nothing
+				OnPropertyChanged("TargetDate")
 			End If
 		End Set
 	End Property
@@ -170,8 +170,8 @@ Public Class EmployeeTraining
 		Set(value As Byte)
 			If _percentageComplete = Nothing AndAlso value <> Nothing OrElse (value <> Nothing AndAlso Not _percentageComplete.Equals(value)) OrElse (value = Nothing AndAlso _percentageComplete <> Nothing) Then
 				_percentageComplete = value
-				OnPropertyChanged("PercentageComplete")
 				_items = Nothing
+				OnPropertyChanged("PercentageComplete")
 			End If
 		End Set
 	End Property
@@ -186,8 +186,8 @@ Public Class EmployeeTraining
 			' are non-null and is case-sensitive.
 			If _status Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _status.Equals(value)) OrElse (value Is Nothing AndAlso _status IsNot Nothing) Then
 				_status = value
-				OnPropertyChanged("Status")
 				_items = Nothing
+				OnPropertyChanged("Status")
 			End If
 		End Set
 	End Property

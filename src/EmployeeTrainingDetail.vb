@@ -114,9 +114,9 @@ Public Class EmployeeTrainingDetail
 			' and 3 -> 0 pass, while 3 -> 3 is ignored.
 			If _employeeTrainingDetailID = Nothing AndAlso value <> Nothing OrElse (value <> Nothing AndAlso Not _employeeTrainingDetailID.Equals(value)) OrElse (value = Nothing AndAlso _employeeTrainingDetailID <> Nothing) Then
 				_employeeTrainingDetailID = value
-				OnPropertyChanged("EmployeeTrainingDetailID")
 				' Clears the Items cache so it reflects the new value on its next read.
 				_items = Nothing
+				OnPropertyChanged("EmployeeTrainingDetailID")
 			End If
 		End Set
 	End Property
@@ -129,8 +129,8 @@ Public Class EmployeeTrainingDetail
 		Set(value As Integer)
 			If _employeeTrainingID = Nothing AndAlso value <> Nothing OrElse (value <> Nothing AndAlso Not _employeeTrainingID.Equals(value)) OrElse (value = Nothing AndAlso _employeeTrainingID <> Nothing) Then
 				_employeeTrainingID = value
-				OnPropertyChanged("EmployeeTrainingID")
 				_items = Nothing
+				OnPropertyChanged("EmployeeTrainingID")
 			End If
 		End Set
 	End Property
@@ -143,8 +143,8 @@ Public Class EmployeeTrainingDetail
 		Set(value As Integer)
 			If _trainingCourseID = Nothing AndAlso value <> Nothing OrElse (value <> Nothing AndAlso Not _trainingCourseID.Equals(value)) OrElse (value = Nothing AndAlso _trainingCourseID <> Nothing) Then
 				_trainingCourseID = value
-				OnPropertyChanged("TrainingCourseID")
 				_items = Nothing
+				OnPropertyChanged("TrainingCourseID")
 			End If
 		End Set
 	End Property
@@ -159,8 +159,8 @@ Public Class EmployeeTrainingDetail
 			' applies.
 			If _targetDate = Nothing AndAlso value <> Nothing OrElse (value <> Nothing AndAlso Not _targetDate.Equals(value)) OrElse (value = Nothing AndAlso _targetDate <> Nothing) Then
 				_targetDate = value
-				OnPropertyChanged("TargetDate")
 				_items = Nothing
+				OnPropertyChanged("TargetDate")
 			End If
 		End Set
 	End Property
@@ -173,8 +173,8 @@ Public Class EmployeeTrainingDetail
 		Set(value As Byte)
 			If _percentageComplete = Nothing AndAlso value <> Nothing OrElse (value <> Nothing AndAlso Not _percentageComplete.Equals(value)) OrElse (value = Nothing AndAlso _percentageComplete <> Nothing) Then
 				_percentageComplete = value
-				OnPropertyChanged("PercentageComplete")
 				_items = Nothing
+				OnPropertyChanged("PercentageComplete")
 			End If
 		End Set
 	End Property
@@ -189,8 +189,8 @@ Public Class EmployeeTrainingDetail
 			' only when both strings are non-null and compares case-sensitively.
 			If _status Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _status.Equals(value)) OrElse (value Is Nothing AndAlso _status IsNot Nothing) Then
 				_status = value
-				OnPropertyChanged("Status")
 				_items = Nothing
+				OnPropertyChanged("Status")
 			End If
 		End Set
 	End Property

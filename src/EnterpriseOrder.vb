@@ -43,8 +43,8 @@ Public Class EnterpriseOrder
             ' raises no PropertyChanged and keeps the cached Items.
             If (CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing)) Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -59,8 +59,8 @@ Public Class EnterpriseOrder
             ' as a change.
             If (_entityName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _entityName.Equals(value)) OrElse (value Is Nothing AndAlso _entityName IsNot Nothing)) Then
                 _entityName = value
-                OnPropertyChanged("EntityName")
                 _items = Nothing
+                OnPropertyChanged("EntityName")
             End If
         End Set
     End Property
@@ -72,8 +72,8 @@ Public Class EnterpriseOrder
         Set(ByVal value As Integer)
             If (CObj(_transactionEnterpriseOrderID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _transactionEnterpriseOrderID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionEnterpriseOrderID) IsNot Nothing)) Then
                 _transactionEnterpriseOrderID = value
-                OnPropertyChanged("TransactionEnterpriseOrderID")
                 _items = Nothing
+                OnPropertyChanged("TransactionEnterpriseOrderID")
             End If
         End Set
     End Property
@@ -85,8 +85,8 @@ Public Class EnterpriseOrder
         Set(ByVal value As Integer)
             If (CObj(_enterpriseOrderStatusID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _enterpriseOrderStatusID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_enterpriseOrderStatusID) IsNot Nothing)) Then
                 _enterpriseOrderStatusID = value
-                OnPropertyChanged("EnterpriseOrderStatusID")
                 _items = Nothing
+                OnPropertyChanged("EnterpriseOrderStatusID")
             End If
         End Set
     End Property
@@ -100,8 +100,8 @@ Public Class EnterpriseOrder
             ' assignment raises nothing.
             If (CObj(_totalQuantity) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _totalQuantity.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_totalQuantity) IsNot Nothing)) Then
                 _totalQuantity = value
-                OnPropertyChanged("TotalQuantity")
                 _items = Nothing
+                OnPropertyChanged("TotalQuantity")
             End If
         End Set
     End Property
@@ -115,8 +115,8 @@ Public Class EnterpriseOrder
             ' assignment raises nothing.
             If (CObj(_totalPrice) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _totalPrice.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_totalPrice) IsNot Nothing)) Then
                 _totalPrice = value
-                OnPropertyChanged("TotalPrice")
                 _items = Nothing
+                OnPropertyChanged("TotalPrice")
             End If
         End Set
     End Property
@@ -130,8 +130,8 @@ Public Class EnterpriseOrder
             ' not copied.
             If (_details Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _details.Equals(value)) OrElse (value Is Nothing AndAlso _details IsNot Nothing)) Then
                 _details = value
-                OnPropertyChanged("Details")
                 _items = Nothing
+                OnPropertyChanged("Details")
             End If
         End Set
     End Property

@@ -39,9 +39,9 @@ Public Class EnterpriseOrderDetail
             ' no event and keeps the Items cache.
             If (CObj(_transactionEnterpriseOrderDetailID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _transactionEnterpriseOrderDetailID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_transactionEnterpriseOrderDetailID) Is Nothing) Then
                 _transactionEnterpriseOrderDetailID = value
-                OnPropertyChanged("TransactionEnterpriseOrderDetailID")
                 ' Clears the Items cache so that it is rebuilt from the new field values.
                 _items = Nothing
+                OnPropertyChanged("TransactionEnterpriseOrderDetailID")
             End If
         End Set
     End Property
@@ -52,8 +52,8 @@ Public Class EnterpriseOrderDetail
         Set(ByVal value As Integer)
             If (CObj(_transactionEnterpriseOrderID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _transactionEnterpriseOrderID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_transactionEnterpriseOrderID) Is Nothing) Then
                 _transactionEnterpriseOrderID = value
-                OnPropertyChanged("TransactionEnterpriseOrderID")
                 _items = Nothing
+                OnPropertyChanged("TransactionEnterpriseOrderID")
             End If
         End Set
     End Property
@@ -64,8 +64,8 @@ Public Class EnterpriseOrderDetail
         Set(ByVal value As Long)
             If (CObj(_entityID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_entityID) Is Nothing) Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -78,8 +78,8 @@ Public Class EnterpriseOrderDetail
             ' from Nothing to text cannot throw.
             If (_entityName Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _entityName.Equals(value)) OrElse (value Is Nothing AndAlso Not _entityName Is Nothing) Then
                 _entityName = value
-                OnPropertyChanged("EntityName")
                 _items = Nothing
+                OnPropertyChanged("EntityName")
             End If
         End Set
     End Property
@@ -90,8 +90,8 @@ Public Class EnterpriseOrderDetail
         Set(ByVal value As Long)
             If (CObj(_itemID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _itemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_itemID) Is Nothing) Then
                 _itemID = value
-                OnPropertyChanged("ItemID")
                 _items = Nothing
+                OnPropertyChanged("ItemID")
             End If
         End Set
     End Property
@@ -102,8 +102,8 @@ Public Class EnterpriseOrderDetail
         Set(ByVal value As String)
             If (_itemName Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _itemName.Equals(value)) OrElse (value Is Nothing AndAlso Not _itemName Is Nothing) Then
                 _itemName = value
-                OnPropertyChanged("ItemName")
                 _items = Nothing
+                OnPropertyChanged("ItemName")
             End If
         End Set
     End Property
@@ -116,8 +116,8 @@ Public Class EnterpriseOrderDetail
             ' event.
             If (CObj(_quantity) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _quantity.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_quantity) Is Nothing) Then
                 _quantity = value
-                OnPropertyChanged("Quantity")
                 _items = Nothing
+                OnPropertyChanged("Quantity")
             End If
         End Set
     End Property
@@ -128,8 +128,8 @@ Public Class EnterpriseOrderDetail
         Set(ByVal value As Decimal)
             If (CObj(_purchasePrice) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _purchasePrice.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_purchasePrice) Is Nothing) Then
                 _purchasePrice = value
-                OnPropertyChanged("PurchasePrice")
                 _items = Nothing
+                OnPropertyChanged("PurchasePrice")
             End If
         End Set
     End Property
@@ -140,8 +140,8 @@ Public Class EnterpriseOrderDetail
         Set(ByVal value As Long)
             If (CObj(_unitOfMeasureID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _unitOfMeasureID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_unitOfMeasureID) Is Nothing) Then
                 _unitOfMeasureID = value
-                OnPropertyChanged("UnitOfMeasureID")
                 _items = Nothing
+                OnPropertyChanged("UnitOfMeasureID")
             End If
         End Set
     End Property
@@ -152,8 +152,8 @@ Public Class EnterpriseOrderDetail
         Set(ByVal value As String)
             If (_uomName Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _uomName.Equals(value)) OrElse (value Is Nothing AndAlso Not _uomName Is Nothing) Then
                 _uomName = value
-                OnPropertyChanged("UomName")
                 _items = Nothing
+                OnPropertyChanged("UomName")
             End If
         End Set
     End Property

@@ -267,8 +267,8 @@ Public Class EnterpriseOrderImport
             ' changes. String equality here is by content.
             If Me._vendorCode Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not Me._vendorCode.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._vendorCode Is Nothing) Then
                 Me._vendorCode = value
-                OnPropertyChanged("VendorCode")
                 _items = Nothing
+                OnPropertyChanged("VendorCode")
             End If
         End Set
     End Property
@@ -285,8 +285,8 @@ Public Class EnterpriseOrderImport
             ' alone decides whether it changed. The same holds for CutoffTime and VendorID.
             If CObj(Me._orderDate) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not Me._orderDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._orderDate) Is Nothing) Then
                 Me._orderDate = value
-                OnPropertyChanged("OrderDate")
                 _items = Nothing
+                OnPropertyChanged("OrderDate")
             End If
         End Set
     End Property
@@ -301,8 +301,8 @@ Public Class EnterpriseOrderImport
         Set(ByVal value As Date)
             If CObj(Me._deliveryDate) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not Me._deliveryDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._deliveryDate) Is Nothing) Then
                 Me._deliveryDate = value
-                OnPropertyChanged("DeliveryDate")
                 _items = Nothing
+                OnPropertyChanged("DeliveryDate")
             End If
         End Set
     End Property
@@ -317,8 +317,8 @@ Public Class EnterpriseOrderImport
         Set(ByVal value As Integer)
             If CObj(Me._cutoffTime) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not Me._cutoffTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._cutoffTime) Is Nothing) Then
                 Me._cutoffTime = value
-                OnPropertyChanged("CutoffTime")
                 _items = Nothing
+                OnPropertyChanged("CutoffTime")
             End If
         End Set
     End Property
@@ -334,8 +334,8 @@ Public Class EnterpriseOrderImport
             ' contents still counts as a change. Editing the current list in place raises nothing.
             If Me._storeNumber Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not Me._storeNumber.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._storeNumber Is Nothing) Then
                 Me._storeNumber = value
-                OnPropertyChanged("StoreNumber")
                 _items = Nothing
+                OnPropertyChanged("StoreNumber")
             End If
         End Set
     End Property
@@ -350,8 +350,8 @@ Public Class EnterpriseOrderImport
         Set(ByVal value As List(Of List(Of String)))
             If Me._quantity Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not Me._quantity.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._quantity Is Nothing) Then
                 Me._quantity = value
-                OnPropertyChanged("Quantity")
                 _items = Nothing
+                OnPropertyChanged("Quantity")
             End If
         End Set
     End Property
@@ -366,8 +366,8 @@ Public Class EnterpriseOrderImport
         Set(ByVal value As List(Of String))
             If Me._itemCode Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not Me._itemCode.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._itemCode Is Nothing) Then
                 Me._itemCode = value
-                OnPropertyChanged("ItemCode")
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -382,8 +382,8 @@ Public Class EnterpriseOrderImport
         Set(ByVal value As Dictionary(Of String, Long))
             If Me._entityID Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not Me._entityID.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._entityID Is Nothing) Then
                 Me._entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -398,8 +398,8 @@ Public Class EnterpriseOrderImport
         Set(ByVal value As Dictionary(Of String, Long))
             If Me._itemID Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not Me._itemID.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._itemID Is Nothing) Then
                 Me._itemID = value
-                OnPropertyChanged("ItemID")
                 _items = Nothing
+                OnPropertyChanged("ItemID")
             End If
         End Set
     End Property
@@ -414,8 +414,8 @@ Public Class EnterpriseOrderImport
         Set(ByVal value As Long)
             If CObj(Me._vendorID) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not Me._vendorID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._vendorID) Is Nothing) Then
                 Me._vendorID = value
-                OnPropertyChanged("VendorID")
                 _items = Nothing
+                OnPropertyChanged("VendorID")
             End If
         End Set
     End Property
@@ -430,8 +430,8 @@ Public Class EnterpriseOrderImport
         Set(ByVal value As Dictionary(Of KeyValuePair(Of Long, Long), String))
             If Me._entityItemQuantity Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not Me._entityItemQuantity.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._entityItemQuantity Is Nothing) Then
                 Me._entityItemQuantity = value
-                OnPropertyChanged("EntityItemQuantity")
                 _items = Nothing
+                OnPropertyChanged("EntityItemQuantity")
             End If
         End Set
     End Property

@@ -17,11 +17,11 @@ Partial Public Class Entity
             ' held raises no event and keeps _items.
             If (CObj(_skinId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _skinId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_skinId) IsNot Nothing)) Then
                 _skinId = value
-                OnPropertyChanged("SkinId")
-                ' This runs after OnPropertyChanged, so handlers still see _items as it was
-                ' before the change. Every non-nullable setter in this file clears _items once
+                ' This runs before OnPropertyChanged, so a handler that reads Items sees the
+                ' new value. Every non-nullable setter in this file clears _items once
                 ' its value differs.
                 _items = Nothing
+                OnPropertyChanged("SkinId")
             End If
         End Set
     End Property
@@ -35,8 +35,8 @@ Partial Public Class Entity
             ' assigning any other value raises.
             If (CObj(_vendorID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _vendorID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_vendorID) IsNot Nothing)) Then
                 _vendorID = value
-                OnPropertyChanged("VendorID")
                 _items = Nothing
+                OnPropertyChanged("VendorID")
             End If
         End Set
     End Property
@@ -51,8 +51,8 @@ Partial Public Class Entity
             ' a change, and so does Nothing to "".
             If (_gLN Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _gLN.Equals(value)) OrElse (value Is Nothing AndAlso _gLN IsNot Nothing)) Then
                 _gLN = value
-                OnPropertyChanged("GLN")
                 _items = Nothing
+                OnPropertyChanged("GLN")
             End If
         End Set
     End Property
@@ -65,8 +65,8 @@ Partial Public Class Entity
             ' A Boolean starts False, so setting False on a new record raises nothing.
             If (CObj(_isFeeTaxable) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _isFeeTaxable.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_isFeeTaxable) IsNot Nothing)) Then
                 _isFeeTaxable = value
-                OnPropertyChanged("IsFeeTaxable")
                 _items = Nothing
+                OnPropertyChanged("IsFeeTaxable")
             End If
         End Set
     End Property
@@ -79,8 +79,8 @@ Partial Public Class Entity
             ' Only Equals decides, because the null tests on a boxed Integer are always False.
             If (CObj(_labourZoneTypeID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _labourZoneTypeID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_labourZoneTypeID) IsNot Nothing)) Then
                 _labourZoneTypeID = value
-                OnPropertyChanged("LabourZoneTypeID")
                 _items = Nothing
+                OnPropertyChanged("LabourZoneTypeID")
             End If
         End Set
     End Property
@@ -94,8 +94,8 @@ Partial Public Class Entity
             ' comparison is ordinal and case-sensitive.
             If (_description2 Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _description2.Equals(value)) OrElse (value Is Nothing AndAlso _description2 IsNot Nothing)) Then
                 _description2 = value
-                OnPropertyChanged("Description2")
                 _items = Nothing
+                OnPropertyChanged("Description2")
             End If
         End Set
     End Property
@@ -108,8 +108,8 @@ Partial Public Class Entity
             ' Only Equals decides, because the null tests on a boxed Integer are always False.
             If (CObj(_grossArea) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _grossArea.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_grossArea) IsNot Nothing)) Then
                 _grossArea = value
-                OnPropertyChanged("GrossArea")
                 _items = Nothing
+                OnPropertyChanged("GrossArea")
             End If
         End Set
     End Property
@@ -122,8 +122,8 @@ Partial Public Class Entity
             ' Only Equals decides, because the null tests on a boxed Integer are always False.
             If (CObj(_sellingArea) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _sellingArea.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_sellingArea) IsNot Nothing)) Then
                 _sellingArea = value
-                OnPropertyChanged("SellingArea")
                 _items = Nothing
+                OnPropertyChanged("SellingArea")
             End If
         End Set
     End Property
@@ -138,8 +138,8 @@ Partial Public Class Entity
             ' Kind is kept.
             If (CObj(_tempCloseDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _tempCloseDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_tempCloseDate) IsNot Nothing)) Then
                 _tempCloseDate = value
-                OnPropertyChanged("TempCloseDate")
                 _items = Nothing
+                OnPropertyChanged("TempCloseDate")
             End If
         End Set
     End Property
@@ -153,8 +153,8 @@ Partial Public Class Entity
             ' raises nothing.
             If (CObj(_reopenDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _reopenDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_reopenDate) IsNot Nothing)) Then
                 _reopenDate = value
-                OnPropertyChanged("ReopenDate")
                 _items = Nothing
+                OnPropertyChanged("ReopenDate")
             End If
         End Set
     End Property
@@ -167,8 +167,8 @@ Partial Public Class Entity
             ' A new record holds Int32.MinValue, so assigning 0 still raises.
             If (CObj(_trafficCounterID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _trafficCounterID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_trafficCounterID) IsNot Nothing)) Then
                 _trafficCounterID = value
-                OnPropertyChanged("TrafficCounterID")
                 _items = Nothing
+                OnPropertyChanged("TrafficCounterID")
             End If
         End Set
     End Property
@@ -181,8 +181,8 @@ Partial Public Class Entity
             ' A new record holds Int32.MinValue, so assigning 0 still raises.
             If (CObj(_testMarketID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _testMarketID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_testMarketID) IsNot Nothing)) Then
                 _testMarketID = value
-                OnPropertyChanged("TestMarketID")
                 _items = Nothing
+                OnPropertyChanged("TestMarketID")
             End If
         End Set
     End Property
@@ -198,8 +198,8 @@ Partial Public Class Entity
             ' Nothing to Nothing does not.
             If (Not _calendarID.HasValue AndAlso value.HasValue) OrElse (_calendarID.HasValue AndAlso Not _calendarID.Value.Equals(value)) Then
                 _calendarID = value
-                OnPropertyChanged("CalendarID")
                 _items = Nothing
+                OnPropertyChanged("CalendarID")
             End If
         End Set
     End Property
@@ -215,8 +215,8 @@ Partial Public Class Entity
         Set(ByVal value As Long)
             If (CObj(_viewRightsEntityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _viewRightsEntityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_viewRightsEntityID) IsNot Nothing)) Then
                 _viewRightsEntityID = value
-                OnPropertyChanged("ViewRightsEntityID")
                 _items = Nothing
+                OnPropertyChanged("ViewRightsEntityID")
             End If
         End Set
     End Property
@@ -230,8 +230,8 @@ Partial Public Class Entity
             ' still raises and clears _items.
             If (_storeEmail Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _storeEmail.Equals(value)) OrElse (value Is Nothing AndAlso _storeEmail IsNot Nothing)) Then
                 _storeEmail = value
-                OnPropertyChanged("StoreEmail")
                 _items = Nothing
+                OnPropertyChanged("StoreEmail")
             End If
         End Set
     End Property
@@ -245,8 +245,8 @@ Partial Public Class Entity
             ' the scale of the old value.
             If (CObj(_latitude) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _latitude.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_latitude) IsNot Nothing)) Then
                 _latitude = value
-                OnPropertyChanged("Latitude")
                 _items = Nothing
+                OnPropertyChanged("Latitude")
             End If
         End Set
     End Property
@@ -259,8 +259,8 @@ Partial Public Class Entity
             ' As with Latitude, equality is numeric and a new record holds Decimal.MinValue.
             If (CObj(_longitude) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _longitude.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_longitude) IsNot Nothing)) Then
                 _longitude = value
-                OnPropertyChanged("Longitude")
                 _items = Nothing
+                OnPropertyChanged("Longitude")
             End If
         End Set
     End Property
@@ -274,8 +274,8 @@ Partial Public Class Entity
             ' and reported as a change.
             If (_timeZone Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _timeZone.Equals(value)) OrElse (value Is Nothing AndAlso _timeZone IsNot Nothing)) Then
                 _timeZone = value
-                OnPropertyChanged("TimeZone")
                 _items = Nothing
+                OnPropertyChanged("TimeZone")
             End If
         End Set
     End Property
@@ -289,8 +289,8 @@ Partial Public Class Entity
             ' to "" counts as a change.
             If (_aCN Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _aCN.Equals(value)) OrElse (value Is Nothing AndAlso _aCN IsNot Nothing)) Then
                 _aCN = value
-                OnPropertyChanged("ACN")
                 _items = Nothing
+                OnPropertyChanged("ACN")
             End If
         End Set
     End Property
@@ -304,8 +304,8 @@ Partial Public Class Entity
             ' still a change.
             If (_storeIPAddress Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _storeIPAddress.Equals(value)) OrElse (value Is Nothing AndAlso _storeIPAddress IsNot Nothing)) Then
                 _storeIPAddress = value
-                OnPropertyChanged("StoreIPAddress")
                 _items = Nothing
+                OnPropertyChanged("StoreIPAddress")
             End If
         End Set
     End Property
@@ -321,8 +321,8 @@ Partial Public Class Entity
         Set(ByVal value As Integer)
             If (CObj(_liveStatus) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _liveStatus.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_liveStatus) IsNot Nothing)) Then
                 _liveStatus = value
-                OnPropertyChanged("LiveStatus")
                 _items = Nothing
+                OnPropertyChanged("LiveStatus")
             End If
         End Set
     End Property
@@ -335,8 +335,8 @@ Partial Public Class Entity
             ' A new record holds Long.MinValue, so assigning 0 still raises.
             If (CObj(_promotionPathID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _promotionPathID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_promotionPathID) IsNot Nothing)) Then
                 _promotionPathID = value
-                OnPropertyChanged("PromotionPathID")
                 _items = Nothing
+                OnPropertyChanged("PromotionPathID")
             End If
         End Set
     End Property
@@ -350,8 +350,8 @@ Partial Public Class Entity
             ' differences count as a change.
             If (_globalStoreNumber Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _globalStoreNumber.Equals(value)) OrElse (value Is Nothing AndAlso _globalStoreNumber IsNot Nothing)) Then
                 _globalStoreNumber = value
-                OnPropertyChanged("GlobalStoreNumber")
                 _items = Nothing
+                OnPropertyChanged("GlobalStoreNumber")
             End If
         End Set
     End Property
@@ -365,8 +365,8 @@ Partial Public Class Entity
             ' raises; Nothing over Nothing does not.
             If (Not _equipmentTypeID.HasValue AndAlso value.HasValue) OrElse (_equipmentTypeID.HasValue AndAlso Not _equipmentTypeID.Value.Equals(value)) Then
                 _equipmentTypeID = value
-                OnPropertyChanged("EquipmentTypeID")
                 _items = Nothing
+                OnPropertyChanged("EquipmentTypeID")
             End If
         End Set
     End Property
@@ -380,8 +380,8 @@ Partial Public Class Entity
             ' is a change, because an empty value differs from any set one.
             If (Not _outdoorArea.HasValue AndAlso value.HasValue) OrElse (_outdoorArea.HasValue AndAlso Not _outdoorArea.Value.Equals(value)) Then
                 _outdoorArea = value
-                OnPropertyChanged("OutdoorArea")
                 _items = Nothing
+                OnPropertyChanged("OutdoorArea")
             End If
         End Set
     End Property
@@ -395,8 +395,8 @@ Partial Public Class Entity
             ' raises; Nothing over Nothing does not.
             If (Not _outdoorSeats.HasValue AndAlso value.HasValue) OrElse (_outdoorSeats.HasValue AndAlso Not _outdoorSeats.Value.Equals(value)) Then
                 _outdoorSeats = value
-                OnPropertyChanged("OutdoorSeats")
                 _items = Nothing
+                OnPropertyChanged("OutdoorSeats")
             End If
         End Set
     End Property
@@ -410,8 +410,8 @@ Partial Public Class Entity
             ' Nothing is a change.
             If (Not _indoorArea.HasValue AndAlso value.HasValue) OrElse (_indoorArea.HasValue AndAlso Not _indoorArea.Value.Equals(value)) Then
                 _indoorArea = value
-                OnPropertyChanged("IndoorArea")
                 _items = Nothing
+                OnPropertyChanged("IndoorArea")
             End If
         End Set
     End Property
@@ -425,8 +425,8 @@ Partial Public Class Entity
             ' raises; Nothing over Nothing does not.
             If (Not _indoorSeats.HasValue AndAlso value.HasValue) OrElse (_indoorSeats.HasValue AndAlso Not _indoorSeats.Value.Equals(value)) Then
                 _indoorSeats = value
-                OnPropertyChanged("IndoorSeats")
                 _items = Nothing
+                OnPropertyChanged("IndoorSeats")
             End If
         End Set
     End Property
@@ -440,8 +440,8 @@ Partial Public Class Entity
             ' raises; Nothing over Nothing does not.
             If (Not _meetingTables.HasValue AndAlso value.HasValue) OrElse (_meetingTables.HasValue AndAlso Not _meetingTables.Value.Equals(value)) Then
                 _meetingTables = value
-                OnPropertyChanged("MeetingTables")
                 _items = Nothing
+                OnPropertyChanged("MeetingTables")
             End If
         End Set
     End Property
@@ -455,8 +455,8 @@ Partial Public Class Entity
             ' raises; Nothing over Nothing does not.
             If (Not _geographicCityID.HasValue AndAlso value.HasValue) OrElse (_geographicCityID.HasValue AndAlso Not _geographicCityID.Value.Equals(value)) Then
                 _geographicCityID = value
-                OnPropertyChanged("GeographicCityID")
                 _items = Nothing
+                OnPropertyChanged("GeographicCityID")
             End If
         End Set
     End Property
@@ -470,8 +470,8 @@ Partial Public Class Entity
             ' raises; Nothing over Nothing does not.
             If (Not _preferredDistributionCenterID.HasValue AndAlso value.HasValue) OrElse (_preferredDistributionCenterID.HasValue AndAlso Not _preferredDistributionCenterID.Value.Equals(value)) Then
                 _preferredDistributionCenterID = value
-                OnPropertyChanged("PreferredDistributionCenterID")
                 _items = Nothing
+                OnPropertyChanged("PreferredDistributionCenterID")
             End If
         End Set
     End Property

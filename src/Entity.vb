@@ -15,8 +15,8 @@ Partial Public Class [Entity]
 
 	''' <summary>
 	''' A serializable site record. Each property setter in this region follows one pattern. If
-	''' the new value differs from the stored one, it stores the value, raises a change notice
-	''' under the property's name, and drops the _items cache. If the value is equal, nothing
+	''' the new value differs from the stored one, it stores the value, drops the _items cache,
+	''' and raises a change notice under the property's name. If the value is equal, nothing
 	''' happens.
 	''' </summary>
 	Public Const EmptyIPAddress As String = "000.000.000.000"
@@ -377,11 +377,10 @@ Partial Public Class [Entity]
 				' The name passed here must match the property's name exactly. If the property
 				' is renamed without updating this literal, bound listeners stop seeing
 				' changes.
-				OnPropertyChanged("EntityID")
-				' The cache is dropped only after OnPropertyChanged returns. Anything a
-				' handler reads from _items during the notice still reflects the values from
-				' before this change.
+				' The cache is dropped before OnPropertyChanged runs. Anything a
+				' handler reads from Items during the notice already reflects this change.
 				_items = Nothing
+				OnPropertyChanged("EntityID")
 			End If
 		End Set
 	End Property
@@ -403,8 +402,8 @@ Partial Public Class [Entity]
 			' same test.
 			If (_entity Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _entity.Equals(value)) OrElse (value Is Nothing AndAlso _entity IsNot Nothing)) Then
 				_entity = value
-				OnPropertyChanged("Entity")
 				_items = Nothing
+				OnPropertyChanged("Entity")
 			End If
 		End Set
 	End Property
@@ -416,8 +415,8 @@ Partial Public Class [Entity]
 		Set(ByVal value As Int64)
 			If (CObj(_entityTypeID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _entityTypeID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityTypeID) IsNot Nothing)) Then
 				_entityTypeID = value
-				OnPropertyChanged("EntityTypeID")
 				_items = Nothing
+				OnPropertyChanged("EntityTypeID")
 			End If
 		End Set
 	End Property
@@ -429,8 +428,8 @@ Partial Public Class [Entity]
 		Set(ByVal value As Int64)
 			If (CObj(_ownerEntityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _ownerEntityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_ownerEntityID) IsNot Nothing)) Then
 				_ownerEntityID = value
-				OnPropertyChanged("OwnerEntityID")
 				_items = Nothing
+				OnPropertyChanged("OwnerEntityID")
 			End If
 		End Set
 	End Property
@@ -442,8 +441,8 @@ Partial Public Class [Entity]
 		Set(ByVal value As String)
 			If (_address1 Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _address1.Equals(value)) OrElse (value Is Nothing AndAlso _address1 IsNot Nothing)) Then
 				_address1 = value
-				OnPropertyChanged("Address1")
 				_items = Nothing
+				OnPropertyChanged("Address1")
 			End If
 		End Set
 	End Property
@@ -455,8 +454,8 @@ Partial Public Class [Entity]
 		Set(ByVal value As String)
 			If (_address2 Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _address2.Equals(value)) OrElse (value Is Nothing AndAlso _address2 IsNot Nothing)) Then
 				_address2 = value
-				OnPropertyChanged("Address2")
 				_items = Nothing
+				OnPropertyChanged("Address2")
 			End If
 		End Set
 	End Property
@@ -468,8 +467,8 @@ Partial Public Class [Entity]
 		Set(ByVal value As String)
 			If (_city Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _city.Equals(value)) OrElse (value Is Nothing AndAlso _city IsNot Nothing)) Then
 				_city = value
-				OnPropertyChanged("City")
 				_items = Nothing
+				OnPropertyChanged("City")
 			End If
 		End Set
 	End Property
@@ -481,8 +480,8 @@ Partial Public Class [Entity]
 		Set(ByVal value As String)
 			If (_state Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _state.Equals(value)) OrElse (value Is Nothing AndAlso _state IsNot Nothing)) Then
 				_state = value
-				OnPropertyChanged("State")
 				_items = Nothing
+				OnPropertyChanged("State")
 			End If
 		End Set
 	End Property
@@ -494,8 +493,8 @@ Partial Public Class [Entity]
 		Set(ByVal value As String)
 			If (_postCode Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _postCode.Equals(value)) OrElse (value Is Nothing AndAlso _postCode IsNot Nothing)) Then
 				_postCode = value
-				OnPropertyChanged("PostCode")
 				_items = Nothing
+				OnPropertyChanged("PostCode")
 			End If
 		End Set
 	End Property
@@ -507,8 +506,8 @@ Partial Public Class [Entity]
 		Set(ByVal value As String)
 			If (_country Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _country.Equals(value)) OrElse (value Is Nothing AndAlso _country IsNot Nothing)) Then
 				_country = value
-				OnPropertyChanged("Country")
 				_items = Nothing
+				OnPropertyChanged("Country")
 			End If
 		End Set
 	End Property
@@ -520,8 +519,8 @@ Partial Public Class [Entity]
 		Set(ByVal value As String)
 			If (_telephone Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _telephone.Equals(value)) OrElse (value Is Nothing AndAlso _telephone IsNot Nothing)) Then
 				_telephone = value
-				OnPropertyChanged("Telephone")
 				_items = Nothing
+				OnPropertyChanged("Telephone")
 			End If
 		End Set
 	End Property
@@ -533,8 +532,8 @@ Partial Public Class [Entity]
 		Set(ByVal value As String)
 			If (_fax Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _fax.Equals(value)) OrElse (value Is Nothing AndAlso _fax IsNot Nothing)) Then
 				_fax = value
-				OnPropertyChanged("Fax")
 				_items = Nothing
+				OnPropertyChanged("Fax")
 			End If
 		End Set
 	End Property
@@ -546,8 +545,8 @@ Partial Public Class [Entity]
 		Set(ByVal value As String)
 			If (_mailAddress1 Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _mailAddress1.Equals(value)) OrElse (value Is Nothing AndAlso _mailAddress1 IsNot Nothing)) Then
 				_mailAddress1 = value
-				OnPropertyChanged("MailAddress1")
 				_items = Nothing
+				OnPropertyChanged("MailAddress1")
 			End If
 		End Set
 	End Property
@@ -559,8 +558,8 @@ Partial Public Class [Entity]
 		Set(ByVal value As String)
 			If (_mailAddress2 Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _mailAddress2.Equals(value)) OrElse (value Is Nothing AndAlso _mailAddress2 IsNot Nothing)) Then
 				_mailAddress2 = value
-				OnPropertyChanged("MailAddress2")
 				_items = Nothing
+				OnPropertyChanged("MailAddress2")
 			End If
 		End Set
 	End Property
@@ -572,8 +571,8 @@ Partial Public Class [Entity]
 		Set(ByVal value As String)
 			If (_mailCity Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _mailCity.Equals(value)) OrElse (value Is Nothing AndAlso _mailCity IsNot Nothing)) Then
 				_mailCity = value
-				OnPropertyChanged("MailCity")
 				_items = Nothing
+				OnPropertyChanged("MailCity")
 			End If
 		End Set
 	End Property
@@ -585,8 +584,8 @@ Partial Public Class [Entity]
 		Set(ByVal value As String)
 			If (_mailState Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _mailState.Equals(value)) OrElse (value Is Nothing AndAlso _mailState IsNot Nothing)) Then
 				_mailState = value
-				OnPropertyChanged("MailState")
 				_items = Nothing
+				OnPropertyChanged("MailState")
 			End If
 		End Set
 	End Property
@@ -598,8 +597,8 @@ Partial Public Class [Entity]
 		Set(ByVal value As String)
 			If (_mailPostCode Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _mailPostCode.Equals(value)) OrElse (value Is Nothing AndAlso _mailPostCode IsNot Nothing)) Then
 				_mailPostCode = value
-				OnPropertyChanged("MailPostCode")
 				_items = Nothing
+				OnPropertyChanged("MailPostCode")
 			End If
 		End Set
 	End Property
@@ -611,8 +610,8 @@ Partial Public Class [Entity]
 		Set(ByVal value As String)
 			If (_mailCountry Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _mailCountry.Equals(value)) OrElse (value Is Nothing AndAlso _mailCountry IsNot Nothing)) Then
 				_mailCountry = value
-				OnPropertyChanged("MailCountry")
 				_items = Nothing
+				OnPropertyChanged("MailCountry")
 			End If
 		End Set
 	End Property
@@ -624,8 +623,8 @@ Partial Public Class [Entity]
 		Set(ByVal value As Int64)
 			If (CObj(_reportsTo) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _reportsTo.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_reportsTo) IsNot Nothing)) Then
 				_reportsTo = value
-				OnPropertyChanged("ReportsTo")
 				_items = Nothing
+				OnPropertyChanged("ReportsTo")
 			End If
 		End Set
 	End Property
@@ -637,8 +636,8 @@ Partial Public Class [Entity]
 		Set(ByVal value As String)
 			If (_style Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _style.Equals(value)) OrElse (value Is Nothing AndAlso _style IsNot Nothing)) Then
 				_style = value
-				OnPropertyChanged("Style")
 				_items = Nothing
+				OnPropertyChanged("Style")
 			End If
 		End Set
 	End Property
@@ -654,8 +653,8 @@ Partial Public Class [Entity]
 		Set(ByVal value As String)
 			If (_class Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _class.Equals(value)) OrElse (value Is Nothing AndAlso _class IsNot Nothing)) Then
 				_class = value
-				OnPropertyChanged("Class")
 				_items = Nothing
+				OnPropertyChanged("Class")
 			End If
 		End Set
 	End Property
@@ -667,8 +666,8 @@ Partial Public Class [Entity]
 		Set(ByVal value As String)
 			If (_status Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _status.Equals(value)) OrElse (value Is Nothing AndAlso _status IsNot Nothing)) Then
 				_status = value
-				OnPropertyChanged("Status")
 				_items = Nothing
+				OnPropertyChanged("Status")
 			End If
 		End Set
 	End Property
@@ -680,8 +679,8 @@ Partial Public Class [Entity]
 		Set(ByVal value As String)
 			If (_territory Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _territory.Equals(value)) OrElse (value Is Nothing AndAlso _territory IsNot Nothing)) Then
 				_territory = value
-				OnPropertyChanged("Territory")
 				_items = Nothing
+				OnPropertyChanged("Territory")
 			End If
 		End Set
 	End Property
@@ -693,8 +692,8 @@ Partial Public Class [Entity]
 		Set(ByVal value As String)
 			If (_ownership Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _ownership.Equals(value)) OrElse (value Is Nothing AndAlso _ownership IsNot Nothing)) Then
 				_ownership = value
-				OnPropertyChanged("Ownership")
 				_items = Nothing
+				OnPropertyChanged("Ownership")
 			End If
 		End Set
 	End Property
@@ -710,8 +709,8 @@ Partial Public Class [Entity]
 		Set(ByVal value As Integer)
 			If (CObj(_entityOwnershipID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _entityOwnershipID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityOwnershipID) IsNot Nothing)) Then
 				_entityOwnershipID = value
-				OnPropertyChanged("EntityOwnershipID")
 				_items = Nothing
+				OnPropertyChanged("EntityOwnershipID")
 			End If
 		End Set
 	End Property
@@ -723,8 +722,8 @@ Partial Public Class [Entity]
 		Set(ByVal value As String)
 			If (_areaManager Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _areaManager.Equals(value)) OrElse (value Is Nothing AndAlso _areaManager IsNot Nothing)) Then
 				_areaManager = value
-				OnPropertyChanged("AreaManager")
 				_items = Nothing
+				OnPropertyChanged("AreaManager")
 			End If
 		End Set
 	End Property
@@ -736,8 +735,8 @@ Partial Public Class [Entity]
 		Set(ByVal value As Int64)
 			If (CObj(_currentPeriod) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _currentPeriod.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_currentPeriod) IsNot Nothing)) Then
 				_currentPeriod = value
-				OnPropertyChanged("CurrentPeriod")
 				_items = Nothing
+				OnPropertyChanged("CurrentPeriod")
 			End If
 		End Set
 	End Property
@@ -749,8 +748,8 @@ Partial Public Class [Entity]
 		Set(ByVal value As Int64)
 			If (CObj(_currency) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _currency.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_currency) IsNot Nothing)) Then
 				_currency = value
-				OnPropertyChanged("Currency")
 				_items = Nothing
+				OnPropertyChanged("Currency")
 			End If
 		End Set
 	End Property
@@ -767,8 +766,8 @@ Partial Public Class [Entity]
 		Set(ByVal value As Int16)
 			If (CObj(_taxCode) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _taxCode.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_taxCode) IsNot Nothing)) Then
 				_taxCode = value
-				OnPropertyChanged("TaxCode")
 				_items = Nothing
+				OnPropertyChanged("TaxCode")
 			End If
 		End Set
 	End Property
@@ -780,8 +779,8 @@ Partial Public Class [Entity]
 		Set(ByVal value As Integer)
 			If (CObj(_applyTax_Product) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _applyTax_Product.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_applyTax_Product) IsNot Nothing)) Then
 				_applyTax_Product = value
-				OnPropertyChanged("ApplyTax_Product")
 				_items = Nothing
+				OnPropertyChanged("ApplyTax_Product")
 			End If
 		End Set
 	End Property
@@ -793,8 +792,8 @@ Partial Public Class [Entity]
 		Set(ByVal value As Int64)
 			If (CObj(_fiscalYear) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _fiscalYear.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_fiscalYear) IsNot Nothing)) Then
 				_fiscalYear = value
-				OnPropertyChanged("FiscalYear")
 				_items = Nothing
+				OnPropertyChanged("FiscalYear")
 			End If
 		End Set
 	End Property

@@ -138,8 +138,8 @@ Public Class EntityAndStatus
           ' kept.
           If (_entityID <> Value) Then
               _entityID = Value
-              OnPropertyChanged("EntityID")
               _items = Nothing
+              OnPropertyChanged("EntityID")
           End If
       End Set
   End Property
@@ -153,8 +153,8 @@ Public Class EntityAndStatus
           ' count as different, so switching between them raises the event.
           If Not String.Equals(_entity, Value) Then
               _entity = Value
-              OnPropertyChanged("Entity")
               _items = Nothing
+              OnPropertyChanged("Entity")
           End If
       End Set
   End Property
@@ -166,8 +166,8 @@ Public Class EntityAndStatus
       Set(ByVal Value As Int64)
           If (_entityTypeID <> Value) Then
               _entityTypeID = Value
-              OnPropertyChanged("EntityTypeID")
               _items = Nothing
+              OnPropertyChanged("EntityTypeID")
           End If
       End Set
   End Property
@@ -179,8 +179,8 @@ Public Class EntityAndStatus
       Set(ByVal Value As Int64)
           If (_ownerEntityID <> Value) Then
               _ownerEntityID = Value
-              OnPropertyChanged("OwnerEntityID")
               _items = Nothing
+              OnPropertyChanged("OwnerEntityID")
           End If
       End Set
   End Property
@@ -192,8 +192,8 @@ Public Class EntityAndStatus
       Set(ByVal Value As Int64)
           If (_currency <> Value) Then
               _currency = Value
-              OnPropertyChanged("Currency")
               _items = Nothing
+              OnPropertyChanged("Currency")
           End If
       End Set
   End Property
@@ -207,8 +207,8 @@ Public Class EntityAndStatus
               ' treated as a change.
               If (_openDate <> Value) Then
                   _openDate = Value
-                  OnPropertyChanged("OpenDate")
                   _items = Nothing
+                  OnPropertyChanged("OpenDate")
               End If
           End Set
       End Property
@@ -220,8 +220,8 @@ Public Class EntityAndStatus
           Set(ByVal Value As String)
               If Not String.Equals(_currentFiscalYear, Value) Then
                   _currentFiscalYear = Value
-                  OnPropertyChanged("CurrentFiscalYear")
                   _items = Nothing
+                  OnPropertyChanged("CurrentFiscalYear")
               End If
           End Set
       End Property
@@ -233,8 +233,8 @@ Public Class EntityAndStatus
           Set(ByVal Value As DateTime)
               If (_currentStartDate <> Value) Then
                   _currentStartDate = Value
-                  OnPropertyChanged("CurrentStartDate")
                   _items = Nothing
+                  OnPropertyChanged("CurrentStartDate")
               End If
           End Set
       End Property
@@ -246,8 +246,8 @@ Public Class EntityAndStatus
           Set(ByVal Value As DateTime)
               If (_currentEndDate <> Value) Then
                   _currentEndDate = Value
-                  OnPropertyChanged("CurrentEndDate")
                   _items = Nothing
+                  OnPropertyChanged("CurrentEndDate")
               End If
           End Set
       End Property
@@ -259,8 +259,8 @@ Public Class EntityAndStatus
           Set(ByVal Value As Integer)
               If (_currentPeriodNo <> Value) Then
                   _currentPeriodNo = Value
-                  OnPropertyChanged("CurrentPeriodNo")
                   _items = Nothing
+                  OnPropertyChanged("CurrentPeriodNo")
               End If
           End Set
       End Property

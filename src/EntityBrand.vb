@@ -23,8 +23,8 @@ Public Class EntityBrand
         Set(ByVal value As Long)
             If _entityID <> value Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -39,8 +39,8 @@ Public Class EntityBrand
         Set(ByVal value As Integer)
             If _brandID <> value Then
                 _brandID = value
-                OnPropertyChanged("BrandID")
                 _items = Nothing
+                OnPropertyChanged("BrandID")
             End If
         End Set
     End Property
@@ -55,8 +55,8 @@ Public Class EntityBrand
         Set(ByVal value As String)
             If (_brand Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _brand.Equals(value)) OrElse (value Is Nothing AndAlso _brand IsNot Nothing) Then
                 _brand = value
-                OnPropertyChanged("Brand")
                 _items = Nothing
+                OnPropertyChanged("Brand")
             End If
         End Set
     End Property

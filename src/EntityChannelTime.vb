@@ -22,8 +22,8 @@ Public Class EntityChannelTime
       ' none. Clearing _items makes Items rebuild its snapshot on the next read.
       If _entityChannelTimeID = Nothing AndAlso value <> Nothing OrElse _entityChannelTimeID <> Nothing AndAlso _entityChannelTimeID.Equals(value) = False OrElse value = Nothing AndAlso _entityChannelTimeID <> Nothing Then
         _entityChannelTimeID = value
-        OnPropertyChanged("EntityChannelTimeID")
         _items = Nothing
+        OnPropertyChanged("EntityChannelTimeID")
       End If
     End Set
   End Property
@@ -34,8 +34,8 @@ Public Class EntityChannelTime
     Set(ByVal value As Long)
       If _entityID = Nothing AndAlso value <> Nothing OrElse _entityID <> Nothing AndAlso _entityID.Equals(value) = False OrElse value = Nothing AndAlso _entityID <> Nothing Then
         _entityID = value
-        OnPropertyChanged("EntityID")
         _items = Nothing
+        OnPropertyChanged("EntityID")
       End If
     End Set
   End Property
@@ -46,8 +46,8 @@ Public Class EntityChannelTime
     Set(ByVal value As Integer)
       If _dayOfWeek = Nothing AndAlso value <> Nothing OrElse _dayOfWeek <> Nothing AndAlso _dayOfWeek.Equals(value) = False OrElse value = Nothing AndAlso _dayOfWeek <> Nothing Then
         _dayOfWeek = value
-        OnPropertyChanged("DayOfWeek")
         _items = Nothing
+        OnPropertyChanged("DayOfWeek")
       End If
     End Set
   End Property
@@ -58,8 +58,8 @@ Public Class EntityChannelTime
     Set(ByVal value As String)
       If _openTime Is Nothing AndAlso Not value Is Nothing OrElse Not _openTime Is Nothing AndAlso _openTime.Equals(value) = False OrElse value Is Nothing AndAlso Not _openTime Is Nothing Then
         _openTime = value
-        OnPropertyChanged("OpenTime")
         _items = Nothing
+        OnPropertyChanged("OpenTime")
       End If
     End Set
   End Property
@@ -70,8 +70,8 @@ Public Class EntityChannelTime
     Set(ByVal value As String)
       If _closeTime Is Nothing AndAlso Not value Is Nothing OrElse Not _closeTime Is Nothing AndAlso _closeTime.Equals(value) = False OrElse value Is Nothing AndAlso Not _closeTime Is Nothing Then
         _closeTime = value
-        OnPropertyChanged("CloseTime")
         _items = Nothing
+        OnPropertyChanged("CloseTime")
       End If
     End Set
   End Property
@@ -84,8 +84,8 @@ Public Class EntityChannelTime
       ' list with the same contents still raises the change.
       If _orderChannels Is Nothing AndAlso Not value Is Nothing OrElse Not _orderChannels Is Nothing AndAlso _orderChannels.Equals(value) = False OrElse value Is Nothing AndAlso Not _orderChannels Is Nothing Then
         _orderChannels = value
-        OnPropertyChanged("OrderChannels")
         _items = Nothing
+        OnPropertyChanged("OrderChannels")
       End If
     End Set
   End Property
@@ -96,8 +96,8 @@ Public Class EntityChannelTime
     Set(ByVal value As EntityDeliveryChannelTimeDetailList)
       If _deliveryChannels Is Nothing AndAlso Not value Is Nothing OrElse Not _deliveryChannels Is Nothing AndAlso _deliveryChannels.Equals(value) = False OrElse value Is Nothing AndAlso Not _deliveryChannels Is Nothing Then
         _deliveryChannels = value
-        OnPropertyChanged("DeliveryChannels")
         _items = Nothing
+        OnPropertyChanged("DeliveryChannels")
       End If
     End Set
   End Property

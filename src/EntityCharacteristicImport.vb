@@ -350,9 +350,9 @@ Public Class EntityCharacteristicImport
       If _storeNumber Is Nothing AndAlso Not Value Is Nothing OrElse (Not Value Is _
        Nothing AndAlso Not _storeNumber.Equals(Value)) OrElse Value Is Nothing AndAlso Not _storeNumber Is Nothing Then
         _storeNumber = Value
-        OnPropertyChanged("StoreNumber")
         ' Drops the cached Items dictionary so that the next read rebuilds it with the new value.
         _items = Nothing
+        OnPropertyChanged("StoreNumber")
       End If
     End Set
   End Property
@@ -370,8 +370,8 @@ Public Class EntityCharacteristicImport
       If CObj(_entityID) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is _
        Nothing AndAlso Not _entityID.Equals(Value)) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_entityID) Is Nothing Then
         _entityID = Value
-        OnPropertyChanged("EntityID")
         _items = Nothing
+        OnPropertyChanged("EntityID")
       End If
     End Set
   End Property
@@ -388,8 +388,8 @@ Public Class EntityCharacteristicImport
       If _hierarchicalLevel1Name Is Nothing AndAlso Not Value Is Nothing OrElse (Not Value Is _
        Nothing AndAlso Not _hierarchicalLevel1Name.Equals(Value)) OrElse Value Is Nothing AndAlso Not _hierarchicalLevel1Name Is Nothing Then
         _hierarchicalLevel1Name = Value
-        OnPropertyChanged("HierarchicalLevel1Name")
         _items = Nothing
+        OnPropertyChanged("HierarchicalLevel1Name")
       End If
     End Set
   End Property
@@ -405,8 +405,8 @@ Public Class EntityCharacteristicImport
       If _hierarchicalLevel1Value Is Nothing AndAlso Not Value Is Nothing OrElse (Not Value Is _
        Nothing AndAlso Not _hierarchicalLevel1Value.Equals(Value)) OrElse Value Is Nothing AndAlso Not _hierarchicalLevel1Value Is Nothing Then
         _hierarchicalLevel1Value = Value
-        OnPropertyChanged("HierarchicalLevel1Value")
         _items = Nothing
+        OnPropertyChanged("HierarchicalLevel1Value")
       End If
     End Set
   End Property
@@ -422,8 +422,8 @@ Public Class EntityCharacteristicImport
       If _hierarchicalLevel2Name Is Nothing AndAlso Not Value Is Nothing OrElse (Not Value Is _
        Nothing AndAlso Not _hierarchicalLevel2Name.Equals(Value)) OrElse Value Is Nothing AndAlso Not _hierarchicalLevel2Name Is Nothing Then
         _hierarchicalLevel2Name = Value
-        OnPropertyChanged("HierarchicalLevel2Name")
         _items = Nothing
+        OnPropertyChanged("HierarchicalLevel2Name")
       End If
     End Set
   End Property
@@ -439,8 +439,8 @@ Public Class EntityCharacteristicImport
       If _hierarchicalLevel2Value Is Nothing AndAlso Not Value Is Nothing OrElse (Not Value Is _
        Nothing AndAlso Not _hierarchicalLevel2Value.Equals(Value)) OrElse Value Is Nothing AndAlso Not _hierarchicalLevel2Value Is Nothing Then
         _hierarchicalLevel2Value = Value
-        OnPropertyChanged("HierarchicalLevel2Value")
         _items = Nothing
+        OnPropertyChanged("HierarchicalLevel2Value")
       End If
     End Set
   End Property
@@ -456,8 +456,8 @@ Public Class EntityCharacteristicImport
       If _hierarchicalLevel3Name Is Nothing AndAlso Not Value Is Nothing OrElse (Not Value Is _
        Nothing AndAlso Not _hierarchicalLevel3Name.Equals(Value)) OrElse Value Is Nothing AndAlso Not _hierarchicalLevel3Name Is Nothing Then
         _hierarchicalLevel3Name = Value
-        OnPropertyChanged("HierarchicalLevel3Name")
         _items = Nothing
+        OnPropertyChanged("HierarchicalLevel3Name")
       End If
     End Set
   End Property
@@ -473,8 +473,8 @@ Public Class EntityCharacteristicImport
       If _hierarchicalLevel3Value Is Nothing AndAlso Not Value Is Nothing OrElse (Not Value Is _
        Nothing AndAlso Not _hierarchicalLevel3Value.Equals(Value)) OrElse Value Is Nothing AndAlso Not _hierarchicalLevel3Value Is Nothing Then
         _hierarchicalLevel3Value = Value
-        OnPropertyChanged("HierarchicalLevel3Value")
         _items = Nothing
+        OnPropertyChanged("HierarchicalLevel3Value")
       End If
     End Set
   End Property
@@ -490,8 +490,8 @@ Public Class EntityCharacteristicImport
       If _hierarchicalLevel4Name Is Nothing AndAlso Not Value Is Nothing OrElse (Not Value Is _
        Nothing AndAlso Not _hierarchicalLevel4Name.Equals(Value)) OrElse Value Is Nothing AndAlso Not _hierarchicalLevel4Name Is Nothing Then
         _hierarchicalLevel4Name = Value
-        OnPropertyChanged("HierarchicalLevel4Name")
         _items = Nothing
+        OnPropertyChanged("HierarchicalLevel4Name")
       End If
     End Set
   End Property
@@ -507,8 +507,8 @@ Public Class EntityCharacteristicImport
       If _hierarchicalLevel4Value Is Nothing AndAlso Not Value Is Nothing OrElse (Not Value Is _
        Nothing AndAlso Not _hierarchicalLevel4Value.Equals(Value)) OrElse Value Is Nothing AndAlso Not _hierarchicalLevel4Value Is Nothing Then
         _hierarchicalLevel4Value = Value
-        OnPropertyChanged("HierarchicalLevel4Value")
         _items = Nothing
+        OnPropertyChanged("HierarchicalLevel4Value")
       End If
     End Set
   End Property
@@ -524,8 +524,8 @@ Public Class EntityCharacteristicImport
       If _hierarchicalLevel5Name Is Nothing AndAlso Not Value Is Nothing OrElse (Not Value Is _
        Nothing AndAlso Not _hierarchicalLevel5Name.Equals(Value)) OrElse Value Is Nothing AndAlso Not _hierarchicalLevel5Name Is Nothing Then
         _hierarchicalLevel5Name = Value
-        OnPropertyChanged("HierarchicalLevel5Name")
         _items = Nothing
+        OnPropertyChanged("HierarchicalLevel5Name")
       End If
     End Set
   End Property
@@ -541,8 +541,8 @@ Public Class EntityCharacteristicImport
       If _hierarchicalLevel5Value Is Nothing AndAlso Not Value Is Nothing OrElse (Not Value Is _
        Nothing AndAlso Not _hierarchicalLevel5Value.Equals(Value)) OrElse Value Is Nothing AndAlso Not _hierarchicalLevel5Value Is Nothing Then
         _hierarchicalLevel5Value = Value
-        OnPropertyChanged("HierarchicalLevel5Value")
         _items = Nothing
+        OnPropertyChanged("HierarchicalLevel5Value")
       End If
     End Set
   End Property
@@ -558,8 +558,8 @@ Public Class EntityCharacteristicImport
       If _hierarchicalLevel6Name Is Nothing AndAlso Not Value Is Nothing OrElse (Not Value Is _
        Nothing AndAlso Not _hierarchicalLevel6Name.Equals(Value)) OrElse Value Is Nothing AndAlso Not _hierarchicalLevel6Name Is Nothing Then
         _hierarchicalLevel6Name = Value
-        OnPropertyChanged("HierarchicalLevel6Name")
         _items = Nothing
+        OnPropertyChanged("HierarchicalLevel6Name")
       End If
     End Set
   End Property
@@ -575,8 +575,8 @@ Public Class EntityCharacteristicImport
       If _hierarchicalLevel6Value Is Nothing AndAlso Not Value Is Nothing OrElse (Not Value Is _
        Nothing AndAlso Not _hierarchicalLevel6Value.Equals(Value)) OrElse Value Is Nothing AndAlso Not _hierarchicalLevel6Value Is Nothing Then
         _hierarchicalLevel6Value = Value
-        OnPropertyChanged("HierarchicalLevel6Value")
         _items = Nothing
+        OnPropertyChanged("HierarchicalLevel6Value")
       End If
     End Set
   End Property
@@ -592,8 +592,8 @@ Public Class EntityCharacteristicImport
       If _attribute1Name Is Nothing AndAlso Not Value Is Nothing OrElse (Not Value Is _
        Nothing AndAlso Not _attribute1Name.Equals(Value)) OrElse Value Is Nothing AndAlso Not _attribute1Name Is Nothing Then
         _attribute1Name = Value
-        OnPropertyChanged("Attribute1Name")
         _items = Nothing
+        OnPropertyChanged("Attribute1Name")
       End If
     End Set
   End Property
@@ -609,8 +609,8 @@ Public Class EntityCharacteristicImport
       If _attribute1Value Is Nothing AndAlso Not Value Is Nothing OrElse (Not Value Is _
        Nothing AndAlso Not _attribute1Value.Equals(Value)) OrElse Value Is Nothing AndAlso Not _attribute1Value Is Nothing Then
         _attribute1Value = Value
-        OnPropertyChanged("Attribute1Value")
         _items = Nothing
+        OnPropertyChanged("Attribute1Value")
       End If
     End Set
   End Property
@@ -626,8 +626,8 @@ Public Class EntityCharacteristicImport
       If _attribute2Name Is Nothing AndAlso Not Value Is Nothing OrElse (Not Value Is _
        Nothing AndAlso Not _attribute2Name.Equals(Value)) OrElse Value Is Nothing AndAlso Not _attribute2Name Is Nothing Then
         _attribute2Name = Value
-        OnPropertyChanged("Attribute2Name")
         _items = Nothing
+        OnPropertyChanged("Attribute2Name")
       End If
     End Set
   End Property
@@ -643,8 +643,8 @@ Public Class EntityCharacteristicImport
       If _attribute2Value Is Nothing AndAlso Not Value Is Nothing OrElse (Not Value Is _
        Nothing AndAlso Not _attribute2Value.Equals(Value)) OrElse Value Is Nothing AndAlso Not _attribute2Value Is Nothing Then
         _attribute2Value = Value
-        OnPropertyChanged("Attribute2Value")
         _items = Nothing
+        OnPropertyChanged("Attribute2Value")
       End If
     End Set
   End Property
@@ -660,8 +660,8 @@ Public Class EntityCharacteristicImport
       If _attribute3Name Is Nothing AndAlso Not Value Is Nothing OrElse (Not Value Is _
        Nothing AndAlso Not _attribute3Name.Equals(Value)) OrElse Value Is Nothing AndAlso Not _attribute3Name Is Nothing Then
         _attribute3Name = Value
-        OnPropertyChanged("Attribute3Name")
         _items = Nothing
+        OnPropertyChanged("Attribute3Name")
       End If
     End Set
   End Property
@@ -677,8 +677,8 @@ Public Class EntityCharacteristicImport
       If _attribute3Value Is Nothing AndAlso Not Value Is Nothing OrElse (Not Value Is _
        Nothing AndAlso Not _attribute3Value.Equals(Value)) OrElse Value Is Nothing AndAlso Not _attribute3Value Is Nothing Then
         _attribute3Value = Value
-        OnPropertyChanged("Attribute3Value")
         _items = Nothing
+        OnPropertyChanged("Attribute3Value")
       End If
     End Set
   End Property
@@ -694,8 +694,8 @@ Public Class EntityCharacteristicImport
       If _attribute4Name Is Nothing AndAlso Not Value Is Nothing OrElse (Not Value Is _
        Nothing AndAlso Not _attribute4Name.Equals(Value)) OrElse Value Is Nothing AndAlso Not _attribute4Name Is Nothing Then
         _attribute4Name = Value
-        OnPropertyChanged("Attribute4Name")
         _items = Nothing
+        OnPropertyChanged("Attribute4Name")
       End If
     End Set
   End Property
@@ -711,8 +711,8 @@ Public Class EntityCharacteristicImport
       If _attribute4Value Is Nothing AndAlso Not Value Is Nothing OrElse (Not Value Is _
        Nothing AndAlso Not _attribute4Value.Equals(Value)) OrElse Value Is Nothing AndAlso Not _attribute4Value Is Nothing Then
         _attribute4Value = Value
-        OnPropertyChanged("Attribute4Value")
         _items = Nothing
+        OnPropertyChanged("Attribute4Value")
       End If
     End Set
   End Property
@@ -728,8 +728,8 @@ Public Class EntityCharacteristicImport
       If _attribute5Name Is Nothing AndAlso Not Value Is Nothing OrElse (Not Value Is _
        Nothing AndAlso Not _attribute5Name.Equals(Value)) OrElse Value Is Nothing AndAlso Not _attribute5Name Is Nothing Then
         _attribute5Name = Value
-        OnPropertyChanged("Attribute5Name")
         _items = Nothing
+        OnPropertyChanged("Attribute5Name")
       End If
     End Set
   End Property
@@ -745,8 +745,8 @@ Public Class EntityCharacteristicImport
       If _attribute5Value Is Nothing AndAlso Not Value Is Nothing OrElse (Not Value Is _
        Nothing AndAlso Not _attribute5Value.Equals(Value)) OrElse Value Is Nothing AndAlso Not _attribute5Value Is Nothing Then
         _attribute5Value = Value
-        OnPropertyChanged("Attribute5Value")
         _items = Nothing
+        OnPropertyChanged("Attribute5Value")
       End If
     End Set
   End Property
@@ -762,8 +762,8 @@ Public Class EntityCharacteristicImport
       If _attribute6Name Is Nothing AndAlso Not Value Is Nothing OrElse (Not Value Is _
        Nothing AndAlso Not _attribute6Name.Equals(Value)) OrElse Value Is Nothing AndAlso Not _attribute6Name Is Nothing Then
         _attribute6Name = Value
-        OnPropertyChanged("Attribute6Name")
         _items = Nothing
+        OnPropertyChanged("Attribute6Name")
       End If
     End Set
   End Property
@@ -779,8 +779,8 @@ Public Class EntityCharacteristicImport
       If _attribute6Value Is Nothing AndAlso Not Value Is Nothing OrElse (Not Value Is _
        Nothing AndAlso Not _attribute6Value.Equals(Value)) OrElse Value Is Nothing AndAlso Not _attribute6Value Is Nothing Then
         _attribute6Value = Value
-        OnPropertyChanged("Attribute6Value")
         _items = Nothing
+        OnPropertyChanged("Attribute6Value")
       End If
     End Set
   End Property

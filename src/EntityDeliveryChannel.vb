@@ -77,8 +77,8 @@ Partial Public Class EntityDeliveryChannel
 		Set(value As Long)
 			If Not _entityID.Equals(value) Then
 				_entityID = value
-				OnPropertyChanged("EntityID")
 				_items = Nothing
+				OnPropertyChanged("EntityID")
 			End If
 		End Set
 	End Property
@@ -90,8 +90,8 @@ Partial Public Class EntityDeliveryChannel
 		Set(value As Short)
 			If Not _deliveryChannelTypeID.Equals(value) Then
 				_deliveryChannelTypeID = value
-				OnPropertyChanged("DeliveryChannelTypeID")
 				_items = Nothing
+				OnPropertyChanged("DeliveryChannelTypeID")
 			End If
 		End Set
 	End Property
@@ -105,8 +105,8 @@ Partial Public Class EntityDeliveryChannel
 			' never runs on a null field. The comparison is ordinal and case-sensitive.
 			If (_deliveryChannel Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _deliveryChannel.Equals(value)) OrElse (value Is Nothing AndAlso _deliveryChannel IsNot Nothing) Then
 				_deliveryChannel = value
-				OnPropertyChanged("DeliveryChannel")
 				_items = Nothing
+				OnPropertyChanged("DeliveryChannel")
 			End If
 		End Set
 	End Property

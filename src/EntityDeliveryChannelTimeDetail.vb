@@ -26,10 +26,10 @@ Imports RENVATEC.Utilities
     Set(ByVal value As Integer)
       If Not _entityChannelTimeID.Equals(value) Then
         _entityChannelTimeID = value
-        OnPropertyChanged("EntityChannelTimeID")
         ' Items is rebuilt lazily from the fields. Any code that writes a field after Items has
         ' been read must clear this cache, or Items goes stale.
         _items = Nothing
+        OnPropertyChanged("EntityChannelTimeID")
       End If
     End Set
   End Property
@@ -48,8 +48,8 @@ Imports RENVATEC.Utilities
     Set(ByVal value As Integer)
       If Not _deliveryChannelID.Equals(value) Then
         _deliveryChannelID = value
-        OnPropertyChanged("DeliveryChannelID")
         _items = Nothing
+        OnPropertyChanged("DeliveryChannelID")
       End If
     End Set
   End Property
@@ -69,8 +69,8 @@ Imports RENVATEC.Utilities
       ' Nothing.
       If (_name Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _name.Equals(value)) OrElse (value Is Nothing AndAlso _name IsNot Nothing) Then
         _name = value
-        OnPropertyChanged("Name")
         _items = Nothing
+        OnPropertyChanged("Name")
       End If
     End Set
   End Property
@@ -87,8 +87,8 @@ Imports RENVATEC.Utilities
     Set(ByVal value As Boolean)
       If Not _status.Equals(value) Then
         _status = value
-        OnPropertyChanged("Status")
         _items = Nothing
+        OnPropertyChanged("Status")
       End If
     End Set
   End Property

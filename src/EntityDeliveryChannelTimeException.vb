@@ -24,10 +24,10 @@ Imports RENVATEC.Utilities
     Set(ByVal value As Integer)
       If Not _entityTimeExceptionID.Equals(value) Then
         _entityTimeExceptionID = value
-        OnPropertyChanged("EntityTimeExceptionID")
         ' Items is rebuilt from the fields on the next read. Code that writes a field after
         ' Items has been read without clearing this cache leaves Items out of date.
         _items = Nothing
+        OnPropertyChanged("EntityTimeExceptionID")
       End If
     End Set
   End Property
@@ -46,8 +46,8 @@ Imports RENVATEC.Utilities
     Set(ByVal value As Integer)
       If Not _deliveryChannelID.Equals(value) Then
         _deliveryChannelID = value
-        OnPropertyChanged("DeliveryChannelID")
         _items = Nothing
+        OnPropertyChanged("DeliveryChannelID")
       End If
     End Set
   End Property
@@ -66,8 +66,8 @@ Imports RENVATEC.Utilities
       ' to Nothing does not, and _name.Equals is only called when _name is set.
       If (_name Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _name.Equals(value)) OrElse (value Is Nothing AndAlso _name IsNot Nothing) Then
         _name = value
-        OnPropertyChanged("Name")
         _items = Nothing
+        OnPropertyChanged("Name")
       End If
     End Set
   End Property
@@ -84,8 +84,8 @@ Imports RENVATEC.Utilities
     Set(ByVal value As Boolean)
       If Not _status.Equals(value) Then
         _status = value
-        OnPropertyChanged("Status")
         _items = Nothing
+        OnPropertyChanged("Status")
       End If
     End Set
   End Property

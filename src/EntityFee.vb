@@ -83,10 +83,10 @@ Public Class EntityFee
         ' actually changes, so setting the same value keeps the cached Items.
         If _entityFeeId <> Value OrElse _entityFeeId = Nothing AndAlso Value <> Nothing Then
           _entityFeeId = Value
-          OnPropertyChanged("EntityFeeId")
           ' Clears the cache so the next read of Items rebuilds it from the current fields.
           ' Every setter needs this line, or Items reports old values.
           _items = Nothing
+          OnPropertyChanged("EntityFeeId")
         End If
       End Set
     End Property
@@ -98,8 +98,8 @@ Public Class EntityFee
       Set(ByVal Value As Long)
         If _entityID <> Value OrElse _entityID = Nothing AndAlso Value <> Nothing Then
           _entityID = Value
-          OnPropertyChanged("EntityID")
           _items = Nothing
+          OnPropertyChanged("EntityID")
         End If
       End Set
     End Property
@@ -111,8 +111,8 @@ Public Class EntityFee
       Set(ByVal Value As Long)
         If _feeID <> Value OrElse _feeID = Nothing AndAlso Value <> Nothing Then
           _feeID = Value
-          OnPropertyChanged("FeeID")
           _items = Nothing
+          OnPropertyChanged("FeeID")
         End If
       End Set
     End Property
@@ -127,8 +127,8 @@ Public Class EntityFee
         ' time.
         If Not _fee.Equals(Value) Then
           _fee = Value
-          OnPropertyChanged("Fee")
           _items = Nothing
+          OnPropertyChanged("Fee")
         End If
       End Set
     End Property
@@ -144,8 +144,8 @@ Public Class EntityFee
         ' case-sensitive, and Nothing to Nothing raises nothing.
         If (_feeTitle Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _feeTitle.Equals(Value)) OrElse (Value Is Nothing AndAlso _feeTitle IsNot Nothing) Then
           _feeTitle = Value
-          OnPropertyChanged("FeeTitle")
           _items = Nothing
+          OnPropertyChanged("FeeTitle")
         End If
       End Set
     End Property
@@ -158,8 +158,8 @@ Public Class EntityFee
         ' Same null-guarded clause order as FeeTitle. Do not reorder the clauses.
         If (_feeDescription Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _feeDescription.Equals(Value)) OrElse (Value Is Nothing AndAlso _feeDescription IsNot Nothing) Then
           _feeDescription = Value
-          OnPropertyChanged("FeeDescription")
           _items = Nothing
+          OnPropertyChanged("FeeDescription")
         End If
       End Set
     End Property
@@ -171,8 +171,8 @@ Public Class EntityFee
       Set(ByVal Value As Long)
         If _accountsLinkID <> Value OrElse _accountsLinkID = Nothing AndAlso Value <> Nothing Then
           _accountsLinkID = Value
-          OnPropertyChanged("AccountsLinkID")
           _items = Nothing
+          OnPropertyChanged("AccountsLinkID")
         End If
       End Set
     End Property
@@ -184,8 +184,8 @@ Public Class EntityFee
       Set(ByVal Value As Long)
         If _feeTypeID <> Value OrElse _feeTypeID = Nothing AndAlso Value <> Nothing Then
           _feeTypeID = Value
-          OnPropertyChanged("FeeTypeID")
           _items = Nothing
+          OnPropertyChanged("FeeTypeID")
         End If
       End Set
     End Property
@@ -197,8 +197,8 @@ Public Class EntityFee
       Set(ByVal Value As String)
         If (_feeType Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _feeType.Equals(Value)) OrElse (Value Is Nothing AndAlso _feeType IsNot Nothing) Then
           _feeType = Value
-          OnPropertyChanged("FeeType")
           _items = Nothing
+          OnPropertyChanged("FeeType")
         End If
       End Set
     End Property
@@ -210,8 +210,8 @@ Public Class EntityFee
       Set(ByVal Value As Integer)
         If _feeApplyObjectID <> Value OrElse _feeApplyObjectID = Nothing AndAlso Value <> Nothing Then
           _feeApplyObjectID = Value
-          OnPropertyChanged("FeeApplyObjectID")
           _items = Nothing
+          OnPropertyChanged("FeeApplyObjectID")
         End If
       End Set
     End Property
@@ -225,8 +225,8 @@ Public Class EntityFee
         ' percentage fees.
         If (_feeApplyObjectName Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _feeApplyObjectName.Equals(Value)) OrElse (Value Is Nothing AndAlso _feeApplyObjectName IsNot Nothing) Then
           _feeApplyObjectName = Value
-          OnPropertyChanged("FeeApplyObjectName")
           _items = Nothing
+          OnPropertyChanged("FeeApplyObjectName")
         End If
       End Set
     End Property
@@ -240,8 +240,8 @@ Public Class EntityFee
         ' the first.
         If _accountingExportable <> Value OrElse _accountingExportable = Nothing AndAlso Value <> Nothing Then
           _accountingExportable = Value
-          OnPropertyChanged("AccountingExportable")
           _items = Nothing
+          OnPropertyChanged("AccountingExportable")
         End If
       End Set
     End Property
@@ -253,8 +253,8 @@ Public Class EntityFee
       Set(ByVal Value As Boolean)
         If _bankingExportable <> Value OrElse _bankingExportable = Nothing AndAlso Value <> Nothing Then
           _bankingExportable = Value
-          OnPropertyChanged("BankingExportable")
           _items = Nothing
+          OnPropertyChanged("BankingExportable")
         End If
       End Set
     End Property
@@ -266,8 +266,8 @@ Public Class EntityFee
       Set(ByVal Value As String)
         If (_bankAccount Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _bankAccount.Equals(Value)) OrElse (Value Is Nothing AndAlso _bankAccount IsNot Nothing) Then
           _bankAccount = Value
-          OnPropertyChanged("BankAccount")
           _items = Nothing
+          OnPropertyChanged("BankAccount")
         End If
       End Set
     End Property
@@ -279,8 +279,8 @@ Public Class EntityFee
       Set(ByVal Value As Boolean)
         If _isInConcession <> Value OrElse _isInConcession = Nothing AndAlso Value <> Nothing Then
           _isInConcession = Value
-          OnPropertyChanged("IsInConcession")
           _items = Nothing
+          OnPropertyChanged("IsInConcession")
         End If
       End Set
     End Property
@@ -292,8 +292,8 @@ Public Class EntityFee
       Set(ByVal Value As Double)
         If Not _currentFee.Equals(Value) Then
           _currentFee = Value
-          OnPropertyChanged("CurrentFee")
           _items = Nothing
+          OnPropertyChanged("CurrentFee")
         End If
       End Set
     End Property
@@ -305,8 +305,8 @@ Public Class EntityFee
       Set(ByVal Value As String)
         If (_feeTypeActual Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _feeTypeActual.Equals(Value)) OrElse (Value Is Nothing AndAlso _feeTypeActual IsNot Nothing) Then
           _feeTypeActual = Value
-          OnPropertyChanged("FeeTypeActual")
           _items = Nothing
+          OnPropertyChanged("FeeTypeActual")
         End If
       End Set
     End Property
@@ -318,8 +318,8 @@ Public Class EntityFee
       Set(ByVal Value As String)
         If (_feeApplyObjectFormula Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _feeApplyObjectFormula.Equals(Value)) OrElse (Value Is Nothing AndAlso _feeApplyObjectFormula IsNot Nothing) Then
           _feeApplyObjectFormula = Value
-          OnPropertyChanged("FeeApplyObjectFormula")
           _items = Nothing
+          OnPropertyChanged("FeeApplyObjectFormula")
         End If
       End Set
     End Property
@@ -333,8 +333,8 @@ Public Class EntityFee
         ' which the loaders use for a missing date.
         If _date <> Value OrElse _date = Nothing AndAlso Value <> Nothing Then
           _date = Value
-          OnPropertyChanged("Date")
           _items = Nothing
+          OnPropertyChanged("Date")
         End If
       End Set
     End Property
@@ -346,8 +346,8 @@ Public Class EntityFee
       Set(ByVal Value As Boolean)
         If _isFeeTaxable <> Value OrElse _isFeeTaxable = Nothing AndAlso Value <> Nothing Then
           _isFeeTaxable = Value
-          OnPropertyChanged("IsFeeTaxable")
           _items = Nothing
+          OnPropertyChanged("IsFeeTaxable")
         End If
       End Set
     End Property
@@ -359,8 +359,8 @@ Public Class EntityFee
       Set(ByVal Value As Double)
         If Not _tax.Equals(Value) Then
           _tax = Value
-          OnPropertyChanged("Tax")
           _items = Nothing
+          OnPropertyChanged("Tax")
         End If
       End Set
     End Property
@@ -372,8 +372,8 @@ Public Class EntityFee
       Set(ByVal Value As Long)
         If _concEntityFeeID <> Value OrElse _concEntityFeeID = Nothing AndAlso Value <> Nothing Then
           _concEntityFeeID = Value
-          OnPropertyChanged("ConcEntityFeeID")
           _items = Nothing
+          OnPropertyChanged("ConcEntityFeeID")
         End If
       End Set
     End Property
@@ -385,8 +385,8 @@ Public Class EntityFee
       Set(ByVal Value As DateTime)
         If _concStartDate <> Value OrElse _concStartDate = Nothing AndAlso Value <> Nothing Then
           _concStartDate = Value
-          OnPropertyChanged("ConcStartDate")
           _items = Nothing
+          OnPropertyChanged("ConcStartDate")
         End If
       End Set
     End Property
@@ -398,8 +398,8 @@ Public Class EntityFee
       Set(ByVal Value As Short)
         If _taxCode <> Value OrElse _taxCode = Nothing AndAlso Value <> Nothing Then
           _taxCode = Value
-          OnPropertyChanged("TaxCode")
           _items = Nothing
+          OnPropertyChanged("TaxCode")
         End If
       End Set
     End Property
@@ -411,8 +411,8 @@ Public Class EntityFee
       Set(ByVal Value As Boolean)
         If _active <> Value OrElse _active = Nothing AndAlso Value <> Nothing Then
           _active = Value
-          OnPropertyChanged("Active")
           _items = Nothing
+          OnPropertyChanged("Active")
         End If
       End Set
     End Property

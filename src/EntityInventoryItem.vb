@@ -225,14 +225,13 @@ Public Class EntityInventoryItem
             ' below.
             If (CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
                 _entityID = value
-                ' Handlers of this event that read Items still get the dictionary cached
-                ' before the change, because _items is cleared only after OnPropertyChanged
-                ' returns. Every setter in this class raises the event before clearing the
-                ' cache in the same way.
-                OnPropertyChanged("EntityID")
+                ' Handlers of this event that read Items get the new values, because _items
+                ' is cleared before OnPropertyChanged runs. Every setter in this class clears
+                ' the cache before raising the event in the same way.
                 ' The next read of Items rebuilds the dictionary from the current field
                 ' values.
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -244,8 +243,8 @@ Public Class EntityInventoryItem
         Set(ByVal value As Long)
             If (CObj(_itemID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _itemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_itemID) IsNot Nothing) Then
                 _itemID = value
-                OnPropertyChanged("ItemID")
                 _items = Nothing
+                OnPropertyChanged("ItemID")
             End If
         End Set
     End Property
@@ -259,8 +258,8 @@ Public Class EntityInventoryItem
             ' event is raised and the stored value keeps its original scale of 1.0.
             If (CObj(_inventoryUnitCost) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _inventoryUnitCost.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_inventoryUnitCost) IsNot Nothing) Then
                 _inventoryUnitCost = value
-                OnPropertyChanged("InventoryUnitCost")
                 _items = Nothing
+                OnPropertyChanged("InventoryUnitCost")
             End If
         End Set
     End Property
@@ -272,8 +271,8 @@ Public Class EntityInventoryItem
         Set(ByVal value As Integer)
             If (CObj(_inUse) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _inUse.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_inUse) IsNot Nothing) Then
                 _inUse = value
-                OnPropertyChanged("InUse")
                 _items = Nothing
+                OnPropertyChanged("InUse")
             End If
         End Set
     End Property
@@ -285,8 +284,8 @@ Public Class EntityInventoryItem
         Set(ByVal value As Integer)
             If (CObj(_spotCheck) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _spotCheck.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_spotCheck) IsNot Nothing) Then
                 _spotCheck = value
-                OnPropertyChanged("SpotCheck")
                 _items = Nothing
+                OnPropertyChanged("SpotCheck")
             End If
         End Set
     End Property
@@ -298,8 +297,8 @@ Public Class EntityInventoryItem
         Set(ByVal value As Integer)
             If (CObj(_spotCheckCount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _spotCheckCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_spotCheckCount) IsNot Nothing) Then
                 _spotCheckCount = value
-                OnPropertyChanged("SpotCheckCount")
                 _items = Nothing
+                OnPropertyChanged("SpotCheckCount")
             End If
         End Set
     End Property
@@ -311,8 +310,8 @@ Public Class EntityInventoryItem
         Set(ByVal value As Integer)
             If (CObj(_dailyCount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _dailyCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_dailyCount) IsNot Nothing) Then
                 _dailyCount = value
-                OnPropertyChanged("DailyCount")
                 _items = Nothing
+                OnPropertyChanged("DailyCount")
             End If
         End Set
     End Property
@@ -324,8 +323,8 @@ Public Class EntityInventoryItem
         Set(ByVal value As Integer)
             If (CObj(_weeklyCount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _weeklyCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_weeklyCount) IsNot Nothing) Then
                 _weeklyCount = value
-                OnPropertyChanged("WeeklyCount")
                 _items = Nothing
+                OnPropertyChanged("WeeklyCount")
             End If
         End Set
     End Property
@@ -337,8 +336,8 @@ Public Class EntityInventoryItem
         Set(ByVal value As Integer)
             If (CObj(_monthlyCount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _monthlyCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_monthlyCount) IsNot Nothing) Then
                 _monthlyCount = value
-                OnPropertyChanged("MonthlyCount")
                 _items = Nothing
+                OnPropertyChanged("MonthlyCount")
             End If
         End Set
     End Property
@@ -350,8 +349,8 @@ Public Class EntityInventoryItem
         Set(ByVal value As Integer)
             If (CObj(_periodCount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _periodCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_periodCount) IsNot Nothing) Then
                 _periodCount = value
-                OnPropertyChanged("PeriodCount")
                 _items = Nothing
+                OnPropertyChanged("PeriodCount")
             End If
         End Set
     End Property
@@ -363,8 +362,8 @@ Public Class EntityInventoryItem
         Set(ByVal value As Integer)
             If (CObj(_waste) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _waste.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_waste) IsNot Nothing) Then
                 _waste = value
-                OnPropertyChanged("Waste")
                 _items = Nothing
+                OnPropertyChanged("Waste")
             End If
         End Set
     End Property
@@ -376,8 +375,8 @@ Public Class EntityInventoryItem
         Set(ByVal value As Integer)
             If (CObj(_varianceCheck) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _varianceCheck.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_varianceCheck) IsNot Nothing) Then
                 _varianceCheck = value
-                OnPropertyChanged("VarianceCheck")
                 _items = Nothing
+                OnPropertyChanged("VarianceCheck")
             End If
         End Set
     End Property
@@ -393,8 +392,8 @@ Public Class EntityInventoryItem
             ' as a change.
             If (_itemCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso _itemCode IsNot Nothing) Then
                 _itemCode = value
-                OnPropertyChanged("ItemCode")
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -406,8 +405,8 @@ Public Class EntityInventoryItem
         Set(ByVal value As String)
             If (_description Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _description.Equals(value)) OrElse (value Is Nothing AndAlso _description IsNot Nothing) Then
                 _description = value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -419,8 +418,8 @@ Public Class EntityInventoryItem
         Set(ByVal value As String)
             If (_inventoryUnit Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _inventoryUnit.Equals(value)) OrElse (value Is Nothing AndAlso _inventoryUnit IsNot Nothing) Then
                 _inventoryUnit = value
-                OnPropertyChanged("InventoryUnit")
                 _items = Nothing
+                OnPropertyChanged("InventoryUnit")
             End If
         End Set
     End Property
@@ -432,8 +431,8 @@ Public Class EntityInventoryItem
         Set(ByVal value As Boolean)
             If (CObj(_easyOrderFlag) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _easyOrderFlag.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_easyOrderFlag) IsNot Nothing) Then
                 _easyOrderFlag = value
-                OnPropertyChanged("EasyOrderFlag")
                 _items = Nothing
+                OnPropertyChanged("EasyOrderFlag")
             End If
         End Set
     End Property
@@ -445,8 +444,8 @@ Public Class EntityInventoryItem
         Set(ByVal value As Boolean)
             If (CObj(_performStockCount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _performStockCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_performStockCount) IsNot Nothing) Then
                 _performStockCount = value
-                OnPropertyChanged("PerformStockCount")
                 _items = Nothing
+                OnPropertyChanged("PerformStockCount")
             End If
         End Set
     End Property
@@ -458,8 +457,8 @@ Public Class EntityInventoryItem
         Set(ByVal value As Short)
             If (CObj(_stocktakeUnit1ID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _stocktakeUnit1ID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_stocktakeUnit1ID) IsNot Nothing) Then
                 _stocktakeUnit1ID = value
-                OnPropertyChanged("StocktakeUnit1ID")
                 _items = Nothing
+                OnPropertyChanged("StocktakeUnit1ID")
             End If
         End Set
     End Property
@@ -471,8 +470,8 @@ Public Class EntityInventoryItem
         Set(ByVal value As Short)
             If (CObj(_stocktakeUnit2ID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _stocktakeUnit2ID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_stocktakeUnit2ID) IsNot Nothing) Then
                 _stocktakeUnit2ID = value
-                OnPropertyChanged("StocktakeUnit2ID")
                 _items = Nothing
+                OnPropertyChanged("StocktakeUnit2ID")
             End If
         End Set
     End Property
@@ -484,8 +483,8 @@ Public Class EntityInventoryItem
         Set(ByVal value As Short)
             If (CObj(_stocktakeUnit4ID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _stocktakeUnit4ID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_stocktakeUnit4ID) IsNot Nothing) Then
                 _stocktakeUnit4ID = value
-                OnPropertyChanged("StocktakeUnit4ID")
                 _items = Nothing
+                OnPropertyChanged("StocktakeUnit4ID")
             End If
         End Set
     End Property
@@ -497,8 +496,8 @@ Public Class EntityInventoryItem
         Set(ByVal value As Long)
             If (CObj(_autoOrderTypeID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _autoOrderTypeID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_autoOrderTypeID) IsNot Nothing) Then
                 _autoOrderTypeID = value
-                OnPropertyChanged("AutoOrderTypeID")
                 _items = Nothing
+                OnPropertyChanged("AutoOrderTypeID")
             End If
         End Set
     End Property
@@ -510,8 +509,8 @@ Public Class EntityInventoryItem
         Set(ByVal value As Boolean)
             If (CObj(_uPTAutoCalc) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _uPTAutoCalc.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_uPTAutoCalc) IsNot Nothing) Then
                 _uPTAutoCalc = value
-                OnPropertyChanged("UPTAutoCalc")
                 _items = Nothing
+                OnPropertyChanged("UPTAutoCalc")
             End If
         End Set
     End Property
@@ -525,8 +524,8 @@ Public Class EntityInventoryItem
             ' NaN over NaN raises nothing and keeps the cache.
             If (CObj(_uPTQty) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _uPTQty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_uPTQty) IsNot Nothing) Then
                 _uPTQty = value
-                OnPropertyChanged("UPTQty")
                 _items = Nothing
+                OnPropertyChanged("UPTQty")
             End If
         End Set
     End Property
@@ -538,8 +537,8 @@ Public Class EntityInventoryItem
         Set(ByVal value As Double)
             If (CObj(_safetyStockNumber) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _safetyStockNumber.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_safetyStockNumber) IsNot Nothing) Then
                 _safetyStockNumber = value
-                OnPropertyChanged("SafetyStockNumber")
                 _items = Nothing
+                OnPropertyChanged("SafetyStockNumber")
             End If
         End Set
     End Property
@@ -551,8 +550,8 @@ Public Class EntityInventoryItem
         Set(ByVal value As Boolean)
             If (CObj(_safetyStockAutoCalc) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _safetyStockAutoCalc.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_safetyStockAutoCalc) IsNot Nothing) Then
                 _safetyStockAutoCalc = value
-                OnPropertyChanged("SafetyStockAutoCalc")
                 _items = Nothing
+                OnPropertyChanged("SafetyStockAutoCalc")
             End If
         End Set
     End Property
@@ -564,8 +563,8 @@ Public Class EntityInventoryItem
         Set(ByVal value As Integer)
             If (CObj(_safetyStockUnit) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _safetyStockUnit.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_safetyStockUnit) IsNot Nothing) Then
                 _safetyStockUnit = value
-                OnPropertyChanged("SafetyStockUnit")
                 _items = Nothing
+                OnPropertyChanged("SafetyStockUnit")
             End If
         End Set
     End Property
@@ -577,8 +576,8 @@ Public Class EntityInventoryItem
         Set(ByVal value As Double)
             If (CObj(_minLevel_qty) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _minLevel_qty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_minLevel_qty) IsNot Nothing) Then
                 _minLevel_qty = value
-                OnPropertyChanged("MinLevel_qty")
                 _items = Nothing
+                OnPropertyChanged("MinLevel_qty")
             End If
         End Set
     End Property
@@ -590,8 +589,8 @@ Public Class EntityInventoryItem
         Set(ByVal value As Double)
             If (CObj(_maxLevel_qty) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _maxLevel_qty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_maxLevel_qty) IsNot Nothing) Then
                 _maxLevel_qty = value
-                OnPropertyChanged("MaxLevel_qty")
                 _items = Nothing
+                OnPropertyChanged("MaxLevel_qty")
             End If
         End Set
     End Property
@@ -603,8 +602,8 @@ Public Class EntityInventoryItem
         Set(ByVal value As Double)
             If (CObj(_reorderLevel_qty) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _reorderLevel_qty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_reorderLevel_qty) IsNot Nothing) Then
                 _reorderLevel_qty = value
-                OnPropertyChanged("ReorderLevel_qty")
                 _items = Nothing
+                OnPropertyChanged("ReorderLevel_qty")
             End If
         End Set
     End Property
@@ -616,8 +615,8 @@ Public Class EntityInventoryItem
         Set(ByVal value As Double)
             If (CObj(_buildToLevel_qty) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _buildToLevel_qty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_buildToLevel_qty) IsNot Nothing) Then
                 _buildToLevel_qty = value
-                OnPropertyChanged("BuildToLevel_qty")
                 _items = Nothing
+                OnPropertyChanged("BuildToLevel_qty")
             End If
         End Set
     End Property
@@ -629,8 +628,8 @@ Public Class EntityInventoryItem
         Set(ByVal value As Double)
             If (CObj(_fOnHand_Qty) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _fOnHand_Qty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_fOnHand_Qty) IsNot Nothing) Then
                 _fOnHand_Qty = value
-                OnPropertyChanged("fOnHand_Qty")
                 _items = Nothing
+                OnPropertyChanged("fOnHand_Qty")
             End If
         End Set
     End Property
@@ -642,8 +641,8 @@ Public Class EntityInventoryItem
         Set(ByVal value As String)
             If (_purchaseUnit Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _purchaseUnit.Equals(value)) OrElse (value Is Nothing AndAlso _purchaseUnit IsNot Nothing) Then
                 _purchaseUnit = value
-                OnPropertyChanged("PurchaseUnit")
                 _items = Nothing
+                OnPropertyChanged("PurchaseUnit")
             End If
         End Set
     End Property
@@ -655,8 +654,8 @@ Public Class EntityInventoryItem
         Set(ByVal value As Boolean)
             If (CObj(_locked) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _locked.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_locked) IsNot Nothing) Then
                 _locked = value
-                OnPropertyChanged("Locked")
                 _items = Nothing
+                OnPropertyChanged("Locked")
             End If
         End Set
     End Property
@@ -668,8 +667,8 @@ Public Class EntityInventoryItem
         Set(ByVal value As Short)
             If (CObj(_taxableFlag) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _taxableFlag.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_taxableFlag) IsNot Nothing) Then
                 _taxableFlag = value
-                OnPropertyChanged("TaxableFlag")
                 _items = Nothing
+                OnPropertyChanged("TaxableFlag")
             End If
         End Set
     End Property
@@ -681,8 +680,8 @@ Public Class EntityInventoryItem
         Set(ByVal value As Short)
             If (CObj(_taxCodeID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _taxCodeID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_taxCodeID) IsNot Nothing) Then
                 _taxCodeID = value
-                OnPropertyChanged("TaxCodeID")
                 _items = Nothing
+                OnPropertyChanged("TaxCodeID")
             End If
         End Set
     End Property
@@ -696,8 +695,8 @@ Public Class EntityInventoryItem
             ' no change. The old Kind is kept.
             If (CObj(_taxEffectiveFrom) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _taxEffectiveFrom.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_taxEffectiveFrom) IsNot Nothing) Then
                 _taxEffectiveFrom = value
-                OnPropertyChanged("TaxEffectiveFrom")
                 _items = Nothing
+                OnPropertyChanged("TaxEffectiveFrom")
             End If
         End Set
     End Property
@@ -709,8 +708,8 @@ Public Class EntityInventoryItem
         Set(ByVal value As DateTime)
             If (CObj(_taxDiscontinueFrom) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _taxDiscontinueFrom.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_taxDiscontinueFrom) IsNot Nothing) Then
                 _taxDiscontinueFrom = value
-                OnPropertyChanged("TaxDiscontinueFrom")
                 _items = Nothing
+                OnPropertyChanged("TaxDiscontinueFrom")
             End If
         End Set
     End Property
@@ -722,8 +721,8 @@ Public Class EntityInventoryItem
         Set(ByVal value As String)
             If (_reportingUnit Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _reportingUnit.Equals(value)) OrElse (value Is Nothing AndAlso _reportingUnit IsNot Nothing) Then
                 _reportingUnit = value
-                OnPropertyChanged("ReportingUnit")
                 _items = Nothing
+                OnPropertyChanged("ReportingUnit")
             End If
         End Set
     End Property
@@ -735,8 +734,8 @@ Public Class EntityInventoryItem
         Set(ByVal value As Boolean)
             If (CObj(_isSuggestedItem) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _isSuggestedItem.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_isSuggestedItem) IsNot Nothing) Then
                 _isSuggestedItem = value
-                OnPropertyChanged("IsSuggestedItem")
                 _items = Nothing
+                OnPropertyChanged("IsSuggestedItem")
             End If
         End Set
     End Property
@@ -748,8 +747,8 @@ Public Class EntityInventoryItem
         Set(ByVal value As String)
             If (_itemType Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _itemType.Equals(value)) OrElse (value Is Nothing AndAlso _itemType IsNot Nothing) Then
                 _itemType = value
-                OnPropertyChanged("ItemType")
                 _items = Nothing
+                OnPropertyChanged("ItemType")
             End If
         End Set
     End Property
@@ -761,8 +760,8 @@ Public Class EntityInventoryItem
         Set(ByVal value As Boolean)
             If (CObj(_uPTDepletionItem) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _uPTDepletionItem.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_uPTDepletionItem) IsNot Nothing) Then
                 _uPTDepletionItem = value
-                OnPropertyChanged("UPTDepletionItem")
                 _items = Nothing
+                OnPropertyChanged("UPTDepletionItem")
             End If
         End Set
     End Property

@@ -178,10 +178,10 @@ Public Class EntityItemActivationImport
       ' change.
       If (_storeNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _storeNumber.Equals(value)) OrElse (value Is Nothing AndAlso _storeNumber IsNot Nothing) Then
         _storeNumber = value
-        OnPropertyChanged("StoreNumber")
         ' Any real change drops the cached Items dictionary so the next read of Items rebuilds
         ' it from current field values.
         _items = Nothing
+        OnPropertyChanged("StoreNumber")
       End If
     End Set
   End Property
@@ -193,8 +193,8 @@ Public Class EntityItemActivationImport
     Set(ByVal value As String)
       If (_itemCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso _itemCode IsNot Nothing) Then
         _itemCode = value
-        OnPropertyChanged("ItemCode")
         _items = Nothing
+        OnPropertyChanged("ItemCode")
       End If
     End Set
   End Property
@@ -208,8 +208,8 @@ Public Class EntityItemActivationImport
       ' never change the result.
       If (CObj(_activationDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _activationDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_activationDate) IsNot Nothing) Then
         _activationDate = value
-        OnPropertyChanged("ActivationDate")
         _items = Nothing
+        OnPropertyChanged("ActivationDate")
       End If
     End Set
   End Property
@@ -223,8 +223,8 @@ Public Class EntityItemActivationImport
       ' to empty, or 5 to 6 raise OnPropertyChanged.
       If (Not _onHandQuantity.HasValue AndAlso value.HasValue) OrElse (_onHandQuantity.HasValue AndAlso Not value.HasValue) OrElse (_onHandQuantity.HasValue AndAlso _onHandQuantity <> value) Then
         _onHandQuantity = value
-        OnPropertyChanged("OnHandQuantity")
         _items = Nothing
+        OnPropertyChanged("OnHandQuantity")
       End If
     End Set
   End Property
@@ -236,8 +236,8 @@ Public Class EntityItemActivationImport
     Set(ByVal value As Nullable(Of Decimal))
       If (Not _averageCost.HasValue AndAlso value.HasValue) OrElse (_averageCost.HasValue AndAlso Not value.HasValue) OrElse (_averageCost.HasValue AndAlso _averageCost <> value) Then
         _averageCost = value
-        OnPropertyChanged("AverageCost")
         _items = Nothing
+        OnPropertyChanged("AverageCost")
       End If
     End Set
   End Property
@@ -249,8 +249,8 @@ Public Class EntityItemActivationImport
     Set(ByVal value As Nullable(Of Double))
       If (Not _minLevel.HasValue AndAlso value.HasValue) OrElse (_minLevel.HasValue AndAlso Not value.HasValue) OrElse (_minLevel.HasValue AndAlso _minLevel <> value) Then
         _minLevel = value
-        OnPropertyChanged("MinLevel")
         _items = Nothing
+        OnPropertyChanged("MinLevel")
       End If
     End Set
   End Property
@@ -264,8 +264,8 @@ Public Class EntityItemActivationImport
       ' and the event is raised.
       If (CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
         _entityID = value
-        OnPropertyChanged("EntityID")
         _items = Nothing
+        OnPropertyChanged("EntityID")
       End If
     End Set
   End Property
@@ -277,8 +277,8 @@ Public Class EntityItemActivationImport
     Set(ByVal value As Item)
       If (_item Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _item.Equals(value)) OrElse (value Is Nothing AndAlso _item IsNot Nothing) Then
         _item = value
-        OnPropertyChanged("Item")
         _items = Nothing
+        OnPropertyChanged("Item")
       End If
     End Set
   End Property
@@ -290,8 +290,8 @@ Public Class EntityItemActivationImport
     Set(ByVal value As EntityItem)
       If (_entityItem Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _entityItem.Equals(value)) OrElse (value Is Nothing AndAlso _entityItem IsNot Nothing) Then
         _entityItem = value
-        OnPropertyChanged("EntityItem")
         _items = Nothing
+        OnPropertyChanged("EntityItem")
       End If
     End Set
   End Property

@@ -81,10 +81,10 @@ Imports RENVATEC.Utilities
             ' event fires.
             If CObj(_itemClassID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso (Not _itemClassID.Equals(value)) OrElse CObj(value) Is Nothing AndAlso CObj(_itemClassID) IsNot Nothing Then
                 _itemClassID = value
-                ' Raised before the cache below is cleared, so a handler reading Items during
-                ' the event may see the old values.
-                OnPropertyChanged("ItemClassID")
+                ' Raised after the cache is cleared, so a handler reading Items during
+                ' the event sees the new values.
                 _items = Nothing
+                OnPropertyChanged("ItemClassID")
             End If
         End Set
     End Property
@@ -96,8 +96,8 @@ Imports RENVATEC.Utilities
         Set(ByVal value As Long)
             If CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso (Not _entityID.Equals(value)) OrElse CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -111,8 +111,8 @@ Imports RENVATEC.Utilities
             ' the stored value keeps the scale of 2.5.
             If CObj(_inventoryUnitCost) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso (Not _inventoryUnitCost.Equals(value)) OrElse CObj(value) Is Nothing AndAlso CObj(_inventoryUnitCost) IsNot Nothing Then
                 _inventoryUnitCost = value
-                OnPropertyChanged("InventoryUnitCost")
                 _items = Nothing
+                OnPropertyChanged("InventoryUnitCost")
             End If
         End Set
     End Property

@@ -529,8 +529,8 @@ Partial Public Class EntityItemImport
             ' so "north" to "North" counts as a change.
             If (_zone Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _zone.Equals(value)) OrElse (value Is Nothing AndAlso _zone IsNot Nothing) Then
                 _zone = value
-                OnPropertyChanged("Zone")
                 _items = Nothing
+                OnPropertyChanged("Zone")
             End If
         End Set
     End Property
@@ -542,8 +542,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As String)
             If (_storeNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _storeNumber.Equals(value)) OrElse (value Is Nothing AndAlso _storeNumber IsNot Nothing) Then
                 _storeNumber = value
-                OnPropertyChanged("StoreNumber")
                 _items = Nothing
+                OnPropertyChanged("StoreNumber")
             End If
         End Set
     End Property
@@ -555,8 +555,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As String)
             If (_itemCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso _itemCode IsNot Nothing) Then
                 _itemCode = value
-                OnPropertyChanged("ItemCode")
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -568,8 +568,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As String)
             If (_status Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _status.Equals(value)) OrElse (value Is Nothing AndAlso _status IsNot Nothing) Then
                 _status = value
-                OnPropertyChanged("Status")
                 _items = Nothing
+                OnPropertyChanged("Status")
             End If
         End Set
     End Property
@@ -584,8 +584,8 @@ Partial Public Class EntityItemImport
             ' to NaN, so assigning NaN twice raises only one event.
             If (CObj(_yieldCorrectionFactor) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _yieldCorrectionFactor.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_yieldCorrectionFactor) IsNot Nothing) Then
                 _yieldCorrectionFactor = value
-                OnPropertyChanged("YieldCorrectionFactor")
                 _items = Nothing
+                OnPropertyChanged("YieldCorrectionFactor")
             End If
         End Set
     End Property
@@ -599,8 +599,8 @@ Partial Public Class EntityItemImport
             ' no event and keeps the stored scale of 1.0.
             If (CObj(_defaultCost) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _defaultCost.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_defaultCost) IsNot Nothing) Then
                 _defaultCost = value
-                OnPropertyChanged("DefaultCost")
                 _items = Nothing
+                OnPropertyChanged("DefaultCost")
             End If
         End Set
     End Property
@@ -612,8 +612,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As String)
             If (_orderCategory Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _orderCategory.Equals(value)) OrElse (value Is Nothing AndAlso _orderCategory IsNot Nothing) Then
                 _orderCategory = value
-                OnPropertyChanged("OrderCategory")
                 _items = Nothing
+                OnPropertyChanged("OrderCategory")
             End If
         End Set
     End Property
@@ -625,8 +625,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As String)
             If (_transferable Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _transferable.Equals(value)) OrElse (value Is Nothing AndAlso _transferable IsNot Nothing) Then
                 _transferable = value
-                OnPropertyChanged("Transferable")
                 _items = Nothing
+                OnPropertyChanged("Transferable")
             End If
         End Set
     End Property
@@ -638,8 +638,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As String)
             If (_waste Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _waste.Equals(value)) OrElse (value Is Nothing AndAlso _waste IsNot Nothing) Then
                 _waste = value
-                OnPropertyChanged("Waste")
                 _items = Nothing
+                OnPropertyChanged("Waste")
             End If
         End Set
     End Property
@@ -651,8 +651,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As String)
             If (_easyOrderItem Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _easyOrderItem.Equals(value)) OrElse (value Is Nothing AndAlso _easyOrderItem IsNot Nothing) Then
                 _easyOrderItem = value
-                OnPropertyChanged("EasyOrderItem")
                 _items = Nothing
+                OnPropertyChanged("EasyOrderItem")
             End If
         End Set
     End Property
@@ -664,8 +664,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As String)
             If (_performStockCount Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _performStockCount.Equals(value)) OrElse (value Is Nothing AndAlso _performStockCount IsNot Nothing) Then
                 _performStockCount = value
-                OnPropertyChanged("PerformStockCount")
                 _items = Nothing
+                OnPropertyChanged("PerformStockCount")
             End If
         End Set
     End Property
@@ -677,8 +677,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As String)
             If (_countFrequencySpot Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _countFrequencySpot.Equals(value)) OrElse (value Is Nothing AndAlso _countFrequencySpot IsNot Nothing) Then
                 _countFrequencySpot = value
-                OnPropertyChanged("CountFrequencySpot")
                 _items = Nothing
+                OnPropertyChanged("CountFrequencySpot")
             End If
         End Set
     End Property
@@ -690,8 +690,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As String)
             If (_countFrequencyDaily Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _countFrequencyDaily.Equals(value)) OrElse (value Is Nothing AndAlso _countFrequencyDaily IsNot Nothing) Then
                 _countFrequencyDaily = value
-                OnPropertyChanged("CountFrequencyDaily")
                 _items = Nothing
+                OnPropertyChanged("CountFrequencyDaily")
             End If
         End Set
     End Property
@@ -703,8 +703,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As String)
             If (_countFrequencyWeekly Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _countFrequencyWeekly.Equals(value)) OrElse (value Is Nothing AndAlso _countFrequencyWeekly IsNot Nothing) Then
                 _countFrequencyWeekly = value
-                OnPropertyChanged("CountFrequencyWeekly")
                 _items = Nothing
+                OnPropertyChanged("CountFrequencyWeekly")
             End If
         End Set
     End Property
@@ -716,8 +716,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As String)
             If (_countFrequencyPeriod Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _countFrequencyPeriod.Equals(value)) OrElse (value Is Nothing AndAlso _countFrequencyPeriod IsNot Nothing) Then
                 _countFrequencyPeriod = value
-                OnPropertyChanged("CountFrequencyPeriod")
                 _items = Nothing
+                OnPropertyChanged("CountFrequencyPeriod")
             End If
         End Set
     End Property
@@ -729,8 +729,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As String)
             If (_countFrequencyMonthly Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _countFrequencyMonthly.Equals(value)) OrElse (value Is Nothing AndAlso _countFrequencyMonthly IsNot Nothing) Then
                 _countFrequencyMonthly = value
-                OnPropertyChanged("CountFrequencyMonthly")
                 _items = Nothing
+                OnPropertyChanged("CountFrequencyMonthly")
             End If
         End Set
     End Property
@@ -742,8 +742,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As String)
             If (_stockTakeOuter Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _stockTakeOuter.Equals(value)) OrElse (value Is Nothing AndAlso _stockTakeOuter IsNot Nothing) Then
                 _stockTakeOuter = value
-                OnPropertyChanged("StockTakeOuter")
                 _items = Nothing
+                OnPropertyChanged("StockTakeOuter")
             End If
         End Set
     End Property
@@ -755,8 +755,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As String)
             If (_stockTakeInner Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _stockTakeInner.Equals(value)) OrElse (value Is Nothing AndAlso _stockTakeInner IsNot Nothing) Then
                 _stockTakeInner = value
-                OnPropertyChanged("StockTakeInner")
                 _items = Nothing
+                OnPropertyChanged("StockTakeInner")
             End If
         End Set
     End Property
@@ -768,8 +768,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As String)
             If (_stockTakeUnit4 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _stockTakeUnit4.Equals(value)) OrElse (value Is Nothing AndAlso _stockTakeUnit4 IsNot Nothing) Then
                 _stockTakeUnit4 = value
-                OnPropertyChanged("StockTakeUnit4")
                 _items = Nothing
+                OnPropertyChanged("StockTakeUnit4")
             End If
         End Set
     End Property
@@ -781,8 +781,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As String)
             If (_reportingUnit Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _reportingUnit.Equals(value)) OrElse (value Is Nothing AndAlso _reportingUnit IsNot Nothing) Then
                 _reportingUnit = value
-                OnPropertyChanged("ReportingUnit")
                 _items = Nothing
+                OnPropertyChanged("ReportingUnit")
             End If
         End Set
     End Property
@@ -794,8 +794,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As Decimal)
             If (CObj(_minLevel) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _minLevel.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_minLevel) IsNot Nothing) Then
                 _minLevel = value
-                OnPropertyChanged("MinLevel")
                 _items = Nothing
+                OnPropertyChanged("MinLevel")
             End If
         End Set
     End Property
@@ -807,8 +807,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As Decimal)
             If (CObj(_maxLevel) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _maxLevel.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_maxLevel) IsNot Nothing) Then
                 _maxLevel = value
-                OnPropertyChanged("MaxLevel")
                 _items = Nothing
+                OnPropertyChanged("MaxLevel")
             End If
         End Set
     End Property
@@ -820,8 +820,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As Decimal)
             If (CObj(_reorderLevel) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _reorderLevel.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_reorderLevel) IsNot Nothing) Then
                 _reorderLevel = value
-                OnPropertyChanged("ReorderLevel")
                 _items = Nothing
+                OnPropertyChanged("ReorderLevel")
             End If
         End Set
     End Property
@@ -833,8 +833,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As String)
             If (_forecastSimilarToItemCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _forecastSimilarToItemCode.Equals(value)) OrElse (value Is Nothing AndAlso _forecastSimilarToItemCode IsNot Nothing) Then
                 _forecastSimilarToItemCode = value
-                OnPropertyChanged("ForecastSimilarToItemCode")
                 _items = Nothing
+                OnPropertyChanged("ForecastSimilarToItemCode")
             End If
         End Set
     End Property
@@ -848,8 +848,8 @@ Partial Public Class EntityItemImport
             ' in Kind is not treated as a change.
             If (CObj(_introductionDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _introductionDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_introductionDate) IsNot Nothing) Then
                 _introductionDate = value
-                OnPropertyChanged("IntroductionDate")
                 _items = Nothing
+                OnPropertyChanged("IntroductionDate")
             End If
         End Set
     End Property
@@ -861,8 +861,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As DateTime)
             If (CObj(_discontinueDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _discontinueDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_discontinueDate) IsNot Nothing) Then
                 _discontinueDate = value
-                OnPropertyChanged("DiscontinueDate")
                 _items = Nothing
+                OnPropertyChanged("DiscontinueDate")
             End If
         End Set
     End Property
@@ -874,8 +874,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As String)
             If (_defaultVendorCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _defaultVendorCode.Equals(value)) OrElse (value Is Nothing AndAlso _defaultVendorCode IsNot Nothing) Then
                 _defaultVendorCode = value
-                OnPropertyChanged("DefaultVendorCode")
                 _items = Nothing
+                OnPropertyChanged("DefaultVendorCode")
             End If
         End Set
     End Property
@@ -887,8 +887,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As String)
             If (_receiveUnit Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _receiveUnit.Equals(value)) OrElse (value Is Nothing AndAlso _receiveUnit IsNot Nothing) Then
                 _receiveUnit = value
-                OnPropertyChanged("ReceiveUnit")
                 _items = Nothing
+                OnPropertyChanged("ReceiveUnit")
             End If
         End Set
     End Property
@@ -900,8 +900,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As String)
             If (_useDefaultCountFrequencySpot Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _useDefaultCountFrequencySpot.Equals(value)) OrElse (value Is Nothing AndAlso _useDefaultCountFrequencySpot IsNot Nothing) Then
                 _useDefaultCountFrequencySpot = value
-                OnPropertyChanged("UseDefaultCountFrequencySpot")
                 _items = Nothing
+                OnPropertyChanged("UseDefaultCountFrequencySpot")
             End If
         End Set
     End Property
@@ -913,8 +913,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As String)
             If (_useDefaultCountFrequencyDaily Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _useDefaultCountFrequencyDaily.Equals(value)) OrElse (value Is Nothing AndAlso _useDefaultCountFrequencyDaily IsNot Nothing) Then
                 _useDefaultCountFrequencyDaily = value
-                OnPropertyChanged("UseDefaultCountFrequencyDaily")
                 _items = Nothing
+                OnPropertyChanged("UseDefaultCountFrequencyDaily")
             End If
         End Set
     End Property
@@ -926,8 +926,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As String)
             If (_useDefaultCountFrequencyWeekly Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _useDefaultCountFrequencyWeekly.Equals(value)) OrElse (value Is Nothing AndAlso _useDefaultCountFrequencyWeekly IsNot Nothing) Then
                 _useDefaultCountFrequencyWeekly = value
-                OnPropertyChanged("UseDefaultCountFrequencyWeekly")
                 _items = Nothing
+                OnPropertyChanged("UseDefaultCountFrequencyWeekly")
             End If
         End Set
     End Property
@@ -939,8 +939,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As String)
             If (_useDefaultCountFrequencyPeriod Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _useDefaultCountFrequencyPeriod.Equals(value)) OrElse (value Is Nothing AndAlso _useDefaultCountFrequencyPeriod IsNot Nothing) Then
                 _useDefaultCountFrequencyPeriod = value
-                OnPropertyChanged("UseDefaultCountFrequencyPeriod")
                 _items = Nothing
+                OnPropertyChanged("UseDefaultCountFrequencyPeriod")
             End If
         End Set
     End Property
@@ -952,8 +952,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As String)
             If (_useDefaultCountFrequencyMonthly Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _useDefaultCountFrequencyMonthly.Equals(value)) OrElse (value Is Nothing AndAlso _useDefaultCountFrequencyMonthly IsNot Nothing) Then
                 _useDefaultCountFrequencyMonthly = value
-                OnPropertyChanged("UseDefaultCountFrequencyMonthly")
                 _items = Nothing
+                OnPropertyChanged("UseDefaultCountFrequencyMonthly")
             End If
         End Set
     End Property
@@ -965,8 +965,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As String)
             If (_sampling Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _sampling.Equals(value)) OrElse (value Is Nothing AndAlso _sampling IsNot Nothing) Then
                 _sampling = value
-                OnPropertyChanged("Sampling")
                 _items = Nothing
+                OnPropertyChanged("Sampling")
             End If
         End Set
     End Property
@@ -978,8 +978,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As String)
             If (_safetyStockType Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _safetyStockType.Equals(value)) OrElse (value Is Nothing AndAlso _safetyStockType IsNot Nothing) Then
                 _safetyStockType = value
-                OnPropertyChanged("SafetyStockType")
                 _items = Nothing
+                OnPropertyChanged("SafetyStockType")
             End If
         End Set
     End Property
@@ -991,8 +991,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As Double)
             If (CObj(_safetyStockValue) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _safetyStockValue.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_safetyStockValue) IsNot Nothing) Then
                 _safetyStockValue = value
-                OnPropertyChanged("SafetyStockValue")
                 _items = Nothing
+                OnPropertyChanged("SafetyStockValue")
             End If
         End Set
     End Property
@@ -1010,8 +1010,8 @@ Partial Public Class EntityItemImport
             Else
                 _isSuggestedItem = False
             End If
-            OnPropertyChanged("IsSuggestedItem")
             _items = Nothing
+            OnPropertyChanged("IsSuggestedItem")
         End Set
     End Property
 
@@ -1024,8 +1024,8 @@ Partial Public Class EntityItemImport
             ' falls back to a default gives False, not Nothing.
             If (Not _autoDepleteByUPT.HasValue AndAlso value.HasValue) OrElse (_autoDepleteByUPT.HasValue AndAlso Not _autoDepleteByUPT.Value.Equals(value)) Then
                 _autoDepleteByUPT = value
-                OnPropertyChanged("AutoDepleteByUPT")
                 _items = Nothing
+                OnPropertyChanged("AutoDepleteByUPT")
             End If
         End Set
     End Property
@@ -1037,8 +1037,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As Double)
             If (CObj(_uptQuantity) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _uptQuantity.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_uptQuantity) IsNot Nothing) Then
                 _uptQuantity = value
-                OnPropertyChanged("UptQuantity")
                 _items = Nothing
+                OnPropertyChanged("UptQuantity")
             End If
         End Set
     End Property
@@ -1054,8 +1054,8 @@ Partial Public Class EntityItemImport
             ' to Nothing and equal numbers raise nothing.
             If (Not _entityID.HasValue AndAlso value.HasValue) OrElse (_entityID.HasValue AndAlso Not _entityID.Value.Equals(value)) Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -1067,8 +1067,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As Integer?)
             If (Not _zoneID.HasValue AndAlso value.HasValue) OrElse (_zoneID.HasValue AndAlso Not _zoneID.Value.Equals(value)) Then
                 _zoneID = value
-                OnPropertyChanged("ZoneID")
                 _items = Nothing
+                OnPropertyChanged("ZoneID")
             End If
         End Set
     End Property
@@ -1080,8 +1080,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As Long?)
             If (Not _itemID.HasValue AndAlso value.HasValue) OrElse (_itemID.HasValue AndAlso Not _itemID.Value.Equals(value)) Then
                 _itemID = value
-                OnPropertyChanged("ItemID")
                 _items = Nothing
+                OnPropertyChanged("ItemID")
             End If
         End Set
     End Property
@@ -1093,8 +1093,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As Integer?)
             If (Not _orderCategoryID.HasValue AndAlso value.HasValue) OrElse (_orderCategoryID.HasValue AndAlso Not _orderCategoryID.Value.Equals(value)) Then
                 _orderCategoryID = value
-                OnPropertyChanged("OrderCategoryID")
                 _items = Nothing
+                OnPropertyChanged("OrderCategoryID")
             End If
         End Set
     End Property
@@ -1106,8 +1106,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As Long?)
             If (Not _forecastSimilarToItemID.HasValue AndAlso value.HasValue) OrElse (_forecastSimilarToItemID.HasValue AndAlso Not _forecastSimilarToItemID.Value.Equals(value)) Then
                 _forecastSimilarToItemID = value
-                OnPropertyChanged("ForecastSimilarToItemID")
                 _items = Nothing
+                OnPropertyChanged("ForecastSimilarToItemID")
             End If
         End Set
     End Property
@@ -1119,8 +1119,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As Long?)
             If (Not _defaultVendorID.HasValue AndAlso value.HasValue) OrElse (_defaultVendorID.HasValue AndAlso Not _defaultVendorID.Value.Equals(value)) Then
                 _defaultVendorID = value
-                OnPropertyChanged("DefaultVendorID")
                 _items = Nothing
+                OnPropertyChanged("DefaultVendorID")
             End If
         End Set
     End Property
@@ -1132,8 +1132,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As Short?)
             If (Not _stockTakeOuterID.HasValue AndAlso value.HasValue) OrElse (_stockTakeOuterID.HasValue AndAlso Not _stockTakeOuterID.Value.Equals(value)) Then
                 _stockTakeOuterID = value
-                OnPropertyChanged("StockTakeOuterID")
                 _items = Nothing
+                OnPropertyChanged("StockTakeOuterID")
             End If
         End Set
     End Property
@@ -1145,8 +1145,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As Short?)
             If (Not _stockTakeInnerID.HasValue AndAlso value.HasValue) OrElse (_stockTakeInnerID.HasValue AndAlso Not _stockTakeInnerID.Value.Equals(value)) Then
                 _stockTakeInnerID = value
-                OnPropertyChanged("StockTakeInnerID")
                 _items = Nothing
+                OnPropertyChanged("StockTakeInnerID")
             End If
         End Set
     End Property
@@ -1158,8 +1158,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As Short?)
             If (Not _reportingUnitID.HasValue AndAlso value.HasValue) OrElse (_reportingUnitID.HasValue AndAlso Not _reportingUnitID.Value.Equals(value)) Then
                 _reportingUnitID = value
-                OnPropertyChanged("ReportingUnitID")
                 _items = Nothing
+                OnPropertyChanged("ReportingUnitID")
             End If
         End Set
     End Property
@@ -1171,8 +1171,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As Short?)
             If (Not _receiveUnitID.HasValue AndAlso value.HasValue) OrElse (_receiveUnitID.HasValue AndAlso Not _receiveUnitID.Value.Equals(value)) Then
                 _receiveUnitID = value
-                OnPropertyChanged("ReceiveUnitID")
                 _items = Nothing
+                OnPropertyChanged("ReceiveUnitID")
             End If
         End Set
     End Property
@@ -1184,8 +1184,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As Short?)
             If (Not _stockTakeUnit4ID.HasValue AndAlso value.HasValue) OrElse (_stockTakeUnit4ID.HasValue AndAlso Not _stockTakeUnit4ID.Value.Equals(value)) Then
                 _stockTakeUnit4ID = value
-                OnPropertyChanged("StockTakeUnit4ID")
                 _items = Nothing
+                OnPropertyChanged("StockTakeUnit4ID")
             End If
         End Set
     End Property
@@ -1197,8 +1197,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As Decimal?)
             If (Not _inventoryUnitCost.HasValue AndAlso value.HasValue) OrElse (_inventoryUnitCost.HasValue AndAlso Not _inventoryUnitCost.Value.Equals(value)) Then
                 _inventoryUnitCost = value
-                OnPropertyChanged("InventoryUnitCost")
                 _items = Nothing
+                OnPropertyChanged("InventoryUnitCost")
             End If
         End Set
     End Property
@@ -1210,8 +1210,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As String)
             If (_inventoryUnit Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _inventoryUnit.Equals(value)) OrElse (value Is Nothing AndAlso _inventoryUnit IsNot Nothing) Then
                 _inventoryUnit = value
-                OnPropertyChanged("InventoryUnit")
                 _items = Nothing
+                OnPropertyChanged("InventoryUnit")
             End If
         End Set
     End Property
@@ -1223,8 +1223,8 @@ Partial Public Class EntityItemImport
         Set(ByVal value As Boolean)
             If (CObj(_forecastSimilarToItemCodeActive) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _forecastSimilarToItemCodeActive.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_forecastSimilarToItemCodeActive) IsNot Nothing) Then
                 _forecastSimilarToItemCodeActive = value
-                OnPropertyChanged("ForecastSimilarToItemCodeActive")
                 _items = Nothing
+                OnPropertyChanged("ForecastSimilarToItemCodeActive")
             End If
         End Set
     End Property

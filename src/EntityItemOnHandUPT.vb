@@ -87,8 +87,8 @@ Public Class EntityItemUPTAdjustment
 			 (CObj(Value) IsNot Nothing AndAlso Not Me._entityId.Equals(Value)) OrElse _
 			 (CObj(Value) Is Nothing AndAlso CObj(Me._entityId) IsNot Nothing) Then
 				Me._entityId = Value
-				Me.OnPropertyChanged("EntityId")
 				Me._items = Nothing
+				Me.OnPropertyChanged("EntityId")
 			End If
 		End Set
 	End Property
@@ -106,8 +106,8 @@ Public Class EntityItemUPTAdjustment
 			 (CObj(Value) IsNot Nothing AndAlso Not Me._itemId.Equals(Value)) OrElse _
 			 (CObj(Value) Is Nothing AndAlso CObj(Me._itemId) IsNot Nothing) Then
 				Me._itemId = Value
-				Me.OnPropertyChanged("ItemId")
 				Me._items = Nothing
+				Me.OnPropertyChanged("ItemId")
 			End If
 		End Set
 	End Property
@@ -127,8 +127,8 @@ Public Class EntityItemUPTAdjustment
 			 (CObj(Value) IsNot Nothing AndAlso Not Me._adjustmentQuantity.Equals(Value)) OrElse _
 			 (CObj(Value) Is Nothing AndAlso CObj(Me._adjustmentQuantity) IsNot Nothing) Then
 				Me._adjustmentQuantity = Value
-				Me.OnPropertyChanged("AdjustmentQuantity")
 				Me._items = Nothing
+				Me.OnPropertyChanged("AdjustmentQuantity")
 			End If
 		End Set
 	End Property
@@ -385,13 +385,13 @@ Public Class EntityItemOnHandUPT
 		End Get
 		Set(ByVal Value As Long)
 			' A boxed Long is never Nothing, so the change test reduces to Equals. Every setter
-			' below follows this pattern and clears the Items cache after raising its event.
+			' below follows this pattern and clears the Items cache before raising its event.
 			If CObj(Me._itemID) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse _
 			 (CObj(Value) IsNot Nothing AndAlso Not Me._itemID.Equals(Value)) OrElse _
 			 (CObj(Value) Is Nothing AndAlso CObj(Me._itemID) IsNot Nothing) Then
 				Me._itemID = Value
-				Me.OnPropertyChanged("ItemID")
 				Me._items = Nothing
+				Me.OnPropertyChanged("ItemID")
 			End If
 		End Set
 	End Property
@@ -413,8 +413,8 @@ Public Class EntityItemOnHandUPT
 			 (Value IsNot Nothing AndAlso Not Me._itemCode.Equals(Value)) OrElse _
 			 (Value Is Nothing AndAlso Me._itemCode IsNot Nothing) Then
 				Me._itemCode = Value
-				Me.OnPropertyChanged("ItemCode")
 				Me._items = Nothing
+				Me.OnPropertyChanged("ItemCode")
 			End If
 		End Set
 	End Property
@@ -432,8 +432,8 @@ Public Class EntityItemOnHandUPT
 			 (Value IsNot Nothing AndAlso Not Me._description.Equals(Value)) OrElse _
 			 (Value Is Nothing AndAlso Me._description IsNot Nothing) Then
 				Me._description = Value
-				Me.OnPropertyChanged("Description")
 				Me._items = Nothing
+				Me.OnPropertyChanged("Description")
 			End If
 		End Set
 	End Property
@@ -453,8 +453,8 @@ Public Class EntityItemOnHandUPT
 			 (CObj(Value) IsNot Nothing AndAlso Not Me._openingCountDate.Equals(Value)) OrElse _
 			 (CObj(Value) Is Nothing AndAlso CObj(Me._openingCountDate) IsNot Nothing) Then
 				Me._openingCountDate = Value
-				Me.OnPropertyChanged("OpeningCountDate")
 				Me._items = Nothing
+				Me.OnPropertyChanged("OpeningCountDate")
 			End If
 		End Set
 	End Property
@@ -474,8 +474,8 @@ Public Class EntityItemOnHandUPT
 			 (CObj(Value) IsNot Nothing AndAlso Not Me._openingCountQty.Equals(Value)) OrElse _
 			 (CObj(Value) Is Nothing AndAlso CObj(Me._openingCountQty) IsNot Nothing) Then
 				Me._openingCountQty = Value
-				Me.OnPropertyChanged("OpeningCountQty")
 				Me._items = Nothing
+				Me.OnPropertyChanged("OpeningCountQty")
 			End If
 		End Set
 	End Property
@@ -493,8 +493,8 @@ Public Class EntityItemOnHandUPT
 			 (CObj(Value) IsNot Nothing AndAlso Not Me._adjustQty.Equals(Value)) OrElse _
 			 (CObj(Value) Is Nothing AndAlso CObj(Me._adjustQty) IsNot Nothing) Then
 				Me._adjustQty = Value
-				Me.OnPropertyChanged("AdjustQty")
 				Me._items = Nothing
+				Me.OnPropertyChanged("AdjustQty")
 			End If
 		End Set
 	End Property
@@ -514,8 +514,8 @@ Public Class EntityItemOnHandUPT
 			 (CObj(Value) IsNot Nothing AndAlso Not Me._totalSales.Equals(Value)) OrElse _
 			 (CObj(Value) Is Nothing AndAlso CObj(Me._totalSales) IsNot Nothing) Then
 				Me._totalSales = Value
-				Me.OnPropertyChanged("TotalSales")
 				Me._items = Nothing
+				Me.OnPropertyChanged("TotalSales")
 			End If
 		End Set
 	End Property
@@ -533,8 +533,8 @@ Public Class EntityItemOnHandUPT
 			 (CObj(Value) IsNot Nothing AndAlso Not Me._uPTFactor.Equals(Value)) OrElse _
 			 (CObj(Value) Is Nothing AndAlso CObj(Me._uPTFactor) IsNot Nothing) Then
 				Me._uPTFactor = Value
-				Me.OnPropertyChanged("UPTFactor")
 				Me._items = Nothing
+				Me.OnPropertyChanged("UPTFactor")
 			End If
 		End Set
 	End Property
@@ -552,8 +552,8 @@ Public Class EntityItemOnHandUPT
 			 (CObj(Value) IsNot Nothing AndAlso Not Me._uPTQty.Equals(Value)) OrElse _
 			 (CObj(Value) Is Nothing AndAlso CObj(Me._uPTQty) IsNot Nothing) Then
 				Me._uPTQty = Value
-				Me.OnPropertyChanged("UPTQty")
 				Me._items = Nothing
+				Me.OnPropertyChanged("UPTQty")
 			End If
 		End Set
 	End Property
@@ -571,8 +571,8 @@ Public Class EntityItemOnHandUPT
 			 (CObj(Value) IsNot Nothing AndAlso Not Me._onHandQty.Equals(Value)) OrElse _
 			 (CObj(Value) Is Nothing AndAlso CObj(Me._onHandQty) IsNot Nothing) Then
 				Me._onHandQty = Value
-				Me.OnPropertyChanged("OnHandQty")
 				Me._items = Nothing
+				Me.OnPropertyChanged("OnHandQty")
 			End If
 		End Set
 	End Property
@@ -590,8 +590,8 @@ Public Class EntityItemOnHandUPT
 			 (Value IsNot Nothing AndAlso Not Me._unit.Equals(Value)) OrElse _
 			 (Value Is Nothing AndAlso Me._unit IsNot Nothing) Then
 				Me._unit = Value
-				Me.OnPropertyChanged("Unit")
 				Me._items = Nothing
+				Me.OnPropertyChanged("Unit")
 			End If
 		End Set
 	End Property
@@ -609,8 +609,8 @@ Public Class EntityItemOnHandUPT
 			 (CObj(Value) IsNot Nothing AndAlso Not Me._boxQty.Equals(Value)) OrElse _
 			 (CObj(Value) Is Nothing AndAlso CObj(Me._boxQty) IsNot Nothing) Then
 				Me._boxQty = Value
-				Me.OnPropertyChanged("BoxQty")
 				Me._items = Nothing
+				Me.OnPropertyChanged("BoxQty")
 			End If
 		End Set
 	End Property
@@ -628,8 +628,8 @@ Public Class EntityItemOnHandUPT
 			 (Value IsNot Nothing AndAlso Not Me._boxUnit.Equals(Value)) OrElse _
 			 (Value Is Nothing AndAlso Me._boxUnit IsNot Nothing) Then
 				Me._boxUnit = Value
-				Me.OnPropertyChanged("BoxUnit")
 				Me._items = Nothing
+				Me.OnPropertyChanged("BoxUnit")
 			End If
 		End Set
 	End Property

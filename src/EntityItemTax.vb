@@ -186,10 +186,10 @@ Imports RENVATEC.Utilities
                 (Not CObj(value) Is Nothing AndAlso Not _taxableFlag.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso Not CObj(_taxableFlag) Is Nothing) Then
                 _taxableFlag = value
-                OnPropertyChanged("TaxableFlag")
                 ' Clearing the cache makes Items rebuild from the new field values on its next
                 ' read.
                 _items = Nothing
+                OnPropertyChanged("TaxableFlag")
             End If
         End Set
     End Property 'TaxableFlag
@@ -203,8 +203,8 @@ Imports RENVATEC.Utilities
                 (Not CObj(value) Is Nothing AndAlso Not _taxCodeID.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso Not CObj(_taxCodeID) Is Nothing) Then
                 _taxCodeID = value
-                OnPropertyChanged("TaxCodeID")
                 _items = Nothing
+                OnPropertyChanged("TaxCodeID")
             End If
         End Set
     End Property 'TaxCodeID
@@ -218,8 +218,8 @@ Imports RENVATEC.Utilities
                 (Not CObj(value) Is Nothing AndAlso Not _taxEffectiveFrom.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso Not CObj(_taxEffectiveFrom) Is Nothing) Then
                 _taxEffectiveFrom = value
-                OnPropertyChanged("TaxEffectiveFrom")
                 _items = Nothing
+                OnPropertyChanged("TaxEffectiveFrom")
             End If
         End Set
     End Property 'TaxEffectiveFrom
@@ -235,8 +235,8 @@ Imports RENVATEC.Utilities
                 (Not CObj(value) Is Nothing AndAlso Not _tax.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso Not CObj(_tax) Is Nothing) Then
                 _tax = value
-                OnPropertyChanged("Tax")
                 _items = Nothing
+                OnPropertyChanged("Tax")
             End If
         End Set
     End Property 'Tax
@@ -250,8 +250,8 @@ Imports RENVATEC.Utilities
                 (Not CObj(value) Is Nothing AndAlso Not _taxDiscontinueFrom.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso Not CObj(_taxDiscontinueFrom) Is Nothing) Then
                 _taxDiscontinueFrom = value
-                OnPropertyChanged("TaxDiscontinueFrom")
                 _items = Nothing
+                OnPropertyChanged("TaxDiscontinueFrom")
             End If
         End Set
     End Property 'TaxDiscontinueFrom

@@ -49,8 +49,8 @@ Public Class EntityItemUPTCalculation
             ' while assigning an equal string does nothing.
             If _itemCode Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not (_itemCode.Equals(value)) OrElse (value Is Nothing AndAlso _itemCode IsNot Nothing)) Then
                 _itemCode = value
-                OnPropertyChanged("ItemCode")
                 Me._items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -62,8 +62,8 @@ Public Class EntityItemUPTCalculation
         Set(ByVal value As String)
             If _description Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not (_description.Equals(value)) OrElse (value Is Nothing AndAlso _description IsNot Nothing)) Then
                 _description = value
-                OnPropertyChanged("Description")
                 Me._items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -78,8 +78,8 @@ Public Class EntityItemUPTCalculation
             ' assignment raises PropertyChanged or clears Items.
             If CObj(_startCountQty) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not (_startCountQty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_startCountQty) IsNot Nothing)) Then
                 _startCountQty = value
-                OnPropertyChanged("StartCountQty")
                 Me._items = Nothing
+                OnPropertyChanged("StartCountQty")
             End If
         End Set
     End Property
@@ -91,8 +91,8 @@ Public Class EntityItemUPTCalculation
         Set(ByVal value As Double)
             If CObj(_transferInQty) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not (_transferInQty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transferInQty) IsNot Nothing)) Then
                 _transferInQty = value
-                OnPropertyChanged("TransferInQty")
                 Me._items = Nothing
+                OnPropertyChanged("TransferInQty")
             End If
         End Set
     End Property
@@ -104,8 +104,8 @@ Public Class EntityItemUPTCalculation
         Set(ByVal value As Double)
             If CObj(_transferOutQty) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not (_transferOutQty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transferOutQty) IsNot Nothing)) Then
                 _transferOutQty = value
-                OnPropertyChanged("TransferOutQty")
                 Me._items = Nothing
+                OnPropertyChanged("TransferOutQty")
             End If
         End Set
     End Property
@@ -117,8 +117,8 @@ Public Class EntityItemUPTCalculation
         Set(ByVal value As Double)
             If CObj(_purchases) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not (_purchases.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_purchases) IsNot Nothing)) Then
                 _purchases = value
-                OnPropertyChanged("Purchases")
                 Me._items = Nothing
+                OnPropertyChanged("Purchases")
             End If
         End Set
     End Property
@@ -130,8 +130,8 @@ Public Class EntityItemUPTCalculation
         Set(ByVal value As Double)
             If CObj(_endCountQty) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not (_endCountQty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_endCountQty) IsNot Nothing)) Then
                 _endCountQty = value
-                OnPropertyChanged("EndCountQty")
                 Me._items = Nothing
+                OnPropertyChanged("EndCountQty")
             End If
         End Set
     End Property
@@ -145,8 +145,8 @@ Public Class EntityItemUPTCalculation
             ' the stored value stays 1.0 and no event is raised.
             If CObj(_sales) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not (_sales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_sales) IsNot Nothing)) Then
                 _sales = value
-                OnPropertyChanged("Sales")
                 Me._items = Nothing
+                OnPropertyChanged("Sales")
             End If
         End Set
     End Property
@@ -158,8 +158,8 @@ Public Class EntityItemUPTCalculation
         Set(ByVal value As Double)
             If CObj(_uPTQty) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not (_uPTQty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_uPTQty) IsNot Nothing)) Then
                 _uPTQty = value
-                OnPropertyChanged("UPTQty")
                 Me._items = Nothing
+                OnPropertyChanged("UPTQty")
             End If
         End Set
     End Property

@@ -35,8 +35,8 @@ Public Class EntityOrderChannel
             ' 9 to 9 none.
             If Me._entityID = Nothing AndAlso value <> Nothing OrElse (Not value = Nothing AndAlso Not Me._entityID.Equals(value) OrElse value = Nothing AndAlso Not Me._entityID = Nothing) Then
                 Me._entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -49,8 +49,8 @@ Public Class EntityOrderChannel
             ' Same rule for Int16. Int16.MinValue, -32768, counts as an ordinary nonzero value.
             If Me._orderChannelTypeID = Nothing AndAlso value <> Nothing OrElse (Not value = Nothing AndAlso Not Me._orderChannelTypeID.Equals(value) OrElse value = Nothing AndAlso Not Me._orderChannelTypeID = Nothing) Then
                 Me._orderChannelTypeID = value
-                OnPropertyChanged("OrderChannelTypeID")
                 _items = Nothing
+                OnPropertyChanged("OrderChannelTypeID")
             End If
         End Set
     End Property
@@ -64,8 +64,8 @@ Public Class EntityOrderChannel
             ' Nothing and an empty string count as different values.
             If Me._orderChannel Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not Me._orderChannel.Equals(value) OrElse value Is Nothing AndAlso Me._orderChannel IsNot Nothing) Then
                 Me._orderChannel = value
-                OnPropertyChanged("OrderChannel")
                 _items = Nothing
+                OnPropertyChanged("OrderChannel")
             End If
         End Set
     End Property

@@ -19,8 +19,8 @@ Public Class EntityOrderChannelTimeDetail
     Set(ByVal value As Integer)
       If _entityChannelTimeID = Nothing AndAlso value <> Nothing OrElse _entityChannelTimeID <> Nothing AndAlso _entityChannelTimeID.Equals(value) = False OrElse value = Nothing AndAlso _entityChannelTimeID <> Nothing Then
         _entityChannelTimeID = value
-        OnPropertyChanged("EntityChannelTimeID")
         _items = Nothing
+        OnPropertyChanged("EntityChannelTimeID")
       End If
     End Set
   End Property
@@ -31,8 +31,8 @@ Public Class EntityOrderChannelTimeDetail
     Set(ByVal value As Integer)
       If _orderChannelID = Nothing AndAlso value <> Nothing OrElse _orderChannelID <> Nothing AndAlso _orderChannelID.Equals(value) = False OrElse value = Nothing AndAlso _orderChannelID <> Nothing Then
         _orderChannelID = value
-        OnPropertyChanged("OrderChannelID")
         _items = Nothing
+        OnPropertyChanged("OrderChannelID")
       End If
     End Set
   End Property
@@ -43,8 +43,8 @@ Public Class EntityOrderChannelTimeDetail
     Set(ByVal value As String)
       If _name Is Nothing AndAlso Not value Is Nothing OrElse Not _name Is Nothing AndAlso _name.Equals(value) = False OrElse value Is Nothing AndAlso Not _name Is Nothing Then
         _name = value
-        OnPropertyChanged("Name")
         _items = Nothing
+        OnPropertyChanged("Name")
       End If
     End Set
   End Property
@@ -57,8 +57,8 @@ Public Class EntityOrderChannelTimeDetail
       ' raises PropertyChanged; True to True does not.
       If _status = Nothing AndAlso value <> Nothing OrElse _status <> Nothing AndAlso _status.Equals(value) = False OrElse value = Nothing AndAlso _status <> Nothing Then
         _status = value
-        OnPropertyChanged("Status")
         _items = Nothing
+        OnPropertyChanged("Status")
       End If
     End Set
   End Property

@@ -39,10 +39,10 @@ Public Class EntityOrderChannelTimeException
 			' here.
 			If Me._entityTimeExceptionID = Nothing AndAlso value <> Nothing OrElse (Not value = Nothing AndAlso Not Me._entityTimeExceptionID.Equals(value) OrElse value = Nothing AndAlso Not Me._entityTimeExceptionID = Nothing) Then
 				Me._entityTimeExceptionID = value
-				OnPropertyChanged("EntityTimeExceptionID")
 				' Clearing the cache makes Items rebuild from the new field values on its next
 				' read.
 				_items = Nothing
+				OnPropertyChanged("EntityTimeExceptionID")
 			End If
 		End Set
 	End Property
@@ -54,8 +54,8 @@ Public Class EntityOrderChannelTimeException
 		Set(ByVal value As Int32)
 			If Me._orderChannelID = Nothing AndAlso value <> Nothing OrElse (Not value = Nothing AndAlso Not Me._orderChannelID.Equals(value) OrElse value = Nothing AndAlso Not Me._orderChannelID = Nothing) Then
 				Me._orderChannelID = value
-				OnPropertyChanged("OrderChannelID")
 				_items = Nothing
+				OnPropertyChanged("OrderChannelID")
 			End If
 		End Set
 	End Property
@@ -70,8 +70,8 @@ Public Class EntityOrderChannelTimeException
 			' different values.
 			If Me._name Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not Me._name.Equals(value) OrElse value Is Nothing AndAlso Me._name IsNot Nothing) Then
 				Me._name = value
-				OnPropertyChanged("Name")
 				_items = Nothing
+				OnPropertyChanged("Name")
 			End If
 		End Set
 	End Property
@@ -84,8 +84,8 @@ Public Class EntityOrderChannelTimeException
 			' For a Boolean, Nothing means False, so a change is raised only when the value flips.
 			If Me._status = Nothing AndAlso value <> Nothing OrElse (Not value = Nothing AndAlso Not Me._status.Equals(value) OrElse value = Nothing AndAlso Not Me._status = Nothing) Then
 				Me._status = value
-				OnPropertyChanged("Status")
 				_items = Nothing
+				OnPropertyChanged("Status")
 			End If
 		End Set
 	End Property

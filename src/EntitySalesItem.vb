@@ -25,11 +25,11 @@ Public Class EntitySalesItem
                 CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value) OrElse _
                 CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 ' Clears the cached Items snapshot so the next read rebuilds it from the current
                 ' fields. Every setter does this. A new property must do it too, or Items would
                 ' keep returning its old value.
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
 
         End Set
@@ -48,8 +48,8 @@ Public Class EntitySalesItem
                 CObj(value) IsNot Nothing AndAlso Not _salesItemID.Equals(value) OrElse _
                 CObj(value) Is Nothing AndAlso CObj(_salesItemID) IsNot Nothing Then
                 _salesItemID = value
-                OnPropertyChanged("SalesItemID")
                 _items = Nothing
+                OnPropertyChanged("SalesItemID")
             End If
 
         End Set
@@ -68,8 +68,8 @@ Public Class EntitySalesItem
                 CObj(value) IsNot Nothing AndAlso Not _salesUnitPrice.Equals(value) OrElse _
                 CObj(value) Is Nothing AndAlso CObj(_salesUnitPrice) IsNot Nothing Then
                 _salesUnitPrice = value
-                OnPropertyChanged("SalesUnitPrice")
                 _items = Nothing
+                OnPropertyChanged("SalesUnitPrice")
             End If
 
         End Set
@@ -88,8 +88,8 @@ Public Class EntitySalesItem
                 CObj(value) IsNot Nothing AndAlso Not _inUse.Equals(value) OrElse _
                 CObj(value) Is Nothing AndAlso CObj(_inUse) IsNot Nothing Then
                 _inUse = value
-                OnPropertyChanged("InUse")
                 _items = Nothing
+                OnPropertyChanged("InUse")
             End If
 
         End Set
@@ -108,8 +108,8 @@ Public Class EntitySalesItem
                 CObj(value) IsNot Nothing AndAlso Not _gST.Equals(value) OrElse _
                 CObj(value) Is Nothing AndAlso CObj(_gST) IsNot Nothing Then
                 _gST = value
-                OnPropertyChanged("GST")
                 _items = Nothing
+                OnPropertyChanged("GST")
             End If
 
         End Set
@@ -128,8 +128,8 @@ Public Class EntitySalesItem
                 CObj(value) IsNot Nothing AndAlso Not _waste.Equals(value) OrElse _
                 CObj(value) Is Nothing AndAlso CObj(_waste) IsNot Nothing Then
                 _waste = value
-                OnPropertyChanged("Waste")
                 _items = Nothing
+                OnPropertyChanged("Waste")
             End If
 
         End Set
@@ -148,8 +148,8 @@ Public Class EntitySalesItem
                 CObj(value) IsNot Nothing AndAlso Not _baseCost.Equals(value) OrElse _
                 CObj(value) Is Nothing AndAlso CObj(_baseCost) IsNot Nothing Then
                 _baseCost = value
-                OnPropertyChanged("BaseCost")
                 _items = Nothing
+                OnPropertyChanged("BaseCost")
             End If
 
         End Set
@@ -173,8 +173,8 @@ Public Class EntitySalesItem
                 CObj(value) IsNot Nothing AndAlso Not _packagingCost.Equals(value) OrElse _
                 CObj(value) Is Nothing AndAlso CObj(_packagingCost) IsNot Nothing Then
                 _packagingCost = value
-                OnPropertyChanged("PackagingCost")
                 _items = Nothing
+                OnPropertyChanged("PackagingCost")
             End If
 
         End Set
@@ -193,8 +193,8 @@ Public Class EntitySalesItem
                 CObj(value) IsNot Nothing AndAlso Not _labourCost.Equals(value) OrElse _
                 CObj(value) Is Nothing AndAlso CObj(_labourCost) IsNot Nothing Then
                 _labourCost = value
-                OnPropertyChanged("LabourCost")
                 _items = Nothing
+                OnPropertyChanged("LabourCost")
             End If
 
         End Set
@@ -213,8 +213,8 @@ Public Class EntitySalesItem
                 CObj(value) IsNot Nothing AndAlso Not _wastageCost.Equals(value) OrElse _
                 CObj(value) Is Nothing AndAlso CObj(_wastageCost) IsNot Nothing Then
                 _wastageCost = value
-                OnPropertyChanged("WastageCost")
                 _items = Nothing
+                OnPropertyChanged("WastageCost")
             End If
 
         End Set
@@ -233,8 +233,8 @@ Public Class EntitySalesItem
                 CObj(value) IsNot Nothing AndAlso Not _salesUnitCost.Equals(value) OrElse _
                 CObj(value) Is Nothing AndAlso CObj(_salesUnitCost) IsNot Nothing Then
                 _salesUnitCost = value
-                OnPropertyChanged("SalesUnitCost")
                 _items = Nothing
+                OnPropertyChanged("SalesUnitCost")
             End If
 
         End Set
@@ -253,8 +253,8 @@ Public Class EntitySalesItem
                 CObj(value) IsNot Nothing AndAlso Not _inventoryUnitCost.Equals(value) OrElse _
                 CObj(value) Is Nothing AndAlso CObj(_inventoryUnitCost) IsNot Nothing Then
                 _inventoryUnitCost = value
-                OnPropertyChanged("InventoryUnitCost")
                 _items = Nothing
+                OnPropertyChanged("InventoryUnitCost")
             End If
 
         End Set
@@ -273,8 +273,8 @@ Public Class EntitySalesItem
                 CObj(value) IsNot Nothing AndAlso Not _salesUnitPrice2.Equals(value) OrElse _
                 CObj(value) Is Nothing AndAlso CObj(_salesUnitPrice2) IsNot Nothing Then
                 _salesUnitPrice2 = value
-                OnPropertyChanged("SalesUnitPrice2")
                 _items = Nothing
+                OnPropertyChanged("SalesUnitPrice2")
             End If
 
         End Set
@@ -293,8 +293,8 @@ Public Class EntitySalesItem
                 CObj(value) IsNot Nothing AndAlso Not _salesUnitPrice3.Equals(value) OrElse _
                 CObj(value) Is Nothing AndAlso CObj(_salesUnitPrice3) IsNot Nothing Then
                 _salesUnitPrice3 = value
-                OnPropertyChanged("SalesUnitPrice3")
                 _items = Nothing
+                OnPropertyChanged("SalesUnitPrice3")
             End If
 
         End Set
@@ -313,8 +313,8 @@ Public Class EntitySalesItem
                 CObj(value) IsNot Nothing AndAlso Not _lastPriceChange.Equals(value) OrElse _
                 CObj(value) Is Nothing AndAlso CObj(_lastPriceChange) IsNot Nothing Then
                 _lastPriceChange = value
-                OnPropertyChanged("LastPriceChange")
                 _items = Nothing
+                OnPropertyChanged("LastPriceChange")
             End If
 
         End Set
@@ -333,8 +333,8 @@ Public Class EntitySalesItem
                 CObj(value) IsNot Nothing AndAlso Not _applyPriceChangeToPOS.Equals(value) OrElse _
                 CObj(value) Is Nothing AndAlso CObj(_applyPriceChangeToPOS) IsNot Nothing Then
                 _applyPriceChangeToPOS = value
-                OnPropertyChanged("ApplyPriceChangeToPOS")
                 _items = Nothing
+                OnPropertyChanged("ApplyPriceChangeToPOS")
             End If
 
         End Set
@@ -357,8 +357,8 @@ Public Class EntitySalesItem
                 value IsNot Nothing AndAlso Not _lastPriceChangeUpdatedBy.Equals(value) OrElse _
                 value Is Nothing AndAlso _lastPriceChangeUpdatedBy IsNot Nothing Then
                 _lastPriceChangeUpdatedBy = value
-                OnPropertyChanged("LastPriceChangeUpdatedBy")
                 _items = Nothing
+                OnPropertyChanged("LastPriceChangeUpdatedBy")
             End If
 
         End Set
@@ -377,8 +377,8 @@ Public Class EntitySalesItem
                 value IsNot Nothing AndAlso Not _pOSStatus.Equals(value) OrElse _
                 value Is Nothing AndAlso _pOSStatus IsNot Nothing Then
                 _pOSStatus = value
-                OnPropertyChanged("POSStatus")
                 _items = Nothing
+                OnPropertyChanged("POSStatus")
             End If
 
         End Set
@@ -397,8 +397,8 @@ Public Class EntitySalesItem
                 CObj(value) IsNot Nothing AndAlso Not _pOSSent.Equals(value) OrElse _
                 CObj(value) Is Nothing AndAlso CObj(_pOSSent) IsNot Nothing Then
                 _pOSSent = value
-                OnPropertyChanged("POSSent")
                 _items = Nothing
+                OnPropertyChanged("POSSent")
             End If
 
         End Set
@@ -417,8 +417,8 @@ Public Class EntitySalesItem
                 CObj(value) IsNot Nothing AndAlso Not _posDepartmentID.Equals(value) OrElse _
                 CObj(value) Is Nothing AndAlso CObj(_posDepartmentID) IsNot Nothing Then
                 _posDepartmentID = value
-                OnPropertyChanged("PosDepartmentID")
                 _items = Nothing
+                OnPropertyChanged("PosDepartmentID")
             End If
 
         End Set
@@ -437,8 +437,8 @@ Public Class EntitySalesItem
                 CObj(value) IsNot Nothing AndAlso Not _canSample.Equals(value) OrElse _
                 CObj(value) Is Nothing AndAlso CObj(_canSample) IsNot Nothing Then
                 _canSample = value
-                OnPropertyChanged("CanSample")
                 _items = Nothing
+                OnPropertyChanged("CanSample")
             End If
 
         End Set

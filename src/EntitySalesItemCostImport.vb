@@ -213,8 +213,8 @@ Public Class EntitySalesItemCostImport
 			' runs when _zone is not Nothing, and the compare is ordinal.
 			If (_zone Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _zone.Equals(Value)) OrElse (Value Is Nothing AndAlso _zone IsNot Nothing) Then
 				_zone = Value
-				OnPropertyChanged("Zone")
 				_items = Nothing
+				OnPropertyChanged("Zone")
 			End If
 		End Set
 	End Property
@@ -226,8 +226,8 @@ Public Class EntitySalesItemCostImport
 		Set(ByVal Value As String)
 			If (_storeNumber Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _storeNumber.Equals(Value)) OrElse (Value Is Nothing AndAlso _storeNumber IsNot Nothing) Then
 				_storeNumber = Value
-				OnPropertyChanged("StoreNumber")
 				_items = Nothing
+				OnPropertyChanged("StoreNumber")
 			End If
 		End Set
 	End Property
@@ -239,8 +239,8 @@ Public Class EntitySalesItemCostImport
 		Set(ByVal Value As String)
 			If (_itemCode Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _itemCode.Equals(Value)) OrElse (Value Is Nothing AndAlso _itemCode IsNot Nothing) Then
 				_itemCode = Value
-				OnPropertyChanged("ItemCode")
 				_items = Nothing
+				OnPropertyChanged("ItemCode")
 			End If
 		End Set
 	End Property
@@ -252,8 +252,8 @@ Public Class EntitySalesItemCostImport
 		Set(ByVal Value As Date)
 			If _costDate <> Value Then
 				_costDate = Value
-				OnPropertyChanged("CostDate")
 				_items = Nothing
+				OnPropertyChanged("CostDate")
 			End If
 		End Set
 	End Property
@@ -265,8 +265,8 @@ Public Class EntitySalesItemCostImport
 		Set(ByVal Value As String)
 			If (_costType Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _costType.Equals(Value)) OrElse (Value Is Nothing AndAlso _costType IsNot Nothing) Then
 				_costType = Value
-				OnPropertyChanged("CostType")
 				_items = Nothing
+				OnPropertyChanged("CostType")
 			End If
 		End Set
 	End Property
@@ -278,8 +278,8 @@ Public Class EntitySalesItemCostImport
 		Set(ByVal Value As Decimal)
 			If _salesCost <> Value Then
 				_salesCost = Value
-				OnPropertyChanged("SalesCost")
 				_items = Nothing
+				OnPropertyChanged("SalesCost")
 			End If
 		End Set
 	End Property
@@ -295,8 +295,8 @@ Public Class EntitySalesItemCostImport
 			' happens.
 			If (Not _entityID.HasValue AndAlso Value.HasValue) OrElse (_entityID.HasValue AndAlso Not _entityID.Value.Equals(CObj(Value))) Then
 				_entityID = Value
-				OnPropertyChanged("EntityID")
 				_items = Nothing
+				OnPropertyChanged("EntityID")
 			End If
 		End Set
 	End Property
@@ -308,8 +308,8 @@ Public Class EntitySalesItemCostImport
 		Set(ByVal Value As System.Nullable(Of Integer))
 			If (Not _zoneID.HasValue AndAlso Value.HasValue) OrElse (_zoneID.HasValue AndAlso Not _zoneID.Value.Equals(CObj(Value))) Then
 				_zoneID = Value
-				OnPropertyChanged("ZoneID")
 				_items = Nothing
+				OnPropertyChanged("ZoneID")
 			End If
 		End Set
 	End Property
@@ -321,8 +321,8 @@ Public Class EntitySalesItemCostImport
 		Set(ByVal Value As System.Nullable(Of Long))
 			If (Not _salesItemID.HasValue AndAlso Value.HasValue) OrElse (_salesItemID.HasValue AndAlso Not _salesItemID.Value.Equals(CObj(Value))) Then
 				_salesItemID = Value
-				OnPropertyChanged("SalesItemID")
 				_items = Nothing
+				OnPropertyChanged("SalesItemID")
 			End If
 		End Set
 	End Property
@@ -334,8 +334,8 @@ Public Class EntitySalesItemCostImport
 		Set(ByVal Value As System.Nullable(Of Short))
 			If (Not _costTypeEnum.HasValue AndAlso Value.HasValue) OrElse (_costTypeEnum.HasValue AndAlso Not _costTypeEnum.Value.Equals(CObj(Value))) Then
 				_costTypeEnum = Value
-				OnPropertyChanged("CostTypeEnum")
 				_items = Nothing
+				OnPropertyChanged("CostTypeEnum")
 			End If
 		End Set
 	End Property

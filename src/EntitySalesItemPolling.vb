@@ -88,8 +88,8 @@ Public Class EntitySalesItemPolling
             ' Clearing _items makes the next Items read rebuild from the new value.
             If (Me._entityID = Nothing AndAlso value <> Nothing) OrElse (Not Me._entityID = Nothing AndAlso Not Me._entityID.Equals(value)) OrElse (value = Nothing AndAlso Not Me._entityID = Nothing) Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -103,8 +103,8 @@ Public Class EntitySalesItemPolling
         Set(value As Long)
             If (Me._salesItemID = Nothing AndAlso value <> Nothing) OrElse (Not Me._salesItemID = Nothing AndAlso Not Me._salesItemID.Equals(value)) OrElse (value = Nothing AndAlso Not Me._salesItemID = Nothing) Then
                 _salesItemID = value
-                OnPropertyChanged("SalesItemID")
                 _items = Nothing
+                OnPropertyChanged("SalesItemID")
             End If
         End Set
     End Property
@@ -118,8 +118,8 @@ Public Class EntitySalesItemPolling
         Set(value As Decimal)
             If (Me._salesUnitPrice = Nothing AndAlso value <> Nothing) OrElse (Not Me._salesUnitPrice = Nothing AndAlso Not Me._salesUnitPrice.Equals(value)) OrElse (value = Nothing AndAlso Not Me._salesUnitPrice = Nothing) Then
                 _salesUnitPrice = value
-                OnPropertyChanged("SalesUnitPrice")
                 _items = Nothing
+                OnPropertyChanged("SalesUnitPrice")
             End If
         End Set
     End Property
@@ -133,8 +133,8 @@ Public Class EntitySalesItemPolling
         Set(value As Integer)
             If (Me._gST = Nothing AndAlso value <> Nothing) OrElse (Not Me._gST = Nothing AndAlso Not Me._gST.Equals(value)) OrElse (value = Nothing AndAlso Not Me._gST = Nothing) Then
                 _gST = value
-                OnPropertyChanged("GST")
                 _items = Nothing
+                OnPropertyChanged("GST")
             End If
         End Set
     End Property

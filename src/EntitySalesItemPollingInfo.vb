@@ -28,8 +28,8 @@ Public Class EntitySalesItemPollingInfo
             ' rebuilds it from the current fields.
             If Me._entityId <> value Then
                 Me._entityId = value
-                Me.OnPropertyChanged("EntityId")
                 Me._items = Nothing
+                Me.OnPropertyChanged("EntityId")
             End If
         End Set
     End Property
@@ -42,8 +42,8 @@ Public Class EntitySalesItemPollingInfo
         Set(ByVal value As Long)
             If Me._salesItemId <> value Then
                 Me._salesItemId = value
-                Me.OnPropertyChanged("SalesItemId")
                 Me._items = Nothing
+                Me.OnPropertyChanged("SalesItemId")
             End If
         End Set
     End Property
@@ -56,8 +56,8 @@ Public Class EntitySalesItemPollingInfo
         Set(ByVal value As Decimal)
             If Me._salesUnitPrice <> value Then
                 Me._salesUnitPrice = value
-                Me.OnPropertyChanged("SalesUnitPrice")
                 Me._items = Nothing
+                Me.OnPropertyChanged("SalesUnitPrice")
             End If
         End Set
     End Property
@@ -72,8 +72,8 @@ Public Class EntitySalesItemPollingInfo
             ' change.
             If Not Me._tax.Equals(value) Then
                 Me._tax = value
-                Me.OnPropertyChanged("Tax")
                 Me._items = Nothing
+                Me.OnPropertyChanged("Tax")
             End If
         End Set
     End Property

@@ -75,13 +75,13 @@ Public Class EntitySalesItemUpdate
             Return _entityID
         End Get
         Set(ByVal value As Long)
-            ' Each setter follows the same order: store the value, raise the change
-            ' notification, then drop the cached Items dictionary so the next read rebuilds it
-            ' from the fields. An equal value does nothing and raises no event.
+            ' Each setter follows the same order: store the value, drop the cached Items
+            ' dictionary so the next read rebuilds it from the fields, then raise the change
+            ' notification. An equal value does nothing and raises no event.
             If Not _entityID.Equals(value) Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -93,8 +93,8 @@ Public Class EntitySalesItemUpdate
         Set(ByVal value As Long)
             If Not _salesItemID.Equals(value) Then
                 _salesItemID = value
-                OnPropertyChanged("SalesItemID")
                 _items = Nothing
+                OnPropertyChanged("SalesItemID")
             End If
         End Set
     End Property
@@ -106,8 +106,8 @@ Public Class EntitySalesItemUpdate
         Set(ByVal value As DateTime)
             If Not _applyDate.Equals(value) Then
                 _applyDate = value
-                OnPropertyChanged("ApplyDate")
                 _items = Nothing
+                OnPropertyChanged("ApplyDate")
             End If
         End Set
     End Property
@@ -119,8 +119,8 @@ Public Class EntitySalesItemUpdate
         Set(ByVal value As Byte)
             If Not _updateType.Equals(value) Then
                 _updateType = value
-                OnPropertyChanged("UpdateType")
                 _items = Nothing
+                OnPropertyChanged("UpdateType")
             End If
         End Set
     End Property
@@ -132,8 +132,8 @@ Public Class EntitySalesItemUpdate
         Set(ByVal value As Byte)
             If Not _updateStatus.Equals(value) Then
                 _updateStatus = value
-                OnPropertyChanged("UpdateStatus")
                 _items = Nothing
+                OnPropertyChanged("UpdateStatus")
             End If
         End Set
     End Property
@@ -148,8 +148,8 @@ Public Class EntitySalesItemUpdate
             ' 1.0 is no change and the stored 1.0 stays.
             If (Not _salesUnitPrice.HasValue AndAlso value.HasValue) OrElse (_salesUnitPrice.HasValue AndAlso Not value.HasValue) OrElse (_salesUnitPrice.HasValue AndAlso value.HasValue AndAlso _salesUnitPrice.Value <> value.Value) Then
                 _salesUnitPrice = value
-                OnPropertyChanged("SalesUnitPrice")
                 _items = Nothing
+                OnPropertyChanged("SalesUnitPrice")
             End If
         End Set
     End Property
@@ -161,8 +161,8 @@ Public Class EntitySalesItemUpdate
         Set(ByVal value As Decimal?)
             If (Not _salesUnitPrice2.HasValue AndAlso value.HasValue) OrElse (_salesUnitPrice2.HasValue AndAlso Not value.HasValue) OrElse (_salesUnitPrice2.HasValue AndAlso value.HasValue AndAlso _salesUnitPrice2.Value <> value.Value) Then
                 _salesUnitPrice2 = value
-                OnPropertyChanged("SalesUnitPrice2")
                 _items = Nothing
+                OnPropertyChanged("SalesUnitPrice2")
             End If
         End Set
     End Property
@@ -174,8 +174,8 @@ Public Class EntitySalesItemUpdate
         Set(ByVal value As Decimal?)
             If (Not _salesUnitPrice3.HasValue AndAlso value.HasValue) OrElse (_salesUnitPrice3.HasValue AndAlso Not value.HasValue) OrElse (_salesUnitPrice3.HasValue AndAlso value.HasValue AndAlso _salesUnitPrice3.Value <> value.Value) Then
                 _salesUnitPrice3 = value
-                OnPropertyChanged("SalesUnitPrice3")
                 _items = Nothing
+                OnPropertyChanged("SalesUnitPrice3")
             End If
         End Set
     End Property
@@ -190,8 +190,8 @@ Public Class EntitySalesItemUpdate
             ' the other raises the event.
             If (_description Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _description.Equals(value)) OrElse (value Is Nothing AndAlso _description IsNot Nothing) Then
                 _description = value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -203,8 +203,8 @@ Public Class EntitySalesItemUpdate
         Set(ByVal value As String)
             If (_itemCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso _itemCode IsNot Nothing) Then
                 _itemCode = value
-                OnPropertyChanged("ItemCode")
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property

@@ -299,8 +299,8 @@ Public Class EntityTime
             ' does nothing.
             If CObj(_entityTimeID) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse Not CObj(Value) Is Nothing AndAlso Not _entityTimeID.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_entityTimeID) Is Nothing Then
                 _entityTimeID = Value
-                OnPropertyChanged("EntityTimeID")
                 _items = Nothing
+                OnPropertyChanged("EntityTimeID")
             End If
         End Set
     End Property
@@ -314,8 +314,8 @@ Public Class EntityTime
         Set(ByVal Value As Long)
             If CObj(_entityID) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse Not CObj(Value) Is Nothing AndAlso Not _entityID.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_entityID) Is Nothing Then
                 _entityID = Value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -329,8 +329,8 @@ Public Class EntityTime
         Set(ByVal Value As Integer)
             If CObj(_dayOfWeek) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse Not CObj(Value) Is Nothing AndAlso Not _dayOfWeek.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_dayOfWeek) Is Nothing Then
                 _dayOfWeek = Value
-                OnPropertyChanged("DayOfWeek")
                 _items = Nothing
+                OnPropertyChanged("DayOfWeek")
             End If
         End Set
     End Property
@@ -347,8 +347,8 @@ Public Class EntityTime
             ' changes. Clearing _items forces Items to rebuild from the current fields.
             If _openSegment Is Nothing AndAlso Not Value Is Nothing OrElse Not Value Is Nothing AndAlso Not _openSegment.Equals(Value) OrElse Value Is Nothing AndAlso Not _openSegment Is Nothing Then
                 _openSegment = Value
-                OnPropertyChanged("OpenSegment")
                 _items = Nothing
+                OnPropertyChanged("OpenSegment")
             End If
         End Set
     End Property
@@ -362,8 +362,8 @@ Public Class EntityTime
         Set(ByVal Value As String)
             If _closeSegment Is Nothing AndAlso Not Value Is Nothing OrElse Not Value Is Nothing AndAlso Not _closeSegment.Equals(Value) OrElse Value Is Nothing AndAlso Not _closeSegment Is Nothing Then
                 _closeSegment = Value
-                OnPropertyChanged("CloseSegment")
                 _items = Nothing
+                OnPropertyChanged("CloseSegment")
             End If
         End Set
     End Property
@@ -377,8 +377,8 @@ Public Class EntityTime
         Set(ByVal Value As String)
             If _openTime Is Nothing AndAlso Not Value Is Nothing OrElse Not Value Is Nothing AndAlso Not _openTime.Equals(Value) OrElse Value Is Nothing AndAlso Not _openTime Is Nothing Then
                 _openTime = Value
-                OnPropertyChanged("OpenTime")
                 _items = Nothing
+                OnPropertyChanged("OpenTime")
             End If
         End Set
     End Property
@@ -392,8 +392,8 @@ Public Class EntityTime
         Set(ByVal Value As String)
             If _closeTime Is Nothing AndAlso Not Value Is Nothing OrElse Not Value Is Nothing AndAlso Not _closeTime.Equals(Value) OrElse Value Is Nothing AndAlso Not _closeTime Is Nothing Then
                 _closeTime = Value
-                OnPropertyChanged("CloseTime")
                 _items = Nothing
+                OnPropertyChanged("CloseTime")
             End If
         End Set
     End Property
@@ -407,8 +407,8 @@ Public Class EntityTime
         Set(ByVal Value As String)
             If _salesPeak1StartTime Is Nothing AndAlso Not Value Is Nothing OrElse Not Value Is Nothing AndAlso Not _salesPeak1StartTime.Equals(Value) OrElse Value Is Nothing AndAlso Not _salesPeak1StartTime Is Nothing Then
                 _salesPeak1StartTime = Value
-                OnPropertyChanged("SalesPeak1StartTime")
                 _items = Nothing
+                OnPropertyChanged("SalesPeak1StartTime")
             End If
         End Set
     End Property
@@ -422,8 +422,8 @@ Public Class EntityTime
         Set(ByVal Value As String)
             If _salesPeak1EndTime Is Nothing AndAlso Not Value Is Nothing OrElse Not Value Is Nothing AndAlso Not _salesPeak1EndTime.Equals(Value) OrElse Value Is Nothing AndAlso Not _salesPeak1EndTime Is Nothing Then
                 _salesPeak1EndTime = Value
-                OnPropertyChanged("SalesPeak1EndTime")
                 _items = Nothing
+                OnPropertyChanged("SalesPeak1EndTime")
             End If
         End Set
     End Property
@@ -437,8 +437,8 @@ Public Class EntityTime
         Set(ByVal Value As String)
             If _salesPeak2StartTime Is Nothing AndAlso Not Value Is Nothing OrElse Not Value Is Nothing AndAlso Not _salesPeak2StartTime.Equals(Value) OrElse Value Is Nothing AndAlso Not _salesPeak2StartTime Is Nothing Then
                 _salesPeak2StartTime = Value
-                OnPropertyChanged("SalesPeak2StartTime")
                 _items = Nothing
+                OnPropertyChanged("SalesPeak2StartTime")
             End If
         End Set
     End Property
@@ -452,8 +452,8 @@ Public Class EntityTime
         Set(ByVal Value As String)
             If _salesPeak2EndTime Is Nothing AndAlso Not Value Is Nothing OrElse Not Value Is Nothing AndAlso Not _salesPeak2EndTime.Equals(Value) OrElse Value Is Nothing AndAlso Not _salesPeak2EndTime Is Nothing Then
                 _salesPeak2EndTime = Value
-                OnPropertyChanged("SalesPeak2EndTime")
                 _items = Nothing
+                OnPropertyChanged("SalesPeak2EndTime")
             End If
         End Set
     End Property
@@ -467,8 +467,8 @@ Public Class EntityTime
         Set(ByVal Value As Integer)
             If CObj(_isClosed) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse Not CObj(Value) Is Nothing AndAlso Not _isClosed.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_isClosed) Is Nothing Then
                 _isClosed = Value
-                OnPropertyChanged("IsClosed")
                 _items = Nothing
+                OnPropertyChanged("IsClosed")
             End If
         End Set
     End Property

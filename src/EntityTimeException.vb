@@ -47,8 +47,8 @@ Public Class EntityTimeException
             ' 0 the third, and 12 to 12 none.
             If Me._entityTimeExceptionID = Nothing AndAlso value <> Nothing OrElse (Not value = Nothing AndAlso Not Me._entityTimeExceptionID.Equals(value) OrElse value = Nothing AndAlso Not Me._entityTimeExceptionID = Nothing) Then
                 Me._entityTimeExceptionID = value
-                OnPropertyChanged("EntityTimeExceptionID")
                 _items = Nothing
+                OnPropertyChanged("EntityTimeExceptionID")
             End If
         End Set
     End Property
@@ -61,8 +61,8 @@ Public Class EntityTimeException
             ' Same rule for Int64. Int64.MinValue is an ordinary nonzero value here.
             If Me._entityID = Nothing AndAlso value <> Nothing OrElse (Not value = Nothing AndAlso Not Me._entityID.Equals(value) OrElse value = Nothing AndAlso Not Me._entityID = Nothing) Then
                 Me._entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -76,8 +76,8 @@ Public Class EntityTimeException
             ' value that differs only in Kind raises no change.
             If Me._calendarDay = Nothing AndAlso value <> Nothing OrElse (Not value = Nothing AndAlso Not Me._calendarDay.Equals(value) OrElse value = Nothing AndAlso Not Me._calendarDay = Nothing) Then
                 Me._calendarDay = value
-                OnPropertyChanged("CalendarDay")
                 _items = Nothing
+                OnPropertyChanged("CalendarDay")
             End If
         End Set
     End Property
@@ -91,8 +91,8 @@ Public Class EntityTimeException
             ' values.
             If Me._openTime Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not Me._openTime.Equals(value) OrElse value Is Nothing AndAlso Me._openTime IsNot Nothing) Then
                 Me._openTime = value
-                OnPropertyChanged("OpenTime")
                 _items = Nothing
+                OnPropertyChanged("OpenTime")
             End If
         End Set
     End Property
@@ -104,8 +104,8 @@ Public Class EntityTimeException
         Set(ByVal value As String)
             If Me._closeTime Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not Me._closeTime.Equals(value) OrElse value Is Nothing AndAlso Me._closeTime IsNot Nothing) Then
                 Me._closeTime = value
-                OnPropertyChanged("CloseTime")
                 _items = Nothing
+                OnPropertyChanged("CloseTime")
             End If
         End Set
     End Property
@@ -117,8 +117,8 @@ Public Class EntityTimeException
         Set(ByVal value As String)
             If Me._comment Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not Me._comment.Equals(value) OrElse value Is Nothing AndAlso Me._comment IsNot Nothing) Then
                 Me._comment = value
-                OnPropertyChanged("Comment")
                 _items = Nothing
+                OnPropertyChanged("Comment")
             End If
         End Set
     End Property
@@ -132,8 +132,8 @@ Public Class EntityTimeException
             ' raises a change. Adding or removing items in the current list raises none.
             If Me._orderChannels Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not Me._orderChannels.Equals(value) OrElse value Is Nothing AndAlso Me._orderChannels IsNot Nothing) Then
                 Me._orderChannels = value
-                OnPropertyChanged("OrderChannels")
                 _items = Nothing
+                OnPropertyChanged("OrderChannels")
             End If
         End Set
     End Property
@@ -145,8 +145,8 @@ Public Class EntityTimeException
         Set(ByVal value As EntityDeliveryChannelTimeExceptionList)
             If Me._deliveryChannels Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not Me._deliveryChannels.Equals(value) OrElse value Is Nothing AndAlso Me._deliveryChannels IsNot Nothing) Then
                 Me._deliveryChannels = value
-                OnPropertyChanged("DeliveryChannels")
                 _items = Nothing
+                OnPropertyChanged("DeliveryChannels")
             End If
         End Set
     End Property
@@ -159,8 +159,8 @@ Public Class EntityTimeException
             ' Compared against 0, so 0 and nonzero values follow the same rule as the ID setters.
             If Me._isClosed = Nothing AndAlso value <> Nothing OrElse (Not value = Nothing AndAlso Not Me._isClosed.Equals(value) OrElse value = Nothing AndAlso Not Me._isClosed = Nothing) Then
                 Me._isClosed = value
-                OnPropertyChanged("IsClosed")
                 _items = Nothing
+                OnPropertyChanged("IsClosed")
             End If
         End Set
     End Property

@@ -100,8 +100,8 @@ Public Class ExportEntityAccSystemDiscountTypeMapping
             ' the Equals comparison decides whether the value changed.
             If (CObj(_ExportEntityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _ExportEntityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_ExportEntityID) IsNot Nothing)) Then
                 _ExportEntityID = value
-                OnPropertyChanged("ExportEntityID")
                 _items = Nothing
+                OnPropertyChanged("ExportEntityID")
             End If
         End Set
     End Property
@@ -115,8 +115,8 @@ Public Class ExportEntityAccSystemDiscountTypeMapping
         Set(ByVal value As Long)
             If (CObj(_AccSystemID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _AccSystemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_AccSystemID) IsNot Nothing)) Then
                 _AccSystemID = value
-                OnPropertyChanged("AccSystemID")
                 _items = Nothing
+                OnPropertyChanged("AccSystemID")
             End If
         End Set
     End Property
@@ -130,8 +130,8 @@ Public Class ExportEntityAccSystemDiscountTypeMapping
         Set(ByVal value As Long)
             If (CObj(_DiscountTypeID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _DiscountTypeID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_DiscountTypeID) IsNot Nothing)) Then
                 _DiscountTypeID = value
-                OnPropertyChanged("DiscountTypeID")
                 _items = Nothing
+                OnPropertyChanged("DiscountTypeID")
             End If
         End Set
     End Property
@@ -147,8 +147,8 @@ Public Class ExportEntityAccSystemDiscountTypeMapping
             ' and case-sensitive, so a change in case alone counts as a change.
             If (_DiscountTypeName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _DiscountTypeName.Equals(value)) OrElse (value Is Nothing AndAlso _DiscountTypeName IsNot Nothing)) Then
                 _DiscountTypeName = value
-                OnPropertyChanged("DiscountTypeName")
                 _items = Nothing
+                OnPropertyChanged("DiscountTypeName")
             End If
         End Set
     End Property
@@ -162,8 +162,8 @@ Public Class ExportEntityAccSystemDiscountTypeMapping
         Set(ByVal value As String)
             If (_AccountName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _AccountName.Equals(value)) OrElse (value Is Nothing AndAlso _AccountName IsNot Nothing)) Then
                 _AccountName = value
-                OnPropertyChanged("AccountName")
                 _items = Nothing
+                OnPropertyChanged("AccountName")
             End If
         End Set
     End Property
@@ -177,8 +177,8 @@ Public Class ExportEntityAccSystemDiscountTypeMapping
         Set(ByVal value As String)
             If (_AccountNumber Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _AccountNumber.Equals(value)) OrElse (value Is Nothing AndAlso _AccountNumber IsNot Nothing)) Then
                 _AccountNumber = value
-                OnPropertyChanged("AccountNumber")
                 _items = Nothing
+                OnPropertyChanged("AccountNumber")
             End If
         End Set
     End Property
@@ -192,8 +192,8 @@ Public Class ExportEntityAccSystemDiscountTypeMapping
         Set(ByVal value As String)
             If (_AccountNameAdditional Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _AccountNameAdditional.Equals(value)) OrElse (value Is Nothing AndAlso _AccountNameAdditional IsNot Nothing)) Then
                 _AccountNameAdditional = value
-                OnPropertyChanged("AccountNameAdditional")
                 _items = Nothing
+                OnPropertyChanged("AccountNameAdditional")
             End If
         End Set
     End Property
@@ -207,8 +207,8 @@ Public Class ExportEntityAccSystemDiscountTypeMapping
         Set(ByVal value As String)
             If (_AccountNumberAdditional Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _AccountNumberAdditional.Equals(value)) OrElse (value Is Nothing AndAlso _AccountNumberAdditional IsNot Nothing)) Then
                 _AccountNumberAdditional = value
-                OnPropertyChanged("AccountNumberAdditional")
                 _items = Nothing
+                OnPropertyChanged("AccountNumberAdditional")
             End If
         End Set
     End Property

@@ -42,8 +42,8 @@ Public Class ExportEntityAccSystemOwnershipMapping
 		Set(ByVal nextValue As Long)
 			If Not _exportEntityID = nextValue Then
 				_exportEntityID = nextValue
-				OnPropertyChanged("ExportEntityID")
 				_items = Nothing
+				OnPropertyChanged("ExportEntityID")
 			End If
 		End Set
 	End Property
@@ -55,8 +55,8 @@ Public Class ExportEntityAccSystemOwnershipMapping
 		Set(ByVal nextValue As Long)
 			If Not _accSystemID = nextValue Then
 				_accSystemID = nextValue
-				OnPropertyChanged("AccSystemID")
 				_items = Nothing
+				OnPropertyChanged("AccSystemID")
 			End If
 		End Set
 	End Property
@@ -69,8 +69,8 @@ Public Class ExportEntityAccSystemOwnershipMapping
 			' A Short holds -32768 to 32767, and -32768 is used as the unset marker.
 			If Not _entityOwnershipID = nextValue Then
 				_entityOwnershipID = nextValue
-				OnPropertyChanged("EntityOwnershipID")
 				_items = Nothing
+				OnPropertyChanged("EntityOwnershipID")
 			End If
 		End Set
 	End Property
@@ -85,8 +85,8 @@ Public Class ExportEntityAccSystemOwnershipMapping
 			' Nothing raise nothing. The comparison is ordinal and case-sensitive.
 			If (_ownership Is Nothing AndAlso nextValue IsNot Nothing) OrElse (nextValue IsNot Nothing AndAlso Not _ownership.Equals(nextValue)) OrElse (nextValue Is Nothing AndAlso _ownership IsNot Nothing) Then
 				_ownership = nextValue
-				OnPropertyChanged("Ownership")
 				_items = Nothing
+				OnPropertyChanged("Ownership")
 			End If
 		End Set
 	End Property
@@ -98,8 +98,8 @@ Public Class ExportEntityAccSystemOwnershipMapping
 		Set(ByVal nextValue As String)
 			If (_accountNumber Is Nothing AndAlso nextValue IsNot Nothing) OrElse (nextValue IsNot Nothing AndAlso Not _accountNumber.Equals(nextValue)) OrElse (nextValue Is Nothing AndAlso _accountNumber IsNot Nothing) Then
 				_accountNumber = nextValue
-				OnPropertyChanged("AccountNumber")
 				_items = Nothing
+				OnPropertyChanged("AccountNumber")
 			End If
 		End Set
 	End Property
@@ -111,8 +111,8 @@ Public Class ExportEntityAccSystemOwnershipMapping
 		Set(ByVal nextValue As String)
 			If (_accountName Is Nothing AndAlso nextValue IsNot Nothing) OrElse (nextValue IsNot Nothing AndAlso Not _accountName.Equals(nextValue)) OrElse (nextValue Is Nothing AndAlso _accountName IsNot Nothing) Then
 				_accountName = nextValue
-				OnPropertyChanged("AccountName")
 				_items = Nothing
+				OnPropertyChanged("AccountName")
 			End If
 		End Set
 	End Property
@@ -124,8 +124,8 @@ Public Class ExportEntityAccSystemOwnershipMapping
 		Set(ByVal nextValue As String)
 			If (_accountNumberAdditional Is Nothing AndAlso nextValue IsNot Nothing) OrElse (nextValue IsNot Nothing AndAlso Not _accountNumberAdditional.Equals(nextValue)) OrElse (nextValue Is Nothing AndAlso _accountNumberAdditional IsNot Nothing) Then
 				_accountNumberAdditional = nextValue
-				OnPropertyChanged("AccountNumberAdditional")
 				_items = Nothing
+				OnPropertyChanged("AccountNumberAdditional")
 			End If
 		End Set
 	End Property
@@ -137,8 +137,8 @@ Public Class ExportEntityAccSystemOwnershipMapping
 		Set(ByVal nextValue As String)
 			If (_accountNameAdditional Is Nothing AndAlso nextValue IsNot Nothing) OrElse (nextValue IsNot Nothing AndAlso Not _accountNameAdditional.Equals(nextValue)) OrElse (nextValue Is Nothing AndAlso _accountNameAdditional IsNot Nothing) Then
 				_accountNameAdditional = nextValue
-				OnPropertyChanged("AccountNameAdditional")
 				_items = Nothing
+				OnPropertyChanged("AccountNameAdditional")
 			End If
 		End Set
 	End Property

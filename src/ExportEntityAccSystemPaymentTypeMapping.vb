@@ -21,8 +21,8 @@ Public Class ExportEntityAccSystemPaymentTypeMapping
       ' only when the value differs: 0 to 7 or 7 to 0, never 7 to 7.
       If _exportEntityID = Nothing AndAlso value <> Nothing OrElse _exportEntityID <> Nothing AndAlso _exportEntityID.Equals(value) = False OrElse value = Nothing AndAlso _exportEntityID <> Nothing Then
         _exportEntityID = value
-        OnPropertyChanged("ExportEntityID")
         _items = Nothing
+        OnPropertyChanged("ExportEntityID")
       End If
     End Set
   End Property
@@ -33,8 +33,8 @@ Public Class ExportEntityAccSystemPaymentTypeMapping
     Set(ByVal value As Long)
       If _accSystemID = Nothing AndAlso value <> Nothing OrElse _accSystemID <> Nothing AndAlso _accSystemID.Equals(value) = False OrElse value = Nothing AndAlso _accSystemID <> Nothing Then
         _accSystemID = value
-        OnPropertyChanged("AccSystemID")
         _items = Nothing
+        OnPropertyChanged("AccSystemID")
       End If
     End Set
   End Property
@@ -45,8 +45,8 @@ Public Class ExportEntityAccSystemPaymentTypeMapping
     Set(ByVal value As Long)
       If _paymentTypeID = Nothing AndAlso value <> Nothing OrElse _paymentTypeID <> Nothing AndAlso _paymentTypeID.Equals(value) = False OrElse value = Nothing AndAlso _paymentTypeID <> Nothing Then
         _paymentTypeID = value
-        OnPropertyChanged("PaymentTypeID")
         _items = Nothing
+        OnPropertyChanged("PaymentTypeID")
       End If
     End Set
   End Property
@@ -59,8 +59,8 @@ Public Class ExportEntityAccSystemPaymentTypeMapping
       ' Nothing and String.Empty also count as different.
       If _paymentTypeName Is Nothing AndAlso Not value Is Nothing OrElse Not _paymentTypeName Is Nothing AndAlso _paymentTypeName.Equals(value) = False OrElse value Is Nothing AndAlso Not _paymentTypeName Is Nothing Then
         _paymentTypeName = value
-        OnPropertyChanged("PaymentTypeName")
         _items = Nothing
+        OnPropertyChanged("PaymentTypeName")
       End If
     End Set
   End Property
@@ -71,8 +71,8 @@ Public Class ExportEntityAccSystemPaymentTypeMapping
     Set(ByVal value As String)
       If _accountName Is Nothing AndAlso Not value Is Nothing OrElse Not _accountName Is Nothing AndAlso _accountName.Equals(value) = False OrElse value Is Nothing AndAlso Not _accountName Is Nothing Then
         _accountName = value
-        OnPropertyChanged("AccountName")
         _items = Nothing
+        OnPropertyChanged("AccountName")
       End If
     End Set
   End Property
@@ -83,8 +83,8 @@ Public Class ExportEntityAccSystemPaymentTypeMapping
     Set(ByVal value As String)
       If _accountNumber Is Nothing AndAlso Not value Is Nothing OrElse Not _accountNumber Is Nothing AndAlso _accountNumber.Equals(value) = False OrElse value Is Nothing AndAlso Not _accountNumber Is Nothing Then
         _accountNumber = value
-        OnPropertyChanged("AccountNumber")
         _items = Nothing
+        OnPropertyChanged("AccountNumber")
       End If
     End Set
   End Property
@@ -95,8 +95,8 @@ Public Class ExportEntityAccSystemPaymentTypeMapping
     Set(ByVal value As String)
       If _accountNameAdditional Is Nothing AndAlso Not value Is Nothing OrElse Not _accountNameAdditional Is Nothing AndAlso _accountNameAdditional.Equals(value) = False OrElse value Is Nothing AndAlso Not _accountNameAdditional Is Nothing Then
         _accountNameAdditional = value
-        OnPropertyChanged("AccountNameAdditional")
         _items = Nothing
+        OnPropertyChanged("AccountNameAdditional")
       End If
     End Set
   End Property
@@ -107,8 +107,8 @@ Public Class ExportEntityAccSystemPaymentTypeMapping
     Set(ByVal value As String)
       If _accountNumberAdditional Is Nothing AndAlso Not value Is Nothing OrElse Not _accountNumberAdditional Is Nothing AndAlso _accountNumberAdditional.Equals(value) = False OrElse value Is Nothing AndAlso Not _accountNumberAdditional Is Nothing Then
         _accountNumberAdditional = value
-        OnPropertyChanged("AccountNumberAdditional")
         _items = Nothing
+        OnPropertyChanged("AccountNumberAdditional")
       End If
     End Set
   End Property

@@ -54,10 +54,10 @@ Public Overridable Property ExportEntityID() As Long
 				(Not CObj(value) Is Nothing AndAlso Not _exportEntityID.Equals(value)) OrElse _
 				(CObj(value) Is Nothing AndAlso Not CObj(_exportEntityID) Is Nothing) Then
 				_exportEntityID = value
-				OnPropertyChanged("ExportEntityID")
 				' Clears the cached Items snapshot so that the next read rebuilds it from the
 				' new value.
 				_items = Nothing
+				OnPropertyChanged("ExportEntityID")
 			End If
 		End Set
 End Property
@@ -73,8 +73,8 @@ Public Overridable Property AccSystemID() As Long
 				(Not CObj(value) Is Nothing AndAlso Not _accSystemID.Equals(value)) OrElse _
 				(CObj(value) Is Nothing AndAlso Not CObj(_accSystemID) Is Nothing) Then
 				_accSystemID = value
-				OnPropertyChanged("AccSystemID")
 				_items = Nothing
+				OnPropertyChanged("AccSystemID")
 			End If
 		End Set
 End Property
@@ -90,8 +90,8 @@ Public Overridable Property PettyCashTypeID() As Integer
 				(Not CObj(value) Is Nothing AndAlso Not _pettyCashTypeID.Equals(value)) OrElse _
 				(CObj(value) Is Nothing AndAlso Not CObj(_pettyCashTypeID) Is Nothing) Then
 				_pettyCashTypeID = value
-				OnPropertyChanged("PettyCashTypeID")
 				_items = Nothing
+				OnPropertyChanged("PettyCashTypeID")
 			End If
 		End Set
 End Property
@@ -110,8 +110,8 @@ Public Overridable Property PettyCashType() As String
 				(Not value Is Nothing AndAlso Not _pettyCashType.Equals(value)) OrElse _
 				(value Is Nothing AndAlso Not _pettyCashType Is Nothing) Then
 				_pettyCashType = value
-				OnPropertyChanged("PettyCashType")
 				_items = Nothing
+				OnPropertyChanged("PettyCashType")
 			End If
 		End Set
 End Property
@@ -129,8 +129,8 @@ Public Overridable Property PettyCashSubTypeID() As Nullable(Of Integer)
 			If (Not _pettyCashSubTypeID.HasValue AndAlso value.HasValue) _
 				OrElse (_pettyCashSubTypeID.HasValue AndAlso Not _pettyCashSubTypeID.Value.Equals(CObj(value))) Then
 				_pettyCashSubTypeID = value
-				OnPropertyChanged("PettyCashSubTypeID")
 				_items = Nothing
+				OnPropertyChanged("PettyCashSubTypeID")
 			End If
 		End Set
 End Property
@@ -146,8 +146,8 @@ Public Overridable Property PettyCashSubType() As String
 				(Not value Is Nothing AndAlso Not _pettyCashSubType.Equals(value)) OrElse _
 				(value Is Nothing AndAlso Not _pettyCashSubType Is Nothing) Then
 				_pettyCashSubType = value
-				OnPropertyChanged("PettyCashSubType")
 				_items = Nothing
+				OnPropertyChanged("PettyCashSubType")
 			End If
 		End Set
 End Property
@@ -163,8 +163,8 @@ Public Overridable Property Description() As String
 				(Not value Is Nothing AndAlso Not _description.Equals(value)) OrElse _
 				(value Is Nothing AndAlso Not _description Is Nothing) Then
 				_description = value
-				OnPropertyChanged("Description")
 				_items = Nothing
+				OnPropertyChanged("Description")
 			End If
 		End Set
 End Property
@@ -180,8 +180,8 @@ Public Overridable Property AccountName() As String
 				(Not value Is Nothing AndAlso Not _accountName.Equals(value)) OrElse _
 				(value Is Nothing AndAlso Not _accountName Is Nothing) Then
 				_accountName = value
-				OnPropertyChanged("AccountName")
 				_items = Nothing
+				OnPropertyChanged("AccountName")
 			End If
 		End Set
 End Property
@@ -197,8 +197,8 @@ Public Overridable Property AccountNumber() As String
 				(Not value Is Nothing AndAlso Not _accountNumber.Equals(value)) OrElse _
 				(value Is Nothing AndAlso Not _accountNumber Is Nothing) Then
 				_accountNumber = value
-				OnPropertyChanged("AccountNumber")
 				_items = Nothing
+				OnPropertyChanged("AccountNumber")
 			End If
 		End Set
 End Property
@@ -214,8 +214,8 @@ Public Overridable Property AccountNameAdditional() As String
 				(Not value Is Nothing AndAlso Not _accountNameAdditional.Equals(value)) OrElse _
 				(value Is Nothing AndAlso Not _accountNameAdditional Is Nothing) Then
 				_accountNameAdditional = value
-				OnPropertyChanged("AccountNameAdditional")
 				_items = Nothing
+				OnPropertyChanged("AccountNameAdditional")
 			End If
 		End Set
 End Property
@@ -231,8 +231,8 @@ Public Overridable Property AccountNumberAdditional() As String
 				(Not value Is Nothing AndAlso Not _accountNumberAdditional.Equals(value)) OrElse _
 				(value Is Nothing AndAlso Not _accountNumberAdditional Is Nothing) Then
 				_accountNumberAdditional = value
-				OnPropertyChanged("AccountNumberAdditional")
 				_items = Nothing
+				OnPropertyChanged("AccountNumberAdditional")
 			End If
 		End Set
 End Property
@@ -248,8 +248,8 @@ Public Overridable Property SortOrder() As Integer
 				(Not CObj(value) Is Nothing AndAlso Not _sortOrder.Equals(value)) OrElse _
 				(CObj(value) Is Nothing AndAlso Not CObj(_sortOrder) Is Nothing) Then
 				_sortOrder = value
-				OnPropertyChanged("SortOrder")
 				_items = Nothing
+				OnPropertyChanged("SortOrder")
 			End If
 		End Set
 End Property
@@ -265,8 +265,8 @@ Public Overridable Property IsHeader() As Boolean
 				(Not CObj(value) Is Nothing AndAlso Not _isHeader.Equals(value)) OrElse _
 				(CObj(value) Is Nothing AndAlso Not CObj(_isHeader) Is Nothing) Then
 				_isHeader = value
-				OnPropertyChanged("IsHeader")
 				_items = Nothing
+				OnPropertyChanged("IsHeader")
 			End If
 		End Set
 End Property

@@ -31,12 +31,12 @@ Public Class ExportEntityAccSystemSalesItemMapping
             ' the current value again does nothing. Every setter below follows the same pattern.
             If Not _exportEntityID = value Then
                 _exportEntityID = value
-                OnPropertyChanged("ExportEntityID")
 
                 ' Items is a snapshot of the fields, taken when it is first read. Clearing it here
                 ' makes the next read rebuild it with the new value; without this, Items would
                 ' keep returning the old value.
                 _items = Nothing
+                OnPropertyChanged("ExportEntityID")
             End If
         End Set
     End Property
@@ -53,9 +53,9 @@ Public Class ExportEntityAccSystemSalesItemMapping
         Set(ByVal value As Long)
             If Not _accSystemID = value Then
                 _accSystemID = value
-                OnPropertyChanged("AccSystemID")
 
                 _items = Nothing
+                OnPropertyChanged("AccSystemID")
             End If
         End Set
     End Property
@@ -72,9 +72,9 @@ Public Class ExportEntityAccSystemSalesItemMapping
         Set(ByVal value As Short)
             If Not _salesItemMappingID = value Then
                 _salesItemMappingID = value
-                OnPropertyChanged("SalesItemMappingID")
 
                 _items = Nothing
+                OnPropertyChanged("SalesItemMappingID")
             End If
         End Set
     End Property
@@ -91,9 +91,9 @@ Public Class ExportEntityAccSystemSalesItemMapping
         Set(ByVal value As Long)
             If Not _salesItemCategoryID = value Then
                 _salesItemCategoryID = value
-                OnPropertyChanged("SalesItemCategoryID")
 
                 _items = Nothing
+                OnPropertyChanged("SalesItemCategoryID")
             End If
         End Set
     End Property
@@ -112,9 +112,9 @@ Public Class ExportEntityAccSystemSalesItemMapping
             ' String.Empty as different, so moving between them counts as a change.
             If Not String.Equals(_salesItemCategoryDesc, value) Then
                 _salesItemCategoryDesc = value
-                OnPropertyChanged("SalesItemCategoryDesc")
 
                 _items = Nothing
+                OnPropertyChanged("SalesItemCategoryDesc")
             End If
         End Set
     End Property
@@ -131,9 +131,9 @@ Public Class ExportEntityAccSystemSalesItemMapping
         Set(ByVal value As String)
             If Not String.Equals(_salesItemCode, value) Then
                 _salesItemCode = value
-                OnPropertyChanged("SalesItemCode")
 
                 _items = Nothing
+                OnPropertyChanged("SalesItemCode")
             End If
         End Set
     End Property
@@ -150,9 +150,9 @@ Public Class ExportEntityAccSystemSalesItemMapping
         Set(ByVal value As String)
             If Not String.Equals(_accountName, value) Then
                 _accountName = value
-                OnPropertyChanged("AccountName")
 
                 _items = Nothing
+                OnPropertyChanged("AccountName")
             End If
         End Set
     End Property
@@ -169,9 +169,9 @@ Public Class ExportEntityAccSystemSalesItemMapping
         Set(ByVal value As String)
             If Not String.Equals(_accountNumber, value) Then
                 _accountNumber = value
-                OnPropertyChanged("AccountNumber")
 
                 _items = Nothing
+                OnPropertyChanged("AccountNumber")
             End If
         End Set
     End Property
@@ -188,9 +188,9 @@ Public Class ExportEntityAccSystemSalesItemMapping
         Set(ByVal value As String)
             If Not String.Equals(_accountNameAdditional, value) Then
                 _accountNameAdditional = value
-                OnPropertyChanged("AccountNameAdditional")
 
                 _items = Nothing
+                OnPropertyChanged("AccountNameAdditional")
             End If
         End Set
     End Property
@@ -207,9 +207,9 @@ Public Class ExportEntityAccSystemSalesItemMapping
         Set(ByVal value As String)
             If Not String.Equals(_accountNumberAdditional, value) Then
                 _accountNumberAdditional = value
-                OnPropertyChanged("AccountNumberAdditional")
 
                 _items = Nothing
+                OnPropertyChanged("AccountNumberAdditional")
             End If
         End Set
     End Property
@@ -230,9 +230,9 @@ Public Class ExportEntityAccSystemSalesItemMapping
             ' contents still show through.
             If Not Object.Equals(_exportEntityAccSystemSalesItemModifierMappings, value) Then
                 _exportEntityAccSystemSalesItemModifierMappings = value
-                OnPropertyChanged("ExportEntityAccSystemSalesItemModifierMappings")
 
                 _items = Nothing
+                OnPropertyChanged("ExportEntityAccSystemSalesItemModifierMappings")
             End If
         End Set
     End Property

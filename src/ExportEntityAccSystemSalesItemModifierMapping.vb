@@ -125,8 +125,8 @@ Imports Brinofen.Common.Data
             ' one resets the Items cache.
             If Not Me._entityAccSystemSalesItemModifierMappingID.HasValue AndAlso value.HasValue OrElse Me._entityAccSystemSalesItemModifierMappingID.HasValue AndAlso Not Me._entityAccSystemSalesItemModifierMappingID.Value.Equals(value) Then
                 Me._entityAccSystemSalesItemModifierMappingID = value
-                OnPropertyChanged("EntityAccSystemSalesItemModifierMappingID")
                 Me._items = Nothing
+                OnPropertyChanged("EntityAccSystemSalesItemModifierMappingID")
             End If
         End Set
     End Property
@@ -140,10 +140,10 @@ Imports Brinofen.Common.Data
             ' cache.
             If CObj(Me._exportEntityID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not Me._exportEntityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._exportEntityID) IsNot Nothing) Then
                 Me._exportEntityID = value
-                OnPropertyChanged("ExportEntityID")
                 ' Clears the cached Items so the next read rebuilds it with the new value.
                 ' Without this, Items would keep returning the old value.
                 Me._items = Nothing
+                OnPropertyChanged("ExportEntityID")
             End If
         End Set
     End Property
@@ -154,8 +154,8 @@ Imports Brinofen.Common.Data
         Set(value as Long)
             If CObj(Me._accSystemID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not Me._accSystemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._accSystemID) IsNot Nothing) Then
                 Me._accSystemID = value
-                OnPropertyChanged("AccSystemID")
                 Me._items = Nothing
+                OnPropertyChanged("AccSystemID")
             End If
         End Set
     End Property
@@ -166,8 +166,8 @@ Imports Brinofen.Common.Data
         Set(value as Long)
             If CObj(Me._salesItemID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not Me._salesItemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._salesItemID) IsNot Nothing) Then
                 Me._salesItemID = value
-                OnPropertyChanged("SalesItemID")
                 Me._items = Nothing
+                OnPropertyChanged("SalesItemID")
             End If
         End Set
     End Property
@@ -181,8 +181,8 @@ Imports Brinofen.Common.Data
             ' Nothing also raises one.
             If Me._accountName Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not Me._accountName.Equals(value)) OrElse (value Is Nothing AndAlso Me._accountName IsNot Nothing) Then
                 Me._accountName = value
-                OnPropertyChanged("AccountName")
                 Me._items = Nothing
+                OnPropertyChanged("AccountName")
             End If
         End Set
     End Property
@@ -193,8 +193,8 @@ Imports Brinofen.Common.Data
         Set(value as String)
             If Me._accountNumber Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not Me._accountNumber.Equals(value)) OrElse (value Is Nothing AndAlso Me._accountNumber IsNot Nothing) Then
                 Me._accountNumber = value
-                OnPropertyChanged("AccountNumber")
                 Me._items = Nothing
+                OnPropertyChanged("AccountNumber")
             End If
         End Set
     End Property
@@ -205,8 +205,8 @@ Imports Brinofen.Common.Data
         Set(value as String)
             If Me._accountNameAdditional Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not Me._accountNameAdditional.Equals(value)) OrElse (value Is Nothing AndAlso Me._accountNameAdditional IsNot Nothing) Then
                 Me._accountNameAdditional = value
-                OnPropertyChanged("AccountNameAdditional")
                 Me._items = Nothing
+                OnPropertyChanged("AccountNameAdditional")
             End If
         End Set
     End Property
@@ -217,8 +217,8 @@ Imports Brinofen.Common.Data
         Set(value as String)
             If Me._accountNumberAdditional Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not Me._accountNumberAdditional.Equals(value)) OrElse (value Is Nothing AndAlso Me._accountNumberAdditional IsNot Nothing) Then
                 Me._accountNumberAdditional = value
-                OnPropertyChanged("AccountNumberAdditional")
                 Me._items = Nothing
+                OnPropertyChanged("AccountNumberAdditional")
             End If
         End Set
     End Property
@@ -229,8 +229,8 @@ Imports Brinofen.Common.Data
         Set(value as String)
             If Me._modifierSalesItemDesc Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not Me._modifierSalesItemDesc.Equals(value)) OrElse (value Is Nothing AndAlso Me._modifierSalesItemDesc IsNot Nothing) Then
                 Me._modifierSalesItemDesc = value
-                OnPropertyChanged("ModifierSalesItemDesc")
                 Me._items = Nothing
+                OnPropertyChanged("ModifierSalesItemDesc")
             End If
         End Set
     End Property
@@ -241,8 +241,8 @@ Imports Brinofen.Common.Data
         Set(value as String)
             If Me._modifierSalesItemCode Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not Me._modifierSalesItemCode.Equals(value)) OrElse (value Is Nothing AndAlso Me._modifierSalesItemCode IsNot Nothing) Then
                 Me._modifierSalesItemCode = value
-                OnPropertyChanged("ModifierSalesItemCode")
                 Me._items = Nothing
+                OnPropertyChanged("ModifierSalesItemCode")
             End If
         End Set
     End Property
@@ -253,8 +253,8 @@ Imports Brinofen.Common.Data
         Set(value as String)
             If Me._modifierSalesItemId Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not Me._modifierSalesItemId.Equals(value)) OrElse (value Is Nothing AndAlso Me._modifierSalesItemId IsNot Nothing) Then
                 Me._modifierSalesItemId = value
-                OnPropertyChanged("ModifierSalesItemId")
                 Me._items = Nothing
+                OnPropertyChanged("ModifierSalesItemId")
             End If
         End Set
     End Property
@@ -265,8 +265,8 @@ Imports Brinofen.Common.Data
         Set(value as String)
             If Me._combinedModifierSalesItemDesc Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not Me._combinedModifierSalesItemDesc.Equals(value)) OrElse (value Is Nothing AndAlso Me._combinedModifierSalesItemDesc IsNot Nothing) Then
                 Me._combinedModifierSalesItemDesc = value
-                OnPropertyChanged("CombinedModifierSalesItemDesc")
                 Me._items = Nothing
+                OnPropertyChanged("CombinedModifierSalesItemDesc")
             End If
         End Set
     End Property
@@ -277,8 +277,8 @@ Imports Brinofen.Common.Data
         Set(value as String)
             If Me._combinedModifierSalesItemCode Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not Me._combinedModifierSalesItemCode.Equals(value)) OrElse (value Is Nothing AndAlso Me._combinedModifierSalesItemCode IsNot Nothing) Then
                 Me._combinedModifierSalesItemCode = value
-                OnPropertyChanged("CombinedModifierSalesItemCode")
                 Me._items = Nothing
+                OnPropertyChanged("CombinedModifierSalesItemCode")
             End If
         End Set
     End Property
@@ -289,8 +289,8 @@ Imports Brinofen.Common.Data
         Set(value as String)
             If Me._combinedModifierSalesItemId Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not Me._combinedModifierSalesItemId.Equals(value)) OrElse (value Is Nothing AndAlso Me._combinedModifierSalesItemId IsNot Nothing) Then
                 Me._combinedModifierSalesItemId = value
-                OnPropertyChanged("CombinedModifierSalesItemId")
                 Me._items = Nothing
+                OnPropertyChanged("CombinedModifierSalesItemId")
             End If
         End Set
     End Property

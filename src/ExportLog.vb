@@ -130,11 +130,10 @@ Public Class ExportLog
                ' current value raises no PropertyChanged and keeps the cached Items.
                If Not Object.Equals(_exportLogID, value) Then
                    _exportLogID = value
-                   OnPropertyChanged("ExportLogID")
-                   ' The cache is cleared only after OnPropertyChanged returns, so anything that
-                   ' reads Items from inside that call still gets the snapshot taken before this
-                   ' change.
+                   ' The cache is cleared before OnPropertyChanged runs, so anything that
+                   ' reads Items from inside that call gets the new value.
                    _items = Nothing
+                   OnPropertyChanged("ExportLogID")
                End If
            End Set
        End Property
@@ -146,8 +145,8 @@ Public Class ExportLog
            Set(ByVal value As Long)
                If Not Object.Equals(_userID, value) Then
                    _userID = value
-                   OnPropertyChanged("UserID")
                    _items = Nothing
+                   OnPropertyChanged("UserID")
                End If
            End Set
        End Property
@@ -159,8 +158,8 @@ Public Class ExportLog
            Set(ByVal value As String)
                If Not Object.Equals(_fullName, value) Then
                    _fullName = value
-                   OnPropertyChanged("FullName")
                    _items = Nothing
+                   OnPropertyChanged("FullName")
                End If
            End Set
        End Property
@@ -172,8 +171,8 @@ Public Class ExportLog
            Set(ByVal value As Byte)
                If Not Object.Equals(_status, value) Then
                    _status = value
-                   OnPropertyChanged("Status")
                    _items = Nothing
+                   OnPropertyChanged("Status")
                End If
            End Set
        End Property
@@ -185,8 +184,8 @@ Public Class ExportLog
            Set(ByVal value As DateTime)
                If Not Object.Equals(_createdDate, value) Then
                    _createdDate = value
-                   OnPropertyChanged("CreatedDate")
                    _items = Nothing
+                   OnPropertyChanged("CreatedDate")
                End If
            End Set
        End Property
@@ -198,8 +197,8 @@ Public Class ExportLog
            Set(ByVal value As DateTime)
                If Not Object.Equals(_updatedDate, value) Then
                    _updatedDate = value
-                   OnPropertyChanged("UpdatedDate")
                    _items = Nothing
+                   OnPropertyChanged("UpdatedDate")
                End If
            End Set
        End Property

@@ -113,10 +113,10 @@ Public Class ExportSecurity
             ' raises no event and keeps the cached Items.
             If (CObj(_taskNameID) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not _taskNameID.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_taskNameID) Is Nothing) Then
                 _taskNameID = Value
-                OnPropertyChanged("TaskNameID")
-                ' _items is cleared after the event, so a handler that reads Items during it still
-                ' gets the earlier dictionary.
+                ' _items is cleared before the event, so a handler that reads Items during it
+                ' gets the new value.
                 _items = Nothing
+                OnPropertyChanged("TaskNameID")
             End If
         End Set
     End Property
@@ -130,8 +130,8 @@ Public Class ExportSecurity
         Set(ByVal Value As Byte)
             If (CObj(_active) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not _active.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_active) Is Nothing) Then
                 _active = Value
-                OnPropertyChanged("Active")
                 _items = Nothing
+                OnPropertyChanged("Active")
             End If
         End Set
     End Property
@@ -148,8 +148,8 @@ Public Class ExportSecurity
             ' change.
             If (_groupName Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not _groupName.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _groupName Is Nothing) Then
                 _groupName = Value
-                OnPropertyChanged("GroupName")
                 _items = Nothing
+                OnPropertyChanged("GroupName")
             End If
         End Set
     End Property
@@ -163,8 +163,8 @@ Public Class ExportSecurity
         Set(ByVal Value As Long)
             If (CObj(_groupID) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not _groupID.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_groupID) Is Nothing) Then
                 _groupID = Value
-                OnPropertyChanged("GroupID")
                 _items = Nothing
+                OnPropertyChanged("GroupID")
             End If
         End Set
     End Property
@@ -178,8 +178,8 @@ Public Class ExportSecurity
         Set(ByVal Value As Boolean)
             If (CObj(_securityGroupOverride) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not _securityGroupOverride.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_securityGroupOverride) Is Nothing) Then
                 _securityGroupOverride = Value
-                OnPropertyChanged("SecurityGroupOverride")
                 _items = Nothing
+                OnPropertyChanged("SecurityGroupOverride")
             End If
         End Set
     End Property

@@ -66,11 +66,11 @@ Public Class FeeEntity
                 ' calls nothing and keeps the cached Items. The same holds for every numeric and
                 ' boolean setter in this class.
                 _feeID = Value
-                OnPropertyChanged("FeeID")
-                ' This is cleared only after OnPropertyChanged has run, so anything reading Items
-                ' from inside that call still gets the dictionary built before this assignment.
+                ' This is cleared before OnPropertyChanged runs, so anything reading Items
+                ' from inside that call sees this assignment.
                 ' The same order is used in every setter.
                 _items = Nothing
+                OnPropertyChanged("FeeID")
             End If
         End Set
     End Property
@@ -88,8 +88,8 @@ Public Class FeeEntity
                 ' because the reader constructor, the dictionary constructor and Empty do not use
                 ' the same value for an absent string.
                 _fee = Value
-                OnPropertyChanged("Fee")
                 _items = Nothing
+                OnPropertyChanged("Fee")
             End If
         End Set
     End Property
@@ -103,8 +103,8 @@ Public Class FeeEntity
             ' If the value changes then set it and mark the items dictionary as invalid (to be regened)
             If (_description Is Nothing AndAlso Not Value Is Nothing) OrElse ((Not Value Is Nothing) AndAlso (Not _description.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _description Is Nothing)) Then
                 _description = Value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -118,8 +118,8 @@ Public Class FeeEntity
             ' If the value changes then set it and mark the items dictionary as invalid (to be regened)
             If (_feeType Is Nothing AndAlso Not Value Is Nothing) OrElse ((Not Value Is Nothing) AndAlso (Not _feeType.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _feeType Is Nothing)) Then
                 _feeType = Value
-                OnPropertyChanged("FeeType")
                 _items = Nothing
+                OnPropertyChanged("FeeType")
             End If
         End Set
     End Property
@@ -135,8 +135,8 @@ Public Class FeeEntity
                 ' Double.Equals treats NaN as equal to NaN and 0.0 as equal to -0.0, so neither
                 ' assignment counts as a change here.
                 _rateOrAmount = Value
-                OnPropertyChanged("RateOrAmount")
                 _items = Nothing
+                OnPropertyChanged("RateOrAmount")
             End If
         End Set
     End Property
@@ -150,8 +150,8 @@ Public Class FeeEntity
             ' If the value changes then set it and mark the items dictionary as invalid (to be regened)
             If (CObj(_accountsLinkID) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse ((Not CObj(Value) Is Nothing) AndAlso (Not _accountsLinkID.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_accountsLinkID) Is Nothing)) Then
                 _accountsLinkID = Value
-                OnPropertyChanged("AccountsLinkID")
                 _items = Nothing
+                OnPropertyChanged("AccountsLinkID")
             End If
         End Set
     End Property
@@ -165,8 +165,8 @@ Public Class FeeEntity
             ' If the value changes then set it and mark the items dictionary as invalid (to be regened)
             If (CObj(_sortOrder) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse ((Not CObj(Value) Is Nothing) AndAlso (Not _sortOrder.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_sortOrder) Is Nothing)) Then
                 _sortOrder = Value
-                OnPropertyChanged("SortOrder")
                 _items = Nothing
+                OnPropertyChanged("SortOrder")
             End If
         End Set
     End Property
@@ -180,8 +180,8 @@ Public Class FeeEntity
             ' If the value changes then set it and mark the items dictionary as invalid (to be regened)
             If (CObj(_exportCounter) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse ((Not CObj(Value) Is Nothing) AndAlso (Not _exportCounter.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_exportCounter) Is Nothing)) Then
                 _exportCounter = Value
-                OnPropertyChanged("ExportCounter")
                 _items = Nothing
+                OnPropertyChanged("ExportCounter")
             End If
         End Set
     End Property
@@ -195,8 +195,8 @@ Public Class FeeEntity
             ' If the value changes then set it and mark the items dictionary as invalid (to be regened)
             If (CObj(_feeApplyObjectID) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse ((Not CObj(Value) Is Nothing) AndAlso (Not _feeApplyObjectID.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_feeApplyObjectID) Is Nothing)) Then
                 _feeApplyObjectID = Value
-                OnPropertyChanged("FeeApplyObjectID")
                 _items = Nothing
+                OnPropertyChanged("FeeApplyObjectID")
             End If
         End Set
     End Property
@@ -210,8 +210,8 @@ Public Class FeeEntity
             ' If the value changes then set it and mark the items dictionary as invalid (to be regened)
             If (CObj(_feeTypeID) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse ((Not CObj(Value) Is Nothing) AndAlso (Not _feeTypeID.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_feeTypeID) Is Nothing)) Then
                 _feeTypeID = Value
-                OnPropertyChanged("FeeTypeID")
                 _items = Nothing
+                OnPropertyChanged("FeeTypeID")
             End If
         End Set
     End Property
@@ -225,8 +225,8 @@ Public Class FeeEntity
             ' If the value changes then set it and mark the items dictionary as invalid (to be regened)
             If (_feeTitle Is Nothing AndAlso Not Value Is Nothing) OrElse ((Not Value Is Nothing) AndAlso (Not _feeTitle.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _feeTitle Is Nothing)) Then
                 _feeTitle = Value
-                OnPropertyChanged("FeeTitle")
                 _items = Nothing
+                OnPropertyChanged("FeeTitle")
             End If
         End Set
     End Property
@@ -240,8 +240,8 @@ Public Class FeeEntity
             ' If the value changes then set it and mark the items dictionary as invalid (to be regened)
             If (_feeApplyObjectName Is Nothing AndAlso Not Value Is Nothing) OrElse ((Not Value Is Nothing) AndAlso (Not _feeApplyObjectName.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _feeApplyObjectName Is Nothing)) Then
                 _feeApplyObjectName = Value
-                OnPropertyChanged("FeeApplyObjectName")
                 _items = Nothing
+                OnPropertyChanged("FeeApplyObjectName")
             End If
         End Set
     End Property
@@ -255,8 +255,8 @@ Public Class FeeEntity
             ' If the value changes then set it and mark the items dictionary as invalid (to be regened)
             If (_feeApplyObjectFormula Is Nothing AndAlso Not Value Is Nothing) OrElse ((Not Value Is Nothing) AndAlso (Not _feeApplyObjectFormula.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _feeApplyObjectFormula Is Nothing)) Then
                 _feeApplyObjectFormula = Value
-                OnPropertyChanged("FeeApplyObjectFormula")
                 _items = Nothing
+                OnPropertyChanged("FeeApplyObjectFormula")
             End If
         End Set
     End Property
@@ -270,8 +270,8 @@ Public Class FeeEntity
             ' If the value changes then set it and mark the items dictionary as invalid (to be regened)
             If (CObj(_accountingExportable) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse ((Not CObj(Value) Is Nothing) AndAlso (Not _accountingExportable.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_accountingExportable) Is Nothing)) Then
                 _accountingExportable = Value
-                OnPropertyChanged("AccountingExportable")
                 _items = Nothing
+                OnPropertyChanged("AccountingExportable")
             End If
         End Set
     End Property
@@ -285,8 +285,8 @@ Public Class FeeEntity
             ' If the value changes then set it and mark the items dictionary as invalid (to be regened)
             If (CObj(_bankingExportable) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse ((Not CObj(Value) Is Nothing) AndAlso (Not _bankingExportable.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_bankingExportable) Is Nothing)) Then
                 _bankingExportable = Value
-                OnPropertyChanged("BankingExportable")
                 _items = Nothing
+                OnPropertyChanged("BankingExportable")
             End If
         End Set
     End Property
@@ -300,8 +300,8 @@ Public Class FeeEntity
             ' If the value changes then set it and mark the items dictionary as invalid (to be regened)
             If (_bankAccount Is Nothing AndAlso Not Value Is Nothing) OrElse ((Not Value Is Nothing) AndAlso (Not _bankAccount.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _bankAccount Is Nothing)) Then
                 _bankAccount = Value
-                OnPropertyChanged("BankAccount")
                 _items = Nothing
+                OnPropertyChanged("BankAccount")
             End If
         End Set
     End Property
@@ -315,8 +315,8 @@ Public Class FeeEntity
             ' If the value changes then set it and mark the items dictionary as invalid (to be regened)
             If (CObj(_taxCode) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse ((Not CObj(Value) Is Nothing) AndAlso (Not _taxCode.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_taxCode) Is Nothing)) Then
                 _taxCode = Value
-                OnPropertyChanged("TaxCode")
                 _items = Nothing
+                OnPropertyChanged("TaxCode")
             End If
         End Set
     End Property

@@ -289,11 +289,11 @@ Public Class FifteenMinutesByServiceType
             ' case-sensitive, so changing "a" to "A" counts as a change.
             If (_storeNumber Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not _storeNumber.Equals(Value) OrElse Value Is Nothing AndAlso Not _storeNumber Is Nothing) Then
                 _storeNumber = Value
-                OnPropertyChanged("StoreNumber")
                 ' Clearing the cache makes the next Items read rebuild it from the current
                 ' fields. A write that goes straight to a field, as the constructors do, skips
                 ' this step and raises no event.
                 _items = Nothing
+                OnPropertyChanged("StoreNumber")
             End If
         End Set
     End Property
@@ -312,8 +312,8 @@ Public Class FifteenMinutesByServiceType
             ' change and the stored scale stays 1.0.
             If (CObj(_netSales) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not _netSales.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_netSales) Is Nothing) Then
                 _netSales = Value
-                OnPropertyChanged("NetSales")
                 _items = Nothing
+                OnPropertyChanged("NetSales")
             End If
         End Set
     End Property
@@ -328,8 +328,8 @@ Public Class FifteenMinutesByServiceType
         Set(ByVal Value As Integer)
             If (CObj(_transactionCount) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not _transactionCount.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_transactionCount) Is Nothing) Then
                 _transactionCount = Value
-                OnPropertyChanged("TransactionCount")
                 _items = Nothing
+                OnPropertyChanged("TransactionCount")
             End If
         End Set
     End Property
@@ -344,8 +344,8 @@ Public Class FifteenMinutesByServiceType
         Set(ByVal Value As Decimal)
             If (CObj(_checkAvg) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not _checkAvg.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_checkAvg) Is Nothing) Then
                 _checkAvg = Value
-                OnPropertyChanged("CheckAvg")
                 _items = Nothing
+                OnPropertyChanged("CheckAvg")
             End If
         End Set
     End Property
@@ -360,8 +360,8 @@ Public Class FifteenMinutesByServiceType
         Set(ByVal Value As Date)
             If (CObj(_currentDate) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not _currentDate.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_currentDate) Is Nothing) Then
                 _currentDate = Value
-                OnPropertyChanged("CurrentDate")
                 _items = Nothing
+                OnPropertyChanged("CurrentDate")
             End If
         End Set
     End Property
@@ -376,8 +376,8 @@ Public Class FifteenMinutesByServiceType
         Set(ByVal Value As String)
             If (_currentDateString Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not _currentDateString.Equals(Value) OrElse Value Is Nothing AndAlso Not _currentDateString Is Nothing) Then
                 _currentDateString = Value
-                OnPropertyChanged("CurrentDateString")
                 _items = Nothing
+                OnPropertyChanged("CurrentDateString")
             End If
         End Set
     End Property
@@ -392,8 +392,8 @@ Public Class FifteenMinutesByServiceType
         Set(ByVal Value As Date)
             If (CObj(_intervalStart) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not _intervalStart.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_intervalStart) Is Nothing) Then
                 _intervalStart = Value
-                OnPropertyChanged("IntervalStart")
                 _items = Nothing
+                OnPropertyChanged("IntervalStart")
             End If
         End Set
     End Property
@@ -408,8 +408,8 @@ Public Class FifteenMinutesByServiceType
         Set(ByVal Value As String)
             If (_intervalStartString Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not _intervalStartString.Equals(Value) OrElse Value Is Nothing AndAlso Not _intervalStartString Is Nothing) Then
                 _intervalStartString = Value
-                OnPropertyChanged("IntervalStartString")
                 _items = Nothing
+                OnPropertyChanged("IntervalStartString")
             End If
         End Set
     End Property
@@ -424,8 +424,8 @@ Public Class FifteenMinutesByServiceType
         Set(ByVal Value As Date)
             If (CObj(_intervalEnd) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not _intervalEnd.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_intervalEnd) Is Nothing) Then
                 _intervalEnd = Value
-                OnPropertyChanged("IntervalEnd")
                 _items = Nothing
+                OnPropertyChanged("IntervalEnd")
             End If
         End Set
     End Property
@@ -440,8 +440,8 @@ Public Class FifteenMinutesByServiceType
         Set(ByVal Value As String)
             If (_intervalEndString Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not _intervalEndString.Equals(Value) OrElse Value Is Nothing AndAlso Not _intervalEndString Is Nothing) Then
                 _intervalEndString = Value
-                OnPropertyChanged("IntervalEndString")
                 _items = Nothing
+                OnPropertyChanged("IntervalEndString")
             End If
         End Set
     End Property
@@ -456,8 +456,8 @@ Public Class FifteenMinutesByServiceType
         Set(ByVal Value As Date)
             If (CObj(_tradingDate) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not _tradingDate.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_tradingDate) Is Nothing) Then
                 _tradingDate = Value
-                OnPropertyChanged("TradingDate")
                 _items = Nothing
+                OnPropertyChanged("TradingDate")
             End If
         End Set
     End Property
@@ -472,8 +472,8 @@ Public Class FifteenMinutesByServiceType
         Set(ByVal Value As String)
             If (_tradingDateString Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not _tradingDateString.Equals(Value) OrElse Value Is Nothing AndAlso Not _tradingDateString Is Nothing) Then
                 _tradingDateString = Value
-                OnPropertyChanged("TradingDateString")
                 _items = Nothing
+                OnPropertyChanged("TradingDateString")
             End If
         End Set
     End Property
@@ -488,8 +488,8 @@ Public Class FifteenMinutesByServiceType
         Set(ByVal Value As Decimal)
             If (CObj(_minuteStart) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not _minuteStart.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_minuteStart) Is Nothing) Then
                 _minuteStart = Value
-                OnPropertyChanged("MinuteStart")
                 _items = Nothing
+                OnPropertyChanged("MinuteStart")
             End If
         End Set
     End Property
@@ -504,8 +504,8 @@ Public Class FifteenMinutesByServiceType
         Set(ByVal Value As Decimal)
             If (CObj(_intervalAmount) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not _intervalAmount.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_intervalAmount) Is Nothing) Then
                 _intervalAmount = Value
-                OnPropertyChanged("IntervalAmount")
                 _items = Nothing
+                OnPropertyChanged("IntervalAmount")
             End If
         End Set
     End Property
@@ -520,8 +520,8 @@ Public Class FifteenMinutesByServiceType
         Set(ByVal Value As Integer)
             If (CObj(_intervalCount) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not _intervalCount.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_intervalCount) Is Nothing) Then
                 _intervalCount = Value
-                OnPropertyChanged("IntervalCount")
                 _items = Nothing
+                OnPropertyChanged("IntervalCount")
             End If
         End Set
     End Property
@@ -536,8 +536,8 @@ Public Class FifteenMinutesByServiceType
         Set(ByVal Value As Decimal)
             If (CObj(_intervalAvg) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not _intervalAvg.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_intervalAvg) Is Nothing) Then
                 _intervalAvg = Value
-                OnPropertyChanged("IntervalAvg")
                 _items = Nothing
+                OnPropertyChanged("IntervalAvg")
             End If
         End Set
     End Property
@@ -552,8 +552,8 @@ Public Class FifteenMinutesByServiceType
         Set(ByVal Value As Decimal)
             If (CObj(_intervalCumulativeAmount) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not _intervalCumulativeAmount.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_intervalCumulativeAmount) Is Nothing) Then
                 _intervalCumulativeAmount = Value
-                OnPropertyChanged("IntervalCumulativeAmount")
                 _items = Nothing
+                OnPropertyChanged("IntervalCumulativeAmount")
             End If
         End Set
     End Property
@@ -571,8 +571,8 @@ Public Class FifteenMinutesByServiceType
             ' not clear the Items cache.
             If (_serviceTypeDetails Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not _serviceTypeDetails.Equals(Value) OrElse Value Is Nothing AndAlso Not _serviceTypeDetails Is Nothing) Then
                 _serviceTypeDetails = Value
-                OnPropertyChanged("ServiceTypeDetails")
                 _items = Nothing
+                OnPropertyChanged("ServiceTypeDetails")
             End If
         End Set
     End Property
@@ -809,8 +809,8 @@ Public Class ForecastAPIRejected
             ' raises no event and keeps the Items cache.
             If (CObj(_entityId) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not _entityId.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_entityId) Is Nothing) Then
                 _entityId = Value
-                OnPropertyChanged("EntityId")
                 _items = Nothing
+                OnPropertyChanged("EntityId")
             End If
         End Set
     End Property
@@ -827,8 +827,8 @@ Public Class ForecastAPIRejected
             ' The comparison is ordinal and case-sensitive.
             If (_storeNumber Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not _storeNumber.Equals(Value) OrElse Value Is Nothing AndAlso Not _storeNumber Is Nothing) Then
                 _storeNumber = Value
-                OnPropertyChanged("StoreNumber")
                 _items = Nothing
+                OnPropertyChanged("StoreNumber")
             End If
         End Set
     End Property
@@ -843,8 +843,8 @@ Public Class ForecastAPIRejected
         Set(ByVal Value As String)
             If (_applyDate Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not _applyDate.Equals(Value) OrElse Value Is Nothing AndAlso Not _applyDate Is Nothing) Then
                 _applyDate = Value
-                OnPropertyChanged("ApplyDate")
                 _items = Nothing
+                OnPropertyChanged("ApplyDate")
             End If
         End Set
     End Property
@@ -859,8 +859,8 @@ Public Class ForecastAPIRejected
         Set(ByVal Value As String)
             If (_rejectionMessage Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not _rejectionMessage.Equals(Value) OrElse Value Is Nothing AndAlso Not _rejectionMessage Is Nothing) Then
                 _rejectionMessage = Value
-                OnPropertyChanged("RejectionMessage")
                 _items = Nothing
+                OnPropertyChanged("RejectionMessage")
             End If
         End Set
     End Property

@@ -110,14 +110,14 @@ Public Class FifteenMinutesSalesExportData
                 (value IsNot Nothing AndAlso Not _storeNumber.Equals(value)) OrElse _
                 (value Is Nothing AndAlso _storeNumber IsNot Nothing) Then
                 _storeNumber = value
-                ' The notification is raised before the cache is cleared. A handler that reads
-                ' Items while handling it still gets the dictionary built from the old values.
-                ' Moving the clear above the notification would change what handlers see.
-                OnPropertyChanged("StoreNumber")
+                ' The cache is cleared before the notification is raised. A handler that reads
+                ' Items while handling it gets a dictionary built from the new values.
+                ' Moving the clear below the notification would change what handlers see.
                 ' Items is built once and reused. Clearing it here makes the next Items read
                 ' rebuild from the fields. Any new setter must do the same, or Items keeps
                 ' reporting the old value.
                 _items = Nothing
+                OnPropertyChanged("StoreNumber")
             End If
         End Set
     End Property
@@ -137,8 +137,8 @@ Public Class FifteenMinutesSalesExportData
                 (CObj(value) IsNot Nothing AndAlso Not _netSales.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso CObj(_netSales) IsNot Nothing) Then
                 _netSales = value
-                OnPropertyChanged("NetSales")
                 _items = Nothing
+                OnPropertyChanged("NetSales")
             End If
         End Set
     End Property
@@ -155,8 +155,8 @@ Public Class FifteenMinutesSalesExportData
                 (value IsNot Nothing AndAlso Not _serviceType.Equals(value)) OrElse _
                 (value Is Nothing AndAlso _serviceType IsNot Nothing) Then
                 _serviceType = value
-                OnPropertyChanged("ServiceType")
                 _items = Nothing
+                OnPropertyChanged("ServiceType")
             End If
         End Set
     End Property
@@ -175,8 +175,8 @@ Public Class FifteenMinutesSalesExportData
                 (CObj(value) IsNot Nothing AndAlso Not _serviceTypeEnum.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso CObj(_serviceTypeEnum) IsNot Nothing) Then
                 _serviceTypeEnum = value
-                OnPropertyChanged("ServiceTypeEnum")
                 _items = Nothing
+                OnPropertyChanged("ServiceTypeEnum")
             End If
         End Set
     End Property
@@ -193,8 +193,8 @@ Public Class FifteenMinutesSalesExportData
                 (CObj(value) IsNot Nothing AndAlso Not _transactionCount.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso CObj(_transactionCount) IsNot Nothing) Then
                 _transactionCount = value
-                OnPropertyChanged("TransactionCount")
                 _items = Nothing
+                OnPropertyChanged("TransactionCount")
             End If
         End Set
     End Property
@@ -215,8 +215,8 @@ Public Class FifteenMinutesSalesExportData
                 (CObj(value) IsNot Nothing AndAlso Not _checkAvg.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso CObj(_checkAvg) IsNot Nothing) Then
                 _checkAvg = value
-                OnPropertyChanged("CheckAvg")
                 _items = Nothing
+                OnPropertyChanged("CheckAvg")
             End If
         End Set
     End Property
@@ -236,8 +236,8 @@ Public Class FifteenMinutesSalesExportData
                 (CObj(value) IsNot Nothing AndAlso Not _currentDate.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso CObj(_currentDate) IsNot Nothing) Then
                 _currentDate = value
-                OnPropertyChanged("CurrentDate")
                 _items = Nothing
+                OnPropertyChanged("CurrentDate")
             End If
         End Set
     End Property
@@ -254,8 +254,8 @@ Public Class FifteenMinutesSalesExportData
                 (value IsNot Nothing AndAlso Not _currentDateString.Equals(value)) OrElse _
                 (value Is Nothing AndAlso _currentDateString IsNot Nothing) Then
                 _currentDateString = value
-                OnPropertyChanged("CurrentDateString")
                 _items = Nothing
+                OnPropertyChanged("CurrentDateString")
             End If
         End Set
     End Property
@@ -272,8 +272,8 @@ Public Class FifteenMinutesSalesExportData
                 (CObj(value) IsNot Nothing AndAlso Not _intervalStart.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso CObj(_intervalStart) IsNot Nothing) Then
                 _intervalStart = value
-                OnPropertyChanged("IntervalStart")
                 _items = Nothing
+                OnPropertyChanged("IntervalStart")
             End If
         End Set
     End Property
@@ -290,8 +290,8 @@ Public Class FifteenMinutesSalesExportData
                 (value IsNot Nothing AndAlso Not _intervalEndString.Equals(value)) OrElse _
                 (value Is Nothing AndAlso _intervalEndString IsNot Nothing) Then
                 _intervalEndString = value
-                OnPropertyChanged("IntervalEndString")
                 _items = Nothing
+                OnPropertyChanged("IntervalEndString")
             End If
         End Set
     End Property
@@ -308,8 +308,8 @@ Public Class FifteenMinutesSalesExportData
                 (value IsNot Nothing AndAlso Not _intervalStartString.Equals(value)) OrElse _
                 (value Is Nothing AndAlso _intervalStartString IsNot Nothing) Then
                 _intervalStartString = value
-                OnPropertyChanged("IntervalStartString")
                 _items = Nothing
+                OnPropertyChanged("IntervalStartString")
             End If
         End Set
     End Property
@@ -326,8 +326,8 @@ Public Class FifteenMinutesSalesExportData
                 (CObj(value) IsNot Nothing AndAlso Not _intervalEnd.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso CObj(_intervalEnd) IsNot Nothing) Then
                 _intervalEnd = value
-                OnPropertyChanged("IntervalEnd")
                 _items = Nothing
+                OnPropertyChanged("IntervalEnd")
             End If
         End Set
     End Property
@@ -344,8 +344,8 @@ Public Class FifteenMinutesSalesExportData
                 (CObj(value) IsNot Nothing AndAlso Not _tradingDate.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso CObj(_tradingDate) IsNot Nothing) Then
                 _tradingDate = value
-                OnPropertyChanged("TradingDate")
                 _items = Nothing
+                OnPropertyChanged("TradingDate")
             End If
         End Set
     End Property
@@ -362,8 +362,8 @@ Public Class FifteenMinutesSalesExportData
                 (value IsNot Nothing AndAlso Not _tradingDateString.Equals(value)) OrElse _
                 (value Is Nothing AndAlso _tradingDateString IsNot Nothing) Then
                 _tradingDateString = value
-                OnPropertyChanged("TradingDateString")
                 _items = Nothing
+                OnPropertyChanged("TradingDateString")
             End If
         End Set
     End Property
@@ -380,8 +380,8 @@ Public Class FifteenMinutesSalesExportData
                 (CObj(value) IsNot Nothing AndAlso Not _minuteStart.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso CObj(_minuteStart) IsNot Nothing) Then
                 _minuteStart = value
-                OnPropertyChanged("MinuteStart")
                 _items = Nothing
+                OnPropertyChanged("MinuteStart")
             End If
         End Set
     End Property
@@ -398,8 +398,8 @@ Public Class FifteenMinutesSalesExportData
                 (CObj(value) IsNot Nothing AndAlso Not _serviceTypeNetSales.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso CObj(_serviceTypeNetSales) IsNot Nothing) Then
                 _serviceTypeNetSales = value
-                OnPropertyChanged("ServiceTypeNetSales")
                 _items = Nothing
+                OnPropertyChanged("ServiceTypeNetSales")
             End If
         End Set
     End Property
@@ -416,8 +416,8 @@ Public Class FifteenMinutesSalesExportData
                 (CObj(value) IsNot Nothing AndAlso Not _serviceTypeTransactionCount.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso CObj(_serviceTypeTransactionCount) IsNot Nothing) Then
                 _serviceTypeTransactionCount = value
-                OnPropertyChanged("ServiceTypeTransactionCount")
                 _items = Nothing
+                OnPropertyChanged("ServiceTypeTransactionCount")
             End If
         End Set
     End Property
@@ -437,8 +437,8 @@ Public Class FifteenMinutesSalesExportData
                 (CObj(value) IsNot Nothing AndAlso Not _serviceTypeCheckAverage.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso CObj(_serviceTypeCheckAverage) IsNot Nothing) Then
                 _serviceTypeCheckAverage = value
-                OnPropertyChanged("ServiceTypeCheckAverage")
                 _items = Nothing
+                OnPropertyChanged("ServiceTypeCheckAverage")
             End If
         End Set
     End Property
@@ -455,8 +455,8 @@ Public Class FifteenMinutesSalesExportData
                 (CObj(value) IsNot Nothing AndAlso Not _serviceTypeCumulativeSales.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso CObj(_serviceTypeCumulativeSales) IsNot Nothing) Then
                 _serviceTypeCumulativeSales = value
-                OnPropertyChanged("ServiceTypeCumulativeSales")
                 _items = Nothing
+                OnPropertyChanged("ServiceTypeCumulativeSales")
             End If
         End Set
     End Property
@@ -473,8 +473,8 @@ Public Class FifteenMinutesSalesExportData
                 (CObj(value) IsNot Nothing AndAlso Not _intervalAmount.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso CObj(_intervalAmount) IsNot Nothing) Then
                 _intervalAmount = value
-                OnPropertyChanged("IntervalAmount")
                 _items = Nothing
+                OnPropertyChanged("IntervalAmount")
             End If
         End Set
     End Property
@@ -491,8 +491,8 @@ Public Class FifteenMinutesSalesExportData
                 (CObj(value) IsNot Nothing AndAlso Not _intervalCount.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso CObj(_intervalCount) IsNot Nothing) Then
                 _intervalCount = value
-                OnPropertyChanged("IntervalCount")
                 _items = Nothing
+                OnPropertyChanged("IntervalCount")
             End If
         End Set
     End Property
@@ -509,8 +509,8 @@ Public Class FifteenMinutesSalesExportData
                 (CObj(value) IsNot Nothing AndAlso Not _intervalAvg.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso CObj(_intervalAvg) IsNot Nothing) Then
                 _intervalAvg = value
-                OnPropertyChanged("IntervalAvg")
                 _items = Nothing
+                OnPropertyChanged("IntervalAvg")
             End If
         End Set
     End Property
@@ -527,8 +527,8 @@ Public Class FifteenMinutesSalesExportData
                 (CObj(value) IsNot Nothing AndAlso Not _intervalCumulativeAmount.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso CObj(_intervalCumulativeAmount) IsNot Nothing) Then
                 _intervalCumulativeAmount = value
-                OnPropertyChanged("IntervalCumulativeAmount")
                 _items = Nothing
+                OnPropertyChanged("IntervalCumulativeAmount")
             End If
         End Set
     End Property

@@ -130,11 +130,10 @@ Public Class FloatCountSettings
             ' drops the cache. Every non-string setter below has the same shape.
             If (CObj(Me._floatCountSettingsID) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._floatCountSettingsID.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._floatCountSettingsID) IsNot Nothing) Then
                 Me._floatCountSettingsID = Value
-                OnPropertyChanged("FloatCountSettingsID")
-                ' Anything OnPropertyChanged runs that reads Items before this line can still
-                ' get the dictionary cached before the change, if one had been built. The
-                ' cache is dropped only after the event call returns.
+                ' The cache is dropped before the event call, so anything OnPropertyChanged
+                ' runs that reads Items gets the new value.
                 _items = Nothing
+                OnPropertyChanged("FloatCountSettingsID")
             End If
         End Set
     End Property
@@ -156,8 +155,8 @@ Public Class FloatCountSettings
             ' Nothing to "" does. The other string setters follow the same rules.
             If (Me._description Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not Me._description.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._description IsNot Nothing) Then
                 Me._description = Value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -169,8 +168,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._useBlindCount) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._useBlindCount.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._useBlindCount) IsNot Nothing) Then
                 Me._useBlindCount = Value
-                OnPropertyChanged("UseBlindCount")
                 _items = Nothing
+                OnPropertyChanged("UseBlindCount")
             End If
         End Set
     End Property
@@ -182,8 +181,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Byte)
             If (CObj(Me._cashCountDisplay) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._cashCountDisplay.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._cashCountDisplay) IsNot Nothing) Then
                 Me._cashCountDisplay = Value
-                OnPropertyChanged("CashCountDisplay")
                 _items = Nothing
+                OnPropertyChanged("CashCountDisplay")
             End If
         End Set
     End Property
@@ -195,8 +194,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._allowRelease) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._allowRelease.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._allowRelease) IsNot Nothing) Then
                 Me._allowRelease = Value
-                OnPropertyChanged("AllowRelease")
                 _items = Nothing
+                OnPropertyChanged("AllowRelease")
             End If
         End Set
     End Property
@@ -208,8 +207,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._allowVariance) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._allowVariance.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._allowVariance) IsNot Nothing) Then
                 Me._allowVariance = Value
-                OnPropertyChanged("AllowVariance")
                 _items = Nothing
+                OnPropertyChanged("AllowVariance")
             End If
         End Set
     End Property
@@ -221,8 +220,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._showRegisters) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._showRegisters.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showRegisters) IsNot Nothing) Then
                 Me._showRegisters = Value
-                OnPropertyChanged("ShowRegisters")
                 _items = Nothing
+                OnPropertyChanged("ShowRegisters")
             End If
         End Set
     End Property
@@ -234,8 +233,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._showLooseCoins) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._showLooseCoins.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showLooseCoins) IsNot Nothing) Then
                 Me._showLooseCoins = Value
-                OnPropertyChanged("ShowLooseCoins")
                 _items = Nothing
+                OnPropertyChanged("ShowLooseCoins")
             End If
         End Set
     End Property
@@ -247,8 +246,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._showWitnessForMorning) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._showWitnessForMorning.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showWitnessForMorning) IsNot Nothing) Then
                 Me._showWitnessForMorning = Value
-                OnPropertyChanged("ShowWitnessForMorning")
                 _items = Nothing
+                OnPropertyChanged("ShowWitnessForMorning")
             End If
         End Set
     End Property
@@ -260,8 +259,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._showWitnessForChangeOver) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._showWitnessForChangeOver.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showWitnessForChangeOver) IsNot Nothing) Then
                 Me._showWitnessForChangeOver = Value
-                OnPropertyChanged("ShowWitnessForChangeOver")
                 _items = Nothing
+                OnPropertyChanged("ShowWitnessForChangeOver")
             End If
         End Set
     End Property
@@ -273,8 +272,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._showWitnessForNight) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._showWitnessForNight.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showWitnessForNight) IsNot Nothing) Then
                 Me._showWitnessForNight = Value
-                OnPropertyChanged("ShowWitnessForNight")
                 _items = Nothing
+                OnPropertyChanged("ShowWitnessForNight")
             End If
         End Set
     End Property
@@ -286,8 +285,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._showChangeRebank) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._showChangeRebank.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showChangeRebank) IsNot Nothing) Then
                 Me._showChangeRebank = Value
-                OnPropertyChanged("ShowChangeRebank")
                 _items = Nothing
+                OnPropertyChanged("ShowChangeRebank")
             End If
         End Set
     End Property
@@ -299,8 +298,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._showChangeReceive) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._showChangeReceive.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showChangeReceive) IsNot Nothing) Then
                 Me._showChangeReceive = Value
-                OnPropertyChanged("ShowChangeReceive")
                 _items = Nothing
+                OnPropertyChanged("ShowChangeReceive")
             End If
         End Set
     End Property
@@ -312,8 +311,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._showChangeSwap) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._showChangeSwap.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showChangeSwap) IsNot Nothing) Then
                 Me._showChangeSwap = Value
-                OnPropertyChanged("ShowChangeSwap")
                 _items = Nothing
+                OnPropertyChanged("ShowChangeSwap")
             End If
         End Set
     End Property
@@ -325,8 +324,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._showChangeBagNo) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._showChangeBagNo.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showChangeBagNo) IsNot Nothing) Then
                 Me._showChangeBagNo = Value
-                OnPropertyChanged("ShowChangeBagNo")
                 _items = Nothing
+                OnPropertyChanged("ShowChangeBagNo")
             End If
         End Set
     End Property
@@ -342,8 +341,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As String)
             If (Me._changeBagNoDefaultValue Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not Me._changeBagNoDefaultValue.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._changeBagNoDefaultValue IsNot Nothing) Then
                 Me._changeBagNoDefaultValue = Value
-                OnPropertyChanged("ChangeBagNoDefaultValue")
                 _items = Nothing
+                OnPropertyChanged("ChangeBagNoDefaultValue")
             End If
         End Set
     End Property
@@ -357,8 +356,8 @@ Public Class FloatCountSettings
             ' raises no event, and the field and Items keep 1.0.
             If (CObj(Me._varianceToleranceForReason) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._varianceToleranceForReason.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._varianceToleranceForReason) IsNot Nothing) Then
                 Me._varianceToleranceForReason = Value
-                OnPropertyChanged("VarianceToleranceForReason")
                 _items = Nothing
+                OnPropertyChanged("VarianceToleranceForReason")
             End If
         End Set
     End Property
@@ -370,8 +369,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Decimal)
             If (CObj(Me._varianceToleranceForNotification) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._varianceToleranceForNotification.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._varianceToleranceForNotification) IsNot Nothing) Then
                 Me._varianceToleranceForNotification = Value
-                OnPropertyChanged("VarianceToleranceForNotification")
                 _items = Nothing
+                OnPropertyChanged("VarianceToleranceForNotification")
             End If
         End Set
     End Property
@@ -383,8 +382,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._showDisclaimers) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._showDisclaimers.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showDisclaimers) IsNot Nothing) Then
                 Me._showDisclaimers = Value
-                OnPropertyChanged("ShowDisclaimers")
                 _items = Nothing
+                OnPropertyChanged("ShowDisclaimers")
             End If
         End Set
     End Property
@@ -396,8 +395,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._showComment) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._showComment.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showComment) IsNot Nothing) Then
                 Me._showComment = Value
-                OnPropertyChanged("ShowComment")
                 _items = Nothing
+                OnPropertyChanged("ShowComment")
             End If
         End Set
     End Property
@@ -409,8 +408,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._autoPopulateRegisters) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._autoPopulateRegisters.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._autoPopulateRegisters) IsNot Nothing) Then
                 Me._autoPopulateRegisters = Value
-                OnPropertyChanged("AutoPopulateRegisters")
                 _items = Nothing
+                OnPropertyChanged("AutoPopulateRegisters")
             End If
         End Set
     End Property
@@ -426,8 +425,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Integer)
             If (CObj(Me._recountAllowance) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._recountAllowance.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._recountAllowance) IsNot Nothing) Then
                 Me._recountAllowance = Value
-                OnPropertyChanged("RecountAllowance")
                 _items = Nothing
+                OnPropertyChanged("RecountAllowance")
             End If
         End Set
     End Property
@@ -439,8 +438,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._showFinalMessage) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._showFinalMessage.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showFinalMessage) IsNot Nothing) Then
                 Me._showFinalMessage = Value
-                OnPropertyChanged("ShowFinalMessage")
                 _items = Nothing
+                OnPropertyChanged("ShowFinalMessage")
             End If
         End Set
     End Property
@@ -456,8 +455,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As String)
             If (Me._printOnVarianceFilePath Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not Me._printOnVarianceFilePath.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._printOnVarianceFilePath IsNot Nothing) Then
                 Me._printOnVarianceFilePath = Value
-                OnPropertyChanged("PrintOnVarianceFilePath")
                 _items = Nothing
+                OnPropertyChanged("PrintOnVarianceFilePath")
             End If
         End Set
     End Property
@@ -469,8 +468,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._showBankingInfo) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._showBankingInfo.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showBankingInfo) IsNot Nothing) Then
                 Me._showBankingInfo = Value
-                OnPropertyChanged("ShowBankingInfo")
                 _items = Nothing
+                OnPropertyChanged("ShowBankingInfo")
             End If
         End Set
     End Property
@@ -486,8 +485,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As String)
             If (Me._bankingDenominationCutoff Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not Me._bankingDenominationCutoff.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._bankingDenominationCutoff IsNot Nothing) Then
                 Me._bankingDenominationCutoff = Value
-                OnPropertyChanged("BankingDenominationCutoff")
                 _items = Nothing
+                OnPropertyChanged("BankingDenominationCutoff")
             End If
         End Set
     End Property
@@ -499,8 +498,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._useChangeFund) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._useChangeFund.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._useChangeFund) IsNot Nothing) Then
                 Me._useChangeFund = Value
-                OnPropertyChanged("UseChangeFund")
                 _items = Nothing
+                OnPropertyChanged("UseChangeFund")
             End If
         End Set
     End Property
@@ -512,8 +511,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Byte)
             If (CObj(Me._changeReceiveCashCountDisplay) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._changeReceiveCashCountDisplay.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._changeReceiveCashCountDisplay) IsNot Nothing) Then
                 Me._changeReceiveCashCountDisplay = Value
-                OnPropertyChanged("ChangeReceiveCashCountDisplay")
                 _items = Nothing
+                OnPropertyChanged("ChangeReceiveCashCountDisplay")
             End If
         End Set
     End Property
@@ -525,8 +524,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Byte)
             If (CObj(Me._changeRebankCashCountDisplay) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._changeRebankCashCountDisplay.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._changeRebankCashCountDisplay) IsNot Nothing) Then
                 Me._changeRebankCashCountDisplay = Value
-                OnPropertyChanged("ChangeRebankCashCountDisplay")
                 _items = Nothing
+                OnPropertyChanged("ChangeRebankCashCountDisplay")
             End If
         End Set
     End Property
@@ -538,8 +537,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._showWitnessForChangeReceive) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._showWitnessForChangeReceive.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showWitnessForChangeReceive) IsNot Nothing) Then
                 Me._showWitnessForChangeReceive = Value
-                OnPropertyChanged("ShowWitnessForChangeReceive")
                 _items = Nothing
+                OnPropertyChanged("ShowWitnessForChangeReceive")
             End If
         End Set
     End Property
@@ -551,8 +550,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._showWitnessForChangeRebank) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._showWitnessForChangeRebank.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showWitnessForChangeRebank) IsNot Nothing) Then
                 Me._showWitnessForChangeRebank = Value
-                OnPropertyChanged("ShowWitnessForChangeRebank")
                 _items = Nothing
+                OnPropertyChanged("ShowWitnessForChangeRebank")
             End If
         End Set
     End Property
@@ -564,8 +563,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._syncOffline) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._syncOffline.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._syncOffline) IsNot Nothing) Then
                 Me._syncOffline = Value
-                OnPropertyChanged("SyncOffline")
                 _items = Nothing
+                OnPropertyChanged("SyncOffline")
             End If
         End Set
     End Property
@@ -577,8 +576,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._singleAuthorisationButton) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._singleAuthorisationButton.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._singleAuthorisationButton) IsNot Nothing) Then
                 Me._singleAuthorisationButton = Value
-                OnPropertyChanged("SingleAuthorisationButton")
                 _items = Nothing
+                OnPropertyChanged("SingleAuthorisationButton")
             End If
         End Set
     End Property
@@ -590,8 +589,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._allowBagNumberEdit) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._allowBagNumberEdit.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._allowBagNumberEdit) IsNot Nothing) Then
                 Me._allowBagNumberEdit = Value
-                OnPropertyChanged("AllowBagNumberEdit")
                 _items = Nothing
+                OnPropertyChanged("AllowBagNumberEdit")
             End If
         End Set
     End Property
@@ -603,8 +602,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._showTargetStoreFloat) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._showTargetStoreFloat.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showTargetStoreFloat) IsNot Nothing) Then
                 Me._showTargetStoreFloat = Value
-                OnPropertyChanged("ShowTargetStoreFloat")
                 _items = Nothing
+                OnPropertyChanged("ShowTargetStoreFloat")
             End If
         End Set
     End Property
@@ -616,8 +615,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._registerConfirmationEnabled) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._registerConfirmationEnabled.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._registerConfirmationEnabled) IsNot Nothing) Then
                 Me._registerConfirmationEnabled = Value
-                OnPropertyChanged("RegisterConfirmationEnabled")
                 _items = Nothing
+                OnPropertyChanged("RegisterConfirmationEnabled")
             End If
         End Set
     End Property
@@ -629,8 +628,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._enforceSeparateAuthorisingUsers) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._enforceSeparateAuthorisingUsers.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._enforceSeparateAuthorisingUsers) IsNot Nothing) Then
                 Me._enforceSeparateAuthorisingUsers = Value
-                OnPropertyChanged("EnforceSeparateAuthorisingUsers")
                 _items = Nothing
+                OnPropertyChanged("EnforceSeparateAuthorisingUsers")
             End If
         End Set
     End Property
@@ -642,8 +641,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._showCustom1OnChangeReceived) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._showCustom1OnChangeReceived.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showCustom1OnChangeReceived) IsNot Nothing) Then
                 Me._showCustom1OnChangeReceived = Value
-                OnPropertyChanged("ShowCustom1OnChangeReceived")
                 _items = Nothing
+                OnPropertyChanged("ShowCustom1OnChangeReceived")
             End If
         End Set
     End Property
@@ -655,8 +654,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._showCustom1OnChangeRebank) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._showCustom1OnChangeRebank.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showCustom1OnChangeRebank) IsNot Nothing) Then
                 Me._showCustom1OnChangeRebank = Value
-                OnPropertyChanged("ShowCustom1OnChangeRebank")
                 _items = Nothing
+                OnPropertyChanged("ShowCustom1OnChangeRebank")
             End If
         End Set
     End Property
@@ -668,8 +667,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._showCustom2OnChangeRebank) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._showCustom2OnChangeRebank.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showCustom2OnChangeRebank) IsNot Nothing) Then
                 Me._showCustom2OnChangeRebank = Value
-                OnPropertyChanged("ShowCustom2OnChangeRebank")
                 _items = Nothing
+                OnPropertyChanged("ShowCustom2OnChangeRebank")
             End If
         End Set
     End Property
@@ -681,8 +680,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._allowNegativeEntries) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._allowNegativeEntries.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._allowNegativeEntries) IsNot Nothing) Then
                 Me._allowNegativeEntries = Value
-                OnPropertyChanged("AllowNegativeEntries")
                 _items = Nothing
+                OnPropertyChanged("AllowNegativeEntries")
             End If
         End Set
     End Property
@@ -694,8 +693,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._tabOrderChangeBeforeFloatCount) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._tabOrderChangeBeforeFloatCount.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._tabOrderChangeBeforeFloatCount) IsNot Nothing) Then
                 Me._tabOrderChangeBeforeFloatCount = Value
-                OnPropertyChanged("TabOrderChangeBeforeFloatCount")
                 _items = Nothing
+                OnPropertyChanged("TabOrderChangeBeforeFloatCount")
             End If
         End Set
     End Property
@@ -707,8 +706,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._showChangeFundDetail) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._showChangeFundDetail.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showChangeFundDetail) IsNot Nothing) Then
                 Me._showChangeFundDetail = Value
-                OnPropertyChanged("ShowChangeFundDetail")
                 _items = Nothing
+                OnPropertyChanged("ShowChangeFundDetail")
             End If
         End Set
     End Property
@@ -720,8 +719,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._lockPastFloatCount) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._lockPastFloatCount.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._lockPastFloatCount) IsNot Nothing) Then
                 Me._lockPastFloatCount = Value
-                OnPropertyChanged("LockPastFloatCount")
                 _items = Nothing
+                OnPropertyChanged("LockPastFloatCount")
             End If
         End Set
     End Property
@@ -733,8 +732,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._showCustomField2) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._showCustomField2.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showCustomField2) IsNot Nothing) Then
                 Me._showCustomField2 = Value
-                OnPropertyChanged("ShowCustomField2")
                 _items = Nothing
+                OnPropertyChanged("ShowCustomField2")
             End If
         End Set
     End Property
@@ -746,8 +745,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._showCustomField3) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._showCustomField3.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showCustomField3) IsNot Nothing) Then
                 Me._showCustomField3 = Value
-                OnPropertyChanged("ShowCustomField3")
                 _items = Nothing
+                OnPropertyChanged("ShowCustomField3")
             End If
         End Set
     End Property
@@ -759,8 +758,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Byte)
             If (CObj(Me._floatCountAuthorizerPlacement) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._floatCountAuthorizerPlacement.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._floatCountAuthorizerPlacement) IsNot Nothing) Then
                 Me._floatCountAuthorizerPlacement = Value
-                OnPropertyChanged("FloatCountAuthorizerPlacement")
                 _items = Nothing
+                OnPropertyChanged("FloatCountAuthorizerPlacement")
             End If
         End Set
     End Property
@@ -772,8 +771,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._showCompareAmountDetail1) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._showCompareAmountDetail1.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showCompareAmountDetail1) IsNot Nothing) Then
                 Me._showCompareAmountDetail1 = Value
-                OnPropertyChanged("ShowCompareAmountDetail1")
                 _items = Nothing
+                OnPropertyChanged("ShowCompareAmountDetail1")
             End If
         End Set
     End Property
@@ -785,8 +784,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._showCompareAmountDetail2) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._showCompareAmountDetail2.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showCompareAmountDetail2) IsNot Nothing) Then
                 Me._showCompareAmountDetail2 = Value
-                OnPropertyChanged("ShowCompareAmountDetail2")
                 _items = Nothing
+                OnPropertyChanged("ShowCompareAmountDetail2")
             End If
         End Set
     End Property
@@ -798,8 +797,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._showCompareAmountDetail3) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._showCompareAmountDetail3.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._showCompareAmountDetail3) IsNot Nothing) Then
                 Me._showCompareAmountDetail3 = Value
-                OnPropertyChanged("ShowCompareAmountDetail3")
                 _items = Nothing
+                OnPropertyChanged("ShowCompareAmountDetail3")
             End If
         End Set
     End Property
@@ -811,8 +810,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._addPettyCashForVariance) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._addPettyCashForVariance.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._addPettyCashForVariance) IsNot Nothing) Then
                 Me._addPettyCashForVariance = Value
-                OnPropertyChanged("AddPettyCashForVariance")
                 _items = Nothing
+                OnPropertyChanged("AddPettyCashForVariance")
             End If
         End Set
     End Property
@@ -827,8 +826,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As String)
             If (Me._floatTabOrder Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not Me._floatTabOrder.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._floatTabOrder IsNot Nothing) Then
                 Me._floatTabOrder = Value
-                OnPropertyChanged("FloatTabOrder")
                 _items = Nothing
+                OnPropertyChanged("FloatTabOrder")
             End If
         End Set
     End Property
@@ -840,8 +839,8 @@ Public Class FloatCountSettings
         Set(ByVal Value As Boolean)
             If (CObj(Me._isSmartSafe) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._isSmartSafe.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._isSmartSafe) IsNot Nothing) Then
                 Me._isSmartSafe = Value
-                OnPropertyChanged("IsSmartSafe")
                 _items = Nothing
+                OnPropertyChanged("IsSmartSafe")
             End If
         End Set
     End Property

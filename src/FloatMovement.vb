@@ -88,10 +88,10 @@ Public Class FloatMovement
                 Return
             Else
                 _floatMovementID = value
-                ' PropertyChanged is raised before the cache is cleared. A handler that reads
-                ' Items during the event still gets the dictionary built before this change.
-                OnPropertyChanged("FloatMovementID")
+                ' The cache is cleared before PropertyChanged is raised. A handler that reads
+                ' Items during the event gets the new value.
                 _items = Nothing
+                OnPropertyChanged("FloatMovementID")
             End If
         End Set
     End Property
@@ -107,8 +107,8 @@ Public Class FloatMovement
                 Return
             Else
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -124,8 +124,8 @@ Public Class FloatMovement
                 Return
             Else
                 _floatMovementTypeID = value
-                OnPropertyChanged("FloatMovementTypeID")
                 _items = Nothing
+                OnPropertyChanged("FloatMovementTypeID")
             End If
         End Set
     End Property
@@ -141,8 +141,8 @@ Public Class FloatMovement
                 Return
             Else
                 _storeTimestamp = value
-                OnPropertyChanged("StoreTimestamp")
                 _items = Nothing
+                OnPropertyChanged("StoreTimestamp")
             End If
         End Set
     End Property
@@ -160,8 +160,8 @@ Public Class FloatMovement
                 Return
             Else
                 _amount = value
-                OnPropertyChanged("Amount")
                 _items = Nothing
+                OnPropertyChanged("Amount")
             End If
         End Set
     End Property
@@ -177,8 +177,8 @@ Public Class FloatMovement
                 Return
             Else
                 _expectedAmount = value
-                OnPropertyChanged("ExpectedAmount")
                 _items = Nothing
+                OnPropertyChanged("ExpectedAmount")
             End If
         End Set
     End Property
@@ -194,8 +194,8 @@ Public Class FloatMovement
                 Return
             Else
                 _runningTotal = value
-                OnPropertyChanged("RunningTotal")
                 _items = Nothing
+                OnPropertyChanged("RunningTotal")
             End If
         End Set
     End Property
@@ -211,8 +211,8 @@ Public Class FloatMovement
                 Return
             Else
                 _managerID = value
-                OnPropertyChanged("ManagerID")
                 _items = Nothing
+                OnPropertyChanged("ManagerID")
             End If
         End Set
     End Property
@@ -228,8 +228,8 @@ Public Class FloatMovement
                 Return
             Else
                 _teamMemberID = value
-                OnPropertyChanged("TeamMemberID")
                 _items = Nothing
+                OnPropertyChanged("TeamMemberID")
             End If
         End Set
     End Property
@@ -248,8 +248,8 @@ Public Class FloatMovement
                 Return
             Else
                 _witnessName = value
-                OnPropertyChanged("WitnessName")
                 _items = Nothing
+                OnPropertyChanged("WitnessName")
             End If
         End Set
     End Property
@@ -265,8 +265,8 @@ Public Class FloatMovement
                 Return
             Else
                 _variance = value
-                OnPropertyChanged("Variance")
                 _items = Nothing
+                OnPropertyChanged("Variance")
             End If
         End Set
     End Property
@@ -282,8 +282,8 @@ Public Class FloatMovement
                 Return
             Else
                 _referenceID = value
-                OnPropertyChanged("ReferenceID")
                 _items = Nothing
+                OnPropertyChanged("ReferenceID")
             End If
         End Set
     End Property
@@ -299,8 +299,8 @@ Public Class FloatMovement
                 Return
             Else
                 _floatMovementSummaryID = value
-                OnPropertyChanged("FloatMovementSummaryID")
                 _items = Nothing
+                OnPropertyChanged("FloatMovementSummaryID")
             End If
         End Set
     End Property
@@ -316,8 +316,8 @@ Public Class FloatMovement
                 Return
             Else
                 _syncId = value
-                OnPropertyChanged("SyncId")
                 _items = Nothing
+                OnPropertyChanged("SyncId")
             End If
         End Set
     End Property
@@ -333,8 +333,8 @@ Public Class FloatMovement
                 Return
             Else
                 _managerFirstName = value
-                OnPropertyChanged("ManagerFirstName")
                 _items = Nothing
+                OnPropertyChanged("ManagerFirstName")
             End If
         End Set
     End Property
@@ -350,8 +350,8 @@ Public Class FloatMovement
                 Return
             Else
                 _managerLastName = value
-                OnPropertyChanged("ManagerLastName")
                 _items = Nothing
+                OnPropertyChanged("ManagerLastName")
             End If
         End Set
     End Property
@@ -367,8 +367,8 @@ Public Class FloatMovement
                 Return
             Else
                 _teamMemberFirstName = value
-                OnPropertyChanged("TeamMemberFirstName")
                 _items = Nothing
+                OnPropertyChanged("TeamMemberFirstName")
             End If
         End Set
     End Property
@@ -384,8 +384,8 @@ Public Class FloatMovement
                 Return
             Else
                 _teamMemberLastName = value
-                OnPropertyChanged("TeamMemberLastName")
                 _items = Nothing
+                OnPropertyChanged("TeamMemberLastName")
             End If
         End Set
     End Property
@@ -401,8 +401,8 @@ Public Class FloatMovement
                 Return
             Else
                 _floatMovementDate = value
-                OnPropertyChanged("FloatMovementDate")
                 _items = Nothing
+                OnPropertyChanged("FloatMovementDate")
             End If
         End Set
     End Property
@@ -420,8 +420,8 @@ Public Class FloatMovement
                 Return
             Else
                 _custom1 = value
-                OnPropertyChanged("Custom1")
                 _items = Nothing
+                OnPropertyChanged("Custom1")
             End If
         End Set
     End Property
@@ -437,8 +437,8 @@ Public Class FloatMovement
                 Return
             Else
                 _custom2 = value
-                OnPropertyChanged("Custom2")
                 _items = Nothing
+                OnPropertyChanged("Custom2")
             End If
         End Set
     End Property
@@ -457,8 +457,8 @@ Public Class FloatMovement
                 Return
             Else
                 _deletedByID = value
-                OnPropertyChanged("DeletedByID")
                 _items = Nothing
+                OnPropertyChanged("DeletedByID")
             End If
         End Set
     End Property
@@ -474,8 +474,8 @@ Public Class FloatMovement
                 Return
             Else
                 _deletedByFirstName = value
-                OnPropertyChanged("DeletedByFirstName")
                 _items = Nothing
+                OnPropertyChanged("DeletedByFirstName")
             End If
         End Set
     End Property
@@ -491,8 +491,8 @@ Public Class FloatMovement
                 Return
             Else
                 _deletedByLastName = value
-                OnPropertyChanged("DeletedByLastName")
                 _items = Nothing
+                OnPropertyChanged("DeletedByLastName")
             End If
         End Set
     End Property

@@ -229,10 +229,10 @@ Public Class ForecastImport
       ' unchanged and raises no event.
       If (CObj(Me._generationDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Me._generationDate.Equals(value) = False) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._generationDate) IsNot Nothing) Then
         Me._generationDate = value
-        Me.OnPropertyChanged("GenerationDate")
         ' Clearing the cache makes Items rebuild from the fields on its next read; every
         ' generated setter does this so Items never returns old values.
         Me._items = Nothing
+        Me.OnPropertyChanged("GenerationDate")
       End If
     End Set
   End Property
@@ -246,8 +246,8 @@ Public Class ForecastImport
       ' called on a null string.
       If (Me._storeNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Me._storeNumber.Equals(value) = False) OrElse (value Is Nothing AndAlso Me._storeNumber IsNot Nothing) Then
         Me._storeNumber = value
-        Me.OnPropertyChanged("StoreNumber")
         Me._items = Nothing
+        Me.OnPropertyChanged("StoreNumber")
       End If
     End Set
   End Property
@@ -261,8 +261,8 @@ Public Class ForecastImport
       ' and DateTime only the Equals test can report a change.
       If (CObj(Me._entityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Me._entityID.Equals(value) = False) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._entityID) IsNot Nothing) Then
         Me._entityID = value
-        Me.OnPropertyChanged("EntityID")
         Me._items = Nothing
+        Me.OnPropertyChanged("EntityID")
       End If
     End Set
   End Property
@@ -274,8 +274,8 @@ Public Class ForecastImport
     Set(ByVal value As System.DateTime)
       If (CObj(Me._businessDay) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Me._businessDay.Equals(value) = False) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._businessDay) IsNot Nothing) Then
         Me._businessDay = value
-        Me.OnPropertyChanged("BusinessDay")
         Me._items = Nothing
+        Me.OnPropertyChanged("BusinessDay")
       End If
     End Set
   End Property
@@ -289,8 +289,8 @@ Public Class ForecastImport
       ' unlike a test with =.
       If (CObj(Me._transactionCount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Me._transactionCount.Equals(value) = False) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._transactionCount) IsNot Nothing) Then
         Me._transactionCount = value
-        Me.OnPropertyChanged("TransactionCount")
         Me._items = Nothing
+        Me.OnPropertyChanged("TransactionCount")
       End If
     End Set
   End Property
@@ -302,8 +302,8 @@ Public Class ForecastImport
     Set(ByVal value As Double)
       If (CObj(Me._sales) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Me._sales.Equals(value) = False) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._sales) IsNot Nothing) Then
         Me._sales = value
-        Me.OnPropertyChanged("Sales")
         Me._items = Nothing
+        Me.OnPropertyChanged("Sales")
       End If
     End Set
   End Property
@@ -315,8 +315,8 @@ Public Class ForecastImport
     Set(ByVal value As Double)
       If (CObj(Me._lastYearTransactionCount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Me._lastYearTransactionCount.Equals(value) = False) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._lastYearTransactionCount) IsNot Nothing) Then
         Me._lastYearTransactionCount = value
-        Me.OnPropertyChanged("LastYearTransactionCount")
         Me._items = Nothing
+        Me.OnPropertyChanged("LastYearTransactionCount")
       End If
     End Set
   End Property
@@ -328,8 +328,8 @@ Public Class ForecastImport
     Set(ByVal value As Double)
       If (CObj(Me._lastYearSales) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Me._lastYearSales.Equals(value) = False) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._lastYearSales) IsNot Nothing) Then
         Me._lastYearSales = value
-        Me.OnPropertyChanged("LastYearSales")
         Me._items = Nothing
+        Me.OnPropertyChanged("LastYearSales")
       End If
     End Set
   End Property
@@ -343,8 +343,8 @@ Public Class ForecastImport
       ' throw, so True, False and no value are all handled.
       If (Me._readOnly Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Me._readOnly.Equals(value) = False) OrElse (value Is Nothing AndAlso Me._readOnly IsNot Nothing) Then
         Me._readOnly = value
-        Me.OnPropertyChanged("ReadOnly")
         Me._items = Nothing
+        Me.OnPropertyChanged("ReadOnly")
       End If
     End Set
   End Property

@@ -168,10 +168,10 @@ Partial Public Class ForecastImportedFromAPI
             ' keeps the cache.
             If (CObj(_entityId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _entityId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityId) IsNot Nothing)) Then
                 _entityId = value
-                ' The event is raised before the cache is cleared, so a handler that reads
-                ' Items sees the dictionary built before this change.
-                OnPropertyChanged("EntityId")
+                ' The cache is cleared before the event is raised, so a handler that reads
+                ' Items sees the new value.
                 _items = Nothing
+                OnPropertyChanged("EntityId")
             End If
         End Set
         Get
@@ -193,8 +193,8 @@ Partial Public Class ForecastImportedFromAPI
             ' change. A change from Nothing to String.Empty also counts.
             If (_storeNumber Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _storeNumber.Equals(value)) OrElse (value Is Nothing AndAlso _storeNumber IsNot Nothing)) Then
                 _storeNumber = value
-                OnPropertyChanged("StoreNumber")
                 _items = Nothing
+                OnPropertyChanged("StoreNumber")
             End If
         End Set
         Get
@@ -216,8 +216,8 @@ Partial Public Class ForecastImportedFromAPI
             ' value raises the event.
             If (CObj(_applyDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _applyDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_applyDate) IsNot Nothing)) Then
                 _applyDate = value
-                OnPropertyChanged("ApplyDate")
                 _items = Nothing
+                OnPropertyChanged("ApplyDate")
             End If
         End Set
         Get

@@ -164,10 +164,10 @@ Partial Public Class ForecastManagerEditOverwritten
             ' Re-assigning the same id raises nothing.
             If (CObj(_entityId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _entityId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityId) IsNot Nothing)) Then
                 _entityId = value
-                ' Raised before the cache is cleared, so a handler reading Items during this
-                ' event gets the old dictionary.
-                OnPropertyChanged("EntityId")
+                ' Raised after the cache is cleared, so a handler reading Items during this
+                ' event gets the new value.
                 _items = Nothing
+                OnPropertyChanged("EntityId")
             End If
         End Set
         Get
@@ -189,8 +189,8 @@ Partial Public Class ForecastManagerEditOverwritten
             ' is Nothing to String.Empty.
             If (_storeName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _storeName.Equals(value)) OrElse (value Is Nothing AndAlso _storeName IsNot Nothing)) Then
                 _storeName = value
-                OnPropertyChanged("StoreName")
                 _items = Nothing
+                OnPropertyChanged("StoreName")
             End If
         End Set
         Get
@@ -212,8 +212,8 @@ Partial Public Class ForecastManagerEditOverwritten
             ' date and time raises the event.
             If (CObj(_applyDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _applyDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_applyDate) IsNot Nothing)) Then
                 _applyDate = value
-                OnPropertyChanged("ApplyDate")
                 _items = Nothing
+                OnPropertyChanged("ApplyDate")
             End If
         End Set
         Get

@@ -169,8 +169,8 @@ Public Class FormStructureDataImport
             ' PropertyChanged and drops the Items cache.
             If (_storeNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _storeNumber.Equals(value)) OrElse (value Is Nothing AndAlso _storeNumber IsNot Nothing) Then
                 _storeNumber = value
-                OnPropertyChanged("StoreNumber")
                 _items = Nothing
+                OnPropertyChanged("StoreNumber")
             End If
         End Set
     End Property
@@ -184,8 +184,8 @@ Public Class FormStructureDataImport
             ' decides whether the value changed.
             If (CObj(_dateKey) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _dateKey.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_dateKey) IsNot Nothing) Then
                 _dateKey = value
-                OnPropertyChanged("DateKey")
                 _items = Nothing
+                OnPropertyChanged("DateKey")
             End If
         End Set
     End Property
@@ -197,8 +197,8 @@ Public Class FormStructureDataImport
         Set(ByVal value As String)
             If (_extraKey Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _extraKey.Equals(value)) OrElse (value Is Nothing AndAlso _extraKey IsNot Nothing) Then
                 _extraKey = value
-                OnPropertyChanged("ExtraKey")
                 _items = Nothing
+                OnPropertyChanged("ExtraKey")
             End If
         End Set
     End Property
@@ -210,8 +210,8 @@ Public Class FormStructureDataImport
         Set(ByVal value As String)
             If (_xmlData Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _xmlData.Equals(value)) OrElse (value Is Nothing AndAlso _xmlData IsNot Nothing) Then
                 _xmlData = value
-                OnPropertyChanged("XmlData")
                 _items = Nothing
+                OnPropertyChanged("XmlData")
             End If
         End Set
     End Property
@@ -223,8 +223,8 @@ Public Class FormStructureDataImport
         Set(ByVal value As Long)
             If (CObj(_entityId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _entityId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityId) IsNot Nothing) Then
                 _entityId = value
-                OnPropertyChanged("EntityId")
                 _items = Nothing
+                OnPropertyChanged("EntityId")
             End If
         End Set
     End Property

@@ -47,8 +47,8 @@ Imports System.Collections.Generic
             ' change and raises no PropertyChanged.
             If (CObj(_netSales4) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _netSales4.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_netSales4) Is Nothing) Then
                 _netSales4 = value
-                OnPropertyChanged("NetSales4")
                 _items = Nothing
+                OnPropertyChanged("NetSales4")
             End If
         End Set
     End Property
@@ -60,8 +60,8 @@ Imports System.Collections.Generic
         Set(ByVal value As Decimal)
             If (CObj(_netSales3) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _netSales3.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_netSales3) Is Nothing) Then
                 _netSales3 = value
-                OnPropertyChanged("NetSales3")
                 _items = Nothing
+                OnPropertyChanged("NetSales3")
             End If
         End Set
     End Property
@@ -73,8 +73,8 @@ Imports System.Collections.Generic
         Set(ByVal value As Decimal)
             If (CObj(_netSales2) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _netSales2.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_netSales2) Is Nothing) Then
                 _netSales2 = value
-                OnPropertyChanged("NetSales2")
                 _items = Nothing
+                OnPropertyChanged("NetSales2")
             End If
         End Set
     End Property
@@ -86,8 +86,8 @@ Imports System.Collections.Generic
         Set(ByVal value As Decimal)
             If (CObj(_netSales1) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _netSales1.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_netSales1) Is Nothing) Then
                 _netSales1 = value
-                OnPropertyChanged("NetSales1")
                 _items = Nothing
+                OnPropertyChanged("NetSales1")
             End If
         End Set
     End Property
@@ -99,8 +99,8 @@ Imports System.Collections.Generic
         Set(ByVal value As Decimal)
             If (CObj(_netSalesLY) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _netSalesLY.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_netSalesLY) Is Nothing) Then
                 _netSalesLY = value
-                OnPropertyChanged("NetSalesLY")
                 _items = Nothing
+                OnPropertyChanged("NetSalesLY")
             End If
         End Set
     End Property
@@ -112,8 +112,8 @@ Imports System.Collections.Generic
         Set(ByVal value As Decimal)
             If (CObj(_netSalesMonthToDate) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _netSalesMonthToDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_netSalesMonthToDate) Is Nothing) Then
                 _netSalesMonthToDate = value
-                OnPropertyChanged("NetSalesMonthToDate")
                 _items = Nothing
+                OnPropertyChanged("NetSalesMonthToDate")
             End If
         End Set
     End Property
@@ -125,8 +125,8 @@ Imports System.Collections.Generic
         Set(ByVal value As Decimal)
             If (CObj(_netSalesMonthToDateLY) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _netSalesMonthToDateLY.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_netSalesMonthToDateLY) Is Nothing) Then
                 _netSalesMonthToDateLY = value
-                OnPropertyChanged("NetSalesMonthToDateLY")
                 _items = Nothing
+                OnPropertyChanged("NetSalesMonthToDateLY")
             End If
         End Set
     End Property
@@ -138,8 +138,8 @@ Imports System.Collections.Generic
         Set(ByVal value As Decimal)
             If (CObj(_custCountMonthToDate) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _custCountMonthToDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_custCountMonthToDate) Is Nothing) Then
                 _custCountMonthToDate = value
-                OnPropertyChanged("CustCountMonthToDate")
                 _items = Nothing
+                OnPropertyChanged("CustCountMonthToDate")
             End If
         End Set
     End Property
@@ -151,8 +151,8 @@ Imports System.Collections.Generic
         Set(ByVal value As Decimal)
             If (CObj(_custCountMonthToDateLY) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _custCountMonthToDateLY.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_custCountMonthToDateLY) Is Nothing) Then
                 _custCountMonthToDateLY = value
-                OnPropertyChanged("CustCountMonthToDateLY")
                 _items = Nothing
+                OnPropertyChanged("CustCountMonthToDateLY")
             End If
         End Set
     End Property
@@ -164,8 +164,8 @@ Imports System.Collections.Generic
         Set(ByVal value As Decimal)
             If (CObj(_custCountWeekly) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _custCountWeekly.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_custCountWeekly) Is Nothing) Then
                 _custCountWeekly = value
-                OnPropertyChanged("CustCountWeekly")
                 _items = Nothing
+                OnPropertyChanged("CustCountWeekly")
             End If
         End Set
     End Property
@@ -177,8 +177,8 @@ Imports System.Collections.Generic
         Set(ByVal value As Decimal)
             If (CObj(_custCountWeeklyLY) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _custCountWeeklyLY.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_custCountWeeklyLY) Is Nothing) Then
                 _custCountWeeklyLY = value
-                OnPropertyChanged("CustCountWeeklyLY")
                 _items = Nothing
+                OnPropertyChanged("CustCountWeeklyLY")
             End If
         End Set
     End Property
@@ -193,8 +193,8 @@ Imports System.Collections.Generic
             ' String.Empty over Nothing is a change.
             If (_entityName Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _entityName.Equals(value)) OrElse (value Is Nothing AndAlso Not _entityName Is Nothing) Then
                 _entityName = value
-                OnPropertyChanged("EntityName")
                 _items = Nothing
+                OnPropertyChanged("EntityName")
             End If
         End Set
     End Property
@@ -206,8 +206,8 @@ Imports System.Collections.Generic
         Set(ByVal value As String)
             If (_country Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _country.Equals(value)) OrElse (value Is Nothing AndAlso Not _country Is Nothing) Then
                 _country = value
-                OnPropertyChanged("Country")
                 _items = Nothing
+                OnPropertyChanged("Country")
             End If
         End Set
     End Property

@@ -44,8 +44,8 @@ Imports System.Collections.Generic
             ' Nothing, raises no PropertyChanged.
             If (_period1 Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _period1.Equals(value)) OrElse (value Is Nothing AndAlso Not _period1 Is Nothing) Then
                 _period1 = value
-                OnPropertyChanged("Period1")
                 _items = Nothing
+                OnPropertyChanged("Period1")
             End If
         End Set
     End Property
@@ -59,8 +59,8 @@ Imports System.Collections.Generic
             ' date again raises no PropertyChanged and keeps the cache.
             If (CObj(_wkEndDate1) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _wkEndDate1.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_wkEndDate1) Is Nothing) Then
                 _wkEndDate1 = value
-                OnPropertyChanged("WkEndDate1")
                 _items = Nothing
+                OnPropertyChanged("WkEndDate1")
             End If
         End Set
     End Property
@@ -72,8 +72,8 @@ Imports System.Collections.Generic
         Set(ByVal value As String)
             If (_period2 Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _period2.Equals(value)) OrElse (value Is Nothing AndAlso Not _period2 Is Nothing) Then
                 _period2 = value
-                OnPropertyChanged("Period2")
                 _items = Nothing
+                OnPropertyChanged("Period2")
             End If
         End Set
     End Property
@@ -85,8 +85,8 @@ Imports System.Collections.Generic
         Set(ByVal value As Date)
             If (CObj(_wkEndDate2) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _wkEndDate2.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_wkEndDate2) Is Nothing) Then
                 _wkEndDate2 = value
-                OnPropertyChanged("WkEndDate2")
                 _items = Nothing
+                OnPropertyChanged("WkEndDate2")
             End If
         End Set
     End Property
@@ -98,8 +98,8 @@ Imports System.Collections.Generic
         Set(ByVal value As String)
             If (_period3 Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _period3.Equals(value)) OrElse (value Is Nothing AndAlso Not _period3 Is Nothing) Then
                 _period3 = value
-                OnPropertyChanged("Period3")
                 _items = Nothing
+                OnPropertyChanged("Period3")
             End If
         End Set
     End Property
@@ -111,8 +111,8 @@ Imports System.Collections.Generic
         Set(ByVal value As Date)
             If (CObj(_wkEndDate3) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _wkEndDate3.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_wkEndDate3) Is Nothing) Then
                 _wkEndDate3 = value
-                OnPropertyChanged("WkEndDate3")
                 _items = Nothing
+                OnPropertyChanged("WkEndDate3")
             End If
         End Set
     End Property
@@ -124,8 +124,8 @@ Imports System.Collections.Generic
         Set(ByVal value As String)
             If (_period4 Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _period4.Equals(value)) OrElse (value Is Nothing AndAlso Not _period4 Is Nothing) Then
                 _period4 = value
-                OnPropertyChanged("Period4")
                 _items = Nothing
+                OnPropertyChanged("Period4")
             End If
         End Set
     End Property
@@ -137,8 +137,8 @@ Imports System.Collections.Generic
         Set(ByVal value As Date)
             If (CObj(_wkEndDate4) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _wkEndDate4.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_wkEndDate4) Is Nothing) Then
                 _wkEndDate4 = value
-                OnPropertyChanged("WkEndDate4")
                 _items = Nothing
+                OnPropertyChanged("WkEndDate4")
             End If
         End Set
     End Property

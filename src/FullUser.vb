@@ -15,7 +15,7 @@ Imports RENVATEC.Utilities
 
 ''' <summary>
 ''' One staff user record, filled from a data row, a dictionary or the full constructor. Setters
-''' raise PropertyChanged only when the value really changes, and then drop the cached Items
+''' raise PropertyChanged only when the value really changes, after dropping the cached Items
 ''' dictionary. The class is marked Serializable, so every field of this class, including the
 ''' _items cache, takes part in binary serialization.
 ''' </summary>
@@ -93,8 +93,8 @@ Public Class FullUser
             ' current value raises no event and keeps the cached Items.
             If Not Me._userID.Equals(value) Then
                 Me._userID = value
-                Me.OnPropertyChanged("UserID")
                 Me._items = Nothing
+                Me.OnPropertyChanged("UserID")
             End If
         End Set
     End Property
@@ -114,14 +114,14 @@ Public Class FullUser
             ' uses this same test.
             If (Me._userName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._userName.Equals(value)) OrElse (value Is Nothing AndAlso Me._userName IsNot Nothing) Then
                 Me._userName = value
-                ' The event is raised before the cache is cleared. A handler that reads Items
-                ' during the event still gets the snapshot built before this change. Every
+                ' The cache is cleared before the event is raised, so a handler that reads Items
+                ' during the event sees the new value. Every
                 ' setter in this class keeps this order.
-                Me.OnPropertyChanged("UserName")
                 ' Clearing the cache makes the next read of Items rebuild it from the fields.
                 ' A new property needs this line in its setter and an entry in Items, or Items
                 ' keeps returning its old value.
                 Me._items = Nothing
+                Me.OnPropertyChanged("UserName")
             End If
         End Set
     End Property
@@ -133,8 +133,8 @@ Public Class FullUser
         Set(ByVal value As String)
             If (Me._userPassword Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._userPassword.Equals(value)) OrElse (value Is Nothing AndAlso Me._userPassword IsNot Nothing) Then
                 Me._userPassword = value
-                Me.OnPropertyChanged("UserPassword")
                 Me._items = Nothing
+                Me.OnPropertyChanged("UserPassword")
             End If
         End Set
     End Property
@@ -146,8 +146,8 @@ Public Class FullUser
         Set(ByVal value As Long)
             If Not Me._entityID.Equals(value) Then
                 Me._entityID = value
-                Me.OnPropertyChanged("EntityID")
                 Me._items = Nothing
+                Me.OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -159,8 +159,8 @@ Public Class FullUser
         Set(ByVal value As Long)
             If Not Me._entityTypeID.Equals(value) Then
                 Me._entityTypeID = value
-                Me.OnPropertyChanged("EntityTypeID")
                 Me._items = Nothing
+                Me.OnPropertyChanged("EntityTypeID")
             End If
         End Set
     End Property
@@ -172,8 +172,8 @@ Public Class FullUser
         Set(ByVal value As String)
             If (Me._title Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._title.Equals(value)) OrElse (value Is Nothing AndAlso Me._title IsNot Nothing) Then
                 Me._title = value
-                Me.OnPropertyChanged("Title")
                 Me._items = Nothing
+                Me.OnPropertyChanged("Title")
             End If
         End Set
     End Property
@@ -185,8 +185,8 @@ Public Class FullUser
         Set(ByVal value As String)
             If (Me._firstName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._firstName.Equals(value)) OrElse (value Is Nothing AndAlso Me._firstName IsNot Nothing) Then
                 Me._firstName = value
-                Me.OnPropertyChanged("FirstName")
                 Me._items = Nothing
+                Me.OnPropertyChanged("FirstName")
             End If
         End Set
     End Property
@@ -198,8 +198,8 @@ Public Class FullUser
         Set(ByVal value As String)
             If (Me._middleName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._middleName.Equals(value)) OrElse (value Is Nothing AndAlso Me._middleName IsNot Nothing) Then
                 Me._middleName = value
-                Me.OnPropertyChanged("MiddleName")
                 Me._items = Nothing
+                Me.OnPropertyChanged("MiddleName")
             End If
         End Set
     End Property
@@ -211,8 +211,8 @@ Public Class FullUser
         Set(ByVal value As String)
             If (Me._lastName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._lastName.Equals(value)) OrElse (value Is Nothing AndAlso Me._lastName IsNot Nothing) Then
                 Me._lastName = value
-                Me.OnPropertyChanged("LastName")
                 Me._items = Nothing
+                Me.OnPropertyChanged("LastName")
             End If
         End Set
     End Property
@@ -224,8 +224,8 @@ Public Class FullUser
         Set(ByVal value As String)
             If (Me._address1 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._address1.Equals(value)) OrElse (value Is Nothing AndAlso Me._address1 IsNot Nothing) Then
                 Me._address1 = value
-                Me.OnPropertyChanged("Address1")
                 Me._items = Nothing
+                Me.OnPropertyChanged("Address1")
             End If
         End Set
     End Property
@@ -237,8 +237,8 @@ Public Class FullUser
         Set(ByVal value As String)
             If (Me._address2 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._address2.Equals(value)) OrElse (value Is Nothing AndAlso Me._address2 IsNot Nothing) Then
                 Me._address2 = value
-                Me.OnPropertyChanged("Address2")
                 Me._items = Nothing
+                Me.OnPropertyChanged("Address2")
             End If
         End Set
     End Property
@@ -250,8 +250,8 @@ Public Class FullUser
         Set(ByVal value As String)
             If (Me._city Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._city.Equals(value)) OrElse (value Is Nothing AndAlso Me._city IsNot Nothing) Then
                 Me._city = value
-                Me.OnPropertyChanged("City")
                 Me._items = Nothing
+                Me.OnPropertyChanged("City")
             End If
         End Set
     End Property
@@ -263,8 +263,8 @@ Public Class FullUser
         Set(ByVal value As String)
             If (Me._state Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._state.Equals(value)) OrElse (value Is Nothing AndAlso Me._state IsNot Nothing) Then
                 Me._state = value
-                Me.OnPropertyChanged("State")
                 Me._items = Nothing
+                Me.OnPropertyChanged("State")
             End If
         End Set
     End Property
@@ -276,8 +276,8 @@ Public Class FullUser
         Set(ByVal value As String)
             If (Me._postCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._postCode.Equals(value)) OrElse (value Is Nothing AndAlso Me._postCode IsNot Nothing) Then
                 Me._postCode = value
-                Me.OnPropertyChanged("PostCode")
                 Me._items = Nothing
+                Me.OnPropertyChanged("PostCode")
             End If
         End Set
     End Property
@@ -289,8 +289,8 @@ Public Class FullUser
         Set(ByVal value As String)
             If (Me._country Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._country.Equals(value)) OrElse (value Is Nothing AndAlso Me._country IsNot Nothing) Then
                 Me._country = value
-                Me.OnPropertyChanged("Country")
                 Me._items = Nothing
+                Me.OnPropertyChanged("Country")
             End If
         End Set
     End Property
@@ -302,8 +302,8 @@ Public Class FullUser
         Set(ByVal value As String)
             If (Me._telephone Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._telephone.Equals(value)) OrElse (value Is Nothing AndAlso Me._telephone IsNot Nothing) Then
                 Me._telephone = value
-                Me.OnPropertyChanged("Telephone")
                 Me._items = Nothing
+                Me.OnPropertyChanged("Telephone")
             End If
         End Set
     End Property
@@ -315,8 +315,8 @@ Public Class FullUser
         Set(ByVal value As String)
             If (Me._fax Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._fax.Equals(value)) OrElse (value Is Nothing AndAlso Me._fax IsNot Nothing) Then
                 Me._fax = value
-                Me.OnPropertyChanged("Fax")
                 Me._items = Nothing
+                Me.OnPropertyChanged("Fax")
             End If
         End Set
     End Property
@@ -328,8 +328,8 @@ Public Class FullUser
         Set(ByVal value As String)
             If (Me._mailAddress1 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._mailAddress1.Equals(value)) OrElse (value Is Nothing AndAlso Me._mailAddress1 IsNot Nothing) Then
                 Me._mailAddress1 = value
-                Me.OnPropertyChanged("MailAddress1")
                 Me._items = Nothing
+                Me.OnPropertyChanged("MailAddress1")
             End If
         End Set
     End Property
@@ -341,8 +341,8 @@ Public Class FullUser
         Set(ByVal value As String)
             If (Me._mailAddress2 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._mailAddress2.Equals(value)) OrElse (value Is Nothing AndAlso Me._mailAddress2 IsNot Nothing) Then
                 Me._mailAddress2 = value
-                Me.OnPropertyChanged("MailAddress2")
                 Me._items = Nothing
+                Me.OnPropertyChanged("MailAddress2")
             End If
         End Set
     End Property
@@ -354,8 +354,8 @@ Public Class FullUser
         Set(ByVal value As String)
             If (Me._mailCity Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._mailCity.Equals(value)) OrElse (value Is Nothing AndAlso Me._mailCity IsNot Nothing) Then
                 Me._mailCity = value
-                Me.OnPropertyChanged("MailCity")
                 Me._items = Nothing
+                Me.OnPropertyChanged("MailCity")
             End If
         End Set
     End Property
@@ -367,8 +367,8 @@ Public Class FullUser
         Set(ByVal value As String)
             If (Me._mailState Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._mailState.Equals(value)) OrElse (value Is Nothing AndAlso Me._mailState IsNot Nothing) Then
                 Me._mailState = value
-                Me.OnPropertyChanged("MailState")
                 Me._items = Nothing
+                Me.OnPropertyChanged("MailState")
             End If
         End Set
     End Property
@@ -380,8 +380,8 @@ Public Class FullUser
         Set(ByVal value As String)
             If (Me._mailPostCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._mailPostCode.Equals(value)) OrElse (value Is Nothing AndAlso Me._mailPostCode IsNot Nothing) Then
                 Me._mailPostCode = value
-                Me.OnPropertyChanged("MailPostCode")
                 Me._items = Nothing
+                Me.OnPropertyChanged("MailPostCode")
             End If
         End Set
     End Property
@@ -393,8 +393,8 @@ Public Class FullUser
         Set(ByVal value As String)
             If (Me._mailCountry Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._mailCountry.Equals(value)) OrElse (value Is Nothing AndAlso Me._mailCountry IsNot Nothing) Then
                 Me._mailCountry = value
-                Me.OnPropertyChanged("MailCountry")
                 Me._items = Nothing
+                Me.OnPropertyChanged("MailCountry")
             End If
         End Set
     End Property
@@ -406,8 +406,8 @@ Public Class FullUser
         Set(ByVal value As Long)
             If Not Me._jobTitle.Equals(value) Then
                 Me._jobTitle = value
-                Me.OnPropertyChanged("JobTitle")
                 Me._items = Nothing
+                Me.OnPropertyChanged("JobTitle")
             End If
         End Set
     End Property
@@ -419,8 +419,8 @@ Public Class FullUser
         Set(ByVal value As String)
             If (Me._rank Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._rank.Equals(value)) OrElse (value Is Nothing AndAlso Me._rank IsNot Nothing) Then
                 Me._rank = value
-                Me.OnPropertyChanged("Rank")
                 Me._items = Nothing
+                Me.OnPropertyChanged("Rank")
             End If
         End Set
     End Property
@@ -432,8 +432,8 @@ Public Class FullUser
         Set(ByVal value As String)
             If (Me._status Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._status.Equals(value)) OrElse (value Is Nothing AndAlso Me._status IsNot Nothing) Then
                 Me._status = value
-                Me.OnPropertyChanged("Status")
                 Me._items = Nothing
+                Me.OnPropertyChanged("Status")
             End If
         End Set
     End Property
@@ -445,8 +445,8 @@ Public Class FullUser
         Set(ByVal value As String)
             If (Me._user_Email Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._user_Email.Equals(value)) OrElse (value Is Nothing AndAlso Me._user_Email IsNot Nothing) Then
                 Me._user_Email = value
-                Me.OnPropertyChanged("User_Email")
                 Me._items = Nothing
+                Me.OnPropertyChanged("User_Email")
             End If
         End Set
     End Property
@@ -458,8 +458,8 @@ Public Class FullUser
         Set(ByVal value As String)
             If (Me._mobile Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._mobile.Equals(value)) OrElse (value Is Nothing AndAlso Me._mobile IsNot Nothing) Then
                 Me._mobile = value
-                Me.OnPropertyChanged("Mobile")
                 Me._items = Nothing
+                Me.OnPropertyChanged("Mobile")
             End If
         End Set
     End Property
@@ -474,8 +474,8 @@ Public Class FullUser
             ' behaves the same way.
             If Not Me._dateOfBirth.Equals(value) Then
                 Me._dateOfBirth = value
-                Me.OnPropertyChanged("DateOfBirth")
                 Me._items = Nothing
+                Me.OnPropertyChanged("DateOfBirth")
             End If
         End Set
     End Property
@@ -487,8 +487,8 @@ Public Class FullUser
         Set(ByVal value As String)
             If (Me._iDNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._iDNumber.Equals(value)) OrElse (value Is Nothing AndAlso Me._iDNumber IsNot Nothing) Then
                 Me._iDNumber = value
-                Me.OnPropertyChanged("IDNumber")
                 Me._items = Nothing
+                Me.OnPropertyChanged("IDNumber")
             End If
         End Set
     End Property
@@ -500,8 +500,8 @@ Public Class FullUser
         Set(ByVal value As Long)
             If Not Me._employeeID.Equals(value) Then
                 Me._employeeID = value
-                Me.OnPropertyChanged("EmployeeID")
                 Me._items = Nothing
+                Me.OnPropertyChanged("EmployeeID")
             End If
         End Set
     End Property
@@ -513,8 +513,8 @@ Public Class FullUser
         Set(ByVal value As String)
             If (Me._pOSIDName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._pOSIDName.Equals(value)) OrElse (value Is Nothing AndAlso Me._pOSIDName IsNot Nothing) Then
                 Me._pOSIDName = value
-                Me.OnPropertyChanged("POSIDName")
                 Me._items = Nothing
+                Me.OnPropertyChanged("POSIDName")
             End If
         End Set
     End Property
@@ -526,8 +526,8 @@ Public Class FullUser
         Set(ByVal value As Boolean)
             If Not Me._isSplashHidden.Equals(value) Then
                 Me._isSplashHidden = value
-                Me.OnPropertyChanged("IsSplashHidden")
                 Me._items = Nothing
+                Me.OnPropertyChanged("IsSplashHidden")
             End If
         End Set
     End Property
@@ -539,8 +539,8 @@ Public Class FullUser
         Set(ByVal value As String)
             If (Me._pOSPswd Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._pOSPswd.Equals(value)) OrElse (value Is Nothing AndAlso Me._pOSPswd IsNot Nothing) Then
                 Me._pOSPswd = value
-                Me.OnPropertyChanged("POSPswd")
                 Me._items = Nothing
+                Me.OnPropertyChanged("POSPswd")
             End If
         End Set
     End Property
@@ -552,8 +552,8 @@ Public Class FullUser
         Set(ByVal value As Date)
             If Not Me._since.Equals(value) Then
                 Me._since = value
-                Me.OnPropertyChanged("Since")
                 Me._items = Nothing
+                Me.OnPropertyChanged("Since")
             End If
         End Set
     End Property
@@ -569,8 +569,8 @@ Public Class FullUser
         Set(ByVal value As String)
             If (Me._type Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._type.Equals(value)) OrElse (value Is Nothing AndAlso Me._type IsNot Nothing) Then
                 Me._type = value
-                Me.OnPropertyChanged("Type")
                 Me._items = Nothing
+                Me.OnPropertyChanged("Type")
             End If
         End Set
     End Property
@@ -582,8 +582,8 @@ Public Class FullUser
         Set(ByVal value As Long)
             If Not Me._divisionID.Equals(value) Then
                 Me._divisionID = value
-                Me.OnPropertyChanged("DivisionID")
                 Me._items = Nothing
+                Me.OnPropertyChanged("DivisionID")
             End If
         End Set
     End Property
@@ -595,8 +595,8 @@ Public Class FullUser
         Set(ByVal value As Long)
             If Not Me._departmentID.Equals(value) Then
                 Me._departmentID = value
-                Me.OnPropertyChanged("DepartmentID")
                 Me._items = Nothing
+                Me.OnPropertyChanged("DepartmentID")
             End If
         End Set
     End Property
@@ -608,8 +608,8 @@ Public Class FullUser
         Set(ByVal value As Long)
             If Not Me._jobTitleID.Equals(value) Then
                 Me._jobTitleID = value
-                Me.OnPropertyChanged("JobTitleID")
                 Me._items = Nothing
+                Me.OnPropertyChanged("JobTitleID")
             End If
         End Set
     End Property
@@ -621,8 +621,8 @@ Public Class FullUser
         Set(ByVal value As Long)
             If Not Me._teamID.Equals(value) Then
                 Me._teamID = value
-                Me.OnPropertyChanged("TeamID")
                 Me._items = Nothing
+                Me.OnPropertyChanged("TeamID")
             End If
         End Set
     End Property
@@ -634,8 +634,8 @@ Public Class FullUser
         Set(ByVal value As String)
             If (Me._employeeNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._employeeNumber.Equals(value)) OrElse (value Is Nothing AndAlso Me._employeeNumber IsNot Nothing) Then
                 Me._employeeNumber = value
-                Me.OnPropertyChanged("EmployeeNumber")
                 Me._items = Nothing
+                Me.OnPropertyChanged("EmployeeNumber")
             End If
         End Set
     End Property
@@ -647,8 +647,8 @@ Public Class FullUser
         Set(ByVal value As Integer)
             If Not Me._languageId.Equals(value) Then
                 Me._languageId = value
-                Me.OnPropertyChanged("LanguageId")
                 Me._items = Nothing
+                Me.OnPropertyChanged("LanguageId")
             End If
         End Set
     End Property
@@ -660,8 +660,8 @@ Public Class FullUser
         Set(ByVal value As String)
             If (Me._longDateFormat Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._longDateFormat.Equals(value)) OrElse (value Is Nothing AndAlso Me._longDateFormat IsNot Nothing) Then
                 Me._longDateFormat = value
-                Me.OnPropertyChanged("LongDateFormat")
                 Me._items = Nothing
+                Me.OnPropertyChanged("LongDateFormat")
             End If
         End Set
     End Property
@@ -673,8 +673,8 @@ Public Class FullUser
         Set(ByVal value As String)
             If (Me._shortDateFormat Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._shortDateFormat.Equals(value)) OrElse (value Is Nothing AndAlso Me._shortDateFormat IsNot Nothing) Then
                 Me._shortDateFormat = value
-                Me.OnPropertyChanged("ShortDateFormat")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ShortDateFormat")
             End If
         End Set
     End Property
@@ -686,8 +686,8 @@ Public Class FullUser
         Set(ByVal value As Integer)
             If Not Me._timeZoneOffsetHours.Equals(value) Then
                 Me._timeZoneOffsetHours = value
-                Me.OnPropertyChanged("TimeZoneOffsetHours")
                 Me._items = Nothing
+                Me.OnPropertyChanged("TimeZoneOffsetHours")
             End If
         End Set
     End Property
@@ -699,8 +699,8 @@ Public Class FullUser
         Set(ByVal value As String)
             If (Me._emergencyContact Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._emergencyContact.Equals(value)) OrElse (value Is Nothing AndAlso Me._emergencyContact IsNot Nothing) Then
                 Me._emergencyContact = value
-                Me.OnPropertyChanged("EmergencyContact")
                 Me._items = Nothing
+                Me.OnPropertyChanged("EmergencyContact")
             End If
         End Set
     End Property
@@ -712,8 +712,8 @@ Public Class FullUser
         Set(ByVal value As String)
             If (Me._emergencyRelationship Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._emergencyRelationship.Equals(value)) OrElse (value Is Nothing AndAlso Me._emergencyRelationship IsNot Nothing) Then
                 Me._emergencyRelationship = value
-                Me.OnPropertyChanged("EmergencyRelationship")
                 Me._items = Nothing
+                Me.OnPropertyChanged("EmergencyRelationship")
             End If
         End Set
     End Property
@@ -725,8 +725,8 @@ Public Class FullUser
         Set(ByVal value As String)
             If (Me._emergencyPhone Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._emergencyPhone.Equals(value)) OrElse (value Is Nothing AndAlso Me._emergencyPhone IsNot Nothing) Then
                 Me._emergencyPhone = value
-                Me.OnPropertyChanged("EmergencyPhone")
                 Me._items = Nothing
+                Me.OnPropertyChanged("EmergencyPhone")
             End If
         End Set
     End Property
@@ -738,8 +738,8 @@ Public Class FullUser
         Set(ByVal value As String)
             If (Me._emergencyMobile Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._emergencyMobile.Equals(value)) OrElse (value Is Nothing AndAlso Me._emergencyMobile IsNot Nothing) Then
                 Me._emergencyMobile = value
-                Me.OnPropertyChanged("EmergencyMobile")
                 Me._items = Nothing
+                Me.OnPropertyChanged("EmergencyMobile")
             End If
         End Set
     End Property
@@ -751,8 +751,8 @@ Public Class FullUser
         Set(ByVal value As Long)
             If Not Me._cultureID.Equals(value) Then
                 Me._cultureID = value
-                Me.OnPropertyChanged("CultureID")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CultureID")
             End If
         End Set
     End Property
@@ -764,8 +764,8 @@ Public Class FullUser
         Set(ByVal value As Integer)
             If Not Me._webSiteID.Equals(value) Then
                 Me._webSiteID = value
-                Me.OnPropertyChanged("WebSiteID")
                 Me._items = Nothing
+                Me.OnPropertyChanged("WebSiteID")
             End If
         End Set
     End Property
@@ -777,8 +777,8 @@ Public Class FullUser
         Set(ByVal value As String)
             If (Me._badgeNo Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._badgeNo.Equals(value)) OrElse (value Is Nothing AndAlso Me._badgeNo IsNot Nothing) Then
                 Me._badgeNo = value
-                Me.OnPropertyChanged("BadgeNo")
                 Me._items = Nothing
+                Me.OnPropertyChanged("BadgeNo")
             End If
         End Set
     End Property
@@ -790,8 +790,8 @@ Public Class FullUser
         Set(ByVal value As Boolean)
             If Not Me._hasHandHeldAccess.Equals(value) Then
                 Me._hasHandHeldAccess = value
-                Me.OnPropertyChanged("HasHandHeldAccess")
                 Me._items = Nothing
+                Me.OnPropertyChanged("HasHandHeldAccess")
             End If
         End Set
     End Property
@@ -803,8 +803,8 @@ Public Class FullUser
         Set(ByVal value As String)
             If (Me._pOSClockId Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._pOSClockId.Equals(value)) OrElse (value Is Nothing AndAlso Me._pOSClockId IsNot Nothing) Then
                 Me._pOSClockId = value
-                Me.OnPropertyChanged("POSClockId")
                 Me._items = Nothing
+                Me.OnPropertyChanged("POSClockId")
             End If
         End Set
     End Property

@@ -34,8 +34,8 @@ Public Class GLAccount
             ' Equals is called.
             If _gLAccountName Is Nothing AndAlso Not Value Is Nothing OrElse (Not Value Is Nothing AndAlso Not _gLAccountName.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _gLAccountName Is Nothing) Then
                 _gLAccountName = Value
-                OnPropertyChanged("GLAccountName")
                 _items = Nothing
+                OnPropertyChanged("GLAccountName")
             End If
         End Set
     End Property
@@ -47,8 +47,8 @@ Public Class GLAccount
         Set(ByVal Value As System.String)
             If _gLAccountNumber Is Nothing AndAlso Not Value Is Nothing OrElse (Not Value Is Nothing AndAlso Not _gLAccountNumber.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _gLAccountNumber Is Nothing) Then
                 _gLAccountNumber = Value
-                OnPropertyChanged("GLAccountNumber")
                 _items = Nothing
+                OnPropertyChanged("GLAccountNumber")
             End If
         End Set
     End Property

@@ -140,8 +140,8 @@ Public Class GoldCardOrderLineItem
             ' count.
             If (Not _customerInformationID.HasValue AndAlso value.HasValue) OrElse (_customerInformationID.HasValue AndAlso Not _customerInformationID.Value.Equals(value)) Then
                 _customerInformationID = value
-                OnPropertyChanged("CustomerInformationID")
                 _items = Nothing
+                OnPropertyChanged("CustomerInformationID")
             End If
         End Set
     End Property
@@ -155,8 +155,8 @@ Public Class GoldCardOrderLineItem
             ' PropertyChanged and drops the Items cache.
             If (_cardNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _cardNumber.Equals(value)) OrElse (value Is Nothing AndAlso _cardNumber IsNot Nothing) Then
                 _cardNumber = value
-                OnPropertyChanged("CardNumber")
                 _items = Nothing
+                OnPropertyChanged("CardNumber")
             End If
         End Set
     End Property
@@ -168,8 +168,8 @@ Public Class GoldCardOrderLineItem
         Set(ByVal value As String)
             If (_pINCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _pINCode.Equals(value)) OrElse (value Is Nothing AndAlso _pINCode IsNot Nothing) Then
                 _pINCode = value
-                OnPropertyChanged("PINCode")
                 _items = Nothing
+                OnPropertyChanged("PINCode")
             End If
         End Set
     End Property
@@ -183,8 +183,8 @@ Public Class GoldCardOrderLineItem
             ' Integer setters below.
             If (CObj(_dateIssued) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _dateIssued.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_dateIssued) IsNot Nothing) Then
                 _dateIssued = value
-                OnPropertyChanged("DateIssued")
                 _items = Nothing
+                OnPropertyChanged("DateIssued")
             End If
         End Set
     End Property
@@ -198,8 +198,8 @@ Public Class GoldCardOrderLineItem
             ' change.
             If (Not _dateActivated.HasValue AndAlso value.HasValue) OrElse (_dateActivated.HasValue AndAlso Not _dateActivated.Value.Equals(value)) Then
                 _dateActivated = value
-                OnPropertyChanged("DateActivated")
                 _items = Nothing
+                OnPropertyChanged("DateActivated")
             End If
         End Set
     End Property
@@ -211,8 +211,8 @@ Public Class GoldCardOrderLineItem
         Set(ByVal value As Integer)
             If (CObj(_currencyId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _currencyId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_currencyId) IsNot Nothing) Then
                 _currencyId = value
-                OnPropertyChanged("CurrencyId")
                 _items = Nothing
+                OnPropertyChanged("CurrencyId")
             End If
         End Set
     End Property
@@ -224,8 +224,8 @@ Public Class GoldCardOrderLineItem
         Set(ByVal value As Integer)
             If (CObj(_status) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _status.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_status) IsNot Nothing) Then
                 _status = value
-                OnPropertyChanged("Status")
                 _items = Nothing
+                OnPropertyChanged("Status")
             End If
         End Set
     End Property
@@ -237,8 +237,8 @@ Public Class GoldCardOrderLineItem
         Set(ByVal value As Integer)
             If (CObj(_statusReason) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _statusReason.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_statusReason) IsNot Nothing) Then
                 _statusReason = value
-                OnPropertyChanged("StatusReason")
                 _items = Nothing
+                OnPropertyChanged("StatusReason")
             End If
         End Set
     End Property
@@ -250,8 +250,8 @@ Public Class GoldCardOrderLineItem
         Set(ByVal value As String)
             If (_webOrderID Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _webOrderID.Equals(value)) OrElse (value Is Nothing AndAlso _webOrderID IsNot Nothing) Then
                 _webOrderID = value
-                OnPropertyChanged("WebOrderID")
                 _items = Nothing
+                OnPropertyChanged("WebOrderID")
             End If
         End Set
     End Property

@@ -35,10 +35,10 @@ Public Class Group
             ' only when the value actually changes. Assigning the current value does nothing.
             If Not _groupID = value Then
                 _groupID = value
-                OnPropertyChanged("GroupID")
                 ' Invalidates the Items snapshot. Any new property must clear it too, or Items
                 ' keeps returning the old value.
                 _items = Nothing
+                OnPropertyChanged("GroupID")
             End If
         End Set
     End Property
@@ -57,8 +57,8 @@ Public Class Group
             ' count as different values.
             If (_groupName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _groupName.Equals(value)) OrElse (value Is Nothing AndAlso _groupName IsNot Nothing) Then
                 _groupName = value
-                OnPropertyChanged("GroupName")
                 _items = Nothing
+                OnPropertyChanged("GroupName")
             End If
         End Set
     End Property
@@ -74,8 +74,8 @@ Public Class Group
             ' called on a Nothing description.
             If (_description Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _description.Equals(value)) OrElse (value Is Nothing AndAlso _description IsNot Nothing) Then
                 _description = value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -89,8 +89,8 @@ Public Class Group
         Set(ByVal value As Int32)
             If Not _specialCode = value Then
                 _specialCode = value
-                OnPropertyChanged("SpecialCode")
                 _items = Nothing
+                OnPropertyChanged("SpecialCode")
             End If
         End Set
     End Property
@@ -104,8 +104,8 @@ Public Class Group
         Set(ByVal value As Int64)
             If Not _usage1 = value Then
                 _usage1 = value
-                OnPropertyChanged("Usage1")
                 _items = Nothing
+                OnPropertyChanged("Usage1")
             End If
         End Set
     End Property
@@ -119,8 +119,8 @@ Public Class Group
         Set(ByVal value As Int64)
             If Not _usage2 = value Then
                 _usage2 = value
-                OnPropertyChanged("Usage2")
                 _items = Nothing
+                OnPropertyChanged("Usage2")
             End If
         End Set
     End Property
@@ -134,8 +134,8 @@ Public Class Group
         Set(ByVal value As Int64)
             If Not _usage3 = value Then
                 _usage3 = value
-                OnPropertyChanged("Usage3")
                 _items = Nothing
+                OnPropertyChanged("Usage3")
             End If
         End Set
     End Property
@@ -149,8 +149,8 @@ Public Class Group
         Set(ByVal value As Int64)
             If Not _usage4 = value Then
                 _usage4 = value
-                OnPropertyChanged("Usage4")
                 _items = Nothing
+                OnPropertyChanged("Usage4")
             End If
         End Set
     End Property
@@ -164,8 +164,8 @@ Public Class Group
         Set(ByVal value As Int64)
             If Not _usage5 = value Then
                 _usage5 = value
-                OnPropertyChanged("Usage5")
                 _items = Nothing
+                OnPropertyChanged("Usage5")
             End If
         End Set
     End Property
@@ -179,8 +179,8 @@ Public Class Group
         Set(ByVal value As Int64)
             If Not _usage6 = value Then
                 _usage6 = value
-                OnPropertyChanged("Usage6")
                 _items = Nothing
+                OnPropertyChanged("Usage6")
             End If
         End Set
     End Property
@@ -194,8 +194,8 @@ Public Class Group
         Set(ByVal value As Int64)
             If Not _usage7 = value Then
                 _usage7 = value
-                OnPropertyChanged("Usage7")
                 _items = Nothing
+                OnPropertyChanged("Usage7")
             End If
         End Set
     End Property
@@ -209,8 +209,8 @@ Public Class Group
         Set(ByVal value As Int64)
             If Not _usage8 = value Then
                 _usage8 = value
-                OnPropertyChanged("Usage8")
                 _items = Nothing
+                OnPropertyChanged("Usage8")
             End If
         End Set
     End Property
@@ -224,8 +224,8 @@ Public Class Group
         Set(ByVal value As Int64)
             If Not _usage9 = value Then
                 _usage9 = value
-                OnPropertyChanged("Usage9")
                 _items = Nothing
+                OnPropertyChanged("Usage9")
             End If
         End Set
     End Property
@@ -239,8 +239,8 @@ Public Class Group
         Set(ByVal value As Int64)
             If Not _usage10 = value Then
                 _usage10 = value
-                OnPropertyChanged("Usage10")
                 _items = Nothing
+                OnPropertyChanged("Usage10")
             End If
         End Set
     End Property
@@ -254,8 +254,8 @@ Public Class Group
         Set(ByVal value As Int64)
             If Not _usage11 = value Then
                 _usage11 = value
-                OnPropertyChanged("Usage11")
                 _items = Nothing
+                OnPropertyChanged("Usage11")
             End If
         End Set
     End Property
@@ -269,8 +269,8 @@ Public Class Group
         Set(ByVal value As Int64)
             If Not _mobileUsage1 = value Then
                 _mobileUsage1 = value
-                OnPropertyChanged("MobileUsage1")
                 _items = Nothing
+                OnPropertyChanged("MobileUsage1")
             End If
         End Set
     End Property
@@ -284,8 +284,8 @@ Public Class Group
         Set(ByVal value As Int64)
             If Not _mobileUsage2 = value Then
                 _mobileUsage2 = value
-                OnPropertyChanged("MobileUsage2")
                 _items = Nothing
+                OnPropertyChanged("MobileUsage2")
             End If
         End Set
     End Property
@@ -299,8 +299,8 @@ Public Class Group
         Set(ByVal value As Int64)
             If Not _mobileUsage3 = value Then
                 _mobileUsage3 = value
-                OnPropertyChanged("MobileUsage3")
                 _items = Nothing
+                OnPropertyChanged("MobileUsage3")
             End If
         End Set
     End Property
@@ -314,8 +314,8 @@ Public Class Group
         Set(ByVal value As Int64)
             If Not _webServiceUsage1 = value Then
                 _webServiceUsage1 = value
-                OnPropertyChanged("WebServiceUsage1")
                 _items = Nothing
+                OnPropertyChanged("WebServiceUsage1")
             End If
         End Set
     End Property
@@ -329,8 +329,8 @@ Public Class Group
         Set(ByVal value As Int64)
             If Not _preference1 = value Then
                 _preference1 = value
-                OnPropertyChanged("Preference1")
                 _items = Nothing
+                OnPropertyChanged("Preference1")
             End If
         End Set
     End Property
@@ -344,8 +344,8 @@ Public Class Group
         Set(ByVal value As Int64)
             If Not _preference2 = value Then
                 _preference2 = value
-                OnPropertyChanged("Preference2")
                 _items = Nothing
+                OnPropertyChanged("Preference2")
             End If
         End Set
     End Property
@@ -359,8 +359,8 @@ Public Class Group
         Set(ByVal value As Int64)
             If Not _preference3 = value Then
                 _preference3 = value
-                OnPropertyChanged("Preference3")
                 _items = Nothing
+                OnPropertyChanged("Preference3")
             End If
         End Set
     End Property
@@ -374,8 +374,8 @@ Public Class Group
         Set(ByVal value As Int64)
             If Not _preference4 = value Then
                 _preference4 = value
-                OnPropertyChanged("Preference4")
                 _items = Nothing
+                OnPropertyChanged("Preference4")
             End If
         End Set
     End Property
@@ -389,8 +389,8 @@ Public Class Group
         Set(ByVal value As Int64)
             If Not _preference5 = value Then
                 _preference5 = value
-                OnPropertyChanged("Preference5")
                 _items = Nothing
+                OnPropertyChanged("Preference5")
             End If
         End Set
     End Property
@@ -406,8 +406,8 @@ Public Class Group
             ' Int32.MinValue (-2147483648), not Int64.MinValue.
             If Not _parentGroupID = value Then
                 _parentGroupID = value
-                OnPropertyChanged("ParentGroupID")
                 _items = Nothing
+                OnPropertyChanged("ParentGroupID")
             End If
         End Set
     End Property

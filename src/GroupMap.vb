@@ -115,8 +115,8 @@ Public Class GroupMap
             ' test, 12 to 0 the second, and 12 to 12 none.
             If (Me._groupMapID = Nothing AndAlso value <> Nothing) OrElse (Not Me._groupMapID = Nothing AndAlso Not Me._groupMapID.Equals(value)) OrElse (value = Nothing AndAlso Not Me._groupMapID = Nothing) Then
                 _groupMapID = value
-                OnPropertyChanged("GroupMapID")
                 _items = Nothing
+                OnPropertyChanged("GroupMapID")
             End If
         End Set
     End Property
@@ -133,8 +133,8 @@ Public Class GroupMap
             ' and case-sensitive, so changing "Admin" to "admin" raises a notification.
             If (Me._sortCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._sortCode.Equals(value)) OrElse (value Is Nothing AndAlso Me._sortCode IsNot Nothing) Then
                 _sortCode = value
-                OnPropertyChanged("SortCode")
                 _items = Nothing
+                OnPropertyChanged("SortCode")
             End If
         End Set
     End Property
@@ -148,8 +148,8 @@ Public Class GroupMap
         Set(value As Integer)
             If (Me._specialCode = Nothing AndAlso value <> Nothing) OrElse (Not Me._specialCode = Nothing AndAlso Not Me._specialCode.Equals(value)) OrElse (value = Nothing AndAlso Not Me._specialCode = Nothing) Then
                 _specialCode = value
-                OnPropertyChanged("SpecialCode")
                 _items = Nothing
+                OnPropertyChanged("SpecialCode")
             End If
         End Set
     End Property
@@ -163,8 +163,8 @@ Public Class GroupMap
         Set(value As String)
             If (Me._title Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._title.Equals(value)) OrElse (value Is Nothing AndAlso Me._title IsNot Nothing) Then
                 _title = value
-                OnPropertyChanged("Title")
                 _items = Nothing
+                OnPropertyChanged("Title")
             End If
         End Set
     End Property
@@ -178,8 +178,8 @@ Public Class GroupMap
         Set(value As Integer)
             If (Me._mapField = Nothing AndAlso value <> Nothing) OrElse (Not Me._mapField = Nothing AndAlso Not Me._mapField.Equals(value)) OrElse (value = Nothing AndAlso Not Me._mapField = Nothing) Then
                 _mapField = value
-                OnPropertyChanged("MapField")
                 _items = Nothing
+                OnPropertyChanged("MapField")
             End If
         End Set
     End Property
@@ -193,8 +193,8 @@ Public Class GroupMap
         Set(value As Long)
             If (Me._mapBit = Nothing AndAlso value <> Nothing) OrElse (Not Me._mapBit = Nothing AndAlso Not Me._mapBit.Equals(value)) OrElse (value = Nothing AndAlso Not Me._mapBit = Nothing) Then
                 _mapBit = value
-                OnPropertyChanged("MapBit")
                 _items = Nothing
+                OnPropertyChanged("MapBit")
             End If
         End Set
     End Property
@@ -210,8 +210,8 @@ Public Class GroupMap
             ' False to True and True to False both notify.
             If (Me._workBit = Nothing AndAlso value <> Nothing) OrElse (Not Me._workBit = Nothing AndAlso Not Me._workBit.Equals(value)) OrElse (value = Nothing AndAlso Not Me._workBit = Nothing) Then
                 _workBit = value
-                OnPropertyChanged("WorkBit")
                 _items = Nothing
+                OnPropertyChanged("WorkBit")
             End If
         End Set
     End Property
@@ -225,8 +225,8 @@ Public Class GroupMap
         Set(value As String)
             If (Me._description Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._description.Equals(value)) OrElse (value Is Nothing AndAlso Me._description IsNot Nothing) Then
                 _description = value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -240,8 +240,8 @@ Public Class GroupMap
         Set(value As Integer)
             If (Me._securityCategoryID = Nothing AndAlso value <> Nothing) OrElse (Not Me._securityCategoryID = Nothing AndAlso Not Me._securityCategoryID.Equals(value)) OrElse (value = Nothing AndAlso Not Me._securityCategoryID = Nothing) Then
                 _securityCategoryID = value
-                OnPropertyChanged("SecurityCategoryID")
                 _items = Nothing
+                OnPropertyChanged("SecurityCategoryID")
             End If
         End Set
     End Property
@@ -255,8 +255,8 @@ Public Class GroupMap
         Set(value As String)
             If (Me._securityCategory Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._securityCategory.Equals(value)) OrElse (value Is Nothing AndAlso Me._securityCategory IsNot Nothing) Then
                 _securityCategory = value
-                OnPropertyChanged("SecurityCategory")
                 _items = Nothing
+                OnPropertyChanged("SecurityCategory")
             End If
         End Set
     End Property
@@ -270,8 +270,8 @@ Public Class GroupMap
         Set(value As String)
             If (Me._proprietaryKey Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._proprietaryKey.Equals(value)) OrElse (value Is Nothing AndAlso Me._proprietaryKey IsNot Nothing) Then
                 _proprietaryKey = value
-                OnPropertyChanged("ProprietaryKey")
                 _items = Nothing
+                OnPropertyChanged("ProprietaryKey")
             End If
         End Set
     End Property
@@ -287,8 +287,8 @@ Public Class GroupMap
             ' so Empty's Byte.MinValue assignment on a new instance raises no notification.
             If (Me._accessLevel = Nothing AndAlso value <> Nothing) OrElse (Not Me._accessLevel = Nothing AndAlso Not Me._accessLevel.Equals(value)) OrElse (value = Nothing AndAlso Not Me._accessLevel = Nothing) Then
                 _accessLevel = value
-                OnPropertyChanged("AccessLevel")
                 _items = Nothing
+                OnPropertyChanged("AccessLevel")
             End If
         End Set
     End Property

@@ -96,9 +96,9 @@ Public Class GroupUser
 			If CObj(_groupUserID) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
 				(Not CObj(value) Is Nothing AndAlso Not _groupUserID.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_groupUserID) Is Nothing) Then
 				_groupUserID = value
-				OnPropertyChanged("GroupUserID")
 				' Clears the cached Items so the next read reflects the change.
 				_items = Nothing
+				OnPropertyChanged("GroupUserID")
 			End If
 		End Set
 	End Property
@@ -115,8 +115,8 @@ Public Class GroupUser
 			If CObj(_groupID) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
 				(Not CObj(value) Is Nothing AndAlso Not _groupID.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_groupID) Is Nothing) Then
 				_groupID = value
-				OnPropertyChanged("GroupID")
 				_items = Nothing
+				OnPropertyChanged("GroupID")
 			End If
 		End Set
 	End Property
@@ -133,8 +133,8 @@ Public Class GroupUser
 			If CObj(_userID) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
 				(Not CObj(value) Is Nothing AndAlso Not _userID.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_userID) Is Nothing) Then
 				_userID = value
-				OnPropertyChanged("UserID")
 				_items = Nothing
+				OnPropertyChanged("UserID")
 			End If
 		End Set
 	End Property
@@ -153,8 +153,8 @@ Public Class GroupUser
 			If _userFullName Is Nothing AndAlso Not value Is Nothing OrElse _
 				(Not value Is Nothing AndAlso Not _userFullName.Equals(value) OrElse value Is Nothing AndAlso Not _userFullName Is Nothing) Then
 				_userFullName = value
-				OnPropertyChanged("UserFullName")
 				_items = Nothing
+				OnPropertyChanged("UserFullName")
 			End If
 		End Set
 	End Property
@@ -171,8 +171,8 @@ Public Class GroupUser
 			If _groupName Is Nothing AndAlso Not value Is Nothing OrElse _
 				(Not value Is Nothing AndAlso Not _groupName.Equals(value) OrElse value Is Nothing AndAlso Not _groupName Is Nothing) Then
 				_groupName = value
-				OnPropertyChanged("GroupName")
 				_items = Nothing
+				OnPropertyChanged("GroupName")
 			End If
 		End Set
 	End Property

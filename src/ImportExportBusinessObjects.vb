@@ -180,10 +180,10 @@ Public Class InventoryItemDetailImport
             ' cache.
             If (_itemCode Is Nothing AndAlso Not (value) Is Nothing) OrElse (Not (value) Is Nothing AndAlso Not (_itemCode.Equals(value))) OrElse ((value) Is Nothing AndAlso Not (_itemCode) Is Nothing) Then
                 _itemCode = value
-                OnPropertyChanged("ItemCode")
                 ' Clearing the cache makes the next read of Items rebuild it from the fields.
                 ' A setter that skipped this would leave Items showing the old value.
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -202,8 +202,8 @@ Public Class InventoryItemDetailImport
             ' and only Equals decides.
             If (CObj(_itemId) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not (_itemId.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_itemId) Is Nothing) Then
                 _itemId = value
-                OnPropertyChanged("ItemId")
                 _items = Nothing
+                OnPropertyChanged("ItemId")
             End If
         End Set
     End Property
@@ -222,8 +222,8 @@ Public Class InventoryItemDetailImport
             ' unchanged, raises no event, and the old Kind is kept.
             If (CObj(_intervalStart) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not (_intervalStart.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_intervalStart) Is Nothing) Then
                 _intervalStart = value
-                OnPropertyChanged("IntervalStart")
                 _items = Nothing
+                OnPropertyChanged("IntervalStart")
             End If
         End Set
     End Property
@@ -242,8 +242,8 @@ Public Class InventoryItemDetailImport
             ' no event.
             If (CObj(_transactionCount) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not (_transactionCount.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_transactionCount) Is Nothing) Then
                 _transactionCount = value
-                OnPropertyChanged("TransactionCount")
                 _items = Nothing
+                OnPropertyChanged("TransactionCount")
             End If
         End Set
     End Property
@@ -260,8 +260,8 @@ Public Class InventoryItemDetailImport
         Set(ByVal value As Double)
             If (CObj(_lastYearCount) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not (_lastYearCount.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_lastYearCount) Is Nothing) Then
                 _lastYearCount = value
-                OnPropertyChanged("LastYearCount")
                 _items = Nothing
+                OnPropertyChanged("LastYearCount")
             End If
         End Set
     End Property
@@ -278,8 +278,8 @@ Public Class InventoryItemDetailImport
         Set(ByVal value As Integer)
             If (CObj(_serviceType) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not (_serviceType.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_serviceType) Is Nothing) Then
                 _serviceType = value
-                OnPropertyChanged("ServiceType")
                 _items = Nothing
+                OnPropertyChanged("ServiceType")
             End If
         End Set
     End Property
@@ -530,8 +530,8 @@ Public Class MetricDetailImport
             ' Ticks alone decide equality, so a change in Kind only is ignored.
             If (CObj(_intervalStart) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not (_intervalStart.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_intervalStart) Is Nothing) Then
                 _intervalStart = value
-                OnPropertyChanged("IntervalStart")
                 _items = Nothing
+                OnPropertyChanged("IntervalStart")
             End If
         End Set
     End Property
@@ -550,8 +550,8 @@ Public Class MetricDetailImport
             ' value keeps the event quiet and the cache intact.
             If (CObj(_sales) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not (_sales.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_sales) Is Nothing) Then
                 _sales = value
-                OnPropertyChanged("Sales")
                 _items = Nothing
+                OnPropertyChanged("Sales")
             End If
         End Set
     End Property
@@ -568,8 +568,8 @@ Public Class MetricDetailImport
         Set(ByVal value As Double)
             If (CObj(_transactionCount) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not (_transactionCount.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_transactionCount) Is Nothing) Then
                 _transactionCount = value
-                OnPropertyChanged("TransactionCount")
                 _items = Nothing
+                OnPropertyChanged("TransactionCount")
             End If
         End Set
     End Property
@@ -586,8 +586,8 @@ Public Class MetricDetailImport
         Set(ByVal value As Integer)
             If (CObj(_serviceType) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not (_serviceType.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_serviceType) Is Nothing) Then
                 _serviceType = value
-                OnPropertyChanged("ServiceType")
                 _items = Nothing
+                OnPropertyChanged("ServiceType")
             End If
         End Set
     End Property
@@ -604,8 +604,8 @@ Public Class MetricDetailImport
         Set(ByVal value As Double)
             If (CObj(_lastYearSales) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not (_lastYearSales.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_lastYearSales) Is Nothing) Then
                 _lastYearSales = value
-                OnPropertyChanged("LastYearSales")
                 _items = Nothing
+                OnPropertyChanged("LastYearSales")
             End If
         End Set
     End Property
@@ -622,8 +622,8 @@ Public Class MetricDetailImport
         Set(ByVal value As Double)
             If (CObj(_lastYearTransactionCount) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not (_lastYearTransactionCount.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_lastYearTransactionCount) Is Nothing) Then
                 _lastYearTransactionCount = value
-                OnPropertyChanged("LastYearTransactionCount")
                 _items = Nothing
+                OnPropertyChanged("LastYearTransactionCount")
             End If
         End Set
     End Property

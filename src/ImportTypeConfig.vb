@@ -37,8 +37,8 @@ Public Class ImportTypeConfig
             ' current value raises no event and keeps Items.
             If CObj(_importTypeConfigId) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not (_importTypeConfigId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_importTypeConfigId) IsNot Nothing)) Then
                 _importTypeConfigId = value
-                OnPropertyChanged("ImportTypeConfigId")
                 Me._items = Nothing
+                OnPropertyChanged("ImportTypeConfigId")
             End If
         End Set
     End Property
@@ -50,8 +50,8 @@ Public Class ImportTypeConfig
         Set(ByVal value As Integer)
             If CObj(_importTypeId) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not (_importTypeId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_importTypeId) IsNot Nothing)) Then
                 _importTypeId = value
-                OnPropertyChanged("ImportTypeId")
                 Me._items = Nothing
+                OnPropertyChanged("ImportTypeId")
             End If
         End Set
     End Property
@@ -65,8 +65,8 @@ Public Class ImportTypeConfig
             ' PropertyChanged.
             If _importTypeDescription Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not (_importTypeDescription.Equals(value)) OrElse (value Is Nothing AndAlso _importTypeDescription IsNot Nothing)) Then
                 _importTypeDescription = value
-                OnPropertyChanged("ImportTypeDescription")
                 Me._items = Nothing
+                OnPropertyChanged("ImportTypeDescription")
             End If
         End Set
     End Property
@@ -80,8 +80,8 @@ Public Class ImportTypeConfig
             ' changes nothing and raises no event.
             If CObj(_enabled) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not (_enabled.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_enabled) IsNot Nothing)) Then
                 _enabled = value
-                OnPropertyChanged("Enabled")
                 Me._items = Nothing
+                OnPropertyChanged("Enabled")
             End If
         End Set
     End Property

@@ -205,11 +205,11 @@ Public Class InventoryActivity
         Set(ByVal value As Long)
             If Not Me._entityID.Equals(value) Then
                 Me._entityID = value
-                OnPropertyChanged("EntityID")
                 ' Clearing the cache makes the next read of Items rebuild from the current fields.
                 ' Items holds copies of the values taken when it was built, so a setter that
                 ' skipped this line would leave Items showing the old value.
                 Me._items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -226,8 +226,8 @@ Public Class InventoryActivity
             ' and "KG" count as a change.
             If (Me._entity Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._entity.Equals(value)) OrElse (value Is Nothing AndAlso Me._entity IsNot Nothing) Then
                 Me._entity = value
-                OnPropertyChanged("Entity")
                 Me._items = Nothing
+                OnPropertyChanged("Entity")
             End If
         End Set
     End Property
@@ -239,8 +239,8 @@ Public Class InventoryActivity
         Set(ByVal value As Long)
             If Not Me._itemID.Equals(value) Then
                 Me._itemID = value
-                OnPropertyChanged("ItemID")
                 Me._items = Nothing
+                OnPropertyChanged("ItemID")
             End If
         End Set
     End Property
@@ -252,8 +252,8 @@ Public Class InventoryActivity
         Set(ByVal value As String)
             If (Me._itemCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._itemCode.Equals(value)) OrElse (value Is Nothing AndAlso Me._itemCode IsNot Nothing) Then
                 Me._itemCode = value
-                OnPropertyChanged("ItemCode")
                 Me._items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -265,8 +265,8 @@ Public Class InventoryActivity
         Set(ByVal value As String)
             If (Me._inventoryUnit Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._inventoryUnit.Equals(value)) OrElse (value Is Nothing AndAlso Me._inventoryUnit IsNot Nothing) Then
                 Me._inventoryUnit = value
-                OnPropertyChanged("InventoryUnit")
                 Me._items = Nothing
+                OnPropertyChanged("InventoryUnit")
             End If
         End Set
     End Property
@@ -278,8 +278,8 @@ Public Class InventoryActivity
         Set(ByVal value As String)
             If (Me._purchaseUnit Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._purchaseUnit.Equals(value)) OrElse (value Is Nothing AndAlso Me._purchaseUnit IsNot Nothing) Then
                 Me._purchaseUnit = value
-                OnPropertyChanged("PurchaseUnit")
                 Me._items = Nothing
+                OnPropertyChanged("PurchaseUnit")
             End If
         End Set
     End Property
@@ -291,8 +291,8 @@ Public Class InventoryActivity
         Set(ByVal value As String)
             If (Me._description Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._description.Equals(value)) OrElse (value Is Nothing AndAlso Me._description IsNot Nothing) Then
                 Me._description = value
-                OnPropertyChanged("Description")
                 Me._items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -304,8 +304,8 @@ Public Class InventoryActivity
         Set(ByVal value As Decimal)
             If Not Me._openingStock.Equals(value) Then
                 Me._openingStock = value
-                OnPropertyChanged("OpeningStock")
                 Me._items = Nothing
+                OnPropertyChanged("OpeningStock")
             End If
         End Set
     End Property
@@ -317,8 +317,8 @@ Public Class InventoryActivity
         Set(ByVal value As Decimal)
             If Not Me._purchase.Equals(value) Then
                 Me._purchase = value
-                OnPropertyChanged("Purchase")
                 Me._items = Nothing
+                OnPropertyChanged("Purchase")
             End If
         End Set
     End Property
@@ -330,8 +330,8 @@ Public Class InventoryActivity
         Set(ByVal value As Decimal)
             If Not Me._transferIn.Equals(value) Then
                 Me._transferIn = value
-                OnPropertyChanged("TransferIn")
                 Me._items = Nothing
+                OnPropertyChanged("TransferIn")
             End If
         End Set
     End Property
@@ -343,8 +343,8 @@ Public Class InventoryActivity
         Set(ByVal value As Decimal)
             If Not Me._transferOut.Equals(value) Then
                 Me._transferOut = value
-                OnPropertyChanged("TransferOut")
                 Me._items = Nothing
+                OnPropertyChanged("TransferOut")
             End If
         End Set
     End Property
@@ -356,8 +356,8 @@ Public Class InventoryActivity
         Set(ByVal value As Decimal)
             If Not Me._closingStock.Equals(value) Then
                 Me._closingStock = value
-                OnPropertyChanged("ClosingStock")
                 Me._items = Nothing
+                OnPropertyChanged("ClosingStock")
             End If
         End Set
     End Property
@@ -369,8 +369,8 @@ Public Class InventoryActivity
         Set(ByVal value As Decimal)
             If Not Me._used.Equals(value) Then
                 Me._used = value
-                OnPropertyChanged("Used")
                 Me._items = Nothing
+                OnPropertyChanged("Used")
             End If
         End Set
     End Property
@@ -382,8 +382,8 @@ Public Class InventoryActivity
         Set(ByVal value As Decimal)
             If Not Me._sold.Equals(value) Then
                 Me._sold = value
-                OnPropertyChanged("Sold")
                 Me._items = Nothing
+                OnPropertyChanged("Sold")
             End If
         End Set
     End Property
@@ -395,8 +395,8 @@ Public Class InventoryActivity
         Set(ByVal value As Decimal)
             If Not Me._waste.Equals(value) Then
                 Me._waste = value
-                OnPropertyChanged("Waste")
                 Me._items = Nothing
+                OnPropertyChanged("Waste")
             End If
         End Set
     End Property
@@ -408,8 +408,8 @@ Public Class InventoryActivity
         Set(ByVal value As Integer)
             If Not Me._sortOrder.Equals(value) Then
                 Me._sortOrder = value
-                OnPropertyChanged("SortOrder")
                 Me._items = Nothing
+                OnPropertyChanged("SortOrder")
             End If
         End Set
     End Property
@@ -421,8 +421,8 @@ Public Class InventoryActivity
         Set(ByVal value As Short)
             If Not Me._stocktakeUnit1ID.Equals(value) Then
                 Me._stocktakeUnit1ID = value
-                OnPropertyChanged("StocktakeUnit1ID")
                 Me._items = Nothing
+                OnPropertyChanged("StocktakeUnit1ID")
             End If
         End Set
     End Property
@@ -434,8 +434,8 @@ Public Class InventoryActivity
         Set(ByVal value As Short)
             If Not Me._reportingUnitID.Equals(value) Then
                 Me._reportingUnitID = value
-                OnPropertyChanged("ReportingUnitID")
                 Me._items = Nothing
+                OnPropertyChanged("ReportingUnitID")
             End If
         End Set
     End Property
@@ -447,8 +447,8 @@ Public Class InventoryActivity
         Set(ByVal value As Decimal)
             If Not Me._purchaseReturnsValue.Equals(value) Then
                 Me._purchaseReturnsValue = value
-                OnPropertyChanged("PurchaseReturnsValue")
                 Me._items = Nothing
+                OnPropertyChanged("PurchaseReturnsValue")
             End If
         End Set
     End Property
@@ -460,8 +460,8 @@ Public Class InventoryActivity
         Set(ByVal value As Double)
             If Not Me._purchaseReturnsCount.Equals(value) Then
                 Me._purchaseReturnsCount = value
-                OnPropertyChanged("PurchaseReturnsCount")
                 Me._items = Nothing
+                OnPropertyChanged("PurchaseReturnsCount")
             End If
         End Set
     End Property

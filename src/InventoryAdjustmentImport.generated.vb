@@ -220,10 +220,10 @@ Partial Public Class InventoryAdjustmentImport
                         AndAlso (Not (Me._storeNumber) Is Nothing))) Then
                 Me._storeNumber = value
                 ' The field is set before the event, so handlers read the new value. Items is
-                ' reset only after the event, so a handler that reads Items during it sees the
-                ' old snapshot if one was built.
-                Me.OnPropertyChanged("StoreNumber")
+                ' reset before the event too, so a handler that reads Items during it sees the
+                ' new value.
                 Me._items = nothing
+                Me.OnPropertyChanged("StoreNumber")
             End If
         End Set
     End Property
@@ -242,8 +242,8 @@ Partial Public Class InventoryAdjustmentImport
                         OrElse ((value Is Nothing)  _
                         AndAlso (Not (Me._adjustmentType) Is Nothing))) Then
                 Me._adjustmentType = value
-                Me.OnPropertyChanged("AdjustmentType")
                 Me._items = nothing
+                Me.OnPropertyChanged("AdjustmentType")
             End If
         End Set
     End Property
@@ -262,8 +262,8 @@ Partial Public Class InventoryAdjustmentImport
                         OrElse ((CType(value, Object) Is Nothing)  _
                         AndAlso (Not CType(Me._adjustmentDate, Object) Is Nothing))) Then
                 Me._adjustmentDate = value
-                Me.OnPropertyChanged("AdjustmentDate")
                 Me._items = nothing
+                Me.OnPropertyChanged("AdjustmentDate")
             End If
         End Set
     End Property
@@ -280,8 +280,8 @@ Partial Public Class InventoryAdjustmentImport
                         OrElse ((value Is Nothing)  _
                         AndAlso (Not (Me._itemCode) Is Nothing))) Then
                 Me._itemCode = value
-                Me.OnPropertyChanged("ItemCode")
                 Me._items = nothing
+                Me.OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -298,8 +298,8 @@ Partial Public Class InventoryAdjustmentImport
                         OrElse ((value Is Nothing)  _
                         AndAlso (Not (Me._reason) Is Nothing))) Then
                 Me._reason = value
-                Me.OnPropertyChanged("Reason")
                 Me._items = nothing
+                Me.OnPropertyChanged("Reason")
             End If
         End Set
     End Property
@@ -318,8 +318,8 @@ Partial Public Class InventoryAdjustmentImport
                         OrElse ((CType(value, Object) Is Nothing)  _
                         AndAlso (Not CType(Me._boxQty, Object) Is Nothing))) Then
                 Me._boxQty = value
-                Me.OnPropertyChanged("BoxQty")
                 Me._items = nothing
+                Me.OnPropertyChanged("BoxQty")
             End If
         End Set
     End Property
@@ -336,8 +336,8 @@ Partial Public Class InventoryAdjustmentImport
                         OrElse ((CType(value, Object) Is Nothing)  _
                         AndAlso (Not CType(Me._innerQty, Object) Is Nothing))) Then
                 Me._innerQty = value
-                Me.OnPropertyChanged("InnerQty")
                 Me._items = nothing
+                Me.OnPropertyChanged("InnerQty")
             End If
         End Set
     End Property
@@ -354,8 +354,8 @@ Partial Public Class InventoryAdjustmentImport
                         OrElse ((CType(value, Object) Is Nothing)  _
                         AndAlso (Not CType(Me._inventoryUnitQty, Object) Is Nothing))) Then
                 Me._inventoryUnitQty = value
-                Me.OnPropertyChanged("InventoryUnitQty")
                 Me._items = nothing
+                Me.OnPropertyChanged("InventoryUnitQty")
             End If
         End Set
     End Property
@@ -374,8 +374,8 @@ Partial Public Class InventoryAdjustmentImport
                         OrElse ((CType(value, Object) Is Nothing)  _
                         AndAlso (Not CType(Me._unitCost, Object) Is Nothing))) Then
                 Me._unitCost = value
-                Me.OnPropertyChanged("UnitCost")
                 Me._items = nothing
+                Me.OnPropertyChanged("UnitCost")
             End If
         End Set
     End Property
@@ -392,8 +392,8 @@ Partial Public Class InventoryAdjustmentImport
                         OrElse ((value Is Nothing)  _
                         AndAlso (Not (Me._comment) Is Nothing))) Then
                 Me._comment = value
-                Me.OnPropertyChanged("Comment")
                 Me._items = nothing
+                Me.OnPropertyChanged("Comment")
             End If
         End Set
     End Property
@@ -412,8 +412,8 @@ Partial Public Class InventoryAdjustmentImport
                         AndAlso Not Me._entityId.Value.Equals(CType(value,Object)))) Then
                 ' Like the reference-type setters, this one resets the Items snapshot.
                 Me._entityId = value
-                Me.OnPropertyChanged("EntityId")
                 Me._items = nothing
+                Me.OnPropertyChanged("EntityId")
             End If
         End Set
     End Property
@@ -430,8 +430,8 @@ Partial Public Class InventoryAdjustmentImport
                         OrElse (Me._adjustmentProcessingType.HasValue  _
                         AndAlso Not Me._adjustmentProcessingType.Value.Equals(CType(value,Object)))) Then
                 Me._adjustmentProcessingType = value
-                Me.OnPropertyChanged("AdjustmentProcessingType")
                 Me._items = nothing
+                Me.OnPropertyChanged("AdjustmentProcessingType")
             End If
         End Set
     End Property
@@ -448,8 +448,8 @@ Partial Public Class InventoryAdjustmentImport
                         OrElse (Me._reasonTypeId.HasValue  _
                         AndAlso Not Me._reasonTypeId.Value.Equals(CType(value,Object)))) Then
                 Me._reasonTypeId = value
-                Me.OnPropertyChanged("ReasonTypeId")
                 Me._items = nothing
+                Me.OnPropertyChanged("ReasonTypeId")
             End If
         End Set
     End Property
@@ -469,8 +469,8 @@ Partial Public Class InventoryAdjustmentImport
                         OrElse ((value Is Nothing)  _
                         AndAlso (Not (Me._item) Is Nothing))) Then
                 Me._item = value
-                Me.OnPropertyChanged("Item")
                 Me._items = nothing
+                Me.OnPropertyChanged("Item")
             End If
         End Set
     End Property
@@ -489,8 +489,8 @@ Partial Public Class InventoryAdjustmentImport
                         OrElse ((value Is Nothing)  _
                         AndAlso (Not (Me._entityItem) Is Nothing))) Then
                 Me._entityItem = value
-                Me.OnPropertyChanged("EntityItem")
                 Me._items = nothing
+                Me.OnPropertyChanged("EntityItem")
             End If
         End Set
     End Property
@@ -508,8 +508,8 @@ Partial Public Class InventoryAdjustmentImport
                         OrElse ((value Is Nothing)  _
                         AndAlso (Not (Me._salesItem) Is Nothing))) Then
                 Me._salesItem = value
-                Me.OnPropertyChanged("SalesItem")
                 Me._items = nothing
+                Me.OnPropertyChanged("SalesItem")
             End If
         End Set
     End Property
@@ -528,8 +528,8 @@ Partial Public Class InventoryAdjustmentImport
                         OrElse ((value Is Nothing)  _
                         AndAlso (Not (Me._entitySalesItem) Is Nothing))) Then
                 Me._entitySalesItem = value
-                Me.OnPropertyChanged("EntitySalesItem")
                 Me._items = nothing
+                Me.OnPropertyChanged("EntitySalesItem")
             End If
         End Set
     End Property
@@ -546,8 +546,8 @@ Partial Public Class InventoryAdjustmentImport
                         OrElse ((value Is Nothing)  _
                         AndAlso (Not (Me._boxUnit) Is Nothing))) Then
                 Me._boxUnit = value
-                Me.OnPropertyChanged("BoxUnit")
                 Me._items = nothing
+                Me.OnPropertyChanged("BoxUnit")
             End If
         End Set
     End Property
@@ -564,8 +564,8 @@ Partial Public Class InventoryAdjustmentImport
                         OrElse ((value Is Nothing)  _
                         AndAlso (Not (Me._innerUnit) Is Nothing))) Then
                 Me._innerUnit = value
-                Me.OnPropertyChanged("InnerUnit")
                 Me._items = nothing
+                Me.OnPropertyChanged("InnerUnit")
             End If
         End Set
     End Property

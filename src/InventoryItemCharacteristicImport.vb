@@ -218,8 +218,8 @@ Public Class InventoryItemCharacteristicImport
                 (Not value Is Nothing AndAlso Not Me._inventoryItemCode.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not Me._inventoryItemCode Is Nothing) Then
                 Me._inventoryItemCode = value
-                Me.OnPropertyChanged("InventoryItemCode")
                 _items = Nothing
+                Me.OnPropertyChanged("InventoryItemCode")
             End If
         End Set
     End Property
@@ -236,8 +236,8 @@ Public Class InventoryItemCharacteristicImport
                 (Not CObj(value) Is Nothing AndAlso Not Me._itemID.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso Not CObj(Me._itemID) Is Nothing) Then
                 Me._itemID = value
-                Me.OnPropertyChanged("ItemID")
                 _items = Nothing
+                Me.OnPropertyChanged("ItemID")
             End If
         End Set
     End Property
@@ -251,8 +251,8 @@ Public Class InventoryItemCharacteristicImport
                 (Not value Is Nothing AndAlso Not Me._inventoryItemDescription.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not Me._inventoryItemDescription Is Nothing) Then
                 Me._inventoryItemDescription = value
-                Me.OnPropertyChanged("InventoryItemDescription")
                 _items = Nothing
+                Me.OnPropertyChanged("InventoryItemDescription")
             End If
         End Set
     End Property
@@ -271,8 +271,8 @@ Public Class InventoryItemCharacteristicImport
                 (Not value Is Nothing AndAlso Not Me._hierarchicalLevel1Name.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not Me._hierarchicalLevel1Name Is Nothing) Then
                 Me._hierarchicalLevel1Name = value
-                Me.OnPropertyChanged("HierarchicalLevel1Name")
                 _items = Nothing
+                Me.OnPropertyChanged("HierarchicalLevel1Name")
             End If
         End Set
     End Property
@@ -286,8 +286,8 @@ Public Class InventoryItemCharacteristicImport
                 (Not value Is Nothing AndAlso Not Me._hierarchicalLevel1Value.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not Me._hierarchicalLevel1Value Is Nothing) Then
                 Me._hierarchicalLevel1Value = value
-                Me.OnPropertyChanged("HierarchicalLevel1Value")
                 _items = Nothing
+                Me.OnPropertyChanged("HierarchicalLevel1Value")
             End If
         End Set
     End Property
@@ -301,8 +301,8 @@ Public Class InventoryItemCharacteristicImport
                 (Not value Is Nothing AndAlso Not Me._hierarchicalLevel2Name.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not Me._hierarchicalLevel2Name Is Nothing) Then
                 Me._hierarchicalLevel2Name = value
-                Me.OnPropertyChanged("HierarchicalLevel2Name")
                 _items = Nothing
+                Me.OnPropertyChanged("HierarchicalLevel2Name")
             End If
         End Set
     End Property
@@ -316,8 +316,8 @@ Public Class InventoryItemCharacteristicImport
                 (Not value Is Nothing AndAlso Not Me._hierarchicalLevel2Value.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not Me._hierarchicalLevel2Value Is Nothing) Then
                 Me._hierarchicalLevel2Value = value
-                Me.OnPropertyChanged("HierarchicalLevel2Value")
                 _items = Nothing
+                Me.OnPropertyChanged("HierarchicalLevel2Value")
             End If
         End Set
     End Property
@@ -331,8 +331,8 @@ Public Class InventoryItemCharacteristicImport
                 (Not value Is Nothing AndAlso Not Me._hierarchicalLevel3Name.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not Me._hierarchicalLevel3Name Is Nothing) Then
                 Me._hierarchicalLevel3Name = value
-                Me.OnPropertyChanged("HierarchicalLevel3Name")
                 _items = Nothing
+                Me.OnPropertyChanged("HierarchicalLevel3Name")
             End If
         End Set
     End Property
@@ -346,8 +346,8 @@ Public Class InventoryItemCharacteristicImport
                 (Not value Is Nothing AndAlso Not Me._hierarchicalLevel3Value.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not Me._hierarchicalLevel3Value Is Nothing) Then
                 Me._hierarchicalLevel3Value = value
-                Me.OnPropertyChanged("HierarchicalLevel3Value")
                 _items = Nothing
+                Me.OnPropertyChanged("HierarchicalLevel3Value")
             End If
         End Set
     End Property
@@ -361,8 +361,8 @@ Public Class InventoryItemCharacteristicImport
                 (Not value Is Nothing AndAlso Not Me._hierarchicalLevel4Name.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not Me._hierarchicalLevel4Name Is Nothing) Then
                 Me._hierarchicalLevel4Name = value
-                Me.OnPropertyChanged("HierarchicalLevel4Name")
                 _items = Nothing
+                Me.OnPropertyChanged("HierarchicalLevel4Name")
             End If
         End Set
     End Property
@@ -376,8 +376,8 @@ Public Class InventoryItemCharacteristicImport
                 (Not value Is Nothing AndAlso Not Me._hierarchicalLevel4Value.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not Me._hierarchicalLevel4Value Is Nothing) Then
                 Me._hierarchicalLevel4Value = value
-                Me.OnPropertyChanged("HierarchicalLevel4Value")
                 _items = Nothing
+                Me.OnPropertyChanged("HierarchicalLevel4Value")
             End If
         End Set
     End Property
@@ -392,8 +392,8 @@ Public Class InventoryItemCharacteristicImport
                 (Not value Is Nothing AndAlso Not Me._hierarchicalLevel5Name.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not Me._hierarchicalLevel5Name Is Nothing) Then
                 Me._hierarchicalLevel5Name = value
-                Me.OnPropertyChanged("HierarchicalLevel5Name")
                 _items = Nothing
+                Me.OnPropertyChanged("HierarchicalLevel5Name")
             End If
         End Set
     End Property
@@ -407,8 +407,8 @@ Public Class InventoryItemCharacteristicImport
                 (Not value Is Nothing AndAlso Not Me._hierarchicalLevel5Value.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not Me._hierarchicalLevel5Value Is Nothing) Then
                 Me._hierarchicalLevel5Value = value
-                Me.OnPropertyChanged("HierarchicalLevel5Value")
                 _items = Nothing
+                Me.OnPropertyChanged("HierarchicalLevel5Value")
             End If
         End Set
     End Property
@@ -423,8 +423,8 @@ Public Class InventoryItemCharacteristicImport
                 (Not value Is Nothing AndAlso Not Me._hierarchicalLevel6Name.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not Me._hierarchicalLevel6Name Is Nothing) Then
                 Me._hierarchicalLevel6Name = value
-                Me.OnPropertyChanged("HierarchicalLevel6Name")
                 _items = Nothing
+                Me.OnPropertyChanged("HierarchicalLevel6Name")
             End If
         End Set
     End Property
@@ -438,8 +438,8 @@ Public Class InventoryItemCharacteristicImport
                 (Not value Is Nothing AndAlso Not Me._hierarchicalLevel6Value.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not Me._hierarchicalLevel6Value Is Nothing) Then
                 Me._hierarchicalLevel6Value = value
-                Me.OnPropertyChanged("HierarchicalLevel6Value")
                 _items = Nothing
+                Me.OnPropertyChanged("HierarchicalLevel6Value")
             End If
         End Set
     End Property
@@ -453,8 +453,8 @@ Public Class InventoryItemCharacteristicImport
                 (Not value Is Nothing AndAlso Not Me._attribute1Name.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not Me._attribute1Name Is Nothing) Then
                 Me._attribute1Name = value
-                Me.OnPropertyChanged("Attribute1Name")
                 _items = Nothing
+                Me.OnPropertyChanged("Attribute1Name")
             End If
         End Set
     End Property
@@ -468,8 +468,8 @@ Public Class InventoryItemCharacteristicImport
                 (Not value Is Nothing AndAlso Not Me._attribute1Value.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not Me._attribute1Value Is Nothing) Then
                 Me._attribute1Value = value
-                Me.OnPropertyChanged("Attribute1Value")
                 _items = Nothing
+                Me.OnPropertyChanged("Attribute1Value")
             End If
         End Set
     End Property
@@ -485,8 +485,8 @@ Public Class InventoryItemCharacteristicImport
                 (Not value Is Nothing AndAlso Not Me._attribute2Name.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not Me._attribute2Name Is Nothing) Then
                 Me._attribute2Name = value
-                Me.OnPropertyChanged("Attribute2Name")
                 _items = Nothing
+                Me.OnPropertyChanged("Attribute2Name")
             End If
         End Set
     End Property
@@ -500,8 +500,8 @@ Public Class InventoryItemCharacteristicImport
                 (Not value Is Nothing AndAlso Not Me._attribute2Value.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not Me._attribute2Value Is Nothing) Then
                 Me._attribute2Value = value
-                Me.OnPropertyChanged("Attribute2Value")
                 _items = Nothing
+                Me.OnPropertyChanged("Attribute2Value")
             End If
         End Set
     End Property
@@ -516,8 +516,8 @@ Public Class InventoryItemCharacteristicImport
                 (Not value Is Nothing AndAlso Not Me._attribute3Name.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not Me._attribute3Name Is Nothing) Then
                 Me._attribute3Name = value
-                Me.OnPropertyChanged("Attribute3Name")
                 _items = Nothing
+                Me.OnPropertyChanged("Attribute3Name")
             End If
         End Set
     End Property
@@ -531,8 +531,8 @@ Public Class InventoryItemCharacteristicImport
                 (Not value Is Nothing AndAlso Not Me._attribute3Value.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not Me._attribute3Value Is Nothing) Then
                 Me._attribute3Value = value
-                Me.OnPropertyChanged("Attribute3Value")
                 _items = Nothing
+                Me.OnPropertyChanged("Attribute3Value")
             End If
         End Set
     End Property
@@ -547,8 +547,8 @@ Public Class InventoryItemCharacteristicImport
                 (Not value Is Nothing AndAlso Not Me._attribute4Name.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not Me._attribute4Name Is Nothing) Then
                 Me._attribute4Name = value
-                Me.OnPropertyChanged("Attribute4Name")
                 _items = Nothing
+                Me.OnPropertyChanged("Attribute4Name")
             End If
         End Set
     End Property
@@ -562,8 +562,8 @@ Public Class InventoryItemCharacteristicImport
                 (Not value Is Nothing AndAlso Not Me._attribute4Value.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not Me._attribute4Value Is Nothing) Then
                 Me._attribute4Value = value
-                Me.OnPropertyChanged("Attribute4Value")
                 _items = Nothing
+                Me.OnPropertyChanged("Attribute4Value")
             End If
         End Set
     End Property
@@ -578,8 +578,8 @@ Public Class InventoryItemCharacteristicImport
                 (Not value Is Nothing AndAlso Not Me._attribute5Name.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not Me._attribute5Name Is Nothing) Then
                 Me._attribute5Name = value
-                Me.OnPropertyChanged("Attribute5Name")
                 _items = Nothing
+                Me.OnPropertyChanged("Attribute5Name")
             End If
         End Set
     End Property
@@ -593,8 +593,8 @@ Public Class InventoryItemCharacteristicImport
                 (Not value Is Nothing AndAlso Not Me._attribute5Value.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not Me._attribute5Value Is Nothing) Then
                 Me._attribute5Value = value
-                Me.OnPropertyChanged("Attribute5Value")
                 _items = Nothing
+                Me.OnPropertyChanged("Attribute5Value")
             End If
         End Set
     End Property
@@ -609,8 +609,8 @@ Public Class InventoryItemCharacteristicImport
                 (Not value Is Nothing AndAlso Not Me._attribute6Name.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not Me._attribute6Name Is Nothing) Then
                 Me._attribute6Name = value
-                Me.OnPropertyChanged("Attribute6Name")
                 _items = Nothing
+                Me.OnPropertyChanged("Attribute6Name")
             End If
         End Set
     End Property
@@ -624,8 +624,8 @@ Public Class InventoryItemCharacteristicImport
                 (Not value Is Nothing AndAlso Not Me._attribute6Value.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not Me._attribute6Value Is Nothing) Then
                 Me._attribute6Value = value
-                Me.OnPropertyChanged("Attribute6Value")
                 _items = Nothing
+                Me.OnPropertyChanged("Attribute6Value")
             End If
         End Set
     End Property

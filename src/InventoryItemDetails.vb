@@ -24,8 +24,8 @@ Public Class InventoryItemDetails
       ' "AB" counts as a change.
       If (_itemCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso _itemCode IsNot Nothing) Then
         _itemCode = value
-        OnPropertyChanged("ItemCode")
         _items = Nothing
+        OnPropertyChanged("ItemCode")
       End If
     End Set
   End Property
@@ -39,8 +39,8 @@ Public Class InventoryItemDetails
       ' Assigning the same date again raises no event.
       If (CObj(_introductionDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _introductionDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_introductionDate) IsNot Nothing) Then
         _introductionDate = value
-        OnPropertyChanged("IntroductionDate")
         _items = Nothing
+        OnPropertyChanged("IntroductionDate")
       End If
     End Set
   End Property
@@ -52,8 +52,8 @@ Public Class InventoryItemDetails
     Set(value As Decimal)
       If (CObj(_inventoryUnitCost) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _inventoryUnitCost.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_inventoryUnitCost) IsNot Nothing) Then
         _inventoryUnitCost = value
-        OnPropertyChanged("InventoryUnitCost")
         _items = Nothing
+        OnPropertyChanged("InventoryUnitCost")
       End If
     End Set
   End Property
@@ -65,8 +65,8 @@ Public Class InventoryItemDetails
     Set(value As String)
       If (_inventoryType Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _inventoryType.Equals(value)) OrElse (value Is Nothing AndAlso _inventoryType IsNot Nothing) Then
         _inventoryType = value
-        OnPropertyChanged("InventoryType")
         _items = Nothing
+        OnPropertyChanged("InventoryType")
       End If
     End Set
   End Property
@@ -78,8 +78,8 @@ Public Class InventoryItemDetails
     Set(value As Decimal)
       If (CObj(_closingCount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _closingCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_closingCount) IsNot Nothing) Then
         _closingCount = value
-        OnPropertyChanged("ClosingCount")
         _items = Nothing
+        OnPropertyChanged("ClosingCount")
       End If
     End Set
   End Property
@@ -91,8 +91,8 @@ Public Class InventoryItemDetails
     Set(value As Decimal)
       If (CObj(_extension) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _extension.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_extension) IsNot Nothing) Then
         _extension = value
-        OnPropertyChanged("Extension")
         _items = Nothing
+        OnPropertyChanged("Extension")
       End If
     End Set
   End Property

@@ -211,9 +211,9 @@ Public Class InventoryItemGroupImport
             ' is case-sensitive, and reassigning an equal value does nothing.
             If (_itemGroupCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._itemGroupCode.Equals(value)) OrElse (value Is Nothing AndAlso Me._itemGroupCode IsNot Nothing) Then
                 Me._itemGroupCode = value
-                Me.OnPropertyChanged("ItemGroupCode")
                 ' Invalidates the Items snapshot so it is rebuilt with the new value.
                 Me._items = Nothing
+                Me.OnPropertyChanged("ItemGroupCode")
             End If
         End Set
     End Property
@@ -224,8 +224,8 @@ Public Class InventoryItemGroupImport
         Set(ByVal value As String)
             If (_description Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._description.Equals(value)) OrElse (value Is Nothing AndAlso Me._description IsNot Nothing) Then
                 Me._description = value
-                Me.OnPropertyChanged("Description")
                 Me._items = Nothing
+                Me.OnPropertyChanged("Description")
             End If
         End Set
     End Property

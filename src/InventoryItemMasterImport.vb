@@ -674,11 +674,11 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _itemCode = Value
-        OnPropertyChanged("ItemCode")
         ' Clearing the Items snapshot makes its next read rebuild from the current fields.
-        ' Because the event is raised first, a handler that reads Items during the event gets
-        ' the snapshot from before this change, if one was already built.
+        ' Because the cache is cleared first, a handler that reads Items during the event gets
+        ' the new value.
         _items = Nothing
+        OnPropertyChanged("ItemCode")
       End If
     End Set
   End Property
@@ -693,8 +693,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _description = Value
-        OnPropertyChanged("Description")
         _items = Nothing
+        OnPropertyChanged("Description")
       End If
     End Set
   End Property
@@ -709,8 +709,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _itemType = Value
-        OnPropertyChanged("ItemType")
         _items = Nothing
+        OnPropertyChanged("ItemType")
       End If
     End Set
   End Property
@@ -725,8 +725,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _bomType = Value
-        OnPropertyChanged("BomType")
         _items = Nothing
+        OnPropertyChanged("BomType")
       End If
     End Set
   End Property
@@ -741,8 +741,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _group = Value
-        OnPropertyChanged("Group")
         _items = Nothing
+        OnPropertyChanged("Group")
       End If
     End Set
   End Property
@@ -757,8 +757,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _subGroup = Value
-        OnPropertyChanged("SubGroup")
         _items = Nothing
+        OnPropertyChanged("SubGroup")
       End If
     End Set
   End Property
@@ -773,8 +773,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _itemClass = Value
-        OnPropertyChanged("ItemClass")
         _items = Nothing
+        OnPropertyChanged("ItemClass")
       End If
     End Set
   End Property
@@ -789,8 +789,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _accountClass = Value
-        OnPropertyChanged("AccountClass")
         _items = Nothing
+        OnPropertyChanged("AccountClass")
       End If
     End Set
   End Property
@@ -805,8 +805,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _orderClass = Value
-        OnPropertyChanged("OrderClass")
         _items = Nothing
+        OnPropertyChanged("OrderClass")
       End If
     End Set
   End Property
@@ -821,8 +821,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _orderCategory = Value
-        OnPropertyChanged("OrderCategory")
         _items = Nothing
+        OnPropertyChanged("OrderCategory")
       End If
     End Set
   End Property
@@ -837,8 +837,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _salesCategory = Value
-        OnPropertyChanged("SalesCategory")
         _items = Nothing
+        OnPropertyChanged("SalesCategory")
       End If
     End Set
   End Property
@@ -853,8 +853,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _royaltyGroup = Value
-        OnPropertyChanged("RoyaltyGroup")
         _items = Nothing
+        OnPropertyChanged("RoyaltyGroup")
       End If
     End Set
   End Property
@@ -869,8 +869,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _stockTakeGroup = Value
-        OnPropertyChanged("StockTakeGroup")
         _items = Nothing
+        OnPropertyChanged("StockTakeGroup")
       End If
     End Set
   End Property
@@ -885,8 +885,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _barCode = Value
-        OnPropertyChanged("BarCode")
         _items = Nothing
+        OnPropertyChanged("BarCode")
       End If
     End Set
   End Property
@@ -901,8 +901,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _multiOrderItem = Value
-        OnPropertyChanged("MultiOrderItem")
         _items = Nothing
+        OnPropertyChanged("MultiOrderItem")
       End If
     End Set
   End Property
@@ -917,8 +917,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _status = Value
-        OnPropertyChanged("Status")
         _items = Nothing
+        OnPropertyChanged("Status")
       End If
     End Set
   End Property
@@ -933,8 +933,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _transferable = Value
-        OnPropertyChanged("Transferable")
         _items = Nothing
+        OnPropertyChanged("Transferable")
       End If
     End Set
   End Property
@@ -949,8 +949,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _waste = Value
-        OnPropertyChanged("Waste")
         _items = Nothing
+        OnPropertyChanged("Waste")
       End If
     End Set
   End Property
@@ -965,8 +965,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _easyOrderItem = Value
-        OnPropertyChanged("EasyOrderItem")
         _items = Nothing
+        OnPropertyChanged("EasyOrderItem")
       End If
     End Set
   End Property
@@ -981,8 +981,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _inventoryUnit = Value
-        OnPropertyChanged("InventoryUnit")
         _items = Nothing
+        OnPropertyChanged("InventoryUnit")
       End If
     End Set
   End Property
@@ -997,8 +997,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _purchaseUnit = Value
-        OnPropertyChanged("PurchaseUnit")
         _items = Nothing
+        OnPropertyChanged("PurchaseUnit")
       End If
     End Set
   End Property
@@ -1013,8 +1013,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _stockTakeOuter = Value
-        OnPropertyChanged("StockTakeOuter")
         _items = Nothing
+        OnPropertyChanged("StockTakeOuter")
       End If
     End Set
   End Property
@@ -1029,8 +1029,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _stockTakeInner = Value
-        OnPropertyChanged("StockTakeInner")
         _items = Nothing
+        OnPropertyChanged("StockTakeInner")
       End If
     End Set
   End Property
@@ -1045,8 +1045,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _stockTakeUnit4 = Value
-        OnPropertyChanged("StockTakeUnit4")
         _items = Nothing
+        OnPropertyChanged("StockTakeUnit4")
       End If
     End Set
   End Property
@@ -1061,8 +1061,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _reportingUnit = Value
-        OnPropertyChanged("ReportingUnit")
         _items = Nothing
+        OnPropertyChanged("ReportingUnit")
       End If
     End Set
   End Property
@@ -1081,8 +1081,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _defaultCost = Value
-        OnPropertyChanged("DefaultCost")
         _items = Nothing
+        OnPropertyChanged("DefaultCost")
       End If
     End Set
   End Property
@@ -1097,8 +1097,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _taxable = Value
-        OnPropertyChanged("Taxable")
         _items = Nothing
+        OnPropertyChanged("Taxable")
       End If
     End Set
   End Property
@@ -1113,8 +1113,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _performStockCount = Value
-        OnPropertyChanged("PerformStockCount")
         _items = Nothing
+        OnPropertyChanged("PerformStockCount")
       End If
     End Set
   End Property
@@ -1129,8 +1129,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _countFrequencySpot = Value
-        OnPropertyChanged("CountFrequencySpot")
         _items = Nothing
+        OnPropertyChanged("CountFrequencySpot")
       End If
     End Set
   End Property
@@ -1145,8 +1145,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _countFrequencyDaily = Value
-        OnPropertyChanged("CountFrequencyDaily")
         _items = Nothing
+        OnPropertyChanged("CountFrequencyDaily")
       End If
     End Set
   End Property
@@ -1161,8 +1161,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _countFrequencyWeekly = Value
-        OnPropertyChanged("CountFrequencyWeekly")
         _items = Nothing
+        OnPropertyChanged("CountFrequencyWeekly")
       End If
     End Set
   End Property
@@ -1177,8 +1177,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _countFrequencyPeriod = Value
-        OnPropertyChanged("CountFrequencyPeriod")
         _items = Nothing
+        OnPropertyChanged("CountFrequencyPeriod")
       End If
     End Set
   End Property
@@ -1193,8 +1193,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _countFrequencyMonthly = Value
-        OnPropertyChanged("CountFrequencyMonthly")
         _items = Nothing
+        OnPropertyChanged("CountFrequencyMonthly")
       End If
     End Set
   End Property
@@ -1209,8 +1209,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _performForecast = Value
-        OnPropertyChanged("PerformForecast")
         _items = Nothing
+        OnPropertyChanged("PerformForecast")
       End If
     End Set
   End Property
@@ -1225,8 +1225,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _vendorCode = Value
-        OnPropertyChanged("VendorCode")
         _items = Nothing
+        OnPropertyChanged("VendorCode")
       End If
     End Set
   End Property
@@ -1241,8 +1241,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _brandMake = Value
-        OnPropertyChanged("BrandMake")
         _items = Nothing
+        OnPropertyChanged("BrandMake")
       End If
     End Set
   End Property
@@ -1257,8 +1257,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _flavour = Value
-        OnPropertyChanged("Flavour")
         _items = Nothing
+        OnPropertyChanged("Flavour")
       End If
     End Set
   End Property
@@ -1273,8 +1273,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _size = Value
-        OnPropertyChanged("Size")
         _items = Nothing
+        OnPropertyChanged("Size")
       End If
     End Set
   End Property
@@ -1289,8 +1289,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _expiryTimeDays = Value
-        OnPropertyChanged("ExpiryTimeDays")
         _items = Nothing
+        OnPropertyChanged("ExpiryTimeDays")
       End If
     End Set
   End Property
@@ -1305,8 +1305,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _expiryTimeHours = Value
-        OnPropertyChanged("ExpiryTimeHours")
         _items = Nothing
+        OnPropertyChanged("ExpiryTimeHours")
       End If
     End Set
   End Property
@@ -1321,8 +1321,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _brand = Value
-        OnPropertyChanged("Brand")
         _items = Nothing
+        OnPropertyChanged("Brand")
       End If
     End Set
   End Property
@@ -1337,8 +1337,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _outerBarcode = Value
-        OnPropertyChanged("OuterBarcode")
         _items = Nothing
+        OnPropertyChanged("OuterBarcode")
       End If
     End Set
   End Property
@@ -1353,8 +1353,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _disableInventoryUnitCount = Value
-        OnPropertyChanged("DisableInventoryUnitCount")
         _items = Nothing
+        OnPropertyChanged("DisableInventoryUnitCount")
       End If
     End Set
   End Property
@@ -1369,8 +1369,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _disableInnerUnitCount = Value
-        OnPropertyChanged("DisableInnerUnitCount")
         _items = Nothing
+        OnPropertyChanged("DisableInnerUnitCount")
       End If
     End Set
   End Property
@@ -1385,8 +1385,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _disableOuterUnitCount = Value
-        OnPropertyChanged("DisableOuterUnitCount")
         _items = Nothing
+        OnPropertyChanged("DisableOuterUnitCount")
       End If
     End Set
   End Property
@@ -1401,8 +1401,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _disableUnit4Count = Value
-        OnPropertyChanged("DisableUnit4Count")
         _items = Nothing
+        OnPropertyChanged("DisableUnit4Count")
       End If
     End Set
   End Property
@@ -1417,8 +1417,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _bOMQty = Value
-        OnPropertyChanged("BOMQty")
         _items = Nothing
+        OnPropertyChanged("BOMQty")
       End If
     End Set
   End Property
@@ -1433,8 +1433,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _productCostClassificationDescription = Value
-        OnPropertyChanged("ProductCostClassificationDescription")
         _items = Nothing
+        OnPropertyChanged("ProductCostClassificationDescription")
       End If
     End Set
   End Property
@@ -1449,8 +1449,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _sampling = Value
-        OnPropertyChanged("Sampling")
         _items = Nothing
+        OnPropertyChanged("Sampling")
       End If
     End Set
   End Property
@@ -1465,8 +1465,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _uPTAutoCalc = Value
-        OnPropertyChanged("UPTAutoCalc")
         _items = Nothing
+        OnPropertyChanged("UPTAutoCalc")
       End If
     End Set
   End Property
@@ -1481,8 +1481,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _safetyStockAutoCalc = Value
-        OnPropertyChanged("SafetyStockAutoCalc")
         _items = Nothing
+        OnPropertyChanged("SafetyStockAutoCalc")
       End If
     End Set
   End Property
@@ -1497,8 +1497,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _autoDepleteByUPT = Value
-        OnPropertyChanged("AutoDepleteByUPT")
         _items = Nothing
+        OnPropertyChanged("AutoDepleteByUPT")
       End If
     End Set
   End Property
@@ -1513,8 +1513,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _isSuggestedItem = Value
-        OnPropertyChanged("IsSuggestedItem")
         _items = Nothing
+        OnPropertyChanged("IsSuggestedItem")
       End If
     End Set
   End Property
@@ -1533,8 +1533,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _groupID = Value
-        OnPropertyChanged("GroupID")
         _items = Nothing
+        OnPropertyChanged("GroupID")
       End If
     End Set
   End Property
@@ -1549,8 +1549,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _subGroupID = Value
-        OnPropertyChanged("SubGroupID")
         _items = Nothing
+        OnPropertyChanged("SubGroupID")
       End If
     End Set
   End Property
@@ -1565,8 +1565,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _itemClassID = Value
-        OnPropertyChanged("ItemClassID")
         _items = Nothing
+        OnPropertyChanged("ItemClassID")
       End If
     End Set
   End Property
@@ -1581,8 +1581,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _orderClassID = Value
-        OnPropertyChanged("OrderClassID")
         _items = Nothing
+        OnPropertyChanged("OrderClassID")
       End If
     End Set
   End Property
@@ -1597,8 +1597,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _orderCategoryID = Value
-        OnPropertyChanged("OrderCategoryID")
         _items = Nothing
+        OnPropertyChanged("OrderCategoryID")
       End If
     End Set
   End Property
@@ -1613,8 +1613,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _salesCategoryID = Value
-        OnPropertyChanged("SalesCategoryID")
         _items = Nothing
+        OnPropertyChanged("SalesCategoryID")
       End If
     End Set
   End Property
@@ -1629,8 +1629,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _royaltyGroupID = Value
-        OnPropertyChanged("RoyaltyGroupID")
         _items = Nothing
+        OnPropertyChanged("RoyaltyGroupID")
       End If
     End Set
   End Property
@@ -1645,8 +1645,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _stockTakeGroupID = Value
-        OnPropertyChanged("StockTakeGroupID")
         _items = Nothing
+        OnPropertyChanged("StockTakeGroupID")
       End If
     End Set
   End Property
@@ -1661,8 +1661,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _vendorID = Value
-        OnPropertyChanged("VendorID")
         _items = Nothing
+        OnPropertyChanged("VendorID")
       End If
     End Set
   End Property
@@ -1677,8 +1677,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _reportingUnitID = Value
-        OnPropertyChanged("ReportingUnitID")
         _items = Nothing
+        OnPropertyChanged("ReportingUnitID")
       End If
     End Set
   End Property
@@ -1693,8 +1693,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _brandID = Value
-        OnPropertyChanged("BrandID")
         _items = Nothing
+        OnPropertyChanged("BrandID")
       End If
     End Set
   End Property
@@ -1713,8 +1713,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _stockTakeOuterDiffenentToInventoryUnit = Value
-        OnPropertyChanged("StockTakeOuterDiffenentToInventoryUnit")
         _items = Nothing
+        OnPropertyChanged("StockTakeOuterDiffenentToInventoryUnit")
       End If
     End Set
   End Property
@@ -1729,8 +1729,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _stockTakeUnit4DiffenentToInventoryUnit = Value
-        OnPropertyChanged("StockTakeUnit4DiffenentToInventoryUnit")
         _items = Nothing
+        OnPropertyChanged("StockTakeUnit4DiffenentToInventoryUnit")
       End If
     End Set
   End Property
@@ -1745,8 +1745,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _inventoryUnitExist = Value
-        OnPropertyChanged("InventoryUnitExist")
         _items = Nothing
+        OnPropertyChanged("InventoryUnitExist")
       End If
     End Set
   End Property
@@ -1761,8 +1761,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _purchaseUnitExist = Value
-        OnPropertyChanged("PurchaseUnitExist")
         _items = Nothing
+        OnPropertyChanged("PurchaseUnitExist")
       End If
     End Set
   End Property
@@ -1777,8 +1777,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _stockTakeOuterExist = Value
-        OnPropertyChanged("StockTakeOuterExist")
         _items = Nothing
+        OnPropertyChanged("StockTakeOuterExist")
       End If
     End Set
   End Property
@@ -1793,8 +1793,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _stockTakeInnerExist = Value
-        OnPropertyChanged("StockTakeInnerExist")
         _items = Nothing
+        OnPropertyChanged("StockTakeInnerExist")
       End If
     End Set
   End Property
@@ -1809,8 +1809,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _stockTakeUnit4Exist = Value
-        OnPropertyChanged("StockTakeUnit4Exist")
         _items = Nothing
+        OnPropertyChanged("StockTakeUnit4Exist")
       End If
     End Set
   End Property
@@ -1825,8 +1825,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _itemID = Value
-        OnPropertyChanged("ItemID")
         _items = Nothing
+        OnPropertyChanged("ItemID")
       End If
     End Set
   End Property
@@ -1841,8 +1841,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _linkedToSalesItem = Value
-        OnPropertyChanged("LinkedToSalesItem")
         _items = Nothing
+        OnPropertyChanged("LinkedToSalesItem")
       End If
     End Set
   End Property
@@ -1857,8 +1857,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _inventoryUnitSame = Value
-        OnPropertyChanged("InventoryUnitSame")
         _items = Nothing
+        OnPropertyChanged("InventoryUnitSame")
       End If
     End Set
   End Property
@@ -1873,8 +1873,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _lowVariance = Value
-        OnPropertyChanged("LowVariance")
         _items = Nothing
+        OnPropertyChanged("LowVariance")
       End If
     End Set
   End Property
@@ -1889,8 +1889,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _highVariance = Value
-        OnPropertyChanged("HighVariance")
         _items = Nothing
+        OnPropertyChanged("HighVariance")
       End If
     End Set
   End Property
@@ -1905,8 +1905,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _updateEntityItemStatus = Value
-        OnPropertyChanged("UpdateEntityItemStatus")
         _items = Nothing
+        OnPropertyChanged("UpdateEntityItemStatus")
       End If
     End Set
   End Property
@@ -1921,8 +1921,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _updateEntityItemWaste = Value
-        OnPropertyChanged("UpdateEntityItemWaste")
         _items = Nothing
+        OnPropertyChanged("UpdateEntityItemWaste")
       End If
     End Set
   End Property
@@ -1937,8 +1937,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _updateEntityItemPerformStockTake = Value
-        OnPropertyChanged("UpdateEntityItemPerformStockTake")
         _items = Nothing
+        OnPropertyChanged("UpdateEntityItemPerformStockTake")
       End If
     End Set
   End Property
@@ -1953,8 +1953,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _updateEntityItemPerformStockTakeExcludeCountType = Value
-        OnPropertyChanged("UpdateEntityItemPerformStockTakeExcludeCountType")
         _items = Nothing
+        OnPropertyChanged("UpdateEntityItemPerformStockTakeExcludeCountType")
       End If
     End Set
   End Property
@@ -1969,8 +1969,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _updateMissingReportingUnitToInventoryUnit = Value
-        OnPropertyChanged("UpdateMissingReportingUnitToInventoryUnit")
         _items = Nothing
+        OnPropertyChanged("UpdateMissingReportingUnitToInventoryUnit")
       End If
     End Set
   End Property
@@ -1985,8 +1985,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _updateEntityItemDisableInventoryUnitCount = Value
-        OnPropertyChanged("UpdateEntityItemDisableInventoryUnitCount")
         _items = Nothing
+        OnPropertyChanged("UpdateEntityItemDisableInventoryUnitCount")
       End If
     End Set
   End Property
@@ -2001,8 +2001,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _updateEntityItemDisableInnerUnitCount = Value
-        OnPropertyChanged("UpdateEntityItemDisableInnerUnitCount")
         _items = Nothing
+        OnPropertyChanged("UpdateEntityItemDisableInnerUnitCount")
       End If
     End Set
   End Property
@@ -2017,8 +2017,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _updateEntityItemDisableOuterUnitCount = Value
-        OnPropertyChanged("UpdateEntityItemDisableOuterUnitCount")
         _items = Nothing
+        OnPropertyChanged("UpdateEntityItemDisableOuterUnitCount")
       End If
     End Set
   End Property
@@ -2033,8 +2033,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _updateEntityItemDisableUnit4Count = Value
-        OnPropertyChanged("UpdateEntityItemDisableUnit4Count")
         _items = Nothing
+        OnPropertyChanged("UpdateEntityItemDisableUnit4Count")
       End If
     End Set
   End Property
@@ -2049,8 +2049,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _updateEntityItemStocktakeUnit4ID = Value
-        OnPropertyChanged("UpdateEntityItemStocktakeUnit4ID")
         _items = Nothing
+        OnPropertyChanged("UpdateEntityItemStocktakeUnit4ID")
       End If
     End Set
   End Property
@@ -2065,8 +2065,8 @@ Public Class InventoryItemMasterImport
         'do nothing
       Else
         _insertMissingProductCostClassifications = Value
-        OnPropertyChanged("InsertMissingProductCostClassifications")
         _items = Nothing
+        OnPropertyChanged("InsertMissingProductCostClassifications")
       End If
     End Set
   End Property

@@ -234,8 +234,8 @@ Public Class InventoryItemSubGroupImport
             ' case-sensitive, and an equal value raises no notification.
             If (_itemSubGroupCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._itemSubGroupCode.Equals(value)) OrElse (value Is Nothing AndAlso Me._itemSubGroupCode IsNot Nothing) Then
                 Me._itemSubGroupCode = value
-                Me.OnPropertyChanged("ItemSubGroupCode")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ItemSubGroupCode")
             End If
         End Set
     End Property
@@ -246,8 +246,8 @@ Public Class InventoryItemSubGroupImport
         Set(ByVal value As String)
             If (_description Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._description.Equals(value)) OrElse (value Is Nothing AndAlso Me._description IsNot Nothing) Then
                 Me._description = value
-                Me.OnPropertyChanged("Description")
                 Me._items = Nothing
+                Me.OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -258,8 +258,8 @@ Public Class InventoryItemSubGroupImport
         Set(ByVal value As String)
             If (_itemGroupCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._itemGroupCode.Equals(value)) OrElse (value Is Nothing AndAlso Me._itemGroupCode IsNot Nothing) Then
                 Me._itemGroupCode = value
-                Me.OnPropertyChanged("ItemGroupCode")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ItemGroupCode")
             End If
         End Set
     End Property
@@ -272,8 +272,8 @@ Public Class InventoryItemSubGroupImport
             ' count as a change.
             If (Not Me._itemGroupID.HasValue AndAlso value.HasValue) OrElse (Me._itemGroupID.HasValue AndAlso Not value.HasValue) OrElse (Me._itemGroupID.HasValue AndAlso Not Me._itemGroupID.Value = value) Then
                 Me._itemGroupID = value
-                Me.OnPropertyChanged("ItemGroupID")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ItemGroupID")
             End If
         End Set
     End Property

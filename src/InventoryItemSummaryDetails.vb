@@ -21,8 +21,8 @@ Public Class InventoryItemSummaryDetails
       ' String.Equals is ordinal, so "a" to "A" counts as a change and raises the event.
       If (_storeNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _storeNumber.Equals(value)) OrElse (value Is Nothing AndAlso _storeNumber IsNot Nothing) Then
         _storeNumber = value
-        OnPropertyChanged("StoreNumber")
         _items = Nothing
+        OnPropertyChanged("StoreNumber")
       End If
     End Set
   End Property
@@ -34,8 +34,8 @@ Public Class InventoryItemSummaryDetails
     Set(value As String)
       If (_inventoryType Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _inventoryType.Equals(value)) OrElse (value Is Nothing AndAlso _inventoryType IsNot Nothing) Then
         _inventoryType = value
-        OnPropertyChanged("InventoryType")
         _items = Nothing
+        OnPropertyChanged("InventoryType")
       End If
     End Set
   End Property
@@ -49,8 +49,8 @@ Public Class InventoryItemSummaryDetails
       ' compare equal, that change raises no event.
       If (CObj(_extension) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _extension.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_extension) IsNot Nothing) Then
         _extension = value
-        OnPropertyChanged("Extension")
         _items = Nothing
+        OnPropertyChanged("Extension")
       End If
     End Set
   End Property

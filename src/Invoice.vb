@@ -293,16 +293,15 @@ Imports Brinofen.Common.Data
             Return _invoiceReconciliationID
         End Get
         Set(ByVal value As Long)
-            ' Every setter follows the same rule. It acts only on a real change, raises
-            ' PropertyChanged under the exact property name, and then drops the Items cache.
+            ' Every setter follows the same rule. It acts only on a real change, drops
+            ' the Items cache, and then raises PropertyChanged under the exact property name.
             ' Assigning the current value does neither.
             If Not _invoiceReconciliationID.Equals(value) Then
                 _invoiceReconciliationID = value
-                OnPropertyChanged("InvoiceReconciliationID")
-                ' The cache is cleared after the notification. If Items was built earlier, a
-                ' handler that reads Items while being notified still sees the old snapshot.
-                ' The next read after the setter returns rebuilds it.
+                ' The cache is cleared before the notification, so a handler that reads Items
+                ' while being notified gets a snapshot rebuilt with the new value.
                 _items = Nothing
+                OnPropertyChanged("InvoiceReconciliationID")
             End If
         End Set
     End Property
@@ -313,8 +312,8 @@ Imports Brinofen.Common.Data
         Set(ByVal value As DateTime)
             If Not _invoiceDate.Equals(value) Then
                 _invoiceDate = value
-                OnPropertyChanged("InvoiceDate")
                 _items = Nothing
+                OnPropertyChanged("InvoiceDate")
             End If
         End Set
     End Property
@@ -325,8 +324,8 @@ Imports Brinofen.Common.Data
         Set(ByVal value As Long)
             If Not _orderNumber.Equals(value) Then
                 _orderNumber = value
-                OnPropertyChanged("OrderNumber")
                 _items = Nothing
+                OnPropertyChanged("OrderNumber")
             End If
         End Set
     End Property
@@ -340,8 +339,8 @@ Imports Brinofen.Common.Data
             ' "A" raises a change.
             If (_consolidatedInvoiceNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _consolidatedInvoiceNumber.Equals(value)) OrElse (value Is Nothing AndAlso _consolidatedInvoiceNumber IsNot Nothing) Then
                 _consolidatedInvoiceNumber = value
-                OnPropertyChanged("ConsolidatedInvoiceNumber")
                 _items = Nothing
+                OnPropertyChanged("ConsolidatedInvoiceNumber")
             End If
         End Set
     End Property
@@ -352,8 +351,8 @@ Imports Brinofen.Common.Data
         Set(ByVal value As String)
             If (_invoiceNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _invoiceNumber.Equals(value)) OrElse (value Is Nothing AndAlso _invoiceNumber IsNot Nothing) Then
                 _invoiceNumber = value
-                OnPropertyChanged("InvoiceNumber")
                 _items = Nothing
+                OnPropertyChanged("InvoiceNumber")
             End If
         End Set
     End Property
@@ -364,8 +363,8 @@ Imports Brinofen.Common.Data
         Set(ByVal value As String)
             If (_vendorCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _vendorCode.Equals(value)) OrElse (value Is Nothing AndAlso _vendorCode IsNot Nothing) Then
                 _vendorCode = value
-                OnPropertyChanged("VendorCode")
                 _items = Nothing
+                OnPropertyChanged("VendorCode")
             End If
         End Set
     End Property
@@ -376,8 +375,8 @@ Imports Brinofen.Common.Data
         Set(ByVal value As Long)
             If Not _vendorID.Equals(value) Then
                 _vendorID = value
-                OnPropertyChanged("VendorID")
                 _items = Nothing
+                OnPropertyChanged("VendorID")
             End If
         End Set
     End Property
@@ -388,8 +387,8 @@ Imports Brinofen.Common.Data
         Set(ByVal value As Long)
             If Not _entityID.Equals(value) Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -400,8 +399,8 @@ Imports Brinofen.Common.Data
         Set(ByVal value As String)
             If (_storeNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _storeNumber.Equals(value)) OrElse (value Is Nothing AndAlso _storeNumber IsNot Nothing) Then
                 _storeNumber = value
-                OnPropertyChanged("StoreNumber")
                 _items = Nothing
+                OnPropertyChanged("StoreNumber")
             End If
         End Set
     End Property
@@ -412,8 +411,8 @@ Imports Brinofen.Common.Data
         Set(ByVal value As Decimal)
             If Not _totalAmountNet.Equals(value) Then
                 _totalAmountNet = value
-                OnPropertyChanged("TotalAmountNet")
                 _items = Nothing
+                OnPropertyChanged("TotalAmountNet")
             End If
         End Set
     End Property
@@ -424,8 +423,8 @@ Imports Brinofen.Common.Data
         Set(ByVal value As Decimal)
             If Not _totalAmountTax.Equals(value) Then
                 _totalAmountTax = value
-                OnPropertyChanged("TotalAmountTax")
                 _items = Nothing
+                OnPropertyChanged("TotalAmountTax")
             End If
         End Set
     End Property
@@ -436,8 +435,8 @@ Imports Brinofen.Common.Data
         Set(ByVal value As Decimal)
             If Not _totalAmountGross.Equals(value) Then
                 _totalAmountGross = value
-                OnPropertyChanged("TotalAmountGross")
                 _items = Nothing
+                OnPropertyChanged("TotalAmountGross")
             End If
         End Set
     End Property
@@ -448,8 +447,8 @@ Imports Brinofen.Common.Data
         Set(ByVal value As Short)
             If Not _isMatched.Equals(value) Then
                 _isMatched = value
-                OnPropertyChanged("IsMatched")
                 _items = Nothing
+                OnPropertyChanged("IsMatched")
             End If
         End Set
     End Property
@@ -460,8 +459,8 @@ Imports Brinofen.Common.Data
         Set(ByVal value As String)
             If (_invoiceComments Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _invoiceComments.Equals(value)) OrElse (value Is Nothing AndAlso _invoiceComments IsNot Nothing) Then
                 _invoiceComments = value
-                OnPropertyChanged("InvoiceComments")
                 _items = Nothing
+                OnPropertyChanged("InvoiceComments")
             End If
         End Set
     End Property
@@ -472,8 +471,8 @@ Imports Brinofen.Common.Data
         Set(ByVal value As DateTime)
             If Not _dueDate.Equals(value) Then
                 _dueDate = value
-                OnPropertyChanged("DueDate")
                 _items = Nothing
+                OnPropertyChanged("DueDate")
             End If
         End Set
     End Property
@@ -484,8 +483,8 @@ Imports Brinofen.Common.Data
         Set(ByVal value As Boolean)
             If Not _isExternal.Equals(value) Then
                 _isExternal = value
-                OnPropertyChanged("IsExternal")
                 _items = Nothing
+                OnPropertyChanged("IsExternal")
             End If
         End Set
     End Property
@@ -496,8 +495,8 @@ Imports Brinofen.Common.Data
         Set(ByVal value As DateTime)
             If Not _createDate.Equals(value) Then
                 _createDate = value
-                OnPropertyChanged("CreateDate")
                 _items = Nothing
+                OnPropertyChanged("CreateDate")
             End If
         End Set
     End Property
@@ -508,8 +507,8 @@ Imports Brinofen.Common.Data
         Set(ByVal value As Long)
             If Not _accountsLinkID.Equals(value) Then
                 _accountsLinkID = value
-                OnPropertyChanged("AccountsLinkID")
                 _items = Nothing
+                OnPropertyChanged("AccountsLinkID")
             End If
         End Set
     End Property
@@ -520,8 +519,8 @@ Imports Brinofen.Common.Data
         Set(ByVal value As String)
             If (_financialInstitution Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _financialInstitution.Equals(value)) OrElse (value Is Nothing AndAlso _financialInstitution IsNot Nothing) Then
                 _financialInstitution = value
-                OnPropertyChanged("FinancialInstitution")
                 _items = Nothing
+                OnPropertyChanged("FinancialInstitution")
             End If
         End Set
     End Property
@@ -532,8 +531,8 @@ Imports Brinofen.Common.Data
         Set(ByVal value As String)
             If (_bankAccountTitle Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _bankAccountTitle.Equals(value)) OrElse (value Is Nothing AndAlso _bankAccountTitle IsNot Nothing) Then
                 _bankAccountTitle = value
-                OnPropertyChanged("BankAccountTitle")
                 _items = Nothing
+                OnPropertyChanged("BankAccountTitle")
             End If
         End Set
     End Property
@@ -544,8 +543,8 @@ Imports Brinofen.Common.Data
         Set(ByVal value As String)
             If (_vendorName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _vendorName.Equals(value)) OrElse (value Is Nothing AndAlso _vendorName IsNot Nothing) Then
                 _vendorName = value
-                OnPropertyChanged("VendorName")
                 _items = Nothing
+                OnPropertyChanged("VendorName")
             End If
         End Set
     End Property
@@ -556,8 +555,8 @@ Imports Brinofen.Common.Data
         Set(ByVal value As String)
             If (_entity Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _entity.Equals(value)) OrElse (value Is Nothing AndAlso _entity IsNot Nothing) Then
                 _entity = value
-                OnPropertyChanged("Entity")
                 _items = Nothing
+                OnPropertyChanged("Entity")
             End If
         End Set
     End Property
@@ -568,8 +567,8 @@ Imports Brinofen.Common.Data
         Set(ByVal value As Decimal)
             If Not _payAmount.Equals(value) Then
                 _payAmount = value
-                OnPropertyChanged("PayAmount")
                 _items = Nothing
+                OnPropertyChanged("PayAmount")
             End If
         End Set
     End Property
@@ -580,8 +579,8 @@ Imports Brinofen.Common.Data
         Set(ByVal value As String)
             If (_payDifferenceReason Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _payDifferenceReason.Equals(value)) OrElse (value Is Nothing AndAlso _payDifferenceReason IsNot Nothing) Then
                 _payDifferenceReason = value
-                OnPropertyChanged("PayDifferenceReason")
                 _items = Nothing
+                OnPropertyChanged("PayDifferenceReason")
             End If
         End Set
     End Property
@@ -592,8 +591,8 @@ Imports Brinofen.Common.Data
         Set(ByVal value As Decimal)
             If Not _expectedAmountGross.Equals(value) Then
                 _expectedAmountGross = value
-                OnPropertyChanged("ExpectedAmountGross")
                 _items = Nothing
+                OnPropertyChanged("ExpectedAmountGross")
             End If
         End Set
     End Property
@@ -604,8 +603,8 @@ Imports Brinofen.Common.Data
         Set(ByVal value As Decimal)
             If Not _expectedAmountTax.Equals(value) Then
                 _expectedAmountTax = value
-                OnPropertyChanged("ExpectedAmountTax")
                 _items = Nothing
+                OnPropertyChanged("ExpectedAmountTax")
             End If
         End Set
     End Property
@@ -616,8 +615,8 @@ Imports Brinofen.Common.Data
         Set(ByVal value As Long)
             If Not _parentInvoiceReconciliationID.Equals(value) Then
                 _parentInvoiceReconciliationID = value
-                OnPropertyChanged("ParentInvoiceReconciliationID")
                 _items = Nothing
+                OnPropertyChanged("ParentInvoiceReconciliationID")
             End If
         End Set
     End Property
@@ -628,8 +627,8 @@ Imports Brinofen.Common.Data
         Set(ByVal value As Boolean)
             If Not _isParent.Equals(value) Then
                 _isParent = value
-                OnPropertyChanged("IsParent")
                 _items = Nothing
+                OnPropertyChanged("IsParent")
             End If
         End Set
     End Property

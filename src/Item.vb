@@ -270,11 +270,11 @@ Public Class Item
             ' Boolean and Byte setter below.
             If (CObj(_itemID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _itemID.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_itemID) Is Nothing)) Then
                 _itemID = value
-                OnPropertyChanged("ItemID")
                 ' Dropping the cache makes the next read of Items rebuild it from the fields.
-                ' This happens after OnPropertyChanged returns, so a read of Items made from
-                ' inside that call can still get the dictionary built before this change.
+                ' This happens before OnPropertyChanged is called, so a read of Items made from
+                ' inside that call gets the new value.
                 _items = Nothing
+                OnPropertyChanged("ItemID")
             End If
         End Set
     End Property
@@ -291,8 +291,8 @@ Public Class Item
             ' change, and so does Nothing to String.Empty.
             If (_itemCode Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _itemCode.Equals(value) OrElse (value Is Nothing AndAlso Not _itemCode Is Nothing)) Then
                 _itemCode = value
-                OnPropertyChanged("ItemCode")
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -304,8 +304,8 @@ Public Class Item
         Set(ByVal value As String)
             If (_description Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _description.Equals(value) OrElse (value Is Nothing AndAlso Not _description Is Nothing)) Then
                 _description = value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -317,8 +317,8 @@ Public Class Item
         Set(ByVal value As String)
             If (_description2 Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _description2.Equals(value) OrElse (value Is Nothing AndAlso Not _description2 Is Nothing)) Then
                 _description2 = value
-                OnPropertyChanged("Description2")
                 _items = Nothing
+                OnPropertyChanged("Description2")
             End If
         End Set
     End Property
@@ -330,8 +330,8 @@ Public Class Item
         Set(ByVal value As String)
             If (_barcode Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _barcode.Equals(value) OrElse (value Is Nothing AndAlso Not _barcode Is Nothing)) Then
                 _barcode = value
-                OnPropertyChanged("Barcode")
                 _items = Nothing
+                OnPropertyChanged("Barcode")
             End If
         End Set
     End Property
@@ -343,8 +343,8 @@ Public Class Item
         Set(ByVal value As Int64)
             If (CObj(_groupID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _groupID.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_groupID) Is Nothing)) Then
                 _groupID = value
-                OnPropertyChanged("GroupID")
                 _items = Nothing
+                OnPropertyChanged("GroupID")
             End If
         End Set
     End Property
@@ -356,8 +356,8 @@ Public Class Item
         Set(ByVal value As Int64)
             If (CObj(_itemKitID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _itemKitID.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_itemKitID) Is Nothing)) Then
                 _itemKitID = value
-                OnPropertyChanged("ItemKitID")
                 _items = Nothing
+                OnPropertyChanged("ItemKitID")
             End If
         End Set
     End Property
@@ -369,8 +369,8 @@ Public Class Item
         Set(ByVal value As String)
             If (_supplier Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _supplier.Equals(value) OrElse (value Is Nothing AndAlso Not _supplier Is Nothing)) Then
                 _supplier = value
-                OnPropertyChanged("Supplier")
                 _items = Nothing
+                OnPropertyChanged("Supplier")
             End If
         End Set
     End Property
@@ -384,8 +384,8 @@ Public Class Item
             ' while 1.0 is held raises no change, and the field keeps 1.0.
             If (CObj(_salesUnitPrice) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _salesUnitPrice.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_salesUnitPrice) Is Nothing)) Then
                 _salesUnitPrice = value
-                OnPropertyChanged("SalesUnitPrice")
                 _items = Nothing
+                OnPropertyChanged("SalesUnitPrice")
             End If
         End Set
     End Property
@@ -397,8 +397,8 @@ Public Class Item
         Set(ByVal value As String)
             If (_brand_Make Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _brand_Make.Equals(value) OrElse (value Is Nothing AndAlso Not _brand_Make Is Nothing)) Then
                 _brand_Make = value
-                OnPropertyChanged("Brand_Make")
                 _items = Nothing
+                OnPropertyChanged("Brand_Make")
             End If
         End Set
     End Property
@@ -410,8 +410,8 @@ Public Class Item
         Set(ByVal value As String)
             If (_flavour_Model Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _flavour_Model.Equals(value) OrElse (value Is Nothing AndAlso Not _flavour_Model Is Nothing)) Then
                 _flavour_Model = value
-                OnPropertyChanged("Flavour_Model")
                 _items = Nothing
+                OnPropertyChanged("Flavour_Model")
             End If
         End Set
     End Property
@@ -423,8 +423,8 @@ Public Class Item
         Set(ByVal value As String)
             If (_itemSize Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _itemSize.Equals(value) OrElse (value Is Nothing AndAlso Not _itemSize Is Nothing)) Then
                 _itemSize = value
-                OnPropertyChanged("ItemSize")
                 _items = Nothing
+                OnPropertyChanged("ItemSize")
             End If
         End Set
     End Property
@@ -436,8 +436,8 @@ Public Class Item
         Set(ByVal value As String)
             If (_purchaseUnit Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _purchaseUnit.Equals(value) OrElse (value Is Nothing AndAlso Not _purchaseUnit Is Nothing)) Then
                 _purchaseUnit = value
-                OnPropertyChanged("PurchaseUnit")
                 _items = Nothing
+                OnPropertyChanged("PurchaseUnit")
             End If
         End Set
     End Property
@@ -449,8 +449,8 @@ Public Class Item
         Set(ByVal value As Int64)
             If (CObj(_itemClassID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _itemClassID.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_itemClassID) Is Nothing)) Then
                 _itemClassID = value
-                OnPropertyChanged("ItemClassID")
                 _items = Nothing
+                OnPropertyChanged("ItemClassID")
             End If
         End Set
     End Property
@@ -462,8 +462,8 @@ Public Class Item
         Set(ByVal value As String)
             If (_salesUnit Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _salesUnit.Equals(value) OrElse (value Is Nothing AndAlso Not _salesUnit Is Nothing)) Then
                 _salesUnit = value
-                OnPropertyChanged("SalesUnit")
                 _items = Nothing
+                OnPropertyChanged("SalesUnit")
             End If
         End Set
     End Property
@@ -475,8 +475,8 @@ Public Class Item
         Set(ByVal value As String)
             If (_inventoryUnit Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _inventoryUnit.Equals(value) OrElse (value Is Nothing AndAlso Not _inventoryUnit Is Nothing)) Then
                 _inventoryUnit = value
-                OnPropertyChanged("InventoryUnit")
                 _items = Nothing
+                OnPropertyChanged("InventoryUnit")
             End If
         End Set
     End Property
@@ -488,8 +488,8 @@ Public Class Item
         Set(ByVal value As Decimal)
             If (CObj(_inventoryUnitCost) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _inventoryUnitCost.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_inventoryUnitCost) Is Nothing)) Then
                 _inventoryUnitCost = value
-                OnPropertyChanged("InventoryUnitCost")
                 _items = Nothing
+                OnPropertyChanged("InventoryUnitCost")
             End If
         End Set
     End Property
@@ -501,8 +501,8 @@ Public Class Item
         Set(ByVal value As Int32)
             If (CObj(_performStockTake) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _performStockTake.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_performStockTake) Is Nothing)) Then
                 _performStockTake = value
-                OnPropertyChanged("PerformStockTake")
                 _items = Nothing
+                OnPropertyChanged("PerformStockTake")
             End If
         End Set
     End Property
@@ -514,8 +514,8 @@ Public Class Item
         Set(ByVal value As Int32)
             If (CObj(_performStockTakeAnalysis) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _performStockTakeAnalysis.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_performStockTakeAnalysis) Is Nothing)) Then
                 _performStockTakeAnalysis = value
-                OnPropertyChanged("PerformStockTakeAnalysis")
                 _items = Nothing
+                OnPropertyChanged("PerformStockTakeAnalysis")
             End If
         End Set
     End Property
@@ -527,8 +527,8 @@ Public Class Item
         Set(ByVal value As Int32)
             If (CObj(_performSalesAnalysis) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _performSalesAnalysis.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_performSalesAnalysis) Is Nothing)) Then
                 _performSalesAnalysis = value
-                OnPropertyChanged("PerformSalesAnalysis")
                 _items = Nothing
+                OnPropertyChanged("PerformSalesAnalysis")
             End If
         End Set
     End Property
@@ -540,8 +540,8 @@ Public Class Item
         Set(ByVal value As Int64)
             If (CObj(_itemSalesCategoryID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _itemSalesCategoryID.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_itemSalesCategoryID) Is Nothing)) Then
                 _itemSalesCategoryID = value
-                OnPropertyChanged("ItemSalesCategoryID")
                 _items = Nothing
+                OnPropertyChanged("ItemSalesCategoryID")
             End If
         End Set
     End Property
@@ -553,8 +553,8 @@ Public Class Item
         Set(ByVal value As Int64)
             If (CObj(_subCategoryID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _subCategoryID.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_subCategoryID) Is Nothing)) Then
                 _subCategoryID = value
-                OnPropertyChanged("SubCategoryID")
                 _items = Nothing
+                OnPropertyChanged("SubCategoryID")
             End If
         End Set
     End Property
@@ -566,8 +566,8 @@ Public Class Item
         Set(ByVal value As String)
             If (_baseUnit Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _baseUnit.Equals(value) OrElse (value Is Nothing AndAlso Not _baseUnit Is Nothing)) Then
                 _baseUnit = value
-                OnPropertyChanged("BaseUnit")
                 _items = Nothing
+                OnPropertyChanged("BaseUnit")
             End If
         End Set
     End Property
@@ -579,8 +579,8 @@ Public Class Item
         Set(ByVal value As Int32)
             If (CObj(_performForecast) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _performForecast.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_performForecast) Is Nothing)) Then
                 _performForecast = value
-                OnPropertyChanged("PerformForecast")
                 _items = Nothing
+                OnPropertyChanged("PerformForecast")
             End If
         End Set
     End Property
@@ -592,8 +592,8 @@ Public Class Item
         Set(ByVal value As String)
             If (_forecastUnit Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _forecastUnit.Equals(value) OrElse (value Is Nothing AndAlso Not _forecastUnit Is Nothing)) Then
                 _forecastUnit = value
-                OnPropertyChanged("ForecastUnit")
                 _items = Nothing
+                OnPropertyChanged("ForecastUnit")
             End If
         End Set
     End Property
@@ -605,8 +605,8 @@ Public Class Item
         Set(ByVal value As String)
             If (_classCode Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _classCode.Equals(value) OrElse (value Is Nothing AndAlso Not _classCode Is Nothing)) Then
                 _classCode = value
-                OnPropertyChanged("ClassCode")
                 _items = Nothing
+                OnPropertyChanged("ClassCode")
             End If
         End Set
     End Property
@@ -618,8 +618,8 @@ Public Class Item
         Set(ByVal value As String)
             If (_itemType Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _itemType.Equals(value) OrElse (value Is Nothing AndAlso Not _itemType Is Nothing)) Then
                 _itemType = value
-                OnPropertyChanged("ItemType")
                 _items = Nothing
+                OnPropertyChanged("ItemType")
             End If
         End Set
     End Property
@@ -631,8 +631,8 @@ Public Class Item
         Set(ByVal value As Int32)
             If (CObj(_taxableFlag) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _taxableFlag.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_taxableFlag) Is Nothing)) Then
                 _taxableFlag = value
-                OnPropertyChanged("TaxableFlag")
                 _items = Nothing
+                OnPropertyChanged("TaxableFlag")
             End If
         End Set
     End Property
@@ -644,8 +644,8 @@ Public Class Item
         Set(ByVal value As Int32)
             If (CObj(_trackSalesFlag) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _trackSalesFlag.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_trackSalesFlag) Is Nothing)) Then
                 _trackSalesFlag = value
-                OnPropertyChanged("TrackSalesFlag")
                 _items = Nothing
+                OnPropertyChanged("TrackSalesFlag")
             End If
         End Set
     End Property
@@ -657,8 +657,8 @@ Public Class Item
         Set(ByVal value As Decimal)
             If (CObj(_averageCost) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _averageCost.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_averageCost) Is Nothing)) Then
                 _averageCost = value
-                OnPropertyChanged("AverageCost")
                 _items = Nothing
+                OnPropertyChanged("AverageCost")
             End If
         End Set
     End Property
@@ -670,8 +670,8 @@ Public Class Item
         Set(ByVal value As Decimal)
             If (CObj(_lastCost) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _lastCost.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_lastCost) Is Nothing)) Then
                 _lastCost = value
-                OnPropertyChanged("LastCost")
                 _items = Nothing
+                OnPropertyChanged("LastCost")
             End If
         End Set
     End Property
@@ -685,8 +685,8 @@ Public Class Item
             ' treated as a change, and the old Kind is kept.
             If (CObj(_lastSalesDate) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _lastSalesDate.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_lastSalesDate) Is Nothing)) Then
                 _lastSalesDate = value
-                OnPropertyChanged("LastSalesDate")
                 _items = Nothing
+                OnPropertyChanged("LastSalesDate")
             End If
         End Set
     End Property
@@ -698,8 +698,8 @@ Public Class Item
         Set(ByVal value As Date)
             If (CObj(_lastSalesReturnDate) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _lastSalesReturnDate.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_lastSalesReturnDate) Is Nothing)) Then
                 _lastSalesReturnDate = value
-                OnPropertyChanged("LastSalesReturnDate")
                 _items = Nothing
+                OnPropertyChanged("LastSalesReturnDate")
             End If
         End Set
     End Property
@@ -711,8 +711,8 @@ Public Class Item
         Set(ByVal value As Date)
             If (CObj(_lastPurcahseDate) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _lastPurcahseDate.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_lastPurcahseDate) Is Nothing)) Then
                 _lastPurcahseDate = value
-                OnPropertyChanged("LastPurcahseDate")
                 _items = Nothing
+                OnPropertyChanged("LastPurcahseDate")
             End If
         End Set
     End Property
@@ -724,8 +724,8 @@ Public Class Item
         Set(ByVal value As Date)
             If (CObj(_lastPurchaseRetrunDate) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _lastPurchaseRetrunDate.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_lastPurchaseRetrunDate) Is Nothing)) Then
                 _lastPurchaseRetrunDate = value
-                OnPropertyChanged("LastPurchaseRetrunDate")
                 _items = Nothing
+                OnPropertyChanged("LastPurchaseRetrunDate")
             End If
         End Set
     End Property
@@ -737,8 +737,8 @@ Public Class Item
         Set(ByVal value As String)
             If (_lastVendor Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _lastVendor.Equals(value) OrElse (value Is Nothing AndAlso Not _lastVendor Is Nothing)) Then
                 _lastVendor = value
-                OnPropertyChanged("LastVendor")
                 _items = Nothing
+                OnPropertyChanged("LastVendor")
             End If
         End Set
     End Property
@@ -750,8 +750,8 @@ Public Class Item
         Set(ByVal value As Int64)
             If (CObj(_manufacturerID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _manufacturerID.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_manufacturerID) Is Nothing)) Then
                 _manufacturerID = value
-                OnPropertyChanged("ManufacturerID")
                 _items = Nothing
+                OnPropertyChanged("ManufacturerID")
             End If
         End Set
     End Property
@@ -763,8 +763,8 @@ Public Class Item
         Set(ByVal value As Int32)
             If (CObj(_easyOrderFlag) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _easyOrderFlag.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_easyOrderFlag) Is Nothing)) Then
                 _easyOrderFlag = value
-                OnPropertyChanged("EasyOrderFlag")
                 _items = Nothing
+                OnPropertyChanged("EasyOrderFlag")
             End If
         End Set
     End Property
@@ -776,8 +776,8 @@ Public Class Item
         Set(ByVal value As Int64)
             If (CObj(_itemRoyaltyGroupID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _itemRoyaltyGroupID.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_itemRoyaltyGroupID) Is Nothing)) Then
                 _itemRoyaltyGroupID = value
-                OnPropertyChanged("ItemRoyaltyGroupID")
                 _items = Nothing
+                OnPropertyChanged("ItemRoyaltyGroupID")
             End If
         End Set
     End Property
@@ -789,8 +789,8 @@ Public Class Item
         Set(ByVal value As Int64)
             If (CObj(_subGroupID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _subGroupID.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_subGroupID) Is Nothing)) Then
                 _subGroupID = value
-                OnPropertyChanged("SubGroupID")
                 _items = Nothing
+                OnPropertyChanged("SubGroupID")
             End If
         End Set
     End Property
@@ -802,8 +802,8 @@ Public Class Item
         Set(ByVal value As String)
             If (_stocktakeUnit1 Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _stocktakeUnit1.Equals(value) OrElse (value Is Nothing AndAlso Not _stocktakeUnit1 Is Nothing)) Then
                 _stocktakeUnit1 = value
-                OnPropertyChanged("StocktakeUnit1")
                 _items = Nothing
+                OnPropertyChanged("StocktakeUnit1")
             End If
         End Set
     End Property
@@ -815,8 +815,8 @@ Public Class Item
         Set(ByVal value As String)
             If (_stocktakeUnit2 Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _stocktakeUnit2.Equals(value) OrElse (value Is Nothing AndAlso Not _stocktakeUnit2 Is Nothing)) Then
                 _stocktakeUnit2 = value
-                OnPropertyChanged("StocktakeUnit2")
                 _items = Nothing
+                OnPropertyChanged("StocktakeUnit2")
             End If
         End Set
     End Property
@@ -828,8 +828,8 @@ Public Class Item
         Set(ByVal value As String)
             If (_stocktakeUnit4 Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _stocktakeUnit4.Equals(value) OrElse (value Is Nothing AndAlso Not _stocktakeUnit4 Is Nothing)) Then
                 _stocktakeUnit4 = value
-                OnPropertyChanged("StocktakeUnit4")
                 _items = Nothing
+                OnPropertyChanged("StocktakeUnit4")
             End If
         End Set
     End Property
@@ -841,8 +841,8 @@ Public Class Item
         Set(ByVal value As Int32)
             If (CObj(_trackSales) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _trackSales.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_trackSales) Is Nothing)) Then
                 _trackSales = value
-                OnPropertyChanged("TrackSales")
                 _items = Nothing
+                OnPropertyChanged("TrackSales")
             End If
         End Set
     End Property
@@ -854,8 +854,8 @@ Public Class Item
         Set(ByVal value As Int32)
             If (CObj(_rebate) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _rebate.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_rebate) Is Nothing)) Then
                 _rebate = value
-                OnPropertyChanged("Rebate")
                 _items = Nothing
+                OnPropertyChanged("Rebate")
             End If
         End Set
     End Property
@@ -867,8 +867,8 @@ Public Class Item
         Set(ByVal value As Int64)
             If (CObj(_stocktakeGroupID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _stocktakeGroupID.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_stocktakeGroupID) Is Nothing)) Then
                 _stocktakeGroupID = value
-                OnPropertyChanged("StocktakeGroupID")
                 _items = Nothing
+                OnPropertyChanged("StocktakeGroupID")
             End If
         End Set
     End Property
@@ -880,8 +880,8 @@ Public Class Item
         Set(ByVal value As Int64)
             If (CObj(_yieldClassID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _yieldClassID.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_yieldClassID) Is Nothing)) Then
                 _yieldClassID = value
-                OnPropertyChanged("YieldClassID")
                 _items = Nothing
+                OnPropertyChanged("YieldClassID")
             End If
         End Set
     End Property
@@ -893,8 +893,8 @@ Public Class Item
         Set(ByVal value As Int32)
             If (CObj(_includeInYield) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _includeInYield.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_includeInYield) Is Nothing)) Then
                 _includeInYield = value
-                OnPropertyChanged("IncludeInYield")
                 _items = Nothing
+                OnPropertyChanged("IncludeInYield")
             End If
         End Set
     End Property
@@ -906,8 +906,8 @@ Public Class Item
         Set(ByVal value As Date)
             If (CObj(_lastPriceChange) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _lastPriceChange.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_lastPriceChange) Is Nothing)) Then
                 _lastPriceChange = value
-                OnPropertyChanged("LastPriceChange")
                 _items = Nothing
+                OnPropertyChanged("LastPriceChange")
             End If
         End Set
     End Property
@@ -919,8 +919,8 @@ Public Class Item
         Set(ByVal value As String)
             If (_lastPriceChangeUpdatedBy Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _lastPriceChangeUpdatedBy.Equals(value) OrElse (value Is Nothing AndAlso Not _lastPriceChangeUpdatedBy Is Nothing)) Then
                 _lastPriceChangeUpdatedBy = value
-                OnPropertyChanged("LastPriceChangeUpdatedBy")
                 _items = Nothing
+                OnPropertyChanged("LastPriceChangeUpdatedBy")
             End If
         End Set
     End Property
@@ -932,8 +932,8 @@ Public Class Item
         Set(ByVal value As Int64)
             If (CObj(_countType) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _countType.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_countType) Is Nothing)) Then
                 _countType = value
-                OnPropertyChanged("CountType")
                 _items = Nothing
+                OnPropertyChanged("CountType")
             End If
         End Set
     End Property
@@ -945,8 +945,8 @@ Public Class Item
         Set(ByVal value As String)
             If (_otherID Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _otherID.Equals(value) OrElse (value Is Nothing AndAlso Not _otherID Is Nothing)) Then
                 _otherID = value
-                OnPropertyChanged("OtherID")
                 _items = Nothing
+                OnPropertyChanged("OtherID")
             End If
         End Set
     End Property
@@ -958,8 +958,8 @@ Public Class Item
         Set(ByVal value As String)
             If (_inventoryUpdateMethod Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _inventoryUpdateMethod.Equals(value) OrElse (value Is Nothing AndAlso Not _inventoryUpdateMethod Is Nothing)) Then
                 _inventoryUpdateMethod = value
-                OnPropertyChanged("InventoryUpdateMethod")
                 _items = Nothing
+                OnPropertyChanged("InventoryUpdateMethod")
             End If
         End Set
     End Property
@@ -971,8 +971,8 @@ Public Class Item
         Set(ByVal value As Int32)
             If (CObj(_orderClassID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _orderClassID.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_orderClassID) Is Nothing)) Then
                 _orderClassID = value
-                OnPropertyChanged("OrderClassID")
                 _items = Nothing
+                OnPropertyChanged("OrderClassID")
             End If
         End Set
     End Property
@@ -984,8 +984,8 @@ Public Class Item
         Set(ByVal value As Byte)
             If (CObj(_multiOrder) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _multiOrder.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_multiOrder) Is Nothing)) Then
                 _multiOrder = value
-                OnPropertyChanged("MultiOrder")
                 _items = Nothing
+                OnPropertyChanged("MultiOrder")
             End If
         End Set
     End Property
@@ -997,8 +997,8 @@ Public Class Item
         Set(ByVal value As Int32)
             If (CObj(_expiryTime) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _expiryTime.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_expiryTime) Is Nothing)) Then
                 _expiryTime = value
-                OnPropertyChanged("ExpiryTime")
                 _items = Nothing
+                OnPropertyChanged("ExpiryTime")
             End If
         End Set
     End Property
@@ -1010,8 +1010,8 @@ Public Class Item
         Set(ByVal value As Int32)
             If (CObj(_orderCategoryID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _orderCategoryID.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_orderCategoryID) Is Nothing)) Then
                 _orderCategoryID = value
-                OnPropertyChanged("OrderCategoryID")
                 _items = Nothing
+                OnPropertyChanged("OrderCategoryID")
             End If
         End Set
     End Property
@@ -1023,8 +1023,8 @@ Public Class Item
         Set(ByVal value As Boolean)
             If (CObj(_localOrderItem) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _localOrderItem.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_localOrderItem) Is Nothing)) Then
                 _localOrderItem = value
-                OnPropertyChanged("LocalOrderItem")
                 _items = Nothing
+                OnPropertyChanged("LocalOrderItem")
             End If
         End Set
     End Property
@@ -1036,8 +1036,8 @@ Public Class Item
         Set(ByVal value As Boolean)
             If (CObj(_includeInForecast) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _includeInForecast.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_includeInForecast) Is Nothing)) Then
                 _includeInForecast = value
-                OnPropertyChanged("IncludeInForecast")
                 _items = Nothing
+                OnPropertyChanged("IncludeInForecast")
             End If
         End Set
     End Property
@@ -1049,8 +1049,8 @@ Public Class Item
         Set(ByVal value As Int32)
             If (CObj(_purchasesItemDeptID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _purchasesItemDeptID.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_purchasesItemDeptID) Is Nothing)) Then
                 _purchasesItemDeptID = value
-                OnPropertyChanged("PurchasesItemDeptID")
                 _items = Nothing
+                OnPropertyChanged("PurchasesItemDeptID")
             End If
         End Set
     End Property
@@ -1062,8 +1062,8 @@ Public Class Item
         Set(ByVal value As Int32)
             If (CObj(_brandID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _brandID.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_brandID) Is Nothing)) Then
                 _brandID = value
-                OnPropertyChanged("BrandID")
                 _items = Nothing
+                OnPropertyChanged("BrandID")
             End If
         End Set
     End Property
@@ -1075,8 +1075,8 @@ Public Class Item
         Set(ByVal value As Int16)
             If (CObj(_preparationUnitID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _preparationUnitID.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_preparationUnitID) Is Nothing)) Then
                 _preparationUnitID = value
-                OnPropertyChanged("PreparationUnitID")
                 _items = Nothing
+                OnPropertyChanged("PreparationUnitID")
             End If
         End Set
     End Property
@@ -1088,8 +1088,8 @@ Public Class Item
         Set(ByVal value As Int64)
             If (CObj(_preparationGroupID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _preparationGroupID.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_preparationGroupID) Is Nothing)) Then
                 _preparationGroupID = value
-                OnPropertyChanged("PreparationGroupID")
                 _items = Nothing
+                OnPropertyChanged("PreparationGroupID")
             End If
         End Set
     End Property
@@ -1101,8 +1101,8 @@ Public Class Item
         Set(ByVal value As Int64)
             If (CObj(_preparationThawGroupID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _preparationThawGroupID.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_preparationThawGroupID) Is Nothing)) Then
                 _preparationThawGroupID = value
-                OnPropertyChanged("PreparationThawGroupID")
                 _items = Nothing
+                OnPropertyChanged("PreparationThawGroupID")
             End If
         End Set
     End Property
@@ -1114,8 +1114,8 @@ Public Class Item
         Set(ByVal value As Int16)
             If (CObj(_productionUnitID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _productionUnitID.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_productionUnitID) Is Nothing)) Then
                 _productionUnitID = value
-                OnPropertyChanged("ProductionUnitID")
                 _items = Nothing
+                OnPropertyChanged("ProductionUnitID")
             End If
         End Set
     End Property
@@ -1127,8 +1127,8 @@ Public Class Item
         Set(ByVal value As Boolean)
             If (CObj(_genericItem) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _genericItem.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_genericItem) Is Nothing)) Then
                 _genericItem = value
-                OnPropertyChanged("GenericItem")
                 _items = Nothing
+                OnPropertyChanged("GenericItem")
             End If
         End Set
     End Property
@@ -1140,8 +1140,8 @@ Public Class Item
         Set(ByVal value As Boolean)
             If (CObj(_replacementItem) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _replacementItem.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_replacementItem) Is Nothing)) Then
                 _replacementItem = value
-                OnPropertyChanged("ReplacementItem")
                 _items = Nothing
+                OnPropertyChanged("ReplacementItem")
             End If
         End Set
     End Property
@@ -1153,8 +1153,8 @@ Public Class Item
         Set(ByVal value As String)
             If (_outerBarcode Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _outerBarcode.Equals(value) OrElse (value Is Nothing AndAlso Not _outerBarcode Is Nothing)) Then
                 _outerBarcode = value
-                OnPropertyChanged("OuterBarcode")
                 _items = Nothing
+                OnPropertyChanged("OuterBarcode")
             End If
         End Set
     End Property
@@ -1166,8 +1166,8 @@ Public Class Item
         Set(ByVal value As Boolean)
             If (CObj(_zeroLineOnDeliveryFlag) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _zeroLineOnDeliveryFlag.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_zeroLineOnDeliveryFlag) Is Nothing)) Then
                 _zeroLineOnDeliveryFlag = value
-                OnPropertyChanged("ZeroLineOnDeliveryFlag")
                 _items = Nothing
+                OnPropertyChanged("ZeroLineOnDeliveryFlag")
             End If
         End Set
     End Property
@@ -1182,8 +1182,8 @@ Public Class Item
             ' them raises none.
             If (CObj(_bOMQty) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _bOMQty.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_bOMQty) Is Nothing)) Then
                 _bOMQty = value
-                OnPropertyChanged("BOMQty")
                 _items = Nothing
+                OnPropertyChanged("BOMQty")
             End If
         End Set
     End Property
@@ -1199,8 +1199,8 @@ Public Class Item
             ' does not.
             If (Not _pLStatus.HasValue AndAlso value.HasValue) OrElse (_pLStatus.HasValue AndAlso Not _pLStatus.Value.Equals(value)) Then
                 _pLStatus = Value
-                OnPropertyChanged("PLStatus")
                 _items = Nothing
+                OnPropertyChanged("PLStatus")
             End If
         End Set
     End Property
@@ -1212,8 +1212,8 @@ Public Class Item
         Set(ByVal value As Int16)
             If (CObj(_yieldUnitID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _yieldUnitID.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_yieldUnitID) Is Nothing)) Then
                 _yieldUnitID = value
-                OnPropertyChanged("YieldUnitID")
                 _items = Nothing
+                OnPropertyChanged("YieldUnitID")
             End If
         End Set
     End Property
@@ -1225,8 +1225,8 @@ Public Class Item
         Set(ByVal value As Double)
             If (CObj(_yieldQty) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _yieldQty.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_yieldQty) Is Nothing)) Then
                 _yieldQty = value
-                OnPropertyChanged("YieldQty")
                 _items = Nothing
+                OnPropertyChanged("YieldQty")
             End If
         End Set
     End Property
@@ -1238,8 +1238,8 @@ Public Class Item
         Set(ByVal value As Decimal)
             If (CObj(_lowVariance) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _lowVariance.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_lowVariance) Is Nothing)) Then
                 _lowVariance = value
-                OnPropertyChanged("LowVariance")
                 _items = Nothing
+                OnPropertyChanged("LowVariance")
             End If
         End Set
     End Property
@@ -1251,8 +1251,8 @@ Public Class Item
         Set(ByVal value As Decimal)
             If (CObj(_highVariance) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _highVariance.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_highVariance) Is Nothing)) Then
                 _highVariance = value
-                OnPropertyChanged("HighVariance")
                 _items = Nothing
+                OnPropertyChanged("HighVariance")
             End If
         End Set
     End Property
@@ -1264,8 +1264,8 @@ Public Class Item
         Set(ByVal value As Boolean)
             If (CObj(_uPTDepletionItem) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _uPTDepletionItem.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_uPTDepletionItem) Is Nothing)) Then
                 _uPTDepletionItem = value
-                OnPropertyChanged("UPTDepletionItem")
                 _items = Nothing
+                OnPropertyChanged("UPTDepletionItem")
             End If
         End Set
     End Property
@@ -1277,8 +1277,8 @@ Public Class Item
         Set(ByVal value As Boolean)
             If (CObj(_pullFromStockroom) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pullFromStockroom.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pullFromStockroom) Is Nothing)) Then
                 _pullFromStockroom = value
-                OnPropertyChanged("PullFromStockroom")
                 _items = Nothing
+                OnPropertyChanged("PullFromStockroom")
             End If
         End Set
     End Property
@@ -1290,8 +1290,8 @@ Public Class Item
         Set(ByVal value As Int32)
             If (CObj(_ingredientTypeID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _ingredientTypeID.Equals(value) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_ingredientTypeID) Is Nothing)) Then
                 _ingredientTypeID = value
-                OnPropertyChanged("IngredientTypeID")
                 _items = Nothing
+                OnPropertyChanged("IngredientTypeID")
             End If
         End Set
     End Property
@@ -1307,8 +1307,8 @@ Public Class Item
         Set(ByVal value As String)
             If (_bOMImportHash Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _bOMImportHash.Equals(value) OrElse (value Is Nothing AndAlso Not _bOMImportHash Is Nothing)) Then
                 _bOMImportHash = value
-                OnPropertyChanged("BOMImportHash")
                 _items = Nothing
+                OnPropertyChanged("BOMImportHash")
             End If
         End Set
     End Property
@@ -1320,8 +1320,8 @@ Public Class Item
         Set(ByVal value As String)
             If (_newItemComment Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _newItemComment.Equals(value) OrElse (value Is Nothing AndAlso Not _newItemComment Is Nothing)) Then
                 _newItemComment = value
-                OnPropertyChanged("NewItemComment")
                 _items = Nothing
+                OnPropertyChanged("NewItemComment")
             End If
         End Set
     End Property

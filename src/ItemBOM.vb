@@ -53,11 +53,11 @@ Imports RENVATEC.Utilities
                 ' The field is stored before OnPropertyChanged so that handlers reading the
                 ' property see the new value.
                 _itemBOMID = value
-                OnPropertyChanged("ItemBOMID")
                 ' Drops the cached name/value dictionary so the next read of Items rebuilds it
                 ' from the fields. A dictionary obtained before this point keeps the old
                 ' values.
                 _items = Nothing
+                OnPropertyChanged("ItemBOMID")
             End If
         End Set
     End Property
@@ -70,8 +70,8 @@ Imports RENVATEC.Utilities
             ' Same change test as ItemBOMID: only a different number counts as a change.
             If (CObj(_itemID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _itemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_itemID) IsNot Nothing)) Then
                 _itemID = value
-                OnPropertyChanged("ItemID")
                 _items = Nothing
+                OnPropertyChanged("ItemID")
             End If
         End Set
     End Property
@@ -86,8 +86,8 @@ Imports RENVATEC.Utilities
             ' changing "kg" to "KG" counts as a change and notifies.
             If (_inventoryUnit Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _inventoryUnit.Equals(value)) OrElse (value Is Nothing AndAlso _inventoryUnit IsNot Nothing)) Then
                 _inventoryUnit = value
-                OnPropertyChanged("InventoryUnit")
                 _items = Nothing
+                OnPropertyChanged("InventoryUnit")
             End If
         End Set
     End Property
@@ -102,8 +102,8 @@ Imports RENVATEC.Utilities
             ' value as it was.
             If (CObj(_inventoryUnitAmount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _inventoryUnitAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_inventoryUnitAmount) IsNot Nothing)) Then
                 _inventoryUnitAmount = value
-                OnPropertyChanged("InventoryUnitAmount")
                 _items = Nothing
+                OnPropertyChanged("InventoryUnitAmount")
             End If
         End Set
     End Property
@@ -115,8 +115,8 @@ Imports RENVATEC.Utilities
         Set(ByVal value As Double)
             If (CObj(_inventoryUnitCost) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _inventoryUnitCost.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_inventoryUnitCost) IsNot Nothing)) Then
                 _inventoryUnitCost = value
-                OnPropertyChanged("InventoryUnitCost")
                 _items = Nothing
+                OnPropertyChanged("InventoryUnitCost")
             End If
         End Set
     End Property
@@ -131,8 +131,8 @@ Imports RENVATEC.Utilities
         Set(ByVal value As Double)
             If (CObj(_wastePercent) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _wastePercent.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_wastePercent) IsNot Nothing)) Then
                 _wastePercent = value
-                OnPropertyChanged("WastePercent")
                 _items = Nothing
+                OnPropertyChanged("WastePercent")
             End If
         End Set
     End Property
@@ -144,8 +144,8 @@ Imports RENVATEC.Utilities
         Set(ByVal value As String)
             If (_classification Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _classification.Equals(value)) OrElse (value Is Nothing AndAlso _classification IsNot Nothing)) Then
                 _classification = value
-                OnPropertyChanged("Classification")
                 _items = Nothing
+                OnPropertyChanged("Classification")
             End If
         End Set
     End Property
@@ -157,8 +157,8 @@ Imports RENVATEC.Utilities
         Set(ByVal value As Integer)
             If (CObj(_zoneID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _zoneID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_zoneID) IsNot Nothing)) Then
                 _zoneID = value
-                OnPropertyChanged("ZoneID")
                 _items = Nothing
+                OnPropertyChanged("ZoneID")
             End If
         End Set
     End Property
@@ -170,8 +170,8 @@ Imports RENVATEC.Utilities
         Set(ByVal value As Int64)
             If (CObj(_bOMID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _bOMID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_bOMID) IsNot Nothing)) Then
                 _bOMID = value
-                OnPropertyChanged("BOMID")
                 _items = Nothing
+                OnPropertyChanged("BOMID")
             End If
         End Set
     End Property
@@ -183,8 +183,8 @@ Imports RENVATEC.Utilities
         Set(ByVal value As Integer)
             If (CObj(_serviceTypeID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _serviceTypeID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_serviceTypeID) IsNot Nothing)) Then
                 _serviceTypeID = value
-                OnPropertyChanged("ServiceTypeID")
                 _items = Nothing
+                OnPropertyChanged("ServiceTypeID")
             End If
         End Set
     End Property
@@ -200,8 +200,8 @@ Imports RENVATEC.Utilities
         Set(ByVal value As Decimal)
             If (CObj(_display_UnitCost) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _display_UnitCost.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_display_UnitCost) IsNot Nothing)) Then
                 _display_UnitCost = value
-                OnPropertyChanged("Display_UnitCost")
                 _items = Nothing
+                OnPropertyChanged("Display_UnitCost")
             End If
         End Set
     End Property
@@ -213,8 +213,8 @@ Imports RENVATEC.Utilities
         Set(ByVal value As Decimal)
             If (CObj(_display_BaseCost) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _display_BaseCost.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_display_BaseCost) IsNot Nothing)) Then
                 _display_BaseCost = value
-                OnPropertyChanged("Display_BaseCost")
                 _items = Nothing
+                OnPropertyChanged("Display_BaseCost")
             End If
         End Set
     End Property
@@ -226,8 +226,8 @@ Imports RENVATEC.Utilities
         Set(ByVal value As Decimal)
             If (CObj(_display_WasteCost) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _display_WasteCost.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_display_WasteCost) IsNot Nothing)) Then
                 _display_WasteCost = value
-                OnPropertyChanged("Display_WasteCost")
                 _items = Nothing
+                OnPropertyChanged("Display_WasteCost")
             End If
         End Set
     End Property
@@ -239,8 +239,8 @@ Imports RENVATEC.Utilities
         Set(ByVal value As Decimal)
             If (CObj(_display_TotalCost) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _display_TotalCost.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_display_TotalCost) IsNot Nothing)) Then
                 _display_TotalCost = value
-                OnPropertyChanged("Display_TotalCost")
                 _items = Nothing
+                OnPropertyChanged("Display_TotalCost")
             End If
         End Set
     End Property
@@ -252,8 +252,8 @@ Imports RENVATEC.Utilities
         Set(ByVal value As String)
             If (_itemType Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _itemType.Equals(value)) OrElse (value Is Nothing AndAlso _itemType IsNot Nothing)) Then
                 _itemType = value
-                OnPropertyChanged("ItemType")
                 _items = Nothing
+                OnPropertyChanged("ItemType")
             End If
         End Set
     End Property
@@ -265,8 +265,8 @@ Imports RENVATEC.Utilities
         Set(ByVal value As Integer)
             If (CObj(_itemLevel) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _itemLevel.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_itemLevel) IsNot Nothing)) Then
                 _itemLevel = value
-                OnPropertyChanged("ItemLevel")
                 _items = Nothing
+                OnPropertyChanged("ItemLevel")
             End If
         End Set
     End Property
@@ -278,8 +278,8 @@ Imports RENVATEC.Utilities
         Set(ByVal value As String)
             If (_bOMInventoryUnit Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _bOMInventoryUnit.Equals(value)) OrElse (value Is Nothing AndAlso _bOMInventoryUnit IsNot Nothing)) Then
                 _bOMInventoryUnit = value
-                OnPropertyChanged("BOMInventoryUnit")
                 _items = Nothing
+                OnPropertyChanged("BOMInventoryUnit")
             End If
         End Set
     End Property
@@ -291,8 +291,8 @@ Imports RENVATEC.Utilities
         Set(ByVal value As Double)
             If (CObj(_bOMQty) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _bOMQty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_bOMQty) IsNot Nothing)) Then
                 _bOMQty = value
-                OnPropertyChanged("BOMQty")
                 _items = Nothing
+                OnPropertyChanged("BOMQty")
             End If
         End Set
     End Property
@@ -304,8 +304,8 @@ Imports RENVATEC.Utilities
         Set(ByVal value As Integer)
             If (CObj(_parentItemBOMID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _parentItemBOMID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_parentItemBOMID) IsNot Nothing)) Then
                 _parentItemBOMID = value
-                OnPropertyChanged("ParentItemBOMID")
                 _items = Nothing
+                OnPropertyChanged("ParentItemBOMID")
             End If
         End Set
     End Property
@@ -317,8 +317,8 @@ Imports RENVATEC.Utilities
         Set(ByVal value As String)
             If (_parentInventoryUpdateMethod Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _parentInventoryUpdateMethod.Equals(value)) OrElse (value Is Nothing AndAlso _parentInventoryUpdateMethod IsNot Nothing)) Then
                 _parentInventoryUpdateMethod = value
-                OnPropertyChanged("ParentInventoryUpdateMethod")
                 _items = Nothing
+                OnPropertyChanged("ParentInventoryUpdateMethod")
             End If
         End Set
     End Property
@@ -331,8 +331,8 @@ Imports RENVATEC.Utilities
             ' Only a real flip of the flag notifies.
             If (CObj(_isTopping) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _isTopping.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_isTopping) IsNot Nothing)) Then
                 _isTopping = value
-                OnPropertyChanged("IsTopping")
                 _items = Nothing
+                OnPropertyChanged("IsTopping")
             End If
         End Set
     End Property

@@ -11,7 +11,7 @@ Imports RENVATEC.Utilities
 
 ''' <summary>
 ''' Holds one product class record. Every setter raises PropertyChanged only when the value
-''' really changes, and then drops the cached Items dictionary so it is rebuilt from the fields.
+''' really changes, after dropping the cached Items dictionary so it is rebuilt from the fields.
 ''' </summary>
 <Serializable()> Public Class ItemClass
     Inherits EntityBase
@@ -145,12 +145,11 @@ Imports RENVATEC.Utilities
             ' and only Not Equals decides. Assigning the current value raises nothing.
             If CObj(_itemClassID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso (Not _itemClassID.Equals(value)) OrElse CObj(value) Is Nothing AndAlso CObj(_itemClassID) IsNot Nothing Then
                 _itemClassID = value
-                ' The event fires before the cache below is cleared. A handler that reads
-                ' Items during the event may still see the dictionary built before this
-                ' change.
-                OnPropertyChanged("ItemClassID")
+                ' The cache below is cleared before the event fires, so a handler that reads
+                ' Items during the event sees the new value.
                 ' Forces Items to be rebuilt on its next read.
                 _items = Nothing
+                OnPropertyChanged("ItemClassID")
             End If
         End Set
     End Property
@@ -165,8 +164,8 @@ Imports RENVATEC.Utilities
             ' different values, so switching between them raises a change.
             If _itemClass Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso (Not _itemClass.Equals(value)) OrElse value Is Nothing AndAlso _itemClass IsNot Nothing Then
                 _itemClass = value
-                OnPropertyChanged("ItemClass")
                 _items = Nothing
+                OnPropertyChanged("ItemClass")
             End If
         End Set
     End Property
@@ -178,8 +177,8 @@ Imports RENVATEC.Utilities
         Set(ByVal value As String)
             If _description Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso (Not _description.Equals(value)) OrElse value Is Nothing AndAlso _description IsNot Nothing Then
                 _description = value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -191,8 +190,8 @@ Imports RENVATEC.Utilities
         Set(ByVal value As String)
             If _salesUnit Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso (Not _salesUnit.Equals(value)) OrElse value Is Nothing AndAlso _salesUnit IsNot Nothing Then
                 _salesUnit = value
-                OnPropertyChanged("SalesUnit")
                 _items = Nothing
+                OnPropertyChanged("SalesUnit")
             End If
         End Set
     End Property
@@ -204,8 +203,8 @@ Imports RENVATEC.Utilities
         Set(ByVal value As String)
             If _itemSalesUnit Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso (Not _itemSalesUnit.Equals(value)) OrElse value Is Nothing AndAlso _itemSalesUnit IsNot Nothing Then
                 _itemSalesUnit = value
-                OnPropertyChanged("ItemSalesUnit")
                 _items = Nothing
+                OnPropertyChanged("ItemSalesUnit")
             End If
         End Set
     End Property
@@ -217,8 +216,8 @@ Imports RENVATEC.Utilities
         Set(ByVal value As String)
             If _inventoryUnit Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso (Not _inventoryUnit.Equals(value)) OrElse value Is Nothing AndAlso _inventoryUnit IsNot Nothing Then
                 _inventoryUnit = value
-                OnPropertyChanged("InventoryUnit")
                 _items = Nothing
+                OnPropertyChanged("InventoryUnit")
             End If
         End Set
     End Property
@@ -232,8 +231,8 @@ Imports RENVATEC.Utilities
             ' 0.0 and -0.0 are also equal, so the sign of a new zero is not stored.
             If CObj(_conversionRate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso (Not _conversionRate.Equals(value)) OrElse CObj(value) Is Nothing AndAlso CObj(_conversionRate) IsNot Nothing Then
                 _conversionRate = value
-                OnPropertyChanged("ConversionRate")
                 _items = Nothing
+                OnPropertyChanged("ConversionRate")
             End If
         End Set
     End Property
@@ -247,8 +246,8 @@ Imports RENVATEC.Utilities
             ' change, and the stored value keeps the scale of 1.0.
             If CObj(_inventoryUnitCost) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso (Not _inventoryUnitCost.Equals(value)) OrElse CObj(value) Is Nothing AndAlso CObj(_inventoryUnitCost) IsNot Nothing Then
                 _inventoryUnitCost = value
-                OnPropertyChanged("InventoryUnitCost")
                 _items = Nothing
+                OnPropertyChanged("InventoryUnitCost")
             End If
         End Set
     End Property
@@ -260,8 +259,8 @@ Imports RENVATEC.Utilities
         Set(ByVal value As String)
             If _salesUnitSymbol Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso (Not _salesUnitSymbol.Equals(value)) OrElse value Is Nothing AndAlso _salesUnitSymbol IsNot Nothing Then
                 _salesUnitSymbol = value
-                OnPropertyChanged("SalesUnitSymbol")
                 _items = Nothing
+                OnPropertyChanged("SalesUnitSymbol")
             End If
         End Set
     End Property
@@ -273,8 +272,8 @@ Imports RENVATEC.Utilities
         Set(ByVal value As String)
             If _inventoryUnitSymbol Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso (Not _inventoryUnitSymbol.Equals(value)) OrElse value Is Nothing AndAlso _inventoryUnitSymbol IsNot Nothing Then
                 _inventoryUnitSymbol = value
-                OnPropertyChanged("InventoryUnitSymbol")
                 _items = Nothing
+                OnPropertyChanged("InventoryUnitSymbol")
             End If
         End Set
     End Property
@@ -286,8 +285,8 @@ Imports RENVATEC.Utilities
         Set(ByVal value As Integer)
             If CObj(_applyGST) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso (Not _applyGST.Equals(value)) OrElse CObj(value) Is Nothing AndAlso CObj(_applyGST) IsNot Nothing Then
                 _applyGST = value
-                OnPropertyChanged("ApplyGST")
                 _items = Nothing
+                OnPropertyChanged("ApplyGST")
             End If
         End Set
     End Property
@@ -299,8 +298,8 @@ Imports RENVATEC.Utilities
         Set(ByVal value As Integer)
             If CObj(_stockTakeValueUsed) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso (Not _stockTakeValueUsed.Equals(value)) OrElse CObj(value) Is Nothing AndAlso CObj(_stockTakeValueUsed) IsNot Nothing Then
                 _stockTakeValueUsed = value
-                OnPropertyChanged("StockTakeValueUsed")
                 _items = Nothing
+                OnPropertyChanged("StockTakeValueUsed")
             End If
         End Set
     End Property
@@ -312,8 +311,8 @@ Imports RENVATEC.Utilities
         Set(ByVal value As Long)
             If CObj(_kPIItemClassID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso (Not _kPIItemClassID.Equals(value)) OrElse CObj(value) Is Nothing AndAlso CObj(_kPIItemClassID) IsNot Nothing Then
                 _kPIItemClassID = value
-                OnPropertyChanged("KPIItemClassID")
                 _items = Nothing
+                OnPropertyChanged("KPIItemClassID")
             End If
         End Set
     End Property
@@ -325,8 +324,8 @@ Imports RENVATEC.Utilities
         Set(ByVal value As Long)
             If CObj(_itemID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso (Not _itemID.Equals(value)) OrElse CObj(value) Is Nothing AndAlso CObj(_itemID) IsNot Nothing Then
                 _itemID = value
-                OnPropertyChanged("ItemID")
                 _items = Nothing
+                OnPropertyChanged("ItemID")
             End If
         End Set
     End Property

@@ -17,10 +17,10 @@ Imports Brinofen.Common.Domain
             ' Assigning an equal value raises no event and keeps the cached Items.
             If (CObj(Me._itemID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._itemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._itemID) Is Nothing) Then
                 Me._itemID = value
-                OnPropertyChanged("ItemID")
                 ' Drops the cached Items snapshot so the next read rebuilds it from the
                 ' current fields. Every setter does this after a real change.
                 _items = Nothing
+                OnPropertyChanged("ItemID")
             End If
         End Set
     End Property
@@ -35,8 +35,8 @@ Imports Brinofen.Common.Domain
             ' alone counts as a change.
             If (Me._inventoryUnit Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._inventoryUnit.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._inventoryUnit Is Nothing) Then
                 Me._inventoryUnit = value
-                OnPropertyChanged("InventoryUnit")
                 _items = Nothing
+                OnPropertyChanged("InventoryUnit")
             End If
         End Set
     End Property
@@ -51,8 +51,8 @@ Imports Brinofen.Common.Domain
             ' event only once.
             If (CObj(Me._inventoryUnitAmount) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._inventoryUnitAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._inventoryUnitAmount) Is Nothing) Then
                 Me._inventoryUnitAmount = value
-                OnPropertyChanged("InventoryUnitAmount")
                 _items = Nothing
+                OnPropertyChanged("InventoryUnitAmount")
             End If
         End Set
     End Property
@@ -65,8 +65,8 @@ Imports Brinofen.Common.Domain
         Set(ByVal value As String)
             If (Me._itemDescription Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._itemDescription.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._itemDescription Is Nothing) Then
                 Me._itemDescription = value
-                OnPropertyChanged("ItemDescription")
                 _items = Nothing
+                OnPropertyChanged("ItemDescription")
             End If
         End Set
     End Property
@@ -79,8 +79,8 @@ Imports Brinofen.Common.Domain
         Set(ByVal value As Decimal)
             If (CObj(Me._cost) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._cost.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._cost) Is Nothing) Then
                 Me._cost = value
-                OnPropertyChanged("Cost")
                 _items = Nothing
+                OnPropertyChanged("Cost")
             End If
         End Set
     End Property
@@ -96,8 +96,8 @@ Imports Brinofen.Common.Domain
             ' not.
             If (Not Me._zoneId.HasValue AndAlso value.HasValue) OrElse (Me._zoneId.HasValue AndAlso Not Me._zoneId.Value.Equals(CObj(value))) Then
                 Me._zoneId = value
-                OnPropertyChanged("ZoneId")
                 _items = Nothing
+                OnPropertyChanged("ZoneId")
             End If
         End Set
     End Property
@@ -110,8 +110,8 @@ Imports Brinofen.Common.Domain
         Set(ByVal value As Nullable(Of Int32))
             If (Not Me._serviceTypeId.HasValue AndAlso value.HasValue) OrElse (Me._serviceTypeId.HasValue AndAlso Not Me._serviceTypeId.Value.Equals(CObj(value))) Then
                 Me._serviceTypeId = value
-                OnPropertyChanged("ServiceTypeId")
                 _items = Nothing
+                OnPropertyChanged("ServiceTypeId")
             End If
         End Set
     End Property
@@ -124,8 +124,8 @@ Imports Brinofen.Common.Domain
         Set(ByVal value As Double)
             If (CObj(Me._yieldCorrectionFactor) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._yieldCorrectionFactor.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._yieldCorrectionFactor) Is Nothing) Then
                 Me._yieldCorrectionFactor = value
-                OnPropertyChanged("YieldCorrectionFactor")
                 _items = Nothing
+                OnPropertyChanged("YieldCorrectionFactor")
             End If
         End Set
     End Property

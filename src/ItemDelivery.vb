@@ -46,11 +46,11 @@ Public Class ItemDelivery
             If CObj(_itemId) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse _
                (CObj(Value) IsNot Nothing AndAlso Not _itemId.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso CObj(_itemId) IsNot Nothing) Then
                 _itemId = Value
-                OnPropertyChanged("ItemId")
                 ' Clearing the cache makes the next read of Items rebuild it from the current
                 ' fields. Without this, Items would keep returning the values from before the
                 ' change.
                 _items = Nothing
+                OnPropertyChanged("ItemId")
             End If
         End Set
     End Property
@@ -69,8 +69,8 @@ Public Class ItemDelivery
             If _itemCode Is Nothing AndAlso Value IsNot Nothing OrElse _
                (Value IsNot Nothing AndAlso Not _itemCode.Equals(Value) OrElse Value Is Nothing AndAlso _itemCode IsNot Nothing) Then
                 _itemCode = Value
-                OnPropertyChanged("ItemCode")
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -88,8 +88,8 @@ Public Class ItemDelivery
             If CObj(_deliveryDate) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse _
                (CObj(Value) IsNot Nothing AndAlso Not _deliveryDate.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso CObj(_deliveryDate) IsNot Nothing) Then
                 _deliveryDate = Value
-                OnPropertyChanged("DeliveryDate")
                 _items = Nothing
+                OnPropertyChanged("DeliveryDate")
             End If
         End Set
     End Property
@@ -103,8 +103,8 @@ Public Class ItemDelivery
             If _invoiceNumber Is Nothing AndAlso Value IsNot Nothing OrElse _
                (Value IsNot Nothing AndAlso Not _invoiceNumber.Equals(Value) OrElse Value Is Nothing AndAlso _invoiceNumber IsNot Nothing) Then
                 _invoiceNumber = Value
-                OnPropertyChanged("InvoiceNumber")
                 _items = Nothing
+                OnPropertyChanged("InvoiceNumber")
             End If
         End Set
     End Property
@@ -118,8 +118,8 @@ Public Class ItemDelivery
             If _vendorItemNumber Is Nothing AndAlso Value IsNot Nothing OrElse _
                (Value IsNot Nothing AndAlso Not _vendorItemNumber.Equals(Value) OrElse Value Is Nothing AndAlso _vendorItemNumber IsNot Nothing) Then
                 _vendorItemNumber = Value
-                OnPropertyChanged("VendorItemNumber")
                 _items = Nothing
+                OnPropertyChanged("VendorItemNumber")
             End If
         End Set
     End Property
@@ -137,8 +137,8 @@ Public Class ItemDelivery
             If CObj(_purchaseAmt) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse _
                (CObj(Value) IsNot Nothing AndAlso Not _purchaseAmt.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso CObj(_purchaseAmt) IsNot Nothing) Then
                 _purchaseAmt = Value
-                OnPropertyChanged("PurchaseAmt")
                 _items = Nothing
+                OnPropertyChanged("PurchaseAmt")
             End If
         End Set
     End Property
@@ -152,8 +152,8 @@ Public Class ItemDelivery
             If _purchaseUnit Is Nothing AndAlso Value IsNot Nothing OrElse _
                (Value IsNot Nothing AndAlso Not _purchaseUnit.Equals(Value) OrElse Value Is Nothing AndAlso _purchaseUnit IsNot Nothing) Then
                 _purchaseUnit = Value
-                OnPropertyChanged("PurchaseUnit")
                 _items = Nothing
+                OnPropertyChanged("PurchaseUnit")
             End If
         End Set
     End Property
@@ -171,8 +171,8 @@ Public Class ItemDelivery
             If CObj(_inventoryAmt) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse _
                (CObj(Value) IsNot Nothing AndAlso Not _inventoryAmt.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso CObj(_inventoryAmt) IsNot Nothing) Then
                 _inventoryAmt = Value
-                OnPropertyChanged("InventoryAmt")
                 _items = Nothing
+                OnPropertyChanged("InventoryAmt")
             End If
         End Set
     End Property
@@ -186,8 +186,8 @@ Public Class ItemDelivery
             If _reportingUomName Is Nothing AndAlso Value IsNot Nothing OrElse _
                (Value IsNot Nothing AndAlso Not _reportingUomName.Equals(Value) OrElse Value Is Nothing AndAlso _reportingUomName IsNot Nothing) Then
                 _reportingUomName = Value
-                OnPropertyChanged("ReportingUomName")
                 _items = Nothing
+                OnPropertyChanged("ReportingUomName")
             End If
         End Set
     End Property
@@ -201,8 +201,8 @@ Public Class ItemDelivery
             If CObj(_reportingUnitCost) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse _
                (CObj(Value) IsNot Nothing AndAlso Not _reportingUnitCost.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso CObj(_reportingUnitCost) IsNot Nothing) Then
                 _reportingUnitCost = Value
-                OnPropertyChanged("ReportingUnitCost")
                 _items = Nothing
+                OnPropertyChanged("ReportingUnitCost")
             End If
         End Set
     End Property
@@ -216,8 +216,8 @@ Public Class ItemDelivery
             If CObj(_totalInventoryCost) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse _
                (CObj(Value) IsNot Nothing AndAlso Not _totalInventoryCost.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso CObj(_totalInventoryCost) IsNot Nothing) Then
                 _totalInventoryCost = Value
-                OnPropertyChanged("TotalInventoryCost")
                 _items = Nothing
+                OnPropertyChanged("TotalInventoryCost")
             End If
         End Set
     End Property
@@ -231,8 +231,8 @@ Public Class ItemDelivery
             If _comments Is Nothing AndAlso Value IsNot Nothing OrElse _
                (Value IsNot Nothing AndAlso Not _comments.Equals(Value) OrElse Value Is Nothing AndAlso _comments IsNot Nothing) Then
                 _comments = Value
-                OnPropertyChanged("Comments")
                 _items = Nothing
+                OnPropertyChanged("Comments")
             End If
         End Set
     End Property
@@ -246,8 +246,8 @@ Public Class ItemDelivery
             If CObj(_inventoryUnitCost) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse _
                (CObj(Value) IsNot Nothing AndAlso Not _inventoryUnitCost.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso CObj(_inventoryUnitCost) IsNot Nothing) Then
                 _inventoryUnitCost = Value
-                OnPropertyChanged("InventoryUnitCost")
                 _items = Nothing
+                OnPropertyChanged("InventoryUnitCost")
             End If
         End Set
     End Property

@@ -325,11 +325,11 @@ Public Class ItemQty
 		Set(ByVal Value As Int64)
 			If Not _itemID.Equals(Value) Then
 				_itemID = Value
-                   OnPropertyChanged("ItemID")
-                   ' Items is cleared only after the event is raised, so a handler that reads
-                   ' Items while handling this change still gets the snapshot from before it.
+                   ' Items is cleared before the event is raised, so a handler that reads
+                   ' Items while handling this change sees the new value.
                    ' Every setter below follows the same order.
                    _items = Nothing
+                   OnPropertyChanged("ItemID")
                End If
 		End Set
 	End Property
@@ -341,8 +341,8 @@ Public Class ItemQty
 		Set(ByVal Value As Int64)
 			If Not _entityID.Equals(Value) Then
 				_entityID = Value
-                   OnPropertyChanged("EntityID")
                    _items = Nothing
+                   OnPropertyChanged("EntityID")
                End If
 		End Set
 	End Property
@@ -354,8 +354,8 @@ Public Class ItemQty
 		Set(ByVal Value As Int32)
 			If Not _iStatus_typ.Equals(Value) Then
 				_iStatus_typ = Value
-                   OnPropertyChanged("iStatus_typ")
                    _items = Nothing
+                   OnPropertyChanged("iStatus_typ")
                End If
 		End Set
 	End Property
@@ -371,8 +371,8 @@ Public Class ItemQty
 			' Nothing to String.Empty.
 			If (_sBin_num Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _sBin_num.Equals(Value)) OrElse (Value Is Nothing AndAlso _sBin_num IsNot Nothing) Then
 				_sBin_num = Value
-                   OnPropertyChanged("sBin_num")
                    _items = Nothing
+                   OnPropertyChanged("sBin_num")
                End If
 		End Set
 	End Property
@@ -386,8 +386,8 @@ Public Class ItemQty
 			' no second event, unlike a comparison with the = operator.
 			If Not _buildToLevel_qty.Equals(Value) Then
 				_buildToLevel_qty = Value
-                   OnPropertyChanged("BuildToLevel_qty")
                    _items = Nothing
+                   OnPropertyChanged("BuildToLevel_qty")
                End If
 		End Set
 	End Property
@@ -399,8 +399,8 @@ Public Class ItemQty
 		Set(ByVal Value As Double)
 			If Not _minLevel_qty.Equals(Value) Then
 				_minLevel_qty = Value
-                   OnPropertyChanged("MinLevel_qty")
                    _items = Nothing
+                   OnPropertyChanged("MinLevel_qty")
                End If
 		End Set
 	End Property
@@ -412,8 +412,8 @@ Public Class ItemQty
 		Set(ByVal Value As Double)
 			If Not _maxLevel_qty.Equals(Value) Then
 				_maxLevel_qty = Value
-                   OnPropertyChanged("MaxLevel_qty")
                    _items = Nothing
+                   OnPropertyChanged("MaxLevel_qty")
                End If
 		End Set
 	End Property
@@ -425,8 +425,8 @@ Public Class ItemQty
 		Set(ByVal Value As Double)
 			If Not _reorderLevel_qty.Equals(Value) Then
 				_reorderLevel_qty = Value
-                   OnPropertyChanged("ReorderLevel_qty")
                    _items = Nothing
+                   OnPropertyChanged("ReorderLevel_qty")
                End If
 		End Set
 	End Property
@@ -438,8 +438,8 @@ Public Class ItemQty
 		Set(ByVal Value As Double)
 			If Not _fOnOrder_qty.Equals(Value) Then
 				_fOnOrder_qty = Value
-                   OnPropertyChanged("fOnOrder_qty")
                    _items = Nothing
+                   OnPropertyChanged("fOnOrder_qty")
                End If
 		End Set
 	End Property
@@ -451,8 +451,8 @@ Public Class ItemQty
 		Set(ByVal Value As Double)
 			If Not _fOnHand_qty.Equals(Value) Then
 				_fOnHand_qty = Value
-                   OnPropertyChanged("fOnHand_qty")
                    _items = Nothing
+                   OnPropertyChanged("fOnHand_qty")
                End If
 		End Set
 	End Property
@@ -464,8 +464,8 @@ Public Class ItemQty
 		Set(ByVal Value As Double)
 			If Not _fCommToOrder_qty.Equals(Value) Then
 				_fCommToOrder_qty = Value
-                   OnPropertyChanged("fCommToOrder_qty")
                    _items = Nothing
+                   OnPropertyChanged("fCommToOrder_qty")
                End If
 		End Set
 	End Property
@@ -477,8 +477,8 @@ Public Class ItemQty
 		Set(ByVal Value As Double)
 			If Not _fCommToInvoice_qty.Equals(Value) Then
 				_fCommToInvoice_qty = Value
-                   OnPropertyChanged("fCommToInvoice_qty")
                    _items = Nothing
+                   OnPropertyChanged("fCommToInvoice_qty")
                End If
 		End Set
 	End Property
@@ -490,8 +490,8 @@ Public Class ItemQty
 		Set(ByVal Value As Double)
 			If Not _fCommToDM_qty.Equals(Value) Then
 				_fCommToDM_qty = Value
-                   OnPropertyChanged("fCommToDM_qty")
                    _items = Nothing
+                   OnPropertyChanged("fCommToDM_qty")
                End If
 		End Set
 	End Property
@@ -503,8 +503,8 @@ Public Class ItemQty
 		Set(ByVal Value As Double)
 			If Not _fCommToTransfer_qty.Equals(Value) Then
 				_fCommToTransfer_qty = Value
-                   OnPropertyChanged("fCommToTransfer_qty")
                    _items = Nothing
+                   OnPropertyChanged("fCommToTransfer_qty")
                End If
 		End Set
 	End Property
@@ -516,8 +516,8 @@ Public Class ItemQty
 		Set(ByVal Value As Double)
 			If Not _fInTransferOut_qty.Equals(Value) Then
 				_fInTransferOut_qty = Value
-                   OnPropertyChanged("fInTransferOut_qty")
                    _items = Nothing
+                   OnPropertyChanged("fInTransferOut_qty")
                End If
 		End Set
 	End Property
@@ -529,8 +529,8 @@ Public Class ItemQty
 		Set(ByVal Value As Double)
 			If Not _fInTransferIn_qty.Equals(Value) Then
 				_fInTransferIn_qty = Value
-                   OnPropertyChanged("fInTransferIn_qty")
                    _items = Nothing
+                   OnPropertyChanged("fInTransferIn_qty")
                End If
 		End Set
 	End Property
@@ -542,8 +542,8 @@ Public Class ItemQty
 		Set(ByVal Value As Double)
 			If Not _fAvailable_qty.Equals(Value) Then
 				_fAvailable_qty = Value
-                   OnPropertyChanged("fAvailable_qty")
                    _items = Nothing
+                   OnPropertyChanged("fAvailable_qty")
                End If
 		End Set
 	End Property
@@ -557,8 +557,8 @@ Public Class ItemQty
 			' no event.
 			If Not _iLastPhysInv_dt.Equals(Value) Then
 				_iLastPhysInv_dt = Value
-                   OnPropertyChanged("iLastPhysInv_dt")
                    _items = Nothing
+                   OnPropertyChanged("iLastPhysInv_dt")
                End If
 		End Set
 	End Property
@@ -570,8 +570,8 @@ Public Class ItemQty
 		Set(ByVal Value As Decimal)
 			If Not _mOrderCost_amt.Equals(Value) Then
 				_mOrderCost_amt = Value
-                   OnPropertyChanged("mOrderCost_amt")
                    _items = Nothing
+                   OnPropertyChanged("mOrderCost_amt")
                End If
 		End Set
 	End Property
@@ -583,8 +583,8 @@ Public Class ItemQty
 		Set(ByVal Value As Decimal)
 			If Not _mCarryCost_amt.Equals(Value) Then
 				_mCarryCost_amt = Value
-                   OnPropertyChanged("mCarryCost_amt")
                    _items = Nothing
+                   OnPropertyChanged("mCarryCost_amt")
                End If
 		End Set
 	End Property
@@ -596,8 +596,8 @@ Public Class ItemQty
 		Set(ByVal Value As String)
 			If (_sComment Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _sComment.Equals(Value)) OrElse (Value Is Nothing AndAlso _sComment IsNot Nothing) Then
 				_sComment = Value
-                   OnPropertyChanged("sComment")
                    _items = Nothing
+                   OnPropertyChanged("sComment")
                End If
 		End Set
 	End Property
@@ -609,8 +609,8 @@ Public Class ItemQty
 		Set(ByVal Value As Date)
 			If Not _dtLastUpdate_dt.Equals(Value) Then
 				_dtLastUpdate_dt = Value
-                   OnPropertyChanged("dtLastUpdate_dt")
                    _items = Nothing
+                   OnPropertyChanged("dtLastUpdate_dt")
                End If
 		End Set
 	End Property
@@ -622,8 +622,8 @@ Public Class ItemQty
 		Set(ByVal Value As String)
 			If (_sLastUpdate_id Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _sLastUpdate_id.Equals(Value)) OrElse (Value Is Nothing AndAlso _sLastUpdate_id IsNot Nothing) Then
 				_sLastUpdate_id = Value
-                   OnPropertyChanged("sLastUpdate_id")
                    _items = Nothing
+                   OnPropertyChanged("sLastUpdate_id")
                End If
 		End Set
 	End Property
@@ -635,8 +635,8 @@ Public Class ItemQty
 		Set(ByVal Value As String)
 			If (_inventoryUnit Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _inventoryUnit.Equals(Value)) OrElse (Value Is Nothing AndAlso _inventoryUnit IsNot Nothing) Then
 				_inventoryUnit = Value
-                   OnPropertyChanged("InventoryUnit")
                    _items = Nothing
+                   OnPropertyChanged("InventoryUnit")
                End If
 		End Set
 	End Property
@@ -648,8 +648,8 @@ Public Class ItemQty
 		Set(ByVal Value As String)
 			If (_purchaseUnit Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _purchaseUnit.Equals(Value)) OrElse (Value Is Nothing AndAlso _purchaseUnit IsNot Nothing) Then
 				_purchaseUnit = Value
-                   OnPropertyChanged("PurchaseUnit")
                    _items = Nothing
+                   OnPropertyChanged("PurchaseUnit")
                End If
 		End Set
 	End Property

@@ -96,10 +96,10 @@ Imports RENVATEC.Utilities
             ' raise a change.
             If _itemCode Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso _itemCode IsNot Nothing) Then
                 _itemCode = value
-                OnPropertyChanged("ItemCode")
                 ' The cached Items dictionary is dropped so it is rebuilt with this value on
                 ' next read. New properties need the same line.
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -111,8 +111,8 @@ Imports RENVATEC.Utilities
         Set(value As String)
             If _description Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _description.Equals(value)) OrElse (value Is Nothing AndAlso _description IsNot Nothing) Then
                 _description = value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -126,8 +126,8 @@ Imports RENVATEC.Utilities
             ' an equal id raises nothing and keeps the Items cache.
             If CObj(_salesItemId) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _salesItemId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesItemId) IsNot Nothing) Then
                 _salesItemId = value
-                OnPropertyChanged("SalesItemId")
                 _items = Nothing
+                OnPropertyChanged("SalesItemId")
             End If
         End Set
     End Property
@@ -139,8 +139,8 @@ Imports RENVATEC.Utilities
         Set(value As Decimal)
             If CObj(_qtySold) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _qtySold.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_qtySold) IsNot Nothing) Then
                 _qtySold = value
-                OnPropertyChanged("QtySold")
                 _items = Nothing
+                OnPropertyChanged("QtySold")
             End If
         End Set
     End Property
@@ -152,8 +152,8 @@ Imports RENVATEC.Utilities
         Set(value As Decimal)
             If CObj(_portion) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _portion.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_portion) IsNot Nothing) Then
                 _portion = value
-                OnPropertyChanged("Portion")
                 _items = Nothing
+                OnPropertyChanged("Portion")
             End If
         End Set
     End Property
@@ -165,8 +165,8 @@ Imports RENVATEC.Utilities
         Set(value As Decimal)
             If CObj(_totalUsage) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _totalUsage.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_totalUsage) IsNot Nothing) Then
                 _totalUsage = value
-                OnPropertyChanged("TotalUsage")
                 _items = Nothing
+                OnPropertyChanged("TotalUsage")
             End If
         End Set
     End Property
@@ -178,8 +178,8 @@ Imports RENVATEC.Utilities
         Set(value As String)
             If _inventoryUnit Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _inventoryUnit.Equals(value)) OrElse (value Is Nothing AndAlso _inventoryUnit IsNot Nothing) Then
                 _inventoryUnit = value
-                OnPropertyChanged("InventoryUnit")
                 _items = Nothing
+                OnPropertyChanged("InventoryUnit")
             End If
         End Set
     End Property
@@ -191,8 +191,8 @@ Imports RENVATEC.Utilities
         Set(value As Decimal)
             If CObj(_reportedInUsage) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _reportedInUsage.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_reportedInUsage) IsNot Nothing) Then
                 _reportedInUsage = value
-                OnPropertyChanged("ReportedInUsage")
                 _items = Nothing
+                OnPropertyChanged("ReportedInUsage")
             End If
         End Set
     End Property
@@ -204,8 +204,8 @@ Imports RENVATEC.Utilities
         Set(value As String)
             If _reportingUomName Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _reportingUomName.Equals(value)) OrElse (value Is Nothing AndAlso _reportingUomName IsNot Nothing) Then
                 _reportingUomName = value
-                OnPropertyChanged("ReportingUomName")
                 _items = Nothing
+                OnPropertyChanged("ReportingUomName")
             End If
         End Set
     End Property

@@ -43,8 +43,8 @@ Public Class ItemTransferIn
             If CObj(_itemId) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse _
                (CObj(Value) IsNot Nothing AndAlso Not _itemId.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso CObj(_itemId) IsNot Nothing) Then
                 _itemId = Value
-                OnPropertyChanged("ItemId")
                 _items = Nothing
+                OnPropertyChanged("ItemId")
             End If
         End Set
     End Property
@@ -62,8 +62,8 @@ Public Class ItemTransferIn
             If _fromStoreName Is Nothing AndAlso Value IsNot Nothing OrElse _
                (Value IsNot Nothing AndAlso Not _fromStoreName.Equals(Value) OrElse Value Is Nothing AndAlso _fromStoreName IsNot Nothing) Then
                 _fromStoreName = Value
-                OnPropertyChanged("FromStoreName")
                 _items = Nothing
+                OnPropertyChanged("FromStoreName")
             End If
         End Set
     End Property
@@ -81,8 +81,8 @@ Public Class ItemTransferIn
             If CObj(_transferDate) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse _
                (CObj(Value) IsNot Nothing AndAlso Not _transferDate.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso CObj(_transferDate) IsNot Nothing) Then
                 _transferDate = Value
-                OnPropertyChanged("TransferDate")
                 _items = Nothing
+                OnPropertyChanged("TransferDate")
             End If
         End Set
     End Property
@@ -96,8 +96,8 @@ Public Class ItemTransferIn
             If _itemCode Is Nothing AndAlso Value IsNot Nothing OrElse _
                (Value IsNot Nothing AndAlso Not _itemCode.Equals(Value) OrElse Value Is Nothing AndAlso _itemCode IsNot Nothing) Then
                 _itemCode = Value
-                OnPropertyChanged("ItemCode")
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -115,8 +115,8 @@ Public Class ItemTransferIn
             If CObj(_transferQty) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse _
                (CObj(Value) IsNot Nothing AndAlso Not _transferQty.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso CObj(_transferQty) IsNot Nothing) Then
                 _transferQty = Value
-                OnPropertyChanged("TransferQty")
                 _items = Nothing
+                OnPropertyChanged("TransferQty")
             End If
         End Set
     End Property
@@ -130,8 +130,8 @@ Public Class ItemTransferIn
             If _reportingUomName Is Nothing AndAlso Value IsNot Nothing OrElse _
                (Value IsNot Nothing AndAlso Not _reportingUomName.Equals(Value) OrElse Value Is Nothing AndAlso _reportingUomName IsNot Nothing) Then
                 _reportingUomName = Value
-                OnPropertyChanged("ReportingUomName")
                 _items = Nothing
+                OnPropertyChanged("ReportingUomName")
             End If
         End Set
     End Property
@@ -149,8 +149,8 @@ Public Class ItemTransferIn
             If CObj(_transferId) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse _
                (CObj(Value) IsNot Nothing AndAlso Not _transferId.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso CObj(_transferId) IsNot Nothing) Then
                 _transferId = Value
-                OnPropertyChanged("TransferId")
                 _items = Nothing
+                OnPropertyChanged("TransferId")
             End If
         End Set
     End Property
@@ -164,8 +164,8 @@ Public Class ItemTransferIn
             If _comment Is Nothing AndAlso Value IsNot Nothing OrElse _
                (Value IsNot Nothing AndAlso Not _comment.Equals(Value) OrElse Value Is Nothing AndAlso _comment IsNot Nothing) Then
                 _comment = Value
-                OnPropertyChanged("Comment")
                 _items = Nothing
+                OnPropertyChanged("Comment")
             End If
         End Set
     End Property
@@ -179,8 +179,8 @@ Public Class ItemTransferIn
             If CObj(_transferCost) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse _
                (CObj(Value) IsNot Nothing AndAlso Not _transferCost.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso CObj(_transferCost) IsNot Nothing) Then
                 _transferCost = Value
-                OnPropertyChanged("TransferCost")
                 _items = Nothing
+                OnPropertyChanged("TransferCost")
             End If
         End Set
     End Property

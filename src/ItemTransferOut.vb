@@ -93,10 +93,10 @@ Imports RENVATEC.Utilities
             ' Assigning the current value again raises no change and keeps the cached Items.
             If CObj(_itemId) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _itemId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_itemId) IsNot Nothing) Then
                 _itemId = value
-                OnPropertyChanged("ItemId")
                 ' Clearing the snapshot makes the next Items read rebuild from the new field
                 ' values. Every setter must do this, or Items keeps returning old values.
                 _items = Nothing
+                OnPropertyChanged("ItemId")
             End If
         End Set
     End Property
@@ -110,8 +110,8 @@ Imports RENVATEC.Utilities
             ' as a change. Nothing to Nothing, or identical text, does not.
             If _toStoreName Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _toStoreName.Equals(value)) OrElse (value Is Nothing AndAlso _toStoreName IsNot Nothing) Then
                 _toStoreName = value
-                OnPropertyChanged("ToStoreName")
                 _items = Nothing
+                OnPropertyChanged("ToStoreName")
             End If
         End Set
     End Property
@@ -123,8 +123,8 @@ Imports RENVATEC.Utilities
         Set(value As Date)
             If CObj(_transferDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _transferDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transferDate) IsNot Nothing) Then
                 _transferDate = value
-                OnPropertyChanged("TransferDate")
                 _items = Nothing
+                OnPropertyChanged("TransferDate")
             End If
         End Set
     End Property
@@ -136,8 +136,8 @@ Imports RENVATEC.Utilities
         Set(value As String)
             If _itemCode Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso _itemCode IsNot Nothing) Then
                 _itemCode = value
-                OnPropertyChanged("ItemCode")
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -149,8 +149,8 @@ Imports RENVATEC.Utilities
         Set(value As Decimal)
             If CObj(_transferQty) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _transferQty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transferQty) IsNot Nothing) Then
                 _transferQty = value
-                OnPropertyChanged("TransferQty")
                 _items = Nothing
+                OnPropertyChanged("TransferQty")
             End If
         End Set
     End Property
@@ -162,8 +162,8 @@ Imports RENVATEC.Utilities
         Set(value As String)
             If _reportingUomName Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _reportingUomName.Equals(value)) OrElse (value Is Nothing AndAlso _reportingUomName IsNot Nothing) Then
                 _reportingUomName = value
-                OnPropertyChanged("ReportingUomName")
                 _items = Nothing
+                OnPropertyChanged("ReportingUomName")
             End If
         End Set
     End Property
@@ -175,8 +175,8 @@ Imports RENVATEC.Utilities
         Set(value As Long)
             If CObj(_transferId) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _transferId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transferId) IsNot Nothing) Then
                 _transferId = value
-                OnPropertyChanged("TransferId")
                 _items = Nothing
+                OnPropertyChanged("TransferId")
             End If
         End Set
     End Property
@@ -188,8 +188,8 @@ Imports RENVATEC.Utilities
         Set(value As String)
             If _comment Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _comment.Equals(value)) OrElse (value Is Nothing AndAlso _comment IsNot Nothing) Then
                 _comment = value
-                OnPropertyChanged("Comment")
                 _items = Nothing
+                OnPropertyChanged("Comment")
             End If
         End Set
     End Property
@@ -201,8 +201,8 @@ Imports RENVATEC.Utilities
         Set(value As Decimal)
             If CObj(_transferCost) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _transferCost.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transferCost) IsNot Nothing) Then
                 _transferCost = value
-                OnPropertyChanged("TransferCost")
                 _items = Nothing
+                OnPropertyChanged("TransferCost")
             End If
         End Set
     End Property

@@ -41,10 +41,10 @@ Public Class ItemWaste : Inherits EntityBase
 
             If _itemId <> value Then
                 _itemId = value
-                Me.OnPropertyChanged("ItemId")
                 ' Every setter must clear the Items snapshot. If one does not, Items keeps
                 ' returning the old value after a change.
                 Me._items = Nothing
+                Me.OnPropertyChanged("ItemId")
             End If
 
         End Set
@@ -61,8 +61,8 @@ Public Class ItemWaste : Inherits EntityBase
             ' String.Empty also counts as a change.
             If (_itemCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso _itemCode IsNot Nothing) Then
                 _itemCode = value
-                Me.OnPropertyChanged("ItemCode")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ItemCode")
             End If
 
         End Set
@@ -78,8 +78,8 @@ Public Class ItemWaste : Inherits EntityBase
             ' treated as a change and is not stored.
             If _wasteDate <> value Then
                 _wasteDate = value
-                Me.OnPropertyChanged("WasteDate")
                 Me._items = Nothing
+                Me.OnPropertyChanged("WasteDate")
             End If
 
         End Set
@@ -95,8 +95,8 @@ Public Class ItemWaste : Inherits EntityBase
             ' and keeps 1.0.
             If _wasteQty <> value Then
                 _wasteQty = value
-                Me.OnPropertyChanged("WasteQty")
                 Me._items = Nothing
+                Me.OnPropertyChanged("WasteQty")
             End If
 
         End Set
@@ -111,8 +111,8 @@ Public Class ItemWaste : Inherits EntityBase
             ' This uses the same null-safe, case-sensitive check as ItemCode.
             If (_reportingUomName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _reportingUomName.Equals(value)) OrElse (value Is Nothing AndAlso _reportingUomName IsNot Nothing) Then
                 _reportingUomName = value
-                Me.OnPropertyChanged("ReportingUomName")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ReportingUomName")
             End If
 
         End Set

@@ -60,8 +60,8 @@ Public Class Job
             ' kept.
             If Not _jobID = value Then
                 _jobID = value
-                OnPropertyChanged("JobID")
                 _items = Nothing
+                OnPropertyChanged("JobID")
             End If
         End Set
     End Property
@@ -78,8 +78,8 @@ Public Class Job
             ' counts as a change, while Nothing to Nothing does not.
             If _name Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _name.Equals(value) OrElse value Is Nothing AndAlso _name IsNot Nothing) Then
                 _name = value
-                OnPropertyChanged("Name")
                 _items = Nothing
+                OnPropertyChanged("Name")
             End If
         End Set
     End Property
@@ -92,8 +92,8 @@ Public Class Job
         Set(ByVal value As Integer)
             If Not _sortOrder = value Then
                 _sortOrder = value
-                OnPropertyChanged("SortOrder")
                 _items = Nothing
+                OnPropertyChanged("SortOrder")
             End If
         End Set
     End Property
@@ -106,8 +106,8 @@ Public Class Job
         Set(ByVal value As Boolean)
             If Not _calculatePayroll = value Then
                 _calculatePayroll = value
-                OnPropertyChanged("CalculatePayroll")
                 _items = Nothing
+                OnPropertyChanged("CalculatePayroll")
             End If
         End Set
     End Property
@@ -120,8 +120,8 @@ Public Class Job
         Set(ByVal value As Integer)
             If Not _earlyClockIn = value Then
                 _earlyClockIn = value
-                OnPropertyChanged("EarlyClockIn")
                 _items = Nothing
+                OnPropertyChanged("EarlyClockIn")
             End If
         End Set
     End Property
@@ -134,8 +134,8 @@ Public Class Job
         Set(ByVal value As Integer)
             If Not _earlyClockOut = value Then
                 _earlyClockOut = value
-                OnPropertyChanged("EarlyClockOut")
                 _items = Nothing
+                OnPropertyChanged("EarlyClockOut")
             End If
         End Set
     End Property
@@ -148,8 +148,8 @@ Public Class Job
         Set(ByVal value As Integer)
             If Not _lateClockIn = value Then
                 _lateClockIn = value
-                OnPropertyChanged("LateClockIn")
                 _items = Nothing
+                OnPropertyChanged("LateClockIn")
             End If
         End Set
     End Property
@@ -162,8 +162,8 @@ Public Class Job
         Set(ByVal value As Integer)
             If Not _lateClockOut = value Then
                 _lateClockOut = value
-                OnPropertyChanged("LateClockOut")
                 _items = Nothing
+                OnPropertyChanged("LateClockOut")
             End If
         End Set
     End Property
@@ -176,8 +176,8 @@ Public Class Job
         Set(ByVal value As Integer)
             If Not _labourAgeCategoryID = value Then
                 _labourAgeCategoryID = value
-                OnPropertyChanged("LabourAgeCategoryID")
                 _items = Nothing
+                OnPropertyChanged("LabourAgeCategoryID")
             End If
         End Set
     End Property
@@ -190,8 +190,8 @@ Public Class Job
         Set(ByVal value As Integer)
             If Not _labourTypeID = value Then
                 _labourTypeID = value
-                OnPropertyChanged("LabourTypeID")
                 _items = Nothing
+                OnPropertyChanged("LabourTypeID")
             End If
         End Set
     End Property
@@ -205,8 +205,8 @@ Public Class Job
             ' Same change test as Name.
             If _labourTypeCode Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _labourTypeCode.Equals(value) OrElse value Is Nothing AndAlso _labourTypeCode IsNot Nothing) Then
                 _labourTypeCode = value
-                OnPropertyChanged("LabourTypeCode")
                 _items = Nothing
+                OnPropertyChanged("LabourTypeCode")
             End If
         End Set
     End Property
@@ -221,8 +221,8 @@ Public Class Job
             ' Nothing to False counts as a change and raises the event.
             If Not (Not _overridePayrate.HasValue AndAlso Not value.HasValue OrElse (_overridePayrate.HasValue AndAlso value.HasValue AndAlso _overridePayrate.Value.Equals(value.Value))) Then
                 _overridePayrate = value
-                OnPropertyChanged("OverridePayrate")
                 _items = Nothing
+                OnPropertyChanged("OverridePayrate")
             End If
         End Set
     End Property

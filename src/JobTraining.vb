@@ -28,8 +28,8 @@ Public Class JobTraining
       ' real change.
       If (CObj(_jobTrainingID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _jobTrainingID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_jobTrainingID) IsNot Nothing) Then
         _jobTrainingID = value
-        OnPropertyChanged("JobTrainingID")
         _items = Nothing
+        OnPropertyChanged("JobTrainingID")
       End If
     End Set
   End Property
@@ -41,8 +41,8 @@ Public Class JobTraining
     Set(value As Int64)
       If (CObj(_jobID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _jobID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_jobID) IsNot Nothing) Then
         _jobID = value
-        OnPropertyChanged("JobID")
         _items = Nothing
+        OnPropertyChanged("JobID")
       End If
     End Set
   End Property
@@ -55,8 +55,8 @@ Public Class JobTraining
       ' Ordinal comparison, so a case-only change to Name counts as a change.
       If (_name Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _name.Equals(value)) OrElse (value Is Nothing AndAlso _name IsNot Nothing) Then
         _name = value
-        OnPropertyChanged("Name")
         _items = Nothing
+        OnPropertyChanged("Name")
       End If
     End Set
   End Property
@@ -68,8 +68,8 @@ Public Class JobTraining
     Set(value As Integer)
       If (CObj(_trainingQualificationID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _trainingQualificationID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_trainingQualificationID) IsNot Nothing) Then
         _trainingQualificationID = value
-        OnPropertyChanged("TrainingQualificationID")
         _items = Nothing
+        OnPropertyChanged("TrainingQualificationID")
       End If
     End Set
   End Property

@@ -107,8 +107,8 @@ Public Class LabourDayShift
 			' so listeners reading DayOpen see the new value.
 			If (CObj(_dayOpen) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _dayOpen.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_dayOpen) IsNot Nothing) Then
 				_dayOpen = value
-				OnPropertyChanged("DayOpen")
 				_items = Nothing
+				OnPropertyChanged("DayOpen")
 			End If
 		End Set
 	End Property
@@ -120,8 +120,8 @@ Public Class LabourDayShift
 		Set(ByVal value As DateTime)
 			If (CObj(_dayClose) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _dayClose.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_dayClose) IsNot Nothing) Then
 				_dayClose = value
-				OnPropertyChanged("DayClose")
 				_items = Nothing
+				OnPropertyChanged("DayClose")
 			End If
 		End Set
 	End Property
@@ -135,8 +135,8 @@ Public Class LabourDayShift
 			' Nothing to Nothing does not count, and a change to or from Nothing always does.
 			If (_dayDesc Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _dayDesc.Equals(value)) OrElse (value Is Nothing AndAlso _dayDesc IsNot Nothing) Then
 				_dayDesc = value
-				OnPropertyChanged("DayDesc")
 				_items = Nothing
+				OnPropertyChanged("DayDesc")
 			End If
 		End Set
 	End Property
@@ -148,8 +148,8 @@ Public Class LabourDayShift
 		Set(ByVal value As DateTime)
 			If (CObj(_shiftOpen) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _shiftOpen.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_shiftOpen) IsNot Nothing) Then
 				_shiftOpen = value
-				OnPropertyChanged("ShiftOpen")
 				_items = Nothing
+				OnPropertyChanged("ShiftOpen")
 			End If
 		End Set
 	End Property
@@ -161,8 +161,8 @@ Public Class LabourDayShift
 		Set(ByVal value As DateTime)
 			If (CObj(_shiftClose) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _shiftClose.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_shiftClose) IsNot Nothing) Then
 				_shiftClose = value
-				OnPropertyChanged("ShiftClose")
 				_items = Nothing
+				OnPropertyChanged("ShiftClose")
 			End If
 		End Set
 	End Property
@@ -174,8 +174,8 @@ Public Class LabourDayShift
 		Set(ByVal value As String)
 			If (_shiftDesc Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _shiftDesc.Equals(value)) OrElse (value Is Nothing AndAlso _shiftDesc IsNot Nothing) Then
 				_shiftDesc = value
-				OnPropertyChanged("ShiftDesc")
 				_items = Nothing
+				OnPropertyChanged("ShiftDesc")
 			End If
 		End Set
 	End Property

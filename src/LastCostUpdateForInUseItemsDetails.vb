@@ -35,10 +35,10 @@ Imports RENVATEC.Utilities
             ' value raises no change event and keeps the cached Items.
             If (CObj(_storeNumber) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _storeNumber.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_storeNumber) Is Nothing) Then
                 _storeNumber = value
-                OnPropertyChanged("StoreNumber")
                 ' Drop the cached dictionary so that Items rebuilds with the new value on the next
                 ' request.
                 _items = Nothing
+                OnPropertyChanged("StoreNumber")
             End If
         End Set
     End Property
@@ -52,8 +52,8 @@ Imports RENVATEC.Utilities
             ' from Nothing to a string cannot throw.
             If (_itemCode Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso Not _itemCode Is Nothing) Then
                 _itemCode = value
-                OnPropertyChanged("ItemCode")
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -65,8 +65,8 @@ Imports RENVATEC.Utilities
         Set(ByVal value As String)
             If (_itemDescription Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _itemDescription.Equals(value)) OrElse (value Is Nothing AndAlso Not _itemDescription Is Nothing) Then
                 _itemDescription = value
-                OnPropertyChanged("ItemDescription")
                 _items = Nothing
+                OnPropertyChanged("ItemDescription")
             End If
         End Set
     End Property
@@ -78,8 +78,8 @@ Imports RENVATEC.Utilities
         Set(ByVal value As DateTime)
             If (CObj(_lastPriceChange) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _lastPriceChange.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_lastPriceChange) Is Nothing) Then
                 _lastPriceChange = value
-                OnPropertyChanged("LastPriceChange")
                 _items = Nothing
+                OnPropertyChanged("LastPriceChange")
             End If
         End Set
     End Property
@@ -91,8 +91,8 @@ Imports RENVATEC.Utilities
         Set(ByVal value As Decimal)
             If (CObj(_lastCost) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _lastCost.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_lastCost) Is Nothing) Then
                 _lastCost = value
-                OnPropertyChanged("LastCost")
                 _items = Nothing
+                OnPropertyChanged("LastCost")
             End If
         End Set
     End Property

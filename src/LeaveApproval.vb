@@ -27,10 +27,10 @@ Public Class LeaveApproval
             ' value again raises no event.
             If (CObj(_leaveApprovalID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _leaveApprovalID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_leaveApprovalID) IsNot Nothing)) Then
                 _leaveApprovalID = value
-                OnPropertyChanged("LeaveApprovalID")
                 ' Clearing the cache makes the next read of Items rebuild it from the current
                 ' fields. Without this step Items would keep returning the old value.
                 _items = Nothing
+                OnPropertyChanged("LeaveApprovalID")
             End If
         End Set
     End Property
@@ -44,8 +44,8 @@ Public Class LeaveApproval
         Set (ByVal value As Int64)
             If (CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing)) Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -63,8 +63,8 @@ Public Class LeaveApproval
             ' change.
             If (_entityName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _entityName.Equals(value)) OrElse (value Is Nothing AndAlso _entityName IsNot Nothing)) Then
                 _entityName = value
-                OnPropertyChanged("EntityName")
                 _items = Nothing
+                OnPropertyChanged("EntityName")
             End If
         End Set
     End Property
@@ -78,8 +78,8 @@ Public Class LeaveApproval
         Set (ByVal value As Int64)
             If (CObj(_userID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _userID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_userID) IsNot Nothing)) Then
                 _userID = value
-                OnPropertyChanged("UserID")
                 _items = Nothing
+                OnPropertyChanged("UserID")
             End If
         End Set
     End Property
@@ -93,8 +93,8 @@ Public Class LeaveApproval
         Set (ByVal value As String)
             If (_userName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _userName.Equals(value)) OrElse (value Is Nothing AndAlso _userName IsNot Nothing)) Then
                 _userName = value
-                OnPropertyChanged("UserName")
                 _items = Nothing
+                OnPropertyChanged("UserName")
             End If
         End Set
     End Property
@@ -108,8 +108,8 @@ Public Class LeaveApproval
         Set (ByVal value As Date)
             If (CObj(_startDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _startDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_startDate) IsNot Nothing)) Then
                 _startDate = value
-                OnPropertyChanged("StartDate")
                 _items = Nothing
+                OnPropertyChanged("StartDate")
             End If
         End Set
     End Property
@@ -123,8 +123,8 @@ Public Class LeaveApproval
         Set (ByVal value As Date)
             If (CObj(_endDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _endDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_endDate) IsNot Nothing)) Then
                 _endDate = value
-                OnPropertyChanged("EndDate")
                 _items = Nothing
+                OnPropertyChanged("EndDate")
             End If
         End Set
     End Property
@@ -138,8 +138,8 @@ Public Class LeaveApproval
         Set (ByVal value As String)
             If (_leaveType Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _leaveType.Equals(value)) OrElse (value Is Nothing AndAlso _leaveType IsNot Nothing)) Then
                 _leaveType = value
-                OnPropertyChanged("LeaveType")
                 _items = Nothing
+                OnPropertyChanged("LeaveType")
             End If
         End Set
     End Property
@@ -153,8 +153,8 @@ Public Class LeaveApproval
         Set (ByVal value As String)
             If (_reason Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _reason.Equals(value)) OrElse (value Is Nothing AndAlso _reason IsNot Nothing)) Then
                 _reason = value
-                OnPropertyChanged("Reason")
                 _items = Nothing
+                OnPropertyChanged("Reason")
             End If
         End Set
     End Property
@@ -170,8 +170,8 @@ Public Class LeaveApproval
             ' before the setter runs.
             If (CObj(_status) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _status.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_status) IsNot Nothing)) Then
                 _status = value
-                OnPropertyChanged("Status")
                 _items = Nothing
+                OnPropertyChanged("Status")
             End If
         End Set
     End Property
@@ -185,8 +185,8 @@ Public Class LeaveApproval
         Set (ByVal value As Boolean)
             If (CObj(_authorised) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _authorised.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_authorised) IsNot Nothing)) Then
                 _authorised = value
-                OnPropertyChanged("Authorised")
                 _items = Nothing
+                OnPropertyChanged("Authorised")
             End If
         End Set
     End Property
@@ -200,8 +200,8 @@ Public Class LeaveApproval
         Set (ByVal value As Int64)
             If (CObj(_authorisedByUserID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _authorisedByUserID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_authorisedByUserID) IsNot Nothing)) Then
                 _authorisedByUserID = value
-                OnPropertyChanged("AuthorisedByUserID")
                 _items = Nothing
+                OnPropertyChanged("AuthorisedByUserID")
             End If
         End Set
     End Property
@@ -215,8 +215,8 @@ Public Class LeaveApproval
         Set (ByVal value As String)
             If (_authorisedByUserName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _authorisedByUserName.Equals(value)) OrElse (value Is Nothing AndAlso _authorisedByUserName IsNot Nothing)) Then
                 _authorisedByUserName = value
-                OnPropertyChanged("AuthorisedByUserName")
                 _items = Nothing
+                OnPropertyChanged("AuthorisedByUserName")
             End If
         End Set
     End Property
@@ -230,8 +230,8 @@ Public Class LeaveApproval
         Set (ByVal value As Boolean)
             If (CObj(_updateAuthorise) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _updateAuthorise.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_updateAuthorise) IsNot Nothing)) Then
                 _updateAuthorise = value
-                OnPropertyChanged("UpdateAuthorise")
                 _items = Nothing
+                OnPropertyChanged("UpdateAuthorise")
             End If
         End Set
     End Property
@@ -245,8 +245,8 @@ Public Class LeaveApproval
         Set (ByVal value As Int32)
             If (CObj(_labourLeaveID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _labourLeaveID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_labourLeaveID) IsNot Nothing)) Then
                 _labourLeaveID = value
-                OnPropertyChanged("LabourLeaveID")
                 _items = Nothing
+                OnPropertyChanged("LabourLeaveID")
             End If
         End Set
     End Property

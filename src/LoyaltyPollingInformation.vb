@@ -64,8 +64,8 @@ Public Class LoyaltyPollingInformation
             ' cache.
             If (_cardNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _cardNumber.Equals(value)) OrElse (value Is Nothing AndAlso _cardNumber IsNot Nothing) Then
                 _cardNumber = value
-                OnPropertyChanged("CardNumber")
                 _items = Nothing
+                OnPropertyChanged("CardNumber")
             End If
         End Set
     End Property
@@ -77,8 +77,8 @@ Public Class LoyaltyPollingInformation
         Set(ByVal value As String)
             If (_benefitNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _benefitNumber.Equals(value)) OrElse (value Is Nothing AndAlso _benefitNumber IsNot Nothing) Then
                 _benefitNumber = value
-                OnPropertyChanged("BenefitNumber")
                 _items = Nothing
+                OnPropertyChanged("BenefitNumber")
             End If
         End Set
     End Property
@@ -92,8 +92,8 @@ Public Class LoyaltyPollingInformation
             ' drops the cached Items so it is rebuilt.
             If Not _actionType.Equals(value) Then
                 _actionType = value
-                OnPropertyChanged("ActionType")
                 _items = Nothing
+                OnPropertyChanged("ActionType")
             End If
         End Set
     End Property
@@ -105,8 +105,8 @@ Public Class LoyaltyPollingInformation
         Set(ByVal value As LoyaltyProcessingType)
             If Not _processingType.Equals(value) Then
                 _processingType = value
-                OnPropertyChanged("ProcessingType")
                 _items = Nothing
+                OnPropertyChanged("ProcessingType")
             End If
         End Set
     End Property

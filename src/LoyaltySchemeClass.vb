@@ -106,11 +106,11 @@ Public Class LoyaltySchemeClass
             ' cached Items.
             If (CObj(_newLoyaltySchemeID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _newLoyaltySchemeID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_newLoyaltySchemeID) IsNot Nothing) Then
                 _newLoyaltySchemeID = value
-                OnPropertyChanged("NewLoyaltySchemeID")
                 ' Items is a cached snapshot of the fields. Every setter clears it after a
                 ' real change, so the next read of Items rebuilds it with the new value. A
                 ' property added without this line would leave Items stale.
                 _items = Nothing
+                OnPropertyChanged("NewLoyaltySchemeID")
             End If
         End Set
     End Property
@@ -128,8 +128,8 @@ Public Class LoyaltySchemeClass
             ' change.
             If (_schemeName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _schemeName.Equals(value)) OrElse (value Is Nothing AndAlso _schemeName IsNot Nothing) Then
                 _schemeName = value
-                OnPropertyChanged("SchemeName")
                 _items = Nothing
+                OnPropertyChanged("SchemeName")
             End If
         End Set
     End Property
@@ -141,8 +141,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As SchemeType)
             If (CObj(_schemeTypeEnum) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _schemeTypeEnum.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_schemeTypeEnum) IsNot Nothing) Then
                 _schemeTypeEnum = value
-                OnPropertyChanged("SchemeTypeEnum")
                 _items = Nothing
+                OnPropertyChanged("SchemeTypeEnum")
             End If
         End Set
     End Property
@@ -156,8 +156,8 @@ Public Class LoyaltySchemeClass
             ' with the same ticks count as unchanged and raise no event.
             If (CObj(_startDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _startDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_startDate) IsNot Nothing) Then
                 _startDate = value
-                OnPropertyChanged("StartDate")
                 _items = Nothing
+                OnPropertyChanged("StartDate")
             End If
         End Set
     End Property
@@ -169,8 +169,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As Date)
             If (CObj(_endDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _endDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_endDate) IsNot Nothing) Then
                 _endDate = value
-                OnPropertyChanged("EndDate")
                 _items = Nothing
+                OnPropertyChanged("EndDate")
             End If
         End Set
     End Property
@@ -182,8 +182,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As String)
             If (_schemeMessage Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _schemeMessage.Equals(value)) OrElse (value Is Nothing AndAlso _schemeMessage IsNot Nothing) Then
                 _schemeMessage = value
-                OnPropertyChanged("SchemeMessage")
                 _items = Nothing
+                OnPropertyChanged("SchemeMessage")
             End If
         End Set
     End Property
@@ -195,8 +195,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As Boolean)
             If (CObj(_defaultAdd) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _defaultAdd.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_defaultAdd) IsNot Nothing) Then
                 _defaultAdd = value
-                OnPropertyChanged("DefaultAdd")
                 _items = Nothing
+                OnPropertyChanged("DefaultAdd")
             End If
         End Set
     End Property
@@ -208,8 +208,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As Boolean)
             If (CObj(_defaultScheme) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _defaultScheme.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_defaultScheme) IsNot Nothing) Then
                 _defaultScheme = value
-                OnPropertyChanged("DefaultScheme")
                 _items = Nothing
+                OnPropertyChanged("DefaultScheme")
             End If
         End Set
     End Property
@@ -221,8 +221,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As Long)
             If (CObj(_currencyID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _currencyID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_currencyID) IsNot Nothing) Then
                 _currencyID = value
-                OnPropertyChanged("CurrencyID")
                 _items = Nothing
+                OnPropertyChanged("CurrencyID")
             End If
         End Set
     End Property
@@ -234,8 +234,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As Integer)
             If (CObj(_voucherLogoNumber) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _voucherLogoNumber.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_voucherLogoNumber) IsNot Nothing) Then
                 _voucherLogoNumber = value
-                OnPropertyChanged("VoucherLogoNumber")
                 _items = Nothing
+                OnPropertyChanged("VoucherLogoNumber")
             End If
         End Set
     End Property
@@ -250,8 +250,8 @@ Public Class LoyaltySchemeClass
             ' between them raises none.
             If (CObj(_pointsLimit) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _pointsLimit.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_pointsLimit) IsNot Nothing) Then
                 _pointsLimit = value
-                OnPropertyChanged("PointsLimit")
                 _items = Nothing
+                OnPropertyChanged("PointsLimit")
             End If
         End Set
     End Property
@@ -263,8 +263,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As String)
             If (_voucherFormat Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _voucherFormat.Equals(value)) OrElse (value Is Nothing AndAlso _voucherFormat IsNot Nothing) Then
                 _voucherFormat = value
-                OnPropertyChanged("VoucherFormat")
                 _items = Nothing
+                OnPropertyChanged("VoucherFormat")
             End If
         End Set
     End Property
@@ -276,8 +276,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As PointsRounding)
             If (CObj(_pointsRoundingEnum) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _pointsRoundingEnum.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_pointsRoundingEnum) IsNot Nothing) Then
                 _pointsRoundingEnum = value
-                OnPropertyChanged("PointsRoundingEnum")
                 _items = Nothing
+                OnPropertyChanged("PointsRoundingEnum")
             End If
         End Set
     End Property
@@ -289,8 +289,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As LoyaltyVoucherCreationPeriod)
             If (CObj(_voucherCreationEnum) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _voucherCreationEnum.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_voucherCreationEnum) IsNot Nothing) Then
                 _voucherCreationEnum = value
-                OnPropertyChanged("VoucherCreationEnum")
                 _items = Nothing
+                OnPropertyChanged("VoucherCreationEnum")
             End If
         End Set
     End Property
@@ -302,8 +302,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As Integer)
             If (CObj(_voucherCreationValue) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _voucherCreationValue.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_voucherCreationValue) IsNot Nothing) Then
                 _voucherCreationValue = value
-                OnPropertyChanged("VoucherCreationValue")
                 _items = Nothing
+                OnPropertyChanged("VoucherCreationValue")
             End If
         End Set
     End Property
@@ -315,8 +315,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As LoyaltyPeriod)
             If (CObj(_voucherExpiryEnum) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _voucherExpiryEnum.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_voucherExpiryEnum) IsNot Nothing) Then
                 _voucherExpiryEnum = value
-                OnPropertyChanged("VoucherExpiryEnum")
                 _items = Nothing
+                OnPropertyChanged("VoucherExpiryEnum")
             End If
         End Set
     End Property
@@ -328,8 +328,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As Integer)
             If (CObj(_voucherExpiryValue) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _voucherExpiryValue.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_voucherExpiryValue) IsNot Nothing) Then
                 _voucherExpiryValue = value
-                OnPropertyChanged("VoucherExpiryValue")
                 _items = Nothing
+                OnPropertyChanged("VoucherExpiryValue")
             End If
         End Set
     End Property
@@ -341,8 +341,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As LoyaltyReviewPeriod)
             If (CObj(_reviewPeriodEnum) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _reviewPeriodEnum.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_reviewPeriodEnum) IsNot Nothing) Then
                 _reviewPeriodEnum = value
-                OnPropertyChanged("ReviewPeriodEnum")
                 _items = Nothing
+                OnPropertyChanged("ReviewPeriodEnum")
             End If
         End Set
     End Property
@@ -354,8 +354,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As Integer)
             If (CObj(_reviewPeriodValue) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _reviewPeriodValue.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_reviewPeriodValue) IsNot Nothing) Then
                 _reviewPeriodValue = value
-                OnPropertyChanged("ReviewPeriodValue")
                 _items = Nothing
+                OnPropertyChanged("ReviewPeriodValue")
             End If
         End Set
     End Property
@@ -367,8 +367,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As Integer)
             If (CObj(_reviewPeriodMonth) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _reviewPeriodMonth.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_reviewPeriodMonth) IsNot Nothing) Then
                 _reviewPeriodMonth = value
-                OnPropertyChanged("ReviewPeriodMonth")
                 _items = Nothing
+                OnPropertyChanged("ReviewPeriodMonth")
             End If
         End Set
     End Property
@@ -380,8 +380,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As Integer)
             If (CObj(_reviewPeriodDay) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _reviewPeriodDay.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_reviewPeriodDay) IsNot Nothing) Then
                 _reviewPeriodDay = value
-                OnPropertyChanged("ReviewPeriodDay")
                 _items = Nothing
+                OnPropertyChanged("ReviewPeriodDay")
             End If
         End Set
     End Property
@@ -393,8 +393,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As Boolean)
             If (CObj(_reviewPeriodIsMonthEnd) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _reviewPeriodIsMonthEnd.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_reviewPeriodIsMonthEnd) IsNot Nothing) Then
                 _reviewPeriodIsMonthEnd = value
-                OnPropertyChanged("ReviewPeriodIsMonthEnd")
                 _items = Nothing
+                OnPropertyChanged("ReviewPeriodIsMonthEnd")
             End If
         End Set
     End Property
@@ -406,8 +406,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As LoyaltyPeriod)
             If (CObj(_pointExpiryEnum) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _pointExpiryEnum.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_pointExpiryEnum) IsNot Nothing) Then
                 _pointExpiryEnum = value
-                OnPropertyChanged("PointExpiryEnum")
                 _items = Nothing
+                OnPropertyChanged("PointExpiryEnum")
             End If
         End Set
     End Property
@@ -419,8 +419,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As Integer)
             If (CObj(_pointExpiryValue) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _pointExpiryValue.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_pointExpiryValue) IsNot Nothing) Then
                 _pointExpiryValue = value
-                OnPropertyChanged("PointExpiryValue")
                 _items = Nothing
+                OnPropertyChanged("PointExpiryValue")
             End If
         End Set
     End Property
@@ -432,8 +432,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As AnniversaryType)
             If (CObj(_anniversaryTypeEnum) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _anniversaryTypeEnum.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_anniversaryTypeEnum) IsNot Nothing) Then
                 _anniversaryTypeEnum = value
-                OnPropertyChanged("AnniversaryTypeEnum")
                 _items = Nothing
+                OnPropertyChanged("AnniversaryTypeEnum")
             End If
         End Set
     End Property
@@ -445,8 +445,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As Integer)
             If (CObj(_anniversaryOffset) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _anniversaryOffset.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_anniversaryOffset) IsNot Nothing) Then
                 _anniversaryOffset = value
-                OnPropertyChanged("AnniversaryOffset")
                 _items = Nothing
+                OnPropertyChanged("AnniversaryOffset")
             End If
         End Set
     End Property
@@ -458,8 +458,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As Integer)
             If (CObj(_anniversaryLength) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _anniversaryLength.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_anniversaryLength) IsNot Nothing) Then
                 _anniversaryLength = value
-                OnPropertyChanged("AnniversaryLength")
                 _items = Nothing
+                OnPropertyChanged("AnniversaryLength")
             End If
         End Set
     End Property
@@ -471,8 +471,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As ReviewType)
             If (CObj(_reviewTypeEnum) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _reviewTypeEnum.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_reviewTypeEnum) IsNot Nothing) Then
                 _reviewTypeEnum = value
-                OnPropertyChanged("ReviewTypeEnum")
                 _items = Nothing
+                OnPropertyChanged("ReviewTypeEnum")
             End If
         End Set
     End Property
@@ -484,8 +484,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As Double)
             If (CObj(_bogofQtyRequired) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _bogofQtyRequired.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_bogofQtyRequired) IsNot Nothing) Then
                 _bogofQtyRequired = value
-                OnPropertyChanged("BogofQtyRequired")
                 _items = Nothing
+                OnPropertyChanged("BogofQtyRequired")
             End If
         End Set
     End Property
@@ -497,8 +497,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As Boolean)
             If (CObj(_allCustomers) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _allCustomers.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_allCustomers) IsNot Nothing) Then
                 _allCustomers = value
-                OnPropertyChanged("AllCustomers")
                 _items = Nothing
+                OnPropertyChanged("AllCustomers")
             End If
         End Set
     End Property
@@ -510,8 +510,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As Double)
             If (CObj(_discountPercent) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _discountPercent.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_discountPercent) IsNot Nothing) Then
                 _discountPercent = value
-                OnPropertyChanged("DiscountPercent")
                 _items = Nothing
+                OnPropertyChanged("DiscountPercent")
             End If
         End Set
     End Property
@@ -523,8 +523,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As Double)
             If (CObj(_discountAmount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _discountAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_discountAmount) IsNot Nothing) Then
                 _discountAmount = value
-                OnPropertyChanged("DiscountAmount")
                 _items = Nothing
+                OnPropertyChanged("DiscountAmount")
             End If
         End Set
     End Property
@@ -536,8 +536,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As Boolean)
             If (CObj(_discountIsImmediate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _discountIsImmediate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_discountIsImmediate) IsNot Nothing) Then
                 _discountIsImmediate = value
-                OnPropertyChanged("DiscountIsImmediate")
                 _items = Nothing
+                OnPropertyChanged("DiscountIsImmediate")
             End If
         End Set
     End Property
@@ -549,8 +549,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As Double)
             If (CObj(_fixedValue) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _fixedValue.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_fixedValue) IsNot Nothing) Then
                 _fixedValue = value
-                OnPropertyChanged("FixedValue")
                 _items = Nothing
+                OnPropertyChanged("FixedValue")
             End If
         End Set
     End Property
@@ -562,8 +562,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As Boolean)
             If (CObj(_entityOnly) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _entityOnly.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityOnly) IsNot Nothing) Then
                 _entityOnly = value
-                OnPropertyChanged("EntityOnly")
                 _items = Nothing
+                OnPropertyChanged("EntityOnly")
             End If
         End Set
     End Property
@@ -575,8 +575,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As Integer)
             If (CObj(_upsellVisits) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _upsellVisits.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_upsellVisits) IsNot Nothing) Then
                 _upsellVisits = value
-                OnPropertyChanged("UpsellVisits")
                 _items = Nothing
+                OnPropertyChanged("UpsellVisits")
             End If
         End Set
     End Property
@@ -588,8 +588,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As Integer)
             If (CObj(_upsellDays) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _upsellDays.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_upsellDays) IsNot Nothing) Then
                 _upsellDays = value
-                OnPropertyChanged("UpsellDays")
                 _items = Nothing
+                OnPropertyChanged("UpsellDays")
             End If
         End Set
     End Property
@@ -601,8 +601,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As Double)
             If (CObj(_voucherValue) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _voucherValue.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_voucherValue) IsNot Nothing) Then
                 _voucherValue = value
-                OnPropertyChanged("VoucherValue")
                 _items = Nothing
+                OnPropertyChanged("VoucherValue")
             End If
         End Set
     End Property
@@ -614,8 +614,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As Boolean)
             If (CObj(_voucherAggregate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _voucherAggregate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_voucherAggregate) IsNot Nothing) Then
                 _voucherAggregate = value
-                OnPropertyChanged("VoucherAggregate")
                 _items = Nothing
+                OnPropertyChanged("VoucherAggregate")
             End If
         End Set
     End Property
@@ -627,8 +627,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As Boolean)
             If (CObj(_voucherAllowPartRedeem) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _voucherAllowPartRedeem.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_voucherAllowPartRedeem) IsNot Nothing) Then
                 _voucherAllowPartRedeem = value
-                OnPropertyChanged("VoucherAllowPartRedeem")
                 _items = Nothing
+                OnPropertyChanged("VoucherAllowPartRedeem")
             End If
         End Set
     End Property
@@ -640,8 +640,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As Date)
             If (CObj(_dateCreated) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _dateCreated.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_dateCreated) IsNot Nothing) Then
                 _dateCreated = value
-                OnPropertyChanged("DateCreated")
                 _items = Nothing
+                OnPropertyChanged("DateCreated")
             End If
         End Set
     End Property
@@ -653,8 +653,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As Date)
             If (CObj(_dateModified) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _dateModified.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_dateModified) IsNot Nothing) Then
                 _dateModified = value
-                OnPropertyChanged("DateModified")
                 _items = Nothing
+                OnPropertyChanged("DateModified")
             End If
         End Set
     End Property
@@ -666,8 +666,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As Boolean)
             If (CObj(_active) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _active.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_active) IsNot Nothing) Then
                 _active = value
-                OnPropertyChanged("Active")
                 _items = Nothing
+                OnPropertyChanged("Active")
             End If
         End Set
     End Property
@@ -679,8 +679,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As Integer)
             If (CObj(_brandID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _brandID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_brandID) IsNot Nothing) Then
                 _brandID = value
-                OnPropertyChanged("BrandID")
                 _items = Nothing
+                OnPropertyChanged("BrandID")
             End If
         End Set
     End Property
@@ -692,8 +692,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As Boolean)
             If (CObj(_immediateLevelUpgrade) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _immediateLevelUpgrade.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_immediateLevelUpgrade) IsNot Nothing) Then
                 _immediateLevelUpgrade = value
-                OnPropertyChanged("ImmediateLevelUpgrade")
                 _items = Nothing
+                OnPropertyChanged("ImmediateLevelUpgrade")
             End If
         End Set
     End Property
@@ -705,8 +705,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As String)
             If (_emailSender Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _emailSender.Equals(value)) OrElse (value Is Nothing AndAlso _emailSender IsNot Nothing) Then
                 _emailSender = value
-                OnPropertyChanged("EmailSender")
                 _items = Nothing
+                OnPropertyChanged("EmailSender")
             End If
         End Set
     End Property
@@ -718,8 +718,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As Short)
             If (CObj(_cardExpiryPeriodType) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _cardExpiryPeriodType.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_cardExpiryPeriodType) IsNot Nothing) Then
                 _cardExpiryPeriodType = value
-                OnPropertyChanged("CardExpiryPeriodType")
                 _items = Nothing
+                OnPropertyChanged("CardExpiryPeriodType")
             End If
         End Set
     End Property
@@ -731,8 +731,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As Integer)
             If (CObj(_cardExpiryPeriodCount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _cardExpiryPeriodCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_cardExpiryPeriodCount) IsNot Nothing) Then
                 _cardExpiryPeriodCount = value
-                OnPropertyChanged("CardExpiryPeriodCount")
                 _items = Nothing
+                OnPropertyChanged("CardExpiryPeriodCount")
             End If
         End Set
     End Property
@@ -744,8 +744,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As MultiCardUsage)
             If (CObj(_multiCardUsageEnum) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _multiCardUsageEnum.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_multiCardUsageEnum) IsNot Nothing) Then
                 _multiCardUsageEnum = value
-                OnPropertyChanged("MultiCardUsageEnum")
                 _items = Nothing
+                OnPropertyChanged("MultiCardUsageEnum")
             End If
         End Set
     End Property
@@ -757,8 +757,8 @@ Public Class LoyaltySchemeClass
         Set(ByVal value As Boolean)
             If (CObj(_multiRegistrationBenefits) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _multiRegistrationBenefits.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_multiRegistrationBenefits) IsNot Nothing) Then
                 _multiRegistrationBenefits = value
-                OnPropertyChanged("MultiRegistrationBenefits")
                 _items = Nothing
+                OnPropertyChanged("MultiRegistrationBenefits")
             End If
         End Set
     End Property

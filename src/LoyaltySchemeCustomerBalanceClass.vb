@@ -110,8 +110,8 @@ Public Class LoyaltySchemeCustomerBalanceClass
             If _newLoyaltySchemeBalanceID.HasValue = False AndAlso value.HasValue = True OrElse _
                _newLoyaltySchemeBalanceID.HasValue = True AndAlso _newLoyaltySchemeBalanceID.Value.Equals(value) = False Then
                 _newLoyaltySchemeBalanceID = value
-                OnPropertyChanged("NewLoyaltySchemeBalanceID")
                 _items = Nothing
+                OnPropertyChanged("NewLoyaltySchemeBalanceID")
             End If
         End Set
     End Property
@@ -126,10 +126,10 @@ Public Class LoyaltySchemeCustomerBalanceClass
             If CObj(_newLoyaltySchemeID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                (CObj(value) IsNot Nothing AndAlso _newLoyaltySchemeID.Equals(value) = False OrElse CObj(value) Is Nothing AndAlso CObj(_newLoyaltySchemeID) IsNot Nothing) Then
                 _newLoyaltySchemeID = value
-                OnPropertyChanged("NewLoyaltySchemeID")
                 ' Clearing the cache makes the next Items read pick up the new value instead
                 ' of the one copied earlier.
                 _items = Nothing
+                OnPropertyChanged("NewLoyaltySchemeID")
             End If
         End Set
     End Property
@@ -141,8 +141,8 @@ Public Class LoyaltySchemeCustomerBalanceClass
             If CObj(_customerInformationID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                (CObj(value) IsNot Nothing AndAlso _customerInformationID.Equals(value) = False OrElse CObj(value) Is Nothing AndAlso CObj(_customerInformationID) IsNot Nothing) Then
                 _customerInformationID = value
-                OnPropertyChanged("CustomerInformationID")
                 _items = Nothing
+                OnPropertyChanged("CustomerInformationID")
             End If
         End Set
     End Property
@@ -156,8 +156,8 @@ Public Class LoyaltySchemeCustomerBalanceClass
             If CObj(_quantity) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                (CObj(value) IsNot Nothing AndAlso _quantity.Equals(value) = False OrElse CObj(value) Is Nothing AndAlso CObj(_quantity) IsNot Nothing) Then
                 _quantity = value
-                OnPropertyChanged("Quantity")
                 _items = Nothing
+                OnPropertyChanged("Quantity")
             End If
         End Set
     End Property
@@ -169,8 +169,8 @@ Public Class LoyaltySchemeCustomerBalanceClass
             If CObj(_monetaryValue) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                (CObj(value) IsNot Nothing AndAlso _monetaryValue.Equals(value) = False OrElse CObj(value) Is Nothing AndAlso CObj(_monetaryValue) IsNot Nothing) Then
                 _monetaryValue = value
-                OnPropertyChanged("MonetaryValue")
                 _items = Nothing
+                OnPropertyChanged("MonetaryValue")
             End If
         End Set
     End Property
@@ -182,8 +182,8 @@ Public Class LoyaltySchemeCustomerBalanceClass
             If CObj(_quantityBalance) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                (CObj(value) IsNot Nothing AndAlso _quantityBalance.Equals(value) = False OrElse CObj(value) Is Nothing AndAlso CObj(_quantityBalance) IsNot Nothing) Then
                 _quantityBalance = value
-                OnPropertyChanged("QuantityBalance")
                 _items = Nothing
+                OnPropertyChanged("QuantityBalance")
             End If
         End Set
     End Property
@@ -195,8 +195,8 @@ Public Class LoyaltySchemeCustomerBalanceClass
             If CObj(_monetaryValueBalance) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                (CObj(value) IsNot Nothing AndAlso _monetaryValueBalance.Equals(value) = False OrElse CObj(value) Is Nothing AndAlso CObj(_monetaryValueBalance) IsNot Nothing) Then
                 _monetaryValueBalance = value
-                OnPropertyChanged("MonetaryValueBalance")
                 _items = Nothing
+                OnPropertyChanged("MonetaryValueBalance")
             End If
         End Set
     End Property
@@ -208,8 +208,8 @@ Public Class LoyaltySchemeCustomerBalanceClass
             If _transactionSummaryID.HasValue = False AndAlso value.HasValue = True OrElse _
                _transactionSummaryID.HasValue = True AndAlso _transactionSummaryID.Value.Equals(value) = False Then
                 _transactionSummaryID = value
-                OnPropertyChanged("TransactionSummaryID")
                 _items = Nothing
+                OnPropertyChanged("TransactionSummaryID")
             End If
         End Set
     End Property
@@ -223,8 +223,8 @@ Public Class LoyaltySchemeCustomerBalanceClass
             If CObj(_dateCreated) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                (CObj(value) IsNot Nothing AndAlso _dateCreated.Equals(value) = False OrElse CObj(value) Is Nothing AndAlso CObj(_dateCreated) IsNot Nothing) Then
                 _dateCreated = value
-                OnPropertyChanged("DateCreated")
                 _items = Nothing
+                OnPropertyChanged("DateCreated")
             End If
         End Set
     End Property
@@ -236,8 +236,8 @@ Public Class LoyaltySchemeCustomerBalanceClass
             If CObj(_dateExpires) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                (CObj(value) IsNot Nothing AndAlso _dateExpires.Equals(value) = False OrElse CObj(value) Is Nothing AndAlso CObj(_dateExpires) IsNot Nothing) Then
                 _dateExpires = value
-                OnPropertyChanged("DateExpires")
                 _items = Nothing
+                OnPropertyChanged("DateExpires")
             End If
         End Set
     End Property
@@ -249,8 +249,8 @@ Public Class LoyaltySchemeCustomerBalanceClass
             If CObj(_dateUpdated) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                (CObj(value) IsNot Nothing AndAlso _dateUpdated.Equals(value) = False OrElse CObj(value) Is Nothing AndAlso CObj(_dateUpdated) IsNot Nothing) Then
                 _dateUpdated = value
-                OnPropertyChanged("DateUpdated")
                 _items = Nothing
+                OnPropertyChanged("DateUpdated")
             End If
         End Set
     End Property
@@ -262,8 +262,8 @@ Public Class LoyaltySchemeCustomerBalanceClass
             If CObj(_active) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                (CObj(value) IsNot Nothing AndAlso _active.Equals(value) = False OrElse CObj(value) Is Nothing AndAlso CObj(_active) IsNot Nothing) Then
                 _active = value
-                OnPropertyChanged("Active")
                 _items = Nothing
+                OnPropertyChanged("Active")
             End If
         End Set
     End Property
@@ -275,8 +275,8 @@ Public Class LoyaltySchemeCustomerBalanceClass
             If _posTransactionID.HasValue = False AndAlso value.HasValue = True OrElse _
                _posTransactionID.HasValue = True AndAlso _posTransactionID.Value.Equals(value) = False Then
                 _posTransactionID = value
-                OnPropertyChanged("PosTransactionID")
                 _items = Nothing
+                OnPropertyChanged("PosTransactionID")
             End If
         End Set
     End Property
@@ -288,8 +288,8 @@ Public Class LoyaltySchemeCustomerBalanceClass
             If _entityID.HasValue = False AndAlso value.HasValue = True OrElse _
                 _entityID.HasValue = True AndAlso _entityID.Value.Equals(value) = False Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -303,8 +303,8 @@ Public Class LoyaltySchemeCustomerBalanceClass
             If _reason Is Nothing AndAlso value IsNot Nothing OrElse _
                (value IsNot Nothing AndAlso _reason.Equals(value) = False OrElse value Is Nothing AndAlso _reason IsNot Nothing) Then
                 _reason = value
-                OnPropertyChanged("Reason")
                 _items = Nothing
+                OnPropertyChanged("Reason")
             End If
         End Set
     End Property
@@ -316,8 +316,8 @@ Public Class LoyaltySchemeCustomerBalanceClass
             If CObj(_exceptionPointsMultiplier) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                (CObj(value) IsNot Nothing AndAlso _exceptionPointsMultiplier.Equals(value) = False OrElse CObj(value) Is Nothing AndAlso CObj(_exceptionPointsMultiplier) IsNot Nothing) Then
                 _exceptionPointsMultiplier = value
-                OnPropertyChanged("ExceptionPointsMultiplier")
                 _items = Nothing
+                OnPropertyChanged("ExceptionPointsMultiplier")
             End If
         End Set
     End Property
@@ -329,8 +329,8 @@ Public Class LoyaltySchemeCustomerBalanceClass
             If CObj(_benefitPointsMultiplier) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                (CObj(value) IsNot Nothing AndAlso _benefitPointsMultiplier.Equals(value) = False OrElse CObj(value) Is Nothing AndAlso CObj(_benefitPointsMultiplier) IsNot Nothing) Then
                 _benefitPointsMultiplier = value
-                OnPropertyChanged("BenefitPointsMultiplier")
                 _items = Nothing
+                OnPropertyChanged("BenefitPointsMultiplier")
             End If
         End Set
     End Property
@@ -342,8 +342,8 @@ Public Class LoyaltySchemeCustomerBalanceClass
             If CObj(_benefitPointsAdded) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                (CObj(value) IsNot Nothing AndAlso _benefitPointsAdded.Equals(value) = False OrElse CObj(value) Is Nothing AndAlso CObj(_benefitPointsAdded) IsNot Nothing) Then
                 _benefitPointsAdded = value
-                OnPropertyChanged("BenefitPointsAdded")
                 _items = Nothing
+                OnPropertyChanged("BenefitPointsAdded")
             End If
         End Set
     End Property
@@ -355,8 +355,8 @@ Public Class LoyaltySchemeCustomerBalanceClass
             If CObj(_flags) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                (CObj(value) IsNot Nothing AndAlso _flags.Equals(value) = False OrElse CObj(value) Is Nothing AndAlso CObj(_flags) IsNot Nothing) Then
                 _flags = value
-                OnPropertyChanged("Flags")
                 _items = Nothing
+                OnPropertyChanged("Flags")
             End If
         End Set
     End Property
@@ -368,8 +368,8 @@ Public Class LoyaltySchemeCustomerBalanceClass
             If CObj(_addedByUserID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                (CObj(value) IsNot Nothing AndAlso _addedByUserID.Equals(value) = False OrElse CObj(value) Is Nothing AndAlso CObj(_addedByUserID) IsNot Nothing) Then
                 _addedByUserID = value
-                OnPropertyChanged("AddedByUserID")
                 _items = Nothing
+                OnPropertyChanged("AddedByUserID")
             End If
         End Set
     End Property
@@ -381,8 +381,8 @@ Public Class LoyaltySchemeCustomerBalanceClass
             If _addedByAgentID Is Nothing AndAlso value IsNot Nothing OrElse _
                (value IsNot Nothing AndAlso _addedByAgentID.Equals(value) = False OrElse value Is Nothing AndAlso _addedByAgentID IsNot Nothing) Then
                 _addedByAgentID = value
-                OnPropertyChanged("AddedByAgentID")
                 _items = Nothing
+                OnPropertyChanged("AddedByAgentID")
             End If
         End Set
     End Property

@@ -103,8 +103,8 @@ Public Class LoyaltySchemeCustomerClass
 			' keeps the cache.
 			If (CObj(_customerInformationID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _customerInformationID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_customerInformationID) IsNot Nothing) Then
 				_customerInformationID = value
-				OnPropertyChanged("CustomerInformationID")
 				_items = Nothing
+				OnPropertyChanged("CustomerInformationID")
 			End If
 		End Set
 	End Property
@@ -116,8 +116,8 @@ Public Class LoyaltySchemeCustomerClass
 		Set(ByVal value As Int64)
 			If (CObj(_newLoyaltySchemeLevelID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _newLoyaltySchemeLevelID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_newLoyaltySchemeLevelID) IsNot Nothing) Then
 				_newLoyaltySchemeLevelID = value
-				OnPropertyChanged("NewLoyaltySchemeLevelID")
 				_items = Nothing
+				OnPropertyChanged("NewLoyaltySchemeLevelID")
 			End If
 		End Set
 	End Property
@@ -129,8 +129,8 @@ Public Class LoyaltySchemeCustomerClass
 		Set(ByVal value As Int64)
 			If (CObj(_newLoyaltySchemeID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _newLoyaltySchemeID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_newLoyaltySchemeID) IsNot Nothing) Then
 				_newLoyaltySchemeID = value
-				OnPropertyChanged("NewLoyaltySchemeID")
 				_items = Nothing
+				OnPropertyChanged("NewLoyaltySchemeID")
 			End If
 		End Set
 	End Property
@@ -143,8 +143,8 @@ Public Class LoyaltySchemeCustomerClass
 			' Double.Equals treats NaN as equal to NaN, so setting NaN over NaN raises no change.
 			If (CObj(_quantityBalance) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _quantityBalance.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_quantityBalance) IsNot Nothing) Then
 				_quantityBalance = value
-				OnPropertyChanged("QuantityBalance")
 				_items = Nothing
+				OnPropertyChanged("QuantityBalance")
 			End If
 		End Set
 	End Property
@@ -156,8 +156,8 @@ Public Class LoyaltySchemeCustomerClass
 		Set(ByVal value As Double)
 			If (CObj(_monetaryValueBalance) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _monetaryValueBalance.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_monetaryValueBalance) IsNot Nothing) Then
 				_monetaryValueBalance = value
-				OnPropertyChanged("MonetaryValueBalance")
 				_items = Nothing
+				OnPropertyChanged("MonetaryValueBalance")
 			End If
 		End Set
 	End Property
@@ -171,8 +171,8 @@ Public Class LoyaltySchemeCustomerClass
 			' is not stored and raises no change.
 			If (CObj(_dateJoined) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _dateJoined.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_dateJoined) IsNot Nothing) Then
 				_dateJoined = value
-				OnPropertyChanged("DateJoined")
 				_items = Nothing
+				OnPropertyChanged("DateJoined")
 			End If
 		End Set
 	End Property
@@ -184,8 +184,8 @@ Public Class LoyaltySchemeCustomerClass
 		Set(ByVal value As DateTime)
 			If (CObj(_dateLeft) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _dateLeft.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_dateLeft) IsNot Nothing) Then
 				_dateLeft = value
-				OnPropertyChanged("DateLeft")
 				_items = Nothing
+				OnPropertyChanged("DateLeft")
 			End If
 		End Set
 	End Property
@@ -197,8 +197,8 @@ Public Class LoyaltySchemeCustomerClass
 		Set(ByVal value As Boolean)
 			If (CObj(_active) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _active.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_active) IsNot Nothing) Then
 				_active = value
-				OnPropertyChanged("Active")
 				_items = Nothing
+				OnPropertyChanged("Active")
 			End If
 		End Set
 	End Property
@@ -210,8 +210,8 @@ Public Class LoyaltySchemeCustomerClass
 		Set(ByVal value As DateTime)
 			If (CObj(_nextReviewDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _nextReviewDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_nextReviewDate) IsNot Nothing) Then
 				_nextReviewDate = value
-				OnPropertyChanged("NextReviewDate")
 				_items = Nothing
+				OnPropertyChanged("NextReviewDate")
 			End If
 		End Set
 	End Property

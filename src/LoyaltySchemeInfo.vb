@@ -67,8 +67,8 @@ Public Class LoyaltySchemeInfo
             ' value-type setters follow the same rule.
             If (CObj(_customerInformationID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _customerInformationID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_customerInformationID) IsNot Nothing) Then
                 _customerInformationID = value
-                OnPropertyChanged("CustomerInformationID")
                 _items = Nothing
+                OnPropertyChanged("CustomerInformationID")
             End If
         End Set
     End Property
@@ -80,8 +80,8 @@ Public Class LoyaltySchemeInfo
         Set(ByVal value As Long)
             If (CObj(_newLoyaltySchemeLevelID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _newLoyaltySchemeLevelID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_newLoyaltySchemeLevelID) IsNot Nothing) Then
                 _newLoyaltySchemeLevelID = value
-                OnPropertyChanged("NewLoyaltySchemeLevelID")
                 _items = Nothing
+                OnPropertyChanged("NewLoyaltySchemeLevelID")
             End If
         End Set
     End Property
@@ -93,8 +93,8 @@ Public Class LoyaltySchemeInfo
         Set(ByVal value As Long)
             If (CObj(_newLoyaltySchemeID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _newLoyaltySchemeID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_newLoyaltySchemeID) IsNot Nothing) Then
                 _newLoyaltySchemeID = value
-                OnPropertyChanged("NewLoyaltySchemeID")
                 _items = Nothing
+                OnPropertyChanged("NewLoyaltySchemeID")
             End If
         End Set
     End Property
@@ -106,8 +106,8 @@ Public Class LoyaltySchemeInfo
         Set(ByVal value As Double)
             If (CObj(_quantityBalance) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _quantityBalance.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_quantityBalance) IsNot Nothing) Then
                 _quantityBalance = value
-                OnPropertyChanged("QuantityBalance")
                 _items = Nothing
+                OnPropertyChanged("QuantityBalance")
             End If
         End Set
     End Property
@@ -119,8 +119,8 @@ Public Class LoyaltySchemeInfo
         Set(ByVal value As Double)
             If (CObj(_monetaryValueBalance) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _monetaryValueBalance.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_monetaryValueBalance) IsNot Nothing) Then
                 _monetaryValueBalance = value
-                OnPropertyChanged("MonetaryValueBalance")
                 _items = Nothing
+                OnPropertyChanged("MonetaryValueBalance")
             End If
         End Set
     End Property
@@ -132,8 +132,8 @@ Public Class LoyaltySchemeInfo
         Set(ByVal value As Date)
             If (CObj(_dateJoined) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _dateJoined.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_dateJoined) IsNot Nothing) Then
                 _dateJoined = value
-                OnPropertyChanged("DateJoined")
                 _items = Nothing
+                OnPropertyChanged("DateJoined")
             End If
         End Set
     End Property
@@ -145,8 +145,8 @@ Public Class LoyaltySchemeInfo
         Set(ByVal value As Date)
             If (CObj(_dateLeft) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _dateLeft.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_dateLeft) IsNot Nothing) Then
                 _dateLeft = value
-                OnPropertyChanged("DateLeft")
                 _items = Nothing
+                OnPropertyChanged("DateLeft")
             End If
         End Set
     End Property
@@ -158,8 +158,8 @@ Public Class LoyaltySchemeInfo
         Set(ByVal value As Boolean)
             If (CObj(_active) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _active.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_active) IsNot Nothing) Then
                 _active = value
-                OnPropertyChanged("Active")
                 _items = Nothing
+                OnPropertyChanged("Active")
             End If
         End Set
     End Property
@@ -173,8 +173,8 @@ Public Class LoyaltySchemeInfo
             ' value to Nothing, also counts as a change.
             If (_schemeLevelName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _schemeLevelName.Equals(value)) OrElse (value Is Nothing AndAlso _schemeLevelName IsNot Nothing) Then
                 _schemeLevelName = value
-                OnPropertyChanged("SchemeLevelName")
                 _items = Nothing
+                OnPropertyChanged("SchemeLevelName")
             End If
         End Set
     End Property
@@ -186,8 +186,8 @@ Public Class LoyaltySchemeInfo
         Set(ByVal value As String)
             If (_alternateSchemeLevelName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _alternateSchemeLevelName.Equals(value)) OrElse (value Is Nothing AndAlso _alternateSchemeLevelName IsNot Nothing) Then
                 _alternateSchemeLevelName = value
-                OnPropertyChanged("AlternateSchemeLevelName")
                 _items = Nothing
+                OnPropertyChanged("AlternateSchemeLevelName")
             End If
         End Set
     End Property
@@ -199,8 +199,8 @@ Public Class LoyaltySchemeInfo
         Set(ByVal value As Double)
             If (CObj(_pointsToUpgrade) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _pointsToUpgrade.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_pointsToUpgrade) IsNot Nothing) Then
                 _pointsToUpgrade = value
-                OnPropertyChanged("PointsToUpgrade")
                 _items = Nothing
+                OnPropertyChanged("PointsToUpgrade")
             End If
         End Set
     End Property
@@ -212,8 +212,8 @@ Public Class LoyaltySchemeInfo
         Set(ByVal value As Decimal)
             If (CObj(_totalSales) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _totalSales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_totalSales) IsNot Nothing) Then
                 _totalSales = value
-                OnPropertyChanged("TotalSales")
                 _items = Nothing
+                OnPropertyChanged("TotalSales")
             End If
         End Set
     End Property
@@ -225,8 +225,8 @@ Public Class LoyaltySchemeInfo
         Set(ByVal value As Double)
             If (CObj(_totalPoints) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _totalPoints.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_totalPoints) IsNot Nothing) Then
                 _totalPoints = value
-                OnPropertyChanged("TotalPoints")
                 _items = Nothing
+                OnPropertyChanged("TotalPoints")
             End If
         End Set
     End Property
@@ -238,8 +238,8 @@ Public Class LoyaltySchemeInfo
         Set(ByVal value As Short)
             If (CObj(_totalVisits) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _totalVisits.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_totalVisits) IsNot Nothing) Then
                 _totalVisits = value
-                OnPropertyChanged("TotalVisits")
                 _items = Nothing
+                OnPropertyChanged("TotalVisits")
             End If
         End Set
     End Property
@@ -251,8 +251,8 @@ Public Class LoyaltySchemeInfo
         Set(ByVal value As Date)
             If (CObj(_internalLastVisit) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _internalLastVisit.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_internalLastVisit) IsNot Nothing) Then
                 _internalLastVisit = value
-                OnPropertyChanged("InternalLastVisit")
                 _items = Nothing
+                OnPropertyChanged("InternalLastVisit")
             End If
         End Set
     End Property
@@ -264,8 +264,8 @@ Public Class LoyaltySchemeInfo
         Set(ByVal value As Date)
             If (CObj(_externalLastVisit) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _externalLastVisit.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_externalLastVisit) IsNot Nothing) Then
                 _externalLastVisit = value
-                OnPropertyChanged("ExternalLastVisit")
                 _items = Nothing
+                OnPropertyChanged("ExternalLastVisit")
             End If
         End Set
     End Property
@@ -277,8 +277,8 @@ Public Class LoyaltySchemeInfo
         Set(ByVal value As Double)
             If (CObj(_redeemConversionRate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _redeemConversionRate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_redeemConversionRate) IsNot Nothing) Then
                 _redeemConversionRate = value
-                OnPropertyChanged("RedeemConversionRate")
                 _items = Nothing
+                OnPropertyChanged("RedeemConversionRate")
             End If
         End Set
     End Property
@@ -290,8 +290,8 @@ Public Class LoyaltySchemeInfo
         Set(ByVal value As Date)
             If (CObj(_firstPointsExpire) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _firstPointsExpire.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_firstPointsExpire) IsNot Nothing) Then
                 _firstPointsExpire = value
-                OnPropertyChanged("FirstPointsExpire")
                 _items = Nothing
+                OnPropertyChanged("FirstPointsExpire")
             End If
         End Set
     End Property

@@ -98,10 +98,10 @@ Public Class LoyaltySchemeLevelClass
             ' really changes. The same holds for every value-type property below.
             If (CObj(Me._newLoyaltySchemeLevelID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not Me._newLoyaltySchemeLevelID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._newLoyaltySchemeLevelID) IsNot Nothing) Then
                 Me._newLoyaltySchemeLevelID = value
-                OnPropertyChanged("NewLoyaltySchemeLevelID")
                 ' Drops the cached Items dictionary so the next read rebuilds it with the new
                 ' value. Without this, Items would keep returning the old value.
                 _items = Nothing
+                OnPropertyChanged("NewLoyaltySchemeLevelID")
             End If
         End Set
     End Property
@@ -115,8 +115,8 @@ Public Class LoyaltySchemeLevelClass
         Set(value As Long)
             If (CObj(Me._newLoyaltySchemeID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not Me._newLoyaltySchemeID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._newLoyaltySchemeID) IsNot Nothing) Then
                 Me._newLoyaltySchemeID = value
-                OnPropertyChanged("NewLoyaltySchemeID")
                 _items = Nothing
+                OnPropertyChanged("NewLoyaltySchemeID")
             End If
         End Set
     End Property
@@ -133,8 +133,8 @@ Public Class LoyaltySchemeLevelClass
             ' "gold" raises a notification.
             If (Me._schemeLevelName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._schemeLevelName.Equals(value)) OrElse (value Is Nothing AndAlso Me._schemeLevelName IsNot Nothing) Then
                 Me._schemeLevelName = value
-                OnPropertyChanged("SchemeLevelName")
                 _items = Nothing
+                OnPropertyChanged("SchemeLevelName")
             End If
         End Set
     End Property
@@ -148,8 +148,8 @@ Public Class LoyaltySchemeLevelClass
         Set(value As Integer)
             If (CObj(Me._schemeLevel) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not Me._schemeLevel.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._schemeLevel) IsNot Nothing) Then
                 Me._schemeLevel = value
-                OnPropertyChanged("SchemeLevel")
                 _items = Nothing
+                OnPropertyChanged("SchemeLevel")
             End If
         End Set
     End Property
@@ -165,8 +165,8 @@ Public Class LoyaltySchemeLevelClass
             ' twice, or -0.0 over 0.0, raises no notification and keeps the stored value.
             If (CObj(Me._conversionRate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not Me._conversionRate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._conversionRate) IsNot Nothing) Then
                 Me._conversionRate = value
-                OnPropertyChanged("ConversionRate")
                 _items = Nothing
+                OnPropertyChanged("ConversionRate")
             End If
         End Set
     End Property
@@ -180,8 +180,8 @@ Public Class LoyaltySchemeLevelClass
         Set(value As Double)
             If (CObj(Me._redeemConversionRate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not Me._redeemConversionRate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._redeemConversionRate) IsNot Nothing) Then
                 Me._redeemConversionRate = value
-                OnPropertyChanged("RedeemConversionRate")
                 _items = Nothing
+                OnPropertyChanged("RedeemConversionRate")
             End If
         End Set
     End Property
@@ -197,8 +197,8 @@ Public Class LoyaltySchemeLevelClass
             ' change, and the stored 1.0 is kept.
             If (CObj(Me._redeemValue) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not Me._redeemValue.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._redeemValue) IsNot Nothing) Then
                 Me._redeemValue = value
-                OnPropertyChanged("RedeemValue")
                 _items = Nothing
+                OnPropertyChanged("RedeemValue")
             End If
         End Set
     End Property
@@ -212,8 +212,8 @@ Public Class LoyaltySchemeLevelClass
         Set(value As Boolean)
             If (CObj(Me._automaticRedemption) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not Me._automaticRedemption.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._automaticRedemption) IsNot Nothing) Then
                 Me._automaticRedemption = value
-                OnPropertyChanged("AutomaticRedemption")
                 _items = Nothing
+                OnPropertyChanged("AutomaticRedemption")
             End If
         End Set
     End Property
@@ -227,8 +227,8 @@ Public Class LoyaltySchemeLevelClass
         Set(value As Double)
             If (CObj(Me._pointsToRetain) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not Me._pointsToRetain.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._pointsToRetain) IsNot Nothing) Then
                 Me._pointsToRetain = value
-                OnPropertyChanged("PointsToRetain")
                 _items = Nothing
+                OnPropertyChanged("PointsToRetain")
             End If
         End Set
     End Property
@@ -242,8 +242,8 @@ Public Class LoyaltySchemeLevelClass
         Set(value As Double)
             If (CObj(Me._pointsToUpgrade) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not Me._pointsToUpgrade.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._pointsToUpgrade) IsNot Nothing) Then
                 Me._pointsToUpgrade = value
-                OnPropertyChanged("PointsToUpgrade")
                 _items = Nothing
+                OnPropertyChanged("PointsToUpgrade")
             End If
         End Set
     End Property
@@ -257,8 +257,8 @@ Public Class LoyaltySchemeLevelClass
         Set(value As Boolean)
             If (CObj(Me._active) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not Me._active.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._active) IsNot Nothing) Then
                 Me._active = value
-                OnPropertyChanged("Active")
                 _items = Nothing
+                OnPropertyChanged("Active")
             End If
         End Set
     End Property
@@ -272,8 +272,8 @@ Public Class LoyaltySchemeLevelClass
         Set(value As Boolean)
             If (CObj(Me._clearPointsBeforeReview) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not Me._clearPointsBeforeReview.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._clearPointsBeforeReview) IsNot Nothing) Then
                 Me._clearPointsBeforeReview = value
-                OnPropertyChanged("ClearPointsBeforeReview")
                 _items = Nothing
+                OnPropertyChanged("ClearPointsBeforeReview")
             End If
         End Set
     End Property
@@ -287,8 +287,8 @@ Public Class LoyaltySchemeLevelClass
         Set(value As Boolean)
             If (CObj(Me._addVisitWhenAddManualPoints) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not Me._addVisitWhenAddManualPoints.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._addVisitWhenAddManualPoints) IsNot Nothing) Then
                 Me._addVisitWhenAddManualPoints = value
-                OnPropertyChanged("AddVisitWhenAddManualPoints")
                 _items = Nothing
+                OnPropertyChanged("AddVisitWhenAddManualPoints")
             End If
         End Set
     End Property

@@ -25,8 +25,8 @@ Public Class LoyaltyTransactionSalesItem
             ' and Decimal setters. Clearing _items forces Items to rebuild.
             If CObj(_transactionSalesItemID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _transactionSalesItemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionSalesItemID) IsNot Nothing) Then
                 _transactionSalesItemID = value
-                MyBase.OnPropertyChanged("TransactionSalesItemID")
                 _items = Nothing
+                MyBase.OnPropertyChanged("TransactionSalesItemID")
             End If
         End Set
     End Property
@@ -40,8 +40,8 @@ Public Class LoyaltyTransactionSalesItem
         Set(ByVal value As Long)
             If CObj(_salesItemID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _salesItemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesItemID) IsNot Nothing) Then
                 _salesItemID = value
-                MyBase.OnPropertyChanged("SalesItemID")
                 _items = Nothing
+                MyBase.OnPropertyChanged("SalesItemID")
             End If
         End Set
     End Property
@@ -55,8 +55,8 @@ Public Class LoyaltyTransactionSalesItem
         Set(ByVal value As Long)
             If CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
                 _entityID = value
-                MyBase.OnPropertyChanged("EntityID")
                 _items = Nothing
+                MyBase.OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -72,8 +72,8 @@ Public Class LoyaltyTransactionSalesItem
             ' event, and the field keeps 10.5.
             If CObj(_sales_Incl_GST) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _sales_Incl_GST.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_sales_Incl_GST) IsNot Nothing) Then
                 _sales_Incl_GST = value
-                MyBase.OnPropertyChanged("Sales_Incl_GST")
                 _items = Nothing
+                MyBase.OnPropertyChanged("Sales_Incl_GST")
             End If
         End Set
     End Property
@@ -87,8 +87,8 @@ Public Class LoyaltyTransactionSalesItem
         Set(ByVal value As Decimal)
             If CObj(_sales_Excl_GST) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _sales_Excl_GST.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_sales_Excl_GST) IsNot Nothing) Then
                 _sales_Excl_GST = value
-                MyBase.OnPropertyChanged("Sales_Excl_GST")
                 _items = Nothing
+                MyBase.OnPropertyChanged("Sales_Excl_GST")
             End If
         End Set
     End Property
@@ -104,8 +104,8 @@ Public Class LoyaltyTransactionSalesItem
             ' from Nothing.
             If _description Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _description.Equals(value)) OrElse (value Is Nothing AndAlso _description IsNot Nothing) Then
                 _description = value
-                MyBase.OnPropertyChanged("Description")
                 _items = Nothing
+                MyBase.OnPropertyChanged("Description")
             End If
         End Set
     End Property

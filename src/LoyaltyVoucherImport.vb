@@ -230,9 +230,9 @@ Imports Brinofen.Common.Domain
             End If
 
             Me._cardNumber = value
-            OnPropertyChanged("CardNumber")
             ' Dropping the cache makes the next Items read rebuild it from the current fields.
             _items = Nothing
+            OnPropertyChanged("CardNumber")
 
         End Set
     End Property
@@ -255,8 +255,8 @@ Imports Brinofen.Common.Domain
             End If
 
             Me._loyaltyScheme = value
-            OnPropertyChanged("LoyaltyScheme")
             _items = Nothing
+            OnPropertyChanged("LoyaltyScheme")
 
         End Set
     End Property
@@ -282,8 +282,8 @@ Imports Brinofen.Common.Domain
             End If
 
             Me._voucherValue = value
-            OnPropertyChanged("VoucherValue")
             _items = Nothing
+            OnPropertyChanged("VoucherValue")
 
         End Set
     End Property
@@ -308,8 +308,8 @@ Imports Brinofen.Common.Domain
             End If
 
             Me._dateIssued = value
-            OnPropertyChanged("DateIssued")
             _items = Nothing
+            OnPropertyChanged("DateIssued")
 
         End Set
     End Property
@@ -332,8 +332,8 @@ Imports Brinofen.Common.Domain
             End If
 
             Me._dateExpires = value
-            OnPropertyChanged("DateExpires")
             _items = Nothing
+            OnPropertyChanged("DateExpires")
 
         End Set
     End Property
@@ -352,8 +352,8 @@ Imports Brinofen.Common.Domain
             End If
 
             Me._customerInformationID = value
-            OnPropertyChanged("CustomerInformationID")
             _items = Nothing
+            OnPropertyChanged("CustomerInformationID")
 
         End Set
     End Property
@@ -370,8 +370,8 @@ Imports Brinofen.Common.Domain
             End If
 
             Me._loyaltySchemeID = value
-            OnPropertyChanged("LoyaltySchemeID")
             _items = Nothing
+            OnPropertyChanged("LoyaltySchemeID")
 
         End Set
     End Property

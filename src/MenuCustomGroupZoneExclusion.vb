@@ -39,8 +39,8 @@ Public Class MenuCustomGroupZoneExclusion
             ' decides. A change raises PropertyChanged and clears Items.
             If (CObj(_menuCustomGroupID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _menuCustomGroupID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_menuCustomGroupID) IsNot Nothing)) Then
                 _menuCustomGroupID = value
-                OnPropertyChanged("MenuCustomGroupID")
                 _items = Nothing
+                OnPropertyChanged("MenuCustomGroupID")
             End If
         End Set
     End Property
@@ -52,8 +52,8 @@ Public Class MenuCustomGroupZoneExclusion
         Set(ByVal value As Integer)
             If (CObj(_zoneID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _zoneID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_zoneID) IsNot Nothing)) Then
                 _zoneID = value
-                OnPropertyChanged("ZoneID")
                 _items = Nothing
+                OnPropertyChanged("ZoneID")
             End If
         End Set
     End Property

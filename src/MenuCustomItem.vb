@@ -7,7 +7,7 @@ Imports RENVATEC.Utilities
 
 ''' <summary>
 ''' Menu item entity with a translatable Name. Constructors assign fields directly, so they
-''' raise no PropertyChanged. Setters raise it only on a real change and then drop the cached
+''' raise no PropertyChanged. Setters raise it only on a real change, after dropping the cached
 ''' Items dictionary.
 ''' </summary>
 <Serializable()> _
@@ -84,8 +84,8 @@ Public Class MenuCustomItem
 			' value-type setters follow the same rule.
 			If (CObj(Me._menuCustomItemID) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._menuCustomItemID.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._menuCustomItemID) IsNot Nothing) Then
 				Me._menuCustomItemID = Value
-				Me.OnPropertyChanged("MenuCustomItemID")
 				Me._items = Nothing
+				Me.OnPropertyChanged("MenuCustomItemID")
 			End If
 		End Set
 	End Property
@@ -98,8 +98,8 @@ Public Class MenuCustomItem
 		Set(ByVal Value As Int64)
 			If (CObj(Me._parentGroupID) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._parentGroupID.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._parentGroupID) IsNot Nothing) Then
 				Me._parentGroupID = Value
-				Me.OnPropertyChanged("ParentGroupID")
 				Me._items = Nothing
+				Me.OnPropertyChanged("ParentGroupID")
 			End If
 		End Set
 	End Property
@@ -112,8 +112,8 @@ Public Class MenuCustomItem
 		Set(ByVal Value As Int64)
 			If (CObj(Me._parentItemID) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._parentItemID.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._parentItemID) IsNot Nothing) Then
 				Me._parentItemID = Value
-				Me.OnPropertyChanged("ParentItemID")
 				Me._items = Nothing
+				Me.OnPropertyChanged("ParentItemID")
 			End If
 		End Set
 	End Property
@@ -128,8 +128,8 @@ Public Class MenuCustomItem
 			' count. Changing "abc" to "ABC" raises a change.
 			If (Me._name Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not Me._name.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._name IsNot Nothing) Then
 				Me._name = Value
-				Me.OnPropertyChanged("Name")
 				Me._items = Nothing
+				Me.OnPropertyChanged("Name")
 			End If
 		End Set
 	End Property
@@ -142,8 +142,8 @@ Public Class MenuCustomItem
 		Set(ByVal Value As String)
 			If (Me._image Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not Me._image.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._image IsNot Nothing) Then
 				Me._image = Value
-				Me.OnPropertyChanged("Image")
 				Me._items = Nothing
+				Me.OnPropertyChanged("Image")
 			End If
 		End Set
 	End Property
@@ -156,8 +156,8 @@ Public Class MenuCustomItem
 		Set(ByVal Value As Int64)
 			If (CObj(Me._itemID) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._itemID.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._itemID) IsNot Nothing) Then
 				Me._itemID = Value
-				Me.OnPropertyChanged("ItemID")
 				Me._items = Nothing
+				Me.OnPropertyChanged("ItemID")
 			End If
 		End Set
 	End Property
@@ -170,8 +170,8 @@ Public Class MenuCustomItem
 		Set(ByVal Value As Int32)
 			If (CObj(Me._sortOrder) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._sortOrder.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._sortOrder) IsNot Nothing) Then
 				Me._sortOrder = Value
-				Me.OnPropertyChanged("SortOrder")
 				Me._items = Nothing
+				Me.OnPropertyChanged("SortOrder")
 			End If
 		End Set
 	End Property
@@ -184,8 +184,8 @@ Public Class MenuCustomItem
 		Set(ByVal Value As Int64)
 			If (CObj(Me._menuItemID) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._menuItemID.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._menuItemID) IsNot Nothing) Then
 				Me._menuItemID = Value
-				Me.OnPropertyChanged("MenuItemID")
 				Me._items = Nothing
+				Me.OnPropertyChanged("MenuItemID")
 			End If
 		End Set
 	End Property
@@ -198,8 +198,8 @@ Public Class MenuCustomItem
 		Set(ByVal Value As String)
 			If (Me._path Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not Me._path.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._path IsNot Nothing) Then
 				Me._path = Value
-				Me.OnPropertyChanged("Path")
 				Me._items = Nothing
+				Me.OnPropertyChanged("Path")
 			End If
 		End Set
 	End Property
@@ -212,8 +212,8 @@ Public Class MenuCustomItem
 		Set(ByVal Value As String)
 			If (Me._uRL Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not Me._uRL.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._uRL IsNot Nothing) Then
 				Me._uRL = Value
-				Me.OnPropertyChanged("URL")
 				Me._items = Nothing
+				Me.OnPropertyChanged("URL")
 			End If
 		End Set
 	End Property
@@ -226,8 +226,8 @@ Public Class MenuCustomItem
 		Set(ByVal Value As Int32)
 			If (CObj(Me._sSL) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._sSL.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._sSL) IsNot Nothing) Then
 				Me._sSL = Value
-				Me.OnPropertyChanged("SSL")
 				Me._items = Nothing
+				Me.OnPropertyChanged("SSL")
 			End If
 		End Set
 	End Property
@@ -240,8 +240,8 @@ Public Class MenuCustomItem
 		Set(ByVal Value As Boolean)
 			If (CObj(Me._openInNewWindow) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._openInNewWindow.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._openInNewWindow) IsNot Nothing) Then
 				Me._openInNewWindow = Value
-				Me.OnPropertyChanged("OpenInNewWindow")
 				Me._items = Nothing
+				Me.OnPropertyChanged("OpenInNewWindow")
 			End If
 		End Set
 	End Property
@@ -254,8 +254,8 @@ Public Class MenuCustomItem
 		Set(ByVal Value As Boolean)
 			If (CObj(Me._isAdminItem) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._isAdminItem.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._isAdminItem) IsNot Nothing) Then
 				Me._isAdminItem = Value
-				Me.OnPropertyChanged("IsAdminItem")
 				Me._items = Nothing
+				Me.OnPropertyChanged("IsAdminItem")
 			End If
 		End Set
 	End Property
@@ -271,8 +271,8 @@ Public Class MenuCustomItem
 			' Nothing to Nothing is not a change.
 			If (Not Me._groupMapID.HasValue AndAlso Value.HasValue) OrElse (Me._groupMapID.HasValue AndAlso Not Me._groupMapID.Value.Equals(CObj(Value))) Then
 				Me._groupMapID = Value
-				Me.OnPropertyChanged("GroupMapID")
 				Me._items = Nothing
+				Me.OnPropertyChanged("GroupMapID")
 			End If
 		End Set
 	End Property
@@ -285,8 +285,8 @@ Public Class MenuCustomItem
 		Set(ByVal Value As Int16)
 			If (CObj(Me._visibility) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._visibility.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._visibility) IsNot Nothing) Then
 				Me._visibility = Value
-				Me.OnPropertyChanged("Visibility")
 				Me._items = Nothing
+				Me.OnPropertyChanged("Visibility")
 			End If
 		End Set
 	End Property

@@ -39,8 +39,8 @@ Public Class MenuCustomItemZoneExclusion
             ' decides. A change raises PropertyChanged and clears Items.
             If (CObj(_menuCustomItemID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _menuCustomItemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_menuCustomItemID) IsNot Nothing)) Then
                 _menuCustomItemID = value
-                OnPropertyChanged("MenuCustomItemID")
                 _items = Nothing
+                OnPropertyChanged("MenuCustomItemID")
             End If
         End Set
     End Property
@@ -52,8 +52,8 @@ Public Class MenuCustomItemZoneExclusion
         Set(ByVal value As Integer)
             If (CObj(_zoneID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _zoneID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_zoneID) IsNot Nothing)) Then
                 _zoneID = value
-                OnPropertyChanged("ZoneID")
                 _items = Nothing
+                OnPropertyChanged("ZoneID")
             End If
         End Set
     End Property

@@ -39,8 +39,8 @@ Public Class MenuCustomSectionZoneExclusion
             ' decides. A change raises PropertyChanged and clears Items.
             If (CObj(_menuCustomSectionID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _menuCustomSectionID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_menuCustomSectionID) IsNot Nothing)) Then
                 _menuCustomSectionID = value
-                OnPropertyChanged("MenuCustomSectionID")
                 _items = Nothing
+                OnPropertyChanged("MenuCustomSectionID")
             End If
         End Set
     End Property
@@ -52,8 +52,8 @@ Public Class MenuCustomSectionZoneExclusion
         Set(ByVal value As Integer)
             If (CObj(_zoneID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _zoneID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_zoneID) IsNot Nothing)) Then
                 _zoneID = value
-                OnPropertyChanged("ZoneID")
                 _items = Nothing
+                OnPropertyChanged("ZoneID")
             End If
         End Set
     End Property

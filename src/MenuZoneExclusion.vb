@@ -103,8 +103,8 @@ Public Class MenuZoneExclusion
         Set(ByVal value As Integer)
             If (CObj(_menuType) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _menuType.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_menuType) Is Nothing) Then
                 _menuType = value
-                Me.OnPropertyChanged("MenuType")
                 _items = Nothing
+                Me.OnPropertyChanged("MenuType")
             End If
         End Set
     End Property
@@ -115,8 +115,8 @@ Public Class MenuZoneExclusion
         Set(ByVal value As Long)
             If (CObj(_menuID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _menuID.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_menuID) Is Nothing) Then
                 _menuID = value
-                Me.OnPropertyChanged("MenuID")
                 _items = Nothing
+                Me.OnPropertyChanged("MenuID")
             End If
         End Set
     End Property
@@ -127,8 +127,8 @@ Public Class MenuZoneExclusion
         Set(ByVal value As Integer)
             If (CObj(_zoneID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _zoneID.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_zoneID) Is Nothing) Then
                 _zoneID = value
-                Me.OnPropertyChanged("ZoneID")
                 _items = Nothing
+                Me.OnPropertyChanged("ZoneID")
             End If
         End Set
     End Property
@@ -139,8 +139,8 @@ Public Class MenuZoneExclusion
         Set(ByVal value As String)
             If (_zone Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _zone.Equals(value) OrElse value Is Nothing AndAlso Not _zone Is Nothing) Then
                 _zone = value
-                Me.OnPropertyChanged("Zone")
                 _items = Nothing
+                Me.OnPropertyChanged("Zone")
             End If
         End Set
     End Property
@@ -151,8 +151,8 @@ Public Class MenuZoneExclusion
         Set(ByVal value As String)
             If (_zoneType Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _zoneType.Equals(value) OrElse value Is Nothing AndAlso Not _zoneType Is Nothing) Then
                 _zoneType = value
-                Me.OnPropertyChanged("ZoneType")
                 _items = Nothing
+                Me.OnPropertyChanged("ZoneType")
             End If
         End Set
     End Property

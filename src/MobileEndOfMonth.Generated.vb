@@ -178,10 +178,10 @@ Partial Public Class MobileEndOfMonth
             ' Setting the same id is a no-op.
             If (CObj(_entityId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _entityId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityId) IsNot Nothing)) Then
                 _entityId = value
-                ' Handlers run before the cache is dropped, so reading Items inside a handler
-                ' returns the values from before this change.
-                OnPropertyChanged("EntityId")
+                ' Handlers run after the cache is dropped, so reading Items inside a handler
+                ' returns the new value.
                 _items = Nothing
+                OnPropertyChanged("EntityId")
             End If
         End Set
         Get
@@ -203,8 +203,8 @@ Partial Public Class MobileEndOfMonth
             ' a change.
             If (_storeName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _storeName.Equals(value)) OrElse (value Is Nothing AndAlso _storeName IsNot Nothing)) Then
                 _storeName = value
-                OnPropertyChanged("StoreName")
                 _items = Nothing
+                OnPropertyChanged("StoreName")
             End If
         End Set
         Get
@@ -226,8 +226,8 @@ Partial Public Class MobileEndOfMonth
             ' the cache.
             If (_errorMessage Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _errorMessage.Equals(value)) OrElse (value Is Nothing AndAlso _errorMessage IsNot Nothing)) Then
                 _errorMessage = value
-                OnPropertyChanged("ErrorMessage")
                 _items = Nothing
+                OnPropertyChanged("ErrorMessage")
             End If
         End Set
         Get
@@ -247,8 +247,8 @@ Partial Public Class MobileEndOfMonth
         Set(ByVal value As String)
             If (_resourceUri Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _resourceUri.Equals(value)) OrElse (value Is Nothing AndAlso _resourceUri IsNot Nothing)) Then
                 _resourceUri = value
-                OnPropertyChanged("ResourceUri")
                 _items = Nothing
+                OnPropertyChanged("ResourceUri")
             End If
         End Set
         Get
@@ -268,8 +268,8 @@ Partial Public Class MobileEndOfMonth
         Set(ByVal value As String)
             If (_user Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _user.Equals(value)) OrElse (value Is Nothing AndAlso _user IsNot Nothing)) Then
                 _user = value
-                OnPropertyChanged("User")
                 _items = Nothing
+                OnPropertyChanged("User")
             End If
         End Set
         Get
@@ -291,8 +291,8 @@ Partial Public Class MobileEndOfMonth
             ' the same month.
             If (_month Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _month.Equals(value)) OrElse (value Is Nothing AndAlso _month IsNot Nothing)) Then
                 _month = value
-                OnPropertyChanged("Month")
                 _items = Nothing
+                OnPropertyChanged("Month")
             End If
         End Set
         Get

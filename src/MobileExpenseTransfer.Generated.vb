@@ -184,10 +184,10 @@ Partial Public Class MobileExpenseTransfer
             ' _toEntityId.Equals(value). Re-assigning the same id raises no event.
             If (CObj(_toEntityId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _toEntityId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_toEntityId) IsNot Nothing)) Then
                 _toEntityId = value
-                ' The event fires before the cache is cleared, so a handler that reads Items
-                ' sees the values from before this change.
-                OnPropertyChanged("ToEntityId")
+                ' The event fires after the cache is cleared, so a handler that reads Items
+                ' sees the new value.
                 _items = Nothing
+                OnPropertyChanged("ToEntityId")
             End If
         End Set
         Get
@@ -209,8 +209,8 @@ Partial Public Class MobileExpenseTransfer
             ' String.Empty is a change.
             If (_toStoreName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _toStoreName.Equals(value)) OrElse (value Is Nothing AndAlso _toStoreName IsNot Nothing)) Then
                 _toStoreName = value
-                OnPropertyChanged("ToStoreName")
                 _items = Nothing
+                OnPropertyChanged("ToStoreName")
             End If
         End Set
         Get
@@ -232,8 +232,8 @@ Partial Public Class MobileExpenseTransfer
             ' clears the cache.
             If (CObj(_fromEntityId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _fromEntityId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_fromEntityId) IsNot Nothing)) Then
                 _fromEntityId = value
-                OnPropertyChanged("FromEntityId")
                 _items = Nothing
+                OnPropertyChanged("FromEntityId")
             End If
         End Set
         Get
@@ -253,8 +253,8 @@ Partial Public Class MobileExpenseTransfer
         Set(ByVal value As String)
             If (_fromStoreName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _fromStoreName.Equals(value)) OrElse (value Is Nothing AndAlso _fromStoreName IsNot Nothing)) Then
                 _fromStoreName = value
-                OnPropertyChanged("FromStoreName")
                 _items = Nothing
+                OnPropertyChanged("FromStoreName")
             End If
         End Set
         Get
@@ -276,8 +276,8 @@ Partial Public Class MobileExpenseTransfer
             ' as a new value.
             If (_category Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _category.Equals(value)) OrElse (value Is Nothing AndAlso _category IsNot Nothing)) Then
                 _category = value
-                OnPropertyChanged("Category")
                 _items = Nothing
+                OnPropertyChanged("Category")
             End If
         End Set
         Get
@@ -297,8 +297,8 @@ Partial Public Class MobileExpenseTransfer
         Set(ByVal value As String)
             If (_comments Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _comments.Equals(value)) OrElse (value Is Nothing AndAlso _comments IsNot Nothing)) Then
                 _comments = value
-                OnPropertyChanged("Comments")
                 _items = Nothing
+                OnPropertyChanged("Comments")
             End If
         End Set
         Get
@@ -320,8 +320,8 @@ Partial Public Class MobileExpenseTransfer
             ' though the numbers are equal.
             If (_amount Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _amount.Equals(value)) OrElse (value Is Nothing AndAlso _amount IsNot Nothing)) Then
                 _amount = value
-                OnPropertyChanged("Amount")
                 _items = Nothing
+                OnPropertyChanged("Amount")
             End If
         End Set
         Get

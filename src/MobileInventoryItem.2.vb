@@ -404,10 +404,10 @@ Public Class MPCInventoryItem
             ' same ID does nothing.
             If _itemID <> value Then
                 _itemID = value
-                OnPropertyChanged("ItemID")
-                ' _items is cleared only after OnPropertyChanged returns. Anything that reads
-                ' Items from within that call still gets the map built before this change.
+                ' _items is cleared before OnPropertyChanged is called, so anything that reads
+                ' Items from within that call gets the new value.
                 _items = Nothing
+                OnPropertyChanged("ItemID")
             End If
         End Set
     End Property
@@ -428,8 +428,8 @@ Public Class MPCInventoryItem
             ' change. Nothing to Nothing raises no notification.
             If (_itemCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso _itemCode IsNot Nothing) Then
                 _itemCode = value
-                OnPropertyChanged("ItemCode")
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -448,8 +448,8 @@ Public Class MPCInventoryItem
             ' clause must stay ahead of the Equals call.
             If (_inventoryUnit Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _inventoryUnit.Equals(value)) OrElse (value Is Nothing AndAlso _inventoryUnit IsNot Nothing) Then
                 _inventoryUnit = value
-                OnPropertyChanged("InventoryUnit")
                 _items = Nothing
+                OnPropertyChanged("InventoryUnit")
             End If
         End Set
     End Property
@@ -468,8 +468,8 @@ Public Class MPCInventoryItem
             ' clause must stay ahead of the Equals call.
             If (_description Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _description.Equals(value)) OrElse (value Is Nothing AndAlso _description IsNot Nothing) Then
                 _description = value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -486,8 +486,8 @@ Public Class MPCInventoryItem
         Set(ByVal value As Boolean)
             If _binFlag <> value Then
                 _binFlag = value
-                OnPropertyChanged("BinFlag")
                 _items = Nothing
+                OnPropertyChanged("BinFlag")
             End If
         End Set
     End Property
@@ -504,8 +504,8 @@ Public Class MPCInventoryItem
         Set(ByVal value As Integer)
             If _sortOrder <> value Then
                 _sortOrder = value
-                OnPropertyChanged("SortOrder")
                 _items = Nothing
+                OnPropertyChanged("SortOrder")
             End If
         End Set
     End Property
@@ -525,8 +525,8 @@ Public Class MPCInventoryItem
             ' while Nothing to 0 raises a notification because HasValue changes.
             If (Not _productionUnitID.HasValue AndAlso value.HasValue) OrElse (_productionUnitID.HasValue AndAlso Not value.HasValue) OrElse (_productionUnitID.HasValue AndAlso value.HasValue AndAlso _productionUnitID.Value <> value.Value) Then
                 _productionUnitID = value
-                OnPropertyChanged("ProductionUnitID")
                 _items = Nothing
+                OnPropertyChanged("ProductionUnitID")
             End If
         End Set
     End Property

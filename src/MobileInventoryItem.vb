@@ -337,11 +337,11 @@ Public Class MobileInventoryItem
                CObj(Value) IsNot Nothing AndAlso Not _itemID.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_itemID) IsNot Nothing Then
                 _itemID = Value
-                OnPropertyChanged("ItemID")
                 ' Clearing the cache makes the next Items read rebuild from the fields. A
                 ' dictionary fetched before this set keeps the old value, because it holds copies
                 ' taken when it was built.
                 _items = Nothing
+                OnPropertyChanged("ItemID")
             End If
         End Set
     End Property
@@ -360,8 +360,8 @@ Public Class MobileInventoryItem
                Value IsNot Nothing AndAlso Not _itemCode.Equals(Value) OrElse _
                Value Is Nothing AndAlso _itemCode IsNot Nothing Then
                 _itemCode = Value
-                OnPropertyChanged("ItemCode")
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -375,8 +375,8 @@ Public Class MobileInventoryItem
                Value IsNot Nothing AndAlso Not _description.Equals(Value) OrElse _
                Value Is Nothing AndAlso _description IsNot Nothing Then
                 _description = Value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -390,8 +390,8 @@ Public Class MobileInventoryItem
                Value IsNot Nothing AndAlso Not _barcode.Equals(Value) OrElse _
                Value Is Nothing AndAlso _barcode IsNot Nothing Then
                 _barcode = Value
-                OnPropertyChanged("Barcode")
                 _items = Nothing
+                OnPropertyChanged("Barcode")
             End If
         End Set
     End Property
@@ -405,8 +405,8 @@ Public Class MobileInventoryItem
                CObj(Value) IsNot Nothing AndAlso Not _groupID.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_groupID) IsNot Nothing Then
                 _groupID = Value
-                OnPropertyChanged("GroupID")
                 _items = Nothing
+                OnPropertyChanged("GroupID")
             End If
         End Set
     End Property
@@ -420,8 +420,8 @@ Public Class MobileInventoryItem
                CObj(Value) IsNot Nothing AndAlso Not _itemClassID.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_itemClassID) IsNot Nothing Then
                 _itemClassID = Value
-                OnPropertyChanged("ItemClassID")
                 _items = Nothing
+                OnPropertyChanged("ItemClassID")
             End If
         End Set
     End Property
@@ -435,8 +435,8 @@ Public Class MobileInventoryItem
                Value IsNot Nothing AndAlso Not _salesUnit.Equals(Value) OrElse _
                Value Is Nothing AndAlso _salesUnit IsNot Nothing Then
                 _salesUnit = Value
-                OnPropertyChanged("SalesUnit")
                 _items = Nothing
+                OnPropertyChanged("SalesUnit")
             End If
         End Set
     End Property
@@ -450,8 +450,8 @@ Public Class MobileInventoryItem
                Value IsNot Nothing AndAlso Not _purchaseUnit.Equals(Value) OrElse _
                Value Is Nothing AndAlso _purchaseUnit IsNot Nothing Then
                 _purchaseUnit = Value
-                OnPropertyChanged("PurchaseUnit")
                 _items = Nothing
+                OnPropertyChanged("PurchaseUnit")
             End If
         End Set
     End Property
@@ -465,8 +465,8 @@ Public Class MobileInventoryItem
                Value IsNot Nothing AndAlso Not _inventoryUnit.Equals(Value) OrElse _
                Value Is Nothing AndAlso _inventoryUnit IsNot Nothing Then
                 _inventoryUnit = Value
-                OnPropertyChanged("InventoryUnit")
                 _items = Nothing
+                OnPropertyChanged("InventoryUnit")
             End If
         End Set
     End Property
@@ -483,8 +483,8 @@ Public Class MobileInventoryItem
                CObj(Value) IsNot Nothing AndAlso Not _inventoryUnitCost.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_inventoryUnitCost) IsNot Nothing Then
                 _inventoryUnitCost = Value
-                OnPropertyChanged("InventoryUnitCost")
                 _items = Nothing
+                OnPropertyChanged("InventoryUnitCost")
             End If
         End Set
     End Property
@@ -498,8 +498,8 @@ Public Class MobileInventoryItem
                CObj(Value) IsNot Nothing AndAlso Not _performStockTake.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_performStockTake) IsNot Nothing Then
                 _performStockTake = Value
-                OnPropertyChanged("PerformStockTake")
                 _items = Nothing
+                OnPropertyChanged("PerformStockTake")
             End If
         End Set
     End Property
@@ -513,8 +513,8 @@ Public Class MobileInventoryItem
                CObj(Value) IsNot Nothing AndAlso Not _itemSalesCategoryID.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_itemSalesCategoryID) IsNot Nothing Then
                 _itemSalesCategoryID = Value
-                OnPropertyChanged("ItemSalesCategoryID")
                 _items = Nothing
+                OnPropertyChanged("ItemSalesCategoryID")
             End If
         End Set
     End Property
@@ -528,8 +528,8 @@ Public Class MobileInventoryItem
                CObj(Value) IsNot Nothing AndAlso Not _subCategoryID.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_subCategoryID) IsNot Nothing Then
                 _subCategoryID = Value
-                OnPropertyChanged("SubCategoryID")
                 _items = Nothing
+                OnPropertyChanged("SubCategoryID")
             End If
         End Set
     End Property
@@ -543,8 +543,8 @@ Public Class MobileInventoryItem
                Value IsNot Nothing AndAlso Not _itemType.Equals(Value) OrElse _
                Value Is Nothing AndAlso _itemType IsNot Nothing Then
                 _itemType = Value
-                OnPropertyChanged("ItemType")
                 _items = Nothing
+                OnPropertyChanged("ItemType")
             End If
         End Set
     End Property
@@ -558,8 +558,8 @@ Public Class MobileInventoryItem
                Value IsNot Nothing AndAlso Not _stocktakeUnit1.Equals(Value) OrElse _
                Value Is Nothing AndAlso _stocktakeUnit1 IsNot Nothing Then
                 _stocktakeUnit1 = Value
-                OnPropertyChanged("StocktakeUnit1")
                 _items = Nothing
+                OnPropertyChanged("StocktakeUnit1")
             End If
         End Set
     End Property
@@ -573,8 +573,8 @@ Public Class MobileInventoryItem
                Value IsNot Nothing AndAlso Not _stocktakeUnit2.Equals(Value) OrElse _
                Value Is Nothing AndAlso _stocktakeUnit2 IsNot Nothing Then
                 _stocktakeUnit2 = Value
-                OnPropertyChanged("StocktakeUnit2")
                 _items = Nothing
+                OnPropertyChanged("StocktakeUnit2")
             End If
         End Set
     End Property
@@ -588,8 +588,8 @@ Public Class MobileInventoryItem
                Value IsNot Nothing AndAlso Not _stocktakeUnit4.Equals(Value) OrElse _
                Value Is Nothing AndAlso _stocktakeUnit4 IsNot Nothing Then
                 _stocktakeUnit4 = Value
-                OnPropertyChanged("StocktakeUnit4")
                 _items = Nothing
+                OnPropertyChanged("StocktakeUnit4")
             End If
         End Set
     End Property
@@ -603,8 +603,8 @@ Public Class MobileInventoryItem
                CObj(Value) IsNot Nothing AndAlso Not _stocktakeGroupID.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_stocktakeGroupID) IsNot Nothing Then
                 _stocktakeGroupID = Value
-                OnPropertyChanged("StocktakeGroupID")
                 _items = Nothing
+                OnPropertyChanged("StocktakeGroupID")
             End If
         End Set
     End Property
@@ -618,8 +618,8 @@ Public Class MobileInventoryItem
                CObj(Value) IsNot Nothing AndAlso Not _orderCategoryID.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_orderCategoryID) IsNot Nothing Then
                 _orderCategoryID = Value
-                OnPropertyChanged("OrderCategoryID")
                 _items = Nothing
+                OnPropertyChanged("OrderCategoryID")
             End If
         End Set
     End Property
@@ -633,8 +633,8 @@ Public Class MobileInventoryItem
                CObj(Value) IsNot Nothing AndAlso Not _countType.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_countType) IsNot Nothing Then
                 _countType = Value
-                OnPropertyChanged("CountType")
                 _items = Nothing
+                OnPropertyChanged("CountType")
             End If
         End Set
     End Property
@@ -648,8 +648,8 @@ Public Class MobileInventoryItem
                CObj(Value) IsNot Nothing AndAlso Not _countSpotCheck.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_countSpotCheck) IsNot Nothing Then
                 _countSpotCheck = Value
-                OnPropertyChanged("CountSpotCheck")
                 _items = Nothing
+                OnPropertyChanged("CountSpotCheck")
             End If
         End Set
     End Property
@@ -663,8 +663,8 @@ Public Class MobileInventoryItem
                CObj(Value) IsNot Nothing AndAlso Not _countDaily.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_countDaily) IsNot Nothing Then
                 _countDaily = Value
-                OnPropertyChanged("CountDaily")
                 _items = Nothing
+                OnPropertyChanged("CountDaily")
             End If
         End Set
     End Property
@@ -678,8 +678,8 @@ Public Class MobileInventoryItem
                CObj(Value) IsNot Nothing AndAlso Not _countWeekly.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_countWeekly) IsNot Nothing Then
                 _countWeekly = Value
-                OnPropertyChanged("CountWeekly")
                 _items = Nothing
+                OnPropertyChanged("CountWeekly")
             End If
         End Set
     End Property
@@ -693,8 +693,8 @@ Public Class MobileInventoryItem
                CObj(Value) IsNot Nothing AndAlso Not _countMonthly.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_countMonthly) IsNot Nothing Then
                 _countMonthly = Value
-                OnPropertyChanged("CountMonthly")
                 _items = Nothing
+                OnPropertyChanged("CountMonthly")
             End If
         End Set
     End Property
@@ -708,8 +708,8 @@ Public Class MobileInventoryItem
                CObj(Value) IsNot Nothing AndAlso Not _countPeriodically.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_countPeriodically) IsNot Nothing Then
                 _countPeriodically = Value
-                OnPropertyChanged("CountPeriodically")
                 _items = Nothing
+                OnPropertyChanged("CountPeriodically")
             End If
         End Set
     End Property
@@ -723,8 +723,8 @@ Public Class MobileInventoryItem
                Value IsNot Nothing AndAlso Not _outerBarcode.Equals(Value) OrElse _
                Value Is Nothing AndAlso _outerBarcode IsNot Nothing Then
                 _outerBarcode = Value
-                OnPropertyChanged("OuterBarcode")
                 _items = Nothing
+                OnPropertyChanged("OuterBarcode")
             End If
         End Set
     End Property

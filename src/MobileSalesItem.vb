@@ -31,7 +31,7 @@ Public Class MobileSalesItem
 #Region " Properties "
 
     ''' <summary>
-    ''' Setters raise PropertyChanged only when the value changes, then drop the cached Items
+    ''' Setters raise PropertyChanged only when the value changes, after dropping the cached Items
     ''' dictionary.
     ''' </summary>
     Public Overridable Property SalesItemID() As Int64
@@ -44,10 +44,10 @@ Public Class MobileSalesItem
             ' raises nothing.
             If Not _salesItemID = value OrElse Not (_salesItemID = Nothing) AndAlso (value = Nothing) Then
                 _salesItemID = value
-                OnPropertyChanged("SalesItemID")
-                ' The cache is cleared after the event, so a handler that reads Items during
-                ' the notification still gets the old snapshot if one was built.
+                ' The cache is cleared before the event, so a handler that reads Items during
+                ' the notification sees the new value.
                 _items = Nothing
+                OnPropertyChanged("SalesItemID")
             End If
         End Set
     End Property
@@ -62,8 +62,8 @@ Public Class MobileSalesItem
             ' change. Nothing to Nothing does not.
             If (_itemCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso _itemCode IsNot Nothing) Then
                 _itemCode = value
-                OnPropertyChanged("ItemCode")
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -75,8 +75,8 @@ Public Class MobileSalesItem
         Set(ByVal value As String)
             If (_description Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _description.Equals(value)) OrElse (value Is Nothing AndAlso _description IsNot Nothing) Then
                 _description = value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -88,8 +88,8 @@ Public Class MobileSalesItem
         Set(ByVal value As Int64)
             If Not _groupID = value OrElse Not (_groupID = Nothing) AndAlso (value = Nothing) Then
                 _groupID = value
-                OnPropertyChanged("GroupID")
                 _items = Nothing
+                OnPropertyChanged("GroupID")
             End If
         End Set
     End Property
@@ -101,8 +101,8 @@ Public Class MobileSalesItem
         Set(ByVal value As String)
             If (_salesUnit Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _salesUnit.Equals(value)) OrElse (value Is Nothing AndAlso _salesUnit IsNot Nothing) Then
                 _salesUnit = value
-                OnPropertyChanged("SalesUnit")
                 _items = Nothing
+                OnPropertyChanged("SalesUnit")
             End If
         End Set
     End Property
@@ -114,8 +114,8 @@ Public Class MobileSalesItem
         Set(ByVal value As Decimal)
             If Not _salesUnitPrice = value OrElse Not (_salesUnitPrice = Nothing) AndAlso (value = Nothing) Then
                 _salesUnitPrice = value
-                OnPropertyChanged("SalesUnitPrice")
                 _items = Nothing
+                OnPropertyChanged("SalesUnitPrice")
             End If
         End Set
     End Property
@@ -127,8 +127,8 @@ Public Class MobileSalesItem
         Set(ByVal value As Decimal)
             If Not _salesUnitPrice2 = value OrElse Not (_salesUnitPrice2 = Nothing) AndAlso (value = Nothing) Then
                 _salesUnitPrice2 = value
-                OnPropertyChanged("SalesUnitPrice2")
                 _items = Nothing
+                OnPropertyChanged("SalesUnitPrice2")
             End If
         End Set
     End Property
@@ -140,8 +140,8 @@ Public Class MobileSalesItem
         Set(ByVal value As String)
             If (_barcode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _barcode.Equals(value)) OrElse (value Is Nothing AndAlso _barcode IsNot Nothing) Then
                 _barcode = value
-                OnPropertyChanged("Barcode")
                 _items = Nothing
+                OnPropertyChanged("Barcode")
             End If
         End Set
     End Property

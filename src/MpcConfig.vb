@@ -138,8 +138,8 @@ Public Class MpcConfig
     Private Shared _empty As MpcConfig
 
     ''' <summary>
-    ''' All properties use the same setter pattern: store, raise PropertyChanged, then clear the
-    ''' Items cache, and only when the value actually changes.
+    ''' All properties use the same setter pattern: store, clear the Items cache, then raise
+    ''' PropertyChanged, and only when the value actually changes.
     ''' </summary>
     Public Overridable Property MPCConfigID() As Long
         Get
@@ -150,11 +150,10 @@ Public Class MpcConfig
             ' decides. Assigning the current value raises no event and keeps the cached Items.
             If (CObj(_mPCConfigID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _mPCConfigID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_mPCConfigID) IsNot Nothing) Then
                 _mPCConfigID = value
-                OnPropertyChanged("MPCConfigID")
-                ' The cache is cleared after the event is raised. A handler that reads Items
-                ' during the event can therefore get a dictionary built before this
-                ' assignment.
+                ' The cache is cleared before the event is raised, so a handler that reads Items
+                ' during the event sees the new value.
                 _items = Nothing
+                OnPropertyChanged("MPCConfigID")
             End If
         End Set
     End Property
@@ -165,8 +164,8 @@ Public Class MpcConfig
         Set(ByVal value As Long)
             If (CObj(_mPCConfigTypeID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _mPCConfigTypeID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_mPCConfigTypeID) IsNot Nothing) Then
                 _mPCConfigTypeID = value
-                OnPropertyChanged("MPCConfigTypeID")
                 _items = Nothing
+                OnPropertyChanged("MPCConfigTypeID")
             End If
         End Set
     End Property
@@ -177,8 +176,8 @@ Public Class MpcConfig
         Set(ByVal value As Long)
             If (CObj(_itemID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _itemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_itemID) IsNot Nothing) Then
                 _itemID = value
-                OnPropertyChanged("ItemID")
                 _items = Nothing
+                OnPropertyChanged("ItemID")
             End If
         End Set
     End Property
@@ -189,8 +188,8 @@ Public Class MpcConfig
         Set(ByVal value As Integer)
             If (CObj(_divisor) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _divisor.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_divisor) IsNot Nothing) Then
                 _divisor = value
-                OnPropertyChanged("Divisor")
                 _items = Nothing
+                OnPropertyChanged("Divisor")
             End If
         End Set
     End Property
@@ -201,8 +200,8 @@ Public Class MpcConfig
         Set(ByVal value As Integer)
             If (CObj(_holdTime) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _holdTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_holdTime) IsNot Nothing) Then
                 _holdTime = value
-                OnPropertyChanged("HoldTime")
                 _items = Nothing
+                OnPropertyChanged("HoldTime")
             End If
         End Set
     End Property
@@ -217,8 +216,8 @@ Public Class MpcConfig
             ' letter case counts as a change.
             If (_holdTimeDescription Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _holdTimeDescription.Equals(value)) OrElse (value Is Nothing AndAlso _holdTimeDescription IsNot Nothing) Then
                 _holdTimeDescription = value
-                OnPropertyChanged("HoldTimeDescription")
                 _items = Nothing
+                OnPropertyChanged("HoldTimeDescription")
             End If
         End Set
     End Property
@@ -229,8 +228,8 @@ Public Class MpcConfig
         Set(ByVal value As Integer)
             If (CObj(_holdTimeMins) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _holdTimeMins.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_holdTimeMins) IsNot Nothing) Then
                 _holdTimeMins = value
-                OnPropertyChanged("HoldTimeMins")
                 _items = Nothing
+                OnPropertyChanged("HoldTimeMins")
             End If
         End Set
     End Property
@@ -241,8 +240,8 @@ Public Class MpcConfig
         Set(ByVal value As Integer)
             If (CObj(_cookTime) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _cookTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_cookTime) IsNot Nothing) Then
                 _cookTime = value
-                OnPropertyChanged("CookTime")
                 _items = Nothing
+                OnPropertyChanged("CookTime")
             End If
         End Set
     End Property
@@ -253,8 +252,8 @@ Public Class MpcConfig
         Set(ByVal value As String)
             If (_cookTimeDescription Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _cookTimeDescription.Equals(value)) OrElse (value Is Nothing AndAlso _cookTimeDescription IsNot Nothing) Then
                 _cookTimeDescription = value
-                OnPropertyChanged("CookTimeDescription")
                 _items = Nothing
+                OnPropertyChanged("CookTimeDescription")
             End If
         End Set
     End Property
@@ -265,8 +264,8 @@ Public Class MpcConfig
         Set(ByVal value As Integer)
             If (CObj(_cookTimeMins) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _cookTimeMins.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_cookTimeMins) IsNot Nothing) Then
                 _cookTimeMins = value
-                OnPropertyChanged("CookTimeMins")
                 _items = Nothing
+                OnPropertyChanged("CookTimeMins")
             End If
         End Set
     End Property
@@ -277,8 +276,8 @@ Public Class MpcConfig
         Set(ByVal value As Integer)
             If (CObj(_preparationTime) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _preparationTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_preparationTime) IsNot Nothing) Then
                 _preparationTime = value
-                OnPropertyChanged("PreparationTime")
                 _items = Nothing
+                OnPropertyChanged("PreparationTime")
             End If
         End Set
     End Property
@@ -289,8 +288,8 @@ Public Class MpcConfig
         Set(ByVal value As String)
             If (_preparationTimeDescription Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _preparationTimeDescription.Equals(value)) OrElse (value Is Nothing AndAlso _preparationTimeDescription IsNot Nothing) Then
                 _preparationTimeDescription = value
-                OnPropertyChanged("PreparationTimeDescription")
                 _items = Nothing
+                OnPropertyChanged("PreparationTimeDescription")
             End If
         End Set
     End Property
@@ -301,8 +300,8 @@ Public Class MpcConfig
         Set(ByVal value As Integer)
             If (CObj(_preparationTimeMins) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _preparationTimeMins.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_preparationTimeMins) IsNot Nothing) Then
                 _preparationTimeMins = value
-                OnPropertyChanged("PreparationTimeMins")
                 _items = Nothing
+                OnPropertyChanged("PreparationTimeMins")
             End If
         End Set
     End Property
@@ -313,8 +312,8 @@ Public Class MpcConfig
         Set(ByVal value As Integer)
             If (CObj(_projectionInterval) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _projectionInterval.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_projectionInterval) IsNot Nothing) Then
                 _projectionInterval = value
-                OnPropertyChanged("ProjectionInterval")
                 _items = Nothing
+                OnPropertyChanged("ProjectionInterval")
             End If
         End Set
     End Property
@@ -325,8 +324,8 @@ Public Class MpcConfig
         Set(ByVal value As String)
             If (_projectionIntervalDescription Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _projectionIntervalDescription.Equals(value)) OrElse (value Is Nothing AndAlso _projectionIntervalDescription IsNot Nothing) Then
                 _projectionIntervalDescription = value
-                OnPropertyChanged("ProjectionIntervalDescription")
                 _items = Nothing
+                OnPropertyChanged("ProjectionIntervalDescription")
             End If
         End Set
     End Property
@@ -337,8 +336,8 @@ Public Class MpcConfig
         Set(ByVal value As Integer)
             If (CObj(_projectionIntervalMins) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _projectionIntervalMins.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_projectionIntervalMins) IsNot Nothing) Then
                 _projectionIntervalMins = value
-                OnPropertyChanged("ProjectionIntervalMins")
                 _items = Nothing
+                OnPropertyChanged("ProjectionIntervalMins")
             End If
         End Set
     End Property
@@ -349,8 +348,8 @@ Public Class MpcConfig
         Set(ByVal value As String)
             If (_mPCConfigType Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _mPCConfigType.Equals(value)) OrElse (value Is Nothing AndAlso _mPCConfigType IsNot Nothing) Then
                 _mPCConfigType = value
-                OnPropertyChanged("MPCConfigType")
                 _items = Nothing
+                OnPropertyChanged("MPCConfigType")
             End If
         End Set
     End Property
@@ -361,8 +360,8 @@ Public Class MpcConfig
         Set(ByVal value As String)
             If (_description Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _description.Equals(value)) OrElse (value Is Nothing AndAlso _description IsNot Nothing) Then
                 _description = value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -373,8 +372,8 @@ Public Class MpcConfig
         Set(ByVal value As Long)
             If (CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -385,8 +384,8 @@ Public Class MpcConfig
         Set(ByVal value As Integer)
             If (CObj(_itemEnabled) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _itemEnabled.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_itemEnabled) IsNot Nothing) Then
                 _itemEnabled = value
-                OnPropertyChanged("ItemEnabled")
                 _items = Nothing
+                OnPropertyChanged("ItemEnabled")
             End If
         End Set
     End Property
@@ -399,8 +398,8 @@ Public Class MpcConfig
             ' event. 0.0 and -0.0 compare equal, so switching between them raises none.
             If (CObj(_minimumHoldQuantity) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _minimumHoldQuantity.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_minimumHoldQuantity) IsNot Nothing) Then
                 _minimumHoldQuantity = value
-                OnPropertyChanged("MinimumHoldQuantity")
                 _items = Nothing
+                OnPropertyChanged("MinimumHoldQuantity")
             End If
         End Set
     End Property
@@ -411,8 +410,8 @@ Public Class MpcConfig
         Set(ByVal value As Double)
             If (CObj(_minimumCookQuantity) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _minimumCookQuantity.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_minimumCookQuantity) IsNot Nothing) Then
                 _minimumCookQuantity = value
-                OnPropertyChanged("MinimumCookQuantity")
                 _items = Nothing
+                OnPropertyChanged("MinimumCookQuantity")
             End If
         End Set
     End Property
@@ -423,8 +422,8 @@ Public Class MpcConfig
         Set(ByVal value As Boolean)
             If (CObj(_productionFlag) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _productionFlag.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_productionFlag) IsNot Nothing) Then
                 _productionFlag = value
-                OnPropertyChanged("ProductionFlag")
                 _items = Nothing
+                OnPropertyChanged("ProductionFlag")
             End If
         End Set
     End Property
@@ -435,8 +434,8 @@ Public Class MpcConfig
         Set(ByVal value As Boolean)
             If (CObj(_preparationFlag) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _preparationFlag.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_preparationFlag) IsNot Nothing) Then
                 _preparationFlag = value
-                OnPropertyChanged("PreparationFlag")
                 _items = Nothing
+                OnPropertyChanged("PreparationFlag")
             End If
         End Set
     End Property
@@ -447,8 +446,8 @@ Public Class MpcConfig
         Set(ByVal value As Boolean)
             If (CObj(_binFlag) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _binFlag.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_binFlag) IsNot Nothing) Then
                 _binFlag = value
-                OnPropertyChanged("BinFlag")
                 _items = Nothing
+                OnPropertyChanged("BinFlag")
             End If
         End Set
     End Property
@@ -459,8 +458,8 @@ Public Class MpcConfig
         Set(ByVal value As Boolean)
             If (CObj(_thawFlag) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _thawFlag.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_thawFlag) IsNot Nothing) Then
                 _thawFlag = value
-                OnPropertyChanged("ThawFlag")
                 _items = Nothing
+                OnPropertyChanged("ThawFlag")
             End If
         End Set
     End Property
@@ -471,8 +470,8 @@ Public Class MpcConfig
         Set(ByVal value As Integer)
             If (CObj(_sortOrder) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _sortOrder.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_sortOrder) IsNot Nothing) Then
                 _sortOrder = value
-                OnPropertyChanged("SortOrder")
                 _items = Nothing
+                OnPropertyChanged("SortOrder")
             End If
         End Set
     End Property
@@ -485,8 +484,8 @@ Public Class MpcConfig
             ' -0.0.
             If (CObj(_thawTime) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _thawTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_thawTime) IsNot Nothing) Then
                 _thawTime = value
-                OnPropertyChanged("ThawTime")
                 _items = Nothing
+                OnPropertyChanged("ThawTime")
             End If
         End Set
     End Property
@@ -497,8 +496,8 @@ Public Class MpcConfig
         Set(ByVal value As Byte)
             If (CObj(_reportDisplayType) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _reportDisplayType.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_reportDisplayType) IsNot Nothing) Then
                 _reportDisplayType = value
-                OnPropertyChanged("ReportDisplayType")
                 _items = Nothing
+                OnPropertyChanged("ReportDisplayType")
             End If
         End Set
     End Property

@@ -178,8 +178,8 @@ Public Class MpcDetail
       If _mPCItemDetailID <> value Then
 
         _mPCItemDetailID = value
-        OnPropertyChanged("MPCItemDetailID")
         _items = Nothing
+        OnPropertyChanged("MPCItemDetailID")
       End If
     End Set
   End Property
@@ -192,8 +192,8 @@ Public Class MpcDetail
       If _mPCID <> value Then
 
         _mPCID = value
-        OnPropertyChanged("MPCID")
         _items = Nothing
+        OnPropertyChanged("MPCID")
       End If
     End Set
   End Property
@@ -206,8 +206,8 @@ Public Class MpcDetail
       If _mPCConfigTypeID <> value Then
 
         _mPCConfigTypeID = value
-        OnPropertyChanged("MPCConfigTypeID")
         _items = Nothing
+        OnPropertyChanged("MPCConfigTypeID")
       End If
     End Set
   End Property
@@ -220,8 +220,8 @@ Public Class MpcDetail
       If _itemID <> value Then
 
         _itemID = value
-        OnPropertyChanged("ItemID")
         _items = Nothing
+        OnPropertyChanged("ItemID")
       End If
     End Set
   End Property
@@ -234,8 +234,8 @@ Public Class MpcDetail
       If _salesItemID <> value Then
 
         _salesItemID = value
-        OnPropertyChanged("SalesItemID")
         _items = Nothing
+        OnPropertyChanged("SalesItemID")
       End If
     End Set
   End Property
@@ -248,8 +248,8 @@ Public Class MpcDetail
       If _trendByDate <> value Then
 
         _trendByDate = value
-        OnPropertyChanged("TrendByDate")
         _items = Nothing
+        OnPropertyChanged("TrendByDate")
       End If
     End Set
   End Property
@@ -262,8 +262,8 @@ Public Class MpcDetail
       If _actualSales <> value Then
 
         _actualSales = value
-        OnPropertyChanged("ActualSales")
         _items = Nothing
+        OnPropertyChanged("ActualSales")
       End If
     End Set
   End Property
@@ -276,8 +276,8 @@ Public Class MpcDetail
       If _trendByProduct <> value Then
 
         _trendByProduct = value
-        OnPropertyChanged("TrendByProduct")
         _items = Nothing
+        OnPropertyChanged("TrendByProduct")
       End If
     End Set
   End Property
@@ -290,8 +290,8 @@ Public Class MpcDetail
       If _trendByProductMPCConfigTypeID <> value Then
 
         _trendByProductMPCConfigTypeID = value
-        OnPropertyChanged("TrendByProductMPCConfigTypeID")
         _items = Nothing
+        OnPropertyChanged("TrendByProductMPCConfigTypeID")
       End If
     End Set
   End Property
@@ -307,8 +307,8 @@ Public Class MpcDetail
       If _trendByProductDescription IsNot Nothing AndAlso Not _trendByProductDescription.Equals(value) OrElse _
           _trendByProductDescription Is Nothing AndAlso value IsNot Nothing Then
         _trendByProductDescription = value
-        OnPropertyChanged("TrendByProductDescription")
         _items = Nothing
+        OnPropertyChanged("TrendByProductDescription")
       End If
     End Set
   End Property
@@ -321,8 +321,8 @@ Public Class MpcDetail
       If _adjustment <> value Then
 
         _adjustment = value
-        OnPropertyChanged("Adjustment")
         _items = Nothing
+        OnPropertyChanged("Adjustment")
       End If
     End Set
   End Property
@@ -335,8 +335,8 @@ Public Class MpcDetail
       If _description IsNot Nothing AndAlso Not _description.Equals(value) OrElse _
           _description Is Nothing AndAlso value IsNot Nothing Then
         _description = value
-        OnPropertyChanged("Description")
         _items = Nothing
+        OnPropertyChanged("Description")
       End If
     End Set
   End Property
@@ -349,8 +349,8 @@ Public Class MpcDetail
       If _divisor <> value Then
 
         _divisor = value
-        OnPropertyChanged("Divisor")
         _items = Nothing
+        OnPropertyChanged("Divisor")
       End If
     End Set
   End Property
@@ -363,8 +363,8 @@ Public Class MpcDetail
       If _holdTime <> value Then
 
         _holdTime = value
-        OnPropertyChanged("HoldTime")
         _items = Nothing
+        OnPropertyChanged("HoldTime")
       End If
     End Set
   End Property
@@ -377,8 +377,8 @@ Public Class MpcDetail
       If _cookTime <> value Then
 
         _cookTime = value
-        OnPropertyChanged("CookTime")
         _items = Nothing
+        OnPropertyChanged("CookTime")
       End If
     End Set
   End Property
@@ -391,8 +391,8 @@ Public Class MpcDetail
       If _projectionInterval <> value Then
 
         _projectionInterval = value
-        OnPropertyChanged("ProjectionInterval")
         _items = Nothing
+        OnPropertyChanged("ProjectionInterval")
       End If
     End Set
   End Property
@@ -405,8 +405,8 @@ Public Class MpcDetail
       If _refresh <> value Then
 
         _refresh = value
-        OnPropertyChanged("Refresh")
         _items = Nothing
+        OnPropertyChanged("Refresh")
       End If
     End Set
   End Property
@@ -419,8 +419,8 @@ Public Class MpcDetail
       If _itemCode IsNot Nothing AndAlso Not _itemCode.Equals(value) OrElse _
           _itemCode Is Nothing AndAlso value IsNot Nothing Then
         _itemCode = value
-        OnPropertyChanged("ItemCode")
         _items = Nothing
+        OnPropertyChanged("ItemCode")
       End If
     End Set
   End Property
@@ -434,8 +434,8 @@ Public Class MpcDetail
       If _usePMAdjustment <> value Then
 
         _usePMAdjustment = value
-        OnPropertyChanged("UsePMAdjustment")
         _items = Nothing
+        OnPropertyChanged("UsePMAdjustment")
       End If
     End Set
   End Property
@@ -449,8 +449,8 @@ Public Class MpcDetail
       If _overrideCalculatedPMAdjustment <> value Then
 
         _overrideCalculatedPMAdjustment = value
-        OnPropertyChanged("OverrideCalculatedPMAdjustment")
         _items = Nothing
+        OnPropertyChanged("OverrideCalculatedPMAdjustment")
       End If
     End Set
   End Property
@@ -468,8 +468,8 @@ Public Class MpcDetail
           OrElse _actualPMAdjustment IsNot Nothing AndAlso Not _actualPMAdjustment.Value.Equals(value) Then
 
         _actualPMAdjustment = value
-        OnPropertyChanged("ActualPMAdjustment")
         _items = Nothing
+        OnPropertyChanged("ActualPMAdjustment")
       End If
     End Set
   End Property
@@ -486,8 +486,8 @@ Public Class MpcDetail
           OrElse _pMStartTime IsNot Nothing AndAlso Not _pMStartTime.Value.Equals(value) Then
 
         _pMStartTime = value
-        OnPropertyChanged("PMStartTime")
         _items = Nothing
+        OnPropertyChanged("PMStartTime")
       End If
     End Set
   End Property
@@ -501,8 +501,8 @@ Public Class MpcDetail
       If _reportDisplayType <> value Then
 
         _reportDisplayType = value
-        OnPropertyChanged("ReportDisplayType")
         _items = Nothing
+        OnPropertyChanged("ReportDisplayType")
       End If
     End Set
   End Property

@@ -118,10 +118,10 @@ Imports Brinofen.Common.Data
       ' reduces to Equals. Setting the same value raises no event and keeps the cached Items.
       If (CObj(_mXDayRulesID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _mXDayRulesID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_mXDayRulesID) IsNot Nothing)) Then
         _mXDayRulesID = value
-        OnPropertyChanged("MXDayRulesID")
         ' Clears the Items snapshot so that it is rebuilt from the new field values on the next
         ' read. Every setter does this, and any new property needs the same line.
         _items = Nothing
+        OnPropertyChanged("MXDayRulesID")
       End If
     End Set
   End Property
@@ -133,8 +133,8 @@ Imports Brinofen.Common.Data
     Set(ByVal value As Long)
       If (CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing)) Then
         _entityID = value
-        OnPropertyChanged("EntityID")
         _items = Nothing
+        OnPropertyChanged("EntityID")
       End If
     End Set
   End Property
@@ -146,8 +146,8 @@ Imports Brinofen.Common.Data
     Set(ByVal value As RuleType)
       If (CObj(_type) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _type.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_type) IsNot Nothing)) Then
         _type = value
-        OnPropertyChanged("Type")
         _items = Nothing
+        OnPropertyChanged("Type")
       End If
     End Set
   End Property
@@ -159,8 +159,8 @@ Imports Brinofen.Common.Data
     Set(ByVal value As DateTime)
       If (CObj(_startTime) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _startTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_startTime) IsNot Nothing)) Then
         _startTime = value
-        OnPropertyChanged("StartTime")
         _items = Nothing
+        OnPropertyChanged("StartTime")
       End If
     End Set
   End Property
@@ -172,8 +172,8 @@ Imports Brinofen.Common.Data
     Set(ByVal value As DateTime)
       If (CObj(_endTime) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _endTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_endTime) IsNot Nothing)) Then
         _endTime = value
-        OnPropertyChanged("EndTime")
         _items = Nothing
+        OnPropertyChanged("EndTime")
       End If
     End Set
   End Property
@@ -185,8 +185,8 @@ Imports Brinofen.Common.Data
     Set(ByVal value As ContinuousType)
       If (CObj(_continuous) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _continuous.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_continuous) IsNot Nothing)) Then
         _continuous = value
-        OnPropertyChanged("Continuous")
         _items = Nothing
+        OnPropertyChanged("Continuous")
       End If
     End Set
   End Property
@@ -198,8 +198,8 @@ Imports Brinofen.Common.Data
     Set(ByVal value As Short)
       If (CObj(_daysInAdvance) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _daysInAdvance.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_daysInAdvance) IsNot Nothing)) Then
         _daysInAdvance = value
-        OnPropertyChanged("DaysInAdvance")
         _items = Nothing
+        OnPropertyChanged("DaysInAdvance")
       End If
     End Set
   End Property
@@ -211,8 +211,8 @@ Imports Brinofen.Common.Data
     Set(ByVal value As Short)
       If (CObj(_maxShiftsPerDay) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _maxShiftsPerDay.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_maxShiftsPerDay) IsNot Nothing)) Then
         _maxShiftsPerDay = value
-        OnPropertyChanged("MaxShiftsPerDay")
         _items = Nothing
+        OnPropertyChanged("MaxShiftsPerDay")
       End If
     End Set
   End Property
@@ -224,8 +224,8 @@ Imports Brinofen.Common.Data
     Set(ByVal value As CalendarDayRuleType)
       If (CObj(_calendarDayRule) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _calendarDayRule.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_calendarDayRule) IsNot Nothing)) Then
         _calendarDayRule = value
-        OnPropertyChanged("CalendarDayRule")
         _items = Nothing
+        OnPropertyChanged("CalendarDayRule")
       End If
     End Set
   End Property
@@ -240,8 +240,8 @@ Imports Brinofen.Common.Data
       ' from Nothing to "" counts as a change.
       If (_shiftNames Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _shiftNames.Equals(value)) OrElse (value Is Nothing AndAlso _shiftNames IsNot Nothing)) Then
         _shiftNames = value
-        OnPropertyChanged("ShiftNames")
         _items = Nothing
+        OnPropertyChanged("ShiftNames")
       End If
     End Set
   End Property
@@ -253,8 +253,8 @@ Imports Brinofen.Common.Data
     Set(ByVal value As Short)
       If (CObj(_calendarDayOffset) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _calendarDayOffset.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_calendarDayOffset) IsNot Nothing)) Then
         _calendarDayOffset = value
-        OnPropertyChanged("CalendarDayOffset")
         _items = Nothing
+        OnPropertyChanged("CalendarDayOffset")
       End If
     End Set
   End Property
@@ -266,8 +266,8 @@ Imports Brinofen.Common.Data
     Set(ByVal value As Boolean)
       If (CObj(_populateMissingMarkers) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _populateMissingMarkers.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_populateMissingMarkers) IsNot Nothing)) Then
         _populateMissingMarkers = value
-        OnPropertyChanged("PopulateMissingMarkers")
         _items = Nothing
+        OnPropertyChanged("PopulateMissingMarkers")
       End If
     End Set
   End Property
@@ -279,8 +279,8 @@ Imports Brinofen.Common.Data
     Set(ByVal value As Short)
       If (CObj(_priorDaysToFix) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _priorDaysToFix.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_priorDaysToFix) IsNot Nothing)) Then
         _priorDaysToFix = value
-        OnPropertyChanged("PriorDaysToFix")
         _items = Nothing
+        OnPropertyChanged("PriorDaysToFix")
       End If
     End Set
   End Property
@@ -292,8 +292,8 @@ Imports Brinofen.Common.Data
     Set(ByVal value As Short)
       If (CObj(_hoursDelayToPopulate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _hoursDelayToPopulate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_hoursDelayToPopulate) IsNot Nothing)) Then
         _hoursDelayToPopulate = value
-        OnPropertyChanged("HoursDelayToPopulate")
         _items = Nothing
+        OnPropertyChanged("HoursDelayToPopulate")
       End If
     End Set
   End Property

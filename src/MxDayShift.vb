@@ -111,8 +111,8 @@ Public Class MxDayShift
                 _mXDayShiftID = value
                 ' The event name must match the property name exactly or bound listeners miss
                 ' the change.
-                OnPropertyChanged("MXDayShiftID")
                 _items = Nothing
+                OnPropertyChanged("MXDayShiftID")
             End If
         End Set
     End Property
@@ -127,8 +127,8 @@ Public Class MxDayShift
             If (Not _mXDayID.Equals(value)) OrElse _
                             (CObj(value) Is Nothing AndAlso CObj(_mXDayID) IsNot Nothing) Then
                 _mXDayID = value
-                OnPropertyChanged("MXDayID")
                 _items = Nothing
+                OnPropertyChanged("MXDayID")
             End If
         End Set
     End Property
@@ -143,8 +143,8 @@ Public Class MxDayShift
             If (Not _shiftType.Equals(value)) OrElse _
                             (CObj(value) Is Nothing AndAlso CObj(_shiftType) IsNot Nothing) Then
                 _shiftType = value
-                OnPropertyChanged("ShiftType")
                 _items = Nothing
+                OnPropertyChanged("ShiftType")
             End If
         End Set
     End Property
@@ -159,8 +159,8 @@ Public Class MxDayShift
             If (Not _shiftNumber.Equals(value)) OrElse _
                             (CObj(value) Is Nothing AndAlso CObj(_shiftNumber) IsNot Nothing) Then
                 _shiftNumber = value
-                OnPropertyChanged("ShiftNumber")
                 _items = Nothing
+                OnPropertyChanged("ShiftNumber")
             End If
         End Set
     End Property
@@ -177,8 +177,8 @@ Public Class MxDayShift
             If (Not _shiftOpen.Equals(value)) OrElse _
                             (CObj(value) Is Nothing AndAlso CObj(_shiftOpen) IsNot Nothing) Then
                 _shiftOpen = value
-                OnPropertyChanged("ShiftOpen")
                 _items = Nothing
+                OnPropertyChanged("ShiftOpen")
             End If
         End Set
     End Property
@@ -193,8 +193,8 @@ Public Class MxDayShift
             If (Not _shiftClose.Equals(value)) OrElse _
                             (CObj(value) Is Nothing AndAlso CObj(_shiftClose) IsNot Nothing) Then
                 _shiftClose = value
-                OnPropertyChanged("ShiftClose")
                 _items = Nothing
+                OnPropertyChanged("ShiftClose")
             End If
         End Set
     End Property
@@ -213,8 +213,8 @@ Public Class MxDayShift
                             (value IsNot Nothing AndAlso Not _title.Equals(value)) OrElse _
                             (value Is Nothing AndAlso _title IsNot Nothing) Then
                 _title = value
-                OnPropertyChanged("Title")
                 _items = Nothing
+                OnPropertyChanged("Title")
             End If
         End Set
     End Property
@@ -230,8 +230,8 @@ Public Class MxDayShift
                             (value IsNot Nothing AndAlso Not _description.Equals(value)) OrElse _
                             (value Is Nothing AndAlso _description IsNot Nothing) Then
                 _description = value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -246,8 +246,8 @@ Public Class MxDayShift
             If (Not _exportComplete.Equals(value)) OrElse _
                             (CObj(value) Is Nothing AndAlso CObj(_exportComplete) IsNot Nothing) Then
                 _exportComplete = value
-                OnPropertyChanged("ExportComplete")
                 _items = Nothing
+                OnPropertyChanged("ExportComplete")
             End If
         End Set
     End Property
@@ -262,8 +262,8 @@ Public Class MxDayShift
             If (Not _accountsExportComplete.Equals(value)) OrElse _
                             (CObj(value) Is Nothing AndAlso CObj(_accountsExportComplete) IsNot Nothing) Then
                 _accountsExportComplete = value
-                OnPropertyChanged("AccountsExportComplete")
                 _items = Nothing
+                OnPropertyChanged("AccountsExportComplete")
             End If
         End Set
     End Property
@@ -279,8 +279,8 @@ Public Class MxDayShift
                             (value IsNot Nothing AndAlso Not _source.Equals(value)) OrElse _
                             (value Is Nothing AndAlso _source IsNot Nothing) Then
                 _source = value
-                OnPropertyChanged("Source")
                 _items = Nothing
+                OnPropertyChanged("Source")
             End If
         End Set
     End Property
@@ -296,8 +296,8 @@ Public Class MxDayShift
                             (value IsNot Nothing AndAlso Not _authorisedBy.Equals(value)) OrElse _
                             (value Is Nothing AndAlso _authorisedBy IsNot Nothing) Then
                 _authorisedBy = value
-                OnPropertyChanged("AuthorisedBy")
                 _items = Nothing
+                OnPropertyChanged("AuthorisedBy")
             End If
         End Set
     End Property
@@ -312,8 +312,8 @@ Public Class MxDayShift
             If (Not _registerID.Equals(value)) OrElse _
                             (CObj(value) Is Nothing AndAlso CObj(_registerID) IsNot Nothing) Then
                 _registerID = value
-                OnPropertyChanged("RegisterID")
                 _items = Nothing
+                OnPropertyChanged("RegisterID")
             End If
         End Set
     End Property
@@ -328,8 +328,8 @@ Public Class MxDayShift
             If (Not _clerkID.Equals(value)) OrElse _
                             (CObj(value) Is Nothing AndAlso CObj(_clerkID) IsNot Nothing) Then
                 _clerkID = value
-                OnPropertyChanged("ClerkID")
                 _items = Nothing
+                OnPropertyChanged("ClerkID")
             End If
         End Set
     End Property
@@ -345,8 +345,8 @@ Public Class MxDayShift
                             (value IsNot Nothing AndAlso Not _clerkName.Equals(value)) OrElse _
                             (value Is Nothing AndAlso _clerkName IsNot Nothing) Then
                 _clerkName = value
-                OnPropertyChanged("ClerkName")
                 _items = Nothing
+                OnPropertyChanged("ClerkName")
             End If
         End Set
     End Property

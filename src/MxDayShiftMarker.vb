@@ -73,10 +73,10 @@ Public Class MxDayShiftMarker
             ' really changes.
             If (CObj(_mXDayShiftMarkerID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _mXDayShiftMarkerID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_mXDayShiftMarkerID) IsNot Nothing) Then
                 _mXDayShiftMarkerID = value
-                OnPropertyChanged("MXDayShiftMarkerID")
                 ' Clearing the cache makes the next read of Items rebuild from the current
                 ' fields. Every setter has to do this, or Items keeps returning stale values.
                 _items = Nothing
+                OnPropertyChanged("MXDayShiftMarkerID")
             End If
         End Set
     End Property
@@ -88,8 +88,8 @@ Public Class MxDayShiftMarker
         Set(ByVal value As Byte)
             If (CObj(_markerType) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _markerType.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_markerType) IsNot Nothing) Then
                 _markerType = value
-                OnPropertyChanged("MarkerType")
                 _items = Nothing
+                OnPropertyChanged("MarkerType")
             End If
         End Set
     End Property
@@ -101,8 +101,8 @@ Public Class MxDayShiftMarker
         Set(ByVal value As Long)
             If (CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -117,8 +117,8 @@ Public Class MxDayShiftMarker
             ' event.
             If (_description Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _description.Equals(value) OrElse value Is Nothing AndAlso _description IsNot Nothing) Then
                 _description = value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -130,8 +130,8 @@ Public Class MxDayShiftMarker
         Set(ByVal value As Date)
             If (CObj(_markerDateTime) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _markerDateTime.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_markerDateTime) IsNot Nothing) Then
                 _markerDateTime = value
-                OnPropertyChanged("MarkerDateTime")
                 _items = Nothing
+                OnPropertyChanged("MarkerDateTime")
             End If
         End Set
     End Property
@@ -143,8 +143,8 @@ Public Class MxDayShiftMarker
         Set(ByVal value As Date)
             If (CObj(_posCalendarDay) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _posCalendarDay.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_posCalendarDay) IsNot Nothing) Then
                 _posCalendarDay = value
-                OnPropertyChanged("PosCalendarDay")
                 _items = Nothing
+                OnPropertyChanged("PosCalendarDay")
             End If
         End Set
     End Property
@@ -156,8 +156,8 @@ Public Class MxDayShiftMarker
         Set(ByVal value As String)
             If (_source Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _source.Equals(value) OrElse value Is Nothing AndAlso _source IsNot Nothing) Then
                 _source = value
-                OnPropertyChanged("Source")
                 _items = Nothing
+                OnPropertyChanged("Source")
             End If
         End Set
     End Property
@@ -169,8 +169,8 @@ Public Class MxDayShiftMarker
         Set(ByVal value As Integer)
             If (CObj(_registerID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _registerID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_registerID) IsNot Nothing) Then
                 _registerID = value
-                OnPropertyChanged("RegisterID")
                 _items = Nothing
+                OnPropertyChanged("RegisterID")
             End If
         End Set
     End Property
@@ -182,8 +182,8 @@ Public Class MxDayShiftMarker
         Set(ByVal value As MxDayRule.DayType)
             If (CObj(_dayType) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _dayType.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_dayType) IsNot Nothing) Then
                 _dayType = value
-                OnPropertyChanged("DayType")
                 _items = Nothing
+                OnPropertyChanged("DayType")
             End If
         End Set
     End Property

@@ -202,8 +202,8 @@ Public Class MxShift
             ' Assigning the same value raises no event and keeps the cached Items.
             If _mXShiftID <> value Then
                 _mXShiftID = value
-                OnPropertyChanged("MXShiftID")
                 _items = Nothing
+                OnPropertyChanged("MXShiftID")
             End If
         End Set
     End Property
@@ -215,8 +215,8 @@ Public Class MxShift
         Set(ByVal value As Int64)
             If _entityID <> value Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -228,8 +228,8 @@ Public Class MxShift
         Set(ByVal value As Byte)
             If _shiftType <> value Then
                 _shiftType = value
-                OnPropertyChanged("ShiftType")
                 _items = Nothing
+                OnPropertyChanged("ShiftType")
             End If
         End Set
     End Property
@@ -241,8 +241,8 @@ Public Class MxShift
         Set(ByVal value As Int64)
             If _shiftNumber <> value Then
                 _shiftNumber = value
-                OnPropertyChanged("ShiftNumber")
                 _items = Nothing
+                OnPropertyChanged("ShiftNumber")
             End If
         End Set
     End Property
@@ -254,8 +254,8 @@ Public Class MxShift
         Set(ByVal value As DateTime)
             If _shiftOpen <> value Then
                 _shiftOpen = value
-                OnPropertyChanged("ShiftOpen")
                 _items = Nothing
+                OnPropertyChanged("ShiftOpen")
             End If
         End Set
     End Property
@@ -267,8 +267,8 @@ Public Class MxShift
         Set(ByVal value As DateTime)
             If _shiftClose <> value Then
                 _shiftClose = value
-                OnPropertyChanged("ShiftClose")
                 _items = Nothing
+                OnPropertyChanged("ShiftClose")
             End If
         End Set
     End Property
@@ -284,8 +284,8 @@ Public Class MxShift
             ' case alone counts as a change and raises the event.
             If (_title Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _title.Equals(value)) OrElse (value Is Nothing AndAlso _title IsNot Nothing)) Then
                 _title = value
-                OnPropertyChanged("Title")
                 _items = Nothing
+                OnPropertyChanged("Title")
             End If
         End Set
     End Property
@@ -297,8 +297,8 @@ Public Class MxShift
         Set(ByVal value As String)
             If (_description Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _description.Equals(value)) OrElse (value Is Nothing AndAlso _description IsNot Nothing)) Then
                 _description = value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -310,8 +310,8 @@ Public Class MxShift
         Set(ByVal value As Byte)
             If _exportComplete <> value Then
                 _exportComplete = value
-                OnPropertyChanged("ExportComplete")
                 _items = Nothing
+                OnPropertyChanged("ExportComplete")
             End If
         End Set
     End Property
@@ -323,8 +323,8 @@ Public Class MxShift
         Set(ByVal value As Byte)
             If _accountsExportComplete <> value Then
                 _accountsExportComplete = value
-                OnPropertyChanged("AccountsExportComplete")
                 _items = Nothing
+                OnPropertyChanged("AccountsExportComplete")
             End If
         End Set
     End Property
@@ -336,8 +336,8 @@ Public Class MxShift
         Set(ByVal value As String)
             If (_source Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _source.Equals(value)) OrElse (value Is Nothing AndAlso _source IsNot Nothing)) Then
                 _source = value
-                OnPropertyChanged("Source")
                 _items = Nothing
+                OnPropertyChanged("Source")
             End If
         End Set
     End Property
@@ -349,8 +349,8 @@ Public Class MxShift
         Set(ByVal value As String)
             If (_authorisedBy Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _authorisedBy.Equals(value)) OrElse (value Is Nothing AndAlso _authorisedBy IsNot Nothing)) Then
                 _authorisedBy = value
-                OnPropertyChanged("AuthorisedBy")
                 _items = Nothing
+                OnPropertyChanged("AuthorisedBy")
             End If
         End Set
     End Property
@@ -362,8 +362,8 @@ Public Class MxShift
         Set(ByVal value As Int32)
             If _registerID <> value Then
                 _registerID = value
-                OnPropertyChanged("RegisterID")
                 _items = Nothing
+                OnPropertyChanged("RegisterID")
             End If
         End Set
     End Property
@@ -375,8 +375,8 @@ Public Class MxShift
         Set(ByVal value As Int32)
             If _clerkID <> value Then
                 _clerkID = value
-                OnPropertyChanged("ClerkID")
                 _items = Nothing
+                OnPropertyChanged("ClerkID")
             End If
         End Set
     End Property
@@ -388,8 +388,8 @@ Public Class MxShift
         Set(ByVal value As String)
             If (_clerkName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _clerkName.Equals(value)) OrElse (value Is Nothing AndAlso _clerkName IsNot Nothing)) Then
                 _clerkName = value
-                OnPropertyChanged("ClerkName")
                 _items = Nothing
+                OnPropertyChanged("ClerkName")
             End If
         End Set
     End Property
@@ -401,8 +401,8 @@ Public Class MxShift
         Set(ByVal value As DateTime)
             If _businessDay <> value Then
                 _businessDay = value
-                OnPropertyChanged("BusinessDay")
                 _items = Nothing
+                OnPropertyChanged("BusinessDay")
             End If
         End Set
     End Property

@@ -26,8 +26,8 @@ Public Class OfflineCashManagementClientToServer
         Set(ByVal value As OfflineSync)
             If _offlineSync IsNot value Then
                 _offlineSync = value
-                OnPropertyChanged("OfflineSync")
                 _items = Nothing
+                OnPropertyChanged("OfflineSync")
             End If
         End Set
     End Property

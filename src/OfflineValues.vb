@@ -59,10 +59,10 @@ Public Class OfflineValues : Inherits EntityBase
             ' over 1.5 counts as no change, raises no event and keeps the cache.
             If (CObj(_floatValue) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _floatValue.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_floatValue) IsNot Nothing) Then
                 _floatValue = value
-                ' The event is raised before the cache is cleared, so a handler that reads
-                ' Items during it gets the dictionary built before this change.
-                OnPropertyChanged("FloatValue")
+                ' The cache is cleared before the event is raised, so a handler that reads
+                ' Items during it sees the new value.
                 _items = Nothing
+                OnPropertyChanged("FloatValue")
             End If
         End Set
     End Property

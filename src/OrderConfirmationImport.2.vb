@@ -502,10 +502,10 @@ Public Class ShippingConfirmationImport
                   (value IsNot Nothing AndAlso Not _storeNumber.Equals(value) OrElse
                   value Is Nothing AndAlso _storeNumber IsNot Nothing) Then
                 _storeNumber = value
-                OnPropertyChanged("StoreNumber")
                 ' Drops the cached snapshot so the next read of Items rebuilds it from the
                 ' current fields.
                 _items = Nothing
+                OnPropertyChanged("StoreNumber")
             End If
         End Set
     End Property
@@ -518,8 +518,8 @@ Public Class ShippingConfirmationImport
                   (value IsNot Nothing AndAlso Not _vendorName.Equals(value) OrElse
                   value Is Nothing AndAlso _vendorName IsNot Nothing) Then
                 _vendorName = value
-                OnPropertyChanged("VendorName")
                 _items = Nothing
+                OnPropertyChanged("VendorName")
             End If
         End Set
     End Property
@@ -532,8 +532,8 @@ Public Class ShippingConfirmationImport
                   (value IsNot Nothing AndAlso Not _vendorCode.Equals(value) OrElse
                   value Is Nothing AndAlso _vendorCode IsNot Nothing) Then
                 _vendorCode = value
-                OnPropertyChanged("VendorCode")
                 _items = Nothing
+                OnPropertyChanged("VendorCode")
             End If
         End Set
     End Property
@@ -549,8 +549,8 @@ Public Class ShippingConfirmationImport
                   (CObj(value) IsNot Nothing AndAlso Not _vendorID.Equals(value) OrElse
                   CObj(value) Is Nothing AndAlso CObj(_vendorID) IsNot Nothing) Then
                 _vendorID = value
-                OnPropertyChanged("VendorID")
                 _items = Nothing
+                OnPropertyChanged("VendorID")
             End If
         End Set
     End Property
@@ -563,8 +563,8 @@ Public Class ShippingConfirmationImport
                   (CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value) OrElse
                   CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -577,8 +577,8 @@ Public Class ShippingConfirmationImport
                   (CObj(value) IsNot Nothing AndAlso Not _purchaseOrderNumber.Equals(value) OrElse
                   CObj(value) Is Nothing AndAlso CObj(_purchaseOrderNumber) IsNot Nothing) Then
                 _purchaseOrderNumber = value
-                OnPropertyChanged("PurchaseOrderNumber")
                 _items = Nothing
+                OnPropertyChanged("PurchaseOrderNumber")
             End If
         End Set
     End Property
@@ -591,8 +591,8 @@ Public Class ShippingConfirmationImport
                   (value IsNot Nothing AndAlso Not _invoiceNumber.Equals(value) OrElse
                   value Is Nothing AndAlso _invoiceNumber IsNot Nothing) Then
                 _invoiceNumber = value
-                OnPropertyChanged("InvoiceNumber")
                 _items = Nothing
+                OnPropertyChanged("InvoiceNumber")
             End If
         End Set
     End Property
@@ -605,8 +605,8 @@ Public Class ShippingConfirmationImport
                   (CObj(value) IsNot Nothing AndAlso Not _tax.Equals(value) OrElse
                   CObj(value) Is Nothing AndAlso CObj(_tax) IsNot Nothing) Then
                 _tax = value
-                OnPropertyChanged("Tax")
                 _items = Nothing
+                OnPropertyChanged("Tax")
             End If
         End Set
     End Property
@@ -619,8 +619,8 @@ Public Class ShippingConfirmationImport
                   (CObj(value) IsNot Nothing AndAlso Not _total.Equals(value) OrElse
                   CObj(value) Is Nothing AndAlso CObj(_total) IsNot Nothing) Then
                 _total = value
-                OnPropertyChanged("Total")
                 _items = Nothing
+                OnPropertyChanged("Total")
             End If
         End Set
     End Property
@@ -633,8 +633,8 @@ Public Class ShippingConfirmationImport
                   (CObj(value) IsNot Nothing AndAlso Not _applyDate.Equals(value) OrElse
                   CObj(value) Is Nothing AndAlso CObj(_applyDate) IsNot Nothing) Then
                 _applyDate = value
-                OnPropertyChanged("ApplyDate")
                 _items = Nothing
+                OnPropertyChanged("ApplyDate")
             End If
         End Set
     End Property
@@ -647,8 +647,8 @@ Public Class ShippingConfirmationImport
                   (value IsNot Nothing AndAlso Not _applyTime.Equals(value) OrElse
                   value Is Nothing AndAlso _applyTime IsNot Nothing) Then
                 _applyTime = value
-                OnPropertyChanged("ApplyTime")
                 _items = Nothing
+                OnPropertyChanged("ApplyTime")
             End If
         End Set
     End Property
@@ -661,8 +661,8 @@ Public Class ShippingConfirmationImport
                   (CObj(value) IsNot Nothing AndAlso Not _isAutoReceive.Equals(value) OrElse
                   CObj(value) Is Nothing AndAlso CObj(_isAutoReceive) IsNot Nothing) Then
                 _isAutoReceive = value
-                OnPropertyChanged("IsAutoReceive")
                 _items = Nothing
+                OnPropertyChanged("IsAutoReceive")
             End If
         End Set
     End Property
@@ -673,8 +673,8 @@ Public Class ShippingConfirmationImport
         Set(value As System.Nullable(Of Date))
             If (Not _deliveryDate.HasValue AndAlso value.HasValue) OrElse (_deliveryDate.HasValue AndAlso Not _deliveryDate.Value.Equals(CObj(value))) Then
                 _deliveryDate = value
-                OnPropertyChanged("DeliveryDate")
                 _items = Nothing
+                OnPropertyChanged("DeliveryDate")
             End If
         End Set
     End Property
@@ -687,8 +687,8 @@ Public Class ShippingConfirmationImport
                   (value IsNot Nothing AndAlso Not _rawDeliveryTime.Equals(value) OrElse
                   value Is Nothing AndAlso _rawDeliveryTime IsNot Nothing) Then
                 _rawDeliveryTime = value
-                OnPropertyChanged("RawDeliveryTime")
                 _items = Nothing
+                OnPropertyChanged("RawDeliveryTime")
             End If
         End Set
     End Property
@@ -701,8 +701,8 @@ Public Class ShippingConfirmationImport
                   (value IsNot Nothing AndAlso Not _rawDeliveryDate.Equals(value) OrElse
                   value Is Nothing AndAlso _rawDeliveryDate IsNot Nothing) Then
                 _rawDeliveryDate = value
-                OnPropertyChanged("RawDeliveryDate")
                 _items = Nothing
+                OnPropertyChanged("RawDeliveryDate")
             End If
         End Set
     End Property

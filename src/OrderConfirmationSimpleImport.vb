@@ -180,8 +180,8 @@ Public Class OrderConfirmationSimpleImport
             ' change.
             If (_storeNumber Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not (_storeNumber.Equals(Value))) OrElse (Value Is Nothing AndAlso Not _storeNumber Is Nothing) Then
                 _storeNumber = Value
-                OnPropertyChanged("StoreNumber")
                 _items = Nothing
+                OnPropertyChanged("StoreNumber")
             End If
         End Set
     End Property
@@ -193,8 +193,8 @@ Public Class OrderConfirmationSimpleImport
         Set(ByVal Value As String)
             If (_vendorCode Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not (_vendorCode.Equals(Value))) OrElse (Value Is Nothing AndAlso Not _vendorCode Is Nothing) Then
                 _vendorCode = Value
-                OnPropertyChanged("VendorCode")
                 _items = Nothing
+                OnPropertyChanged("VendorCode")
             End If
         End Set
     End Property
@@ -208,8 +208,8 @@ Public Class OrderConfirmationSimpleImport
             ' cached Items.
             If (CObj(_purchaseOrderNumber) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not (_purchaseOrderNumber.Equals(Value))) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_purchaseOrderNumber) Is Nothing) Then
                 _purchaseOrderNumber = Value
-                OnPropertyChanged("PurchaseOrderNumber")
                 _items = Nothing
+                OnPropertyChanged("PurchaseOrderNumber")
             End If
         End Set
     End Property
@@ -221,8 +221,8 @@ Public Class OrderConfirmationSimpleImport
         Set(ByVal Value As Boolean)
             If (CObj(_distributionVendorAcknowledge) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not (_distributionVendorAcknowledge.Equals(Value))) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_distributionVendorAcknowledge) Is Nothing) Then
                 _distributionVendorAcknowledge = Value
-                OnPropertyChanged("DistributionVendorAcknowledge")
                 _items = Nothing
+                OnPropertyChanged("DistributionVendorAcknowledge")
             End If
         End Set
     End Property
@@ -234,8 +234,8 @@ Public Class OrderConfirmationSimpleImport
         Set(ByVal Value As Long)
             If (CObj(_entityID) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not (_entityID.Equals(Value))) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_entityID) Is Nothing) Then
                 _entityID = Value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -247,8 +247,8 @@ Public Class OrderConfirmationSimpleImport
         Set(ByVal Value As Long)
             If (CObj(_vendorID) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not (_vendorID.Equals(Value))) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_vendorID) Is Nothing) Then
                 _vendorID = Value
-                OnPropertyChanged("VendorID")
                 _items = Nothing
+                OnPropertyChanged("VendorID")
             End If
         End Set
     End Property
@@ -260,8 +260,8 @@ Public Class OrderConfirmationSimpleImport
         Set(ByVal Value As String)
             If (_vendorName Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not (_vendorName.Equals(Value))) OrElse (Value Is Nothing AndAlso Not _vendorName Is Nothing) Then
                 _vendorName = Value
-                OnPropertyChanged("VendorName")
                 _items = Nothing
+                OnPropertyChanged("VendorName")
             End If
         End Set
     End Property

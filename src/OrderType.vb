@@ -82,9 +82,9 @@ Public Class OrderType
             If CObj(_orderTypeID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso _
          Not _orderTypeID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_orderTypeID) IsNot Nothing) Then
                 _orderTypeID = value
-                OnPropertyChanged("OrderTypeID")
 
                 _items = Nothing
+                OnPropertyChanged("OrderTypeID")
             End If
 		End Set
 	End Property
@@ -104,9 +104,9 @@ Public Class OrderType
             If _orderFunction Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso _
          Not _orderFunction.Equals(value)) OrElse (value Is Nothing AndAlso _orderFunction IsNot Nothing) Then
                 _orderFunction = value
-                OnPropertyChanged("OrderFunction")
 
                 _items = Nothing
+                OnPropertyChanged("OrderFunction")
             End If
 		End Set
 	End Property
@@ -123,9 +123,9 @@ Public Class OrderType
             If _title Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso _
          Not _title.Equals(value)) OrElse (value Is Nothing AndAlso _title IsNot Nothing) Then
                 _title = value
-                OnPropertyChanged("Title")
 
                 _items = Nothing
+                OnPropertyChanged("Title")
             End If
 		End Set
 	End Property
@@ -142,9 +142,9 @@ Public Class OrderType
             If CObj(_active) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso _
          Not _active.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_active) IsNot Nothing) Then
                 _active = value
-                OnPropertyChanged("Active")
 
                 _items = Nothing
+                OnPropertyChanged("Active")
             End If
 		End Set
 	End Property
@@ -161,9 +161,9 @@ Public Class OrderType
             If CObj(_sortOrder) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso _
          Not _sortOrder.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_sortOrder) IsNot Nothing) Then
                 _sortOrder = value
-                OnPropertyChanged("SortOrder")
 
                 _items = Nothing
+                OnPropertyChanged("SortOrder")
             End If
 		End Set
 	End Property
@@ -182,9 +182,9 @@ Public Class OrderType
             If _validForAutoOrder Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso _
          Not _validForAutoOrder.Equals(value)) OrElse (value Is Nothing AndAlso _validForAutoOrder IsNot Nothing) Then
                 _validForAutoOrder = value
-                OnPropertyChanged("ValidForAutoOrder")
 
                 _items = Nothing
+                OnPropertyChanged("ValidForAutoOrder")
             End If
         End Set
     End Property

@@ -197,9 +197,9 @@ Set(value As Long)
 ' Double values compare with Equals, so NaN set over NaN counts as unchanged.
 If Not System.Object.Equals(_ExceptionID, value) Then
 	_ExceptionID = value
-	OnPropertyChanged("ExceptionID")
 	' Clearing the cache makes the next Items read rebuild it with the new value.
 	_items = Nothing
+	OnPropertyChanged("ExceptionID")
 End If
 End Set
 End Property
@@ -211,8 +211,8 @@ End Get
 Set(value As String)
 If Not System.Object.Equals(_ExceptionName, value) Then
 	_ExceptionName = value
-	OnPropertyChanged("ExceptionName")
 	_items = Nothing
+	OnPropertyChanged("ExceptionName")
 End If
 End Set
 End Property
@@ -224,8 +224,8 @@ End Get
 Set(value As String)
 If Not System.Object.Equals(_ExceptionDescription, value) Then
 	_ExceptionDescription = value
-	OnPropertyChanged("ExceptionDescription")
 	_items = Nothing
+	OnPropertyChanged("ExceptionDescription")
 End If
 End Set
 End Property
@@ -237,8 +237,8 @@ End Get
 Set(value As Integer)
 If Not System.Object.Equals(_InUse, value) Then
 	_InUse = value
-	OnPropertyChanged("InUse")
 	_items = Nothing
+	OnPropertyChanged("InUse")
 End If
 End Set
 End Property
@@ -250,8 +250,8 @@ End Get
 Set(value As String)
 If Not System.Object.Equals(_ExceptionCode, value) Then
 	_ExceptionCode = value
-	OnPropertyChanged("ExceptionCode")
 	_items = Nothing
+	OnPropertyChanged("ExceptionCode")
 End If
 End Set
 End Property
@@ -263,8 +263,8 @@ End Get
 Set(value As Double)
 If Not System.Object.Equals(_ExceptionAmount, value) Then
 	_ExceptionAmount = value
-	OnPropertyChanged("ExceptionAmount")
 	_items = Nothing
+	OnPropertyChanged("ExceptionAmount")
 End If
 End Set
 End Property
@@ -276,8 +276,8 @@ End Get
 Set(value As Double)
 If Not System.Object.Equals(_ExceptionPercent, value) Then
 	_ExceptionPercent = value
-	OnPropertyChanged("ExceptionPercent")
 	_items = Nothing
+	OnPropertyChanged("ExceptionPercent")
 End If
 End Set
 End Property
@@ -289,8 +289,8 @@ End Get
 Set(value As Integer)
 If Not System.Object.Equals(_UseSetAmount, value) Then
 	_UseSetAmount = value
-	OnPropertyChanged("UseSetAmount")
 	_items = Nothing
+	OnPropertyChanged("UseSetAmount")
 End If
 End Set
 End Property
@@ -302,8 +302,8 @@ End Get
 Set(value As Integer)
 If Not System.Object.Equals(_UsePercent, value) Then
 	_UsePercent = value
-	OnPropertyChanged("UsePercent")
 	_items = Nothing
+	OnPropertyChanged("UsePercent")
 End If
 End Set
 End Property
@@ -315,8 +315,8 @@ End Get
 Set(value As Integer)
 If Not System.Object.Equals(_UseEMail, value) Then
 	_UseEMail = value
-	OnPropertyChanged("UseEMail")
 	_items = Nothing
+	OnPropertyChanged("UseEMail")
 End If
 End Set
 End Property
@@ -328,8 +328,8 @@ End Get
 Set(value As String)
 If Not System.Object.Equals(_EMail, value) Then
 	_EMail = value
-	OnPropertyChanged("EMail")
 	_items = Nothing
+	OnPropertyChanged("EMail")
 End If
 End Set
 End Property
@@ -341,8 +341,8 @@ End Get
 Set(value As Integer)
 If Not System.Object.Equals(_Criteria, value) Then
 	_Criteria = value
-	OnPropertyChanged("Criteria")
 	_items = Nothing
+	OnPropertyChanged("Criteria")
 End If
 End Set
 End Property
@@ -354,8 +354,8 @@ End Get
 Set(value As Integer)
 If Not System.Object.Equals(_AutoCheck, value) Then
 	_AutoCheck = value
-	OnPropertyChanged("AutoCheck")
 	_items = Nothing
+	OnPropertyChanged("AutoCheck")
 End If
 End Set
 End Property
@@ -367,8 +367,8 @@ End Get
 Set(value As String)
 If Not System.Object.Equals(_ExceptionReport, value) Then
 	_ExceptionReport = value
-	OnPropertyChanged("ExceptionReport")
 	_items = Nothing
+	OnPropertyChanged("ExceptionReport")
 End If
 End Set
 End Property
@@ -380,8 +380,8 @@ End Get
 Set(value As Integer)
 If Not System.Object.Equals(_PreviousDay, value) Then
 	_PreviousDay = value
-	OnPropertyChanged("PreviousDay")
 	_items = Nothing
+	OnPropertyChanged("PreviousDay")
 End If
 End Set
 End Property
@@ -393,8 +393,8 @@ End Get
 Set(value As Boolean)
 If Not System.Object.Equals(_NotifyHO, value) Then
 	_NotifyHO = value
-	OnPropertyChanged("NotifyHO")
 	_items = Nothing
+	OnPropertyChanged("NotifyHO")
 End If
 End Set
 End Property
@@ -406,8 +406,8 @@ End Get
 Set(value As Boolean)
 If Not System.Object.Equals(_NotifyStores, value) Then
 	_NotifyStores = value
-	OnPropertyChanged("NotifyStores")
 	_items = Nothing
+	OnPropertyChanged("NotifyStores")
 End If
 End Set
 End Property

@@ -251,8 +251,8 @@ Partial Public Class POSItemMappingImport
                value Is Nothing AndAlso _storeNumber IsNot Nothing Then
 
                 _storeNumber = value
-                OnPropertyChanged("StoreNumber")
                 _items = Nothing
+                OnPropertyChanged("StoreNumber")
             End If
         End Set
     End Property
@@ -267,8 +267,8 @@ Partial Public Class POSItemMappingImport
                value Is Nothing AndAlso _pOSType IsNot Nothing Then
 
                 _pOSType = value
-                OnPropertyChanged("POSType")
                 _items = Nothing
+                OnPropertyChanged("POSType")
             End If
         End Set
     End Property
@@ -283,8 +283,8 @@ Partial Public Class POSItemMappingImport
                value Is Nothing AndAlso _itemCode IsNot Nothing Then
 
                 _itemCode = value
-                OnPropertyChanged("ItemCode")
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -299,8 +299,8 @@ Partial Public Class POSItemMappingImport
                value Is Nothing AndAlso _pOLLCode IsNot Nothing Then
 
                 _pOLLCode = value
-                OnPropertyChanged("POLLCode")
                 _items = Nothing
+                OnPropertyChanged("POLLCode")
             End If
         End Set
     End Property
@@ -317,8 +317,8 @@ Partial Public Class POSItemMappingImport
                CObj(value) Is Nothing AndAlso CObj(_pollCodeID) IsNot Nothing Then
 
                 _pollCodeID = value
-                OnPropertyChanged("PollCodeID")
                 _items = Nothing
+                OnPropertyChanged("PollCodeID")
             End If
         End Set
     End Property
@@ -334,8 +334,8 @@ Partial Public Class POSItemMappingImport
            Not _entityID.HasValue AndAlso value.HasValue OrElse _
             _entityID.HasValue AndAlso _entityID.Value <> value Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -349,8 +349,8 @@ Partial Public Class POSItemMappingImport
            Not _salesItemID.HasValue AndAlso value.HasValue OrElse _
             _salesItemID.HasValue AndAlso _salesItemID.Value <> value Then
                 _salesItemID = value
-                OnPropertyChanged("SalesItemID")
                 _items = Nothing
+                OnPropertyChanged("SalesItemID")
             End If
         End Set
     End Property
@@ -365,8 +365,8 @@ Partial Public Class POSItemMappingImport
                value Is Nothing AndAlso _itemDescription IsNot Nothing Then
 
                 _itemDescription = value
-                OnPropertyChanged("ItemDescription")
                 _items = Nothing
+                OnPropertyChanged("ItemDescription")
             End If
         End Set
     End Property
@@ -380,8 +380,8 @@ Partial Public Class POSItemMappingImport
            Not _pOSTypeID.HasValue AndAlso value.HasValue OrElse _
             _pOSTypeID.HasValue AndAlso _pOSTypeID.Value <> value Then
                 _pOSTypeID = value
-                OnPropertyChanged("POSTypeID")
                 _items = Nothing
+                OnPropertyChanged("POSTypeID")
             End If
         End Set
     End Property
@@ -397,8 +397,8 @@ Partial Public Class POSItemMappingImport
                CObj(value) Is Nothing AndAlso CObj(_pOLLCodeMappingExist) IsNot Nothing Then
 
                 _pOLLCodeMappingExist = value
-                OnPropertyChanged("POLLCodeMappingExist")
                 _items = Nothing
+                OnPropertyChanged("POLLCodeMappingExist")
             End If
         End Set
     End Property
@@ -413,8 +413,8 @@ Partial Public Class POSItemMappingImport
                CObj(value) Is Nothing AndAlso CObj(_pOLLCodeIDMappingExist) IsNot Nothing Then
 
                 _pOLLCodeIDMappingExist = value
-                OnPropertyChanged("POLLCodeIDMappingExist")
                 _items = Nothing
+                OnPropertyChanged("POLLCodeIDMappingExist")
             End If
         End Set
     End Property

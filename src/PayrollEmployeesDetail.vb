@@ -14,7 +14,7 @@ Imports RENVATEC.Utilities
 ''' <summary>
 ''' Holds one employee's payroll settings, tax flags, allowances, withholding amounts, filing
 ''' statuses, year-to-date and last-pay totals, contract bounds and document dates. A setter stores
-''' a value, calls OnPropertyChanged and drops the Items cache only when the new value differs from
+''' a value, drops the Items cache and calls OnPropertyChanged only when the new value differs from
 ''' the stored one. Unset numbers are held as MinValue of their type, and unset dates as
 ''' MxConstants.DATETIME_NULL. The loading constructors assign fields directly and raise no change
 ''' notification.
@@ -148,13 +148,12 @@ Public Class PayrollEmployeesDetail
                  (value IsNot Nothing AndAlso Not _companyID.Equals(value)) OrElse _
                  value Is Nothing AndAlso _companyID IsNot Nothing Then
                 _companyID = value
-                ' The field already holds the new value when OnPropertyChanged runs, but _items is
-                ' cleared only after that call returns. Anything reached from OnPropertyChanged
-                ' that reads Items therefore still gets the dictionary built before this change,
-                ' if one was built. Every setter in this class uses the same three steps in the
-                ' same order: store the value, notify, then drop the cache.
-                MyBase.OnPropertyChanged("CompanyID")
+                ' The field already holds the new value when OnPropertyChanged runs, and _items is
+                ' cleared before that call, so anything reached from OnPropertyChanged that reads
+                ' Items sees the new value. Every setter in this class uses the same three steps in
+                ' the same order: store the value, drop the cache, then notify.
                 _items = Nothing
+                MyBase.OnPropertyChanged("CompanyID")
             End If
         End Set
     End Property
@@ -168,8 +167,8 @@ Public Class PayrollEmployeesDetail
                  (value IsNot Nothing AndAlso Not _divisionID.Equals(value)) OrElse _
                  value Is Nothing AndAlso _divisionID IsNot Nothing Then
                 _divisionID = value
-                MyBase.OnPropertyChanged("DivisionID")
                 _items = Nothing
+                MyBase.OnPropertyChanged("DivisionID")
             End If
         End Set
     End Property
@@ -183,8 +182,8 @@ Public Class PayrollEmployeesDetail
                  (value IsNot Nothing AndAlso Not _departmentID.Equals(value)) OrElse _
                  value Is Nothing AndAlso _departmentID IsNot Nothing Then
                 _departmentID = value
-                MyBase.OnPropertyChanged("DepartmentID")
                 _items = Nothing
+                MyBase.OnPropertyChanged("DepartmentID")
             End If
         End Set
     End Property
@@ -198,8 +197,8 @@ Public Class PayrollEmployeesDetail
                  (value IsNot Nothing AndAlso Not _employeeID.Equals(value)) OrElse _
                  value Is Nothing AndAlso _employeeID IsNot Nothing Then
                 _employeeID = value
-                MyBase.OnPropertyChanged("EmployeeID")
                 _items = Nothing
+                MyBase.OnPropertyChanged("EmployeeID")
             End If
         End Set
     End Property
@@ -219,8 +218,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _payYN.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_payYN) IsNot Nothing Then
                 _payYN = value
-                MyBase.OnPropertyChanged("PayYN")
                 _items = Nothing
+                MyBase.OnPropertyChanged("PayYN")
             End If
         End Set
     End Property
@@ -234,8 +233,8 @@ Public Class PayrollEmployeesDetail
                  (value IsNot Nothing AndAlso Not _payType.Equals(value)) OrElse _
                  value Is Nothing AndAlso _payType IsNot Nothing Then
                 _payType = value
-                MyBase.OnPropertyChanged("PayType")
                 _items = Nothing
+                MyBase.OnPropertyChanged("PayType")
             End If
         End Set
     End Property
@@ -249,8 +248,8 @@ Public Class PayrollEmployeesDetail
                  (value IsNot Nothing AndAlso Not _payFrequency.Equals(value)) OrElse _
                  value Is Nothing AndAlso _payFrequency IsNot Nothing Then
                 _payFrequency = value
-                MyBase.OnPropertyChanged("PayFrequency")
                 _items = Nothing
+                MyBase.OnPropertyChanged("PayFrequency")
             End If
         End Set
     End Property
@@ -268,8 +267,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _salary.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_salary) IsNot Nothing Then
                 _salary = value
-                MyBase.OnPropertyChanged("Salary")
                 _items = Nothing
+                MyBase.OnPropertyChanged("Salary")
             End If
         End Set
     End Property
@@ -283,8 +282,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _hourlyRate.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_hourlyRate) IsNot Nothing Then
                 _hourlyRate = value
-                MyBase.OnPropertyChanged("HourlyRate")
                 _items = Nothing
+                MyBase.OnPropertyChanged("HourlyRate")
             End If
         End Set
     End Property
@@ -303,8 +302,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _commissionCalc.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_commissionCalc) IsNot Nothing Then
                 _commissionCalc = value
-                MyBase.OnPropertyChanged("CommissionCalc")
                 _items = Nothing
+                MyBase.OnPropertyChanged("CommissionCalc")
             End If
         End Set
     End Property
@@ -321,8 +320,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _comissionPerc.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_comissionPerc) IsNot Nothing Then
                 _comissionPerc = value
-                MyBase.OnPropertyChanged("ComissionPerc")
                 _items = Nothing
+                MyBase.OnPropertyChanged("ComissionPerc")
             End If
         End Set
     End Property
@@ -336,8 +335,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _overtimeRate.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_overtimeRate) IsNot Nothing Then
                 _overtimeRate = value
-                MyBase.OnPropertyChanged("OvertimeRate")
                 _items = Nothing
+                MyBase.OnPropertyChanged("OvertimeRate")
             End If
         End Set
     End Property
@@ -351,8 +350,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _fICAYN.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_fICAYN) IsNot Nothing Then
                 _fICAYN = value
-                MyBase.OnPropertyChanged("FICAYN")
                 _items = Nothing
+                MyBase.OnPropertyChanged("FICAYN")
             End If
         End Set
     End Property
@@ -366,8 +365,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _fITYN.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_fITYN) IsNot Nothing Then
                 _fITYN = value
-                MyBase.OnPropertyChanged("FITYN")
                 _items = Nothing
+                MyBase.OnPropertyChanged("FITYN")
             End If
         End Set
     End Property
@@ -381,8 +380,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _fICAMedYN.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_fICAMedYN) IsNot Nothing Then
                 _fICAMedYN = value
-                MyBase.OnPropertyChanged("FICAMedYN")
                 _items = Nothing
+                MyBase.OnPropertyChanged("FICAMedYN")
             End If
         End Set
     End Property
@@ -396,8 +395,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _fUTAYN.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_fUTAYN) IsNot Nothing Then
                 _fUTAYN = value
-                MyBase.OnPropertyChanged("FUTAYN")
                 _items = Nothing
+                MyBase.OnPropertyChanged("FUTAYN")
             End If
         End Set
     End Property
@@ -411,8 +410,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _sUTAYN.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_sUTAYN) IsNot Nothing Then
                 _sUTAYN = value
-                MyBase.OnPropertyChanged("SUTAYN")
                 _items = Nothing
+                MyBase.OnPropertyChanged("SUTAYN")
             End If
         End Set
     End Property
@@ -426,8 +425,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _sITYN.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_sITYN) IsNot Nothing Then
                 _sITYN = value
-                MyBase.OnPropertyChanged("SITYN")
                 _items = Nothing
+                MyBase.OnPropertyChanged("SITYN")
             End If
         End Set
     End Property
@@ -441,8 +440,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _sDIYN.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_sDIYN) IsNot Nothing Then
                 _sDIYN = value
-                MyBase.OnPropertyChanged("SDIYN")
                 _items = Nothing
+                MyBase.OnPropertyChanged("SDIYN")
             End If
         End Set
     End Property
@@ -456,8 +455,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _localYN.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_localYN) IsNot Nothing Then
                 _localYN = value
-                MyBase.OnPropertyChanged("LocalYN")
                 _items = Nothing
+                MyBase.OnPropertyChanged("LocalYN")
             End If
         End Set
     End Property
@@ -471,8 +470,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _lUIYN.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_lUIYN) IsNot Nothing Then
                 _lUIYN = value
-                MyBase.OnPropertyChanged("LUIYN")
                 _items = Nothing
+                MyBase.OnPropertyChanged("LUIYN")
             End If
         End Set
     End Property
@@ -486,8 +485,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _federalAllowance.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_federalAllowance) IsNot Nothing Then
                 _federalAllowance = value
-                MyBase.OnPropertyChanged("FederalAllowance")
                 _items = Nothing
+                MyBase.OnPropertyChanged("FederalAllowance")
             End If
         End Set
     End Property
@@ -501,8 +500,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _stateAllowance.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_stateAllowance) IsNot Nothing Then
                 _stateAllowance = value
-                MyBase.OnPropertyChanged("StateAllowance")
                 _items = Nothing
+                MyBase.OnPropertyChanged("StateAllowance")
             End If
         End Set
     End Property
@@ -516,8 +515,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _countyAllowance.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_countyAllowance) IsNot Nothing Then
                 _countyAllowance = value
-                MyBase.OnPropertyChanged("CountyAllowance")
                 _items = Nothing
+                MyBase.OnPropertyChanged("CountyAllowance")
             End If
         End Set
     End Property
@@ -531,8 +530,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _cityAllowance.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_cityAllowance) IsNot Nothing Then
                 _cityAllowance = value
-                MyBase.OnPropertyChanged("CityAllowance")
                 _items = Nothing
+                MyBase.OnPropertyChanged("CityAllowance")
             End If
         End Set
     End Property
@@ -546,8 +545,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _federalWithholdingAmount.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_federalWithholdingAmount) IsNot Nothing Then
                 _federalWithholdingAmount = value
-                MyBase.OnPropertyChanged("FederalWithholdingAmount")
                 _items = Nothing
+                MyBase.OnPropertyChanged("FederalWithholdingAmount")
             End If
         End Set
     End Property
@@ -561,8 +560,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _stateWithholdingAmount.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_stateWithholdingAmount) IsNot Nothing Then
                 _stateWithholdingAmount = value
-                MyBase.OnPropertyChanged("StateWithholdingAmount")
                 _items = Nothing
+                MyBase.OnPropertyChanged("StateWithholdingAmount")
             End If
         End Set
     End Property
@@ -576,8 +575,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _countyWithhoddingAmount.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_countyWithhoddingAmount) IsNot Nothing Then
                 _countyWithhoddingAmount = value
-                MyBase.OnPropertyChanged("CountyWithhoddingAmount")
                 _items = Nothing
+                MyBase.OnPropertyChanged("CountyWithhoddingAmount")
             End If
         End Set
     End Property
@@ -591,8 +590,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _cityWithhoddingAmount.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_cityWithhoddingAmount) IsNot Nothing Then
                 _cityWithhoddingAmount = value
-                MyBase.OnPropertyChanged("CityWithhoddingAmount")
                 _items = Nothing
+                MyBase.OnPropertyChanged("CityWithhoddingAmount")
             End If
         End Set
     End Property
@@ -606,8 +605,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _otherAmount.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_otherAmount) IsNot Nothing Then
                 _otherAmount = value
-                MyBase.OnPropertyChanged("OtherAmount")
                 _items = Nothing
+                MyBase.OnPropertyChanged("OtherAmount")
             End If
         End Set
     End Property
@@ -621,8 +620,8 @@ Public Class PayrollEmployeesDetail
                  (value IsNot Nothing AndAlso Not _federalFilingStatus.Equals(value)) OrElse _
                  value Is Nothing AndAlso _federalFilingStatus IsNot Nothing Then
                 _federalFilingStatus = value
-                MyBase.OnPropertyChanged("FederalFilingStatus")
                 _items = Nothing
+                MyBase.OnPropertyChanged("FederalFilingStatus")
             End If
         End Set
     End Property
@@ -636,8 +635,8 @@ Public Class PayrollEmployeesDetail
                  (value IsNot Nothing AndAlso Not _stateFilingStatus.Equals(value)) OrElse _
                  value Is Nothing AndAlso _stateFilingStatus IsNot Nothing Then
                 _stateFilingStatus = value
-                MyBase.OnPropertyChanged("StateFilingStatus")
                 _items = Nothing
+                MyBase.OnPropertyChanged("StateFilingStatus")
             End If
         End Set
     End Property
@@ -651,8 +650,8 @@ Public Class PayrollEmployeesDetail
                  (value IsNot Nothing AndAlso Not _countyFilingStatus.Equals(value)) OrElse _
                  value Is Nothing AndAlso _countyFilingStatus IsNot Nothing Then
                 _countyFilingStatus = value
-                MyBase.OnPropertyChanged("CountyFilingStatus")
                 _items = Nothing
+                MyBase.OnPropertyChanged("CountyFilingStatus")
             End If
         End Set
     End Property
@@ -666,8 +665,8 @@ Public Class PayrollEmployeesDetail
                  (value IsNot Nothing AndAlso Not _cityFilingStatus.Equals(value)) OrElse _
                  value Is Nothing AndAlso _cityFilingStatus IsNot Nothing Then
                 _cityFilingStatus = value
-                MyBase.OnPropertyChanged("CityFilingStatus")
                 _items = Nothing
+                MyBase.OnPropertyChanged("CityFilingStatus")
             End If
         End Set
     End Property
@@ -681,8 +680,8 @@ Public Class PayrollEmployeesDetail
                  (value IsNot Nothing AndAlso Not _otherStatus.Equals(value)) OrElse _
                  value Is Nothing AndAlso _otherStatus IsNot Nothing Then
                 _otherStatus = value
-                MyBase.OnPropertyChanged("OtherStatus")
                 _items = Nothing
+                MyBase.OnPropertyChanged("OtherStatus")
             End If
         End Set
     End Property
@@ -701,8 +700,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _dependents.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_dependents) IsNot Nothing Then
                 _dependents = value
-                MyBase.OnPropertyChanged("Dependents")
                 _items = Nothing
+                MyBase.OnPropertyChanged("Dependents")
             End If
         End Set
     End Property
@@ -716,8 +715,8 @@ Public Class PayrollEmployeesDetail
                  (value IsNot Nothing AndAlso Not _maleFemale.Equals(value)) OrElse _
                  value Is Nothing AndAlso _maleFemale IsNot Nothing Then
                 _maleFemale = value
-                MyBase.OnPropertyChanged("MaleFemale")
                 _items = Nothing
+                MyBase.OnPropertyChanged("MaleFemale")
             End If
         End Set
     End Property
@@ -731,8 +730,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _amount.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_amount) IsNot Nothing Then
                 _amount = value
-                MyBase.OnPropertyChanged("Amount")
                 _items = Nothing
+                MyBase.OnPropertyChanged("Amount")
             End If
         End Set
     End Property
@@ -746,8 +745,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _netAmount.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_netAmount) IsNot Nothing Then
                 _netAmount = value
-                MyBase.OnPropertyChanged("NetAmount")
                 _items = Nothing
+                MyBase.OnPropertyChanged("NetAmount")
             End If
         End Set
     End Property
@@ -761,8 +760,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _additions.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_additions) IsNot Nothing Then
                 _additions = value
-                MyBase.OnPropertyChanged("Additions")
                 _items = Nothing
+                MyBase.OnPropertyChanged("Additions")
             End If
         End Set
     End Property
@@ -776,8 +775,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _deductions.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_deductions) IsNot Nothing Then
                 _deductions = value
-                MyBase.OnPropertyChanged("Deductions")
                 _items = Nothing
+                MyBase.OnPropertyChanged("Deductions")
             End If
         End Set
     End Property
@@ -791,8 +790,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _preTaxedAmount.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_preTaxedAmount) IsNot Nothing Then
                 _preTaxedAmount = value
-                MyBase.OnPropertyChanged("PreTaxedAmount")
                 _items = Nothing
+                MyBase.OnPropertyChanged("PreTaxedAmount")
             End If
         End Set
     End Property
@@ -806,8 +805,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _blankCheckHourlyRate.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_blankCheckHourlyRate) IsNot Nothing Then
                 _blankCheckHourlyRate = value
-                MyBase.OnPropertyChanged("BlankCheckHourlyRate")
                 _items = Nothing
+                MyBase.OnPropertyChanged("BlankCheckHourlyRate")
             End If
         End Set
     End Property
@@ -821,8 +820,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _blankCheckOvertimeRate.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_blankCheckOvertimeRate) IsNot Nothing Then
                 _blankCheckOvertimeRate = value
-                MyBase.OnPropertyChanged("BlankCheckOvertimeRate")
                 _items = Nothing
+                MyBase.OnPropertyChanged("BlankCheckOvertimeRate")
             End If
         End Set
     End Property
@@ -836,8 +835,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _yearToDateGross.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_yearToDateGross) IsNot Nothing Then
                 _yearToDateGross = value
-                MyBase.OnPropertyChanged("YearToDateGross")
                 _items = Nothing
+                MyBase.OnPropertyChanged("YearToDateGross")
             End If
         End Set
     End Property
@@ -851,8 +850,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _yearToDateAGI.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_yearToDateAGI) IsNot Nothing Then
                 _yearToDateAGI = value
-                MyBase.OnPropertyChanged("YearToDateAGI")
                 _items = Nothing
+                MyBase.OnPropertyChanged("YearToDateAGI")
             End If
         End Set
     End Property
@@ -866,8 +865,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _yearToDateFICA.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_yearToDateFICA) IsNot Nothing Then
                 _yearToDateFICA = value
-                MyBase.OnPropertyChanged("YearToDateFICA")
                 _items = Nothing
+                MyBase.OnPropertyChanged("YearToDateFICA")
             End If
         End Set
     End Property
@@ -881,8 +880,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _yearToDateFIT.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_yearToDateFIT) IsNot Nothing Then
                 _yearToDateFIT = value
-                MyBase.OnPropertyChanged("YearToDateFIT")
                 _items = Nothing
+                MyBase.OnPropertyChanged("YearToDateFIT")
             End If
         End Set
     End Property
@@ -896,8 +895,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _yearToDateFICAMed.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_yearToDateFICAMed) IsNot Nothing Then
                 _yearToDateFICAMed = value
-                MyBase.OnPropertyChanged("YearToDateFICAMed")
                 _items = Nothing
+                MyBase.OnPropertyChanged("YearToDateFICAMed")
             End If
         End Set
     End Property
@@ -911,8 +910,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _yearToDateFUTA.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_yearToDateFUTA) IsNot Nothing Then
                 _yearToDateFUTA = value
-                MyBase.OnPropertyChanged("YearToDateFUTA")
                 _items = Nothing
+                MyBase.OnPropertyChanged("YearToDateFUTA")
             End If
         End Set
     End Property
@@ -926,8 +925,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _yearToDateSUTA.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_yearToDateSUTA) IsNot Nothing Then
                 _yearToDateSUTA = value
-                MyBase.OnPropertyChanged("YearToDateSUTA")
                 _items = Nothing
+                MyBase.OnPropertyChanged("YearToDateSUTA")
             End If
         End Set
     End Property
@@ -941,8 +940,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _yearToDateSIT.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_yearToDateSIT) IsNot Nothing Then
                 _yearToDateSIT = value
-                MyBase.OnPropertyChanged("YearToDateSIT")
                 _items = Nothing
+                MyBase.OnPropertyChanged("YearToDateSIT")
             End If
         End Set
     End Property
@@ -956,8 +955,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _yearToDateSDI.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_yearToDateSDI) IsNot Nothing Then
                 _yearToDateSDI = value
-                MyBase.OnPropertyChanged("YearToDateSDI")
                 _items = Nothing
+                MyBase.OnPropertyChanged("YearToDateSDI")
             End If
         End Set
     End Property
@@ -971,8 +970,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _yearToDateLocal.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_yearToDateLocal) IsNot Nothing Then
                 _yearToDateLocal = value
-                MyBase.OnPropertyChanged("YearToDateLocal")
                 _items = Nothing
+                MyBase.OnPropertyChanged("YearToDateLocal")
             End If
         End Set
     End Property
@@ -986,8 +985,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _yearToDateLUI.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_yearToDateLUI) IsNot Nothing Then
                 _yearToDateLUI = value
-                MyBase.OnPropertyChanged("YearToDateLUI")
                 _items = Nothing
+                MyBase.OnPropertyChanged("YearToDateLUI")
             End If
         End Set
     End Property
@@ -1001,8 +1000,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _lastGross.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_lastGross) IsNot Nothing Then
                 _lastGross = value
-                MyBase.OnPropertyChanged("LastGross")
                 _items = Nothing
+                MyBase.OnPropertyChanged("LastGross")
             End If
         End Set
     End Property
@@ -1016,8 +1015,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _lastAGI.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_lastAGI) IsNot Nothing Then
                 _lastAGI = value
-                MyBase.OnPropertyChanged("LastAGI")
                 _items = Nothing
+                MyBase.OnPropertyChanged("LastAGI")
             End If
         End Set
     End Property
@@ -1031,8 +1030,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _lastFICA.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_lastFICA) IsNot Nothing Then
                 _lastFICA = value
-                MyBase.OnPropertyChanged("LastFICA")
                 _items = Nothing
+                MyBase.OnPropertyChanged("LastFICA")
             End If
         End Set
     End Property
@@ -1046,8 +1045,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _lastFIT.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_lastFIT) IsNot Nothing Then
                 _lastFIT = value
-                MyBase.OnPropertyChanged("LastFIT")
                 _items = Nothing
+                MyBase.OnPropertyChanged("LastFIT")
             End If
         End Set
     End Property
@@ -1061,8 +1060,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _lastFICAMed.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_lastFICAMed) IsNot Nothing Then
                 _lastFICAMed = value
-                MyBase.OnPropertyChanged("LastFICAMed")
                 _items = Nothing
+                MyBase.OnPropertyChanged("LastFICAMed")
             End If
         End Set
     End Property
@@ -1076,8 +1075,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _lastFUTA.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_lastFUTA) IsNot Nothing Then
                 _lastFUTA = value
-                MyBase.OnPropertyChanged("LastFUTA")
                 _items = Nothing
+                MyBase.OnPropertyChanged("LastFUTA")
             End If
         End Set
     End Property
@@ -1091,8 +1090,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _lastSUTA.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_lastSUTA) IsNot Nothing Then
                 _lastSUTA = value
-                MyBase.OnPropertyChanged("LastSUTA")
                 _items = Nothing
+                MyBase.OnPropertyChanged("LastSUTA")
             End If
         End Set
     End Property
@@ -1106,8 +1105,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _lastSIT.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_lastSIT) IsNot Nothing Then
                 _lastSIT = value
-                MyBase.OnPropertyChanged("LastSIT")
                 _items = Nothing
+                MyBase.OnPropertyChanged("LastSIT")
             End If
         End Set
     End Property
@@ -1121,8 +1120,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _lastSDI.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_lastSDI) IsNot Nothing Then
                 _lastSDI = value
-                MyBase.OnPropertyChanged("LastSDI")
                 _items = Nothing
+                MyBase.OnPropertyChanged("LastSDI")
             End If
         End Set
     End Property
@@ -1136,8 +1135,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _lastLocal.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_lastLocal) IsNot Nothing Then
                 _lastLocal = value
-                MyBase.OnPropertyChanged("LastLocal")
                 _items = Nothing
+                MyBase.OnPropertyChanged("LastLocal")
             End If
         End Set
     End Property
@@ -1151,8 +1150,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _lastLUI.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_lastLUI) IsNot Nothing Then
                 _lastLUI = value
-                MyBase.OnPropertyChanged("LastLUI")
                 _items = Nothing
+                MyBase.OnPropertyChanged("LastLUI")
             End If
         End Set
     End Property
@@ -1166,8 +1165,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _lastCommissionAmount.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_lastCommissionAmount) IsNot Nothing Then
                 _lastCommissionAmount = value
-                MyBase.OnPropertyChanged("LastCommissionAmount")
                 _items = Nothing
+                MyBase.OnPropertyChanged("LastCommissionAmount")
             End If
         End Set
     End Property
@@ -1184,8 +1183,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _yearToDateRegularHours.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_yearToDateRegularHours) IsNot Nothing Then
                 _yearToDateRegularHours = value
-                MyBase.OnPropertyChanged("YearToDateRegularHours")
                 _items = Nothing
+                MyBase.OnPropertyChanged("YearToDateRegularHours")
             End If
         End Set
     End Property
@@ -1199,8 +1198,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _yearToDateOvertimeHours.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_yearToDateOvertimeHours) IsNot Nothing Then
                 _yearToDateOvertimeHours = value
-                MyBase.OnPropertyChanged("YearToDateOvertimeHours")
                 _items = Nothing
+                MyBase.OnPropertyChanged("YearToDateOvertimeHours")
             End If
         End Set
     End Property
@@ -1214,8 +1213,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _lastHours.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_lastHours) IsNot Nothing Then
                 _lastHours = value
-                MyBase.OnPropertyChanged("LastHours")
                 _items = Nothing
+                MyBase.OnPropertyChanged("LastHours")
             End If
         End Set
     End Property
@@ -1232,8 +1231,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _lastPayDate.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_lastPayDate) IsNot Nothing Then
                 _lastPayDate = value
-                MyBase.OnPropertyChanged("LastPayDate")
                 _items = Nothing
+                MyBase.OnPropertyChanged("LastPayDate")
             End If
         End Set
     End Property
@@ -1249,8 +1248,8 @@ Public Class PayrollEmployeesDetail
                  (value IsNot Nothing AndAlso Not _lockedBy.Equals(value)) OrElse _
                  value Is Nothing AndAlso _lockedBy IsNot Nothing Then
                 _lockedBy = value
-                MyBase.OnPropertyChanged("LockedBy")
                 _items = Nothing
+                MyBase.OnPropertyChanged("LockedBy")
             End If
         End Set
     End Property
@@ -1264,8 +1263,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _lockTS.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_lockTS) IsNot Nothing Then
                 _lockTS = value
-                MyBase.OnPropertyChanged("LockTS")
                 _items = Nothing
+                MyBase.OnPropertyChanged("LockTS")
             End If
         End Set
     End Property
@@ -1280,8 +1279,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _systemEmployeeID.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_systemEmployeeID) IsNot Nothing Then
                 _systemEmployeeID = value
-                MyBase.OnPropertyChanged("SystemEmployeeID")
                 _items = Nothing
+                MyBase.OnPropertyChanged("SystemEmployeeID")
             End If
         End Set
     End Property
@@ -1298,8 +1297,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _workVisaStart.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_workVisaStart) IsNot Nothing Then
                 _workVisaStart = value
-                MyBase.OnPropertyChanged("WorkVisaStart")
                 _items = Nothing
+                MyBase.OnPropertyChanged("WorkVisaStart")
             End If
         End Set
     End Property
@@ -1313,8 +1312,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _workVisaEnd.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_workVisaEnd) IsNot Nothing Then
                 _workVisaEnd = value
-                MyBase.OnPropertyChanged("WorkVisaEnd")
                 _items = Nothing
+                MyBase.OnPropertyChanged("WorkVisaEnd")
             End If
         End Set
     End Property
@@ -1328,8 +1327,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _contractStart.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_contractStart) IsNot Nothing Then
                 _contractStart = value
-                MyBase.OnPropertyChanged("ContractStart")
                 _items = Nothing
+                MyBase.OnPropertyChanged("ContractStart")
             End If
         End Set
     End Property
@@ -1343,8 +1342,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _contractEnd.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_contractEnd) IsNot Nothing Then
                 _contractEnd = value
-                MyBase.OnPropertyChanged("ContractEnd")
                 _items = Nothing
+                MyBase.OnPropertyChanged("ContractEnd")
             End If
         End Set
     End Property
@@ -1360,8 +1359,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _contractMinHrs.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_contractMinHrs) IsNot Nothing Then
                 _contractMinHrs = value
-                MyBase.OnPropertyChanged("ContractMinHrs")
                 _items = Nothing
+                MyBase.OnPropertyChanged("ContractMinHrs")
             End If
         End Set
     End Property
@@ -1375,8 +1374,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _contractMaxHrs.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_contractMaxHrs) IsNot Nothing Then
                 _contractMaxHrs = value
-                MyBase.OnPropertyChanged("ContractMaxHrs")
                 _items = Nothing
+                MyBase.OnPropertyChanged("ContractMaxHrs")
             End If
         End Set
     End Property
@@ -1390,8 +1389,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _healthCertExpiry.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_healthCertExpiry) IsNot Nothing Then
                 _healthCertExpiry = value
-                MyBase.OnPropertyChanged("HealthCertExpiry")
                 _items = Nothing
+                MyBase.OnPropertyChanged("HealthCertExpiry")
             End If
         End Set
     End Property
@@ -1405,8 +1404,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _workPermitExpiry.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_workPermitExpiry) IsNot Nothing Then
                 _workPermitExpiry = value
-                MyBase.OnPropertyChanged("WorkPermitExpiry")
                 _items = Nothing
+                MyBase.OnPropertyChanged("WorkPermitExpiry")
             End If
         End Set
     End Property
@@ -1422,8 +1421,8 @@ Public Class PayrollEmployeesDetail
                  (CObj(value) IsNot Nothing AndAlso Not _baseHours.Equals(value)) OrElse _
                  CObj(value) Is Nothing AndAlso CObj(_baseHours) IsNot Nothing Then
                 _baseHours = value
-                MyBase.OnPropertyChanged("BaseHours")
                 _items = Nothing
+                MyBase.OnPropertyChanged("BaseHours")
             End If
         End Set
     End Property

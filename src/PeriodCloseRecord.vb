@@ -46,8 +46,8 @@ Public Class PeriodCloseRecord
            Set(ByVal Value As Long)
                If _entityID <> Value Then
                    _entityID = Value
-                   OnPropertyChanged("EntityID")
                    _items = Nothing
+                   OnPropertyChanged("EntityID")
                End If
            End Set
        End Property
@@ -59,8 +59,8 @@ Public Class PeriodCloseRecord
 		Set(ByVal Value As Integer)
 			If _moduleID <> Value Then
 				_moduleID = Value
-				OnPropertyChanged("ModuleID")
 				_items = Nothing
+				OnPropertyChanged("ModuleID")
 			End If
 		End Set
 	End Property
@@ -72,8 +72,8 @@ Public Class PeriodCloseRecord
 		Set(ByVal Value As Date)
 			If _calendarDay <> Value Then
 				_calendarDay = Value
-				OnPropertyChanged("CalendarDay")
 				_items = Nothing
+				OnPropertyChanged("CalendarDay")
 			End If
 		End Set
 	End Property
@@ -85,8 +85,8 @@ Public Class PeriodCloseRecord
 		Set(ByVal Value As Integer)
 			If _status <> Value Then
 				_status = Value
-				OnPropertyChanged("Status")
 				_items = Nothing
+				OnPropertyChanged("Status")
 			End If
 		End Set
 	End Property
@@ -101,8 +101,8 @@ Public Class PeriodCloseRecord
 			' Equals never runs on Nothing. The compare is ordinal and case-sensitive.
 			If (_lockedBy Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _lockedBy.Equals(Value)) OrElse (Value Is Nothing AndAlso _lockedBy IsNot Nothing) Then
 				_lockedBy = Value
-				OnPropertyChanged("LockedBy")
 				_items = Nothing
+				OnPropertyChanged("LockedBy")
 			End If
 		End Set
 	End Property
@@ -114,8 +114,8 @@ Public Class PeriodCloseRecord
 		Set(ByVal Value As Date)
 			If _lockDate <> Value Then
 				_lockDate = Value
-				OnPropertyChanged("LockDate")
 				_items = Nothing
+				OnPropertyChanged("LockDate")
 			End If
 		End Set
 	End Property
@@ -127,8 +127,8 @@ Public Class PeriodCloseRecord
 		Set(ByVal Value As String)
 			If (_comments Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _comments.Equals(Value)) OrElse (Value Is Nothing AndAlso _comments IsNot Nothing) Then
 				_comments = Value
-				OnPropertyChanged("Comments")
 				_items = Nothing
+				OnPropertyChanged("Comments")
 			End If
 		End Set
 	End Property

@@ -64,8 +64,8 @@ Public Overridable Property sFiscalyear() As System.String
         ' distinct from any text. Equals is never called on a Nothing field.
         If _sFiscalyear Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _sFiscalyear.Equals(value)) OrElse (value Is Nothing AndAlso Not _sFiscalyear Is Nothing) Then
             _sFiscalyear = value
-            OnPropertyChanged("sFiscalyear")
             _items = Nothing
+            OnPropertyChanged("sFiscalyear")
         End If
     End Set
 End Property
@@ -80,8 +80,8 @@ Public Overridable Property iPeriodBegin_dt() As System.DateTime
         ' unchanged.
         If CObj(_iPeriodBegin_dt) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _iPeriodBegin_dt.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_iPeriodBegin_dt) Is Nothing) Then
             _iPeriodBegin_dt = value
-            OnPropertyChanged("iPeriodBegin_dt")
             _items = Nothing
+            OnPropertyChanged("iPeriodBegin_dt")
         End If
     End Set
 End Property
@@ -93,8 +93,8 @@ Public Overridable Property iPeriodEnd_dt() As System.DateTime
     Set (ByVal value As System.DateTime)
         If CObj(_iPeriodEnd_dt) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _iPeriodEnd_dt.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_iPeriodEnd_dt) Is Nothing) Then
             _iPeriodEnd_dt = value
-            OnPropertyChanged("iPeriodEnd_dt")
             _items = Nothing
+            OnPropertyChanged("iPeriodEnd_dt")
         End If
     End Set
 End Property
@@ -107,8 +107,8 @@ Public Overridable Property PeriodNo() As System.Int32
         ' A boxed Int32 is never Nothing, so reassigning the same number raises nothing.
         If CObj(_periodNo) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _periodNo.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_periodNo) Is Nothing) Then
             _periodNo = value
-            OnPropertyChanged("PeriodNo")
             _items = Nothing
+            OnPropertyChanged("PeriodNo")
         End If
     End Set
 End Property
@@ -120,8 +120,8 @@ Public Overridable Property MonthNo() As System.Int32
     Set (ByVal value As System.Int32)
         If CObj(_monthNo) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _monthNo.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_monthNo) Is Nothing) Then
             _monthNo = value
-            OnPropertyChanged("MonthNo")
             _items = Nothing
+            OnPropertyChanged("MonthNo")
         End If
     End Set
 End Property
@@ -133,8 +133,8 @@ Public Overridable Property SequenceCode() As System.Int64
     Set (ByVal value As System.Int64)
         If CObj(_sequenceCode) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _sequenceCode.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_sequenceCode) Is Nothing) Then
             _sequenceCode = value
-            OnPropertyChanged("SequenceCode")
             _items = Nothing
+            OnPropertyChanged("SequenceCode")
         End If
     End Set
 End Property
@@ -146,8 +146,8 @@ Public Overridable Property MonthName() As System.String
     Set (ByVal value As System.String)
         If _monthName Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _monthName.Equals(value)) OrElse (value Is Nothing AndAlso Not _monthName Is Nothing) Then
             _monthName = value
-            OnPropertyChanged("MonthName")
             _items = Nothing
+            OnPropertyChanged("MonthName")
         End If
     End Set
 End Property

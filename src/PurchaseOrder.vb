@@ -3,7 +3,7 @@ Imports RENVATEC.Utilities
 Imports Brinofen.Common.Data
 Imports System.Xml.Serialization
 ''' <summary>
-''' Each setter raises a change notification only when the value really differs, and then clears
+''' Each setter raises a change notification only when the value really differs, and first clears
 ''' the cached Items dictionary. The constructors write the backing fields directly, so building
 ''' an instance raises no notifications. Adding a field means updating every constructor, the
 ''' copy constructor, Items, Empty and PropertyInformation together.
@@ -223,10 +223,10 @@ Public Class PurchaseOrder
 			' ordinal and case-sensitive, so a change in letter case alone counts as a change.
 			If (_type Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _type.Equals(value)) OrElse (value Is Nothing AndAlso _type IsNot Nothing) Then
 				_type = value
-				OnPropertyChanged("Type")
-				' Clearing the cache after the notification means a handler that reads Items
-				' inside the event still gets the old snapshot.
+				' Clearing the cache before the notification means a handler that reads Items
+				' inside the event sees the new value.
 				_items = Nothing
+				OnPropertyChanged("Type")
 			End If
 		End Set
 	End Property
@@ -241,8 +241,8 @@ Public Class PurchaseOrder
 			' test can be true. The guard comes down to Not _date.Equals(value).
 			If (CObj(_date) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _date.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_date) IsNot Nothing) Then
 				_date = value
-				OnPropertyChanged("Date")
 				_items = Nothing
+				OnPropertyChanged("Date")
 			End If
 		End Set
 	End Property
@@ -255,8 +255,8 @@ Public Class PurchaseOrder
 		Set(ByVal value As Long)
 			If (CObj(_vendorID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _vendorID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_vendorID) IsNot Nothing) Then
 				_vendorID = value
-				OnPropertyChanged("VendorID")
 				_items = Nothing
+				OnPropertyChanged("VendorID")
 			End If
 		End Set
 	End Property
@@ -269,8 +269,8 @@ Public Class PurchaseOrder
 		Set(ByVal value As String)
 			If (_vendorName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _vendorName.Equals(value)) OrElse (value Is Nothing AndAlso _vendorName IsNot Nothing) Then
 				_vendorName = value
-				OnPropertyChanged("VendorName")
 				_items = Nothing
+				OnPropertyChanged("VendorName")
 			End If
 		End Set
 	End Property
@@ -283,8 +283,8 @@ Public Class PurchaseOrder
 		Set(ByVal value As Long)
 			If (CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
 				_entityID = value
-				OnPropertyChanged("EntityID")
 				_items = Nothing
+				OnPropertyChanged("EntityID")
 			End If
 		End Set
 	End Property
@@ -297,8 +297,8 @@ Public Class PurchaseOrder
 		Set(ByVal value As String)
 			If (_entityName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _entityName.Equals(value)) OrElse (value Is Nothing AndAlso _entityName IsNot Nothing) Then
 				_entityName = value
-				OnPropertyChanged("EntityName")
 				_items = Nothing
+				OnPropertyChanged("EntityName")
 			End If
 		End Set
 	End Property
@@ -311,8 +311,8 @@ Public Class PurchaseOrder
 		Set(ByVal value As Long)
 			If (CObj(_orderNumber) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _orderNumber.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_orderNumber) IsNot Nothing) Then
 				_orderNumber = value
-				OnPropertyChanged("OrderNumber")
 				_items = Nothing
+				OnPropertyChanged("OrderNumber")
 			End If
 		End Set
 	End Property
@@ -325,8 +325,8 @@ Public Class PurchaseOrder
 		Set(ByVal value As String)
 			If (_invoiceNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _invoiceNumber.Equals(value)) OrElse (value Is Nothing AndAlso _invoiceNumber IsNot Nothing) Then
 				_invoiceNumber = value
-				OnPropertyChanged("InvoiceNumber")
 				_items = Nothing
+				OnPropertyChanged("InvoiceNumber")
 			End If
 		End Set
 	End Property
@@ -339,8 +339,8 @@ Public Class PurchaseOrder
 		Set(ByVal value As String)
 			If (_consolidatedInvoiceNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _consolidatedInvoiceNumber.Equals(value)) OrElse (value Is Nothing AndAlso _consolidatedInvoiceNumber IsNot Nothing) Then
 				_consolidatedInvoiceNumber = value
-				OnPropertyChanged("ConsolidatedInvoiceNumber")
 				_items = Nothing
+				OnPropertyChanged("ConsolidatedInvoiceNumber")
 			End If
 		End Set
 	End Property
@@ -355,8 +355,8 @@ Public Class PurchaseOrder
 			' stored 1.0 raises no event and keeps 1.0 with its original scale.
 			If (CObj(_expectedAmount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _expectedAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_expectedAmount) IsNot Nothing) Then
 				_expectedAmount = value
-				OnPropertyChanged("ExpectedAmount")
 				_items = Nothing
+				OnPropertyChanged("ExpectedAmount")
 			End If
 		End Set
 	End Property
@@ -369,8 +369,8 @@ Public Class PurchaseOrder
 		Set(ByVal value As Decimal)
 			If (CObj(_invoiceAmount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _invoiceAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_invoiceAmount) IsNot Nothing) Then
 				_invoiceAmount = value
-				OnPropertyChanged("InvoiceAmount")
 				_items = Nothing
+				OnPropertyChanged("InvoiceAmount")
 			End If
 		End Set
 	End Property
@@ -383,8 +383,8 @@ Public Class PurchaseOrder
 		Set(ByVal value As Decimal)
 			If (CObj(_invoiceTaxAmount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _invoiceTaxAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_invoiceTaxAmount) IsNot Nothing) Then
 				_invoiceTaxAmount = value
-				OnPropertyChanged("InvoiceTaxAmount")
 				_items = Nothing
+				OnPropertyChanged("InvoiceTaxAmount")
 			End If
 		End Set
 	End Property
@@ -399,8 +399,8 @@ Public Class PurchaseOrder
 			' event. The sentinel Double.MinValue compares like any other number.
 			If (CObj(_variance) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _variance.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_variance) IsNot Nothing) Then
 				_variance = value
-				OnPropertyChanged("Variance")
 				_items = Nothing
+				OnPropertyChanged("Variance")
 			End If
 		End Set
 	End Property
@@ -413,8 +413,8 @@ Public Class PurchaseOrder
 		Set(ByVal value As String)
 			If (_comment Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _comment.Equals(value)) OrElse (value Is Nothing AndAlso _comment IsNot Nothing) Then
 				_comment = value
-				OnPropertyChanged("Comment")
 				_items = Nothing
+				OnPropertyChanged("Comment")
 			End If
 		End Set
 	End Property
@@ -427,8 +427,8 @@ Public Class PurchaseOrder
 		Set(ByVal value As Decimal)
 			If (CObj(_taxAmount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _taxAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_taxAmount) IsNot Nothing) Then
 				_taxAmount = value
-				OnPropertyChanged("TaxAmount")
 				_items = Nothing
+				OnPropertyChanged("TaxAmount")
 			End If
 		End Set
 	End Property
@@ -441,8 +441,8 @@ Public Class PurchaseOrder
 		Set(ByVal value As Integer)
 			If (CObj(_approvedForPayment) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _approvedForPayment.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_approvedForPayment) IsNot Nothing) Then
 				_approvedForPayment = value
-				OnPropertyChanged("ApprovedForPayment")
 				_items = Nothing
+				OnPropertyChanged("ApprovedForPayment")
 			End If
 		End Set
 	End Property
@@ -455,8 +455,8 @@ Public Class PurchaseOrder
 		Set(ByVal value As Boolean)
 			If (CObj(_isParent) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _isParent.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_isParent) IsNot Nothing) Then
 				_isParent = value
-				OnPropertyChanged("IsParent")
 				_items = Nothing
+				OnPropertyChanged("IsParent")
 			End If
 		End Set
 	End Property
@@ -469,8 +469,8 @@ Public Class PurchaseOrder
 		Set(ByVal value As Long)
 			If (CObj(_invoiceReconciliationID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _invoiceReconciliationID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_invoiceReconciliationID) IsNot Nothing) Then
 				_invoiceReconciliationID = value
-				OnPropertyChanged("InvoiceReconciliationID")
 				_items = Nothing
+				OnPropertyChanged("InvoiceReconciliationID")
 			End If
 		End Set
 	End Property
@@ -483,8 +483,8 @@ Public Class PurchaseOrder
 		Set(ByVal value As Long)
 			If (CObj(_parentInvoiceReconciliationID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _parentInvoiceReconciliationID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_parentInvoiceReconciliationID) IsNot Nothing) Then
 				_parentInvoiceReconciliationID = value
-				OnPropertyChanged("ParentInvoiceReconciliationID")
 				_items = Nothing
+				OnPropertyChanged("ParentInvoiceReconciliationID")
 			End If
 		End Set
 	End Property
@@ -497,8 +497,8 @@ Public Class PurchaseOrder
 		Set(ByVal value As Decimal)
 			If (CObj(_reconInvoiceAmount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _reconInvoiceAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_reconInvoiceAmount) IsNot Nothing) Then
 				_reconInvoiceAmount = value
-				OnPropertyChanged("ReconInvoiceAmount")
 				_items = Nothing
+				OnPropertyChanged("ReconInvoiceAmount")
 			End If
 		End Set
 	End Property
@@ -511,8 +511,8 @@ Public Class PurchaseOrder
 		Set(ByVal value As Decimal)
 			If (CObj(_reconInvoiceTaxAmount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _reconInvoiceTaxAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_reconInvoiceTaxAmount) IsNot Nothing) Then
 				_reconInvoiceTaxAmount = value
-				OnPropertyChanged("ReconInvoiceTaxAmount")
 				_items = Nothing
+				OnPropertyChanged("ReconInvoiceTaxAmount")
 			End If
 		End Set
 	End Property
@@ -525,8 +525,8 @@ Public Class PurchaseOrder
 		Set(ByVal value As Decimal)
 			If (CObj(_expectedAmountGross) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _expectedAmountGross.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_expectedAmountGross) IsNot Nothing) Then
 				_expectedAmountGross = value
-				OnPropertyChanged("ExpectedAmountGross")
 				_items = Nothing
+				OnPropertyChanged("ExpectedAmountGross")
 			End If
 		End Set
 	End Property
@@ -539,8 +539,8 @@ Public Class PurchaseOrder
 		Set(ByVal value As Decimal)
 			If (CObj(_expectedAmountTax) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _expectedAmountTax.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_expectedAmountTax) IsNot Nothing) Then
 				_expectedAmountTax = value
-				OnPropertyChanged("ExpectedAmountTax")
 				_items = Nothing
+				OnPropertyChanged("ExpectedAmountTax")
 			End If
 		End Set
 	End Property
@@ -553,8 +553,8 @@ Public Class PurchaseOrder
 		Set(ByVal value As DateTime)
 			If (CObj(_approvedDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _approvedDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_approvedDate) IsNot Nothing) Then
 				_approvedDate = value
-				OnPropertyChanged("ApprovedDate")
 				_items = Nothing
+				OnPropertyChanged("ApprovedDate")
 			End If
 		End Set
 	End Property

@@ -23,11 +23,11 @@ Public Class PurchaseOrderDetails
 		Set(value As Long)
 			If _orderNumber <> value Then
 				_orderNumber = value
-				OnPropertyChanged("OrderNumber")
 				' Clearing the cached Items dictionary makes its next read rebuild from the
 				' current fields. Every setter does this, so a new property must do the same
 				' or Items will show stale values.
 				_items = Nothing
+				OnPropertyChanged("OrderNumber")
 			End If
 		End Set
 	End Property
@@ -44,8 +44,8 @@ Public Class PurchaseOrderDetails
 			' "abc" to "ABC" counts as a change.
 			If (_item Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _item.Equals(value)) OrElse (value Is Nothing AndAlso _item IsNot Nothing) Then
 				_item = value
-				OnPropertyChanged("Item")
 				_items = Nothing
+				OnPropertyChanged("Item")
 			End If
 		End Set
 	End Property
@@ -59,8 +59,8 @@ Public Class PurchaseOrderDetails
 		Set(value As String)
 			If (_itemCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso _itemCode IsNot Nothing) Then
 				_itemCode = value
-				OnPropertyChanged("ItemCode")
 				_items = Nothing
+				OnPropertyChanged("ItemCode")
 			End If
 		End Set
 	End Property
@@ -74,8 +74,8 @@ Public Class PurchaseOrderDetails
 		Set(value As String)
 			If (_purchaseUnit Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _purchaseUnit.Equals(value)) OrElse (value Is Nothing AndAlso _purchaseUnit IsNot Nothing) Then
 				_purchaseUnit = value
-				OnPropertyChanged("PurchaseUnit")
 				_items = Nothing
+				OnPropertyChanged("PurchaseUnit")
 			End If
 		End Set
 	End Property
@@ -91,8 +91,8 @@ Public Class PurchaseOrderDetails
 			' notification. The <> operator would report NaN as always changed.
 			If Not _orderQty.Equals(value) Then
 				_orderQty = value
-				OnPropertyChanged("OrderQty")
 				_items = Nothing
+				OnPropertyChanged("OrderQty")
 			End If
 		End Set
 	End Property
@@ -106,8 +106,8 @@ Public Class PurchaseOrderDetails
 		Set(value As Double)
 			If Not _receiveQty.Equals(value) Then
 				_receiveQty = value
-				OnPropertyChanged("ReceiveQty")
 				_items = Nothing
+				OnPropertyChanged("ReceiveQty")
 			End If
 		End Set
 	End Property
@@ -121,8 +121,8 @@ Public Class PurchaseOrderDetails
 		Set(value As Double)
 			If Not _creditQty.Equals(value) Then
 				_creditQty = value
-				OnPropertyChanged("CreditQty")
 				_items = Nothing
+				OnPropertyChanged("CreditQty")
 			End If
 		End Set
 	End Property
@@ -136,8 +136,8 @@ Public Class PurchaseOrderDetails
 		Set(value As Double)
 			If Not _invoiceQty.Equals(value) Then
 				_invoiceQty = value
-				OnPropertyChanged("InvoiceQty")
 				_items = Nothing
+				OnPropertyChanged("InvoiceQty")
 			End If
 		End Set
 	End Property
@@ -151,8 +151,8 @@ Public Class PurchaseOrderDetails
 		Set(value As Decimal)
 			If _expectedAmount <> value Then
 				_expectedAmount = value
-				OnPropertyChanged("ExpectedAmount")
 				_items = Nothing
+				OnPropertyChanged("ExpectedAmount")
 			End If
 		End Set
 	End Property
@@ -166,8 +166,8 @@ Public Class PurchaseOrderDetails
 		Set(value As Decimal)
 			If _extendedAmount <> value Then
 				_extendedAmount = value
-				OnPropertyChanged("ExtendedAmount")
 				_items = Nothing
+				OnPropertyChanged("ExtendedAmount")
 			End If
 		End Set
 	End Property
@@ -181,8 +181,8 @@ Public Class PurchaseOrderDetails
 		Set(value As Decimal)
 			If _expectedTaxAmount <> value Then
 				_expectedTaxAmount = value
-				OnPropertyChanged("ExpectedTaxAmount")
 				_items = Nothing
+				OnPropertyChanged("ExpectedTaxAmount")
 			End If
 		End Set
 	End Property
@@ -196,8 +196,8 @@ Public Class PurchaseOrderDetails
 		Set(value As Decimal)
 			If _invoiceAmount <> value Then
 				_invoiceAmount = value
-				OnPropertyChanged("InvoiceAmount")
 				_items = Nothing
+				OnPropertyChanged("InvoiceAmount")
 			End If
 		End Set
 	End Property
@@ -211,8 +211,8 @@ Public Class PurchaseOrderDetails
 		Set(value As Decimal)
 			If _unitPrice <> value Then
 				_unitPrice = value
-				OnPropertyChanged("UnitPrice")
 				_items = Nothing
+				OnPropertyChanged("UnitPrice")
 			End If
 		End Set
 	End Property
@@ -226,8 +226,8 @@ Public Class PurchaseOrderDetails
 		Set(value As Integer)
 			If _sortOrder <> value Then
 				_sortOrder = value
-				OnPropertyChanged("SortOrder")
 				_items = Nothing
+				OnPropertyChanged("SortOrder")
 			End If
 		End Set
 	End Property

@@ -318,10 +318,10 @@ Public Class ReceiptAdviceDetailImport
             ' case-sensitive, so "abc" to "ABC" counts as a change and raises PropertyChanged.
             If (_vendorItemCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _vendorItemCode.Equals(value)) OrElse (value Is Nothing AndAlso _vendorItemCode IsNot Nothing) Then
                 _vendorItemCode = value
-                OnPropertyChanged("VendorItemCode")
                 ' Clearing the cached Items dictionary makes it rebuild from the fields on its
                 ' next read. Every setter must do this, or Items keeps serving stale values.
                 _items = Nothing
+                OnPropertyChanged("VendorItemCode")
             End If
         End Set
     End Property
@@ -335,8 +335,8 @@ Public Class ReceiptAdviceDetailImport
             ' that Validate checks for.
             If Not _receivedQuantity.Equals(value) Then
                 _receivedQuantity = value
-                OnPropertyChanged("ReceivedQuantity")
                 _items = Nothing
+                OnPropertyChanged("ReceivedQuantity")
             End If
         End Set
     End Property
@@ -347,8 +347,8 @@ Public Class ReceiptAdviceDetailImport
         Set(ByVal value As Long)
             If Not _itemId.Equals(value) Then
                 _itemId = value
-                OnPropertyChanged("ItemId")
                 _items = Nothing
+                OnPropertyChanged("ItemId")
             End If
         End Set
     End Property
@@ -359,8 +359,8 @@ Public Class ReceiptAdviceDetailImport
         Set(ByVal value As String)
             If (_itemCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso _itemCode IsNot Nothing) Then
                 _itemCode = value
-                OnPropertyChanged("ItemCode")
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -371,8 +371,8 @@ Public Class ReceiptAdviceDetailImport
         Set(ByVal value As Double)
             If Not _orderedQuantity.Equals(value) Then
                 _orderedQuantity = value
-                OnPropertyChanged("OrderedQuantity")
                 _items = Nothing
+                OnPropertyChanged("OrderedQuantity")
             End If
         End Set
     End Property
@@ -383,8 +383,8 @@ Public Class ReceiptAdviceDetailImport
         Set(ByVal value As Double)
             If Not _shippedQuantity.Equals(value) Then
                 _shippedQuantity = value
-                OnPropertyChanged("ShippedQuantity")
                 _items = Nothing
+                OnPropertyChanged("ShippedQuantity")
             End If
         End Set
     End Property
@@ -395,8 +395,8 @@ Public Class ReceiptAdviceDetailImport
         Set(ByVal value As String)
             If (_purchaseUnit Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _purchaseUnit.Equals(value)) OrElse (value Is Nothing AndAlso _purchaseUnit IsNot Nothing) Then
                 _purchaseUnit = value
-                OnPropertyChanged("PurchaseUnit")
                 _items = Nothing
+                OnPropertyChanged("PurchaseUnit")
             End If
         End Set
     End Property
@@ -408,8 +408,8 @@ Public Class ReceiptAdviceDetailImport
             ' Decimal.MinValue marks a price that was not supplied. Validate does not check it.
             If Not _purchasePrice.Equals(value) Then
                 _purchasePrice = value
-                OnPropertyChanged("PurchasePrice")
                 _items = Nothing
+                OnPropertyChanged("PurchasePrice")
             End If
         End Set
     End Property
@@ -420,8 +420,8 @@ Public Class ReceiptAdviceDetailImport
         Set(ByVal value As String)
             If (_description Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _description.Equals(value)) OrElse (value Is Nothing AndAlso _description IsNot Nothing) Then
                 _description = value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -432,8 +432,8 @@ Public Class ReceiptAdviceDetailImport
         Set(ByVal value As Boolean)
             If Not _isInOrder.Equals(value) Then
                 _isInOrder = value
-                OnPropertyChanged("IsInOrder")
                 _items = Nothing
+                OnPropertyChanged("IsInOrder")
             End If
         End Set
     End Property
@@ -444,8 +444,8 @@ Public Class ReceiptAdviceDetailImport
         Set(ByVal value As Boolean)
             If Not _isInImport.Equals(value) Then
                 _isInImport = value
-                OnPropertyChanged("IsInImport")
                 _items = Nothing
+                OnPropertyChanged("IsInImport")
             End If
         End Set
     End Property
@@ -456,8 +456,8 @@ Public Class ReceiptAdviceDetailImport
         Set(ByVal value As Boolean)
             If Not _isMatchedOrder.Equals(value) Then
                 _isMatchedOrder = value
-                OnPropertyChanged("IsMatchedOrder")
                 _items = Nothing
+                OnPropertyChanged("IsMatchedOrder")
             End If
         End Set
     End Property

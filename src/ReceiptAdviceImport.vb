@@ -239,8 +239,8 @@ Public Class ReceiptAdviceImport
             ' differs. Assigning the same value does nothing.
             If _orderNumber <> value OrElse _orderNumber = Nothing AndAlso value <> Nothing OrElse value = Nothing AndAlso _orderNumber <> Nothing Then
                 _orderNumber = value
-                OnPropertyChanged("OrderNumber")
                 _items = Nothing
+                OnPropertyChanged("OrderNumber")
             End If
         End Set
     End Property
@@ -251,8 +251,8 @@ Public Class ReceiptAdviceImport
         Set(ByVal value As Date)
             If _receiptIssueDate <> value OrElse _receiptIssueDate = Nothing AndAlso value <> Nothing OrElse value = Nothing AndAlso _receiptIssueDate <> Nothing Then
                 _receiptIssueDate = value
-                OnPropertyChanged("ReceiptIssueDate")
                 _items = Nothing
+                OnPropertyChanged("ReceiptIssueDate")
             End If
         End Set
     End Property
@@ -263,8 +263,8 @@ Public Class ReceiptAdviceImport
         Set(ByVal value As Date)
             If _deliveryDate <> value OrElse _deliveryDate = Nothing AndAlso value <> Nothing OrElse value = Nothing AndAlso _deliveryDate <> Nothing Then
                 _deliveryDate = value
-                OnPropertyChanged("DeliveryDate")
                 _items = Nothing
+                OnPropertyChanged("DeliveryDate")
             End If
         End Set
     End Property
@@ -275,8 +275,8 @@ Public Class ReceiptAdviceImport
         Set(ByVal value As Long)
             If _entityId <> value OrElse _entityId = Nothing AndAlso value <> Nothing OrElse value = Nothing AndAlso _entityId <> Nothing Then
                 _entityId = value
-                OnPropertyChanged("EntityId")
                 _items = Nothing
+                OnPropertyChanged("EntityId")
             End If
         End Set
     End Property
@@ -289,8 +289,8 @@ Public Class ReceiptAdviceImport
             ' to null does nothing.
             If _entity Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso Not _entity.Equals(value) OrElse value Is Nothing AndAlso _entity IsNot Nothing Then
                 _entity = value
-                OnPropertyChanged("Entity")
                 _items = Nothing
+                OnPropertyChanged("Entity")
             End If
         End Set
     End Property
@@ -301,8 +301,8 @@ Public Class ReceiptAdviceImport
         Set(ByVal value As Date)
             If _receivedDate <> value OrElse _receivedDate = Nothing AndAlso value <> Nothing OrElse value = Nothing AndAlso _receivedDate <> Nothing Then
                 _receivedDate = value
-                OnPropertyChanged("ReceivedDate")
                 _items = Nothing
+                OnPropertyChanged("ReceivedDate")
             End If
         End Set
     End Property
@@ -313,8 +313,8 @@ Public Class ReceiptAdviceImport
         Set(ByVal value As Long)
             If _vendorId <> value OrElse _vendorId = Nothing AndAlso value <> Nothing OrElse value = Nothing AndAlso _vendorId <> Nothing Then
                 _vendorId = value
-                OnPropertyChanged("VendorId")
                 _items = Nothing
+                OnPropertyChanged("VendorId")
             End If
         End Set
     End Property
@@ -325,8 +325,8 @@ Public Class ReceiptAdviceImport
         Set(ByVal value As String)
             If _vendor Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso Not _vendor.Equals(value) OrElse value Is Nothing AndAlso _vendor IsNot Nothing Then
                 _vendor = value
-                OnPropertyChanged("Vendor")
                 _items = Nothing
+                OnPropertyChanged("Vendor")
             End If
         End Set
     End Property
@@ -337,8 +337,8 @@ Public Class ReceiptAdviceImport
         Set(ByVal value As String)
             If _invoiceNumber Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso Not _invoiceNumber.Equals(value) OrElse value Is Nothing AndAlso _invoiceNumber IsNot Nothing Then
                 _invoiceNumber = value
-                OnPropertyChanged("InvoiceNumber")
                 _items = Nothing
+                OnPropertyChanged("InvoiceNumber")
             End If
         End Set
     End Property

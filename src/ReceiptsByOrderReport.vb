@@ -80,8 +80,8 @@ Public Class ReceiptsByOrderReport
                 ' The field is assigned before the event is raised, so a handler that reads
                 ' the property sees the new value.
                 _orderID = value
-                OnPropertyChanged("OrderID")
                 _items = Nothing
+                OnPropertyChanged("OrderID")
             End If
         End Set
     End Property
@@ -96,8 +96,8 @@ Public Class ReceiptsByOrderReport
             ' and so does Nothing to String.Empty.
             If (_inventoryItemCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _inventoryItemCode.Equals(value)) OrElse (value Is Nothing AndAlso _inventoryItemCode IsNot Nothing) Then
                 _inventoryItemCode = value
-                OnPropertyChanged("InventoryItemCode")
                 _items = Nothing
+                OnPropertyChanged("InventoryItemCode")
             End If
         End Set
     End Property
@@ -109,8 +109,8 @@ Public Class ReceiptsByOrderReport
         Set(ByVal value As String)
             If (_description Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _description.Equals(value)) OrElse (value Is Nothing AndAlso _description IsNot Nothing) Then
                 _description = value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -124,8 +124,8 @@ Public Class ReceiptsByOrderReport
             ' those assignments raises a change.
             If (CObj(_fOrdered_qty) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _fOrdered_qty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_fOrdered_qty) IsNot Nothing) Then
                 _fOrdered_qty = value
-                OnPropertyChanged("fOrdered_qty")
                 _items = Nothing
+                OnPropertyChanged("fOrdered_qty")
             End If
         End Set
     End Property
@@ -140,8 +140,8 @@ Public Class ReceiptsByOrderReport
             ' kept.
             If (CObj(_distributionAuthoriseDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _distributionAuthoriseDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_distributionAuthoriseDate) IsNot Nothing) Then
                 _distributionAuthoriseDate = value
-                OnPropertyChanged("DistributionAuthoriseDate")
                 _items = Nothing
+                OnPropertyChanged("DistributionAuthoriseDate")
             End If
         End Set
     End Property
@@ -153,8 +153,8 @@ Public Class ReceiptsByOrderReport
         Set(ByVal value As String)
             If (_entity Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _entity.Equals(value)) OrElse (value Is Nothing AndAlso _entity IsNot Nothing) Then
                 _entity = value
-                OnPropertyChanged("Entity")
                 _items = Nothing
+                OnPropertyChanged("Entity")
             End If
         End Set
     End Property
@@ -166,8 +166,8 @@ Public Class ReceiptsByOrderReport
         Set(ByVal value As Integer)
             If (CObj(_iTransaction_Num) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _iTransaction_Num.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_iTransaction_Num) IsNot Nothing) Then
                 _iTransaction_Num = value
-                OnPropertyChanged("iTransaction_Num")
                 _items = Nothing
+                OnPropertyChanged("iTransaction_Num")
             End If
         End Set
     End Property
@@ -179,8 +179,8 @@ Public Class ReceiptsByOrderReport
         Set(ByVal value As DateTime)
             If (CObj(_applydate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _applydate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_applydate) IsNot Nothing) Then
                 _applydate = value
-                OnPropertyChanged("applydate")
                 _items = Nothing
+                OnPropertyChanged("applydate")
             End If
         End Set
     End Property
@@ -192,8 +192,8 @@ Public Class ReceiptsByOrderReport
         Set(ByVal value As Double)
             If (CObj(_purchaseamt) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _purchaseamt.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_purchaseamt) IsNot Nothing) Then
                 _purchaseamt = value
-                OnPropertyChanged("Purchaseamt")
                 _items = Nothing
+                OnPropertyChanged("Purchaseamt")
             End If
         End Set
     End Property
@@ -205,8 +205,8 @@ Public Class ReceiptsByOrderReport
         Set(ByVal value As Double)
             If (CObj(_purchaseUnitCost) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _purchaseUnitCost.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_purchaseUnitCost) IsNot Nothing) Then
                 _purchaseUnitCost = value
-                OnPropertyChanged("PurchaseUnitCost")
                 _items = Nothing
+                OnPropertyChanged("PurchaseUnitCost")
             End If
         End Set
     End Property
@@ -218,8 +218,8 @@ Public Class ReceiptsByOrderReport
         Set(ByVal value As String)
             If (_purchaseUnit Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _purchaseUnit.Equals(value)) OrElse (value Is Nothing AndAlso _purchaseUnit IsNot Nothing) Then
                 _purchaseUnit = value
-                OnPropertyChanged("PurchaseUnit")
                 _items = Nothing
+                OnPropertyChanged("PurchaseUnit")
             End If
         End Set
     End Property
@@ -231,8 +231,8 @@ Public Class ReceiptsByOrderReport
         Set(ByVal value As Double)
             If (CObj(_totalInventorycost) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _totalInventorycost.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_totalInventorycost) IsNot Nothing) Then
                 _totalInventorycost = value
-                OnPropertyChanged("totalInventorycost")
                 _items = Nothing
+                OnPropertyChanged("totalInventorycost")
             End If
         End Set
     End Property
@@ -244,8 +244,8 @@ Public Class ReceiptsByOrderReport
         Set(ByVal value As String)
             If (_itemCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso _itemCode IsNot Nothing) Then
                 _itemCode = value
-                OnPropertyChanged("ItemCode")
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -257,8 +257,8 @@ Public Class ReceiptsByOrderReport
         Set(ByVal value As String)
             If (_sYourReference Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _sYourReference.Equals(value)) OrElse (value Is Nothing AndAlso _sYourReference IsNot Nothing) Then
                 _sYourReference = value
-                OnPropertyChanged("sYourReference")
                 _items = Nothing
+                OnPropertyChanged("sYourReference")
             End If
         End Set
     End Property
@@ -270,8 +270,8 @@ Public Class ReceiptsByOrderReport
         Set(ByVal value As String)
             If (_vendorName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _vendorName.Equals(value)) OrElse (value Is Nothing AndAlso _vendorName IsNot Nothing) Then
                 _vendorName = value
-                OnPropertyChanged("VendorName")
                 _items = Nothing
+                OnPropertyChanged("VendorName")
             End If
         End Set
     End Property
@@ -285,8 +285,8 @@ Public Class ReceiptsByOrderReport
             ' change.
             If (CObj(_locationSortOrder) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _locationSortOrder.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_locationSortOrder) IsNot Nothing) Then
                 _locationSortOrder = value
-                OnPropertyChanged("LocationSortOrder")
                 _items = Nothing
+                OnPropertyChanged("LocationSortOrder")
             End If
         End Set
     End Property
@@ -298,8 +298,8 @@ Public Class ReceiptsByOrderReport
         Set(ByVal value As Long)
             If (CObj(_travelPath) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _travelPath.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_travelPath) IsNot Nothing) Then
                 _travelPath = value
-                OnPropertyChanged("TravelPath")
                 _items = Nothing
+                OnPropertyChanged("TravelPath")
             End If
         End Set
     End Property
@@ -311,8 +311,8 @@ Public Class ReceiptsByOrderReport
         Set(ByVal value As String)
             If (_group Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _group.Equals(value)) OrElse (value Is Nothing AndAlso _group IsNot Nothing) Then
                 _group = value
-                OnPropertyChanged("Group")
                 _items = Nothing
+                OnPropertyChanged("Group")
             End If
         End Set
     End Property
@@ -324,8 +324,8 @@ Public Class ReceiptsByOrderReport
         Set(ByVal value As String)
             If (_subGroup Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _subGroup.Equals(value)) OrElse (value Is Nothing AndAlso _subGroup IsNot Nothing) Then
                 _subGroup = value
-                OnPropertyChanged("SubGroup")
                 _items = Nothing
+                OnPropertyChanged("SubGroup")
             End If
         End Set
     End Property

@@ -76,11 +76,10 @@ Public Class ReceiveDetailReport
 				' VB is case-insensitive, so Value here is the setter parameter and not the
 				' Value property of this class.
 				_entityID = Value
-				OnPropertyChanged("EntityID")
-				' The cache is cleared only after OnPropertyChanged returns. Anything that
-				' reads Items from inside that call gets the dictionary built before this
-				' change.
+				' The cache is cleared before OnPropertyChanged, so anything that reads Items
+				' from inside that call sees the new value.
 				_items = Nothing
+				OnPropertyChanged("EntityID")
 			End If
 		End Set
 	End Property
@@ -94,8 +93,8 @@ Public Class ReceiveDetailReport
 			' treated as unchanged, is not stored, and raises no event.
 			If (CObj(_startDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso _startDate.Equals(value) = False) OrElse (CObj(value) Is Nothing AndAlso CObj(_startDate) IsNot Nothing)) Then
 				_startDate = Value
-				OnPropertyChanged("StartDate")
 				_items = Nothing
+				OnPropertyChanged("StartDate")
 			End If
 		End Set
 	End Property
@@ -107,8 +106,8 @@ Public Class ReceiveDetailReport
 		Set(ByVal value As Date)
 			If (CObj(_endDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso _endDate.Equals(value) = False) OrElse (CObj(value) Is Nothing AndAlso CObj(_endDate) IsNot Nothing)) Then
 				_endDate = Value
-				OnPropertyChanged("EndDate")
 				_items = Nothing
+				OnPropertyChanged("EndDate")
 			End If
 		End Set
 	End Property
@@ -123,8 +122,8 @@ Public Class ReceiveDetailReport
 			' and back. An empty string counts as a value, distinct from Nothing.
 			If (_entity Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso _entity.Equals(value) = False) OrElse (value Is Nothing AndAlso _entity IsNot Nothing)) Then
 				_entity = Value
-				OnPropertyChanged("Entity")
 				_items = Nothing
+				OnPropertyChanged("Entity")
 			End If
 		End Set
 	End Property
@@ -136,8 +135,8 @@ Public Class ReceiveDetailReport
 		Set(ByVal value As String)
 			If (_suppliercode Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso _suppliercode.Equals(value) = False) OrElse (value Is Nothing AndAlso _suppliercode IsNot Nothing)) Then
 				_suppliercode = Value
-				OnPropertyChanged("suppliercode")
 				_items = Nothing
+				OnPropertyChanged("suppliercode")
 			End If
 		End Set
 	End Property
@@ -149,8 +148,8 @@ Public Class ReceiveDetailReport
 		Set(ByVal value As String)
 			If (_vendorName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso _vendorName.Equals(value) = False) OrElse (value Is Nothing AndAlso _vendorName IsNot Nothing)) Then
 				_vendorName = Value
-				OnPropertyChanged("VendorName")
 				_items = Nothing
+				OnPropertyChanged("VendorName")
 			End If
 		End Set
 	End Property
@@ -162,8 +161,8 @@ Public Class ReceiveDetailReport
 		Set(ByVal value As String)
 			If (_contactPhone Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso _contactPhone.Equals(value) = False) OrElse (value Is Nothing AndAlso _contactPhone IsNot Nothing)) Then
 				_contactPhone = Value
-				OnPropertyChanged("ContactPhone")
 				_items = Nothing
+				OnPropertyChanged("ContactPhone")
 			End If
 		End Set
 	End Property
@@ -175,8 +174,8 @@ Public Class ReceiveDetailReport
 		Set(ByVal value As Integer)
 			If (CObj(_pO_Number) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso _pO_Number.Equals(value) = False) OrElse (CObj(value) Is Nothing AndAlso CObj(_pO_Number) IsNot Nothing)) Then
 				_pO_Number = Value
-				OnPropertyChanged("PO_Number")
 				_items = Nothing
+				OnPropertyChanged("PO_Number")
 			End If
 		End Set
 	End Property
@@ -188,8 +187,8 @@ Public Class ReceiveDetailReport
 		Set(ByVal value As String)
 			If (_blanketOrderNo Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso _blanketOrderNo.Equals(value) = False) OrElse (value Is Nothing AndAlso _blanketOrderNo IsNot Nothing)) Then
 				_blanketOrderNo = Value
-				OnPropertyChanged("BlanketOrderNo")
 				_items = Nothing
+				OnPropertyChanged("BlanketOrderNo")
 			End If
 		End Set
 	End Property
@@ -201,8 +200,8 @@ Public Class ReceiveDetailReport
 		Set(ByVal value As String)
 			If (_sYourreference Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso _sYourreference.Equals(value) = False) OrElse (value Is Nothing AndAlso _sYourreference IsNot Nothing)) Then
 				_sYourreference = Value
-				OnPropertyChanged("sYourreference")
 				_items = Nothing
+				OnPropertyChanged("sYourreference")
 			End If
 		End Set
 	End Property
@@ -214,8 +213,8 @@ Public Class ReceiveDetailReport
 		Set(ByVal value As Date)
 			If (CObj(_orderDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso _orderDate.Equals(value) = False) OrElse (CObj(value) Is Nothing AndAlso CObj(_orderDate) IsNot Nothing)) Then
 				_orderDate = Value
-				OnPropertyChanged("OrderDate")
 				_items = Nothing
+				OnPropertyChanged("OrderDate")
 			End If
 		End Set
 	End Property
@@ -227,8 +226,8 @@ Public Class ReceiveDetailReport
 		Set(ByVal value As Date)
 			If (CObj(_deliveryDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso _deliveryDate.Equals(value) = False) OrElse (CObj(value) Is Nothing AndAlso CObj(_deliveryDate) IsNot Nothing)) Then
 				_deliveryDate = Value
-				OnPropertyChanged("DeliveryDate")
 				_items = Nothing
+				OnPropertyChanged("DeliveryDate")
 			End If
 		End Set
 	End Property
@@ -240,8 +239,8 @@ Public Class ReceiveDetailReport
 		Set(ByVal value As Double)
 			If (CObj(_mTax_amt) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso _mTax_amt.Equals(value) = False) OrElse (CObj(value) Is Nothing AndAlso CObj(_mTax_amt) IsNot Nothing)) Then
 				_mTax_amt = Value
-				OnPropertyChanged("mTax_amt")
 				_items = Nothing
+				OnPropertyChanged("mTax_amt")
 			End If
 		End Set
 	End Property
@@ -253,8 +252,8 @@ Public Class ReceiveDetailReport
 		Set(ByVal value As Integer)
 			If (CObj(_overWriteTax) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso _overWriteTax.Equals(value) = False) OrElse (CObj(value) Is Nothing AndAlso CObj(_overWriteTax) IsNot Nothing)) Then
 				_overWriteTax = Value
-				OnPropertyChanged("OverWriteTax")
 				_items = Nothing
+				OnPropertyChanged("OverWriteTax")
 			End If
 		End Set
 	End Property
@@ -266,8 +265,8 @@ Public Class ReceiveDetailReport
 		Set(ByVal value As Double)
 			If (CObj(_overWrittenTaxAmt) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso _overWrittenTaxAmt.Equals(value) = False) OrElse (CObj(value) Is Nothing AndAlso CObj(_overWrittenTaxAmt) IsNot Nothing)) Then
 				_overWrittenTaxAmt = Value
-				OnPropertyChanged("OverWrittenTaxAmt")
 				_items = Nothing
+				OnPropertyChanged("OverWrittenTaxAmt")
 			End If
 		End Set
 	End Property
@@ -279,8 +278,8 @@ Public Class ReceiveDetailReport
 		Set(ByVal value As String)
 			If (_itemCode Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso _itemCode.Equals(value) = False) OrElse (value Is Nothing AndAlso _itemCode IsNot Nothing)) Then
 				_itemCode = Value
-				OnPropertyChanged("ItemCode")
 				_items = Nothing
+				OnPropertyChanged("ItemCode")
 			End If
 		End Set
 	End Property
@@ -292,8 +291,8 @@ Public Class ReceiveDetailReport
 		Set(ByVal value As String)
 			If (_classCode Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso _classCode.Equals(value) = False) OrElse (value Is Nothing AndAlso _classCode IsNot Nothing)) Then
 				_classCode = Value
-				OnPropertyChanged("ClassCode")
 				_items = Nothing
+				OnPropertyChanged("ClassCode")
 			End If
 		End Set
 	End Property
@@ -305,8 +304,8 @@ Public Class ReceiveDetailReport
 		Set(ByVal value As String)
 			If (_description Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso _description.Equals(value) = False) OrElse (value Is Nothing AndAlso _description IsNot Nothing)) Then
 				_description = Value
-				OnPropertyChanged("Description")
 				_items = Nothing
+				OnPropertyChanged("Description")
 			End If
 		End Set
 	End Property
@@ -321,8 +320,8 @@ Public Class ReceiveDetailReport
 			' and raises no event.
 			If (CObj(_ordered) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso _ordered.Equals(value) = False) OrElse (CObj(value) Is Nothing AndAlso CObj(_ordered) IsNot Nothing)) Then
 				_ordered = Value
-				OnPropertyChanged("Ordered")
 				_items = Nothing
+				OnPropertyChanged("Ordered")
 			End If
 		End Set
 	End Property
@@ -334,8 +333,8 @@ Public Class ReceiveDetailReport
 		Set(ByVal value As Double)
 			If (CObj(_received) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso _received.Equals(value) = False) OrElse (CObj(value) Is Nothing AndAlso CObj(_received) IsNot Nothing)) Then
 				_received = Value
-				OnPropertyChanged("Received")
 				_items = Nothing
+				OnPropertyChanged("Received")
 			End If
 		End Set
 	End Property
@@ -347,8 +346,8 @@ Public Class ReceiveDetailReport
 		Set(ByVal value As Double)
 			If (CObj(_outstand) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso _outstand.Equals(value) = False) OrElse (CObj(value) Is Nothing AndAlso CObj(_outstand) IsNot Nothing)) Then
 				_outstand = Value
-				OnPropertyChanged("Outstand")
 				_items = Nothing
+				OnPropertyChanged("Outstand")
 			End If
 		End Set
 	End Property
@@ -360,8 +359,8 @@ Public Class ReceiveDetailReport
 		Set(ByVal value As Double)
 			If (CObj(_unit_rate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso _unit_rate.Equals(value) = False) OrElse (CObj(value) Is Nothing AndAlso CObj(_unit_rate) IsNot Nothing)) Then
 				_unit_rate = Value
-				OnPropertyChanged("Unit_rate")
 				_items = Nothing
+				OnPropertyChanged("Unit_rate")
 			End If
 		End Set
 	End Property
@@ -373,8 +372,8 @@ Public Class ReceiveDetailReport
 		Set(ByVal value As String)
 			If (_cTN_Qty Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso _cTN_Qty.Equals(value) = False) OrElse (value Is Nothing AndAlso _cTN_Qty IsNot Nothing)) Then
 				_cTN_Qty = Value
-				OnPropertyChanged("CTN_Qty")
 				_items = Nothing
+				OnPropertyChanged("CTN_Qty")
 			End If
 		End Set
 	End Property
@@ -388,8 +387,8 @@ Public Class ReceiveDetailReport
 				' The parameter named value hides the Value property inside this setter, so
 				' the right-hand side is always the incoming argument.
 				_value = value
-				OnPropertyChanged("Value")
 				_items = Nothing
+				OnPropertyChanged("Value")
 			End If
 		End Set
 	End Property
@@ -401,8 +400,8 @@ Public Class ReceiveDetailReport
 		Set(ByVal value As Double)
 			If (CObj(_addedOnReceive) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso _addedOnReceive.Equals(value) = False) OrElse (CObj(value) Is Nothing AndAlso CObj(_addedOnReceive) IsNot Nothing)) Then
 				_addedOnReceive = Value
-				OnPropertyChanged("AddedOnReceive")
 				_items = Nothing
+				OnPropertyChanged("AddedOnReceive")
 			End If
 		End Set
 	End Property
@@ -414,8 +413,8 @@ Public Class ReceiveDetailReport
 		Set(ByVal value As Int64)
 			If (CObj(_locationSortOrder) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso _locationSortOrder.Equals(value) = False) OrElse (CObj(value) Is Nothing AndAlso CObj(_locationSortOrder) IsNot Nothing)) Then
 				_locationSortOrder = Value
-				OnPropertyChanged("LocationSortOrder")
 				_items = Nothing
+				OnPropertyChanged("LocationSortOrder")
 			End If
 		End Set
 	End Property
@@ -427,8 +426,8 @@ Public Class ReceiveDetailReport
 		Set(ByVal value As Int64)
 			If (CObj(_travelPath) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso _travelPath.Equals(value) = False) OrElse (CObj(value) Is Nothing AndAlso CObj(_travelPath) IsNot Nothing)) Then
 				_travelPath = Value
-				OnPropertyChanged("TravelPath")
 				_items = Nothing
+				OnPropertyChanged("TravelPath")
 			End If
 		End Set
 	End Property
@@ -440,8 +439,8 @@ Public Class ReceiveDetailReport
 		Set(ByVal value As String)
 			If (_group Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso _group.Equals(value) = False) OrElse (value Is Nothing AndAlso _group IsNot Nothing)) Then
 				_group = Value
-				OnPropertyChanged("Group")
 				_items = Nothing
+				OnPropertyChanged("Group")
 			End If
 		End Set
 	End Property
@@ -453,8 +452,8 @@ Public Class ReceiveDetailReport
 		Set(ByVal value As String)
 			If (_subGroup Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso _subGroup.Equals(value) = False) OrElse (value Is Nothing AndAlso _subGroup IsNot Nothing)) Then
 				_subGroup = Value
-				OnPropertyChanged("SubGroup")
 				_items = Nothing
+				OnPropertyChanged("SubGroup")
 			End If
 		End Set
 	End Property
@@ -466,8 +465,8 @@ Public Class ReceiveDetailReport
 		Set(ByVal value As String)
 			If (_sItem_cd Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso _sItem_cd.Equals(value) = False) OrElse (value Is Nothing AndAlso _sItem_cd IsNot Nothing)) Then
 				_sItem_cd = Value
-				OnPropertyChanged("sItem_cd")
 				_items = Nothing
+				OnPropertyChanged("sItem_cd")
 			End If
 		End Set
 	End Property
@@ -479,8 +478,8 @@ Public Class ReceiveDetailReport
 		Set(ByVal value As String)
 			If (_sDescription Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso _sDescription.Equals(value) = False) OrElse (value Is Nothing AndAlso _sDescription IsNot Nothing)) Then
 				_sDescription = Value
-				OnPropertyChanged("sDescription")
 				_items = Nothing
+				OnPropertyChanged("sDescription")
 			End If
 		End Set
 	End Property

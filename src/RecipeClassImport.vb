@@ -243,8 +243,8 @@ Public Class RecipeClassImport
 			' ordinally.
 			If Me._classCode Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not Me._classCode.Equals(value) OrElse value Is Nothing AndAlso Not Me._classCode Is Nothing) Then
 				Me._classCode = value
-				Me.OnPropertyChanged("ClassCode")
 				Me._items = Nothing
+				Me.OnPropertyChanged("ClassCode")
 			End If
 		End Set
 	End Property
@@ -258,8 +258,8 @@ Public Class RecipeClassImport
 		Set(ByVal value As String)
 			If Me._recipeUOM Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not Me._recipeUOM.Equals(value) OrElse value Is Nothing AndAlso Not Me._recipeUOM Is Nothing) Then
 				Me._recipeUOM = value
-				Me.OnPropertyChanged("RecipeUOM")
 				Me._items = Nothing
+				Me.OnPropertyChanged("RecipeUOM")
 			End If
 		End Set
 	End Property
@@ -275,8 +275,8 @@ Public Class RecipeClassImport
 			' the value changed.
 			If CObj(Me._quantity) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not Me._quantity.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(Me._quantity) Is Nothing) Then
 				Me._quantity = value
-				Me.OnPropertyChanged("Quantity")
 				Me._items = Nothing
+				Me.OnPropertyChanged("Quantity")
 			End If
 		End Set
 	End Property
@@ -290,8 +290,8 @@ Public Class RecipeClassImport
 		Set(ByVal value As String)
 			If Me._zone Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not Me._zone.Equals(value) OrElse value Is Nothing AndAlso Not Me._zone Is Nothing) Then
 				Me._zone = value
-				Me.OnPropertyChanged("Zone")
 				Me._items = Nothing
+				Me.OnPropertyChanged("Zone")
 			End If
 		End Set
 	End Property
@@ -305,8 +305,8 @@ Public Class RecipeClassImport
 		Set(ByVal value As String)
 			If Me._serviceType Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not Me._serviceType.Equals(value) OrElse value Is Nothing AndAlso Not Me._serviceType Is Nothing) Then
 				Me._serviceType = value
-				Me.OnPropertyChanged("ServiceType")
 				Me._items = Nothing
+				Me.OnPropertyChanged("ServiceType")
 			End If
 		End Set
 	End Property
@@ -324,8 +324,8 @@ Public Class RecipeClassImport
 		Set(ByVal value As String)
 			If Me._classification Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not Me._classification.Equals(value) OrElse value Is Nothing AndAlso Not Me._classification Is Nothing) Then
 				Me._classification = value
-				Me.OnPropertyChanged("Classification")
 				Me._items = Nothing
+				Me.OnPropertyChanged("Classification")
 			End If
 		End Set
 	End Property
@@ -339,8 +339,8 @@ Public Class RecipeClassImport
 		Set(ByVal value As Decimal)
 			If CObj(Me._wastePercentage) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not Me._wastePercentage.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(Me._wastePercentage) Is Nothing) Then
 				Me._wastePercentage = value
-				Me.OnPropertyChanged("WastePercentage")
 				Me._items = Nothing
+				Me.OnPropertyChanged("WastePercentage")
 			End If
 		End Set
 	End Property
@@ -354,8 +354,8 @@ Public Class RecipeClassImport
 		Set(ByVal value As String)
 			If Me._performVarianceAnalysis Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not Me._performVarianceAnalysis.Equals(value) OrElse value Is Nothing AndAlso Not Me._performVarianceAnalysis Is Nothing) Then
 				Me._performVarianceAnalysis = value
-				Me.OnPropertyChanged("PerformVarianceAnalysis")
 				Me._items = Nothing
+				Me.OnPropertyChanged("PerformVarianceAnalysis")
 			End If
 		End Set
 	End Property
@@ -369,8 +369,8 @@ Public Class RecipeClassImport
 		Set(ByVal value As String)
 			If Me._description Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not Me._description.Equals(value) OrElse value Is Nothing AndAlso Not Me._description Is Nothing) Then
 				Me._description = value
-				Me.OnPropertyChanged("Description")
 				Me._items = Nothing
+				Me.OnPropertyChanged("Description")
 			End If
 		End Set
 	End Property
@@ -386,8 +386,8 @@ Public Class RecipeClassImport
 			' Nothing is False.
 			If (Not Me._recipeUOMID.HasValue AndAlso value.HasValue) OrElse (Me._recipeUOMID.HasValue AndAlso Not Me._recipeUOMID.Value.Equals(value)) Then
 				Me._recipeUOMID = value
-				Me.OnPropertyChanged("RecipeUOMID")
 				Me._items = Nothing
+				Me.OnPropertyChanged("RecipeUOMID")
 			End If
 		End Set
 	End Property
@@ -401,8 +401,8 @@ Public Class RecipeClassImport
 		Set(ByVal value As Nullable(Of Long))
 			If (Not Me._classID.HasValue AndAlso value.HasValue) OrElse (Me._classID.HasValue AndAlso Not Me._classID.Value.Equals(value)) Then
 				Me._classID = value
-				Me.OnPropertyChanged("ClassID")
 				Me._items = Nothing
+				Me.OnPropertyChanged("ClassID")
 			End If
 		End Set
 	End Property
@@ -416,8 +416,8 @@ Public Class RecipeClassImport
 		Set(ByVal value As Nullable(Of Integer))
 			If (Not Me._zoneID.HasValue AndAlso value.HasValue) OrElse (Me._zoneID.HasValue AndAlso Not Me._zoneID.Value.Equals(value)) Then
 				Me._zoneID = value
-				Me.OnPropertyChanged("ZoneID")
 				Me._items = Nothing
+				Me.OnPropertyChanged("ZoneID")
 			End If
 		End Set
 	End Property
@@ -431,8 +431,8 @@ Public Class RecipeClassImport
 		Set(ByVal value As Nullable(Of Integer))
 			If (Not Me._serviceTypeID.HasValue AndAlso value.HasValue) OrElse (Me._serviceTypeID.HasValue AndAlso Not Me._serviceTypeID.Value.Equals(value)) Then
 				Me._serviceTypeID = value
-				Me.OnPropertyChanged("ServiceTypeID")
 				Me._items = Nothing
+				Me.OnPropertyChanged("ServiceTypeID")
 			End If
 		End Set
 	End Property
@@ -446,8 +446,8 @@ Public Class RecipeClassImport
 		Set(ByVal value As String)
 			If Me._inventoryUnit Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not Me._inventoryUnit.Equals(value) OrElse value Is Nothing AndAlso Not Me._inventoryUnit Is Nothing) Then
 				Me._inventoryUnit = value
-				Me.OnPropertyChanged("InventoryUnit")
 				Me._items = Nothing
+				Me.OnPropertyChanged("InventoryUnit")
 			End If
 		End Set
 	End Property

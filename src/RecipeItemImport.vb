@@ -256,10 +256,10 @@ Public Class RecipeItemImport
                 (Value Is Nothing AndAlso _itemCode IsNot Nothing) _
             Then
                 _itemCode = Value
-                OnPropertyChanged("ItemCode")
                 ' Drops the cached Items dictionary so the next read rebuilds it from the new
                 ' field values.
                 Me._items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -275,8 +275,8 @@ Public Class RecipeItemImport
                 (Value Is Nothing AndAlso _recipeUOM IsNot Nothing) _
             Then
                 _recipeUOM = Value
-                OnPropertyChanged("RecipeUOM")
                 Me._items = Nothing
+                OnPropertyChanged("RecipeUOM")
             End If
         End Set
     End Property
@@ -288,8 +288,8 @@ Public Class RecipeItemImport
         Set(ByVal Value As Decimal)
             If Not _quantity = Value Then
                 _quantity = Value
-                OnPropertyChanged("Quantity")
                 Me._items = Nothing
+                OnPropertyChanged("Quantity")
             End If
         End Set
     End Property
@@ -305,8 +305,8 @@ Public Class RecipeItemImport
                 (Value Is Nothing AndAlso _zone IsNot Nothing) _
             Then
                 _zone = Value
-                OnPropertyChanged("Zone")
                 Me._items = Nothing
+                OnPropertyChanged("Zone")
             End If
         End Set
     End Property
@@ -322,8 +322,8 @@ Public Class RecipeItemImport
                 (Value Is Nothing AndAlso _serviceType IsNot Nothing) _
             Then
                 _serviceType = Value
-                OnPropertyChanged("ServiceType")
                 Me._items = Nothing
+                OnPropertyChanged("ServiceType")
             End If
         End Set
     End Property
@@ -339,8 +339,8 @@ Public Class RecipeItemImport
                 (Value Is Nothing AndAlso _classification IsNot Nothing) _
             Then
                 _classification = Value
-                OnPropertyChanged("Classification")
                 Me._items = Nothing
+                OnPropertyChanged("Classification")
             End If
         End Set
     End Property
@@ -352,8 +352,8 @@ Public Class RecipeItemImport
         Set(ByVal Value As Decimal)
             If Not _wastePercentage = Value Then
                 _wastePercentage = Value
-                OnPropertyChanged("WastePercentage")
                 Me._items = Nothing
+                OnPropertyChanged("WastePercentage")
             End If
         End Set
     End Property
@@ -369,8 +369,8 @@ Public Class RecipeItemImport
                 (Value Is Nothing AndAlso _description IsNot Nothing) _
             Then
                 _description = Value
-                OnPropertyChanged("Description")
                 Me._items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -388,8 +388,8 @@ Public Class RecipeItemImport
                 (_recipeUOMID.HasValue AndAlso Not _recipeUOMID.Value.Equals(Value)) _
             Then
                 _recipeUOMID = Value
-                OnPropertyChanged("RecipeUOMID")
                 Me._items = Nothing
+                OnPropertyChanged("RecipeUOMID")
             End If
         End Set
     End Property
@@ -404,8 +404,8 @@ Public Class RecipeItemImport
                 (_itemID.HasValue AndAlso Not _itemID.Value.Equals(Value)) _
             Then
                 _itemID = Value
-                OnPropertyChanged("ItemID")
                 Me._items = Nothing
+                OnPropertyChanged("ItemID")
             End If
         End Set
     End Property
@@ -420,8 +420,8 @@ Public Class RecipeItemImport
                 (_zoneID.HasValue AndAlso Not _zoneID.Value.Equals(Value)) _
             Then
                 _zoneID = Value
-                OnPropertyChanged("ZoneID")
                 Me._items = Nothing
+                OnPropertyChanged("ZoneID")
             End If
         End Set
     End Property
@@ -436,8 +436,8 @@ Public Class RecipeItemImport
                 (_serviceTypeID.HasValue AndAlso Not _serviceTypeID.Value.Equals(Value)) _
             Then
                 _serviceTypeID = Value
-                OnPropertyChanged("ServiceTypeID")
                 Me._items = Nothing
+                OnPropertyChanged("ServiceTypeID")
             End If
         End Set
     End Property
@@ -453,8 +453,8 @@ Public Class RecipeItemImport
                 (Value Is Nothing AndAlso _inventoryUnit IsNot Nothing) _
             Then
                 _inventoryUnit = Value
-                OnPropertyChanged("InventoryUnit")
                 Me._items = Nothing
+                OnPropertyChanged("InventoryUnit")
             End If
         End Set
     End Property

@@ -142,8 +142,8 @@ Public Class ReferenceData
             ' Assigning the current value raises no notification and keeps Items.
             If CObj(_value) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _value.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_value) Is Nothing) Then
                 _value = Value
-                OnPropertyChanged("Value")
                 _items = Nothing
+                OnPropertyChanged("Value")
             End If
         End Set
     End Property
@@ -157,8 +157,8 @@ Public Class ReferenceData
             ' between Nothing and a string; Equals compares case-sensitively.
             If _name Is Nothing AndAlso Not Value Is Nothing OrElse (Not Value Is Nothing AndAlso Not _name.Equals(Value) OrElse Value Is Nothing AndAlso Not _name Is Nothing) Then
                 _name = Value
-                OnPropertyChanged("Name")
                 _items = Nothing
+                OnPropertyChanged("Name")
             End If
         End Set
     End Property

@@ -120,8 +120,8 @@ Public Class RegularCardImport
       ' change.
       If (_cardNumber Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Value.Equals(_cardNumber) = False) OrElse (Value Is Nothing AndAlso _cardNumber IsNot Nothing) Then
         _cardNumber = Value
-        OnPropertyChanged("CardNumber")
         _items = Nothing
+        OnPropertyChanged("CardNumber")
       End If
 
     End Set
@@ -137,8 +137,8 @@ Public Class RegularCardImport
     Set(ByVal Value As String)
       If (_pINCode Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Value.Equals(_pINCode) = False) OrElse (Value Is Nothing AndAlso _pINCode IsNot Nothing) Then
         _pINCode = Value
-        OnPropertyChanged("PINCode")
         _items = Nothing
+        OnPropertyChanged("PINCode")
       End If
 
     End Set
@@ -154,8 +154,8 @@ Public Class RegularCardImport
     Set(ByVal Value As String)
       If (_currencyCode Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Value.Equals(_currencyCode) = False) OrElse (Value Is Nothing AndAlso _currencyCode IsNot Nothing) Then
         _currencyCode = Value
-        OnPropertyChanged("CurrencyCode")
         _items = Nothing
+        OnPropertyChanged("CurrencyCode")
       End If
 
     End Set

@@ -125,8 +125,8 @@ Public Class ReportCustom
         Set(ByVal value As Long)
             If (CObj(_reportCustomID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _reportCustomID.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_reportCustomID) Is Nothing) Then
                 _reportCustomID = value
-                Me.OnPropertyChanged("ReportCustomID")
                 _items = Nothing
+                Me.OnPropertyChanged("ReportCustomID")
             End If
         End Set
     End Property
@@ -137,8 +137,8 @@ Public Class ReportCustom
         Set(ByVal value As String)
             If (_reportName Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _reportName.Equals(value) OrElse value Is Nothing AndAlso Not _reportName Is Nothing) Then
                 _reportName = value
-                Me.OnPropertyChanged("ReportName")
                 _items = Nothing
+                Me.OnPropertyChanged("ReportName")
             End If
         End Set
     End Property
@@ -149,8 +149,8 @@ Public Class ReportCustom
         Set(ByVal value As String)
             If (_callMethod Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _callMethod.Equals(value) OrElse value Is Nothing AndAlso Not _callMethod Is Nothing) Then
                 _callMethod = value
-                Me.OnPropertyChanged("CallMethod")
                 _items = Nothing
+                Me.OnPropertyChanged("CallMethod")
             End If
         End Set
     End Property
@@ -161,8 +161,8 @@ Public Class ReportCustom
         Set(ByVal value As String)
             If (_customReportName Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _customReportName.Equals(value) OrElse value Is Nothing AndAlso Not _customReportName Is Nothing) Then
                 _customReportName = value
-                Me.OnPropertyChanged("CustomReportName")
                 _items = Nothing
+                Me.OnPropertyChanged("CustomReportName")
             End If
         End Set
     End Property
@@ -173,8 +173,8 @@ Public Class ReportCustom
         Set(ByVal value As String)
             If (_reportVersion Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _reportVersion.Equals(value) OrElse value Is Nothing AndAlso Not _reportVersion Is Nothing) Then
                 _reportVersion = value
-                Me.OnPropertyChanged("ReportVersion")
                 _items = Nothing
+                Me.OnPropertyChanged("ReportVersion")
             End If
         End Set
     End Property
@@ -185,8 +185,8 @@ Public Class ReportCustom
         Set(ByVal value As String)
             If (_comments Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _comments.Equals(value) OrElse value Is Nothing AndAlso Not _comments Is Nothing) Then
                 _comments = value
-                Me.OnPropertyChanged("Comments")
                 _items = Nothing
+                Me.OnPropertyChanged("Comments")
             End If
         End Set
     End Property
@@ -197,8 +197,8 @@ Public Class ReportCustom
         Set(ByVal value As String)
             If (_defaultReportFormat Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _defaultReportFormat.Equals(value) OrElse value Is Nothing AndAlso Not _defaultReportFormat Is Nothing) Then
                 _defaultReportFormat = value
-                Me.OnPropertyChanged("DefaultReportFormat")
                 _items = Nothing
+                Me.OnPropertyChanged("DefaultReportFormat")
             End If
         End Set
     End Property
@@ -209,8 +209,8 @@ Public Class ReportCustom
         Set(ByVal value As System.Nullable(Of Integer))
             If (Not _zoneID.HasValue AndAlso value.HasValue) OrElse (_zoneID.HasValue AndAlso Not _zoneID.Value.Equals(value)) Then
                 _zoneID = value
-                Me.OnPropertyChanged("ZoneID")
                 _items = Nothing
+                Me.OnPropertyChanged("ZoneID")
             End If
         End Set
     End Property

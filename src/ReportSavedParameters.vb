@@ -32,8 +32,8 @@ Public Class ReportSavedParameters
             ' through the first clause, because the two values differ.
             If Not _reportID = value OrElse Not (_reportID = Nothing) AndAlso (value = Nothing) Then
                 _reportID = value
-                OnPropertyChanged("ReportID")
                 _items = Nothing
+                OnPropertyChanged("ReportID")
             End If
         End Set
     End Property
@@ -45,8 +45,8 @@ Public Class ReportSavedParameters
         Set(ByVal value As Int64)
             If Not _userID = value OrElse Not (_userID = Nothing) AndAlso (value = Nothing) Then
                 _userID = value
-                OnPropertyChanged("UserID")
                 _items = Nothing
+                OnPropertyChanged("UserID")
             End If
         End Set
     End Property
@@ -60,8 +60,8 @@ Public Class ReportSavedParameters
             ' different values here, so switching between them raises PropertyChanged.
             If (_parameters Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _parameters.Equals(value)) OrElse (value Is Nothing AndAlso _parameters IsNot Nothing) Then
                 _parameters = value
-                OnPropertyChanged("Parameters")
                 _items = Nothing
+                OnPropertyChanged("Parameters")
             End If
         End Set
     End Property

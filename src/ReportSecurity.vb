@@ -47,11 +47,10 @@ Public Class ReportSecurity
             If CObj(_reportID) IsNot Nothing OrElse CObj(value) IsNot Nothing Then
                 If CObj(_reportID) Is Nothing OrElse CObj(value) Is Nothing OrElse Not _reportID.Equals(value) Then
                     _reportID = value
-                    OnPropertyChanged("ReportID")
-                    ' The cache is cleared after the event. A handler that reads Items inside
-                    ' OnPropertyChanged therefore gets a dictionary built before this change, if
-                    ' one was already cached.
+                    ' The cache is cleared before the event, so a handler that reads Items inside
+                    ' OnPropertyChanged sees the new value.
                     _items = Nothing
+                    OnPropertyChanged("ReportID")
                 End If
             End If
         End Set
@@ -65,8 +64,8 @@ Public Class ReportSecurity
             If CObj(_active) IsNot Nothing OrElse CObj(value) IsNot Nothing Then
                 If CObj(_active) Is Nothing OrElse CObj(value) Is Nothing OrElse Not _active.Equals(value) Then
                     _active = value
-                    OnPropertyChanged("Active")
                     _items = Nothing
+                    OnPropertyChanged("Active")
                 End If
             End If
         End Set
@@ -80,8 +79,8 @@ Public Class ReportSecurity
             If _groupName IsNot Nothing OrElse value IsNot Nothing Then
                 If _groupName Is Nothing OrElse value Is Nothing OrElse Not _groupName.Equals(value) Then
                     _groupName = value
-                    OnPropertyChanged("GroupName")
                     _items = Nothing
+                    OnPropertyChanged("GroupName")
                 End If
             End If
         End Set
@@ -95,8 +94,8 @@ Public Class ReportSecurity
             If CObj(_groupID) IsNot Nothing OrElse CObj(value) IsNot Nothing Then
                 If CObj(_groupID) Is Nothing OrElse CObj(value) Is Nothing OrElse Not _groupID.Equals(value) Then
                     _groupID = value
-                    OnPropertyChanged("GroupID")
                     _items = Nothing
+                    OnPropertyChanged("GroupID")
                 End If
             End If
         End Set
@@ -110,8 +109,8 @@ Public Class ReportSecurity
             If CObj(_securityGroupOverride) IsNot Nothing OrElse CObj(value) IsNot Nothing Then
                 If CObj(_securityGroupOverride) Is Nothing OrElse CObj(value) Is Nothing OrElse Not _securityGroupOverride.Equals(value) Then
                     _securityGroupOverride = value
-                    OnPropertyChanged("SecurityGroupOverride")
                     _items = Nothing
+                    OnPropertyChanged("SecurityGroupOverride")
                 End If
             End If
         End Set

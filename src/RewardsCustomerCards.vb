@@ -253,8 +253,8 @@ Public Class RewardsCustomerCards
             ' False when given Nothing.
             If (Not _rewardsCustomerCardsID.HasValue AndAlso Value.HasValue) OrElse (_rewardsCustomerCardsID.HasValue AndAlso Not _rewardsCustomerCardsID.Value.Equals(Value)) Then
                 _rewardsCustomerCardsID = Value
-                OnPropertyChanged("RewardsCustomerCardsID")
                 _items = Nothing
+                OnPropertyChanged("RewardsCustomerCardsID")
             End If
         End Set
         Get
@@ -267,8 +267,8 @@ Public Class RewardsCustomerCards
         Set(ByVal Value As Long?)
             If (Not _customerInformationID.HasValue AndAlso Value.HasValue) OrElse (_customerInformationID.HasValue AndAlso Not _customerInformationID.Value.Equals(Value)) Then
                 _customerInformationID = Value
-                OnPropertyChanged("CustomerInformationID")
                 _items = Nothing
+                OnPropertyChanged("CustomerInformationID")
             End If
         End Set
         Get
@@ -284,10 +284,10 @@ Public Class RewardsCustomerCards
             ' "abc" to "ABC" counts as a change.
             If (_cardNumber Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not _cardNumber.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _cardNumber Is Nothing) Then
                 _cardNumber = Value
-                OnPropertyChanged("CardNumber")
                 ' Drops the cached Items dictionary so the next read of Items rebuilds it with
                 ' the new value.
                 _items = Nothing
+                OnPropertyChanged("CardNumber")
             End If
         End Set
         Get
@@ -300,8 +300,8 @@ Public Class RewardsCustomerCards
         Set(ByVal Value As String)
             If (_pINCode Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not _pINCode.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _pINCode Is Nothing) Then
                 _pINCode = Value
-                OnPropertyChanged("PINCode")
                 _items = Nothing
+                OnPropertyChanged("PINCode")
             End If
         End Set
         Get
@@ -314,8 +314,8 @@ Public Class RewardsCustomerCards
         Set(ByVal Value As String)
             If (_cardStatus Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not _cardStatus.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _cardStatus Is Nothing) Then
                 _cardStatus = Value
-                OnPropertyChanged("CardStatus")
                 _items = Nothing
+                OnPropertyChanged("CardStatus")
             End If
         End Set
         Get
@@ -328,8 +328,8 @@ Public Class RewardsCustomerCards
         Set(ByVal Value As Long?)
             If (Not _entityID.HasValue AndAlso Value.HasValue) OrElse (_entityID.HasValue AndAlso Not _entityID.Value.Equals(Value)) Then
                 _entityID = Value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
         Get
@@ -344,8 +344,8 @@ Public Class RewardsCustomerCards
             ' whether the value changed.
             If (CObj(_dateIssued) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not _dateIssued.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_dateIssued) Is Nothing) Then
                 _dateIssued = Value
-                OnPropertyChanged("DateIssued")
                 _items = Nothing
+                OnPropertyChanged("DateIssued")
             End If
         End Set
         Get
@@ -358,8 +358,8 @@ Public Class RewardsCustomerCards
         Set(ByVal Value As Date?)
             If (Not _dateExpires.HasValue AndAlso Value.HasValue) OrElse (_dateExpires.HasValue AndAlso Not _dateExpires.Value.Equals(Value)) Then
                 _dateExpires = Value
-                OnPropertyChanged("DateExpires")
                 _items = Nothing
+                OnPropertyChanged("DateExpires")
             End If
         End Set
         Get
@@ -372,8 +372,8 @@ Public Class RewardsCustomerCards
         Set(ByVal Value As Date?)
             If (Not _dateActivated.HasValue AndAlso Value.HasValue) OrElse (_dateActivated.HasValue AndAlso Not _dateActivated.Value.Equals(Value)) Then
                 _dateActivated = Value
-                OnPropertyChanged("DateActivated")
                 _items = Nothing
+                OnPropertyChanged("DateActivated")
             End If
         End Set
         Get
@@ -388,8 +388,8 @@ Public Class RewardsCustomerCards
             ' new values.
             If (CObj(_status) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not _status.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_status) Is Nothing) Then
                 _status = Value
-                OnPropertyChanged("Status")
                 _items = Nothing
+                OnPropertyChanged("Status")
             End If
         End Set
         Get
@@ -402,8 +402,8 @@ Public Class RewardsCustomerCards
         Set(ByVal Value As Int32)
             If (CObj(_statusReason) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not _statusReason.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_statusReason) Is Nothing) Then
                 _statusReason = Value
-                OnPropertyChanged("StatusReason")
                 _items = Nothing
+                OnPropertyChanged("StatusReason")
             End If
         End Set
         Get
@@ -416,8 +416,8 @@ Public Class RewardsCustomerCards
         Set(ByVal Value As String)
             If (_comment Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not _comment.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _comment Is Nothing) Then
                 _comment = Value
-                OnPropertyChanged("Comment")
                 _items = Nothing
+                OnPropertyChanged("Comment")
             End If
         End Set
         Get
@@ -430,8 +430,8 @@ Public Class RewardsCustomerCards
         Set(ByVal Value As Long?)
             If (Not _newLoyaltySchemeID.HasValue AndAlso Value.HasValue) OrElse (_newLoyaltySchemeID.HasValue AndAlso Not _newLoyaltySchemeID.Value.Equals(Value)) Then
                 _newLoyaltySchemeID = Value
-                OnPropertyChanged("NewLoyaltySchemeID")
                 _items = Nothing
+                OnPropertyChanged("NewLoyaltySchemeID")
             End If
         End Set
         Get
@@ -444,8 +444,8 @@ Public Class RewardsCustomerCards
         Set(ByVal Value As Decimal?)
             If (Not _balance.HasValue AndAlso Value.HasValue) OrElse (_balance.HasValue AndAlso Not _balance.Value.Equals(Value)) Then
                 _balance = Value
-                OnPropertyChanged("Balance")
                 _items = Nothing
+                OnPropertyChanged("Balance")
             End If
         End Set
         Get
@@ -458,8 +458,8 @@ Public Class RewardsCustomerCards
         Set(ByVal Value As Long?)
             If (Not _currencyID.HasValue AndAlso Value.HasValue) OrElse (_currencyID.HasValue AndAlso Not _currencyID.Value.Equals(Value)) Then
                 _currencyID = Value
-                OnPropertyChanged("CurrencyID")
                 _items = Nothing
+                OnPropertyChanged("CurrencyID")
             End If
         End Set
         Get
@@ -472,8 +472,8 @@ Public Class RewardsCustomerCards
         Set(ByVal Value As Int16?)
             If (Not _storedValueCardType.HasValue AndAlso Value.HasValue) OrElse (_storedValueCardType.HasValue AndAlso Not _storedValueCardType.Value.Equals(Value)) Then
                 _storedValueCardType = Value
-                OnPropertyChanged("StoredValueCardType")
                 _items = Nothing
+                OnPropertyChanged("StoredValueCardType")
             End If
         End Set
         Get
@@ -486,8 +486,8 @@ Public Class RewardsCustomerCards
         Set(ByVal Value As Date?)
             If (Not _dateCancelled.HasValue AndAlso Value.HasValue) OrElse (_dateCancelled.HasValue AndAlso Not _dateCancelled.Value.Equals(Value)) Then
                 _dateCancelled = Value
-                OnPropertyChanged("DateCancelled")
                 _items = Nothing
+                OnPropertyChanged("DateCancelled")
             End If
         End Set
         Get
@@ -500,8 +500,8 @@ Public Class RewardsCustomerCards
         Set(ByVal Value As String)
             If (_cardNumberSuffix Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not _cardNumberSuffix.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _cardNumberSuffix Is Nothing) Then
                 _cardNumberSuffix = Value
-                OnPropertyChanged("CardNumberSuffix")
                 _items = Nothing
+                OnPropertyChanged("CardNumberSuffix")
             End If
         End Set
         Get
@@ -516,8 +516,8 @@ Public Class RewardsCustomerCards
             ' decides.
             If (CObj(_isDefault) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not _isDefault.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_isDefault) Is Nothing) Then
                 _isDefault = Value
-                OnPropertyChanged("IsDefault")
                 _items = Nothing
+                OnPropertyChanged("IsDefault")
             End If
         End Set
         Get
@@ -530,8 +530,8 @@ Public Class RewardsCustomerCards
         Set(ByVal Value As String)
             If (_nickname Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not _nickname.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _nickname Is Nothing) Then
                 _nickname = Value
-                OnPropertyChanged("Nickname")
                 _items = Nothing
+                OnPropertyChanged("Nickname")
             End If
         End Set
         Get
@@ -544,8 +544,8 @@ Public Class RewardsCustomerCards
         Set(ByVal Value As String)
             If (_currencyCode Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not _currencyCode.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _currencyCode Is Nothing) Then
                 _currencyCode = Value
-                OnPropertyChanged("CurrencyCode")
                 _items = Nothing
+                OnPropertyChanged("CurrencyCode")
             End If
         End Set
         Get
@@ -558,8 +558,8 @@ Public Class RewardsCustomerCards
         Set(ByVal Value As String)
             If (_purchaseStore Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not _purchaseStore.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _purchaseStore Is Nothing) Then
                 _purchaseStore = Value
-                OnPropertyChanged("PurchaseStore")
                 _items = Nothing
+                OnPropertyChanged("PurchaseStore")
             End If
         End Set
         Get
@@ -572,8 +572,8 @@ Public Class RewardsCustomerCards
         Set(ByVal Value As String)
             If (_organization Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not _organization.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _organization Is Nothing) Then
                 _organization = Value
-                OnPropertyChanged("Organization")
                 _items = Nothing
+                OnPropertyChanged("Organization")
             End If
         End Set
         Get
@@ -586,8 +586,8 @@ Public Class RewardsCustomerCards
         Set(ByVal Value As Int32?)
             If (Not _cardTypeId.HasValue AndAlso Value.HasValue) OrElse (_cardTypeId.HasValue AndAlso Not _cardTypeId.Value.Equals(Value)) Then
                 _cardTypeId = Value
-                OnPropertyChanged("CardTypeId")
                 _items = Nothing
+                OnPropertyChanged("CardTypeId")
             End If
         End Set
         Get
@@ -600,8 +600,8 @@ Public Class RewardsCustomerCards
         Set(ByVal Value As String)
             If (_cardType Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not _cardType.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _cardType Is Nothing) Then
                 _cardType = Value
-                OnPropertyChanged("CardType")
                 _items = Nothing
+                OnPropertyChanged("CardType")
             End If
         End Set
         Get
@@ -614,8 +614,8 @@ Public Class RewardsCustomerCards
         Set(ByVal Value As String)
             If (_pOSItemCode Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not _pOSItemCode.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _pOSItemCode Is Nothing) Then
                 _pOSItemCode = Value
-                OnPropertyChanged("POSItemCode")
                 _items = Nothing
+                OnPropertyChanged("POSItemCode")
             End If
         End Set
         Get

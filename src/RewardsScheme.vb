@@ -45,11 +45,10 @@ Partial Public Class RewardsScheme
             ' current value again does nothing.
             If Not Me._rewardsSchemeID.Equals(Value) Then
                 Me._rewardsSchemeID = Value
-                Me.OnPropertyChanged("RewardsSchemeID")
-                ' The cache is cleared only after OnPropertyChanged returns. Anything that
-                ' reads Items during that call still gets the snapshot taken before this
-                ' change. Moving this line above the call would hand it the new value instead.
+                ' The cache is cleared before OnPropertyChanged, so anything that reads Items
+                ' during that call gets the new value.
                 Me._items = Nothing
+                Me.OnPropertyChanged("RewardsSchemeID")
             End If
         End Set
     End Property
@@ -72,8 +71,8 @@ Partial Public Class RewardsScheme
             ' and so is Nothing to "".
             If (Me._rewardType Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not Me._rewardType.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._rewardType IsNot Nothing) Then
                 Me._rewardType = Value
-                Me.OnPropertyChanged("RewardType")
                 Me._items = Nothing
+                Me.OnPropertyChanged("RewardType")
             End If
         End Set
     End Property
@@ -90,8 +89,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As Byte)
             If Not Me._schemeActive.Equals(Value) Then
                 Me._schemeActive = Value
-                Me.OnPropertyChanged("SchemeActive")
                 Me._items = Nothing
+                Me.OnPropertyChanged("SchemeActive")
             End If
         End Set
     End Property
@@ -104,8 +103,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As String)
             If (Me._schemeName Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not Me._schemeName.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._schemeName IsNot Nothing) Then
                 Me._schemeName = Value
-                Me.OnPropertyChanged("SchemeName")
                 Me._items = Nothing
+                Me.OnPropertyChanged("SchemeName")
             End If
         End Set
     End Property
@@ -123,8 +122,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As Double)
             If Not Me._maxLimit.Equals(Value) Then
                 Me._maxLimit = Value
-                Me.OnPropertyChanged("MaxLimit")
                 Me._items = Nothing
+                Me.OnPropertyChanged("MaxLimit")
             End If
         End Set
     End Property
@@ -137,8 +136,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As String)
             If (Me._validityCode Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not Me._validityCode.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._validityCode IsNot Nothing) Then
                 Me._validityCode = Value
-                Me.OnPropertyChanged("ValidityCode")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ValidityCode")
             End If
         End Set
     End Property
@@ -156,8 +155,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As DateTime)
             If Not Me._startDate.Equals(Value) Then
                 Me._startDate = Value
-                Me.OnPropertyChanged("StartDate")
                 Me._items = Nothing
+                Me.OnPropertyChanged("StartDate")
             End If
         End Set
     End Property
@@ -170,8 +169,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As DateTime)
             If Not Me._endDate.Equals(Value) Then
                 Me._endDate = Value
-                Me.OnPropertyChanged("EndDate")
                 Me._items = Nothing
+                Me.OnPropertyChanged("EndDate")
             End If
         End Set
     End Property
@@ -189,8 +188,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As String)
             If (Me._dayOfWeek Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not Me._dayOfWeek.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._dayOfWeek IsNot Nothing) Then
                 Me._dayOfWeek = Value
-                Me.OnPropertyChanged("DayOfWeek")
                 Me._items = Nothing
+                Me.OnPropertyChanged("DayOfWeek")
             End If
         End Set
     End Property
@@ -203,8 +202,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As String)
             If (Me._note Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not Me._note.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._note IsNot Nothing) Then
                 Me._note = Value
-                Me.OnPropertyChanged("Note")
                 Me._items = Nothing
+                Me.OnPropertyChanged("Note")
             End If
         End Set
     End Property
@@ -217,8 +216,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As Integer)
             If Not Me._defaultAdd.Equals(Value) Then
                 Me._defaultAdd = Value
-                Me.OnPropertyChanged("DefaultAdd")
                 Me._items = Nothing
+                Me.OnPropertyChanged("DefaultAdd")
             End If
         End Set
     End Property
@@ -231,8 +230,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As String)
             If (Me._rewardScheme Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not Me._rewardScheme.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._rewardScheme IsNot Nothing) Then
                 Me._rewardScheme = Value
-                Me.OnPropertyChanged("RewardScheme")
                 Me._items = Nothing
+                Me.OnPropertyChanged("RewardScheme")
             End If
         End Set
     End Property
@@ -249,8 +248,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As Double)
             If Not Me._conversionRate.Equals(Value) Then
                 Me._conversionRate = Value
-                Me.OnPropertyChanged("ConversionRate")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ConversionRate")
             End If
         End Set
     End Property
@@ -263,8 +262,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As Double)
             If Not Me._redeemConversionRate.Equals(Value) Then
                 Me._redeemConversionRate = Value
-                Me.OnPropertyChanged("RedeemConversionRate")
                 Me._items = Nothing
+                Me.OnPropertyChanged("RedeemConversionRate")
             End If
         End Set
     End Property
@@ -277,8 +276,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As Double)
             If Not Me._fixedValue.Equals(Value) Then
                 Me._fixedValue = Value
-                Me.OnPropertyChanged("FixedValue")
                 Me._items = Nothing
+                Me.OnPropertyChanged("FixedValue")
             End If
         End Set
     End Property
@@ -295,8 +294,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As String)
             If (Me._timeOfDayStart Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not Me._timeOfDayStart.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._timeOfDayStart IsNot Nothing) Then
                 Me._timeOfDayStart = Value
-                Me.OnPropertyChanged("TimeOfDayStart")
                 Me._items = Nothing
+                Me.OnPropertyChanged("TimeOfDayStart")
             End If
         End Set
     End Property
@@ -309,8 +308,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As String)
             If (Me._timeOfDayEnd Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not Me._timeOfDayEnd.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._timeOfDayEnd IsNot Nothing) Then
                 Me._timeOfDayEnd = Value
-                Me.OnPropertyChanged("TimeOfDayEnd")
                 Me._items = Nothing
+                Me.OnPropertyChanged("TimeOfDayEnd")
             End If
         End Set
     End Property
@@ -323,8 +322,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As String)
             If (Me._products Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not Me._products.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._products IsNot Nothing) Then
                 Me._products = Value
-                Me.OnPropertyChanged("Products")
                 Me._items = Nothing
+                Me.OnPropertyChanged("Products")
             End If
         End Set
     End Property
@@ -337,8 +336,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As Double)
             If Not Me._quantity1.Equals(Value) Then
                 Me._quantity1 = Value
-                Me.OnPropertyChanged("Quantity1")
                 Me._items = Nothing
+                Me.OnPropertyChanged("Quantity1")
             End If
         End Set
     End Property
@@ -351,8 +350,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As Double)
             If Not Me._value1.Equals(Value) Then
                 Me._value1 = Value
-                Me.OnPropertyChanged("Value1")
                 Me._items = Nothing
+                Me.OnPropertyChanged("Value1")
             End If
         End Set
     End Property
@@ -365,8 +364,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As Double)
             If Not Me._nOfOneOfn.Equals(Value) Then
                 Me._nOfOneOfn = Value
-                Me.OnPropertyChanged("nOfOneOfn")
                 Me._items = Nothing
+                Me.OnPropertyChanged("nOfOneOfn")
             End If
         End Set
     End Property
@@ -379,8 +378,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As Byte)
             If Not Me._onlyShowIfValid.Equals(Value) Then
                 Me._onlyShowIfValid = Value
-                Me.OnPropertyChanged("OnlyShowIfValid")
                 Me._items = Nothing
+                Me.OnPropertyChanged("OnlyShowIfValid")
             End If
         End Set
     End Property
@@ -393,8 +392,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As String)
             If (Me._schemeSubType Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not Me._schemeSubType.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._schemeSubType IsNot Nothing) Then
                 Me._schemeSubType = Value
-                Me.OnPropertyChanged("SchemeSubType")
                 Me._items = Nothing
+                Me.OnPropertyChanged("SchemeSubType")
             End If
         End Set
     End Property
@@ -407,8 +406,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As String)
             If (Me._schemeMessage Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not Me._schemeMessage.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._schemeMessage IsNot Nothing) Then
                 Me._schemeMessage = Value
-                Me.OnPropertyChanged("SchemeMessage")
                 Me._items = Nothing
+                Me.OnPropertyChanged("SchemeMessage")
             End If
         End Set
     End Property
@@ -421,8 +420,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As Byte)
             If Not Me._defaultScheme.Equals(Value) Then
                 Me._defaultScheme = Value
-                Me.OnPropertyChanged("DefaultScheme")
                 Me._items = Nothing
+                Me.OnPropertyChanged("DefaultScheme")
             End If
         End Set
     End Property
@@ -435,8 +434,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As Long)
             If Not Me._currencyID.Equals(Value) Then
                 Me._currencyID = Value
-                Me.OnPropertyChanged("CurrencyID")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CurrencyID")
             End If
         End Set
     End Property
@@ -449,8 +448,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As Integer)
             If Not Me._voucherLogoNumber.Equals(Value) Then
                 Me._voucherLogoNumber = Value
-                Me.OnPropertyChanged("VoucherLogoNumber")
                 Me._items = Nothing
+                Me.OnPropertyChanged("VoucherLogoNumber")
             End If
         End Set
     End Property
@@ -468,8 +467,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As Short)
             If Not Me._memberPeriod.Equals(Value) Then
                 Me._memberPeriod = Value
-                Me.OnPropertyChanged("MemberPeriod")
                 Me._items = Nothing
+                Me.OnPropertyChanged("MemberPeriod")
             End If
         End Set
     End Property
@@ -487,8 +486,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As Integer)
             If Not Me._memberSpendCount.Equals(Value) Then
                 Me._memberSpendCount = Value
-                Me.OnPropertyChanged("MemberSpendCount")
                 Me._items = Nothing
+                Me.OnPropertyChanged("MemberSpendCount")
             End If
         End Set
     End Property
@@ -501,8 +500,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As Integer)
             If Not Me._memberVisitCount.Equals(Value) Then
                 Me._memberVisitCount = Value
-                Me.OnPropertyChanged("MemberVisitCount")
                 Me._items = Nothing
+                Me.OnPropertyChanged("MemberVisitCount")
             End If
         End Set
     End Property
@@ -515,8 +514,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As Integer)
             If Not Me._memberSecondarySpendCount.Equals(Value) Then
                 Me._memberSecondarySpendCount = Value
-                Me.OnPropertyChanged("MemberSecondarySpendCount")
                 Me._items = Nothing
+                Me.OnPropertyChanged("MemberSecondarySpendCount")
             End If
         End Set
     End Property
@@ -529,8 +528,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As Integer)
             If Not Me._memberSecondaryVisitCount.Equals(Value) Then
                 Me._memberSecondaryVisitCount = Value
-                Me.OnPropertyChanged("MemberSecondaryVisitCount")
                 Me._items = Nothing
+                Me.OnPropertyChanged("MemberSecondaryVisitCount")
             End If
         End Set
     End Property
@@ -543,8 +542,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As Integer)
             If Not Me._memberSecondarySampleSize.Equals(Value) Then
                 Me._memberSecondarySampleSize = Value
-                Me.OnPropertyChanged("MemberSecondarySampleSize")
                 Me._items = Nothing
+                Me.OnPropertyChanged("MemberSecondarySampleSize")
             End If
         End Set
     End Property
@@ -557,8 +556,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As String)
             If (Me._anniversaryType Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not Me._anniversaryType.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._anniversaryType IsNot Nothing) Then
                 Me._anniversaryType = Value
-                Me.OnPropertyChanged("AnniversaryType")
                 Me._items = Nothing
+                Me.OnPropertyChanged("AnniversaryType")
             End If
         End Set
     End Property
@@ -571,8 +570,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As Integer)
             If Not Me._anniversaryOffset.Equals(Value) Then
                 Me._anniversaryOffset = Value
-                Me.OnPropertyChanged("AnniversaryOffset")
                 Me._items = Nothing
+                Me.OnPropertyChanged("AnniversaryOffset")
             End If
         End Set
     End Property
@@ -585,8 +584,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As Integer)
             If Not Me._anniversaryLength.Equals(Value) Then
                 Me._anniversaryLength = Value
-                Me.OnPropertyChanged("AnniversaryLength")
                 Me._items = Nothing
+                Me.OnPropertyChanged("AnniversaryLength")
             End If
         End Set
     End Property
@@ -603,8 +602,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As Boolean)
             If Not Me._entityOnly.Equals(Value) Then
                 Me._entityOnly = Value
-                Me.OnPropertyChanged("EntityOnly")
                 Me._items = Nothing
+                Me.OnPropertyChanged("EntityOnly")
             End If
         End Set
     End Property
@@ -617,8 +616,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As Integer)
             If Not Me._voucherExpiry.Equals(Value) Then
                 Me._voucherExpiry = Value
-                Me.OnPropertyChanged("VoucherExpiry")
                 Me._items = Nothing
+                Me.OnPropertyChanged("VoucherExpiry")
             End If
         End Set
     End Property
@@ -631,8 +630,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As Integer)
             If Not Me._voucherLimit.Equals(Value) Then
                 Me._voucherLimit = Value
-                Me.OnPropertyChanged("VoucherLimit")
                 Me._items = Nothing
+                Me.OnPropertyChanged("VoucherLimit")
             End If
         End Set
     End Property
@@ -648,8 +647,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As Short)
             If Not Me._voucherLimitPeriod.Equals(Value) Then
                 Me._voucherLimitPeriod = Value
-                Me.OnPropertyChanged("VoucherLimitPeriod")
                 Me._items = Nothing
+                Me.OnPropertyChanged("VoucherLimitPeriod")
             End If
         End Set
     End Property
@@ -662,8 +661,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As String)
             If (Me._voucherAction Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not Me._voucherAction.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._voucherAction IsNot Nothing) Then
                 Me._voucherAction = Value
-                Me.OnPropertyChanged("VoucherAction")
                 Me._items = Nothing
+                Me.OnPropertyChanged("VoucherAction")
             End If
         End Set
     End Property
@@ -676,8 +675,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As Double)
             If Not Me._pointsLimit.Equals(Value) Then
                 Me._pointsLimit = Value
-                Me.OnPropertyChanged("PointsLimit")
                 Me._items = Nothing
+                Me.OnPropertyChanged("PointsLimit")
             End If
         End Set
     End Property
@@ -690,8 +689,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As String)
             If (Me._voucherFormat Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not Me._voucherFormat.Equals(Value)) OrElse (Value Is Nothing AndAlso Me._voucherFormat IsNot Nothing) Then
                 Me._voucherFormat = Value
-                Me.OnPropertyChanged("VoucherFormat")
                 Me._items = Nothing
+                Me.OnPropertyChanged("VoucherFormat")
             End If
         End Set
     End Property
@@ -704,8 +703,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As Integer)
             If Not Me._upsellVisits.Equals(Value) Then
                 Me._upsellVisits = Value
-                Me.OnPropertyChanged("UpsellVisits")
                 Me._items = Nothing
+                Me.OnPropertyChanged("UpsellVisits")
             End If
         End Set
     End Property
@@ -718,8 +717,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As Integer)
             If Not Me._upsellDays.Equals(Value) Then
                 Me._upsellDays = Value
-                Me.OnPropertyChanged("UpsellDays")
                 Me._items = Nothing
+                Me.OnPropertyChanged("UpsellDays")
             End If
         End Set
     End Property
@@ -737,8 +736,8 @@ Partial Public Class RewardsScheme
         Set(ByVal Value As Boolean)
             If Not Me._allCustomers.Equals(Value) Then
                 Me._allCustomers = Value
-                Me.OnPropertyChanged("AllCustomers")
                 Me._items = Nothing
+                Me.OnPropertyChanged("AllCustomers")
             End If
         End Set
     End Property

@@ -194,8 +194,8 @@ Public Class SalesAdjustmentImport
             ' String.Equals is ordinal and case-sensitive, so "a1" to "A1" counts as a change.
             If _storeNumber Is Nothing AndAlso Value IsNot Nothing OrElse Not (Value Is Nothing) AndAlso Not _storeNumber.Equals(Value) OrElse Value Is Nothing AndAlso Not _storeNumber Is Nothing Then
                 _storeNumber = Value
-                Me.OnPropertyChanged("StoreNumber")
                 _items = Nothing
+                Me.OnPropertyChanged("StoreNumber")
             End If
         End Set
     End Property
@@ -211,8 +211,8 @@ Public Class SalesAdjustmentImport
             ' no change and keeps _items.
             If CObj(_entityID) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse Not (CObj(Value) Is Nothing) AndAlso Not _entityID.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_entityID) Is Nothing Then
                 _entityID = Value
-                Me.OnPropertyChanged("EntityID")
                 _items = Nothing
+                Me.OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -225,8 +225,8 @@ Public Class SalesAdjustmentImport
         Set(ByVal Value As [String])
             If _storeName Is Nothing AndAlso Value IsNot Nothing OrElse Not (Value Is Nothing) AndAlso Not _storeName.Equals(Value) OrElse Value Is Nothing AndAlso Not _storeName Is Nothing Then
                 _storeName = Value
-                Me.OnPropertyChanged("StoreName")
                 _items = Nothing
+                Me.OnPropertyChanged("StoreName")
             End If
         End Set
     End Property
@@ -242,8 +242,8 @@ Public Class SalesAdjustmentImport
             ' the old Kind stays.
             If CObj(_businessDay) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse Not (CObj(Value) Is Nothing) AndAlso Not _businessDay.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_businessDay) Is Nothing Then
                 _businessDay = Value
-                Me.OnPropertyChanged("BusinessDay")
                 _items = Nothing
+                Me.OnPropertyChanged("BusinessDay")
             End If
         End Set
     End Property
@@ -256,8 +256,8 @@ Public Class SalesAdjustmentImport
         Set(ByVal Value As DateTime)
             If CObj(_adjustmentDateTime) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse Not (CObj(Value) Is Nothing) AndAlso Not _adjustmentDateTime.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_adjustmentDateTime) Is Nothing Then
                 _adjustmentDateTime = Value
-                Me.OnPropertyChanged("AdjustmentDateTime")
                 _items = Nothing
+                Me.OnPropertyChanged("AdjustmentDateTime")
             End If
         End Set
     End Property
@@ -272,8 +272,8 @@ Public Class SalesAdjustmentImport
             ' raises no change and the field keeps 1.5, which still formats as "1.5".
             If CObj(_grossSales) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse Not (CObj(Value) Is Nothing) AndAlso Not _grossSales.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_grossSales) Is Nothing Then
                 _grossSales = Value
-                Me.OnPropertyChanged("GrossSales")
                 _items = Nothing
+                Me.OnPropertyChanged("GrossSales")
             End If
         End Set
     End Property
@@ -286,8 +286,8 @@ Public Class SalesAdjustmentImport
         Set(ByVal Value As [Decimal])
             If CObj(_tax) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse Not (CObj(Value) Is Nothing) AndAlso Not _tax.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_tax) Is Nothing Then
                 _tax = Value
-                Me.OnPropertyChanged("Tax")
                 _items = Nothing
+                Me.OnPropertyChanged("Tax")
             End If
         End Set
     End Property
@@ -300,8 +300,8 @@ Public Class SalesAdjustmentImport
         Set(ByVal Value As [Decimal])
             If CObj(_discounts) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse Not (CObj(Value) Is Nothing) AndAlso Not _discounts.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_discounts) Is Nothing Then
                 _discounts = Value
-                Me.OnPropertyChanged("Discounts")
                 _items = Nothing
+                Me.OnPropertyChanged("Discounts")
             End If
         End Set
     End Property
@@ -314,8 +314,8 @@ Public Class SalesAdjustmentImport
         Set(ByVal Value As Int32)
             If CObj(_transactionCount) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse Not (CObj(Value) Is Nothing) AndAlso Not _transactionCount.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_transactionCount) Is Nothing Then
                 _transactionCount = Value
-                Me.OnPropertyChanged("TransactionCount")
                 _items = Nothing
+                Me.OnPropertyChanged("TransactionCount")
             End If
         End Set
     End Property
@@ -328,8 +328,8 @@ Public Class SalesAdjustmentImport
         Set(ByVal Value As [String])
             If _daySegment Is Nothing AndAlso Value IsNot Nothing OrElse Not (Value Is Nothing) AndAlso Not _daySegment.Equals(Value) OrElse Value Is Nothing AndAlso Not _daySegment Is Nothing Then
                 _daySegment = Value
-                Me.OnPropertyChanged("DaySegment")
                 _items = Nothing
+                Me.OnPropertyChanged("DaySegment")
             End If
         End Set
     End Property
@@ -342,8 +342,8 @@ Public Class SalesAdjustmentImport
         Set(ByVal Value As [String])
             If _serviceType Is Nothing AndAlso Value IsNot Nothing OrElse Not (Value Is Nothing) AndAlso Not _serviceType.Equals(Value) OrElse Value Is Nothing AndAlso Not _serviceType Is Nothing Then
                 _serviceType = Value
-                Me.OnPropertyChanged("ServiceType")
                 _items = Nothing
+                Me.OnPropertyChanged("ServiceType")
             End If
         End Set
     End Property
@@ -356,8 +356,8 @@ Public Class SalesAdjustmentImport
         Set(ByVal Value As Int32)
             If CObj(_serviceTypeID) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse Not (CObj(Value) Is Nothing) AndAlso Not _serviceTypeID.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_serviceTypeID) Is Nothing Then
                 _serviceTypeID = Value
-                Me.OnPropertyChanged("ServiceTypeID")
                 _items = Nothing
+                Me.OnPropertyChanged("ServiceTypeID")
             End If
         End Set
     End Property
@@ -370,8 +370,8 @@ Public Class SalesAdjustmentImport
         Set(ByVal Value As [String])
             If _adjustmentReason Is Nothing AndAlso Value IsNot Nothing OrElse Not (Value Is Nothing) AndAlso Not _adjustmentReason.Equals(Value) OrElse Value Is Nothing AndAlso Not _adjustmentReason Is Nothing Then
                 _adjustmentReason = Value
-                Me.OnPropertyChanged("AdjustmentReason")
                 _items = Nothing
+                Me.OnPropertyChanged("AdjustmentReason")
             End If
         End Set
     End Property
@@ -384,8 +384,8 @@ Public Class SalesAdjustmentImport
         Set(ByVal Value As Int32)
             If CObj(_adjustmentReasonID) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse Not (CObj(Value) Is Nothing) AndAlso Not _adjustmentReasonID.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_adjustmentReasonID) Is Nothing Then
                 _adjustmentReasonID = Value
-                Me.OnPropertyChanged("AdjustmentReasonID")
                 _items = Nothing
+                Me.OnPropertyChanged("AdjustmentReasonID")
             End If
         End Set
     End Property
@@ -398,8 +398,8 @@ Public Class SalesAdjustmentImport
         Set(ByVal Value As [String])
             If _userName Is Nothing AndAlso Value IsNot Nothing OrElse Not (Value Is Nothing) AndAlso Not _userName.Equals(Value) OrElse Value Is Nothing AndAlso Not _userName Is Nothing Then
                 _userName = Value
-                Me.OnPropertyChanged("UserName")
                 _items = Nothing
+                Me.OnPropertyChanged("UserName")
             End If
         End Set
     End Property
@@ -412,8 +412,8 @@ Public Class SalesAdjustmentImport
         Set(ByVal Value As [String])
             If _fiscalYear Is Nothing AndAlso Value IsNot Nothing OrElse Not (Value Is Nothing) AndAlso Not _fiscalYear.Equals(Value) OrElse Value Is Nothing AndAlso Not _fiscalYear Is Nothing Then
                 _fiscalYear = Value
-                Me.OnPropertyChanged("FiscalYear")
                 _items = Nothing
+                Me.OnPropertyChanged("FiscalYear")
             End If
         End Set
     End Property
@@ -426,8 +426,8 @@ Public Class SalesAdjustmentImport
         Set(ByVal Value As Int32)
             If CObj(_periodNo) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse Not (CObj(Value) Is Nothing) AndAlso Not _periodNo.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_periodNo) Is Nothing Then
                 _periodNo = Value
-                Me.OnPropertyChanged("PeriodNo")
                 _items = Nothing
+                Me.OnPropertyChanged("PeriodNo")
             End If
         End Set
     End Property
@@ -440,8 +440,8 @@ Public Class SalesAdjustmentImport
         Set(ByVal Value As DateTime)
             If CObj(_startDate) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse Not (CObj(Value) Is Nothing) AndAlso Not _startDate.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_startDate) Is Nothing Then
                 _startDate = Value
-                Me.OnPropertyChanged("StartDate")
                 _items = Nothing
+                Me.OnPropertyChanged("StartDate")
             End If
         End Set
     End Property
@@ -454,8 +454,8 @@ Public Class SalesAdjustmentImport
         Set(ByVal Value As DateTime)
             If CObj(_endDate) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse Not (CObj(Value) Is Nothing) AndAlso Not _endDate.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_endDate) Is Nothing Then
                 _endDate = Value
-                Me.OnPropertyChanged("EndDate")
                 _items = Nothing
+                Me.OnPropertyChanged("EndDate")
             End If
         End Set
     End Property
@@ -468,8 +468,8 @@ Public Class SalesAdjustmentImport
         Set(ByVal Value As Int64)
             If CObj(_transactionSummaryID) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse Not (CObj(Value) Is Nothing) AndAlso Not _transactionSummaryID.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_transactionSummaryID) Is Nothing Then
                 _transactionSummaryID = Value
-                Me.OnPropertyChanged("TransactionSummaryID")
                 _items = Nothing
+                Me.OnPropertyChanged("TransactionSummaryID")
             End If
         End Set
     End Property

@@ -119,8 +119,8 @@ Public Class SalesItem
 	Private _items As System.Collections.Generic.Dictionary(Of String, Object)
 
 	''' <summary>
-	''' Every setter follows one pattern: compare, assign, raise OnPropertyChanged with the
-	''' property name, then clear Items. An override that does not call the base setter also
+	''' Every setter follows one pattern: compare, assign, clear Items, then raise
+	''' OnPropertyChanged with the property name. An override that does not call the base setter also
 	''' skips clearing Items, which leaves that dictionary stale.
 	''' </summary>
 	Public Overridable Property SalesItemID() As Long
@@ -134,12 +134,11 @@ Public Class SalesItem
 			' and clears Items.
 			If (CObj(_salesItemID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _salesItemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesItemID) IsNot Nothing)) Then
 				' The field is set before OnPropertyChanged, so anything reacting to the
-				' change reads the new value from the property. Items is cleared only after
-				' that call, so an Items dictionary already built is still the old one while
-				' OnPropertyChanged runs.
+				' change reads the new value from the property. Items is cleared before that
+				' call too, so Items also gives the new value while OnPropertyChanged runs.
 				_salesItemID = value
-				OnPropertyChanged("SalesItemID")
 				_items = Nothing
+				OnPropertyChanged("SalesItemID")
 			End If
 		End Set
 	End Property
@@ -153,8 +152,8 @@ Public Class SalesItem
 			' change, "" over Nothing counts as a change, and Nothing over Nothing does not.
 			If (_itemCode Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso _itemCode IsNot Nothing)) Then
 				_itemCode = value
-				OnPropertyChanged("ItemCode")
 				_items = Nothing
+				OnPropertyChanged("ItemCode")
 			End If
 		End Set
 	End Property
@@ -166,8 +165,8 @@ Public Class SalesItem
 		Set(ByVal value As Long)
 			If (CObj(_itemID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _itemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_itemID) IsNot Nothing)) Then
 				_itemID = value
-				OnPropertyChanged("ItemID")
 				_items = Nothing
+				OnPropertyChanged("ItemID")
 			End If
 		End Set
 	End Property
@@ -179,8 +178,8 @@ Public Class SalesItem
 		Set(ByVal value As String)
 			If (_description Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _description.Equals(value)) OrElse (value Is Nothing AndAlso _description IsNot Nothing)) Then
 				_description = value
-				OnPropertyChanged("Description")
 				_items = Nothing
+				OnPropertyChanged("Description")
 			End If
 		End Set
 	End Property
@@ -192,8 +191,8 @@ Public Class SalesItem
 		Set(ByVal value As String)
 			If (_description2 Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _description2.Equals(value)) OrElse (value Is Nothing AndAlso _description2 IsNot Nothing)) Then
 				_description2 = value
-				OnPropertyChanged("Description2")
 				_items = Nothing
+				OnPropertyChanged("Description2")
 			End If
 		End Set
 	End Property
@@ -205,8 +204,8 @@ Public Class SalesItem
 		Set(ByVal value As Long)
 			If (CObj(_groupID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _groupID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_groupID) IsNot Nothing)) Then
 				_groupID = value
-				OnPropertyChanged("GroupID")
 				_items = Nothing
+				OnPropertyChanged("GroupID")
 			End If
 		End Set
 	End Property
@@ -222,8 +221,8 @@ Public Class SalesItem
 			' 6 raises, 5 to 5 does not, and Nothing to Nothing does not.
 			If (Not _itemClassID.HasValue AndAlso value.HasValue) OrElse (_itemClassID.HasValue AndAlso Not _itemClassID.Value.Equals(CObj(value))) Then
 				_itemClassID = value
-				OnPropertyChanged("ItemClassID")
 				_items = Nothing
+				OnPropertyChanged("ItemClassID")
 			End If
 		End Set
 	End Property
@@ -235,8 +234,8 @@ Public Class SalesItem
 		Set(ByVal value As String)
 			If (_salesUnit Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _salesUnit.Equals(value)) OrElse (value Is Nothing AndAlso _salesUnit IsNot Nothing)) Then
 				_salesUnit = value
-				OnPropertyChanged("SalesUnit")
 				_items = Nothing
+				OnPropertyChanged("SalesUnit")
 			End If
 		End Set
 	End Property
@@ -250,8 +249,8 @@ Public Class SalesItem
 			' no change and leaves the stored scale as it was.
 			If (CObj(_inventoryUnitCost) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _inventoryUnitCost.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_inventoryUnitCost) IsNot Nothing)) Then
 				_inventoryUnitCost = value
-				OnPropertyChanged("InventoryUnitCost")
 				_items = Nothing
+				OnPropertyChanged("InventoryUnitCost")
 			End If
 		End Set
 	End Property
@@ -266,8 +265,8 @@ Public Class SalesItem
 			' bit.
 			If (CObj(_salesUnitAmount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _salesUnitAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesUnitAmount) IsNot Nothing)) Then
 				_salesUnitAmount = value
-				OnPropertyChanged("SalesUnitAmount")
 				_items = Nothing
+				OnPropertyChanged("SalesUnitAmount")
 			End If
 		End Set
 	End Property
@@ -279,8 +278,8 @@ Public Class SalesItem
 		Set(ByVal value As Decimal)
 			If (CObj(_salesUnitCost) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _salesUnitCost.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesUnitCost) IsNot Nothing)) Then
 				_salesUnitCost = value
-				OnPropertyChanged("SalesUnitCost")
 				_items = Nothing
+				OnPropertyChanged("SalesUnitCost")
 			End If
 		End Set
 	End Property
@@ -294,8 +293,8 @@ Public Class SalesItem
 			' those two are set on their own.
 			If (CObj(_salesUnitPrice) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _salesUnitPrice.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesUnitPrice) IsNot Nothing)) Then
 				_salesUnitPrice = value
-				OnPropertyChanged("SalesUnitPrice")
 				_items = Nothing
+				OnPropertyChanged("SalesUnitPrice")
 			End If
 		End Set
 	End Property
@@ -307,8 +306,8 @@ Public Class SalesItem
 		Set(ByVal value As Nullable(Of Long))
 			If (Not _salesItemPackSizeID.HasValue AndAlso value.HasValue) OrElse (_salesItemPackSizeID.HasValue AndAlso Not _salesItemPackSizeID.Value.Equals(CObj(value))) Then
 				_salesItemPackSizeID = value
-				OnPropertyChanged("SalesItemPackSizeID")
 				_items = Nothing
+				OnPropertyChanged("SalesItemPackSizeID")
 			End If
 		End Set
 	End Property
@@ -320,8 +319,8 @@ Public Class SalesItem
 		Set(ByVal value As Integer)
 			If (CObj(_performVarianceAnalysis) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _performVarianceAnalysis.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_performVarianceAnalysis) IsNot Nothing)) Then
 				_performVarianceAnalysis = value
-				OnPropertyChanged("PerformVarianceAnalysis")
 				_items = Nothing
+				OnPropertyChanged("PerformVarianceAnalysis")
 			End If
 		End Set
 	End Property
@@ -333,8 +332,8 @@ Public Class SalesItem
 		Set(ByVal value As Integer)
 			If (CObj(_performPackSizeAnalysis) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _performPackSizeAnalysis.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_performPackSizeAnalysis) IsNot Nothing)) Then
 				_performPackSizeAnalysis = value
-				OnPropertyChanged("PerformPackSizeAnalysis")
 				_items = Nothing
+				OnPropertyChanged("PerformPackSizeAnalysis")
 			End If
 		End Set
 	End Property
@@ -346,8 +345,8 @@ Public Class SalesItem
 		Set(ByVal value As String)
 			If (_brand_Make Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _brand_Make.Equals(value)) OrElse (value Is Nothing AndAlso _brand_Make IsNot Nothing)) Then
 				_brand_Make = value
-				OnPropertyChanged("Brand_Make")
 				_items = Nothing
+				OnPropertyChanged("Brand_Make")
 			End If
 		End Set
 	End Property
@@ -359,8 +358,8 @@ Public Class SalesItem
 		Set(ByVal value As String)
 			If (_flavour_Model Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _flavour_Model.Equals(value)) OrElse (value Is Nothing AndAlso _flavour_Model IsNot Nothing)) Then
 				_flavour_Model = value
-				OnPropertyChanged("Flavour_Model")
 				_items = Nothing
+				OnPropertyChanged("Flavour_Model")
 			End If
 		End Set
 	End Property
@@ -372,8 +371,8 @@ Public Class SalesItem
 		Set(ByVal value As String)
 			If (_itemSize Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _itemSize.Equals(value)) OrElse (value Is Nothing AndAlso _itemSize IsNot Nothing)) Then
 				_itemSize = value
-				OnPropertyChanged("ItemSize")
 				_items = Nothing
+				OnPropertyChanged("ItemSize")
 			End If
 		End Set
 	End Property
@@ -385,8 +384,8 @@ Public Class SalesItem
 		Set(ByVal value As String)
 			If (_barcode Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _barcode.Equals(value)) OrElse (value Is Nothing AndAlso _barcode IsNot Nothing)) Then
 				_barcode = value
-				OnPropertyChanged("Barcode")
 				_items = Nothing
+				OnPropertyChanged("Barcode")
 			End If
 		End Set
 	End Property
@@ -398,8 +397,8 @@ Public Class SalesItem
 		Set(ByVal value As Nullable(Of Integer))
 			If (Not _displayImage.HasValue AndAlso value.HasValue) OrElse (_displayImage.HasValue AndAlso Not _displayImage.Value.Equals(CObj(value))) Then
 				_displayImage = value
-				OnPropertyChanged("DisplayImage")
 				_items = Nothing
+				OnPropertyChanged("DisplayImage")
 			End If
 		End Set
 	End Property
@@ -411,8 +410,8 @@ Public Class SalesItem
 		Set(ByVal value As Nullable(Of Integer))
 			If (Not _nI_HeartTick.HasValue AndAlso value.HasValue) OrElse (_nI_HeartTick.HasValue AndAlso Not _nI_HeartTick.Value.Equals(CObj(value))) Then
 				_nI_HeartTick = value
-				OnPropertyChanged("NI_HeartTick")
 				_items = Nothing
+				OnPropertyChanged("NI_HeartTick")
 			End If
 		End Set
 	End Property
@@ -424,8 +423,8 @@ Public Class SalesItem
 		Set(ByVal value As Nullable(Of Double))
 			If (Not _nI_Calories.HasValue AndAlso value.HasValue) OrElse (_nI_Calories.HasValue AndAlso Not _nI_Calories.Value.Equals(CObj(value))) Then
 				_nI_Calories = value
-				OnPropertyChanged("NI_Calories")
 				_items = Nothing
+				OnPropertyChanged("NI_Calories")
 			End If
 		End Set
 	End Property
@@ -437,8 +436,8 @@ Public Class SalesItem
 		Set(ByVal value As Nullable(Of Double))
 			If (Not _nI_Protein.HasValue AndAlso value.HasValue) OrElse (_nI_Protein.HasValue AndAlso Not _nI_Protein.Value.Equals(CObj(value))) Then
 				_nI_Protein = value
-				OnPropertyChanged("NI_Protein")
 				_items = Nothing
+				OnPropertyChanged("NI_Protein")
 			End If
 		End Set
 	End Property
@@ -450,8 +449,8 @@ Public Class SalesItem
 		Set(ByVal value As Nullable(Of Double))
 			If (Not _nI_Carbohydrates.HasValue AndAlso value.HasValue) OrElse (_nI_Carbohydrates.HasValue AndAlso Not _nI_Carbohydrates.Value.Equals(CObj(value))) Then
 				_nI_Carbohydrates = value
-				OnPropertyChanged("NI_Carbohydrates")
 				_items = Nothing
+				OnPropertyChanged("NI_Carbohydrates")
 			End If
 		End Set
 	End Property
@@ -463,8 +462,8 @@ Public Class SalesItem
 		Set(ByVal value As Nullable(Of Double))
 			If (Not _nI_Energy.HasValue AndAlso value.HasValue) OrElse (_nI_Energy.HasValue AndAlso Not _nI_Energy.Value.Equals(CObj(value))) Then
 				_nI_Energy = value
-				OnPropertyChanged("NI_Energy")
 				_items = Nothing
+				OnPropertyChanged("NI_Energy")
 			End If
 		End Set
 	End Property
@@ -476,8 +475,8 @@ Public Class SalesItem
 		Set(ByVal value As Nullable(Of Double))
 			If (Not _nI_Fat.HasValue AndAlso value.HasValue) OrElse (_nI_Fat.HasValue AndAlso Not _nI_Fat.Value.Equals(CObj(value))) Then
 				_nI_Fat = value
-				OnPropertyChanged("NI_Fat")
 				_items = Nothing
+				OnPropertyChanged("NI_Fat")
 			End If
 		End Set
 	End Property
@@ -489,8 +488,8 @@ Public Class SalesItem
 		Set(ByVal value As Nullable(Of Double))
 			If (Not _nI_SaturatedFat.HasValue AndAlso value.HasValue) OrElse (_nI_SaturatedFat.HasValue AndAlso Not _nI_SaturatedFat.Value.Equals(CObj(value))) Then
 				_nI_SaturatedFat = value
-				OnPropertyChanged("NI_SaturatedFat")
 				_items = Nothing
+				OnPropertyChanged("NI_SaturatedFat")
 			End If
 		End Set
 	End Property
@@ -502,8 +501,8 @@ Public Class SalesItem
 		Set(ByVal value As Nullable(Of Double))
 			If (Not _nI_DietryFibre.HasValue AndAlso value.HasValue) OrElse (_nI_DietryFibre.HasValue AndAlso Not _nI_DietryFibre.Value.Equals(CObj(value))) Then
 				_nI_DietryFibre = value
-				OnPropertyChanged("NI_DietryFibre")
 				_items = Nothing
+				OnPropertyChanged("NI_DietryFibre")
 			End If
 		End Set
 	End Property
@@ -515,8 +514,8 @@ Public Class SalesItem
 		Set(ByVal value As Nullable(Of Double))
 			If (Not _nI_Sodium.HasValue AndAlso value.HasValue) OrElse (_nI_Sodium.HasValue AndAlso Not _nI_Sodium.Value.Equals(CObj(value))) Then
 				_nI_Sodium = value
-				OnPropertyChanged("NI_Sodium")
 				_items = Nothing
+				OnPropertyChanged("NI_Sodium")
 			End If
 		End Set
 	End Property
@@ -528,8 +527,8 @@ Public Class SalesItem
 		Set(ByVal value As Nullable(Of Double))
 			If (Not _nI_Sugar.HasValue AndAlso value.HasValue) OrElse (_nI_Sugar.HasValue AndAlso Not _nI_Sugar.Value.Equals(CObj(value))) Then
 				_nI_Sugar = value
-				OnPropertyChanged("NI_Sugar")
 				_items = Nothing
+				OnPropertyChanged("NI_Sugar")
 			End If
 		End Set
 	End Property
@@ -541,8 +540,8 @@ Public Class SalesItem
 		Set(ByVal value As Nullable(Of Double))
 			If (Not _nI_Cholesterol.HasValue AndAlso value.HasValue) OrElse (_nI_Cholesterol.HasValue AndAlso Not _nI_Cholesterol.Value.Equals(CObj(value))) Then
 				_nI_Cholesterol = value
-				OnPropertyChanged("NI_Cholesterol")
 				_items = Nothing
+				OnPropertyChanged("NI_Cholesterol")
 			End If
 		End Set
 	End Property
@@ -554,8 +553,8 @@ Public Class SalesItem
 		Set(ByVal value As Integer)
 			If (CObj(_web_ListItem) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _web_ListItem.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_web_ListItem) IsNot Nothing)) Then
 				_web_ListItem = value
-				OnPropertyChanged("Web_ListItem")
 				_items = Nothing
+				OnPropertyChanged("Web_ListItem")
 			End If
 		End Set
 	End Property
@@ -567,8 +566,8 @@ Public Class SalesItem
 		Set(ByVal value As Integer)
 			If (CObj(_web_DisplayImage) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _web_DisplayImage.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_web_DisplayImage) IsNot Nothing)) Then
 				_web_DisplayImage = value
-				OnPropertyChanged("Web_DisplayImage")
 				_items = Nothing
+				OnPropertyChanged("Web_DisplayImage")
 			End If
 		End Set
 	End Property
@@ -580,8 +579,8 @@ Public Class SalesItem
 		Set(ByVal value As Integer)
 			If (CObj(_web_NutritionalInfo) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _web_NutritionalInfo.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_web_NutritionalInfo) IsNot Nothing)) Then
 				_web_NutritionalInfo = value
-				OnPropertyChanged("Web_NutritionalInfo")
 				_items = Nothing
+				OnPropertyChanged("Web_NutritionalInfo")
 			End If
 		End Set
 	End Property
@@ -593,8 +592,8 @@ Public Class SalesItem
 		Set(ByVal value As String)
 			If (_type Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _type.Equals(value)) OrElse (value Is Nothing AndAlso _type IsNot Nothing)) Then
 				_type = value
-				OnPropertyChanged("Type")
 				_items = Nothing
+				OnPropertyChanged("Type")
 			End If
 		End Set
 	End Property
@@ -606,8 +605,8 @@ Public Class SalesItem
 		Set(ByVal value As String)
 			If (_inventoryLink Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _inventoryLink.Equals(value)) OrElse (value Is Nothing AndAlso _inventoryLink IsNot Nothing)) Then
 				_inventoryLink = value
-				OnPropertyChanged("InventoryLink")
 				_items = Nothing
+				OnPropertyChanged("InventoryLink")
 			End If
 		End Set
 	End Property
@@ -619,8 +618,8 @@ Public Class SalesItem
 		Set(ByVal value As Long)
 			If (CObj(_inventoryLinkID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _inventoryLinkID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_inventoryLinkID) IsNot Nothing)) Then
 				_inventoryLinkID = value
-				OnPropertyChanged("InventoryLinkID")
 				_items = Nothing
+				OnPropertyChanged("InventoryLinkID")
 			End If
 		End Set
 	End Property
@@ -632,8 +631,8 @@ Public Class SalesItem
 		Set(ByVal value As Long)
 			If (CObj(_salesCategoryID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _salesCategoryID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesCategoryID) IsNot Nothing)) Then
 				_salesCategoryID = value
-				OnPropertyChanged("SalesCategoryID")
 				_items = Nothing
+				OnPropertyChanged("SalesCategoryID")
 			End If
 		End Set
 	End Property
@@ -645,8 +644,8 @@ Public Class SalesItem
 		Set(ByVal value As Decimal)
 			If (CObj(_packagingCost) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _packagingCost.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_packagingCost) IsNot Nothing)) Then
 				_packagingCost = value
-				OnPropertyChanged("PackagingCost")
 				_items = Nothing
+				OnPropertyChanged("PackagingCost")
 			End If
 		End Set
 	End Property
@@ -658,8 +657,8 @@ Public Class SalesItem
 		Set(ByVal value As Decimal)
 			If (CObj(_labourCost) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _labourCost.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_labourCost) IsNot Nothing)) Then
 				_labourCost = value
-				OnPropertyChanged("LabourCost")
 				_items = Nothing
+				OnPropertyChanged("LabourCost")
 			End If
 		End Set
 	End Property
@@ -671,8 +670,8 @@ Public Class SalesItem
 		Set(ByVal value As Decimal)
 			If (CObj(_wastageCost) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _wastageCost.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_wastageCost) IsNot Nothing)) Then
 				_wastageCost = value
-				OnPropertyChanged("WastageCost")
 				_items = Nothing
+				OnPropertyChanged("WastageCost")
 			End If
 		End Set
 	End Property
@@ -684,8 +683,8 @@ Public Class SalesItem
 		Set(ByVal value As Decimal)
 			If (CObj(_baseCost) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _baseCost.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_baseCost) IsNot Nothing)) Then
 				_baseCost = value
-				OnPropertyChanged("BaseCost")
 				_items = Nothing
+				OnPropertyChanged("BaseCost")
 			End If
 		End Set
 	End Property
@@ -697,8 +696,8 @@ Public Class SalesItem
 		Set(ByVal value As String)
 			If (_incidenceCode Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _incidenceCode.Equals(value)) OrElse (value Is Nothing AndAlso _incidenceCode IsNot Nothing)) Then
 				_incidenceCode = value
-				OnPropertyChanged("IncidenceCode")
 				_items = Nothing
+				OnPropertyChanged("IncidenceCode")
 			End If
 		End Set
 	End Property
@@ -710,8 +709,8 @@ Public Class SalesItem
 		Set(ByVal value As Integer)
 			If (CObj(_countsAsItem) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _countsAsItem.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_countsAsItem) IsNot Nothing)) Then
 				_countsAsItem = value
-				OnPropertyChanged("CountsAsItem")
 				_items = Nothing
+				OnPropertyChanged("CountsAsItem")
 			End If
 		End Set
 	End Property
@@ -723,8 +722,8 @@ Public Class SalesItem
 		Set(ByVal value As String)
 			If (_costCenterCode Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _costCenterCode.Equals(value)) OrElse (value Is Nothing AndAlso _costCenterCode IsNot Nothing)) Then
 				_costCenterCode = value
-				OnPropertyChanged("CostCenterCode")
 				_items = Nothing
+				OnPropertyChanged("CostCenterCode")
 			End If
 		End Set
 	End Property
@@ -736,8 +735,8 @@ Public Class SalesItem
 		Set(ByVal value As Long)
 			If (CObj(_salesItemDeptID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _salesItemDeptID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesItemDeptID) IsNot Nothing)) Then
 				_salesItemDeptID = value
-				OnPropertyChanged("SalesItemDeptID")
 				_items = Nothing
+				OnPropertyChanged("SalesItemDeptID")
 			End If
 		End Set
 	End Property
@@ -749,8 +748,8 @@ Public Class SalesItem
 		Set(ByVal value As Decimal)
 			If (CObj(_salesUnitPrice2) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _salesUnitPrice2.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesUnitPrice2) IsNot Nothing)) Then
 				_salesUnitPrice2 = value
-				OnPropertyChanged("SalesUnitPrice2")
 				_items = Nothing
+				OnPropertyChanged("SalesUnitPrice2")
 			End If
 		End Set
 	End Property
@@ -762,8 +761,8 @@ Public Class SalesItem
 		Set(ByVal value As Decimal)
 			If (CObj(_salesUnitPrice3) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _salesUnitPrice3.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesUnitPrice3) IsNot Nothing)) Then
 				_salesUnitPrice3 = value
-				OnPropertyChanged("SalesUnitPrice3")
 				_items = Nothing
+				OnPropertyChanged("SalesUnitPrice3")
 			End If
 		End Set
 	End Property
@@ -781,8 +780,8 @@ Public Class SalesItem
 			' written over one marked Local raises no change and keeps the old Kind.
 			If (CObj(_lastPriceChange) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _lastPriceChange.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_lastPriceChange) IsNot Nothing)) Then
 				_lastPriceChange = value
-				OnPropertyChanged("LastPriceChange")
 				_items = Nothing
+				OnPropertyChanged("LastPriceChange")
 			End If
 		End Set
 	End Property
@@ -794,8 +793,8 @@ Public Class SalesItem
 		Set(ByVal value As String)
 			If (_lastPriceChangeUpdatedBy Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _lastPriceChangeUpdatedBy.Equals(value)) OrElse (value Is Nothing AndAlso _lastPriceChangeUpdatedBy IsNot Nothing)) Then
 				_lastPriceChangeUpdatedBy = value
-				OnPropertyChanged("LastPriceChangeUpdatedBy")
 				_items = Nothing
+				OnPropertyChanged("LastPriceChangeUpdatedBy")
 			End If
 		End Set
 	End Property
@@ -807,8 +806,8 @@ Public Class SalesItem
 		Set(ByVal value As String)
 			If (_salesItemGroup Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _salesItemGroup.Equals(value)) OrElse (value Is Nothing AndAlso _salesItemGroup IsNot Nothing)) Then
 				_salesItemGroup = value
-				OnPropertyChanged("SalesItemGroup")
 				_items = Nothing
+				OnPropertyChanged("SalesItemGroup")
 			End If
 		End Set
 	End Property
@@ -820,8 +819,8 @@ Public Class SalesItem
 		Set(ByVal value As Nullable(Of Integer))
 			If (Not _salesItemTypeID.HasValue AndAlso value.HasValue) OrElse (_salesItemTypeID.HasValue AndAlso Not _salesItemTypeID.Value.Equals(CObj(value))) Then
 				_salesItemTypeID = value
-				OnPropertyChanged("SalesItemTypeID")
 				_items = Nothing
+				OnPropertyChanged("SalesItemTypeID")
 			End If
 		End Set
 	End Property
@@ -833,8 +832,8 @@ Public Class SalesItem
 		Set(ByVal value As Nullable(Of Integer))
 			If (Not _salesItemStyleID.HasValue AndAlso value.HasValue) OrElse (_salesItemStyleID.HasValue AndAlso Not _salesItemStyleID.Value.Equals(CObj(value))) Then
 				_salesItemStyleID = value
-				OnPropertyChanged("SalesItemStyleID")
 				_items = Nothing
+				OnPropertyChanged("SalesItemStyleID")
 			End If
 		End Set
 	End Property
@@ -848,8 +847,8 @@ Public Class SalesItem
 			' nothing.
 			If (CObj(_breakTableUsage) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _breakTableUsage.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_breakTableUsage) IsNot Nothing)) Then
 				_breakTableUsage = value
-				OnPropertyChanged("BreakTableUsage")
 				_items = Nothing
+				OnPropertyChanged("BreakTableUsage")
 			End If
 		End Set
 	End Property
@@ -861,8 +860,8 @@ Public Class SalesItem
 		Set(ByVal value As Boolean)
 			If (CObj(_includeInForecast) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _includeInForecast.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_includeInForecast) IsNot Nothing)) Then
 				_includeInForecast = value
-				OnPropertyChanged("IncludeInForecast")
 				_items = Nothing
+				OnPropertyChanged("IncludeInForecast")
 			End If
 		End Set
 	End Property
@@ -874,8 +873,8 @@ Public Class SalesItem
 		Set(ByVal value As Double)
 			If (CObj(_noOfCovers) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _noOfCovers.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_noOfCovers) IsNot Nothing)) Then
 				_noOfCovers = value
-				OnPropertyChanged("NoOfCovers")
 				_items = Nothing
+				OnPropertyChanged("NoOfCovers")
 			End If
 		End Set
 	End Property
@@ -887,8 +886,8 @@ Public Class SalesItem
 		Set(ByVal value As Nullable(Of Integer))
 			If (Not _brandID.HasValue AndAlso value.HasValue) OrElse (_brandID.HasValue AndAlso Not _brandID.Value.Equals(CObj(value))) Then
 				_brandID = value
-				OnPropertyChanged("BrandID")
 				_items = Nothing
+				OnPropertyChanged("BrandID")
 			End If
 		End Set
 	End Property
@@ -900,8 +899,8 @@ Public Class SalesItem
 		Set(ByVal value As Nullable(Of Integer))
 			If (Not _basketCategoryValueId.HasValue AndAlso value.HasValue) OrElse (_basketCategoryValueId.HasValue AndAlso Not _basketCategoryValueId.Value.Equals(CObj(value))) Then
 				_basketCategoryValueId = value
-				OnPropertyChanged("BasketCategoryValueId")
 				_items = Nothing
+				OnPropertyChanged("BasketCategoryValueId")
 			End If
 		End Set
 	End Property
@@ -917,8 +916,8 @@ Public Class SalesItem
 		Set(ByVal value As Nullable(Of DateTime))
 			If (Not _validForSaleFrom.HasValue AndAlso value.HasValue) OrElse (_validForSaleFrom.HasValue AndAlso Not _validForSaleFrom.Value.Equals(CObj(value))) Then
 				_validForSaleFrom = value
-				OnPropertyChanged("ValidForSaleFrom")
 				_items = Nothing
+				OnPropertyChanged("ValidForSaleFrom")
 			End If
 		End Set
 	End Property
@@ -930,8 +929,8 @@ Public Class SalesItem
 		Set(ByVal value As Nullable(Of DateTime))
 			If (Not _validForSaleTo.HasValue AndAlso value.HasValue) OrElse (_validForSaleTo.HasValue AndAlso Not _validForSaleTo.Value.Equals(CObj(value))) Then
 				_validForSaleTo = value
-				OnPropertyChanged("ValidForSaleTo")
 				_items = Nothing
+				OnPropertyChanged("ValidForSaleTo")
 			End If
 		End Set
 	End Property
@@ -943,8 +942,8 @@ Public Class SalesItem
 		Set(ByVal value As String)
 			If (_onlineName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _onlineName.Equals(value)) OrElse (value Is Nothing AndAlso _onlineName IsNot Nothing)) Then
 				_onlineName = value
-				OnPropertyChanged("OnlineName")
 				_items = Nothing
+				OnPropertyChanged("OnlineName")
 			End If
 		End Set
 	End Property
@@ -956,8 +955,8 @@ Public Class SalesItem
 		Set(ByVal value As String)
 			If (_onlineDescription Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _onlineDescription.Equals(value)) OrElse (value Is Nothing AndAlso _onlineDescription IsNot Nothing)) Then
 				_onlineDescription = value
-				OnPropertyChanged("OnlineDescription")
 				_items = Nothing
+				OnPropertyChanged("OnlineDescription")
 			End If
 		End Set
 	End Property
@@ -969,8 +968,8 @@ Public Class SalesItem
 		Set(ByVal value As String)
 			If (_onlineSummary Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _onlineSummary.Equals(value)) OrElse (value Is Nothing AndAlso _onlineSummary IsNot Nothing)) Then
 				_onlineSummary = value
-				OnPropertyChanged("OnlineSummary")
 				_items = Nothing
+				OnPropertyChanged("OnlineSummary")
 			End If
 		End Set
 	End Property
@@ -982,8 +981,8 @@ Public Class SalesItem
 		Set(ByVal value As Nullable(Of Integer))
 			If (Not _pLStatus.HasValue AndAlso value.HasValue) OrElse (_pLStatus.HasValue AndAlso Not _pLStatus.Value.Equals(CObj(value))) Then
 				_pLStatus = value
-				OnPropertyChanged("PLStatus")
 				_items = Nothing
+				OnPropertyChanged("PLStatus")
 			End If
 		End Set
 	End Property
@@ -995,8 +994,8 @@ Public Class SalesItem
 		Set(ByVal value As Nullable(Of Integer))
 			If (Not _seasonID.HasValue AndAlso value.HasValue) OrElse (_seasonID.HasValue AndAlso Not _seasonID.Value.Equals(CObj(value))) Then
 				_seasonID = value
-				OnPropertyChanged("SeasonID")
 				_items = Nothing
+				OnPropertyChanged("SeasonID")
 			End If
 		End Set
 	End Property
@@ -1008,8 +1007,8 @@ Public Class SalesItem
 		Set(ByVal value As Boolean)
 			If (CObj(_modifier) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _modifier.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_modifier) IsNot Nothing)) Then
 				_modifier = value
-				OnPropertyChanged("Modifier")
 				_items = Nothing
+				OnPropertyChanged("Modifier")
 			End If
 		End Set
 	End Property
@@ -1021,8 +1020,8 @@ Public Class SalesItem
 		Set(ByVal value As Boolean)
 			If (CObj(_visibleInForecasting) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _visibleInForecasting.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_visibleInForecasting) IsNot Nothing)) Then
 				_visibleInForecasting = value
-				OnPropertyChanged("VisibleInForecasting")
 				_items = Nothing
+				OnPropertyChanged("VisibleInForecasting")
 			End If
 		End Set
 	End Property
@@ -1034,8 +1033,8 @@ Public Class SalesItem
 		Set(ByVal value As String)
 			If (_recipeImportHash Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _recipeImportHash.Equals(value)) OrElse (value Is Nothing AndAlso _recipeImportHash IsNot Nothing)) Then
 				_recipeImportHash = value
-				OnPropertyChanged("RecipeImportHash")
 				_items = Nothing
+				OnPropertyChanged("RecipeImportHash")
 			End If
 		End Set
 	End Property

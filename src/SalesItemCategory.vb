@@ -225,8 +225,8 @@ Public Class SalesItemCategory
             If _itemSalesCategoryId.Equals(Value) Then Exit Property
 
             _itemSalesCategoryId = Value
-            OnPropertyChanged("ItemSalesCategoryId")
             _items = Nothing
+            OnPropertyChanged("ItemSalesCategoryId")
         End Set
     End Property
 
@@ -242,10 +242,10 @@ Public Class SalesItemCategory
                (Value IsNot Nothing AndAlso _categoryName IsNot Nothing AndAlso _categoryName.Equals(Value)) Then Exit Property
 
             _categoryName = Value
-            ' The cache is cleared only after OnPropertyChanged returns, so anything that
-            ' reads Items during that call still sees the dictionary built before the change.
-            OnPropertyChanged("CategoryName")
+            ' The cache is cleared before OnPropertyChanged, so anything that reads Items
+            ' during that call sees the new value.
             _items = Nothing
+            OnPropertyChanged("CategoryName")
         End Set
     End Property
 
@@ -258,8 +258,8 @@ Public Class SalesItemCategory
                (Value IsNot Nothing AndAlso _categoryDescription IsNot Nothing AndAlso _categoryDescription.Equals(Value)) Then Exit Property
 
             _categoryDescription = Value
-            OnPropertyChanged("CategoryDescription")
             _items = Nothing
+            OnPropertyChanged("CategoryDescription")
         End Set
     End Property
 
@@ -271,8 +271,8 @@ Public Class SalesItemCategory
             If _categorySortCode.Equals(Value) Then Exit Property
 
             _categorySortCode = Value
-            OnPropertyChanged("CategorySortCode")
             _items = Nothing
+            OnPropertyChanged("CategorySortCode")
         End Set
     End Property
 
@@ -285,8 +285,8 @@ Public Class SalesItemCategory
                (Value IsNot Nothing AndAlso _posDepartmentCode IsNot Nothing AndAlso _posDepartmentCode.Equals(Value)) Then Exit Property
 
             _posDepartmentCode = Value
-            OnPropertyChanged("PosDepartmentCode")
             _items = Nothing
+            OnPropertyChanged("PosDepartmentCode")
         End Set
     End Property
 
@@ -298,8 +298,8 @@ Public Class SalesItemCategory
             If _salesItemDeptId.Equals(Value) Then Exit Property
 
             _salesItemDeptId = Value
-            OnPropertyChanged("SalesItemDeptId")
             _items = Nothing
+            OnPropertyChanged("SalesItemDeptId")
         End Set
     End Property
 
@@ -312,8 +312,8 @@ Public Class SalesItemCategory
                (Value IsNot Nothing AndAlso _departmentName IsNot Nothing AndAlso _departmentName.Equals(Value)) Then Exit Property
 
             _departmentName = Value
-            OnPropertyChanged("DepartmentName")
             _items = Nothing
+            OnPropertyChanged("DepartmentName")
         End Set
     End Property
 
@@ -326,8 +326,8 @@ Public Class SalesItemCategory
                (Value IsNot Nothing AndAlso _departmentDescription IsNot Nothing AndAlso _departmentDescription.Equals(Value)) Then Exit Property
 
             _departmentDescription = Value
-            OnPropertyChanged("DepartmentDescription")
             _items = Nothing
+            OnPropertyChanged("DepartmentDescription")
         End Set
     End Property
 
@@ -339,8 +339,8 @@ Public Class SalesItemCategory
             If _departmentSortCode.Equals(Value) Then Exit Property
 
             _departmentSortCode = Value
-            OnPropertyChanged("DepartmentSortCode")
             _items = Nothing
+            OnPropertyChanged("DepartmentSortCode")
         End Set
     End Property
 
@@ -352,8 +352,8 @@ Public Class SalesItemCategory
             If _categoryApplyGST.Equals(Value) Then Exit Property
 
             _categoryApplyGST = Value
-            OnPropertyChanged("CategoryApplyGST")
             _items = Nothing
+            OnPropertyChanged("CategoryApplyGST")
         End Set
     End Property
 
@@ -365,8 +365,8 @@ Public Class SalesItemCategory
             If _categoryStatus.Equals(Value) Then Exit Property
 
             _categoryStatus = Value
-            OnPropertyChanged("CategoryStatus")
             _items = Nothing
+            OnPropertyChanged("CategoryStatus")
         End Set
     End Property
 

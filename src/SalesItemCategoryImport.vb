@@ -176,8 +176,8 @@ Public Class SalesItemCategoryImport
             ' other string setters follow the same rule.
             If _salesItemCategoryCode Is Nothing AndAlso Not value Is Nothing OrElse value IsNot Nothing AndAlso Not _salesItemCategoryCode.Equals(value) OrElse value Is Nothing AndAlso Not _salesItemCategoryCode Is Nothing Then
                 _salesItemCategoryCode = value
-                Me.OnPropertyChanged("SalesItemCategoryCode")
                 _items = Nothing
+                Me.OnPropertyChanged("SalesItemCategoryCode")
             End If
         End Set
     End Property
@@ -190,8 +190,8 @@ Public Class SalesItemCategoryImport
         Set(ByVal value As String)
             If _description Is Nothing AndAlso Not value Is Nothing OrElse value IsNot Nothing AndAlso Not _description.Equals(value) OrElse value Is Nothing AndAlso Not _description Is Nothing Then
                 _description = value
-                Me.OnPropertyChanged("Description")
                 _items = Nothing
+                Me.OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -204,8 +204,8 @@ Public Class SalesItemCategoryImport
         Set(ByVal value As String)
             If _salesItemDeptCode Is Nothing AndAlso Not value Is Nothing OrElse value IsNot Nothing AndAlso Not _salesItemDeptCode.Equals(value) OrElse value Is Nothing AndAlso Not _salesItemDeptCode Is Nothing Then
                 _salesItemDeptCode = value
-                Me.OnPropertyChanged("SalesItemDeptCode")
                 _items = Nothing
+                Me.OnPropertyChanged("SalesItemDeptCode")
             End If
         End Set
     End Property
@@ -218,8 +218,8 @@ Public Class SalesItemCategoryImport
         Set(ByVal value As String)
             If _posDepartmentCode Is Nothing AndAlso Not value Is Nothing OrElse value IsNot Nothing AndAlso Not _posDepartmentCode.Equals(value) OrElse value Is Nothing AndAlso Not _posDepartmentCode Is Nothing Then
                 _posDepartmentCode = value
-                Me.OnPropertyChanged("PosDepartmentCode")
                 _items = Nothing
+                Me.OnPropertyChanged("PosDepartmentCode")
             End If
         End Set
     End Property
@@ -233,8 +233,8 @@ Public Class SalesItemCategoryImport
             ' An Integer always boxes to a non-null object, so only the Equals test decides.
             If CObj(_sortCode) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse CObj(value) IsNot Nothing AndAlso Not _sortCode.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_sortCode) Is Nothing Then
                 _sortCode = value
-                Me.OnPropertyChanged("SortCode")
                 _items = Nothing
+                Me.OnPropertyChanged("SortCode")
             End If
         End Set
     End Property
@@ -247,8 +247,8 @@ Public Class SalesItemCategoryImport
         Set(ByVal value As String)
             If _status Is Nothing AndAlso Not value Is Nothing OrElse value IsNot Nothing AndAlso Not _status.Equals(value) OrElse value Is Nothing AndAlso Not _status Is Nothing Then
                 _status = value
-                Me.OnPropertyChanged("Status")
                 _items = Nothing
+                Me.OnPropertyChanged("Status")
             End If
         End Set
     End Property
@@ -266,8 +266,8 @@ Public Class SalesItemCategoryImport
               OrElse _salesItemDeptID IsNot Nothing AndAlso Not (_salesItemDeptID.Value = value) _
               OrElse _salesItemDeptID IsNot Nothing AndAlso value Is Nothing Then
                 _salesItemDeptID = value
-                Me.OnPropertyChanged("SalesItemDeptID")
                 _items = Nothing
+                Me.OnPropertyChanged("SalesItemDeptID")
             End If
         End Set
     End Property

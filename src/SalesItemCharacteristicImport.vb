@@ -440,8 +440,8 @@ Public Overridable Property SalesItemCode() As String
         ' repeats this pattern.
         If (_salesItemCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _salesItemCode.Equals(value)) OrElse (value Is Nothing AndAlso _salesItemCode IsNot Nothing) Then
             _salesItemCode = value
-            OnPropertyChanged("SalesItemCode")
             _items = Nothing
+            OnPropertyChanged("SalesItemCode")
         End If
     End Set
 End Property
@@ -455,8 +455,8 @@ Public Overridable Property SalesItemID() As Long
         ' fires and Items is dropped exactly when the new number differs from the stored one.
         If (CObj(_salesItemID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _salesItemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesItemID) IsNot Nothing) Then
             _salesItemID = value
-            OnPropertyChanged("SalesItemID")
             _items = Nothing
+            OnPropertyChanged("SalesItemID")
         End If
     End Set
 End Property
@@ -468,8 +468,8 @@ Public Overridable Property SalesItemDescription() As String
     Set(ByVal value As String)
         If (_salesItemDescription Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _salesItemDescription.Equals(value)) OrElse (value Is Nothing AndAlso _salesItemDescription IsNot Nothing) Then
             _salesItemDescription = value
-            OnPropertyChanged("SalesItemDescription")
             _items = Nothing
+            OnPropertyChanged("SalesItemDescription")
         End If
     End Set
 End Property
@@ -481,8 +481,8 @@ Public Overridable Property HierarchicalLevel1Name() As String
     Set(ByVal value As String)
         If (_hierarchicalLevel1Name Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _hierarchicalLevel1Name.Equals(value)) OrElse (value Is Nothing AndAlso _hierarchicalLevel1Name IsNot Nothing) Then
             _hierarchicalLevel1Name = value
-            OnPropertyChanged("HierarchicalLevel1Name")
             _items = Nothing
+            OnPropertyChanged("HierarchicalLevel1Name")
         End If
     End Set
 End Property
@@ -494,8 +494,8 @@ Public Overridable Property HierarchicalLevel1Value() As String
     Set(ByVal value As String)
         If (_hierarchicalLevel1Value Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _hierarchicalLevel1Value.Equals(value)) OrElse (value Is Nothing AndAlso _hierarchicalLevel1Value IsNot Nothing) Then
             _hierarchicalLevel1Value = value
-            OnPropertyChanged("HierarchicalLevel1Value")
             _items = Nothing
+            OnPropertyChanged("HierarchicalLevel1Value")
         End If
     End Set
 End Property
@@ -507,8 +507,8 @@ Public Overridable Property HierarchicalLevel2Name() As String
     Set(ByVal value As String)
         If (_hierarchicalLevel2Name Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _hierarchicalLevel2Name.Equals(value)) OrElse (value Is Nothing AndAlso _hierarchicalLevel2Name IsNot Nothing) Then
             _hierarchicalLevel2Name = value
-            OnPropertyChanged("HierarchicalLevel2Name")
             _items = Nothing
+            OnPropertyChanged("HierarchicalLevel2Name")
         End If
     End Set
 End Property
@@ -520,8 +520,8 @@ Public Overridable Property HierarchicalLevel2Value() As String
     Set(ByVal value As String)
         If (_hierarchicalLevel2Value Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _hierarchicalLevel2Value.Equals(value)) OrElse (value Is Nothing AndAlso _hierarchicalLevel2Value IsNot Nothing) Then
             _hierarchicalLevel2Value = value
-            OnPropertyChanged("HierarchicalLevel2Value")
             _items = Nothing
+            OnPropertyChanged("HierarchicalLevel2Value")
         End If
     End Set
 End Property
@@ -533,8 +533,8 @@ Public Overridable Property HierarchicalLevel3Name() As String
     Set(ByVal value As String)
         If (_hierarchicalLevel3Name Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _hierarchicalLevel3Name.Equals(value)) OrElse (value Is Nothing AndAlso _hierarchicalLevel3Name IsNot Nothing) Then
             _hierarchicalLevel3Name = value
-            OnPropertyChanged("HierarchicalLevel3Name")
             _items = Nothing
+            OnPropertyChanged("HierarchicalLevel3Name")
         End If
     End Set
 End Property
@@ -546,8 +546,8 @@ Public Overridable Property HierarchicalLevel3Value() As String
     Set(ByVal value As String)
         If (_hierarchicalLevel3Value Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _hierarchicalLevel3Value.Equals(value)) OrElse (value Is Nothing AndAlso _hierarchicalLevel3Value IsNot Nothing) Then
             _hierarchicalLevel3Value = value
-            OnPropertyChanged("HierarchicalLevel3Value")
             _items = Nothing
+            OnPropertyChanged("HierarchicalLevel3Value")
         End If
     End Set
 End Property
@@ -559,8 +559,8 @@ Public Overridable Property HierarchicalLevel4Name() As String
     Set(ByVal value As String)
         If (_hierarchicalLevel4Name Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _hierarchicalLevel4Name.Equals(value)) OrElse (value Is Nothing AndAlso _hierarchicalLevel4Name IsNot Nothing) Then
             _hierarchicalLevel4Name = value
-            OnPropertyChanged("HierarchicalLevel4Name")
             _items = Nothing
+            OnPropertyChanged("HierarchicalLevel4Name")
         End If
     End Set
 End Property
@@ -572,8 +572,8 @@ Public Overridable Property HierarchicalLevel4Value() As String
     Set(ByVal value As String)
         If (_hierarchicalLevel4Value Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _hierarchicalLevel4Value.Equals(value)) OrElse (value Is Nothing AndAlso _hierarchicalLevel4Value IsNot Nothing) Then
             _hierarchicalLevel4Value = value
-            OnPropertyChanged("HierarchicalLevel4Value")
             _items = Nothing
+            OnPropertyChanged("HierarchicalLevel4Value")
         End If
     End Set
 End Property
@@ -585,8 +585,8 @@ Public Overridable Property HierarchicalLevel5Name() As String
     Set(ByVal value As String)
         If (_hierarchicalLevel5Name Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _hierarchicalLevel5Name.Equals(value)) OrElse (value Is Nothing AndAlso _hierarchicalLevel5Name IsNot Nothing) Then
             _hierarchicalLevel5Name = value
-            OnPropertyChanged("HierarchicalLevel5Name")
             _items = Nothing
+            OnPropertyChanged("HierarchicalLevel5Name")
         End If
     End Set
 End Property
@@ -598,8 +598,8 @@ Public Overridable Property HierarchicalLevel5Value() As String
     Set(ByVal value As String)
         If (_hierarchicalLevel5Value Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _hierarchicalLevel5Value.Equals(value)) OrElse (value Is Nothing AndAlso _hierarchicalLevel5Value IsNot Nothing) Then
             _hierarchicalLevel5Value = value
-            OnPropertyChanged("HierarchicalLevel5Value")
             _items = Nothing
+            OnPropertyChanged("HierarchicalLevel5Value")
         End If
     End Set
 End Property
@@ -611,8 +611,8 @@ Public Overridable Property HierarchicalLevel6Name() As String
     Set(ByVal value As String)
         If (_hierarchicalLevel6Name Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _hierarchicalLevel6Name.Equals(value)) OrElse (value Is Nothing AndAlso _hierarchicalLevel6Name IsNot Nothing) Then
             _hierarchicalLevel6Name = value
-            OnPropertyChanged("HierarchicalLevel6Name")
             _items = Nothing
+            OnPropertyChanged("HierarchicalLevel6Name")
         End If
     End Set
 End Property
@@ -624,8 +624,8 @@ Public Overridable Property HierarchicalLevel6Value() As String
     Set(ByVal value As String)
         If (_hierarchicalLevel6Value Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _hierarchicalLevel6Value.Equals(value)) OrElse (value Is Nothing AndAlso _hierarchicalLevel6Value IsNot Nothing) Then
             _hierarchicalLevel6Value = value
-            OnPropertyChanged("HierarchicalLevel6Value")
             _items = Nothing
+            OnPropertyChanged("HierarchicalLevel6Value")
         End If
     End Set
 End Property
@@ -637,8 +637,8 @@ Public Overridable Property HierarchicalLevel7Name() As String
     Set(ByVal value As String)
         If (_hierarchicalLevel7Name Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _hierarchicalLevel7Name.Equals(value)) OrElse (value Is Nothing AndAlso _hierarchicalLevel7Name IsNot Nothing) Then
             _hierarchicalLevel7Name = value
-            OnPropertyChanged("HierarchicalLevel7Name")
             _items = Nothing
+            OnPropertyChanged("HierarchicalLevel7Name")
         End If
     End Set
 End Property
@@ -650,8 +650,8 @@ Public Overridable Property HierarchicalLevel7Value() As String
     Set(ByVal value As String)
         If (_hierarchicalLevel7Value Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _hierarchicalLevel7Value.Equals(value)) OrElse (value Is Nothing AndAlso _hierarchicalLevel7Value IsNot Nothing) Then
             _hierarchicalLevel7Value = value
-            OnPropertyChanged("HierarchicalLevel7Value")
             _items = Nothing
+            OnPropertyChanged("HierarchicalLevel7Value")
         End If
     End Set
 End Property
@@ -663,8 +663,8 @@ Public Overridable Property Attribute1Name() As String
     Set(ByVal value As String)
         If (_attribute1Name Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _attribute1Name.Equals(value)) OrElse (value Is Nothing AndAlso _attribute1Name IsNot Nothing) Then
             _attribute1Name = value
-            OnPropertyChanged("Attribute1Name")
             _items = Nothing
+            OnPropertyChanged("Attribute1Name")
         End If
     End Set
 End Property
@@ -676,8 +676,8 @@ Public Overridable Property Attribute1Value() As String
     Set(ByVal value As String)
         If (_attribute1Value Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _attribute1Value.Equals(value)) OrElse (value Is Nothing AndAlso _attribute1Value IsNot Nothing) Then
             _attribute1Value = value
-            OnPropertyChanged("Attribute1Value")
             _items = Nothing
+            OnPropertyChanged("Attribute1Value")
         End If
     End Set
 End Property
@@ -689,8 +689,8 @@ Public Overridable Property Attribute2Name() As String
     Set(ByVal value As String)
         If (_attribute2Name Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _attribute2Name.Equals(value)) OrElse (value Is Nothing AndAlso _attribute2Name IsNot Nothing) Then
             _attribute2Name = value
-            OnPropertyChanged("Attribute2Name")
             _items = Nothing
+            OnPropertyChanged("Attribute2Name")
         End If
     End Set
 End Property
@@ -702,8 +702,8 @@ Public Overridable Property Attribute2Value() As String
     Set(ByVal value As String)
         If (_attribute2Value Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _attribute2Value.Equals(value)) OrElse (value Is Nothing AndAlso _attribute2Value IsNot Nothing) Then
             _attribute2Value = value
-            OnPropertyChanged("Attribute2Value")
             _items = Nothing
+            OnPropertyChanged("Attribute2Value")
         End If
     End Set
 End Property
@@ -715,8 +715,8 @@ Public Overridable Property Attribute3Name() As String
     Set(ByVal value As String)
         If (_attribute3Name Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _attribute3Name.Equals(value)) OrElse (value Is Nothing AndAlso _attribute3Name IsNot Nothing) Then
             _attribute3Name = value
-            OnPropertyChanged("Attribute3Name")
             _items = Nothing
+            OnPropertyChanged("Attribute3Name")
         End If
     End Set
 End Property
@@ -728,8 +728,8 @@ Public Overridable Property Attribute3Value() As String
     Set(ByVal value As String)
         If (_attribute3Value Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _attribute3Value.Equals(value)) OrElse (value Is Nothing AndAlso _attribute3Value IsNot Nothing) Then
             _attribute3Value = value
-            OnPropertyChanged("Attribute3Value")
             _items = Nothing
+            OnPropertyChanged("Attribute3Value")
         End If
     End Set
 End Property
@@ -741,8 +741,8 @@ Public Overridable Property Attribute4Name() As String
     Set(ByVal value As String)
         If (_attribute4Name Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _attribute4Name.Equals(value)) OrElse (value Is Nothing AndAlso _attribute4Name IsNot Nothing) Then
             _attribute4Name = value
-            OnPropertyChanged("Attribute4Name")
             _items = Nothing
+            OnPropertyChanged("Attribute4Name")
         End If
     End Set
 End Property
@@ -754,8 +754,8 @@ Public Overridable Property Attribute4Value() As String
     Set(ByVal value As String)
         If (_attribute4Value Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _attribute4Value.Equals(value)) OrElse (value Is Nothing AndAlso _attribute4Value IsNot Nothing) Then
             _attribute4Value = value
-            OnPropertyChanged("Attribute4Value")
             _items = Nothing
+            OnPropertyChanged("Attribute4Value")
         End If
     End Set
 End Property
@@ -767,8 +767,8 @@ Public Overridable Property Attribute5Name() As String
     Set(ByVal value As String)
         If (_attribute5Name Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _attribute5Name.Equals(value)) OrElse (value Is Nothing AndAlso _attribute5Name IsNot Nothing) Then
             _attribute5Name = value
-            OnPropertyChanged("Attribute5Name")
             _items = Nothing
+            OnPropertyChanged("Attribute5Name")
         End If
     End Set
 End Property
@@ -780,8 +780,8 @@ Public Overridable Property Attribute5Value() As String
     Set(ByVal value As String)
         If (_attribute5Value Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _attribute5Value.Equals(value)) OrElse (value Is Nothing AndAlso _attribute5Value IsNot Nothing) Then
             _attribute5Value = value
-            OnPropertyChanged("Attribute5Value")
             _items = Nothing
+            OnPropertyChanged("Attribute5Value")
         End If
     End Set
 End Property
@@ -793,8 +793,8 @@ Public Overridable Property Attribute6Name() As String
     Set(ByVal value As String)
         If (_attribute6Name Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _attribute6Name.Equals(value)) OrElse (value Is Nothing AndAlso _attribute6Name IsNot Nothing) Then
             _attribute6Name = value
-            OnPropertyChanged("Attribute6Name")
             _items = Nothing
+            OnPropertyChanged("Attribute6Name")
         End If
     End Set
 End Property
@@ -806,8 +806,8 @@ Public Overridable Property Attribute6Value() As String
     Set(ByVal value As String)
         If (_attribute6Value Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _attribute6Value.Equals(value)) OrElse (value Is Nothing AndAlso _attribute6Value IsNot Nothing) Then
             _attribute6Value = value
-            OnPropertyChanged("Attribute6Value")
             _items = Nothing
+            OnPropertyChanged("Attribute6Value")
         End If
     End Set
 End Property

@@ -5,8 +5,8 @@ Imports Brinofen.Common.Data
 #Region "SalesItemCombo"
 
 ''' <summary>
-''' One component of a combo sales item. Each setter raises a change notice only when the value
-''' differs, and then drops the cached Items dictionary.
+''' One component of a combo sales item. Each setter drops the cached Items dictionary and
+''' raises a change notice only when the value differs.
 ''' </summary>
 <Serializable()> _
 Public Class SalesItemCombo
@@ -149,11 +149,10 @@ Public Class SalesItemCombo
                ' the cache.
                If (CObj(_salesItemComboID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _salesItemComboID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesItemComboID) IsNot Nothing) Then
                    _salesItemComboID = value
-                   ' The notice is raised before the cache is dropped. A handler that reads Items
-                   ' during the notice gets the dictionary built before this change, if one had
-                   ' been built.
-                   OnPropertyChanged("SalesItemComboID")
-				_items = Nothing
+                   ' The cache is dropped before the notice is raised, so a handler that reads Items
+                   ' during the notice gets the new value.
+                   _items = Nothing
+				OnPropertyChanged("SalesItemComboID")
                End If
            End Set
        End Property
@@ -168,8 +167,8 @@ Public Class SalesItemCombo
            Set(ByVal value As Int64)
                If (CObj(_comboItemID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _comboItemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_comboItemID) IsNot Nothing) Then
                    _comboItemID = value
-                   OnPropertyChanged("ComboItemID")
-				_items = Nothing
+                   _items = Nothing
+				OnPropertyChanged("ComboItemID")
                End If
            End Set
        End Property
@@ -184,8 +183,8 @@ Public Class SalesItemCombo
            Set(ByVal value As Int64)
                If (CObj(_salesItemID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _salesItemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesItemID) IsNot Nothing) Then
                    _salesItemID = value
-                   OnPropertyChanged("SalesItemID")
-				_items = Nothing
+                   _items = Nothing
+				OnPropertyChanged("SalesItemID")
                End If
            End Set
        End Property
@@ -202,8 +201,8 @@ Public Class SalesItemCombo
                ' to -0.0 raises no notice and keeps 0.0.
                If (CObj(_salesUnitAmount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _salesUnitAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesUnitAmount) IsNot Nothing) Then
                    _salesUnitAmount = value
-                   OnPropertyChanged("SalesUnitAmount")
-				_items = Nothing
+                   _items = Nothing
+				OnPropertyChanged("SalesUnitAmount")
                End If
            End Set
        End Property
@@ -220,8 +219,8 @@ Public Class SalesItemCombo
                ' over 1.0 raises nothing, and the stored value keeps its one decimal place.
                If (CObj(_salesPrice) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _salesPrice.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesPrice) IsNot Nothing) Then
                    _salesPrice = value
-                   OnPropertyChanged("SalesPrice")
-				_items = Nothing
+                   _items = Nothing
+				OnPropertyChanged("SalesPrice")
                End If
            End Set
        End Property
@@ -239,8 +238,8 @@ Public Class SalesItemCombo
                ' so "a" to "A" raises a notice.
                If (_itemCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso _itemCode IsNot Nothing) Then
                    _itemCode = value
-                   OnPropertyChanged("ItemCode")
-				_items = Nothing
+                   _items = Nothing
+				OnPropertyChanged("ItemCode")
                End If
            End Set
        End Property
@@ -255,8 +254,8 @@ Public Class SalesItemCombo
            Set(ByVal value As Integer)
                If (CObj(_zoneID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _zoneID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_zoneID) IsNot Nothing) Then
                    _zoneID = value
-                   OnPropertyChanged("ZoneID")
-				_items = Nothing
+                   _items = Nothing
+				OnPropertyChanged("ZoneID")
                End If
            End Set
        End Property
@@ -271,8 +270,8 @@ Public Class SalesItemCombo
            Set(ByVal value As Integer)
                If (CObj(_serviceTypeID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _serviceTypeID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_serviceTypeID) IsNot Nothing) Then
                    _serviceTypeID = value
-                   OnPropertyChanged("ServiceTypeID")
-				_items = Nothing
+                   _items = Nothing
+				OnPropertyChanged("ServiceTypeID")
                End If
            End Set
        End Property
@@ -675,10 +674,10 @@ Public Class SalesItemRecipe
 			' Boxing a value type never gives Nothing, so this test comes down to Not Equals.
 			If (CObj(_salesItemRecipeID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _salesItemRecipeID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesItemRecipeID) IsNot Nothing) Then
 				_salesItemRecipeID = value
-				' The notice is raised before the cache is dropped. A handler reading Items
-				' during the notice still sees the dictionary built before this change.
-				OnPropertyChanged("SalesItemRecipeID")
+				' The cache is dropped before the notice is raised, so a handler reading Items
+				' during the notice sees the new value.
 				_items = Nothing
+				OnPropertyChanged("SalesItemRecipeID")
 			End If
 		End Set
 	End Property
@@ -693,8 +692,8 @@ Public Class SalesItemRecipe
 		Set(ByVal value As Int64)
 			If (CObj(_salesItemID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _salesItemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesItemID) IsNot Nothing) Then
 				_salesItemID = value
-				OnPropertyChanged("SalesItemID")
 				_items = Nothing
+				OnPropertyChanged("SalesItemID")
 			End If
 		End Set
 	End Property
@@ -711,8 +710,8 @@ Public Class SalesItemRecipe
 			' comparison is ordinal and case-sensitive.
 			If (_type Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _type.Equals(value)) OrElse (value Is Nothing AndAlso _type IsNot Nothing) Then
 				_type = value
-				OnPropertyChanged("Type")
 				_items = Nothing
+				OnPropertyChanged("Type")
 			End If
 		End Set
 	End Property
@@ -727,8 +726,8 @@ Public Class SalesItemRecipe
 		Set(ByVal value As Int64)
 			If (CObj(_typeID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _typeID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_typeID) IsNot Nothing) Then
 				_typeID = value
-				OnPropertyChanged("TypeID")
 				_items = Nothing
+				OnPropertyChanged("TypeID")
 			End If
 		End Set
 	End Property
@@ -743,8 +742,8 @@ Public Class SalesItemRecipe
 		Set(ByVal value As String)
 			If (_typeDescription Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _typeDescription.Equals(value)) OrElse (value Is Nothing AndAlso _typeDescription IsNot Nothing) Then
 				_typeDescription = value
-				OnPropertyChanged("TypeDescription")
 				_items = Nothing
+				OnPropertyChanged("TypeDescription")
 			End If
 		End Set
 	End Property
@@ -759,8 +758,8 @@ Public Class SalesItemRecipe
 		Set(ByVal value As String)
 			If (_salesUnit Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _salesUnit.Equals(value)) OrElse (value Is Nothing AndAlso _salesUnit IsNot Nothing) Then
 				_salesUnit = value
-				OnPropertyChanged("SalesUnit")
 				_items = Nothing
+				OnPropertyChanged("SalesUnit")
 			End If
 		End Set
 	End Property
@@ -777,8 +776,8 @@ Public Class SalesItemRecipe
 			' holds for SalesUnitCost and WastePercent.
 			If (CObj(_salesUnitAmount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _salesUnitAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesUnitAmount) IsNot Nothing) Then
 				_salesUnitAmount = value
-				OnPropertyChanged("SalesUnitAmount")
 				_items = Nothing
+				OnPropertyChanged("SalesUnitAmount")
 			End If
 		End Set
 	End Property
@@ -793,8 +792,8 @@ Public Class SalesItemRecipe
 		Set(ByVal value As Double)
 			If (CObj(_salesUnitCost) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _salesUnitCost.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesUnitCost) IsNot Nothing) Then
 				_salesUnitCost = value
-				OnPropertyChanged("SalesUnitCost")
 				_items = Nothing
+				OnPropertyChanged("SalesUnitCost")
 			End If
 		End Set
 	End Property
@@ -809,8 +808,8 @@ Public Class SalesItemRecipe
 		Set(ByVal value As Integer)
 			If (CObj(_performVarianceAnalysis) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _performVarianceAnalysis.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_performVarianceAnalysis) IsNot Nothing) Then
 				_performVarianceAnalysis = value
-				OnPropertyChanged("PerformVarianceAnalysis")
 				_items = Nothing
+				OnPropertyChanged("PerformVarianceAnalysis")
 			End If
 		End Set
 	End Property
@@ -827,8 +826,8 @@ Public Class SalesItemRecipe
 			' keeps 2.5.
 			If (CObj(_salesPrice) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _salesPrice.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesPrice) IsNot Nothing) Then
 				_salesPrice = value
-				OnPropertyChanged("SalesPrice")
 				_items = Nothing
+				OnPropertyChanged("SalesPrice")
 			End If
 		End Set
 	End Property
@@ -843,8 +842,8 @@ Public Class SalesItemRecipe
 		Set(ByVal value As Double)
 			If (CObj(_wastePercent) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _wastePercent.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_wastePercent) IsNot Nothing) Then
 				_wastePercent = value
-				OnPropertyChanged("WastePercent")
 				_items = Nothing
+				OnPropertyChanged("WastePercent")
 			End If
 		End Set
 	End Property
@@ -859,8 +858,8 @@ Public Class SalesItemRecipe
 		Set(ByVal value As String)
 			If (_classification Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _classification.Equals(value)) OrElse (value Is Nothing AndAlso _classification IsNot Nothing) Then
 				_classification = value
-				OnPropertyChanged("Classification")
 				_items = Nothing
+				OnPropertyChanged("Classification")
 			End If
 		End Set
 	End Property
@@ -875,8 +874,8 @@ Public Class SalesItemRecipe
 		Set(ByVal value As Integer)
 			If (CObj(_zoneID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _zoneID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_zoneID) IsNot Nothing) Then
 				_zoneID = value
-				OnPropertyChanged("ZoneID")
 				_items = Nothing
+				OnPropertyChanged("ZoneID")
 			End If
 		End Set
 	End Property
@@ -891,8 +890,8 @@ Public Class SalesItemRecipe
 		Set(ByVal value As Integer)
 			If (CObj(_serviceTypeID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _serviceTypeID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_serviceTypeID) IsNot Nothing) Then
 				_serviceTypeID = value
-				OnPropertyChanged("ServiceTypeID")
 				_items = Nothing
+				OnPropertyChanged("ServiceTypeID")
 			End If
 		End Set
 	End Property
@@ -908,8 +907,8 @@ Public Class SalesItemRecipe
 			' For a Boolean the test comes down to a plain inequality.
 			If (CObj(_isTopping) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _isTopping.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_isTopping) IsNot Nothing) Then
 				_isTopping = value
-				OnPropertyChanged("IsTopping")
 				_items = Nothing
+				OnPropertyChanged("IsTopping")
 			End If
 		End Set
 	End Property

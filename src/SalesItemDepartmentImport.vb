@@ -163,8 +163,8 @@ Public Class SalesItemDepartmentImport
             ' other string setters follow the same rule.
             If _salesItemDeptCode Is Nothing AndAlso Not value Is Nothing OrElse value IsNot Nothing AndAlso Not _salesItemDeptCode.Equals(value) OrElse value Is Nothing AndAlso Not _salesItemDeptCode Is Nothing Then
                 _salesItemDeptCode = value
-                Me.OnPropertyChanged("SalesItemDeptCode")
                 _items = Nothing
+                Me.OnPropertyChanged("SalesItemDeptCode")
             End If
         End Set
     End Property
@@ -177,8 +177,8 @@ Public Class SalesItemDepartmentImport
         Set(ByVal value As String)
             If _description Is Nothing AndAlso Not value Is Nothing OrElse value IsNot Nothing AndAlso Not _description.Equals(value) OrElse value Is Nothing AndAlso Not _description Is Nothing Then
                 _description = value
-                Me.OnPropertyChanged("Description")
                 _items = Nothing
+                Me.OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -192,8 +192,8 @@ Public Class SalesItemDepartmentImport
             ' An Integer always boxes to a non-null object, so only the Equals test decides.
             If CObj(_sortCode) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse CObj(value) IsNot Nothing AndAlso Not _sortCode.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_sortCode) Is Nothing Then
                 _sortCode = value
-                Me.OnPropertyChanged("SortCode")
                 _items = Nothing
+                Me.OnPropertyChanged("SortCode")
             End If
         End Set
     End Property
@@ -206,8 +206,8 @@ Public Class SalesItemDepartmentImport
         Set(ByVal value As String)
             If _status Is Nothing AndAlso Not value Is Nothing OrElse value IsNot Nothing AndAlso Not _status.Equals(value) OrElse value Is Nothing AndAlso Not _status Is Nothing Then
                 _status = value
-                Me.OnPropertyChanged("Status")
                 _items = Nothing
+                Me.OnPropertyChanged("Status")
             End If
         End Set
     End Property

@@ -33,8 +33,8 @@ Public Class SalesItemDetailImport
 		 Set(ByVal Value As String)
 			If (_salesItemCode Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _salesItemCode.Equals(Value)) OrElse (Value Is Nothing AndAlso _salesItemCode IsNot Nothing) Then
 				_salesItemCode = Value
-				OnPropertyChanged("SalesItemCode")
 				_items = Nothing
+				OnPropertyChanged("SalesItemCode")
 			End If
 		 End Set
 	 End Property	
@@ -45,8 +45,8 @@ Public Class SalesItemDetailImport
            Set(ByVal Value As Long)
                If (CObj(_itemId) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not _itemId.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(_itemId) IsNot Nothing) Then
                    _itemId = Value
-                   OnPropertyChanged("ItemId")
                    _items = Nothing
+                   OnPropertyChanged("ItemId")
                End If
            End Set
        End Property
@@ -59,8 +59,8 @@ Public Class SalesItemDetailImport
                ' equal and raise no change.
                If (CObj(_intervalStart) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not _intervalStart.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(_intervalStart) IsNot Nothing) Then
                    _intervalStart = Value
-                   OnPropertyChanged("IntervalStart")
                    _items = Nothing
+                   OnPropertyChanged("IntervalStart")
                End If
            End Set
        End Property
@@ -73,8 +73,8 @@ Public Class SalesItemDetailImport
                ' replacement raises a change.
                If (CObj(_transactionCount) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not _transactionCount.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(_transactionCount) IsNot Nothing) Then
                    _transactionCount = Value
-                   OnPropertyChanged("TransactionCount")
                    _items = Nothing
+                   OnPropertyChanged("TransactionCount")
                End If
            End Set
        End Property
@@ -85,8 +85,8 @@ Public Class SalesItemDetailImport
            Set(ByVal Value As Double)
                If (CObj(_lastYearCount) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not _lastYearCount.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(_lastYearCount) IsNot Nothing) Then
                    _lastYearCount = Value
-                   OnPropertyChanged("LastYearCount")
                    _items = Nothing
+                   OnPropertyChanged("LastYearCount")
                End If
            End Set
        End Property
@@ -97,8 +97,8 @@ Public Class SalesItemDetailImport
            Set(ByVal Value As Integer)
                If (CObj(_serviceType) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not _serviceType.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(_serviceType) IsNot Nothing) Then
                    _serviceType = Value
-                   OnPropertyChanged("ServiceType")
                    _items = Nothing
+                   OnPropertyChanged("ServiceType")
                End If
            End Set
        End Property

@@ -213,9 +213,9 @@ Public Class SalesItemForExport
            Set(ByVal value As Long)
                If Not _salesItemID.Equals(value) Then
                    _salesItemID = value
-                   OnPropertyChanged("SalesItemID")
                    ' Clearing _items makes the next read of Items rebuild it with the new value.
                    _items = Nothing
+                   OnPropertyChanged("SalesItemID")
                End If
            End Set
        End Property
@@ -239,8 +239,8 @@ Public Class SalesItemForExport
                ' Nothing. Assigning the same value raises no event and keeps the Items cache.
                If (_itemCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso _itemCode IsNot Nothing) Then
                    _itemCode = value
-                   OnPropertyChanged("ItemCode")
                    _items = Nothing
+                   OnPropertyChanged("ItemCode")
                End If
            End Set
        End Property
@@ -261,8 +261,8 @@ Public Class SalesItemForExport
            Set(ByVal value As String)
                If (_onlineDescription Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _onlineDescription.Equals(value)) OrElse (value Is Nothing AndAlso _onlineDescription IsNot Nothing) Then
                    _onlineDescription = value
-                   OnPropertyChanged("OnlineDescription")
                    _items = Nothing
+                   OnPropertyChanged("OnlineDescription")
                End If
            End Set
        End Property
@@ -283,8 +283,8 @@ Public Class SalesItemForExport
            Set(ByVal value As String)
                If (_onlineName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _onlineName.Equals(value)) OrElse (value Is Nothing AndAlso _onlineName IsNot Nothing) Then
                    _onlineName = value
-                   OnPropertyChanged("OnlineName")
                    _items = Nothing
+                   OnPropertyChanged("OnlineName")
                End If
            End Set
        End Property
@@ -305,8 +305,8 @@ Public Class SalesItemForExport
            Set(ByVal value As String)
                If (_onlineSummary Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _onlineSummary.Equals(value)) OrElse (value Is Nothing AndAlso _onlineSummary IsNot Nothing) Then
                    _onlineSummary = value
-                   OnPropertyChanged("OnlineSummary")
                    _items = Nothing
+                   OnPropertyChanged("OnlineSummary")
                End If
            End Set
        End Property
@@ -331,8 +331,8 @@ Public Class SalesItemForExport
                ' real new date.
                If (_validForSaleFrom.HasValue = False AndAlso value.HasValue) OrElse (_validForSaleFrom.HasValue AndAlso value.HasValue = False) OrElse (_validForSaleFrom.HasValue AndAlso _validForSaleFrom.Value <> value.GetValueOrDefault) Then
                    _validForSaleFrom = value
-                   OnPropertyChanged("ValidForSaleFrom")
                    _items = Nothing
+                   OnPropertyChanged("ValidForSaleFrom")
                End If
            End Set
        End Property
@@ -353,8 +353,8 @@ Public Class SalesItemForExport
            Set(ByVal value As Nullable(Of DateTime))
                If (_validForSaleTo.HasValue = False AndAlso value.HasValue) OrElse (_validForSaleTo.HasValue AndAlso value.HasValue = False) OrElse (_validForSaleTo.HasValue AndAlso _validForSaleTo.Value <> value.GetValueOrDefault) Then
                    _validForSaleTo = value
-                   OnPropertyChanged("ValidForSaleTo")
                    _items = Nothing
+                   OnPropertyChanged("ValidForSaleTo")
                End If
            End Set
        End Property
@@ -375,8 +375,8 @@ Public Class SalesItemForExport
            Set(ByVal value As Integer)
                If Not _productKey.Equals(value) Then
                    _productKey = value
-                   OnPropertyChanged("ProductKey")
                    _items = Nothing
+                   OnPropertyChanged("ProductKey")
                End If
            End Set
        End Property
@@ -397,8 +397,8 @@ Public Class SalesItemForExport
            Set(ByVal value As String)
                If (_productName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _productName.Equals(value)) OrElse (value Is Nothing AndAlso _productName IsNot Nothing) Then
                    _productName = value
-                   OnPropertyChanged("ProductName")
                    _items = Nothing
+                   OnPropertyChanged("ProductName")
                End If
            End Set
        End Property
@@ -419,8 +419,8 @@ Public Class SalesItemForExport
            Set(ByVal value As String)
                If (_productCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _productCode.Equals(value)) OrElse (value Is Nothing AndAlso _productCode IsNot Nothing) Then
                    _productCode = value
-                   OnPropertyChanged("ProductCode")
                    _items = Nothing
+                   OnPropertyChanged("ProductCode")
                End If
            End Set
        End Property
@@ -441,8 +441,8 @@ Public Class SalesItemForExport
            Set(ByVal value As String)
                If (_target Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _target.Equals(value)) OrElse (value Is Nothing AndAlso _target IsNot Nothing) Then
                    _target = value
-                   OnPropertyChanged("Target")
                    _items = Nothing
+                   OnPropertyChanged("Target")
                End If
            End Set
        End Property
@@ -463,8 +463,8 @@ Public Class SalesItemForExport
            Set(ByVal value As String)
                If (_script Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _script.Equals(value)) OrElse (value Is Nothing AndAlso _script IsNot Nothing) Then
                    _script = value
-                   OnPropertyChanged("Script")
                    _items = Nothing
+                   OnPropertyChanged("Script")
                End If
            End Set
        End Property
@@ -485,8 +485,8 @@ Public Class SalesItemForExport
            Set(ByVal value As Nullable(Of Integer))
                If (_style.HasValue = False AndAlso value.HasValue) OrElse (_style.HasValue AndAlso value.HasValue = False) OrElse (_style.HasValue AndAlso _style.Value <> value.GetValueOrDefault) Then
                    _style = value
-                   OnPropertyChanged("Style")
                    _items = Nothing
+                   OnPropertyChanged("Style")
                End If
            End Set
        End Property
@@ -507,8 +507,8 @@ Public Class SalesItemForExport
            Set(ByVal value As String)
                If (_size Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _size.Equals(value)) OrElse (value Is Nothing AndAlso _size IsNot Nothing) Then
                    _size = value
-                   OnPropertyChanged("Size")
                    _items = Nothing
+                   OnPropertyChanged("Size")
                End If
            End Set
        End Property
@@ -529,8 +529,8 @@ Public Class SalesItemForExport
            Set(ByVal value As Nullable(Of Integer))
                If (_base.HasValue = False AndAlso value.HasValue) OrElse (_base.HasValue AndAlso value.HasValue = False) OrElse (_base.HasValue AndAlso _base.Value <> value.GetValueOrDefault) Then
                    _base = value
-                   OnPropertyChanged("Base")
                    _items = Nothing
+                   OnPropertyChanged("Base")
                End If
            End Set
        End Property
@@ -551,8 +551,8 @@ Public Class SalesItemForExport
            Set(ByVal value As Nullable(Of Integer))
                If (_category.HasValue = False AndAlso value.HasValue) OrElse (_category.HasValue AndAlso value.HasValue = False) OrElse (_category.HasValue AndAlso _category.Value <> value.GetValueOrDefault) Then
                    _category = value
-                   OnPropertyChanged("Category")
                    _items = Nothing
+                   OnPropertyChanged("Category")
                End If
            End Set
        End Property
@@ -573,8 +573,8 @@ Public Class SalesItemForExport
            Set(ByVal value As Boolean)
                If Not _isStyle.Equals(value) Then
                    _isStyle = value
-                   OnPropertyChanged("IsStyle")
                    _items = Nothing
+                   OnPropertyChanged("IsStyle")
                End If
            End Set
        End Property
@@ -595,8 +595,8 @@ Public Class SalesItemForExport
            Set(ByVal value As Boolean)
                If Not _isProduct.Equals(value) Then
                    _isProduct = value
-                   OnPropertyChanged("IsProduct")
                    _items = Nothing
+                   OnPropertyChanged("IsProduct")
                End If
            End Set
        End Property
@@ -617,8 +617,8 @@ Public Class SalesItemForExport
            Set(ByVal value As Decimal)
                If Not _taxRate.Equals(value) Then
                    _taxRate = value
-                   OnPropertyChanged("TaxRate")
                    _items = Nothing
+                   OnPropertyChanged("TaxRate")
                End If
            End Set
        End Property

@@ -214,9 +214,9 @@ Public Class SalesItemGroupImport
             ' assigning the same value again raises nothing.
             If (_salesItemGroupCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._salesItemGroupCode.Equals(value)) OrElse (value Is Nothing AndAlso Me._salesItemGroupCode IsNot Nothing) Then
                 Me._salesItemGroupCode = value
-                Me.OnPropertyChanged("SalesItemGroupCode")
                 ' Drops the cached Items snapshot so the next read rebuilds it from the new value.
                 Me._items = Nothing
+                Me.OnPropertyChanged("SalesItemGroupCode")
             End If
         End Set
     End Property
@@ -227,8 +227,8 @@ Public Class SalesItemGroupImport
         Set(ByVal value As String)
             If (_description Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._description.Equals(value)) OrElse (value Is Nothing AndAlso Me._description IsNot Nothing) Then
                 Me._description = value
-                Me.OnPropertyChanged("Description")
                 Me._items = Nothing
+                Me.OnPropertyChanged("Description")
             End If
         End Set
     End Property

@@ -445,8 +445,8 @@ Imports Brinofen.Common.Data
             ' the cached Items dictionary.
             If _itemCode Is Nothing AndAlso Value IsNot Nothing OrElse (Not Value Is Nothing AndAlso Not _itemCode.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _itemCode Is Nothing) Then
                 _itemCode = Value
-                OnPropertyChanged("ItemCode")
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -458,8 +458,8 @@ Imports Brinofen.Common.Data
         Set(ByVal Value As String)
             If _description Is Nothing AndAlso Value IsNot Nothing OrElse (Not Value Is Nothing AndAlso Not _description.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _description Is Nothing) Then
                 _description = Value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -471,8 +471,8 @@ Imports Brinofen.Common.Data
         Set(ByVal Value As String)
             If _itemType Is Nothing AndAlso Value IsNot Nothing OrElse (Not Value Is Nothing AndAlso Not _itemType.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _itemType Is Nothing) Then
                 _itemType = Value
-                OnPropertyChanged("ItemType")
                 _items = Nothing
+                OnPropertyChanged("ItemType")
             End If
         End Set
     End Property
@@ -484,8 +484,8 @@ Imports Brinofen.Common.Data
         Set(ByVal Value As String)
             If _groupName Is Nothing AndAlso Value IsNot Nothing OrElse (Not Value Is Nothing AndAlso Not _groupName.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _groupName Is Nothing) Then
                 _groupName = Value
-                OnPropertyChanged("GroupName")
                 _items = Nothing
+                OnPropertyChanged("GroupName")
             End If
         End Set
     End Property
@@ -497,8 +497,8 @@ Imports Brinofen.Common.Data
         Set(ByVal Value As String)
             If _departmentName Is Nothing AndAlso Value IsNot Nothing OrElse (Not Value Is Nothing AndAlso Not _departmentName.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _departmentName Is Nothing) Then
                 _departmentName = Value
-                OnPropertyChanged("DepartmentName")
                 _items = Nothing
+                OnPropertyChanged("DepartmentName")
             End If
         End Set
     End Property
@@ -510,8 +510,8 @@ Imports Brinofen.Common.Data
         Set(ByVal Value As String)
             If _categoryName Is Nothing AndAlso Value IsNot Nothing OrElse (Not Value Is Nothing AndAlso Not _categoryName.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _categoryName Is Nothing) Then
                 _categoryName = Value
-                OnPropertyChanged("CategoryName")
                 _items = Nothing
+                OnPropertyChanged("CategoryName")
             End If
         End Set
     End Property
@@ -523,8 +523,8 @@ Imports Brinofen.Common.Data
         Set(ByVal Value As String)
             If _sellingUOM Is Nothing AndAlso Value IsNot Nothing OrElse (Not Value Is Nothing AndAlso Not _sellingUOM.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _sellingUOM Is Nothing) Then
                 _sellingUOM = Value
-                OnPropertyChanged("SellingUOM")
                 _items = Nothing
+                OnPropertyChanged("SellingUOM")
             End If
         End Set
     End Property
@@ -539,8 +539,8 @@ Imports Brinofen.Common.Data
             ' 1.00 when 1.0 is stored raises no change and keeps the cached Items.
             If CObj(_sellingAmount) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _sellingAmount.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_sellingAmount) Is Nothing) Then
                 _sellingAmount = Value
-                OnPropertyChanged("SellingAmount")
                 _items = Nothing
+                OnPropertyChanged("SellingAmount")
             End If
         End Set
     End Property
@@ -552,8 +552,8 @@ Imports Brinofen.Common.Data
         Set(ByVal Value As Decimal)
             If CObj(_unitSellingPrice) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _unitSellingPrice.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_unitSellingPrice) Is Nothing) Then
                 _unitSellingPrice = Value
-                OnPropertyChanged("UnitSellingPrice")
                 _items = Nothing
+                OnPropertyChanged("UnitSellingPrice")
             End If
         End Set
     End Property
@@ -565,8 +565,8 @@ Imports Brinofen.Common.Data
         Set(ByVal Value As String)
             If _barcode Is Nothing AndAlso Value IsNot Nothing OrElse (Not Value Is Nothing AndAlso Not _barcode.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _barcode Is Nothing) Then
                 _barcode = Value
-                OnPropertyChanged("Barcode")
                 _items = Nothing
+                OnPropertyChanged("Barcode")
             End If
         End Set
     End Property
@@ -578,8 +578,8 @@ Imports Brinofen.Common.Data
         Set(ByVal Value As String)
             If _brandMake Is Nothing AndAlso Value IsNot Nothing OrElse (Not Value Is Nothing AndAlso Not _brandMake.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _brandMake Is Nothing) Then
                 _brandMake = Value
-                OnPropertyChanged("BrandMake")
                 _items = Nothing
+                OnPropertyChanged("BrandMake")
             End If
         End Set
     End Property
@@ -591,8 +591,8 @@ Imports Brinofen.Common.Data
         Set(ByVal Value As String)
             If _flavour Is Nothing AndAlso Value IsNot Nothing OrElse (Not Value Is Nothing AndAlso Not _flavour.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _flavour Is Nothing) Then
                 _flavour = Value
-                OnPropertyChanged("Flavour")
                 _items = Nothing
+                OnPropertyChanged("Flavour")
             End If
         End Set
     End Property
@@ -604,8 +604,8 @@ Imports Brinofen.Common.Data
         Set(ByVal Value As String)
             If _size Is Nothing AndAlso Value IsNot Nothing OrElse (Not Value Is Nothing AndAlso Not _size.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _size Is Nothing) Then
                 _size = Value
-                OnPropertyChanged("Size")
                 _items = Nothing
+                OnPropertyChanged("Size")
             End If
         End Set
     End Property
@@ -617,8 +617,8 @@ Imports Brinofen.Common.Data
         Set(ByVal Value As String)
             If _brand Is Nothing AndAlso Value IsNot Nothing OrElse (Not Value Is Nothing AndAlso Not _brand.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _brand Is Nothing) Then
                 _brand = Value
-                OnPropertyChanged("Brand")
                 _items = Nothing
+                OnPropertyChanged("Brand")
             End If
         End Set
     End Property
@@ -630,8 +630,8 @@ Imports Brinofen.Common.Data
         Set(ByVal Value As String)
             If _status Is Nothing AndAlso Value IsNot Nothing OrElse (Not Value Is Nothing AndAlso Not _status.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _status Is Nothing) Then
                 _status = Value
-                OnPropertyChanged("Status")
                 _items = Nothing
+                OnPropertyChanged("Status")
             End If
         End Set
     End Property
@@ -643,8 +643,8 @@ Imports Brinofen.Common.Data
         Set(ByVal Value As String)
             If _productCostClassificationDescription Is Nothing AndAlso Value IsNot Nothing OrElse (Not Value Is Nothing AndAlso Not _productCostClassificationDescription.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _productCostClassificationDescription Is Nothing) Then
                 _productCostClassificationDescription = Value
-                OnPropertyChanged("ProductCostClassificationDescription")
                 _items = Nothing
+                OnPropertyChanged("ProductCostClassificationDescription")
             End If
         End Set
     End Property
@@ -659,8 +659,8 @@ Imports Brinofen.Common.Data
             ' Nothing is no change.
             If (Not _itemGroupID.HasValue AndAlso Value.HasValue) OrElse (_itemGroupID.HasValue AndAlso Not _itemGroupID.Value.Equals(CObj(Value))) Then
                 _itemGroupID = Value
-                OnPropertyChanged("ItemGroupID")
                 _items = Nothing
+                OnPropertyChanged("ItemGroupID")
             End If
         End Set
     End Property
@@ -672,8 +672,8 @@ Imports Brinofen.Common.Data
         Set(ByVal Value As Long?)
             If (Not _itemDepartmentID.HasValue AndAlso Value.HasValue) OrElse (_itemDepartmentID.HasValue AndAlso Not _itemDepartmentID.Value.Equals(CObj(Value))) Then
                 _itemDepartmentID = Value
-                OnPropertyChanged("ItemDepartmentID")
                 _items = Nothing
+                OnPropertyChanged("ItemDepartmentID")
             End If
         End Set
     End Property
@@ -685,8 +685,8 @@ Imports Brinofen.Common.Data
         Set(ByVal Value As Long?)
             If (Not _itemCategoryID.HasValue AndAlso Value.HasValue) OrElse (_itemCategoryID.HasValue AndAlso Not _itemCategoryID.Value.Equals(CObj(Value))) Then
                 _itemCategoryID = Value
-                OnPropertyChanged("ItemCategoryID")
                 _items = Nothing
+                OnPropertyChanged("ItemCategoryID")
             End If
         End Set
     End Property
@@ -698,8 +698,8 @@ Imports Brinofen.Common.Data
         Set(ByVal Value As Integer?)
             If (Not _brandID.HasValue AndAlso Value.HasValue) OrElse (_brandID.HasValue AndAlso Not _brandID.Value.Equals(CObj(Value))) Then
                 _brandID = Value
-                OnPropertyChanged("BrandID")
                 _items = Nothing
+                OnPropertyChanged("BrandID")
             End If
         End Set
     End Property
@@ -712,8 +712,8 @@ Imports Brinofen.Common.Data
             ' CObj of a Boolean is never Nothing, so this is a plain inequality test.
             If CObj(_uomExist) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _uomExist.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_uomExist) Is Nothing) Then
                 _uomExist = Value
-                OnPropertyChanged("UomExist")
                 _items = Nothing
+                OnPropertyChanged("UomExist")
             End If
         End Set
     End Property
@@ -725,8 +725,8 @@ Imports Brinofen.Common.Data
         Set(ByVal Value As Boolean)
             If CObj(_updateEntitySalesItemStatus) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _updateEntitySalesItemStatus.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_updateEntitySalesItemStatus) Is Nothing) Then
                 _updateEntitySalesItemStatus = Value
-                OnPropertyChanged("UpdateEntitySalesItemStatus")
                 _items = Nothing
+                OnPropertyChanged("UpdateEntitySalesItemStatus")
             End If
         End Set
     End Property
@@ -738,8 +738,8 @@ Imports Brinofen.Common.Data
         Set(ByVal Value As String)
             If _countryCode Is Nothing AndAlso Value IsNot Nothing OrElse (Not Value Is Nothing AndAlso Not _countryCode.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _countryCode Is Nothing) Then
                 _countryCode = Value
-                OnPropertyChanged("CountryCode")
                 _items = Nothing
+                OnPropertyChanged("CountryCode")
             End If
         End Set
     End Property

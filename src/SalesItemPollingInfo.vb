@@ -27,10 +27,10 @@ Imports System.Reflection
             ' as a change.
             If ((_itemCode Is Nothing) AndAlso (Not Value Is Nothing) OrElse (Not Value Is Nothing) AndAlso (Not _itemCode.Equals(Value)) OrElse (Value Is Nothing) AndAlso (Not _itemCode Is Nothing)) Then
                 _itemCode = Value
-                OnPropertyChanged("ItemCode")
                 ' Clearing the cache keeps Items in step with the fields; without it Items
                 ' would keep returning the values from its last build.
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -43,8 +43,8 @@ Imports System.Reflection
         Set(ByVal Value As String)
             If ((_type Is Nothing) AndAlso (Not Value Is Nothing) OrElse (Not Value Is Nothing) AndAlso (Not _type.Equals(Value)) OrElse (Value Is Nothing) AndAlso (Not _type Is Nothing)) Then
                 _type = Value
-                OnPropertyChanged("Type")
                 _items = Nothing
+                OnPropertyChanged("Type")
             End If
         End Set
     End Property
@@ -59,8 +59,8 @@ Imports System.Reflection
             ' decides. The event fires whenever the new value differs from the stored one.
             If (CObj(_salesCategoryID) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse Not CObj(Value) Is Nothing AndAlso Not _salesCategoryID.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_salesCategoryID) Is Nothing) Then
                 _salesCategoryID = Value
-                OnPropertyChanged("SalesCategoryID")
                 _items = Nothing
+                OnPropertyChanged("SalesCategoryID")
             End If
         End Set
     End Property
@@ -73,8 +73,8 @@ Imports System.Reflection
         Set(ByVal Value As String)
             If ((_inventoryLink Is Nothing) AndAlso (Not Value Is Nothing) OrElse (Not Value Is Nothing) AndAlso (Not _inventoryLink.Equals(Value)) OrElse (Value Is Nothing) AndAlso (Not _inventoryLink Is Nothing)) Then
                 _inventoryLink = Value
-                OnPropertyChanged("InventoryLink")
                 _items = Nothing
+                OnPropertyChanged("InventoryLink")
             End If
         End Set
     End Property
@@ -90,8 +90,8 @@ Imports System.Reflection
             ' Setting 5 over 5 boxes 5, compares equal, and does nothing.
             If (((Not _inventoryLinkID.HasValue) AndAlso (Value.HasValue)) OrElse ((_inventoryLinkID.HasValue) AndAlso (Not _inventoryLinkID.Value.Equals(CObj(Value))))) Then
                 _inventoryLinkID = Value
-                OnPropertyChanged("InventoryLinkID")
                 _items = Nothing
+                OnPropertyChanged("InventoryLinkID")
             End If
         End Set
     End Property
@@ -104,8 +104,8 @@ Imports System.Reflection
         Set(ByVal Value As String)
             If ((_salesUnit Is Nothing) AndAlso (Not Value Is Nothing) OrElse (Not Value Is Nothing) AndAlso (Not _salesUnit.Equals(Value)) OrElse (Value Is Nothing) AndAlso (Not _salesUnit Is Nothing)) Then
                 _salesUnit = Value
-                OnPropertyChanged("SalesUnit")
                 _items = Nothing
+                OnPropertyChanged("SalesUnit")
             End If
         End Set
     End Property
@@ -120,8 +120,8 @@ Imports System.Reflection
             ' NaN twice, or -0.0 over 0.0, raises the event at most once.
             If (CObj(_salesUnitAmount) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse Not CObj(Value) Is Nothing AndAlso Not _salesUnitAmount.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_salesUnitAmount) Is Nothing) Then
                 _salesUnitAmount = Value
-                OnPropertyChanged("SalesUnitAmount")
                 _items = Nothing
+                OnPropertyChanged("SalesUnitAmount")
             End If
         End Set
     End Property
@@ -134,8 +134,8 @@ Imports System.Reflection
         Set(ByVal Value As Nullable(Of Long))
             If (((Not _itemClassID.HasValue) AndAlso (Value.HasValue)) OrElse ((_itemClassID.HasValue) AndAlso (Not _itemClassID.Value.Equals(CObj(Value))))) Then
                 _itemClassID = Value
-                OnPropertyChanged("ItemClassID")
                 _items = Nothing
+                OnPropertyChanged("ItemClassID")
             End If
         End Set
     End Property
@@ -148,8 +148,8 @@ Imports System.Reflection
         Set(ByVal Value As Nullable(Of Integer))
             If (((Not _performVarianceAnalysis.HasValue) AndAlso (Value.HasValue)) OrElse ((_performVarianceAnalysis.HasValue) AndAlso (Not _performVarianceAnalysis.Value.Equals(CObj(Value))))) Then
                 _performVarianceAnalysis = Value
-                OnPropertyChanged("PerformVarianceAnalysis")
                 _items = Nothing
+                OnPropertyChanged("PerformVarianceAnalysis")
             End If
         End Set
     End Property
@@ -162,8 +162,8 @@ Imports System.Reflection
         Set(ByVal Value As Integer)
             If (CObj(_countsAsItem) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse Not CObj(Value) Is Nothing AndAlso Not _countsAsItem.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_countsAsItem) Is Nothing) Then
                 _countsAsItem = Value
-                OnPropertyChanged("CountsAsItem")
                 _items = Nothing
+                OnPropertyChanged("CountsAsItem")
             End If
         End Set
     End Property
@@ -176,8 +176,8 @@ Imports System.Reflection
         Set(ByVal Value As Double)
             If (CObj(_noOfCovers) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse Not CObj(Value) Is Nothing AndAlso Not _noOfCovers.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_noOfCovers) Is Nothing) Then
                 _noOfCovers = Value
-                OnPropertyChanged("NoOfCovers")
                 _items = Nothing
+                OnPropertyChanged("NoOfCovers")
             End If
         End Set
     End Property
@@ -190,8 +190,8 @@ Imports System.Reflection
         Set(ByVal Value As String)
             If ((_itemSalesCategory Is Nothing) AndAlso (Not Value Is Nothing) OrElse (Not Value Is Nothing) AndAlso (Not _itemSalesCategory.Equals(Value)) OrElse (Value Is Nothing) AndAlso (Not _itemSalesCategory Is Nothing)) Then
                 _itemSalesCategory = Value
-                OnPropertyChanged("ItemSalesCategory")
                 _items = Nothing
+                OnPropertyChanged("ItemSalesCategory")
             End If
         End Set
     End Property
@@ -204,8 +204,8 @@ Imports System.Reflection
         Set(ByVal Value As Integer)
             If (CObj(_applyGST) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse Not CObj(Value) Is Nothing AndAlso Not _applyGST.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_applyGST) Is Nothing) Then
                 _applyGST = Value
-                OnPropertyChanged("ApplyGST")
                 _items = Nothing
+                OnPropertyChanged("ApplyGST")
             End If
         End Set
     End Property
@@ -218,8 +218,8 @@ Imports System.Reflection
         Set(ByVal Value As Nullable(Of Integer))
             If (((Not _basketCategoryValueId.HasValue) AndAlso (Value.HasValue)) OrElse ((_basketCategoryValueId.HasValue) AndAlso (Not _basketCategoryValueId.Value.Equals(CObj(Value))))) Then
                 _basketCategoryValueId = Value
-                OnPropertyChanged("BasketCategoryValueId")
                 _items = Nothing
+                OnPropertyChanged("BasketCategoryValueId")
             End If
         End Set
     End Property
@@ -232,8 +232,8 @@ Imports System.Reflection
         Set(ByVal Value As String)
             If ((_description Is Nothing) AndAlso (Not Value Is Nothing) OrElse (Not Value Is Nothing) AndAlso (Not _description.Equals(Value)) OrElse (Value Is Nothing) AndAlso (Not _description Is Nothing)) Then
                 _description = Value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -246,8 +246,8 @@ Imports System.Reflection
         Set(ByVal Value As Integer)
             If (CObj(_breakSetID) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse Not CObj(Value) Is Nothing AndAlso Not _breakSetID.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_breakSetID) Is Nothing) Then
                 _breakSetID = Value
-                OnPropertyChanged("BreakSetID")
                 _items = Nothing
+                OnPropertyChanged("BreakSetID")
             End If
         End Set
     End Property

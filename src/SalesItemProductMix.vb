@@ -24,8 +24,8 @@ Inherits Brinofen.Common.Domain.EntityBase
 			' Assigning the current value raises no notice and keeps the cache.
 			If ((_itemCode Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso Not _itemCode Is Nothing)) Then
 				_itemCode = value
-				OnPropertyChanged("ItemCode")
 				_items = Nothing
+				OnPropertyChanged("ItemCode")
 			End If
 		End Set
 	End Property
@@ -38,8 +38,8 @@ Inherits Brinofen.Common.Domain.EntityBase
 		Set (ByVal value As String)
 			If ((_description Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _description.Equals(value)) OrElse (value Is Nothing AndAlso Not _description Is Nothing)) Then
 				_description = value
-				OnPropertyChanged("Description")
 				_items = Nothing
+				OnPropertyChanged("Description")
 			End If
 		End Set
 	End Property
@@ -54,8 +54,8 @@ Inherits Brinofen.Common.Domain.EntityBase
 			' decides.
 			If ((CObj(_salesUnitPrice) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _salesUnitPrice.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_salesUnitPrice) Is Nothing)) Then
 				_salesUnitPrice = value
-				OnPropertyChanged("SalesUnitPrice")
 				_items = Nothing
+				OnPropertyChanged("SalesUnitPrice")
 			End If
 		End Set
 	End Property
@@ -70,8 +70,8 @@ Inherits Brinofen.Common.Domain.EntityBase
 			' as equal to NaN, so assigning NaN over NaN raises no notice.
 			If ((CObj(_soldUnitPrice) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _soldUnitPrice.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_soldUnitPrice) Is Nothing)) Then
 				_soldUnitPrice = value
-				OnPropertyChanged("SoldUnitPrice")
 				_items = Nothing
+				OnPropertyChanged("SoldUnitPrice")
 			End If
 		End Set
 	End Property
@@ -84,8 +84,8 @@ Inherits Brinofen.Common.Domain.EntityBase
 		Set (ByVal value As Double)
 			If ((CObj(_soldCount) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _soldCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_soldCount) Is Nothing)) Then
 				_soldCount = value
-				OnPropertyChanged("SoldCount")
 				_items = Nothing
+				OnPropertyChanged("SoldCount")
 			End If
 		End Set
 	End Property
@@ -98,8 +98,8 @@ Inherits Brinofen.Common.Domain.EntityBase
 		Set (ByVal value As Decimal)
 			If ((CObj(_soldAmount) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _soldAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_soldAmount) Is Nothing)) Then
 				_soldAmount = value
-				OnPropertyChanged("SoldAmount")
 				_items = Nothing
+				OnPropertyChanged("SoldAmount")
 			End If
 		End Set
 	End Property
@@ -112,8 +112,8 @@ Inherits Brinofen.Common.Domain.EntityBase
 		Set (ByVal value As Double)
 			If ((CObj(_pOSPromoCount) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pOSPromoCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pOSPromoCount) Is Nothing)) Then
 				_pOSPromoCount = value
-				OnPropertyChanged("POSPromoCount")
 				_items = Nothing
+				OnPropertyChanged("POSPromoCount")
 			End If
 		End Set
 	End Property
@@ -126,8 +126,8 @@ Inherits Brinofen.Common.Domain.EntityBase
 		Set (ByVal value As Double)
 			If ((CObj(_otherPromoCount) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _otherPromoCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_otherPromoCount) Is Nothing)) Then
 				_otherPromoCount = value
-				OnPropertyChanged("OtherPromoCount")
 				_items = Nothing
+				OnPropertyChanged("OtherPromoCount")
 			End If
 		End Set
 	End Property
@@ -140,8 +140,8 @@ Inherits Brinofen.Common.Domain.EntityBase
 		Set (ByVal value As Double)
 			If ((CObj(_pOSSampledCount) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pOSSampledCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pOSSampledCount) Is Nothing)) Then
 				_pOSSampledCount = value
-				OnPropertyChanged("POSSampledCount")
 				_items = Nothing
+				OnPropertyChanged("POSSampledCount")
 			End If
 		End Set
 	End Property
@@ -154,8 +154,8 @@ Inherits Brinofen.Common.Domain.EntityBase
 		Set (ByVal value As Double)
 			If ((CObj(_otherSampledCount) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _otherSampledCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_otherSampledCount) Is Nothing)) Then
 				_otherSampledCount = value
-				OnPropertyChanged("OtherSampledCount")
 				_items = Nothing
+				OnPropertyChanged("OtherSampledCount")
 			End If
 		End Set
 	End Property
@@ -168,8 +168,8 @@ Inherits Brinofen.Common.Domain.EntityBase
 		Set (ByVal value As Double)
 			If ((CObj(_pOSWasteCount) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pOSWasteCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pOSWasteCount) Is Nothing)) Then
 				_pOSWasteCount = value
-				OnPropertyChanged("POSWasteCount")
 				_items = Nothing
+				OnPropertyChanged("POSWasteCount")
 			End If
 		End Set
 	End Property
@@ -182,8 +182,8 @@ Inherits Brinofen.Common.Domain.EntityBase
 		Set (ByVal value As Double)
 			If ((CObj(_otherWasteCount) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _otherWasteCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_otherWasteCount) Is Nothing)) Then
 				_otherWasteCount = value
-				OnPropertyChanged("OtherWasteCount")
 				_items = Nothing
+				OnPropertyChanged("OtherWasteCount")
 			End If
 		End Set
 	End Property
@@ -196,8 +196,8 @@ Inherits Brinofen.Common.Domain.EntityBase
 		Set (ByVal value As Double)
 			If ((CObj(_refundCount) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _refundCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_refundCount) Is Nothing)) Then
 				_refundCount = value
-				OnPropertyChanged("RefundCount")
 				_items = Nothing
+				OnPropertyChanged("RefundCount")
 			End If
 		End Set
 	End Property
@@ -210,8 +210,8 @@ Inherits Brinofen.Common.Domain.EntityBase
 		Set (ByVal value As DateTime)
 			If ((CObj(_itemEntryDate) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _itemEntryDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_itemEntryDate) Is Nothing)) Then
 				_itemEntryDate = value
-				OnPropertyChanged("ItemEntryDate")
 				_items = Nothing
+				OnPropertyChanged("ItemEntryDate")
 			End If
 		End Set
 	End Property
@@ -224,8 +224,8 @@ Inherits Brinofen.Common.Domain.EntityBase
 		Set (ByVal value As String)
 			If ((_brand Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _brand.Equals(value)) OrElse (value Is Nothing AndAlso Not _brand Is Nothing)) Then
 				_brand = value
-				OnPropertyChanged("Brand")
 				_items = Nothing
+				OnPropertyChanged("Brand")
 			End If
 		End Set
 	End Property

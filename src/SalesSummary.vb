@@ -465,8 +465,8 @@ Imports RENVATEC.Utilities
             (Not CObj(value) Is Nothing AndAlso (Me._isAdjusted.Equals(value) = False)) OrElse _
             (CObj(value) Is Nothing AndAlso Not CObj(Me._isAdjusted) Is Nothing)) Then
                 Me._isAdjusted = value
-                OnPropertyChanged("IsAdjusted")
                 _items = Nothing
+                OnPropertyChanged("IsAdjusted")
             End If
         End Set
     End Property
@@ -484,8 +484,8 @@ Imports RENVATEC.Utilities
             (Not CObj(value) Is Nothing AndAlso (Me._salesSummaryDate.Equals(value) = False)) OrElse _
             (CObj(value) Is Nothing AndAlso Not CObj(Me._salesSummaryDate) Is Nothing)) Then
                 Me._salesSummaryDate = value
-                OnPropertyChanged("SalesSummaryDate")
                 _items = Nothing
+                OnPropertyChanged("SalesSummaryDate")
             End If
         End Set
     End Property
@@ -503,8 +503,8 @@ Imports RENVATEC.Utilities
             (Not CObj(value) Is Nothing AndAlso (Me._grossSales.Equals(value) = False)) OrElse _
             (CObj(value) Is Nothing AndAlso Not CObj(Me._grossSales) Is Nothing)) Then
                 Me._grossSales = value
-                OnPropertyChanged("GrossSales")
                 _items = Nothing
+                OnPropertyChanged("GrossSales")
             End If
         End Set
     End Property
@@ -520,8 +520,8 @@ Imports RENVATEC.Utilities
             (Not CObj(value) Is Nothing AndAlso (Me._tax.Equals(value) = False)) OrElse _
             (CObj(value) Is Nothing AndAlso Not CObj(Me._tax) Is Nothing)) Then
                 Me._tax = value
-                OnPropertyChanged("Tax")
                 _items = Nothing
+                OnPropertyChanged("Tax")
             End If
         End Set
     End Property
@@ -537,8 +537,8 @@ Imports RENVATEC.Utilities
             (Not CObj(value) Is Nothing AndAlso (Me._discounts.Equals(value) = False)) OrElse _
             (CObj(value) Is Nothing AndAlso Not CObj(Me._discounts) Is Nothing)) Then
                 Me._discounts = value
-                OnPropertyChanged("Discounts")
                 _items = Nothing
+                OnPropertyChanged("Discounts")
             End If
         End Set
     End Property
@@ -554,8 +554,8 @@ Imports RENVATEC.Utilities
             (Not CObj(value) Is Nothing AndAlso (Me._netSales.Equals(value) = False)) OrElse _
             (CObj(value) Is Nothing AndAlso Not CObj(Me._netSales) Is Nothing)) Then
                 Me._netSales = value
-                OnPropertyChanged("NetSales")
                 _items = Nothing
+                OnPropertyChanged("NetSales")
             End If
         End Set
     End Property
@@ -571,8 +571,8 @@ Imports RENVATEC.Utilities
             (Not CObj(value) Is Nothing AndAlso (Me._nonSales.Equals(value) = False)) OrElse _
             (CObj(value) Is Nothing AndAlso Not CObj(Me._nonSales) Is Nothing)) Then
                 Me._nonSales = value
-                OnPropertyChanged("NonSales")
                 _items = Nothing
+                OnPropertyChanged("NonSales")
             End If
         End Set
     End Property
@@ -588,8 +588,8 @@ Imports RENVATEC.Utilities
             (Not CObj(value) Is Nothing AndAlso (Me._cashDrops.Equals(value) = False)) OrElse _
             (CObj(value) Is Nothing AndAlso Not CObj(Me._cashDrops) Is Nothing)) Then
                 Me._cashDrops = value
-                OnPropertyChanged("CashDrops")
                 _items = Nothing
+                OnPropertyChanged("CashDrops")
             End If
         End Set
     End Property
@@ -605,8 +605,8 @@ Imports RENVATEC.Utilities
             (Not CObj(value) Is Nothing AndAlso (Me._cards.Equals(value) = False)) OrElse _
             (CObj(value) Is Nothing AndAlso Not CObj(Me._cards) Is Nothing)) Then
                 Me._cards = value
-                OnPropertyChanged("Cards")
                 _items = Nothing
+                OnPropertyChanged("Cards")
             End If
         End Set
     End Property
@@ -622,8 +622,8 @@ Imports RENVATEC.Utilities
             (Not CObj(value) Is Nothing AndAlso (Me._vouchers.Equals(value) = False)) OrElse _
             (CObj(value) Is Nothing AndAlso Not CObj(Me._vouchers) Is Nothing)) Then
                 Me._vouchers = value
-                OnPropertyChanged("Vouchers")
                 _items = Nothing
+                OnPropertyChanged("Vouchers")
             End If
         End Set
     End Property
@@ -639,8 +639,8 @@ Imports RENVATEC.Utilities
             (Not CObj(value) Is Nothing AndAlso (Me._voucherCheques.Equals(value) = False)) OrElse _
             (CObj(value) Is Nothing AndAlso Not CObj(Me._voucherCheques) Is Nothing)) Then
                 Me._voucherCheques = value
-                OnPropertyChanged("VoucherCheques")
                 _items = Nothing
+                OnPropertyChanged("VoucherCheques")
             End If
         End Set
     End Property
@@ -656,8 +656,8 @@ Imports RENVATEC.Utilities
             (Not CObj(value) Is Nothing AndAlso (Me._pettyCash.Equals(value) = False)) OrElse _
             (CObj(value) Is Nothing AndAlso Not CObj(Me._pettyCash) Is Nothing)) Then
                 Me._pettyCash = value
-                OnPropertyChanged("PettyCash")
                 _items = Nothing
+                OnPropertyChanged("PettyCash")
             End If
         End Set
     End Property
@@ -673,8 +673,8 @@ Imports RENVATEC.Utilities
             (Not CObj(value) Is Nothing AndAlso (Me._cashOut.Equals(value) = False)) OrElse _
             (CObj(value) Is Nothing AndAlso Not CObj(Me._cashOut) Is Nothing)) Then
                 Me._cashOut = value
-                OnPropertyChanged("CashOut")
                 _items = Nothing
+                OnPropertyChanged("CashOut")
             End If
         End Set
     End Property
@@ -690,8 +690,8 @@ Imports RENVATEC.Utilities
             (Not CObj(value) Is Nothing AndAlso (Me._difference.Equals(value) = False)) OrElse _
             (CObj(value) Is Nothing AndAlso Not CObj(Me._difference) Is Nothing)) Then
                 Me._difference = value
-                OnPropertyChanged("Difference")
                 _items = Nothing
+                OnPropertyChanged("Difference")
             End If
         End Set
     End Property
@@ -707,8 +707,8 @@ Imports RENVATEC.Utilities
             (Not CObj(value) Is Nothing AndAlso (Me._rebank.Equals(value) = False)) OrElse _
             (CObj(value) Is Nothing AndAlso Not CObj(Me._rebank) Is Nothing)) Then
                 Me._rebank = value
-                OnPropertyChanged("Rebank")
                 _items = Nothing
+                OnPropertyChanged("Rebank")
             End If
         End Set
     End Property
@@ -724,8 +724,8 @@ Imports RENVATEC.Utilities
             (Not CObj(value) Is Nothing AndAlso (Me._specialDeposits.Equals(value) = False)) OrElse _
             (CObj(value) Is Nothing AndAlso Not CObj(Me._specialDeposits) Is Nothing)) Then
                 Me._specialDeposits = value
-                OnPropertyChanged("SpecialDeposits")
                 _items = Nothing
+                OnPropertyChanged("SpecialDeposits")
             End If
         End Set
     End Property
@@ -741,8 +741,8 @@ Imports RENVATEC.Utilities
             (Not CObj(value) Is Nothing AndAlso (Me._totalBanked.Equals(value) = False)) OrElse _
             (CObj(value) Is Nothing AndAlso Not CObj(Me._totalBanked) Is Nothing)) Then
                 Me._totalBanked = value
-                OnPropertyChanged("TotalBanked")
                 _items = Nothing
+                OnPropertyChanged("TotalBanked")
             End If
         End Set
     End Property
@@ -760,8 +760,8 @@ Imports RENVATEC.Utilities
             (Not CObj(value) Is Nothing AndAlso (Me._customerCount.Equals(value) = False)) OrElse _
             (CObj(value) Is Nothing AndAlso Not CObj(Me._customerCount) Is Nothing)) Then
                 Me._customerCount = value
-                OnPropertyChanged("CustomerCount")
                 _items = Nothing
+                OnPropertyChanged("CustomerCount")
             End If
         End Set
     End Property
@@ -777,8 +777,8 @@ Imports RENVATEC.Utilities
             (Not CObj(value) Is Nothing AndAlso (Me._customerCount_2.Equals(value) = False)) OrElse _
             (CObj(value) Is Nothing AndAlso Not CObj(Me._customerCount_2) Is Nothing)) Then
                 Me._customerCount_2 = value
-                OnPropertyChanged("CustomerCount_2")
                 _items = Nothing
+                OnPropertyChanged("CustomerCount_2")
             End If
         End Set
     End Property
@@ -794,8 +794,8 @@ Imports RENVATEC.Utilities
             (Not CObj(value) Is Nothing AndAlso (Me._pMBanking.Equals(value) = False)) OrElse _
             (CObj(value) Is Nothing AndAlso Not CObj(Me._pMBanking) Is Nothing)) Then
                 Me._pMBanking = value
-                OnPropertyChanged("PMBanking")
                 _items = Nothing
+                OnPropertyChanged("PMBanking")
             End If
         End Set
     End Property
@@ -811,8 +811,8 @@ Imports RENVATEC.Utilities
             (Not CObj(value) Is Nothing AndAlso (Me._aMBanking.Equals(value) = False)) OrElse _
             (CObj(value) Is Nothing AndAlso Not CObj(Me._aMBanking) Is Nothing)) Then
                 Me._aMBanking = value
-                OnPropertyChanged("AMBanking")
                 _items = Nothing
+                OnPropertyChanged("AMBanking")
             End If
         End Set
     End Property
@@ -828,8 +828,8 @@ Imports RENVATEC.Utilities
             (Not CObj(value) Is Nothing AndAlso (Me._banking.Equals(value) = False)) OrElse _
             (CObj(value) Is Nothing AndAlso Not CObj(Me._banking) Is Nothing)) Then
                 Me._banking = value
-                OnPropertyChanged("Banking")
                 _items = Nothing
+                OnPropertyChanged("Banking")
             End If
         End Set
     End Property
@@ -845,8 +845,8 @@ Imports RENVATEC.Utilities
             (Not CObj(value) Is Nothing AndAlso (Me._bankingDifference.Equals(value) = False)) OrElse _
             (CObj(value) Is Nothing AndAlso Not CObj(Me._bankingDifference) Is Nothing)) Then
                 Me._bankingDifference = value
-                OnPropertyChanged("BankingDifference")
                 _items = Nothing
+                OnPropertyChanged("BankingDifference")
             End If
         End Set
     End Property
@@ -862,8 +862,8 @@ Imports RENVATEC.Utilities
             (Not CObj(value) Is Nothing AndAlso (Me._cheques.Equals(value) = False)) OrElse _
             (CObj(value) Is Nothing AndAlso Not CObj(Me._cheques) Is Nothing)) Then
                 Me._cheques = value
-                OnPropertyChanged("Cheques")
                 _items = Nothing
+                OnPropertyChanged("Cheques")
             End If
         End Set
     End Property
@@ -879,8 +879,8 @@ Imports RENVATEC.Utilities
             (Not CObj(value) Is Nothing AndAlso (Me._pOSTransactionID.Equals(value) = False)) OrElse _
             (CObj(value) Is Nothing AndAlso Not CObj(Me._pOSTransactionID) Is Nothing)) Then
                 Me._pOSTransactionID = value
-                OnPropertyChanged("POSTransactionID")
                 _items = Nothing
+                OnPropertyChanged("POSTransactionID")
             End If
         End Set
     End Property
@@ -896,8 +896,8 @@ Imports RENVATEC.Utilities
             (Not CObj(value) Is Nothing AndAlso (Me._paidIn.Equals(value) = False)) OrElse _
             (CObj(value) Is Nothing AndAlso Not CObj(Me._paidIn) Is Nothing)) Then
                 Me._paidIn = value
-                OnPropertyChanged("PaidIn")
                 _items = Nothing
+                OnPropertyChanged("PaidIn")
             End If
         End Set
     End Property
@@ -913,8 +913,8 @@ Imports RENVATEC.Utilities
             (Not value Is Nothing AndAlso (Me._weekday.Equals(value) = False)) OrElse _
             (value Is Nothing AndAlso Not Me._weekday Is Nothing)) Then
                 Me._weekday = value
-                OnPropertyChanged("Weekday")
                 _items = Nothing
+                OnPropertyChanged("Weekday")
             End If
         End Set
     End Property
@@ -930,8 +930,8 @@ Imports RENVATEC.Utilities
             (Not value Is Nothing AndAlso (Me._adjustment.Equals(value) = False)) OrElse _
             (value Is Nothing AndAlso Not Me._adjustment Is Nothing)) Then
                 Me._adjustment = value
-                OnPropertyChanged("Adjustment")
                 _items = Nothing
+                OnPropertyChanged("Adjustment")
             End If
         End Set
     End Property

@@ -241,8 +241,8 @@ Public Class Schedule
             ' the same value again raises nothing.
             If _scheduleID <> value Then
                 _scheduleID = value
-                Me.OnPropertyChanged("ScheduleID")
                 _items = Nothing
+                Me.OnPropertyChanged("ScheduleID")
             End If
         End Set
     End Property
@@ -254,8 +254,8 @@ Public Class Schedule
         Set(ByVal value As Int64)
             If _entityID <> value Then
                 _entityID = value
-                Me.OnPropertyChanged("EntityID")
                 _items = Nothing
+                Me.OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -267,8 +267,8 @@ Public Class Schedule
         Set(ByVal value As Int32)
             If _historicalWeeks <> value Then
                 _historicalWeeks = value
-                Me.OnPropertyChanged("HistoricalWeeks")
                 _items = Nothing
+                Me.OnPropertyChanged("HistoricalWeeks")
             End If
         End Set
     End Property
@@ -280,8 +280,8 @@ Public Class Schedule
         Set(ByVal value As Int32)
             If _historicalBlockSize <> value Then
                 _historicalBlockSize = value
-                Me.OnPropertyChanged("HistoricalBlockSize")
                 _items = Nothing
+                Me.OnPropertyChanged("HistoricalBlockSize")
             End If
         End Set
     End Property
@@ -295,8 +295,8 @@ Public Class Schedule
             ' is also True. With <>, assigning NaN over NaN would raise a change every time.
             If Not _targetLabourCost.Equals(value) Then
                 _targetLabourCost = value
-                Me.OnPropertyChanged("TargetLabourCost")
                 _items = Nothing
+                Me.OnPropertyChanged("TargetLabourCost")
             End If
         End Set
     End Property
@@ -308,8 +308,8 @@ Public Class Schedule
         Set(ByVal value As Int32)
             If _targetBlockMinimum <> value Then
                 _targetBlockMinimum = value
-                Me.OnPropertyChanged("TargetBlockMinimum")
                 _items = Nothing
+                Me.OnPropertyChanged("TargetBlockMinimum")
             End If
         End Set
     End Property
@@ -321,8 +321,8 @@ Public Class Schedule
         Set(ByVal value As Int32)
             If _targetBlockMaximum <> value Then
                 _targetBlockMaximum = value
-                Me.OnPropertyChanged("TargetBlockMaximum")
                 _items = Nothing
+                Me.OnPropertyChanged("TargetBlockMaximum")
             End If
         End Set
     End Property
@@ -334,8 +334,8 @@ Public Class Schedule
         Set(ByVal value As Decimal)
             If _targetPayDay <> value Then
                 _targetPayDay = value
-                Me.OnPropertyChanged("TargetPayDay")
                 _items = Nothing
+                Me.OnPropertyChanged("TargetPayDay")
             End If
         End Set
     End Property
@@ -347,8 +347,8 @@ Public Class Schedule
         Set(ByVal value As Decimal)
             If _targetPayWeek <> value Then
                 _targetPayWeek = value
-                Me.OnPropertyChanged("TargetPayWeek")
                 _items = Nothing
+                Me.OnPropertyChanged("TargetPayWeek")
             End If
         End Set
     End Property
@@ -360,8 +360,8 @@ Public Class Schedule
         Set(ByVal value As Byte)
             If _startDay <> value Then
                 _startDay = value
-                Me.OnPropertyChanged("StartDay")
                 _items = Nothing
+                Me.OnPropertyChanged("StartDay")
             End If
         End Set
     End Property
@@ -373,8 +373,8 @@ Public Class Schedule
         Set(ByVal value As Int32)
             If _barStyle <> value Then
                 _barStyle = value
-                Me.OnPropertyChanged("BarStyle")
                 _items = Nothing
+                Me.OnPropertyChanged("BarStyle")
             End If
         End Set
     End Property
@@ -386,8 +386,8 @@ Public Class Schedule
         Set(ByVal value As Int32)
             If _targetMinutesDay <> value Then
                 _targetMinutesDay = value
-                Me.OnPropertyChanged("TargetMinutesDay")
                 _items = Nothing
+                Me.OnPropertyChanged("TargetMinutesDay")
             End If
         End Set
     End Property
@@ -399,8 +399,8 @@ Public Class Schedule
         Set(ByVal value As Int32)
             If _targetMinutesWeek <> value Then
                 _targetMinutesWeek = value
-                Me.OnPropertyChanged("TargetMinutesWeek")
                 _items = Nothing
+                Me.OnPropertyChanged("TargetMinutesWeek")
             End If
         End Set
     End Property
@@ -416,8 +416,8 @@ Public Class Schedule
             ' ordinal and case-sensitive, so "ab" over "AB" counts as a change.
             If (_autoAssignRuleOrder Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _autoAssignRuleOrder.Equals(value)) OrElse (value Is Nothing AndAlso _autoAssignRuleOrder IsNot Nothing) Then
                 _autoAssignRuleOrder = value
-                Me.OnPropertyChanged("AutoAssignRuleOrder")
                 _items = Nothing
+                Me.OnPropertyChanged("AutoAssignRuleOrder")
             End If
         End Set
     End Property
@@ -429,8 +429,8 @@ Public Class Schedule
         Set(ByVal value As Int32)
             If _scheduleRule <> value Then
                 _scheduleRule = value
-                Me.OnPropertyChanged("ScheduleRule")
                 _items = Nothing
+                Me.OnPropertyChanged("ScheduleRule")
             End If
         End Set
     End Property
@@ -442,8 +442,8 @@ Public Class Schedule
         Set(ByVal value As Double)
             If Not _targetLabourTime.Equals(value) Then
                 _targetLabourTime = value
-                Me.OnPropertyChanged("TargetLabourTime")
                 _items = Nothing
+                Me.OnPropertyChanged("TargetLabourTime")
             End If
         End Set
     End Property
@@ -455,8 +455,8 @@ Public Class Schedule
         Set(ByVal value As Int32)
             If _scheduleProjection <> value Then
                 _scheduleProjection = value
-                Me.OnPropertyChanged("ScheduleProjection")
                 _items = Nothing
+                Me.OnPropertyChanged("ScheduleProjection")
             End If
         End Set
     End Property
@@ -468,8 +468,8 @@ Public Class Schedule
         Set(ByVal value As Boolean)
             If _showGroups <> value Then
                 _showGroups = value
-                Me.OnPropertyChanged("ShowGroups")
                 _items = Nothing
+                Me.OnPropertyChanged("ShowGroups")
             End If
         End Set
     End Property
@@ -481,8 +481,8 @@ Public Class Schedule
         Set(ByVal value As Int32)
             If _targetBlockLarge <> value Then
                 _targetBlockLarge = value
-                Me.OnPropertyChanged("TargetBlockLarge")
                 _items = Nothing
+                Me.OnPropertyChanged("TargetBlockLarge")
             End If
         End Set
     End Property
@@ -494,8 +494,8 @@ Public Class Schedule
         Set(ByVal value As Int32)
             If _targetBlockLargeCount <> value Then
                 _targetBlockLargeCount = value
-                Me.OnPropertyChanged("TargetBlockLargeCount")
                 _items = Nothing
+                Me.OnPropertyChanged("TargetBlockLargeCount")
             End If
         End Set
     End Property
@@ -507,8 +507,8 @@ Public Class Schedule
         Set(ByVal value As Int32)
             If _targetMaximumGap <> value Then
                 _targetMaximumGap = value
-                Me.OnPropertyChanged("TargetMaximumGap")
                 _items = Nothing
+                Me.OnPropertyChanged("TargetMaximumGap")
             End If
         End Set
     End Property
@@ -520,8 +520,8 @@ Public Class Schedule
         Set(ByVal value As Boolean)
             If _templateCalculatePayroll <> value Then
                 _templateCalculatePayroll = value
-                Me.OnPropertyChanged("TemplateCalculatePayroll")
                 _items = Nothing
+                Me.OnPropertyChanged("TemplateCalculatePayroll")
             End If
         End Set
     End Property
@@ -533,8 +533,8 @@ Public Class Schedule
         Set(ByVal value As Int32)
             If _breakRequired <> value Then
                 _breakRequired = value
-                Me.OnPropertyChanged("BreakRequired")
                 _items = Nothing
+                Me.OnPropertyChanged("BreakRequired")
             End If
         End Set
     End Property
@@ -546,8 +546,8 @@ Public Class Schedule
         Set(ByVal value As Int32)
             If _breakStart <> value Then
                 _breakStart = value
-                Me.OnPropertyChanged("BreakStart")
                 _items = Nothing
+                Me.OnPropertyChanged("BreakStart")
             End If
         End Set
     End Property
@@ -559,8 +559,8 @@ Public Class Schedule
         Set(ByVal value As Int32)
             If _breakDuration <> value Then
                 _breakDuration = value
-                Me.OnPropertyChanged("BreakDuration")
                 _items = Nothing
+                Me.OnPropertyChanged("BreakDuration")
             End If
         End Set
     End Property
@@ -572,8 +572,8 @@ Public Class Schedule
         Set(ByVal value As Int32)
             If _breakMiddle <> value Then
                 _breakMiddle = value
-                Me.OnPropertyChanged("BreakMiddle")
                 _items = Nothing
+                Me.OnPropertyChanged("BreakMiddle")
             End If
         End Set
     End Property
@@ -585,8 +585,8 @@ Public Class Schedule
         Set(ByVal value As Double)
             If Not _targetManagementHours.Equals(value) Then
                 _targetManagementHours = value
-                Me.OnPropertyChanged("TargetManagementHours")
                 _items = Nothing
+                Me.OnPropertyChanged("TargetManagementHours")
             End If
         End Set
     End Property
@@ -598,8 +598,8 @@ Public Class Schedule
         Set(ByVal value As Double)
             If Not _targetCrewHours.Equals(value) Then
                 _targetCrewHours = value
-                Me.OnPropertyChanged("TargetCrewHours")
                 _items = Nothing
+                Me.OnPropertyChanged("TargetCrewHours")
             End If
         End Set
     End Property
@@ -614,8 +614,8 @@ Public Class Schedule
             ' the field is not Nothing.
             If (_entity Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _entity.Equals(value)) OrElse (value Is Nothing AndAlso _entity IsNot Nothing) Then
                 _entity = value
-                Me.OnPropertyChanged("Entity")
                 _items = Nothing
+                Me.OnPropertyChanged("Entity")
             End If
         End Set
     End Property

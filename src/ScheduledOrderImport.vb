@@ -267,8 +267,8 @@ Public Class ScheduledOrderImport
             ' Items cache.
             If (CObj(_skipDuplicates) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _skipDuplicates.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_skipDuplicates) IsNot Nothing) Then
                 _skipDuplicates = value
-                OnPropertyChanged("SkipDuplicates")
                 _items = Nothing
+                OnPropertyChanged("SkipDuplicates")
             End If
         End Set
     End Property
@@ -282,10 +282,10 @@ Public Class ScheduledOrderImport
             ' change. Nothing to Nothing is not a change, while Nothing to an empty string is.
             If (_vendor Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _vendor.Equals(value)) OrElse (value Is Nothing AndAlso _vendor IsNot Nothing) Then
                 _vendor = value
-                OnPropertyChanged("Vendor")
                 ' Every real change drops the Items snapshot so that the next read rebuilds it
                 ' from the fields.
                 _items = Nothing
+                OnPropertyChanged("Vendor")
             End If
         End Set
     End Property
@@ -297,8 +297,8 @@ Public Class ScheduledOrderImport
         Set(ByVal value As String)
             If (_vendorName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _vendorName.Equals(value)) OrElse (value Is Nothing AndAlso _vendorName IsNot Nothing) Then
                 _vendorName = value
-                OnPropertyChanged("VendorName")
                 _items = Nothing
+                OnPropertyChanged("VendorName")
             End If
         End Set
     End Property
@@ -310,8 +310,8 @@ Public Class ScheduledOrderImport
         Set(ByVal value As String)
             If (_storeCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _storeCode.Equals(value)) OrElse (value Is Nothing AndAlso _storeCode IsNot Nothing) Then
                 _storeCode = value
-                OnPropertyChanged("StoreCode")
                 _items = Nothing
+                OnPropertyChanged("StoreCode")
             End If
         End Set
     End Property
@@ -323,8 +323,8 @@ Public Class ScheduledOrderImport
         Set(ByVal value As String)
             If (_orderClass Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _orderClass.Equals(value)) OrElse (value Is Nothing AndAlso _orderClass IsNot Nothing) Then
                 _orderClass = value
-                OnPropertyChanged("OrderClass")
                 _items = Nothing
+                OnPropertyChanged("OrderClass")
             End If
         End Set
     End Property
@@ -338,8 +338,8 @@ Public Class ScheduledOrderImport
             ' treated as unchanged.
             If (CObj(_orderDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _orderDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_orderDate) IsNot Nothing) Then
                 _orderDate = value
-                OnPropertyChanged("OrderDate")
                 _items = Nothing
+                OnPropertyChanged("OrderDate")
             End If
         End Set
     End Property
@@ -351,8 +351,8 @@ Public Class ScheduledOrderImport
         Set(ByVal value As DateTime)
             If (CObj(_deliveryDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _deliveryDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_deliveryDate) IsNot Nothing) Then
                 _deliveryDate = value
-                OnPropertyChanged("DeliveryDate")
                 _items = Nothing
+                OnPropertyChanged("DeliveryDate")
             End If
         End Set
     End Property
@@ -364,8 +364,8 @@ Public Class ScheduledOrderImport
         Set(ByVal value As DateTime)
             If (CObj(_cutoffTime) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _cutoffTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_cutoffTime) IsNot Nothing) Then
                 _cutoffTime = value
-                OnPropertyChanged("CutoffTime")
                 _items = Nothing
+                OnPropertyChanged("CutoffTime")
             End If
         End Set
     End Property
@@ -377,8 +377,8 @@ Public Class ScheduledOrderImport
         Set(ByVal value As DateTime)
             If (CObj(_deliveryTime) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _deliveryTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_deliveryTime) IsNot Nothing) Then
                 _deliveryTime = value
-                OnPropertyChanged("DeliveryTime")
                 _items = Nothing
+                OnPropertyChanged("DeliveryTime")
             End If
         End Set
     End Property
@@ -390,8 +390,8 @@ Public Class ScheduledOrderImport
         Set(ByVal value As Boolean)
             If (CObj(_autoSubmit) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _autoSubmit.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_autoSubmit) IsNot Nothing) Then
                 _autoSubmit = value
-                OnPropertyChanged("AutoSubmit")
                 _items = Nothing
+                OnPropertyChanged("AutoSubmit")
             End If
         End Set
     End Property
@@ -406,8 +406,8 @@ Public Class ScheduledOrderImport
         Set(ByVal value As Long)
             If (CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -419,8 +419,8 @@ Public Class ScheduledOrderImport
         Set(ByVal value As Long)
             If (CObj(_vendorID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _vendorID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_vendorID) IsNot Nothing) Then
                 _vendorID = value
-                OnPropertyChanged("VendorID")
                 _items = Nothing
+                OnPropertyChanged("VendorID")
             End If
         End Set
     End Property
@@ -432,8 +432,8 @@ Public Class ScheduledOrderImport
         Set(ByVal value As Integer)
             If (CObj(_orderClassID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _orderClassID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_orderClassID) IsNot Nothing) Then
                 _orderClassID = value
-                OnPropertyChanged("OrderClassID")
                 _items = Nothing
+                OnPropertyChanged("OrderClassID")
             End If
         End Set
     End Property
@@ -445,8 +445,8 @@ Public Class ScheduledOrderImport
         Set(ByVal value As DateTime)
             If (CObj(_actualStartDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _actualStartDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_actualStartDate) IsNot Nothing) Then
                 _actualStartDate = value
-                OnPropertyChanged("ActualStartDate")
                 _items = Nothing
+                OnPropertyChanged("ActualStartDate")
             End If
         End Set
     End Property
@@ -458,8 +458,8 @@ Public Class ScheduledOrderImport
         Set(ByVal value As Short)
             If (CObj(_actualCutoffMinutes) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _actualCutoffMinutes.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_actualCutoffMinutes) IsNot Nothing) Then
                 _actualCutoffMinutes = value
-                OnPropertyChanged("ActualCutoffMinutes")
                 _items = Nothing
+                OnPropertyChanged("ActualCutoffMinutes")
             End If
         End Set
     End Property

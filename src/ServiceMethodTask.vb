@@ -28,10 +28,10 @@ Public Class ServiceMethodTask
 			' the same way.
 			If CObj(_nameId) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _nameId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_nameId) Is Nothing) Then
 				_nameId = value
-				OnPropertyChanged("NameId")
 				' Clears the cached Items dictionary so its next read shows the new value. Every
 				' setter does this after a real change.
 				_items = Nothing
+				OnPropertyChanged("NameId")
 			End If
 		End Set
 	End Property
@@ -45,8 +45,8 @@ Public Class ServiceMethodTask
 			' only the letter case also counts.
 			If _taskName Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _taskName.Equals(value)) OrElse (value Is Nothing AndAlso Not _taskName Is Nothing) Then
 				_taskName = value
-				OnPropertyChanged("TaskName")
 				_items = Nothing
+				OnPropertyChanged("TaskName")
 			End If
 		End Set
 	End Property
@@ -57,8 +57,8 @@ Public Class ServiceMethodTask
 		Set(ByVal value As Global.System.Int32)
 			If CObj(_logLevel) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _logLevel.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_logLevel) Is Nothing) Then
 				_logLevel = value
-				OnPropertyChanged("LogLevel")
 				_items = Nothing
+				OnPropertyChanged("LogLevel")
 			End If
 		End Set
 	End Property
@@ -69,8 +69,8 @@ Public Class ServiceMethodTask
 		Set(ByVal value As Global.System.Int32)
 			If CObj(_logEnabled) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _logEnabled.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_logEnabled) Is Nothing) Then
 				_logEnabled = value
-				OnPropertyChanged("LogEnabled")
 				_items = Nothing
+				OnPropertyChanged("LogEnabled")
 			End If
 		End Set
 	End Property
@@ -81,8 +81,8 @@ Public Class ServiceMethodTask
 		Set(ByVal value As Global.System.Int32)
 			If CObj(_autoStart) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _autoStart.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_autoStart) Is Nothing) Then
 				_autoStart = value
-				OnPropertyChanged("AutoStart")
 				_items = Nothing
+				OnPropertyChanged("AutoStart")
 			End If
 		End Set
 	End Property
@@ -93,8 +93,8 @@ Public Class ServiceMethodTask
 		Set(ByVal value As Global.System.String)
 			If _serviceMethod Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _serviceMethod.Equals(value)) OrElse (value Is Nothing AndAlso Not _serviceMethod Is Nothing) Then
 				_serviceMethod = value
-				OnPropertyChanged("ServiceMethod")
 				_items = Nothing
+				OnPropertyChanged("ServiceMethod")
 			End If
 		End Set
 	End Property
@@ -105,8 +105,8 @@ Public Class ServiceMethodTask
 		Set(ByVal value As Global.System.Boolean)
 			If CObj(_eventDrivenTask) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _eventDrivenTask.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_eventDrivenTask) Is Nothing) Then
 				_eventDrivenTask = value
-				OnPropertyChanged("EventDrivenTask")
 				_items = Nothing
+				OnPropertyChanged("EventDrivenTask")
 			End If
 		End Set
 	End Property
@@ -117,8 +117,8 @@ Public Class ServiceMethodTask
 		Set(ByVal value As Global.System.Int32)
 			If CObj(_delaySeconds) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _delaySeconds.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_delaySeconds) Is Nothing) Then
 				_delaySeconds = value
-				OnPropertyChanged("DelaySeconds")
 				_items = Nothing
+				OnPropertyChanged("DelaySeconds")
 			End If
 		End Set
 	End Property
@@ -129,8 +129,8 @@ Public Class ServiceMethodTask
 		Set(ByVal value As Global.System.Int32)
 			If CObj(_retriesCount) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _retriesCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_retriesCount) Is Nothing) Then
 				_retriesCount = value
-				OnPropertyChanged("RetriesCount")
 				_items = Nothing
+				OnPropertyChanged("RetriesCount")
 			End If
 		End Set
 	End Property
@@ -141,8 +141,8 @@ Public Class ServiceMethodTask
 		Set(ByVal value As Global.System.Int32)
 			If CObj(_retryIntervalSeconds) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _retryIntervalSeconds.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_retryIntervalSeconds) Is Nothing) Then
 				_retryIntervalSeconds = value
-				OnPropertyChanged("RetryIntervalSeconds")
 				_items = Nothing
+				OnPropertyChanged("RetryIntervalSeconds")
 			End If
 		End Set
 	End Property
@@ -153,8 +153,8 @@ Public Class ServiceMethodTask
 		Set(ByVal value As Global.System.Int32)
 			If CObj(_queueNumber) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _queueNumber.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_queueNumber) Is Nothing) Then
 				_queueNumber = value
-				OnPropertyChanged("QueueNumber")
 				_items = Nothing
+				OnPropertyChanged("QueueNumber")
 			End If
 		End Set
 	End Property

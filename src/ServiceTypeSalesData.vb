@@ -75,8 +75,8 @@ Public Class ServiceTypeSalesData
             ' raises PropertyChanged and clears Items.
             If (_serviceType Is Nothing AndAlso Not (value) Is Nothing) OrElse (Not (value) Is Nothing AndAlso Not (_serviceType.Equals(value))) OrElse ((value) Is Nothing AndAlso Not (_serviceType) Is Nothing) Then
                 _serviceType = value
-                OnPropertyChanged("ServiceType")
                 _items = Nothing
+                OnPropertyChanged("ServiceType")
             End If
         End Set
     End Property
@@ -95,8 +95,8 @@ Public Class ServiceTypeSalesData
             ' unchanged and the stored scale stays as it was.
             If (CObj(_serviceTypeNetSales) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not (_serviceTypeNetSales.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_serviceTypeNetSales) Is Nothing) Then
                 _serviceTypeNetSales = value
-                OnPropertyChanged("ServiceTypeNetSales")
                 _items = Nothing
+                OnPropertyChanged("ServiceTypeNetSales")
             End If
         End Set
     End Property
@@ -115,8 +115,8 @@ Public Class ServiceTypeSalesData
             ' fires.
             If (CObj(_serviceTypeTransactionCount) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not (_serviceTypeTransactionCount.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_serviceTypeTransactionCount) Is Nothing) Then
                 _serviceTypeTransactionCount = value
-                OnPropertyChanged("ServiceTypeTransactionCount")
                 _items = Nothing
+                OnPropertyChanged("ServiceTypeTransactionCount")
             End If
         End Set
     End Property
@@ -133,8 +133,8 @@ Public Class ServiceTypeSalesData
         Set(ByVal value As Decimal)
             If (CObj(_serviceTypeCheckAverage) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not (_serviceTypeCheckAverage.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_serviceTypeCheckAverage) Is Nothing) Then
                 _serviceTypeCheckAverage = value
-                OnPropertyChanged("ServiceTypeCheckAverage")
                 _items = Nothing
+                OnPropertyChanged("ServiceTypeCheckAverage")
             End If
         End Set
     End Property
@@ -151,8 +151,8 @@ Public Class ServiceTypeSalesData
         Set(ByVal value As Decimal)
             If (CObj(_serviceTypeCumulativeSales) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not (_serviceTypeCumulativeSales.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_serviceTypeCumulativeSales) Is Nothing) Then
                 _serviceTypeCumulativeSales = value
-                OnPropertyChanged("ServiceTypeCumulativeSales")
                 _items = Nothing
+                OnPropertyChanged("ServiceTypeCumulativeSales")
             End If
         End Set
     End Property

@@ -171,12 +171,12 @@ Public Class ShiftApproval
                 CObj(value) Is Nothing AndAlso CObj(Me._shiftApprovalID) IsNot Nothing Then
 
                 Me._shiftApprovalID = value
-                OnPropertyChanged("ShiftApprovalID")
 
                 ' Clearing the cache after every change makes the next Items call rebuild from
                 ' current field values. Without this, Items would keep returning values from
                 ' before the change.
                 Me._items = Nothing
+                OnPropertyChanged("ShiftApprovalID")
             End If
         End Set
     End Property
@@ -195,9 +195,9 @@ Public Class ShiftApproval
                 CObj(value) Is Nothing AndAlso CObj(Me._entityID) IsNot Nothing Then
 
                 Me._entityID = value
-                OnPropertyChanged("EntityID")
 
                 Me._items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -219,9 +219,9 @@ Public Class ShiftApproval
                 (value Is Nothing AndAlso Me._entityName IsNot Nothing) Then
 
                 Me._entityName = value
-                OnPropertyChanged("EntityName")
 
                 Me._items = Nothing
+                OnPropertyChanged("EntityName")
             End If
         End Set
     End Property
@@ -240,9 +240,9 @@ Public Class ShiftApproval
                 CObj(value) Is Nothing AndAlso CObj(Me._userID) IsNot Nothing Then
 
                 Me._userID = value
-                OnPropertyChanged("UserID")
 
                 Me._items = Nothing
+                OnPropertyChanged("UserID")
             End If
         End Set
     End Property
@@ -261,9 +261,9 @@ Public Class ShiftApproval
                 (value Is Nothing AndAlso Me._userName IsNot Nothing) Then
 
                 Me._userName = value
-                OnPropertyChanged("UserName")
 
                 Me._items = Nothing
+                OnPropertyChanged("UserName")
             End If
         End Set
     End Property
@@ -282,9 +282,9 @@ Public Class ShiftApproval
                 CObj(value) Is Nothing AndAlso CObj(Me._startTime) IsNot Nothing Then
 
                 Me._startTime = value
-                OnPropertyChanged("StartTime")
 
                 Me._items = Nothing
+                OnPropertyChanged("StartTime")
             End If
         End Set
     End Property
@@ -303,9 +303,9 @@ Public Class ShiftApproval
                 CObj(value) Is Nothing AndAlso CObj(Me._endTime) IsNot Nothing Then
 
                 Me._endTime = value
-                OnPropertyChanged("EndTime")
 
                 Me._items = Nothing
+                OnPropertyChanged("EndTime")
             End If
         End Set
     End Property
@@ -324,9 +324,9 @@ Public Class ShiftApproval
                 CObj(value) Is Nothing AndAlso CObj(Me._jobID) IsNot Nothing Then
 
                 Me._jobID = value
-                OnPropertyChanged("JobID")
 
                 Me._items = Nothing
+                OnPropertyChanged("JobID")
             End If
         End Set
     End Property
@@ -345,9 +345,9 @@ Public Class ShiftApproval
                 CObj(value) Is Nothing AndAlso CObj(Me._status) IsNot Nothing Then
 
                 Me._status = value
-                OnPropertyChanged("Status")
 
                 Me._items = Nothing
+                OnPropertyChanged("Status")
             End If
         End Set
     End Property
@@ -366,9 +366,9 @@ Public Class ShiftApproval
                 CObj(value) Is Nothing AndAlso CObj(Me._authorised) IsNot Nothing Then
 
                 Me._authorised = value
-                OnPropertyChanged("Authorised")
 
                 Me._items = Nothing
+                OnPropertyChanged("Authorised")
             End If
         End Set
     End Property
@@ -387,9 +387,9 @@ Public Class ShiftApproval
                 CObj(value) Is Nothing AndAlso CObj(Me._authorisedByUserID) IsNot Nothing Then
 
                 Me._authorisedByUserID = value
-                OnPropertyChanged("AuthorisedByUserID")
 
                 Me._items = Nothing
+                OnPropertyChanged("AuthorisedByUserID")
             End If
         End Set
     End Property
@@ -408,9 +408,9 @@ Public Class ShiftApproval
                 (value Is Nothing AndAlso Me._authorisedByUserName IsNot Nothing) Then
 
                 Me._authorisedByUserName = value
-                OnPropertyChanged("AuthorisedByUserName")
 
                 Me._items = Nothing
+                OnPropertyChanged("AuthorisedByUserName")
             End If
         End Set
     End Property
@@ -429,9 +429,9 @@ Public Class ShiftApproval
                 CObj(value) Is Nothing AndAlso CObj(Me._updateAuthorise) IsNot Nothing Then
 
                 Me._updateAuthorise = value
-                OnPropertyChanged("UpdateAuthorise")
 
                 Me._items = Nothing
+                OnPropertyChanged("UpdateAuthorise")
             End If
         End Set
     End Property
@@ -450,9 +450,9 @@ Public Class ShiftApproval
                 CObj(value) Is Nothing AndAlso CObj(Me._scheduledShiftID) IsNot Nothing Then
 
                 Me._scheduledShiftID = value
-                OnPropertyChanged("ScheduledShiftID")
 
                 Me._items = Nothing
+                OnPropertyChanged("ScheduledShiftID")
             End If
         End Set
     End Property

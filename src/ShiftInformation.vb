@@ -32,8 +32,8 @@ Public Class ShiftInformation
             ' Nothing counts as no change.
             If (_entity Is Nothing AndAlso Not value Is Nothing) OrElse value IsNot Nothing AndAlso Not _entity.Equals(value) OrElse value Is Nothing AndAlso Not (_entity is Nothing) Then
                 _entity = value
-                Me.OnPropertyChanged("Entity")
                 _items = Nothing
+                Me.OnPropertyChanged("Entity")
             End If
         End Set
     End Property
@@ -48,8 +48,8 @@ Public Class ShiftInformation
             ' decides. The same holds for the other DateTime and Long setters.
             If (CObj(_date) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse CObj(value) IsNot Nothing AndAlso Not _date.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not (CObj(_date) Is Nothing) Then
                 _date = value
-                Me.OnPropertyChanged("Date")
                 _items = Nothing
+                Me.OnPropertyChanged("Date")
             End If
         End Set
     End Property
@@ -62,8 +62,8 @@ Public Class ShiftInformation
         Set(ByVal value As Long)
             If (CObj(_employeeNumber) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse CObj(value) IsNot Nothing AndAlso Not _employeeNumber.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not (CObj(_employeeNumber) Is Nothing) Then
                 _employeeNumber = value
-                Me.OnPropertyChanged("EmployeeNumber")
                 _items = Nothing
+                Me.OnPropertyChanged("EmployeeNumber")
             End If
         End Set
     End Property
@@ -76,8 +76,8 @@ Public Class ShiftInformation
         Set(ByVal value As DateTime)
             If (CObj(_payStart) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse CObj(value) IsNot Nothing AndAlso Not _payStart.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not (CObj(_payStart) Is Nothing) Then
                 _payStart = value
-                Me.OnPropertyChanged("PayStart")
                 _items = Nothing
+                Me.OnPropertyChanged("PayStart")
             End If
         End Set
     End Property
@@ -90,8 +90,8 @@ Public Class ShiftInformation
         Set(ByVal value As DateTime)
             If (CObj(_payEnd) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse CObj(value) IsNot Nothing AndAlso Not _payEnd.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not (CObj(_payEnd) Is Nothing) Then
                 _payEnd = value
-                Me.OnPropertyChanged("PayEnd")
                 _items = Nothing
+                Me.OnPropertyChanged("PayEnd")
             End If
         End Set
     End Property
@@ -104,8 +104,8 @@ Public Class ShiftInformation
         Set(ByVal value As Long)
             If (CObj(_jobCode) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse CObj(value) IsNot Nothing AndAlso Not _jobCode.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not (CObj(_jobCode) Is Nothing) Then
                 _jobCode = value
-                Me.OnPropertyChanged("JobCode")
                 _items = Nothing
+                Me.OnPropertyChanged("JobCode")
             End If
         End Set
     End Property

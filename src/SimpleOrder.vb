@@ -148,8 +148,8 @@ Public Class SimpleOrder
             ' Setting the same value does neither.
             If (CObj(_transactionSupplyOrderId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _transactionSupplyOrderId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionSupplyOrderId) IsNot Nothing)) Then
                 _transactionSupplyOrderId = value
-                OnPropertyChanged("TransactionSupplyOrderId")
                 _items = Nothing
+                OnPropertyChanged("TransactionSupplyOrderId")
             End If
         End Set
     End Property
@@ -164,8 +164,8 @@ Public Class SimpleOrder
             ' Nothing checks come first so Equals is never called on a Nothing field.
             If (_status Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _status.Equals(value)) OrElse (value Is Nothing AndAlso _status IsNot Nothing)) Then
                 _status = value
-                OnPropertyChanged("Status")
                 _items = Nothing
+                OnPropertyChanged("Status")
             End If
         End Set
     End Property
@@ -177,8 +177,8 @@ Public Class SimpleOrder
         Set(ByVal value As Int32)
             If (CObj(_distributionAuthorised) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _distributionAuthorised.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_distributionAuthorised) IsNot Nothing)) Then
                 _distributionAuthorised = value
-                OnPropertyChanged("DistributionAuthorised")
                 _items = Nothing
+                OnPropertyChanged("DistributionAuthorised")
             End If
         End Set
     End Property
@@ -190,8 +190,8 @@ Public Class SimpleOrder
         Set(ByVal value As String)
             If (_lastUser Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _lastUser.Equals(value)) OrElse (value Is Nothing AndAlso _lastUser IsNot Nothing)) Then
                 _lastUser = value
-                OnPropertyChanged("LastUser")
                 _items = Nothing
+                OnPropertyChanged("LastUser")
             End If
         End Set
     End Property
@@ -203,8 +203,8 @@ Public Class SimpleOrder
         Set(ByVal value As String)
             If (_blanketOrderNo Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _blanketOrderNo.Equals(value)) OrElse (value Is Nothing AndAlso _blanketOrderNo IsNot Nothing)) Then
                 _blanketOrderNo = value
-                OnPropertyChanged("BlanketOrderNo")
                 _items = Nothing
+                OnPropertyChanged("BlanketOrderNo")
             End If
         End Set
     End Property
@@ -216,8 +216,8 @@ Public Class SimpleOrder
         Set(ByVal value As String)
             If (_customerReference Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _customerReference.Equals(value)) OrElse (value Is Nothing AndAlso _customerReference IsNot Nothing)) Then
                 _customerReference = value
-                OnPropertyChanged("CustomerReference")
                 _items = Nothing
+                OnPropertyChanged("CustomerReference")
             End If
         End Set
     End Property
@@ -229,8 +229,8 @@ Public Class SimpleOrder
         Set(ByVal value As Int64)
             If (CObj(_entityId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _entityId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityId) IsNot Nothing)) Then
                 _entityId = value
-                OnPropertyChanged("EntityId")
                 _items = Nothing
+                OnPropertyChanged("EntityId")
             End If
         End Set
     End Property
@@ -242,8 +242,8 @@ Public Class SimpleOrder
         Set(ByVal value As String)
             If (_storeNumber Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _storeNumber.Equals(value)) OrElse (value Is Nothing AndAlso _storeNumber IsNot Nothing)) Then
                 _storeNumber = value
-                OnPropertyChanged("StoreNumber")
                 _items = Nothing
+                OnPropertyChanged("StoreNumber")
             End If
         End Set
     End Property
@@ -255,8 +255,8 @@ Public Class SimpleOrder
         Set(ByVal value As DateTime)
             If (CObj(_orderDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _orderDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_orderDate) IsNot Nothing)) Then
                 _orderDate = value
-                OnPropertyChanged("OrderDate")
                 _items = Nothing
+                OnPropertyChanged("OrderDate")
             End If
         End Set
     End Property
@@ -268,8 +268,8 @@ Public Class SimpleOrder
         Set(ByVal value As String)
             If (_comments Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _comments.Equals(value)) OrElse (value Is Nothing AndAlso _comments IsNot Nothing)) Then
                 _comments = value
-                OnPropertyChanged("Comments")
                 _items = Nothing
+                OnPropertyChanged("Comments")
             End If
         End Set
     End Property
@@ -281,8 +281,8 @@ Public Class SimpleOrder
         Set(ByVal value As Boolean)
             If (CObj(_distributionGoodsReceived) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _distributionGoodsReceived.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_distributionGoodsReceived) IsNot Nothing)) Then
                 _distributionGoodsReceived = value
-                OnPropertyChanged("DistributionGoodsReceived")
                 _items = Nothing
+                OnPropertyChanged("DistributionGoodsReceived")
             End If
         End Set
     End Property
@@ -294,8 +294,8 @@ Public Class SimpleOrder
         Set(ByVal value As String)
             If (_shipmentNumber Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _shipmentNumber.Equals(value)) OrElse (value Is Nothing AndAlso _shipmentNumber IsNot Nothing)) Then
                 _shipmentNumber = value
-                OnPropertyChanged("ShipmentNumber")
                 _items = Nothing
+                OnPropertyChanged("ShipmentNumber")
             End If
         End Set
     End Property
@@ -310,8 +310,8 @@ Public Class SimpleOrder
             ' empty values count as unchanged and raise nothing.
             If (Not _deliveryDate.HasValue AndAlso value.HasValue) OrElse (_deliveryDate <> value) OrElse (_deliveryDate.HasValue AndAlso Not value.HasValue) Then
                 _deliveryDate = value
-                OnPropertyChanged("DeliveryDate")
                 _items = Nothing
+                OnPropertyChanged("DeliveryDate")
             End If
         End Set
     End Property
@@ -323,8 +323,8 @@ Public Class SimpleOrder
         Set(ByVal value As Boolean)
             If (CObj(_isMultipleShip) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _isMultipleShip.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_isMultipleShip) IsNot Nothing)) Then
                 _isMultipleShip = value
-                OnPropertyChanged("IsMultipleShip")
                 _items = Nothing
+                OnPropertyChanged("IsMultipleShip")
             End If
         End Set
     End Property

@@ -68,10 +68,10 @@ Public Class SimpleOrderItem
             If CObj(_itemID) IsNot Nothing OrElse CObj(value) IsNot Nothing Then
                 If CObj(_itemID) Is Nothing OrElse CObj(value) Is Nothing OrElse Not _itemID.Equals(value) Then
                     _itemID = value
-                    OnPropertyChanged("ItemID")
-                    ' Cleared after the event, so a handler reading Items during OnPropertyChanged
-                    ' still sees the dictionary cached before this change.
+                    ' Cleared before the event, so a handler reading Items during OnPropertyChanged
+                    ' sees the new value.
                     _items = Nothing
+                    OnPropertyChanged("ItemID")
                 End If
             End If
         End Set
@@ -85,8 +85,8 @@ Public Class SimpleOrderItem
             If _itemCode IsNot Nothing OrElse value IsNot Nothing Then
                 If _itemCode Is Nothing OrElse value Is Nothing OrElse Not _itemCode.Equals(value) Then
                     _itemCode = value
-                    OnPropertyChanged("ItemCode")
                     _items = Nothing
+                    OnPropertyChanged("ItemCode")
                 End If
             End If
         End Set
@@ -100,8 +100,8 @@ Public Class SimpleOrderItem
             If _description IsNot Nothing OrElse value IsNot Nothing Then
                 If _description Is Nothing OrElse value Is Nothing OrElse Not _description.Equals(value) Then
                     _description = value
-                    OnPropertyChanged("Description")
                     _items = Nothing
+                    OnPropertyChanged("Description")
                 End If
             End If
         End Set
@@ -115,8 +115,8 @@ Public Class SimpleOrderItem
             If _inventoryUnit IsNot Nothing OrElse value IsNot Nothing Then
                 If _inventoryUnit Is Nothing OrElse value Is Nothing OrElse Not _inventoryUnit.Equals(value) Then
                     _inventoryUnit = value
-                    OnPropertyChanged("InventoryUnit")
                     _items = Nothing
+                    OnPropertyChanged("InventoryUnit")
                 End If
             End If
         End Set
@@ -133,8 +133,8 @@ Public Class SimpleOrderItem
             If _autoOrderTypeID.HasValue OrElse value.HasValue Then
                 If Not _autoOrderTypeID.HasValue OrElse Not value.HasValue OrElse Not _autoOrderTypeID.Value.Equals(value) Then
                     _autoOrderTypeID = value
-                    OnPropertyChanged("AutoOrderTypeID")
                     _items = Nothing
+                    OnPropertyChanged("AutoOrderTypeID")
                 End If
             End If
         End Set
@@ -151,8 +151,8 @@ Public Class SimpleOrderItem
             If CObj(_uPTQty) IsNot Nothing OrElse CObj(value) IsNot Nothing Then
                 If CObj(_uPTQty) Is Nothing OrElse CObj(value) Is Nothing OrElse Not _uPTQty.Equals(value) Then
                     _uPTQty = value
-                    OnPropertyChanged("UPTQty")
                     _items = Nothing
+                    OnPropertyChanged("UPTQty")
                 End If
             End If
         End Set
@@ -166,8 +166,8 @@ Public Class SimpleOrderItem
             If CObj(_buildToLevel_qty) IsNot Nothing OrElse CObj(value) IsNot Nothing Then
                 If CObj(_buildToLevel_qty) Is Nothing OrElse CObj(value) Is Nothing OrElse Not _buildToLevel_qty.Equals(value) Then
                     _buildToLevel_qty = value
-                    OnPropertyChanged("BuildToLevel_qty")
                     _items = Nothing
+                    OnPropertyChanged("BuildToLevel_qty")
                 End If
             End If
         End Set
@@ -181,8 +181,8 @@ Public Class SimpleOrderItem
             If CObj(_minLevel_qty) IsNot Nothing OrElse CObj(value) IsNot Nothing Then
                 If CObj(_minLevel_qty) Is Nothing OrElse CObj(value) Is Nothing OrElse Not _minLevel_qty.Equals(value) Then
                     _minLevel_qty = value
-                    OnPropertyChanged("MinLevel_qty")
                     _items = Nothing
+                    OnPropertyChanged("MinLevel_qty")
                 End If
             End If
         End Set
@@ -196,8 +196,8 @@ Public Class SimpleOrderItem
             If CObj(_maxLevel_qty) IsNot Nothing OrElse CObj(value) IsNot Nothing Then
                 If CObj(_maxLevel_qty) Is Nothing OrElse CObj(value) Is Nothing OrElse Not _maxLevel_qty.Equals(value) Then
                     _maxLevel_qty = value
-                    OnPropertyChanged("MaxLevel_qty")
                     _items = Nothing
+                    OnPropertyChanged("MaxLevel_qty")
                 End If
             End If
         End Set
@@ -211,8 +211,8 @@ Public Class SimpleOrderItem
             If CObj(_fOnHand_qty) IsNot Nothing OrElse CObj(value) IsNot Nothing Then
                 If CObj(_fOnHand_qty) Is Nothing OrElse CObj(value) Is Nothing OrElse Not _fOnHand_qty.Equals(value) Then
                     _fOnHand_qty = value
-                    OnPropertyChanged("fOnHand_qty")
                     _items = Nothing
+                    OnPropertyChanged("fOnHand_qty")
                 End If
             End If
         End Set
@@ -226,8 +226,8 @@ Public Class SimpleOrderItem
             If CObj(_backOrder_qty) IsNot Nothing OrElse CObj(value) IsNot Nothing Then
                 If CObj(_backOrder_qty) Is Nothing OrElse CObj(value) Is Nothing OrElse Not _backOrder_qty.Equals(value) Then
                     _backOrder_qty = value
-                    OnPropertyChanged("BackOrder_qty")
                     _items = Nothing
+                    OnPropertyChanged("BackOrder_qty")
                 End If
             End If
         End Set
@@ -241,8 +241,8 @@ Public Class SimpleOrderItem
             If CObj(_safetyStockUnit) IsNot Nothing OrElse CObj(value) IsNot Nothing Then
                 If CObj(_safetyStockUnit) Is Nothing OrElse CObj(value) Is Nothing OrElse Not _safetyStockUnit.Equals(value) Then
                     _safetyStockUnit = value
-                    OnPropertyChanged("SafetyStockUnit")
                     _items = Nothing
+                    OnPropertyChanged("SafetyStockUnit")
                 End If
             End If
         End Set
@@ -256,8 +256,8 @@ Public Class SimpleOrderItem
             If CObj(_safetyStockNumber) IsNot Nothing OrElse CObj(value) IsNot Nothing Then
                 If CObj(_safetyStockNumber) Is Nothing OrElse CObj(value) Is Nothing OrElse Not _safetyStockNumber.Equals(value) Then
                     _safetyStockNumber = value
-                    OnPropertyChanged("SafetyStockNumber")
                     _items = Nothing
+                    OnPropertyChanged("SafetyStockNumber")
                 End If
             End If
         End Set
@@ -271,8 +271,8 @@ Public Class SimpleOrderItem
             If CObj(_multiOrder) IsNot Nothing OrElse CObj(value) IsNot Nothing Then
                 If CObj(_multiOrder) Is Nothing OrElse CObj(value) Is Nothing OrElse Not _multiOrder.Equals(value) Then
                     _multiOrder = value
-                    OnPropertyChanged("MultiOrder")
                     _items = Nothing
+                    OnPropertyChanged("MultiOrder")
                 End If
             End If
         End Set
@@ -286,8 +286,8 @@ Public Class SimpleOrderItem
             If CObj(_taxableFlag) IsNot Nothing OrElse CObj(value) IsNot Nothing Then
                 If CObj(_taxableFlag) Is Nothing OrElse CObj(value) Is Nothing OrElse Not _taxableFlag.Equals(value) Then
                     _taxableFlag = value
-                    OnPropertyChanged("TaxableFlag")
                     _items = Nothing
+                    OnPropertyChanged("TaxableFlag")
                 End If
             End If
         End Set
@@ -301,8 +301,8 @@ Public Class SimpleOrderItem
             If _stockroomParentItemId.HasValue OrElse value.HasValue Then
                 If Not _stockroomParentItemId.HasValue OrElse Not value.HasValue OrElse Not _stockroomParentItemId.Value.Equals(value) Then
                     _stockroomParentItemId = value
-                    OnPropertyChanged("StockroomParentItemId")
                     _items = Nothing
+                    OnPropertyChanged("StockroomParentItemId")
                 End If
             End If
         End Set

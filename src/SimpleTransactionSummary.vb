@@ -117,8 +117,8 @@ Public Class SimpleTransactionSummary
                (CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse _
                (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -131,8 +131,8 @@ Public Class SimpleTransactionSummary
                (CObj(value) IsNot Nothing AndAlso Not _tradingDate.Equals(value)) OrElse _
                (CObj(value) Is Nothing AndAlso CObj(_tradingDate) IsNot Nothing) Then
                 _tradingDate = value
-                OnPropertyChanged("TradingDate")
                 _items = Nothing
+                OnPropertyChanged("TradingDate")
             End If
         End Set
     End Property
@@ -145,8 +145,8 @@ Public Class SimpleTransactionSummary
                (CObj(value) IsNot Nothing AndAlso Not _minuteStart.Equals(value)) OrElse _
                (CObj(value) Is Nothing AndAlso CObj(_minuteStart) IsNot Nothing) Then
                 _minuteStart = value
-                OnPropertyChanged("MinuteStart")
                 _items = Nothing
+                OnPropertyChanged("MinuteStart")
             End If
         End Set
     End Property
@@ -159,8 +159,8 @@ Public Class SimpleTransactionSummary
                (CObj(value) IsNot Nothing AndAlso Not _sales_Excl_GST_Excl.Equals(value)) OrElse _
                (CObj(value) Is Nothing AndAlso CObj(_sales_Excl_GST_Excl) IsNot Nothing) Then
                 _sales_Excl_GST_Excl = value
-                OnPropertyChanged("Sales_Excl_GST_Excl")
                 _items = Nothing
+                OnPropertyChanged("Sales_Excl_GST_Excl")
             End If
         End Set
     End Property
@@ -173,8 +173,8 @@ Public Class SimpleTransactionSummary
                (CObj(value) IsNot Nothing AndAlso Not _transactionCount.Equals(value)) OrElse _
                (CObj(value) Is Nothing AndAlso CObj(_transactionCount) IsNot Nothing) Then
                 _transactionCount = value
-                OnPropertyChanged("TransactionCount")
                 _items = Nothing
+                OnPropertyChanged("TransactionCount")
             End If
         End Set
     End Property
@@ -187,8 +187,8 @@ Public Class SimpleTransactionSummary
                (CObj(value) IsNot Nothing AndAlso Not _serviceType.Equals(value)) OrElse _
                (CObj(value) Is Nothing AndAlso CObj(_serviceType) IsNot Nothing) Then
                 _serviceType = value
-                OnPropertyChanged("ServiceType")
                 _items = Nothing
+                OnPropertyChanged("ServiceType")
             End If
         End Set
     End Property

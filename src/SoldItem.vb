@@ -46,10 +46,10 @@ Public Class SoldItem
             ' setters.
             If (CObj(_transactionSummaryID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _transactionSummaryID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionSummaryID) IsNot Nothing) Then
                 _transactionSummaryID = value
-                OnPropertyChanged("TransactionSummaryID")
                 ' Clearing the cached Items dictionary makes the next read rebuild it with the
                 ' new value. Every setter must keep doing this, or Items goes stale.
                 _items = Nothing
+                OnPropertyChanged("TransactionSummaryID")
             End If
         End Set
     End Property
@@ -63,8 +63,8 @@ Public Class SoldItem
             ' tested first.
             If (_entity Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _entity.Equals(value)) OrElse (value Is Nothing AndAlso _entity IsNot Nothing) Then
                 _entity = value
-                OnPropertyChanged("Entity")
                 _items = Nothing
+                OnPropertyChanged("Entity")
             End If
         End Set
     End Property
@@ -76,8 +76,8 @@ Public Class SoldItem
         Set(ByVal value As DateTime)
             If (CObj(_transactionDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _transactionDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionDate) IsNot Nothing) Then
                 _transactionDate = value
-                OnPropertyChanged("TransactionDate")
                 _items = Nothing
+                OnPropertyChanged("TransactionDate")
             End If
         End Set
     End Property
@@ -89,8 +89,8 @@ Public Class SoldItem
         Set(ByVal value As Double)
             If (CObj(_quantity) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _quantity.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_quantity) IsNot Nothing) Then
                 _quantity = value
-                OnPropertyChanged("Quantity")
                 _items = Nothing
+                OnPropertyChanged("Quantity")
             End If
         End Set
     End Property
@@ -102,8 +102,8 @@ Public Class SoldItem
         Set(ByVal value As Decimal)
             If (CObj(_price) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _price.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_price) IsNot Nothing) Then
                 _price = value
-                OnPropertyChanged("Price")
                 _items = Nothing
+                OnPropertyChanged("Price")
             End If
         End Set
     End Property
@@ -115,8 +115,8 @@ Public Class SoldItem
         Set(ByVal value As String)
             If (_jointDescription Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _jointDescription.Equals(value)) OrElse (value Is Nothing AndAlso _jointDescription IsNot Nothing) Then
                 _jointDescription = value
-                OnPropertyChanged("JointDescription")
                 _items = Nothing
+                OnPropertyChanged("JointDescription")
             End If
         End Set
     End Property
@@ -128,8 +128,8 @@ Public Class SoldItem
         Set(ByVal value As String)
             If (_description Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _description.Equals(value)) OrElse (value Is Nothing AndAlso _description IsNot Nothing) Then
                 _description = value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -141,8 +141,8 @@ Public Class SoldItem
         Set(ByVal value As String)
             If (_alternateDescription Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _alternateDescription.Equals(value)) OrElse (value Is Nothing AndAlso _alternateDescription IsNot Nothing) Then
                 _alternateDescription = value
-                OnPropertyChanged("AlternateDescription")
                 _items = Nothing
+                OnPropertyChanged("AlternateDescription")
             End If
         End Set
     End Property

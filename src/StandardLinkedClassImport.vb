@@ -163,8 +163,8 @@ Public Class StandardLinkedClassImport
             ' rebuilds from the new values.
             If _classCode Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _classCode.Equals(value)) OrElse (value Is Nothing AndAlso Not _classCode Is Nothing) Then
                 _classCode = value
-                Me.OnPropertyChanged("ClassCode")
                 _items = Nothing
+                Me.OnPropertyChanged("ClassCode")
             End If
         End Set
     End Property
@@ -176,8 +176,8 @@ Public Class StandardLinkedClassImport
         Set(ByVal value As Long?)
             If (_classID.HasValue <> value.HasValue) OrElse (_classID.HasValue AndAlso _classID.Value <> value.Value) Then
                 _classID = value
-                Me.OnPropertyChanged("ClassID")
                 _items = Nothing
+                Me.OnPropertyChanged("ClassID")
             End If
         End Set
     End Property
@@ -189,8 +189,8 @@ Public Class StandardLinkedClassImport
         Set(ByVal value As String)
             If _salesUnit Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _salesUnit.Equals(value)) OrElse (value Is Nothing AndAlso Not _salesUnit Is Nothing) Then
                 _salesUnit = value
-                Me.OnPropertyChanged("SalesUnit")
                 _items = Nothing
+                Me.OnPropertyChanged("SalesUnit")
             End If
         End Set
     End Property
@@ -202,8 +202,8 @@ Public Class StandardLinkedClassImport
         Set(ByVal value As String)
             If _inventoryUnit Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _inventoryUnit.Equals(value)) OrElse (value Is Nothing AndAlso Not _inventoryUnit Is Nothing) Then
                 _inventoryUnit = value
-                Me.OnPropertyChanged("InventoryUnit")
                 _items = Nothing
+                Me.OnPropertyChanged("InventoryUnit")
             End If
         End Set
     End Property

@@ -163,8 +163,8 @@ Public Class StandardLinkedItemImport
             ' rebuilds from the new values.
             If _itemCode Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso Not _itemCode Is Nothing) Then
                 _itemCode = value
-                Me.OnPropertyChanged("ItemCode")
                 _items = Nothing
+                Me.OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -176,8 +176,8 @@ Public Class StandardLinkedItemImport
         Set(ByVal value As Long?)
             If Not Nullable.Equals(_itemID, value) Then
                 _itemID = value
-                Me.OnPropertyChanged("ItemID")
                 _items = Nothing
+                Me.OnPropertyChanged("ItemID")
             End If
         End Set
     End Property
@@ -189,8 +189,8 @@ Public Class StandardLinkedItemImport
         Set(ByVal value As String)
             If _salesUnit Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _salesUnit.Equals(value)) OrElse (value Is Nothing AndAlso Not _salesUnit Is Nothing) Then
                 _salesUnit = value
-                Me.OnPropertyChanged("SalesUnit")
                 _items = Nothing
+                Me.OnPropertyChanged("SalesUnit")
             End If
         End Set
     End Property
@@ -202,8 +202,8 @@ Public Class StandardLinkedItemImport
         Set(ByVal value As String)
             If _inventoryUnit Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _inventoryUnit.Equals(value)) OrElse (value Is Nothing AndAlso Not _inventoryUnit Is Nothing) Then
                 _inventoryUnit = value
-                Me.OnPropertyChanged("InventoryUnit")
                 _items = Nothing
+                Me.OnPropertyChanged("InventoryUnit")
             End If
         End Set
     End Property

@@ -82,9 +82,9 @@ Public Class StockAdjustment
             ' Assigning the same value raises no change and keeps the cached Items.
             If (CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 ' Dropping the cache makes the next Items read rebuild it with the new value.
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -96,8 +96,8 @@ Public Class StockAdjustment
         Set(ByVal value As DateTime)
             If (CObj(_tradingDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _tradingDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_tradingDate) IsNot Nothing) Then
                 _tradingDate = value
-                OnPropertyChanged("TradingDate")
                 _items = Nothing
+                OnPropertyChanged("TradingDate")
             End If
         End Set
     End Property
@@ -109,8 +109,8 @@ Public Class StockAdjustment
         Set(ByVal value As DateTime)
             If (CObj(_applyDateTime) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _applyDateTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_applyDateTime) IsNot Nothing) Then
                 _applyDateTime = value
-                OnPropertyChanged("ApplyDateTime")
                 _items = Nothing
+                OnPropertyChanged("ApplyDateTime")
             End If
         End Set
     End Property
@@ -125,8 +125,8 @@ Public Class StockAdjustment
             ' and an empty string count as different values.
             If (_itemGroup Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _itemGroup.Equals(value)) OrElse (value Is Nothing AndAlso _itemGroup IsNot Nothing) Then
                 _itemGroup = value
-                OnPropertyChanged("ItemGroup")
                 _items = Nothing
+                OnPropertyChanged("ItemGroup")
             End If
         End Set
     End Property
@@ -138,8 +138,8 @@ Public Class StockAdjustment
         Set(ByVal value As String)
             If (_salesCategory Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _salesCategory.Equals(value)) OrElse (value Is Nothing AndAlso _salesCategory IsNot Nothing) Then
                 _salesCategory = value
-                OnPropertyChanged("SalesCategory")
                 _items = Nothing
+                OnPropertyChanged("SalesCategory")
             End If
         End Set
     End Property
@@ -151,8 +151,8 @@ Public Class StockAdjustment
         Set(ByVal value As String)
             If (_itemCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso _itemCode IsNot Nothing) Then
                 _itemCode = value
-                OnPropertyChanged("ItemCode")
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -164,8 +164,8 @@ Public Class StockAdjustment
         Set(ByVal value As String)
             If (_itemDescription Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _itemDescription.Equals(value)) OrElse (value Is Nothing AndAlso _itemDescription IsNot Nothing) Then
                 _itemDescription = value
-                OnPropertyChanged("ItemDescription")
                 _items = Nothing
+                OnPropertyChanged("ItemDescription")
             End If
         End Set
     End Property
@@ -177,8 +177,8 @@ Public Class StockAdjustment
         Set(ByVal value As String)
             If (_baseUnit Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _baseUnit.Equals(value)) OrElse (value Is Nothing AndAlso _baseUnit IsNot Nothing) Then
                 _baseUnit = value
-                OnPropertyChanged("BaseUnit")
                 _items = Nothing
+                OnPropertyChanged("BaseUnit")
             End If
         End Set
     End Property
@@ -192,8 +192,8 @@ Public Class StockAdjustment
             ' change.
             If (CObj(_baseQty) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _baseQty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_baseQty) IsNot Nothing) Then
                 _baseQty = value
-                OnPropertyChanged("BaseQty")
                 _items = Nothing
+                OnPropertyChanged("BaseQty")
             End If
         End Set
     End Property
@@ -207,8 +207,8 @@ Public Class StockAdjustment
             ' the old stored scale.
             If (CObj(_cost) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _cost.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_cost) IsNot Nothing) Then
                 _cost = value
-                OnPropertyChanged("Cost")
                 _items = Nothing
+                OnPropertyChanged("Cost")
             End If
         End Set
     End Property
@@ -220,8 +220,8 @@ Public Class StockAdjustment
         Set(ByVal value As Decimal)
             If (CObj(_foodCost) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _foodCost.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_foodCost) IsNot Nothing) Then
                 _foodCost = value
-                OnPropertyChanged("FoodCost")
                 _items = Nothing
+                OnPropertyChanged("FoodCost")
             End If
         End Set
     End Property
@@ -233,8 +233,8 @@ Public Class StockAdjustment
         Set(ByVal value As Decimal)
             If (CObj(_paperCost) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _paperCost.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_paperCost) IsNot Nothing) Then
                 _paperCost = value
-                OnPropertyChanged("PaperCost")
                 _items = Nothing
+                OnPropertyChanged("PaperCost")
             End If
         End Set
     End Property

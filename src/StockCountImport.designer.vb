@@ -70,8 +70,8 @@ Partial Public Class StockCountImport
         Set(ByVal value As String)
             If _storeNumber Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _storeNumber.Equals(value) OrElse value Is Nothing AndAlso _storeNumber IsNot Nothing) Then
                 _storeNumber = value
-                OnPropertyChanged("StoreNumber")
                 _items = Nothing
+                OnPropertyChanged("StoreNumber")
             End If
         End Set
     End Property
@@ -85,8 +85,8 @@ Partial Public Class StockCountImport
         Set(ByVal value As Date)
             If CObj(_stockCountApplyDateTime) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _stockCountApplyDateTime.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_stockCountApplyDateTime) IsNot Nothing) Then
                 _stockCountApplyDateTime = value
-                OnPropertyChanged("StockCountApplyDateTime")
                 _items = Nothing
+                OnPropertyChanged("StockCountApplyDateTime")
             End If
         End Set
     End Property
@@ -100,8 +100,8 @@ Partial Public Class StockCountImport
         Set(ByVal value As String)
             If _stockCountType Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _stockCountType.Equals(value) OrElse value Is Nothing AndAlso _stockCountType IsNot Nothing) Then
                 _stockCountType = value
-                OnPropertyChanged("StockCountType")
                 _items = Nothing
+                OnPropertyChanged("StockCountType")
             End If
         End Set
     End Property
@@ -115,8 +115,8 @@ Partial Public Class StockCountImport
         Set(ByVal value As String)
             If _clerkName Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _clerkName.Equals(value) OrElse value Is Nothing AndAlso _clerkName IsNot Nothing) Then
                 _clerkName = value
-                OnPropertyChanged("ClerkName")
                 _items = Nothing
+                OnPropertyChanged("ClerkName")
             End If
         End Set
     End Property
@@ -130,8 +130,8 @@ Partial Public Class StockCountImport
         Set(ByVal value As List(Of StockCountItemImport))
             If _stockCountItems Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _stockCountItems.Equals(value) OrElse value Is Nothing AndAlso _stockCountItems IsNot Nothing) Then
                 _stockCountItems = value
-                OnPropertyChanged("StockCountItems")
                 _items = Nothing
+                OnPropertyChanged("StockCountItems")
             End If
         End Set
     End Property
@@ -145,8 +145,8 @@ Partial Public Class StockCountImport
         Set(ByVal value As Long)
             If CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -160,8 +160,8 @@ Partial Public Class StockCountImport
         Set(ByVal value As Long)
             If CObj(_clerkID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _clerkID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_clerkID) IsNot Nothing) Then
                 _clerkID = value
-                OnPropertyChanged("ClerkID")
                 _items = Nothing
+                OnPropertyChanged("ClerkID")
             End If
         End Set
     End Property
@@ -175,8 +175,8 @@ Partial Public Class StockCountImport
         Set(ByVal value As Integer)
             If CObj(_stockCountTypeID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _stockCountTypeID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_stockCountTypeID) IsNot Nothing) Then
                 _stockCountTypeID = value
-                OnPropertyChanged("StockCountTypeID")
                 _items = Nothing
+                OnPropertyChanged("StockCountTypeID")
             End If
         End Set
     End Property

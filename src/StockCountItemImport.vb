@@ -34,10 +34,10 @@ Imports System.Xml.Serialization
             ' again raises no event and keeps the Items cache.
             If Me._itemCode Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not Me._itemCode.Equals(value) OrElse value Is Nothing AndAlso Me._itemCode IsNot Nothing) Then
                 Me._itemCode = value
-                OnPropertyChanged("ItemCode")
                 ' Every setter clears the cache so the next Items read rebuilds it from the
                 ' current fields.
                 Me._items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -54,8 +54,8 @@ Imports System.Xml.Serialization
             ' treats NaN as equal to NaN, so assigning NaN twice raises one event.
             If CObj(Me._boxQty) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not Me._boxQty.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(Me._boxQty) IsNot Nothing) Then
                 Me._boxQty = value
-                OnPropertyChanged("BoxQty")
                 Me._items = Nothing
+                OnPropertyChanged("BoxQty")
             End If
         End Set
     End Property
@@ -70,8 +70,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Double)
             If CObj(Me._innerQty) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not Me._innerQty.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(Me._innerQty) IsNot Nothing) Then
                 Me._innerQty = value
-                OnPropertyChanged("InnerQty")
                 Me._items = Nothing
+                OnPropertyChanged("InnerQty")
             End If
         End Set
     End Property
@@ -86,8 +86,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Double)
             If CObj(Me._unit4Qty) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not Me._unit4Qty.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(Me._unit4Qty) IsNot Nothing) Then
                 Me._unit4Qty = value
-                OnPropertyChanged("Unit4Qty")
                 Me._items = Nothing
+                OnPropertyChanged("Unit4Qty")
             End If
         End Set
     End Property
@@ -102,8 +102,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As Double)
             If CObj(Me._inventoryUnitQty) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not Me._inventoryUnitQty.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(Me._inventoryUnitQty) IsNot Nothing) Then
                 Me._inventoryUnitQty = value
-                OnPropertyChanged("InventoryUnitQty")
                 Me._items = Nothing
+                OnPropertyChanged("InventoryUnitQty")
             End If
         End Set
     End Property
@@ -117,8 +117,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If Me._boxUnit Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not Me._boxUnit.Equals(value) OrElse value Is Nothing AndAlso Me._boxUnit IsNot Nothing) Then
                 Me._boxUnit = value
-                OnPropertyChanged("BoxUnit")
                 Me._items = Nothing
+                OnPropertyChanged("BoxUnit")
             End If
         End Set
     End Property
@@ -132,8 +132,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If Me._innerUnit Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not Me._innerUnit.Equals(value) OrElse value Is Nothing AndAlso Me._innerUnit IsNot Nothing) Then
                 Me._innerUnit = value
-                OnPropertyChanged("InnerUnit")
                 Me._items = Nothing
+                OnPropertyChanged("InnerUnit")
             End If
         End Set
     End Property
@@ -147,8 +147,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If Me._unit4Unit Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not Me._unit4Unit.Equals(value) OrElse value Is Nothing AndAlso Me._unit4Unit IsNot Nothing) Then
                 Me._unit4Unit = value
-                OnPropertyChanged("Unit4Unit")
                 Me._items = Nothing
+                OnPropertyChanged("Unit4Unit")
             End If
         End Set
     End Property
@@ -162,8 +162,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If Me._inventoryUnit Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not Me._inventoryUnit.Equals(value) OrElse value Is Nothing AndAlso Me._inventoryUnit IsNot Nothing) Then
                 Me._inventoryUnit = value
-                OnPropertyChanged("InventoryUnit")
                 Me._items = Nothing
+                OnPropertyChanged("InventoryUnit")
             End If
         End Set
     End Property
@@ -177,8 +177,8 @@ Imports System.Xml.Serialization
         Set(ByVal value As String)
             If Me._itemCountLocation Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not Me._itemCountLocation.Equals(value) OrElse value Is Nothing AndAlso Me._itemCountLocation IsNot Nothing) Then
                 Me._itemCountLocation = value
-                OnPropertyChanged("ItemCountLocation")
                 Me._items = Nothing
+                OnPropertyChanged("ItemCountLocation")
             End If
         End Set
     End Property
@@ -194,8 +194,8 @@ Imports System.Xml.Serialization
             ' ItemID 0 is the default when no id was supplied.
             If CObj(Me._itemID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not Me._itemID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(Me._itemID) IsNot Nothing) Then
                 Me._itemID = value
-                OnPropertyChanged("ItemID")
                 Me._items = Nothing
+                OnPropertyChanged("ItemID")
             End If
         End Set
     End Property
@@ -211,8 +211,8 @@ Imports System.Xml.Serialization
             ' Int64.MinValue, not 0.
             If CObj(Me._entityLocationID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not Me._entityLocationID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(Me._entityLocationID) IsNot Nothing) Then
                 Me._entityLocationID = value
-                OnPropertyChanged("EntityLocationID")
                 Me._items = Nothing
+                OnPropertyChanged("EntityLocationID")
             End If
         End Set
     End Property

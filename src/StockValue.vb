@@ -196,10 +196,10 @@ Public Class StockValue
             ' nothing and keeps the cached Items.
             If Not _itemId.Equals(value) Then
                 _itemId = value
-                OnPropertyChanged("ItemId")
-                ' Cleared only after OnPropertyChanged, so code that reads Items during that
-                ' call still sees the previous snapshot.
+                ' Cleared before OnPropertyChanged, so code that reads Items during that
+                ' call sees the new value.
                 _items = Nothing
+                OnPropertyChanged("ItemId")
             End If
         End Set
     End Property
@@ -217,8 +217,8 @@ Public Class StockValue
             ' case-sensitive: "abc" to "ABC" counts as a change.
             If (_description Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _description.Equals(value)) OrElse (value Is Nothing AndAlso _description IsNot Nothing) Then
                 _description = value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -235,8 +235,8 @@ Public Class StockValue
             ' The other Double setters follow the same rule.
             If Not _totalAdjustedStockValue.Equals(value) Then
                 _totalAdjustedStockValue = value
-                OnPropertyChanged("TotalAdjustedStockValue")
                 _items = Nothing
+                OnPropertyChanged("TotalAdjustedStockValue")
             End If
         End Set
     End Property
@@ -250,8 +250,8 @@ Public Class StockValue
         Set(ByVal value As Double)
             If Not _totalAdjustedStockCount.Equals(value) Then
                 _totalAdjustedStockCount = value
-                OnPropertyChanged("TotalAdjustedStockCount")
                 _items = Nothing
+                OnPropertyChanged("TotalAdjustedStockCount")
             End If
         End Set
     End Property
@@ -265,8 +265,8 @@ Public Class StockValue
         Set(ByVal value As Double)
             If Not _stockCountValue.Equals(value) Then
                 _stockCountValue = value
-                OnPropertyChanged("StockCountValue")
                 _items = Nothing
+                OnPropertyChanged("StockCountValue")
             End If
         End Set
     End Property
@@ -280,8 +280,8 @@ Public Class StockValue
         Set(ByVal value As Double)
             If Not _stockCountQuantity.Equals(value) Then
                 _stockCountQuantity = value
-                OnPropertyChanged("StockCountQuantity")
                 _items = Nothing
+                OnPropertyChanged("StockCountQuantity")
             End If
         End Set
     End Property
@@ -295,8 +295,8 @@ Public Class StockValue
         Set(ByVal value As Double)
             If Not _purchase1Value.Equals(value) Then
                 _purchase1Value = value
-                OnPropertyChanged("Purchase1Value")
                 _items = Nothing
+                OnPropertyChanged("Purchase1Value")
             End If
         End Set
     End Property
@@ -310,8 +310,8 @@ Public Class StockValue
         Set(ByVal value As Double)
             If Not _purchase1Quantity.Equals(value) Then
                 _purchase1Quantity = value
-                OnPropertyChanged("Purchase1Quantity")
                 _items = Nothing
+                OnPropertyChanged("Purchase1Quantity")
             End If
         End Set
     End Property
@@ -325,8 +325,8 @@ Public Class StockValue
         Set(ByVal value As Double)
             If Not _purchaseStockAdjustValue.Equals(value) Then
                 _purchaseStockAdjustValue = value
-                OnPropertyChanged("PurchaseStockAdjustValue")
                 _items = Nothing
+                OnPropertyChanged("PurchaseStockAdjustValue")
             End If
         End Set
     End Property
@@ -340,8 +340,8 @@ Public Class StockValue
         Set(ByVal value As Double)
             If Not _purchaseStockAdjustQuantiy.Equals(value) Then
                 _purchaseStockAdjustQuantiy = value
-                OnPropertyChanged("PurchaseStockAdjustQuantiy")
                 _items = Nothing
+                OnPropertyChanged("PurchaseStockAdjustQuantiy")
             End If
         End Set
     End Property
@@ -355,8 +355,8 @@ Public Class StockValue
         Set(ByVal value As Double)
             If Not _retWasteInternalValue.Equals(value) Then
                 _retWasteInternalValue = value
-                OnPropertyChanged("RetWasteInternalValue")
                 _items = Nothing
+                OnPropertyChanged("RetWasteInternalValue")
             End If
         End Set
     End Property
@@ -370,8 +370,8 @@ Public Class StockValue
         Set(ByVal value As Double)
             If Not _retWasteInternalQuantity.Equals(value) Then
                 _retWasteInternalQuantity = value
-                OnPropertyChanged("RetWasteInternalQuantity")
                 _items = Nothing
+                OnPropertyChanged("RetWasteInternalQuantity")
             End If
         End Set
     End Property
@@ -385,8 +385,8 @@ Public Class StockValue
         Set(ByVal value As Double)
             If Not _transferInValue.Equals(value) Then
                 _transferInValue = value
-                OnPropertyChanged("TransferInValue")
                 _items = Nothing
+                OnPropertyChanged("TransferInValue")
             End If
         End Set
     End Property
@@ -400,8 +400,8 @@ Public Class StockValue
         Set(ByVal value As Double)
             If Not _transferInQuantity.Equals(value) Then
                 _transferInQuantity = value
-                OnPropertyChanged("TransferInQuantity")
                 _items = Nothing
+                OnPropertyChanged("TransferInQuantity")
             End If
         End Set
     End Property
@@ -415,8 +415,8 @@ Public Class StockValue
         Set(ByVal value As Double)
             If Not _transferOutValue.Equals(value) Then
                 _transferOutValue = value
-                OnPropertyChanged("TransferOutValue")
                 _items = Nothing
+                OnPropertyChanged("TransferOutValue")
             End If
         End Set
     End Property
@@ -430,8 +430,8 @@ Public Class StockValue
         Set(ByVal value As Double)
             If Not _transferOutQuantity.Equals(value) Then
                 _transferOutQuantity = value
-                OnPropertyChanged("TransferOutQuantity")
                 _items = Nothing
+                OnPropertyChanged("TransferOutQuantity")
             End If
         End Set
     End Property
@@ -445,8 +445,8 @@ Public Class StockValue
         Set(ByVal value As Double)
             If Not _salesValue.Equals(value) Then
                 _salesValue = value
-                OnPropertyChanged("SalesValue")
                 _items = Nothing
+                OnPropertyChanged("SalesValue")
             End If
         End Set
     End Property
@@ -460,8 +460,8 @@ Public Class StockValue
         Set(ByVal value As Double)
             If Not _salesAmount.Equals(value) Then
                 _salesAmount = value
-                OnPropertyChanged("SalesAmount")
                 _items = Nothing
+                OnPropertyChanged("SalesAmount")
             End If
         End Set
     End Property
@@ -475,8 +475,8 @@ Public Class StockValue
         Set(ByVal value As Double)
             If Not _bOMMakeValue.Equals(value) Then
                 _bOMMakeValue = value
-                OnPropertyChanged("BOMMakeValue")
                 _items = Nothing
+                OnPropertyChanged("BOMMakeValue")
             End If
         End Set
     End Property
@@ -490,8 +490,8 @@ Public Class StockValue
         Set(ByVal value As Double)
             If Not _bOMMakeAmount.Equals(value) Then
                 _bOMMakeAmount = value
-                OnPropertyChanged("BOMMakeAmount")
                 _items = Nothing
+                OnPropertyChanged("BOMMakeAmount")
             End If
         End Set
     End Property
@@ -505,8 +505,8 @@ Public Class StockValue
         Set(ByVal value As Double)
             If Not _bOMUseValue.Equals(value) Then
                 _bOMUseValue = value
-                OnPropertyChanged("BOMUseValue")
                 _items = Nothing
+                OnPropertyChanged("BOMUseValue")
             End If
         End Set
     End Property
@@ -520,8 +520,8 @@ Public Class StockValue
         Set(ByVal value As Double)
             If Not _bOMUseAmount.Equals(value) Then
                 _bOMUseAmount = value
-                OnPropertyChanged("BOMUseAmount")
                 _items = Nothing
+                OnPropertyChanged("BOMUseAmount")
             End If
         End Set
     End Property

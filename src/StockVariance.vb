@@ -72,10 +72,10 @@ Public Class StockVariance
             ' the same value again raises no event.
             If _entityID <> value Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 ' Items holds copies of the field values taken when it was built, so every
                 ' setter must clear it or Items would keep returning the old values.
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -87,8 +87,8 @@ Public Class StockVariance
         Set(ByVal value As Long)
             If _itemID <> value Then
                 _itemID = value
-                OnPropertyChanged("ItemID")
                 _items = Nothing
+                OnPropertyChanged("ItemID")
             End If
         End Set
     End Property
@@ -100,8 +100,8 @@ Public Class StockVariance
         Set(ByVal value As Date)
             If _startTime <> value Then
                 _startTime = value
-                OnPropertyChanged("StartTime")
                 _items = Nothing
+                OnPropertyChanged("StartTime")
             End If
         End Set
     End Property
@@ -113,8 +113,8 @@ Public Class StockVariance
         Set(ByVal value As Date)
             If _endTime <> value Then
                 _endTime = value
-                OnPropertyChanged("EndTime")
                 _items = Nothing
+                OnPropertyChanged("EndTime")
             End If
         End Set
     End Property
@@ -128,8 +128,8 @@ Public Class StockVariance
             ' which a plain <> comparison would not do.
             If Not _purchaseQty.Equals(value) Then
                 _purchaseQty = value
-                OnPropertyChanged("PurchaseQty")
                 _items = Nothing
+                OnPropertyChanged("PurchaseQty")
             End If
         End Set
     End Property
@@ -141,8 +141,8 @@ Public Class StockVariance
         Set(ByVal value As Double)
             If Not _salesQty.Equals(value) Then
                 _salesQty = value
-                OnPropertyChanged("SalesQty")
                 _items = Nothing
+                OnPropertyChanged("SalesQty")
             End If
         End Set
     End Property
@@ -154,8 +154,8 @@ Public Class StockVariance
         Set(ByVal value As Double)
             If Not _wasteQty.Equals(value) Then
                 _wasteQty = value
-                OnPropertyChanged("WasteQty")
                 _items = Nothing
+                OnPropertyChanged("WasteQty")
             End If
         End Set
     End Property
@@ -167,8 +167,8 @@ Public Class StockVariance
         Set(ByVal value As Double)
             If Not _otherAdjustQty.Equals(value) Then
                 _otherAdjustQty = value
-                OnPropertyChanged("OtherAdjustQty")
                 _items = Nothing
+                OnPropertyChanged("OtherAdjustQty")
             End If
         End Set
     End Property
@@ -180,8 +180,8 @@ Public Class StockVariance
         Set(ByVal value As Double)
             If Not _transferINQty.Equals(value) Then
                 _transferINQty = value
-                OnPropertyChanged("TransferINQty")
                 _items = Nothing
+                OnPropertyChanged("TransferINQty")
             End If
         End Set
     End Property
@@ -193,8 +193,8 @@ Public Class StockVariance
         Set(ByVal value As Double)
             If Not _transferOUTQty.Equals(value) Then
                 _transferOUTQty = value
-                OnPropertyChanged("TransferOUTQty")
                 _items = Nothing
+                OnPropertyChanged("TransferOUTQty")
             End If
         End Set
     End Property
@@ -206,8 +206,8 @@ Public Class StockVariance
         Set(ByVal value As Double)
             If Not _bOMMakeQty.Equals(value) Then
                 _bOMMakeQty = value
-                OnPropertyChanged("BOMMakeQty")
                 _items = Nothing
+                OnPropertyChanged("BOMMakeQty")
             End If
         End Set
     End Property
@@ -219,8 +219,8 @@ Public Class StockVariance
         Set(ByVal value As Double)
             If Not _bOMUseQty.Equals(value) Then
                 _bOMUseQty = value
-                OnPropertyChanged("BOMUseQty")
                 _items = Nothing
+                OnPropertyChanged("BOMUseQty")
             End If
         End Set
     End Property

@@ -133,10 +133,10 @@ Public Class SupplyOrderMonthlyReport
             ' unchanged value raises no event and keeps the cached Items.
             If (CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 ' Dropping the cache makes the next read of Items rebuild it from the fields.
                 ' Every setter must do this, or Items keeps returning the old values.
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -151,8 +151,8 @@ Public Class SupplyOrderMonthlyReport
             ' replacing "Acme" counts as a change.
             If (_entityName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _entityName.Equals(value)) OrElse (value Is Nothing AndAlso _entityName IsNot Nothing) Then
                 _entityName = value
-                OnPropertyChanged("EntityName")
                 _items = Nothing
+                OnPropertyChanged("EntityName")
             End If
         End Set
     End Property
@@ -164,8 +164,8 @@ Public Class SupplyOrderMonthlyReport
         Set(ByVal value As DateTime)
             If (CObj(_orderDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _orderDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_orderDate) IsNot Nothing) Then
                 _orderDate = value
-                OnPropertyChanged("OrderDate")
                 _items = Nothing
+                OnPropertyChanged("OrderDate")
             End If
         End Set
     End Property
@@ -177,8 +177,8 @@ Public Class SupplyOrderMonthlyReport
         Set(ByVal value As String)
             If (_orderNum Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _orderNum.Equals(value)) OrElse (value Is Nothing AndAlso _orderNum IsNot Nothing) Then
                 _orderNum = value
-                OnPropertyChanged("OrderNum")
                 _items = Nothing
+                OnPropertyChanged("OrderNum")
             End If
         End Set
     End Property
@@ -190,8 +190,8 @@ Public Class SupplyOrderMonthlyReport
         Set(ByVal value As String)
             If (_vendorName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _vendorName.Equals(value)) OrElse (value Is Nothing AndAlso _vendorName IsNot Nothing) Then
                 _vendorName = value
-                OnPropertyChanged("VendorName")
                 _items = Nothing
+                OnPropertyChanged("VendorName")
             End If
         End Set
     End Property
@@ -203,8 +203,8 @@ Public Class SupplyOrderMonthlyReport
         Set(ByVal value As SupplyOrderType)
             If (CObj(_orderTypeID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _orderTypeID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_orderTypeID) IsNot Nothing) Then
                 _orderTypeID = value
-                OnPropertyChanged("OrderTypeID")
                 _items = Nothing
+                OnPropertyChanged("OrderTypeID")
             End If
         End Set
     End Property
@@ -216,8 +216,8 @@ Public Class SupplyOrderMonthlyReport
         Set(ByVal value As String)
             If (_orderType Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _orderType.Equals(value)) OrElse (value Is Nothing AndAlso _orderType IsNot Nothing) Then
                 _orderType = value
-                OnPropertyChanged("OrderType")
                 _items = Nothing
+                OnPropertyChanged("OrderType")
             End If
         End Set
     End Property
@@ -229,8 +229,8 @@ Public Class SupplyOrderMonthlyReport
         Set(ByVal value As SupplyOrderStatus)
             If (CObj(_orderStatusID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _orderStatusID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_orderStatusID) IsNot Nothing) Then
                 _orderStatusID = value
-                OnPropertyChanged("OrderStatusID")
                 _items = Nothing
+                OnPropertyChanged("OrderStatusID")
             End If
         End Set
     End Property
@@ -242,8 +242,8 @@ Public Class SupplyOrderMonthlyReport
         Set(ByVal value As String)
             If (_orderStatus Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _orderStatus.Equals(value)) OrElse (value Is Nothing AndAlso _orderStatus IsNot Nothing) Then
                 _orderStatus = value
-                OnPropertyChanged("OrderStatus")
                 _items = Nothing
+                OnPropertyChanged("OrderStatus")
             End If
         End Set
     End Property
@@ -255,8 +255,8 @@ Public Class SupplyOrderMonthlyReport
         Set(ByVal value As DateTime)
             If (CObj(_receiptDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _receiptDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_receiptDate) IsNot Nothing) Then
                 _receiptDate = value
-                OnPropertyChanged("ReceiptDate")
                 _items = Nothing
+                OnPropertyChanged("ReceiptDate")
             End If
         End Set
     End Property
@@ -268,8 +268,8 @@ Public Class SupplyOrderMonthlyReport
         Set(ByVal value As String)
             If (_shipmentNum Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _shipmentNum.Equals(value)) OrElse (value Is Nothing AndAlso _shipmentNum IsNot Nothing) Then
                 _shipmentNum = value
-                OnPropertyChanged("ShipmentNum")
                 _items = Nothing
+                OnPropertyChanged("ShipmentNum")
             End If
         End Set
     End Property
@@ -281,8 +281,8 @@ Public Class SupplyOrderMonthlyReport
         Set(ByVal value As SupplyOrderReceiptType)
             If (CObj(_receiptTypeID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _receiptTypeID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_receiptTypeID) IsNot Nothing) Then
                 _receiptTypeID = value
-                OnPropertyChanged("ReceiptTypeID")
                 _items = Nothing
+                OnPropertyChanged("ReceiptTypeID")
             End If
         End Set
     End Property
@@ -294,8 +294,8 @@ Public Class SupplyOrderMonthlyReport
         Set(ByVal value As String)
             If (_receiptType Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _receiptType.Equals(value)) OrElse (value Is Nothing AndAlso _receiptType IsNot Nothing) Then
                 _receiptType = value
-                OnPropertyChanged("ReceiptType")
                 _items = Nothing
+                OnPropertyChanged("ReceiptType")
             End If
         End Set
     End Property
@@ -307,8 +307,8 @@ Public Class SupplyOrderMonthlyReport
         Set(ByVal value As SupplyOrderReceiptStatus)
             If (CObj(_receiptStatusID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _receiptStatusID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_receiptStatusID) IsNot Nothing) Then
                 _receiptStatusID = value
-                OnPropertyChanged("ReceiptStatusID")
                 _items = Nothing
+                OnPropertyChanged("ReceiptStatusID")
             End If
         End Set
     End Property
@@ -320,8 +320,8 @@ Public Class SupplyOrderMonthlyReport
         Set(ByVal value As String)
             If (_receiptStatus Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _receiptStatus.Equals(value)) OrElse (value Is Nothing AndAlso _receiptStatus IsNot Nothing) Then
                 _receiptStatus = value
-                OnPropertyChanged("ReceiptStatus")
                 _items = Nothing
+                OnPropertyChanged("ReceiptStatus")
             End If
         End Set
     End Property
@@ -333,8 +333,8 @@ Public Class SupplyOrderMonthlyReport
         Set(ByVal value As SupplyOrderRVR)
             If (CObj(_rVRID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _rVRID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_rVRID) IsNot Nothing) Then
                 _rVRID = value
-                OnPropertyChanged("RVRID")
                 _items = Nothing
+                OnPropertyChanged("RVRID")
             End If
         End Set
     End Property
@@ -346,8 +346,8 @@ Public Class SupplyOrderMonthlyReport
         Set(ByVal value As String)
             If (_rVR Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _rVR.Equals(value)) OrElse (value Is Nothing AndAlso _rVR IsNot Nothing) Then
                 _rVR = value
-                OnPropertyChanged("RVR")
                 _items = Nothing
+                OnPropertyChanged("RVR")
             End If
         End Set
     End Property
@@ -359,8 +359,8 @@ Public Class SupplyOrderMonthlyReport
         Set(ByVal value As Integer)
             If (CObj(_received) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _received.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_received) IsNot Nothing) Then
                 _received = value
-                OnPropertyChanged("Received")
                 _items = Nothing
+                OnPropertyChanged("Received")
             End If
         End Set
     End Property
@@ -372,8 +372,8 @@ Public Class SupplyOrderMonthlyReport
         Set(ByVal value As Boolean)
             If (CObj(_receivedOnTime) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _receivedOnTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_receivedOnTime) IsNot Nothing) Then
                 _receivedOnTime = value
-                OnPropertyChanged("ReceivedOnTime")
                 _items = Nothing
+                OnPropertyChanged("ReceivedOnTime")
             End If
         End Set
     End Property

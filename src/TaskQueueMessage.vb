@@ -232,8 +232,8 @@ Public Class TaskQueueMessage
             ' Nothing does not.
             If ((_taskQueueMessageID.HasValue AndAlso Not _taskQueueMessageID.Value.Equals(value)) OrElse (Not _taskQueueMessageID.HasValue AndAlso value.HasValue)) Then
                 _taskQueueMessageID = value
-                OnPropertyChanged("TaskQueueMessageID")
                 _items = Nothing
+                OnPropertyChanged("TaskQueueMessageID")
             End If
 
         End Set
@@ -254,10 +254,10 @@ Public Class TaskQueueMessage
             ' value properties below use the same form.
             If ((CObj(_taskNameID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing AndAlso Not _taskNameID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_taskNameID) Is Nothing))) Then
                 _taskNameID = value
-                ' The notice is raised before the cache is cleared. A handler that reads Items
-                ' during the notice therefore still gets the previous values.
-                OnPropertyChanged("TaskNameID")
+                ' The cache is cleared before the notice is raised. A handler that reads Items
+                ' during the notice therefore gets the new values.
                 _items = Nothing
+                OnPropertyChanged("TaskNameID")
             End If
 
         End Set
@@ -274,8 +274,8 @@ Public Class TaskQueueMessage
 
             If ((CObj(_eventID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing AndAlso Not _eventID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_eventID) Is Nothing))) Then
                 _eventID = value
-                OnPropertyChanged("EventID")
                 _items = Nothing
+                OnPropertyChanged("EventID")
             End If
 
         End Set
@@ -295,8 +295,8 @@ Public Class TaskQueueMessage
             ' change. Nothing versus String.Empty also counts as a change.
             If ((_eventName Is Nothing AndAlso Not value Is Nothing) OrElse ((Not value Is Nothing AndAlso Not _eventName.Equals(value)) OrElse (value Is Nothing AndAlso Not _eventName Is Nothing))) Then
                 _eventName = value
-                OnPropertyChanged("EventName")
                 _items = Nothing
+                OnPropertyChanged("EventName")
             End If
 
         End Set
@@ -313,8 +313,8 @@ Public Class TaskQueueMessage
 
             If ((CObj(_entityEventTime) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing AndAlso Not _entityEventTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_entityEventTime) Is Nothing))) Then
                 _entityEventTime = value
-                OnPropertyChanged("EntityEventTime")
                 _items = Nothing
+                OnPropertyChanged("EntityEventTime")
             End If
 
         End Set
@@ -331,8 +331,8 @@ Public Class TaskQueueMessage
 
             If ((CObj(_entityID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_entityID) Is Nothing))) Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
 
         End Set
@@ -349,8 +349,8 @@ Public Class TaskQueueMessage
 
             If ((CObj(_businessDay) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing AndAlso Not _businessDay.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_businessDay) Is Nothing))) Then
                 _businessDay = value
-                OnPropertyChanged("BusinessDay")
                 _items = Nothing
+                OnPropertyChanged("BusinessDay")
             End If
 
         End Set
@@ -367,8 +367,8 @@ Public Class TaskQueueMessage
 
             If ((_vendorID.HasValue AndAlso Not _vendorID.Value.Equals(value)) OrElse (Not _vendorID.HasValue AndAlso value.HasValue)) Then
                 _vendorID = value
-                OnPropertyChanged("VendorID")
                 _items = Nothing
+                OnPropertyChanged("VendorID")
             End If
 
         End Set
@@ -385,8 +385,8 @@ Public Class TaskQueueMessage
 
             If ((_integerKeyType Is Nothing AndAlso Not value Is Nothing) OrElse ((Not value Is Nothing AndAlso Not _integerKeyType.Equals(value)) OrElse (value Is Nothing AndAlso Not _integerKeyType Is Nothing))) Then
                 _integerKeyType = value
-                OnPropertyChanged("IntegerKeyType")
                 _items = Nothing
+                OnPropertyChanged("IntegerKeyType")
             End If
 
         End Set
@@ -403,8 +403,8 @@ Public Class TaskQueueMessage
 
             If ((_integerKey.HasValue AndAlso Not _integerKey.Value.Equals(value)) OrElse (Not _integerKey.HasValue AndAlso value.HasValue)) Then
                 _integerKey = value
-                OnPropertyChanged("IntegerKey")
                 _items = Nothing
+                OnPropertyChanged("IntegerKey")
             End If
 
         End Set
@@ -421,8 +421,8 @@ Public Class TaskQueueMessage
 
             If ((_longKeyType Is Nothing AndAlso Not value Is Nothing) OrElse ((Not value Is Nothing AndAlso Not _longKeyType.Equals(value)) OrElse (value Is Nothing AndAlso Not _longKeyType Is Nothing))) Then
                 _longKeyType = value
-                OnPropertyChanged("LongKeyType")
                 _items = Nothing
+                OnPropertyChanged("LongKeyType")
             End If
 
         End Set
@@ -439,8 +439,8 @@ Public Class TaskQueueMessage
 
             If ((_longKey.HasValue AndAlso Not _longKey.Value.Equals(value)) OrElse (Not _longKey.HasValue AndAlso value.HasValue)) Then
                 _longKey = value
-                OnPropertyChanged("LongKey")
                 _items = Nothing
+                OnPropertyChanged("LongKey")
             End If
 
         End Set
@@ -457,8 +457,8 @@ Public Class TaskQueueMessage
 
             If ((_stringKeyType Is Nothing AndAlso Not value Is Nothing) OrElse ((Not value Is Nothing AndAlso Not _stringKeyType.Equals(value)) OrElse (value Is Nothing AndAlso Not _stringKeyType Is Nothing))) Then
                 _stringKeyType = value
-                OnPropertyChanged("StringKeyType")
                 _items = Nothing
+                OnPropertyChanged("StringKeyType")
             End If
 
         End Set
@@ -475,8 +475,8 @@ Public Class TaskQueueMessage
 
             If ((_stringKey Is Nothing AndAlso Not value Is Nothing) OrElse ((Not value Is Nothing AndAlso Not _stringKey.Equals(value)) OrElse (value Is Nothing AndAlso Not _stringKey Is Nothing))) Then
                 _stringKey = value
-                OnPropertyChanged("StringKey")
                 _items = Nothing
+                OnPropertyChanged("StringKey")
             End If
 
         End Set
@@ -493,8 +493,8 @@ Public Class TaskQueueMessage
 
             If ((CObj(_executionTime) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing AndAlso Not _executionTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_executionTime) Is Nothing))) Then
                 _executionTime = value
-                OnPropertyChanged("ExecutionTime")
                 _items = Nothing
+                OnPropertyChanged("ExecutionTime")
             End If
 
         End Set
@@ -511,8 +511,8 @@ Public Class TaskQueueMessage
 
             If ((CObj(_retryCount) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing AndAlso Not _retryCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_retryCount) Is Nothing))) Then
                 _retryCount = value
-                OnPropertyChanged("RetryCount")
                 _items = Nothing
+                OnPropertyChanged("RetryCount")
             End If
 
         End Set
@@ -529,8 +529,8 @@ Public Class TaskQueueMessage
 
             If ((CObj(_status) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing AndAlso Not _status.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_status) Is Nothing))) Then
                 _status = value
-                OnPropertyChanged("Status")
                 _items = Nothing
+                OnPropertyChanged("Status")
             End If
 
         End Set
@@ -547,8 +547,8 @@ Public Class TaskQueueMessage
 
             If ((_comment Is Nothing AndAlso Not value Is Nothing) OrElse ((Not value Is Nothing AndAlso Not _comment.Equals(value)) OrElse (value Is Nothing AndAlso Not _comment Is Nothing))) Then
                 _comment = value
-                OnPropertyChanged("Comment")
                 _items = Nothing
+                OnPropertyChanged("Comment")
             End If
 
         End Set
@@ -565,8 +565,8 @@ Public Class TaskQueueMessage
 
             If ((_completeTime.HasValue AndAlso Not _completeTime.Value.Equals(value)) OrElse (Not _completeTime.HasValue AndAlso value.HasValue)) Then
                 _completeTime = value
-                OnPropertyChanged("CompleteTime")
                 _items = Nothing
+                OnPropertyChanged("CompleteTime")
             End If
 
         End Set

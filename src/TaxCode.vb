@@ -155,9 +155,9 @@ Public Class TaxCode
                (Not CObj(Value) Is Nothing AndAlso Not _taxCodeID.Equals(Value)) _
                OrElse CObj(Value) Is Nothing AndAlso Not CObj(_taxCodeID) Is Nothing Then
                 _taxCodeID = Value
-                OnPropertyChanged("TaxCodeID")
                 ' Drops the cached Items so the next read rebuilds it from the new value.
                 _items = Nothing
+                OnPropertyChanged("TaxCodeID")
             End If
         End Set
     End Property
@@ -173,8 +173,8 @@ Public Class TaxCode
                (Not Value Is Nothing AndAlso Not _description.Equals(Value)) _
                OrElse Value Is Nothing AndAlso Not _description Is Nothing Then
                 _description = Value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -190,8 +190,8 @@ Public Class TaxCode
                (Not CObj(Value) Is Nothing AndAlso Not _tax.Equals(Value)) _
                OrElse CObj(Value) Is Nothing AndAlso Not CObj(_tax) Is Nothing Then
                 _tax = Value
-                OnPropertyChanged("Tax")
                 _items = Nothing
+                OnPropertyChanged("Tax")
             End If
         End Set
     End Property
@@ -205,8 +205,8 @@ Public Class TaxCode
                (Not CObj(Value) Is Nothing AndAlso Not _defaultInItemTaxControl.Equals(Value)) _
                OrElse CObj(Value) Is Nothing AndAlso Not CObj(_defaultInItemTaxControl) Is Nothing Then
                 _defaultInItemTaxControl = Value
-                OnPropertyChanged("DefaultInItemTaxControl")
                 _items = Nothing
+                OnPropertyChanged("DefaultInItemTaxControl")
             End If
         End Set
     End Property

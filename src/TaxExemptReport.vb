@@ -9,7 +9,7 @@ Imports System.Xml.Serialization
 
 ''' <summary>
 ''' One tax-exempt sale for reporting. A setter raises a change notice only when the value
-''' really changes, and then drops the cached Items dictionary so it is rebuilt on the next
+''' really changes, after dropping the cached Items dictionary so it is rebuilt on the next
 ''' read.
 ''' </summary>
 <Serializable()> _
@@ -49,9 +49,9 @@ Public Class TaxExemptReport
             ' as unchanged and raises no notice.
             If Not _transactionDate.Equals(value) Then
                 _transactionDate = value
-                Me.OnPropertyChanged("TransactionDate")
                 ' Clearing the cache here keeps Items in step with the fields.
                 _items = Nothing
+                Me.OnPropertyChanged("TransactionDate")
             End If
         End Set
     End Property
@@ -67,8 +67,8 @@ Public Class TaxExemptReport
             If Not _checkNumber Is Nothing AndAlso Not _checkNumber.Equals(value) OrElse _
                _checkNumber Is Nothing AndAlso Not value Is Nothing Then
                 _checkNumber = value
-                Me.OnPropertyChanged("CheckNumber")
                 _items = Nothing
+                Me.OnPropertyChanged("CheckNumber")
             End If
         End Set
     End Property
@@ -82,8 +82,8 @@ Public Class TaxExemptReport
             ' unchanged and the old scale is kept.
             If Not _amount.Equals(value) Then
                 _amount = value
-                Me.OnPropertyChanged("Amount")
                 _items = Nothing
+                Me.OnPropertyChanged("Amount")
             End If
         End Set
     End Property
@@ -95,8 +95,8 @@ Public Class TaxExemptReport
         Set(ByVal value As Decimal)
             If Not _tax.Equals(value) Then
                 _tax = value
-                Me.OnPropertyChanged("Tax")
                 _items = Nothing
+                Me.OnPropertyChanged("Tax")
             End If
         End Set
     End Property
@@ -111,8 +111,8 @@ Public Class TaxExemptReport
             If Not _manager Is Nothing AndAlso Not _manager.Equals(value) OrElse _
                _manager Is Nothing AndAlso Not value Is Nothing Then
                 _manager = value
-                Me.OnPropertyChanged("Manager")
                 _items = Nothing
+                Me.OnPropertyChanged("Manager")
             End If
         End Set
     End Property
@@ -125,8 +125,8 @@ Public Class TaxExemptReport
             If Not _entity Is Nothing AndAlso Not _entity.Equals(value) OrElse _
                _entity Is Nothing AndAlso Not value Is Nothing Then
                 _entity = value
-                Me.OnPropertyChanged("Entity")
                 _items = Nothing
+                Me.OnPropertyChanged("Entity")
             End If
         End Set
     End Property
@@ -139,8 +139,8 @@ Public Class TaxExemptReport
             If Not _shiftNumber Is Nothing AndAlso Not _shiftNumber.Equals(value) OrElse _
                _shiftNumber Is Nothing AndAlso Not value Is Nothing Then
                 _shiftNumber = value
-                Me.OnPropertyChanged("ShiftNumber")
                 _items = Nothing
+                Me.OnPropertyChanged("ShiftNumber")
             End If
         End Set
     End Property
@@ -154,8 +154,8 @@ Public Class TaxExemptReport
             ' Empty assigns.
             If Not _customerInformationID.Equals(value) Then
                 _customerInformationID = value
-                Me.OnPropertyChanged("CustomerInformationID")
                 _items = Nothing
+                Me.OnPropertyChanged("CustomerInformationID")
             End If
         End Set
     End Property
@@ -168,8 +168,8 @@ Public Class TaxExemptReport
             If Not _driver Is Nothing AndAlso Not _driver.Equals(value) OrElse _
                _driver Is Nothing AndAlso Not value Is Nothing Then
                 _driver = value
-                Me.OnPropertyChanged("Driver")
                 _items = Nothing
+                Me.OnPropertyChanged("Driver")
             End If
         End Set
     End Property
@@ -182,8 +182,8 @@ Public Class TaxExemptReport
             If Not _phoneNumber Is Nothing AndAlso Not _phoneNumber.Equals(value) OrElse _
                _phoneNumber Is Nothing AndAlso Not value Is Nothing Then
                 _phoneNumber = value
-                Me.OnPropertyChanged("PhoneNumber")
                 _items = Nothing
+                Me.OnPropertyChanged("PhoneNumber")
             End If
         End Set
     End Property
@@ -196,8 +196,8 @@ Public Class TaxExemptReport
             If Not _customerName Is Nothing AndAlso Not _customerName.Equals(value) OrElse _
                _customerName Is Nothing AndAlso Not value Is Nothing Then
                 _customerName = value
-                Me.OnPropertyChanged("CustomerName")
                 _items = Nothing
+                Me.OnPropertyChanged("CustomerName")
             End If
         End Set
     End Property
@@ -210,8 +210,8 @@ Public Class TaxExemptReport
             If Not _address Is Nothing AndAlso Not _address.Equals(value) OrElse _
                _address Is Nothing AndAlso Not value Is Nothing Then
                 _address = value
-                Me.OnPropertyChanged("Address")
                 _items = Nothing
+                Me.OnPropertyChanged("Address")
             End If
         End Set
     End Property
@@ -224,8 +224,8 @@ Public Class TaxExemptReport
             If Not _taxExemptNo Is Nothing AndAlso Not _taxExemptNo.Equals(value) OrElse _
                _taxExemptNo Is Nothing AndAlso Not value Is Nothing Then
                 _taxExemptNo = value
-                Me.OnPropertyChanged("TaxExemptNo")
                 _items = Nothing
+                Me.OnPropertyChanged("TaxExemptNo")
             End If
         End Set
     End Property

@@ -250,10 +250,10 @@ Public Class TimePunchImport
             ' Equals call, which would fail on a null field.
             If (_storeNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _storeNumber.Equals(value)) OrElse (value Is Nothing AndAlso _storeNumber IsNot Nothing) Then
                 _storeNumber = value
-                OnPropertyChanged("StoreNumber")
                 ' Setting this to Nothing forces Items to rebuild from the fields on its next
                 ' read, so the snapshot never goes stale after a setter.
                 _items = Nothing
+                OnPropertyChanged("StoreNumber")
             End If
         End Set
     End Property
@@ -265,8 +265,8 @@ Public Class TimePunchImport
         Set(ByVal value As String)
             If (_punchType Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _punchType.Equals(value)) OrElse (value Is Nothing AndAlso _punchType IsNot Nothing) Then
                 _punchType = value
-                OnPropertyChanged("PunchType")
                 _items = Nothing
+                OnPropertyChanged("PunchType")
             End If
         End Set
     End Property
@@ -280,8 +280,8 @@ Public Class TimePunchImport
             ' decides. The same holds for every numeric property below.
             If (CObj(_laborDay) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _laborDay.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_laborDay) IsNot Nothing) Then
                 _laborDay = value
-                OnPropertyChanged("LaborDay")
                 _items = Nothing
+                OnPropertyChanged("LaborDay")
             End If
         End Set
     End Property
@@ -293,8 +293,8 @@ Public Class TimePunchImport
         Set(ByVal value As DateTime)
             If (CObj(_time) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _time.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_time) IsNot Nothing) Then
                 _time = value
-                OnPropertyChanged("Time")
                 _items = Nothing
+                OnPropertyChanged("Time")
             End If
         End Set
     End Property
@@ -306,8 +306,8 @@ Public Class TimePunchImport
         Set(ByVal value As String)
             If (_source Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _source.Equals(value)) OrElse (value Is Nothing AndAlso _source IsNot Nothing) Then
                 _source = value
-                OnPropertyChanged("Source")
                 _items = Nothing
+                OnPropertyChanged("Source")
             End If
         End Set
     End Property
@@ -319,8 +319,8 @@ Public Class TimePunchImport
         Set(ByVal value As String)
             If (_status Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _status.Equals(value)) OrElse (value Is Nothing AndAlso _status IsNot Nothing) Then
                 _status = value
-                OnPropertyChanged("Status")
                 _items = Nothing
+                OnPropertyChanged("Status")
             End If
         End Set
     End Property
@@ -332,8 +332,8 @@ Public Class TimePunchImport
         Set(ByVal value As String)
             If (_employeeName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _employeeName.Equals(value)) OrElse (value Is Nothing AndAlso _employeeName IsNot Nothing) Then
                 _employeeName = value
-                OnPropertyChanged("EmployeeName")
                 _items = Nothing
+                OnPropertyChanged("EmployeeName")
             End If
         End Set
     End Property
@@ -345,8 +345,8 @@ Public Class TimePunchImport
         Set(ByVal value As String)
             If (_employeeNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _employeeNumber.Equals(value)) OrElse (value Is Nothing AndAlso _employeeNumber IsNot Nothing) Then
                 _employeeNumber = value
-                OnPropertyChanged("EmployeeNumber")
                 _items = Nothing
+                OnPropertyChanged("EmployeeNumber")
             End If
         End Set
     End Property
@@ -358,8 +358,8 @@ Public Class TimePunchImport
         Set(ByVal value As Int32)
             If (CObj(_jobCode) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _jobCode.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_jobCode) IsNot Nothing) Then
                 _jobCode = value
-                OnPropertyChanged("JobCode")
                 _items = Nothing
+                OnPropertyChanged("JobCode")
             End If
         End Set
     End Property
@@ -371,8 +371,8 @@ Public Class TimePunchImport
         Set(ByVal value As String)
             If (_jobName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _jobName.Equals(value)) OrElse (value Is Nothing AndAlso _jobName IsNot Nothing) Then
                 _jobName = value
-                OnPropertyChanged("JobName")
                 _items = Nothing
+                OnPropertyChanged("JobName")
             End If
         End Set
     End Property
@@ -384,8 +384,8 @@ Public Class TimePunchImport
         Set(ByVal value As String)
             If (_posJobCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _posJobCode.Equals(value)) OrElse (value Is Nothing AndAlso _posJobCode IsNot Nothing) Then
                 _posJobCode = value
-                OnPropertyChanged("PosJobCode")
                 _items = Nothing
+                OnPropertyChanged("PosJobCode")
             End If
         End Set
     End Property
@@ -397,8 +397,8 @@ Public Class TimePunchImport
         Set(ByVal value As Int32)
             If (CObj(_roleCode) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _roleCode.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_roleCode) IsNot Nothing) Then
                 _roleCode = value
-                OnPropertyChanged("RoleCode")
                 _items = Nothing
+                OnPropertyChanged("RoleCode")
             End If
         End Set
     End Property
@@ -410,8 +410,8 @@ Public Class TimePunchImport
         Set(ByVal value As String)
             If (_roleName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _roleName.Equals(value)) OrElse (value Is Nothing AndAlso _roleName IsNot Nothing) Then
                 _roleName = value
-                OnPropertyChanged("RoleName")
                 _items = Nothing
+                OnPropertyChanged("RoleName")
             End If
         End Set
     End Property
@@ -423,8 +423,8 @@ Public Class TimePunchImport
         Set(ByVal value As Double)
             If (CObj(_payRate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _payRate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_payRate) IsNot Nothing) Then
                 _payRate = value
-                OnPropertyChanged("PayRate")
                 _items = Nothing
+                OnPropertyChanged("PayRate")
             End If
         End Set
     End Property
@@ -437,8 +437,8 @@ Public Class TimePunchImport
         Set(ByVal value As Long)
             If (CObj(_entityId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _entityId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityId) IsNot Nothing) Then
                 _entityId = value
-                OnPropertyChanged("EntityId")
                 _items = Nothing
+                OnPropertyChanged("EntityId")
             End If
         End Set
     End Property
@@ -450,8 +450,8 @@ Public Class TimePunchImport
         Set(ByVal value As Long)
             If (CObj(_employeeId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _employeeId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_employeeId) IsNot Nothing) Then
                 _employeeId = value
-                OnPropertyChanged("EmployeeId")
                 _items = Nothing
+                OnPropertyChanged("EmployeeId")
             End If
         End Set
     End Property
@@ -463,8 +463,8 @@ Public Class TimePunchImport
         Set(ByVal value As Int32)
             If (CObj(_laborJobTypeId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _laborJobTypeId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_laborJobTypeId) IsNot Nothing) Then
                 _laborJobTypeId = value
-                OnPropertyChanged("LaborJobTypeId")
                 _items = Nothing
+                OnPropertyChanged("LaborJobTypeId")
             End If
         End Set
     End Property
@@ -476,8 +476,8 @@ Public Class TimePunchImport
         Set(ByVal value As Int32)
             If (CObj(_laborRoleId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _laborRoleId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_laborRoleId) IsNot Nothing) Then
                 _laborRoleId = value
-                OnPropertyChanged("LaborRoleId")
                 _items = Nothing
+                OnPropertyChanged("LaborRoleId")
             End If
         End Set
     End Property

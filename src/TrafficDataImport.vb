@@ -192,10 +192,10 @@ Public Class TrafficDataImport
             ' Assigning the same value raises no PropertyChanged and keeps the Items cache.
             If (CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing)) Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 ' Items is a snapshot of the fields. Clearing it makes the next Items read
                 ' rebuild from current values.
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -209,8 +209,8 @@ Public Class TrafficDataImport
             ' PropertyChanged.
             If (_storeNumber Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _storeNumber.Equals(value)) OrElse (value Is Nothing AndAlso _storeNumber IsNot Nothing)) Then
                 _storeNumber = value
-                OnPropertyChanged("StoreNumber")
                 _items = Nothing
+                OnPropertyChanged("StoreNumber")
             End If
         End Set
     End Property
@@ -222,8 +222,8 @@ Public Class TrafficDataImport
         Set(ByVal value As Date)
             If (CObj(_businessDay) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _businessDay.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_businessDay) IsNot Nothing)) Then
                 _businessDay = value
-                OnPropertyChanged("BusinessDay")
                 _items = Nothing
+                OnPropertyChanged("BusinessDay")
             End If
         End Set
     End Property
@@ -235,8 +235,8 @@ Public Class TrafficDataImport
         Set(ByVal value As Integer)
             If (CObj(_readingMinutes) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _readingMinutes.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_readingMinutes) IsNot Nothing)) Then
                 _readingMinutes = value
-                OnPropertyChanged("ReadingMinutes")
                 _items = Nothing
+                OnPropertyChanged("ReadingMinutes")
             End If
         End Set
     End Property
@@ -248,8 +248,8 @@ Public Class TrafficDataImport
         Set(ByVal value As Integer)
             If (CObj(_trafficCount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _trafficCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_trafficCount) IsNot Nothing)) Then
                 _trafficCount = value
-                OnPropertyChanged("TrafficCount")
                 _items = Nothing
+                OnPropertyChanged("TrafficCount")
             End If
         End Set
     End Property

@@ -139,11 +139,11 @@ Imports RENVATEC.Utilities
             If CObj(_trainingCourseID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                 (CObj(value) IsNot Nothing AndAlso Not _trainingCourseID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_trainingCourseID) IsNot Nothing) Then
                 _trainingCourseID = value
-                ' The event fires before _items is cleared. A handler that reads Items during
-                ' the event can still get the previous values.
-                OnPropertyChanged("TrainingCourseID")
+                ' The event fires after _items is cleared. A handler that reads Items during
+                ' the event gets the new values.
                 'Reset items (for child referencing)
                 _items = Nothing
+                OnPropertyChanged("TrainingCourseID")
             End If
 
         End Set
@@ -157,9 +157,9 @@ Imports RENVATEC.Utilities
             If CObj(_courseID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                 (CObj(value) IsNot Nothing AndAlso Not _courseID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_courseID) IsNot Nothing) Then
                 _courseID = value
-                OnPropertyChanged("CourseID")
                 'Reset items (for child referencing)
                 _items = Nothing
+                OnPropertyChanged("CourseID")
             End If
 
         End Set
@@ -176,9 +176,9 @@ Imports RENVATEC.Utilities
             If _name Is Nothing AndAlso value IsNot Nothing OrElse _
                 (value IsNot Nothing AndAlso Not _name.Equals(value) OrElse value Is Nothing AndAlso _name IsNot Nothing) Then
                 _name = value
-                OnPropertyChanged("Name")
                 'Reset items (for child referencing)
                 _items = Nothing
+                OnPropertyChanged("Name")
             End If
 
         End Set
@@ -192,9 +192,9 @@ Imports RENVATEC.Utilities
             If _description Is Nothing AndAlso value IsNot Nothing OrElse _
                 (value IsNot Nothing AndAlso Not _description.Equals(value) OrElse value Is Nothing AndAlso _description IsNot Nothing) Then
                 _description = value
-                OnPropertyChanged("Description")
                 'Reset items (for child referencing)
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
 
         End Set
@@ -208,9 +208,9 @@ Imports RENVATEC.Utilities
             If CObj(_passMark) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                 (CObj(value) IsNot Nothing AndAlso Not _passMark.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_passMark) IsNot Nothing) Then
                 _passMark = value
-                OnPropertyChanged("PassMark")
                 'Reset items (for child referencing)
                 _items = Nothing
+                OnPropertyChanged("PassMark")
             End If
 
         End Set
@@ -224,9 +224,9 @@ Imports RENVATEC.Utilities
             If CObj(_trainingQualificationID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                 (CObj(value) IsNot Nothing AndAlso Not _trainingQualificationID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_trainingQualificationID) IsNot Nothing) Then
                 _trainingQualificationID = value
-                OnPropertyChanged("TrainingQualificationID")
                 'Reset items (for child referencing)
                 _items = Nothing
+                OnPropertyChanged("TrainingQualificationID")
             End If
 
         End Set

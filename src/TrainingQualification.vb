@@ -40,10 +40,10 @@ Public Class TrainingQualification
                 (CObj(value) IsNot Nothing AndAlso Not _trainingQualificationID.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso CObj(_trainingQualificationID) IsNot Nothing) Then
                 _trainingQualificationID = value
-                OnPropertyChanged("TrainingQualificationID")
                 ' Clearing the cache makes the next Items read rebuild from the fields; without it
                 ' Items would keep returning the old value.
                 _items = Nothing
+                OnPropertyChanged("TrainingQualificationID")
             End If
         End Set
     End Property
@@ -59,8 +59,8 @@ Public Class TrainingQualification
                 (value IsNot Nothing AndAlso Not _name.Equals(value)) OrElse _
                 (value Is Nothing AndAlso _name IsNot Nothing) Then
                 _name = value
-                OnPropertyChanged("Name")
                 _items = Nothing
+                OnPropertyChanged("Name")
             End If
         End Set
     End Property
@@ -73,8 +73,8 @@ Public Class TrainingQualification
                 (value IsNot Nothing AndAlso Not _code.Equals(value)) OrElse _
                 (value Is Nothing AndAlso _code IsNot Nothing) Then
                 _code = value
-                OnPropertyChanged("Code")
                 _items = Nothing
+                OnPropertyChanged("Code")
             End If
         End Set
     End Property
@@ -87,8 +87,8 @@ Public Class TrainingQualification
                 (value IsNot Nothing AndAlso Not _description.Equals(value)) OrElse _
                 (value Is Nothing AndAlso _description IsNot Nothing) Then
                 _description = value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -102,8 +102,8 @@ Public Class TrainingQualification
                 (CObj(value) IsNot Nothing AndAlso Not _isExternal.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso CObj(_isExternal) IsNot Nothing) Then
                 _isExternal = value
-                OnPropertyChanged("IsExternal")
                 _items = Nothing
+                OnPropertyChanged("IsExternal")
             End If
         End Set
     End Property
@@ -117,8 +117,8 @@ Public Class TrainingQualification
                 (CObj(value) IsNot Nothing AndAlso Not _learningDuration.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso CObj(_learningDuration) IsNot Nothing) Then
                 _learningDuration = value
-                OnPropertyChanged("LearningDuration")
                 _items = Nothing
+                OnPropertyChanged("LearningDuration")
             End If
         End Set
     End Property
@@ -131,8 +131,8 @@ Public Class TrainingQualification
                 (CObj(value) IsNot Nothing AndAlso Not _validDuration.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso CObj(_validDuration) IsNot Nothing) Then
                 _validDuration = value
-                OnPropertyChanged("ValidDuration")
                 _items = Nothing
+                OnPropertyChanged("ValidDuration")
             End If
         End Set
     End Property
@@ -145,8 +145,8 @@ Public Class TrainingQualification
                 (CObj(value) IsNot Nothing AndAlso Not _equivalentQualificationID.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso CObj(_equivalentQualificationID) IsNot Nothing) Then
                 _equivalentQualificationID = value
-                OnPropertyChanged("EquivalentQualificationID")
                 _items = Nothing
+                OnPropertyChanged("EquivalentQualificationID")
             End If
         End Set
     End Property

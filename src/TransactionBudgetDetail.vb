@@ -42,10 +42,10 @@ Public Class TransactionBudgetDetail
 				CObj(value) IsNot Nothing AndAlso Not _transactionBudgetDetailID.Equals(value) OrElse _
 				CObj(value) Is Nothing AndAlso CObj(_transactionBudgetDetailID) IsNot Nothing Then
 				_transactionBudgetDetailID = value
-				OnPropertyChanged("TransactionBudgetDetailID")
 				' Dropping the cache makes the next Items read rebuild from the fields. A
 				' setter that skipped this would leave Items showing the old value.
 				_items = Nothing
+				OnPropertyChanged("TransactionBudgetDetailID")
 			End If
 		End Set
 	End Property
@@ -61,8 +61,8 @@ Public Class TransactionBudgetDetail
 				CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value) OrElse _
 				CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing Then
 				_entityID = value
-				OnPropertyChanged("EntityID")
 				_items = Nothing
+				OnPropertyChanged("EntityID")
 			End If
 		End Set
 	End Property
@@ -78,8 +78,8 @@ Public Class TransactionBudgetDetail
 				CObj(value) IsNot Nothing AndAlso Not _entityTypeID.Equals(value) OrElse _
 				CObj(value) Is Nothing AndAlso CObj(_entityTypeID) IsNot Nothing Then
 				_entityTypeID = value
-				OnPropertyChanged("EntityTypeID")
 				_items = Nothing
+				OnPropertyChanged("EntityTypeID")
 			End If
 		End Set
 	End Property
@@ -95,8 +95,8 @@ Public Class TransactionBudgetDetail
 				CObj(value) IsNot Nothing AndAlso Not _ownerEntityID.Equals(value) OrElse _
 				CObj(value) Is Nothing AndAlso CObj(_ownerEntityID) IsNot Nothing Then
 				_ownerEntityID = value
-				OnPropertyChanged("OwnerEntityID")
 				_items = Nothing
+				OnPropertyChanged("OwnerEntityID")
 			End If
 		End Set
 	End Property
@@ -116,8 +116,8 @@ Public Class TransactionBudgetDetail
 				value IsNot Nothing AndAlso Not _fiscalYear.Equals(value) OrElse _
 				value Is Nothing AndAlso _fiscalYear IsNot Nothing Then
 				_fiscalYear = value
-				OnPropertyChanged("FiscalYear")
 				_items = Nothing
+				OnPropertyChanged("FiscalYear")
 			End If
 		End Set
 	End Property
@@ -136,8 +136,8 @@ Public Class TransactionBudgetDetail
 				CObj(value) IsNot Nothing AndAlso Not _startDate.Equals(value) OrElse _
 				CObj(value) Is Nothing AndAlso CObj(_startDate) IsNot Nothing Then
 				_startDate = value
-				OnPropertyChanged("StartDate")
 				_items = Nothing
+				OnPropertyChanged("StartDate")
 			End If
 		End Set
 	End Property
@@ -153,8 +153,8 @@ Public Class TransactionBudgetDetail
 				CObj(value) IsNot Nothing AndAlso Not _endDate.Equals(value) OrElse _
 				CObj(value) Is Nothing AndAlso CObj(_endDate) IsNot Nothing Then
 				_endDate = value
-				OnPropertyChanged("EndDate")
 				_items = Nothing
+				OnPropertyChanged("EndDate")
 			End If
 		End Set
 	End Property
@@ -170,8 +170,8 @@ Public Class TransactionBudgetDetail
 				CObj(value) IsNot Nothing AndAlso Not _periodNo.Equals(value) OrElse _
 				CObj(value) Is Nothing AndAlso CObj(_periodNo) IsNot Nothing Then
 				_periodNo = value
-				OnPropertyChanged("PeriodNo")
 				_items = Nothing
+				OnPropertyChanged("PeriodNo")
 			End If
 		End Set
 	End Property
@@ -187,8 +187,8 @@ Public Class TransactionBudgetDetail
 				CObj(value) IsNot Nothing AndAlso Not _budgetDate.Equals(value) OrElse _
 				CObj(value) Is Nothing AndAlso CObj(_budgetDate) IsNot Nothing Then
 				_budgetDate = value
-				OnPropertyChanged("BudgetDate")
 				_items = Nothing
+				OnPropertyChanged("BudgetDate")
 			End If
 		End Set
 	End Property
@@ -204,8 +204,8 @@ Public Class TransactionBudgetDetail
 				value IsNot Nothing AndAlso Not _budgetStatus.Equals(value) OrElse _
 				value Is Nothing AndAlso _budgetStatus IsNot Nothing Then
 				_budgetStatus = value
-				OnPropertyChanged("BudgetStatus")
 				_items = Nothing
+				OnPropertyChanged("BudgetStatus")
 			End If
 		End Set
 	End Property
@@ -221,8 +221,8 @@ Public Class TransactionBudgetDetail
 				value IsNot Nothing AndAlso Not _budgetType.Equals(value) OrElse _
 				value Is Nothing AndAlso _budgetType IsNot Nothing Then
 				_budgetType = value
-				OnPropertyChanged("BudgetType")
 				_items = Nothing
+				OnPropertyChanged("BudgetType")
 			End If
 		End Set
 	End Property
@@ -240,8 +240,8 @@ Public Class TransactionBudgetDetail
 				CObj(value) IsNot Nothing AndAlso Not _adjust.Equals(value) OrElse _
 				CObj(value) Is Nothing AndAlso CObj(_adjust) IsNot Nothing Then
 				_adjust = value
-				OnPropertyChanged("Adjust")
 				_items = Nothing
+				OnPropertyChanged("Adjust")
 			End If
 		End Set
 	End Property
@@ -259,8 +259,8 @@ Public Class TransactionBudgetDetail
 				CObj(value) IsNot Nothing AndAlso Not _budget.Equals(value) OrElse _
 				CObj(value) Is Nothing AndAlso CObj(_budget) IsNot Nothing Then
 				_budget = value
-				OnPropertyChanged("Budget")
 				_items = Nothing
+				OnPropertyChanged("Budget")
 			End If
 		End Set
 	End Property
@@ -276,8 +276,8 @@ Public Class TransactionBudgetDetail
 				CObj(value) IsNot Nothing AndAlso Not _prevBudget.Equals(value) OrElse _
 				CObj(value) Is Nothing AndAlso CObj(_prevBudget) IsNot Nothing Then
 				_prevBudget = value
-				OnPropertyChanged("PrevBudget")
 				_items = Nothing
+				OnPropertyChanged("PrevBudget")
 			End If
 		End Set
 	End Property
@@ -293,8 +293,8 @@ Public Class TransactionBudgetDetail
 				value IsNot Nothing AndAlso Not _comment.Equals(value) OrElse _
 				value Is Nothing AndAlso _comment IsNot Nothing Then
 				_comment = value
-				OnPropertyChanged("Comment")
 				_items = Nothing
+				OnPropertyChanged("Comment")
 			End If
 		End Set
 	End Property
@@ -310,8 +310,8 @@ Public Class TransactionBudgetDetail
 				CObj(value) IsNot Nothing AndAlso Not _sales_Current.Equals(value) OrElse _
 				CObj(value) Is Nothing AndAlso CObj(_sales_Current) IsNot Nothing Then
 				_sales_Current = value
-				OnPropertyChanged("Sales_Current")
 				_items = Nothing
+				OnPropertyChanged("Sales_Current")
 			End If
 		End Set
 	End Property
@@ -327,8 +327,8 @@ Public Class TransactionBudgetDetail
 				CObj(value) IsNot Nothing AndAlso Not _sales_Prev1.Equals(value) OrElse _
 				CObj(value) Is Nothing AndAlso CObj(_sales_Prev1) IsNot Nothing Then
 				_sales_Prev1 = value
-				OnPropertyChanged("Sales_Prev1")
 				_items = Nothing
+				OnPropertyChanged("Sales_Prev1")
 			End If
 		End Set
 	End Property
@@ -344,8 +344,8 @@ Public Class TransactionBudgetDetail
 				CObj(value) IsNot Nothing AndAlso Not _sales_Prev2.Equals(value) OrElse _
 				CObj(value) Is Nothing AndAlso CObj(_sales_Prev2) IsNot Nothing Then
 				_sales_Prev2 = value
-				OnPropertyChanged("Sales_Prev2")
 				_items = Nothing
+				OnPropertyChanged("Sales_Prev2")
 			End If
 		End Set
 	End Property
@@ -361,8 +361,8 @@ Public Class TransactionBudgetDetail
 				value IsNot Nothing AndAlso Not _fiscalYear_Prev1.Equals(value) OrElse _
 				value Is Nothing AndAlso _fiscalYear_Prev1 IsNot Nothing Then
 				_fiscalYear_Prev1 = value
-				OnPropertyChanged("FiscalYear_Prev1")
 				_items = Nothing
+				OnPropertyChanged("FiscalYear_Prev1")
 			End If
 		End Set
 	End Property
@@ -378,8 +378,8 @@ Public Class TransactionBudgetDetail
 				value IsNot Nothing AndAlso Not _fiscalYear_Prev2.Equals(value) OrElse _
 				value Is Nothing AndAlso _fiscalYear_Prev2 IsNot Nothing Then
 				_fiscalYear_Prev2 = value
-				OnPropertyChanged("FiscalYear_Prev2")
 				_items = Nothing
+				OnPropertyChanged("FiscalYear_Prev2")
 			End If
 		End Set
 	End Property
@@ -395,8 +395,8 @@ Public Class TransactionBudgetDetail
 				CObj(value) IsNot Nothing AndAlso Not _varianceBudget.Equals(value) OrElse _
 				CObj(value) Is Nothing AndAlso CObj(_varianceBudget) IsNot Nothing Then
 				_varianceBudget = value
-				OnPropertyChanged("VarianceBudget")
 				_items = Nothing
+				OnPropertyChanged("VarianceBudget")
 			End If
 		End Set
 	End Property
@@ -412,8 +412,8 @@ Public Class TransactionBudgetDetail
 				CObj(value) IsNot Nothing AndAlso Not _varianceCurrent.Equals(value) OrElse _
 				CObj(value) Is Nothing AndAlso CObj(_varianceCurrent) IsNot Nothing Then
 				_varianceCurrent = value
-				OnPropertyChanged("VarianceCurrent")
 				_items = Nothing
+				OnPropertyChanged("VarianceCurrent")
 			End If
 		End Set
 	End Property
@@ -429,8 +429,8 @@ Public Class TransactionBudgetDetail
 				CObj(value) IsNot Nothing AndAlso Not _variancePrev1.Equals(value) OrElse _
 				CObj(value) Is Nothing AndAlso CObj(_variancePrev1) IsNot Nothing Then
 				_variancePrev1 = value
-				OnPropertyChanged("VariancePrev1")
 				_items = Nothing
+				OnPropertyChanged("VariancePrev1")
 			End If
 		End Set
 	End Property
@@ -446,8 +446,8 @@ Public Class TransactionBudgetDetail
 				CObj(value) IsNot Nothing AndAlso Not _forecast.Equals(value) OrElse _
 				CObj(value) Is Nothing AndAlso CObj(_forecast) IsNot Nothing Then
 				_forecast = value
-				OnPropertyChanged("Forecast")
 				_items = Nothing
+				OnPropertyChanged("Forecast")
 			End If
 		End Set
 	End Property
@@ -463,8 +463,8 @@ Public Class TransactionBudgetDetail
 				CObj(value) IsNot Nothing AndAlso Not _plan.Equals(value) OrElse _
 				CObj(value) Is Nothing AndAlso CObj(_plan) IsNot Nothing Then
 				_plan = value
-				OnPropertyChanged("Plan")
 				_items = Nothing
+				OnPropertyChanged("Plan")
 			End If
 		End Set
 	End Property
@@ -480,8 +480,8 @@ Public Class TransactionBudgetDetail
 				CObj(value) IsNot Nothing AndAlso Not _quantity.Equals(value) OrElse _
 				CObj(value) Is Nothing AndAlso CObj(_quantity) IsNot Nothing Then
 				_quantity = value
-				OnPropertyChanged("Quantity")
 				_items = Nothing
+				OnPropertyChanged("Quantity")
 			End If
 		End Set
 	End Property
@@ -497,8 +497,8 @@ Public Class TransactionBudgetDetail
 				CObj(value) IsNot Nothing AndAlso Not _forecastQty.Equals(value) OrElse _
 				CObj(value) Is Nothing AndAlso CObj(_forecastQty) IsNot Nothing Then
 				_forecastQty = value
-				OnPropertyChanged("ForecastQty")
 				_items = Nothing
+				OnPropertyChanged("ForecastQty")
 			End If
 		End Set
 	End Property

@@ -229,8 +229,8 @@ Public Class TransactionBudgetImport
             ' current fields.
             If _storeNumber Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _storeNumber.Equals(value)) OrElse (value Is Nothing AndAlso _storeNumber IsNot Nothing) Then
                 _storeNumber = value
-                OnPropertyChanged("StoreNumber")
                 _items = Nothing
+                OnPropertyChanged("StoreNumber")
             End If
         End Set
     End Property
@@ -245,8 +245,8 @@ Public Class TransactionBudgetImport
             ' down to Not _budgetDate.Equals(value).
             If CObj(_budgetDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _budgetDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_budgetDate) IsNot Nothing) Then
                 _budgetDate = value
-                OnPropertyChanged("BudgetDate")
                 _items = Nothing
+                OnPropertyChanged("BudgetDate")
             End If
         End Set
     End Property
@@ -261,8 +261,8 @@ Public Class TransactionBudgetImport
             ' while setting 5 to Nothing counts as a change.
             If (Not _budgetValue.HasValue AndAlso value.HasValue) OrElse (_budgetValue.HasValue AndAlso Not _budgetValue.Value.Equals(value)) Then
                 _budgetValue = value
-                OnPropertyChanged("BudgetValue")
                 _items = Nothing
+                OnPropertyChanged("BudgetValue")
             End If
         End Set
     End Property
@@ -275,8 +275,8 @@ Public Class TransactionBudgetImport
         Set(ByVal value As Entity)
             If _entity Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _entity.Equals(value)) OrElse (value Is Nothing AndAlso _entity IsNot Nothing) Then
                 _entity = value
-                OnPropertyChanged("Entity")
                 _items = Nothing
+                OnPropertyChanged("Entity")
             End If
         End Set
     End Property
@@ -289,8 +289,8 @@ Public Class TransactionBudgetImport
         Set(ByVal value As Nullable(Of Decimal))
             If (Not _forecast.HasValue AndAlso value.HasValue) OrElse (_forecast.HasValue AndAlso Not _forecast.Value.Equals(value)) Then
                 _forecast = value
-                OnPropertyChanged("Forecast")
                 _items = Nothing
+                OnPropertyChanged("Forecast")
             End If
         End Set
     End Property
@@ -303,8 +303,8 @@ Public Class TransactionBudgetImport
         Set(ByVal value As Nullable(Of Decimal))
             If (Not _transactionCount.HasValue AndAlso value.HasValue) OrElse (_transactionCount.HasValue AndAlso Not _transactionCount.Value.Equals(value)) Then
                 _transactionCount = value
-                OnPropertyChanged("TransactionCount")
                 _items = Nothing
+                OnPropertyChanged("TransactionCount")
             End If
         End Set
     End Property
@@ -317,8 +317,8 @@ Public Class TransactionBudgetImport
         Set(ByVal value As Nullable(Of Decimal))
             If (Not _forecastTransactionCount.HasValue AndAlso value.HasValue) OrElse (_forecastTransactionCount.HasValue AndAlso Not _forecastTransactionCount.Value.Equals(value)) Then
                 _forecastTransactionCount = value
-                OnPropertyChanged("ForecastTransactionCount")
                 _items = Nothing
+                OnPropertyChanged("ForecastTransactionCount")
             End If
         End Set
     End Property

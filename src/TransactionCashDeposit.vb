@@ -63,8 +63,8 @@ Public Class TransactionCashDeposit
         Set(ByVal value As Long)
             If _transactionCashDepositID <> value Then
                 _transactionCashDepositID = value
-                OnPropertyChanged("TransactionCashDepositID")
                 _items = Nothing
+                OnPropertyChanged("TransactionCashDepositID")
             End If
         End Set
     End Property
@@ -76,8 +76,8 @@ Public Class TransactionCashDeposit
         Set(ByVal value As Long)
             If _entityID <> value Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -89,8 +89,8 @@ Public Class TransactionCashDeposit
         Set(ByVal value As DateTime)
             If _cashDepositDate <> value Then
                 _cashDepositDate = value
-                OnPropertyChanged("CashDepositDate")
                 _items = Nothing
+                OnPropertyChanged("CashDepositDate")
             End If
         End Set
     End Property
@@ -102,8 +102,8 @@ Public Class TransactionCashDeposit
         Set(ByVal value As Decimal)
             If _registerSales <> value Then
                 _registerSales = value
-                OnPropertyChanged("RegisterSales")
                 _items = Nothing
+                OnPropertyChanged("RegisterSales")
             End If
         End Set
     End Property
@@ -115,8 +115,8 @@ Public Class TransactionCashDeposit
         Set(ByVal value As Decimal)
             If _cashOver <> value Then
                 _cashOver = value
-                OnPropertyChanged("CashOver")
                 _items = Nothing
+                OnPropertyChanged("CashOver")
             End If
         End Set
     End Property
@@ -128,8 +128,8 @@ Public Class TransactionCashDeposit
         Set(ByVal value As Integer)
             If _statusVerificationAuthorised <> value Then
                 _statusVerificationAuthorised = value
-                OnPropertyChanged("StatusVerificationAuthorised")
                 _items = Nothing
+                OnPropertyChanged("StatusVerificationAuthorised")
             End If
         End Set
     End Property

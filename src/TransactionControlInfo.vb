@@ -248,8 +248,8 @@ Public Class TransactionControlInfo
             ' current value raises no event. Every setter in this region follows the same pattern.
             If Not (_transactionControlInfoID) = value Then
                 _transactionControlInfoID = value
-                OnPropertyChanged("TransactionControlInfoID")
                 _items = Nothing
+                OnPropertyChanged("TransactionControlInfoID")
             End If
         End Set
     End Property
@@ -262,8 +262,8 @@ Public Class TransactionControlInfo
         Set(ByVal value As Int64)
             If Not (_controlInfoID) = value Then
                 _controlInfoID = value
-                OnPropertyChanged("ControlInfoID")
                 _items = Nothing
+                OnPropertyChanged("ControlInfoID")
             End If
         End Set
     End Property
@@ -280,8 +280,8 @@ Public Class TransactionControlInfo
             ' change.
             If (_controlInfo Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _controlInfo.Equals(value)) OrElse (value Is Nothing AndAlso _controlInfo IsNot Nothing) Then
                 _controlInfo = value
-                OnPropertyChanged("ControlInfo")
                 _items = Nothing
+                OnPropertyChanged("ControlInfo")
             End If
         End Set
     End Property
@@ -294,8 +294,8 @@ Public Class TransactionControlInfo
         Set(ByVal value As String)
             If (_controlInfoSystemCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _controlInfoSystemCode.Equals(value)) OrElse (value Is Nothing AndAlso _controlInfoSystemCode IsNot Nothing) Then
                 _controlInfoSystemCode = value
-                OnPropertyChanged("ControlInfoSystemCode")
                 _items = Nothing
+                OnPropertyChanged("ControlInfoSystemCode")
             End If
         End Set
     End Property
@@ -308,8 +308,8 @@ Public Class TransactionControlInfo
         Set(ByVal value As Int64)
             If Not (_entityID) = value Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -322,8 +322,8 @@ Public Class TransactionControlInfo
         Set(ByVal value As Int64)
             If Not (_entityTypeID) = value Then
                 _entityTypeID = value
-                OnPropertyChanged("EntityTypeID")
                 _items = Nothing
+                OnPropertyChanged("EntityTypeID")
             End If
         End Set
     End Property
@@ -336,8 +336,8 @@ Public Class TransactionControlInfo
         Set(ByVal value As Int64)
             If Not (_ownerEntityID) = value Then
                 _ownerEntityID = value
-                OnPropertyChanged("OwnerEntityID")
                 _items = Nothing
+                OnPropertyChanged("OwnerEntityID")
             End If
         End Set
     End Property
@@ -350,8 +350,8 @@ Public Class TransactionControlInfo
         Set(ByVal value As String)
             If (_fiscalYear Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _fiscalYear.Equals(value)) OrElse (value Is Nothing AndAlso _fiscalYear IsNot Nothing) Then
                 _fiscalYear = value
-                OnPropertyChanged("FiscalYear")
                 _items = Nothing
+                OnPropertyChanged("FiscalYear")
             End If
         End Set
     End Property
@@ -364,8 +364,8 @@ Public Class TransactionControlInfo
         Set(ByVal value As DateTime)
             If Not (_startDate) = value Then
                 _startDate = value
-                OnPropertyChanged("StartDate")
                 _items = Nothing
+                OnPropertyChanged("StartDate")
             End If
         End Set
     End Property
@@ -378,8 +378,8 @@ Public Class TransactionControlInfo
         Set(ByVal value As DateTime)
             If Not (_endDate) = value Then
                 _endDate = value
-                OnPropertyChanged("EndDate")
                 _items = Nothing
+                OnPropertyChanged("EndDate")
             End If
         End Set
     End Property
@@ -392,8 +392,8 @@ Public Class TransactionControlInfo
         Set(ByVal value As Integer)
             If Not (_periodNo) = value Then
                 _periodNo = value
-                OnPropertyChanged("PeriodNo")
                 _items = Nothing
+                OnPropertyChanged("PeriodNo")
             End If
         End Set
     End Property
@@ -406,8 +406,8 @@ Public Class TransactionControlInfo
         Set(ByVal value As DateTime)
             If Not (_transactionDate) = value Then
                 _transactionDate = value
-                OnPropertyChanged("TransactionDate")
                 _items = Nothing
+                OnPropertyChanged("TransactionDate")
             End If
         End Set
     End Property
@@ -420,8 +420,8 @@ Public Class TransactionControlInfo
         Set(ByVal value As Integer)
             If Not (_registerNumber) = value Then
                 _registerNumber = value
-                OnPropertyChanged("RegisterNumber")
                 _items = Nothing
+                OnPropertyChanged("RegisterNumber")
             End If
         End Set
     End Property
@@ -434,8 +434,8 @@ Public Class TransactionControlInfo
         Set(ByVal value As String)
             If (_clerkName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _clerkName.Equals(value)) OrElse (value Is Nothing AndAlso _clerkName IsNot Nothing) Then
                 _clerkName = value
-                OnPropertyChanged("ClerkName")
                 _items = Nothing
+                OnPropertyChanged("ClerkName")
             End If
         End Set
     End Property
@@ -448,8 +448,8 @@ Public Class TransactionControlInfo
         Set(ByVal value As Decimal)
             If Not (_controlInfoAmount) = value Then
                 _controlInfoAmount = value
-                OnPropertyChanged("ControlInfoAmount")
                 _items = Nothing
+                OnPropertyChanged("ControlInfoAmount")
             End If
         End Set
     End Property
@@ -464,8 +464,8 @@ Public Class TransactionControlInfo
             ' already holds NaN raises no event.
             If Not _controlInfoCount.Equals(value) Then
                 _controlInfoCount = value
-                OnPropertyChanged("ControlInfoCount")
                 _items = Nothing
+                OnPropertyChanged("ControlInfoCount")
             End If
         End Set
     End Property
@@ -478,8 +478,8 @@ Public Class TransactionControlInfo
         Set(ByVal value As Int64)
             If Not (_polledDataID) = value Then
                 _polledDataID = value
-                OnPropertyChanged("PolledDataID")
                 _items = Nothing
+                OnPropertyChanged("PolledDataID")
             End If
         End Set
     End Property
@@ -492,8 +492,8 @@ Public Class TransactionControlInfo
         Set(ByVal value As Int64)
             If Not (_pOSTransactionID) = value Then
                 _pOSTransactionID = value
-                OnPropertyChanged("POSTransactionID")
                 _items = Nothing
+                OnPropertyChanged("POSTransactionID")
             End If
         End Set
     End Property
@@ -506,8 +506,8 @@ Public Class TransactionControlInfo
         Set(ByVal value As String)
             If (_otherInfo1 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _otherInfo1.Equals(value)) OrElse (value Is Nothing AndAlso _otherInfo1 IsNot Nothing) Then
                 _otherInfo1 = value
-                OnPropertyChanged("OtherInfo1")
                 _items = Nothing
+                OnPropertyChanged("OtherInfo1")
             End If
         End Set
     End Property
@@ -520,8 +520,8 @@ Public Class TransactionControlInfo
         Set(ByVal value As Int64)
             If Not (_currentDayNumber) = value Then
                 _currentDayNumber = value
-                OnPropertyChanged("CurrentDayNumber")
                 _items = Nothing
+                OnPropertyChanged("CurrentDayNumber")
             End If
         End Set
     End Property
@@ -534,8 +534,8 @@ Public Class TransactionControlInfo
         Set(ByVal value As Int64)
             If Not (_currentShiftNumber) = value Then
                 _currentShiftNumber = value
-                OnPropertyChanged("CurrentShiftNumber")
                 _items = Nothing
+                OnPropertyChanged("CurrentShiftNumber")
             End If
         End Set
     End Property
@@ -548,8 +548,8 @@ Public Class TransactionControlInfo
         Set(ByVal value As String)
             If (_otherInfo2 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _otherInfo2.Equals(value)) OrElse (value Is Nothing AndAlso _otherInfo2 IsNot Nothing) Then
                 _otherInfo2 = value
-                OnPropertyChanged("OtherInfo2")
                 _items = Nothing
+                OnPropertyChanged("OtherInfo2")
             End If
         End Set
     End Property
@@ -562,8 +562,8 @@ Public Class TransactionControlInfo
         Set(ByVal value As String)
             If (_otherInfo3 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _otherInfo3.Equals(value)) OrElse (value Is Nothing AndAlso _otherInfo3 IsNot Nothing) Then
                 _otherInfo3 = value
-                OnPropertyChanged("OtherInfo3")
                 _items = Nothing
+                OnPropertyChanged("OtherInfo3")
             End If
         End Set
     End Property
@@ -576,8 +576,8 @@ Public Class TransactionControlInfo
         Set(ByVal value As Int64)
             If Not (_systemTransactionID) = value Then
                 _systemTransactionID = value
-                OnPropertyChanged("SystemTransactionID")
                 _items = Nothing
+                OnPropertyChanged("SystemTransactionID")
             End If
         End Set
     End Property
@@ -590,8 +590,8 @@ Public Class TransactionControlInfo
         Set(ByVal value As DateTime)
             If Not (_dateAdded) = value Then
                 _dateAdded = value
-                OnPropertyChanged("DateAdded")
                 _items = Nothing
+                OnPropertyChanged("DateAdded")
             End If
         End Set
     End Property
@@ -608,8 +608,8 @@ Public Class TransactionControlInfo
             ' same date raises none.
             If (Not _businessDay.HasValue AndAlso value.HasValue) OrElse (_businessDay.HasValue AndAlso Not _businessDay.Value.Equals(CObj(value))) Then
                 _businessDay = value
-                OnPropertyChanged("BusinessDay")
                 _items = Nothing
+                OnPropertyChanged("BusinessDay")
             End If
         End Set
     End Property
@@ -622,8 +622,8 @@ Public Class TransactionControlInfo
         Set(ByVal value As Integer)
             If Not (_clerkID) = value Then
                 _clerkID = value
-                OnPropertyChanged("ClerkID")
                 _items = Nothing
+                OnPropertyChanged("ClerkID")
             End If
         End Set
     End Property
@@ -636,8 +636,8 @@ Public Class TransactionControlInfo
         Set(ByVal value As Integer)
             If Not (_status) = value Then
                 _status = value
-                OnPropertyChanged("Status")
                 _items = Nothing
+                OnPropertyChanged("Status")
             End If
         End Set
     End Property

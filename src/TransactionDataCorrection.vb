@@ -124,8 +124,8 @@ Public Class TransactionDataCorrection
             ' raised. Setting 5 again raises nothing. Nothing to Nothing is not a change.
             If (Not _transactionSummaryId.HasValue AndAlso Value.HasValue) OrElse (_transactionSummaryId.HasValue AndAlso Not _transactionSummaryId.Value.Equals(Value)) Then
                 _transactionSummaryId = Value
-                OnPropertyChanged("TransactionSummaryId")
                 _items = Nothing
+                OnPropertyChanged("TransactionSummaryId")
             End If
         End Set
     End Property
@@ -141,11 +141,11 @@ Public Class TransactionDataCorrection
             ' the value already held raises no event and keeps the cached Items.
             If (CObj(_correctionType) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not _correctionType.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_correctionType) Is Nothing) Then
                 _correctionType = Value
-                OnPropertyChanged("CorrectionType")
                 ' The field is set before the event, so handlers read the new value. _items is
-                ' cleared only after the event, so a handler that reads Items during it still gets
-                ' the dictionary built earlier.
+                ' cleared before the event too, so a handler that reads Items during it also gets
+                ' the new value.
                 _items = Nothing
+                OnPropertyChanged("CorrectionType")
             End If
         End Set
     End Property
@@ -159,8 +159,8 @@ Public Class TransactionDataCorrection
         Set(ByVal Value As Boolean)
             If (CObj(_consumeInventoryItem) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not _consumeInventoryItem.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_consumeInventoryItem) Is Nothing) Then
                 _consumeInventoryItem = Value
-                OnPropertyChanged("ConsumeInventoryItem")
                 _items = Nothing
+                OnPropertyChanged("ConsumeInventoryItem")
             End If
         End Set
     End Property
@@ -174,8 +174,8 @@ Public Class TransactionDataCorrection
         Set(ByVal Value As Nullable(Of Long))
             If (Not _sourceEntityId.HasValue AndAlso Value.HasValue) OrElse (_sourceEntityId.HasValue AndAlso Not _sourceEntityId.Value.Equals(Value)) Then
                 _sourceEntityId = Value
-                OnPropertyChanged("SourceEntityId")
                 _items = Nothing
+                OnPropertyChanged("SourceEntityId")
             End If
         End Set
     End Property
@@ -189,8 +189,8 @@ Public Class TransactionDataCorrection
         Set(ByVal Value As Nullable(Of Date))
             If (Not _sourceDate.HasValue AndAlso Value.HasValue) OrElse (_sourceDate.HasValue AndAlso Not _sourceDate.Value.Equals(Value)) Then
                 _sourceDate = Value
-                OnPropertyChanged("SourceDate")
                 _items = Nothing
+                OnPropertyChanged("SourceDate")
             End If
         End Set
     End Property
@@ -204,8 +204,8 @@ Public Class TransactionDataCorrection
         Set(ByVal Value As Long)
             If (CObj(_targetEntityId) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not _targetEntityId.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_targetEntityId) Is Nothing) Then
                 _targetEntityId = Value
-                OnPropertyChanged("TargetEntityId")
                 _items = Nothing
+                OnPropertyChanged("TargetEntityId")
             End If
         End Set
     End Property
@@ -219,8 +219,8 @@ Public Class TransactionDataCorrection
         Set(ByVal Value As Date)
             If (CObj(_targetDate) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not _targetDate.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_targetDate) Is Nothing) Then
                 _targetDate = Value
-                OnPropertyChanged("TargetDate")
                 _items = Nothing
+                OnPropertyChanged("TargetDate")
             End If
         End Set
     End Property
@@ -234,8 +234,8 @@ Public Class TransactionDataCorrection
         Set(ByVal Value As Nullable(Of Date))
             If (Not _sourceStartMxday.HasValue AndAlso Value.HasValue) OrElse (_sourceStartMxday.HasValue AndAlso Not _sourceStartMxday.Value.Equals(Value)) Then
                 _sourceStartMxday = Value
-                OnPropertyChanged("SourceStartMxday")
                 _items = Nothing
+                OnPropertyChanged("SourceStartMxday")
             End If
         End Set
     End Property
@@ -249,8 +249,8 @@ Public Class TransactionDataCorrection
         Set(ByVal Value As Nullable(Of Date))
             If (Not _targetStartMxday.HasValue AndAlso Value.HasValue) OrElse (_targetStartMxday.HasValue AndAlso Not _targetStartMxday.Value.Equals(Value)) Then
                 _targetStartMxday = Value
-                OnPropertyChanged("TargetStartMxday")
                 _items = Nothing
+                OnPropertyChanged("TargetStartMxday")
             End If
         End Set
     End Property
@@ -264,8 +264,8 @@ Public Class TransactionDataCorrection
         Set(ByVal Value As Nullable(Of Date))
             If (Not _targetEndMxday.HasValue AndAlso Value.HasValue) OrElse (_targetEndMxday.HasValue AndAlso Not _targetEndMxday.Value.Equals(Value)) Then
                 _targetEndMxday = Value
-                OnPropertyChanged("TargetEndMxday")
                 _items = Nothing
+                OnPropertyChanged("TargetEndMxday")
             End If
         End Set
     End Property
@@ -279,8 +279,8 @@ Public Class TransactionDataCorrection
         Set(ByVal Value As Nullable(Of Decimal))
             If (Not _targetSalesAmount.HasValue AndAlso Value.HasValue) OrElse (_targetSalesAmount.HasValue AndAlso Not _targetSalesAmount.Value.Equals(Value)) Then
                 _targetSalesAmount = Value
-                OnPropertyChanged("TargetSalesAmount")
                 _items = Nothing
+                OnPropertyChanged("TargetSalesAmount")
             End If
         End Set
     End Property
@@ -294,8 +294,8 @@ Public Class TransactionDataCorrection
         Set(ByVal Value As Nullable(Of Date))
             If (Not _transactionDate.HasValue AndAlso Value.HasValue) OrElse (_transactionDate.HasValue AndAlso Not _transactionDate.Value.Equals(Value)) Then
                 _transactionDate = Value
-                OnPropertyChanged("TransactionDate")
                 _items = Nothing
+                OnPropertyChanged("TransactionDate")
             End If
         End Set
     End Property
@@ -309,8 +309,8 @@ Public Class TransactionDataCorrection
         Set(ByVal Value As Nullable(Of Long))
             If (Not _salesInjectionStatusId.HasValue AndAlso Value.HasValue) OrElse (_salesInjectionStatusId.HasValue AndAlso Not _salesInjectionStatusId.Value.Equals(Value)) Then
                 _salesInjectionStatusId = Value
-                OnPropertyChanged("SalesInjectionStatusId")
                 _items = Nothing
+                OnPropertyChanged("SalesInjectionStatusId")
             End If
         End Set
     End Property

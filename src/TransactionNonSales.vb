@@ -135,8 +135,8 @@ Public Class TransactionNonSales
 			' Equals is False in the second case.
 			If _transactionNonSalesID Is Nothing AndAlso value IsNot Nothing OrElse (_transactionNonSalesID IsNot Nothing AndAlso Not _transactionNonSalesID.Value.Equals(CObj(value))) Then
 				_transactionNonSalesID = value
-				OnPropertyChanged("TransactionNonSalesID")
 				_items = Nothing
+				OnPropertyChanged("TransactionNonSalesID")
 			End If
 		End Set
 	End Property
@@ -149,8 +149,8 @@ Public Class TransactionNonSales
 			' same value raises no event and keeps the cached Items.
 			If CObj(_transactionSummaryID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _transactionSummaryID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionSummaryID) IsNot Nothing) Then
 				_transactionSummaryID = value
-				OnPropertyChanged("TransactionSummaryID")
 				_items = Nothing
+				OnPropertyChanged("TransactionSummaryID")
 			End If
 		End Set
 	End Property
@@ -161,8 +161,8 @@ Public Class TransactionNonSales
 		Set(ByVal value As Long)
 			If CObj(_transactionSalesItemID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _transactionSalesItemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionSalesItemID) IsNot Nothing) Then
 				_transactionSalesItemID = value
-				OnPropertyChanged("TransactionSalesItemID")
 				_items = Nothing
+				OnPropertyChanged("TransactionSalesItemID")
 			End If
 		End Set
 	End Property
@@ -173,8 +173,8 @@ Public Class TransactionNonSales
 		Set(ByVal value As Long)
 			If CObj(_salesItemID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _salesItemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesItemID) IsNot Nothing) Then
 				_salesItemID = value
-				OnPropertyChanged("SalesItemID")
 				_items = Nothing
+				OnPropertyChanged("SalesItemID")
 			End If
 		End Set
 	End Property
@@ -185,8 +185,8 @@ Public Class TransactionNonSales
 		Set(ByVal value As Decimal)
 			If CObj(_amount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _amount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_amount) IsNot Nothing) Then
 				_amount = value
-				OnPropertyChanged("Amount")
 				_items = Nothing
+				OnPropertyChanged("Amount")
 			End If
 		End Set
 	End Property
@@ -197,8 +197,8 @@ Public Class TransactionNonSales
 		Set(ByVal value As Double)
 			If CObj(_quantity) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _quantity.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_quantity) IsNot Nothing) Then
 				_quantity = value
-				OnPropertyChanged("Quantity")
 				_items = Nothing
+				OnPropertyChanged("Quantity")
 			End If
 		End Set
 	End Property
@@ -209,8 +209,8 @@ Public Class TransactionNonSales
 		Set(ByVal value As Integer)
 			If CObj(_sequenceNo) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _sequenceNo.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_sequenceNo) IsNot Nothing) Then
 				_sequenceNo = value
-				OnPropertyChanged("SequenceNo")
 				_items = Nothing
+				OnPropertyChanged("SequenceNo")
 			End If
 		End Set
 	End Property

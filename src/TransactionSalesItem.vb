@@ -130,10 +130,10 @@ Public Class TransactionSalesItem
                 ' The field is written before OnPropertyChanged so that handlers read the new
                 ' value from the property.
                 _transactionSalesItemID = value
-                OnPropertyChanged("TransactionSalesItemID")
-                ' _items is cleared only after the notice. A handler that reads Items while
-                ' the notice is running therefore gets the snapshot built before this change.
+                ' _items is cleared before the notice. A handler that reads Items while
+                ' the notice is running therefore gets the new value.
                 _items = Nothing
+                OnPropertyChanged("TransactionSalesItemID")
             End If
         End Set
     End Property
@@ -145,8 +145,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Long)
             If (IsNothing(_salesItemID) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _salesItemID.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_salesItemID)) Then
                 _salesItemID = value
-                OnPropertyChanged("SalesItemID")
                 _items = Nothing
+                OnPropertyChanged("SalesItemID")
             End If
         End Set
     End Property
@@ -158,8 +158,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Long)
             If (IsNothing(_entityID) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _entityID.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_entityID)) Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -171,8 +171,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Long)
             If (IsNothing(_entityTypeID) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _entityTypeID.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_entityTypeID)) Then
                 _entityTypeID = value
-                OnPropertyChanged("EntityTypeID")
                 _items = Nothing
+                OnPropertyChanged("EntityTypeID")
             End If
         End Set
     End Property
@@ -184,8 +184,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Long)
             If (IsNothing(_ownerEntityID) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _ownerEntityID.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_ownerEntityID)) Then
                 _ownerEntityID = value
-                OnPropertyChanged("OwnerEntityID")
                 _items = Nothing
+                OnPropertyChanged("OwnerEntityID")
             End If
         End Set
     End Property
@@ -202,8 +202,8 @@ Public Class TransactionSalesItem
             ' different values.
             If (IsNothing(_fiscalYear) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _fiscalYear.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_fiscalYear)) Then
                 _fiscalYear = value
-                OnPropertyChanged("FiscalYear")
                 _items = Nothing
+                OnPropertyChanged("FiscalYear")
             End If
         End Set
     End Property
@@ -217,8 +217,8 @@ Public Class TransactionSalesItem
             ' Kind is not a change, and the Kind already stored is kept.
             If (IsNothing(_startDate) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _startDate.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_startDate)) Then
                 _startDate = value
-                OnPropertyChanged("StartDate")
                 _items = Nothing
+                OnPropertyChanged("StartDate")
             End If
         End Set
     End Property
@@ -230,8 +230,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Date)
             If (IsNothing(_endDate) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _endDate.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_endDate)) Then
                 _endDate = value
-                OnPropertyChanged("EndDate")
                 _items = Nothing
+                OnPropertyChanged("EndDate")
             End If
         End Set
     End Property
@@ -243,8 +243,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Int32)
             If (IsNothing(_periodNo) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _periodNo.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_periodNo)) Then
                 _periodNo = value
-                OnPropertyChanged("PeriodNo")
                 _items = Nothing
+                OnPropertyChanged("PeriodNo")
             End If
         End Set
     End Property
@@ -258,8 +258,8 @@ Public Class TransactionSalesItem
             ' NaN over NaN, or -0.0 over 0.0, is not a change.
             If (IsNothing(_quantity) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _quantity.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_quantity)) Then
                 _quantity = value
-                OnPropertyChanged("Quantity")
                 _items = Nothing
+                OnPropertyChanged("Quantity")
             End If
         End Set
     End Property
@@ -274,8 +274,8 @@ Public Class TransactionSalesItem
             ' decimal place.
             If (IsNothing(_sales_Incl_GST) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _sales_Incl_GST.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_sales_Incl_GST)) Then
                 _sales_Incl_GST = value
-                OnPropertyChanged("Sales_Incl_GST")
                 _items = Nothing
+                OnPropertyChanged("Sales_Incl_GST")
             End If
         End Set
     End Property
@@ -287,8 +287,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Decimal)
             If (IsNothing(_sales_Excl_GST) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _sales_Excl_GST.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_sales_Excl_GST)) Then
                 _sales_Excl_GST = value
-                OnPropertyChanged("Sales_Excl_GST")
                 _items = Nothing
+                OnPropertyChanged("Sales_Excl_GST")
             End If
         End Set
     End Property
@@ -300,8 +300,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Double)
             If (IsNothing(_gSTRate) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _gSTRate.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_gSTRate)) Then
                 _gSTRate = value
-                OnPropertyChanged("GSTRate")
                 _items = Nothing
+                OnPropertyChanged("GSTRate")
             End If
         End Set
     End Property
@@ -313,8 +313,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Int32)
             If (IsNothing(_applyGST) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _applyGST.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_applyGST)) Then
                 _applyGST = value
-                OnPropertyChanged("ApplyGST")
                 _items = Nothing
+                OnPropertyChanged("ApplyGST")
             End If
         End Set
     End Property
@@ -326,8 +326,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Date)
             If (IsNothing(_transactionTime) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _transactionTime.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_transactionTime)) Then
                 _transactionTime = value
-                OnPropertyChanged("TransactionTime")
                 _items = Nothing
+                OnPropertyChanged("TransactionTime")
             End If
         End Set
     End Property
@@ -339,8 +339,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Int32)
             If (IsNothing(_status) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _status.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_status)) Then
                 _status = value
-                OnPropertyChanged("Status")
                 _items = Nothing
+                OnPropertyChanged("Status")
             End If
         End Set
     End Property
@@ -352,8 +352,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Int32)
             If (IsNothing(_inventoryUpdate) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _inventoryUpdate.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_inventoryUpdate)) Then
                 _inventoryUpdate = value
-                OnPropertyChanged("InventoryUpdate")
                 _items = Nothing
+                OnPropertyChanged("InventoryUpdate")
             End If
         End Set
     End Property
@@ -365,8 +365,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Date)
             If (IsNothing(_inventoryUpdateDate) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _inventoryUpdateDate.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_inventoryUpdateDate)) Then
                 _inventoryUpdateDate = value
-                OnPropertyChanged("InventoryUpdateDate")
                 _items = Nothing
+                OnPropertyChanged("InventoryUpdateDate")
             End If
         End Set
     End Property
@@ -378,8 +378,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As String)
             If (IsNothing(_salesItemType) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _salesItemType.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_salesItemType)) Then
                 _salesItemType = value
-                OnPropertyChanged("SalesItemType")
                 _items = Nothing
+                OnPropertyChanged("SalesItemType")
             End If
         End Set
     End Property
@@ -391,8 +391,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As String)
             If (IsNothing(_inventoryLink) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _inventoryLink.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_inventoryLink)) Then
                 _inventoryLink = value
-                OnPropertyChanged("InventoryLink")
                 _items = Nothing
+                OnPropertyChanged("InventoryLink")
             End If
         End Set
     End Property
@@ -404,8 +404,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Long)
             If (IsNothing(_inventoryLinkID) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _inventoryLinkID.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_inventoryLinkID)) Then
                 _inventoryLinkID = value
-                OnPropertyChanged("InventoryLinkID")
                 _items = Nothing
+                OnPropertyChanged("InventoryLinkID")
             End If
         End Set
     End Property
@@ -417,8 +417,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Int32)
             If (IsNothing(_categorySalesUpdate) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _categorySalesUpdate.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_categorySalesUpdate)) Then
                 _categorySalesUpdate = value
-                OnPropertyChanged("CategorySalesUpdate")
                 _items = Nothing
+                OnPropertyChanged("CategorySalesUpdate")
             End If
         End Set
     End Property
@@ -430,8 +430,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Date)
             If (IsNothing(_categorySalesUpdateDate) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _categorySalesUpdateDate.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_categorySalesUpdateDate)) Then
                 _categorySalesUpdateDate = value
-                OnPropertyChanged("CategorySalesUpdateDate")
                 _items = Nothing
+                OnPropertyChanged("CategorySalesUpdateDate")
             End If
         End Set
     End Property
@@ -443,8 +443,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Long)
             If (IsNothing(_itemSalesCategoryID) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _itemSalesCategoryID.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_itemSalesCategoryID)) Then
                 _itemSalesCategoryID = value
-                OnPropertyChanged("ItemSalesCategoryID")
                 _items = Nothing
+                OnPropertyChanged("ItemSalesCategoryID")
             End If
         End Set
     End Property
@@ -456,8 +456,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Int32)
             If (IsNothing(_varianceUpdate) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _varianceUpdate.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_varianceUpdate)) Then
                 _varianceUpdate = value
-                OnPropertyChanged("VarianceUpdate")
                 _items = Nothing
+                OnPropertyChanged("VarianceUpdate")
             End If
         End Set
     End Property
@@ -469,8 +469,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Date)
             If (IsNothing(_varianceUpdateDate) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _varianceUpdateDate.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_varianceUpdateDate)) Then
                 _varianceUpdateDate = value
-                OnPropertyChanged("VarianceUpdateDate")
                 _items = Nothing
+                OnPropertyChanged("VarianceUpdateDate")
             End If
         End Set
     End Property
@@ -482,8 +482,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As String)
             If (IsNothing(_monthName) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _monthName.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_monthName)) Then
                 _monthName = value
-                OnPropertyChanged("MonthName")
                 _items = Nothing
+                OnPropertyChanged("MonthName")
             End If
         End Set
     End Property
@@ -495,8 +495,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Long)
             If (IsNothing(_pOSTransactionID) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _pOSTransactionID.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_pOSTransactionID)) Then
                 _pOSTransactionID = value
-                OnPropertyChanged("POSTransactionID")
                 _items = Nothing
+                OnPropertyChanged("POSTransactionID")
             End If
         End Set
     End Property
@@ -508,8 +508,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As String)
             If (IsNothing(_clerkIDName) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _clerkIDName.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_clerkIDName)) Then
                 _clerkIDName = value
-                OnPropertyChanged("ClerkIDName")
                 _items = Nothing
+                OnPropertyChanged("ClerkIDName")
             End If
         End Set
     End Property
@@ -521,8 +521,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Int32)
             If (IsNothing(_registerNumber) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _registerNumber.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_registerNumber)) Then
                 _registerNumber = value
-                OnPropertyChanged("RegisterNumber")
                 _items = Nothing
+                OnPropertyChanged("RegisterNumber")
             End If
         End Set
     End Property
@@ -534,8 +534,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Int32)
             If (IsNothing(_salesGeneralUpdate) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _salesGeneralUpdate.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_salesGeneralUpdate)) Then
                 _salesGeneralUpdate = value
-                OnPropertyChanged("SalesGeneralUpdate")
                 _items = Nothing
+                OnPropertyChanged("SalesGeneralUpdate")
             End If
         End Set
     End Property
@@ -547,8 +547,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Date)
             If (IsNothing(_salesGeneralUpdateDate) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _salesGeneralUpdateDate.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_salesGeneralUpdateDate)) Then
                 _salesGeneralUpdateDate = value
-                OnPropertyChanged("SalesGeneralUpdateDate")
                 _items = Nothing
+                OnPropertyChanged("SalesGeneralUpdateDate")
             End If
         End Set
     End Property
@@ -560,8 +560,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Int32)
             If (IsNothing(_itemsPerSaleUpdate) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _itemsPerSaleUpdate.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_itemsPerSaleUpdate)) Then
                 _itemsPerSaleUpdate = value
-                OnPropertyChanged("ItemsPerSaleUpdate")
                 _items = Nothing
+                OnPropertyChanged("ItemsPerSaleUpdate")
             End If
         End Set
     End Property
@@ -573,8 +573,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Date)
             If (IsNothing(_itemsPerSaleUpdateDate) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _itemsPerSaleUpdateDate.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_itemsPerSaleUpdateDate)) Then
                 _itemsPerSaleUpdateDate = value
-                OnPropertyChanged("ItemsPerSaleUpdateDate")
                 _items = Nothing
+                OnPropertyChanged("ItemsPerSaleUpdateDate")
             End If
         End Set
     End Property
@@ -586,8 +586,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Long)
             If (IsNothing(_systemTransactionID) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _systemTransactionID.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_systemTransactionID)) Then
                 _systemTransactionID = value
-                OnPropertyChanged("SystemTransactionID")
                 _items = Nothing
+                OnPropertyChanged("SystemTransactionID")
             End If
         End Set
     End Property
@@ -599,8 +599,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As String)
             If (IsNothing(_otherInfo1) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _otherInfo1.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_otherInfo1)) Then
                 _otherInfo1 = value
-                OnPropertyChanged("OtherInfo1")
                 _items = Nothing
+                OnPropertyChanged("OtherInfo1")
             End If
         End Set
     End Property
@@ -612,8 +612,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Long)
             If (IsNothing(_currentDayNumber) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _currentDayNumber.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_currentDayNumber)) Then
                 _currentDayNumber = value
-                OnPropertyChanged("CurrentDayNumber")
                 _items = Nothing
+                OnPropertyChanged("CurrentDayNumber")
             End If
         End Set
     End Property
@@ -625,8 +625,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Long)
             If (IsNothing(_currentShiftNumber) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _currentShiftNumber.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_currentShiftNumber)) Then
                 _currentShiftNumber = value
-                OnPropertyChanged("CurrentShiftNumber")
                 _items = Nothing
+                OnPropertyChanged("CurrentShiftNumber")
             End If
         End Set
     End Property
@@ -638,8 +638,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As String)
             If (IsNothing(_otherInfo2) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _otherInfo2.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_otherInfo2)) Then
                 _otherInfo2 = value
-                OnPropertyChanged("OtherInfo2")
                 _items = Nothing
+                OnPropertyChanged("OtherInfo2")
             End If
         End Set
     End Property
@@ -651,8 +651,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As String)
             If (IsNothing(_otherInfo3) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _otherInfo3.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_otherInfo3)) Then
                 _otherInfo3 = value
-                OnPropertyChanged("OtherInfo3")
                 _items = Nothing
+                OnPropertyChanged("OtherInfo3")
             End If
         End Set
     End Property
@@ -664,8 +664,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Int32)
             If (IsNothing(_inOutDel) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _inOutDel.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_inOutDel)) Then
                 _inOutDel = value
-                OnPropertyChanged("InOutDel")
                 _items = Nothing
+                OnPropertyChanged("InOutDel")
             End If
         End Set
     End Property
@@ -677,8 +677,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Decimal)
             If (IsNothing(_salesCost) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _salesCost.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_salesCost)) Then
                 _salesCost = value
-                OnPropertyChanged("SalesCost")
                 _items = Nothing
+                OnPropertyChanged("SalesCost")
             End If
         End Set
     End Property
@@ -696,8 +696,8 @@ Public Class TransactionSalesItem
             ' RefundQuantity follow the same rule.
             If ((Not _businessDay.HasValue AndAlso value.HasValue) OrElse (_businessDay.HasValue AndAlso Not _businessDay.Value.Equals(value))) Then
                 _businessDay = value
-                OnPropertyChanged("BusinessDay")
                 _items = Nothing
+                OnPropertyChanged("BusinessDay")
             End If
         End Set
     End Property
@@ -709,8 +709,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Int32)
             If (IsNothing(_zoneID) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _zoneID.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_zoneID)) Then
                 _zoneID = value
-                OnPropertyChanged("ZoneID")
                 _items = Nothing
+                OnPropertyChanged("ZoneID")
             End If
         End Set
     End Property
@@ -722,8 +722,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Int32)
             If (IsNothing(_serviceTypeID) AndAlso Not IsNothing(value)) OrElse (Not IsNothing(value) AndAlso Not _serviceTypeID.Equals(value)) OrElse (IsNothing(value) AndAlso Not IsNothing(_serviceTypeID)) Then
                 _serviceTypeID = value
-                OnPropertyChanged("ServiceTypeID")
                 _items = Nothing
+                OnPropertyChanged("ServiceTypeID")
             End If
         End Set
     End Property
@@ -735,8 +735,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Nullable(Of Byte))
             If ((Not _revenueCentreID.HasValue AndAlso value.HasValue) OrElse (_revenueCentreID.HasValue AndAlso Not _revenueCentreID.Value.Equals(value))) Then
                 _revenueCentreID = value
-                OnPropertyChanged("RevenueCentreID")
                 _items = Nothing
+                OnPropertyChanged("RevenueCentreID")
             End If
         End Set
     End Property
@@ -748,8 +748,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Nullable(Of Int32))
             If ((Not _sequenceNo.HasValue AndAlso value.HasValue) OrElse (_sequenceNo.HasValue AndAlso Not _sequenceNo.Value.Equals(value))) Then
                 _sequenceNo = value
-                OnPropertyChanged("SequenceNo")
                 _items = Nothing
+                OnPropertyChanged("SequenceNo")
             End If
         End Set
     End Property
@@ -761,8 +761,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Nullable(Of Byte))
             If ((Not _locationNumber.HasValue AndAlso value.HasValue) OrElse (_locationNumber.HasValue AndAlso Not _locationNumber.Value.Equals(value))) Then
                 _locationNumber = value
-                OnPropertyChanged("LocationNumber")
                 _items = Nothing
+                OnPropertyChanged("LocationNumber")
             End If
         End Set
     End Property
@@ -774,8 +774,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Nullable(Of Int16))
             If ((Not _taxCodeID.HasValue AndAlso value.HasValue) OrElse (_taxCodeID.HasValue AndAlso Not _taxCodeID.Value.Equals(value))) Then
                 _taxCodeID = value
-                OnPropertyChanged("TaxCodeID")
                 _items = Nothing
+                OnPropertyChanged("TaxCodeID")
             End If
         End Set
     End Property
@@ -787,8 +787,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Nullable(Of Double))
             If ((Not _usageQuantity.HasValue AndAlso value.HasValue) OrElse (_usageQuantity.HasValue AndAlso Not _usageQuantity.Value.Equals(value))) Then
                 _usageQuantity = value
-                OnPropertyChanged("UsageQuantity")
                 _items = Nothing
+                OnPropertyChanged("UsageQuantity")
             End If
         End Set
     End Property
@@ -800,8 +800,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Nullable(Of Long))
             If ((Not _customerInformationId.HasValue AndAlso value.HasValue) OrElse (_customerInformationId.HasValue AndAlso Not _customerInformationId.Value.Equals(value))) Then
                 _customerInformationId = value
-                OnPropertyChanged("CustomerInformationId")
                 _items = Nothing
+                OnPropertyChanged("CustomerInformationId")
             End If
         End Set
     End Property
@@ -813,8 +813,8 @@ Public Class TransactionSalesItem
         Set(ByVal value As Nullable(Of Int32))
             If ((Not _refundQuantity.HasValue AndAlso value.HasValue) OrElse (_refundQuantity.HasValue AndAlso Not _refundQuantity.Value.Equals(value))) Then
                 _refundQuantity = value
-                OnPropertyChanged("RefundQuantity")
                 _items = Nothing
+                OnPropertyChanged("RefundQuantity")
             End If
         End Set
     End Property

@@ -25,10 +25,10 @@ Public Class TransactionSalesItemCombo
             If CObj(_transactionSalesItemID) Is Nothing AndAlso Not CObj(value) Is Nothing  _
                 OrElse (Not CObj(value) Is Nothing AndAlso Not _transactionSalesItemID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_transactionSalesItemID) IsNot Nothing) Then
                 _transactionSalesItemID = value
-                OnPropertyChanged("TransactionSalesItemID")
                 ' Drop the cached dictionary so that the next Items read rebuilds it with this
                 ' value.
                 _items = Nothing
+                OnPropertyChanged("TransactionSalesItemID")
             End If
         End Set
     End Property
@@ -43,8 +43,8 @@ Public Class TransactionSalesItemCombo
             If CObj(_parentId) Is Nothing AndAlso Not CObj(value) Is Nothing  _
                 OrElse (Not CObj(value) Is Nothing AndAlso Not _parentId.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_parentId) IsNot Nothing) Then
                 _parentId = value
-                OnPropertyChanged("ParentId")
                 _items = Nothing
+                OnPropertyChanged("ParentId")
             End If
         End Set
     End Property
@@ -61,8 +61,8 @@ Public Class TransactionSalesItemCombo
             If CObj(_notionalPrice) Is Nothing AndAlso Not CObj(value) Is Nothing  _
                 OrElse (Not CObj(value) Is Nothing AndAlso Not _notionalPrice.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_notionalPrice) IsNot Nothing) Then
                 _notionalPrice = value
-                OnPropertyChanged("NotionalPrice")
                 _items = Nothing
+                OnPropertyChanged("NotionalPrice")
             End If
         End Set
     End Property
@@ -77,8 +77,8 @@ Public Class TransactionSalesItemCombo
             If CObj(_notionalCost) Is Nothing AndAlso Not CObj(value) Is Nothing  _
                 OrElse (Not CObj(value) Is Nothing AndAlso Not _notionalCost.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_notionalCost) IsNot Nothing) Then
                 _notionalCost = value
-                OnPropertyChanged("NotionalCost")
                 _items = Nothing
+                OnPropertyChanged("NotionalCost")
             End If
         End Set
     End Property
@@ -93,8 +93,8 @@ Public Class TransactionSalesItemCombo
             If CObj(_combinedChildPrice) Is Nothing AndAlso Not CObj(value) Is Nothing  _
                 OrElse (Not CObj(value) Is Nothing AndAlso Not _combinedChildPrice.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_combinedChildPrice) IsNot Nothing) Then
                 _combinedChildPrice = value
-                OnPropertyChanged("CombinedChildPrice")
                 _items = Nothing
+                OnPropertyChanged("CombinedChildPrice")
             End If
         End Set
     End Property
@@ -109,8 +109,8 @@ Public Class TransactionSalesItemCombo
             If CObj(_childPrice) Is Nothing AndAlso Not CObj(value) Is Nothing  _
                 OrElse (Not CObj(value) Is Nothing AndAlso Not _childPrice.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_childPrice) IsNot Nothing) Then
                 _childPrice = value
-                OnPropertyChanged("ChildPrice")
                 _items = Nothing
+                OnPropertyChanged("ChildPrice")
             End If
         End Set
     End Property

@@ -1052,11 +1052,10 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Long)
             If Not _iTransaction_num.Equals(Value) Then
                 _iTransaction_num = Value
-                ' OnPropertyChanged runs before _items is cleared on the next line. If Items
-                ' had already been built, a handler that reads it at this point gets the
-                ' dictionary from before this change.
-                OnPropertyChanged("iTransaction_num")
+                ' _items is cleared on the next line, before OnPropertyChanged runs, so a
+                ' handler that reads Items during the event gets the new value.
                 _items = Nothing
+                OnPropertyChanged("iTransaction_num")
             End If
         End Set
     End Property
@@ -1068,8 +1067,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Long)
             If Not _iTransaction_typ.Equals(Value) Then
                 _iTransaction_typ = Value
-                OnPropertyChanged("iTransaction_typ")
                 _items = Nothing
+                OnPropertyChanged("iTransaction_typ")
             End If
         End Set
     End Property
@@ -1081,8 +1080,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Integer)
             If Not _iQuote_num.Equals(Value) Then
                 _iQuote_num = Value
-                OnPropertyChanged("iQuote_num")
                 _items = Nothing
+                OnPropertyChanged("iQuote_num")
             End If
         End Set
     End Property
@@ -1094,8 +1093,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Integer)
             If Not _iOrder_typ.Equals(Value) Then
                 _iOrder_typ = Value
-                OnPropertyChanged("iOrder_typ")
                 _items = Nothing
+                OnPropertyChanged("iOrder_typ")
             End If
         End Set
     End Property
@@ -1107,8 +1106,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Integer)
             If Not _iStatus_typ.Equals(Value) Then
                 _iStatus_typ = Value
-                OnPropertyChanged("iStatus_typ")
                 _items = Nothing
+                OnPropertyChanged("iStatus_typ")
             End If
         End Set
     End Property
@@ -1124,8 +1123,8 @@ Public Class TransactionSalesOrder
             ' same holds for every DateTime property below.
             If Not _iEntry_dt.Equals(Value) Then
                 _iEntry_dt = Value
-                OnPropertyChanged("iEntry_dt")
                 _items = Nothing
+                OnPropertyChanged("iEntry_dt")
             End If
         End Set
     End Property
@@ -1137,8 +1136,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As DateTime)
             If Not _iApply_dt.Equals(Value) Then
                 _iApply_dt = Value
-                OnPropertyChanged("iApply_dt")
                 _items = Nothing
+                OnPropertyChanged("iApply_dt")
             End If
         End Set
     End Property
@@ -1150,8 +1149,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As DateTime)
             If Not _iRequired_dt.Equals(Value) Then
                 _iRequired_dt = Value
-                OnPropertyChanged("iRequired_dt")
                 _items = Nothing
+                OnPropertyChanged("iRequired_dt")
             End If
         End Set
     End Property
@@ -1163,8 +1162,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As DateTime)
             If Not _iReceived_dt.Equals(Value) Then
                 _iReceived_dt = Value
-                OnPropertyChanged("iReceived_dt")
                 _items = Nothing
+                OnPropertyChanged("iReceived_dt")
             End If
         End Set
     End Property
@@ -1176,8 +1175,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As DateTime)
             If Not _iDue_dt.Equals(Value) Then
                 _iDue_dt = Value
-                OnPropertyChanged("iDue_dt")
                 _items = Nothing
+                OnPropertyChanged("iDue_dt")
             End If
         End Set
     End Property
@@ -1199,8 +1198,8 @@ Public Class TransactionSalesOrder
             ' Every string property below uses this same condition.
             If (_sTax_cd Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _sTax_cd.Equals(Value)) OrElse (Value Is Nothing AndAlso _sTax_cd IsNot Nothing) Then
                 _sTax_cd = Value
-                OnPropertyChanged("sTax_cd")
                 _items = Nothing
+                OnPropertyChanged("sTax_cd")
             End If
         End Set
     End Property
@@ -1212,8 +1211,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Integer)
             If Not _iTerms_cd.Equals(Value) Then
                 _iTerms_cd = Value
-                OnPropertyChanged("iTerms_cd")
                 _items = Nothing
+                OnPropertyChanged("iTerms_cd")
             End If
         End Set
     End Property
@@ -1225,8 +1224,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As String)
             If (_sPosting_cd Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _sPosting_cd.Equals(Value)) OrElse (Value Is Nothing AndAlso _sPosting_cd IsNot Nothing) Then
                 _sPosting_cd = Value
-                OnPropertyChanged("sPosting_cd")
                 _items = Nothing
+                OnPropertyChanged("sPosting_cd")
             End If
         End Set
     End Property
@@ -1238,8 +1237,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As String)
             If (_sSalesrep_cd Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _sSalesrep_cd.Equals(Value)) OrElse (Value Is Nothing AndAlso _sSalesrep_cd IsNot Nothing) Then
                 _sSalesrep_cd = Value
-                OnPropertyChanged("sSalesrep_cd")
                 _items = Nothing
+                OnPropertyChanged("sSalesrep_cd")
             End If
         End Set
     End Property
@@ -1251,8 +1250,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As String)
             If (_sDunn_cd Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _sDunn_cd.Equals(Value)) OrElse (Value Is Nothing AndAlso _sDunn_cd IsNot Nothing) Then
                 _sDunn_cd = Value
-                OnPropertyChanged("sDunn_cd")
                 _items = Nothing
+                OnPropertyChanged("sDunn_cd")
             End If
         End Set
     End Property
@@ -1264,8 +1263,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As String)
             If (_sPrice_cd Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _sPrice_cd.Equals(Value)) OrElse (Value Is Nothing AndAlso _sPrice_cd IsNot Nothing) Then
                 _sPrice_cd = Value
-                OnPropertyChanged("sPrice_cd")
                 _items = Nothing
+                OnPropertyChanged("sPrice_cd")
             End If
         End Set
     End Property
@@ -1284,8 +1283,8 @@ Public Class TransactionSalesOrder
             ' Every Decimal property below behaves the same way.
             If Not _mTaxable_amt.Equals(Value) Then
                 _mTaxable_amt = Value
-                OnPropertyChanged("mTaxable_amt")
                 _items = Nothing
+                OnPropertyChanged("mTaxable_amt")
             End If
         End Set
     End Property
@@ -1297,8 +1296,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Decimal)
             If Not _mNonTaxable_amt.Equals(Value) Then
                 _mNonTaxable_amt = Value
-                OnPropertyChanged("mNonTaxable_amt")
                 _items = Nothing
+                OnPropertyChanged("mNonTaxable_amt")
             End If
         End Set
     End Property
@@ -1310,8 +1309,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Decimal)
             If Not _mTax_amt.Equals(Value) Then
                 _mTax_amt = Value
-                OnPropertyChanged("mTax_amt")
                 _items = Nothing
+                OnPropertyChanged("mTax_amt")
             End If
         End Set
     End Property
@@ -1323,8 +1322,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Decimal)
             If Not _mFreight_amt.Equals(Value) Then
                 _mFreight_amt = Value
-                OnPropertyChanged("mFreight_amt")
                 _items = Nothing
+                OnPropertyChanged("mFreight_amt")
             End If
         End Set
     End Property
@@ -1336,8 +1335,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Decimal)
             If Not _mTotal_amt.Equals(Value) Then
                 _mTotal_amt = Value
-                OnPropertyChanged("mTotal_amt")
                 _items = Nothing
+                OnPropertyChanged("mTotal_amt")
             End If
         End Set
     End Property
@@ -1349,8 +1348,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Decimal)
             If Not _mPaid_amt.Equals(Value) Then
                 _mPaid_amt = Value
-                OnPropertyChanged("mPaid_amt")
                 _items = Nothing
+                OnPropertyChanged("mPaid_amt")
             End If
         End Set
     End Property
@@ -1362,8 +1361,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Decimal)
             If Not _mDue_amt.Equals(Value) Then
                 _mDue_amt = Value
-                OnPropertyChanged("mDue_amt")
                 _items = Nothing
+                OnPropertyChanged("mDue_amt")
             End If
         End Set
     End Property
@@ -1375,8 +1374,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Decimal)
             If Not _mBlanket_amt.Equals(Value) Then
                 _mBlanket_amt = Value
-                OnPropertyChanged("mBlanket_amt")
                 _items = Nothing
+                OnPropertyChanged("mBlanket_amt")
             End If
         End Set
     End Property
@@ -1388,8 +1387,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Decimal)
             If Not _mShipped_amt.Equals(Value) Then
                 _mShipped_amt = Value
-                OnPropertyChanged("mShipped_amt")
                 _items = Nothing
+                OnPropertyChanged("mShipped_amt")
             End If
         End Set
     End Property
@@ -1401,8 +1400,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Decimal)
             If Not _mDiscount_amt.Equals(Value) Then
                 _mDiscount_amt = Value
-                OnPropertyChanged("mDiscount_amt")
                 _items = Nothing
+                OnPropertyChanged("mDiscount_amt")
             End If
         End Set
     End Property
@@ -1417,8 +1416,8 @@ Public Class TransactionSalesOrder
             ' and the old sign is kept.
             If Not _fTax_pc.Equals(Value) Then
                 _fTax_pc = Value
-                OnPropertyChanged("fTax_pc")
                 _items = Nothing
+                OnPropertyChanged("fTax_pc")
             End If
         End Set
     End Property
@@ -1430,8 +1429,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As String)
             If (_sCustomer_cd Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _sCustomer_cd.Equals(Value)) OrElse (Value Is Nothing AndAlso _sCustomer_cd IsNot Nothing) Then
                 _sCustomer_cd = Value
-                OnPropertyChanged("sCustomer_cd")
                 _items = Nothing
+                OnPropertyChanged("sCustomer_cd")
             End If
         End Set
     End Property
@@ -1443,8 +1442,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As String)
             If (_sCustomer_nm Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _sCustomer_nm.Equals(Value)) OrElse (Value Is Nothing AndAlso _sCustomer_nm IsNot Nothing) Then
                 _sCustomer_nm = Value
-                OnPropertyChanged("sCustomer_nm")
                 _items = Nothing
+                OnPropertyChanged("sCustomer_nm")
             End If
         End Set
     End Property
@@ -1456,8 +1455,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As String)
             If (_sCustomerAttn Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _sCustomerAttn.Equals(Value)) OrElse (Value Is Nothing AndAlso _sCustomerAttn IsNot Nothing) Then
                 _sCustomerAttn = Value
-                OnPropertyChanged("sCustomerAttn")
                 _items = Nothing
+                OnPropertyChanged("sCustomerAttn")
             End If
         End Set
     End Property
@@ -1469,8 +1468,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As String)
             If (_sCustomerAddress1 Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _sCustomerAddress1.Equals(Value)) OrElse (Value Is Nothing AndAlso _sCustomerAddress1 IsNot Nothing) Then
                 _sCustomerAddress1 = Value
-                OnPropertyChanged("sCustomerAddress1")
                 _items = Nothing
+                OnPropertyChanged("sCustomerAddress1")
             End If
         End Set
     End Property
@@ -1482,8 +1481,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As String)
             If (_sCustomerAddress2 Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _sCustomerAddress2.Equals(Value)) OrElse (Value Is Nothing AndAlso _sCustomerAddress2 IsNot Nothing) Then
                 _sCustomerAddress2 = Value
-                OnPropertyChanged("sCustomerAddress2")
                 _items = Nothing
+                OnPropertyChanged("sCustomerAddress2")
             End If
         End Set
     End Property
@@ -1495,8 +1494,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As String)
             If (_sCustomerAddress3 Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _sCustomerAddress3.Equals(Value)) OrElse (Value Is Nothing AndAlso _sCustomerAddress3 IsNot Nothing) Then
                 _sCustomerAddress3 = Value
-                OnPropertyChanged("sCustomerAddress3")
                 _items = Nothing
+                OnPropertyChanged("sCustomerAddress3")
             End If
         End Set
     End Property
@@ -1508,8 +1507,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As String)
             If (_sShipTo_cd Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _sShipTo_cd.Equals(Value)) OrElse (Value Is Nothing AndAlso _sShipTo_cd IsNot Nothing) Then
                 _sShipTo_cd = Value
-                OnPropertyChanged("sShipTo_cd")
                 _items = Nothing
+                OnPropertyChanged("sShipTo_cd")
             End If
         End Set
     End Property
@@ -1521,8 +1520,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As String)
             If (_sShipToAttn Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _sShipToAttn.Equals(Value)) OrElse (Value Is Nothing AndAlso _sShipToAttn IsNot Nothing) Then
                 _sShipToAttn = Value
-                OnPropertyChanged("sShipToAttn")
                 _items = Nothing
+                OnPropertyChanged("sShipToAttn")
             End If
         End Set
     End Property
@@ -1534,8 +1533,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As String)
             If (_sShipTo_nm Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _sShipTo_nm.Equals(Value)) OrElse (Value Is Nothing AndAlso _sShipTo_nm IsNot Nothing) Then
                 _sShipTo_nm = Value
-                OnPropertyChanged("sShipTo_nm")
                 _items = Nothing
+                OnPropertyChanged("sShipTo_nm")
             End If
         End Set
     End Property
@@ -1547,8 +1546,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As String)
             If (_sShipToAddress1 Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _sShipToAddress1.Equals(Value)) OrElse (Value Is Nothing AndAlso _sShipToAddress1 IsNot Nothing) Then
                 _sShipToAddress1 = Value
-                OnPropertyChanged("sShipToAddress1")
                 _items = Nothing
+                OnPropertyChanged("sShipToAddress1")
             End If
         End Set
     End Property
@@ -1560,8 +1559,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As String)
             If (_sShipToAddress2 Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _sShipToAddress2.Equals(Value)) OrElse (Value Is Nothing AndAlso _sShipToAddress2 IsNot Nothing) Then
                 _sShipToAddress2 = Value
-                OnPropertyChanged("sShipToAddress2")
                 _items = Nothing
+                OnPropertyChanged("sShipToAddress2")
             End If
         End Set
     End Property
@@ -1573,8 +1572,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As String)
             If (_sShipToAddress3 Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _sShipToAddress3.Equals(Value)) OrElse (Value Is Nothing AndAlso _sShipToAddress3 IsNot Nothing) Then
                 _sShipToAddress3 = Value
-                OnPropertyChanged("sShipToAddress3")
                 _items = Nothing
+                OnPropertyChanged("sShipToAddress3")
             End If
         End Set
     End Property
@@ -1586,8 +1585,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As String)
             If (_sYourReference Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _sYourReference.Equals(Value)) OrElse (Value Is Nothing AndAlso _sYourReference IsNot Nothing) Then
                 _sYourReference = Value
-                OnPropertyChanged("sYourReference")
                 _items = Nothing
+                OnPropertyChanged("sYourReference")
             End If
         End Set
     End Property
@@ -1599,8 +1598,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As String)
             If (_sComment Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _sComment.Equals(Value)) OrElse (Value Is Nothing AndAlso _sComment IsNot Nothing) Then
                 _sComment = Value
-                OnPropertyChanged("sComment")
                 _items = Nothing
+                OnPropertyChanged("sComment")
             End If
         End Set
     End Property
@@ -1612,8 +1611,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As String)
             If (_sVia_cd Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _sVia_cd.Equals(Value)) OrElse (Value Is Nothing AndAlso _sVia_cd IsNot Nothing) Then
                 _sVia_cd = Value
-                OnPropertyChanged("sVia_cd")
                 _items = Nothing
+                OnPropertyChanged("sVia_cd")
             End If
         End Set
     End Property
@@ -1625,8 +1624,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As String)
             If (_sFob_cd Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _sFob_cd.Equals(Value)) OrElse (Value Is Nothing AndAlso _sFob_cd IsNot Nothing) Then
                 _sFob_cd = Value
-                OnPropertyChanged("sFob_cd")
                 _items = Nothing
+                OnPropertyChanged("sFob_cd")
             End If
         End Set
     End Property
@@ -1638,8 +1637,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As String)
             If (_sLocation_cd Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _sLocation_cd.Equals(Value)) OrElse (Value Is Nothing AndAlso _sLocation_cd IsNot Nothing) Then
                 _sLocation_cd = Value
-                OnPropertyChanged("sLocation_cd")
                 _items = Nothing
+                OnPropertyChanged("sLocation_cd")
             End If
         End Set
     End Property
@@ -1651,8 +1650,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Integer)
             If Not _iToApprove_num.Equals(Value) Then
                 _iToApprove_num = Value
-                OnPropertyChanged("iToApprove_num")
                 _items = Nothing
+                OnPropertyChanged("iToApprove_num")
             End If
         End Set
     End Property
@@ -1664,8 +1663,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Integer)
             If Not _iNextLine_id.Equals(Value) Then
                 _iNextLine_id = Value
-                OnPropertyChanged("iNextLine_id")
                 _items = Nothing
+                OnPropertyChanged("iNextLine_id")
             End If
         End Set
     End Property
@@ -1677,8 +1676,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As String)
             If (_sReference Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _sReference.Equals(Value)) OrElse (Value Is Nothing AndAlso _sReference IsNot Nothing) Then
                 _sReference = Value
-                OnPropertyChanged("sReference")
                 _items = Nothing
+                OnPropertyChanged("sReference")
             End If
         End Set
     End Property
@@ -1690,8 +1689,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As String)
             If (_sUserApproved Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _sUserApproved.Equals(Value)) OrElse (Value Is Nothing AndAlso _sUserApproved IsNot Nothing) Then
                 _sUserApproved = Value
-                OnPropertyChanged("sUserApproved")
                 _items = Nothing
+                OnPropertyChanged("sUserApproved")
             End If
         End Set
     End Property
@@ -1703,8 +1702,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Integer)
             If Not _iRecurring_typ.Equals(Value) Then
                 _iRecurring_typ = Value
-                OnPropertyChanged("iRecurring_typ")
                 _items = Nothing
+                OnPropertyChanged("iRecurring_typ")
             End If
         End Set
     End Property
@@ -1716,8 +1715,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Integer)
             If Not _iToRecur_num.Equals(Value) Then
                 _iToRecur_num = Value
-                OnPropertyChanged("iToRecur_num")
                 _items = Nothing
+                OnPropertyChanged("iToRecur_num")
             End If
         End Set
     End Property
@@ -1729,8 +1728,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Integer)
             If Not _iToRecur_dt.Equals(Value) Then
                 _iToRecur_dt = Value
-                OnPropertyChanged("iToRecur_dt")
                 _items = Nothing
+                OnPropertyChanged("iToRecur_dt")
             End If
         End Set
     End Property
@@ -1742,8 +1741,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Integer)
             If Not _iSplitComm_fl.Equals(Value) Then
                 _iSplitComm_fl = Value
-                OnPropertyChanged("iSplitComm_fl")
                 _items = Nothing
+                OnPropertyChanged("iSplitComm_fl")
             End If
         End Set
     End Property
@@ -1755,8 +1754,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Integer)
             If Not _iPrinted_num.Equals(Value) Then
                 _iPrinted_num = Value
-                OnPropertyChanged("iPrinted_num")
                 _items = Nothing
+                OnPropertyChanged("iPrinted_num")
             End If
         End Set
     End Property
@@ -1768,8 +1767,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Integer)
             If Not _iToBeInvoiced_num.Equals(Value) Then
                 _iToBeInvoiced_num = Value
-                OnPropertyChanged("iToBeInvoiced_num")
                 _items = Nothing
+                OnPropertyChanged("iToBeInvoiced_num")
             End If
         End Set
     End Property
@@ -1781,8 +1780,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Integer)
             If Not _iInvoiced_num.Equals(Value) Then
                 _iInvoiced_num = Value
-                OnPropertyChanged("iInvoiced_num")
                 _items = Nothing
+                OnPropertyChanged("iInvoiced_num")
             End If
         End Set
     End Property
@@ -1794,8 +1793,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Integer)
             If Not _iSource_typ.Equals(Value) Then
                 _iSource_typ = Value
-                OnPropertyChanged("iSource_typ")
                 _items = Nothing
+                OnPropertyChanged("iSource_typ")
             End If
         End Set
     End Property
@@ -1807,8 +1806,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Integer)
             If Not _iSource_num.Equals(Value) Then
                 _iSource_num = Value
-                OnPropertyChanged("iSource_num")
                 _items = Nothing
+                OnPropertyChanged("iSource_num")
             End If
         End Set
     End Property
@@ -1820,8 +1819,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As DateTime)
             If Not _dtPost_dt.Equals(Value) Then
                 _dtPost_dt = Value
-                OnPropertyChanged("dtPost_dt")
                 _items = Nothing
+                OnPropertyChanged("dtPost_dt")
             End If
         End Set
     End Property
@@ -1833,8 +1832,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As DateTime)
             If Not _dtLastUpdate_dt.Equals(Value) Then
                 _dtLastUpdate_dt = Value
-                OnPropertyChanged("dtLastUpdate_dt")
                 _items = Nothing
+                OnPropertyChanged("dtLastUpdate_dt")
             End If
         End Set
     End Property
@@ -1850,8 +1849,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Long)
             If Not _entityID.Equals(Value) Then
                 _entityID = Value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -1863,8 +1862,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As String)
             If (_sCommentForOrder Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _sCommentForOrder.Equals(Value)) OrElse (Value Is Nothing AndAlso _sCommentForOrder IsNot Nothing) Then
                 _sCommentForOrder = Value
-                OnPropertyChanged("sCommentForOrder")
                 _items = Nothing
+                OnPropertyChanged("sCommentForOrder")
             End If
         End Set
     End Property
@@ -1876,8 +1875,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As String)
             If (_sStatus Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _sStatus.Equals(Value)) OrElse (Value Is Nothing AndAlso _sStatus IsNot Nothing) Then
                 _sStatus = Value
-                OnPropertyChanged("sStatus")
                 _items = Nothing
+                OnPropertyChanged("sStatus")
             End If
         End Set
     End Property
@@ -1889,8 +1888,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Integer)
             If Not _iShipmentOrder.Equals(Value) Then
                 _iShipmentOrder = Value
-                OnPropertyChanged("iShipmentOrder")
                 _items = Nothing
+                OnPropertyChanged("iShipmentOrder")
             End If
         End Set
     End Property
@@ -1902,8 +1901,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As String)
             If (_sOrderNote Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _sOrderNote.Equals(Value)) OrElse (Value Is Nothing AndAlso _sOrderNote IsNot Nothing) Then
                 _sOrderNote = Value
-                OnPropertyChanged("sOrderNote")
                 _items = Nothing
+                OnPropertyChanged("sOrderNote")
             End If
         End Set
     End Property
@@ -1915,8 +1914,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Integer)
             If Not _distributionAuthorised.Equals(Value) Then
                 _distributionAuthorised = Value
-                OnPropertyChanged("DistributionAuthorised")
                 _items = Nothing
+                OnPropertyChanged("DistributionAuthorised")
             End If
         End Set
     End Property
@@ -1928,8 +1927,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As DateTime)
             If Not _distributionAuthoriseDate.Equals(Value) Then
                 _distributionAuthoriseDate = Value
-                OnPropertyChanged("DistributionAuthoriseDate")
                 _items = Nothing
+                OnPropertyChanged("DistributionAuthoriseDate")
             End If
         End Set
     End Property
@@ -1941,8 +1940,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As String)
             If (_distributionAuthorisedBy Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _distributionAuthorisedBy.Equals(Value)) OrElse (Value Is Nothing AndAlso _distributionAuthorisedBy IsNot Nothing) Then
                 _distributionAuthorisedBy = Value
-                OnPropertyChanged("DistributionAuthorisedBy")
                 _items = Nothing
+                OnPropertyChanged("DistributionAuthorisedBy")
             End If
         End Set
     End Property
@@ -1954,8 +1953,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Integer)
             If Not _distributionSupplyOrderCreated.Equals(Value) Then
                 _distributionSupplyOrderCreated = Value
-                OnPropertyChanged("DistributionSupplyOrderCreated")
                 _items = Nothing
+                OnPropertyChanged("DistributionSupplyOrderCreated")
             End If
         End Set
     End Property
@@ -1967,8 +1966,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As DateTime)
             If Not _distributionSupplyOrderCreateDate.Equals(Value) Then
                 _distributionSupplyOrderCreateDate = Value
-                OnPropertyChanged("DistributionSupplyOrderCreateDate")
                 _items = Nothing
+                OnPropertyChanged("DistributionSupplyOrderCreateDate")
             End If
         End Set
     End Property
@@ -1980,8 +1979,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As String)
             If (_distributionSupplyOrderAuthorisedBy Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _distributionSupplyOrderAuthorisedBy.Equals(Value)) OrElse (Value Is Nothing AndAlso _distributionSupplyOrderAuthorisedBy IsNot Nothing) Then
                 _distributionSupplyOrderAuthorisedBy = Value
-                OnPropertyChanged("DistributionSupplyOrderAuthorisedBy")
                 _items = Nothing
+                OnPropertyChanged("DistributionSupplyOrderAuthorisedBy")
             End If
         End Set
     End Property
@@ -1993,8 +1992,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Integer)
             If Not _distributionPrintInvoice.Equals(Value) Then
                 _distributionPrintInvoice = Value
-                OnPropertyChanged("DistributionPrintInvoice")
                 _items = Nothing
+                OnPropertyChanged("DistributionPrintInvoice")
             End If
         End Set
     End Property
@@ -2006,8 +2005,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As DateTime)
             If Not _distributionPrintInvoiceDate.Equals(Value) Then
                 _distributionPrintInvoiceDate = Value
-                OnPropertyChanged("DistributionPrintInvoiceDate")
                 _items = Nothing
+                OnPropertyChanged("DistributionPrintInvoiceDate")
             End If
         End Set
     End Property
@@ -2019,8 +2018,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As String)
             If (_distributionPrintInvoiceBy Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _distributionPrintInvoiceBy.Equals(Value)) OrElse (Value Is Nothing AndAlso _distributionPrintInvoiceBy IsNot Nothing) Then
                 _distributionPrintInvoiceBy = Value
-                OnPropertyChanged("DistributionPrintInvoiceBy")
                 _items = Nothing
+                OnPropertyChanged("DistributionPrintInvoiceBy")
             End If
         End Set
     End Property
@@ -2032,8 +2031,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Integer)
             If Not _distributionPayment.Equals(Value) Then
                 _distributionPayment = Value
-                OnPropertyChanged("DistributionPayment")
                 _items = Nothing
+                OnPropertyChanged("DistributionPayment")
             End If
         End Set
     End Property
@@ -2045,8 +2044,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As DateTime)
             If Not _distributionPaymentDate.Equals(Value) Then
                 _distributionPaymentDate = Value
-                OnPropertyChanged("DistributionPaymentDate")
                 _items = Nothing
+                OnPropertyChanged("DistributionPaymentDate")
             End If
         End Set
     End Property
@@ -2058,8 +2057,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As String)
             If (_distributionPaymentBy Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _distributionPaymentBy.Equals(Value)) OrElse (Value Is Nothing AndAlso _distributionPaymentBy IsNot Nothing) Then
                 _distributionPaymentBy = Value
-                OnPropertyChanged("DistributionPaymentBy")
                 _items = Nothing
+                OnPropertyChanged("DistributionPaymentBy")
             End If
         End Set
     End Property
@@ -2071,8 +2070,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As String)
             If (_sLastUpdate_id Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _sLastUpdate_id.Equals(Value)) OrElse (Value Is Nothing AndAlso _sLastUpdate_id IsNot Nothing) Then
                 _sLastUpdate_id = Value
-                OnPropertyChanged("sLastUpdate_id")
                 _items = Nothing
+                OnPropertyChanged("sLastUpdate_id")
             End If
         End Set
     End Property
@@ -2084,8 +2083,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Long)
             If Not _vendorID.Equals(Value) Then
                 _vendorID = Value
-                OnPropertyChanged("VendorID")
                 _items = Nothing
+                OnPropertyChanged("VendorID")
             End If
         End Set
     End Property
@@ -2097,8 +2096,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As String)
             If (_vendorName Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _vendorName.Equals(Value)) OrElse (Value Is Nothing AndAlso _vendorName IsNot Nothing) Then
                 _vendorName = Value
-                OnPropertyChanged("VendorName")
                 _items = Nothing
+                OnPropertyChanged("VendorName")
             End If
         End Set
     End Property
@@ -2110,8 +2109,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As String)
             If (_blanketOrderNo Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _blanketOrderNo.Equals(Value)) OrElse (Value Is Nothing AndAlso _blanketOrderNo IsNot Nothing) Then
                 _blanketOrderNo = Value
-                OnPropertyChanged("BlanketOrderNo")
                 _items = Nothing
+                OnPropertyChanged("BlanketOrderNo")
             End If
         End Set
     End Property
@@ -2125,8 +2124,8 @@ Public Class TransactionSalesOrder
             ' because the fallback used everywhere for this property is 0.
             If Not _overWriteTax.Equals(Value) Then
                 _overWriteTax = Value
-                OnPropertyChanged("OverWriteTax")
                 _items = Nothing
+                OnPropertyChanged("OverWriteTax")
             End If
         End Set
     End Property
@@ -2138,8 +2137,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Byte)
             If Not _freightTaxable.Equals(Value) Then
                 _freightTaxable = Value
-                OnPropertyChanged("FreightTaxable")
                 _items = Nothing
+                OnPropertyChanged("FreightTaxable")
             End If
         End Set
     End Property
@@ -2151,8 +2150,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Decimal)
             If Not _mFreightTax_amt.Equals(Value) Then
                 _mFreightTax_amt = Value
-                OnPropertyChanged("mFreightTax_amt")
                 _items = Nothing
+                OnPropertyChanged("mFreightTax_amt")
             End If
         End Set
     End Property
@@ -2164,8 +2163,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Integer)
             If Not _orderClassID.Equals(Value) Then
                 _orderClassID = Value
-                OnPropertyChanged("OrderClassID")
                 _items = Nothing
+                OnPropertyChanged("OrderClassID")
             End If
         End Set
     End Property
@@ -2177,8 +2176,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Integer)
             If Not _daysToCover.Equals(Value) Then
                 _daysToCover = Value
-                OnPropertyChanged("DaysToCover")
                 _items = Nothing
+                OnPropertyChanged("DaysToCover")
             End If
         End Set
     End Property
@@ -2194,8 +2193,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Integer)
             If Not _customSortByField.Equals(Value) Then
                 _customSortByField = Value
-                OnPropertyChanged("CustomSortByField")
                 _items = Nothing
+                OnPropertyChanged("CustomSortByField")
             End If
         End Set
     End Property
@@ -2207,8 +2206,8 @@ Public Class TransactionSalesOrder
         Set(ByVal Value As Integer)
             If Not _customerSortDirection.Equals(Value) Then
                 _customerSortDirection = Value
-                OnPropertyChanged("CustomerSortDirection")
                 _items = Nothing
+                OnPropertyChanged("CustomerSortDirection")
             End If
         End Set
     End Property
@@ -2222,8 +2221,8 @@ Public Class TransactionSalesOrder
             ' parameterless construction and Decimal.MinValue when loaded without the column.
             If Not _controlOrderTotal.Equals(Value) Then
                 _controlOrderTotal = Value
-                OnPropertyChanged("ControlOrderTotal")
                 _items = Nothing
+                OnPropertyChanged("ControlOrderTotal")
             End If
         End Set
     End Property

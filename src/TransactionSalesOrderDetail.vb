@@ -214,15 +214,14 @@ Public Class TransactionSalesOrderDetail
             ' case-sensitive, so "ab" to "AB" and "ab" to "ab " each raise an event.
             If _headerTitle Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _headerTitle.Equals(value)) OrElse (value Is Nothing AndAlso _headerTitle IsNot Nothing) Then
                 _headerTitle = value
-                ' The change event is raised before _items is cleared, so a handler that reads
-                ' Items inside the event still gets the snapshot built before this change.
-                ' Only reads made after the setter returns see the new value.
-                OnPropertyChanged("HeaderTitle")
+                ' The change event is raised after _items is cleared, so a handler that reads
+                ' Items inside the event gets the new value.
                 ' Items caches a dictionary of every field. Clearing it here makes the next
                 ' Items read rebuild it from the current fields. Any new setter, or any
                 ' override of this one, must clear it too, or Items keeps returning the old
                 ' value.
                 _items = Nothing
+                OnPropertyChanged("HeaderTitle")
             End If
         End Set
     End Property
@@ -234,8 +233,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As String)
             If _headerColour Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _headerColour.Equals(value)) OrElse (value Is Nothing AndAlso _headerColour IsNot Nothing) Then
                 _headerColour = value
-                OnPropertyChanged("HeaderColour")
                 _items = Nothing
+                OnPropertyChanged("HeaderColour")
             End If
         End Set
     End Property
@@ -251,8 +250,8 @@ Public Class TransactionSalesOrderDetail
             ' keeps the cached Items.
             If CObj(_headerType) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _headerType.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_headerType) IsNot Nothing) Then
                 _headerType = value
-                OnPropertyChanged("HeaderType")
                 _items = Nothing
+                OnPropertyChanged("HeaderType")
             End If
         End Set
     End Property
@@ -264,8 +263,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As String)
             If _headerFontSize Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _headerFontSize.Equals(value)) OrElse (value Is Nothing AndAlso _headerFontSize IsNot Nothing) Then
                 _headerFontSize = value
-                OnPropertyChanged("HeaderFontSize")
                 _items = Nothing
+                OnPropertyChanged("HeaderFontSize")
             End If
         End Set
     End Property
@@ -277,8 +276,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Int32)
             If CObj(_headerVisible) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _headerVisible.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_headerVisible) IsNot Nothing) Then
                 _headerVisible = value
-                OnPropertyChanged("HeaderVisible")
                 _items = Nothing
+                OnPropertyChanged("HeaderVisible")
             End If
         End Set
     End Property
@@ -292,8 +291,8 @@ Public Class TransactionSalesOrderDetail
             ' the ID already held raises no event.
             If CObj(_transactionSalesOrderDetailID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _transactionSalesOrderDetailID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionSalesOrderDetailID) IsNot Nothing) Then
                 _transactionSalesOrderDetailID = value
-                OnPropertyChanged("TransactionSalesOrderDetailID")
                 _items = Nothing
+                OnPropertyChanged("TransactionSalesOrderDetailID")
             End If
         End Set
     End Property
@@ -305,8 +304,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Int32)
             If CObj(_iTransaction_typ) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _iTransaction_typ.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_iTransaction_typ) IsNot Nothing) Then
                 _iTransaction_typ = value
-                OnPropertyChanged("iTransaction_typ")
                 _items = Nothing
+                OnPropertyChanged("iTransaction_typ")
             End If
         End Set
     End Property
@@ -318,8 +317,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Int32)
             If CObj(_iTransaction_num) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _iTransaction_num.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_iTransaction_num) IsNot Nothing) Then
                 _iTransaction_num = value
-                OnPropertyChanged("iTransaction_num")
                 _items = Nothing
+                OnPropertyChanged("iTransaction_num")
             End If
         End Set
     End Property
@@ -331,8 +330,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Int32)
             If CObj(_iDetail_num) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _iDetail_num.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_iDetail_num) IsNot Nothing) Then
                 _iDetail_num = value
-                OnPropertyChanged("iDetail_num")
                 _items = Nothing
+                OnPropertyChanged("iDetail_num")
             End If
         End Set
     End Property
@@ -344,8 +343,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Int32)
             If CObj(_iStatus_typ) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _iStatus_typ.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_iStatus_typ) IsNot Nothing) Then
                 _iStatus_typ = value
-                OnPropertyChanged("iStatus_typ")
                 _items = Nothing
+                OnPropertyChanged("iStatus_typ")
             End If
         End Set
     End Property
@@ -360,8 +359,8 @@ Public Class TransactionSalesOrderDetail
             ' over the padded one raises an event and replaces the stored value.
             If _sItem_cd Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _sItem_cd.Equals(value)) OrElse (value Is Nothing AndAlso _sItem_cd IsNot Nothing) Then
                 _sItem_cd = value
-                OnPropertyChanged("sItem_cd")
                 _items = Nothing
+                OnPropertyChanged("sItem_cd")
             End If
         End Set
     End Property
@@ -373,8 +372,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As String)
             If _sLocation_cd Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _sLocation_cd.Equals(value)) OrElse (value Is Nothing AndAlso _sLocation_cd IsNot Nothing) Then
                 _sLocation_cd = value
-                OnPropertyChanged("sLocation_cd")
                 _items = Nothing
+                OnPropertyChanged("sLocation_cd")
             End If
         End Set
     End Property
@@ -389,8 +388,8 @@ Public Class TransactionSalesOrderDetail
             ' event.
             If CObj(_iApply_dt) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _iApply_dt.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_iApply_dt) IsNot Nothing) Then
                 _iApply_dt = value
-                OnPropertyChanged("iApply_dt")
                 _items = Nothing
+                OnPropertyChanged("iApply_dt")
             End If
         End Set
     End Property
@@ -402,8 +401,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Date)
             If CObj(_iEntry_dt) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _iEntry_dt.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_iEntry_dt) IsNot Nothing) Then
                 _iEntry_dt = value
-                OnPropertyChanged("iEntry_dt")
                 _items = Nothing
+                OnPropertyChanged("iEntry_dt")
             End If
         End Set
     End Property
@@ -415,8 +414,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As String)
             If _sDescription Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _sDescription.Equals(value)) OrElse (value Is Nothing AndAlso _sDescription IsNot Nothing) Then
                 _sDescription = value
-                OnPropertyChanged("sDescription")
                 _items = Nothing
+                OnPropertyChanged("sDescription")
             End If
         End Set
     End Property
@@ -431,8 +430,8 @@ Public Class TransactionSalesOrderDetail
             ' between them is not stored.
             If CObj(_fOrdered_qty) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _fOrdered_qty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_fOrdered_qty) IsNot Nothing) Then
                 _fOrdered_qty = value
-                OnPropertyChanged("fOrdered_qty")
                 _items = Nothing
+                OnPropertyChanged("fOrdered_qty")
             End If
         End Set
     End Property
@@ -444,8 +443,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Double)
             If CObj(_fShipped_qty) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _fShipped_qty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_fShipped_qty) IsNot Nothing) Then
                 _fShipped_qty = value
-                OnPropertyChanged("fShipped_qty")
                 _items = Nothing
+                OnPropertyChanged("fShipped_qty")
             End If
         End Set
     End Property
@@ -457,8 +456,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Double)
             If CObj(_fBackorder_qty) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _fBackorder_qty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_fBackorder_qty) IsNot Nothing) Then
                 _fBackorder_qty = value
-                OnPropertyChanged("fBackorder_qty")
                 _items = Nothing
+                OnPropertyChanged("fBackorder_qty")
             End If
         End Set
     End Property
@@ -470,8 +469,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Double)
             If CObj(_fReturned_qty) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _fReturned_qty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_fReturned_qty) IsNot Nothing) Then
                 _fReturned_qty = value
-                OnPropertyChanged("fReturned_qty")
                 _items = Nothing
+                OnPropertyChanged("fReturned_qty")
             End If
         End Set
     End Property
@@ -483,8 +482,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As String)
             If _sSellUnit_cd Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _sSellUnit_cd.Equals(value)) OrElse (value Is Nothing AndAlso _sSellUnit_cd IsNot Nothing) Then
                 _sSellUnit_cd = value
-                OnPropertyChanged("sSellUnit_cd")
                 _items = Nothing
+                OnPropertyChanged("sSellUnit_cd")
             End If
         End Set
     End Property
@@ -499,8 +498,8 @@ Public Class TransactionSalesOrderDetail
             ' differently.
             If CObj(_mSellUnitPrice_amt) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _mSellUnitPrice_amt.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_mSellUnitPrice_amt) IsNot Nothing) Then
                 _mSellUnitPrice_amt = value
-                OnPropertyChanged("mSellUnitPrice_amt")
                 _items = Nothing
+                OnPropertyChanged("mSellUnitPrice_amt")
             End If
         End Set
     End Property
@@ -512,8 +511,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Decimal)
             If CObj(_mSellUnitExtended_amt) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _mSellUnitExtended_amt.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_mSellUnitExtended_amt) IsNot Nothing) Then
                 _mSellUnitExtended_amt = value
-                OnPropertyChanged("mSellUnitExtended_amt")
                 _items = Nothing
+                OnPropertyChanged("mSellUnitExtended_amt")
             End If
         End Set
     End Property
@@ -525,8 +524,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As String)
             If _sUnit_cd Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _sUnit_cd.Equals(value)) OrElse (value Is Nothing AndAlso _sUnit_cd IsNot Nothing) Then
                 _sUnit_cd = value
-                OnPropertyChanged("sUnit_cd")
                 _items = Nothing
+                OnPropertyChanged("sUnit_cd")
             End If
         End Set
     End Property
@@ -538,8 +537,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Decimal)
             If CObj(_mUnitPrice_amt) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _mUnitPrice_amt.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_mUnitPrice_amt) IsNot Nothing) Then
                 _mUnitPrice_amt = value
-                OnPropertyChanged("mUnitPrice_amt")
                 _items = Nothing
+                OnPropertyChanged("mUnitPrice_amt")
             End If
         End Set
     End Property
@@ -551,8 +550,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Decimal)
             If CObj(_mExtended_amt) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _mExtended_amt.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_mExtended_amt) IsNot Nothing) Then
                 _mExtended_amt = value
-                OnPropertyChanged("mExtended_amt")
                 _items = Nothing
+                OnPropertyChanged("mExtended_amt")
             End If
         End Set
     End Property
@@ -564,8 +563,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As String)
             If _sTax_cd Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _sTax_cd.Equals(value)) OrElse (value Is Nothing AndAlso _sTax_cd IsNot Nothing) Then
                 _sTax_cd = value
-                OnPropertyChanged("sTax_cd")
                 _items = Nothing
+                OnPropertyChanged("sTax_cd")
             End If
         End Set
     End Property
@@ -577,8 +576,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As String)
             If _sJob_cd Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _sJob_cd.Equals(value)) OrElse (value Is Nothing AndAlso _sJob_cd IsNot Nothing) Then
                 _sJob_cd = value
-                OnPropertyChanged("sJob_cd")
                 _items = Nothing
+                OnPropertyChanged("sJob_cd")
             End If
         End Set
     End Property
@@ -590,8 +589,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As String)
             If _sRevenueAcct_cd Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _sRevenueAcct_cd.Equals(value)) OrElse (value Is Nothing AndAlso _sRevenueAcct_cd IsNot Nothing) Then
                 _sRevenueAcct_cd = value
-                OnPropertyChanged("sRevenueAcct_cd")
                 _items = Nothing
+                OnPropertyChanged("sRevenueAcct_cd")
             End If
         End Set
     End Property
@@ -603,8 +602,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Decimal)
             If CObj(_mCost_amt) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _mCost_amt.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_mCost_amt) IsNot Nothing) Then
                 _mCost_amt = value
-                OnPropertyChanged("mCost_amt")
                 _items = Nothing
+                OnPropertyChanged("mCost_amt")
             End If
         End Set
     End Property
@@ -616,8 +615,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Decimal)
             If CObj(_mTax_amt) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _mTax_amt.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_mTax_amt) IsNot Nothing) Then
                 _mTax_amt = value
-                OnPropertyChanged("mTax_amt")
                 _items = Nothing
+                OnPropertyChanged("mTax_amt")
             End If
         End Set
     End Property
@@ -629,8 +628,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Double)
             If CObj(_fTax_pc) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _fTax_pc.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_fTax_pc) IsNot Nothing) Then
                 _fTax_pc = value
-                OnPropertyChanged("fTax_pc")
                 _items = Nothing
+                OnPropertyChanged("fTax_pc")
             End If
         End Set
     End Property
@@ -642,8 +641,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Decimal)
             If CObj(_mDiscount_amt) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _mDiscount_amt.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_mDiscount_amt) IsNot Nothing) Then
                 _mDiscount_amt = value
-                OnPropertyChanged("mDiscount_amt")
                 _items = Nothing
+                OnPropertyChanged("mDiscount_amt")
             End If
         End Set
     End Property
@@ -655,8 +654,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Double)
             If CObj(_fDiscount_pc) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _fDiscount_pc.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_fDiscount_pc) IsNot Nothing) Then
                 _fDiscount_pc = value
-                OnPropertyChanged("fDiscount_pc")
                 _items = Nothing
+                OnPropertyChanged("fDiscount_pc")
             End If
         End Set
     End Property
@@ -668,8 +667,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As String)
             If _sIVUnit_cd Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _sIVUnit_cd.Equals(value)) OrElse (value Is Nothing AndAlso _sIVUnit_cd IsNot Nothing) Then
                 _sIVUnit_cd = value
-                OnPropertyChanged("sIVUnit_cd")
                 _items = Nothing
+                OnPropertyChanged("sIVUnit_cd")
             End If
         End Set
     End Property
@@ -681,8 +680,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Double)
             If CObj(_fInIVUnit_qty) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _fInIVUnit_qty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_fInIVUnit_qty) IsNot Nothing) Then
                 _fInIVUnit_qty = value
-                OnPropertyChanged("fInIVUnit_qty")
                 _items = Nothing
+                OnPropertyChanged("fInIVUnit_qty")
             End If
         End Set
     End Property
@@ -694,8 +693,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Int32)
             If CObj(_iItem_typ) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _iItem_typ.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_iItem_typ) IsNot Nothing) Then
                 _iItem_typ = value
-                OnPropertyChanged("iItem_typ")
                 _items = Nothing
+                OnPropertyChanged("iItem_typ")
             End If
         End Set
     End Property
@@ -707,8 +706,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Double)
             If CObj(_fConversionRate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _fConversionRate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_fConversionRate) IsNot Nothing) Then
                 _fConversionRate = value
-                OnPropertyChanged("fConversionRate")
                 _items = Nothing
+                OnPropertyChanged("fConversionRate")
             End If
         End Set
     End Property
@@ -720,8 +719,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Int32)
             If CObj(_iLine_id) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _iLine_id.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_iLine_id) IsNot Nothing) Then
                 _iLine_id = value
-                OnPropertyChanged("iLine_id")
                 _items = Nothing
+                OnPropertyChanged("iLine_id")
             End If
         End Set
     End Property
@@ -733,8 +732,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Int32)
             If CObj(_iKit_id) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _iKit_id.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_iKit_id) IsNot Nothing) Then
                 _iKit_id = value
-                OnPropertyChanged("iKit_id")
                 _items = Nothing
+                OnPropertyChanged("iKit_id")
             End If
         End Set
     End Property
@@ -746,8 +745,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Int32)
             If CObj(_iSourceDetail_num) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _iSourceDetail_num.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_iSourceDetail_num) IsNot Nothing) Then
                 _iSourceDetail_num = value
-                OnPropertyChanged("iSourceDetail_num")
                 _items = Nothing
+                OnPropertyChanged("iSourceDetail_num")
             End If
         End Set
     End Property
@@ -759,8 +758,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Int64)
             If CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -772,8 +771,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Int64)
             If CObj(_itemID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _itemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_itemID) IsNot Nothing) Then
                 _itemID = value
-                OnPropertyChanged("ItemID")
                 _items = Nothing
+                OnPropertyChanged("ItemID")
             End If
         End Set
     End Property
@@ -785,8 +784,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Date)
             If CObj(_salesOrderDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _salesOrderDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesOrderDate) IsNot Nothing) Then
                 _salesOrderDate = value
-                OnPropertyChanged("SalesOrderDate")
                 _items = Nothing
+                OnPropertyChanged("SalesOrderDate")
             End If
         End Set
     End Property
@@ -798,8 +797,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As String)
             If _purchaseUnit_cd Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _purchaseUnit_cd.Equals(value)) OrElse (value Is Nothing AndAlso _purchaseUnit_cd IsNot Nothing) Then
                 _purchaseUnit_cd = value
-                OnPropertyChanged("PurchaseUnit_cd")
                 _items = Nothing
+                OnPropertyChanged("PurchaseUnit_cd")
             End If
         End Set
     End Property
@@ -811,8 +810,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Double)
             If CObj(_purchaseUnit_Qty) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _purchaseUnit_Qty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_purchaseUnit_Qty) IsNot Nothing) Then
                 _purchaseUnit_Qty = value
-                OnPropertyChanged("PurchaseUnit_Qty")
                 _items = Nothing
+                OnPropertyChanged("PurchaseUnit_Qty")
             End If
         End Set
     End Property
@@ -824,8 +823,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Double)
             If CObj(_purchaseUnit_ConversionRate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _purchaseUnit_ConversionRate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_purchaseUnit_ConversionRate) IsNot Nothing) Then
                 _purchaseUnit_ConversionRate = value
-                OnPropertyChanged("PurchaseUnit_ConversionRate")
                 _items = Nothing
+                OnPropertyChanged("PurchaseUnit_ConversionRate")
             End If
         End Set
     End Property
@@ -837,8 +836,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Int32)
             If CObj(_iTaxableFlag) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _iTaxableFlag.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_iTaxableFlag) IsNot Nothing) Then
                 _iTaxableFlag = value
-                OnPropertyChanged("iTaxableFlag")
                 _items = Nothing
+                OnPropertyChanged("iTaxableFlag")
             End If
         End Set
     End Property
@@ -850,8 +849,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Int64)
             If CObj(_vendorID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _vendorID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_vendorID) IsNot Nothing) Then
                 _vendorID = value
-                OnPropertyChanged("VendorID")
                 _items = Nothing
+                OnPropertyChanged("VendorID")
             End If
         End Set
     End Property
@@ -863,8 +862,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Int32)
             If CObj(_sortOrder) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _sortOrder.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_sortOrder) IsNot Nothing) Then
                 _sortOrder = value
-                OnPropertyChanged("SortOrder")
                 _items = Nothing
+                OnPropertyChanged("SortOrder")
             End If
         End Set
     End Property
@@ -876,8 +875,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Double)
             If CObj(_fOnHand_qty) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _fOnHand_qty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_fOnHand_qty) IsNot Nothing) Then
                 _fOnHand_qty = value
-                OnPropertyChanged("fOnHand_qty")
                 _items = Nothing
+                OnPropertyChanged("fOnHand_qty")
             End If
         End Set
     End Property
@@ -889,8 +888,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Double)
             If CObj(_fOnOrder_qty) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _fOnOrder_qty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_fOnOrder_qty) IsNot Nothing) Then
                 _fOnOrder_qty = value
-                OnPropertyChanged("fOnOrder_qty")
                 _items = Nothing
+                OnPropertyChanged("fOnOrder_qty")
             End If
         End Set
     End Property
@@ -902,8 +901,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Double)
             If CObj(_sales_Qty) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _sales_Qty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_sales_Qty) IsNot Nothing) Then
                 _sales_Qty = value
-                OnPropertyChanged("Sales_Qty")
                 _items = Nothing
+                OnPropertyChanged("Sales_Qty")
             End If
         End Set
     End Property
@@ -915,8 +914,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Double)
             If CObj(_onHand_PU) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _onHand_PU.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_onHand_PU) IsNot Nothing) Then
                 _onHand_PU = value
-                OnPropertyChanged("OnHand_PU")
                 _items = Nothing
+                OnPropertyChanged("OnHand_PU")
             End If
         End Set
     End Property
@@ -928,8 +927,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Double)
             If CObj(_onOrder_PU) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _onOrder_PU.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_onOrder_PU) IsNot Nothing) Then
                 _onOrder_PU = value
-                OnPropertyChanged("OnOrder_PU")
                 _items = Nothing
+                OnPropertyChanged("OnOrder_PU")
             End If
         End Set
     End Property
@@ -941,8 +940,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Double)
             If CObj(_sales_Qty_PU) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _sales_Qty_PU.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_sales_Qty_PU) IsNot Nothing) Then
                 _sales_Qty_PU = value
-                OnPropertyChanged("Sales_Qty_PU")
                 _items = Nothing
+                OnPropertyChanged("Sales_Qty_PU")
             End If
         End Set
     End Property
@@ -954,8 +953,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As String)
             If _lastOrder_PU Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _lastOrder_PU.Equals(value)) OrElse (value Is Nothing AndAlso _lastOrder_PU IsNot Nothing) Then
                 _lastOrder_PU = value
-                OnPropertyChanged("LastOrder_PU")
                 _items = Nothing
+                OnPropertyChanged("LastOrder_PU")
             End If
         End Set
     End Property
@@ -971,8 +970,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As String)
             If _weekEndingDate Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _weekEndingDate.Equals(value)) OrElse (value Is Nothing AndAlso _weekEndingDate IsNot Nothing) Then
                 _weekEndingDate = value
-                OnPropertyChanged("WeekEndingDate")
                 _items = Nothing
+                OnPropertyChanged("WeekEndingDate")
             End If
         End Set
     End Property
@@ -984,8 +983,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Double)
             If CObj(_buildToLevelQty) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _buildToLevelQty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_buildToLevelQty) IsNot Nothing) Then
                 _buildToLevelQty = value
-                OnPropertyChanged("BuildToLevelQty")
                 _items = Nothing
+                OnPropertyChanged("BuildToLevelQty")
             End If
         End Set
     End Property
@@ -997,8 +996,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Double)
             If CObj(_usage) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _usage.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_usage) IsNot Nothing) Then
                 _usage = value
-                OnPropertyChanged("Usage")
                 _items = Nothing
+                OnPropertyChanged("Usage")
             End If
         End Set
     End Property
@@ -1010,8 +1009,8 @@ Public Class TransactionSalesOrderDetail
         Set(ByVal value As Double)
             If CObj(_safetyStock) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _safetyStock.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_safetyStock) IsNot Nothing) Then
                 _safetyStock = value
-                OnPropertyChanged("SafetyStock")
                 _items = Nothing
+                OnPropertyChanged("SafetyStock")
             End If
         End Set
     End Property

@@ -183,10 +183,10 @@ Public Class TransactionSalesOrderDetailImport
                Value IsNot Nothing AndAlso Not _vendorItemCode.Equals(Value) OrElse _
                Value Is Nothing AndAlso _vendorItemCode IsNot Nothing Then
                 _vendorItemCode = Value
-                OnPropertyChanged("VendorItemCode")
                 ' Clears the Items snapshot so its next read rebuilds it from the new field
                 ' values. Each setter must do this, or Items would report stale data.
                 _items = Nothing
+                OnPropertyChanged("VendorItemCode")
             End If
         End Set
     End Property
@@ -204,8 +204,8 @@ Public Class TransactionSalesOrderDetailImport
                CObj(Value) IsNot Nothing AndAlso Not _itemID.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_itemID) IsNot Nothing Then
                 _itemID = Value
-                OnPropertyChanged("ItemID")
                 _items = Nothing
+                OnPropertyChanged("ItemID")
             End If
         End Set
     End Property
@@ -219,8 +219,8 @@ Public Class TransactionSalesOrderDetailImport
                CObj(Value) IsNot Nothing AndAlso Not _vendorEntityItemID.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_vendorEntityItemID) IsNot Nothing Then
                 _vendorEntityItemID = Value
-                OnPropertyChanged("VendorEntityItemID")
                 _items = Nothing
+                OnPropertyChanged("VendorEntityItemID")
             End If
         End Set
     End Property
@@ -236,8 +236,8 @@ Public Class TransactionSalesOrderDetailImport
                CObj(Value) IsNot Nothing AndAlso Not _orderQuantity.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_orderQuantity) IsNot Nothing Then
                 _orderQuantity = Value
-                OnPropertyChanged("OrderQuantity")
                 _items = Nothing
+                OnPropertyChanged("OrderQuantity")
             End If
         End Set
     End Property
@@ -251,8 +251,8 @@ Public Class TransactionSalesOrderDetailImport
                CObj(Value) IsNot Nothing AndAlso Not _invoiceQuantity.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_invoiceQuantity) IsNot Nothing Then
                 _invoiceQuantity = Value
-                OnPropertyChanged("InvoiceQuantity")
                 _items = Nothing
+                OnPropertyChanged("InvoiceQuantity")
             End If
         End Set
     End Property
@@ -266,8 +266,8 @@ Public Class TransactionSalesOrderDetailImport
                Value IsNot Nothing AndAlso Not _purchaseUnit.Equals(Value) OrElse _
                Value Is Nothing AndAlso _purchaseUnit IsNot Nothing Then
                 _purchaseUnit = Value
-                OnPropertyChanged("PurchaseUnit")
                 _items = Nothing
+                OnPropertyChanged("PurchaseUnit")
             End If
         End Set
     End Property
@@ -281,8 +281,8 @@ Public Class TransactionSalesOrderDetailImport
                Value IsNot Nothing AndAlso Not _itemDescription.Equals(Value) OrElse _
                Value Is Nothing AndAlso _itemDescription IsNot Nothing Then
                 _itemDescription = Value
-                OnPropertyChanged("ItemDescription")
                 _items = Nothing
+                OnPropertyChanged("ItemDescription")
             End If
         End Set
     End Property
@@ -296,8 +296,8 @@ Public Class TransactionSalesOrderDetailImport
                CObj(Value) IsNot Nothing AndAlso Not _purchasePrice.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_purchasePrice) IsNot Nothing Then
                 _purchasePrice = Value
-                OnPropertyChanged("PurchasePrice")
                 _items = Nothing
+                OnPropertyChanged("PurchasePrice")
             End If
         End Set
     End Property
@@ -311,8 +311,8 @@ Public Class TransactionSalesOrderDetailImport
                CObj(Value) IsNot Nothing AndAlso Not _invoiceAmount.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_invoiceAmount) IsNot Nothing Then
                 _invoiceAmount = Value
-                OnPropertyChanged("InvoiceAmount")
                 _items = Nothing
+                OnPropertyChanged("InvoiceAmount")
             End If
         End Set
     End Property
@@ -326,8 +326,8 @@ Public Class TransactionSalesOrderDetailImport
                CObj(Value) IsNot Nothing AndAlso Not _taxableFlag.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_taxableFlag) IsNot Nothing Then
                 _taxableFlag = Value
-                OnPropertyChanged("TaxableFlag")
                 _items = Nothing
+                OnPropertyChanged("TaxableFlag")
             End If
         End Set
     End Property

@@ -212,10 +212,10 @@ Public Class TransactionSalesOrderImport
             ' replacing "ABC" counts as a change.
             If (_vendorCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _vendorCode.Equals(value)) OrElse (value Is Nothing AndAlso _vendorCode IsNot Nothing) Then
                 _vendorCode = value
-                OnPropertyChanged("VendorCode")
                 ' Forces Items to be rebuilt, so it never returns the value that was just
                 ' replaced.
                 _items = Nothing
+                OnPropertyChanged("VendorCode")
             End If
         End Set
     End Property
@@ -229,8 +229,8 @@ Public Class TransactionSalesOrderImport
             ' current value raises no event and keeps the cache.
             If (CObj(_vendorID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _vendorID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_vendorID) IsNot Nothing) Then
                 _vendorID = value
-                OnPropertyChanged("VendorID")
                 _items = Nothing
+                OnPropertyChanged("VendorID")
             End If
         End Set
     End Property
@@ -242,8 +242,8 @@ Public Class TransactionSalesOrderImport
         Set(ByVal value As String)
             If (_vendorName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _vendorName.Equals(value)) OrElse (value Is Nothing AndAlso _vendorName IsNot Nothing) Then
                 _vendorName = value
-                OnPropertyChanged("VendorName")
                 _items = Nothing
+                OnPropertyChanged("VendorName")
             End If
         End Set
     End Property
@@ -255,8 +255,8 @@ Public Class TransactionSalesOrderImport
         Set(ByVal value As String)
             If (_storeNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _storeNumber.Equals(value)) OrElse (value Is Nothing AndAlso _storeNumber IsNot Nothing) Then
                 _storeNumber = value
-                OnPropertyChanged("StoreNumber")
                 _items = Nothing
+                OnPropertyChanged("StoreNumber")
             End If
         End Set
     End Property
@@ -268,8 +268,8 @@ Public Class TransactionSalesOrderImport
         Set(ByVal value As Long)
             If (CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -281,8 +281,8 @@ Public Class TransactionSalesOrderImport
         Set(ByVal value As String)
             If (_scheduledPurchaseOrderNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _scheduledPurchaseOrderNumber.Equals(value)) OrElse (value Is Nothing AndAlso _scheduledPurchaseOrderNumber IsNot Nothing) Then
                 _scheduledPurchaseOrderNumber = value
-                OnPropertyChanged("ScheduledPurchaseOrderNumber")
                 _items = Nothing
+                OnPropertyChanged("ScheduledPurchaseOrderNumber")
             End If
         End Set
     End Property
@@ -294,8 +294,8 @@ Public Class TransactionSalesOrderImport
         Set(ByVal value As DateTime)
             If (CObj(_scheduledPurchaseOrderDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _scheduledPurchaseOrderDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_scheduledPurchaseOrderDate) IsNot Nothing) Then
                 _scheduledPurchaseOrderDate = value
-                OnPropertyChanged("ScheduledPurchaseOrderDate")
                 _items = Nothing
+                OnPropertyChanged("ScheduledPurchaseOrderDate")
             End If
         End Set
     End Property
@@ -307,8 +307,8 @@ Public Class TransactionSalesOrderImport
         Set(ByVal value As DateTime)
             If (CObj(_scheduledPurchaseOrderTime) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _scheduledPurchaseOrderTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_scheduledPurchaseOrderTime) IsNot Nothing) Then
                 _scheduledPurchaseOrderTime = value
-                OnPropertyChanged("ScheduledPurchaseOrderTime")
                 _items = Nothing
+                OnPropertyChanged("ScheduledPurchaseOrderTime")
             End If
         End Set
     End Property
@@ -320,8 +320,8 @@ Public Class TransactionSalesOrderImport
         Set(ByVal value As Decimal)
             If (CObj(_totalAmount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _totalAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_totalAmount) IsNot Nothing) Then
                 _totalAmount = value
-                OnPropertyChanged("TotalAmount")
                 _items = Nothing
+                OnPropertyChanged("TotalAmount")
             End If
         End Set
     End Property
@@ -333,8 +333,8 @@ Public Class TransactionSalesOrderImport
         Set(ByVal value As String)
             If (_invoiceType Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _invoiceType.Equals(value)) OrElse (value Is Nothing AndAlso _invoiceType IsNot Nothing) Then
                 _invoiceType = value
-                OnPropertyChanged("InvoiceType")
                 _items = Nothing
+                OnPropertyChanged("InvoiceType")
             End If
         End Set
     End Property
@@ -346,8 +346,8 @@ Public Class TransactionSalesOrderImport
         Set(ByVal value As DateTime)
             If (CObj(_deliveryDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _deliveryDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_deliveryDate) IsNot Nothing) Then
                 _deliveryDate = value
-                OnPropertyChanged("DeliveryDate")
                 _items = Nothing
+                OnPropertyChanged("DeliveryDate")
             End If
         End Set
     End Property
@@ -359,8 +359,8 @@ Public Class TransactionSalesOrderImport
         Set(ByVal value As DateTime)
             If (CObj(_coverUntilDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _coverUntilDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_coverUntilDate) IsNot Nothing) Then
                 _coverUntilDate = value
-                OnPropertyChanged("CoverUntilDate")
                 _items = Nothing
+                OnPropertyChanged("CoverUntilDate")
             End If
         End Set
     End Property
@@ -374,8 +374,8 @@ Public Class TransactionSalesOrderImport
             ' between a value and no value. Equals handles two values, or two empties.
             If (CObj(_coverUntilDays) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _coverUntilDays.Equals(CObj(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_coverUntilDays) IsNot Nothing) Then
                 _coverUntilDays = value
-                OnPropertyChanged("CoverUntilDays")
                 _items = Nothing
+                OnPropertyChanged("CoverUntilDays")
             End If
         End Set
     End Property
@@ -387,8 +387,8 @@ Public Class TransactionSalesOrderImport
         Set(ByVal value As Nullable(Of Boolean))
             If (CObj(_suppressOrderDetails) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _suppressOrderDetails.Equals(CObj(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_suppressOrderDetails) IsNot Nothing) Then
                 _suppressOrderDetails = value
-                OnPropertyChanged("SuppressOrderDetails")
                 _items = Nothing
+                OnPropertyChanged("SuppressOrderDetails")
             End If
         End Set
     End Property

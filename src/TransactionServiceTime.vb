@@ -36,8 +36,8 @@ Public Overridable Property TransactionServiceTimeID() As long
                (CObj(value) IsNot Nothing AndAlso Not _transactionServiceTimeID.Equals(value)) OrElse _
                (CObj(value) Is Nothing AndAlso CObj(_transactionServiceTimeID) IsNot Nothing) Then
                 _transactionServiceTimeID = value
-                OnPropertyChanged("TransactionServiceTimeID")
                 _items = Nothing
+                OnPropertyChanged("TransactionServiceTimeID")
             End If
         End Set
     End Property
@@ -51,8 +51,8 @@ Public Overridable Property TransactionServiceTimeID() As long
                (CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse _
                (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -66,8 +66,8 @@ Public Overridable Property TransactionServiceTimeID() As long
                (CObj(value) IsNot Nothing AndAlso Not _driverID.Equals(value)) OrElse _
                (CObj(value) Is Nothing AndAlso CObj(_driverID) IsNot Nothing) Then
                 _driverID = value
-                OnPropertyChanged("DriverID")
                 _items = Nothing
+                OnPropertyChanged("DriverID")
             End If
         End Set
     End Property
@@ -85,8 +85,8 @@ Public Overridable Property TransactionServiceTimeID() As long
                (value IsNot Nothing AndAlso Not _driverName.Equals(value)) OrElse _
                (value Is Nothing AndAlso _driverName IsNot Nothing) Then
                 _driverName = value
-                OnPropertyChanged("DriverName")
                 _items = Nothing
+                OnPropertyChanged("DriverName")
             End If
         End Set
     End Property
@@ -100,8 +100,8 @@ Public Overridable Property TransactionServiceTimeID() As long
                (CObj(value) IsNot Nothing AndAlso Not _serviceTime.Equals(value)) OrElse _
                (CObj(value) Is Nothing AndAlso CObj(_serviceTime) IsNot Nothing) Then
                 _serviceTime = value
-                OnPropertyChanged("ServiceTime")
                 _items = Nothing
+                OnPropertyChanged("ServiceTime")
             End If
         End Set
     End Property
@@ -115,8 +115,8 @@ Public Overridable Property TransactionServiceTimeID() As long
                (value IsNot Nothing AndAlso Not _serviceEvent.Equals(value)) OrElse _
                (value Is Nothing AndAlso _serviceEvent IsNot Nothing) Then
                 _serviceEvent = value
-                OnPropertyChanged("ServiceEvent")
                 _items = Nothing
+                OnPropertyChanged("ServiceEvent")
             End If
         End Set
     End Property
@@ -133,8 +133,8 @@ Public Overridable Property TransactionServiceTimeID() As long
                (CObj(value) IsNot Nothing AndAlso Not _value.Equals(value)) OrElse _
                (CObj(value) Is Nothing AndAlso CObj(_value) IsNot Nothing) Then
                 _value = value
-                OnPropertyChanged("Value")
                 _items = Nothing
+                OnPropertyChanged("Value")
             End If
         End Set
     End Property
@@ -148,8 +148,8 @@ Public Overridable Property TransactionServiceTimeID() As long
                (CObj(value) IsNot Nothing AndAlso Not _transactionSummaryID.Equals(value)) OrElse _
                (CObj(value) Is Nothing AndAlso CObj(_transactionSummaryID) IsNot Nothing) Then
                 _transactionSummaryID = value
-                OnPropertyChanged("TransactionSummaryID")
                 _items = Nothing
+                OnPropertyChanged("TransactionSummaryID")
             End If
         End Set
     End Property
@@ -163,8 +163,8 @@ Public Overridable Property TransactionServiceTimeID() As long
                (CObj(value) IsNot Nothing AndAlso Not _status.Equals(value)) OrElse _
                (CObj(value) Is Nothing AndAlso CObj(_status) IsNot Nothing) Then
                 _status = value
-                OnPropertyChanged("Status")
                 _items = Nothing
+                OnPropertyChanged("Status")
             End If
         End Set
     End Property
@@ -178,8 +178,8 @@ Public Overridable Property TransactionServiceTimeID() As long
                (value IsNot Nothing AndAlso Not _destination.Equals(value)) OrElse _
                (value Is Nothing AndAlso _destination IsNot Nothing) Then
                 _destination = value
-                OnPropertyChanged("Destination")
                 _items = Nothing
+                OnPropertyChanged("Destination")
             End If
         End Set
     End Property
@@ -195,8 +195,8 @@ Public Overridable Property TransactionServiceTimeID() As long
             If Not _clerkID.HasValue AndAlso value.HasValue OrElse _
                (_clerkID.HasValue AndAlso Not _clerkID.Value.Equals(CObj(value))) Then
                 _clerkID = value
-                OnPropertyChanged("ClerkID")
                 _items = Nothing
+                OnPropertyChanged("ClerkID")
             End If
         End Set
     End Property
@@ -210,8 +210,8 @@ Public Overridable Property TransactionServiceTimeID() As long
                (value IsNot Nothing AndAlso Not _clerkName.Equals(value)) OrElse _
                (value Is Nothing AndAlso _clerkName IsNot Nothing) Then
                 _clerkName = value
-                OnPropertyChanged("ClerkName")
                 _items = Nothing
+                OnPropertyChanged("ClerkName")
             End If
         End Set
     End Property
@@ -226,8 +226,8 @@ Public Overridable Property TransactionServiceTimeID() As long
             If Not _deviceID.HasValue AndAlso value.HasValue OrElse _
                (_deviceID.HasValue AndAlso Not _deviceID.Value.Equals(CObj(value))) Then
                 _deviceID = value
-                OnPropertyChanged("DeviceID")
                 _items = Nothing
+                OnPropertyChanged("DeviceID")
             End If
         End Set
     End Property

@@ -135,11 +135,10 @@ Public Class TransactionStockAdjust
                 _transactionStockAdjustID = value
                 ' The name passed here must match the property name exactly, including case
                 ' and underscores, or listeners keyed on the name will not match it.
-                OnPropertyChanged("TransactionStockAdjustID")
-                ' The cache is cleared only after the event has been raised. A handler that
-                ' reads Items during the event still gets the dictionary built before this
-                ' change.
+                ' The cache is cleared before the event is raised. A handler that
+                ' reads Items during the event therefore gets the new value.
                 _items = Nothing
+                OnPropertyChanged("TransactionStockAdjustID")
             End If
         End Set
     End Property
@@ -159,8 +158,8 @@ Public Class TransactionStockAdjust
             ' them also raises the event.
             If ((Nothing Is _itemGroup AndAlso Not (Nothing Is value)) OrElse ((Not (Nothing Is value) AndAlso (Not _itemGroup.Equals(value))) OrElse ((Nothing Is value) AndAlso Not (Nothing Is _itemGroup)))) Then
                 _itemGroup = value
-                OnPropertyChanged("ItemGroup")
                 _items = Nothing
+                OnPropertyChanged("ItemGroup")
             End If
         End Set
     End Property
@@ -172,8 +171,8 @@ Public Class TransactionStockAdjust
         Set
             If ((Nothing Is CObj(_entityID) AndAlso Not (Nothing Is CObj(value))) OrElse ((Not (Nothing Is CObj(value)) AndAlso (Not _entityID.Equals(value))) OrElse ((Nothing Is CObj(value)) AndAlso Not (Nothing Is CObj(_entityID))))) Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -185,8 +184,8 @@ Public Class TransactionStockAdjust
         Set
             If ((Nothing Is CObj(_itemID) AndAlso Not (Nothing Is CObj(value))) OrElse ((Not (Nothing Is CObj(value)) AndAlso (Not _itemID.Equals(value))) OrElse ((Nothing Is CObj(value)) AndAlso Not (Nothing Is CObj(_itemID))))) Then
                 _itemID = value
-                OnPropertyChanged("ItemID")
                 _items = Nothing
+                OnPropertyChanged("ItemID")
             End If
         End Set
     End Property
@@ -198,8 +197,8 @@ Public Class TransactionStockAdjust
         Set
             If ((Nothing Is _itemCode AndAlso Not (Nothing Is value)) OrElse ((Not (Nothing Is value) AndAlso (Not _itemCode.Equals(value))) OrElse ((Nothing Is value) AndAlso Not (Nothing Is _itemCode)))) Then
                 _itemCode = value
-                OnPropertyChanged("ItemCode")
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -211,8 +210,8 @@ Public Class TransactionStockAdjust
         Set
             If ((Nothing Is _description AndAlso Not (Nothing Is value)) OrElse ((Not (Nothing Is value) AndAlso (Not _description.Equals(value))) OrElse ((Nothing Is value) AndAlso Not (Nothing Is _description)))) Then
                 _description = value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -224,8 +223,8 @@ Public Class TransactionStockAdjust
         Set
             If ((Nothing Is _stockAdjustType AndAlso Not (Nothing Is value)) OrElse ((Not (Nothing Is value) AndAlso (Not _stockAdjustType.Equals(value))) OrElse ((Nothing Is value) AndAlso Not (Nothing Is _stockAdjustType)))) Then
                 _stockAdjustType = value
-                OnPropertyChanged("StockAdjustType")
                 _items = Nothing
+                OnPropertyChanged("StockAdjustType")
             End If
         End Set
     End Property
@@ -241,8 +240,8 @@ Public Class TransactionStockAdjust
         Set
             If ((Nothing Is CObj(_stockAdjust_amt) AndAlso Not (Nothing Is CObj(value))) OrElse ((Not (Nothing Is CObj(value)) AndAlso (Not _stockAdjust_amt.Equals(value))) OrElse ((Nothing Is CObj(value)) AndAlso Not (Nothing Is CObj(_stockAdjust_amt))))) Then
                 _stockAdjust_amt = value
-                OnPropertyChanged("StockAdjust_amt")
                 _items = Nothing
+                OnPropertyChanged("StockAdjust_amt")
             End If
         End Set
     End Property
@@ -258,8 +257,8 @@ Public Class TransactionStockAdjust
         Set
             If ((Nothing Is CObj(_stockAdjust_qty) AndAlso Not (Nothing Is CObj(value))) OrElse ((Not (Nothing Is CObj(value)) AndAlso (Not _stockAdjust_qty.Equals(value))) OrElse ((Nothing Is CObj(value)) AndAlso Not (Nothing Is CObj(_stockAdjust_qty))))) Then
                 _stockAdjust_qty = value
-                OnPropertyChanged("StockAdjust_qty")
                 _items = Nothing
+                OnPropertyChanged("StockAdjust_qty")
             End If
         End Set
     End Property
@@ -276,8 +275,8 @@ Public Class TransactionStockAdjust
         Set
             If ((Nothing Is CObj(_stockAdjustDate) AndAlso Not (Nothing Is CObj(value))) OrElse ((Not (Nothing Is CObj(value)) AndAlso (Not _stockAdjustDate.Equals(value))) OrElse ((Nothing Is CObj(value)) AndAlso Not (Nothing Is CObj(_stockAdjustDate))))) Then
                 _stockAdjustDate = value
-                OnPropertyChanged("StockAdjustDate")
                 _items = Nothing
+                OnPropertyChanged("StockAdjustDate")
             End If
         End Set
     End Property
@@ -289,8 +288,8 @@ Public Class TransactionStockAdjust
         Set
             If ((Nothing Is CObj(_applyDate) AndAlso Not (Nothing Is CObj(value))) OrElse ((Not (Nothing Is CObj(value)) AndAlso (Not _applyDate.Equals(value))) OrElse ((Nothing Is CObj(value)) AndAlso Not (Nothing Is CObj(_applyDate))))) Then
                 _applyDate = value
-                OnPropertyChanged("ApplyDate")
                 _items = Nothing
+                OnPropertyChanged("ApplyDate")
             End If
         End Set
     End Property
@@ -302,8 +301,8 @@ Public Class TransactionStockAdjust
         Set
             If ((Nothing Is CObj(_clerkID) AndAlso Not (Nothing Is CObj(value))) OrElse ((Not (Nothing Is CObj(value)) AndAlso (Not _clerkID.Equals(value))) OrElse ((Nothing Is CObj(value)) AndAlso Not (Nothing Is CObj(_clerkID))))) Then
                 _clerkID = value
-                OnPropertyChanged("ClerkID")
                 _items = Nothing
+                OnPropertyChanged("ClerkID")
             End If
         End Set
     End Property
@@ -315,8 +314,8 @@ Public Class TransactionStockAdjust
         Set
             If ((Nothing Is _clerkName AndAlso Not (Nothing Is value)) OrElse ((Not (Nothing Is value) AndAlso (Not _clerkName.Equals(value))) OrElse ((Nothing Is value) AndAlso Not (Nothing Is _clerkName)))) Then
                 _clerkName = value
-                OnPropertyChanged("ClerkName")
                 _items = Nothing
+                OnPropertyChanged("ClerkName")
             End If
         End Set
     End Property
@@ -328,8 +327,8 @@ Public Class TransactionStockAdjust
         Set
             If ((Nothing Is CObj(_createDate) AndAlso Not (Nothing Is CObj(value))) OrElse ((Not (Nothing Is CObj(value)) AndAlso (Not _createDate.Equals(value))) OrElse ((Nothing Is CObj(value)) AndAlso Not (Nothing Is CObj(_createDate))))) Then
                 _createDate = value
-                OnPropertyChanged("CreateDate")
                 _items = Nothing
+                OnPropertyChanged("CreateDate")
             End If
         End Set
     End Property
@@ -345,8 +344,8 @@ Public Class TransactionStockAdjust
         Set
             If ((Nothing Is CObj(_stockOnHand1) AndAlso Not (Nothing Is CObj(value))) OrElse ((Not (Nothing Is CObj(value)) AndAlso (Not _stockOnHand1.Equals(value))) OrElse ((Nothing Is CObj(value)) AndAlso Not (Nothing Is CObj(_stockOnHand1))))) Then
                 _stockOnHand1 = value
-                OnPropertyChanged("StockOnHand1")
                 _items = Nothing
+                OnPropertyChanged("StockOnHand1")
             End If
         End Set
     End Property
@@ -358,8 +357,8 @@ Public Class TransactionStockAdjust
         Set
             If ((Nothing Is CObj(_stockOnHand2) AndAlso Not (Nothing Is CObj(value))) OrElse ((Not (Nothing Is CObj(value)) AndAlso (Not _stockOnHand2.Equals(value))) OrElse ((Nothing Is CObj(value)) AndAlso Not (Nothing Is CObj(_stockOnHand2))))) Then
                 _stockOnHand2 = value
-                OnPropertyChanged("StockOnHand2")
                 _items = Nothing
+                OnPropertyChanged("StockOnHand2")
             End If
         End Set
     End Property
@@ -371,8 +370,8 @@ Public Class TransactionStockAdjust
         Set
             If ((Nothing Is CObj(_stockOnHand3) AndAlso Not (Nothing Is CObj(value))) OrElse ((Not (Nothing Is CObj(value)) AndAlso (Not _stockOnHand3.Equals(value))) OrElse ((Nothing Is CObj(value)) AndAlso Not (Nothing Is CObj(_stockOnHand3))))) Then
                 _stockOnHand3 = value
-                OnPropertyChanged("StockOnHand3")
                 _items = Nothing
+                OnPropertyChanged("StockOnHand3")
             End If
         End Set
     End Property
@@ -384,8 +383,8 @@ Public Class TransactionStockAdjust
         Set
             If ((Nothing Is CObj(_stockOnHand4) AndAlso Not (Nothing Is CObj(value))) OrElse ((Not (Nothing Is CObj(value)) AndAlso (Not _stockOnHand4.Equals(value))) OrElse ((Nothing Is CObj(value)) AndAlso Not (Nothing Is CObj(_stockOnHand4))))) Then
                 _stockOnHand4 = value
-                OnPropertyChanged("StockOnHand4")
                 _items = Nothing
+                OnPropertyChanged("StockOnHand4")
             End If
         End Set
     End Property
@@ -397,8 +396,8 @@ Public Class TransactionStockAdjust
         Set
             If ((Nothing Is _stockUnit1 AndAlso Not (Nothing Is value)) OrElse ((Not (Nothing Is value) AndAlso (Not _stockUnit1.Equals(value))) OrElse ((Nothing Is value) AndAlso Not (Nothing Is _stockUnit1)))) Then
                 _stockUnit1 = value
-                OnPropertyChanged("StockUnit1")
                 _items = Nothing
+                OnPropertyChanged("StockUnit1")
             End If
         End Set
     End Property
@@ -410,8 +409,8 @@ Public Class TransactionStockAdjust
         Set
             If ((Nothing Is _stockUnit2 AndAlso Not (Nothing Is value)) OrElse ((Not (Nothing Is value) AndAlso (Not _stockUnit2.Equals(value))) OrElse ((Nothing Is value) AndAlso Not (Nothing Is _stockUnit2)))) Then
                 _stockUnit2 = value
-                OnPropertyChanged("StockUnit2")
                 _items = Nothing
+                OnPropertyChanged("StockUnit2")
             End If
         End Set
     End Property
@@ -423,8 +422,8 @@ Public Class TransactionStockAdjust
         Set
             If ((Nothing Is _stockUnit3 AndAlso Not (Nothing Is value)) OrElse ((Not (Nothing Is value) AndAlso (Not _stockUnit3.Equals(value))) OrElse ((Nothing Is value) AndAlso Not (Nothing Is _stockUnit3)))) Then
                 _stockUnit3 = value
-                OnPropertyChanged("StockUnit3")
                 _items = Nothing
+                OnPropertyChanged("StockUnit3")
             End If
         End Set
     End Property
@@ -436,8 +435,8 @@ Public Class TransactionStockAdjust
         Set
             If ((Nothing Is _stockUnit4 AndAlso Not (Nothing Is value)) OrElse ((Not (Nothing Is value) AndAlso (Not _stockUnit4.Equals(value))) OrElse ((Nothing Is value) AndAlso Not (Nothing Is _stockUnit4)))) Then
                 _stockUnit4 = value
-                OnPropertyChanged("StockUnit4")
                 _items = Nothing
+                OnPropertyChanged("StockUnit4")
             End If
         End Set
     End Property
@@ -449,8 +448,8 @@ Public Class TransactionStockAdjust
         Set
             If ((Nothing Is _reason AndAlso Not (Nothing Is value)) OrElse ((Not (Nothing Is value) AndAlso (Not _reason.Equals(value))) OrElse ((Nothing Is value) AndAlso Not (Nothing Is _reason)))) Then
                 _reason = value
-                OnPropertyChanged("Reason")
                 _items = Nothing
+                OnPropertyChanged("Reason")
             End If
         End Set
     End Property
@@ -462,8 +461,8 @@ Public Class TransactionStockAdjust
         Set
             If ((Nothing Is CObj(_salesItemID) AndAlso Not (Nothing Is CObj(value))) OrElse ((Not (Nothing Is CObj(value)) AndAlso (Not _salesItemID.Equals(value))) OrElse ((Nothing Is CObj(value)) AndAlso Not (Nothing Is CObj(_salesItemID))))) Then
                 _salesItemID = value
-                OnPropertyChanged("SalesItemID")
                 _items = Nothing
+                OnPropertyChanged("SalesItemID")
             End If
         End Set
     End Property
@@ -475,8 +474,8 @@ Public Class TransactionStockAdjust
         Set
             If ((Nothing Is CObj(_businessDay) AndAlso Not (Nothing Is CObj(value))) OrElse ((Not (Nothing Is CObj(value)) AndAlso (Not _businessDay.Equals(value))) OrElse ((Nothing Is CObj(value)) AndAlso Not (Nothing Is CObj(_businessDay))))) Then
                 _businessDay = value
-                OnPropertyChanged("BusinessDay")
                 _items = Nothing
+                OnPropertyChanged("BusinessDay")
             End If
         End Set
     End Property
@@ -488,8 +487,8 @@ Public Class TransactionStockAdjust
         Set
             If ((Nothing Is CObj(_transactionWasteID) AndAlso Not (Nothing Is CObj(value))) OrElse ((Not (Nothing Is CObj(value)) AndAlso (Not _transactionWasteID.Equals(value))) OrElse ((Nothing Is CObj(value)) AndAlso Not (Nothing Is CObj(_transactionWasteID))))) Then
                 _transactionWasteID = value
-                OnPropertyChanged("TransactionWasteID")
                 _items = Nothing
+                OnPropertyChanged("TransactionWasteID")
             End If
         End Set
     End Property
@@ -501,8 +500,8 @@ Public Class TransactionStockAdjust
         Set
             If ((Nothing Is CObj(_foodCost) AndAlso Not (Nothing Is CObj(value))) OrElse ((Not (Nothing Is CObj(value)) AndAlso (Not _foodCost.Equals(value))) OrElse ((Nothing Is CObj(value)) AndAlso Not (Nothing Is CObj(_foodCost))))) Then
                 _foodCost = value
-                OnPropertyChanged("FoodCost")
                 _items = Nothing
+                OnPropertyChanged("FoodCost")
             End If
         End Set
     End Property
@@ -514,8 +513,8 @@ Public Class TransactionStockAdjust
         Set
             If ((Nothing Is CObj(_paperCost) AndAlso Not (Nothing Is CObj(value))) OrElse ((Not (Nothing Is CObj(value)) AndAlso (Not _paperCost.Equals(value))) OrElse ((Nothing Is CObj(value)) AndAlso Not (Nothing Is CObj(_paperCost))))) Then
                 _paperCost = value
-                OnPropertyChanged("PaperCost")
                 _items = Nothing
+                OnPropertyChanged("PaperCost")
             End If
         End Set
     End Property
@@ -527,8 +526,8 @@ Public Class TransactionStockAdjust
         Set
             If ((Nothing Is CObj(_itemSubGroupId) AndAlso Not (Nothing Is CObj(value))) OrElse ((Not (Nothing Is CObj(value)) AndAlso (Not _itemSubGroupId.Equals(value))) OrElse ((Nothing Is CObj(value)) AndAlso Not (Nothing Is CObj(_itemSubGroupId))))) Then
                 _itemSubGroupId = value
-                OnPropertyChanged("ItemSubGroupId")
                 _items = Nothing
+                OnPropertyChanged("ItemSubGroupId")
             End If
         End Set
     End Property
@@ -540,8 +539,8 @@ Public Class TransactionStockAdjust
         Set
             If ((Nothing Is _itemSubGroup AndAlso Not (Nothing Is value)) OrElse ((Not (Nothing Is value) AndAlso (Not _itemSubGroup.Equals(value))) OrElse ((Nothing Is value) AndAlso Not (Nothing Is _itemSubGroup)))) Then
                 _itemSubGroup = value
-                OnPropertyChanged("ItemSubGroup")
                 _items = Nothing
+                OnPropertyChanged("ItemSubGroup")
             End If
         End Set
     End Property

@@ -53,8 +53,8 @@ Public Class TransactionStockAdjustExport
             ' Items so it is rebuilt on next read.
             If (_storeNumber Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _storeNumber.Equals(value)) OrElse (value Is Nothing AndAlso _storeNumber IsNot Nothing)) Then
                 _storeNumber = value
-                OnPropertyChanged("StoreNumber")
                 _items = Nothing
+                OnPropertyChanged("StoreNumber")
             End If
         End Set
     End Property
@@ -66,8 +66,8 @@ Public Class TransactionStockAdjustExport
         Set(ByVal value As String)
             If (_itemCode Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso _itemCode IsNot Nothing)) Then
                 _itemCode = value
-                OnPropertyChanged("ItemCode")
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -79,8 +79,8 @@ Public Class TransactionStockAdjustExport
         Set(ByVal value As String)
             If (_reason Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _reason.Equals(value)) OrElse (value Is Nothing AndAlso _reason IsNot Nothing)) Then
                 _reason = value
-                OnPropertyChanged("Reason")
                 _items = Nothing
+                OnPropertyChanged("Reason")
             End If
         End Set
     End Property
@@ -94,8 +94,8 @@ Public Class TransactionStockAdjustExport
             ' the same DateTime twice raises no event.
             If (CObj(_applyDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _applyDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_applyDate) IsNot Nothing)) Then
                 _applyDate = value
-                OnPropertyChanged("ApplyDate")
                 _items = Nothing
+                OnPropertyChanged("ApplyDate")
             End If
         End Set
     End Property
@@ -109,8 +109,8 @@ Public Class TransactionStockAdjustExport
             ' 0.0 as equal to -0.0, so neither reassignment raises an event.
             If (CObj(_quantity) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _quantity.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_quantity) IsNot Nothing)) Then
                 _quantity = value
-                OnPropertyChanged("Quantity")
                 _items = Nothing
+                OnPropertyChanged("Quantity")
             End If
         End Set
     End Property
@@ -122,8 +122,8 @@ Public Class TransactionStockAdjustExport
         Set(ByVal value As String)
             If (_unit Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _unit.Equals(value)) OrElse (value Is Nothing AndAlso _unit IsNot Nothing)) Then
                 _unit = value
-                OnPropertyChanged("Unit")
                 _items = Nothing
+                OnPropertyChanged("Unit")
             End If
         End Set
     End Property
@@ -135,8 +135,8 @@ Public Class TransactionStockAdjustExport
         Set(ByVal value As String)
             If (_type Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _type.Equals(value)) OrElse (value Is Nothing AndAlso _type IsNot Nothing)) Then
                 _type = value
-                OnPropertyChanged("Type")
                 _items = Nothing
+                OnPropertyChanged("Type")
             End If
         End Set
     End Property
@@ -148,8 +148,8 @@ Public Class TransactionStockAdjustExport
         Set(ByVal value As String)
             If (_source Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _source.Equals(value)) OrElse (value Is Nothing AndAlso _source IsNot Nothing)) Then
                 _source = value
-                OnPropertyChanged("Source")
                 _items = Nothing
+                OnPropertyChanged("Source")
             End If
         End Set
     End Property

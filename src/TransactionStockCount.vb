@@ -64,12 +64,12 @@ Public Class TransactionStockCount
             Return _transactionStockCountID
         End Get
         Set(ByVal value As Long)
-            ' Each setter follows the same order: skip when unchanged, store, raise the event,
-            ' then drop the cached Items dictionary so its next read is rebuilt from the fields.
+            ' Each setter follows the same order: skip when unchanged, store, drop the cached
+            ' Items dictionary so its next read is rebuilt from the fields, then raise the event.
             If Not _transactionStockCountID.Equals(value) Then
                 _transactionStockCountID = value
-                OnPropertyChanged("TransactionStockCountID")
                 _items = Nothing
+                OnPropertyChanged("TransactionStockCountID")
             End If
         End Set
     End Property
@@ -81,8 +81,8 @@ Public Class TransactionStockCount
         Set(ByVal value As Long)
             If Not _entityID.Equals(value) Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -97,8 +97,8 @@ Public Class TransactionStockCount
             ' raises the event, while "A" over "A" and Nothing over Nothing do not.
             If (_fiscalYear Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _fiscalYear.Equals(value)) OrElse (value Is Nothing AndAlso _fiscalYear IsNot Nothing) Then
                 _fiscalYear = value
-                OnPropertyChanged("FiscalYear")
                 _items = Nothing
+                OnPropertyChanged("FiscalYear")
             End If
         End Set
     End Property
@@ -112,8 +112,8 @@ Public Class TransactionStockCount
             ' the same instant raises no event.
             If Not _startDate.Equals(value) Then
                 _startDate = value
-                OnPropertyChanged("StartDate")
                 _items = Nothing
+                OnPropertyChanged("StartDate")
             End If
         End Set
     End Property
@@ -125,8 +125,8 @@ Public Class TransactionStockCount
         Set(ByVal value As DateTime)
             If Not _endDate.Equals(value) Then
                 _endDate = value
-                OnPropertyChanged("EndDate")
                 _items = Nothing
+                OnPropertyChanged("EndDate")
             End If
         End Set
     End Property
@@ -138,8 +138,8 @@ Public Class TransactionStockCount
         Set(ByVal value As Integer)
             If Not _periodNo.Equals(value) Then
                 _periodNo = value
-                OnPropertyChanged("PeriodNo")
                 _items = Nothing
+                OnPropertyChanged("PeriodNo")
             End If
         End Set
     End Property
@@ -151,8 +151,8 @@ Public Class TransactionStockCount
         Set(ByVal value As Long)
             If Not _itemID.Equals(value) Then
                 _itemID = value
-                OnPropertyChanged("ItemID")
                 _items = Nothing
+                OnPropertyChanged("ItemID")
             End If
         End Set
     End Property
@@ -166,8 +166,8 @@ Public Class TransactionStockCount
             ' only once. 0.0 and -0.0 also compare equal, so switching between them is silent.
             If Not _stockCount.Equals(value) Then
                 _stockCount = value
-                OnPropertyChanged("StockCount")
                 _items = Nothing
+                OnPropertyChanged("StockCount")
             End If
         End Set
     End Property
@@ -181,8 +181,8 @@ Public Class TransactionStockCount
             ' stays as it was.
             If Not _adjust_amt.Equals(value) Then
                 _adjust_amt = value
-                OnPropertyChanged("Adjust_amt")
                 _items = Nothing
+                OnPropertyChanged("Adjust_amt")
             End If
         End Set
     End Property
@@ -194,8 +194,8 @@ Public Class TransactionStockCount
         Set(ByVal value As Double)
             If Not _adjust_qty.Equals(value) Then
                 _adjust_qty = value
-                OnPropertyChanged("Adjust_qty")
                 _items = Nothing
+                OnPropertyChanged("Adjust_qty")
             End If
         End Set
     End Property
@@ -207,8 +207,8 @@ Public Class TransactionStockCount
         Set(ByVal value As Decimal)
             If Not _inventory_amt.Equals(value) Then
                 _inventory_amt = value
-                OnPropertyChanged("Inventory_amt")
                 _items = Nothing
+                OnPropertyChanged("Inventory_amt")
             End If
         End Set
     End Property
@@ -220,8 +220,8 @@ Public Class TransactionStockCount
         Set(ByVal value As Double)
             If Not _inventory_qty.Equals(value) Then
                 _inventory_qty = value
-                OnPropertyChanged("Inventory_qty")
                 _items = Nothing
+                OnPropertyChanged("Inventory_qty")
             End If
         End Set
     End Property
@@ -233,8 +233,8 @@ Public Class TransactionStockCount
         Set(ByVal value As DateTime)
             If Not _stockCountDate.Equals(value) Then
                 _stockCountDate = value
-                OnPropertyChanged("StockCountDate")
                 _items = Nothing
+                OnPropertyChanged("StockCountDate")
             End If
         End Set
     End Property
@@ -246,8 +246,8 @@ Public Class TransactionStockCount
         Set(ByVal value As DateTime)
             If Not _applyDate.Equals(value) Then
                 _applyDate = value
-                OnPropertyChanged("ApplyDate")
                 _items = Nothing
+                OnPropertyChanged("ApplyDate")
             End If
         End Set
     End Property
@@ -259,8 +259,8 @@ Public Class TransactionStockCount
         Set(ByVal value As Long)
             If Not _clerkID.Equals(value) Then
                 _clerkID = value
-                OnPropertyChanged("ClerkID")
                 _items = Nothing
+                OnPropertyChanged("ClerkID")
             End If
         End Set
     End Property
@@ -273,8 +273,8 @@ Public Class TransactionStockCount
             ' This uses the same null-aware, case-sensitive test as FiscalYear.
             If (_clerkName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _clerkName.Equals(value)) OrElse (value Is Nothing AndAlso _clerkName IsNot Nothing) Then
                 _clerkName = value
-                OnPropertyChanged("ClerkName")
                 _items = Nothing
+                OnPropertyChanged("ClerkName")
             End If
         End Set
     End Property
@@ -286,8 +286,8 @@ Public Class TransactionStockCount
         Set(ByVal value As DateTime)
             If Not _createDate.Equals(value) Then
                 _createDate = value
-                OnPropertyChanged("CreateDate")
                 _items = Nothing
+                OnPropertyChanged("CreateDate")
             End If
         End Set
     End Property
@@ -299,8 +299,8 @@ Public Class TransactionStockCount
         Set(ByVal value As Double)
             If Not _stockOnHand1.Equals(value) Then
                 _stockOnHand1 = value
-                OnPropertyChanged("StockOnHand1")
                 _items = Nothing
+                OnPropertyChanged("StockOnHand1")
             End If
         End Set
     End Property
@@ -312,8 +312,8 @@ Public Class TransactionStockCount
         Set(ByVal value As Double)
             If Not _stockOnHand2.Equals(value) Then
                 _stockOnHand2 = value
-                OnPropertyChanged("StockOnHand2")
                 _items = Nothing
+                OnPropertyChanged("StockOnHand2")
             End If
         End Set
     End Property
@@ -325,8 +325,8 @@ Public Class TransactionStockCount
         Set(ByVal value As Double)
             If Not _stockOnHand3.Equals(value) Then
                 _stockOnHand3 = value
-                OnPropertyChanged("StockOnHand3")
                 _items = Nothing
+                OnPropertyChanged("StockOnHand3")
             End If
         End Set
     End Property
@@ -338,8 +338,8 @@ Public Class TransactionStockCount
         Set(ByVal value As Double)
             If Not _stockOnHand4.Equals(value) Then
                 _stockOnHand4 = value
-                OnPropertyChanged("StockOnHand4")
                 _items = Nothing
+                OnPropertyChanged("StockOnHand4")
             End If
         End Set
     End Property
@@ -352,8 +352,8 @@ Public Class TransactionStockCount
             ' This uses the same null-aware, case-sensitive test as FiscalYear.
             If (_stockUnit1 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _stockUnit1.Equals(value)) OrElse (value Is Nothing AndAlso _stockUnit1 IsNot Nothing) Then
                 _stockUnit1 = value
-                OnPropertyChanged("StockUnit1")
                 _items = Nothing
+                OnPropertyChanged("StockUnit1")
             End If
         End Set
     End Property
@@ -366,8 +366,8 @@ Public Class TransactionStockCount
             ' This uses the same null-aware, case-sensitive test as FiscalYear.
             If (_stockUnit2 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _stockUnit2.Equals(value)) OrElse (value Is Nothing AndAlso _stockUnit2 IsNot Nothing) Then
                 _stockUnit2 = value
-                OnPropertyChanged("StockUnit2")
                 _items = Nothing
+                OnPropertyChanged("StockUnit2")
             End If
         End Set
     End Property
@@ -380,8 +380,8 @@ Public Class TransactionStockCount
             ' This uses the same null-aware, case-sensitive test as FiscalYear.
             If (_stockUnit3 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _stockUnit3.Equals(value)) OrElse (value Is Nothing AndAlso _stockUnit3 IsNot Nothing) Then
                 _stockUnit3 = value
-                OnPropertyChanged("StockUnit3")
                 _items = Nothing
+                OnPropertyChanged("StockUnit3")
             End If
         End Set
     End Property
@@ -394,8 +394,8 @@ Public Class TransactionStockCount
             ' This uses the same null-aware, case-sensitive test as FiscalYear.
             If (_stockUnit4 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _stockUnit4.Equals(value)) OrElse (value Is Nothing AndAlso _stockUnit4 IsNot Nothing) Then
                 _stockUnit4 = value
-                OnPropertyChanged("StockUnit4")
                 _items = Nothing
+                OnPropertyChanged("StockUnit4")
             End If
         End Set
     End Property
@@ -407,8 +407,8 @@ Public Class TransactionStockCount
         Set(ByVal value As Long)
             If Not _transactionStockCountLocationID.Equals(value) Then
                 _transactionStockCountLocationID = value
-                OnPropertyChanged("TransactionStockCountLocationID")
                 _items = Nothing
+                OnPropertyChanged("TransactionStockCountLocationID")
             End If
         End Set
     End Property
@@ -420,8 +420,8 @@ Public Class TransactionStockCount
         Set(ByVal value As Double)
             If Not _applyAdjust_qty.Equals(value) Then
                 _applyAdjust_qty = value
-                OnPropertyChanged("ApplyAdjust_qty")
                 _items = Nothing
+                OnPropertyChanged("ApplyAdjust_qty")
             End If
         End Set
     End Property
@@ -433,8 +433,8 @@ Public Class TransactionStockCount
         Set(ByVal value As Decimal)
             If Not _applyAdjust_amt.Equals(value) Then
                 _applyAdjust_amt = value
-                OnPropertyChanged("ApplyAdjust_amt")
                 _items = Nothing
+                OnPropertyChanged("ApplyAdjust_amt")
             End If
         End Set
     End Property
@@ -446,8 +446,8 @@ Public Class TransactionStockCount
         Set(ByVal value As Double)
             If Not _countTimeQty.Equals(value) Then
                 _countTimeQty = value
-                OnPropertyChanged("CountTimeQty")
                 _items = Nothing
+                OnPropertyChanged("CountTimeQty")
             End If
         End Set
     End Property
@@ -463,8 +463,8 @@ Public Class TransactionStockCount
             ' and never equals a Decimal.
             If Not _unitCost.HasValue AndAlso value.HasValue OrElse (_unitCost.HasValue AndAlso Not _unitCost.Value.Equals(value)) Then
                 _unitCost = value
-                OnPropertyChanged("UnitCost")
                 _items = Nothing
+                OnPropertyChanged("UnitCost")
             End If
         End Set
     End Property
@@ -478,8 +478,8 @@ Public Class TransactionStockCount
             ' date to Nothing, or to another date, raises OriginalApplyDate.
             If Not _originalApplyDate.HasValue AndAlso value.HasValue OrElse (_originalApplyDate.HasValue AndAlso Not _originalApplyDate.Value.Equals(value)) Then
                 _originalApplyDate = value
-                OnPropertyChanged("OriginalApplyDate")
                 _items = Nothing
+                OnPropertyChanged("OriginalApplyDate")
             End If
         End Set
     End Property

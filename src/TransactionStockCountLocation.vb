@@ -95,9 +95,9 @@ Public Class TransactionStockCountLocation
 			' event and keeps the cached Items.
 			If (CObj(_transactionStockCountLocationID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _transactionStockCountLocationID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionStockCountLocationID) IsNot Nothing)) Then
 				_transactionStockCountLocationID = value
-				OnPropertyChanged("TransactionStockCountLocationID")
 				' Clearing the cache makes the next read of Items rebuild it from the fields.
 				_items = Nothing
+				OnPropertyChanged("TransactionStockCountLocationID")
 			End If
 		End Set
 	End Property
@@ -109,8 +109,8 @@ Public Class TransactionStockCountLocation
 		Set(ByVal value As Long)
 			If (CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing)) Then
 				_entityID = value
-				OnPropertyChanged("EntityID")
 				_items = Nothing
+				OnPropertyChanged("EntityID")
 			End If
 		End Set
 	End Property
@@ -125,8 +125,8 @@ Public Class TransactionStockCountLocation
 			' change.
 			If (Not _applyDate.HasValue AndAlso value.HasValue) OrElse (_applyDate.HasValue AndAlso Not _applyDate.Value.Equals(value)) Then
 				_applyDate = value
-				OnPropertyChanged("ApplyDate")
 				_items = Nothing
+				OnPropertyChanged("ApplyDate")
 			End If
 		End Set
 	End Property
@@ -138,8 +138,8 @@ Public Class TransactionStockCountLocation
 		Set(ByVal value As Nullable(Of DateTime))
 			If (Not _applicablePeriod.HasValue AndAlso value.HasValue) OrElse (_applicablePeriod.HasValue AndAlso Not _applicablePeriod.Value.Equals(value)) Then
 				_applicablePeriod = value
-				OnPropertyChanged("ApplicablePeriod")
 				_items = Nothing
+				OnPropertyChanged("ApplicablePeriod")
 			End If
 		End Set
 	End Property
@@ -151,8 +151,8 @@ Public Class TransactionStockCountLocation
 		Set(ByVal value As Long)
 			If (CObj(_clerkID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _clerkID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_clerkID) IsNot Nothing)) Then
 				_clerkID = value
-				OnPropertyChanged("ClerkID")
 				_items = Nothing
+				OnPropertyChanged("ClerkID")
 			End If
 		End Set
 	End Property
@@ -166,8 +166,8 @@ Public Class TransactionStockCountLocation
 			' change and raises the event.
 			If (_clerkName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _clerkName.Equals(value)) OrElse (value Is Nothing AndAlso _clerkName IsNot Nothing)) Then
 				_clerkName = value
-				OnPropertyChanged("ClerkName")
 				_items = Nothing
+				OnPropertyChanged("ClerkName")
 			End If
 		End Set
 	End Property
@@ -179,8 +179,8 @@ Public Class TransactionStockCountLocation
 		Set(ByVal value As Date)
 			If (CObj(_createDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _createDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_createDate) IsNot Nothing)) Then
 				_createDate = value
-				OnPropertyChanged("CreateDate")
 				_items = Nothing
+				OnPropertyChanged("CreateDate")
 			End If
 		End Set
 	End Property
@@ -192,8 +192,8 @@ Public Class TransactionStockCountLocation
 		Set(ByVal value As String)
 			If (_stockCountType Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _stockCountType.Equals(value)) OrElse (value Is Nothing AndAlso _stockCountType IsNot Nothing)) Then
 				_stockCountType = value
-				OnPropertyChanged("StockCountType")
 				_items = Nothing
+				OnPropertyChanged("StockCountType")
 			End If
 		End Set
 	End Property
@@ -205,8 +205,8 @@ Public Class TransactionStockCountLocation
 		Set(ByVal value As String)
 			If (_stockCountName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _stockCountName.Equals(value)) OrElse (value Is Nothing AndAlso _stockCountName IsNot Nothing)) Then
 				_stockCountName = value
-				OnPropertyChanged("StockCountName")
 				_items = Nothing
+				OnPropertyChanged("StockCountName")
 			End If
 		End Set
 	End Property
@@ -218,8 +218,8 @@ Public Class TransactionStockCountLocation
 		Set(ByVal value As String)
 			If (_status Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _status.Equals(value)) OrElse (value Is Nothing AndAlso _status IsNot Nothing)) Then
 				_status = value
-				OnPropertyChanged("Status")
 				_items = Nothing
+				OnPropertyChanged("Status")
 			End If
 		End Set
 	End Property
@@ -231,8 +231,8 @@ Public Class TransactionStockCountLocation
 		Set(ByVal value As Integer)
 			If (CObj(_stockCountTypeID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _stockCountTypeID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_stockCountTypeID) IsNot Nothing)) Then
 				_stockCountTypeID = value
-				OnPropertyChanged("StockCountTypeID")
 				_items = Nothing
+				OnPropertyChanged("StockCountTypeID")
 			End If
 		End Set
 	End Property
@@ -244,8 +244,8 @@ Public Class TransactionStockCountLocation
 		Set(ByVal value As Nullable(Of Integer))
 			If (Not _batchID.HasValue AndAlso value.HasValue) OrElse (_batchID.HasValue AndAlso Not _batchID.Value.Equals(value)) Then
 				_batchID = value
-				OnPropertyChanged("BatchID")
 				_items = Nothing
+				OnPropertyChanged("BatchID")
 			End If
 		End Set
 	End Property
@@ -257,8 +257,8 @@ Public Class TransactionStockCountLocation
 		Set(ByVal value As Nullable(Of DateTime))
 			If (Not _startTime.HasValue AndAlso value.HasValue) OrElse (_startTime.HasValue AndAlso Not _startTime.Value.Equals(value)) Then
 				_startTime = value
-				OnPropertyChanged("StartTime")
 				_items = Nothing
+				OnPropertyChanged("StartTime")
 			End If
 		End Set
 	End Property
@@ -270,8 +270,8 @@ Public Class TransactionStockCountLocation
 		Set(ByVal value As Nullable(Of DateTime))
 			If (Not _endTime.HasValue AndAlso value.HasValue) OrElse (_endTime.HasValue AndAlso Not _endTime.Value.Equals(value)) Then
 				_endTime = value
-				OnPropertyChanged("EndTime")
 				_items = Nothing
+				OnPropertyChanged("EndTime")
 			End If
 		End Set
 	End Property
@@ -283,8 +283,8 @@ Public Class TransactionStockCountLocation
 		Set(ByVal value As Nullable(Of DateTime))
 			If (Not _originalApplyDate.HasValue AndAlso value.HasValue) OrElse (_originalApplyDate.HasValue AndAlso Not _originalApplyDate.Value.Equals(value)) Then
 				_originalApplyDate = value
-				OnPropertyChanged("OriginalApplyDate")
 				_items = Nothing
+				OnPropertyChanged("OriginalApplyDate")
 			End If
 		End Set
 	End Property
@@ -296,8 +296,8 @@ Public Class TransactionStockCountLocation
 		Set(ByVal value As String)
 			If (_entity Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _entity.Equals(value)) OrElse (value Is Nothing AndAlso _entity IsNot Nothing)) Then
 				_entity = value
-				OnPropertyChanged("Entity")
 				_items = Nothing
+				OnPropertyChanged("Entity")
 			End If
 		End Set
 	End Property
@@ -309,8 +309,8 @@ Public Class TransactionStockCountLocation
 		Set(ByVal value As Nullable(Of Date))
 			If (Not _dailyCreateDate.HasValue AndAlso value.HasValue) OrElse (_dailyCreateDate.HasValue AndAlso Not _dailyCreateDate.Value.Equals(value)) Then
 				_dailyCreateDate = value
-				OnPropertyChanged("DailyCreateDate")
 				_items = Nothing
+				OnPropertyChanged("DailyCreateDate")
 			End If
 		End Set
 	End Property
@@ -322,8 +322,8 @@ Public Class TransactionStockCountLocation
 		Set(ByVal value As Nullable(Of Date))
 			If (Not _monthlyCreateDate.HasValue AndAlso value.HasValue) OrElse (_monthlyCreateDate.HasValue AndAlso Not _monthlyCreateDate.Value.Equals(value)) Then
 				_monthlyCreateDate = value
-				OnPropertyChanged("MonthlyCreateDate")
 				_items = Nothing
+				OnPropertyChanged("MonthlyCreateDate")
 			End If
 		End Set
 	End Property
@@ -335,8 +335,8 @@ Public Class TransactionStockCountLocation
 		Set(ByVal value As ApplyStatus)
 			If (CObj(_applyStatus) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _applyStatus.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_applyStatus) IsNot Nothing)) Then
 				_applyStatus = value
-				OnPropertyChanged("ApplyStatus")
 				_items = Nothing
+				OnPropertyChanged("ApplyStatus")
 			End If
 		End Set
 	End Property
@@ -348,8 +348,8 @@ Public Class TransactionStockCountLocation
 		Set(ByVal value As Long?)
 			If (Not _referenceNumber.HasValue AndAlso value.HasValue) OrElse (_referenceNumber.HasValue AndAlso Not _referenceNumber.Value.Equals(value)) Then
 				_referenceNumber = value
-				OnPropertyChanged("ReferenceNumber")
 				_items = Nothing
+				OnPropertyChanged("ReferenceNumber")
 			End If
 		End Set
 	End Property

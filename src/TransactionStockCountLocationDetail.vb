@@ -298,10 +298,10 @@ Public Class TransactionStockCountLocationDetail
 					_itemID <> Nothing AndAlso Not _itemID.Equals(Value) OrElse _
 					Value = Nothing AndAlso _itemID <> Nothing Then
 				_itemID = Value
-				OnPropertyChanged("ItemID")
 				' Drops the cached Items dictionary so the next read of Items rebuilds it with the
 				' new value.
 				_items = Nothing
+				OnPropertyChanged("ItemID")
 			End If
 		End Set
 	End Property
@@ -320,8 +320,8 @@ Public Class TransactionStockCountLocationDetail
 					_stockCount <> Nothing AndAlso Not _stockCount.Equals(Value) OrElse _
 					Value = Nothing AndAlso _stockCount <> Nothing Then
 				_stockCount = Value
-				OnPropertyChanged("StockCount")
 				_items = Nothing
+				OnPropertyChanged("StockCount")
 			End If
 		End Set
 	End Property
@@ -337,8 +337,8 @@ Public Class TransactionStockCountLocationDetail
 					_stockOnHand1 <> Nothing AndAlso Not _stockOnHand1.Equals(Value) OrElse _
 					Value = Nothing AndAlso _stockOnHand1 <> Nothing Then
 				_stockOnHand1 = Value
-				OnPropertyChanged("StockOnHand1")
 				_items = Nothing
+				OnPropertyChanged("StockOnHand1")
 			End If
 		End Set
 	End Property
@@ -354,8 +354,8 @@ Public Class TransactionStockCountLocationDetail
 					_stockOnHand2 <> Nothing AndAlso Not _stockOnHand2.Equals(Value) OrElse _
 					Value = Nothing AndAlso _stockOnHand2 <> Nothing Then
 				_stockOnHand2 = Value
-				OnPropertyChanged("StockOnHand2")
 				_items = Nothing
+				OnPropertyChanged("StockOnHand2")
 			End If
 		End Set
 	End Property
@@ -371,8 +371,8 @@ Public Class TransactionStockCountLocationDetail
 					_stockOnHand3 <> Nothing AndAlso Not _stockOnHand3.Equals(Value) OrElse _
 					Value = Nothing AndAlso _stockOnHand3 <> Nothing Then
 				_stockOnHand3 = Value
-				OnPropertyChanged("StockOnHand3")
 				_items = Nothing
+				OnPropertyChanged("StockOnHand3")
 			End If
 		End Set
 	End Property
@@ -388,8 +388,8 @@ Public Class TransactionStockCountLocationDetail
 					_stockOnHand4 <> Nothing AndAlso Not _stockOnHand4.Equals(Value) OrElse _
 					Value = Nothing AndAlso _stockOnHand4 <> Nothing Then
 				_stockOnHand4 = Value
-				OnPropertyChanged("StockOnHand4")
 				_items = Nothing
+				OnPropertyChanged("StockOnHand4")
 			End If
 		End Set
 	End Property
@@ -409,8 +409,8 @@ Public Class TransactionStockCountLocationDetail
 					Value IsNot Nothing AndAlso Not _stockUnit1.Equals(Value) OrElse _
 					Value Is Nothing AndAlso _stockUnit1 IsNot Nothing Then
 				_stockUnit1 = Value
-				OnPropertyChanged("StockUnit1")
 				_items = Nothing
+				OnPropertyChanged("StockUnit1")
 			End If
 		End Set
 	End Property
@@ -426,8 +426,8 @@ Public Class TransactionStockCountLocationDetail
 					Value IsNot Nothing AndAlso Not _stockUnit2.Equals(Value) OrElse _
 					Value Is Nothing AndAlso _stockUnit2 IsNot Nothing Then
 				_stockUnit2 = Value
-				OnPropertyChanged("StockUnit2")
 				_items = Nothing
+				OnPropertyChanged("StockUnit2")
 			End If
 		End Set
 	End Property
@@ -443,8 +443,8 @@ Public Class TransactionStockCountLocationDetail
 					Value IsNot Nothing AndAlso Not _stockUnit3.Equals(Value) OrElse _
 					Value Is Nothing AndAlso _stockUnit3 IsNot Nothing Then
 				_stockUnit3 = Value
-				OnPropertyChanged("StockUnit3")
 				_items = Nothing
+				OnPropertyChanged("StockUnit3")
 			End If
 		End Set
 	End Property
@@ -460,8 +460,8 @@ Public Class TransactionStockCountLocationDetail
 					Value IsNot Nothing AndAlso Not _stockUnit4.Equals(Value) OrElse _
 					Value Is Nothing AndAlso _stockUnit4 IsNot Nothing Then
 				_stockUnit4 = Value
-				OnPropertyChanged("StockUnit4")
 				_items = Nothing
+				OnPropertyChanged("StockUnit4")
 			End If
 		End Set
 	End Property
@@ -477,8 +477,8 @@ Public Class TransactionStockCountLocationDetail
                     _entityID <> Nothing AndAlso Not _entityID.Equals(Value) OrElse _
                     Value = Nothing AndAlso _entityID <> Nothing Then
                 _entityID = Value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -496,8 +496,8 @@ Public Class TransactionStockCountLocationDetail
 					_applyDate <> Nothing AndAlso Not _applyDate.Equals(Value) OrElse _
 					Value = Nothing AndAlso _applyDate <> Nothing Then
 				_applyDate = Value
-				OnPropertyChanged("ApplyDate")
 				_items = Nothing
+				OnPropertyChanged("ApplyDate")
 			End If
 		End Set
 	End Property
@@ -513,8 +513,8 @@ Public Class TransactionStockCountLocationDetail
 					_clerkID <> Nothing AndAlso Not _clerkID.Equals(Value) OrElse _
 					Value = Nothing AndAlso _clerkID <> Nothing Then
 				_clerkID = Value
-				OnPropertyChanged("ClerkID")
 				_items = Nothing
+				OnPropertyChanged("ClerkID")
 			End If
 		End Set
 	End Property
@@ -530,8 +530,8 @@ Public Class TransactionStockCountLocationDetail
 					Value IsNot Nothing AndAlso Not _clerkName.Equals(Value) OrElse _
 					Value Is Nothing AndAlso _clerkName IsNot Nothing Then
 				_clerkName = Value
-				OnPropertyChanged("ClerkName")
 				_items = Nothing
+				OnPropertyChanged("ClerkName")
 			End If
 		End Set
 	End Property
@@ -547,8 +547,8 @@ Public Class TransactionStockCountLocationDetail
 					_locationID <> Nothing AndAlso Not _locationID.Equals(Value) OrElse _
 					Value = Nothing AndAlso _locationID <> Nothing Then
 				_locationID = Value
-				OnPropertyChanged("LocationID")
 				_items = Nothing
+				OnPropertyChanged("LocationID")
 			End If
 		End Set
 	End Property
@@ -564,8 +564,8 @@ Public Class TransactionStockCountLocationDetail
 					_apply <> Nothing AndAlso Not _apply.Equals(Value) OrElse _
 					Value = Nothing AndAlso _apply <> Nothing Then
 				_apply = Value
-				OnPropertyChanged("Apply")
 				_items = Nothing
+				OnPropertyChanged("Apply")
 			End If
 		End Set
 	End Property
@@ -581,8 +581,8 @@ Public Class TransactionStockCountLocationDetail
 					_readyToApply <> Nothing AndAlso Not _readyToApply.Equals(Value) OrElse _
 					Value = Nothing AndAlso _readyToApply <> Nothing Then
 				_readyToApply = Value
-				OnPropertyChanged("ReadyToApply")
 				_items = Nothing
+				OnPropertyChanged("ReadyToApply")
 			End If
 		End Set
 	End Property
@@ -598,8 +598,8 @@ Public Class TransactionStockCountLocationDetail
 					_readyToChange <> Nothing AndAlso Not _readyToChange.Equals(Value) OrElse _
 					Value = Nothing AndAlso _readyToChange <> Nothing Then
 				_readyToChange = Value
-				OnPropertyChanged("ReadyToChange")
 				_items = Nothing
+				OnPropertyChanged("ReadyToChange")
 			End If
 		End Set
 	End Property
@@ -615,8 +615,8 @@ Public Class TransactionStockCountLocationDetail
 					_createDate <> Nothing AndAlso Not _createDate.Equals(Value) OrElse _
 					Value = Nothing AndAlso _createDate <> Nothing Then
 				_createDate = Value
-				OnPropertyChanged("CreateDate")
 				_items = Nothing
+				OnPropertyChanged("CreateDate")
 			End If
 		End Set
 	End Property
@@ -632,8 +632,8 @@ Public Class TransactionStockCountLocationDetail
 					_transactionStockCountLocationID <> Nothing AndAlso Not _transactionStockCountLocationID.Equals(Value) OrElse _
 					Value = Nothing AndAlso _transactionStockCountLocationID <> Nothing Then
 				_transactionStockCountLocationID = Value
-				OnPropertyChanged("TransactionStockCountLocationID")
 				_items = Nothing
+				OnPropertyChanged("TransactionStockCountLocationID")
 			End If
 		End Set
 	End Property
@@ -649,8 +649,8 @@ Public Class TransactionStockCountLocationDetail
 					_transactionStockCountLocationDetailID <> Nothing AndAlso Not _transactionStockCountLocationDetailID.Equals(Value) OrElse _
 					Value = Nothing AndAlso _transactionStockCountLocationDetailID <> Nothing Then
 				_transactionStockCountLocationDetailID = Value
-				OnPropertyChanged("TransactionStockCountLocationDetailID")
 				_items = Nothing
+				OnPropertyChanged("TransactionStockCountLocationDetailID")
 			End If
 		End Set
 	End Property
@@ -669,8 +669,8 @@ Public Class TransactionStockCountLocationDetail
 			If Not _countTime.HasValue AndAlso Value.HasValue OrElse _
 					_countTime.HasValue AndAlso Not _countTime.Value.Equals(CObj(Value)) Then
 				_countTime = Value
-				OnPropertyChanged("CountTime")
 				_items = Nothing
+				OnPropertyChanged("CountTime")
 			End If
 		End Set
 	End Property
@@ -686,8 +686,8 @@ Public Class TransactionStockCountLocationDetail
 			If Not _vendorEntityItemID.HasValue AndAlso Value.HasValue OrElse _
 					_vendorEntityItemID.HasValue AndAlso Not _vendorEntityItemID.Value.Equals(CObj(Value)) Then
 				_vendorEntityItemID = Value
-				OnPropertyChanged("VendorEntityItemID")
 				_items = Nothing
+				OnPropertyChanged("VendorEntityItemID")
 			End If
 		End Set
 	End Property

@@ -40,12 +40,11 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _transactionSummaryID.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_transactionSummaryID) IsNot Nothing Then
                 _transactionSummaryID = Value
-                OnPropertyChanged("TransactionSummaryID")
-                ' The cache is cleared after OnPropertyChanged, not before. A handler that
-                ' reads Items while being notified still gets the dictionary built before this
-                ' change. Every setter in the class follows this order, and only the next read
-                ' of Items after the handler returns sees the new value.
+                ' The cache is cleared before OnPropertyChanged, not after. A handler that
+                ' reads Items while being notified therefore gets the new value. Every setter
+                ' in the class follows this order.
                 _items = Nothing
+                OnPropertyChanged("TransactionSummaryID")
             End If
         End Set
     End Property
@@ -59,8 +58,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _entityID.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing Then
                 _entityID = Value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -74,8 +73,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _entityTypeID.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_entityTypeID) IsNot Nothing Then
                 _entityTypeID = Value
-                OnPropertyChanged("EntityTypeID")
                 _items = Nothing
+                OnPropertyChanged("EntityTypeID")
             End If
         End Set
     End Property
@@ -89,8 +88,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _ownerEntityID.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_ownerEntityID) IsNot Nothing Then
                 _ownerEntityID = Value
-                OnPropertyChanged("OwnerEntityID")
                 _items = Nothing
+                OnPropertyChanged("OwnerEntityID")
             End If
         End Set
     End Property
@@ -109,8 +108,8 @@ Public Class TransactionSummary
                Value IsNot Nothing AndAlso Not _fiscalYear.Equals(Value) OrElse _
                Value Is Nothing AndAlso _fiscalYear IsNot Nothing Then
                 _fiscalYear = Value
-                OnPropertyChanged("FiscalYear")
                 _items = Nothing
+                OnPropertyChanged("FiscalYear")
             End If
         End Set
     End Property
@@ -126,8 +125,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _startDate.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_startDate) IsNot Nothing Then
                 _startDate = Value
-                OnPropertyChanged("StartDate")
                 _items = Nothing
+                OnPropertyChanged("StartDate")
             End If
         End Set
     End Property
@@ -141,8 +140,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _endDate.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_endDate) IsNot Nothing Then
                 _endDate = Value
-                OnPropertyChanged("EndDate")
                 _items = Nothing
+                OnPropertyChanged("EndDate")
             End If
         End Set
     End Property
@@ -156,8 +155,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _periodNo.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_periodNo) IsNot Nothing Then
                 _periodNo = Value
-                OnPropertyChanged("PeriodNo")
                 _items = Nothing
+                OnPropertyChanged("PeriodNo")
             End If
         End Set
     End Property
@@ -174,8 +173,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _salesItemCount.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_salesItemCount) IsNot Nothing Then
                 _salesItemCount = Value
-                OnPropertyChanged("SalesItemCount")
                 _items = Nothing
+                OnPropertyChanged("SalesItemCount")
             End If
         End Set
     End Property
@@ -192,8 +191,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _sales_Incl_GST_INCL.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_sales_Incl_GST_INCL) IsNot Nothing Then
                 _sales_Incl_GST_INCL = Value
-                OnPropertyChanged("Sales_Incl_GST_INCL")
                 _items = Nothing
+                OnPropertyChanged("Sales_Incl_GST_INCL")
             End If
         End Set
     End Property
@@ -207,8 +206,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _sales_Excl_GST_INCL.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_sales_Excl_GST_INCL) IsNot Nothing Then
                 _sales_Excl_GST_INCL = Value
-                OnPropertyChanged("Sales_Excl_GST_INCL")
                 _items = Nothing
+                OnPropertyChanged("Sales_Excl_GST_INCL")
             End If
         End Set
     End Property
@@ -222,8 +221,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _gSTAmount.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_gSTAmount) IsNot Nothing Then
                 _gSTAmount = Value
-                OnPropertyChanged("GSTAmount")
                 _items = Nothing
+                OnPropertyChanged("GSTAmount")
             End If
         End Set
     End Property
@@ -237,8 +236,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _transactionDate.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_transactionDate) IsNot Nothing Then
                 _transactionDate = Value
-                OnPropertyChanged("TransactionDate")
                 _items = Nothing
+                OnPropertyChanged("TransactionDate")
             End If
         End Set
     End Property
@@ -252,8 +251,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _discount.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_discount) IsNot Nothing Then
                 _discount = Value
-                OnPropertyChanged("Discount")
                 _items = Nothing
+                OnPropertyChanged("Discount")
             End If
         End Set
     End Property
@@ -267,8 +266,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _compliment.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_compliment) IsNot Nothing Then
                 _compliment = Value
-                OnPropertyChanged("Compliment")
                 _items = Nothing
+                OnPropertyChanged("Compliment")
             End If
         End Set
     End Property
@@ -282,8 +281,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _free.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_free) IsNot Nothing Then
                 _free = Value
-                OnPropertyChanged("Free")
                 _items = Nothing
+                OnPropertyChanged("Free")
             End If
         End Set
     End Property
@@ -297,8 +296,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _waste.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_waste) IsNot Nothing Then
                 _waste = Value
-                OnPropertyChanged("Waste")
                 _items = Nothing
+                OnPropertyChanged("Waste")
             End If
         End Set
     End Property
@@ -312,8 +311,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _rounding.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_rounding) IsNot Nothing Then
                 _rounding = Value
-                OnPropertyChanged("Rounding")
                 _items = Nothing
+                OnPropertyChanged("Rounding")
             End If
         End Set
     End Property
@@ -327,8 +326,8 @@ Public Class TransactionSummary
                Value IsNot Nothing AndAlso Not _monthName.Equals(Value) OrElse _
                Value Is Nothing AndAlso _monthName IsNot Nothing Then
                 _monthName = Value
-                OnPropertyChanged("MonthName")
                 _items = Nothing
+                OnPropertyChanged("MonthName")
             End If
         End Set
     End Property
@@ -342,8 +341,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _pOSTransactionID.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_pOSTransactionID) IsNot Nothing Then
                 _pOSTransactionID = Value
-                OnPropertyChanged("POSTransactionID")
                 _items = Nothing
+                OnPropertyChanged("POSTransactionID")
             End If
         End Set
     End Property
@@ -357,8 +356,8 @@ Public Class TransactionSummary
                Value IsNot Nothing AndAlso Not _clerkIDName.Equals(Value) OrElse _
                Value Is Nothing AndAlso _clerkIDName IsNot Nothing Then
                 _clerkIDName = Value
-                OnPropertyChanged("ClerkIDName")
                 _items = Nothing
+                OnPropertyChanged("ClerkIDName")
             End If
         End Set
     End Property
@@ -372,8 +371,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _registerNumber.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_registerNumber) IsNot Nothing Then
                 _registerNumber = Value
-                OnPropertyChanged("RegisterNumber")
                 _items = Nothing
+                OnPropertyChanged("RegisterNumber")
             End If
         End Set
     End Property
@@ -387,8 +386,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _dateAdded.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_dateAdded) IsNot Nothing Then
                 _dateAdded = Value
-                OnPropertyChanged("DateAdded")
                 _items = Nothing
+                OnPropertyChanged("DateAdded")
             End If
         End Set
     End Property
@@ -402,8 +401,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _pollPOSID.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_pollPOSID) IsNot Nothing Then
                 _pollPOSID = Value
-                OnPropertyChanged("PollPOSID")
                 _items = Nothing
+                OnPropertyChanged("PollPOSID")
             End If
         End Set
     End Property
@@ -417,8 +416,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _customerInformationID.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_customerInformationID) IsNot Nothing Then
                 _customerInformationID = Value
-                OnPropertyChanged("CustomerInformationID")
                 _items = Nothing
+                OnPropertyChanged("CustomerInformationID")
             End If
         End Set
     End Property
@@ -432,8 +431,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _rewardsSchemeID.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_rewardsSchemeID) IsNot Nothing Then
                 _rewardsSchemeID = Value
-                OnPropertyChanged("RewardsSchemeID")
                 _items = Nothing
+                OnPropertyChanged("RewardsSchemeID")
             End If
         End Set
     End Property
@@ -447,8 +446,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _processComplete.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_processComplete) IsNot Nothing Then
                 _processComplete = Value
-                OnPropertyChanged("ProcessComplete")
                 _items = Nothing
+                OnPropertyChanged("ProcessComplete")
             End If
         End Set
     End Property
@@ -465,8 +464,8 @@ Public Class TransactionSummary
             If Not _processCompleteDate.HasValue AndAlso Value.HasValue OrElse _
                _processCompleteDate.HasValue AndAlso Not _processCompleteDate.Value.Equals(Value) Then
                 _processCompleteDate = Value
-                OnPropertyChanged("ProcessCompleteDate")
                 _items = Nothing
+                OnPropertyChanged("ProcessCompleteDate")
             End If
         End Set
     End Property
@@ -480,8 +479,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _sales_Incl_GST_EXCL.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_sales_Incl_GST_EXCL) IsNot Nothing Then
                 _sales_Incl_GST_EXCL = Value
-                OnPropertyChanged("Sales_Incl_GST_EXCL")
                 _items = Nothing
+                OnPropertyChanged("Sales_Incl_GST_EXCL")
             End If
         End Set
     End Property
@@ -495,8 +494,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _sales_Excl_GST_EXCL.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_sales_Excl_GST_EXCL) IsNot Nothing Then
                 _sales_Excl_GST_EXCL = Value
-                OnPropertyChanged("Sales_Excl_GST_EXCL")
                 _items = Nothing
+                OnPropertyChanged("Sales_Excl_GST_EXCL")
             End If
         End Set
     End Property
@@ -510,8 +509,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _noOfCovers.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_noOfCovers) IsNot Nothing Then
                 _noOfCovers = Value
-                OnPropertyChanged("NoOfCovers")
                 _items = Nothing
+                OnPropertyChanged("NoOfCovers")
             End If
         End Set
     End Property
@@ -525,8 +524,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _processLoyalty.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_processLoyalty) IsNot Nothing Then
                 _processLoyalty = Value
-                OnPropertyChanged("ProcessLoyalty")
                 _items = Nothing
+                OnPropertyChanged("ProcessLoyalty")
             End If
         End Set
     End Property
@@ -539,8 +538,8 @@ Public Class TransactionSummary
             If Not _processLoyaltyDate.HasValue AndAlso Value.HasValue OrElse _
                _processLoyaltyDate.HasValue AndAlso Not _processLoyaltyDate.Value.Equals(Value) Then
                 _processLoyaltyDate = Value
-                OnPropertyChanged("ProcessLoyaltyDate")
                 _items = Nothing
+                OnPropertyChanged("ProcessLoyaltyDate")
             End If
         End Set
     End Property
@@ -554,8 +553,8 @@ Public Class TransactionSummary
                Value IsNot Nothing AndAlso Not _otherInfo1.Equals(Value) OrElse _
                Value Is Nothing AndAlso _otherInfo1 IsNot Nothing Then
                 _otherInfo1 = Value
-                OnPropertyChanged("OtherInfo1")
                 _items = Nothing
+                OnPropertyChanged("OtherInfo1")
             End If
         End Set
     End Property
@@ -569,8 +568,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _currentDayNumber.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_currentDayNumber) IsNot Nothing Then
                 _currentDayNumber = Value
-                OnPropertyChanged("CurrentDayNumber")
                 _items = Nothing
+                OnPropertyChanged("CurrentDayNumber")
             End If
         End Set
     End Property
@@ -584,8 +583,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _currentShiftNumber.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_currentShiftNumber) IsNot Nothing Then
                 _currentShiftNumber = Value
-                OnPropertyChanged("CurrentShiftNumber")
                 _items = Nothing
+                OnPropertyChanged("CurrentShiftNumber")
             End If
         End Set
     End Property
@@ -599,8 +598,8 @@ Public Class TransactionSummary
                Value IsNot Nothing AndAlso Not _otherInfo2.Equals(Value) OrElse _
                Value Is Nothing AndAlso _otherInfo2 IsNot Nothing Then
                 _otherInfo2 = Value
-                OnPropertyChanged("OtherInfo2")
                 _items = Nothing
+                OnPropertyChanged("OtherInfo2")
             End If
         End Set
     End Property
@@ -614,8 +613,8 @@ Public Class TransactionSummary
                Value IsNot Nothing AndAlso Not _otherInfo3.Equals(Value) OrElse _
                Value Is Nothing AndAlso _otherInfo3 IsNot Nothing Then
                 _otherInfo3 = Value
-                OnPropertyChanged("OtherInfo3")
                 _items = Nothing
+                OnPropertyChanged("OtherInfo3")
             End If
         End Set
     End Property
@@ -629,8 +628,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _inOutDel.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_inOutDel) IsNot Nothing Then
                 _inOutDel = Value
-                OnPropertyChanged("InOutDel")
                 _items = Nothing
+                OnPropertyChanged("InOutDel")
             End If
         End Set
     End Property
@@ -643,8 +642,8 @@ Public Class TransactionSummary
             If Not _serviceTime1.HasValue AndAlso Value.HasValue OrElse _
                _serviceTime1.HasValue AndAlso Not _serviceTime1.Value.Equals(Value) Then
                 _serviceTime1 = Value
-                OnPropertyChanged("ServiceTime1")
                 _items = Nothing
+                OnPropertyChanged("ServiceTime1")
             End If
         End Set
     End Property
@@ -657,8 +656,8 @@ Public Class TransactionSummary
             If Not _serviceTime2.HasValue AndAlso Value.HasValue OrElse _
                _serviceTime2.HasValue AndAlso Not _serviceTime2.Value.Equals(Value) Then
                 _serviceTime2 = Value
-                OnPropertyChanged("ServiceTime2")
                 _items = Nothing
+                OnPropertyChanged("ServiceTime2")
             End If
         End Set
     End Property
@@ -671,8 +670,8 @@ Public Class TransactionSummary
             If Not _serviceTime3.HasValue AndAlso Value.HasValue OrElse _
                _serviceTime3.HasValue AndAlso Not _serviceTime3.Value.Equals(Value) Then
                 _serviceTime3 = Value
-                OnPropertyChanged("ServiceTime3")
                 _items = Nothing
+                OnPropertyChanged("ServiceTime3")
             End If
         End Set
     End Property
@@ -688,8 +687,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _countAsTransaction.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_countAsTransaction) IsNot Nothing Then
                 _countAsTransaction = Value
-                OnPropertyChanged("CountAsTransaction")
                 _items = Nothing
+                OnPropertyChanged("CountAsTransaction")
             End If
         End Set
     End Property
@@ -706,8 +705,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _transactionCount.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_transactionCount) IsNot Nothing Then
                 _transactionCount = Value
-                OnPropertyChanged("TransactionCount")
                 _items = Nothing
+                OnPropertyChanged("TransactionCount")
             End If
         End Set
     End Property
@@ -720,8 +719,8 @@ Public Class TransactionSummary
             If Not _businessDay.HasValue AndAlso Value.HasValue OrElse _
                _businessDay.HasValue AndAlso Not _businessDay.Value.Equals(Value) Then
                 _businessDay = Value
-                OnPropertyChanged("BusinessDay")
                 _items = Nothing
+                OnPropertyChanged("BusinessDay")
             End If
         End Set
     End Property
@@ -737,8 +736,8 @@ Public Class TransactionSummary
             If Not _revenueCentreID.HasValue AndAlso Value.HasValue OrElse
                _revenueCentreID.HasValue AndAlso Not _revenueCentreID.Value.Equals(Value) Then
                 _revenueCentreID = Value
-                OnPropertyChanged("RevenueCentreID")
                 _items = Nothing
+                OnPropertyChanged("RevenueCentreID")
             End If
         End Set
     End Property
@@ -752,8 +751,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _nonSales.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_nonSales) IsNot Nothing Then
                 _nonSales = Value
-                OnPropertyChanged("NonSales")
                 _items = Nothing
+                OnPropertyChanged("NonSales")
             End If
         End Set
     End Property
@@ -770,8 +769,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _taxExempt.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_taxExempt) IsNot Nothing Then
                 _taxExempt = Value
-                OnPropertyChanged("TaxExempt")
                 _items = Nothing
+                OnPropertyChanged("TaxExempt")
             End If
         End Set
     End Property
@@ -784,8 +783,8 @@ Public Class TransactionSummary
             If Not _clerkID.HasValue AndAlso Value.HasValue OrElse
                _clerkID.HasValue AndAlso Not _clerkID.Value.Equals(Value) Then
                 _clerkID = Value
-                OnPropertyChanged("ClerkID")
                 _items = Nothing
+                OnPropertyChanged("ClerkID")
             End If
         End Set
     End Property
@@ -798,8 +797,8 @@ Public Class TransactionSummary
             If Not _adjustmentReasonID.HasValue AndAlso Value.HasValue OrElse
                _adjustmentReasonID.HasValue AndAlso Not _adjustmentReasonID.Value.Equals(Value) Then
                 _adjustmentReasonID = Value
-                OnPropertyChanged("AdjustmentReasonID")
                 _items = Nothing
+                OnPropertyChanged("AdjustmentReasonID")
             End If
         End Set
     End Property
@@ -812,8 +811,8 @@ Public Class TransactionSummary
             If Not _transactionVersion.HasValue AndAlso Value.HasValue OrElse
                _transactionVersion.HasValue AndAlso Not _transactionVersion.Value.Equals(Value) Then
                 _transactionVersion = Value
-                OnPropertyChanged("TransactionVersion")
                 _items = Nothing
+                OnPropertyChanged("TransactionVersion")
             End If
         End Set
     End Property
@@ -827,8 +826,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _netSales.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_netSales) IsNot Nothing Then
                 _netSales = Value
-                OnPropertyChanged("NetSales")
                 _items = Nothing
+                OnPropertyChanged("NetSales")
             End If
         End Set
     End Property
@@ -842,8 +841,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _tax.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_tax) IsNot Nothing Then
                 _tax = Value
-                OnPropertyChanged("Tax")
                 _items = Nothing
+                OnPropertyChanged("Tax")
             End If
         End Set
     End Property
@@ -857,8 +856,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _grossSales.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_grossSales) IsNot Nothing Then
                 _grossSales = Value
-                OnPropertyChanged("GrossSales")
                 _items = Nothing
+                OnPropertyChanged("GrossSales")
             End If
         End Set
     End Property
@@ -872,8 +871,8 @@ Public Class TransactionSummary
                CObj(Value) IsNot Nothing AndAlso Not _transactions.Equals(Value) OrElse _
                CObj(Value) Is Nothing AndAlso CObj(_transactions) IsNot Nothing Then
                 _transactions = Value
-                OnPropertyChanged("Transactions")
                 _items = Nothing
+                OnPropertyChanged("Transactions")
             End If
         End Set
     End Property
@@ -887,8 +886,8 @@ Public Class TransactionSummary
                Value IsNot Nothing AndAlso Not _entity.Equals(Value) OrElse _
                Value Is Nothing AndAlso _entity IsNot Nothing Then
                 _entity = Value
-                OnPropertyChanged("Entity")
                 _items = Nothing
+                OnPropertyChanged("Entity")
             End If
         End Set
     End Property
@@ -902,8 +901,8 @@ Public Class TransactionSummary
                 CObj(Value) IsNot Nothing AndAlso Not _isRefund.Equals(Value) OrElse _
                 CObj(Value) Is Nothing AndAlso CObj(_isRefund) IsNot Nothing Then
                 _isRefund = Value
-                OnPropertyChanged("IsRefund")
                 _items = Nothing
+                OnPropertyChanged("IsRefund")
             End If
         End Set
     End Property

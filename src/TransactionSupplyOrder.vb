@@ -980,11 +980,10 @@ Public Class TransactionSupplyOrder
 
         _concatNo = value
 
-        ' The event fires before the cache is cleared. A handler that reads Items while the
-        ' event is running gets the snapshot built before this assignment, if one was built.
-        ' Only reads after the setter returns rebuild the dictionary from the new field values.
-        OnPropertyChanged("ConcatNo")
+        ' The event fires after the cache is cleared. A handler that reads Items while the
+        ' event is running gets the dictionary rebuilt from the new field values.
         _items = Nothing
+        OnPropertyChanged("ConcatNo")
 
       End If
     End Set
@@ -1006,8 +1005,8 @@ Public Class TransactionSupplyOrder
 
         _iTransaction_num = value
 
-        OnPropertyChanged("iTransaction_num")
         _items = Nothing
+        OnPropertyChanged("iTransaction_num")
 
       End If
     End Set
@@ -1025,8 +1024,8 @@ Public Class TransactionSupplyOrder
 
         _iTransaction_typ = value
 
-        OnPropertyChanged("iTransaction_typ")
         _items = Nothing
+        OnPropertyChanged("iTransaction_typ")
 
       End If
     End Set
@@ -1044,8 +1043,8 @@ Public Class TransactionSupplyOrder
 
         _iQuote_num = value
 
-        OnPropertyChanged("iQuote_num")
         _items = Nothing
+        OnPropertyChanged("iQuote_num")
 
       End If
     End Set
@@ -1063,8 +1062,8 @@ Public Class TransactionSupplyOrder
 
         _iOrder_typ = value
 
-        OnPropertyChanged("iOrder_typ")
         _items = Nothing
+        OnPropertyChanged("iOrder_typ")
 
       End If
     End Set
@@ -1082,8 +1081,8 @@ Public Class TransactionSupplyOrder
 
         _iStatus_typ = value
 
-        OnPropertyChanged("iStatus_typ")
         _items = Nothing
+        OnPropertyChanged("iStatus_typ")
 
       End If
     End Set
@@ -1105,8 +1104,8 @@ Public Class TransactionSupplyOrder
 
         _iEntry_dt = value
 
-        OnPropertyChanged("iEntry_dt")
         _items = Nothing
+        OnPropertyChanged("iEntry_dt")
 
       End If
     End Set
@@ -1124,8 +1123,8 @@ Public Class TransactionSupplyOrder
 
         _iApply_dt = value
 
-        OnPropertyChanged("iApply_dt")
         _items = Nothing
+        OnPropertyChanged("iApply_dt")
 
       End If
     End Set
@@ -1143,8 +1142,8 @@ Public Class TransactionSupplyOrder
 
         _iRequired_dt = value
 
-        OnPropertyChanged("iRequired_dt")
         _items = Nothing
+        OnPropertyChanged("iRequired_dt")
 
       End If
     End Set
@@ -1162,8 +1161,8 @@ Public Class TransactionSupplyOrder
 
         _iReceived_dt = value
 
-        OnPropertyChanged("iReceived_dt")
         _items = Nothing
+        OnPropertyChanged("iReceived_dt")
 
       End If
     End Set
@@ -1181,8 +1180,8 @@ Public Class TransactionSupplyOrder
 
         _iDue_dt = value
 
-        OnPropertyChanged("iDue_dt")
         _items = Nothing
+        OnPropertyChanged("iDue_dt")
 
       End If
     End Set
@@ -1204,8 +1203,8 @@ Public Class TransactionSupplyOrder
 
         _sTax_cd = value
 
-        OnPropertyChanged("sTax_cd")
         _items = Nothing
+        OnPropertyChanged("sTax_cd")
 
       End If
     End Set
@@ -1223,8 +1222,8 @@ Public Class TransactionSupplyOrder
 
         _iTerms_cd = value
 
-        OnPropertyChanged("iTerms_cd")
         _items = Nothing
+        OnPropertyChanged("iTerms_cd")
 
       End If
     End Set
@@ -1242,8 +1241,8 @@ Public Class TransactionSupplyOrder
 
         _sPosting_cd = value
 
-        OnPropertyChanged("sPosting_cd")
         _items = Nothing
+        OnPropertyChanged("sPosting_cd")
 
       End If
     End Set
@@ -1261,8 +1260,8 @@ Public Class TransactionSupplyOrder
 
         _sSalesrep_cd = value
 
-        OnPropertyChanged("sSalesrep_cd")
         _items = Nothing
+        OnPropertyChanged("sSalesrep_cd")
 
       End If
     End Set
@@ -1280,8 +1279,8 @@ Public Class TransactionSupplyOrder
 
         _sDunn_cd = value
 
-        OnPropertyChanged("sDunn_cd")
         _items = Nothing
+        OnPropertyChanged("sDunn_cd")
 
       End If
     End Set
@@ -1299,8 +1298,8 @@ Public Class TransactionSupplyOrder
 
         _sPrice_cd = value
 
-        OnPropertyChanged("sPrice_cd")
         _items = Nothing
+        OnPropertyChanged("sPrice_cd")
 
       End If
     End Set
@@ -1322,8 +1321,8 @@ Public Class TransactionSupplyOrder
 
         _mTaxable_amt = value
 
-        OnPropertyChanged("mTaxable_amt")
         _items = Nothing
+        OnPropertyChanged("mTaxable_amt")
 
       End If
     End Set
@@ -1341,8 +1340,8 @@ Public Class TransactionSupplyOrder
 
         _mNonTaxable_amt = value
 
-        OnPropertyChanged("mNonTaxable_amt")
         _items = Nothing
+        OnPropertyChanged("mNonTaxable_amt")
 
       End If
     End Set
@@ -1360,8 +1359,8 @@ Public Class TransactionSupplyOrder
 
         _mTax_amt = value
 
-        OnPropertyChanged("mTax_amt")
         _items = Nothing
+        OnPropertyChanged("mTax_amt")
 
       End If
     End Set
@@ -1379,8 +1378,8 @@ Public Class TransactionSupplyOrder
 
         _mFreight_amt = value
 
-        OnPropertyChanged("mFreight_amt")
         _items = Nothing
+        OnPropertyChanged("mFreight_amt")
 
       End If
     End Set
@@ -1402,8 +1401,8 @@ Public Class TransactionSupplyOrder
 
         _mTotal_amt = value
 
-        OnPropertyChanged("mTotal_amt")
         _items = Nothing
+        OnPropertyChanged("mTotal_amt")
 
       End If
     End Set
@@ -1421,8 +1420,8 @@ Public Class TransactionSupplyOrder
 
         _mPaid_amt = value
 
-        OnPropertyChanged("mPaid_amt")
         _items = Nothing
+        OnPropertyChanged("mPaid_amt")
 
       End If
     End Set
@@ -1440,8 +1439,8 @@ Public Class TransactionSupplyOrder
 
         _mDue_amt = value
 
-        OnPropertyChanged("mDue_amt")
         _items = Nothing
+        OnPropertyChanged("mDue_amt")
 
       End If
     End Set
@@ -1462,8 +1461,8 @@ Public Class TransactionSupplyOrder
 
         _mBlanket_amt = value
 
-        OnPropertyChanged("mBlanket_amt")
         _items = Nothing
+        OnPropertyChanged("mBlanket_amt")
 
       End If
     End Set
@@ -1481,8 +1480,8 @@ Public Class TransactionSupplyOrder
 
         _mShipped_amt = value
 
-        OnPropertyChanged("mShipped_amt")
         _items = Nothing
+        OnPropertyChanged("mShipped_amt")
 
       End If
     End Set
@@ -1500,8 +1499,8 @@ Public Class TransactionSupplyOrder
 
         _mDiscount_amt = value
 
-        OnPropertyChanged("mDiscount_amt")
         _items = Nothing
+        OnPropertyChanged("mDiscount_amt")
 
       End If
     End Set
@@ -1523,8 +1522,8 @@ Public Class TransactionSupplyOrder
 
         _fTax_pc = value
 
-        OnPropertyChanged("fTax_pc")
         _items = Nothing
+        OnPropertyChanged("fTax_pc")
 
       End If
     End Set
@@ -1542,8 +1541,8 @@ Public Class TransactionSupplyOrder
 
         _sCustomer_cd = value
 
-        OnPropertyChanged("sCustomer_cd")
         _items = Nothing
+        OnPropertyChanged("sCustomer_cd")
 
       End If
     End Set
@@ -1561,8 +1560,8 @@ Public Class TransactionSupplyOrder
 
         _sCustomer_nm = value
 
-        OnPropertyChanged("sCustomer_nm")
         _items = Nothing
+        OnPropertyChanged("sCustomer_nm")
 
       End If
     End Set
@@ -1580,8 +1579,8 @@ Public Class TransactionSupplyOrder
 
         _sCustomerAttn = value
 
-        OnPropertyChanged("sCustomerAttn")
         _items = Nothing
+        OnPropertyChanged("sCustomerAttn")
 
       End If
     End Set
@@ -1599,8 +1598,8 @@ Public Class TransactionSupplyOrder
 
         _sCustomerAddress1 = value
 
-        OnPropertyChanged("sCustomerAddress1")
         _items = Nothing
+        OnPropertyChanged("sCustomerAddress1")
 
       End If
     End Set
@@ -1618,8 +1617,8 @@ Public Class TransactionSupplyOrder
 
         _sCustomerAddress2 = value
 
-        OnPropertyChanged("sCustomerAddress2")
         _items = Nothing
+        OnPropertyChanged("sCustomerAddress2")
 
       End If
     End Set
@@ -1637,8 +1636,8 @@ Public Class TransactionSupplyOrder
 
         _sCustomerAddress3 = value
 
-        OnPropertyChanged("sCustomerAddress3")
         _items = Nothing
+        OnPropertyChanged("sCustomerAddress3")
 
       End If
     End Set
@@ -1656,8 +1655,8 @@ Public Class TransactionSupplyOrder
 
         _sShipTo_cd = value
 
-        OnPropertyChanged("sShipTo_cd")
         _items = Nothing
+        OnPropertyChanged("sShipTo_cd")
 
       End If
     End Set
@@ -1675,8 +1674,8 @@ Public Class TransactionSupplyOrder
 
         _sShipToAttn = value
 
-        OnPropertyChanged("sShipToAttn")
         _items = Nothing
+        OnPropertyChanged("sShipToAttn")
 
       End If
     End Set
@@ -1694,8 +1693,8 @@ Public Class TransactionSupplyOrder
 
         _sShipTo_nm = value
 
-        OnPropertyChanged("sShipTo_nm")
         _items = Nothing
+        OnPropertyChanged("sShipTo_nm")
 
       End If
     End Set
@@ -1713,8 +1712,8 @@ Public Class TransactionSupplyOrder
 
         _sShipToAddress1 = value
 
-        OnPropertyChanged("sShipToAddress1")
         _items = Nothing
+        OnPropertyChanged("sShipToAddress1")
 
       End If
     End Set
@@ -1732,8 +1731,8 @@ Public Class TransactionSupplyOrder
 
         _sShipToAddress2 = value
 
-        OnPropertyChanged("sShipToAddress2")
         _items = Nothing
+        OnPropertyChanged("sShipToAddress2")
 
       End If
     End Set
@@ -1751,8 +1750,8 @@ Public Class TransactionSupplyOrder
 
         _sShipToAddress3 = value
 
-        OnPropertyChanged("sShipToAddress3")
         _items = Nothing
+        OnPropertyChanged("sShipToAddress3")
 
       End If
     End Set
@@ -1770,8 +1769,8 @@ Public Class TransactionSupplyOrder
 
         _sYourReference = value
 
-        OnPropertyChanged("sYourReference")
         _items = Nothing
+        OnPropertyChanged("sYourReference")
 
       End If
     End Set
@@ -1789,8 +1788,8 @@ Public Class TransactionSupplyOrder
 
         _sComment = value
 
-        OnPropertyChanged("sComment")
         _items = Nothing
+        OnPropertyChanged("sComment")
 
       End If
     End Set
@@ -1808,8 +1807,8 @@ Public Class TransactionSupplyOrder
 
         _sVia_cd = value
 
-        OnPropertyChanged("sVia_cd")
         _items = Nothing
+        OnPropertyChanged("sVia_cd")
 
       End If
     End Set
@@ -1827,8 +1826,8 @@ Public Class TransactionSupplyOrder
 
         _sFob_cd = value
 
-        OnPropertyChanged("sFob_cd")
         _items = Nothing
+        OnPropertyChanged("sFob_cd")
 
       End If
     End Set
@@ -1846,8 +1845,8 @@ Public Class TransactionSupplyOrder
 
         _sLocation_cd = value
 
-        OnPropertyChanged("sLocation_cd")
         _items = Nothing
+        OnPropertyChanged("sLocation_cd")
 
       End If
     End Set
@@ -1865,8 +1864,8 @@ Public Class TransactionSupplyOrder
 
         _iToApprove_num = value
 
-        OnPropertyChanged("iToApprove_num")
         _items = Nothing
+        OnPropertyChanged("iToApprove_num")
 
       End If
     End Set
@@ -1884,8 +1883,8 @@ Public Class TransactionSupplyOrder
 
         _iNextLine_id = value
 
-        OnPropertyChanged("iNextLine_id")
         _items = Nothing
+        OnPropertyChanged("iNextLine_id")
 
       End If
     End Set
@@ -1903,8 +1902,8 @@ Public Class TransactionSupplyOrder
 
         _sReference = value
 
-        OnPropertyChanged("sReference")
         _items = Nothing
+        OnPropertyChanged("sReference")
 
       End If
     End Set
@@ -1922,8 +1921,8 @@ Public Class TransactionSupplyOrder
 
         _sUserApproved = value
 
-        OnPropertyChanged("sUserApproved")
         _items = Nothing
+        OnPropertyChanged("sUserApproved")
 
       End If
     End Set
@@ -1941,8 +1940,8 @@ Public Class TransactionSupplyOrder
 
         _iRecurring_typ = value
 
-        OnPropertyChanged("iRecurring_typ")
         _items = Nothing
+        OnPropertyChanged("iRecurring_typ")
 
       End If
     End Set
@@ -1960,8 +1959,8 @@ Public Class TransactionSupplyOrder
 
         _iToRecur_num = value
 
-        OnPropertyChanged("iToRecur_num")
         _items = Nothing
+        OnPropertyChanged("iToRecur_num")
 
       End If
     End Set
@@ -1983,8 +1982,8 @@ Public Class TransactionSupplyOrder
 
         _iToRecur_dt = value
 
-        OnPropertyChanged("iToRecur_dt")
         _items = Nothing
+        OnPropertyChanged("iToRecur_dt")
 
       End If
     End Set
@@ -2002,8 +2001,8 @@ Public Class TransactionSupplyOrder
 
         _iSplitComm_fl = value
 
-        OnPropertyChanged("iSplitComm_fl")
         _items = Nothing
+        OnPropertyChanged("iSplitComm_fl")
 
       End If
     End Set
@@ -2021,8 +2020,8 @@ Public Class TransactionSupplyOrder
 
         _iPrinted_num = value
 
-        OnPropertyChanged("iPrinted_num")
         _items = Nothing
+        OnPropertyChanged("iPrinted_num")
 
       End If
     End Set
@@ -2040,8 +2039,8 @@ Public Class TransactionSupplyOrder
 
         _iToBeInvoiced_num = value
 
-        OnPropertyChanged("iToBeInvoiced_num")
         _items = Nothing
+        OnPropertyChanged("iToBeInvoiced_num")
 
       End If
     End Set
@@ -2059,8 +2058,8 @@ Public Class TransactionSupplyOrder
 
         _iInvoiced_num = value
 
-        OnPropertyChanged("iInvoiced_num")
         _items = Nothing
+        OnPropertyChanged("iInvoiced_num")
 
       End If
     End Set
@@ -2078,8 +2077,8 @@ Public Class TransactionSupplyOrder
 
         _iSource_typ = value
 
-        OnPropertyChanged("iSource_typ")
         _items = Nothing
+        OnPropertyChanged("iSource_typ")
 
       End If
     End Set
@@ -2097,8 +2096,8 @@ Public Class TransactionSupplyOrder
 
         _iSource_num = value
 
-        OnPropertyChanged("iSource_num")
         _items = Nothing
+        OnPropertyChanged("iSource_num")
 
       End If
     End Set
@@ -2116,8 +2115,8 @@ Public Class TransactionSupplyOrder
 
         _dtPost_dt = value
 
-        OnPropertyChanged("dtPost_dt")
         _items = Nothing
+        OnPropertyChanged("dtPost_dt")
 
       End If
     End Set
@@ -2135,8 +2134,8 @@ Public Class TransactionSupplyOrder
 
         _dtLastUpdate_dt = value
 
-        OnPropertyChanged("dtLastUpdate_dt")
         _items = Nothing
+        OnPropertyChanged("dtLastUpdate_dt")
 
       End If
     End Set
@@ -2158,8 +2157,8 @@ Public Class TransactionSupplyOrder
 
         _entityID = value
 
-        OnPropertyChanged("EntityID")
         _items = Nothing
+        OnPropertyChanged("EntityID")
 
       End If
     End Set
@@ -2177,8 +2176,8 @@ Public Class TransactionSupplyOrder
 
         _sCommentForOrder = value
 
-        OnPropertyChanged("sCommentForOrder")
         _items = Nothing
+        OnPropertyChanged("sCommentForOrder")
 
       End If
     End Set
@@ -2196,8 +2195,8 @@ Public Class TransactionSupplyOrder
 
         _sStatus = value
 
-        OnPropertyChanged("sStatus")
         _items = Nothing
+        OnPropertyChanged("sStatus")
 
       End If
     End Set
@@ -2215,8 +2214,8 @@ Public Class TransactionSupplyOrder
 
         _iShipmentOrder = value
 
-        OnPropertyChanged("iShipmentOrder")
         _items = Nothing
+        OnPropertyChanged("iShipmentOrder")
 
       End If
     End Set
@@ -2234,8 +2233,8 @@ Public Class TransactionSupplyOrder
 
         _sOrderNote = value
 
-        OnPropertyChanged("sOrderNote")
         _items = Nothing
+        OnPropertyChanged("sOrderNote")
 
       End If
     End Set
@@ -2257,8 +2256,8 @@ Public Class TransactionSupplyOrder
 
         _sVendor_cd = value
 
-        OnPropertyChanged("sVendor_cd")
         _items = Nothing
+        OnPropertyChanged("sVendor_cd")
 
       End If
     End Set
@@ -2276,8 +2275,8 @@ Public Class TransactionSupplyOrder
 
         _sVendor_nm = value
 
-        OnPropertyChanged("sVendor_nm")
         _items = Nothing
+        OnPropertyChanged("sVendor_nm")
 
       End If
     End Set
@@ -2295,8 +2294,8 @@ Public Class TransactionSupplyOrder
 
         _sVendorAttn = value
 
-        OnPropertyChanged("sVendorAttn")
         _items = Nothing
+        OnPropertyChanged("sVendorAttn")
 
       End If
     End Set
@@ -2314,8 +2313,8 @@ Public Class TransactionSupplyOrder
 
         _sVendorAddress1 = value
 
-        OnPropertyChanged("sVendorAddress1")
         _items = Nothing
+        OnPropertyChanged("sVendorAddress1")
 
       End If
     End Set
@@ -2333,8 +2332,8 @@ Public Class TransactionSupplyOrder
 
         _sVendorAddress2 = value
 
-        OnPropertyChanged("sVendorAddress2")
         _items = Nothing
+        OnPropertyChanged("sVendorAddress2")
 
       End If
     End Set
@@ -2352,8 +2351,8 @@ Public Class TransactionSupplyOrder
 
         _sVendorAddress3 = value
 
-        OnPropertyChanged("sVendorAddress3")
         _items = Nothing
+        OnPropertyChanged("sVendorAddress3")
 
       End If
     End Set
@@ -2375,8 +2374,8 @@ Public Class TransactionSupplyOrder
 
         _distributionPrintOrder = value
 
-        OnPropertyChanged("DistributionPrintOrder")
         _items = Nothing
+        OnPropertyChanged("DistributionPrintOrder")
 
       End If
     End Set
@@ -2398,8 +2397,8 @@ Public Class TransactionSupplyOrder
 
         _distributionPrintOrderDate = value
 
-        OnPropertyChanged("DistributionPrintOrderDate")
         _items = Nothing
+        OnPropertyChanged("DistributionPrintOrderDate")
 
       End If
     End Set
@@ -2417,8 +2416,8 @@ Public Class TransactionSupplyOrder
 
         _distributionPrintOrderBy = value
 
-        OnPropertyChanged("DistributionPrintOrderBy")
         _items = Nothing
+        OnPropertyChanged("DistributionPrintOrderBy")
 
       End If
     End Set
@@ -2436,8 +2435,8 @@ Public Class TransactionSupplyOrder
 
         _distributionVendorAcknowledge = value
 
-        OnPropertyChanged("DistributionVendorAcknowledge")
         _items = Nothing
+        OnPropertyChanged("DistributionVendorAcknowledge")
 
       End If
     End Set
@@ -2455,8 +2454,8 @@ Public Class TransactionSupplyOrder
 
         _distributionVendorAcknowledgeDate = value
 
-        OnPropertyChanged("DistributionVendorAcknowledgeDate")
         _items = Nothing
+        OnPropertyChanged("DistributionVendorAcknowledgeDate")
 
       End If
     End Set
@@ -2474,8 +2473,8 @@ Public Class TransactionSupplyOrder
 
         _distributionVendorAcknowledgeBy = value
 
-        OnPropertyChanged("DistributionVendorAcknowledgeBy")
         _items = Nothing
+        OnPropertyChanged("DistributionVendorAcknowledgeBy")
 
       End If
     End Set
@@ -2493,8 +2492,8 @@ Public Class TransactionSupplyOrder
 
         _distributionGoodsDispatched = value
 
-        OnPropertyChanged("DistributionGoodsDispatched")
         _items = Nothing
+        OnPropertyChanged("DistributionGoodsDispatched")
 
       End If
     End Set
@@ -2512,8 +2511,8 @@ Public Class TransactionSupplyOrder
 
         _distributionGoodsDispatchedDate = value
 
-        OnPropertyChanged("DistributionGoodsDispatchedDate")
         _items = Nothing
+        OnPropertyChanged("DistributionGoodsDispatchedDate")
 
       End If
     End Set
@@ -2531,8 +2530,8 @@ Public Class TransactionSupplyOrder
 
         _distributionGoodsDispatchedBy = value
 
-        OnPropertyChanged("DistributionGoodsDispatchedBy")
         _items = Nothing
+        OnPropertyChanged("DistributionGoodsDispatchedBy")
 
       End If
     End Set
@@ -2550,8 +2549,8 @@ Public Class TransactionSupplyOrder
 
         _distributionGoodsReceived = value
 
-        OnPropertyChanged("DistributionGoodsReceived")
         _items = Nothing
+        OnPropertyChanged("DistributionGoodsReceived")
 
       End If
     End Set
@@ -2569,8 +2568,8 @@ Public Class TransactionSupplyOrder
 
         _distributionGoodsReceivedDate = value
 
-        OnPropertyChanged("DistributionGoodsReceivedDate")
         _items = Nothing
+        OnPropertyChanged("DistributionGoodsReceivedDate")
 
       End If
     End Set
@@ -2588,8 +2587,8 @@ Public Class TransactionSupplyOrder
 
         _distributionGoodsReceivedBy = value
 
-        OnPropertyChanged("DistributionGoodsReceivedBy")
         _items = Nothing
+        OnPropertyChanged("DistributionGoodsReceivedBy")
 
       End If
     End Set
@@ -2607,8 +2606,8 @@ Public Class TransactionSupplyOrder
 
         _transactionSalesOrderID = value
 
-        OnPropertyChanged("TransactionSalesOrderID")
         _items = Nothing
+        OnPropertyChanged("TransactionSalesOrderID")
 
       End If
     End Set
@@ -2626,8 +2625,8 @@ Public Class TransactionSupplyOrder
 
         _distributionPrintInvoice = value
 
-        OnPropertyChanged("DistributionPrintInvoice")
         _items = Nothing
+        OnPropertyChanged("DistributionPrintInvoice")
 
       End If
     End Set
@@ -2645,8 +2644,8 @@ Public Class TransactionSupplyOrder
 
         _distributionPrintInvoiceDate = value
 
-        OnPropertyChanged("DistributionPrintInvoiceDate")
         _items = Nothing
+        OnPropertyChanged("DistributionPrintInvoiceDate")
 
       End If
     End Set
@@ -2664,8 +2663,8 @@ Public Class TransactionSupplyOrder
 
         _distributionPrintInvoiceBy = value
 
-        OnPropertyChanged("DistributionPrintInvoiceBy")
         _items = Nothing
+        OnPropertyChanged("DistributionPrintInvoiceBy")
 
       End If
     End Set
@@ -2687,8 +2686,8 @@ Public Class TransactionSupplyOrder
 
         _distributionAuthorised = value
 
-        OnPropertyChanged("DistributionAuthorised")
         _items = Nothing
+        OnPropertyChanged("DistributionAuthorised")
 
       End If
     End Set
@@ -2706,8 +2705,8 @@ Public Class TransactionSupplyOrder
 
         _distributionAuthorisedBy = value
 
-        OnPropertyChanged("DistributionAuthorisedBy")
         _items = Nothing
+        OnPropertyChanged("DistributionAuthorisedBy")
 
       End If
     End Set
@@ -2725,8 +2724,8 @@ Public Class TransactionSupplyOrder
 
         _distributionAuthoriseDate = value
 
-        OnPropertyChanged("DistributionAuthoriseDate")
         _items = Nothing
+        OnPropertyChanged("DistributionAuthoriseDate")
 
       End If
     End Set
@@ -2744,8 +2743,8 @@ Public Class TransactionSupplyOrder
 
         _sLastUpdate_id = value
 
-        OnPropertyChanged("sLastUpdate_id")
         _items = Nothing
+        OnPropertyChanged("sLastUpdate_id")
 
       End If
     End Set
@@ -2763,8 +2762,8 @@ Public Class TransactionSupplyOrder
 
         _distributionPayment = value
 
-        OnPropertyChanged("DistributionPayment")
         _items = Nothing
+        OnPropertyChanged("DistributionPayment")
 
       End If
     End Set
@@ -2782,8 +2781,8 @@ Public Class TransactionSupplyOrder
 
         _distributionPaymentBy = value
 
-        OnPropertyChanged("DistributionPaymentBy")
         _items = Nothing
+        OnPropertyChanged("DistributionPaymentBy")
 
       End If
     End Set
@@ -2801,8 +2800,8 @@ Public Class TransactionSupplyOrder
 
         _distributionPaymentDate = value
 
-        OnPropertyChanged("DistributionPaymentDate")
         _items = Nothing
+        OnPropertyChanged("DistributionPaymentDate")
 
       End If
     End Set
@@ -2820,8 +2819,8 @@ Public Class TransactionSupplyOrder
 
         _blanketOrderNo = value
 
-        OnPropertyChanged("BlanketOrderNo")
         _items = Nothing
+        OnPropertyChanged("BlanketOrderNo")
 
       End If
     End Set
@@ -2842,8 +2841,8 @@ Public Class TransactionSupplyOrder
 
         _createdFromOrder = value
 
-        OnPropertyChanged("CreatedFromOrder")
         _items = Nothing
+        OnPropertyChanged("CreatedFromOrder")
 
       End If
     End Set
@@ -2860,8 +2859,8 @@ Public Class TransactionSupplyOrder
 
         _consolidatedInvoiceNum = value
 
-        OnPropertyChanged("ConsolidatedInvoiceNum")
         _items = Nothing
+        OnPropertyChanged("ConsolidatedInvoiceNum")
 
       End If
     End Set
@@ -2878,8 +2877,8 @@ Public Class TransactionSupplyOrder
 
         _approvedForPayment = value
 
-        OnPropertyChanged("ApprovedForPayment")
         _items = Nothing
+        OnPropertyChanged("ApprovedForPayment")
 
       End If
     End Set
@@ -2896,8 +2895,8 @@ Public Class TransactionSupplyOrder
 
         _invoiceReconComment = value
 
-        OnPropertyChanged("InvoiceReconComment")
         _items = Nothing
+        OnPropertyChanged("InvoiceReconComment")
 
       End If
     End Set
@@ -2914,8 +2913,8 @@ Public Class TransactionSupplyOrder
 
         _invoiceAmount = value
 
-        OnPropertyChanged("InvoiceAmount")
         _items = Nothing
+        OnPropertyChanged("InvoiceAmount")
 
       End If
     End Set
@@ -2932,8 +2931,8 @@ Public Class TransactionSupplyOrder
 
         _invoiceTaxAmount = value
 
-        OnPropertyChanged("InvoiceTaxAmount")
         _items = Nothing
+        OnPropertyChanged("InvoiceTaxAmount")
 
       End If
     End Set
@@ -2953,8 +2952,8 @@ Public Class TransactionSupplyOrder
 
         _overWriteTax = value
 
-        OnPropertyChanged("OverWriteTax")
         _items = Nothing
+        OnPropertyChanged("OverWriteTax")
 
       End If
     End Set
@@ -2971,8 +2970,8 @@ Public Class TransactionSupplyOrder
 
         _freightTaxable = value
 
-        OnPropertyChanged("FreightTaxable")
         _items = Nothing
+        OnPropertyChanged("FreightTaxable")
 
       End If
     End Set
@@ -2989,8 +2988,8 @@ Public Class TransactionSupplyOrder
 
         _mFreightTax_amt = value
 
-        OnPropertyChanged("mFreightTax_amt")
         _items = Nothing
+        OnPropertyChanged("mFreightTax_amt")
 
       End If
     End Set
@@ -3007,8 +3006,8 @@ Public Class TransactionSupplyOrder
 
         _orderClassID = value
 
-        OnPropertyChanged("OrderClassID")
         _items = Nothing
+        OnPropertyChanged("OrderClassID")
 
       End If
     End Set
@@ -3025,8 +3024,8 @@ Public Class TransactionSupplyOrder
 
         _tranCount = value
 
-        OnPropertyChanged("TranCount")
         _items = Nothing
+        OnPropertyChanged("TranCount")
 
       End If
     End Set
@@ -3047,8 +3046,8 @@ Public Class TransactionSupplyOrder
 
         _tranMin = value
 
-        OnPropertyChanged("TranMin")
         _items = Nothing
+        OnPropertyChanged("TranMin")
 
       End If
     End Set
@@ -3065,8 +3064,8 @@ Public Class TransactionSupplyOrder
 
         _tranMax = value
 
-        OnPropertyChanged("TranMax")
         _items = Nothing
+        OnPropertyChanged("TranMax")
 
       End If
     End Set
@@ -3084,8 +3083,8 @@ Public Class TransactionSupplyOrder
         ' There is no sentinel for this field. Zero is the unset value, and setting zero on a
         ' new instance raises no event.
         _extendScheduleReceiveDateByHour = value
-        OnPropertyChanged("ExtendScheduleReceiveDateByHour")
         _items = Nothing
+        OnPropertyChanged("ExtendScheduleReceiveDateByHour")
 
       End If
     End Set
@@ -3102,8 +3101,8 @@ Public Class TransactionSupplyOrder
 
         _receivingComments = value
 
-        OnPropertyChanged("ReceivingComments")
         _items = Nothing
+        OnPropertyChanged("ReceivingComments")
 
       End If
     End Set
@@ -3124,8 +3123,8 @@ Public Class TransactionSupplyOrder
 
         _title = value
 
-        OnPropertyChanged("Title")
         _items = Nothing
+        OnPropertyChanged("Title")
 
       End If
     End Set
@@ -3146,8 +3145,8 @@ Public Class TransactionSupplyOrder
 
         _splitOrder = value
 
-        OnPropertyChanged("SplitOrder")
         _items = Nothing
+        OnPropertyChanged("SplitOrder")
 
       End If
     End Set
@@ -3169,8 +3168,8 @@ Public Class TransactionSupplyOrder
 
         _parentOrderID = value
 
-        OnPropertyChanged("ParentOrderID")
         _items = Nothing
+        OnPropertyChanged("ParentOrderID")
 
       End If
     End Set
@@ -3190,8 +3189,8 @@ Public Class TransactionSupplyOrder
 
         _originalApplyDate = value
 
-        OnPropertyChanged("OriginalApplyDate")
         _items = Nothing
+        OnPropertyChanged("OriginalApplyDate")
 
       End If
     End Set
@@ -3212,8 +3211,8 @@ Public Class TransactionSupplyOrder
 
         _receivedShippingNotification = value
 
-        OnPropertyChanged("ReceivedShippingNotification")
         _items = Nothing
+        OnPropertyChanged("ReceivedShippingNotification")
 
       End If
     End Set
@@ -3234,8 +3233,8 @@ Public Class TransactionSupplyOrder
 
         _autoStatus = value
 
-        OnPropertyChanged("AutoStatus")
         _items = Nothing
+        OnPropertyChanged("AutoStatus")
 
       End If
     End Set

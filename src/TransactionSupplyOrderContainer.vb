@@ -130,8 +130,8 @@ Partial Public Class TransactionSupplyOrderContainer
 			' read rebuild from the current fields.
 			If Not _transactionSupplyOrderContainerID.Equals(value) Then
 				_transactionSupplyOrderContainerID = value
-				OnPropertyChanged("TransactionSupplyOrderContainerID")
 				_items = Nothing
+				OnPropertyChanged("TransactionSupplyOrderContainerID")
 			End If
 		End Set
 	End Property
@@ -143,8 +143,8 @@ Partial Public Class TransactionSupplyOrderContainer
 		Set(value As Long)
 			If Not _iTransaction_num.Equals(value) Then
 				_iTransaction_num = value
-				OnPropertyChanged("iTransaction_num")
 				_items = Nothing
+				OnPropertyChanged("iTransaction_num")
 			End If
 		End Set
 	End Property
@@ -159,8 +159,8 @@ Partial Public Class TransactionSupplyOrderContainer
 			' Nothing. The comparison is ordinal and case-sensitive.
 			If (_itemCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso _itemCode IsNot Nothing) Then
 				_itemCode = value
-				OnPropertyChanged("ItemCode")
 				_items = Nothing
+				OnPropertyChanged("ItemCode")
 			End If
 		End Set
 	End Property
@@ -172,8 +172,8 @@ Partial Public Class TransactionSupplyOrderContainer
 		Set(value As Date)
 			If Not _entryDate.Equals(value) Then
 				_entryDate = value
-				OnPropertyChanged("EntryDate")
 				_items = Nothing
+				OnPropertyChanged("EntryDate")
 			End If
 		End Set
 	End Property
@@ -185,8 +185,8 @@ Partial Public Class TransactionSupplyOrderContainer
 		Set(value As String)
 			If (_description Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _description.Equals(value)) OrElse (value Is Nothing AndAlso _description IsNot Nothing) Then
 				_description = value
-				OnPropertyChanged("Description")
 				_items = Nothing
+				OnPropertyChanged("Description")
 			End If
 		End Set
 	End Property
@@ -198,8 +198,8 @@ Partial Public Class TransactionSupplyOrderContainer
 		Set(value As Double)
 			If Not _shipped_qty.Equals(value) Then
 				_shipped_qty = value
-				OnPropertyChanged("Shipped_qty")
 				_items = Nothing
+				OnPropertyChanged("Shipped_qty")
 			End If
 		End Set
 	End Property
@@ -211,8 +211,8 @@ Partial Public Class TransactionSupplyOrderContainer
 		Set(value As Double)
 			If Not _returned_qty.Equals(value) Then
 				_returned_qty = value
-				OnPropertyChanged("Returned_qty")
 				_items = Nothing
+				OnPropertyChanged("Returned_qty")
 			End If
 		End Set
 	End Property
@@ -224,8 +224,8 @@ Partial Public Class TransactionSupplyOrderContainer
 		Set(value As Long)
 			If Not _entityID.Equals(value) Then
 				_entityID = value
-				OnPropertyChanged("EntityID")
 				_items = Nothing
+				OnPropertyChanged("EntityID")
 			End If
 		End Set
 	End Property
@@ -237,8 +237,8 @@ Partial Public Class TransactionSupplyOrderContainer
 		Set(value As Long)
 			If Not _itemID.Equals(value) Then
 				_itemID = value
-				OnPropertyChanged("ItemID")
 				_items = Nothing
+				OnPropertyChanged("ItemID")
 			End If
 		End Set
 	End Property
@@ -250,8 +250,8 @@ Partial Public Class TransactionSupplyOrderContainer
 		Set(value As Boolean)
 			If Not _remove.Equals(value) Then
 				_remove = value
-				OnPropertyChanged("Remove")
 				_items = Nothing
+				OnPropertyChanged("Remove")
 			End If
 		End Set
 	End Property

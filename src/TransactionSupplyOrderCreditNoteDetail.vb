@@ -299,11 +299,11 @@ Public Class TransactionSupplyOrderCreditNoteDetail
             ' Integer, Double and Decimal setter below.
             If CObj(Me._transactionSupplyOrderCreditNoteDetailID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not Me._transactionSupplyOrderCreditNoteDetailID.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._transactionSupplyOrderCreditNoteDetailID) IsNot Nothing) Then
                 Me._transactionSupplyOrderCreditNoteDetailID = value
-                OnPropertyChanged("TransactionSupplyOrderCreditNoteDetailID")
                 ' Drops the cached Items dictionary so the next read of Items rebuilds it with
                 ' the new value. Every setter must do this, or Items would keep returning
                 ' values from before the change.
                 Me._items = Nothing
+                OnPropertyChanged("TransactionSupplyOrderCreditNoteDetailID")
             End If
         End Set
     End Property
@@ -315,8 +315,8 @@ Public Class TransactionSupplyOrderCreditNoteDetail
         Set(ByVal value As Long)
             If CObj(Me._transactionSupplyOrderCreditNoteID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not Me._transactionSupplyOrderCreditNoteID.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._transactionSupplyOrderCreditNoteID) IsNot Nothing) Then
                 Me._transactionSupplyOrderCreditNoteID = value
-                OnPropertyChanged("TransactionSupplyOrderCreditNoteID")
                 Me._items = Nothing
+                OnPropertyChanged("TransactionSupplyOrderCreditNoteID")
             End If
         End Set
     End Property
@@ -328,8 +328,8 @@ Public Class TransactionSupplyOrderCreditNoteDetail
         Set(ByVal value As Long)
             If CObj(Me._transactionSupplyOrderDetailID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not Me._transactionSupplyOrderDetailID.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._transactionSupplyOrderDetailID) IsNot Nothing) Then
                 Me._transactionSupplyOrderDetailID = value
-                OnPropertyChanged("TransactionSupplyOrderDetailID")
                 Me._items = Nothing
+                OnPropertyChanged("TransactionSupplyOrderDetailID")
             End If
         End Set
     End Property
@@ -341,8 +341,8 @@ Public Class TransactionSupplyOrderCreditNoteDetail
         Set(ByVal value As Integer)
             If CObj(Me._iTransaction_num) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not Me._iTransaction_num.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._iTransaction_num) IsNot Nothing) Then
                 Me._iTransaction_num = value
-                OnPropertyChanged("iTransaction_num")
                 Me._items = Nothing
+                OnPropertyChanged("iTransaction_num")
             End If
         End Set
     End Property
@@ -357,8 +357,8 @@ Public Class TransactionSupplyOrderCreditNoteDetail
             ' between Nothing and String.Empty also counts as a change.
             If Me._sItem_cd Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso (Not Me._sItem_cd.Equals(value))) OrElse (value Is Nothing AndAlso Me._sItem_cd IsNot Nothing) Then
                 Me._sItem_cd = value
-                OnPropertyChanged("sItem_cd")
                 Me._items = Nothing
+                OnPropertyChanged("sItem_cd")
             End If
         End Set
     End Property
@@ -370,8 +370,8 @@ Public Class TransactionSupplyOrderCreditNoteDetail
         Set(ByVal value As String)
             If Me._sDescription Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso (Not Me._sDescription.Equals(value))) OrElse (value Is Nothing AndAlso Me._sDescription IsNot Nothing) Then
                 Me._sDescription = value
-                OnPropertyChanged("sDescription")
                 Me._items = Nothing
+                OnPropertyChanged("sDescription")
             End If
         End Set
     End Property
@@ -383,8 +383,8 @@ Public Class TransactionSupplyOrderCreditNoteDetail
         Set(ByVal value As String)
             If Me._sSellUnit_cd Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso (Not Me._sSellUnit_cd.Equals(value))) OrElse (value Is Nothing AndAlso Me._sSellUnit_cd IsNot Nothing) Then
                 Me._sSellUnit_cd = value
-                OnPropertyChanged("sSellUnit_cd")
                 Me._items = Nothing
+                OnPropertyChanged("sSellUnit_cd")
             End If
         End Set
     End Property
@@ -399,8 +399,8 @@ Public Class TransactionSupplyOrderCreditNoteDetail
             ' event either.
             If CObj(Me._fOrdered_qty) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not Me._fOrdered_qty.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._fOrdered_qty) IsNot Nothing) Then
                 Me._fOrdered_qty = value
-                OnPropertyChanged("fOrdered_qty")
                 Me._items = Nothing
+                OnPropertyChanged("fOrdered_qty")
             End If
         End Set
     End Property
@@ -412,8 +412,8 @@ Public Class TransactionSupplyOrderCreditNoteDetail
         Set(ByVal value As Double)
             If CObj(Me._fShipped_qty) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not Me._fShipped_qty.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._fShipped_qty) IsNot Nothing) Then
                 Me._fShipped_qty = value
-                OnPropertyChanged("fShipped_qty")
                 Me._items = Nothing
+                OnPropertyChanged("fShipped_qty")
             End If
         End Set
     End Property
@@ -425,8 +425,8 @@ Public Class TransactionSupplyOrderCreditNoteDetail
         Set(ByVal value As Double)
             If CObj(Me._fReturned_qty) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not Me._fReturned_qty.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._fReturned_qty) IsNot Nothing) Then
                 Me._fReturned_qty = value
-                OnPropertyChanged("fReturned_qty")
                 Me._items = Nothing
+                OnPropertyChanged("fReturned_qty")
             End If
         End Set
     End Property
@@ -438,8 +438,8 @@ Public Class TransactionSupplyOrderCreditNoteDetail
         Set(ByVal value As Double)
             If CObj(Me._creditQty) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not Me._creditQty.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._creditQty) IsNot Nothing) Then
                 Me._creditQty = value
-                OnPropertyChanged("creditQty")
                 Me._items = Nothing
+                OnPropertyChanged("creditQty")
             End If
         End Set
     End Property
@@ -451,8 +451,8 @@ Public Class TransactionSupplyOrderCreditNoteDetail
         Set(ByVal value As Double)
             If CObj(Me._invoiceQty) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not Me._invoiceQty.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._invoiceQty) IsNot Nothing) Then
                 Me._invoiceQty = value
-                OnPropertyChanged("invoiceQty")
                 Me._items = Nothing
+                OnPropertyChanged("invoiceQty")
             End If
         End Set
     End Property
@@ -464,8 +464,8 @@ Public Class TransactionSupplyOrderCreditNoteDetail
         Set(ByVal value As Decimal)
             If CObj(Me._mSellUnitPrice_amt) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not Me._mSellUnitPrice_amt.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._mSellUnitPrice_amt) IsNot Nothing) Then
                 Me._mSellUnitPrice_amt = value
-                OnPropertyChanged("mSellUnitPrice_amt")
                 Me._items = Nothing
+                OnPropertyChanged("mSellUnitPrice_amt")
             End If
         End Set
     End Property
@@ -477,8 +477,8 @@ Public Class TransactionSupplyOrderCreditNoteDetail
         Set(ByVal value As Decimal)
             If CObj(Me._mSellUnitExtended_amt) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not Me._mSellUnitExtended_amt.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._mSellUnitExtended_amt) IsNot Nothing) Then
                 Me._mSellUnitExtended_amt = value
-                OnPropertyChanged("mSellUnitExtended_amt")
                 Me._items = Nothing
+                OnPropertyChanged("mSellUnitExtended_amt")
             End If
         End Set
     End Property
@@ -490,8 +490,8 @@ Public Class TransactionSupplyOrderCreditNoteDetail
         Set(ByVal value As Integer)
             If CObj(Me._iTaxableFlag) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not Me._iTaxableFlag.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._iTaxableFlag) IsNot Nothing) Then
                 Me._iTaxableFlag = value
-                OnPropertyChanged("iTaxableFlag")
                 Me._items = Nothing
+                OnPropertyChanged("iTaxableFlag")
             End If
         End Set
     End Property
@@ -503,8 +503,8 @@ Public Class TransactionSupplyOrderCreditNoteDetail
         Set(ByVal value As Long)
             If CObj(Me._itemID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not Me._itemID.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._itemID) IsNot Nothing) Then
                 Me._itemID = value
-                OnPropertyChanged("ItemID")
                 Me._items = Nothing
+                OnPropertyChanged("ItemID")
             End If
         End Set
     End Property
@@ -516,8 +516,8 @@ Public Class TransactionSupplyOrderCreditNoteDetail
         Set(ByVal value As Double)
             If CObj(Me._fTax_pc) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not Me._fTax_pc.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._fTax_pc) IsNot Nothing) Then
                 Me._fTax_pc = value
-                OnPropertyChanged("fTax_pc")
                 Me._items = Nothing
+                OnPropertyChanged("fTax_pc")
             End If
         End Set
     End Property
@@ -529,8 +529,8 @@ Public Class TransactionSupplyOrderCreditNoteDetail
         Set(ByVal value As String)
             If Me._sIVUnit_cd Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso (Not Me._sIVUnit_cd.Equals(value))) OrElse (value Is Nothing AndAlso Me._sIVUnit_cd IsNot Nothing) Then
                 Me._sIVUnit_cd = value
-                OnPropertyChanged("sIVUnit_cd")
                 Me._items = Nothing
+                OnPropertyChanged("sIVUnit_cd")
             End If
         End Set
     End Property
@@ -546,8 +546,8 @@ Public Class TransactionSupplyOrderCreditNoteDetail
         Set(ByVal value As String)
             If Me._warning Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso (Not Me._warning.Equals(value))) OrElse (value Is Nothing AndAlso Me._warning IsNot Nothing) Then
                 Me._warning = value
-                OnPropertyChanged("Warning")
                 Me._items = Nothing
+                OnPropertyChanged("Warning")
             End If
         End Set
     End Property
@@ -559,8 +559,8 @@ Public Class TransactionSupplyOrderCreditNoteDetail
         Set(ByVal value As Double)
             If CObj(Me._authorisedOrderQty) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not Me._authorisedOrderQty.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._authorisedOrderQty) IsNot Nothing) Then
                 Me._authorisedOrderQty = value
-                OnPropertyChanged("AuthorisedOrderQty")
                 Me._items = Nothing
+                OnPropertyChanged("AuthorisedOrderQty")
             End If
         End Set
     End Property
@@ -572,8 +572,8 @@ Public Class TransactionSupplyOrderCreditNoteDetail
         Set(ByVal value As Double)
             If CObj(Me._vendorShippedQty) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not Me._vendorShippedQty.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._vendorShippedQty) IsNot Nothing) Then
                 Me._vendorShippedQty = value
-                OnPropertyChanged("VendorShippedQty")
                 Me._items = Nothing
+                OnPropertyChanged("VendorShippedQty")
             End If
         End Set
     End Property
@@ -585,8 +585,8 @@ Public Class TransactionSupplyOrderCreditNoteDetail
         Set(ByVal value As Double)
             If CObj(Me._overReceive) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not Me._overReceive.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._overReceive) IsNot Nothing) Then
                 Me._overReceive = value
-                OnPropertyChanged("OverReceive")
                 Me._items = Nothing
+                OnPropertyChanged("OverReceive")
             End If
         End Set
     End Property
@@ -602,8 +602,8 @@ Public Class TransactionSupplyOrderCreditNoteDetail
         Set(ByVal value As Double)
             If CObj(Me._short) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not Me._short.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._short) IsNot Nothing) Then
                 Me._short = value
-                OnPropertyChanged("Short")
                 Me._items = Nothing
+                OnPropertyChanged("Short")
             End If
         End Set
     End Property
@@ -615,8 +615,8 @@ Public Class TransactionSupplyOrderCreditNoteDetail
         Set(ByVal value As Double)
             If CObj(Me._damaged) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not Me._damaged.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._damaged) IsNot Nothing) Then
                 Me._damaged = value
-                OnPropertyChanged("Damaged")
                 Me._items = Nothing
+                OnPropertyChanged("Damaged")
             End If
         End Set
     End Property
@@ -628,8 +628,8 @@ Public Class TransactionSupplyOrderCreditNoteDetail
         Set(ByVal value As Double)
             If CObj(Me._lowQuality) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not Me._lowQuality.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._lowQuality) IsNot Nothing) Then
                 Me._lowQuality = value
-                OnPropertyChanged("LowQuality")
                 Me._items = Nothing
+                OnPropertyChanged("LowQuality")
             End If
         End Set
     End Property
@@ -641,8 +641,8 @@ Public Class TransactionSupplyOrderCreditNoteDetail
         Set(ByVal value As Double)
             If CObj(Me._overShelf) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not Me._overShelf.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._overShelf) IsNot Nothing) Then
                 Me._overShelf = value
-                OnPropertyChanged("OverShelf")
                 Me._items = Nothing
+                OnPropertyChanged("OverShelf")
             End If
         End Set
     End Property
@@ -654,8 +654,8 @@ Public Class TransactionSupplyOrderCreditNoteDetail
         Set(ByVal value As String)
             If Me._itemCode Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso (Not Me._itemCode.Equals(value))) OrElse (value Is Nothing AndAlso Me._itemCode IsNot Nothing) Then
                 Me._itemCode = value
-                OnPropertyChanged("ItemCode")
                 Me._items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -667,8 +667,8 @@ Public Class TransactionSupplyOrderCreditNoteDetail
         Set(ByVal value As String)
             If Me._description Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso (Not Me._description.Equals(value))) OrElse (value Is Nothing AndAlso Me._description IsNot Nothing) Then
                 Me._description = value
-                OnPropertyChanged("Description")
                 Me._items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property

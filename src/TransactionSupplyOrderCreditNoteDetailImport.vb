@@ -195,10 +195,10 @@ Public Class TransactionSupplyOrderCreditNoteDetailImport
                 (value IsNot Nothing AndAlso Not _vendorItemCode.Equals(value)) OrElse _
                 (value Is Nothing AndAlso _vendorItemCode IsNot Nothing) Then
                 _vendorItemCode = value
-                OnPropertyChanged("VendorItemCode")
                 ' Clearing the cache makes Items rebuild from the current fields on its next
                 ' read.
                 _items = Nothing
+                OnPropertyChanged("VendorItemCode")
             End If
         End Set
     End Property
@@ -217,8 +217,8 @@ Public Class TransactionSupplyOrderCreditNoteDetailImport
                 (value IsNot Nothing AndAlso Not _itemCode.Equals(value)) OrElse _
                 (value Is Nothing AndAlso _itemCode IsNot Nothing) Then
                 _itemCode = value
-                OnPropertyChanged("ItemCode")
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -239,8 +239,8 @@ Public Class TransactionSupplyOrderCreditNoteDetailImport
                 (CObj(value) IsNot Nothing AndAlso Not _creditQuantity.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso CObj(_creditQuantity) IsNot Nothing) Then
                 _creditQuantity = value
-                OnPropertyChanged("CreditQuantity")
                 _items = Nothing
+                OnPropertyChanged("CreditQuantity")
             End If
         End Set
     End Property
@@ -259,8 +259,8 @@ Public Class TransactionSupplyOrderCreditNoteDetailImport
                 (CObj(value) IsNot Nothing AndAlso Not _invoiceQuantity.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso CObj(_invoiceQuantity) IsNot Nothing) Then
                 _invoiceQuantity = value
-                OnPropertyChanged("InvoiceQuantity")
                 _items = Nothing
+                OnPropertyChanged("InvoiceQuantity")
             End If
         End Set
     End Property
@@ -279,8 +279,8 @@ Public Class TransactionSupplyOrderCreditNoteDetailImport
                 (value IsNot Nothing AndAlso Not _purchaseUnit.Equals(value)) OrElse _
                 (value Is Nothing AndAlso _purchaseUnit IsNot Nothing) Then
                 _purchaseUnit = value
-                OnPropertyChanged("PurchaseUnit")
                 _items = Nothing
+                OnPropertyChanged("PurchaseUnit")
             End If
         End Set
     End Property
@@ -299,8 +299,8 @@ Public Class TransactionSupplyOrderCreditNoteDetailImport
                 (CObj(value) IsNot Nothing AndAlso Not _creditUnitPrice.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso CObj(_creditUnitPrice) IsNot Nothing) Then
                 _creditUnitPrice = value
-                OnPropertyChanged("CreditUnitPrice")
                 _items = Nothing
+                OnPropertyChanged("CreditUnitPrice")
             End If
         End Set
     End Property
@@ -319,8 +319,8 @@ Public Class TransactionSupplyOrderCreditNoteDetailImport
                 (CObj(value) IsNot Nothing AndAlso Not _creditAmount.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso CObj(_creditAmount) IsNot Nothing) Then
                 _creditAmount = value
-                OnPropertyChanged("CreditAmount")
                 _items = Nothing
+                OnPropertyChanged("CreditAmount")
             End If
         End Set
     End Property
@@ -339,8 +339,8 @@ Public Class TransactionSupplyOrderCreditNoteDetailImport
                 (CObj(value) IsNot Nothing AndAlso Not _creditTaxAmount.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso CObj(_creditTaxAmount) IsNot Nothing) Then
                 _creditTaxAmount = value
-                OnPropertyChanged("CreditTaxAmount")
                 _items = Nothing
+                OnPropertyChanged("CreditTaxAmount")
             End If
         End Set
     End Property
@@ -359,8 +359,8 @@ Public Class TransactionSupplyOrderCreditNoteDetailImport
                 (CObj(value) IsNot Nothing AndAlso Not _taxableFlag.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso CObj(_taxableFlag) IsNot Nothing) Then
                 _taxableFlag = value
-                OnPropertyChanged("TaxableFlag")
                 _items = Nothing
+                OnPropertyChanged("TaxableFlag")
             End If
         End Set
     End Property
@@ -379,8 +379,8 @@ Public Class TransactionSupplyOrderCreditNoteDetailImport
                 (value IsNot Nothing AndAlso Not _reason.Equals(value)) OrElse _
                 (value Is Nothing AndAlso _reason IsNot Nothing) Then
                 _reason = value
-                OnPropertyChanged("Reason")
                 _items = Nothing
+                OnPropertyChanged("Reason")
             End If
         End Set
     End Property
@@ -399,8 +399,8 @@ Public Class TransactionSupplyOrderCreditNoteDetailImport
                 (CObj(value) IsNot Nothing AndAlso Not _itemID.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso CObj(_itemID) IsNot Nothing) Then
                 _itemID = value
-                OnPropertyChanged("ItemID")
                 _items = Nothing
+                OnPropertyChanged("ItemID")
             End If
         End Set
     End Property
@@ -419,8 +419,8 @@ Public Class TransactionSupplyOrderCreditNoteDetailImport
                 (CObj(value) IsNot Nothing AndAlso Not _itemCodeItemID.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso CObj(_itemCodeItemID) IsNot Nothing) Then
                 _itemCodeItemID = value
-                OnPropertyChanged("ItemCodeItemID")
                 _items = Nothing
+                OnPropertyChanged("ItemCodeItemID")
             End If
         End Set
     End Property
@@ -439,8 +439,8 @@ Public Class TransactionSupplyOrderCreditNoteDetailImport
                 (CObj(value) IsNot Nothing AndAlso Not _vendorCodeItemID.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso CObj(_vendorCodeItemID) IsNot Nothing) Then
                 _vendorCodeItemID = value
-                OnPropertyChanged("VendorCodeItemID")
                 _items = Nothing
+                OnPropertyChanged("VendorCodeItemID")
             End If
         End Set
     End Property
@@ -459,8 +459,8 @@ Public Class TransactionSupplyOrderCreditNoteDetailImport
                 (value IsNot Nothing AndAlso Not _itemCodeForOrder.Equals(value)) OrElse _
                 (value Is Nothing AndAlso _itemCodeForOrder IsNot Nothing) Then
                 _itemCodeForOrder = value
-                OnPropertyChanged("ItemCodeForOrder")
                 _items = Nothing
+                OnPropertyChanged("ItemCodeForOrder")
             End If
         End Set
     End Property
@@ -479,8 +479,8 @@ Public Class TransactionSupplyOrderCreditNoteDetailImport
                 (value IsNot Nothing AndAlso Not _description.Equals(value)) OrElse _
                 (value Is Nothing AndAlso _description IsNot Nothing) Then
                 _description = value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -499,8 +499,8 @@ Public Class TransactionSupplyOrderCreditNoteDetailImport
                 (value IsNot Nothing AndAlso Not _inventoryUnit.Equals(value)) OrElse _
                 (value Is Nothing AndAlso _inventoryUnit IsNot Nothing) Then
                 _inventoryUnit = value
-                OnPropertyChanged("InventoryUnit")
                 _items = Nothing
+                OnPropertyChanged("InventoryUnit")
             End If
         End Set
     End Property
@@ -519,8 +519,8 @@ Public Class TransactionSupplyOrderCreditNoteDetailImport
                 (CObj(value) IsNot Nothing AndAlso Not _adjustedQty.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso CObj(_adjustedQty) IsNot Nothing) Then
                 _adjustedQty = value
-                OnPropertyChanged("AdjustedQty")
                 _items = Nothing
+                OnPropertyChanged("AdjustedQty")
             End If
         End Set
     End Property
@@ -539,8 +539,8 @@ Public Class TransactionSupplyOrderCreditNoteDetailImport
                 (CObj(value) IsNot Nothing AndAlso Not _inventoryUnitCost.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso CObj(_inventoryUnitCost) IsNot Nothing) Then
                 _inventoryUnitCost = value
-                OnPropertyChanged("InventoryUnitCost")
                 _items = Nothing
+                OnPropertyChanged("InventoryUnitCost")
             End If
         End Set
     End Property
@@ -559,8 +559,8 @@ Public Class TransactionSupplyOrderCreditNoteDetailImport
                 (CObj(value) IsNot Nothing AndAlso Not _transactionSupplyOrderDetailID.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso CObj(_transactionSupplyOrderDetailID) IsNot Nothing) Then
                 _transactionSupplyOrderDetailID = value
-                OnPropertyChanged("TransactionSupplyOrderDetailID")
                 _items = Nothing
+                OnPropertyChanged("TransactionSupplyOrderDetailID")
             End If
         End Set
     End Property
@@ -582,8 +582,8 @@ Public Class TransactionSupplyOrderCreditNoteDetailImport
             If (Not _transactionCreditMemoTypeId.HasValue AndAlso value.HasValue) _
                 OrElse (_transactionCreditMemoTypeId.HasValue AndAlso Not _transactionCreditMemoTypeId.Value.Equals(DirectCast(value, Object))) Then
                 _transactionCreditMemoTypeId = value
-                OnPropertyChanged("TransactionCreditMemoTypeId")
                 _items = Nothing
+                OnPropertyChanged("TransactionCreditMemoTypeId")
             End If
         End Set
     End Property

@@ -125,10 +125,10 @@ Partial Public Class TransactionSupplyOrderCreditNoteImport
     Set(ByVal value As String)
       If _creditNoteNumber Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _creditNoteNumber.Equals(value)) OrElse (value Is Nothing AndAlso _creditNoteNumber IsNot Nothing) Then
         _creditNoteNumber = value
-        OnPropertyChanged("CreditNoteNumber")
         ' Clearing the cache makes the next Items read rebuild it from the current fields. A
         ' setter that skips this leaves Items returning old values.
         _items = Nothing
+        OnPropertyChanged("CreditNoteNumber")
       End If
     End Set
   End Property
@@ -142,8 +142,8 @@ Partial Public Class TransactionSupplyOrderCreditNoteImport
       ' decides and the null branches never match.
       If CObj(_creditNoteDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _creditNoteDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_creditNoteDate) IsNot Nothing) Then
         _creditNoteDate = value
-        OnPropertyChanged("CreditNoteDate")
         _items = Nothing
+        OnPropertyChanged("CreditNoteDate")
       End If
     End Set
   End Property
@@ -155,8 +155,8 @@ Partial Public Class TransactionSupplyOrderCreditNoteImport
     Set(ByVal value As String)
       If _invoiceNumber Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _invoiceNumber.Equals(value)) OrElse (value Is Nothing AndAlso _invoiceNumber IsNot Nothing) Then
         _invoiceNumber = value
-        OnPropertyChanged("InvoiceNumber")
         _items = Nothing
+        OnPropertyChanged("InvoiceNumber")
       End If
     End Set
   End Property
@@ -168,8 +168,8 @@ Partial Public Class TransactionSupplyOrderCreditNoteImport
     Set(ByVal value As DateTime)
       If CObj(_invoiceDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _invoiceDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_invoiceDate) IsNot Nothing) Then
         _invoiceDate = value
-        OnPropertyChanged("InvoiceDate")
         _items = Nothing
+        OnPropertyChanged("InvoiceDate")
       End If
     End Set
   End Property
@@ -185,8 +185,8 @@ Partial Public Class TransactionSupplyOrderCreditNoteImport
     Set(ByVal value As String)
       If _storeNumber Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _storeNumber.Equals(value)) OrElse (value Is Nothing AndAlso _storeNumber IsNot Nothing) Then
         _storeNumber = value
-        OnPropertyChanged("StoreNumber")
         _items = Nothing
+        OnPropertyChanged("StoreNumber")
       End If
     End Set
   End Property
@@ -198,8 +198,8 @@ Partial Public Class TransactionSupplyOrderCreditNoteImport
         Set(ByVal value As String)
             If _entityAccountCode Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _entityAccountCode.Equals(value)) OrElse (value Is Nothing AndAlso _entityAccountCode IsNot Nothing) Then
                 _entityAccountCode = value
-                OnPropertyChanged("EntityAccountCode")
                 _items = Nothing
+                OnPropertyChanged("EntityAccountCode")
             End If
         End Set
     End Property
@@ -211,8 +211,8 @@ Partial Public Class TransactionSupplyOrderCreditNoteImport
     Set(ByVal value As String)
       If _vendorCode Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _vendorCode.Equals(value)) OrElse (value Is Nothing AndAlso _vendorCode IsNot Nothing) Then
         _vendorCode = value
-        OnPropertyChanged("VendorCode")
         _items = Nothing
+        OnPropertyChanged("VendorCode")
       End If
     End Set
   End Property
@@ -224,8 +224,8 @@ Partial Public Class TransactionSupplyOrderCreditNoteImport
     Set(ByVal value As Decimal)
       If CObj(_taxableAmount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _taxableAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_taxableAmount) IsNot Nothing) Then
         _taxableAmount = value
-        OnPropertyChanged("TaxableAmount")
         _items = Nothing
+        OnPropertyChanged("TaxableAmount")
       End If
     End Set
   End Property
@@ -237,8 +237,8 @@ Partial Public Class TransactionSupplyOrderCreditNoteImport
     Set(ByVal value As Decimal)
       If CObj(_nonTaxableAmount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _nonTaxableAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_nonTaxableAmount) IsNot Nothing) Then
         _nonTaxableAmount = value
-        OnPropertyChanged("NonTaxableAmount")
         _items = Nothing
+        OnPropertyChanged("NonTaxableAmount")
       End If
     End Set
   End Property
@@ -254,8 +254,8 @@ Partial Public Class TransactionSupplyOrderCreditNoteImport
     Set(ByVal value As Decimal)
       If CObj(_taxAmount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _taxAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_taxAmount) IsNot Nothing) Then
         _taxAmount = value
-        OnPropertyChanged("TaxAmount")
         _items = Nothing
+        OnPropertyChanged("TaxAmount")
       End If
     End Set
   End Property
@@ -270,8 +270,8 @@ Partial Public Class TransactionSupplyOrderCreditNoteImport
     Set(ByVal value As Decimal)
       If CObj(_totalAmount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _totalAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_totalAmount) IsNot Nothing) Then
         _totalAmount = value
-        OnPropertyChanged("TotalAmount")
         _items = Nothing
+        OnPropertyChanged("TotalAmount")
       End If
     End Set
   End Property
@@ -283,8 +283,8 @@ Partial Public Class TransactionSupplyOrderCreditNoteImport
     Set(ByVal value As Decimal)
       If CObj(_confirmAmount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _confirmAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_confirmAmount) IsNot Nothing) Then
         _confirmAmount = value
-        OnPropertyChanged("ConfirmAmount")
         _items = Nothing
+        OnPropertyChanged("ConfirmAmount")
       End If
     End Set
   End Property
@@ -296,8 +296,8 @@ Partial Public Class TransactionSupplyOrderCreditNoteImport
     Set(ByVal value As Decimal)
       If CObj(_confirmTaxAmount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _confirmTaxAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_confirmTaxAmount) IsNot Nothing) Then
         _confirmTaxAmount = value
-        OnPropertyChanged("ConfirmTaxAmount")
         _items = Nothing
+        OnPropertyChanged("ConfirmTaxAmount")
       End If
     End Set
   End Property
@@ -313,8 +313,8 @@ Partial Public Class TransactionSupplyOrderCreditNoteImport
     Set(ByVal value As Double)
       If CObj(_taxRate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _taxRate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_taxRate) IsNot Nothing) Then
         _taxRate = value
-        OnPropertyChanged("TaxRate")
         _items = Nothing
+        OnPropertyChanged("TaxRate")
       End If
     End Set
   End Property
@@ -326,8 +326,8 @@ Partial Public Class TransactionSupplyOrderCreditNoteImport
     Set(ByVal value As String)
       If _consolidatedInvoiceNumber Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _consolidatedInvoiceNumber.Equals(value)) OrElse (value Is Nothing AndAlso _consolidatedInvoiceNumber IsNot Nothing) Then
         _consolidatedInvoiceNumber = value
-        OnPropertyChanged("ConsolidatedInvoiceNumber")
         _items = Nothing
+        OnPropertyChanged("ConsolidatedInvoiceNumber")
       End If
     End Set
   End Property
@@ -339,8 +339,8 @@ Partial Public Class TransactionSupplyOrderCreditNoteImport
     Set(ByVal value As String)
       If _reason Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _reason.Equals(value)) OrElse (value Is Nothing AndAlso _reason IsNot Nothing) Then
         _reason = value
-        OnPropertyChanged("Reason")
         _items = Nothing
+        OnPropertyChanged("Reason")
       End If
     End Set
   End Property
@@ -352,8 +352,8 @@ Partial Public Class TransactionSupplyOrderCreditNoteImport
     Set(ByVal value As String)
       If _status Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _status.Equals(value)) OrElse (value Is Nothing AndAlso _status IsNot Nothing) Then
         _status = value
-        OnPropertyChanged("Status")
         _items = Nothing
+        OnPropertyChanged("Status")
       End If
     End Set
   End Property
@@ -365,8 +365,8 @@ Partial Public Class TransactionSupplyOrderCreditNoteImport
     Set(ByVal value As String)
       If _reference Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _reference.Equals(value)) OrElse (value Is Nothing AndAlso _reference IsNot Nothing) Then
         _reference = value
-        OnPropertyChanged("Reference")
         _items = Nothing
+        OnPropertyChanged("Reference")
       End If
     End Set
   End Property
@@ -382,8 +382,8 @@ Partial Public Class TransactionSupplyOrderCreditNoteImport
     Set(ByVal value As Long)
       If CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
         _entityID = value
-        OnPropertyChanged("EntityID")
         _items = Nothing
+        OnPropertyChanged("EntityID")
       End If
     End Set
   End Property
@@ -395,8 +395,8 @@ Partial Public Class TransactionSupplyOrderCreditNoteImport
     Set(ByVal value As String)
       If _entity Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _entity.Equals(value)) OrElse (value Is Nothing AndAlso _entity IsNot Nothing) Then
         _entity = value
-        OnPropertyChanged("Entity")
         _items = Nothing
+        OnPropertyChanged("Entity")
       End If
     End Set
   End Property
@@ -412,8 +412,8 @@ Partial Public Class TransactionSupplyOrderCreditNoteImport
     Set(ByVal value As Long)
       If CObj(_vendorID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _vendorID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_vendorID) IsNot Nothing) Then
         _vendorID = value
-        OnPropertyChanged("VendorID")
         _items = Nothing
+        OnPropertyChanged("VendorID")
       End If
     End Set
   End Property
@@ -425,8 +425,8 @@ Partial Public Class TransactionSupplyOrderCreditNoteImport
     Set(ByVal value As String)
       If _vendorName Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _vendorName.Equals(value)) OrElse (value Is Nothing AndAlso _vendorName IsNot Nothing) Then
         _vendorName = value
-        OnPropertyChanged("VendorName")
         _items = Nothing
+        OnPropertyChanged("VendorName")
       End If
     End Set
   End Property
@@ -442,8 +442,8 @@ Partial Public Class TransactionSupplyOrderCreditNoteImport
     Set(ByVal value As Double)
       If CObj(_entityTaxRate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _entityTaxRate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityTaxRate) IsNot Nothing) Then
         _entityTaxRate = value
-        OnPropertyChanged("EntityTaxRate")
         _items = Nothing
+        OnPropertyChanged("EntityTaxRate")
       End If
     End Set
   End Property
@@ -455,8 +455,8 @@ Partial Public Class TransactionSupplyOrderCreditNoteImport
     Set(ByVal value As String)
       If _entityTaxDescription Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _entityTaxDescription.Equals(value)) OrElse (value Is Nothing AndAlso _entityTaxDescription IsNot Nothing) Then
         _entityTaxDescription = value
-        OnPropertyChanged("EntityTaxDescription")
         _items = Nothing
+        OnPropertyChanged("EntityTaxDescription")
       End If
     End Set
   End Property
@@ -471,8 +471,8 @@ Partial Public Class TransactionSupplyOrderCreditNoteImport
     Set(ByVal value As Long)
       If CObj(_iTransaction_num) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _iTransaction_num.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_iTransaction_num) IsNot Nothing) Then
         _iTransaction_num = value
-        OnPropertyChanged("iTransaction_num")
         _items = Nothing
+        OnPropertyChanged("iTransaction_num")
       End If
     End Set
   End Property
@@ -484,8 +484,8 @@ Partial Public Class TransactionSupplyOrderCreditNoteImport
     Set(ByVal value As Boolean)
       If CObj(_creditNoteExist) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _creditNoteExist.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_creditNoteExist) IsNot Nothing) Then
         _creditNoteExist = value
-        OnPropertyChanged("CreditNoteExist")
         _items = Nothing
+        OnPropertyChanged("CreditNoteExist")
       End If
     End Set
   End Property

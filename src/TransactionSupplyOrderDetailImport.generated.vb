@@ -15,8 +15,8 @@ Partial Public Class TransactionSupplyOrderDetailImport
         Set(ByVal value As String)
             If Not Object.Equals(_vendorItemCode, value) Then
                 _vendorItemCode = value
-                OnPropertyChanged("VendorItemCode")
                 _items = Nothing
+                OnPropertyChanged("VendorItemCode")
             End If
         End Set
     End Property
@@ -29,8 +29,8 @@ Partial Public Class TransactionSupplyOrderDetailImport
         Set(ByVal value As String)
             If Not Object.Equals(_itemCode, value) Then
                 _itemCode = value
-                OnPropertyChanged("ItemCode")
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -43,8 +43,8 @@ Partial Public Class TransactionSupplyOrderDetailImport
         Set(ByVal value As Long)
             If Not Object.Equals(_itemID, value) Then
                 _itemID = value
-                OnPropertyChanged("ItemID")
                 _items = Nothing
+                OnPropertyChanged("ItemID")
             End If
         End Set
     End Property
@@ -57,8 +57,8 @@ Partial Public Class TransactionSupplyOrderDetailImport
         Set(ByVal value As Long)
             If Not Object.Equals(_itemCodeItemID, value) Then
                 _itemCodeItemID = value
-                OnPropertyChanged("ItemCodeItemID")
                 _items = Nothing
+                OnPropertyChanged("ItemCodeItemID")
             End If
         End Set
     End Property
@@ -71,8 +71,8 @@ Partial Public Class TransactionSupplyOrderDetailImport
         Set(ByVal value As Long)
             If Not Object.Equals(_vendorCodeItemID, value) Then
                 _vendorCodeItemID = value
-                OnPropertyChanged("VendorCodeItemID")
                 _items = Nothing
+                OnPropertyChanged("VendorCodeItemID")
             End If
         End Set
     End Property
@@ -85,8 +85,8 @@ Partial Public Class TransactionSupplyOrderDetailImport
         Set(ByVal value As Double)
             If Not Object.Equals(_orderedQuantity, value) Then
                 _orderedQuantity = value
-                OnPropertyChanged("OrderedQuantity")
                 _items = Nothing
+                OnPropertyChanged("OrderedQuantity")
             End If
         End Set
     End Property
@@ -99,8 +99,8 @@ Partial Public Class TransactionSupplyOrderDetailImport
         Set(ByVal value As Double)
             If Not Object.Equals(_invoiceQuantity, value) Then
                 _invoiceQuantity = value
-                OnPropertyChanged("InvoiceQuantity")
                 _items = Nothing
+                OnPropertyChanged("InvoiceQuantity")
             End If
         End Set
     End Property
@@ -113,8 +113,8 @@ Partial Public Class TransactionSupplyOrderDetailImport
         Set(ByVal value As Decimal)
             If Not Object.Equals(_purchasePrice, value) Then
                 _purchasePrice = value
-                OnPropertyChanged("PurchasePrice")
                 _items = Nothing
+                OnPropertyChanged("PurchasePrice")
             End If
         End Set
     End Property
@@ -127,8 +127,8 @@ Partial Public Class TransactionSupplyOrderDetailImport
         Set(ByVal value As Decimal)
             If Not Object.Equals(_invoiceAmount, value) Then
                 _invoiceAmount = value
-                OnPropertyChanged("InvoiceAmount")
                 _items = Nothing
+                OnPropertyChanged("InvoiceAmount")
             End If
         End Set
     End Property
@@ -141,8 +141,8 @@ Partial Public Class TransactionSupplyOrderDetailImport
         Set(ByVal value As Decimal)
             If Not Object.Equals(_invoiceTaxAmount, value) Then
                 _invoiceTaxAmount = value
-                OnPropertyChanged("InvoiceTaxAmount")
                 _items = Nothing
+                OnPropertyChanged("InvoiceTaxAmount")
             End If
         End Set
     End Property
@@ -155,8 +155,8 @@ Partial Public Class TransactionSupplyOrderDetailImport
         Set(ByVal value As Boolean)
             If Not Object.Equals(_taxableFlag, value) Then
                 _taxableFlag = value
-                OnPropertyChanged("TaxableFlag")
                 _items = Nothing
+                OnPropertyChanged("TaxableFlag")
             End If
         End Set
     End Property

@@ -371,11 +371,11 @@ Public Class TransactionSupplyOrderImport
 			' current value is not Nothing.
 			If (_purchaseOrderNumber Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _purchaseOrderNumber.Equals(value)) OrElse (value Is Nothing AndAlso _purchaseOrderNumber IsNot Nothing)) Then
 				_purchaseOrderNumber = value
-				OnPropertyChanged("PurchaseOrderNumber")
 				' Every setter clears _items so that the next Items read rebuilds the
 				' dictionary from the current fields. A new property must do the same, or
 				' Items will go stale.
 				_items = Nothing
+				OnPropertyChanged("PurchaseOrderNumber")
 			End If
 		End Set
 	End Property
@@ -390,8 +390,8 @@ Public Class TransactionSupplyOrderImport
 			' no PropertyChanged and keeps the Items cache.
 			If (CObj(_purchaseOrderDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _purchaseOrderDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_purchaseOrderDate) IsNot Nothing)) Then
 				_purchaseOrderDate = value
-				OnPropertyChanged("PurchaseOrderDate")
 				_items = Nothing
+				OnPropertyChanged("PurchaseOrderDate")
 			End If
 		End Set
 	End Property
@@ -403,8 +403,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As String)
 			If (_invoiceNumber Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _invoiceNumber.Equals(value)) OrElse (value Is Nothing AndAlso _invoiceNumber IsNot Nothing)) Then
 				_invoiceNumber = value
-				OnPropertyChanged("InvoiceNumber")
 				_items = Nothing
+				OnPropertyChanged("InvoiceNumber")
 			End If
 		End Set
 	End Property
@@ -416,8 +416,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As String)
 			If (_storeNumber Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _storeNumber.Equals(value)) OrElse (value Is Nothing AndAlso _storeNumber IsNot Nothing)) Then
 				_storeNumber = value
-				OnPropertyChanged("StoreNumber")
 				_items = Nothing
+				OnPropertyChanged("StoreNumber")
 			End If
 		End Set
 	End Property
@@ -429,8 +429,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As String)
 			If (_entityAccountCode Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _entityAccountCode.Equals(value)) OrElse (value Is Nothing AndAlso _entityAccountCode IsNot Nothing)) Then
 				_entityAccountCode = value
-				OnPropertyChanged("EntityAccountCode")
 				_items = Nothing
+				OnPropertyChanged("EntityAccountCode")
 			End If
 		End Set
 	End Property
@@ -442,8 +442,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As String)
 			If (_vendorCode Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _vendorCode.Equals(value)) OrElse (value Is Nothing AndAlso _vendorCode IsNot Nothing)) Then
 				_vendorCode = value
-				OnPropertyChanged("VendorCode")
 				_items = Nothing
+				OnPropertyChanged("VendorCode")
 			End If
 		End Set
 	End Property
@@ -455,8 +455,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As DateTime)
 			If (CObj(_invoiceDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _invoiceDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_invoiceDate) IsNot Nothing)) Then
 				_invoiceDate = value
-				OnPropertyChanged("InvoiceDate")
 				_items = Nothing
+				OnPropertyChanged("InvoiceDate")
 			End If
 		End Set
 	End Property
@@ -468,8 +468,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As DateTime)
 			If (CObj(_requiredDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _requiredDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_requiredDate) IsNot Nothing)) Then
 				_requiredDate = value
-				OnPropertyChanged("RequiredDate")
 				_items = Nothing
+				OnPropertyChanged("RequiredDate")
 			End If
 		End Set
 	End Property
@@ -481,8 +481,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As String)
 			If (_consolidatedInvoiceNumber Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _consolidatedInvoiceNumber.Equals(value)) OrElse (value Is Nothing AndAlso _consolidatedInvoiceNumber IsNot Nothing)) Then
 				_consolidatedInvoiceNumber = value
-				OnPropertyChanged("ConsolidatedInvoiceNumber")
 				_items = Nothing
+				OnPropertyChanged("ConsolidatedInvoiceNumber")
 			End If
 		End Set
 	End Property
@@ -494,8 +494,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As String)
 			If (_vendorAttentionName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _vendorAttentionName.Equals(value)) OrElse (value Is Nothing AndAlso _vendorAttentionName IsNot Nothing)) Then
 				_vendorAttentionName = value
-				OnPropertyChanged("VendorAttentionName")
 				_items = Nothing
+				OnPropertyChanged("VendorAttentionName")
 			End If
 		End Set
 	End Property
@@ -507,8 +507,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As Decimal)
 			If (CObj(_taxableAmount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _taxableAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_taxableAmount) IsNot Nothing)) Then
 				_taxableAmount = value
-				OnPropertyChanged("TaxableAmount")
 				_items = Nothing
+				OnPropertyChanged("TaxableAmount")
 			End If
 		End Set
 	End Property
@@ -520,8 +520,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As Decimal)
 			If (CObj(_nonTaxableAmount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _nonTaxableAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_nonTaxableAmount) IsNot Nothing)) Then
 				_nonTaxableAmount = value
-				OnPropertyChanged("NonTaxableAmount")
 				_items = Nothing
+				OnPropertyChanged("NonTaxableAmount")
 			End If
 		End Set
 	End Property
@@ -533,8 +533,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As Decimal)
 			If (CObj(_taxAmount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _taxAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_taxAmount) IsNot Nothing)) Then
 				_taxAmount = value
-				OnPropertyChanged("TaxAmount")
 				_items = Nothing
+				OnPropertyChanged("TaxAmount")
 			End If
 		End Set
 	End Property
@@ -546,8 +546,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As Decimal)
 			If (CObj(_freightAmount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _freightAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_freightAmount) IsNot Nothing)) Then
 				_freightAmount = value
-				OnPropertyChanged("FreightAmount")
 				_items = Nothing
+				OnPropertyChanged("FreightAmount")
 			End If
 		End Set
 	End Property
@@ -559,8 +559,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As Decimal)
 			If (CObj(_freightTaxAmount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _freightTaxAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_freightTaxAmount) IsNot Nothing)) Then
 				_freightTaxAmount = value
-				OnPropertyChanged("FreightTaxAmount")
 				_items = Nothing
+				OnPropertyChanged("FreightTaxAmount")
 			End If
 		End Set
 	End Property
@@ -572,8 +572,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As Decimal)
 			If (CObj(_totalAmount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _totalAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_totalAmount) IsNot Nothing)) Then
 				_totalAmount = value
-				OnPropertyChanged("TotalAmount")
 				_items = Nothing
+				OnPropertyChanged("TotalAmount")
 			End If
 		End Set
 	End Property
@@ -585,8 +585,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As Decimal)
 			If (CObj(_paidAmount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _paidAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_paidAmount) IsNot Nothing)) Then
 				_paidAmount = value
-				OnPropertyChanged("PaidAmount")
 				_items = Nothing
+				OnPropertyChanged("PaidAmount")
 			End If
 		End Set
 	End Property
@@ -598,8 +598,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As Decimal)
 			If (CObj(_discountAmount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _discountAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_discountAmount) IsNot Nothing)) Then
 				_discountAmount = value
-				OnPropertyChanged("DiscountAmount")
 				_items = Nothing
+				OnPropertyChanged("DiscountAmount")
 			End If
 		End Set
 	End Property
@@ -611,8 +611,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As Double)
 			If (CObj(_taxRate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _taxRate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_taxRate) IsNot Nothing)) Then
 				_taxRate = value
-				OnPropertyChanged("TaxRate")
 				_items = Nothing
+				OnPropertyChanged("TaxRate")
 			End If
 		End Set
 	End Property
@@ -624,8 +624,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As String)
 			If (_vendorAddress1 Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _vendorAddress1.Equals(value)) OrElse (value Is Nothing AndAlso _vendorAddress1 IsNot Nothing)) Then
 				_vendorAddress1 = value
-				OnPropertyChanged("VendorAddress1")
 				_items = Nothing
+				OnPropertyChanged("VendorAddress1")
 			End If
 		End Set
 	End Property
@@ -637,8 +637,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As String)
 			If (_vendorAddress2 Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _vendorAddress2.Equals(value)) OrElse (value Is Nothing AndAlso _vendorAddress2 IsNot Nothing)) Then
 				_vendorAddress2 = value
-				OnPropertyChanged("VendorAddress2")
 				_items = Nothing
+				OnPropertyChanged("VendorAddress2")
 			End If
 		End Set
 	End Property
@@ -650,8 +650,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As String)
 			If (_vendorAddress3 Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _vendorAddress3.Equals(value)) OrElse (value Is Nothing AndAlso _vendorAddress3 IsNot Nothing)) Then
 				_vendorAddress3 = value
-				OnPropertyChanged("VendorAddress3")
 				_items = Nothing
+				OnPropertyChanged("VendorAddress3")
 			End If
 		End Set
 	End Property
@@ -663,8 +663,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As String)
 			If (_customerAddress1 Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _customerAddress1.Equals(value)) OrElse (value Is Nothing AndAlso _customerAddress1 IsNot Nothing)) Then
 				_customerAddress1 = value
-				OnPropertyChanged("CustomerAddress1")
 				_items = Nothing
+				OnPropertyChanged("CustomerAddress1")
 			End If
 		End Set
 	End Property
@@ -676,8 +676,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As String)
 			If (_customerAddress2 Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _customerAddress2.Equals(value)) OrElse (value Is Nothing AndAlso _customerAddress2 IsNot Nothing)) Then
 				_customerAddress2 = value
-				OnPropertyChanged("CustomerAddress2")
 				_items = Nothing
+				OnPropertyChanged("CustomerAddress2")
 			End If
 		End Set
 	End Property
@@ -689,8 +689,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As String)
 			If (_customerAddress3 Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _customerAddress3.Equals(value)) OrElse (value Is Nothing AndAlso _customerAddress3 IsNot Nothing)) Then
 				_customerAddress3 = value
-				OnPropertyChanged("CustomerAddress3")
 				_items = Nothing
+				OnPropertyChanged("CustomerAddress3")
 			End If
 		End Set
 	End Property
@@ -702,8 +702,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As String)
 			If (_shipToAttention Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _shipToAttention.Equals(value)) OrElse (value Is Nothing AndAlso _shipToAttention IsNot Nothing)) Then
 				_shipToAttention = value
-				OnPropertyChanged("ShipToAttention")
 				_items = Nothing
+				OnPropertyChanged("ShipToAttention")
 			End If
 		End Set
 	End Property
@@ -715,8 +715,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As String)
 			If (_shipToName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _shipToName.Equals(value)) OrElse (value Is Nothing AndAlso _shipToName IsNot Nothing)) Then
 				_shipToName = value
-				OnPropertyChanged("ShipToName")
 				_items = Nothing
+				OnPropertyChanged("ShipToName")
 			End If
 		End Set
 	End Property
@@ -728,8 +728,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As String)
 			If (_shipToAddress1 Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _shipToAddress1.Equals(value)) OrElse (value Is Nothing AndAlso _shipToAddress1 IsNot Nothing)) Then
 				_shipToAddress1 = value
-				OnPropertyChanged("ShipToAddress1")
 				_items = Nothing
+				OnPropertyChanged("ShipToAddress1")
 			End If
 		End Set
 	End Property
@@ -741,8 +741,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As String)
 			If (_shipToAddress2 Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _shipToAddress2.Equals(value)) OrElse (value Is Nothing AndAlso _shipToAddress2 IsNot Nothing)) Then
 				_shipToAddress2 = value
-				OnPropertyChanged("ShipToAddress2")
 				_items = Nothing
+				OnPropertyChanged("ShipToAddress2")
 			End If
 		End Set
 	End Property
@@ -754,8 +754,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As String)
 			If (_shipToAddress3 Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _shipToAddress3.Equals(value)) OrElse (value Is Nothing AndAlso _shipToAddress3 IsNot Nothing)) Then
 				_shipToAddress3 = value
-				OnPropertyChanged("ShipToAddress3")
 				_items = Nothing
+				OnPropertyChanged("ShipToAddress3")
 			End If
 		End Set
 	End Property
@@ -767,8 +767,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As String)
 			If (_comment Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _comment.Equals(value)) OrElse (value Is Nothing AndAlso _comment IsNot Nothing)) Then
 				_comment = value
-				OnPropertyChanged("Comment")
 				_items = Nothing
+				OnPropertyChanged("Comment")
 			End If
 		End Set
 	End Property
@@ -780,8 +780,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As String)
 			If (_invoiceType Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _invoiceType.Equals(value)) OrElse (value Is Nothing AndAlso _invoiceType IsNot Nothing)) Then
 				_invoiceType = value
-				OnPropertyChanged("InvoiceType")
 				_items = Nothing
+				OnPropertyChanged("InvoiceType")
 			End If
 		End Set
 	End Property
@@ -793,8 +793,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As Long)
 			If (CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing)) Then
 				_entityID = value
-				OnPropertyChanged("EntityID")
 				_items = Nothing
+				OnPropertyChanged("EntityID")
 			End If
 		End Set
 	End Property
@@ -806,8 +806,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As String)
 			If (_entity Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _entity.Equals(value)) OrElse (value Is Nothing AndAlso _entity IsNot Nothing)) Then
 				_entity = value
-				OnPropertyChanged("Entity")
 				_items = Nothing
+				OnPropertyChanged("Entity")
 			End If
 		End Set
 	End Property
@@ -819,8 +819,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As Long)
 			If (CObj(_vendorID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _vendorID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_vendorID) IsNot Nothing)) Then
 				_vendorID = value
-				OnPropertyChanged("VendorID")
 				_items = Nothing
+				OnPropertyChanged("VendorID")
 			End If
 		End Set
 	End Property
@@ -832,8 +832,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As Long)
 			If (CObj(_transactionSupplyOrderID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _transactionSupplyOrderID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionSupplyOrderID) IsNot Nothing)) Then
 				_transactionSupplyOrderID = value
-				OnPropertyChanged("TransactionSupplyOrderID")
 				_items = Nothing
+				OnPropertyChanged("TransactionSupplyOrderID")
 			End If
 		End Set
 	End Property
@@ -845,8 +845,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As String)
 			If (_vendorName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _vendorName.Equals(value)) OrElse (value Is Nothing AndAlso _vendorName IsNot Nothing)) Then
 				_vendorName = value
-				OnPropertyChanged("VendorName")
 				_items = Nothing
+				OnPropertyChanged("VendorName")
 			End If
 		End Set
 	End Property
@@ -858,8 +858,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As Double)
 			If (CObj(_entityTaxRate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _entityTaxRate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityTaxRate) IsNot Nothing)) Then
 				_entityTaxRate = value
-				OnPropertyChanged("EntityTaxRate")
 				_items = Nothing
+				OnPropertyChanged("EntityTaxRate")
 			End If
 		End Set
 	End Property
@@ -871,8 +871,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As String)
 			If (_entityTaxDescription Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _entityTaxDescription.Equals(value)) OrElse (value Is Nothing AndAlso _entityTaxDescription IsNot Nothing)) Then
 				_entityTaxDescription = value
-				OnPropertyChanged("EntityTaxDescription")
 				_items = Nothing
+				OnPropertyChanged("EntityTaxDescription")
 			End If
 		End Set
 	End Property
@@ -884,8 +884,8 @@ Public Class TransactionSupplyOrderImport
 		Set(ByVal value As Boolean)
 			If (CObj(_autoReceive) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _autoReceive.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_autoReceive) IsNot Nothing)) Then
 				_autoReceive = value
-				OnPropertyChanged("AutoReceive")
 				_items = Nothing
+				OnPropertyChanged("AutoReceive")
 			End If
 		End Set
 	End Property

@@ -35,8 +35,8 @@ Public Class TransactionTransfer
             ' same holds for every Long, Int16 and DateTime property below.
             If CObj(_transactionTransferID) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse ((Not CObj(value) Is Nothing AndAlso Not _transactionTransferID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_transactionTransferID) Is Nothing)) Then
                 _transactionTransferID = value
-                OnPropertyChanged("TransactionTransferID")
                 _items = Nothing
+                OnPropertyChanged("TransactionTransferID")
             End If
         End Set
     End Property
@@ -51,8 +51,8 @@ Public Class TransactionTransfer
         Set(ByVal value As Long)
             If CObj(_transferFromEntityID) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse ((Not CObj(value) Is Nothing AndAlso Not _transferFromEntityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_transferFromEntityID) Is Nothing)) Then
                 _transferFromEntityID = value
-                OnPropertyChanged("TransferFromEntityID")
                 _items = Nothing
+                OnPropertyChanged("TransferFromEntityID")
             End If
         End Set
     End Property
@@ -67,8 +67,8 @@ Public Class TransactionTransfer
         Set(ByVal value As Long)
             If CObj(_transferToEntityID) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse ((Not CObj(value) Is Nothing AndAlso Not _transferToEntityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_transferToEntityID) Is Nothing)) Then
                 _transferToEntityID = value
-                OnPropertyChanged("TransferToEntityID")
                 _items = Nothing
+                OnPropertyChanged("TransferToEntityID")
             End If
         End Set
     End Property
@@ -88,8 +88,8 @@ Public Class TransactionTransfer
             ' String.Empty over Nothing. Every String property below follows this pattern.
             If _transferStatus Is Nothing AndAlso Not value Is Nothing OrElse ((Not value Is Nothing AndAlso Not _transferStatus.Equals(value)) OrElse (value Is Nothing AndAlso Not _transferStatus Is Nothing)) Then
                 _transferStatus = value
-                OnPropertyChanged("TransferStatus")
                 _items = Nothing
+                OnPropertyChanged("TransferStatus")
             End If
         End Set
     End Property
@@ -106,8 +106,8 @@ Public Class TransactionTransfer
             ' Kind alone counts as unchanged and raises nothing.
             If CObj(_transferDate) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse ((Not CObj(value) Is Nothing AndAlso Not _transferDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_transferDate) Is Nothing)) Then
                 _transferDate = value
-                OnPropertyChanged("TransferDate")
                 _items = Nothing
+                OnPropertyChanged("TransferDate")
             End If
         End Set
     End Property
@@ -122,8 +122,8 @@ Public Class TransactionTransfer
         Set(ByVal value As System.DateTime)
             If CObj(_receiveDate) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse ((Not CObj(value) Is Nothing AndAlso Not _receiveDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_receiveDate) Is Nothing)) Then
                 _receiveDate = value
-                OnPropertyChanged("ReceiveDate")
                 _items = Nothing
+                OnPropertyChanged("ReceiveDate")
             End If
         End Set
     End Property
@@ -138,8 +138,8 @@ Public Class TransactionTransfer
         Set(ByVal value As System.DateTime)
             If CObj(_createDate) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse ((Not CObj(value) Is Nothing AndAlso Not _createDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_createDate) Is Nothing)) Then
                 _createDate = value
-                OnPropertyChanged("CreateDate")
                 _items = Nothing
+                OnPropertyChanged("CreateDate")
             End If
         End Set
     End Property
@@ -154,8 +154,8 @@ Public Class TransactionTransfer
         Set(ByVal value As String)
             If _transferedBy Is Nothing AndAlso Not value Is Nothing OrElse ((Not value Is Nothing AndAlso Not _transferedBy.Equals(value)) OrElse (value Is Nothing AndAlso Not _transferedBy Is Nothing)) Then
                 _transferedBy = value
-                OnPropertyChanged("TransferedBy")
                 _items = Nothing
+                OnPropertyChanged("TransferedBy")
             End If
         End Set
     End Property
@@ -170,8 +170,8 @@ Public Class TransactionTransfer
         Set(ByVal value As String)
             If _receivedBy Is Nothing AndAlso Not value Is Nothing OrElse ((Not value Is Nothing AndAlso Not _receivedBy.Equals(value)) OrElse (value Is Nothing AndAlso Not _receivedBy Is Nothing)) Then
                 _receivedBy = value
-                OnPropertyChanged("ReceivedBy")
                 _items = Nothing
+                OnPropertyChanged("ReceivedBy")
             End If
         End Set
     End Property
@@ -186,8 +186,8 @@ Public Class TransactionTransfer
         Set(ByVal value As String)
             If _cancelledBy Is Nothing AndAlso Not value Is Nothing OrElse ((Not value Is Nothing AndAlso Not _cancelledBy.Equals(value)) OrElse (value Is Nothing AndAlso Not _cancelledBy Is Nothing)) Then
                 _cancelledBy = value
-                OnPropertyChanged("CancelledBy")
                 _items = Nothing
+                OnPropertyChanged("CancelledBy")
             End If
         End Set
     End Property
@@ -202,8 +202,8 @@ Public Class TransactionTransfer
         Set(ByVal value As System.DateTime)
             If CObj(_transferStoreDateTime) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse ((Not CObj(value) Is Nothing AndAlso Not _transferStoreDateTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_transferStoreDateTime) Is Nothing)) Then
                 _transferStoreDateTime = value
-                OnPropertyChanged("TransferStoreDateTime")
                 _items = Nothing
+                OnPropertyChanged("TransferStoreDateTime")
             End If
         End Set
     End Property
@@ -218,8 +218,8 @@ Public Class TransactionTransfer
         Set(ByVal value As System.DateTime)
             If CObj(_receiveStoreDateTime) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse ((Not CObj(value) Is Nothing AndAlso Not _receiveStoreDateTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_receiveStoreDateTime) Is Nothing)) Then
                 _receiveStoreDateTime = value
-                OnPropertyChanged("ReceiveStoreDateTime")
                 _items = Nothing
+                OnPropertyChanged("ReceiveStoreDateTime")
             End If
         End Set
     End Property
@@ -234,8 +234,8 @@ Public Class TransactionTransfer
         Set(ByVal value As System.DateTime)
             If CObj(_cancelStoreDateTime) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse ((Not CObj(value) Is Nothing AndAlso Not _cancelStoreDateTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_cancelStoreDateTime) Is Nothing)) Then
                 _cancelStoreDateTime = value
-                OnPropertyChanged("CancelStoreDateTime")
                 _items = Nothing
+                OnPropertyChanged("CancelStoreDateTime")
             End If
         End Set
     End Property
@@ -250,8 +250,8 @@ Public Class TransactionTransfer
         Set(ByVal value As System.DateTime)
             If CObj(_returnStoreDateTime) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse ((Not CObj(value) Is Nothing AndAlso Not _returnStoreDateTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_returnStoreDateTime) Is Nothing)) Then
                 _returnStoreDateTime = value
-                OnPropertyChanged("ReturnStoreDateTime")
                 _items = Nothing
+                OnPropertyChanged("ReturnStoreDateTime")
             End If
         End Set
     End Property
@@ -266,8 +266,8 @@ Public Class TransactionTransfer
         Set(ByVal value As String)
             If _returnedBy Is Nothing AndAlso Not value Is Nothing OrElse ((Not value Is Nothing AndAlso Not _returnedBy.Equals(value)) OrElse (value Is Nothing AndAlso Not _returnedBy Is Nothing)) Then
                 _returnedBy = value
-                OnPropertyChanged("ReturnedBy")
                 _items = Nothing
+                OnPropertyChanged("ReturnedBy")
             End If
         End Set
     End Property
@@ -282,8 +282,8 @@ Public Class TransactionTransfer
         Set(ByVal value As System.Int16)
             If CObj(_transferReasonID) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse ((Not CObj(value) Is Nothing AndAlso Not _transferReasonID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_transferReasonID) Is Nothing)) Then
                 _transferReasonID = value
-                OnPropertyChanged("TransferReasonID")
                 _items = Nothing
+                OnPropertyChanged("TransferReasonID")
             End If
         End Set
     End Property
@@ -298,8 +298,8 @@ Public Class TransactionTransfer
         Set(ByVal value As String)
             If _comment Is Nothing AndAlso Not value Is Nothing OrElse ((Not value Is Nothing AndAlso Not _comment.Equals(value)) OrElse (value Is Nothing AndAlso Not _comment Is Nothing)) Then
                 _comment = value
-                OnPropertyChanged("Comment")
                 _items = Nothing
+                OnPropertyChanged("Comment")
             End If
         End Set
     End Property
@@ -314,8 +314,8 @@ Public Class TransactionTransfer
         Set(ByVal value As System.DateTime)
             If CObj(_notifyDate) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse ((Not CObj(value) Is Nothing AndAlso Not _notifyDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_notifyDate) Is Nothing)) Then
                 _notifyDate = value
-                OnPropertyChanged("NotifyDate")
                 _items = Nothing
+                OnPropertyChanged("NotifyDate")
             End If
         End Set
     End Property
@@ -330,8 +330,8 @@ Public Class TransactionTransfer
         Set(ByVal value As String)
             If _fromStote Is Nothing AndAlso Not value Is Nothing OrElse ((Not value Is Nothing AndAlso Not _fromStote.Equals(value)) OrElse (value Is Nothing AndAlso Not _fromStote Is Nothing)) Then
                 _fromStote = value
-                OnPropertyChanged("FromStote")
                 _items = Nothing
+                OnPropertyChanged("FromStote")
             End If
         End Set
     End Property
@@ -346,8 +346,8 @@ Public Class TransactionTransfer
         Set(ByVal value As String)
             If _toStore Is Nothing AndAlso Not value Is Nothing OrElse ((Not value Is Nothing AndAlso Not _toStore.Equals(value)) OrElse (value Is Nothing AndAlso Not _toStore Is Nothing)) Then
                 _toStore = value
-                OnPropertyChanged("ToStore")
                 _items = Nothing
+                OnPropertyChanged("ToStore")
             End If
         End Set
     End Property

@@ -27,10 +27,10 @@ Public Class TransactionTransferDetail
             ' the field is known to be non-null.
             If _itemCode Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _itemCode.Equals(value) OrElse value Is Nothing AndAlso _itemCode IsNot Nothing) Then
                 _itemCode = value
-                OnPropertyChanged("ItemCode")
                 ' Clearing the cache after each real change keeps Items from reporting an old
                 ' value for this property.
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -44,8 +44,8 @@ Public Class TransactionTransferDetail
         Set(ByVal value As String)
             If _description Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _description.Equals(value) OrElse value Is Nothing AndAlso _description IsNot Nothing) Then
                 _description = value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -63,8 +63,8 @@ Public Class TransactionTransferDetail
             ' so setting 0 raises no event.
             If CObj(_transactionTransferDetailID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _transactionTransferDetailID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_transactionTransferDetailID) IsNot Nothing) Then
                 _transactionTransferDetailID = value
-                OnPropertyChanged("TransactionTransferDetailID")
                 _items = Nothing
+                OnPropertyChanged("TransactionTransferDetailID")
             End If
         End Set
     End Property
@@ -79,8 +79,8 @@ Public Class TransactionTransferDetail
         Set(ByVal value As Int64)
             If CObj(_transactionTransferID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _transactionTransferID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_transactionTransferID) IsNot Nothing) Then
                 _transactionTransferID = value
-                OnPropertyChanged("TransactionTransferID")
                 _items = Nothing
+                OnPropertyChanged("TransactionTransferID")
             End If
         End Set
     End Property
@@ -95,8 +95,8 @@ Public Class TransactionTransferDetail
         Set(ByVal value As Int64)
             If CObj(_itemID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _itemID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_itemID) IsNot Nothing) Then
                 _itemID = value
-                OnPropertyChanged("ItemID")
                 _items = Nothing
+                OnPropertyChanged("ItemID")
             End If
         End Set
     End Property
@@ -110,8 +110,8 @@ Public Class TransactionTransferDetail
         Set(ByVal value As String)
             If _itemType Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _itemType.Equals(value) OrElse value Is Nothing AndAlso _itemType IsNot Nothing) Then
                 _itemType = value
-                OnPropertyChanged("ItemType")
                 _items = Nothing
+                OnPropertyChanged("ItemType")
             End If
         End Set
     End Property
@@ -128,8 +128,8 @@ Public Class TransactionTransferDetail
             ' event. 0.0 and -0.0 compare equal, so the sign of a zero is never replaced.
             If CObj(_transferQty) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _transferQty.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_transferQty) IsNot Nothing) Then
                 _transferQty = value
-                OnPropertyChanged("TransferQty")
                 _items = Nothing
+                OnPropertyChanged("TransferQty")
             End If
         End Set
     End Property
@@ -150,8 +150,8 @@ Public Class TransactionTransferDetail
             ' nothing, and the field keeps the scale of 1.0.
             If CObj(_transferCost) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _transferCost.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_transferCost) IsNot Nothing) Then
                 _transferCost = value
-                OnPropertyChanged("TransferCost")
                 _items = Nothing
+                OnPropertyChanged("TransferCost")
             End If
         End Set
     End Property
@@ -165,8 +165,8 @@ Public Class TransactionTransferDetail
         Set(ByVal value As String)
             If _transferUnit1 Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _transferUnit1.Equals(value) OrElse value Is Nothing AndAlso _transferUnit1 IsNot Nothing) Then
                 _transferUnit1 = value
-                OnPropertyChanged("TransferUnit1")
                 _items = Nothing
+                OnPropertyChanged("TransferUnit1")
             End If
         End Set
     End Property
@@ -180,8 +180,8 @@ Public Class TransactionTransferDetail
         Set(ByVal value As String)
             If _transferUnit2 Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _transferUnit2.Equals(value) OrElse value Is Nothing AndAlso _transferUnit2 IsNot Nothing) Then
                 _transferUnit2 = value
-                OnPropertyChanged("TransferUnit2")
                 _items = Nothing
+                OnPropertyChanged("TransferUnit2")
             End If
         End Set
     End Property
@@ -198,8 +198,8 @@ Public Class TransactionTransferDetail
         Set(ByVal value As String)
             If _transferUnit3 Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _transferUnit3.Equals(value) OrElse value Is Nothing AndAlso _transferUnit3 IsNot Nothing) Then
                 _transferUnit3 = value
-                OnPropertyChanged("TransferUnit3")
                 _items = Nothing
+                OnPropertyChanged("TransferUnit3")
             End If
         End Set
     End Property
@@ -218,8 +218,8 @@ Public Class TransactionTransferDetail
         Set(ByVal value As Double)
             If CObj(_transferQty1) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _transferQty1.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_transferQty1) IsNot Nothing) Then
                 _transferQty1 = value
-                OnPropertyChanged("TransferQty1")
                 _items = Nothing
+                OnPropertyChanged("TransferQty1")
             End If
         End Set
     End Property
@@ -234,8 +234,8 @@ Public Class TransactionTransferDetail
         Set(ByVal value As Double)
             If CObj(_transferQty2) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _transferQty2.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_transferQty2) IsNot Nothing) Then
                 _transferQty2 = value
-                OnPropertyChanged("TransferQty2")
                 _items = Nothing
+                OnPropertyChanged("TransferQty2")
             End If
         End Set
     End Property
@@ -250,8 +250,8 @@ Public Class TransactionTransferDetail
         Set(ByVal value As Double)
             If CObj(_transferQty3) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _transferQty3.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_transferQty3) IsNot Nothing) Then
                 _transferQty3 = value
-                OnPropertyChanged("TransferQty3")
                 _items = Nothing
+                OnPropertyChanged("TransferQty3")
             End If
         End Set
     End Property
@@ -270,8 +270,8 @@ Public Class TransactionTransferDetail
         Set(ByVal value As Double)
             If CObj(_originalTransferQty) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _originalTransferQty.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_originalTransferQty) IsNot Nothing) Then
                 _originalTransferQty = value
-                OnPropertyChanged("OriginalTransferQty")
                 _items = Nothing
+                OnPropertyChanged("OriginalTransferQty")
             End If
         End Set
     End Property
@@ -285,8 +285,8 @@ Public Class TransactionTransferDetail
         Set(ByVal value As String)
             If _comment Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _comment.Equals(value) OrElse value Is Nothing AndAlso _comment IsNot Nothing) Then
                 _comment = value
-                OnPropertyChanged("Comment")
                 _items = Nothing
+                OnPropertyChanged("Comment")
             End If
         End Set
     End Property
@@ -301,8 +301,8 @@ Public Class TransactionTransferDetail
         Set(ByVal value As Decimal)
             If CObj(_transferUnitCost) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _transferUnitCost.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_transferUnitCost) IsNot Nothing) Then
                 _transferUnitCost = value
-                OnPropertyChanged("TransferUnitCost")
                 _items = Nothing
+                OnPropertyChanged("TransferUnitCost")
             End If
         End Set
     End Property
@@ -317,8 +317,8 @@ Public Class TransactionTransferDetail
         Set(ByVal value As Boolean)
             If CObj(_stocktakeUnit1ReadOnly) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _stocktakeUnit1ReadOnly.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_stocktakeUnit1ReadOnly) IsNot Nothing) Then
                 _stocktakeUnit1ReadOnly = value
-                OnPropertyChanged("StocktakeUnit1ReadOnly")
                 _items = Nothing
+                OnPropertyChanged("StocktakeUnit1ReadOnly")
             End If
         End Set
     End Property
@@ -333,8 +333,8 @@ Public Class TransactionTransferDetail
         Set(ByVal value As Boolean)
             If CObj(_stocktakeUnit2ReadOnly) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _stocktakeUnit2ReadOnly.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_stocktakeUnit2ReadOnly) IsNot Nothing) Then
                 _stocktakeUnit2ReadOnly = value
-                OnPropertyChanged("StocktakeUnit2ReadOnly")
                 _items = Nothing
+                OnPropertyChanged("StocktakeUnit2ReadOnly")
             End If
         End Set
     End Property
@@ -352,8 +352,8 @@ Public Class TransactionTransferDetail
         Set(ByVal value As String)
             If _reportingUnit Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _reportingUnit.Equals(value) OrElse value Is Nothing AndAlso _reportingUnit IsNot Nothing) Then
                 _reportingUnit = value
-                OnPropertyChanged("ReportingUnit")
                 _items = Nothing
+                OnPropertyChanged("ReportingUnit")
             End If
         End Set
     End Property
@@ -371,8 +371,8 @@ Public Class TransactionTransferDetail
             ' False. Nothing to Nothing does not count.
             If Not _vendorID.HasValue AndAlso value.HasValue OrElse (_vendorID.HasValue AndAlso Not _vendorID.Value.Equals(CObj(value))) Then
                 _vendorID = value
-                OnPropertyChanged("VendorID")
                 _items = Nothing
+                OnPropertyChanged("VendorID")
             End If
         End Set
     End Property
@@ -391,8 +391,8 @@ Public Class TransactionTransferDetail
         Set(ByVal value As Double)
             If CObj(_onHandQty) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _onHandQty.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_onHandQty) IsNot Nothing) Then
                 _onHandQty = value
-                OnPropertyChanged("OnHandQty")
                 _items = Nothing
+                OnPropertyChanged("OnHandQty")
             End If
         End Set
     End Property
@@ -407,8 +407,8 @@ Public Class TransactionTransferDetail
         Set(ByVal value As Double)
             If CObj(_ycfSendingStore) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _ycfSendingStore.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_ycfSendingStore) IsNot Nothing) Then
                 _ycfSendingStore = value
-                OnPropertyChanged("YcfSendingStore")
                 _items = Nothing
+                OnPropertyChanged("YcfSendingStore")
             End If
         End Set
     End Property
@@ -423,8 +423,8 @@ Public Class TransactionTransferDetail
         Set(ByVal value As Double)
             If CObj(_ycfReceivingStore) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _ycfReceivingStore.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_ycfReceivingStore) IsNot Nothing) Then
                 _ycfReceivingStore = value
-                OnPropertyChanged("YcfReceivingStore")
                 _items = Nothing
+                OnPropertyChanged("YcfReceivingStore")
             End If
         End Set
     End Property
@@ -438,8 +438,8 @@ Public Class TransactionTransferDetail
         Set(ByVal value As Boolean)
             If CObj(_isIngredient) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _isIngredient.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_isIngredient) IsNot Nothing) Then
                 _isIngredient = value
-                OnPropertyChanged("IsIngredient")
                 _items = Nothing
+                OnPropertyChanged("IsIngredient")
             End If
         End Set
     End Property

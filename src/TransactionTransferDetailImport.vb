@@ -171,8 +171,8 @@ Public Class TransactionTransferDetailImport
     Set(ByVal Value As String)
       If (_itemCode Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Value.Equals(_itemCode) = False) OrElse (Value Is Nothing AndAlso _itemCode IsNot Nothing) Then
         _itemCode = Value
-        OnPropertyChanged("ItemCode")
         _items = Nothing
+        OnPropertyChanged("ItemCode")
       End If
 
     End Set
@@ -191,8 +191,8 @@ Public Class TransactionTransferDetailImport
       ' once.
       If (CObj(_boxQty) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso _boxQty.Equals(Value) = False) OrElse (CObj(Value) Is Nothing AndAlso CObj(_boxQty) IsNot Nothing) Then
         _boxQty = Value
-        OnPropertyChanged("BoxQty")
         _items = Nothing
+        OnPropertyChanged("BoxQty")
       End If
 
     End Set
@@ -208,8 +208,8 @@ Public Class TransactionTransferDetailImport
     Set(ByVal Value As Double)
       If (CObj(_innerQty) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso _innerQty.Equals(Value) = False) OrElse (CObj(Value) Is Nothing AndAlso CObj(_innerQty) IsNot Nothing) Then
         _innerQty = Value
-        OnPropertyChanged("InnerQty")
         _items = Nothing
+        OnPropertyChanged("InnerQty")
       End If
 
     End Set
@@ -225,8 +225,8 @@ Public Class TransactionTransferDetailImport
     Set(ByVal Value As Double)
       If (CObj(_inventoryUnitQty) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso _inventoryUnitQty.Equals(Value) = False) OrElse (CObj(Value) Is Nothing AndAlso CObj(_inventoryUnitQty) IsNot Nothing) Then
         _inventoryUnitQty = Value
-        OnPropertyChanged("InventoryUnitQty")
         _items = Nothing
+        OnPropertyChanged("InventoryUnitQty")
       End If
 
     End Set
@@ -245,8 +245,8 @@ Public Class TransactionTransferDetailImport
     Set(ByVal Value As Decimal)
       If (CObj(_unitCost) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso _unitCost.Equals(Value) = False) OrElse (CObj(Value) Is Nothing AndAlso CObj(_unitCost) IsNot Nothing) Then
         _unitCost = Value
-        OnPropertyChanged("UnitCost")
         _items = Nothing
+        OnPropertyChanged("UnitCost")
       End If
 
     End Set
@@ -266,8 +266,8 @@ Public Class TransactionTransferDetailImport
     Set(ByVal Value As Long)
       If (CObj(_itemID) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso _itemID.Equals(Value) = False) OrElse (CObj(Value) Is Nothing AndAlso CObj(_itemID) IsNot Nothing) Then
         _itemID = Value
-        OnPropertyChanged("ItemID")
         _items = Nothing
+        OnPropertyChanged("ItemID")
       End If
 
     End Set
@@ -288,8 +288,8 @@ Public Class TransactionTransferDetailImport
     Set(ByVal Value As Double)
       If (CObj(_transferQty) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso _transferQty.Equals(Value) = False) OrElse (CObj(Value) Is Nothing AndAlso CObj(_transferQty) IsNot Nothing) Then
         _transferQty = Value
-        OnPropertyChanged("TransferQty")
         _items = Nothing
+        OnPropertyChanged("TransferQty")
       End If
 
     End Set
@@ -306,8 +306,8 @@ Public Class TransactionTransferDetailImport
     Set(ByVal Value As String)
       If (_transferUnit1 Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Value.Equals(_transferUnit1) = False) OrElse (Value Is Nothing AndAlso _transferUnit1 IsNot Nothing) Then
         _transferUnit1 = Value
-        OnPropertyChanged("TransferUnit1")
         _items = Nothing
+        OnPropertyChanged("TransferUnit1")
       End If
 
     End Set
@@ -324,8 +324,8 @@ Public Class TransactionTransferDetailImport
     Set(ByVal Value As String)
       If (_transferUnit2 Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Value.Equals(_transferUnit2) = False) OrElse (Value Is Nothing AndAlso _transferUnit2 IsNot Nothing) Then
         _transferUnit2 = Value
-        OnPropertyChanged("TransferUnit2")
         _items = Nothing
+        OnPropertyChanged("TransferUnit2")
       End If
 
     End Set
@@ -342,8 +342,8 @@ Public Class TransactionTransferDetailImport
     Set(ByVal Value As String)
       If (_transferUnit3 Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Value.Equals(_transferUnit3) = False) OrElse (Value Is Nothing AndAlso _transferUnit3 IsNot Nothing) Then
         _transferUnit3 = Value
-        OnPropertyChanged("TransferUnit3")
         _items = Nothing
+        OnPropertyChanged("TransferUnit3")
       End If
 
     End Set

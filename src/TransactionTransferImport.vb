@@ -198,8 +198,8 @@ Public Class TransactionTransferImport
 			' cache.
 			If (_fromStoreNumber Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not _fromStoreNumber.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _fromStoreNumber Is Nothing) Then
 				_fromStoreNumber = Value
-				OnPropertyChanged("FromStoreNumber")
-					_items = Nothing
+				_items = Nothing
+					OnPropertyChanged("FromStoreNumber")
 			End If
 		End Set
 	End Property
@@ -214,8 +214,8 @@ Public Class TransactionTransferImport
 			' Same null-safe change test as FromStoreNumber.
 			If (_toStoreNumber Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not _toStoreNumber.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _toStoreNumber Is Nothing) Then
 				_toStoreNumber = Value
-				OnPropertyChanged("ToStoreNumber")
-					_items = Nothing
+				_items = Nothing
+					OnPropertyChanged("ToStoreNumber")
 			End If
 		End Set
 	End Property
@@ -230,8 +230,8 @@ Public Class TransactionTransferImport
 			' An equal DateTime raises nothing and keeps the Items cache.
 			If Not _transferDate.Equals(Value) Then
 				_transferDate = Value
-				OnPropertyChanged("TransferDate")
-					_items = Nothing
+				_items = Nothing
+					OnPropertyChanged("TransferDate")
 			End If
 		End Set
 	End Property
@@ -245,8 +245,8 @@ Public Class TransactionTransferImport
 		Set(ByVal Value As DateTime)
 			If Not _receivedDate.Equals(Value) Then
 				_receivedDate = Value
-				OnPropertyChanged("ReceivedDate")
-					_items = Nothing
+				_items = Nothing
+					OnPropertyChanged("ReceivedDate")
 			End If
 		End Set
 	End Property
@@ -261,8 +261,8 @@ Public Class TransactionTransferImport
 			' Same null-safe change test as FromStoreNumber.
 			If (_comment Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not _comment.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _comment Is Nothing) Then
 				_comment = Value
-				OnPropertyChanged("Comment")
-					_items = Nothing
+				_items = Nothing
+					OnPropertyChanged("Comment")
 			End If
 		End Set
 	End Property
@@ -276,8 +276,8 @@ Public Class TransactionTransferImport
 		Set(ByVal Value As Long)
 			If Not _fromEntityID.Equals(Value) Then
 				_fromEntityID = Value
-				OnPropertyChanged("FromEntityID")
-					_items = Nothing
+				_items = Nothing
+					OnPropertyChanged("FromEntityID")
 			End If
 		End Set
 	End Property
@@ -291,8 +291,8 @@ Public Class TransactionTransferImport
 		Set(ByVal Value As Long)
 			If Not _toEntityID.Equals(Value) Then
 				_toEntityID = Value
-				OnPropertyChanged("ToEntityID")
-					_items = Nothing
+				_items = Nothing
+					OnPropertyChanged("ToEntityID")
 			End If
 		End Set
 	End Property
@@ -521,8 +521,8 @@ Namespace Sales
                 ' Only a changed value raises PropertyChanged and clears the Items cache.
                 If Not _transactionTaxDetailID.Equals(Value) Then
 					_transactionTaxDetailID = Value
-					OnPropertyChanged("TransactionTaxDetailID")
-						_items = Nothing
+					_items = Nothing
+						OnPropertyChanged("TransactionTaxDetailID")
 				End If
 			End Set
         End Property
@@ -536,8 +536,8 @@ Namespace Sales
             Set(ByVal Value As Long)
                 If Not _transactionSummaryID.Equals(Value) Then
 					_transactionSummaryID = Value
-					OnPropertyChanged("TransactionSummaryID")
-						_items = Nothing
+					_items = Nothing
+						OnPropertyChanged("TransactionSummaryID")
 				End If
 			End Set
         End Property
@@ -551,8 +551,8 @@ Namespace Sales
             Set(ByVal Value As Short)
                 If Not _taxDetailTypeID.Equals(Value) Then
 					_taxDetailTypeID = Value
-					OnPropertyChanged("TaxDetailTypeID")
-						_items = Nothing
+					_items = Nothing
+						OnPropertyChanged("TaxDetailTypeID")
 				End If
 			End Set
         End Property
@@ -566,8 +566,8 @@ Namespace Sales
             Set(ByVal Value As Decimal)
                 If Not _amount.Equals(Value) Then
 					_amount = Value
-					OnPropertyChanged("Amount")
-						_items = Nothing
+					_items = Nothing
+						OnPropertyChanged("Amount")
 				End If
 			End Set
         End Property
@@ -583,8 +583,8 @@ Namespace Sales
                 ' value to Nothing.
                 If (_code Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not _code.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _code Is Nothing) Then
 					_code = Value
-					OnPropertyChanged("Code")
-						_items = Nothing
+					_items = Nothing
+						OnPropertyChanged("Code")
 				End If
 			End Set
         End Property
@@ -598,8 +598,8 @@ Namespace Sales
             Set(ByVal Value As String)
                 If (_description Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not _description.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _description Is Nothing) Then
 					_description = Value
-					OnPropertyChanged("Description")
-						_items = Nothing
+					_items = Nothing
+						OnPropertyChanged("Description")
 				End If
 			End Set
         End Property

@@ -180,10 +180,10 @@ Public Class TransactionWaste : Inherits EntityBase
                 Not _transactionWasteID = Nothing AndAlso Not _transactionWasteID.Equals(Value) OrElse _
                 Value = Nothing AndAlso Not _transactionWasteID = Nothing Then
                 _transactionWasteID = Value
-                MyBase.OnPropertyChanged("TransactionWasteID")
                 ' Items holds boxed copies of the field values, so it must be dropped after
                 ' any change or it would keep reporting the old value.
                 _items = Nothing
+                MyBase.OnPropertyChanged("TransactionWasteID")
             End If
         End Set
     End Property
@@ -198,8 +198,8 @@ Public Class TransactionWaste : Inherits EntityBase
                 Not _tradingDate = Nothing AndAlso Not _tradingDate.Equals(Value) OrElse _
                 Value = Nothing AndAlso Not _tradingDate = Nothing Then
                 _tradingDate = Value
-                MyBase.OnPropertyChanged("TradingDate")
                 _items = Nothing
+                MyBase.OnPropertyChanged("TradingDate")
             End If
         End Set
     End Property
@@ -212,8 +212,8 @@ Public Class TransactionWaste : Inherits EntityBase
                 Not _entityID = Nothing AndAlso Not _entityID.Equals(Value) OrElse _
                 Value = Nothing AndAlso Not _entityID = Nothing Then
                 _entityID = Value
-                MyBase.OnPropertyChanged("EntityID")
                 _items = Nothing
+                MyBase.OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -230,8 +230,8 @@ Public Class TransactionWaste : Inherits EntityBase
                 Value IsNot Nothing AndAlso Not _salesItemGroup.Equals(Value) OrElse _
                 Value Is Nothing AndAlso _salesItemGroup IsNot Nothing Then
                 _salesItemGroup = Value
-                MyBase.OnPropertyChanged("SalesItemGroup")
                 _items = Nothing
+                MyBase.OnPropertyChanged("SalesItemGroup")
             End If
         End Set
     End Property
@@ -244,8 +244,8 @@ Public Class TransactionWaste : Inherits EntityBase
                 Value IsNot Nothing AndAlso Not _itemSalesCategory.Equals(Value) OrElse _
                 Value Is Nothing AndAlso _itemSalesCategory IsNot Nothing Then
                 _itemSalesCategory = Value
-                MyBase.OnPropertyChanged("ItemSalesCategory")
                 _items = Nothing
+                MyBase.OnPropertyChanged("ItemSalesCategory")
             End If
         End Set
     End Property
@@ -258,8 +258,8 @@ Public Class TransactionWaste : Inherits EntityBase
                 Value IsNot Nothing AndAlso Not _type.Equals(Value) OrElse _
                 Value Is Nothing AndAlso _type IsNot Nothing Then
                 _type = Value
-                MyBase.OnPropertyChanged("Type")
                 _items = Nothing
+                MyBase.OnPropertyChanged("Type")
             End If
         End Set
     End Property
@@ -272,8 +272,8 @@ Public Class TransactionWaste : Inherits EntityBase
                 Not _typeID = Nothing AndAlso Not _typeID.Equals(Value) OrElse _
                 Value = Nothing AndAlso Not _typeID = Nothing Then
                 _typeID = Value
-                MyBase.OnPropertyChanged("TypeID")
                 _items = Nothing
+                MyBase.OnPropertyChanged("TypeID")
             End If
         End Set
     End Property
@@ -286,8 +286,8 @@ Public Class TransactionWaste : Inherits EntityBase
                 Value IsNot Nothing AndAlso Not _itemCode.Equals(Value) OrElse _
                 Value Is Nothing AndAlso _itemCode IsNot Nothing Then
                 _itemCode = Value
-                MyBase.OnPropertyChanged("ItemCode")
                 _items = Nothing
+                MyBase.OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -300,8 +300,8 @@ Public Class TransactionWaste : Inherits EntityBase
                 Value IsNot Nothing AndAlso Not _description.Equals(Value) OrElse _
                 Value Is Nothing AndAlso _description IsNot Nothing Then
                 _description = Value
-                MyBase.OnPropertyChanged("Description")
                 _items = Nothing
+                MyBase.OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -314,8 +314,8 @@ Public Class TransactionWaste : Inherits EntityBase
                 Value IsNot Nothing AndAlso Not _unit.Equals(Value) OrElse _
                 Value Is Nothing AndAlso _unit IsNot Nothing Then
                 _unit = Value
-                MyBase.OnPropertyChanged("Unit")
                 _items = Nothing
+                MyBase.OnPropertyChanged("Unit")
             End If
         End Set
     End Property
@@ -332,8 +332,8 @@ Public Class TransactionWaste : Inherits EntityBase
                 Not _unitCost = Nothing AndAlso Not _unitCost.Equals(Value) OrElse _
                 Value = Nothing AndAlso Not _unitCost = Nothing Then
                 _unitCost = Value
-                MyBase.OnPropertyChanged("UnitCost")
                 _items = Nothing
+                MyBase.OnPropertyChanged("UnitCost")
             End If
         End Set
     End Property
@@ -346,8 +346,8 @@ Public Class TransactionWaste : Inherits EntityBase
                 Not _wasteQty = Nothing AndAlso Not _wasteQty.Equals(Value) OrElse _
                 Value = Nothing AndAlso Not _wasteQty = Nothing Then
                 _wasteQty = Value
-                MyBase.OnPropertyChanged("WasteQty")
                 _items = Nothing
+                MyBase.OnPropertyChanged("WasteQty")
             End If
         End Set
     End Property
@@ -360,8 +360,8 @@ Public Class TransactionWaste : Inherits EntityBase
                 Not _wasteValue = Nothing AndAlso Not _wasteValue.Equals(Value) OrElse _
                 Value = Nothing AndAlso Not _wasteValue = Nothing Then
                 _wasteValue = Value
-                MyBase.OnPropertyChanged("WasteValue")
                 _items = Nothing
+                MyBase.OnPropertyChanged("WasteValue")
             End If
         End Set
     End Property
@@ -374,8 +374,8 @@ Public Class TransactionWaste : Inherits EntityBase
                 Value IsNot Nothing AndAlso Not _comments.Equals(Value) OrElse _
                 Value Is Nothing AndAlso _comments IsNot Nothing Then
                 _comments = Value
-                MyBase.OnPropertyChanged("Comments")
                 _items = Nothing
+                MyBase.OnPropertyChanged("Comments")
             End If
         End Set
     End Property
@@ -388,8 +388,8 @@ Public Class TransactionWaste : Inherits EntityBase
                 Not _wasteDate = Nothing AndAlso Not _wasteDate.Equals(Value) OrElse _
                 Value = Nothing AndAlso Not _wasteDate = Nothing Then
                 _wasteDate = Value
-                MyBase.OnPropertyChanged("WasteDate")
                 _items = Nothing
+                MyBase.OnPropertyChanged("WasteDate")
             End If
         End Set
     End Property
@@ -402,8 +402,8 @@ Public Class TransactionWaste : Inherits EntityBase
                 Not _wasteQty1 = Nothing AndAlso Not _wasteQty1.Equals(Value) OrElse _
                 Value = Nothing AndAlso Not _wasteQty1 = Nothing Then
                 _wasteQty1 = Value
-                MyBase.OnPropertyChanged("WasteQty1")
                 _items = Nothing
+                MyBase.OnPropertyChanged("WasteQty1")
             End If
         End Set
     End Property
@@ -416,8 +416,8 @@ Public Class TransactionWaste : Inherits EntityBase
                 Not _wasteQty2 = Nothing AndAlso Not _wasteQty2.Equals(Value) OrElse _
                 Value = Nothing AndAlso Not _wasteQty2 = Nothing Then
                 _wasteQty2 = Value
-                MyBase.OnPropertyChanged("WasteQty2")
                 _items = Nothing
+                MyBase.OnPropertyChanged("WasteQty2")
             End If
         End Set
     End Property
@@ -430,8 +430,8 @@ Public Class TransactionWaste : Inherits EntityBase
                 Not _wasteQty3 = Nothing AndAlso Not _wasteQty3.Equals(Value) OrElse _
                 Value = Nothing AndAlso Not _wasteQty3 = Nothing Then
                 _wasteQty3 = Value
-                MyBase.OnPropertyChanged("WasteQty3")
                 _items = Nothing
+                MyBase.OnPropertyChanged("WasteQty3")
             End If
         End Set
     End Property
@@ -444,8 +444,8 @@ Public Class TransactionWaste : Inherits EntityBase
                 Value IsNot Nothing AndAlso Not _wasteUnit1.Equals(Value) OrElse _
                 Value Is Nothing AndAlso _wasteUnit1 IsNot Nothing Then
                 _wasteUnit1 = Value
-                MyBase.OnPropertyChanged("WasteUnit1")
                 _items = Nothing
+                MyBase.OnPropertyChanged("WasteUnit1")
             End If
         End Set
     End Property
@@ -458,8 +458,8 @@ Public Class TransactionWaste : Inherits EntityBase
                 Value IsNot Nothing AndAlso Not _wasteUnit2.Equals(Value) OrElse _
                 Value Is Nothing AndAlso _wasteUnit2 IsNot Nothing Then
                 _wasteUnit2 = Value
-                MyBase.OnPropertyChanged("WasteUnit2")
                 _items = Nothing
+                MyBase.OnPropertyChanged("WasteUnit2")
             End If
         End Set
     End Property
@@ -476,8 +476,8 @@ Public Class TransactionWaste : Inherits EntityBase
                 Not _wasteUnit1ReadOnly = Nothing AndAlso Not _wasteUnit1ReadOnly.Equals(Value) OrElse _
                 Value = Nothing AndAlso Not _wasteUnit1ReadOnly = Nothing Then
                 _wasteUnit1ReadOnly = Value
-                MyBase.OnPropertyChanged("WasteUnit1ReadOnly")
                 _items = Nothing
+                MyBase.OnPropertyChanged("WasteUnit1ReadOnly")
             End If
         End Set
     End Property
@@ -490,8 +490,8 @@ Public Class TransactionWaste : Inherits EntityBase
                 Not _wasteUnit2ReadOnly = Nothing AndAlso Not _wasteUnit2ReadOnly.Equals(Value) OrElse _
                 Value = Nothing AndAlso Not _wasteUnit2ReadOnly = Nothing Then
                 _wasteUnit2ReadOnly = Value
-                MyBase.OnPropertyChanged("WasteUnit2ReadOnly")
                 _items = Nothing
+                MyBase.OnPropertyChanged("WasteUnit2ReadOnly")
             End If
         End Set
     End Property
@@ -504,8 +504,8 @@ Public Class TransactionWaste : Inherits EntityBase
                 Not _transactionSummaryID = Nothing AndAlso Not _transactionSummaryID.Equals(Value) OrElse _
                 Value = Nothing AndAlso Not _transactionSummaryID = Nothing Then
                 _transactionSummaryID = Value
-                MyBase.OnPropertyChanged("TransactionSummaryID")
                 _items = Nothing
+                MyBase.OnPropertyChanged("TransactionSummaryID")
             End If
         End Set
     End Property
@@ -518,8 +518,8 @@ Public Class TransactionWaste : Inherits EntityBase
                 Value IsNot Nothing AndAlso Not _source.Equals(Value) OrElse _
                 Value Is Nothing AndAlso _source IsNot Nothing Then
                 _source = Value
-                MyBase.OnPropertyChanged("Source")
                 _items = Nothing
+                MyBase.OnPropertyChanged("Source")
             End If
         End Set
     End Property
@@ -535,8 +535,8 @@ Public Class TransactionWaste : Inherits EntityBase
                 _businessDay.HasValue AndAlso Value.HasValue AndAlso _businessDay.Value <> Value.Value OrElse _
                 Not Value.HasValue AndAlso _businessDay.HasValue Then
                 _businessDay = Value
-                MyBase.OnPropertyChanged("BusinessDay")
                 _items = Nothing
+                MyBase.OnPropertyChanged("BusinessDay")
             End If
         End Set
     End Property

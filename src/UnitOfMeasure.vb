@@ -100,10 +100,10 @@ Public Class UnitOfMeasure
 			If CObj(_unitOfMeasureID) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
 				(Not CObj(value) Is Nothing AndAlso Not _unitOfMeasureID.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_unitOfMeasureID) Is Nothing) Then
 				_unitOfMeasureID = value
-				OnPropertyChanged("UnitOfMeasureID")
 				' Drops the cached Items dictionary so the next read rebuilds it with the new
 				' value.
 				_items = Nothing
+				OnPropertyChanged("UnitOfMeasureID")
 			End If
 		End Set
 	End Property
@@ -122,8 +122,8 @@ Public Class UnitOfMeasure
 			If _uomName Is Nothing AndAlso Not value Is Nothing OrElse _
 				(Not value Is Nothing AndAlso Not _uomName.Equals(value) OrElse value Is Nothing AndAlso Not _uomName Is Nothing) Then
 				_uomName = value
-				OnPropertyChanged("UomName")
 				_items = Nothing
+				OnPropertyChanged("UomName")
 			End If
 		End Set
 	End Property
@@ -140,8 +140,8 @@ Public Class UnitOfMeasure
 			If _uomDescription Is Nothing AndAlso Not value Is Nothing OrElse _
 				(Not value Is Nothing AndAlso Not _uomDescription.Equals(value) OrElse value Is Nothing AndAlso Not _uomDescription Is Nothing) Then
 				_uomDescription = value
-				OnPropertyChanged("UomDescription")
 				_items = Nothing
+				OnPropertyChanged("UomDescription")
 			End If
 		End Set
 	End Property

@@ -16,7 +16,7 @@ Imports RENVATEC.Utilities.Extensions
 
 ''' <summary>
 ''' A user's report subscription: report, user, entity, timing, title and default checked state.
-''' Setters raise OnPropertyChanged only on a real change and then clear the cached Items
+''' Setters raise OnPropertyChanged only on a real change, after clearing the cached Items
 ''' dictionary.
 ''' </summary>
 <Serializable()> _
@@ -45,9 +45,9 @@ Public Class UserReport : Inherits EntityBase
             ' cached Items dictionary is kept.
             If _reportUserID <> value Then
                 _reportUserID = value
-                Me.OnPropertyChanged("ReportUserID")
                 ' Clearing _items makes Items rebuild from the fields on its next read.
                 Me._items = Nothing
+                Me.OnPropertyChanged("ReportUserID")
             End If
 
         End Set
@@ -61,8 +61,8 @@ Public Class UserReport : Inherits EntityBase
 
             If _reportID <> value Then
                 _reportID = value
-                Me.OnPropertyChanged("ReportID")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ReportID")
             End If
 
         End Set
@@ -79,8 +79,8 @@ Public Class UserReport : Inherits EntityBase
             ' Nothing to String.Empty.
             If (_timing Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _timing.Equals(value)) OrElse (value Is Nothing AndAlso _timing IsNot Nothing) Then
                 _timing = value
-                Me.OnPropertyChanged("Timing")
                 Me._items = Nothing
+                Me.OnPropertyChanged("Timing")
             End If
 
         End Set
@@ -95,8 +95,8 @@ Public Class UserReport : Inherits EntityBase
             ' Same rule as the other Long setters: no effect when the value is unchanged.
             If _userID <> value Then
                 _userID = value
-                Me.OnPropertyChanged("UserID")
                 Me._items = Nothing
+                Me.OnPropertyChanged("UserID")
             End If
 
         End Set
@@ -110,8 +110,8 @@ Public Class UserReport : Inherits EntityBase
 
             If _entityID <> value Then
                 _entityID = value
-                Me.OnPropertyChanged("EntityID")
                 Me._items = Nothing
+                Me.OnPropertyChanged("EntityID")
             End If
 
         End Set
@@ -126,8 +126,8 @@ Public Class UserReport : Inherits EntityBase
             ' This uses the same null-safe, case-sensitive check as Timing.
             If (_title Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _title.Equals(value)) OrElse (value Is Nothing AndAlso _title IsNot Nothing) Then
                 _title = value
-                Me.OnPropertyChanged("Title")
                 Me._items = Nothing
+                Me.OnPropertyChanged("Title")
             End If
 
         End Set
@@ -141,8 +141,8 @@ Public Class UserReport : Inherits EntityBase
 
             If _defaultCheckedState <> value Then
                 _defaultCheckedState = value
-                Me.OnPropertyChanged("DefaultCheckedState")
                 Me._items = Nothing
+                Me.OnPropertyChanged("DefaultCheckedState")
             End If
 
         End Set

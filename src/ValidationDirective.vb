@@ -42,8 +42,8 @@ Public Class ValidationDirective
         Set(ByVal Value As String)
             If (_propertyName Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _propertyName.Equals(value)) OrElse (value Is Nothing AndAlso Not _propertyName Is Nothing) Then
                 _propertyName = value
-                OnPropertyChanged("PropertyName")
                 _items = Nothing
+                OnPropertyChanged("PropertyName")
             End If
         End Set
     End Property
@@ -60,8 +60,8 @@ Public Class ValidationDirective
         Set(ByVal Value As String)
             If (_directive Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _directive.Equals(value)) OrElse (value Is Nothing AndAlso Not _directive Is Nothing) Then
                 _directive = value
-                OnPropertyChanged("Directive")
                 _items = Nothing
+                OnPropertyChanged("Directive")
             End If
         End Set
     End Property
@@ -75,8 +75,8 @@ Public Class ValidationDirective
             ' contents still raises a change, and editing the current list in place raises none.
             If (_directiveList Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _directiveList.Equals(value)) OrElse (value Is Nothing AndAlso Not _directiveList Is Nothing) Then
                 _directiveList = value
-                OnPropertyChanged("DirectiveList")
                 _items = Nothing
+                OnPropertyChanged("DirectiveList")
             End If
         End Set
     End Property

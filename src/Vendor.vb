@@ -208,10 +208,10 @@ Public Class Vendor
                 ' The field is assigned before the event, so handlers read the new value through
                 ' the property.
                 _vendorName = value
-                OnPropertyChanged("VendorName")
-                ' The cache is cleared only after OnPropertyChanged returns. A handler that reads
-                ' Items during the event sees the snapshot as it was before this change.
+                ' The cache is cleared before OnPropertyChanged runs. A handler that reads
+                ' Items during the event sees the new value.
                 _items = Nothing
+                OnPropertyChanged("VendorName")
             End If
         End Set
     End Property
@@ -235,8 +235,8 @@ Public Class Vendor
             If CObj(_vendorID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                     (CObj(value) IsNot Nothing AndAlso Not _vendorID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_vendorID) IsNot Nothing) Then
                 _vendorID = value
-                OnPropertyChanged("VendorID")
                 _items = Nothing
+                OnPropertyChanged("VendorID")
             End If
         End Set
     End Property
@@ -258,8 +258,8 @@ Public Class Vendor
             If _internalVendorCode Is Nothing AndAlso value IsNot Nothing OrElse _
                     (value IsNot Nothing AndAlso Not _internalVendorCode.Equals(value) OrElse value Is Nothing AndAlso _internalVendorCode IsNot Nothing) Then
                 _internalVendorCode = value
-                OnPropertyChanged("InternalVendorCode")
                 _items = Nothing
+                OnPropertyChanged("InternalVendorCode")
             End If
         End Set
     End Property
@@ -281,8 +281,8 @@ Public Class Vendor
             If _vendorNumber Is Nothing AndAlso value IsNot Nothing OrElse _
                     (value IsNot Nothing AndAlso Not _vendorNumber.Equals(value) OrElse value Is Nothing AndAlso _vendorNumber IsNot Nothing) Then
                 _vendorNumber = value
-                OnPropertyChanged("VendorNumber")
                 _items = Nothing
+                OnPropertyChanged("VendorNumber")
             End If
         End Set
     End Property
@@ -303,8 +303,8 @@ Public Class Vendor
             If CObj(_sendScheduledOrderNotification) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                     (CObj(value) IsNot Nothing AndAlso Not _sendScheduledOrderNotification.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_sendScheduledOrderNotification) IsNot Nothing) Then
                 _sendScheduledOrderNotification = value
-                OnPropertyChanged("SendScheduledOrderNotification")
                 _items = Nothing
+                OnPropertyChanged("SendScheduledOrderNotification")
             End If
         End Set
     End Property
@@ -323,8 +323,8 @@ Public Class Vendor
             If CObj(_localVendor) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                     (CObj(value) IsNot Nothing AndAlso Not _localVendor.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_localVendor) IsNot Nothing) Then
                 _localVendor = value
-                OnPropertyChanged("LocalVendor")
                 _items = Nothing
+                OnPropertyChanged("LocalVendor")
             End If
         End Set
     End Property
@@ -346,8 +346,8 @@ Public Class Vendor
             If _attentionName Is Nothing AndAlso value IsNot Nothing OrElse _
                     (value IsNot Nothing AndAlso Not _attentionName.Equals(value) OrElse value Is Nothing AndAlso _attentionName IsNot Nothing) Then
                 _attentionName = value
-                OnPropertyChanged("AttentionName")
                 _items = Nothing
+                OnPropertyChanged("AttentionName")
             End If
         End Set
     End Property
@@ -369,8 +369,8 @@ Public Class Vendor
             If _phone1 Is Nothing AndAlso value IsNot Nothing OrElse _
                     (value IsNot Nothing AndAlso Not _phone1.Equals(value) OrElse value Is Nothing AndAlso _phone1 IsNot Nothing) Then
                 _phone1 = value
-                OnPropertyChanged("Phone1")
                 _items = Nothing
+                OnPropertyChanged("Phone1")
             End If
         End Set
     End Property
@@ -389,8 +389,8 @@ Public Class Vendor
             If CObj(_receiveWithShippingNoticeOnly) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                     (CObj(value) IsNot Nothing AndAlso Not _receiveWithShippingNoticeOnly.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_receiveWithShippingNoticeOnly) IsNot Nothing) Then
                 _receiveWithShippingNoticeOnly = value
-                OnPropertyChanged("ReceiveWithShippingNoticeOnly")
                 _items = Nothing
+                OnPropertyChanged("ReceiveWithShippingNoticeOnly")
             End If
         End Set
     End Property
@@ -409,8 +409,8 @@ Public Class Vendor
             If CObj(_updateZeroPriceOnShippingNotice) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                     (CObj(value) IsNot Nothing AndAlso Not _updateZeroPriceOnShippingNotice.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_updateZeroPriceOnShippingNotice) IsNot Nothing) Then
                 _updateZeroPriceOnShippingNotice = value
-                OnPropertyChanged("UpdateZeroPriceOnShippingNotice")
                 _items = Nothing
+                OnPropertyChanged("UpdateZeroPriceOnShippingNotice")
             End If
         End Set
     End Property
@@ -429,8 +429,8 @@ Public Class Vendor
             If CObj(_orderByMultipleMinQty) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                     (CObj(value) IsNot Nothing AndAlso Not _orderByMultipleMinQty.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_orderByMultipleMinQty) IsNot Nothing) Then
                 _orderByMultipleMinQty = value
-                OnPropertyChanged("OrderByMultipleMinQty")
                 _items = Nothing
+                OnPropertyChanged("OrderByMultipleMinQty")
             End If
         End Set
     End Property
@@ -452,8 +452,8 @@ Public Class Vendor
             If _address1 Is Nothing AndAlso value IsNot Nothing OrElse _
                     (value IsNot Nothing AndAlso Not _address1.Equals(value) OrElse value Is Nothing AndAlso _address1 IsNot Nothing) Then
                 _address1 = value
-                OnPropertyChanged("Address1")
                 _items = Nothing
+                OnPropertyChanged("Address1")
             End If
         End Set
     End Property
@@ -475,8 +475,8 @@ Public Class Vendor
             If _address2 Is Nothing AndAlso value IsNot Nothing OrElse _
                     (value IsNot Nothing AndAlso Not _address2.Equals(value) OrElse value Is Nothing AndAlso _address2 IsNot Nothing) Then
                 _address2 = value
-                OnPropertyChanged("Address2")
                 _items = Nothing
+                OnPropertyChanged("Address2")
             End If
         End Set
     End Property
@@ -498,8 +498,8 @@ Public Class Vendor
             If _city Is Nothing AndAlso value IsNot Nothing OrElse _
                     (value IsNot Nothing AndAlso Not _city.Equals(value) OrElse value Is Nothing AndAlso _city IsNot Nothing) Then
                 _city = value
-                OnPropertyChanged("City")
                 _items = Nothing
+                OnPropertyChanged("City")
             End If
         End Set
     End Property
@@ -518,8 +518,8 @@ Public Class Vendor
             If _state Is Nothing AndAlso value IsNot Nothing OrElse _
                     (value IsNot Nothing AndAlso Not _state.Equals(value) OrElse value Is Nothing AndAlso _state IsNot Nothing) Then
                 _state = value
-                OnPropertyChanged("State")
                 _items = Nothing
+                OnPropertyChanged("State")
             End If
         End Set
     End Property
@@ -541,8 +541,8 @@ Public Class Vendor
             If _postCode Is Nothing AndAlso value IsNot Nothing OrElse _
                     (value IsNot Nothing AndAlso Not _postCode.Equals(value) OrElse value Is Nothing AndAlso _postCode IsNot Nothing) Then
                 _postCode = value
-                OnPropertyChanged("PostCode")
                 _items = Nothing
+                OnPropertyChanged("PostCode")
             End If
         End Set
     End Property
@@ -564,8 +564,8 @@ Public Class Vendor
             If _country Is Nothing AndAlso value IsNot Nothing OrElse _
                     (value IsNot Nothing AndAlso Not _country.Equals(value) OrElse value Is Nothing AndAlso _country IsNot Nothing) Then
                 _country = value
-                OnPropertyChanged("Country")
                 _items = Nothing
+                OnPropertyChanged("Country")
             End If
         End Set
     End Property
@@ -587,8 +587,8 @@ Public Class Vendor
             ' no value raises nothing.
             If Not _calendarID.HasValue AndAlso value.HasValue OrElse _calendarID.HasValue AndAlso Not _calendarID.Value.Equals(CObj(value)) Then
                 _calendarID = value
-                OnPropertyChanged("CalendarID")
                 _items = Nothing
+                OnPropertyChanged("CalendarID")
             End If
         End Set
     End Property
@@ -607,8 +607,8 @@ Public Class Vendor
             If _vendorType Is Nothing AndAlso value IsNot Nothing OrElse _
                     (value IsNot Nothing AndAlso Not _vendorType.Equals(value) OrElse value Is Nothing AndAlso _vendorType IsNot Nothing) Then
                 _vendorType = value
-                OnPropertyChanged("VendorType")
                 _items = Nothing
+                OnPropertyChanged("VendorType")
             End If
         End Set
     End Property
@@ -627,8 +627,8 @@ Public Class Vendor
             If _orderFileNamePattern Is Nothing AndAlso value IsNot Nothing OrElse _
                     (value IsNot Nothing AndAlso Not _orderFileNamePattern.Equals(value) OrElse value Is Nothing AndAlso _orderFileNamePattern IsNot Nothing) Then
                 _orderFileNamePattern = value
-                OnPropertyChanged("OrderFileNamePattern")
                 _items = Nothing
+                OnPropertyChanged("OrderFileNamePattern")
             End If
         End Set
     End Property
@@ -647,8 +647,8 @@ Public Class Vendor
             If _orderConfirmationProcessStartTime Is Nothing AndAlso value IsNot Nothing OrElse _
                     (value IsNot Nothing AndAlso Not _orderConfirmationProcessStartTime.Equals(value) OrElse value Is Nothing AndAlso _orderConfirmationProcessStartTime IsNot Nothing) Then
                 _orderConfirmationProcessStartTime = value
-                OnPropertyChanged("OrderConfirmationProcessStartTime")
                 _items = Nothing
+                OnPropertyChanged("OrderConfirmationProcessStartTime")
             End If
         End Set
     End Property
@@ -667,8 +667,8 @@ Public Class Vendor
             If _orderConfirmationProcessEndTime Is Nothing AndAlso value IsNot Nothing OrElse _
                     (value IsNot Nothing AndAlso Not _orderConfirmationProcessEndTime.Equals(value) OrElse value Is Nothing AndAlso _orderConfirmationProcessEndTime IsNot Nothing) Then
                 _orderConfirmationProcessEndTime = value
-                OnPropertyChanged("OrderConfirmationProcessEndTime")
                 _items = Nothing
+                OnPropertyChanged("OrderConfirmationProcessEndTime")
             End If
         End Set
     End Property
@@ -687,8 +687,8 @@ Public Class Vendor
             If CObj(_orderConfirmationProcessResponseTime) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                     (CObj(value) IsNot Nothing AndAlso Not _orderConfirmationProcessResponseTime.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_orderConfirmationProcessResponseTime) IsNot Nothing) Then
                 _orderConfirmationProcessResponseTime = value
-                OnPropertyChanged("OrderConfirmationProcessResponseTime")
                 _items = Nothing
+                OnPropertyChanged("OrderConfirmationProcessResponseTime")
             End If
         End Set
     End Property
@@ -708,8 +708,8 @@ Public Class Vendor
             ' as a change; clearing an already empty one does not.
             If Not _vendorZoneId.HasValue AndAlso value.HasValue OrElse _vendorZoneId.HasValue AndAlso Not _vendorZoneId.Value.Equals(CObj(value)) Then
                 _vendorZoneId = value
-                OnPropertyChanged("VendorZoneId")
                 _items = Nothing
+                OnPropertyChanged("VendorZoneId")
             End If
         End Set
     End Property
@@ -728,8 +728,8 @@ Public Class Vendor
             If CObj(_createMetricUnit) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                     (CObj(value) IsNot Nothing AndAlso Not _createMetricUnit.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_createMetricUnit) IsNot Nothing) Then
                 _createMetricUnit = value
-                OnPropertyChanged("CreateMetricUnit")
                 _items = Nothing
+                OnPropertyChanged("CreateMetricUnit")
             End If
         End Set
     End Property
@@ -748,8 +748,8 @@ Public Class Vendor
             If CObj(_allowASNAutoCreate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse _
                     (CObj(value) IsNot Nothing AndAlso Not _allowASNAutoCreate.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_allowASNAutoCreate) IsNot Nothing) Then
                 _allowASNAutoCreate = value
-                OnPropertyChanged("AllowASNAutoCreate")
                 _items = Nothing
+                OnPropertyChanged("AllowASNAutoCreate")
             End If
         End Set
     End Property

@@ -121,14 +121,13 @@ Public Class VendorDistributionFormat
                 CObj(value) IsNot Nothing AndAlso Not _distributionType.Equals(value) OrElse
                 CObj(value) Is Nothing AndAlso CObj(_distributionType) IsNot Nothing Then
                 _distributionType = value
-                ' If a handler reads Items during this event, it may still get the dictionary
-                ' built before this change, because the cache is cleared only on the next
-                ' line.
-                OnPropertyChanged("DistributionType")
+                ' If a handler reads Items during the event, it gets the new value, because
+                ' the cache is cleared on the next line, before OnPropertyChanged runs.
                 ' Clears the cached Items dictionary so the next read rebuilds it with the new
                 ' value. Every setter does this; a setter added without it would leave Items
                 ' and GetPropertyValueAsString returning the old value.
                 _items = Nothing
+                OnPropertyChanged("DistributionType")
             End If
         End Set
     End Property
@@ -145,8 +144,8 @@ Public Class VendorDistributionFormat
                 value IsNot Nothing AndAlso Not _description.Equals(value) OrElse
                 value Is Nothing AndAlso _description IsNot Nothing Then
                 _description = value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -160,8 +159,8 @@ Public Class VendorDistributionFormat
                 value IsNot Nothing AndAlso Not _xSLT_File.Equals(value) OrElse
                 value Is Nothing AndAlso _xSLT_File IsNot Nothing Then
                 _xSLT_File = value
-                OnPropertyChanged("XSLT_File")
                 _items = Nothing
+                OnPropertyChanged("XSLT_File")
             End If
         End Set
     End Property
@@ -175,8 +174,8 @@ Public Class VendorDistributionFormat
                 CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value) OrElse
                 CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -190,8 +189,8 @@ Public Class VendorDistributionFormat
                 CObj(value) IsNot Nothing AndAlso Not _sVendor_cd.Equals(value) OrElse
                 CObj(value) Is Nothing AndAlso CObj(_sVendor_cd) IsNot Nothing Then
                 _sVendor_cd = value
-                OnPropertyChanged("sVendor_cd")
                 _items = Nothing
+                OnPropertyChanged("sVendor_cd")
             End If
         End Set
     End Property
@@ -205,8 +204,8 @@ Public Class VendorDistributionFormat
                 value IsNot Nothing AndAlso Not _loginUserName.Equals(value) OrElse
                 value Is Nothing AndAlso _loginUserName IsNot Nothing Then
                 _loginUserName = value
-                OnPropertyChanged("LoginUserName")
                 _items = Nothing
+                OnPropertyChanged("LoginUserName")
             End If
         End Set
     End Property
@@ -220,8 +219,8 @@ Public Class VendorDistributionFormat
                 value IsNot Nothing AndAlso Not _loginPassword.Equals(value) OrElse
                 value Is Nothing AndAlso _loginPassword IsNot Nothing Then
                 _loginPassword = value
-                OnPropertyChanged("LoginPassword")
                 _items = Nothing
+                OnPropertyChanged("LoginPassword")
             End If
         End Set
     End Property
@@ -235,8 +234,8 @@ Public Class VendorDistributionFormat
                 value IsNot Nothing AndAlso Not _address.Equals(value) OrElse
                 value Is Nothing AndAlso _address IsNot Nothing Then
                 _address = value
-                OnPropertyChanged("Address")
                 _items = Nothing
+                OnPropertyChanged("Address")
             End If
         End Set
     End Property
@@ -250,8 +249,8 @@ Public Class VendorDistributionFormat
                 CObj(value) IsNot Nothing AndAlso Not _port.Equals(value) OrElse
                 CObj(value) Is Nothing AndAlso CObj(_port) IsNot Nothing Then
                 _port = value
-                OnPropertyChanged("Port")
                 _items = Nothing
+                OnPropertyChanged("Port")
             End If
         End Set
     End Property
@@ -265,8 +264,8 @@ Public Class VendorDistributionFormat
                 value IsNot Nothing AndAlso Not _fileName.Equals(value) OrElse
                 value Is Nothing AndAlso _fileName IsNot Nothing Then
                 _fileName = value
-                OnPropertyChanged("FileName")
                 _items = Nothing
+                OnPropertyChanged("FileName")
             End If
         End Set
     End Property
@@ -280,8 +279,8 @@ Public Class VendorDistributionFormat
                 value IsNot Nothing AndAlso Not _storeNumber5Digits.Equals(value) OrElse
                 value Is Nothing AndAlso _storeNumber5Digits IsNot Nothing Then
                 _storeNumber5Digits = value
-                OnPropertyChanged("StoreNumber5Digits")
                 _items = Nothing
+                OnPropertyChanged("StoreNumber5Digits")
             End If
         End Set
     End Property
@@ -295,8 +294,8 @@ Public Class VendorDistributionFormat
                 value IsNot Nothing AndAlso Not _storeNumber.Equals(value) OrElse
                 value Is Nothing AndAlso _storeNumber IsNot Nothing Then
                 _storeNumber = value
-                OnPropertyChanged("StoreNumber")
                 _items = Nothing
+                OnPropertyChanged("StoreNumber")
             End If
         End Set
     End Property
@@ -310,8 +309,8 @@ Public Class VendorDistributionFormat
                 value IsNot Nothing AndAlso Not _quatroID.Equals(value) OrElse
                 value Is Nothing AndAlso _quatroID IsNot Nothing Then
                 _quatroID = value
-                OnPropertyChanged("QuatroID")
                 _items = Nothing
+                OnPropertyChanged("QuatroID")
             End If
         End Set
     End Property
@@ -325,8 +324,8 @@ Public Class VendorDistributionFormat
                 CObj(value) IsNot Nothing AndAlso Not _transmissionType.Equals(value) OrElse
                 CObj(value) Is Nothing AndAlso CObj(_transmissionType) IsNot Nothing Then
                 _transmissionType = value
-                OnPropertyChanged("TransmissionType")
                 _items = Nothing
+                OnPropertyChanged("TransmissionType")
             End If
         End Set
     End Property
@@ -340,8 +339,8 @@ Public Class VendorDistributionFormat
                 CObj(value) IsNot Nothing AndAlso Not _vendorDistributionMethodID.Equals(value) OrElse
                 CObj(value) Is Nothing AndAlso CObj(_vendorDistributionMethodID) IsNot Nothing Then
                 _vendorDistributionMethodID = value
-                OnPropertyChanged("VendorDistributionMethodID")
                 _items = Nothing
+                OnPropertyChanged("VendorDistributionMethodID")
             End If
         End Set
     End Property
@@ -355,8 +354,8 @@ Public Class VendorDistributionFormat
                 CObj(value) IsNot Nothing AndAlso Not _ediMapping.Equals(value) OrElse
                 CObj(value) Is Nothing AndAlso CObj(_ediMapping) IsNot Nothing Then
                 _ediMapping = value
-                OnPropertyChanged("EdiMapping")
                 _items = Nothing
+                OnPropertyChanged("EdiMapping")
             End If
         End Set
     End Property
@@ -370,8 +369,8 @@ Public Class VendorDistributionFormat
                 CObj(value) IsNot Nothing AndAlso Not _ediMessageReferenceNo.Equals(value) OrElse
                 CObj(value) Is Nothing AndAlso CObj(_ediMessageReferenceNo) IsNot Nothing Then
                 _ediMessageReferenceNo = value
-                OnPropertyChanged("EdiMessageReferenceNo")
                 _items = Nothing
+                OnPropertyChanged("EdiMessageReferenceNo")
             End If
         End Set
     End Property
@@ -385,8 +384,8 @@ Public Class VendorDistributionFormat
                 CObj(value) IsNot Nothing AndAlso Not _ediItemTypeCode.Equals(value) OrElse
                 CObj(value) Is Nothing AndAlso CObj(_ediItemTypeCode) IsNot Nothing Then
                 _ediItemTypeCode = value
-                OnPropertyChanged("EdiItemTypeCode")
                 _items = Nothing
+                OnPropertyChanged("EdiItemTypeCode")
             End If
         End Set
     End Property
@@ -400,8 +399,8 @@ Public Class VendorDistributionFormat
                 CObj(value) IsNot Nothing AndAlso Not _ediAcknowledgementRequired.Equals(value) OrElse
                 CObj(value) Is Nothing AndAlso CObj(_ediAcknowledgementRequired) IsNot Nothing Then
                 _ediAcknowledgementRequired = value
-                OnPropertyChanged("EdiAcknowledgementRequired")
                 _items = Nothing
+                OnPropertyChanged("EdiAcknowledgementRequired")
             End If
         End Set
     End Property
@@ -415,8 +414,8 @@ Public Class VendorDistributionFormat
                 CObj(value) IsNot Nothing AndAlso Not _ediIncludePRI.Equals(value) OrElse
                 CObj(value) Is Nothing AndAlso CObj(_ediIncludePRI) IsNot Nothing Then
                 _ediIncludePRI = value
-                OnPropertyChanged("EdiIncludePRI")
                 _items = Nothing
+                OnPropertyChanged("EdiIncludePRI")
             End If
         End Set
     End Property

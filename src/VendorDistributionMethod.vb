@@ -27,8 +27,8 @@ Public Class VendorDistributionMethod
                ' OnPropertyChanged with "VendorDistributionMethodID" and clears _items.
                If ((CObj(Me._vendorDistributionMethodID) Is Nothing) AndAlso (Not CObj(value) Is Nothing)) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._vendorDistributionMethodID.Equals(value))) OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._vendorDistributionMethodID) Is Nothing))) Then
                    Me._vendorDistributionMethodID = value
-                   Me.OnPropertyChanged("VendorDistributionMethodID")
                    Me._items = Nothing
+                   Me.OnPropertyChanged("VendorDistributionMethodID")
                End If
            End Set
        End Property
@@ -44,8 +44,8 @@ Public Class VendorDistributionMethod
                ' differs.
                If ((CObj(Me._vendorID) Is Nothing) AndAlso (Not CObj(value) Is Nothing)) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._vendorID.Equals(value))) OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._vendorID) Is Nothing))) Then
                    Me._vendorID = value
-                   Me.OnPropertyChanged("VendorID")
                    Me._items = Nothing
+                   Me.OnPropertyChanged("VendorID")
                End If
            End Set
        End Property
@@ -59,8 +59,8 @@ Public Class VendorDistributionMethod
            Set(ByVal value As Int32)
                If ((CObj(Me._vendorDistributionType) Is Nothing) AndAlso (Not CObj(value) Is Nothing)) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._vendorDistributionType.Equals(value))) OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._vendorDistributionType) Is Nothing))) Then
                    Me._vendorDistributionType = value
-                   Me.OnPropertyChanged("VendorDistributionType")
                    Me._items = Nothing
+                   Me.OnPropertyChanged("VendorDistributionType")
                End If
            End Set
        End Property
@@ -78,8 +78,8 @@ Public Class VendorDistributionMethod
                ' and case-sensitive, so "abc" to "ABC" counts as a change.
                If ((Me._address Is Nothing) AndAlso (Not value Is Nothing)) OrElse ((Not value Is Nothing) AndAlso (Not (Me._address.Equals(value))) OrElse ((value Is Nothing) AndAlso (Not Me._address Is Nothing))) Then
                    Me._address = value
-                   Me.OnPropertyChanged("Address")
                    Me._items = Nothing
+                   Me.OnPropertyChanged("Address")
                End If
            End Set
        End Property
@@ -94,8 +94,8 @@ Public Class VendorDistributionMethod
                ' Same three-case string test as Address.
                If ((Me._loginUsername Is Nothing) AndAlso (Not value Is Nothing)) OrElse ((Not value Is Nothing) AndAlso (Not (Me._loginUsername.Equals(value))) OrElse ((value Is Nothing) AndAlso (Not Me._loginUsername Is Nothing))) Then
                    Me._loginUsername = value
-                   Me.OnPropertyChanged("LoginUsername")
                    Me._items = Nothing
+                   Me.OnPropertyChanged("LoginUsername")
                End If
            End Set
        End Property
@@ -112,8 +112,8 @@ Public Class VendorDistributionMethod
                ' held here.
                If ((Me._loginPassword Is Nothing) AndAlso (Not value Is Nothing)) OrElse ((Not value Is Nothing) AndAlso (Not (Me._loginPassword.Equals(value))) OrElse ((value Is Nothing) AndAlso (Not Me._loginPassword Is Nothing))) Then
                    Me._loginPassword = value
-                   Me.OnPropertyChanged("LoginPassword")
                    Me._items = Nothing
+                   Me.OnPropertyChanged("LoginPassword")
                End If
            End Set
        End Property
@@ -128,8 +128,8 @@ Public Class VendorDistributionMethod
                ' Only False to True or True to False counts as a change.
                If ((CObj(Me._active) Is Nothing) AndAlso (Not CObj(value) Is Nothing)) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._active.Equals(value))) OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._active) Is Nothing))) Then
                    Me._active = value
-                   Me.OnPropertyChanged("Active")
                    Me._items = Nothing
+                   Me.OnPropertyChanged("Active")
                End If
            End Set
        End Property
@@ -145,8 +145,8 @@ Public Class VendorDistributionMethod
                ' the reader, dictionary and Empty use for an unset port.
                If ((CObj(Me._port) Is Nothing) AndAlso (Not CObj(value) Is Nothing)) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._port.Equals(value))) OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._port) Is Nothing))) Then
                    Me._port = value
-                   Me.OnPropertyChanged("Port")
                    Me._items = Nothing
+                   Me.OnPropertyChanged("Port")
                End If
            End Set
        End Property
@@ -161,8 +161,8 @@ Public Class VendorDistributionMethod
                ' Same three-case string test as Address.
                If ((Me._fileName Is Nothing) AndAlso (Not value Is Nothing)) OrElse ((Not value Is Nothing) AndAlso (Not (Me._fileName.Equals(value))) OrElse ((value Is Nothing) AndAlso (Not Me._fileName Is Nothing))) Then
                    Me._fileName = value
-                   Me.OnPropertyChanged("FileName")
                    Me._items = Nothing
+                   Me.OnPropertyChanged("FileName")
                End If
            End Set
        End Property
@@ -177,8 +177,8 @@ Public Class VendorDistributionMethod
                ' Int16.MinValue marks an unset mapping in the reader, dictionary and Empty.
                If ((CObj(Me._ediMapping) Is Nothing) AndAlso (Not CObj(value) Is Nothing)) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._ediMapping.Equals(value))) OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._ediMapping) Is Nothing))) Then
                    Me._ediMapping = value
-                   Me.OnPropertyChanged("EdiMapping")
                    Me._items = Nothing
+                   Me.OnPropertyChanged("EdiMapping")
                End If
            End Set
        End Property
@@ -194,8 +194,8 @@ Public Class VendorDistributionMethod
                ' Empty.
                If ((CObj(Me._ediMessageReferenceNo) Is Nothing) AndAlso (Not CObj(value) Is Nothing)) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._ediMessageReferenceNo.Equals(value))) OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._ediMessageReferenceNo) Is Nothing))) Then
                    Me._ediMessageReferenceNo = value
-                   Me.OnPropertyChanged("EdiMessageReferenceNo")
                    Me._items = Nothing
+                   Me.OnPropertyChanged("EdiMessageReferenceNo")
                End If
            End Set
        End Property
@@ -211,8 +211,8 @@ Public Class VendorDistributionMethod
                ' missing value.
                If ((CObj(Me._ediItemTypeCode) Is Nothing) AndAlso (Not CObj(value) Is Nothing)) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._ediItemTypeCode.Equals(value))) OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._ediItemTypeCode) Is Nothing))) Then
                    Me._ediItemTypeCode = value
-                   Me.OnPropertyChanged("EdiItemTypeCode")
                    Me._items = Nothing
+                   Me.OnPropertyChanged("EdiItemTypeCode")
                End If
            End Set
        End Property
@@ -226,8 +226,8 @@ Public Class VendorDistributionMethod
            Set(ByVal value As Boolean)
                If ((CObj(Me._ediAcknowledgementRequired) Is Nothing) AndAlso (Not CObj(value) Is Nothing)) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._ediAcknowledgementRequired.Equals(value))) OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._ediAcknowledgementRequired) Is Nothing))) Then
                    Me._ediAcknowledgementRequired = value
-                   Me.OnPropertyChanged("EdiAcknowledgementRequired")
                    Me._items = Nothing
+                   Me.OnPropertyChanged("EdiAcknowledgementRequired")
                End If
            End Set
        End Property
@@ -241,8 +241,8 @@ Public Class VendorDistributionMethod
            Set(ByVal value As Boolean)
                If ((CObj(Me._ediIncludePRI) Is Nothing) AndAlso (Not CObj(value) Is Nothing)) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._ediIncludePRI.Equals(value))) OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._ediIncludePRI) Is Nothing))) Then
                    Me._ediIncludePRI = value
-                   Me.OnPropertyChanged("EdiIncludePRI")
                    Me._items = Nothing
+                   Me.OnPropertyChanged("EdiIncludePRI")
                End If
            End Set
        End Property

@@ -192,8 +192,8 @@ Public Class VendorEntity
             ' OnPropertyChanged, so handlers read the new value.
             If Not _vendorEntityID.Equals(Value) Then
                 _vendorEntityID = Value
-                Me.OnPropertyChanged("VendorEntityID")
                 _items = Nothing
+                Me.OnPropertyChanged("VendorEntityID")
             End If
         End Set
     End Property
@@ -207,8 +207,8 @@ Public Class VendorEntity
         Set(ByVal Value As Long)
             If Not _vendorID.Equals(Value) Then
                 _vendorID = Value
-                Me.OnPropertyChanged("VendorID")
                 _items = Nothing
+                Me.OnPropertyChanged("VendorID")
             End If
         End Set
     End Property
@@ -222,8 +222,8 @@ Public Class VendorEntity
         Set(ByVal Value As Long)
             If Not _entityID.Equals(Value) Then
                 _entityID = Value
-                Me.OnPropertyChanged("EntityID")
                 _items = Nothing
+                Me.OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -237,8 +237,8 @@ Public Class VendorEntity
         Set(ByVal Value As Integer)
             If Not _daysRequiredIn.Equals(Value) Then
                 _daysRequiredIn = Value
-                Me.OnPropertyChanged("DaysRequiredIn")
                 _items = Nothing
+                Me.OnPropertyChanged("DaysRequiredIn")
             End If
         End Set
     End Property
@@ -256,8 +256,8 @@ Public Class VendorEntity
             ' event.
             If (_entityAccountCode Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _entityAccountCode.Equals(Value)) OrElse (Value Is Nothing AndAlso _entityAccountCode IsNot Nothing) Then
                 _entityAccountCode = Value
-                Me.OnPropertyChanged("EntityAccountCode")
                 _items = Nothing
+                Me.OnPropertyChanged("EntityAccountCode")
             End If
         End Set
     End Property
@@ -273,8 +273,8 @@ Public Class VendorEntity
             ' either of those over itself raises no event.
             If Not _leadTime.Equals(Value) Then
                 _leadTime = Value
-                Me.OnPropertyChanged("LeadTime")
                 _items = Nothing
+                Me.OnPropertyChanged("LeadTime")
             End If
         End Set
     End Property
@@ -288,8 +288,8 @@ Public Class VendorEntity
         Set(ByVal Value As Byte)
             If Not _autoClearBackOrder.Equals(Value) Then
                 _autoClearBackOrder = Value
-                Me.OnPropertyChanged("AutoClearBackOrder")
                 _items = Nothing
+                Me.OnPropertyChanged("AutoClearBackOrder")
             End If
         End Set
     End Property
@@ -303,8 +303,8 @@ Public Class VendorEntity
         Set(ByVal Value As Byte)
             If Not _invoiceVendor.Equals(Value) Then
                 _invoiceVendor = Value
-                Me.OnPropertyChanged("InvoiceVendor")
                 _items = Nothing
+                Me.OnPropertyChanged("InvoiceVendor")
             End If
         End Set
     End Property
@@ -318,8 +318,8 @@ Public Class VendorEntity
         Set(ByVal Value As Byte)
             If Not _includeVendorInvoiceInRemit.Equals(Value) Then
                 _includeVendorInvoiceInRemit = Value
-                Me.OnPropertyChanged("IncludeVendorInvoiceInRemit")
                 _items = Nothing
+                Me.OnPropertyChanged("IncludeVendorInvoiceInRemit")
             End If
         End Set
     End Property
@@ -333,8 +333,8 @@ Public Class VendorEntity
         Set(ByVal Value As Double)
             If Not _orderFrequency.Equals(Value) Then
                 _orderFrequency = Value
-                Me.OnPropertyChanged("OrderFrequency")
                 _items = Nothing
+                Me.OnPropertyChanged("OrderFrequency")
             End If
         End Set
     End Property
@@ -348,8 +348,8 @@ Public Class VendorEntity
         Set(ByVal Value As Byte)
             If Not _blanketOrderRequired.Equals(Value) Then
                 _blanketOrderRequired = Value
-                Me.OnPropertyChanged("BlanketOrderRequired")
                 _items = Nothing
+                Me.OnPropertyChanged("BlanketOrderRequired")
             End If
         End Set
     End Property
@@ -365,8 +365,8 @@ Public Class VendorEntity
             ' distinct from String.Empty.
             If (_quatroID Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _quatroID.Equals(Value)) OrElse (Value Is Nothing AndAlso _quatroID IsNot Nothing) Then
                 _quatroID = Value
-                Me.OnPropertyChanged("QuatroID")
                 _items = Nothing
+                Me.OnPropertyChanged("QuatroID")
             End If
         End Set
     End Property
@@ -380,8 +380,8 @@ Public Class VendorEntity
         Set(ByVal Value As Integer)
             If Not _createQuatroOrder.Equals(Value) Then
                 _createQuatroOrder = Value
-                Me.OnPropertyChanged("CreateQuatroOrder")
                 _items = Nothing
+                Me.OnPropertyChanged("CreateQuatroOrder")
             End If
         End Set
     End Property
@@ -397,8 +397,8 @@ Public Class VendorEntity
             ' distinct from String.Empty.
             If (_orderItemCode Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _orderItemCode.Equals(Value)) OrElse (Value Is Nothing AndAlso _orderItemCode IsNot Nothing) Then
                 _orderItemCode = Value
-                Me.OnPropertyChanged("OrderItemCode")
                 _items = Nothing
+                Me.OnPropertyChanged("OrderItemCode")
             End If
         End Set
     End Property
@@ -414,8 +414,8 @@ Public Class VendorEntity
             ' distinct from String.Empty.
             If (_distribCode Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _distribCode.Equals(Value)) OrElse (Value Is Nothing AndAlso _distribCode IsNot Nothing) Then
                 _distribCode = Value
-                Me.OnPropertyChanged("DistribCode")
                 _items = Nothing
+                Me.OnPropertyChanged("DistribCode")
             End If
         End Set
     End Property
@@ -429,8 +429,8 @@ Public Class VendorEntity
         Set(ByVal Value As Byte)
             If Not _generateCreditNote.Equals(Value) Then
                 _generateCreditNote = Value
-                Me.OnPropertyChanged("GenerateCreditNote")
                 _items = Nothing
+                Me.OnPropertyChanged("GenerateCreditNote")
             End If
         End Set
     End Property
@@ -444,8 +444,8 @@ Public Class VendorEntity
         Set(ByVal Value As Byte)
             If Not _overWriteTax.Equals(Value) Then
                 _overWriteTax = Value
-                Me.OnPropertyChanged("OverWriteTax")
                 _items = Nothing
+                Me.OnPropertyChanged("OverWriteTax")
             End If
         End Set
     End Property
@@ -459,8 +459,8 @@ Public Class VendorEntity
         Set(ByVal Value As Byte)
             If Not _freightTaxable.Equals(Value) Then
                 _freightTaxable = Value
-                Me.OnPropertyChanged("FreightTaxable")
                 _items = Nothing
+                Me.OnPropertyChanged("FreightTaxable")
             End If
         End Set
     End Property
@@ -474,8 +474,8 @@ Public Class VendorEntity
         Set(ByVal Value As Integer)
             If Not _scheduledOrderExtraDays.Equals(Value) Then
                 _scheduledOrderExtraDays = Value
-                Me.OnPropertyChanged("ScheduledOrderExtraDays")
                 _items = Nothing
+                Me.OnPropertyChanged("ScheduledOrderExtraDays")
             End If
         End Set
     End Property
@@ -489,8 +489,8 @@ Public Class VendorEntity
         Set(ByVal Value As Boolean)
             If Not _emailOrder.Equals(Value) Then
                 _emailOrder = Value
-                Me.OnPropertyChanged("EmailOrder")
                 _items = Nothing
+                Me.OnPropertyChanged("EmailOrder")
             End If
         End Set
     End Property
@@ -504,8 +504,8 @@ Public Class VendorEntity
         Set(ByVal Value As Int32)
             If Not _distributionCenterId.Equals(Value) Then
                 _distributionCenterId = Value
-                Me.OnPropertyChanged("DistributionCenterId")
                 _items = Nothing
+                Me.OnPropertyChanged("DistributionCenterId")
             End If
         End Set
     End Property
@@ -519,8 +519,8 @@ Public Class VendorEntity
         Set(ByVal Value As Boolean)
             If Not _autoReceive.Equals(Value) Then
                 _autoReceive = Value
-                Me.OnPropertyChanged("AutoReceive")
                 _items = Nothing
+                Me.OnPropertyChanged("AutoReceive")
             End If
         End Set
     End Property
@@ -537,8 +537,8 @@ Public Class VendorEntity
             ' neither branch and raises nothing.
             If (Not _autoReceiveDelayMinutes.HasValue AndAlso Value.HasValue) OrElse (_autoReceiveDelayMinutes.HasValue AndAlso Not _autoReceiveDelayMinutes.Value.Equals(CObj(Value))) Then
                 _autoReceiveDelayMinutes = Value
-                Me.OnPropertyChanged("AutoReceiveDelayMinutes")
                 _items = Nothing
+                Me.OnPropertyChanged("AutoReceiveDelayMinutes")
             End If
         End Set
     End Property
@@ -555,8 +555,8 @@ Public Class VendorEntity
         Set(ByVal Value As Boolean)
             If Not _suppressOrderDetails.Equals(Value) Then
                 _suppressOrderDetails = Value
-                Me.OnPropertyChanged("SuppressOrderDetails")
                 _items = Nothing
+                Me.OnPropertyChanged("SuppressOrderDetails")
             End If
         End Set
     End Property

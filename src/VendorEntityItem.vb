@@ -94,8 +94,8 @@ Inherits EntityBase
 			' do nothing.
 			If (Not Me._discontinueDate.HasValue AndAlso value.HasValue) OrElse (Me._discontinueDate.HasValue AndAlso (Me._discontinueDate.Value <> value OrElse Not value.HasValue)) Then
 				Me._discontinueDate = value
-				OnPropertyChanged("DiscontinueDate")
 				Me._items = Nothing
+				OnPropertyChanged("DiscontinueDate")
 			End If
 		End Set
 	End Property
@@ -122,10 +122,10 @@ Inherits EntityBase
 			' pattern.
 			If (CObj(Me._vendorEntityItemID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._vendorEntityItemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._vendorEntityItemID) IsNot Nothing)) Then
 				Me._vendorEntityItemID = value
-				OnPropertyChanged("VendorEntityItemID")
 				' Clearing _items forces the next read of Items to rebuild from the current
 				' fields. Items does not rebuild any other way.
 				Me._items = Nothing
+				OnPropertyChanged("VendorEntityItemID")
 			End If
 		End Set
 	End Property
@@ -137,8 +137,8 @@ Inherits EntityBase
 		Set(ByVal value As Long)
 			If (CObj(Me._vendorID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._vendorID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._vendorID) IsNot Nothing)) Then
 				Me._vendorID = value
-				OnPropertyChanged("VendorID")
 				Me._items = Nothing
+				OnPropertyChanged("VendorID")
 			End If
 		End Set
 	End Property
@@ -150,8 +150,8 @@ Inherits EntityBase
 		Set(ByVal value As Long)
 			If (CObj(Me._entityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._entityID) IsNot Nothing)) Then
 				Me._entityID = value
-				OnPropertyChanged("EntityID")
 				Me._items = Nothing
+				OnPropertyChanged("EntityID")
 			End If
 		End Set
 	End Property
@@ -163,8 +163,8 @@ Inherits EntityBase
 		Set(ByVal value As Long)
 			If (CObj(Me._itemID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._itemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._itemID) IsNot Nothing)) Then
 				Me._itemID = value
-				OnPropertyChanged("ItemID")
 				Me._items = Nothing
+				OnPropertyChanged("ItemID")
 			End If
 		End Set
 	End Property
@@ -178,8 +178,8 @@ Inherits EntityBase
 			' scale differs.
 			If (CObj(Me._purchasePrice) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._purchasePrice.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._purchasePrice) IsNot Nothing)) Then
 				Me._purchasePrice = value
-				OnPropertyChanged("PurchasePrice")
 				Me._items = Nothing
+				OnPropertyChanged("PurchasePrice")
 			End If
 		End Set
 	End Property
@@ -193,8 +193,8 @@ Inherits EntityBase
 			' those assignments raises an event.
 			If (CObj(Me._standardOrderQty) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._standardOrderQty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._standardOrderQty) IsNot Nothing)) Then
 				Me._standardOrderQty = value
-				OnPropertyChanged("StandardOrderQty")
 				Me._items = Nothing
+				OnPropertyChanged("StandardOrderQty")
 			End If
 		End Set
 	End Property
@@ -206,8 +206,8 @@ Inherits EntityBase
 		Set(ByVal value As Integer)
 			If (CObj(Me._includeInStandardOrder) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._includeInStandardOrder.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._includeInStandardOrder) IsNot Nothing)) Then
 				Me._includeInStandardOrder = value
-				OnPropertyChanged("IncludeInStandardOrder")
 				Me._items = Nothing
+				OnPropertyChanged("IncludeInStandardOrder")
 			End If
 		End Set
 	End Property
@@ -219,8 +219,8 @@ Inherits EntityBase
 		Set(ByVal value As Integer)
 			If (CObj(Me._updateWithLastPurchasePrice) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._updateWithLastPurchasePrice.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._updateWithLastPurchasePrice) IsNot Nothing)) Then
 				Me._updateWithLastPurchasePrice = value
-				OnPropertyChanged("UpdateWithLastPurchasePrice")
 				Me._items = Nothing
+				OnPropertyChanged("UpdateWithLastPurchasePrice")
 			End If
 		End Set
 	End Property
@@ -235,8 +235,8 @@ Inherits EntityBase
 			' counts as a change, and String.Empty and Nothing are treated as different values.
 			If (Me._purchaseUnit Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not Me._purchaseUnit.Equals(value)) OrElse (value Is Nothing AndAlso Me._purchaseUnit IsNot Nothing)) Then
 				Me._purchaseUnit = value
-				OnPropertyChanged("PurchaseUnit")
 				Me._items = Nothing
+				OnPropertyChanged("PurchaseUnit")
 			End If
 		End Set
 	End Property
@@ -248,8 +248,8 @@ Inherits EntityBase
 		Set(ByVal value As String)
 			If (Me._vendorCode Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not Me._vendorCode.Equals(value)) OrElse (value Is Nothing AndAlso Me._vendorCode IsNot Nothing)) Then
 				Me._vendorCode = value
-				OnPropertyChanged("VendorCode")
 				Me._items = Nothing
+				OnPropertyChanged("VendorCode")
 			End If
 		End Set
 	End Property
@@ -261,8 +261,8 @@ Inherits EntityBase
 		Set(ByVal value As String)
 			If (Me._vendorDescription Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not Me._vendorDescription.Equals(value)) OrElse (value Is Nothing AndAlso Me._vendorDescription IsNot Nothing)) Then
 				Me._vendorDescription = value
-				OnPropertyChanged("VendorDescription")
 				Me._items = Nothing
+				OnPropertyChanged("VendorDescription")
 			End If
 		End Set
 	End Property
@@ -274,8 +274,8 @@ Inherits EntityBase
 		Set(ByVal value As Double)
 			If (CObj(Me._orderRatio) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._orderRatio.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._orderRatio) IsNot Nothing)) Then
 				Me._orderRatio = value
-				OnPropertyChanged("OrderRatio")
 				Me._items = Nothing
+				OnPropertyChanged("OrderRatio")
 			End If
 		End Set
 	End Property
@@ -287,8 +287,8 @@ Inherits EntityBase
 		Set(ByVal value As Boolean)
 			If (CObj(Me._performStockCount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._performStockCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._performStockCount) IsNot Nothing)) Then
 				Me._performStockCount = value
-				OnPropertyChanged("PerformStockCount")
 				Me._items = Nothing
+				OnPropertyChanged("PerformStockCount")
 			End If
 		End Set
 	End Property
@@ -300,8 +300,8 @@ Inherits EntityBase
 		Set(ByVal value As Boolean)
 			If (CObj(Me._restrictedOrder) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._restrictedOrder.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._restrictedOrder) IsNot Nothing)) Then
 				Me._restrictedOrder = value
-				OnPropertyChanged("RestrictedOrder")
 				Me._items = Nothing
+				OnPropertyChanged("RestrictedOrder")
 			End If
 		End Set
 	End Property
@@ -313,8 +313,8 @@ Inherits EntityBase
 		Set(ByVal value As Short)
 			If (CObj(Me._stockCountUnit2ID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._stockCountUnit2ID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._stockCountUnit2ID) IsNot Nothing)) Then
 				Me._stockCountUnit2ID = value
-				OnPropertyChanged("StockCountUnit2ID")
 				Me._items = Nothing
+				OnPropertyChanged("StockCountUnit2ID")
 			End If
 		End Set
 	End Property
@@ -326,8 +326,8 @@ Inherits EntityBase
 		Set(ByVal value As String)
 			If (Me._stockCountUnit2Name Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not Me._stockCountUnit2Name.Equals(value)) OrElse (value Is Nothing AndAlso Me._stockCountUnit2Name IsNot Nothing)) Then
 				Me._stockCountUnit2Name = value
-				OnPropertyChanged("StockCountUnit2Name")
 				Me._items = Nothing
+				OnPropertyChanged("StockCountUnit2Name")
 			End If
 		End Set
 	End Property
@@ -341,8 +341,8 @@ Inherits EntityBase
 			' MaxOrderQty.
 			If (CObj(Me._minOrderQty) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._minOrderQty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._minOrderQty) IsNot Nothing)) Then
 				Me._minOrderQty = value
-				OnPropertyChanged("MinOrderQty")
 				Me._items = Nothing
+				OnPropertyChanged("MinOrderQty")
 			End If
 		End Set
 	End Property
@@ -354,8 +354,8 @@ Inherits EntityBase
 		Set(ByVal value As Double)
 			If (CObj(Me._maxOrderQty) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._maxOrderQty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._maxOrderQty) IsNot Nothing)) Then
 				Me._maxOrderQty = value
-				OnPropertyChanged("MaxOrderQty")
 				Me._items = Nothing
+				OnPropertyChanged("MaxOrderQty")
 			End If
 		End Set
 	End Property
@@ -370,8 +370,8 @@ Inherits EntityBase
 			' with the same ticks compare equal and raise nothing.
 			If (Not Me._introductionDate.HasValue AndAlso value.HasValue) OrElse (Me._introductionDate.HasValue AndAlso Not Me._introductionDate.Value.Equals(value)) Then
 				Me._introductionDate = value
-				OnPropertyChanged("IntroductionDate")
 				Me._items = Nothing
+				OnPropertyChanged("IntroductionDate")
 			End If
 		End Set
 	End Property
@@ -383,8 +383,8 @@ Inherits EntityBase
 		Set(ByVal value As Nullable(Of DateTime))
 			If (Not Me._discontinueDate.HasValue AndAlso value.HasValue) OrElse (Me._discontinueDate.HasValue AndAlso Not Me._discontinueDate.Value.Equals(value)) Then
 				Me._discontinueDate = value
-				OnPropertyChanged("DiscontinueDate")
 				Me._items = Nothing
+				OnPropertyChanged("DiscontinueDate")
 			End If
 		End Set
 	End Property
@@ -396,8 +396,8 @@ Inherits EntityBase
 		Set(ByVal value As Nullable(Of DateTime))
 			If (Not Me._lastPurchaseDate.HasValue AndAlso value.HasValue) OrElse (Me._lastPurchaseDate.HasValue AndAlso Not Me._lastPurchaseDate.Value.Equals(value)) Then
 				Me._lastPurchaseDate = value
-				OnPropertyChanged("LastPurchaseDate")
 				Me._items = Nothing
+				OnPropertyChanged("LastPurchaseDate")
 			End If
 		End Set
 	End Property
@@ -411,8 +411,8 @@ Inherits EntityBase
 			' not, and 42 to 42 raises nothing.
 			If (Not Me._billingVendorID.HasValue AndAlso value.HasValue) OrElse (Me._billingVendorID.HasValue AndAlso Not Me._billingVendorID.Value.Equals(value)) Then
 				Me._billingVendorID = value
-				OnPropertyChanged("BillingVendorID")
 				Me._items = Nothing
+				OnPropertyChanged("BillingVendorID")
 			End If
 		End Set
 	End Property
@@ -424,8 +424,8 @@ Inherits EntityBase
 		Set(ByVal value As String)
 			If (Me._billingVendorCode Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not Me._billingVendorCode.Equals(value)) OrElse (value Is Nothing AndAlso Me._billingVendorCode IsNot Nothing)) Then
 				Me._billingVendorCode = value
-				OnPropertyChanged("BillingVendorCode")
 				Me._items = Nothing
+				OnPropertyChanged("BillingVendorCode")
 			End If
 		End Set
 	End Property
@@ -437,8 +437,8 @@ Inherits EntityBase
 		Set(ByVal value As Boolean)
 			If (CObj(Me._discontinueDateOverrideEnabled) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._discontinueDateOverrideEnabled.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._discontinueDateOverrideEnabled) IsNot Nothing)) Then
 				Me._discontinueDateOverrideEnabled = value
-				OnPropertyChanged("DiscontinueDateOverrideEnabled")
 				Me._items = Nothing
+				OnPropertyChanged("DiscontinueDateOverrideEnabled")
 			End If
 		End Set
 	End Property
@@ -450,8 +450,8 @@ Inherits EntityBase
 		Set(ByVal value As Short)
 			If (CObj(Me._discontinueDateOverridden) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._discontinueDateOverridden.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._discontinueDateOverridden) IsNot Nothing)) Then
 				Me._discontinueDateOverridden = value
-				OnPropertyChanged("DiscontinueDateOverridden")
 				Me._items = Nothing
+				OnPropertyChanged("DiscontinueDateOverridden")
 			End If
 		End Set
 	End Property
@@ -463,8 +463,8 @@ Inherits EntityBase
 		Set(ByVal value As Long)
 			If (CObj(Me._sortOrder) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._sortOrder.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._sortOrder) IsNot Nothing)) Then
 				Me._sortOrder = value
-				OnPropertyChanged("SortOrder")
 				Me._items = Nothing
+				OnPropertyChanged("SortOrder")
 			End If
 		End Set
 	End Property
@@ -476,8 +476,8 @@ Inherits EntityBase
 		Set(ByVal value As Boolean)
 			If (CObj(Me._updateVendorCode) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._updateVendorCode.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._updateVendorCode) IsNot Nothing)) Then
 				Me._updateVendorCode = value
-				OnPropertyChanged("UpdateVendorCode")
 				Me._items = Nothing
+				OnPropertyChanged("UpdateVendorCode")
 			End If
 		End Set
 	End Property
@@ -489,8 +489,8 @@ Inherits EntityBase
 		Set(ByVal value As Boolean)
 			If (CObj(Me._updateVendorDescription) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._updateVendorDescription.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._updateVendorDescription) IsNot Nothing)) Then
 				Me._updateVendorDescription = value
-				OnPropertyChanged("UpdateVendorDescription")
 				Me._items = Nothing
+				OnPropertyChanged("UpdateVendorDescription")
 			End If
 		End Set
 	End Property
@@ -502,8 +502,8 @@ Inherits EntityBase
 		Set(ByVal value As Boolean)
 			If (CObj(Me._updatePurchasePrice) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._updatePurchasePrice.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._updatePurchasePrice) IsNot Nothing)) Then
 				Me._updatePurchasePrice = value
-				OnPropertyChanged("UpdatePurchasePrice")
 				Me._items = Nothing
+				OnPropertyChanged("UpdatePurchasePrice")
 			End If
 		End Set
 	End Property
@@ -515,8 +515,8 @@ Inherits EntityBase
 		Set(ByVal value As Boolean)
 			If (CObj(Me._updateUpdateWithLastPurchasePrice) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._updateUpdateWithLastPurchasePrice.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._updateUpdateWithLastPurchasePrice) IsNot Nothing)) Then
 				Me._updateUpdateWithLastPurchasePrice = value
-				OnPropertyChanged("UpdateUpdateWithLastPurchasePrice")
 				Me._items = Nothing
+				OnPropertyChanged("UpdateUpdateWithLastPurchasePrice")
 			End If
 		End Set
 	End Property
@@ -528,8 +528,8 @@ Inherits EntityBase
 		Set(ByVal value As Boolean)
 			If (CObj(Me._updatePurchaseUnit) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._updatePurchaseUnit.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._updatePurchaseUnit) IsNot Nothing)) Then
 				Me._updatePurchaseUnit = value
-				OnPropertyChanged("UpdatePurchaseUnit")
 				Me._items = Nothing
+				OnPropertyChanged("UpdatePurchaseUnit")
 			End If
 		End Set
 	End Property
@@ -541,8 +541,8 @@ Inherits EntityBase
 		Set(ByVal value As Boolean)
 			If (CObj(Me._updatePerformStockCount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._updatePerformStockCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._updatePerformStockCount) IsNot Nothing)) Then
 				Me._updatePerformStockCount = value
-				OnPropertyChanged("UpdatePerformStockCount")
 				Me._items = Nothing
+				OnPropertyChanged("UpdatePerformStockCount")
 			End If
 		End Set
 	End Property
@@ -554,8 +554,8 @@ Inherits EntityBase
 		Set(ByVal value As Boolean)
 			If (CObj(Me._updateRestrictedOrder) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._updateRestrictedOrder.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._updateRestrictedOrder) IsNot Nothing)) Then
 				Me._updateRestrictedOrder = value
-				OnPropertyChanged("UpdateRestrictedOrder")
 				Me._items = Nothing
+				OnPropertyChanged("UpdateRestrictedOrder")
 			End If
 		End Set
 	End Property
@@ -567,8 +567,8 @@ Inherits EntityBase
 		Set(ByVal value As Boolean)
 			If (CObj(Me._updateStockCountUnit2ID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._updateStockCountUnit2ID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._updateStockCountUnit2ID) IsNot Nothing)) Then
 				Me._updateStockCountUnit2ID = value
-				OnPropertyChanged("UpdateStockCountUnit2ID")
 				Me._items = Nothing
+				OnPropertyChanged("UpdateStockCountUnit2ID")
 			End If
 		End Set
 	End Property
@@ -580,8 +580,8 @@ Inherits EntityBase
 		Set(ByVal value As Boolean)
 			If (CObj(Me._updateOrderRatio) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._updateOrderRatio.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._updateOrderRatio) IsNot Nothing)) Then
 				Me._updateOrderRatio = value
-				OnPropertyChanged("UpdateOrderRatio")
 				Me._items = Nothing
+				OnPropertyChanged("UpdateOrderRatio")
 			End If
 		End Set
 	End Property
@@ -593,8 +593,8 @@ Inherits EntityBase
 		Set(ByVal value As Boolean)
 			If (CObj(Me._updateMinMaxOrderQty) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._updateMinMaxOrderQty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._updateMinMaxOrderQty) IsNot Nothing)) Then
 				Me._updateMinMaxOrderQty = value
-				OnPropertyChanged("UpdateMinMaxOrderQty")
 				Me._items = Nothing
+				OnPropertyChanged("UpdateMinMaxOrderQty")
 			End If
 		End Set
 	End Property
@@ -606,8 +606,8 @@ Inherits EntityBase
 		Set(ByVal value As Boolean)
 			If (CObj(Me._updateIntroductionDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._updateIntroductionDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._updateIntroductionDate) IsNot Nothing)) Then
 				Me._updateIntroductionDate = value
-				OnPropertyChanged("UpdateIntroductionDate")
 				Me._items = Nothing
+				OnPropertyChanged("UpdateIntroductionDate")
 			End If
 		End Set
 	End Property
@@ -619,8 +619,8 @@ Inherits EntityBase
 		Set(ByVal value As Boolean)
 			If (CObj(Me._updateDiscontinueDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._updateDiscontinueDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._updateDiscontinueDate) IsNot Nothing)) Then
 				Me._updateDiscontinueDate = value
-				OnPropertyChanged("UpdateDiscontinueDate")
 				Me._items = Nothing
+				OnPropertyChanged("UpdateDiscontinueDate")
 			End If
 		End Set
 	End Property
@@ -632,8 +632,8 @@ Inherits EntityBase
 		Set(ByVal value As Boolean)
 			If (CObj(Me._updateBillingVendor) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._updateBillingVendor.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._updateBillingVendor) IsNot Nothing)) Then
 				Me._updateBillingVendor = value
-				OnPropertyChanged("UpdateBillingVendor")
 				Me._items = Nothing
+				OnPropertyChanged("UpdateBillingVendor")
 			End If
 		End Set
 	End Property
@@ -645,8 +645,8 @@ Inherits EntityBase
 		Set(ByVal value As Boolean)
 			If (CObj(Me._updateDiscontinueDateOverrideEnabled) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._updateDiscontinueDateOverrideEnabled.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._updateDiscontinueDateOverrideEnabled) IsNot Nothing)) Then
 				Me._updateDiscontinueDateOverrideEnabled = value
-				OnPropertyChanged("UpdateDiscontinueDateOverrideEnabled")
 				Me._items = Nothing
+				OnPropertyChanged("UpdateDiscontinueDateOverrideEnabled")
 			End If
 		End Set
 	End Property
@@ -658,8 +658,8 @@ Inherits EntityBase
 		Set(ByVal value As Boolean)
 			If (CObj(Me._updateEntityItemPurchaseUnit) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._updateEntityItemPurchaseUnit.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._updateEntityItemPurchaseUnit) IsNot Nothing)) Then
 				Me._updateEntityItemPurchaseUnit = value
-				OnPropertyChanged("UpdateEntityItemPurchaseUnit")
 				Me._items = Nothing
+				OnPropertyChanged("UpdateEntityItemPurchaseUnit")
 			End If
 		End Set
 	End Property
@@ -671,8 +671,8 @@ Inherits EntityBase
 		Set(ByVal value As Boolean)
 			If (CObj(Me._updateEntityItemStockTakeInner) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._updateEntityItemStockTakeInner.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._updateEntityItemStockTakeInner) IsNot Nothing)) Then
 				Me._updateEntityItemStockTakeInner = value
-				OnPropertyChanged("UpdateEntityItemStockTakeInner")
 				Me._items = Nothing
+				OnPropertyChanged("UpdateEntityItemStockTakeInner")
 			End If
 		End Set
 	End Property
@@ -684,8 +684,8 @@ Inherits EntityBase
 		Set(ByVal value As Boolean)
 			If (CObj(Me._updateEntityItemStockTakeInner4) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._updateEntityItemStockTakeInner4.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._updateEntityItemStockTakeInner4) IsNot Nothing)) Then
 				Me._updateEntityItemStockTakeInner4 = value
-				OnPropertyChanged("UpdateEntityItemStockTakeInner4")
 				Me._items = Nothing
+				OnPropertyChanged("UpdateEntityItemStockTakeInner4")
 			End If
 		End Set
 	End Property
@@ -697,8 +697,8 @@ Inherits EntityBase
 		Set(ByVal value As Boolean)
 			If (CObj(Me._updateEntityItemPerformStockCount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._updateEntityItemPerformStockCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._updateEntityItemPerformStockCount) IsNot Nothing)) Then
 				Me._updateEntityItemPerformStockCount = value
-				OnPropertyChanged("UpdateEntityItemPerformStockCount")
 				Me._items = Nothing
+				OnPropertyChanged("UpdateEntityItemPerformStockCount")
 			End If
 		End Set
 	End Property
@@ -710,8 +710,8 @@ Inherits EntityBase
 		Set(ByVal value As Boolean)
 			If (CObj(Me._updateDiscontinueDateOverridden) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._updateDiscontinueDateOverridden.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._updateDiscontinueDateOverridden) IsNot Nothing)) Then
 				Me._updateDiscontinueDateOverridden = value
-				OnPropertyChanged("UpdateDiscontinueDateOverridden")
 				Me._items = Nothing
+				OnPropertyChanged("UpdateDiscontinueDateOverridden")
 			End If
 		End Set
 	End Property
@@ -723,8 +723,8 @@ Inherits EntityBase
 		Set(ByVal value As String)
 			If (Me._itemCode Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not Me._itemCode.Equals(value)) OrElse (value Is Nothing AndAlso Me._itemCode IsNot Nothing)) Then
 				Me._itemCode = value
-				OnPropertyChanged("ItemCode")
 				Me._items = Nothing
+				OnPropertyChanged("ItemCode")
 			End If
 		End Set
 	End Property
@@ -736,8 +736,8 @@ Inherits EntityBase
 		Set(ByVal value As String)
 			If (Me._itemDescription Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not Me._itemDescription.Equals(value)) OrElse (value Is Nothing AndAlso Me._itemDescription IsNot Nothing)) Then
 				Me._itemDescription = value
-				OnPropertyChanged("ItemDescription")
 				Me._items = Nothing
+				OnPropertyChanged("ItemDescription")
 			End If
 		End Set
 	End Property
@@ -749,8 +749,8 @@ Inherits EntityBase
 		Set(ByVal value As Byte)
 			If (CObj(Me._multiOrder) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._multiOrder.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._multiOrder) IsNot Nothing)) Then
 				Me._multiOrder = value
-				OnPropertyChanged("MultiOrder")
 				Me._items = Nothing
+				OnPropertyChanged("MultiOrder")
 			End If
 		End Set
 	End Property
@@ -762,8 +762,8 @@ Inherits EntityBase
 		Set(ByVal value As Boolean)
 			If (CObj(Me._editVendor) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._editVendor.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._editVendor) IsNot Nothing)) Then
 				Me._editVendor = value
-				OnPropertyChanged("EditVendor")
 				Me._items = Nothing
+				OnPropertyChanged("EditVendor")
 			End If
 		End Set
 	End Property
@@ -775,8 +775,8 @@ Inherits EntityBase
 		Set(ByVal value As Double)
 			If (CObj(Me._sumRatio) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not Me._sumRatio.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._sumRatio) IsNot Nothing)) Then
 				Me._sumRatio = value
-				OnPropertyChanged("SumRatio")
 				Me._items = Nothing
+				OnPropertyChanged("SumRatio")
 			End If
 		End Set
 	End Property

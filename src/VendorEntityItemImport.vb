@@ -369,9 +369,9 @@ Public Class VendorEntityItemImport
             ' counts as a change.
             If _vendorCode Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso Not _vendorCode.Equals(value) OrElse value Is Nothing AndAlso _vendorCode IsNot Nothing Then
                 _vendorCode = value
-                OnPropertyChanged("VendorCode")
                 'Clear out the dictionary of object properties.
                 _items = Nothing
+                OnPropertyChanged("VendorCode")
             End If
         End Set
     End Property
@@ -383,9 +383,9 @@ Public Class VendorEntityItemImport
         Set(ByVal value As String)
             If _zone Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso Not _zone.Equals(value) OrElse value Is Nothing AndAlso _zone IsNot Nothing Then
                 _zone = value
-                OnPropertyChanged("Zone")
                 'Clear out the dictionary of object properties.
                 _items = Nothing
+                OnPropertyChanged("Zone")
             End If
         End Set
     End Property
@@ -397,9 +397,9 @@ Public Class VendorEntityItemImport
         Set(ByVal value As String)
             If _storeNumber Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso Not _storeNumber.Equals(value) OrElse value Is Nothing AndAlso _storeNumber IsNot Nothing Then
                 _storeNumber = value
-                OnPropertyChanged("StoreNumber")
                 'Clear out the dictionary of object properties.
                 _items = Nothing
+                OnPropertyChanged("StoreNumber")
             End If
         End Set
     End Property
@@ -411,9 +411,9 @@ Public Class VendorEntityItemImport
         Set(ByVal value As String)
             If _itemCode Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso Not _itemCode.Equals(value) OrElse value Is Nothing AndAlso _itemCode IsNot Nothing Then
                 _itemCode = value
-                OnPropertyChanged("ItemCode")
                 'Clear out the dictionary of object properties.
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -425,9 +425,9 @@ Public Class VendorEntityItemImport
         Set(ByVal value As String)
             If _vendorItemCode Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso Not _vendorItemCode.Equals(value) OrElse value Is Nothing AndAlso _vendorItemCode IsNot Nothing Then
                 _vendorItemCode = value
-                OnPropertyChanged("VendorItemCode")
                 'Clear out the dictionary of object properties.
                 _items = Nothing
+                OnPropertyChanged("VendorItemCode")
             End If
         End Set
     End Property
@@ -440,9 +440,9 @@ Public Class VendorEntityItemImport
         Set(ByVal value As String)
             If _vendorDescription Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso Not _vendorDescription.Equals(value) OrElse value Is Nothing AndAlso _vendorDescription IsNot Nothing Then
                 _vendorDescription = value
-                OnPropertyChanged("VendorDescription")
                 'Clear out the dictionary of object properties.
                 _items = Nothing
+                OnPropertyChanged("VendorDescription")
             End If
         End Set
     End Property
@@ -454,9 +454,9 @@ Public Class VendorEntityItemImport
         Set(ByVal value As String)
             If _purchaseUnit Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso Not _purchaseUnit.Equals(value) OrElse value Is Nothing AndAlso _purchaseUnit IsNot Nothing Then
                 _purchaseUnit = value
-                OnPropertyChanged("PurchaseUnit")
                 'Clear out the dictionary of object properties.
                 _items = Nothing
+                OnPropertyChanged("PurchaseUnit")
             End If
         End Set
     End Property
@@ -471,9 +471,9 @@ Public Class VendorEntityItemImport
             ' equality ignores scale: changing 1.0 to 1.00 raises no notification.
             If CObj(_vendorPrice) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso Not _vendorPrice.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_vendorPrice) IsNot Nothing Then
                 _vendorPrice = value
-                OnPropertyChanged("VendorPrice")
                 'Clear out the dictionary of object properties.
                 _items = Nothing
+                OnPropertyChanged("VendorPrice")
             End If
         End Set
     End Property
@@ -485,9 +485,9 @@ Public Class VendorEntityItemImport
         Set(ByVal value As String)
             If _performStockCount Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso Not _performStockCount.Equals(value) OrElse value Is Nothing AndAlso _performStockCount IsNot Nothing Then
                 _performStockCount = value
-                OnPropertyChanged("PerformStockCount")
                 'Clear out the dictionary of object properties.
                 _items = Nothing
+                OnPropertyChanged("PerformStockCount")
             End If
         End Set
     End Property
@@ -499,9 +499,9 @@ Public Class VendorEntityItemImport
         Set(ByVal value As String)
             If _stockTakeInner Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso Not _stockTakeInner.Equals(value) OrElse value Is Nothing AndAlso _stockTakeInner IsNot Nothing Then
                 _stockTakeInner = value
-                OnPropertyChanged("StockTakeInner")
                 'Clear out the dictionary of object properties.
                 _items = Nothing
+                OnPropertyChanged("StockTakeInner")
             End If
         End Set
     End Property
@@ -513,9 +513,9 @@ Public Class VendorEntityItemImport
         Set(ByVal value As String)
             If _setCostToLastPurchasePrice Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso Not _setCostToLastPurchasePrice.Equals(value) OrElse value Is Nothing AndAlso _setCostToLastPurchasePrice IsNot Nothing Then
                 _setCostToLastPurchasePrice = value
-                OnPropertyChanged("SetCostToLastPurchasePrice")
                 'Clear out the dictionary of object properties.
                 _items = Nothing
+                OnPropertyChanged("SetCostToLastPurchasePrice")
             End If
         End Set
     End Property
@@ -530,9 +530,9 @@ Public Class VendorEntityItemImport
             ' reported as a change.
             If CObj(_minOrderQty) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso Not _minOrderQty.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_minOrderQty) IsNot Nothing Then
                 _minOrderQty = value
-                OnPropertyChanged("MinOrderQty")
                 'Clear out the dictionary of object properties.
                 _items = Nothing
+                OnPropertyChanged("MinOrderQty")
             End If
         End Set
     End Property
@@ -544,9 +544,9 @@ Public Class VendorEntityItemImport
         Set(ByVal value As Double)
             If CObj(_maxOrderQty) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso Not _maxOrderQty.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_maxOrderQty) IsNot Nothing Then
                 _maxOrderQty = value
-                OnPropertyChanged("MaxOrderQty")
                 'Clear out the dictionary of object properties.
                 _items = Nothing
+                OnPropertyChanged("MaxOrderQty")
             End If
         End Set
     End Property
@@ -560,9 +560,9 @@ Public Class VendorEntityItemImport
             ' reported as a change.
             If CObj(_introductionDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso Not _introductionDate.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_introductionDate) IsNot Nothing Then
                 _introductionDate = value
-                OnPropertyChanged("IntroductionDate")
                 'Clear out the dictionary of object properties.
                 _items = Nothing
+                OnPropertyChanged("IntroductionDate")
             End If
         End Set
     End Property
@@ -574,9 +574,9 @@ Public Class VendorEntityItemImport
         Set(ByVal value As Date)
             If CObj(_discontinueDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso Not _discontinueDate.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_discontinueDate) IsNot Nothing Then
                 _discontinueDate = value
-                OnPropertyChanged("DiscontinueDate")
                 'Clear out the dictionary of object properties.
                 _items = Nothing
+                OnPropertyChanged("DiscontinueDate")
             End If
         End Set
     End Property
@@ -588,9 +588,9 @@ Public Class VendorEntityItemImport
         Set(ByVal value As String)
             If _overrideLocalStatus Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso Not _overrideLocalStatus.Equals(value) OrElse value Is Nothing AndAlso _overrideLocalStatus IsNot Nothing Then
                 _overrideLocalStatus = value
-                OnPropertyChanged("OverrideLocalStatus")
                 'Clear out the dictionary of object properties.
                 _items = Nothing
+                OnPropertyChanged("OverrideLocalStatus")
             End If
         End Set
     End Property
@@ -602,9 +602,9 @@ Public Class VendorEntityItemImport
         Set(ByVal value As String)
             If _discontinueDateOverrideEnabled Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso Not _discontinueDateOverrideEnabled.Equals(value) OrElse value Is Nothing AndAlso _discontinueDateOverrideEnabled IsNot Nothing Then
                 _discontinueDateOverrideEnabled = value
-                OnPropertyChanged("DiscontinueDateOverrideEnabled")
                 'Clear out the dictionary of object properties.
                 _items = Nothing
+                OnPropertyChanged("DiscontinueDateOverrideEnabled")
             End If
         End Set
     End Property
@@ -616,9 +616,9 @@ Public Class VendorEntityItemImport
         Set(ByVal value As Int16)
             If CObj(_discontinueDateOverridden) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso Not _discontinueDateOverridden.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_discontinueDateOverridden) IsNot Nothing Then
                 _discontinueDateOverridden = value
-                OnPropertyChanged("DiscontinueDateOverridden")
                 'Clear out the dictionary of object properties.
                 _items = Nothing
+                OnPropertyChanged("DiscontinueDateOverridden")
             End If
         End Set
     End Property
@@ -631,9 +631,9 @@ Public Class VendorEntityItemImport
         Set(ByVal value As Boolean)
             If CObj(_restrictedOrder) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso Not _restrictedOrder.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_restrictedOrder) IsNot Nothing Then
                 _restrictedOrder = value
-                OnPropertyChanged("RestrictedOrder")
                 'Clear out the dictionary of object properties.
                 _items = Nothing
+                OnPropertyChanged("RestrictedOrder")
             End If
         End Set
     End Property
@@ -645,9 +645,9 @@ Public Class VendorEntityItemImport
         Set(ByVal value As String)
             If _operation Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso Not _operation.Equals(value) OrElse value Is Nothing AndAlso _operation IsNot Nothing Then
                 _operation = value
-                OnPropertyChanged("Operation")
                 'Clear out the dictionary of object properties.
                 _items = Nothing
+                OnPropertyChanged("Operation")
             End If
         End Set
     End Property
@@ -659,9 +659,9 @@ Public Class VendorEntityItemImport
         Set(ByVal value As String)
             If _replacedVendorItemCode Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso Not _replacedVendorItemCode.Equals(value) OrElse value Is Nothing AndAlso _replacedVendorItemCode IsNot Nothing Then
                 _replacedVendorItemCode = value
-                OnPropertyChanged("ReplacedVendorItemCode")
                 'Clear out the dictionary of object properties.
                 _items = Nothing
+                OnPropertyChanged("ReplacedVendorItemCode")
             End If
         End Set
     End Property
@@ -677,8 +677,8 @@ Public Class VendorEntityItemImport
             ' boxed Long? is false for Nothing, so clearing an ID is seen as a change.
             If Not _vendorID.HasValue AndAlso value.HasValue OrElse _vendorID.HasValue AndAlso Not _vendorID.Value.Equals(value) Then
                 _vendorID = value
-                OnPropertyChanged("VendorID")
                 _items = Nothing
+                OnPropertyChanged("VendorID")
             End If
         End Set
     End Property
@@ -690,8 +690,8 @@ Public Class VendorEntityItemImport
         Set(ByVal value As Long?)
             If Not _entityID.HasValue AndAlso value.HasValue OrElse _entityID.HasValue AndAlso Not _entityID.Value.Equals(value) Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -703,8 +703,8 @@ Public Class VendorEntityItemImport
         Set(ByVal value As Integer?)
             If Not _zoneID.HasValue AndAlso value.HasValue OrElse _zoneID.HasValue AndAlso Not _zoneID.Value.Equals(value) Then
                 _zoneID = value
-                OnPropertyChanged("ZoneID")
                 _items = Nothing
+                OnPropertyChanged("ZoneID")
             End If
         End Set
     End Property
@@ -716,8 +716,8 @@ Public Class VendorEntityItemImport
         Set(ByVal value As Long?)
             If Not _itemID.HasValue AndAlso value.HasValue OrElse _itemID.HasValue AndAlso Not _itemID.Value.Equals(value) Then
                 _itemID = value
-                OnPropertyChanged("ItemID")
                 _items = Nothing
+                OnPropertyChanged("ItemID")
             End If
         End Set
     End Property
@@ -729,8 +729,8 @@ Public Class VendorEntityItemImport
         Set(ByVal value As Int16?)
             If Not _purchaseUnitID.HasValue AndAlso value.HasValue OrElse _purchaseUnitID.HasValue AndAlso Not _purchaseUnitID.Value.Equals(value) Then
                 _purchaseUnitID = value
-                OnPropertyChanged("PurchaseUnitID")
                 _items = Nothing
+                OnPropertyChanged("PurchaseUnitID")
             End If
         End Set
     End Property
@@ -742,8 +742,8 @@ Public Class VendorEntityItemImport
         Set(ByVal value As Int16?)
             If Not _stockTakeInnerID.HasValue AndAlso value.HasValue OrElse _stockTakeInnerID.HasValue AndAlso Not _stockTakeInnerID.Value.Equals(value) Then
                 _stockTakeInnerID = value
-                OnPropertyChanged("StockTakeInnerID")
                 _items = Nothing
+                OnPropertyChanged("StockTakeInnerID")
             End If
         End Set
     End Property
@@ -758,9 +758,9 @@ Public Class VendorEntityItemImport
         Set(ByVal value As String)
             If _inventoryUnit Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso Not _inventoryUnit.Equals(value) OrElse value Is Nothing AndAlso _inventoryUnit IsNot Nothing Then
                 _inventoryUnit = value
-                OnPropertyChanged("InventoryUnit")
                 'Clear out the dictionary of object properties.
                 _items = Nothing
+                OnPropertyChanged("InventoryUnit")
             End If
         End Set
     End Property
@@ -775,9 +775,9 @@ Public Class VendorEntityItemImport
             ' on a new instance raises nothing.
             If CObj(_updateEntityItemPerformStockCount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso Not _updateEntityItemPerformStockCount.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_updateEntityItemPerformStockCount) IsNot Nothing Then
                 _updateEntityItemPerformStockCount = value
-                OnPropertyChanged("UpdateEntityItemPerformStockCount")
                 'Clear out the dictionary of object properties.
                 _items = Nothing
+                OnPropertyChanged("UpdateEntityItemPerformStockCount")
             End If
         End Set
     End Property
@@ -789,9 +789,9 @@ Public Class VendorEntityItemImport
         Set(ByVal value As Boolean)
             If CObj(_updateEntityItemPurchaseUnit) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso Not _updateEntityItemPurchaseUnit.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_updateEntityItemPurchaseUnit) IsNot Nothing Then
                 _updateEntityItemPurchaseUnit = value
-                OnPropertyChanged("UpdateEntityItemPurchaseUnit")
                 'Clear out the dictionary of object properties.
                 _items = Nothing
+                OnPropertyChanged("UpdateEntityItemPurchaseUnit")
             End If
         End Set
     End Property
@@ -803,9 +803,9 @@ Public Class VendorEntityItemImport
         Set(ByVal value As Boolean)
             If CObj(_updateEntityItemStockTakeInner) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso Not _updateEntityItemStockTakeInner.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_updateEntityItemStockTakeInner) IsNot Nothing Then
                 _updateEntityItemStockTakeInner = value
-                OnPropertyChanged("UpdateEntityItemStockTakeInner")
                 'Clear out the dictionary of object properties.
                 _items = Nothing
+                OnPropertyChanged("UpdateEntityItemStockTakeInner")
             End If
         End Set
     End Property
@@ -817,9 +817,9 @@ Public Class VendorEntityItemImport
         Set(ByVal value As Boolean)
             If CObj(_updateEntityItemReportingUnitForFirstVendorEntityItem) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso Not _updateEntityItemReportingUnitForFirstVendorEntityItem.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_updateEntityItemReportingUnitForFirstVendorEntityItem) IsNot Nothing Then
                 _updateEntityItemReportingUnitForFirstVendorEntityItem = value
-                OnPropertyChanged("UpdateEntityItemReportingUnitForFirstVendorEntityItem")
                 'Clear out the dictionary of object properties.
                 _items = Nothing
+                OnPropertyChanged("UpdateEntityItemReportingUnitForFirstVendorEntityItem")
             End If
         End Set
     End Property

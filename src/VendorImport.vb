@@ -176,8 +176,8 @@ Public Class VendorImport
             ' rebuilt with the new value. Every setter below follows the same pattern.
             If (_vendorCode Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _vendorCode.Equals(value)) OrElse (value Is Nothing AndAlso Not _vendorCode Is Nothing) Then
                 _vendorCode = value
-                OnPropertyChanged("VendorCode")
                 _items = Nothing
+                OnPropertyChanged("VendorCode")
             End If
         End Set
     End Property
@@ -190,8 +190,8 @@ Public Class VendorImport
         Set(ByVal Value As String)
             If (_vendorName Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _vendorName.Equals(value)) OrElse (value Is Nothing AndAlso Not _vendorName Is Nothing) Then
                 _vendorName = value
-                OnPropertyChanged("VendorName")
                 _items = Nothing
+                OnPropertyChanged("VendorName")
             End If
         End Set
     End Property
@@ -204,8 +204,8 @@ Public Class VendorImport
         Set(ByVal Value As String)
             If (_phoneNumber Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _phoneNumber.Equals(value)) OrElse (value Is Nothing AndAlso Not _phoneNumber Is Nothing) Then
                 _phoneNumber = value
-                OnPropertyChanged("PhoneNumber")
                 _items = Nothing
+                OnPropertyChanged("PhoneNumber")
             End If
         End Set
     End Property
@@ -218,8 +218,8 @@ Public Class VendorImport
         Set(ByVal Value As String)
             If (_faxNumber Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _faxNumber.Equals(value)) OrElse (value Is Nothing AndAlso Not _faxNumber Is Nothing) Then
                 _faxNumber = value
-                OnPropertyChanged("FaxNumber")
                 _items = Nothing
+                OnPropertyChanged("FaxNumber")
             End If
         End Set
     End Property
@@ -232,8 +232,8 @@ Public Class VendorImport
         Set(ByVal Value As String)
             If (_contactName Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _contactName.Equals(value)) OrElse (value Is Nothing AndAlso Not _contactName Is Nothing) Then
                 _contactName = value
-                OnPropertyChanged("ContactName")
                 _items = Nothing
+                OnPropertyChanged("ContactName")
             End If
         End Set
     End Property
@@ -246,8 +246,8 @@ Public Class VendorImport
         Set(ByVal Value As String)
             If (_ordersEmail Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _ordersEmail.Equals(value)) OrElse (value Is Nothing AndAlso Not _ordersEmail Is Nothing) Then
                 _ordersEmail = value
-                OnPropertyChanged("OrdersEmail")
                 _items = Nothing
+                OnPropertyChanged("OrdersEmail")
             End If
         End Set
     End Property
@@ -260,8 +260,8 @@ Public Class VendorImport
         Set(ByVal Value As String)
             If (_relationShip Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _relationShip.Equals(value)) OrElse (value Is Nothing AndAlso Not _relationShip Is Nothing) Then
                 _relationShip = value
-                OnPropertyChanged("RelationShip")
                 _items = Nothing
+                OnPropertyChanged("RelationShip")
             End If
         End Set
     End Property
@@ -274,8 +274,8 @@ Public Class VendorImport
         Set(ByVal Value As String)
             If (_vendorType Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _vendorType.Equals(value)) OrElse (value Is Nothing AndAlso Not _vendorType Is Nothing) Then
                 _vendorType = value
-                OnPropertyChanged("VendorType")
                 _items = Nothing
+                OnPropertyChanged("VendorType")
             End If
         End Set
     End Property
@@ -288,8 +288,8 @@ Public Class VendorImport
         Set(ByVal Value As String)
             If (_rating Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _rating.Equals(value)) OrElse (value Is Nothing AndAlso Not _rating Is Nothing) Then
                 _rating = value
-                OnPropertyChanged("Rating")
                 _items = Nothing
+                OnPropertyChanged("Rating")
             End If
         End Set
     End Property
@@ -302,8 +302,8 @@ Public Class VendorImport
         Set(ByVal Value As String)
             If (_vendorNumber Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _vendorNumber.Equals(value)) OrElse (value Is Nothing AndAlso Not _vendorNumber Is Nothing) Then
                 _vendorNumber = value
-                OnPropertyChanged("VendorNumber")
                 _items = Nothing
+                OnPropertyChanged("VendorNumber")
             End If
         End Set
     End Property

@@ -147,11 +147,11 @@ Public Class VendorItem
          ' raises no change event and keeps the Items cache.
          If (CObj(_vendorItemID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _vendorItemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_vendorItemID) IsNot Nothing) Then
             _vendorItemID = value
-            OnPropertyChanged("VendorItemID")
             ' Every setter clears the cached Items dictionary so the next read rebuilds it from
             ' the fields. A new property that leaves out this line lets Items keep returning
             ' the old value after a change.
             _items = Nothing
+            OnPropertyChanged("VendorItemID")
          End If
       End Set
    End Property
@@ -166,8 +166,8 @@ Public Class VendorItem
       Set(ByVal value As Int64)
          If (CObj(_vendorID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _vendorID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_vendorID) IsNot Nothing) Then
             _vendorID = value
-            OnPropertyChanged("VendorID")
             _items = Nothing
+            OnPropertyChanged("VendorID")
          End If
       End Set
    End Property
@@ -182,8 +182,8 @@ Public Class VendorItem
          ' not.
          If (_vendorName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _vendorName.Equals(value)) OrElse (value Is Nothing AndAlso _vendorName IsNot Nothing) Then
             _vendorName = value
-            OnPropertyChanged("VendorName")
             _items = Nothing
+            OnPropertyChanged("VendorName")
          End If
       End Set
    End Property
@@ -198,8 +198,8 @@ Public Class VendorItem
       Set(ByVal value As Int64)
          If (CObj(_itemID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _itemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_itemID) IsNot Nothing) Then
             _itemID = value
-            OnPropertyChanged("ItemID")
             _items = Nothing
+            OnPropertyChanged("ItemID")
          End If
       End Set
    End Property
@@ -211,8 +211,8 @@ Public Class VendorItem
       Set(ByVal value As String)
          If (_itemCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso _itemCode IsNot Nothing) Then
             _itemCode = value
-            OnPropertyChanged("ItemCode")
             _items = Nothing
+            OnPropertyChanged("ItemCode")
          End If
       End Set
    End Property
@@ -227,8 +227,8 @@ Public Class VendorItem
          ' the loaders pass and the value Empty holds.
          If (CObj(_vendorPrice) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _vendorPrice.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_vendorPrice) IsNot Nothing) Then
             _vendorPrice = value
-            OnPropertyChanged("VendorPrice")
             _items = Nothing
+            OnPropertyChanged("VendorPrice")
          End If
       End Set
    End Property
@@ -240,8 +240,8 @@ Public Class VendorItem
       Set(ByVal value As String)
          If (_vendorCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _vendorCode.Equals(value)) OrElse (value Is Nothing AndAlso _vendorCode IsNot Nothing) Then
             _vendorCode = value
-            OnPropertyChanged("VendorCode")
             _items = Nothing
+            OnPropertyChanged("VendorCode")
          End If
       End Set
    End Property
@@ -253,8 +253,8 @@ Public Class VendorItem
       Set(ByVal value As String)
          If (_vendorBin Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _vendorBin.Equals(value)) OrElse (value Is Nothing AndAlso _vendorBin IsNot Nothing) Then
             _vendorBin = value
-            OnPropertyChanged("VendorBin")
             _items = Nothing
+            OnPropertyChanged("VendorBin")
          End If
       End Set
    End Property
@@ -266,8 +266,8 @@ Public Class VendorItem
       Set(ByVal value As String)
          If (_vendorDescription Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _vendorDescription.Equals(value)) OrElse (value Is Nothing AndAlso _vendorDescription IsNot Nothing) Then
             _vendorDescription = value
-            OnPropertyChanged("VendorDescription")
             _items = Nothing
+            OnPropertyChanged("VendorDescription")
          End If
       End Set
    End Property
@@ -283,8 +283,8 @@ Public Class VendorItem
       Set(ByVal value As Int16)
          If (CObj(_purchaseUnitID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _purchaseUnitID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_purchaseUnitID) IsNot Nothing) Then
             _purchaseUnitID = value
-            OnPropertyChanged("PurchaseUnitID")
             _items = Nothing
+            OnPropertyChanged("PurchaseUnitID")
          End If
       End Set
    End Property
@@ -296,8 +296,8 @@ Public Class VendorItem
       Set(ByVal value As Boolean)
          If (CObj(_localVendor) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _localVendor.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_localVendor) IsNot Nothing) Then
             _localVendor = value
-            OnPropertyChanged("LocalVendor")
             _items = Nothing
+            OnPropertyChanged("LocalVendor")
          End If
       End Set
    End Property
@@ -313,8 +313,8 @@ Public Class VendorItem
       Set(ByVal value As Boolean)
          If (CObj(_updateStores) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _updateStores.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_updateStores) IsNot Nothing) Then
             _updateStores = value
-            OnPropertyChanged("UpdateStores")
             _items = Nothing
+            OnPropertyChanged("UpdateStores")
          End If
       End Set
    End Property
@@ -326,8 +326,8 @@ Public Class VendorItem
       Set(ByVal value As Int64)
          If (CObj(_itemGroupID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _itemGroupID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_itemGroupID) IsNot Nothing) Then
             _itemGroupID = value
-            OnPropertyChanged("ItemGroupID")
             _items = Nothing
+            OnPropertyChanged("ItemGroupID")
          End If
       End Set
    End Property
@@ -339,8 +339,8 @@ Public Class VendorItem
       Set(ByVal value As String)
          If (_itemGroup Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _itemGroup.Equals(value)) OrElse (value Is Nothing AndAlso _itemGroup IsNot Nothing) Then
             _itemGroup = value
-            OnPropertyChanged("ItemGroup")
             _items = Nothing
+            OnPropertyChanged("ItemGroup")
          End If
       End Set
    End Property
@@ -354,8 +354,8 @@ Public Class VendorItem
          ' is reported. Nothing here compares the value with MaxOrderQty.
          If (CObj(_minOrderQty) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _minOrderQty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_minOrderQty) IsNot Nothing) Then
             _minOrderQty = value
-            OnPropertyChanged("MinOrderQty")
             _items = Nothing
+            OnPropertyChanged("MinOrderQty")
          End If
       End Set
    End Property
@@ -369,8 +369,8 @@ Public Class VendorItem
          ' on this limit has to tell that value apart from a real maximum.
          If (CObj(_maxOrderQty) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _maxOrderQty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_maxOrderQty) IsNot Nothing) Then
             _maxOrderQty = value
-            OnPropertyChanged("MaxOrderQty")
             _items = Nothing
+            OnPropertyChanged("MaxOrderQty")
          End If
       End Set
    End Property
@@ -382,8 +382,8 @@ Public Class VendorItem
       Set(ByVal value As Boolean)
          If (CObj(_restrictedOrder) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _restrictedOrder.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_restrictedOrder) IsNot Nothing) Then
             _restrictedOrder = value
-            OnPropertyChanged("RestrictedOrder")
             _items = Nothing
+            OnPropertyChanged("RestrictedOrder")
          End If
       End Set
    End Property
@@ -399,8 +399,8 @@ Public Class VendorItem
          ' raises no event.
          If (Not _introductionDate.HasValue AndAlso value.HasValue) OrElse (_introductionDate.HasValue AndAlso Not _introductionDate.Value.Equals(CObj(value))) Then
             _introductionDate = value
-            OnPropertyChanged("IntroductionDate")
             _items = Nothing
+            OnPropertyChanged("IntroductionDate")
          End If
       End Set
    End Property
@@ -414,8 +414,8 @@ Public Class VendorItem
          ' DiscontinueDate as having no end.
          If (Not _discontinueDate.HasValue AndAlso value.HasValue) OrElse (_discontinueDate.HasValue AndAlso Not _discontinueDate.Value.Equals(CObj(value))) Then
             _discontinueDate = value
-            OnPropertyChanged("DiscontinueDate")
             _items = Nothing
+            OnPropertyChanged("DiscontinueDate")
          End If
       End Set
    End Property
@@ -429,8 +429,8 @@ Public Class VendorItem
          ' and Nothing over Nothing does not.
          If (Not _billingVendorID.HasValue AndAlso value.HasValue) OrElse (_billingVendorID.HasValue AndAlso Not _billingVendorID.Value.Equals(CObj(value))) Then
             _billingVendorID = value
-            OnPropertyChanged("BillingVendorID")
             _items = Nothing
+            OnPropertyChanged("BillingVendorID")
          End If
       End Set
    End Property
@@ -446,8 +446,8 @@ Public Class VendorItem
       Set(ByVal value As Boolean)
          If (CObj(_updateEntityPrice) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _updateEntityPrice.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_updateEntityPrice) IsNot Nothing) Then
             _updateEntityPrice = value
-            OnPropertyChanged("UpdateEntityPrice")
             _items = Nothing
+            OnPropertyChanged("UpdateEntityPrice")
          End If
       End Set
    End Property
@@ -463,8 +463,8 @@ Public Class VendorItem
       Set(ByVal value As Boolean)
          If (CObj(_updateEntityUnit) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _updateEntityUnit.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_updateEntityUnit) IsNot Nothing) Then
             _updateEntityUnit = value
-            OnPropertyChanged("UpdateEntityUnit")
             _items = Nothing
+            OnPropertyChanged("UpdateEntityUnit")
          End If
       End Set
    End Property
@@ -479,8 +479,8 @@ Public Class VendorItem
       Set(ByVal value As Int16)
          If (CObj(_innerUnitID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _innerUnitID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_innerUnitID) IsNot Nothing) Then
             _innerUnitID = value
-            OnPropertyChanged("InnerUnitID")
             _items = Nothing
+            OnPropertyChanged("InnerUnitID")
          End If
       End Set
    End Property
@@ -495,8 +495,8 @@ Public Class VendorItem
       Set(ByVal value As Int16)
          If (CObj(_innerUnit4ID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _innerUnit4ID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_innerUnit4ID) IsNot Nothing) Then
             _innerUnit4ID = value
-            OnPropertyChanged("InnerUnit4ID")
             _items = Nothing
+            OnPropertyChanged("InnerUnit4ID")
          End If
       End Set
    End Property
@@ -508,8 +508,8 @@ Public Class VendorItem
       Set(ByVal value As String)
          If (_purchaseUnitTranslation Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _purchaseUnitTranslation.Equals(value)) OrElse (value Is Nothing AndAlso _purchaseUnitTranslation IsNot Nothing) Then
             _purchaseUnitTranslation = value
-            OnPropertyChanged("PurchaseUnitTranslation")
             _items = Nothing
+            OnPropertyChanged("PurchaseUnitTranslation")
          End If
       End Set
    End Property
@@ -521,8 +521,8 @@ Public Class VendorItem
       Set(ByVal value As String)
          If (_newVendorItemComment Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _newVendorItemComment.Equals(value)) OrElse (value Is Nothing AndAlso _newVendorItemComment IsNot Nothing) Then
             _newVendorItemComment = value
-            OnPropertyChanged("NewVendorItemComment")
             _items = Nothing
+            OnPropertyChanged("NewVendorItemComment")
          End If
       End Set
    End Property
@@ -534,8 +534,8 @@ Public Class VendorItem
       Set(ByVal value As Boolean)
          If (CObj(_entityDiscontinueDateOverrideEnabled) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _entityDiscontinueDateOverrideEnabled.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityDiscontinueDateOverrideEnabled) IsNot Nothing) Then
             _entityDiscontinueDateOverrideEnabled = value
-            OnPropertyChanged("EntityDiscontinueDateOverrideEnabled")
             _items = Nothing
+            OnPropertyChanged("EntityDiscontinueDateOverrideEnabled")
          End If
       End Set
    End Property
@@ -551,8 +551,8 @@ Public Class VendorItem
       Set(ByVal value As Int16)
          If (CObj(_entityDiscontinueDateOverridden) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _entityDiscontinueDateOverridden.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityDiscontinueDateOverridden) IsNot Nothing) Then
             _entityDiscontinueDateOverridden = value
-            OnPropertyChanged("EntityDiscontinueDateOverridden")
             _items = Nothing
+            OnPropertyChanged("EntityDiscontinueDateOverridden")
          End If
       End Set
    End Property
@@ -564,8 +564,8 @@ Public Class VendorItem
       Set(ByVal value As Boolean)
          If (CObj(_setCostToLastPurchasePrice) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _setCostToLastPurchasePrice.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_setCostToLastPurchasePrice) IsNot Nothing) Then
             _setCostToLastPurchasePrice = value
-            OnPropertyChanged("SetCostToLastPurchasePrice")
             _items = Nothing
+            OnPropertyChanged("SetCostToLastPurchasePrice")
          End If
       End Set
    End Property
@@ -581,8 +581,8 @@ Public Class VendorItem
       Set(ByVal value As Boolean)
          If (CObj(_performStockCount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _performStockCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_performStockCount) IsNot Nothing) Then
             _performStockCount = value
-            OnPropertyChanged("PerformStockCount")
             _items = Nothing
+            OnPropertyChanged("PerformStockCount")
          End If
       End Set
    End Property
@@ -597,8 +597,8 @@ Public Class VendorItem
       Set(ByVal value As String)
          If (_replacedVendorItemCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _replacedVendorItemCode.Equals(value)) OrElse (value Is Nothing AndAlso _replacedVendorItemCode IsNot Nothing) Then
             _replacedVendorItemCode = value
-            OnPropertyChanged("ReplacedVendorItemCode")
             _items = Nothing
+            OnPropertyChanged("ReplacedVendorItemCode")
          End If
       End Set
    End Property
@@ -615,8 +615,8 @@ Public Class VendorItem
       Set(ByVal value As Boolean)
          If (CObj(_insertVendorEntityItem_VendorItemCode) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _insertVendorEntityItem_VendorItemCode.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_insertVendorEntityItem_VendorItemCode) IsNot Nothing) Then
             _insertVendorEntityItem_VendorItemCode = value
-            OnPropertyChanged("InsertVendorEntityItem_VendorItemCode")
             _items = Nothing
+            OnPropertyChanged("InsertVendorEntityItem_VendorItemCode")
          End If
       End Set
    End Property
@@ -628,8 +628,8 @@ Public Class VendorItem
       Set(ByVal value As Boolean)
          If (CObj(_updateVendorEntityItem_PurchaseUnit) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _updateVendorEntityItem_PurchaseUnit.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_updateVendorEntityItem_PurchaseUnit) IsNot Nothing) Then
             _updateVendorEntityItem_PurchaseUnit = value
-            OnPropertyChanged("UpdateVendorEntityItem_PurchaseUnit")
             _items = Nothing
+            OnPropertyChanged("UpdateVendorEntityItem_PurchaseUnit")
          End If
       End Set
    End Property
@@ -641,8 +641,8 @@ Public Class VendorItem
       Set(ByVal value As Boolean)
          If (CObj(_defaultToReportingUnit_PurchaseUnit) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _defaultToReportingUnit_PurchaseUnit.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_defaultToReportingUnit_PurchaseUnit) IsNot Nothing) Then
             _defaultToReportingUnit_PurchaseUnit = value
-            OnPropertyChanged("DefaultToReportingUnit_PurchaseUnit")
             _items = Nothing
+            OnPropertyChanged("DefaultToReportingUnit_PurchaseUnit")
          End If
       End Set
    End Property
@@ -654,8 +654,8 @@ Public Class VendorItem
       Set(ByVal value As Boolean)
          If (CObj(_updateFromItem_PurchaseUnit) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _updateFromItem_PurchaseUnit.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_updateFromItem_PurchaseUnit) IsNot Nothing) Then
             _updateFromItem_PurchaseUnit = value
-            OnPropertyChanged("UpdateFromItem_PurchaseUnit")
             _items = Nothing
+            OnPropertyChanged("UpdateFromItem_PurchaseUnit")
          End If
       End Set
    End Property
@@ -667,8 +667,8 @@ Public Class VendorItem
       Set(ByVal value As Boolean)
          If (CObj(_addUOMMapping_PurchaseUnit) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _addUOMMapping_PurchaseUnit.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_addUOMMapping_PurchaseUnit) IsNot Nothing) Then
             _addUOMMapping_PurchaseUnit = value
-            OnPropertyChanged("AddUOMMapping_PurchaseUnit")
             _items = Nothing
+            OnPropertyChanged("AddUOMMapping_PurchaseUnit")
          End If
       End Set
    End Property
@@ -680,8 +680,8 @@ Public Class VendorItem
       Set(ByVal value As Boolean)
          If (CObj(_updateVendorEntityItem_DiscontinueDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _updateVendorEntityItem_DiscontinueDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_updateVendorEntityItem_DiscontinueDate) IsNot Nothing) Then
             _updateVendorEntityItem_DiscontinueDate = value
-            OnPropertyChanged("UpdateVendorEntityItem_DiscontinueDate")
             _items = Nothing
+            OnPropertyChanged("UpdateVendorEntityItem_DiscontinueDate")
          End If
       End Set
    End Property
@@ -693,8 +693,8 @@ Public Class VendorItem
       Set(ByVal value As Boolean)
          If (CObj(_updateVendorEntityItem_PerformStockCount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _updateVendorEntityItem_PerformStockCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_updateVendorEntityItem_PerformStockCount) IsNot Nothing) Then
             _updateVendorEntityItem_PerformStockCount = value
-            OnPropertyChanged("UpdateVendorEntityItem_PerformStockCount")
             _items = Nothing
+            OnPropertyChanged("UpdateVendorEntityItem_PerformStockCount")
          End If
       End Set
    End Property
@@ -706,8 +706,8 @@ Public Class VendorItem
       Set(ByVal value As Boolean)
          If (CObj(_updateVendorEntityItem_StockTakeInner) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _updateVendorEntityItem_StockTakeInner.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_updateVendorEntityItem_StockTakeInner) IsNot Nothing) Then
             _updateVendorEntityItem_StockTakeInner = value
-            OnPropertyChanged("UpdateVendorEntityItem_StockTakeInner")
             _items = Nothing
+            OnPropertyChanged("UpdateVendorEntityItem_StockTakeInner")
          End If
       End Set
    End Property
@@ -719,8 +719,8 @@ Public Class VendorItem
       Set(ByVal value As Boolean)
          If (CObj(_updateVendorEntityItem_StockTakeInner4) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _updateVendorEntityItem_StockTakeInner4.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_updateVendorEntityItem_StockTakeInner4) IsNot Nothing) Then
             _updateVendorEntityItem_StockTakeInner4 = value
-            OnPropertyChanged("UpdateVendorEntityItem_StockTakeInner4")
             _items = Nothing
+            OnPropertyChanged("UpdateVendorEntityItem_StockTakeInner4")
          End If
       End Set
    End Property
@@ -732,8 +732,8 @@ Public Class VendorItem
       Set(ByVal value As Boolean)
          If (CObj(_updateVendorEntityItem_SetCostToLastPurchasePrice) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _updateVendorEntityItem_SetCostToLastPurchasePrice.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_updateVendorEntityItem_SetCostToLastPurchasePrice) IsNot Nothing) Then
             _updateVendorEntityItem_SetCostToLastPurchasePrice = value
-            OnPropertyChanged("UpdateVendorEntityItem_SetCostToLastPurchasePrice")
             _items = Nothing
+            OnPropertyChanged("UpdateVendorEntityItem_SetCostToLastPurchasePrice")
          End If
       End Set
    End Property
@@ -745,8 +745,8 @@ Public Class VendorItem
       Set(ByVal value As Boolean)
          If (CObj(_updateVendorEntityItem_ReplacedVendorItemCode) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _updateVendorEntityItem_ReplacedVendorItemCode.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_updateVendorEntityItem_ReplacedVendorItemCode) IsNot Nothing) Then
             _updateVendorEntityItem_ReplacedVendorItemCode = value
-            OnPropertyChanged("UpdateVendorEntityItem_ReplacedVendorItemCode")
             _items = Nothing
+            OnPropertyChanged("UpdateVendorEntityItem_ReplacedVendorItemCode")
          End If
       End Set
    End Property
@@ -758,8 +758,8 @@ Public Class VendorItem
       Set(ByVal value As Boolean)
          If (CObj(_updateEntityItem_PurchaseUnit) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _updateEntityItem_PurchaseUnit.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_updateEntityItem_PurchaseUnit) IsNot Nothing) Then
             _updateEntityItem_PurchaseUnit = value
-            OnPropertyChanged("UpdateEntityItem_PurchaseUnit")
             _items = Nothing
+            OnPropertyChanged("UpdateEntityItem_PurchaseUnit")
          End If
       End Set
    End Property
@@ -771,8 +771,8 @@ Public Class VendorItem
       Set(ByVal value As Boolean)
          If (CObj(_updateEntityItem_StockTakeInner) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _updateEntityItem_StockTakeInner.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_updateEntityItem_StockTakeInner) IsNot Nothing) Then
             _updateEntityItem_StockTakeInner = value
-            OnPropertyChanged("UpdateEntityItem_StockTakeInner")
             _items = Nothing
+            OnPropertyChanged("UpdateEntityItem_StockTakeInner")
          End If
       End Set
    End Property

@@ -45,10 +45,10 @@ Public Class VendorItemEntityRule
             ' and assigning the same number raises nothing.
             If (CObj(_vendorItemRuleId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _vendorItemRuleId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_vendorItemRuleId) IsNot Nothing)) Then
                 _vendorItemRuleId = value
-                OnPropertyChanged("VendorItemRuleId")
                 ' Dropping the cached dictionary makes Items pick up the new value on its next
                 ' read.
                 _items = Nothing
+                OnPropertyChanged("VendorItemRuleId")
             End If
         End Set
     End Property
@@ -62,8 +62,8 @@ Public Class VendorItemEntityRule
             ' String.Equals is ordinal, so a case-only change counts as a change.
             If (_vendorCode Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _vendorCode.Equals(value)) OrElse (value Is Nothing AndAlso _vendorCode IsNot Nothing)) Then
                 _vendorCode = value
-                OnPropertyChanged("VendorCode")
                 _items = Nothing
+                OnPropertyChanged("VendorCode")
             End If
         End Set
     End Property
@@ -75,8 +75,8 @@ Public Class VendorItemEntityRule
         Set(ByVal value As Int64)
             If (CObj(_entityId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _entityId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityId) IsNot Nothing)) Then
                 _entityId = value
-                OnPropertyChanged("EntityId")
                 _items = Nothing
+                OnPropertyChanged("EntityId")
             End If
         End Set
     End Property
@@ -88,8 +88,8 @@ Public Class VendorItemEntityRule
         Set(ByVal value As String)
             If (_rule Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _rule.Equals(value)) OrElse (value Is Nothing AndAlso _rule IsNot Nothing)) Then
                 _rule = value
-                OnPropertyChanged("Rule")
                 _items = Nothing
+                OnPropertyChanged("Rule")
             End If
         End Set
     End Property
@@ -103,8 +103,8 @@ Public Class VendorItemEntityRule
             ' covers setting, changing and clearing a date. Both empty counts as no change.
             If (Not _activeDate.HasValue AndAlso value.HasValue) OrElse (_activeDate.HasValue AndAlso Not _activeDate.Value.Equals(CObj(value))) Then
                 _activeDate = value
-                OnPropertyChanged("ActiveDate")
                 _items = Nothing
+                OnPropertyChanged("ActiveDate")
             End If
         End Set
     End Property
@@ -116,8 +116,8 @@ Public Class VendorItemEntityRule
         Set(ByVal value As Nullable(Of Date))
             If (Not _expirationDate.HasValue AndAlso value.HasValue) OrElse (_expirationDate.HasValue AndAlso Not _expirationDate.Value.Equals(CObj(value))) Then
                 _expirationDate = value
-                OnPropertyChanged("ExpirationDate")
                 _items = Nothing
+                OnPropertyChanged("ExpirationDate")
             End If
         End Set
     End Property
@@ -129,8 +129,8 @@ Public Class VendorItemEntityRule
         Set(ByVal value As Nullable(Of Date))
             If (Not _applyDate.HasValue AndAlso value.HasValue) OrElse (_applyDate.HasValue AndAlso Not _applyDate.Value.Equals(CObj(value))) Then
                 _applyDate = value
-                OnPropertyChanged("ApplyDate")
                 _items = Nothing
+                OnPropertyChanged("ApplyDate")
             End If
         End Set
     End Property
@@ -142,8 +142,8 @@ Public Class VendorItemEntityRule
         Set(ByVal value As Nullable(Of Date))
             If (Not _updatedDate.HasValue AndAlso value.HasValue) OrElse (_updatedDate.HasValue AndAlso Not _updatedDate.Value.Equals(CObj(value))) Then
                 _updatedDate = value
-                OnPropertyChanged("UpdatedDate")
                 _items = Nothing
+                OnPropertyChanged("UpdatedDate")
             End If
         End Set
     End Property
@@ -155,8 +155,8 @@ Public Class VendorItemEntityRule
         Set(ByVal value As String)
             If (_updatedBy Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _updatedBy.Equals(value)) OrElse (value Is Nothing AndAlso _updatedBy IsNot Nothing)) Then
                 _updatedBy = value
-                OnPropertyChanged("UpdatedBy")
                 _items = Nothing
+                OnPropertyChanged("UpdatedBy")
             End If
         End Set
     End Property
@@ -168,8 +168,8 @@ Public Class VendorItemEntityRule
         Set(ByVal value As Boolean)
             If (CObj(_deleted) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _deleted.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_deleted) IsNot Nothing)) Then
                 _deleted = value
-                OnPropertyChanged("Deleted")
                 _items = Nothing
+                OnPropertyChanged("Deleted")
             End If
         End Set
     End Property
@@ -181,8 +181,8 @@ Public Class VendorItemEntityRule
         Set(ByVal value As Int64)
             If (CObj(_ruleIdExtRef) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _ruleIdExtRef.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_ruleIdExtRef) IsNot Nothing)) Then
                 _ruleIdExtRef = value
-                OnPropertyChanged("RuleIdExtRef")
                 _items = Nothing
+                OnPropertyChanged("RuleIdExtRef")
             End If
         End Set
     End Property

@@ -357,8 +357,8 @@ Public Class VendorItemImport
             ' Items is rebuilt with the new value. Assigning the same value does neither.
             If (_vendorCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _vendorCode.Equals(value)) OrElse (value Is Nothing AndAlso _vendorCode IsNot Nothing) Then
                 _vendorCode = value
-                OnPropertyChanged("VendorCode")
                 _items = Nothing
+                OnPropertyChanged("VendorCode")
             End If
         End Set
     End Property
@@ -369,8 +369,8 @@ Public Class VendorItemImport
         Set(value As String)
             If (_itemCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso _itemCode IsNot Nothing) Then
                 _itemCode = value
-                OnPropertyChanged("ItemCode")
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -381,8 +381,8 @@ Public Class VendorItemImport
         Set(value As String)
             If (_vendorItemCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _vendorItemCode.Equals(value)) OrElse (value Is Nothing AndAlso _vendorItemCode IsNot Nothing) Then
                 _vendorItemCode = value
-                OnPropertyChanged("VendorItemCode")
                 _items = Nothing
+                OnPropertyChanged("VendorItemCode")
             End If
         End Set
     End Property
@@ -393,8 +393,8 @@ Public Class VendorItemImport
         Set(value As String)
             If (_vendorDescription Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _vendorDescription.Equals(value)) OrElse (value Is Nothing AndAlso _vendorDescription IsNot Nothing) Then
                 _vendorDescription = value
-                OnPropertyChanged("VendorDescription")
                 _items = Nothing
+                OnPropertyChanged("VendorDescription")
             End If
         End Set
     End Property
@@ -405,8 +405,8 @@ Public Class VendorItemImport
         Set(value As String)
             If (_purchaseUnit Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _purchaseUnit.Equals(value)) OrElse (value Is Nothing AndAlso _purchaseUnit IsNot Nothing) Then
                 _purchaseUnit = value
-                OnPropertyChanged("PurchaseUnit")
                 _items = Nothing
+                OnPropertyChanged("PurchaseUnit")
             End If
         End Set
     End Property
@@ -419,8 +419,8 @@ Public Class VendorItemImport
             ' value changed. The same holds for the date, quantity and Boolean setters below.
             If (CObj(_vendorPrice) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _vendorPrice.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_vendorPrice) IsNot Nothing) Then
                 _vendorPrice = value
-                OnPropertyChanged("VendorPrice")
                 _items = Nothing
+                OnPropertyChanged("VendorPrice")
             End If
         End Set
     End Property
@@ -431,8 +431,8 @@ Public Class VendorItemImport
         Set(value As System.DateTime)
             If (CObj(_introductionDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _introductionDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_introductionDate) IsNot Nothing) Then
                 _introductionDate = value
-                OnPropertyChanged("IntroductionDate")
                 _items = Nothing
+                OnPropertyChanged("IntroductionDate")
             End If
         End Set
     End Property
@@ -443,8 +443,8 @@ Public Class VendorItemImport
         Set(value As System.DateTime)
             If (CObj(_discontinueDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _discontinueDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_discontinueDate) IsNot Nothing) Then
                 _discontinueDate = value
-                OnPropertyChanged("DiscontinueDate")
                 _items = Nothing
+                OnPropertyChanged("DiscontinueDate")
             End If
         End Set
     End Property
@@ -455,8 +455,8 @@ Public Class VendorItemImport
         Set(value As String)
             If (_autoUpdateEntityPrice Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _autoUpdateEntityPrice.Equals(value)) OrElse (value Is Nothing AndAlso _autoUpdateEntityPrice IsNot Nothing) Then
                 _autoUpdateEntityPrice = value
-                OnPropertyChanged("AutoUpdateEntityPrice")
                 _items = Nothing
+                OnPropertyChanged("AutoUpdateEntityPrice")
             End If
         End Set
     End Property
@@ -467,8 +467,8 @@ Public Class VendorItemImport
         Set(value As String)
             If (_autoUpdateEntityUnit Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _autoUpdateEntityUnit.Equals(value)) OrElse (value Is Nothing AndAlso _autoUpdateEntityUnit IsNot Nothing) Then
                 _autoUpdateEntityUnit = value
-                OnPropertyChanged("AutoUpdateEntityUnit")
                 _items = Nothing
+                OnPropertyChanged("AutoUpdateEntityUnit")
             End If
         End Set
     End Property
@@ -479,8 +479,8 @@ Public Class VendorItemImport
         Set(value As String)
             If (_operation Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _operation.Equals(value)) OrElse (value Is Nothing AndAlso _operation IsNot Nothing) Then
                 _operation = value
-                OnPropertyChanged("Operation")
                 _items = Nothing
+                OnPropertyChanged("Operation")
             End If
         End Set
     End Property
@@ -494,8 +494,8 @@ Public Class VendorItemImport
             ' count as changes.
             If (Not _vendorID.HasValue AndAlso value.HasValue) OrElse (_vendorID.HasValue AndAlso Not _vendorID.Value.Equals(value)) Then
                 _vendorID = value
-                OnPropertyChanged("VendorID")
                 _items = Nothing
+                OnPropertyChanged("VendorID")
             End If
         End Set
     End Property
@@ -506,8 +506,8 @@ Public Class VendorItemImport
         Set(value As System.Nullable(Of System.Int64))
             If (Not _itemID.HasValue AndAlso value.HasValue) OrElse (_itemID.HasValue AndAlso Not _itemID.Value.Equals(value)) Then
                 _itemID = value
-                OnPropertyChanged("ItemID")
                 _items = Nothing
+                OnPropertyChanged("ItemID")
             End If
         End Set
     End Property
@@ -518,8 +518,8 @@ Public Class VendorItemImport
         Set(value As System.Nullable(Of System.Int16))
             If (Not _purchaseUnitID.HasValue AndAlso value.HasValue) OrElse (_purchaseUnitID.HasValue AndAlso Not _purchaseUnitID.Value.Equals(value)) Then
                 _purchaseUnitID = value
-                OnPropertyChanged("PurchaseUnitID")
                 _items = Nothing
+                OnPropertyChanged("PurchaseUnitID")
             End If
         End Set
     End Property
@@ -530,8 +530,8 @@ Public Class VendorItemImport
         Set(value As String)
             If (_inventoryUnit Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _inventoryUnit.Equals(value)) OrElse (value Is Nothing AndAlso _inventoryUnit IsNot Nothing) Then
                 _inventoryUnit = value
-                OnPropertyChanged("InventoryUnit")
                 _items = Nothing
+                OnPropertyChanged("InventoryUnit")
             End If
         End Set
     End Property
@@ -542,8 +542,8 @@ Public Class VendorItemImport
         Set(value As String)
             If (_vendorDistributionCenterCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _vendorDistributionCenterCode.Equals(value)) OrElse (value Is Nothing AndAlso _vendorDistributionCenterCode IsNot Nothing) Then
                 _vendorDistributionCenterCode = value
-                OnPropertyChanged("VendorDistributionCenterCode")
                 _items = Nothing
+                OnPropertyChanged("VendorDistributionCenterCode")
             End If
         End Set
     End Property
@@ -554,8 +554,8 @@ Public Class VendorItemImport
         Set(value As String)
             If (_entityDiscontinueDateOverrideEnabled Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _entityDiscontinueDateOverrideEnabled.Equals(value)) OrElse (value Is Nothing AndAlso _entityDiscontinueDateOverrideEnabled IsNot Nothing) Then
                 _entityDiscontinueDateOverrideEnabled = value
-                OnPropertyChanged("EntityDiscontinueDateOverrideEnabled")
                 _items = Nothing
+                OnPropertyChanged("EntityDiscontinueDateOverrideEnabled")
             End If
         End Set
     End Property
@@ -566,8 +566,8 @@ Public Class VendorItemImport
         Set(value As System.Nullable(Of System.Int16))
             If (Not _entityDiscontinueDateOverridden.HasValue AndAlso value.HasValue) OrElse (_entityDiscontinueDateOverridden.HasValue AndAlso Not _entityDiscontinueDateOverridden.Value.Equals(value)) Then
                 _entityDiscontinueDateOverridden = value
-                OnPropertyChanged("EntityDiscontinueDateOverridden")
                 _items = Nothing
+                OnPropertyChanged("EntityDiscontinueDateOverridden")
             End If
         End Set
     End Property
@@ -578,8 +578,8 @@ Public Class VendorItemImport
         Set(value As String)
             If (_purchaseUnitTranslation Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _purchaseUnitTranslation.Equals(value)) OrElse (value Is Nothing AndAlso _purchaseUnitTranslation IsNot Nothing) Then
                 _purchaseUnitTranslation = value
-                OnPropertyChanged("PurchaseUnitTranslation")
                 _items = Nothing
+                OnPropertyChanged("PurchaseUnitTranslation")
             End If
         End Set
     End Property
@@ -590,8 +590,8 @@ Public Class VendorItemImport
         Set(value As String)
             If (_billingVendorCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _billingVendorCode.Equals(value)) OrElse (value Is Nothing AndAlso _billingVendorCode IsNot Nothing) Then
                 _billingVendorCode = value
-                OnPropertyChanged("BillingVendorCode")
                 _items = Nothing
+                OnPropertyChanged("BillingVendorCode")
             End If
         End Set
     End Property
@@ -602,8 +602,8 @@ Public Class VendorItemImport
         Set(value As System.Double)
             If (CObj(_minOrderQty) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _minOrderQty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_minOrderQty) IsNot Nothing) Then
                 _minOrderQty = value
-                OnPropertyChanged("MinOrderQty")
                 _items = Nothing
+                OnPropertyChanged("MinOrderQty")
             End If
         End Set
     End Property
@@ -614,8 +614,8 @@ Public Class VendorItemImport
         Set(value As System.Double)
             If (CObj(_maxOrderQty) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _maxOrderQty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_maxOrderQty) IsNot Nothing) Then
                 _maxOrderQty = value
-                OnPropertyChanged("MaxOrderQty")
                 _items = Nothing
+                OnPropertyChanged("MaxOrderQty")
             End If
         End Set
     End Property
@@ -626,8 +626,8 @@ Public Class VendorItemImport
         Set(value As String)
             If (_stockTakeInner Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _stockTakeInner.Equals(value)) OrElse (value Is Nothing AndAlso _stockTakeInner IsNot Nothing) Then
                 _stockTakeInner = value
-                OnPropertyChanged("StockTakeInner")
                 _items = Nothing
+                OnPropertyChanged("StockTakeInner")
             End If
         End Set
     End Property
@@ -638,8 +638,8 @@ Public Class VendorItemImport
         Set(value As System.Nullable(Of System.Int16))
             If (Not _stockTakeInnerID.HasValue AndAlso value.HasValue) OrElse (_stockTakeInnerID.HasValue AndAlso Not _stockTakeInnerID.Value.Equals(value)) Then
                 _stockTakeInnerID = value
-                OnPropertyChanged("StockTakeInnerID")
                 _items = Nothing
+                OnPropertyChanged("StockTakeInnerID")
             End If
         End Set
     End Property
@@ -650,8 +650,8 @@ Public Class VendorItemImport
         Set(value As String)
             If (_performStockCount Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _performStockCount.Equals(value)) OrElse (value Is Nothing AndAlso _performStockCount IsNot Nothing) Then
                 _performStockCount = value
-                OnPropertyChanged("PerformStockCount")
                 _items = Nothing
+                OnPropertyChanged("PerformStockCount")
             End If
         End Set
     End Property
@@ -662,8 +662,8 @@ Public Class VendorItemImport
         Set(value As String)
             If (_setCostToLastPurchasePrice Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _setCostToLastPurchasePrice.Equals(value)) OrElse (value Is Nothing AndAlso _setCostToLastPurchasePrice IsNot Nothing) Then
                 _setCostToLastPurchasePrice = value
-                OnPropertyChanged("SetCostToLastPurchasePrice")
                 _items = Nothing
+                OnPropertyChanged("SetCostToLastPurchasePrice")
             End If
         End Set
     End Property
@@ -674,8 +674,8 @@ Public Class VendorItemImport
         Set(value As String)
             If (_replacedVendorItemCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _replacedVendorItemCode.Equals(value)) OrElse (value Is Nothing AndAlso _replacedVendorItemCode IsNot Nothing) Then
                 _replacedVendorItemCode = value
-                OnPropertyChanged("ReplacedVendorItemCode")
                 _items = Nothing
+                OnPropertyChanged("ReplacedVendorItemCode")
             End If
         End Set
     End Property
@@ -690,8 +690,8 @@ Public Class VendorItemImport
         Set(value As Boolean)
             If (CObj(_insertVendorEntityItem_VendorItemCode) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _insertVendorEntityItem_VendorItemCode.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_insertVendorEntityItem_VendorItemCode) IsNot Nothing) Then
                 _insertVendorEntityItem_VendorItemCode = value
-                OnPropertyChanged("InsertVendorEntityItem_VendorItemCode")
                 _items = Nothing
+                OnPropertyChanged("InsertVendorEntityItem_VendorItemCode")
             End If
         End Set
     End Property
@@ -702,8 +702,8 @@ Public Class VendorItemImport
         Set(value As Boolean)
             If (CObj(_updateVendorEntityItem_PurchaseUnit) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _updateVendorEntityItem_PurchaseUnit.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_updateVendorEntityItem_PurchaseUnit) IsNot Nothing) Then
                 _updateVendorEntityItem_PurchaseUnit = value
-                OnPropertyChanged("UpdateVendorEntityItem_PurchaseUnit")
                 _items = Nothing
+                OnPropertyChanged("UpdateVendorEntityItem_PurchaseUnit")
             End If
         End Set
     End Property
@@ -714,8 +714,8 @@ Public Class VendorItemImport
         Set(value As Boolean)
             If (CObj(_defaultToReportingUnit_PurchaseUnit) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _defaultToReportingUnit_PurchaseUnit.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_defaultToReportingUnit_PurchaseUnit) IsNot Nothing) Then
                 _defaultToReportingUnit_PurchaseUnit = value
-                OnPropertyChanged("DefaultToReportingUnit_PurchaseUnit")
                 _items = Nothing
+                OnPropertyChanged("DefaultToReportingUnit_PurchaseUnit")
             End If
         End Set
     End Property
@@ -726,8 +726,8 @@ Public Class VendorItemImport
         Set(value As Boolean)
             If (CObj(_updateFromItem_PurchaseUnit) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _updateFromItem_PurchaseUnit.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_updateFromItem_PurchaseUnit) IsNot Nothing) Then
                 _updateFromItem_PurchaseUnit = value
-                OnPropertyChanged("UpdateFromItem_PurchaseUnit")
                 _items = Nothing
+                OnPropertyChanged("UpdateFromItem_PurchaseUnit")
             End If
         End Set
     End Property
@@ -738,8 +738,8 @@ Public Class VendorItemImport
         Set(value As Boolean)
             If (CObj(_addUOMMapping_PurchaseUnit) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _addUOMMapping_PurchaseUnit.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_addUOMMapping_PurchaseUnit) IsNot Nothing) Then
                 _addUOMMapping_PurchaseUnit = value
-                OnPropertyChanged("AddUOMMapping_PurchaseUnit")
                 _items = Nothing
+                OnPropertyChanged("AddUOMMapping_PurchaseUnit")
             End If
         End Set
     End Property
@@ -750,8 +750,8 @@ Public Class VendorItemImport
         Set(value As Boolean)
             If (CObj(_updateVendorEntityItem_DiscontinueDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _updateVendorEntityItem_DiscontinueDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_updateVendorEntityItem_DiscontinueDate) IsNot Nothing) Then
                 _updateVendorEntityItem_DiscontinueDate = value
-                OnPropertyChanged("UpdateVendorEntityItem_DiscontinueDate")
                 _items = Nothing
+                OnPropertyChanged("UpdateVendorEntityItem_DiscontinueDate")
             End If
         End Set
     End Property
@@ -762,8 +762,8 @@ Public Class VendorItemImport
         Set(value As Boolean)
             If (CObj(_updateVendorEntityItem_PerformStockCount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _updateVendorEntityItem_PerformStockCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_updateVendorEntityItem_PerformStockCount) IsNot Nothing) Then
                 _updateVendorEntityItem_PerformStockCount = value
-                OnPropertyChanged("UpdateVendorEntityItem_PerformStockCount")
                 _items = Nothing
+                OnPropertyChanged("UpdateVendorEntityItem_PerformStockCount")
             End If
         End Set
     End Property
@@ -774,8 +774,8 @@ Public Class VendorItemImport
         Set(value As Boolean)
             If (CObj(_updateVendorEntityItem_StockTakeInner) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _updateVendorEntityItem_StockTakeInner.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_updateVendorEntityItem_StockTakeInner) IsNot Nothing) Then
                 _updateVendorEntityItem_StockTakeInner = value
-                OnPropertyChanged("UpdateVendorEntityItem_StockTakeInner")
                 _items = Nothing
+                OnPropertyChanged("UpdateVendorEntityItem_StockTakeInner")
             End If
         End Set
     End Property
@@ -786,8 +786,8 @@ Public Class VendorItemImport
         Set(value As Boolean)
             If (CObj(_updateVendorEntityItem_SetCostToLastPurchasePrice) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _updateVendorEntityItem_SetCostToLastPurchasePrice.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_updateVendorEntityItem_SetCostToLastPurchasePrice) IsNot Nothing) Then
                 _updateVendorEntityItem_SetCostToLastPurchasePrice = value
-                OnPropertyChanged("UpdateVendorEntityItem_SetCostToLastPurchasePrice")
                 _items = Nothing
+                OnPropertyChanged("UpdateVendorEntityItem_SetCostToLastPurchasePrice")
             End If
         End Set
     End Property
@@ -798,8 +798,8 @@ Public Class VendorItemImport
         Set(value As Boolean)
             If (CObj(_updateVendorEntityItem_ReplacedVendorItemCode) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _updateVendorEntityItem_ReplacedVendorItemCode.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_updateVendorEntityItem_ReplacedVendorItemCode) IsNot Nothing) Then
                 _updateVendorEntityItem_ReplacedVendorItemCode = value
-                OnPropertyChanged("UpdateVendorEntityItem_ReplacedVendorItemCode")
                 _items = Nothing
+                OnPropertyChanged("UpdateVendorEntityItem_ReplacedVendorItemCode")
             End If
         End Set
     End Property
@@ -810,8 +810,8 @@ Public Class VendorItemImport
         Set(value As Boolean)
             If (CObj(_updateEntityItem_StockTakeInner) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _updateEntityItem_StockTakeInner.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_updateEntityItem_StockTakeInner) IsNot Nothing) Then
                 _updateEntityItem_StockTakeInner = value
-                OnPropertyChanged("UpdateEntityItem_StockTakeInner")
                 _items = Nothing
+                OnPropertyChanged("UpdateEntityItem_StockTakeInner")
             End If
         End Set
     End Property
@@ -822,8 +822,8 @@ Public Class VendorItemImport
         Set(value As Boolean)
             If (CObj(_updateEntityItem_PurchaseUnit) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _updateEntityItem_PurchaseUnit.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_updateEntityItem_PurchaseUnit) IsNot Nothing) Then
                 _updateEntityItem_PurchaseUnit = value
-                OnPropertyChanged("UpdateEntityItem_PurchaseUnit")
                 _items = Nothing
+                OnPropertyChanged("UpdateEntityItem_PurchaseUnit")
             End If
         End Set
     End Property

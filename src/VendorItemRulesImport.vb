@@ -185,10 +185,10 @@ Public Class VendorItemRulesImport
                (Not Value = Nothing AndAlso _
                     Not Ctype(Value,Object).Equals(Me._vendorId)) Then
                 Me._vendorId = Value
-                OnPropertyChanged("VendorId")
                 ' Drops the cached Items snapshot so the next read rebuilds it with the new value.
                 ' Every setter does this after a real change.
                 Me._items = Nothing
+                OnPropertyChanged("VendorId")
             End If
         End Set
     End Property
@@ -203,8 +203,8 @@ Public Class VendorItemRulesImport
                (Not Value = Nothing AndAlso _
                     Not Ctype(Value,Object).Equals(Me._ruleId)) Then
                 Me._ruleId = Value
-                OnPropertyChanged("RuleId")
                 Me._items = Nothing
+                OnPropertyChanged("RuleId")
             End If
         End Set
     End Property
@@ -223,8 +223,8 @@ Public Class VendorItemRulesImport
                (Value IsNot Nothing AndAlso Not Me._vendorItemCode.Equals(Value)) OrElse _
                (Value Is Nothing AndAlso Me._vendorItemCode IsNot Nothing) Then
                 Me._vendorItemCode = Value
-                OnPropertyChanged("VendorItemCode")
                 Me._items = Nothing
+                OnPropertyChanged("VendorItemCode")
             End If
         End Set
     End Property
@@ -238,8 +238,8 @@ Public Class VendorItemRulesImport
                (Value IsNot Nothing AndAlso Not Me._ruleTypeCode.Equals(Value)) OrElse _
                (Value Is Nothing AndAlso Me._ruleTypeCode IsNot Nothing) Then
                 Me._ruleTypeCode = Value
-                OnPropertyChanged("RuleTypeCode")
                 Me._items = Nothing
+                OnPropertyChanged("RuleTypeCode")
             End If
         End Set
     End Property
@@ -254,8 +254,8 @@ Public Class VendorItemRulesImport
                (Not Value = Nothing AndAlso _
                     Not Ctype(Value,Object).Equals(Me._filterTypeId)) Then
                 Me._filterTypeId = Value
-                OnPropertyChanged("FilterTypeId")
                 Me._items = Nothing
+                OnPropertyChanged("FilterTypeId")
             End If
         End Set
     End Property
@@ -269,8 +269,8 @@ Public Class VendorItemRulesImport
                (Value IsNot Nothing AndAlso Not Me._filterValue.Equals(Value)) OrElse _
                (Value Is Nothing AndAlso Me._filterValue IsNot Nothing) Then
                 Me._filterValue = Value
-                OnPropertyChanged("FilterValue")
                 Me._items = Nothing
+                OnPropertyChanged("FilterValue")
             End If
         End Set
     End Property
@@ -285,8 +285,8 @@ Public Class VendorItemRulesImport
                (Not Value = Nothing AndAlso _
                     Not Ctype(Value,Object).Equals(Me._startDate)) Then
                 Me._startDate = Value
-                OnPropertyChanged("StartDate")
                 Me._items = Nothing
+                OnPropertyChanged("StartDate")
             End If
         End Set
     End Property
@@ -301,8 +301,8 @@ Public Class VendorItemRulesImport
                (Not Value = Nothing AndAlso _
                     Not Ctype(Value,Object).Equals(Me._endDate)) Then
                 Me._endDate = Value
-                OnPropertyChanged("EndDate")
                 Me._items = Nothing
+                OnPropertyChanged("EndDate")
             End If
         End Set
     End Property
@@ -317,8 +317,8 @@ Public Class VendorItemRulesImport
                (Not Value = Nothing AndAlso _
                     Not Ctype(Value,Object).Equals(Me._lastUpdateDate)) Then
                 Me._lastUpdateDate = Value
-                OnPropertyChanged("LastUpdateDate")
                 Me._items = Nothing
+                OnPropertyChanged("LastUpdateDate")
             End If
         End Set
     End Property
@@ -333,8 +333,8 @@ Public Class VendorItemRulesImport
                (Not Value = Nothing AndAlso _
                     Not Ctype(Value,Object).Equals(Me._zoneId)) Then
                 Me._zoneId = Value
-                OnPropertyChanged("ZoneId")
                 Me._items = Nothing
+                OnPropertyChanged("ZoneId")
             End If
         End Set
     End Property
@@ -349,8 +349,8 @@ Public Class VendorItemRulesImport
                (Not Value = Nothing AndAlso _
                     Not Ctype(Value,Object).Equals(Me._zoneTypeId)) Then
                 Me._zoneTypeId = Value
-                OnPropertyChanged("ZoneTypeId")
                 Me._items = Nothing
+                OnPropertyChanged("ZoneTypeId")
             End If
         End Set
     End Property
@@ -365,8 +365,8 @@ Public Class VendorItemRulesImport
                (Not Value = Nothing AndAlso _
                     Not Ctype(Value,Object).Equals(Me._entityId)) Then
                 Me._entityId = Value
-                OnPropertyChanged("EntityId")
                 Me._items = Nothing
+                OnPropertyChanged("EntityId")
             End If
         End Set
     End Property

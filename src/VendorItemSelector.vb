@@ -350,11 +350,11 @@ Public Class VendorItemSelector
                 (CObj(value) Is Nothing AndAlso CObj(_vendorEntityItemID) IsNot Nothing) Then
 
                 _vendorEntityItemID = value
-                OnPropertyChanged("VendorEntityItemID")
                 ' Clearing the cache makes the next read of Items rebuild it with the new value.
                 ' Without this line, Items would keep returning the value captured when it was
                 ' first built.
                 _items = Nothing
+                OnPropertyChanged("VendorEntityItemID")
             End If
 
 
@@ -374,8 +374,8 @@ Public Class VendorItemSelector
                 (CObj(value) Is Nothing AndAlso CObj(_vendorItemID) IsNot Nothing) Then
 
                 _vendorItemID = value
-                OnPropertyChanged("VendorItemID")
                 _items = Nothing
+                OnPropertyChanged("VendorItemID")
             End If
 
 
@@ -395,8 +395,8 @@ Public Class VendorItemSelector
                 (CObj(value) Is Nothing AndAlso CObj(_itemID) IsNot Nothing) Then
 
                 _itemID = value
-                OnPropertyChanged("ItemID")
                 _items = Nothing
+                OnPropertyChanged("ItemID")
             End If
 
 
@@ -416,8 +416,8 @@ Public Class VendorItemSelector
                 (CObj(value) Is Nothing AndAlso CObj(_itemGroupID) IsNot Nothing) Then
 
                 _itemGroupID = value
-                OnPropertyChanged("ItemGroupID")
                 _items = Nothing
+                OnPropertyChanged("ItemGroupID")
             End If
 
 
@@ -437,8 +437,8 @@ Public Class VendorItemSelector
                 (CObj(value) Is Nothing AndAlso CObj(_vendorID) IsNot Nothing) Then
 
                 _vendorID = value
-                OnPropertyChanged("VendorID")
                 _items = Nothing
+                OnPropertyChanged("VendorID")
             End If
 
 
@@ -458,8 +458,8 @@ Public Class VendorItemSelector
                 (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
 
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
 
 
@@ -484,8 +484,8 @@ Public Class VendorItemSelector
                 (value Is Nothing AndAlso _vendorCode IsNot Nothing) Then
 
                 _vendorCode = value
-                OnPropertyChanged("VendorCode")
                 _items = Nothing
+                OnPropertyChanged("VendorCode")
             End If
 
 
@@ -506,8 +506,8 @@ Public Class VendorItemSelector
                 (value Is Nothing AndAlso _vendorDescription IsNot Nothing) Then
 
                 _vendorDescription = value
-                OnPropertyChanged("VendorDescription")
                 _items = Nothing
+                OnPropertyChanged("VendorDescription")
             End If
 
 
@@ -529,8 +529,8 @@ Public Class VendorItemSelector
                 (CObj(value) Is Nothing AndAlso CObj(_purchaseUnitID) IsNot Nothing) Then
 
                 _purchaseUnitID = value
-                OnPropertyChanged("PurchaseUnitID")
                 _items = Nothing
+                OnPropertyChanged("PurchaseUnitID")
             End If
 
 
@@ -551,8 +551,8 @@ Public Class VendorItemSelector
                 (value Is Nothing AndAlso _purchaseUnitName IsNot Nothing) Then
 
                 _purchaseUnitName = value
-                OnPropertyChanged("PurchaseUnitName")
                 _items = Nothing
+                OnPropertyChanged("PurchaseUnitName")
             End If
 
 
@@ -572,8 +572,8 @@ Public Class VendorItemSelector
                 (CObj(value) Is Nothing AndAlso CObj(_innerUnitID) IsNot Nothing) Then
 
                 _innerUnitID = value
-                OnPropertyChanged("InnerUnitID")
                 _items = Nothing
+                OnPropertyChanged("InnerUnitID")
             End If
 
 
@@ -594,8 +594,8 @@ Public Class VendorItemSelector
                 (CObj(value) Is Nothing AndAlso CObj(_innerUnit4ID) IsNot Nothing) Then
 
                 _innerUnit4ID = value
-                OnPropertyChanged("InnerUnit4ID")
                 _items = Nothing
+                OnPropertyChanged("InnerUnit4ID")
             End If
 
 
@@ -616,8 +616,8 @@ Public Class VendorItemSelector
                 (value Is Nothing AndAlso _innerUnitName IsNot Nothing) Then
 
                 _innerUnitName = value
-                OnPropertyChanged("InnerUnitName")
                 _items = Nothing
+                OnPropertyChanged("InnerUnitName")
             End If
 
 
@@ -637,8 +637,8 @@ Public Class VendorItemSelector
                 (CObj(value) Is Nothing AndAlso CObj(_inventoryUnitID) IsNot Nothing) Then
 
                 _inventoryUnitID = value
-                OnPropertyChanged("InventoryUnitID")
                 _items = Nothing
+                OnPropertyChanged("InventoryUnitID")
             End If
 
 
@@ -659,8 +659,8 @@ Public Class VendorItemSelector
                 (value Is Nothing AndAlso _inventoryUnitName IsNot Nothing) Then
 
                 _inventoryUnitName = value
-                OnPropertyChanged("InventoryUnitName")
                 _items = Nothing
+                OnPropertyChanged("InventoryUnitName")
             End If
 
 
@@ -682,8 +682,8 @@ Public Class VendorItemSelector
                 (CObj(value) Is Nothing AndAlso CObj(_purchasePrice) IsNot Nothing) Then
 
                 _purchasePrice = value
-                OnPropertyChanged("PurchasePrice")
                 _items = Nothing
+                OnPropertyChanged("PurchasePrice")
             End If
 
 
@@ -703,8 +703,8 @@ Public Class VendorItemSelector
                 (CObj(value) Is Nothing AndAlso CObj(_purchaseQty) IsNot Nothing) Then
 
                 _purchaseQty = value
-                OnPropertyChanged("PurchaseQty")
                 _items = Nothing
+                OnPropertyChanged("PurchaseQty")
             End If
 
 
@@ -726,8 +726,8 @@ Public Class VendorItemSelector
                 (CObj(value) Is Nothing AndAlso CObj(_taxableFlag) IsNot Nothing) Then
 
                 _taxableFlag = value
-                OnPropertyChanged("TaxableFlag")
                 _items = Nothing
+                OnPropertyChanged("TaxableFlag")
             End If
 
 
@@ -750,8 +750,8 @@ Public Class VendorItemSelector
                 (CObj(value) Is Nothing AndAlso CObj(_minOrderQty) IsNot Nothing) Then
 
                 _minOrderQty = value
-                OnPropertyChanged("MinOrderQty")
                 _items = Nothing
+                OnPropertyChanged("MinOrderQty")
             End If
 
 
@@ -772,8 +772,8 @@ Public Class VendorItemSelector
                 (CObj(value) Is Nothing AndAlso CObj(_maxOrderQty) IsNot Nothing) Then
 
                 _maxOrderQty = value
-                OnPropertyChanged("MaxOrderQty")
                 _items = Nothing
+                OnPropertyChanged("MaxOrderQty")
             End If
 
 
@@ -793,8 +793,8 @@ Public Class VendorItemSelector
                 (CObj(value) Is Nothing AndAlso CObj(_restrictedOrder) IsNot Nothing) Then
 
                 _restrictedOrder = value
-                OnPropertyChanged("RestrictedOrder")
                 _items = Nothing
+                OnPropertyChanged("RestrictedOrder")
             End If
 
 
@@ -813,8 +813,8 @@ Public Class VendorItemSelector
             ' value to a different one, does.
             If (Not _introductionDate.HasValue AndAlso value.HasValue) OrElse (_introductionDate.HasValue AndAlso Not _introductionDate.Value.Equals(value)) Then
                 _introductionDate = value
-                OnPropertyChanged("IntroductionDate")
                 _items = Nothing
+                OnPropertyChanged("IntroductionDate")
             End If
         End Set
     End Property
@@ -830,8 +830,8 @@ Public Class VendorItemSelector
             ' a value to a different one, raises DiscontinueDate.
             If (Not _discontinueDate.HasValue AndAlso value.HasValue) OrElse (_discontinueDate.HasValue AndAlso Not _discontinueDate.Value.Equals(value)) Then
                 _discontinueDate = value
-                OnPropertyChanged("DiscontinueDate")
                 _items = Nothing
+                OnPropertyChanged("DiscontinueDate")
             End If
         End Set
     End Property
@@ -851,8 +851,8 @@ Public Class VendorItemSelector
                 (CObj(value) Is Nothing AndAlso CObj(_updateEntityItemPurchaseUnit) IsNot Nothing) Then
 
                 _updateEntityItemPurchaseUnit = value
-                OnPropertyChanged("UpdateEntityItemPurchaseUnit")
                 _items = Nothing
+                OnPropertyChanged("UpdateEntityItemPurchaseUnit")
             End If
 
 
@@ -872,8 +872,8 @@ Public Class VendorItemSelector
                 (CObj(value) Is Nothing AndAlso CObj(_updateEntityItemStockTakeInner) IsNot Nothing) Then
 
                 _updateEntityItemStockTakeInner = value
-                OnPropertyChanged("UpdateEntityItemStockTakeInner")
                 _items = Nothing
+                OnPropertyChanged("UpdateEntityItemStockTakeInner")
             End If
 
 
@@ -893,8 +893,8 @@ Public Class VendorItemSelector
                 (CObj(value) Is Nothing AndAlso CObj(_updateEntityItemPerformStockCount) IsNot Nothing) Then
 
                 _updateEntityItemPerformStockCount = value
-                OnPropertyChanged("UpdateEntityItemPerformStockCount")
                 _items = Nothing
+                OnPropertyChanged("UpdateEntityItemPerformStockCount")
             End If
 
 

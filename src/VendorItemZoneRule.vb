@@ -39,10 +39,10 @@ Public Class VendorItemZoneRule
             ' Equals test decides. Setting the same id twice raises one notification, not two.
             If (CObj(_vendorItemRuleId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _vendorItemRuleId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_vendorItemRuleId) IsNot Nothing) Then
                 _vendorItemRuleId = value
-                OnPropertyChanged("VendorItemRuleId")
                 ' Clearing the cache makes the next read of Items rebuild it with the new
                 ' value.
                 _items = Nothing
+                OnPropertyChanged("VendorItemRuleId")
             End If
         End Set
     End Property
@@ -57,8 +57,8 @@ Public Class VendorItemZoneRule
             ' "AB" counts as a change.
             If (_vendorCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _vendorCode.Equals(value)) OrElse (value Is Nothing AndAlso _vendorCode IsNot Nothing) Then
                 _vendorCode = value
-                OnPropertyChanged("VendorCode")
                 _items = Nothing
+                OnPropertyChanged("VendorCode")
             End If
         End Set
     End Property
@@ -70,8 +70,8 @@ Public Class VendorItemZoneRule
         Set(ByVal value As Integer)
             If (CObj(_zoneId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _zoneId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_zoneId) IsNot Nothing) Then
                 _zoneId = value
-                OnPropertyChanged("ZoneId")
                 _items = Nothing
+                OnPropertyChanged("ZoneId")
             End If
         End Set
     End Property
@@ -83,8 +83,8 @@ Public Class VendorItemZoneRule
         Set(ByVal value As Integer)
             If (CObj(_zoneTypeId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _zoneTypeId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_zoneTypeId) IsNot Nothing) Then
                 _zoneTypeId = value
-                OnPropertyChanged("ZoneTypeId")
                 _items = Nothing
+                OnPropertyChanged("ZoneTypeId")
             End If
         End Set
     End Property
@@ -96,8 +96,8 @@ Public Class VendorItemZoneRule
         Set(ByVal value As String)
             If (_rule Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _rule.Equals(value)) OrElse (value Is Nothing AndAlso _rule IsNot Nothing) Then
                 _rule = value
-                OnPropertyChanged("Rule")
                 _items = Nothing
+                OnPropertyChanged("Rule")
             End If
         End Set
     End Property
@@ -112,8 +112,8 @@ Public Class VendorItemZoneRule
             ' not.
             If (Not _activeDate.HasValue AndAlso value.HasValue) OrElse (_activeDate.HasValue AndAlso Not _activeDate.Value.Equals(CObj(value))) Then
                 _activeDate = value
-                OnPropertyChanged("ActiveDate")
                 _items = Nothing
+                OnPropertyChanged("ActiveDate")
             End If
         End Set
     End Property
@@ -125,8 +125,8 @@ Public Class VendorItemZoneRule
         Set(ByVal value As Nullable(Of DateTime))
             If (Not _expirationDate.HasValue AndAlso value.HasValue) OrElse (_expirationDate.HasValue AndAlso Not _expirationDate.Value.Equals(CObj(value))) Then
                 _expirationDate = value
-                OnPropertyChanged("ExpirationDate")
                 _items = Nothing
+                OnPropertyChanged("ExpirationDate")
             End If
         End Set
     End Property
@@ -138,8 +138,8 @@ Public Class VendorItemZoneRule
         Set(ByVal value As Nullable(Of DateTime))
             If (Not _applyDate.HasValue AndAlso value.HasValue) OrElse (_applyDate.HasValue AndAlso Not _applyDate.Value.Equals(CObj(value))) Then
                 _applyDate = value
-                OnPropertyChanged("ApplyDate")
                 _items = Nothing
+                OnPropertyChanged("ApplyDate")
             End If
         End Set
     End Property
@@ -151,8 +151,8 @@ Public Class VendorItemZoneRule
         Set(ByVal value As Nullable(Of DateTime))
             If (Not _updatedDate.HasValue AndAlso value.HasValue) OrElse (_updatedDate.HasValue AndAlso Not _updatedDate.Value.Equals(CObj(value))) Then
                 _updatedDate = value
-                OnPropertyChanged("UpdatedDate")
                 _items = Nothing
+                OnPropertyChanged("UpdatedDate")
             End If
         End Set
     End Property
@@ -164,8 +164,8 @@ Public Class VendorItemZoneRule
         Set(ByVal value As String)
             If (_updatedBy Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _updatedBy.Equals(value)) OrElse (value Is Nothing AndAlso _updatedBy IsNot Nothing) Then
                 _updatedBy = value
-                OnPropertyChanged("UpdatedBy")
                 _items = Nothing
+                OnPropertyChanged("UpdatedBy")
             End If
         End Set
     End Property
@@ -179,8 +179,8 @@ Public Class VendorItemZoneRule
             ' decides.
             If (CObj(_deleted) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _deleted.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_deleted) IsNot Nothing) Then
                 _deleted = value
-                OnPropertyChanged("Deleted")
                 _items = Nothing
+                OnPropertyChanged("Deleted")
             End If
         End Set
     End Property
@@ -192,8 +192,8 @@ Public Class VendorItemZoneRule
         Set(ByVal value As Long)
             If (CObj(_ruleIdExtRef) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _ruleIdExtRef.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_ruleIdExtRef) IsNot Nothing) Then
                 _ruleIdExtRef = value
-                OnPropertyChanged("RuleIdExtRef")
                 _items = Nothing
+                OnPropertyChanged("RuleIdExtRef")
             End If
         End Set
     End Property

@@ -376,8 +376,8 @@ Public Class VendorPricingImport
                     OrElse (Value Is Nothing AndAlso Not _vendorCode Is Nothing) Then
 
                 _vendorCode = Value
-                OnPropertyChanged("VendorCode")
                 _items = Nothing
+                OnPropertyChanged("VendorCode")
             End If
         End Set
     End Property
@@ -394,8 +394,8 @@ Public Class VendorPricingImport
                     OrElse (Value Is Nothing AndAlso Not _itemCode Is Nothing) Then
 
                 _itemCode = Value
-                OnPropertyChanged("ItemCode")
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -412,8 +412,8 @@ Public Class VendorPricingImport
                     OrElse (Value Is Nothing AndAlso Not _vendorItemCode Is Nothing) Then
 
                 _vendorItemCode = Value
-                OnPropertyChanged("VendorItemCode")
                 _items = Nothing
+                OnPropertyChanged("VendorItemCode")
             End If
         End Set
     End Property
@@ -430,8 +430,8 @@ Public Class VendorPricingImport
                     OrElse (Value Is Nothing AndAlso Not _zone Is Nothing) Then
 
                 _zone = Value
-                OnPropertyChanged("Zone")
                 _items = Nothing
+                OnPropertyChanged("Zone")
             End If
         End Set
     End Property
@@ -450,8 +450,8 @@ Public Class VendorPricingImport
                     OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_zoneID) Is Nothing) Then
 
                 _zoneID = Value
-                OnPropertyChanged("ZoneID")
                 _items = Nothing
+                OnPropertyChanged("ZoneID")
             End If
         End Set
     End Property
@@ -468,8 +468,8 @@ Public Class VendorPricingImport
                     OrElse (Value Is Nothing AndAlso Not _description Is Nothing) Then
 
                 _description = Value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -486,8 +486,8 @@ Public Class VendorPricingImport
                     OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_price) Is Nothing) Then
 
                 _price = Value
-                OnPropertyChanged("Price")
                 _items = Nothing
+                OnPropertyChanged("Price")
             End If
         End Set
     End Property
@@ -504,8 +504,8 @@ Public Class VendorPricingImport
                     OrElse (Value Is Nothing AndAlso Not _purchaseUOM Is Nothing) Then
 
                 _purchaseUOM = Value
-                OnPropertyChanged("PurchaseUOM")
                 _items = Nothing
+                OnPropertyChanged("PurchaseUOM")
             End If
         End Set
     End Property
@@ -522,8 +522,8 @@ Public Class VendorPricingImport
                     OrElse (Value Is Nothing AndAlso Not _inventoryUOM Is Nothing) Then
 
                 _inventoryUOM = Value
-                OnPropertyChanged("InventoryUOM")
                 _items = Nothing
+                OnPropertyChanged("InventoryUOM")
             End If
         End Set
     End Property
@@ -540,8 +540,8 @@ Public Class VendorPricingImport
                     OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_conversionFactor) Is Nothing) Then
 
                 _conversionFactor = Value
-                OnPropertyChanged("ConversionFactor")
                 _items = Nothing
+                OnPropertyChanged("ConversionFactor")
             End If
         End Set
     End Property
@@ -558,8 +558,8 @@ Public Class VendorPricingImport
                     OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_effectiveFrom) Is Nothing) Then
 
                 _effectiveFrom = Value
-                OnPropertyChanged("EffectiveFrom")
                 _items = Nothing
+                OnPropertyChanged("EffectiveFrom")
             End If
         End Set
     End Property
@@ -576,8 +576,8 @@ Public Class VendorPricingImport
                     OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_effectiveTo) Is Nothing) Then
 
                 _effectiveTo = Value
-                OnPropertyChanged("EffectiveTo")
                 _items = Nothing
+                OnPropertyChanged("EffectiveTo")
             End If
         End Set
     End Property
@@ -594,8 +594,8 @@ Public Class VendorPricingImport
                     OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_programRunDate) Is Nothing) Then
 
                 _programRunDate = Value
-                OnPropertyChanged("ProgramRunDate")
                 _items = Nothing
+                OnPropertyChanged("ProgramRunDate")
             End If
         End Set
     End Property
@@ -612,8 +612,8 @@ Public Class VendorPricingImport
                     OrElse (Value Is Nothing AndAlso Not _importReference Is Nothing) Then
 
                 _importReference = Value
-                OnPropertyChanged("ImportReference")
                 _items = Nothing
+                OnPropertyChanged("ImportReference")
             End If
         End Set
     End Property
@@ -630,8 +630,8 @@ Public Class VendorPricingImport
                     OrElse (Value Is Nothing AndAlso Not _storeNumber Is Nothing) Then
 
                 _storeNumber = Value
-                OnPropertyChanged("StoreNumber")
                 _items = Nothing
+                OnPropertyChanged("StoreNumber")
             End If
         End Set
     End Property
@@ -648,8 +648,8 @@ Public Class VendorPricingImport
                     OrElse (Value Is Nothing AndAlso Not _status Is Nothing) Then
 
                 _status = Value
-                OnPropertyChanged("Status")
                 _items = Nothing
+                OnPropertyChanged("Status")
             End If
         End Set
     End Property
@@ -666,8 +666,8 @@ Public Class VendorPricingImport
                     OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_updateGenericItemPrice) Is Nothing) Then
 
                 _updateGenericItemPrice = Value
-                OnPropertyChanged("UpdateGenericItemPrice")
                 _items = Nothing
+                OnPropertyChanged("UpdateGenericItemPrice")
             End If
         End Set
     End Property
@@ -684,8 +684,8 @@ Public Class VendorPricingImport
                     OrElse (Value Is Nothing AndAlso Not _logDescription Is Nothing) Then
 
                 _logDescription = Value
-                OnPropertyChanged("LogDescription")
                 _items = Nothing
+                OnPropertyChanged("LogDescription")
             End If
         End Set
     End Property

@@ -65,8 +65,8 @@ Public Class VendorPricingImportDetails
 			' the current value raises no PropertyChanged and keeps the Items cache.
 			If (CObj(_errorType) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _errorType.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_errorType) IsNot Nothing)) Then
 				_errorType = value
-				OnPropertyChanged("ErrorType")
 				_items = Nothing
+				OnPropertyChanged("ErrorType")
 			End If
 		End Set
 	End Property
@@ -78,8 +78,8 @@ Public Class VendorPricingImportDetails
 		Set(value As Integer)
 			If (CObj(_errorCount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _errorCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_errorCount) IsNot Nothing)) Then
 				_errorCount = value
-				OnPropertyChanged("ErrorCount")
 				_items = Nothing
+				OnPropertyChanged("ErrorCount")
 			End If
 		End Set
 	End Property
@@ -94,8 +94,8 @@ Public Class VendorPricingImportDetails
 			' change.
 			If (_errorMessage Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _errorMessage.Equals(value)) OrElse (value Is Nothing AndAlso _errorMessage IsNot Nothing)) Then
 				_errorMessage = value
-				OnPropertyChanged("ErrorMessage")
 				_items = Nothing
+				OnPropertyChanged("ErrorMessage")
 			End If
 		End Set
 	End Property
@@ -107,8 +107,8 @@ Public Class VendorPricingImportDetails
 		Set(value As String)
 			If (_vendorCode Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _vendorCode.Equals(value)) OrElse (value Is Nothing AndAlso _vendorCode IsNot Nothing)) Then
 				_vendorCode = value
-				OnPropertyChanged("VendorCode")
 				_items = Nothing
+				OnPropertyChanged("VendorCode")
 			End If
 		End Set
 	End Property
@@ -120,8 +120,8 @@ Public Class VendorPricingImportDetails
 		Set(value As String)
 			If (_itemCode Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso _itemCode IsNot Nothing)) Then
 				_itemCode = value
-				OnPropertyChanged("ItemCode")
 				_items = Nothing
+				OnPropertyChanged("ItemCode")
 			End If
 		End Set
 	End Property
@@ -133,8 +133,8 @@ Public Class VendorPricingImportDetails
 		Set(value As String)
 			If (_logDescription Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _logDescription.Equals(value)) OrElse (value Is Nothing AndAlso _logDescription IsNot Nothing)) Then
 				_logDescription = value
-				OnPropertyChanged("LogDescription")
 				_items = Nothing
+				OnPropertyChanged("LogDescription")
 			End If
 		End Set
 	End Property
@@ -146,8 +146,8 @@ Public Class VendorPricingImportDetails
 		Set(value As String)
 			If (_vendorItemCode Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _vendorItemCode.Equals(value)) OrElse (value Is Nothing AndAlso _vendorItemCode IsNot Nothing)) Then
 				_vendorItemCode = value
-				OnPropertyChanged("VendorItemCode")
 				_items = Nothing
+				OnPropertyChanged("VendorItemCode")
 			End If
 		End Set
 	End Property
@@ -159,8 +159,8 @@ Public Class VendorPricingImportDetails
 		Set(value As String)
 			If (_zone Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _zone.Equals(value)) OrElse (value Is Nothing AndAlso _zone IsNot Nothing)) Then
 				_zone = value
-				OnPropertyChanged("Zone")
 				_items = Nothing
+				OnPropertyChanged("Zone")
 			End If
 		End Set
 	End Property
@@ -172,8 +172,8 @@ Public Class VendorPricingImportDetails
 		Set(value As String)
 			If (_store Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _store.Equals(value)) OrElse (value Is Nothing AndAlso _store IsNot Nothing)) Then
 				_store = value
-				OnPropertyChanged("Store")
 				_items = Nothing
+				OnPropertyChanged("Store")
 			End If
 		End Set
 	End Property
@@ -185,8 +185,8 @@ Public Class VendorPricingImportDetails
 		Set(value As String)
 			If (_unitOfMeasure Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _unitOfMeasure.Equals(value)) OrElse (value Is Nothing AndAlso _unitOfMeasure IsNot Nothing)) Then
 				_unitOfMeasure = value
-				OnPropertyChanged("UnitOfMeasure")
 				_items = Nothing
+				OnPropertyChanged("UnitOfMeasure")
 			End If
 		End Set
 	End Property
@@ -198,8 +198,8 @@ Public Class VendorPricingImportDetails
 		Set(value As String)
 			If (_recordNumber Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _recordNumber.Equals(value)) OrElse (value Is Nothing AndAlso _recordNumber IsNot Nothing)) Then
 				_recordNumber = value
-				OnPropertyChanged("RecordNumber")
 				_items = Nothing
+				OnPropertyChanged("RecordNumber")
 			End If
 		End Set
 	End Property
@@ -213,8 +213,8 @@ Public Class VendorPricingImportDetails
 			' when Equals reports a different value.
 			If (CObj(_importDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _importDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_importDate) IsNot Nothing)) Then
 				_importDate = value
-				OnPropertyChanged("ImportDate")
 				_items = Nothing
+				OnPropertyChanged("ImportDate")
 			End If
 		End Set
 	End Property
@@ -226,8 +226,8 @@ Public Class VendorPricingImportDetails
 		Set(value As String)
 			If (_importFileName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _importFileName.Equals(value)) OrElse (value Is Nothing AndAlso _importFileName IsNot Nothing)) Then
 				_importFileName = value
-				OnPropertyChanged("ImportFileName")
 				_items = Nothing
+				OnPropertyChanged("ImportFileName")
 			End If
 		End Set
 	End Property

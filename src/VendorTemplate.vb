@@ -34,8 +34,8 @@ Public Class VendorTemplate
             ' setters below work the same way.
             If (CObj(_vendorSettingsTemplateId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _vendorSettingsTemplateId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_vendorSettingsTemplateId) IsNot Nothing) Then
                 _vendorSettingsTemplateId = value
-                OnPropertyChanged("VendorSettingsTemplateId")
                 _items = Nothing
+                OnPropertyChanged("VendorSettingsTemplateId")
             End If
         End Set
     End Property
@@ -49,8 +49,8 @@ Public Class VendorTemplate
             ' case-sensitive.
             If (_templateName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _templateName.Equals(value)) OrElse (value Is Nothing AndAlso _templateName IsNot Nothing) Then
                 _templateName = value
-                OnPropertyChanged("TemplateName")
                 _items = Nothing
+                OnPropertyChanged("TemplateName")
             End If
         End Set
     End Property
@@ -62,8 +62,8 @@ Public Class VendorTemplate
         Set(ByVal value As Boolean)
             If (CObj(_autoClearBackOrder) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _autoClearBackOrder.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_autoClearBackOrder) IsNot Nothing) Then
                 _autoClearBackOrder = value
-                OnPropertyChanged("AutoClearBackOrder")
                 _items = Nothing
+                OnPropertyChanged("AutoClearBackOrder")
             End If
         End Set
     End Property
@@ -75,8 +75,8 @@ Public Class VendorTemplate
         Set(ByVal value As Integer)
             If (CObj(_leadTime) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _leadTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_leadTime) IsNot Nothing) Then
                 _leadTime = value
-                OnPropertyChanged("LeadTime")
                 _items = Nothing
+                OnPropertyChanged("LeadTime")
             End If
         End Set
     End Property
@@ -88,8 +88,8 @@ Public Class VendorTemplate
         Set(ByVal value As Boolean)
             If (CObj(_emailOrder) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _emailOrder.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_emailOrder) IsNot Nothing) Then
                 _emailOrder = value
-                OnPropertyChanged("EmailOrder")
                 _items = Nothing
+                OnPropertyChanged("EmailOrder")
             End If
         End Set
     End Property
@@ -101,8 +101,8 @@ Public Class VendorTemplate
         Set(ByVal value As Boolean)
             If (CObj(_electronicOrder) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _electronicOrder.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_electronicOrder) IsNot Nothing) Then
                 _electronicOrder = value
-                OnPropertyChanged("ElectronicOrder")
                 _items = Nothing
+                OnPropertyChanged("ElectronicOrder")
             End If
         End Set
     End Property
@@ -114,8 +114,8 @@ Public Class VendorTemplate
         Set(ByVal value As String)
             If (_orderItemCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _orderItemCode.Equals(value)) OrElse (value Is Nothing AndAlso _orderItemCode IsNot Nothing) Then
                 _orderItemCode = value
-                OnPropertyChanged("OrderItemCode")
                 _items = Nothing
+                OnPropertyChanged("OrderItemCode")
             End If
         End Set
     End Property

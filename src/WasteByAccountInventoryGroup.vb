@@ -75,8 +75,8 @@ Public Class WasteByAccountInventoryGroup
 		Set
 			If (_accountGroupDescription Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso (Not _accountGroupDescription.Equals(value))) OrElse (value Is Nothing AndAlso _accountGroupDescription IsNot Nothing)
 				_accountGroupDescription = value
-				OnPropertyChanged("AccountGroupDescription")
 				_items = Nothing
+				OnPropertyChanged("AccountGroupDescription")
 			End If
 		End Set
 	End Property
@@ -88,8 +88,8 @@ Public Class WasteByAccountInventoryGroup
 		Set
 			If (CObj(_sumOfWasteAmount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso (Not _sumOfWasteAmount.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_sumOfWasteAmount) IsNot Nothing)
 				_sumOfWasteAmount = value
-				OnPropertyChanged("SumOfWasteAmount")
 				_items = Nothing
+				OnPropertyChanged("SumOfWasteAmount")
 			End If
 		End Set
 	End Property

@@ -89,8 +89,8 @@ Public Class WebServiceCall
             ' Setting Nothing over Nothing raises no event and keeps the cache.
             If (Not _webServiceCallId.HasValue AndAlso value.HasValue) OrElse (_webServiceCallId.HasValue AndAlso Not _webServiceCallId.Value.Equals(value)) Then
                 _webServiceCallId = value
-                OnPropertyChanged("WebServiceCallId")
                 _items = Nothing
+                OnPropertyChanged("WebServiceCallId")
             End If
         End Set
     End Property
@@ -105,8 +105,8 @@ Public Class WebServiceCall
             ' the same number again raises no event.
             If (CObj(_webServiceId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _webServiceId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_webServiceId) IsNot Nothing)) Then
                 _webServiceId = value
-                OnPropertyChanged("WebServiceId")
                 _items = Nothing
+                OnPropertyChanged("WebServiceId")
             End If
         End Set
     End Property
@@ -121,8 +121,8 @@ Public Class WebServiceCall
             ' a change. A null old or new value is handled by the first and last tests.
             If (_userName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _userName.Equals(value)) OrElse (value Is Nothing AndAlso _userName IsNot Nothing)) Then
                 _userName = value
-                OnPropertyChanged("UserName")
                 _items = Nothing
+                OnPropertyChanged("UserName")
             End If
         End Set
     End Property
@@ -135,8 +135,8 @@ Public Class WebServiceCall
         Set(ByVal value As String)
             If (_sourceIP Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _sourceIP.Equals(value)) OrElse (value Is Nothing AndAlso _sourceIP IsNot Nothing)) Then
                 _sourceIP = value
-                OnPropertyChanged("SourceIP")
                 _items = Nothing
+                OnPropertyChanged("SourceIP")
             End If
         End Set
     End Property
@@ -151,8 +151,8 @@ Public Class WebServiceCall
             ' is not treated as a change.
             If (CObj(_auditDateTime) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _auditDateTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_auditDateTime) IsNot Nothing)) Then
                 _auditDateTime = value
-                OnPropertyChanged("AuditDateTime")
                 _items = Nothing
+                OnPropertyChanged("AuditDateTime")
             End If
         End Set
     End Property
@@ -165,8 +165,8 @@ Public Class WebServiceCall
         Set(ByVal value As String)
             If (_method Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _method.Equals(value)) OrElse (value Is Nothing AndAlso _method IsNot Nothing)) Then
                 _method = value
-                OnPropertyChanged("Method")
                 _items = Nothing
+                OnPropertyChanged("Method")
             End If
         End Set
     End Property
@@ -179,8 +179,8 @@ Public Class WebServiceCall
         Set(ByVal value As String)
             If (_parameter1 Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _parameter1.Equals(value)) OrElse (value Is Nothing AndAlso _parameter1 IsNot Nothing)) Then
                 _parameter1 = value
-                OnPropertyChanged("Parameter1")
                 _items = Nothing
+                OnPropertyChanged("Parameter1")
             End If
         End Set
     End Property
@@ -193,8 +193,8 @@ Public Class WebServiceCall
         Set(ByVal value As String)
             If (_parameter2 Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _parameter2.Equals(value)) OrElse (value Is Nothing AndAlso _parameter2 IsNot Nothing)) Then
                 _parameter2 = value
-                OnPropertyChanged("Parameter2")
                 _items = Nothing
+                OnPropertyChanged("Parameter2")
             End If
         End Set
     End Property
@@ -207,8 +207,8 @@ Public Class WebServiceCall
         Set(ByVal value As String)
             If (_parameter3 Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _parameter3.Equals(value)) OrElse (value Is Nothing AndAlso _parameter3 IsNot Nothing)) Then
                 _parameter3 = value
-                OnPropertyChanged("Parameter3")
                 _items = Nothing
+                OnPropertyChanged("Parameter3")
             End If
         End Set
     End Property
@@ -221,8 +221,8 @@ Public Class WebServiceCall
         Set(ByVal value As String)
             If (_parameter4 Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _parameter4.Equals(value)) OrElse (value Is Nothing AndAlso _parameter4 IsNot Nothing)) Then
                 _parameter4 = value
-                OnPropertyChanged("Parameter4")
                 _items = Nothing
+                OnPropertyChanged("Parameter4")
             End If
         End Set
     End Property
@@ -235,8 +235,8 @@ Public Class WebServiceCall
         Set(ByVal value As String)
             If (_parameter5 Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _parameter5.Equals(value)) OrElse (value Is Nothing AndAlso _parameter5 IsNot Nothing)) Then
                 _parameter5 = value
-                OnPropertyChanged("Parameter5")
                 _items = Nothing
+                OnPropertyChanged("Parameter5")
             End If
         End Set
     End Property
@@ -249,8 +249,8 @@ Public Class WebServiceCall
         Set(ByVal value As String)
             If (_parameterOthers Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _parameterOthers.Equals(value)) OrElse (value Is Nothing AndAlso _parameterOthers IsNot Nothing)) Then
                 _parameterOthers = value
-                OnPropertyChanged("ParameterOthers")
                 _items = Nothing
+                OnPropertyChanged("ParameterOthers")
             End If
         End Set
     End Property
@@ -264,8 +264,8 @@ Public Class WebServiceCall
             ' Same change rule as WebServiceCallId: Nothing over Nothing is not a change.
             If (Not _methodGroup.HasValue AndAlso value.HasValue) OrElse (_methodGroup.HasValue AndAlso Not _methodGroup.Value.Equals(value)) Then
                 _methodGroup = value
-                OnPropertyChanged("MethodGroup")
                 _items = Nothing
+                OnPropertyChanged("MethodGroup")
             End If
         End Set
     End Property

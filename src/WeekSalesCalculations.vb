@@ -82,9 +82,9 @@ Public Class WeekSalesCalculations
 			' ordinal and case-sensitive, so changing "a" to "A" counts as a change.
 			If _principal Is Nothing AndAlso Value IsNot Nothing OrElse (Value IsNot Nothing AndAlso _principal.Equals(Value) = False) OrElse (Value Is Nothing AndAlso _principal IsNot Nothing) Then
 				_principal = Value
-				OnPropertyChanged("Principal")
 				' Drops the cached Items so the next read rebuilds it from the current fields.
 				_items = nothing
+				OnPropertyChanged("Principal")
 			End If
 		End Set
 	End Property
@@ -96,8 +96,8 @@ Public Class WeekSalesCalculations
 		Set(ByVal Value As String)
 			If _territory Is Nothing AndAlso Value IsNot Nothing OrElse (Value IsNot Nothing AndAlso _territory.Equals(Value) = False) OrElse (Value Is Nothing AndAlso _territory IsNot Nothing) Then
 				_territory = Value
-				OnPropertyChanged("Territory")
 				_items = nothing
+				OnPropertyChanged("Territory")
 			End If
 		End Set
 	End Property
@@ -109,8 +109,8 @@ Public Class WeekSalesCalculations
 		Set(ByVal Value As String)
 			If _fiscalWeek Is Nothing AndAlso Value IsNot Nothing OrElse (Value IsNot Nothing AndAlso _fiscalWeek.Equals(Value) = False) OrElse (Value Is Nothing AndAlso _fiscalWeek IsNot Nothing) Then
 				_fiscalWeek = Value
-				OnPropertyChanged("FiscalWeek")
 				_items = nothing
+				OnPropertyChanged("FiscalWeek")
 			End If
 		End Set
 	End Property
@@ -125,8 +125,8 @@ Public Class WeekSalesCalculations
 			' NaN equals NaN, so setting NaN twice raises the event once.
 			If CObj(_netSales) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse (CObj(Value) IsNot Nothing AndAlso _netSales.Equals(Value) = False) OrElse (CObj(Value) Is Nothing AndAlso CObj(_netSales) IsNot Nothing) Then
 				_netSales = Value
-				OnPropertyChanged("NetSales")
 				_items = nothing
+				OnPropertyChanged("NetSales")
 			End If
 		End Set
 	End Property
@@ -140,8 +140,8 @@ Public Class WeekSalesCalculations
 			' nothing.
 			If CObj(_salesVsTarget) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse (CObj(Value) IsNot Nothing AndAlso _salesVsTarget.Equals(Value) = False) OrElse (CObj(Value) Is Nothing AndAlso CObj(_salesVsTarget) IsNot Nothing) Then
 				_salesVsTarget = Value
-				OnPropertyChanged("SalesVsTarget")
 				_items = nothing
+				OnPropertyChanged("SalesVsTarget")
 			End If
 		End Set
 	End Property
@@ -153,8 +153,8 @@ Public Class WeekSalesCalculations
 		Set(ByVal Value As Double)
 			If CObj(_salesGrowth) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse (CObj(Value) IsNot Nothing AndAlso _salesGrowth.Equals(Value) = False) OrElse (CObj(Value) Is Nothing AndAlso CObj(_salesGrowth) IsNot Nothing) Then
 				_salesGrowth = Value
-				OnPropertyChanged("SalesGrowth")
 				_items = nothing
+				OnPropertyChanged("SalesGrowth")
 			End If
 		End Set
 	End Property
@@ -166,8 +166,8 @@ Public Class WeekSalesCalculations
 		Set(ByVal Value As Double)
 			If CObj(_comp) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse (CObj(Value) IsNot Nothing AndAlso _comp.Equals(Value) = False) OrElse (CObj(Value) Is Nothing AndAlso CObj(_comp) IsNot Nothing) Then
 				_comp = Value
-				OnPropertyChanged("Comp")
 				_items = nothing
+				OnPropertyChanged("Comp")
 			End If
 		End Set
 	End Property
@@ -179,8 +179,8 @@ Public Class WeekSalesCalculations
 		Set(ByVal Value As Double)
 			If CObj(_salesWTD) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse (CObj(Value) IsNot Nothing AndAlso _salesWTD.Equals(Value) = False) OrElse (CObj(Value) Is Nothing AndAlso CObj(_salesWTD) IsNot Nothing) Then
 				_salesWTD = Value
-				OnPropertyChanged("SalesWTD")
 				_items = nothing
+				OnPropertyChanged("SalesWTD")
 			End If
 		End Set
 	End Property
@@ -192,8 +192,8 @@ Public Class WeekSalesCalculations
 		Set(ByVal Value As Double)
 			If CObj(_salesVsTargetWTD) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse (CObj(Value) IsNot Nothing AndAlso _salesVsTargetWTD.Equals(Value) = False) OrElse (CObj(Value) Is Nothing AndAlso CObj(_salesVsTargetWTD) IsNot Nothing) Then
 				_salesVsTargetWTD = Value
-				OnPropertyChanged("SalesVsTargetWTD")
 				_items = nothing
+				OnPropertyChanged("SalesVsTargetWTD")
 			End If
 		End Set
 	End Property
@@ -205,8 +205,8 @@ Public Class WeekSalesCalculations
 		Set(ByVal Value As Decimal)
 			If CObj(_salesGrowthWTD) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse (CObj(Value) IsNot Nothing AndAlso _salesGrowthWTD.Equals(Value) = False) OrElse (CObj(Value) Is Nothing AndAlso CObj(_salesGrowthWTD) IsNot Nothing) Then
 				_salesGrowthWTD = Value
-				OnPropertyChanged("SalesGrowthWTD")
 				_items = nothing
+				OnPropertyChanged("SalesGrowthWTD")
 			End If
 		End Set
 	End Property
@@ -218,8 +218,8 @@ Public Class WeekSalesCalculations
 		Set(ByVal Value As Decimal)
 			If CObj(_compWTD) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse (CObj(Value) IsNot Nothing AndAlso _compWTD.Equals(Value) = False) OrElse (CObj(Value) Is Nothing AndAlso CObj(_compWTD) IsNot Nothing) Then
 				_compWTD = Value
-				OnPropertyChanged("CompWTD")
 				_items = nothing
+				OnPropertyChanged("CompWTD")
 			End If
 		End Set
 	End Property
@@ -231,8 +231,8 @@ Public Class WeekSalesCalculations
 		Set(ByVal Value As Decimal)
 			If CObj(_salesLY) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse (CObj(Value) IsNot Nothing AndAlso _salesLY.Equals(Value) = False) OrElse (CObj(Value) Is Nothing AndAlso CObj(_salesLY) IsNot Nothing) Then
 				_salesLY = Value
-				OnPropertyChanged("SalesLY")
 				_items = nothing
+				OnPropertyChanged("SalesLY")
 			End If
 		End Set
 	End Property
@@ -244,8 +244,8 @@ Public Class WeekSalesCalculations
 		Set(ByVal Value As Decimal)
 			If CObj(_netSalesComp) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse (CObj(Value) IsNot Nothing AndAlso _netSalesComp.Equals(Value) = False) OrElse (CObj(Value) Is Nothing AndAlso CObj(_netSalesComp) IsNot Nothing) Then
 				_netSalesComp = Value
-				OnPropertyChanged("NetSalesComp")
 				_items = nothing
+				OnPropertyChanged("NetSalesComp")
 			End If
 		End Set
 	End Property
@@ -257,8 +257,8 @@ Public Class WeekSalesCalculations
 		Set(ByVal Value As Decimal)
 			If CObj(_compSalesLY) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse (CObj(Value) IsNot Nothing AndAlso _compSalesLY.Equals(Value) = False) OrElse (CObj(Value) Is Nothing AndAlso CObj(_compSalesLY) IsNot Nothing) Then
 				_compSalesLY = Value
-				OnPropertyChanged("CompSalesLY")
 				_items = nothing
+				OnPropertyChanged("CompSalesLY")
 			End If
 		End Set
 	End Property
@@ -270,8 +270,8 @@ Public Class WeekSalesCalculations
 		Set(ByVal Value As Decimal)
 			If CObj(_salesWTD_LY) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse (CObj(Value) IsNot Nothing AndAlso _salesWTD_LY.Equals(Value) = False) OrElse (CObj(Value) Is Nothing AndAlso CObj(_salesWTD_LY) IsNot Nothing) Then
 				_salesWTD_LY = Value
-				OnPropertyChanged("SalesWTD_LY")
 				_items = nothing
+				OnPropertyChanged("SalesWTD_LY")
 			End If
 		End Set
 	End Property
@@ -283,8 +283,8 @@ Public Class WeekSalesCalculations
 		Set(ByVal Value As Decimal)
 			If CObj(_compSalesWTD) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse (CObj(Value) IsNot Nothing AndAlso _compSalesWTD.Equals(Value) = False) OrElse (CObj(Value) Is Nothing AndAlso CObj(_compSalesWTD) IsNot Nothing) Then
 				_compSalesWTD = Value
-				OnPropertyChanged("CompSalesWTD")
 				_items = nothing
+				OnPropertyChanged("CompSalesWTD")
 			End If
 		End Set
 	End Property
@@ -296,8 +296,8 @@ Public Class WeekSalesCalculations
 		Set(ByVal Value As Decimal)
 			If CObj(_compSalesWTDLY) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse (CObj(Value) IsNot Nothing AndAlso _compSalesWTDLY.Equals(Value) = False) OrElse (CObj(Value) Is Nothing AndAlso CObj(_compSalesWTDLY) IsNot Nothing) Then
 				_compSalesWTDLY = Value
-				OnPropertyChanged("CompSalesWTDLY")
 				_items = nothing
+				OnPropertyChanged("CompSalesWTDLY")
 			End If
 		End Set
 	End Property
@@ -311,8 +311,8 @@ Public Class WeekSalesCalculations
 			' different Kind is not a change.
 			If CObj(_lastTradingDate) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse (CObj(Value) IsNot Nothing AndAlso _lastTradingDate.Equals(Value) = False) OrElse (CObj(Value) Is Nothing AndAlso CObj(_lastTradingDate) IsNot Nothing) Then
 				_lastTradingDate = Value
-				OnPropertyChanged("LastTradingDate")
 				_items = nothing
+				OnPropertyChanged("LastTradingDate")
 			End If
 		End Set
 	End Property
@@ -324,8 +324,8 @@ Public Class WeekSalesCalculations
 		Set(ByVal Value As String)
 			If _lastFiscalWeek Is Nothing AndAlso Value IsNot Nothing OrElse (Value IsNot Nothing AndAlso _lastFiscalWeek.Equals(Value) = False) OrElse (Value Is Nothing AndAlso _lastFiscalWeek IsNot Nothing) Then
 				_lastFiscalWeek = Value
-				OnPropertyChanged("LastFiscalWeek")
 				_items = nothing
+				OnPropertyChanged("LastFiscalWeek")
 			End If
 		End Set
 	End Property

@@ -196,8 +196,8 @@ Public Class WeeklyActivityReportLabour
             ' raises no OnPropertyChanged and keeps the Items cache.
             If Not _entityID = value OrElse (CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing) Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -211,8 +211,8 @@ Public Class WeeklyActivityReportLabour
             ' counts as equal and is not stored.
             If Not _businessDay = value OrElse (CObj(_businessDay) Is Nothing AndAlso CObj(value) IsNot Nothing) Then
                 _businessDay = value
-                OnPropertyChanged("BusinessDay")
                 _items = Nothing
+                OnPropertyChanged("BusinessDay")
             End If
         End Set
     End Property
@@ -226,8 +226,8 @@ Public Class WeeklyActivityReportLabour
             ' and the stored scale stays 10.5.
             If Not _managerPay = value OrElse (CObj(_managerPay) Is Nothing AndAlso CObj(value) IsNot Nothing) Then
                 _managerPay = value
-                OnPropertyChanged("ManagerPay")
                 _items = Nothing
+                OnPropertyChanged("ManagerPay")
             End If
         End Set
     End Property
@@ -239,8 +239,8 @@ Public Class WeeklyActivityReportLabour
         Set(ByVal value As Decimal)
             If Not _supervisorPay = value OrElse (CObj(_supervisorPay) Is Nothing AndAlso CObj(value) IsNot Nothing) Then
                 _supervisorPay = value
-                OnPropertyChanged("SupervisorPay")
                 _items = Nothing
+                OnPropertyChanged("SupervisorPay")
             End If
         End Set
     End Property
@@ -252,8 +252,8 @@ Public Class WeeklyActivityReportLabour
         Set(ByVal value As Decimal)
             If Not _deliveryPay = value OrElse (CObj(_deliveryPay) Is Nothing AndAlso CObj(value) IsNot Nothing) Then
                 _deliveryPay = value
-                OnPropertyChanged("DeliveryPay")
                 _items = Nothing
+                OnPropertyChanged("DeliveryPay")
             End If
         End Set
     End Property
@@ -265,8 +265,8 @@ Public Class WeeklyActivityReportLabour
         Set(ByVal value As Decimal)
             If Not _kitchenPay = value OrElse (CObj(_kitchenPay) Is Nothing AndAlso CObj(value) IsNot Nothing) Then
                 _kitchenPay = value
-                OnPropertyChanged("KitchenPay")
                 _items = Nothing
+                OnPropertyChanged("KitchenPay")
             End If
         End Set
     End Property
@@ -280,8 +280,8 @@ Public Class WeeklyActivityReportLabour
                 ' TotalPay is stored as given. Nothing here derives it from ManagerPay,
                 ' SupervisorPay, DeliveryPay and KitchenPay.
                 _totalPay = value
-                OnPropertyChanged("TotalPay")
                 _items = Nothing
+                OnPropertyChanged("TotalPay")
             End If
         End Set
     End Property
@@ -293,8 +293,8 @@ Public Class WeeklyActivityReportLabour
         Set(ByVal value As Decimal)
             If Not _totalHours = value OrElse (CObj(_totalHours) Is Nothing AndAlso CObj(value) IsNot Nothing) Then
                 _totalHours = value
-                OnPropertyChanged("TotalHours")
                 _items = Nothing
+                OnPropertyChanged("TotalHours")
             End If
         End Set
     End Property
@@ -308,8 +308,8 @@ Public Class WeeklyActivityReportLabour
             ' change.
             If Not _averagePay = value OrElse (CObj(_averagePay) Is Nothing AndAlso CObj(value) IsNot Nothing) Then
                 _averagePay = value
-                OnPropertyChanged("AveragePay")
                 _items = Nothing
+                OnPropertyChanged("AveragePay")
             End If
         End Set
     End Property
@@ -321,8 +321,8 @@ Public Class WeeklyActivityReportLabour
         Set(ByVal value As Integer)
             If Not _eagleCar = value OrElse (CObj(_eagleCar) Is Nothing AndAlso CObj(value) IsNot Nothing) Then
                 _eagleCar = value
-                OnPropertyChanged("EagleCar")
                 _items = Nothing
+                OnPropertyChanged("EagleCar")
             End If
         End Set
     End Property
@@ -334,8 +334,8 @@ Public Class WeeklyActivityReportLabour
         Set(ByVal value As Decimal)
             If Not _netSales = value OrElse (CObj(_netSales) Is Nothing AndAlso CObj(value) IsNot Nothing) Then
                 _netSales = value
-                OnPropertyChanged("NetSales")
                 _items = Nothing
+                OnPropertyChanged("NetSales")
             End If
         End Set
     End Property
@@ -347,8 +347,8 @@ Public Class WeeklyActivityReportLabour
         Set(ByVal value As Integer)
             If Not _deliveryTransactionCount = value OrElse (CObj(_deliveryTransactionCount) Is Nothing AndAlso CObj(value) IsNot Nothing) Then
                 _deliveryTransactionCount = value
-                OnPropertyChanged("DeliveryTransactionCount")
                 _items = Nothing
+                OnPropertyChanged("DeliveryTransactionCount")
             End If
         End Set
     End Property
@@ -360,8 +360,8 @@ Public Class WeeklyActivityReportLabour
         Set(ByVal value As Integer)
             If Not _pizzaQuantity = value OrElse (CObj(_pizzaQuantity) Is Nothing AndAlso CObj(value) IsNot Nothing) Then
                 _pizzaQuantity = value
-                OnPropertyChanged("PizzaQuantity")
                 _items = Nothing
+                OnPropertyChanged("PizzaQuantity")
             End If
         End Set
     End Property

@@ -106,11 +106,11 @@ Public Class WeeklySellThroughByColour
           _brandName = value
           ' The compiler does not check this name, so renaming the property means updating this
           ' string as well.
-          OnPropertyChanged("BrandName")
             ' Drops the cached Items dictionary so the next read rebuilds it from the fields.
             ' Without this, Items would keep returning the values from before the change. Every
             ' setter must do this after storing the new value.
-            _items = Nothing
+          _items = Nothing
+            OnPropertyChanged("BrandName")
         End If
       End Set
     End Property
@@ -123,8 +123,8 @@ Public Class WeeklySellThroughByColour
 
         If _department Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _department.Equals(value)) OrElse (value Is Nothing AndAlso Not _department Is Nothing) Then
           _department = value
-          OnPropertyChanged("Department")
-            _items = Nothing
+          _items = Nothing
+            OnPropertyChanged("Department")
         End If
       End Set
     End Property
@@ -137,8 +137,8 @@ Public Class WeeklySellThroughByColour
 
         If _category Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _category.Equals(value)) OrElse (value Is Nothing AndAlso Not _category Is Nothing) Then
           _category = value
-          OnPropertyChanged("Category")
-            _items = Nothing
+          _items = Nothing
+            OnPropertyChanged("Category")
         End If
       End Set
     End Property
@@ -151,8 +151,8 @@ Public Class WeeklySellThroughByColour
 
         If _styleNumber Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _styleNumber.Equals(value)) OrElse (value Is Nothing AndAlso Not _styleNumber Is Nothing) Then
           _styleNumber = value
-          OnPropertyChanged("StyleNumber")
-            _items = Nothing
+          _items = Nothing
+            OnPropertyChanged("StyleNumber")
         End If
       End Set
     End Property
@@ -165,8 +165,8 @@ Public Class WeeklySellThroughByColour
 
         If _styleName Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _styleName.Equals(value)) OrElse (value Is Nothing AndAlso Not _styleName Is Nothing) Then
           _styleName = value
-          OnPropertyChanged("StyleName")
-            _items = Nothing
+          _items = Nothing
+            OnPropertyChanged("StyleName")
         End If
       End Set
     End Property
@@ -179,8 +179,8 @@ Public Class WeeklySellThroughByColour
 
         If _colour Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _colour.Equals(value)) OrElse (value Is Nothing AndAlso Not _colour Is Nothing) Then
           _colour = value
-          OnPropertyChanged("Colour")
-            _items = Nothing
+          _items = Nothing
+            OnPropertyChanged("Colour")
         End If
       End Set
     End Property
@@ -193,8 +193,8 @@ Public Class WeeklySellThroughByColour
 
         If _season Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _season.Equals(value)) OrElse (value Is Nothing AndAlso Not _season Is Nothing) Then
           _season = value
-          OnPropertyChanged("Season")
-            _items = Nothing
+          _items = Nothing
+            OnPropertyChanged("Season")
         End If
       End Set
     End Property
@@ -207,8 +207,8 @@ Public Class WeeklySellThroughByColour
 
         If _range Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _range.Equals(value)) OrElse (value Is Nothing AndAlso Not _range Is Nothing) Then
           _range = value
-          OnPropertyChanged("Range")
-            _items = Nothing
+          _items = Nothing
+            OnPropertyChanged("Range")
         End If
       End Set
     End Property
@@ -225,8 +225,8 @@ Public Class WeeklySellThroughByColour
         ' the cached Items. Every numeric setter below follows this rule.
         If CObj(_itemCost) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _itemCost.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_itemCost) Is Nothing) Then
           _itemCost = value
-          OnPropertyChanged("ItemCost")
-            _items = Nothing
+          _items = Nothing
+            OnPropertyChanged("ItemCost")
         End If
       End Set
     End Property
@@ -239,8 +239,8 @@ Public Class WeeklySellThroughByColour
 
         If CObj(_originalRetailPrice) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _originalRetailPrice.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_originalRetailPrice) Is Nothing) Then
           _originalRetailPrice = value
-          OnPropertyChanged("OriginalRetailPrice")
-            _items = Nothing
+          _items = Nothing
+            OnPropertyChanged("OriginalRetailPrice")
         End If
       End Set
     End Property
@@ -253,8 +253,8 @@ Public Class WeeklySellThroughByColour
 
         If CObj(_inputMarkup) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _inputMarkup.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_inputMarkup) Is Nothing) Then
           _inputMarkup = value
-          OnPropertyChanged("InputMarkup")
-            _items = Nothing
+          _items = Nothing
+            OnPropertyChanged("InputMarkup")
         End If
       End Set
     End Property
@@ -267,8 +267,8 @@ Public Class WeeklySellThroughByColour
 
         If CObj(_unitsReceived) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _unitsReceived.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_unitsReceived) Is Nothing) Then
           _unitsReceived = value
-          OnPropertyChanged("UnitsReceived")
-            _items = Nothing
+          _items = Nothing
+            OnPropertyChanged("UnitsReceived")
         End If
       End Set
     End Property
@@ -281,8 +281,8 @@ Public Class WeeklySellThroughByColour
 
         If CObj(_storesReceivedIn) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _storesReceivedIn.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_storesReceivedIn) Is Nothing) Then
           _storesReceivedIn = value
-          OnPropertyChanged("StoresReceivedIn")
-            _items = Nothing
+          _items = Nothing
+            OnPropertyChanged("StoresReceivedIn")
         End If
       End Set
     End Property
@@ -295,8 +295,8 @@ Public Class WeeklySellThroughByColour
 
         If CObj(_storesSoldIn) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _storesSoldIn.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_storesSoldIn) Is Nothing) Then
           _storesSoldIn = value
-          OnPropertyChanged("StoresSoldIn")
-            _items = Nothing
+          _items = Nothing
+            OnPropertyChanged("StoresSoldIn")
         End If
       End Set
     End Property
@@ -309,8 +309,8 @@ Public Class WeeklySellThroughByColour
 
         If CObj(_warehouseStockOnHand) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _warehouseStockOnHand.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_warehouseStockOnHand) Is Nothing) Then
           _warehouseStockOnHand = value
-          OnPropertyChanged("WarehouseStockOnHand")
-            _items = Nothing
+          _items = Nothing
+            OnPropertyChanged("WarehouseStockOnHand")
         End If
       End Set
     End Property
@@ -323,8 +323,8 @@ Public Class WeeklySellThroughByColour
 
         If CObj(_weeksInStore) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _weeksInStore.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_weeksInStore) Is Nothing) Then
           _weeksInStore = value
-          OnPropertyChanged("WeeksInStore")
-            _items = Nothing
+          _items = Nothing
+            OnPropertyChanged("WeeksInStore")
         End If
       End Set
     End Property
@@ -337,8 +337,8 @@ Public Class WeeklySellThroughByColour
 
         If CObj(_weekQtySold) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _weekQtySold.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_weekQtySold) Is Nothing) Then
           _weekQtySold = value
-          OnPropertyChanged("WeekQtySold")
-            _items = Nothing
+          _items = Nothing
+            OnPropertyChanged("WeekQtySold")
         End If
       End Set
     End Property
@@ -351,8 +351,8 @@ Public Class WeeklySellThroughByColour
 
         If CObj(_weekQtySoldLastWeek) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _weekQtySoldLastWeek.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_weekQtySoldLastWeek) Is Nothing) Then
           _weekQtySoldLastWeek = value
-          OnPropertyChanged("WeekQtySoldLastWeek")
-            _items = Nothing
+          _items = Nothing
+            OnPropertyChanged("WeekQtySoldLastWeek")
         End If
       End Set
     End Property
@@ -365,8 +365,8 @@ Public Class WeeklySellThroughByColour
 
         If CObj(_weekQtySoldTwoWeeksAgo) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _weekQtySoldTwoWeeksAgo.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_weekQtySoldTwoWeeksAgo) Is Nothing) Then
           _weekQtySoldTwoWeeksAgo = value
-          OnPropertyChanged("WeekQtySoldTwoWeeksAgo")
-            _items = Nothing
+          _items = Nothing
+            OnPropertyChanged("WeekQtySoldTwoWeeksAgo")
         End If
       End Set
     End Property
@@ -379,8 +379,8 @@ Public Class WeeklySellThroughByColour
 
         If CObj(_weekNetSales) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _weekNetSales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_weekNetSales) Is Nothing) Then
           _weekNetSales = value
-          OnPropertyChanged("WeekNetSales")
-            _items = Nothing
+          _items = Nothing
+            OnPropertyChanged("WeekNetSales")
         End If
       End Set
     End Property
@@ -393,8 +393,8 @@ Public Class WeeklySellThroughByColour
 
         If CObj(_weekClosingSONH) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _weekClosingSONH.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_weekClosingSONH) Is Nothing) Then
           _weekClosingSONH = value
-          OnPropertyChanged("WeekClosingSONH")
-            _items = Nothing
+          _items = Nothing
+            OnPropertyChanged("WeekClosingSONH")
         End If
       End Set
     End Property
@@ -407,8 +407,8 @@ Public Class WeeklySellThroughByColour
 
         If CObj(_weeksOfCover) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _weeksOfCover.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_weeksOfCover) Is Nothing) Then
           _weeksOfCover = value
-          OnPropertyChanged("WeeksOfCover")
-            _items = Nothing
+          _items = Nothing
+            OnPropertyChanged("WeeksOfCover")
         End If
       End Set
     End Property
@@ -421,8 +421,8 @@ Public Class WeeklySellThroughByColour
 
         If CObj(_weekSellThrough) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _weekSellThrough.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_weekSellThrough) Is Nothing) Then
           _weekSellThrough = value
-          OnPropertyChanged("WeekSellThrough")
-            _items = Nothing
+          _items = Nothing
+            OnPropertyChanged("WeekSellThrough")
         End If
       End Set
     End Property
@@ -435,8 +435,8 @@ Public Class WeeklySellThroughByColour
 
         If CObj(_weekSellThroughLastWeek) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _weekSellThroughLastWeek.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_weekSellThroughLastWeek) Is Nothing) Then
           _weekSellThroughLastWeek = value
-          OnPropertyChanged("WeekSellThroughLastWeek")
-            _items = Nothing
+          _items = Nothing
+            OnPropertyChanged("WeekSellThroughLastWeek")
         End If
       End Set
     End Property
@@ -449,8 +449,8 @@ Public Class WeeklySellThroughByColour
 
         If CObj(_weekSellThroughTwoWeeksAgo) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _weekSellThroughTwoWeeksAgo.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_weekSellThroughTwoWeeksAgo) Is Nothing) Then
           _weekSellThroughTwoWeeksAgo = value
-          OnPropertyChanged("WeekSellThroughTwoWeeksAgo")
-            _items = Nothing
+          _items = Nothing
+            OnPropertyChanged("WeekSellThroughTwoWeeksAgo")
         End If
       End Set
     End Property
@@ -463,8 +463,8 @@ Public Class WeeklySellThroughByColour
 
         If CObj(_seasonCurrentPrice) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _seasonCurrentPrice.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_seasonCurrentPrice) Is Nothing) Then
           _seasonCurrentPrice = value
-          OnPropertyChanged("SeasonCurrentPrice")
-            _items = Nothing
+          _items = Nothing
+            OnPropertyChanged("SeasonCurrentPrice")
         End If
       End Set
     End Property
@@ -477,8 +477,8 @@ Public Class WeeklySellThroughByColour
 
         If CObj(_seasonQtySold) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _seasonQtySold.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_seasonQtySold) Is Nothing) Then
           _seasonQtySold = value
-          OnPropertyChanged("SeasonQtySold")
-            _items = Nothing
+          _items = Nothing
+            OnPropertyChanged("SeasonQtySold")
         End If
       End Set
     End Property
@@ -491,8 +491,8 @@ Public Class WeeklySellThroughByColour
 
         If CObj(_seasonNetSales) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _seasonNetSales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_seasonNetSales) Is Nothing) Then
           _seasonNetSales = value
-          OnPropertyChanged("SeasonNetSales")
-            _items = Nothing
+          _items = Nothing
+            OnPropertyChanged("SeasonNetSales")
         End If
       End Set
     End Property
@@ -505,8 +505,8 @@ Public Class WeeklySellThroughByColour
 
         If CObj(_seasonSellThrough) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _seasonSellThrough.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_seasonSellThrough) Is Nothing) Then
           _seasonSellThrough = value
-          OnPropertyChanged("SeasonSellThrough")
-            _items = Nothing
+          _items = Nothing
+            OnPropertyChanged("SeasonSellThrough")
         End If
       End Set
     End Property
@@ -519,8 +519,8 @@ Public Class WeeklySellThroughByColour
 
         If CObj(_seasonAvgSellThrough) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _seasonAvgSellThrough.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_seasonAvgSellThrough) Is Nothing) Then
           _seasonAvgSellThrough = value
-          OnPropertyChanged("SeasonAvgSellThrough")
-            _items = Nothing
+          _items = Nothing
+            OnPropertyChanged("SeasonAvgSellThrough")
         End If
       End Set
     End Property
@@ -533,8 +533,8 @@ Public Class WeeklySellThroughByColour
 
         If CObj(_seasonGP) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _seasonGP.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_seasonGP) Is Nothing) Then
           _seasonGP = value
-          OnPropertyChanged("SeasonGP")
-            _items = Nothing
+          _items = Nothing
+            OnPropertyChanged("SeasonGP")
         End If
       End Set
     End Property
@@ -547,8 +547,8 @@ Public Class WeeklySellThroughByColour
 
         If CObj(_unitsSold1st4Weeks) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _unitsSold1st4Weeks.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_unitsSold1st4Weeks) Is Nothing) Then
           _unitsSold1st4Weeks = value
-          OnPropertyChanged("UnitsSold1st4Weeks")
-            _items = Nothing
+          _items = Nothing
+            OnPropertyChanged("UnitsSold1st4Weeks")
         End If
       End Set
     End Property
@@ -561,8 +561,8 @@ Public Class WeeklySellThroughByColour
 
         If CObj(_unitsRec1st4Weeks) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _unitsRec1st4Weeks.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_unitsRec1st4Weeks) Is Nothing) Then
           _unitsRec1st4Weeks = value
-          OnPropertyChanged("UnitsRec1st4Weeks")
-            _items = Nothing
+          _items = Nothing
+            OnPropertyChanged("UnitsRec1st4Weeks")
         End If
       End Set
     End Property

@@ -119,12 +119,12 @@ Public Class WeeklySellThroughBySeason
          Not value Is Nothing AndAlso Not _brandName.Equals(value) OrElse _
          value Is Nothing AndAlso Not _brandName Is Nothing Then
         _brandName = value
-        OnPropertyChanged("BrandName")
         ' Items caches boxed copies of the field values, so every successful set must drop the
-        ' cache or Items would keep returning old values. The cache is cleared after the event
-        ' is raised. A handler that reads Items during PropertyChanged therefore still sees the
-        ' values cached before this change.
+        ' cache or Items would keep returning old values. The cache is cleared before the event
+        ' is raised. A handler that reads Items during PropertyChanged therefore sees the
+        ' new values.
         _items = Nothing
+        OnPropertyChanged("BrandName")
       End If
     End Set
   End Property
@@ -139,8 +139,8 @@ Public Class WeeklySellThroughBySeason
          Not value Is Nothing AndAlso Not _department.Equals(value) OrElse _
          value Is Nothing AndAlso Not _department Is Nothing Then
         _department = value
-        OnPropertyChanged("Department")
         _items = Nothing
+        OnPropertyChanged("Department")
       End If
     End Set
   End Property
@@ -155,8 +155,8 @@ Public Class WeeklySellThroughBySeason
          Not value Is Nothing AndAlso Not _category.Equals(value) OrElse _
          value Is Nothing AndAlso Not _category Is Nothing Then
         _category = value
-        OnPropertyChanged("Category")
         _items = Nothing
+        OnPropertyChanged("Category")
       End If
     End Set
   End Property
@@ -171,8 +171,8 @@ Public Class WeeklySellThroughBySeason
          Not value Is Nothing AndAlso Not _styleNumber.Equals(value) OrElse _
          value Is Nothing AndAlso Not _styleNumber Is Nothing Then
         _styleNumber = value
-        OnPropertyChanged("StyleNumber")
         _items = Nothing
+        OnPropertyChanged("StyleNumber")
       End If
     End Set
   End Property
@@ -187,8 +187,8 @@ Public Class WeeklySellThroughBySeason
          Not value Is Nothing AndAlso Not _styleName.Equals(value) OrElse _
          value Is Nothing AndAlso Not _styleName Is Nothing Then
         _styleName = value
-        OnPropertyChanged("StyleName")
         _items = Nothing
+        OnPropertyChanged("StyleName")
       End If
     End Set
   End Property
@@ -203,8 +203,8 @@ Public Class WeeklySellThroughBySeason
          Not value Is Nothing AndAlso Not _colour.Equals(value) OrElse _
          value Is Nothing AndAlso Not _colour Is Nothing Then
         _colour = value
-        OnPropertyChanged("Colour")
         _items = Nothing
+        OnPropertyChanged("Colour")
       End If
     End Set
   End Property
@@ -219,8 +219,8 @@ Public Class WeeklySellThroughBySeason
          Not value Is Nothing AndAlso Not _season.Equals(value) OrElse _
          value Is Nothing AndAlso Not _season Is Nothing Then
         _season = value
-        OnPropertyChanged("Season")
         _items = Nothing
+        OnPropertyChanged("Season")
       End If
     End Set
   End Property
@@ -235,8 +235,8 @@ Public Class WeeklySellThroughBySeason
          Not value Is Nothing AndAlso Not _range.Equals(value) OrElse _
          value Is Nothing AndAlso Not _range Is Nothing Then
         _range = value
-        OnPropertyChanged("Range")
         _items = Nothing
+        OnPropertyChanged("Range")
       End If
     End Set
   End Property
@@ -255,8 +255,8 @@ Public Class WeeklySellThroughBySeason
          Not CObj(value) Is Nothing AndAlso Not _itemCost.Equals(value) OrElse _
          CObj(value) Is Nothing AndAlso Not CObj(_itemCost) Is Nothing Then
         _itemCost = value
-        OnPropertyChanged("ItemCost")
         _items = Nothing
+        OnPropertyChanged("ItemCost")
       End If
     End Set
   End Property
@@ -271,8 +271,8 @@ Public Class WeeklySellThroughBySeason
          Not CObj(value) Is Nothing AndAlso Not _originalRetailPrice.Equals(value) OrElse _
          CObj(value) Is Nothing AndAlso Not CObj(_originalRetailPrice) Is Nothing Then
         _originalRetailPrice = value
-        OnPropertyChanged("OriginalRetailPrice")
         _items = Nothing
+        OnPropertyChanged("OriginalRetailPrice")
       End If
     End Set
   End Property
@@ -287,8 +287,8 @@ Public Class WeeklySellThroughBySeason
          Not CObj(value) Is Nothing AndAlso Not _inputMarkup.Equals(value) OrElse _
          CObj(value) Is Nothing AndAlso Not CObj(_inputMarkup) Is Nothing Then
         _inputMarkup = value
-        OnPropertyChanged("InputMarkup")
         _items = Nothing
+        OnPropertyChanged("InputMarkup")
       End If
     End Set
   End Property
@@ -303,8 +303,8 @@ Public Class WeeklySellThroughBySeason
          Not CObj(value) Is Nothing AndAlso Not _unitsReceived.Equals(value) OrElse _
          CObj(value) Is Nothing AndAlso Not CObj(_unitsReceived) Is Nothing Then
         _unitsReceived = value
-        OnPropertyChanged("UnitsReceived")
         _items = Nothing
+        OnPropertyChanged("UnitsReceived")
       End If
     End Set
   End Property
@@ -319,8 +319,8 @@ Public Class WeeklySellThroughBySeason
          Not CObj(value) Is Nothing AndAlso Not _storesReceivedIn.Equals(value) OrElse _
          CObj(value) Is Nothing AndAlso Not CObj(_storesReceivedIn) Is Nothing Then
         _storesReceivedIn = value
-        OnPropertyChanged("StoresReceivedIn")
         _items = Nothing
+        OnPropertyChanged("StoresReceivedIn")
       End If
     End Set
   End Property
@@ -335,8 +335,8 @@ Public Class WeeklySellThroughBySeason
          Not CObj(value) Is Nothing AndAlso Not _storesSoldIn.Equals(value) OrElse _
          CObj(value) Is Nothing AndAlso Not CObj(_storesSoldIn) Is Nothing Then
         _storesSoldIn = value
-        OnPropertyChanged("StoresSoldIn")
         _items = Nothing
+        OnPropertyChanged("StoresSoldIn")
       End If
     End Set
   End Property
@@ -351,8 +351,8 @@ Public Class WeeklySellThroughBySeason
          Not CObj(value) Is Nothing AndAlso Not _warehouseStockOnHand.Equals(value) OrElse _
          CObj(value) Is Nothing AndAlso Not CObj(_warehouseStockOnHand) Is Nothing Then
         _warehouseStockOnHand = value
-        OnPropertyChanged("WarehouseStockOnHand")
         _items = Nothing
+        OnPropertyChanged("WarehouseStockOnHand")
       End If
     End Set
   End Property
@@ -367,8 +367,8 @@ Public Class WeeklySellThroughBySeason
          Not CObj(value) Is Nothing AndAlso Not _weeksInStore.Equals(value) OrElse _
          CObj(value) Is Nothing AndAlso Not CObj(_weeksInStore) Is Nothing Then
         _weeksInStore = value
-        OnPropertyChanged("WeeksInStore")
         _items = Nothing
+        OnPropertyChanged("WeeksInStore")
       End If
     End Set
   End Property
@@ -383,8 +383,8 @@ Public Class WeeklySellThroughBySeason
          Not CObj(value) Is Nothing AndAlso Not _weekQtySold.Equals(value) OrElse _
          CObj(value) Is Nothing AndAlso Not CObj(_weekQtySold) Is Nothing Then
         _weekQtySold = value
-        OnPropertyChanged("WeekQtySold")
         _items = Nothing
+        OnPropertyChanged("WeekQtySold")
       End If
     End Set
   End Property
@@ -399,8 +399,8 @@ Public Class WeeklySellThroughBySeason
          Not CObj(value) Is Nothing AndAlso Not _weekQtySoldLastWeek.Equals(value) OrElse _
          CObj(value) Is Nothing AndAlso Not CObj(_weekQtySoldLastWeek) Is Nothing Then
         _weekQtySoldLastWeek = value
-        OnPropertyChanged("WeekQtySoldLastWeek")
         _items = Nothing
+        OnPropertyChanged("WeekQtySoldLastWeek")
       End If
     End Set
   End Property
@@ -415,8 +415,8 @@ Public Class WeeklySellThroughBySeason
          Not CObj(value) Is Nothing AndAlso Not _weekQtySoldTwoWeeksAgo.Equals(value) OrElse _
          CObj(value) Is Nothing AndAlso Not CObj(_weekQtySoldTwoWeeksAgo) Is Nothing Then
         _weekQtySoldTwoWeeksAgo = value
-        OnPropertyChanged("WeekQtySoldTwoWeeksAgo")
         _items = Nothing
+        OnPropertyChanged("WeekQtySoldTwoWeeksAgo")
       End If
     End Set
   End Property
@@ -431,8 +431,8 @@ Public Class WeeklySellThroughBySeason
          Not CObj(value) Is Nothing AndAlso Not _weekNetSales.Equals(value) OrElse _
          CObj(value) Is Nothing AndAlso Not CObj(_weekNetSales) Is Nothing Then
         _weekNetSales = value
-        OnPropertyChanged("WeekNetSales")
         _items = Nothing
+        OnPropertyChanged("WeekNetSales")
       End If
     End Set
   End Property
@@ -447,8 +447,8 @@ Public Class WeeklySellThroughBySeason
          Not CObj(value) Is Nothing AndAlso Not _weekClosingSONH.Equals(value) OrElse _
          CObj(value) Is Nothing AndAlso Not CObj(_weekClosingSONH) Is Nothing Then
         _weekClosingSONH = value
-        OnPropertyChanged("WeekClosingSONH")
         _items = Nothing
+        OnPropertyChanged("WeekClosingSONH")
       End If
     End Set
   End Property
@@ -463,8 +463,8 @@ Public Class WeeklySellThroughBySeason
          Not CObj(value) Is Nothing AndAlso Not _weeksOfCover.Equals(value) OrElse _
          CObj(value) Is Nothing AndAlso Not CObj(_weeksOfCover) Is Nothing Then
         _weeksOfCover = value
-        OnPropertyChanged("WeeksOfCover")
         _items = Nothing
+        OnPropertyChanged("WeeksOfCover")
       End If
     End Set
   End Property
@@ -479,8 +479,8 @@ Public Class WeeklySellThroughBySeason
          Not CObj(value) Is Nothing AndAlso Not _weekSellThrough.Equals(value) OrElse _
          CObj(value) Is Nothing AndAlso Not CObj(_weekSellThrough) Is Nothing Then
         _weekSellThrough = value
-        OnPropertyChanged("WeekSellThrough")
         _items = Nothing
+        OnPropertyChanged("WeekSellThrough")
       End If
     End Set
   End Property
@@ -495,8 +495,8 @@ Public Class WeeklySellThroughBySeason
          Not CObj(value) Is Nothing AndAlso Not _weekSellThroughLastWeek.Equals(value) OrElse _
          CObj(value) Is Nothing AndAlso Not CObj(_weekSellThroughLastWeek) Is Nothing Then
         _weekSellThroughLastWeek = value
-        OnPropertyChanged("WeekSellThroughLastWeek")
         _items = Nothing
+        OnPropertyChanged("WeekSellThroughLastWeek")
       End If
     End Set
   End Property
@@ -511,8 +511,8 @@ Public Class WeeklySellThroughBySeason
          Not CObj(value) Is Nothing AndAlso Not _weekSellThroughTwoWeeksAgo.Equals(value) OrElse _
          CObj(value) Is Nothing AndAlso Not CObj(_weekSellThroughTwoWeeksAgo) Is Nothing Then
         _weekSellThroughTwoWeeksAgo = value
-        OnPropertyChanged("WeekSellThroughTwoWeeksAgo")
         _items = Nothing
+        OnPropertyChanged("WeekSellThroughTwoWeeksAgo")
       End If
     End Set
   End Property
@@ -527,8 +527,8 @@ Public Class WeeklySellThroughBySeason
          Not CObj(value) Is Nothing AndAlso Not _seasonCurrentPrice.Equals(value) OrElse _
          CObj(value) Is Nothing AndAlso Not CObj(_seasonCurrentPrice) Is Nothing Then
         _seasonCurrentPrice = value
-        OnPropertyChanged("SeasonCurrentPrice")
         _items = Nothing
+        OnPropertyChanged("SeasonCurrentPrice")
       End If
     End Set
   End Property
@@ -543,8 +543,8 @@ Public Class WeeklySellThroughBySeason
          Not CObj(value) Is Nothing AndAlso Not _seasonQtySold.Equals(value) OrElse _
          CObj(value) Is Nothing AndAlso Not CObj(_seasonQtySold) Is Nothing Then
         _seasonQtySold = value
-        OnPropertyChanged("SeasonQtySold")
         _items = Nothing
+        OnPropertyChanged("SeasonQtySold")
       End If
     End Set
   End Property
@@ -559,8 +559,8 @@ Public Class WeeklySellThroughBySeason
          Not CObj(value) Is Nothing AndAlso Not _seasonNetSales.Equals(value) OrElse _
          CObj(value) Is Nothing AndAlso Not CObj(_seasonNetSales) Is Nothing Then
         _seasonNetSales = value
-        OnPropertyChanged("SeasonNetSales")
         _items = Nothing
+        OnPropertyChanged("SeasonNetSales")
       End If
     End Set
   End Property
@@ -575,8 +575,8 @@ Public Class WeeklySellThroughBySeason
          Not CObj(value) Is Nothing AndAlso Not _seasonSellThrough.Equals(value) OrElse _
          CObj(value) Is Nothing AndAlso Not CObj(_seasonSellThrough) Is Nothing Then
         _seasonSellThrough = value
-        OnPropertyChanged("SeasonSellThrough")
         _items = Nothing
+        OnPropertyChanged("SeasonSellThrough")
       End If
     End Set
   End Property
@@ -591,8 +591,8 @@ Public Class WeeklySellThroughBySeason
          Not CObj(value) Is Nothing AndAlso Not _seasonAvgSellThrough.Equals(value) OrElse _
          CObj(value) Is Nothing AndAlso Not CObj(_seasonAvgSellThrough) Is Nothing Then
         _seasonAvgSellThrough = value
-        OnPropertyChanged("SeasonAvgSellThrough")
         _items = Nothing
+        OnPropertyChanged("SeasonAvgSellThrough")
       End If
     End Set
   End Property
@@ -607,8 +607,8 @@ Public Class WeeklySellThroughBySeason
          Not CObj(value) Is Nothing AndAlso Not _seasonGP.Equals(value) OrElse _
          CObj(value) Is Nothing AndAlso Not CObj(_seasonGP) Is Nothing Then
         _seasonGP = value
-        OnPropertyChanged("SeasonGP")
         _items = Nothing
+        OnPropertyChanged("SeasonGP")
       End If
     End Set
   End Property
@@ -623,8 +623,8 @@ Public Class WeeklySellThroughBySeason
          Not CObj(value) Is Nothing AndAlso Not _unitsSold1st4Weeks.Equals(value) OrElse _
          CObj(value) Is Nothing AndAlso Not CObj(_unitsSold1st4Weeks) Is Nothing Then
         _unitsSold1st4Weeks = value
-        OnPropertyChanged("UnitsSold1st4Weeks")
         _items = Nothing
+        OnPropertyChanged("UnitsSold1st4Weeks")
       End If
     End Set
   End Property
@@ -639,8 +639,8 @@ Public Class WeeklySellThroughBySeason
          Not CObj(value) Is Nothing AndAlso Not _unitsRec1st4Weeks.Equals(value) OrElse _
          CObj(value) Is Nothing AndAlso Not CObj(_unitsRec1st4Weeks) Is Nothing Then
         _unitsRec1st4Weeks = value
-        OnPropertyChanged("UnitsRec1st4Weeks")
         _items = Nothing
+        OnPropertyChanged("UnitsRec1st4Weeks")
       End If
     End Set
   End Property

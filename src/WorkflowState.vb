@@ -75,8 +75,8 @@ Public Class WorkflowState
             ' only when the value actually changes.
             If (CObj(_instanceID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _instanceID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_instanceID) IsNot Nothing) Then
                 _instanceID = value
-                OnPropertyChanged("InstanceID")
                 _items = Nothing
+                OnPropertyChanged("InstanceID")
             End If
         End Set
     End Property
@@ -89,8 +89,8 @@ Public Class WorkflowState
             ' Same change test as InstanceID. Assigning the current value raises no event.
             If (CObj(_templateID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _templateID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_templateID) IsNot Nothing) Then
                 _templateID = value
-                OnPropertyChanged("TemplateID")
                 _items = Nothing
+                OnPropertyChanged("TemplateID")
             End If
         End Set
     End Property
@@ -104,8 +104,8 @@ Public Class WorkflowState
             ' unchanged and is not stored.
             If (CObj(_businessDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _businessDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_businessDate) IsNot Nothing) Then
                 _businessDate = value
-                OnPropertyChanged("BusinessDate")
                 _items = Nothing
+                OnPropertyChanged("BusinessDate")
             End If
         End Set
     End Property
@@ -117,8 +117,8 @@ Public Class WorkflowState
         Set(value As Long)
             If (CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -133,8 +133,8 @@ Public Class WorkflowState
             ' as different, so switching between them raises PropertyChanged.
             If (_entity Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _entity.Equals(value)) OrElse (value Is Nothing AndAlso _entity IsNot Nothing) Then
                 _entity = value
-                OnPropertyChanged("Entity")
                 _items = Nothing
+                OnPropertyChanged("Entity")
             End If
         End Set
     End Property
@@ -146,8 +146,8 @@ Public Class WorkflowState
         Set(value As String)
             If (_description Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _description.Equals(value)) OrElse (value Is Nothing AndAlso _description IsNot Nothing) Then
                 _description = value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -161,8 +161,8 @@ Public Class WorkflowState
             ' and clears the cache.
             If (CObj(_previousInstanceStatus) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _previousInstanceStatus.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_previousInstanceStatus) IsNot Nothing) Then
                 _previousInstanceStatus = value
-                OnPropertyChanged("PreviousInstanceStatus")
                 _items = Nothing
+                OnPropertyChanged("PreviousInstanceStatus")
             End If
         End Set
     End Property
@@ -174,8 +174,8 @@ Public Class WorkflowState
         Set(value As String)
             If (_data Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _data.Equals(value)) OrElse (value Is Nothing AndAlso _data IsNot Nothing) Then
                 _data = value
-                OnPropertyChanged("Data")
                 _items = Nothing
+                OnPropertyChanged("Data")
             End If
         End Set
     End Property
@@ -189,8 +189,8 @@ Public Class WorkflowState
             ' raises no event.
             If (CObj(_refreshRequired) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _refreshRequired.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_refreshRequired) IsNot Nothing) Then
                 _refreshRequired = value
-                OnPropertyChanged("RefreshRequired")
                 _items = Nothing
+                OnPropertyChanged("RefreshRequired")
             End If
         End Set
     End Property
@@ -202,8 +202,8 @@ Public Class WorkflowState
         Set(value As Boolean)
             If (CObj(_checkPendingTasks) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _checkPendingTasks.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_checkPendingTasks) IsNot Nothing) Then
                 _checkPendingTasks = value
-                OnPropertyChanged("CheckPendingTasks")
                 _items = Nothing
+                OnPropertyChanged("CheckPendingTasks")
             End If
         End Set
     End Property
@@ -215,8 +215,8 @@ Public Class WorkflowState
         Set(value As String)
             If (_errorMessage Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _errorMessage.Equals(value)) OrElse (value Is Nothing AndAlso _errorMessage IsNot Nothing) Then
                 _errorMessage = value
-                OnPropertyChanged("ErrorMessage")
                 _items = Nothing
+                OnPropertyChanged("ErrorMessage")
             End If
         End Set
     End Property
@@ -228,8 +228,8 @@ Public Class WorkflowState
         Set(value As Boolean)
             If (CObj(_isCompleted) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _isCompleted.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_isCompleted) IsNot Nothing) Then
                 _isCompleted = value
-                OnPropertyChanged("IsCompleted")
                 _items = Nothing
+                OnPropertyChanged("IsCompleted")
             End If
         End Set
     End Property

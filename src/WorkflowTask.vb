@@ -68,11 +68,11 @@ Public Class WorkflowTask
 			' pattern.
 			If (CObj(_taskID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _taskID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_taskID) IsNot Nothing)) Then
 				_taskID = value
-				OnPropertyChanged("TaskID")
 				' This clears the cached Items dictionary so that the next read rebuilds it
 				' from the fields. A setter that skips this line would leave Items reporting
 				' the old value.
 				_items = Nothing
+				OnPropertyChanged("TaskID")
 			End If
 		End Set
 	End Property
@@ -87,8 +87,8 @@ Public Class WorkflowTask
 			' Equals is called on it. The other string setters follow the same rules.
 			If (_description Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _description.Equals(value)) OrElse (value Is Nothing AndAlso _description IsNot Nothing)) Then
 				_description = value
-				OnPropertyChanged("Description")
 				_items = Nothing
+				OnPropertyChanged("Description")
 			End If
 		End Set
 	End Property
@@ -100,8 +100,8 @@ Public Class WorkflowTask
 		Set(ByVal value As Long)
 			If (CObj(_roleID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _roleID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_roleID) IsNot Nothing)) Then
 				_roleID = value
-				OnPropertyChanged("RoleID")
 				_items = Nothing
+				OnPropertyChanged("RoleID")
 			End If
 		End Set
 	End Property
@@ -113,8 +113,8 @@ Public Class WorkflowTask
 		Set(ByVal value As String)
 			If (_actionLink Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _actionLink.Equals(value)) OrElse (value Is Nothing AndAlso _actionLink IsNot Nothing)) Then
 				_actionLink = value
-				OnPropertyChanged("ActionLink")
 				_items = Nothing
+				OnPropertyChanged("ActionLink")
 			End If
 		End Set
 	End Property
@@ -126,8 +126,8 @@ Public Class WorkflowTask
 		Set(ByVal value As Long)
 			If (CObj(_notificationID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _notificationID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_notificationID) IsNot Nothing)) Then
 				_notificationID = value
-				OnPropertyChanged("NotificationID")
 				_items = Nothing
+				OnPropertyChanged("NotificationID")
 			End If
 		End Set
 	End Property
@@ -139,8 +139,8 @@ Public Class WorkflowTask
 		Set(ByVal value As Long)
 			If (CObj(_taskParentID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _taskParentID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_taskParentID) IsNot Nothing)) Then
 				_taskParentID = value
-				OnPropertyChanged("TaskParentID")
 				_items = Nothing
+				OnPropertyChanged("TaskParentID")
 			End If
 		End Set
 	End Property
@@ -152,8 +152,8 @@ Public Class WorkflowTask
 		Set(ByVal value As Boolean)
 			If (CObj(_repeatEnabled) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _repeatEnabled.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_repeatEnabled) IsNot Nothing)) Then
 				_repeatEnabled = value
-				OnPropertyChanged("RepeatEnabled")
 				_items = Nothing
+				OnPropertyChanged("RepeatEnabled")
 			End If
 		End Set
 	End Property
@@ -165,8 +165,8 @@ Public Class WorkflowTask
 		Set(ByVal value As Boolean)
 			If (CObj(_rollbackDisabled) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _rollbackDisabled.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_rollbackDisabled) IsNot Nothing)) Then
 				_rollbackDisabled = value
-				OnPropertyChanged("RollbackDisabled")
 				_items = Nothing
+				OnPropertyChanged("RollbackDisabled")
 			End If
 		End Set
 	End Property
@@ -178,8 +178,8 @@ Public Class WorkflowTask
 		Set(ByVal value As Boolean)
 			If (CObj(_confirmComplete) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _confirmComplete.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_confirmComplete) IsNot Nothing)) Then
 				_confirmComplete = value
-				OnPropertyChanged("ConfirmComplete")
 				_items = Nothing
+				OnPropertyChanged("ConfirmComplete")
 			End If
 		End Set
 	End Property
@@ -191,8 +191,8 @@ Public Class WorkflowTask
 		Set(ByVal value As Boolean)
 			If (CObj(_allowReadOnlyAccess) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _allowReadOnlyAccess.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_allowReadOnlyAccess) IsNot Nothing)) Then
 				_allowReadOnlyAccess = value
-				OnPropertyChanged("AllowReadOnlyAccess")
 				_items = Nothing
+				OnPropertyChanged("AllowReadOnlyAccess")
 			End If
 		End Set
 	End Property
@@ -204,8 +204,8 @@ Public Class WorkflowTask
 		Set(ByVal value As Boolean)
 			If (CObj(_contextCompleteOverridesConfirmationQuery) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _contextCompleteOverridesConfirmationQuery.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_contextCompleteOverridesConfirmationQuery) IsNot Nothing)) Then
 				_contextCompleteOverridesConfirmationQuery = value
-				OnPropertyChanged("ContextCompleteOverridesConfirmationQuery")
 				_items = Nothing
+				OnPropertyChanged("ContextCompleteOverridesConfirmationQuery")
 			End If
 		End Set
 	End Property
@@ -217,8 +217,8 @@ Public Class WorkflowTask
 		Set(ByVal value As Long)
 			If (CObj(_scheduleID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _scheduleID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_scheduleID) IsNot Nothing)) Then
 				_scheduleID = value
-				OnPropertyChanged("ScheduleID")
 				_items = Nothing
+				OnPropertyChanged("ScheduleID")
 			End If
 		End Set
 	End Property
@@ -230,8 +230,8 @@ Public Class WorkflowTask
 		Set(ByVal value As String)
 			If (_notCompleteMessage Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _notCompleteMessage.Equals(value)) OrElse (value Is Nothing AndAlso _notCompleteMessage IsNot Nothing)) Then
 				_notCompleteMessage = value
-				OnPropertyChanged("NotCompleteMessage")
 				_items = Nothing
+				OnPropertyChanged("NotCompleteMessage")
 			End If
 		End Set
 	End Property
@@ -243,8 +243,8 @@ Public Class WorkflowTask
 		Set(ByVal value As String)
 			If (_toolTip Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _toolTip.Equals(value)) OrElse (value Is Nothing AndAlso _toolTip IsNot Nothing)) Then
 				_toolTip = value
-				OnPropertyChanged("ToolTip")
 				_items = Nothing
+				OnPropertyChanged("ToolTip")
 			End If
 		End Set
 	End Property
@@ -256,8 +256,8 @@ Public Class WorkflowTask
 		Set(ByVal value As Boolean)
 			If (CObj(_isHolder) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _isHolder.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_isHolder) IsNot Nothing)) Then
 				_isHolder = value
-				OnPropertyChanged("IsHolder")
 				_items = Nothing
+				OnPropertyChanged("IsHolder")
 			End If
 		End Set
 	End Property
@@ -269,8 +269,8 @@ Public Class WorkflowTask
 		Set(ByVal value As String)
 			If (_startTime Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _startTime.Equals(value)) OrElse (value Is Nothing AndAlso _startTime IsNot Nothing)) Then
 				_startTime = value
-				OnPropertyChanged("StartTime")
 				_items = Nothing
+				OnPropertyChanged("StartTime")
 			End If
 		End Set
 	End Property
@@ -282,8 +282,8 @@ Public Class WorkflowTask
 		Set(ByVal value As String)
 			If (_endTime Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _endTime.Equals(value)) OrElse (value Is Nothing AndAlso _endTime IsNot Nothing)) Then
 				_endTime = value
-				OnPropertyChanged("EndTime")
 				_items = Nothing
+				OnPropertyChanged("EndTime")
 			End If
 		End Set
 	End Property
@@ -295,8 +295,8 @@ Public Class WorkflowTask
 		Set(ByVal value As Boolean)
 			If (CObj(_runOnce) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _runOnce.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_runOnce) IsNot Nothing)) Then
 				_runOnce = value
-				OnPropertyChanged("RunOnce")
 				_items = Nothing
+				OnPropertyChanged("RunOnce")
 			End If
 		End Set
 	End Property
@@ -308,8 +308,8 @@ Public Class WorkflowTask
 		Set(ByVal value As Boolean)
 			If (CObj(_disableClickAfterComplete) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _disableClickAfterComplete.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_disableClickAfterComplete) IsNot Nothing)) Then
 				_disableClickAfterComplete = value
-				OnPropertyChanged("DisableClickAfterComplete")
 				_items = Nothing
+				OnPropertyChanged("DisableClickAfterComplete")
 			End If
 		End Set
 	End Property
@@ -321,8 +321,8 @@ Public Class WorkflowTask
 		Set(ByVal value As Boolean)
 			If (CObj(_newBrowserWindow) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _newBrowserWindow.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_newBrowserWindow) IsNot Nothing)) Then
 				_newBrowserWindow = value
-				OnPropertyChanged("NewBrowserWindow")
 				_items = Nothing
+				OnPropertyChanged("NewBrowserWindow")
 			End If
 		End Set
 	End Property
@@ -334,8 +334,8 @@ Public Class WorkflowTask
 		Set(ByVal value As Boolean)
 			If (CObj(_reportInDashboard) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _reportInDashboard.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_reportInDashboard) IsNot Nothing)) Then
 				_reportInDashboard = value
-				OnPropertyChanged("ReportInDashboard")
 				_items = Nothing
+				OnPropertyChanged("ReportInDashboard")
 			End If
 		End Set
 	End Property
@@ -347,8 +347,8 @@ Public Class WorkflowTask
 		Set(ByVal value As Boolean)
 			If (CObj(_autoRollback) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _autoRollback.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_autoRollback) IsNot Nothing)) Then
 				_autoRollback = value
-				OnPropertyChanged("AutoRollback")
 				_items = Nothing
+				OnPropertyChanged("AutoRollback")
 			End If
 		End Set
 	End Property

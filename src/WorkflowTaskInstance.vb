@@ -421,10 +421,10 @@ Public Class WorkflowTaskInstance
                   (CObj(value) Is Nothing AndAlso CObj(_workFlowStatusID) IsNot Nothing)) Then
                 _workFlowStatusID = value
                 ' The field is already updated at this point, so handlers read the new value.
-                ' Items is cleared only after the event, so a handler that reads Items during
-                ' the event gets the dictionary built before this change.
-                OnPropertyChanged("WorkFlowStatusID")
+                ' Items is cleared before the event, so a handler that reads Items during
+                ' the event gets the new value.
                 _items = Nothing
+                OnPropertyChanged("WorkFlowStatusID")
             End If
 
         End Set
@@ -441,8 +441,8 @@ Public Class WorkflowTaskInstance
                   ((CObj(value) IsNot Nothing AndAlso Not _taskID.Equals(value)) OrElse _
                   (CObj(value) Is Nothing AndAlso CObj(_taskID) IsNot Nothing)) Then
                 _taskID = value
-                OnPropertyChanged("TaskID")
                 _items = Nothing
+                OnPropertyChanged("TaskID")
             End If
 
         End Set
@@ -459,8 +459,8 @@ Public Class WorkflowTaskInstance
                   ((CObj(value) IsNot Nothing AndAlso Not _instanceID.Equals(value)) OrElse _
                   (CObj(value) Is Nothing AndAlso CObj(_instanceID) IsNot Nothing)) Then
                 _instanceID = value
-                OnPropertyChanged("InstanceID")
                 _items = Nothing
+                OnPropertyChanged("InstanceID")
             End If
 
         End Set
@@ -479,8 +479,8 @@ Public Class WorkflowTaskInstance
                   ((CObj(value) IsNot Nothing AndAlso Not _statusID.Equals(value)) OrElse _
                   (CObj(value) Is Nothing AndAlso CObj(_statusID) IsNot Nothing)) Then
                 _statusID = value
-                OnPropertyChanged("StatusID")
                 _items = Nothing
+                OnPropertyChanged("StatusID")
             End If
 
         End Set
@@ -497,8 +497,8 @@ Public Class WorkflowTaskInstance
                   ((CObj(value) IsNot Nothing AndAlso Not _override.Equals(value)) OrElse _
                   (CObj(value) Is Nothing AndAlso CObj(_override) IsNot Nothing)) Then
                 _override = value
-                OnPropertyChanged("Override")
                 _items = Nothing
+                OnPropertyChanged("Override")
             End If
 
         End Set
@@ -519,8 +519,8 @@ Public Class WorkflowTaskInstance
                   ((value IsNot Nothing AndAlso Not _overrideReason.Equals(value)) OrElse _
                   (value Is Nothing AndAlso _overrideReason IsNot Nothing)) Then
                 _overrideReason = value
-                OnPropertyChanged("OverrideReason")
                 _items = Nothing
+                OnPropertyChanged("OverrideReason")
             End If
 
         End Set
@@ -537,8 +537,8 @@ Public Class WorkflowTaskInstance
                   ((CObj(value) IsNot Nothing AndAlso Not _overrideUserID.Equals(value)) OrElse _
                   (CObj(value) Is Nothing AndAlso CObj(_overrideUserID) IsNot Nothing)) Then
                 _overrideUserID = value
-                OnPropertyChanged("OverrideUserID")
                 _items = Nothing
+                OnPropertyChanged("OverrideUserID")
             End If
 
         End Set
@@ -555,8 +555,8 @@ Public Class WorkflowTaskInstance
                   ((CObj(value) IsNot Nothing AndAlso Not _userID.Equals(value)) OrElse _
                   (CObj(value) Is Nothing AndAlso CObj(_userID) IsNot Nothing)) Then
                 _userID = value
-                OnPropertyChanged("UserID")
                 _items = Nothing
+                OnPropertyChanged("UserID")
             End If
 
         End Set
@@ -575,8 +575,8 @@ Public Class WorkflowTaskInstance
                   ((CObj(value) IsNot Nothing AndAlso Not _actionDate.Equals(value)) OrElse _
                   (CObj(value) Is Nothing AndAlso CObj(_actionDate) IsNot Nothing)) Then
                 _actionDate = value
-                OnPropertyChanged("ActionDate")
                 _items = Nothing
+                OnPropertyChanged("ActionDate")
             End If
 
         End Set
@@ -593,8 +593,8 @@ Public Class WorkflowTaskInstance
                   ((CObj(value) IsNot Nothing AndAlso Not _startTime.Equals(value)) OrElse _
                   (CObj(value) Is Nothing AndAlso CObj(_startTime) IsNot Nothing)) Then
                 _startTime = value
-                OnPropertyChanged("StartTime")
                 _items = Nothing
+                OnPropertyChanged("StartTime")
             End If
 
         End Set
@@ -611,8 +611,8 @@ Public Class WorkflowTaskInstance
                   ((CObj(value) IsNot Nothing AndAlso Not _endTime.Equals(value)) OrElse _
                   (CObj(value) Is Nothing AndAlso CObj(_endTime) IsNot Nothing)) Then
                 _endTime = value
-                OnPropertyChanged("EndTime")
                 _items = Nothing
+                OnPropertyChanged("EndTime")
             End If
 
         End Set
@@ -629,8 +629,8 @@ Public Class WorkflowTaskInstance
                   ((CObj(value) IsNot Nothing AndAlso Not _workFlowStatusParentID.Equals(value)) OrElse _
                   (CObj(value) Is Nothing AndAlso CObj(_workFlowStatusParentID) IsNot Nothing)) Then
                 _workFlowStatusParentID = value
-                OnPropertyChanged("WorkFlowStatusParentID")
                 _items = Nothing
+                OnPropertyChanged("WorkFlowStatusParentID")
             End If
 
         End Set
@@ -647,8 +647,8 @@ Public Class WorkflowTaskInstance
                   ((CObj(value) IsNot Nothing AndAlso Not _confirmComplete.Equals(value)) OrElse _
                   (CObj(value) Is Nothing AndAlso CObj(_confirmComplete) IsNot Nothing)) Then
                 _confirmComplete = value
-                OnPropertyChanged("ConfirmComplete")
                 _items = Nothing
+                OnPropertyChanged("ConfirmComplete")
             End If
 
         End Set
@@ -670,8 +670,8 @@ Public Class WorkflowTaskInstance
                   ((CObj(value) IsNot Nothing AndAlso Not _scheduleID.Equals(value)) OrElse _
                   (CObj(value) Is Nothing AndAlso CObj(_scheduleID) IsNot Nothing)) Then
                 _scheduleID = value
-                OnPropertyChanged("scheduleID")
                 _items = Nothing
+                OnPropertyChanged("scheduleID")
             End If
 
         End Set
@@ -688,8 +688,8 @@ Public Class WorkflowTaskInstance
                   ((CObj(value) IsNot Nothing AndAlso Not _isHolder.Equals(value)) OrElse _
                   (CObj(value) Is Nothing AndAlso CObj(_isHolder) IsNot Nothing)) Then
                 _isHolder = value
-                OnPropertyChanged("isHolder")
                 _items = Nothing
+                OnPropertyChanged("isHolder")
             End If
 
         End Set
@@ -706,8 +706,8 @@ Public Class WorkflowTaskInstance
                   ((CObj(value) IsNot Nothing AndAlso Not _actionItemID.Equals(value)) OrElse _
                   (CObj(value) Is Nothing AndAlso CObj(_actionItemID) IsNot Nothing)) Then
                 _actionItemID = value
-                OnPropertyChanged("ActionItemID")
                 _items = Nothing
+                OnPropertyChanged("ActionItemID")
             End If
 
         End Set
@@ -728,8 +728,8 @@ Public Class WorkflowTaskInstance
                   ((value IsNot Nothing AndAlso Not _holderStartTime.Equals(value)) OrElse _
                   (value Is Nothing AndAlso _holderStartTime IsNot Nothing)) Then
                 _holderStartTime = value
-                OnPropertyChanged("HolderStartTime")
                 _items = Nothing
+                OnPropertyChanged("HolderStartTime")
             End If
 
         End Set
@@ -746,8 +746,8 @@ Public Class WorkflowTaskInstance
                   ((value IsNot Nothing AndAlso Not _holderEndTime.Equals(value)) OrElse _
                   (value Is Nothing AndAlso _holderEndTime IsNot Nothing)) Then
                 _holderEndTime = value
-                OnPropertyChanged("HolderEndTime")
                 _items = Nothing
+                OnPropertyChanged("HolderEndTime")
             End If
 
         End Set
@@ -764,8 +764,8 @@ Public Class WorkflowTaskInstance
                   ((value IsNot Nothing AndAlso Not _taskDescription.Equals(value)) OrElse _
                   (value Is Nothing AndAlso _taskDescription IsNot Nothing)) Then
                 _taskDescription = value
-                OnPropertyChanged("TaskDescription")
                 _items = Nothing
+                OnPropertyChanged("TaskDescription")
             End If
 
         End Set
@@ -782,8 +782,8 @@ Public Class WorkflowTaskInstance
                   ((CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse _
                   (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing)) Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
 
         End Set
@@ -800,8 +800,8 @@ Public Class WorkflowTaskInstance
                   ((value IsNot Nothing AndAlso Not _confirmationQuery.Equals(value)) OrElse _
                   (value Is Nothing AndAlso _confirmationQuery IsNot Nothing)) Then
                 _confirmationQuery = value
-                OnPropertyChanged("ConfirmationQuery")
                 _items = Nothing
+                OnPropertyChanged("ConfirmationQuery")
             End If
 
         End Set

@@ -123,9 +123,9 @@ Public Class XSLTExportTaskZones
                 ((Not CObj(value) Is Nothing AndAlso Not _taskNameId.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso Not CObj(_taskNameId) Is Nothing))) Then
                 _taskNameId = value
-                OnPropertyChanged("TaskNameId")
                 ' reset the items in the items collection
                 _items = Nothing
+                OnPropertyChanged("TaskNameId")
             End If
 
         End Set
@@ -143,9 +143,9 @@ Public Class XSLTExportTaskZones
                 ((Not CObj(value) Is Nothing AndAlso Not _zoneId.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso Not CObj(_zoneId) Is Nothing))) Then
                 _zoneId = value
-                OnPropertyChanged("ZoneId")
                 ' reset the items in the items collection
                 _items = Nothing
+                OnPropertyChanged("ZoneId")
             End If
 
         End Set
@@ -163,9 +163,9 @@ Public Class XSLTExportTaskZones
                 ((Not CObj(value) Is Nothing AndAlso Not _zoneTypeId.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso Not CObj(_zoneTypeId) Is Nothing))) Then
                 _zoneTypeId = value
-                OnPropertyChanged("ZoneTypeId")
                 ' reset the items in the items collection
                 _items = Nothing
+                OnPropertyChanged("ZoneTypeId")
             End If
 
         End Set

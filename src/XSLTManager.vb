@@ -250,10 +250,10 @@ Set(ByVal Value As Long)
   ' same value raises nothing.
   If (CObj(_xSLTManagerID) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not _xSLTManagerID.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(_xSLTManagerID) IsNot Nothing)) Then
      _xSLTManagerID = Value
-     OnPropertyChanged("XSLTManagerID")
-     ' Cleared after OnPropertyChanged, so a handler that reads Items during notification
-     ' still gets the previous snapshot.
+     ' Cleared before OnPropertyChanged, so a handler that reads Items during notification
+     ' gets the new value.
      _items = Nothing
+     OnPropertyChanged("XSLTManagerID")
   End If
 End Set
 End Property
@@ -268,8 +268,8 @@ Set(ByVal Value As String)
   ' ordinal, so a change of letter case alone counts as a change.
   If (_name Is Nothing AndAlso Value IsNot Nothing) OrElse ((Value IsNot Nothing AndAlso Not _name.Equals(Value)) OrElse (Value Is Nothing AndAlso _name IsNot Nothing)) Then
      _name = Value
-     OnPropertyChanged("Name")
      _items = Nothing
+     OnPropertyChanged("Name")
   End If
 End Set
 End Property
@@ -282,8 +282,8 @@ End Get
 Set(ByVal Value As String)
   If (_description Is Nothing AndAlso Value IsNot Nothing) OrElse ((Value IsNot Nothing AndAlso Not _description.Equals(Value)) OrElse (Value Is Nothing AndAlso _description IsNot Nothing)) Then
      _description = Value
-     OnPropertyChanged("Description")
      _items = Nothing
+     OnPropertyChanged("Description")
   End If
 End Set
 End Property
@@ -296,8 +296,8 @@ End Get
 Set(ByVal Value As String)
   If (_storedProcedure Is Nothing AndAlso Value IsNot Nothing) OrElse ((Value IsNot Nothing AndAlso Not _storedProcedure.Equals(Value)) OrElse (Value Is Nothing AndAlso _storedProcedure IsNot Nothing)) Then
      _storedProcedure = Value
-     OnPropertyChanged("StoredProcedure")
      _items = Nothing
+     OnPropertyChanged("StoredProcedure")
   End If
 End Set
 End Property
@@ -310,8 +310,8 @@ End Get
 Set(ByVal Value As Boolean)
   If (CObj(_userAccess) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not _userAccess.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(_userAccess) IsNot Nothing)) Then
      _userAccess = Value
-     OnPropertyChanged("UserAccess")
      _items = Nothing
+     OnPropertyChanged("UserAccess")
   End If
 End Set
 End Property
@@ -324,8 +324,8 @@ End Get
 Set(ByVal Value As String)
   If (_instructions Is Nothing AndAlso Value IsNot Nothing) OrElse ((Value IsNot Nothing AndAlso Not _instructions.Equals(Value)) OrElse (Value Is Nothing AndAlso _instructions IsNot Nothing)) Then
      _instructions = Value
-     OnPropertyChanged("Instructions")
      _items = Nothing
+     OnPropertyChanged("Instructions")
   End If
 End Set
 End Property
@@ -338,8 +338,8 @@ End Get
 Set(ByVal Value As String)
   If (_fileName Is Nothing AndAlso Value IsNot Nothing) OrElse ((Value IsNot Nothing AndAlso Not _fileName.Equals(Value)) OrElse (Value Is Nothing AndAlso _fileName IsNot Nothing)) Then
      _fileName = Value
-     OnPropertyChanged("FileName")
      _items = Nothing
+     OnPropertyChanged("FileName")
   End If
 End Set
 End Property
@@ -352,8 +352,8 @@ End Get
 Set(ByVal Value As String)
   If (_frequency Is Nothing AndAlso Value IsNot Nothing) OrElse ((Value IsNot Nothing AndAlso Not _frequency.Equals(Value)) OrElse (Value Is Nothing AndAlso _frequency IsNot Nothing)) Then
      _frequency = Value
-     OnPropertyChanged("Frequency")
      _items = Nothing
+     OnPropertyChanged("Frequency")
   End If
 End Set
 End Property
@@ -366,8 +366,8 @@ End Get
 Set(ByVal Value As Boolean)
   If (CObj(_active) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not _active.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(_active) IsNot Nothing)) Then
      _active = Value
-     OnPropertyChanged("Active")
      _items = Nothing
+     OnPropertyChanged("Active")
   End If
 End Set
 End Property
@@ -380,8 +380,8 @@ End Get
 Set(ByVal Value As Boolean)
   If (CObj(_businessCalendar) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not _businessCalendar.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(_businessCalendar) IsNot Nothing)) Then
      _businessCalendar = Value
-     OnPropertyChanged("BusinessCalendar")
      _items = Nothing
+     OnPropertyChanged("BusinessCalendar")
   End If
 End Set
 End Property
@@ -394,8 +394,8 @@ End Get
 Set(ByVal Value As Boolean)
   If (CObj(_checkExportStatus) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not _checkExportStatus.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(_checkExportStatus) IsNot Nothing)) Then
      _checkExportStatus = Value
-     OnPropertyChanged("CheckExportStatus")
      _items = Nothing
+     OnPropertyChanged("CheckExportStatus")
   End If
 End Set
 End Property
@@ -408,8 +408,8 @@ End Get
 Set(ByVal Value As String)
   If (_serviceMethod Is Nothing AndAlso Value IsNot Nothing) OrElse ((Value IsNot Nothing AndAlso Not _serviceMethod.Equals(Value)) OrElse (Value Is Nothing AndAlso _serviceMethod IsNot Nothing)) Then
      _serviceMethod = Value
-     OnPropertyChanged("ServiceMethod")
      _items = Nothing
+     OnPropertyChanged("ServiceMethod")
   End If
 End Set
 End Property
@@ -422,8 +422,8 @@ End Get
 Set(ByVal Value As Boolean)
   If (CObj(_periodEndDateInFilename) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not _periodEndDateInFilename.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(_periodEndDateInFilename) IsNot Nothing)) Then
      _periodEndDateInFilename = Value
-     OnPropertyChanged("PeriodEndDateInFilename")
      _items = Nothing
+     OnPropertyChanged("PeriodEndDateInFilename")
   End If
 End Set
 End Property
@@ -436,8 +436,8 @@ End Get
 Set(ByVal Value As Long)
   If (CObj(_highWatermark) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not _highWatermark.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(_highWatermark) IsNot Nothing)) Then
      _highWatermark = Value
-     OnPropertyChanged("HighWatermark")
      _items = Nothing
+     OnPropertyChanged("HighWatermark")
   End If
 End Set
 End Property
@@ -454,8 +454,8 @@ End Get
 Set(ByVal Value As Integer)
   If (CObj(_limitPerFile) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not _limitPerFile.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(_limitPerFile) IsNot Nothing)) Then
      _limitPerFile = Value
-     OnPropertyChanged("LimitPerFile")
      _items = Nothing
+     OnPropertyChanged("LimitPerFile")
   End If
 End Set
 End Property

@@ -86,8 +86,8 @@ Public Class XSLTQueueExport
             If Not _xSLTQueueExportID.HasValue AndAlso Value.HasValue OrElse _
                 _xSLTQueueExportID.HasValue AndAlso Not _xSLTQueueExportID.Value.Equals(Value) Then
                 _xSLTQueueExportID = Value
-                OnPropertyChanged("XSLTQueueExportID")
                 _items = Nothing
+                OnPropertyChanged("XSLTQueueExportID")
             End If
         End Set
     End Property
@@ -104,8 +104,8 @@ Public Class XSLTQueueExport
             ' the fields. An unchanged value neither notifies nor clears.
             If _xSLTExportTaskID <> Value Then
                 _xSLTExportTaskID = Value
-                OnPropertyChanged("XSLTExportTaskID")
                 _items = Nothing
+                OnPropertyChanged("XSLTExportTaskID")
             End If
         End Set
     End Property
@@ -120,8 +120,8 @@ Public Class XSLTQueueExport
         Set(ByVal Value As Int64)
             If _entityID <> Value Then
                 _entityID = Value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -138,8 +138,8 @@ Public Class XSLTQueueExport
             ' counts as unchanged.
             If _businessDay <> Value Then
                 _businessDay = Value
-                OnPropertyChanged("BusinessDay")
                 _items = Nothing
+                OnPropertyChanged("BusinessDay")
             End If
         End Set
     End Property
@@ -155,8 +155,8 @@ Public Class XSLTQueueExport
             If Not _startDate.HasValue AndAlso Value.HasValue OrElse _
                 _startDate.HasValue AndAlso Not _startDate.Value.Equals(Value) Then
                 _startDate = Value
-                OnPropertyChanged("StartDate")
                 _items = Nothing
+                OnPropertyChanged("StartDate")
             End If
         End Set
     End Property
@@ -172,8 +172,8 @@ Public Class XSLTQueueExport
             If Not _endDate.HasValue AndAlso Value.HasValue OrElse _
                 _endDate.HasValue AndAlso Not _endDate.Value.Equals(Value) Then
                 _endDate = Value
-                OnPropertyChanged("EndDate")
                 _items = Nothing
+                OnPropertyChanged("EndDate")
             End If
         End Set
     End Property
@@ -193,8 +193,8 @@ Public Class XSLTQueueExport
                             (Value IsNot Nothing AndAlso Not _storeNumber.Equals(Value)) OrElse _
                             (Value Is Nothing AndAlso _storeNumber IsNot Nothing) Then
                 _storeNumber = Value
-                OnPropertyChanged("StoreNumber")
                 _items = Nothing
+                OnPropertyChanged("StoreNumber")
             End If
         End Set
     End Property
@@ -210,8 +210,8 @@ Public Class XSLTQueueExport
             If Not _entityLocalTime.HasValue AndAlso Value.HasValue OrElse _
                 _entityLocalTime.HasValue AndAlso Not _entityLocalTime.Value.Equals(Value) Then
                 _entityLocalTime = Value
-                OnPropertyChanged("EntityLocalTime")
                 _items = Nothing
+                OnPropertyChanged("EntityLocalTime")
             End If
         End Set
     End Property
@@ -227,8 +227,8 @@ Public Class XSLTQueueExport
             If Not _timeToExport.HasValue AndAlso Value.HasValue OrElse _
                 _timeToExport.HasValue AndAlso Not _timeToExport.Value.Equals(Value) Then
                 _timeToExport = Value
-                OnPropertyChanged("TimeToExport")
                 _items = Nothing
+                OnPropertyChanged("TimeToExport")
             End If
         End Set
     End Property
@@ -243,8 +243,8 @@ Public Class XSLTQueueExport
         Set(ByVal Value As Int16)
             If _retryCount <> Value Then
                 _retryCount = Value
-                OnPropertyChanged("RetryCount")
                 _items = Nothing
+                OnPropertyChanged("RetryCount")
             End If
         End Set
     End Property
@@ -259,8 +259,8 @@ Public Class XSLTQueueExport
         Set(ByVal Value As Int16)
             If _status <> Value Then
                 _status = Value
-                OnPropertyChanged("Status")
                 _items = Nothing
+                OnPropertyChanged("Status")
             End If
         End Set
     End Property
@@ -277,8 +277,8 @@ Public Class XSLTQueueExport
                             (Value IsNot Nothing AndAlso Not _comment.Equals(Value)) OrElse _
                             (Value Is Nothing AndAlso _comment IsNot Nothing) Then
                 _comment = Value
-                OnPropertyChanged("Comment")
                 _items = Nothing
+                OnPropertyChanged("Comment")
             End If
         End Set
     End Property
@@ -293,8 +293,8 @@ Public Class XSLTQueueExport
         Set(ByVal Value As DateTime)
             If _completeTime <> Value Then
                 _completeTime = Value
-                OnPropertyChanged("CompleteTime")
                 _items = Nothing
+                OnPropertyChanged("CompleteTime")
             End If
         End Set
     End Property
@@ -309,8 +309,8 @@ Public Class XSLTQueueExport
         Set(ByVal Value As Int16)
             If _entityOwnershipId <> Value Then
                 _entityOwnershipId = Value
-                OnPropertyChanged("EntityOwnershipId")
                 _items = Nothing
+                OnPropertyChanged("EntityOwnershipId")
             End If
         End Set
     End Property
@@ -325,8 +325,8 @@ Public Class XSLTQueueExport
         Set(ByVal Value As Int64)
             If _accSystemID <> Value Then
                 _accSystemID = Value
-                OnPropertyChanged("AccSystemID")
                 _items = Nothing
+                OnPropertyChanged("AccSystemID")
             End If
         End Set
     End Property
@@ -341,8 +341,8 @@ Public Class XSLTQueueExport
         Set(ByVal Value As Int64)
             If _exportEntityId <> Value Then
                 _exportEntityId = Value
-                OnPropertyChanged("ExportEntityId")
                 _items = Nothing
+                OnPropertyChanged("ExportEntityId")
             End If
         End Set
     End Property
@@ -358,8 +358,8 @@ Public Class XSLTQueueExport
             If Not _integerKey.HasValue AndAlso Value.HasValue OrElse _
                 _integerKey.HasValue AndAlso Not _integerKey.Value.Equals(Value) Then
                 _integerKey = Value
-                OnPropertyChanged("IntegerKey")
                 _items = Nothing
+                OnPropertyChanged("IntegerKey")
             End If
         End Set
     End Property
@@ -375,8 +375,8 @@ Public Class XSLTQueueExport
             If Not _longKey.HasValue AndAlso Value.HasValue OrElse _
                 _longKey.HasValue AndAlso Not _longKey.Value.Equals(Value) Then
                 _longKey = Value
-                OnPropertyChanged("LongKey")
                 _items = Nothing
+                OnPropertyChanged("LongKey")
             End If
         End Set
     End Property
@@ -393,8 +393,8 @@ Public Class XSLTQueueExport
                             (Value IsNot Nothing AndAlso Not _stringKey.Equals(Value)) OrElse _
                             (Value Is Nothing AndAlso _stringKey IsNot Nothing) Then
                 _stringKey = Value
-                OnPropertyChanged("StringKey")
                 _items = Nothing
+                OnPropertyChanged("StringKey")
             End If
         End Set
     End Property
@@ -409,8 +409,8 @@ Public Class XSLTQueueExport
         Set(ByVal Value As Int64)
             If _vendorID <> Value Then
                 _vendorID = Value
-                OnPropertyChanged("VendorID")
                 _items = Nothing
+                OnPropertyChanged("VendorID")
             End If
         End Set
     End Property
@@ -425,8 +425,8 @@ Public Class XSLTQueueExport
         Set(ByVal Value As Int32)
             If _eventID <> Value Then
                 _eventID = Value
-                OnPropertyChanged("EventID")
                 _items = Nothing
+                OnPropertyChanged("EventID")
             End If
         End Set
     End Property
@@ -443,8 +443,8 @@ Public Class XSLTQueueExport
                             (Value IsNot Nothing AndAlso Not _eventName.Equals(Value)) OrElse _
                             (Value Is Nothing AndAlso _eventName IsNot Nothing) Then
                 _eventName = Value
-                OnPropertyChanged("EventName")
                 _items = Nothing
+                OnPropertyChanged("EventName")
             End If
         End Set
     End Property

@@ -105,11 +105,11 @@ Public Class XSLTExportTask
             ' keep the whole sequence, or Items will keep reporting the old value.
             If (Not _taskNameId.Equals(value)) Then
                 _taskNameId = value
-                OnPropertyChanged("TaskNameId")
                 ' This clears the dictionary that Items builds, so the next read of Items rebuilds
                 ' it from the fields. Without this line, Items would keep the value it held before
                 ' this assignment.
                 _items = Nothing
+                OnPropertyChanged("TaskNameId")
             End If
         End Set
     End Property
@@ -127,8 +127,8 @@ Public Class XSLTExportTask
             ' TaskName. Every string property below uses this same test.
             If (_taskName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _taskName.Equals(value)) OrElse (value Is Nothing AndAlso _taskName IsNot Nothing) Then
                 _taskName = value
-                OnPropertyChanged("TaskName")
                 _items = Nothing
+                OnPropertyChanged("TaskName")
             End If
         End Set
     End Property
@@ -140,8 +140,8 @@ Public Class XSLTExportTask
         Set(value As String)
             If (_taskDescription Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _taskDescription.Equals(value)) OrElse (value Is Nothing AndAlso _taskDescription IsNot Nothing) Then
                 _taskDescription = value
-                OnPropertyChanged("TaskDescription")
                 _items = Nothing
+                OnPropertyChanged("TaskDescription")
             End If
         End Set
     End Property
@@ -153,8 +153,8 @@ Public Class XSLTExportTask
         Set(value As String)
             If (_exportDestination Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _exportDestination.Equals(value)) OrElse (value Is Nothing AndAlso _exportDestination IsNot Nothing) Then
                 _exportDestination = value
-                OnPropertyChanged("ExportDestination")
                 _items = Nothing
+                OnPropertyChanged("ExportDestination")
             End If
         End Set
     End Property
@@ -166,8 +166,8 @@ Public Class XSLTExportTask
         Set(value As Boolean)
             If (Not _exportMissingDays.Equals(value)) Then
                 _exportMissingDays = value
-                OnPropertyChanged("ExportMissingDays")
                 _items = Nothing
+                OnPropertyChanged("ExportMissingDays")
             End If
         End Set
     End Property
@@ -179,8 +179,8 @@ Public Class XSLTExportTask
         Set(value As Boolean)
             If (Not _concatenation.Equals(value)) Then
                 _concatenation = value
-                OnPropertyChanged("Concatenation")
                 _items = Nothing
+                OnPropertyChanged("Concatenation")
             End If
         End Set
     End Property
@@ -192,8 +192,8 @@ Public Class XSLTExportTask
         Set(value As Int64)
             If (Not _concatenationXSLTManagerID.Equals(value)) Then
                 _concatenationXSLTManagerID = value
-                OnPropertyChanged("ConcatenationXSLTManagerID")
                 _items = Nothing
+                OnPropertyChanged("ConcatenationXSLTManagerID")
             End If
         End Set
     End Property
@@ -205,8 +205,8 @@ Public Class XSLTExportTask
         Set(value As String)
             If (_concatenationFileName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _concatenationFileName.Equals(value)) OrElse (value Is Nothing AndAlso _concatenationFileName IsNot Nothing) Then
                 _concatenationFileName = value
-                OnPropertyChanged("ConcatenationFileName")
                 _items = Nothing
+                OnPropertyChanged("ConcatenationFileName")
             End If
         End Set
     End Property
@@ -218,8 +218,8 @@ Public Class XSLTExportTask
         Set(value As Boolean)
             If (Not _compression.Equals(value)) Then
                 _compression = value
-                OnPropertyChanged("Compression")
                 _items = Nothing
+                OnPropertyChanged("Compression")
             End If
         End Set
     End Property
@@ -231,8 +231,8 @@ Public Class XSLTExportTask
         Set(value As String)
             If (_compressionFileName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _compressionFileName.Equals(value)) OrElse (value Is Nothing AndAlso _compressionFileName IsNot Nothing) Then
                 _compressionFileName = value
-                OnPropertyChanged("CompressionFileName")
                 _items = Nothing
+                OnPropertyChanged("CompressionFileName")
             End If
         End Set
     End Property
@@ -244,8 +244,8 @@ Public Class XSLTExportTask
         Set(value As Boolean)
             If (Not _confirmationSuccess.Equals(value)) Then
                 _confirmationSuccess = value
-                OnPropertyChanged("ConfirmationSuccess")
                 _items = Nothing
+                OnPropertyChanged("ConfirmationSuccess")
             End If
         End Set
     End Property
@@ -257,8 +257,8 @@ Public Class XSLTExportTask
         Set(value As String)
             If (_confirmationSuccessFileName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _confirmationSuccessFileName.Equals(value)) OrElse (value Is Nothing AndAlso _confirmationSuccessFileName IsNot Nothing) Then
                 _confirmationSuccessFileName = value
-                OnPropertyChanged("ConfirmationSuccessFileName")
                 _items = Nothing
+                OnPropertyChanged("ConfirmationSuccessFileName")
             End If
         End Set
     End Property
@@ -270,8 +270,8 @@ Public Class XSLTExportTask
         Set(value As Boolean)
             If (Not _confirmationError.Equals(value)) Then
                 _confirmationError = value
-                OnPropertyChanged("ConfirmationError")
                 _items = Nothing
+                OnPropertyChanged("ConfirmationError")
             End If
         End Set
     End Property
@@ -283,8 +283,8 @@ Public Class XSLTExportTask
         Set(value As String)
             If (_confirmationErrorFileName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _confirmationErrorFileName.Equals(value)) OrElse (value Is Nothing AndAlso _confirmationErrorFileName IsNot Nothing) Then
                 _confirmationErrorFileName = value
-                OnPropertyChanged("ConfirmationErrorFileName")
                 _items = Nothing
+                OnPropertyChanged("ConfirmationErrorFileName")
             End If
         End Set
     End Property
@@ -296,8 +296,8 @@ Public Class XSLTExportTask
         Set(value As Boolean)
             If (Not _createEmptyFiles.Equals(value)) Then
                 _createEmptyFiles = value
-                OnPropertyChanged("CreateEmptyFiles")
                 _items = Nothing
+                OnPropertyChanged("CreateEmptyFiles")
             End If
         End Set
     End Property
@@ -309,8 +309,8 @@ Public Class XSLTExportTask
         Set(value As Boolean)
             If (Not _archiveAfterSent.Equals(value)) Then
                 _archiveAfterSent = value
-                OnPropertyChanged("ArchiveAfterSent")
                 _items = Nothing
+                OnPropertyChanged("ArchiveAfterSent")
             End If
         End Set
     End Property
@@ -322,8 +322,8 @@ Public Class XSLTExportTask
         Set(value As Boolean)
             If (Not _autoStart.Equals(value)) Then
                 _autoStart = value
-                OnPropertyChanged("AutoStart")
                 _items = Nothing
+                OnPropertyChanged("AutoStart")
             End If
         End Set
     End Property
@@ -335,8 +335,8 @@ Public Class XSLTExportTask
         Set(value As Boolean)
             If (Not _exportAllPendingDays.Equals(value)) Then
                 _exportAllPendingDays = value
-                OnPropertyChanged("ExportAllPendingDays")
                 _items = Nothing
+                OnPropertyChanged("ExportAllPendingDays")
             End If
         End Set
     End Property
@@ -348,8 +348,8 @@ Public Class XSLTExportTask
         Set(value As Date)
             If (Not _exportStartDate.Equals(value)) Then
                 _exportStartDate = value
-                OnPropertyChanged("ExportStartDate")
                 _items = Nothing
+                OnPropertyChanged("ExportStartDate")
             End If
         End Set
     End Property
@@ -361,8 +361,8 @@ Public Class XSLTExportTask
         Set(value As Date)
             If (Not _exportEndDate.Equals(value)) Then
                 _exportEndDate = value
-                OnPropertyChanged("ExportEndDate")
                 _items = Nothing
+                OnPropertyChanged("ExportEndDate")
             End If
         End Set
     End Property
@@ -374,8 +374,8 @@ Public Class XSLTExportTask
         Set(value As Boolean)
             If (Not _useManagerFrequency.Equals(value)) Then
                 _useManagerFrequency = value
-                OnPropertyChanged("UseManagerFrequency")
                 _items = Nothing
+                OnPropertyChanged("UseManagerFrequency")
             End If
         End Set
     End Property
@@ -387,8 +387,8 @@ Public Class XSLTExportTask
         Set(value As Boolean)
             If (Not _concatenateAll.Equals(value)) Then
                 _concatenateAll = value
-                OnPropertyChanged("ConcatenateAll")
                 _items = Nothing
+                OnPropertyChanged("ConcatenateAll")
             End If
         End Set
     End Property
@@ -400,8 +400,8 @@ Public Class XSLTExportTask
         Set(value As Int64)
             If (Not _concatenateAllXSLTManagerID.Equals(value)) Then
                 _concatenateAllXSLTManagerID = value
-                OnPropertyChanged("ConcatenateAllXSLTManagerID")
                 _items = Nothing
+                OnPropertyChanged("ConcatenateAllXSLTManagerID")
             End If
         End Set
     End Property
@@ -413,8 +413,8 @@ Public Class XSLTExportTask
         Set(value As String)
             If (_concatenateAllFileName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _concatenateAllFileName.Equals(value)) OrElse (value Is Nothing AndAlso _concatenateAllFileName IsNot Nothing) Then
                 _concatenateAllFileName = value
-                OnPropertyChanged("ConcatenateAllFileName")
                 _items = Nothing
+                OnPropertyChanged("ConcatenateAllFileName")
             End If
         End Set
     End Property
@@ -426,8 +426,8 @@ Public Class XSLTExportTask
         Set(value As Boolean)
             If (Not _compressAll.Equals(value)) Then
                 _compressAll = value
-                OnPropertyChanged("CompressAll")
                 _items = Nothing
+                OnPropertyChanged("CompressAll")
             End If
         End Set
     End Property
@@ -439,8 +439,8 @@ Public Class XSLTExportTask
         Set(value As String)
             If (_compressAllFileName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _compressAllFileName.Equals(value)) OrElse (value Is Nothing AndAlso _compressAllFileName IsNot Nothing) Then
                 _compressAllFileName = value
-                OnPropertyChanged("CompressAllFileName")
                 _items = Nothing
+                OnPropertyChanged("CompressAllFileName")
             End If
         End Set
     End Property
@@ -452,8 +452,8 @@ Public Class XSLTExportTask
         Set(value As Boolean)
             If (Not _exportCurrentDay.Equals(value)) Then
                 _exportCurrentDay = value
-                OnPropertyChanged("ExportCurrentDay")
                 _items = Nothing
+                OnPropertyChanged("ExportCurrentDay")
             End If
         End Set
     End Property
@@ -465,8 +465,8 @@ Public Class XSLTExportTask
         Set(value As Boolean)
             If (Not _overwriteExistingFiles.Equals(value)) Then
                 _overwriteExistingFiles = value
-                OnPropertyChanged("OverwriteExistingFiles")
                 _items = Nothing
+                OnPropertyChanged("OverwriteExistingFiles")
             End If
         End Set
     End Property
@@ -478,8 +478,8 @@ Public Class XSLTExportTask
         Set(value As Boolean)
             If (Not _periodEndDateInFilename.Equals(value)) Then
                 _periodEndDateInFilename = value
-                OnPropertyChanged("PeriodEndDateInFilename")
                 _items = Nothing
+                OnPropertyChanged("PeriodEndDateInFilename")
             End If
         End Set
     End Property
@@ -491,8 +491,8 @@ Public Class XSLTExportTask
         Set(value As Int16)
             If (Not _queueMessageType.Equals(value)) Then
                 _queueMessageType = value
-                OnPropertyChanged("QueueMessageType")
                 _items = Nothing
+                OnPropertyChanged("QueueMessageType")
             End If
         End Set
     End Property
@@ -504,8 +504,8 @@ Public Class XSLTExportTask
         Set(value As Int16)
             If (Not _queueMessageRetry.Equals(value)) Then
                 _queueMessageRetry = value
-                OnPropertyChanged("QueueMessageRetry")
                 _items = Nothing
+                OnPropertyChanged("QueueMessageRetry")
             End If
         End Set
     End Property
@@ -517,8 +517,8 @@ Public Class XSLTExportTask
         Set(value As Int32)
             If (Not _queueMessageRetryInterval.Equals(value)) Then
                 _queueMessageRetryInterval = value
-                OnPropertyChanged("QueueMessageRetryInterval")
                 _items = Nothing
+                OnPropertyChanged("QueueMessageRetryInterval")
             End If
         End Set
     End Property
@@ -530,8 +530,8 @@ Public Class XSLTExportTask
         Set(value As Int32)
             If (Not _queueMessageDelay.Equals(value)) Then
                 _queueMessageDelay = value
-                OnPropertyChanged("QueueMessageDelay")
                 _items = Nothing
+                OnPropertyChanged("QueueMessageDelay")
             End If
         End Set
     End Property
@@ -543,8 +543,8 @@ Public Class XSLTExportTask
         Set(value As Boolean)
             If (Not _runFromExportQueue.Equals(value)) Then
                 _runFromExportQueue = value
-                OnPropertyChanged("RunFromExportQueue")
                 _items = Nothing
+                OnPropertyChanged("RunFromExportQueue")
             End If
         End Set
     End Property
@@ -556,8 +556,8 @@ Public Class XSLTExportTask
         Set(value As Int16)
             If (Not _exportDateRangeType.Equals(value)) Then
                 _exportDateRangeType = value
-                OnPropertyChanged("ExportDateRangeType")
                 _items = Nothing
+                OnPropertyChanged("ExportDateRangeType")
             End If
         End Set
     End Property
@@ -569,8 +569,8 @@ Public Class XSLTExportTask
         Set(value As Int64)
             If (Not _exportEntityID.Equals(value)) Then
                 _exportEntityID = value
-                OnPropertyChanged("ExportEntityID")
                 _items = Nothing
+                OnPropertyChanged("ExportEntityID")
             End If
         End Set
     End Property
@@ -582,8 +582,8 @@ Public Class XSLTExportTask
         Set(value As Int64)
             If (Not _accSystemID.Equals(value)) Then
                 _accSystemID = value
-                OnPropertyChanged("AccSystemID")
                 _items = Nothing
+                OnPropertyChanged("AccSystemID")
             End If
         End Set
     End Property
@@ -595,8 +595,8 @@ Public Class XSLTExportTask
         Set(value As Int16)
             If (Not _entityOwnershipID.Equals(value)) Then
                 _entityOwnershipID = value
-                OnPropertyChanged("EntityOwnershipID")
                 _items = Nothing
+                OnPropertyChanged("EntityOwnershipID")
             End If
         End Set
     End Property
@@ -608,8 +608,8 @@ Public Class XSLTExportTask
         Set(value As Boolean)
             If (Not _validateExportRule.Equals(value)) Then
                 _validateExportRule = value
-                OnPropertyChanged("ValidateExportRule")
                 _items = Nothing
+                OnPropertyChanged("ValidateExportRule")
             End If
         End Set
     End Property
@@ -621,8 +621,8 @@ Public Class XSLTExportTask
         Set(value As String)
             If (_exportRuleName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _exportRuleName.Equals(value)) OrElse (value Is Nothing AndAlso _exportRuleName IsNot Nothing) Then
                 _exportRuleName = value
-                OnPropertyChanged("ExportRuleName")
                 _items = Nothing
+                OnPropertyChanged("ExportRuleName")
             End If
         End Set
     End Property
@@ -634,8 +634,8 @@ Public Class XSLTExportTask
         Set(value As Boolean)
             If (Not _overwriteQueueMessage.Equals(value)) Then
                 _overwriteQueueMessage = value
-                OnPropertyChanged("OverwriteQueueMessage")
                 _items = Nothing
+                OnPropertyChanged("OverwriteQueueMessage")
             End If
         End Set
     End Property
@@ -647,8 +647,8 @@ Public Class XSLTExportTask
         Set(value As Boolean)
             If (Not _exportNonTradingDay.Equals(value)) Then
                 _exportNonTradingDay = value
-                OnPropertyChanged("ExportNonTradingDay")
                 _items = Nothing
+                OnPropertyChanged("ExportNonTradingDay")
             End If
         End Set
     End Property
@@ -660,8 +660,8 @@ Public Class XSLTExportTask
         Set(value As Int32)
             If (Not _integerKey.Equals(value)) Then
                 _integerKey = value
-                OnPropertyChanged("IntegerKey")
                 _items = Nothing
+                OnPropertyChanged("IntegerKey")
             End If
         End Set
     End Property
@@ -673,8 +673,8 @@ Public Class XSLTExportTask
         Set(value As Int64)
             If (Not _longKey.Equals(value)) Then
                 _longKey = value
-                OnPropertyChanged("LongKey")
                 _items = Nothing
+                OnPropertyChanged("LongKey")
             End If
         End Set
     End Property
@@ -686,8 +686,8 @@ Public Class XSLTExportTask
         Set(value As String)
             If (_stringKey Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _stringKey.Equals(value)) OrElse (value Is Nothing AndAlso _stringKey IsNot Nothing) Then
                 _stringKey = value
-                OnPropertyChanged("StringKey")
                 _items = Nothing
+                OnPropertyChanged("StringKey")
             End If
         End Set
     End Property
@@ -699,8 +699,8 @@ Public Class XSLTExportTask
         Set(value As Boolean)
             If (Not _dontRunBeforeStoreClose.Equals(value)) Then
                 _dontRunBeforeStoreClose = value
-                OnPropertyChanged("DontRunBeforeStoreClose")
                 _items = Nothing
+                OnPropertyChanged("DontRunBeforeStoreClose")
             End If
         End Set
     End Property
@@ -712,8 +712,8 @@ Public Class XSLTExportTask
         Set(value As Boolean)
             If (Not _availableInMxConnect.Equals(value)) Then
                 _availableInMxConnect = value
-                OnPropertyChanged("AvailableInMxConnect")
                 _items = Nothing
+                OnPropertyChanged("AvailableInMxConnect")
             End If
         End Set
     End Property
@@ -725,8 +725,8 @@ Public Class XSLTExportTask
         Set(value As Boolean)
             If (Not _combineEntity.Equals(value)) Then
                 _combineEntity = value
-                OnPropertyChanged("CombineEntity")
                 _items = Nothing
+                OnPropertyChanged("CombineEntity")
             End If
         End Set
     End Property
@@ -738,8 +738,8 @@ Public Class XSLTExportTask
         Set(value As String)
             If (_combineStoreCustomFileName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _combineStoreCustomFileName.Equals(value)) OrElse (value Is Nothing AndAlso _combineStoreCustomFileName IsNot Nothing) Then
                 _combineStoreCustomFileName = value
-                OnPropertyChanged("CombineStoreCustomFileName")
                 _items = Nothing
+                OnPropertyChanged("CombineStoreCustomFileName")
             End If
         End Set
     End Property
@@ -751,8 +751,8 @@ Public Class XSLTExportTask
         Set(value As Int32)
             If (Not _runOnQueueNumber.Equals(value)) Then
                 _runOnQueueNumber = value
-                OnPropertyChanged("RunOnQueueNumber")
                 _items = Nothing
+                OnPropertyChanged("RunOnQueueNumber")
             End If
         End Set
     End Property
@@ -767,8 +767,8 @@ Public Class XSLTExportTask
             ' Nothing to Nothing raises nothing.
             If (Not _runningOnQueueNumber.Equals(value)) Then
                 _runningOnQueueNumber = value
-                OnPropertyChanged("RunningOnQueueNumber")
                 _items = Nothing
+                OnPropertyChanged("RunningOnQueueNumber")
             End If
         End Set
     End Property
@@ -780,8 +780,8 @@ Public Class XSLTExportTask
         Set(value As Int32)
             If (Not _queueMessagePriority.Equals(value)) Then
                 _queueMessagePriority = value
-                OnPropertyChanged("QueueMessagePriority")
                 _items = Nothing
+                OnPropertyChanged("QueueMessagePriority")
             End If
         End Set
     End Property
@@ -793,8 +793,8 @@ Public Class XSLTExportTask
         Set(value As Int64)
             If (Not _vendorID.Equals(value)) Then
                 _vendorID = value
-                OnPropertyChanged("VendorID")
                 _items = Nothing
+                OnPropertyChanged("VendorID")
             End If
         End Set
     End Property
@@ -806,8 +806,8 @@ Public Class XSLTExportTask
         Set(value As Boolean)
             If (Not _performValidationBeforeQueueMessageCreated.Equals(value)) Then
                 _performValidationBeforeQueueMessageCreated = value
-                OnPropertyChanged("PerformValidationBeforeQueueMessageCreated")
                 _items = Nothing
+                OnPropertyChanged("PerformValidationBeforeQueueMessageCreated")
             End If
         End Set
     End Property

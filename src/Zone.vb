@@ -125,8 +125,8 @@ Set(ByVal Value As Integer)
   ' raised.
   If (CObj(_zoneId) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not _zoneId.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(_zoneId) IsNot Nothing)) Then
      _zoneId = Value
-     OnPropertyChanged("ZoneId")
      _items = Nothing
+     OnPropertyChanged("ZoneId")
   End If
 End Set
 End Property
@@ -140,8 +140,8 @@ Set(ByVal Value As String)
   ' String comparison is ordinal and handles Nothing on either side.
   If (_zone Is Nothing AndAlso Value IsNot Nothing) OrElse ((Value IsNot Nothing AndAlso Not _zone.Equals(Value)) OrElse (Value Is Nothing AndAlso _zone IsNot Nothing)) Then
      _zone = Value
-     OnPropertyChanged("Zone")
      _items = Nothing
+     OnPropertyChanged("Zone")
   End If
 End Set
 End Property
@@ -154,8 +154,8 @@ End Get
 Set(ByVal Value As String)
   If (_zoneType Is Nothing AndAlso Value IsNot Nothing) OrElse ((Value IsNot Nothing AndAlso Not _zoneType.Equals(Value)) OrElse (Value Is Nothing AndAlso _zoneType IsNot Nothing)) Then
      _zoneType = Value
-     OnPropertyChanged("ZoneType")
      _items = Nothing
+     OnPropertyChanged("ZoneType")
   End If
 End Set
 End Property
@@ -168,8 +168,8 @@ End Get
 Set(ByVal Value As Integer)
   If (CObj(_zoneTypeId) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse ((CObj(Value) IsNot Nothing AndAlso Not _zoneTypeId.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(_zoneTypeId) IsNot Nothing)) Then
      _zoneTypeId = Value
-     OnPropertyChanged("ZoneTypeId")
      _items = Nothing
+     OnPropertyChanged("ZoneTypeId")
   End If
 End Set
 End Property
@@ -182,8 +182,8 @@ End Get
 Set(ByVal Value As String)
   If (_zoneExtRef Is Nothing AndAlso Value IsNot Nothing) OrElse ((Value IsNot Nothing AndAlso Not _zoneExtRef.Equals(Value)) OrElse (Value Is Nothing AndAlso _zoneExtRef IsNot Nothing)) Then
      _zoneExtRef = Value
-     OnPropertyChanged("ZoneExtRef")
      _items = Nothing
+     OnPropertyChanged("ZoneExtRef")
   End If
 End Set
 End Property

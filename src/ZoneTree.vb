@@ -52,8 +52,8 @@ Public Class ZoneTree
             ' and clears the Items cache.
             If (CObj(_nodeKey) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _nodeKey.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_nodeKey) IsNot Nothing)) Then
                 _nodeKey = value
-                OnPropertyChanged("NodeKey")
                 _items = Nothing
+                OnPropertyChanged("NodeKey")
             End If
         End Set
     End Property
@@ -65,8 +65,8 @@ Public Class ZoneTree
         Set(ByVal value As [String])
             If (_nodeValue Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _nodeValue.Equals(value)) OrElse (value Is Nothing AndAlso _nodeValue IsNot Nothing)) Then
                 _nodeValue = value
-                OnPropertyChanged("NodeValue")
                 _items = Nothing
+                OnPropertyChanged("NodeValue")
             End If
         End Set
     End Property
@@ -78,8 +78,8 @@ Public Class ZoneTree
         Set(ByVal value As Long)
             If (CObj(_nodeType) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _nodeType.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_nodeType) IsNot Nothing)) Then
                 _nodeType = value
-                OnPropertyChanged("NodeType")
                 _items = Nothing
+                OnPropertyChanged("NodeType")
             End If
         End Set
     End Property
@@ -94,8 +94,8 @@ Public Class ZoneTree
             ' two values.
             If (CObj(_parentNodeKey) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _parentNodeKey.Equals(CObj(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_parentNodeKey) IsNot Nothing)) Then
                 _parentNodeKey = value
-                OnPropertyChanged("ParentNodeKey")
                 _items = Nothing
+                OnPropertyChanged("ParentNodeKey")
             End If
         End Set
     End Property

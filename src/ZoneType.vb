@@ -35,8 +35,8 @@ Public Class ZoneType
             ' changes.
             If Not _zoneTypeId.Equals(value) Then
                 _zoneTypeId = value
-                OnPropertyChanged("ZoneTypeId")
                 _items = Nothing
+                OnPropertyChanged("ZoneTypeId")
             End If
         End Set
     End Property
@@ -51,8 +51,8 @@ Public Class ZoneType
             ' case-sensitive.
             If (_zoneType Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _zoneType.Equals(value)) OrElse (value Is Nothing AndAlso _zoneType IsNot Nothing) Then
                 _zoneType = value
-                OnPropertyChanged("ZoneType")
                 _items = Nothing
+                OnPropertyChanged("ZoneType")
             End If
         End Set
     End Property
@@ -64,8 +64,8 @@ Public Class ZoneType
         Set(ByVal value As String)
             If (_zoneCategory Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _zoneCategory.Equals(value)) OrElse (value Is Nothing AndAlso _zoneCategory IsNot Nothing) Then
                 _zoneCategory = value
-                OnPropertyChanged("ZoneCategory")
                 _items = Nothing
+                OnPropertyChanged("ZoneCategory")
             End If
         End Set
     End Property
@@ -77,8 +77,8 @@ Public Class ZoneType
         Set(ByVal value As String)
             If (_displayName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _displayName.Equals(value)) OrElse (value Is Nothing AndAlso _displayName IsNot Nothing) Then
                 _displayName = value
-                OnPropertyChanged("DisplayName")
                 _items = Nothing
+                OnPropertyChanged("DisplayName")
             End If
         End Set
     End Property
@@ -94,8 +94,8 @@ Public Class ZoneType
         Set(ByVal value As Integer)
             If Not _isAutoZone.Equals(value) Then
                 _isAutoZone = value
-                OnPropertyChanged("IsAutoZone")
                 _items = Nothing
+                OnPropertyChanged("IsAutoZone")
             End If
         End Set
     End Property
@@ -107,8 +107,8 @@ Public Class ZoneType
         Set(ByVal value As Integer)
             If Not _zoneTypeExtRef.Equals(value) Then
                 _zoneTypeExtRef = value
-                OnPropertyChanged("ZoneTypeExtRef")
                 _items = Nothing
+                OnPropertyChanged("ZoneTypeExtRef")
             End If
         End Set
     End Property

@@ -26,11 +26,11 @@ Partial Public Class Entity
                 _aBN = Value
                 ' The name passed matches the property name exactly. Renaming one without the
                 ' other leaves listeners watching a name that is never raised.
-                OnPropertyChanged("ABN")
-                ' _items is cleared only on a real change, and only after OnPropertyChanged
-                ' returns. Code run by the notification still finds the old _items, and a
+                ' _items is cleared only on a real change, and before OnPropertyChanged
+                ' runs. Code run by the notification sees the new values in Items, and a
                 ' "nothing changed" path leaves the cache as it was.
                 _items = Nothing
+                OnPropertyChanged("ABN")
             End If
         End Set
     End Property
@@ -51,8 +51,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _legalOwner = Value
-                OnPropertyChanged("LegalOwner")
                 _items = Nothing
+                OnPropertyChanged("LegalOwner")
             End If
         End Set
     End Property
@@ -74,8 +74,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _firstName = Value
-                OnPropertyChanged("FirstName")
                 _items = Nothing
+                OnPropertyChanged("FirstName")
             End If
         End Set
     End Property
@@ -94,8 +94,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _lastName = Value
-                OnPropertyChanged("LastName")
                 _items = Nothing
+                OnPropertyChanged("LastName")
             End If
         End Set
     End Property
@@ -116,8 +116,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _contact_Phone = Value
-                OnPropertyChanged("Contact_Phone")
                 _items = Nothing
+                OnPropertyChanged("Contact_Phone")
             End If
         End Set
     End Property
@@ -136,8 +136,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _contact_Fax = Value
-                OnPropertyChanged("Contact_Fax")
                 _items = Nothing
+                OnPropertyChanged("Contact_Fax")
             End If
         End Set
     End Property
@@ -158,8 +158,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _contact_Email = Value
-                OnPropertyChanged("Contact_Email")
                 _items = Nothing
+                OnPropertyChanged("Contact_Email")
             End If
         End Set
     End Property
@@ -178,8 +178,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _contact_Mobile = Value
-                OnPropertyChanged("Contact_Mobile")
                 _items = Nothing
+                OnPropertyChanged("Contact_Mobile")
             End If
         End Set
     End Property
@@ -200,8 +200,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _firstName1 = Value
-                OnPropertyChanged("FirstName1")
                 _items = Nothing
+                OnPropertyChanged("FirstName1")
             End If
         End Set
     End Property
@@ -222,8 +222,8 @@ Partial Public Class Entity
                 ' Written before the event, as in every setter here, so handlers read the new
                 ' value.
                 _lastName1 = Value
-                OnPropertyChanged("LastName1")
                 _items = Nothing
+                OnPropertyChanged("LastName1")
             End If
         End Set
     End Property
@@ -242,8 +242,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _contact_Phone1 = Value
-                OnPropertyChanged("Contact_Phone1")
                 _items = Nothing
+                OnPropertyChanged("Contact_Phone1")
             End If
         End Set
     End Property
@@ -262,8 +262,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _contact_Fax1 = Value
-                OnPropertyChanged("Contact_Fax1")
                 _items = Nothing
+                OnPropertyChanged("Contact_Fax1")
             End If
         End Set
     End Property
@@ -283,8 +283,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _contact_Email1 = Value
-                OnPropertyChanged("Contact_Email1")
                 _items = Nothing
+                OnPropertyChanged("Contact_Email1")
             End If
         End Set
     End Property
@@ -303,8 +303,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _contact_Mobile1 = Value
-                OnPropertyChanged("Contact_Mobile1")
                 _items = Nothing
+                OnPropertyChanged("Contact_Mobile1")
             End If
         End Set
     End Property
@@ -323,8 +323,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _firstName2 = Value
-                OnPropertyChanged("FirstName2")
                 _items = Nothing
+                OnPropertyChanged("FirstName2")
             End If
         End Set
     End Property
@@ -345,8 +345,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _lastName2 = Value
-                OnPropertyChanged("LastName2")
                 _items = Nothing
+                OnPropertyChanged("LastName2")
             End If
         End Set
     End Property
@@ -365,8 +365,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _contact_Phone2 = Value
-                OnPropertyChanged("Contact_Phone2")
                 _items = Nothing
+                OnPropertyChanged("Contact_Phone2")
             End If
         End Set
     End Property
@@ -385,8 +385,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _contact_Fax2 = Value
-                OnPropertyChanged("Contact_Fax2")
                 _items = Nothing
+                OnPropertyChanged("Contact_Fax2")
             End If
         End Set
     End Property
@@ -405,8 +405,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _contact_Email2 = Value
-                OnPropertyChanged("Contact_Email2")
                 _items = Nothing
+                OnPropertyChanged("Contact_Email2")
             End If
         End Set
     End Property
@@ -425,8 +425,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _contact_Mobile2 = Value
-                OnPropertyChanged("Contact_Mobile2")
                 _items = Nothing
+                OnPropertyChanged("Contact_Mobile2")
             End If
         End Set
     End Property
@@ -447,8 +447,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _firstName3 = Value
-                OnPropertyChanged("FirstName3")
                 _items = Nothing
+                OnPropertyChanged("FirstName3")
             End If
         End Set
     End Property
@@ -467,8 +467,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _lastName3 = Value
-                OnPropertyChanged("LastName3")
                 _items = Nothing
+                OnPropertyChanged("LastName3")
             End If
         End Set
     End Property
@@ -487,8 +487,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _contact_Phone3 = Value
-                OnPropertyChanged("Contact_Phone3")
                 _items = Nothing
+                OnPropertyChanged("Contact_Phone3")
             End If
         End Set
     End Property
@@ -507,8 +507,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _contact_Fax3 = Value
-                OnPropertyChanged("Contact_Fax3")
                 _items = Nothing
+                OnPropertyChanged("Contact_Fax3")
             End If
         End Set
     End Property
@@ -527,8 +527,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _contact_Email3 = Value
-                OnPropertyChanged("Contact_Email3")
                 _items = Nothing
+                OnPropertyChanged("Contact_Email3")
             End If
         End Set
     End Property
@@ -547,8 +547,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _contact_Mobile3 = Value
-                OnPropertyChanged("Contact_Mobile3")
                 _items = Nothing
+                OnPropertyChanged("Contact_Mobile3")
             End If
         End Set
     End Property
@@ -569,8 +569,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _openDate = Value
-                OnPropertyChanged("OpenDate")
                 _items = Nothing
+                OnPropertyChanged("OpenDate")
             End If
         End Set
     End Property
@@ -593,8 +593,8 @@ Partial Public Class Entity
                 ' Assigning Nothing to this DateTime passes DateTime.MinValue. If the field
                 ' already holds MinValue, the earlier branch returns and no event is raised.
                 _closeDate = Value
-                OnPropertyChanged("CloseDate")
                 _items = Nothing
+                OnPropertyChanged("CloseDate")
             End If
         End Set
     End Property
@@ -615,8 +615,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _distributorID = Value
-                OnPropertyChanged("DistributorID")
                 _items = Nothing
+                OnPropertyChanged("DistributorID")
             End If
         End Set
     End Property
@@ -636,8 +636,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _forecastNewStoreEstimateType = Value
-                OnPropertyChanged("ForecastNewStoreEstimateType")
                 _items = Nothing
+                OnPropertyChanged("ForecastNewStoreEstimateType")
             End If
         End Set
     End Property
@@ -658,8 +658,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _forecastSimilarStoreID = Value
-                OnPropertyChanged("ForecastSimilarStoreID")
                 _items = Nothing
+                OnPropertyChanged("ForecastSimilarStoreID")
             End If
         End Set
     End Property
@@ -680,8 +680,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _forecastNewStorePercent = Value
-                OnPropertyChanged("ForecastNewStorePercent")
                 _items = Nothing
+                OnPropertyChanged("ForecastNewStorePercent")
             End If
         End Set
     End Property
@@ -701,8 +701,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _forecastStoreForecastPercent = Value
-                OnPropertyChanged("ForecastStoreForecastPercent")
                 _items = Nothing
+                OnPropertyChanged("ForecastStoreForecastPercent")
             End If
         End Set
     End Property
@@ -722,8 +722,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _locationID = Value
-                OnPropertyChanged("LocationID")
                 _items = Nothing
+                OnPropertyChanged("LocationID")
             End If
         End Set
     End Property
@@ -743,8 +743,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _siteType = Value
-                OnPropertyChanged("SiteType")
                 _items = Nothing
+                OnPropertyChanged("SiteType")
             End If
         End Set
     End Property
@@ -764,8 +764,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _returnType = Value
-                OnPropertyChanged("ReturnType")
                 _items = Nothing
+                OnPropertyChanged("ReturnType")
             End If
         End Set
     End Property
@@ -786,8 +786,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _performForecast = Value
-                OnPropertyChanged("PerformForecast")
                 _items = Nothing
+                OnPropertyChanged("PerformForecast")
             End If
         End Set
     End Property
@@ -807,8 +807,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _royaltyModel = Value
-                OnPropertyChanged("RoyaltyModel")
                 _items = Nothing
+                OnPropertyChanged("RoyaltyModel")
             End If
         End Set
     End Property
@@ -828,8 +828,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _principalRoyalty = Value
-                OnPropertyChanged("PrincipalRoyalty")
                 _items = Nothing
+                OnPropertyChanged("PrincipalRoyalty")
             End If
         End Set
     End Property
@@ -849,8 +849,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _payNote = Value
-                OnPropertyChanged("PayNote")
                 _items = Nothing
+                OnPropertyChanged("PayNote")
             End If
         End Set
     End Property
@@ -870,8 +870,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _payFeesInstruction = Value
-                OnPropertyChanged("PayFeesInstruction")
                 _items = Nothing
+                OnPropertyChanged("PayFeesInstruction")
             End If
         End Set
     End Property
@@ -891,8 +891,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _payAdFundInstruction = Value
-                OnPropertyChanged("PayAdFundInstruction")
                 _items = Nothing
+                OnPropertyChanged("PayAdFundInstruction")
             End If
         End Set
     End Property
@@ -913,8 +913,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _includeInStoreSales = Value
-                OnPropertyChanged("IncludeInStoreSales")
                 _items = Nothing
+                OnPropertyChanged("IncludeInStoreSales")
             End If
         End Set
     End Property
@@ -935,8 +935,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _incldeInPurchaseReports = Value
-                OnPropertyChanged("IncldeInPurchaseReports")
                 _items = Nothing
+                OnPropertyChanged("IncldeInPurchaseReports")
             End If
         End Set
     End Property
@@ -956,8 +956,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _includeInBudgetReports = Value
-                OnPropertyChanged("IncludeInBudgetReports")
                 _items = Nothing
+                OnPropertyChanged("IncludeInBudgetReports")
             End If
         End Set
     End Property
@@ -977,8 +977,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _includeInManageReports = Value
-                OnPropertyChanged("IncludeInManageReports")
                 _items = Nothing
+                OnPropertyChanged("IncludeInManageReports")
             End If
         End Set
     End Property
@@ -998,8 +998,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _useGPManager = Value
-                OnPropertyChanged("UseGPManager")
                 _items = Nothing
+                OnPropertyChanged("UseGPManager")
             End If
         End Set
     End Property
@@ -1019,8 +1019,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _useSpeedOfService = Value
-                OnPropertyChanged("UseSpeedOfService")
                 _items = Nothing
+                OnPropertyChanged("UseSpeedOfService")
             End If
         End Set
     End Property
@@ -1041,8 +1041,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _openTime = Value
-                OnPropertyChanged("OpenTime")
                 _items = Nothing
+                OnPropertyChanged("OpenTime")
             End If
         End Set
     End Property
@@ -1063,8 +1063,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _closeTime = Value
-                OnPropertyChanged("CloseTime")
                 _items = Nothing
+                OnPropertyChanged("CloseTime")
             End If
         End Set
     End Property
@@ -1084,8 +1084,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _openSegment = Value
-                OnPropertyChanged("OpenSegment")
                 _items = Nothing
+                OnPropertyChanged("OpenSegment")
             End If
         End Set
     End Property
@@ -1105,8 +1105,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _closeSegment = Value
-                OnPropertyChanged("CloseSegment")
                 _items = Nothing
+                OnPropertyChanged("CloseSegment")
             End If
         End Set
     End Property
@@ -1126,8 +1126,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _storeTitle = Value
-                OnPropertyChanged("StoreTitle")
                 _items = Nothing
+                OnPropertyChanged("StoreTitle")
             End If
         End Set
     End Property
@@ -1147,8 +1147,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _storeNumber = Value
-                OnPropertyChanged("StoreNumber")
                 _items = Nothing
+                OnPropertyChanged("StoreNumber")
             End If
         End Set
     End Property
@@ -1168,8 +1168,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _kPICOGS = Value
-                OnPropertyChanged("KPICOGS")
                 _items = Nothing
+                OnPropertyChanged("KPICOGS")
             End If
         End Set
     End Property
@@ -1189,8 +1189,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _defaultAccountLinkID = Value
-                OnPropertyChanged("DefaultAccountLinkID")
                 _items = Nothing
+                OnPropertyChanged("DefaultAccountLinkID")
             End If
         End Set
     End Property
@@ -1210,8 +1210,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _gLAssignmentCode = Value
-                OnPropertyChanged("GLAssignmentCode")
                 _items = Nothing
+                OnPropertyChanged("GLAssignmentCode")
             End If
         End Set
     End Property
@@ -1232,8 +1232,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _gLCostCentreCode = Value
-                OnPropertyChanged("GLCostCentreCode")
                 _items = Nothing
+                OnPropertyChanged("GLCostCentreCode")
             End If
         End Set
     End Property
@@ -1253,8 +1253,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _accSystemID = Value
-                OnPropertyChanged("AccSystemID")
                 _items = Nothing
+                OnPropertyChanged("AccSystemID")
             End If
         End Set
     End Property
@@ -1275,8 +1275,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _purchaseJournal = Value
-                OnPropertyChanged("PurchaseJournal")
                 _items = Nothing
+                OnPropertyChanged("PurchaseJournal")
             End If
         End Set
     End Property
@@ -1297,8 +1297,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _payrollCompanyID = Value
-                OnPropertyChanged("PayrollCompanyID")
                 _items = Nothing
+                OnPropertyChanged("PayrollCompanyID")
             End If
         End Set
     End Property
@@ -1318,8 +1318,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _payrollDivisionID = Value
-                OnPropertyChanged("PayrollDivisionID")
                 _items = Nothing
+                OnPropertyChanged("PayrollDivisionID")
             End If
         End Set
     End Property
@@ -1339,8 +1339,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _payrollDepartmentID = Value
-                OnPropertyChanged("PayrollDepartmentID")
                 _items = Nothing
+                OnPropertyChanged("PayrollDepartmentID")
             End If
         End Set
     End Property
@@ -1361,8 +1361,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _timeZoneOffsetHours = Value
-                OnPropertyChanged("TimeZoneOffsetHours")
                 _items = Nothing
+                OnPropertyChanged("TimeZoneOffsetHours")
             End If
         End Set
     End Property
@@ -1382,8 +1382,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _languageId = Value
-                OnPropertyChanged("LanguageId")
                 _items = Nothing
+                OnPropertyChanged("LanguageId")
             End If
         End Set
     End Property
@@ -1403,8 +1403,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _quatroID = Value
-                OnPropertyChanged("QuatroID")
                 _items = Nothing
+                OnPropertyChanged("QuatroID")
             End If
         End Set
     End Property
@@ -1425,8 +1425,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _longDateFormat = Value
-                OnPropertyChanged("LongDateFormat")
                 _items = Nothing
+                OnPropertyChanged("LongDateFormat")
             End If
         End Set
     End Property
@@ -1446,8 +1446,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _shortDateFormat = Value
-                OnPropertyChanged("ShortDateFormat")
                 _items = Nothing
+                OnPropertyChanged("ShortDateFormat")
             End If
         End Set
     End Property
@@ -1469,8 +1469,8 @@ Partial Public Class Entity
             Else
                 _currentbalance = Value
                 ' Passes the lower-case name exactly as the property is declared.
-                OnPropertyChanged("currentbalance")
                 _items = Nothing
+                OnPropertyChanged("currentbalance")
             End If
         End Set
     End Property
@@ -1492,8 +1492,8 @@ Partial Public Class Entity
             Else
                 _isactive = Value
                 ' Raised as "isactive", all lower case, matching the declaration.
-                OnPropertyChanged("isactive")
                 _items = Nothing
+                OnPropertyChanged("isactive")
             End If
         End Set
     End Property
@@ -1515,8 +1515,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _defaultStoreFloat = Value
-                OnPropertyChanged("DefaultStoreFloat")
                 _items = Nothing
+                OnPropertyChanged("DefaultStoreFloat")
             End If
         End Set
     End Property
@@ -1537,8 +1537,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _defaultRegisterFloat = Value
-                OnPropertyChanged("DefaultRegisterFloat")
                 _items = Nothing
+                OnPropertyChanged("DefaultRegisterFloat")
             End If
         End Set
     End Property
@@ -1559,8 +1559,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _targetStoreFloat = Value
-                OnPropertyChanged("TargetStoreFloat")
                 _items = Nothing
+                OnPropertyChanged("TargetStoreFloat")
             End If
         End Set
     End Property
@@ -1580,8 +1580,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _numberOfRegisterFloats = Value
-                OnPropertyChanged("NumberOfRegisterFloats")
                 _items = Nothing
+                OnPropertyChanged("NumberOfRegisterFloats")
             End If
         End Set
     End Property
@@ -1601,8 +1601,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _orderRouting = Value
-                OnPropertyChanged("OrderRouting")
                 _items = Nothing
+                OnPropertyChanged("OrderRouting")
             End If
         End Set
     End Property
@@ -1622,8 +1622,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _cultureID = Value
-                OnPropertyChanged("CultureID")
                 _items = Nothing
+                OnPropertyChanged("CultureID")
             End If
         End Set
     End Property
@@ -1643,8 +1643,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _notificationCultureID = Value
-                OnPropertyChanged("NotificationCultureID")
                 _items = Nothing
+                OnPropertyChanged("NotificationCultureID")
             End If
         End Set
     End Property
@@ -1664,8 +1664,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _webSiteID = Value
-                OnPropertyChanged("WebSiteID")
                 _items = Nothing
+                OnPropertyChanged("WebSiteID")
             End If
         End Set
     End Property
@@ -1686,8 +1686,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _storeChangeFund = Value
-                OnPropertyChanged("StoreChangeFund")
                 _items = Nothing
+                OnPropertyChanged("StoreChangeFund")
             End If
         End Set
     End Property
@@ -1708,8 +1708,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _exportStartDate = Value
-                OnPropertyChanged("ExportStartDate")
                 _items = Nothing
+                OnPropertyChanged("ExportStartDate")
             End If
         End Set
     End Property
@@ -1730,8 +1730,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _defaultStoreTotalFloat = Value
-                OnPropertyChanged("DefaultStoreTotalFloat")
                 _items = Nothing
+                OnPropertyChanged("DefaultStoreTotalFloat")
             End If
         End Set
     End Property
@@ -1753,8 +1753,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _overTimeThreshold = Value
-                OnPropertyChanged("OverTimeThreshold")
                 _items = Nothing
+                OnPropertyChanged("OverTimeThreshold")
             End If
         End Set
     End Property
@@ -1774,8 +1774,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _overTimeRate = Value
-                OnPropertyChanged("OverTimeRate")
                 _items = Nothing
+                OnPropertyChanged("OverTimeRate")
             End If
         End Set
     End Property
@@ -1795,8 +1795,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _holidayRate = Value
-                OnPropertyChanged("HolidayRate")
                 _items = Nothing
+                OnPropertyChanged("HolidayRate")
             End If
         End Set
     End Property
@@ -1817,8 +1817,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _taxRate = Value
-                OnPropertyChanged("TaxRate")
                 _items = Nothing
+                OnPropertyChanged("TaxRate")
             End If
         End Set
     End Property
@@ -1839,8 +1839,8 @@ Partial Public Class Entity
                 ' nothing changed
             Else
                 _dMRRate = Value
-                OnPropertyChanged("DMRRate")
                 _items = Nothing
+                OnPropertyChanged("DMRRate")
             End If
         End Set
     End Property

@@ -99,8 +99,8 @@ Namespace CashManagement
                 If (_financialGroupID Is Nothing AndAlso Not value Is Nothing) OrElse _
                  (Not _financialGroupID Is Nothing AndAlso (value Is Nothing OrElse _financialGroupID.Value <> value.Value)) Then
                     _financialGroupID = value
-                    OnPropertyChanged("FinancialGroupID")
                     _items = Nothing
+                    OnPropertyChanged("FinancialGroupID")
                 End If
             End Set
         End Property
@@ -117,8 +117,8 @@ Namespace CashManagement
                  (Not value Is Nothing AndAlso Not _description.Equals(value)) OrElse _
                  (value Is Nothing AndAlso Not _description Is Nothing) Then
                     _description = value
-                    OnPropertyChanged("Description")
                     _items = Nothing
+                    OnPropertyChanged("Description")
                 End If
             End Set
         End Property

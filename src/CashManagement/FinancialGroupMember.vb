@@ -133,8 +133,8 @@ Namespace CashManagement
                 If (_financialGroupMemberID Is Nothing AndAlso Not value Is Nothing) OrElse _
                  (Not _financialGroupMemberID Is Nothing AndAlso (value Is Nothing OrElse _financialGroupMemberID.Value <> value)) Then
                     _financialGroupMemberID = value
-                    OnPropertyChanged("FinancialGroupMemberID")
                     _items = Nothing
+                    OnPropertyChanged("FinancialGroupMemberID")
                 End If
             End Set
         End Property
@@ -151,9 +151,9 @@ Namespace CashManagement
                  (Not CObj(value) Is Nothing AndAlso Not _financialGroupID.Equals(value)) OrElse _
                  (CObj(value) Is Nothing AndAlso Not CObj(_financialGroupID) Is Nothing) Then
                     _financialGroupID = value
-                    OnPropertyChanged("FinancialGroupID")
                     ' Clears the cached Items so the next read rebuilds it with the new value.
                     _items = Nothing
+                    OnPropertyChanged("FinancialGroupID")
                 End If
             End Set
         End Property
@@ -170,8 +170,8 @@ Namespace CashManagement
                  (Not CObj(value) Is Nothing AndAlso Not _calculationOptionEnum.Equals(value)) OrElse _
                  (CObj(value) Is Nothing AndAlso Not CObj(_calculationOptionEnum) Is Nothing) Then
                     _calculationOptionEnum = value
-                    OnPropertyChanged("CalculationOptionEnum")
                     _items = Nothing
+                    OnPropertyChanged("CalculationOptionEnum")
                 End If
             End Set
         End Property
@@ -186,8 +186,8 @@ Namespace CashManagement
                  (Not CObj(value) Is Nothing AndAlso Not _paymentTypeID.Equals(value)) OrElse _
                  (CObj(value) Is Nothing AndAlso Not CObj(_paymentTypeID) Is Nothing) Then
                     _paymentTypeID = value
-                    OnPropertyChanged("PaymentTypeID")
                     _items = Nothing
+                    OnPropertyChanged("PaymentTypeID")
                 End If
             End Set
         End Property
@@ -202,8 +202,8 @@ Namespace CashManagement
                  (Not CObj(value) Is Nothing AndAlso Not _controlInfoID.Equals(value)) OrElse _
                  (CObj(value) Is Nothing AndAlso Not CObj(_controlInfoID) Is Nothing) Then
                     _controlInfoID = value
-                    OnPropertyChanged("ControlInfoID")
                     _items = Nothing
+                    OnPropertyChanged("ControlInfoID")
                 End If
             End Set
         End Property
@@ -218,8 +218,8 @@ Namespace CashManagement
                  (Not CObj(value) Is Nothing AndAlso Not _pettyCashTypeID.Equals(value)) OrElse _
                  (CObj(value) Is Nothing AndAlso Not CObj(_pettyCashTypeID) Is Nothing) Then
                     _pettyCashTypeID = value
-                    OnPropertyChanged("PettyCashTypeID")
                     _items = Nothing
+                    OnPropertyChanged("PettyCashTypeID")
                 End If
             End Set
         End Property
@@ -234,8 +234,8 @@ Namespace CashManagement
                  (Not CObj(value) Is Nothing AndAlso Not _cashDepositFinancialTypeID.Equals(value)) OrElse _
                  (CObj(value) Is Nothing AndAlso Not CObj(_cashDepositFinancialTypeID) Is Nothing) Then
                     _cashDepositFinancialTypeID = value
-                    OnPropertyChanged("CashDepositFinancialTypeID")
                     _items = Nothing
+                    OnPropertyChanged("CashDepositFinancialTypeID")
                 End If
             End Set
         End Property

@@ -125,10 +125,10 @@ Namespace CashManagement
                  (Not CObj(value) Is Nothing AndAlso Not _financialGroupMemberID.Equals(value)) OrElse _
                  (CObj(value) Is Nothing AndAlso Not CObj(_financialGroupMemberID) Is Nothing) Then
                     _financialGroupMemberID = value
-                    OnPropertyChanged("FinancialGroupMemberID")
                     ' Clears the cached Items so the next read rebuilds it with the new value.
                     ' Every setter must do this, or Items keeps the old value.
                     _items = Nothing
+                    OnPropertyChanged("FinancialGroupMemberID")
                 End If
             End Set
         End Property
@@ -143,8 +143,8 @@ Namespace CashManagement
                  (Not CObj(value) Is Nothing AndAlso Not _financialGroupID.Equals(value)) OrElse _
                  (CObj(value) Is Nothing AndAlso Not CObj(_financialGroupID) Is Nothing) Then
                     _financialGroupID = value
-                    OnPropertyChanged("FinancialGroupID")
                     _items = Nothing
+                    OnPropertyChanged("FinancialGroupID")
                 End If
             End Set
         End Property
@@ -159,8 +159,8 @@ Namespace CashManagement
                  (Not CObj(value) Is Nothing AndAlso Not _calculationOptionEnum.Equals(value)) OrElse _
                  (CObj(value) Is Nothing AndAlso Not CObj(_calculationOptionEnum) Is Nothing) Then
                     _calculationOptionEnum = value
-                    OnPropertyChanged("CalculationOptionEnum")
                     _items = Nothing
+                    OnPropertyChanged("CalculationOptionEnum")
                 End If
             End Set
         End Property
@@ -175,8 +175,8 @@ Namespace CashManagement
                  (Not CObj(value) Is Nothing AndAlso Not _financialGroupMemberTypeID.Equals(value)) OrElse _
                  (CObj(value) Is Nothing AndAlso Not CObj(_financialGroupMemberTypeID) Is Nothing) Then
                     _financialGroupMemberTypeID = value
-                    OnPropertyChanged("FinancialGroupMemberTypeID")
                     _items = Nothing
+                    OnPropertyChanged("FinancialGroupMemberTypeID")
                 End If
             End Set
         End Property
@@ -193,8 +193,8 @@ Namespace CashManagement
                  (Not value Is Nothing AndAlso Not _financialGroupMemberType.Equals(value)) OrElse _
                  (value Is Nothing AndAlso Not _financialGroupMemberType Is Nothing) Then
                     _financialGroupMemberType = value
-                    OnPropertyChanged("FinancialGroupMemberType")
                     _items = Nothing
+                    OnPropertyChanged("FinancialGroupMemberType")
                 End If
             End Set
         End Property
@@ -209,8 +209,8 @@ Namespace CashManagement
                  (Not value Is Nothing AndAlso Not _financialGroupMemberCategory.Equals(value)) OrElse _
                  (value Is Nothing AndAlso Not _financialGroupMemberCategory Is Nothing) Then
                     _financialGroupMemberCategory = value
-                    OnPropertyChanged("FinancialGroupMemberCategory")
                     _items = Nothing
+                    OnPropertyChanged("FinancialGroupMemberCategory")
                 End If
             End Set
         End Property
@@ -225,8 +225,8 @@ Namespace CashManagement
                  (Not CObj(value) Is Nothing AndAlso Not _financialGroupMemberCategoryID.Equals(value)) OrElse _
                  (CObj(value) Is Nothing AndAlso Not CObj(_financialGroupMemberCategoryID) Is Nothing) Then
                     _financialGroupMemberCategoryID = value
-                    OnPropertyChanged("FinancialGroupMemberCategoryID")
                     _items = Nothing
+                    OnPropertyChanged("FinancialGroupMemberCategoryID")
                 End If
             End Set
         End Property

@@ -120,11 +120,10 @@ Namespace CashManagement
                 ' no PropertyChanged and keeps the cached Items.
                 If CObj(_financialGroupID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _financialGroupID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_financialGroupID) Is Nothing) Then
                     _financialGroupID = value
-                    OnPropertyChanged("FinancialGroupID")
-                    ' The cache is cleared after OnPropertyChanged runs. A handler that reads
-                    ' Items during the notification still sees the dictionary built before this
-                    ' change, if one existed.
+                    ' The cache is cleared before OnPropertyChanged runs. A handler that reads
+                    ' Items during the notification sees the new value.
                     _items = Nothing
+                    OnPropertyChanged("FinancialGroupID")
                 End If
             End Set
         End Property
@@ -143,8 +142,8 @@ Namespace CashManagement
                 ' to "ABC" counts as a change. Nothing to String.Empty also counts as a change.
                 If _description Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _description.Equals(value)) OrElse (value Is Nothing AndAlso Not _description Is Nothing) Then
                     _description = value
-                    OnPropertyChanged("Description")
                     _items = Nothing
+                    OnPropertyChanged("Description")
                 End If
             End Set
         End Property
@@ -160,8 +159,8 @@ Namespace CashManagement
             Set(value As Integer)
                 If CObj(_operationEnum) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _operationEnum.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_operationEnum) Is Nothing) Then
                     _operationEnum = value
-                    OnPropertyChanged("OperationEnum")
                     _items = Nothing
+                    OnPropertyChanged("OperationEnum")
                 End If
             End Set
         End Property
@@ -177,8 +176,8 @@ Namespace CashManagement
             Set(value As Integer)
                 If CObj(_sortOrder) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _sortOrder.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_sortOrder) Is Nothing) Then
                     _sortOrder = value
-                    OnPropertyChanged("SortOrder")
                     _items = Nothing
+                    OnPropertyChanged("SortOrder")
                 End If
             End Set
         End Property
@@ -194,8 +193,8 @@ Namespace CashManagement
             Set(value As Integer)
                 If CObj(_status) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _status.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_status) Is Nothing) Then
                     _status = value
-                    OnPropertyChanged("Status")
                     _items = Nothing
+                    OnPropertyChanged("Status")
                 End If
             End Set
         End Property
@@ -211,8 +210,8 @@ Namespace CashManagement
             Set(value As Integer)
                 If CObj(_functionEnum) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _functionEnum.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_functionEnum) Is Nothing) Then
                     _functionEnum = value
-                    OnPropertyChanged("FunctionEnum")
                     _items = Nothing
+                    OnPropertyChanged("FunctionEnum")
                 End If
             End Set
         End Property
@@ -228,8 +227,8 @@ Namespace CashManagement
             Set(value As Integer)
                 If CObj(_zoneID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _zoneID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_zoneID) Is Nothing) Then
                     _zoneID = value
-                    OnPropertyChanged("ZoneID")
                     _items = Nothing
+                    OnPropertyChanged("ZoneID")
                 End If
             End Set
         End Property
@@ -245,8 +244,8 @@ Namespace CashManagement
             Set(value As Short)
                 If CObj(_childFinancialGroupID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _childFinancialGroupID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_childFinancialGroupID) Is Nothing) Then
                     _childFinancialGroupID = value
-                    OnPropertyChanged("ChildFinancialGroupID")
                     _items = Nothing
+                    OnPropertyChanged("ChildFinancialGroupID")
                 End If
             End Set
         End Property
@@ -264,8 +263,8 @@ Namespace CashManagement
                 ' "ChildDescription".
                 If _childDescription Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _childDescription.Equals(value)) OrElse (value Is Nothing AndAlso Not _childDescription Is Nothing) Then
                     _childDescription = value
-                    OnPropertyChanged("ChildDescription")
                     _items = Nothing
+                    OnPropertyChanged("ChildDescription")
                 End If
             End Set
         End Property
@@ -281,8 +280,8 @@ Namespace CashManagement
             Set(value As Integer)
                 If CObj(_childOperationEnum) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _childOperationEnum.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_childOperationEnum) Is Nothing) Then
                     _childOperationEnum = value
-                    OnPropertyChanged("ChildOperationEnum")
                     _items = Nothing
+                    OnPropertyChanged("ChildOperationEnum")
                 End If
             End Set
         End Property
@@ -298,8 +297,8 @@ Namespace CashManagement
             Set(value As Integer)
                 If CObj(_childSortOrder) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _childSortOrder.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_childSortOrder) Is Nothing) Then
                     _childSortOrder = value
-                    OnPropertyChanged("ChildSortOrder")
                     _items = Nothing
+                    OnPropertyChanged("ChildSortOrder")
                 End If
             End Set
         End Property
@@ -315,8 +314,8 @@ Namespace CashManagement
             Set(value As Integer)
                 If CObj(_childStatus) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _childStatus.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_childStatus) Is Nothing) Then
                     _childStatus = value
-                    OnPropertyChanged("ChildStatus")
                     _items = Nothing
+                    OnPropertyChanged("ChildStatus")
                 End If
             End Set
         End Property
@@ -332,8 +331,8 @@ Namespace CashManagement
             Set(value As Integer)
                 If CObj(_childFunctionEnum) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _childFunctionEnum.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_childFunctionEnum) Is Nothing) Then
                     _childFunctionEnum = value
-                    OnPropertyChanged("ChildFunctionEnum")
                     _items = Nothing
+                    OnPropertyChanged("ChildFunctionEnum")
                 End If
             End Set
         End Property
@@ -349,8 +348,8 @@ Namespace CashManagement
             Set(value As Integer)
                 If CObj(_childZoneID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _childZoneID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_childZoneID) Is Nothing) Then
                     _childZoneID = value
-                    OnPropertyChanged("ChildZoneID")
                     _items = Nothing
+                    OnPropertyChanged("ChildZoneID")
                 End If
             End Set
         End Property
@@ -369,8 +368,8 @@ Namespace CashManagement
                 ' raised.
                 If CObj(_amount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _amount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_amount) Is Nothing) Then
                     _amount = value
-                    OnPropertyChanged("Amount")
                     _items = Nothing
+                    OnPropertyChanged("Amount")
                 End If
             End Set
         End Property
@@ -386,8 +385,8 @@ Namespace CashManagement
             Set(value As Integer)
                 If CObj(_quantity) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _quantity.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_quantity) Is Nothing) Then
                     _quantity = value
-                    OnPropertyChanged("Quantity")
                     _items = Nothing
+                    OnPropertyChanged("Quantity")
                 End If
             End Set
         End Property

@@ -97,10 +97,10 @@ Namespace CashManagement
                 ' current value raises no event and keeps the Items cache.
                 If (CObj(_financialTypeID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _financialTypeID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_financialTypeID) IsNot Nothing) Then
                     _financialTypeID = value
-                    OnPropertyChanged("FinancialTypeID")
                     ' Clearing the cache makes the next Items call rebuild from the new field
                     ' values.
                     _items = Nothing
+                    OnPropertyChanged("FinancialTypeID")
                 End If
             End Set
         End Property
@@ -112,8 +112,8 @@ Namespace CashManagement
             Set(ByVal value As FinancialType.Type)
                 If (CObj(_financialTypeEnum) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _financialTypeEnum.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_financialTypeEnum) IsNot Nothing) Then
                     _financialTypeEnum = value
-                    OnPropertyChanged("FinancialTypeEnum")
                     _items = Nothing
+                    OnPropertyChanged("FinancialTypeEnum")
                 End If
             End Set
         End Property
@@ -127,8 +127,8 @@ Namespace CashManagement
                 ' _description.Equals, so swapping them would call Equals on Nothing.
                 If (_description Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _description.Equals(value) OrElse value Is Nothing AndAlso _description IsNot Nothing) Then
                     _description = value
-                    OnPropertyChanged("Description")
                     _items = Nothing
+                    OnPropertyChanged("Description")
                 End If
             End Set
         End Property

@@ -144,8 +144,8 @@ Namespace CashManagement
                 ' decides. An unchanged value raises no event and leaves the Items cache intact.
                 If (CObj(_financialTypeMemberID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _financialTypeMemberID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_financialTypeMemberID) IsNot Nothing) Then
                     _financialTypeMemberID = value
-                    OnPropertyChanged("FinancialTypeMemberID")
                     _items = Nothing
+                    OnPropertyChanged("FinancialTypeMemberID")
                 End If
             End Set
         End Property
@@ -157,8 +157,8 @@ Namespace CashManagement
             Set(ByVal value As Byte)
                 If (CObj(_financialTypeID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _financialTypeID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_financialTypeID) IsNot Nothing) Then
                     _financialTypeID = value
-                    OnPropertyChanged("FinancialTypeID")
                     _items = Nothing
+                    OnPropertyChanged("FinancialTypeID")
                 End If
             End Set
         End Property
@@ -170,8 +170,8 @@ Namespace CashManagement
             Set(ByVal value As Short)
                 If (CObj(_financialGroupID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _financialGroupID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_financialGroupID) IsNot Nothing) Then
                     _financialGroupID = value
-                    OnPropertyChanged("FinancialGroupID")
                     _items = Nothing
+                    OnPropertyChanged("FinancialGroupID")
                 End If
             End Set
         End Property
@@ -185,8 +185,8 @@ Namespace CashManagement
                 ' only when the field holds a string.
                 If (_description Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _description.Equals(value) OrElse value Is Nothing AndAlso _description IsNot Nothing) Then
                     _description = value
-                    OnPropertyChanged("Description")
                     _items = Nothing
+                    OnPropertyChanged("Description")
                 End If
             End Set
         End Property
@@ -198,8 +198,8 @@ Namespace CashManagement
             Set(ByVal value As Byte)
                 If (CObj(_operationEnum) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _operationEnum.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_operationEnum) IsNot Nothing) Then
                     _operationEnum = value
-                    OnPropertyChanged("OperationEnum")
                     _items = Nothing
+                    OnPropertyChanged("OperationEnum")
                 End If
             End Set
         End Property
@@ -211,8 +211,8 @@ Namespace CashManagement
             Set(ByVal value As Short)
                 If (CObj(_sortOrder) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _sortOrder.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_sortOrder) IsNot Nothing) Then
                     _sortOrder = value
-                    OnPropertyChanged("SortOrder")
                     _items = Nothing
+                    OnPropertyChanged("SortOrder")
                 End If
             End Set
         End Property
@@ -224,8 +224,8 @@ Namespace CashManagement
             Set(ByVal value As Boolean)
                 If (CObj(_active) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _active.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_active) IsNot Nothing) Then
                     _active = value
-                    OnPropertyChanged("Active")
                     _items = Nothing
+                    OnPropertyChanged("Active")
                 End If
             End Set
         End Property
@@ -237,8 +237,8 @@ Namespace CashManagement
             Set(ByVal value As Byte)
                 If (CObj(_status) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _status.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_status) IsNot Nothing) Then
                     _status = value
-                    OnPropertyChanged("Status")
                     _items = Nothing
+                    OnPropertyChanged("Status")
                 End If
             End Set
         End Property
@@ -250,8 +250,8 @@ Namespace CashManagement
             Set(ByVal value As Byte)
                 If (CObj(_functionEnum) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _functionEnum.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_functionEnum) IsNot Nothing) Then
                     _functionEnum = value
-                    OnPropertyChanged("FunctionEnum")
                     _items = Nothing
+                    OnPropertyChanged("FunctionEnum")
                 End If
             End Set
         End Property
@@ -263,8 +263,8 @@ Namespace CashManagement
             Set(ByVal value As Integer)
                 If (CObj(_zoneID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _zoneID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_zoneID) IsNot Nothing) Then
                     _zoneID = value
-                    OnPropertyChanged("ZoneID")
                     _items = Nothing
+                    OnPropertyChanged("ZoneID")
                 End If
             End Set
         End Property

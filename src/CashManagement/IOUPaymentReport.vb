@@ -99,9 +99,9 @@ Namespace CashManagement
                 ' is assigned. Assigning an equal string raises no event and keeps the cache.
                 If _country Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso Not _country.Equals(value) OrElse value Is Nothing AndAlso _country IsNot Nothing Then
                     _country = value
-                    OnPropertyChanged("Country")
                     '[IMPORTANT] The below line is added to keep the cached items in sync with the current property values.
                     _items = Nothing
+                    OnPropertyChanged("Country")
                 End If
             End Set
         End Property
@@ -117,9 +117,9 @@ Namespace CashManagement
             Set(ByVal value As String)
                 If _state Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso Not _state.Equals(value) OrElse value Is Nothing AndAlso _state IsNot Nothing Then
                     _state = value
-                    OnPropertyChanged("State")
                     '[IMPORTANT] The below line is added to keep the cached items in sync with the current property values.
                     _items = Nothing
+                    OnPropertyChanged("State")
                 End If
             End Set
         End Property
@@ -135,9 +135,9 @@ Namespace CashManagement
             Set(ByVal value As String)
                 If _area Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso Not _area.Equals(value) OrElse value Is Nothing AndAlso _area IsNot Nothing Then
                     _area = value
-                    OnPropertyChanged("Area")
                     '[IMPORTANT] The below line is added to keep the cached items in sync with the current property values.
                     _items = Nothing
+                    OnPropertyChanged("Area")
                 End If
             End Set
         End Property
@@ -153,9 +153,9 @@ Namespace CashManagement
             Set(ByVal value As String)
                 If _entity Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso Not _entity.Equals(value) OrElse value Is Nothing AndAlso _entity IsNot Nothing Then
                     _entity = value
-                    OnPropertyChanged("Entity")
                     '[IMPORTANT] The below line is added to keep the cached items in sync with the current property values.
                     _items = Nothing
+                    OnPropertyChanged("Entity")
                 End If
             End Set
         End Property
@@ -171,9 +171,9 @@ Namespace CashManagement
             Set(ByVal value As String)
                 If _reportLevel Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso Not _reportLevel.Equals(value) OrElse value Is Nothing AndAlso _reportLevel IsNot Nothing Then
                     _reportLevel = value
-                    OnPropertyChanged("ReportLevel")
                     '[IMPORTANT] The below line is added to keep the cached items in sync with the current property values.
                     _items = Nothing
+                    OnPropertyChanged("ReportLevel")
                 End If
             End Set
         End Property
@@ -196,9 +196,9 @@ Namespace CashManagement
                 ' 1.00 over 1.0 raises no event and keeps the stored 1.0.
                 If _cashVariance = Nothing AndAlso value <> Nothing OrElse value <> Nothing AndAlso Not _cashVariance.Equals(value) OrElse value = Nothing AndAlso _cashVariance <> Nothing Then
                     _cashVariance = value
-                    OnPropertyChanged("CashVariance")
                     '[IMPORTANT] The below line is added to keep the cached items in sync with the current property values.
                     _items = Nothing
+                    OnPropertyChanged("CashVariance")
                 End If
             End Set
         End Property
@@ -214,9 +214,9 @@ Namespace CashManagement
             Set(ByVal value As Decimal)
                 If _cashVarianceLastYear = Nothing AndAlso value <> Nothing OrElse value <> Nothing AndAlso Not (_cashVarianceLastYear.Equals(value)) OrElse value = Nothing AndAlso _cashVarianceLastYear <> Nothing Then
                     _cashVarianceLastYear = value
-                    OnPropertyChanged("CashVarianceLastYear")
                     '[IMPORTANT] The below line is added to keep the cached items in sync with the current property values.
                     _items = Nothing
+                    OnPropertyChanged("CashVarianceLastYear")
                 End If
             End Set
         End Property
@@ -228,9 +228,9 @@ Namespace CashManagement
             Set(ByVal value As Decimal)
                 If _cashVarianceLastYearVar = Nothing AndAlso value <> Nothing OrElse value <> Nothing AndAlso Not (_cashVarianceLastYearVar.Equals(value)) OrElse value = Nothing AndAlso _cashVarianceLastYearVar <> Nothing Then
                     _cashVarianceLastYearVar = value
-                    OnPropertyChanged("CashVarianceLastYearVar")
                     '[IMPORTANT] The below line is added to keep the cached items in sync with the current property values.
                     _items = Nothing
+                    OnPropertyChanged("CashVarianceLastYearVar")
                 End If
             End Set
         End Property
@@ -246,9 +246,9 @@ Namespace CashManagement
             Set(ByVal value As Decimal)
                 If _cashVarianceMonthToDate = Nothing AndAlso value <> Nothing OrElse value <> Nothing AndAlso Not _cashVarianceMonthToDate.Equals(value) OrElse value = Nothing AndAlso _cashVarianceMonthToDate <> Nothing Then
                     _cashVarianceMonthToDate = value
-                    OnPropertyChanged("CashVarianceMonthToDate")
                     '[IMPORTANT] The below line is added to keep the cached items in sync with the current property values.
                     _items = Nothing
+                    OnPropertyChanged("CashVarianceMonthToDate")
                 End If
             End Set
         End Property
@@ -264,9 +264,9 @@ Namespace CashManagement
             Set(ByVal value As Decimal)
                 If _cashVarianceMonthToDateLastYear = Nothing AndAlso value <> Nothing OrElse value <> Nothing AndAlso Not _cashVarianceMonthToDateLastYear.Equals(value) OrElse value = Nothing AndAlso _cashVarianceMonthToDateLastYear <> Nothing Then
                     _cashVarianceMonthToDateLastYear = value
-                    OnPropertyChanged("CashVarianceMonthToDateLastYear")
                     '[IMPORTANT] The below line is added to keep the cached items in sync with the current property values.
                     _items = Nothing
+                    OnPropertyChanged("CashVarianceMonthToDateLastYear")
                 End If
             End Set
         End Property
@@ -279,9 +279,9 @@ Namespace CashManagement
             Set(ByVal value As Decimal)
                 If _cashVarianceMonthToDateLastYearVar = Nothing AndAlso value <> Nothing OrElse value <> Nothing AndAlso Not _cashVarianceMonthToDateLastYearVar.Equals(value) OrElse value = Nothing AndAlso _cashVarianceMonthToDateLastYearVar <> Nothing Then
                     _cashVarianceMonthToDateLastYearVar = value
-                    OnPropertyChanged("CashVarianceMonthToDateLastYearVar")
                     '[IMPORTANT] The below line is added to keep the cached items in sync with the current property values.
                     _items = Nothing
+                    OnPropertyChanged("CashVarianceMonthToDateLastYearVar")
                 End If
             End Set
         End Property
@@ -297,9 +297,9 @@ Namespace CashManagement
             Set(ByVal value As Decimal)
                 If _cashVarianceYearToDate = Nothing AndAlso value <> Nothing OrElse value <> Nothing AndAlso Not _cashVarianceYearToDate.Equals(value) OrElse value = Nothing AndAlso _cashVarianceYearToDate <> Nothing Then
                     _cashVarianceYearToDate = value
-                    OnPropertyChanged("CashVarianceYearToDate")
                     '[IMPORTANT] The below line is added to keep the cached items in sync with the current property values.
                     _items = Nothing
+                    OnPropertyChanged("CashVarianceYearToDate")
                 End If
             End Set
         End Property
@@ -316,9 +316,9 @@ Namespace CashManagement
             Set(ByVal value As Decimal)
                 If _cashVarianceYearToDateLastYear = Nothing AndAlso value <> Nothing OrElse value <> Nothing AndAlso Not _cashVarianceYearToDateLastYear.Equals(value) OrElse value = Nothing AndAlso _cashVarianceYearToDateLastYear <> Nothing Then
                     _cashVarianceYearToDateLastYear = value
-                    OnPropertyChanged("CashVarianceYearToDateLastYear")
                     '[IMPORTANT] The below line is added to keep the cached items in sync with the current property values.
                     _items = Nothing
+                    OnPropertyChanged("CashVarianceYearToDateLastYear")
                 End If
             End Set
         End Property
@@ -331,9 +331,9 @@ Namespace CashManagement
             Set(ByVal value As Decimal)
                 If _cashVarianceYearToDateLastYearVar = Nothing AndAlso value <> Nothing OrElse value <> Nothing AndAlso Not _cashVarianceYearToDateLastYearVar.Equals(value) OrElse value = Nothing AndAlso _cashVarianceYearToDateLastYearVar <> Nothing Then
                     _cashVarianceYearToDateLastYearVar = value
-                    OnPropertyChanged("CashVarianceYearToDateLastYearVar")
                     '[IMPORTANT] The below line is added to keep the cached items in sync with the current property values.
                     _items = Nothing
+                    OnPropertyChanged("CashVarianceYearToDateLastYearVar")
                 End If
             End Set
         End Property

@@ -136,10 +136,10 @@ Namespace CashManagement
                 ' change. Assigning an equal value raises nothing and keeps the cache.
                 If (_country Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _country.Equals(value)) OrElse (value Is Nothing AndAlso _country IsNot Nothing) Then
                     _country = value
-                    OnPropertyChanged("Country")
                     ' Items is a snapshot of the fields, so every setter must drop it to have the
                     ' next read rebuild from current values.
                     _items = Nothing
+                    OnPropertyChanged("Country")
                 End If
             End Set
         End Property
@@ -154,8 +154,8 @@ Namespace CashManagement
                 ' Same null-aware, ordinal comparison and cache reset as Country.
                 If (_state Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _state.Equals(value)) OrElse (value Is Nothing AndAlso _state IsNot Nothing) Then
                     _state = value
-                    OnPropertyChanged("State")
                     _items = Nothing
+                    OnPropertyChanged("State")
                 End If
             End Set
         End Property
@@ -170,8 +170,8 @@ Namespace CashManagement
                 ' Same null-aware, ordinal comparison and cache reset as Country.
                 If (_area Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _area.Equals(value)) OrElse (value Is Nothing AndAlso _area IsNot Nothing) Then
                     _area = value
-                    OnPropertyChanged("Area")
                     _items = Nothing
+                    OnPropertyChanged("Area")
                 End If
             End Set
         End Property
@@ -186,8 +186,8 @@ Namespace CashManagement
                 ' Same null-aware, ordinal comparison and cache reset as Country.
                 If (_entity Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _entity.Equals(value)) OrElse (value Is Nothing AndAlso _entity IsNot Nothing) Then
                     _entity = value
-                    OnPropertyChanged("Entity")
                     _items = Nothing
+                    OnPropertyChanged("Entity")
                 End If
             End Set
         End Property
@@ -203,8 +203,8 @@ Namespace CashManagement
                 ' comparison and cache reset work as in Country.
                 If (_reportLevel Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _reportLevel.Equals(value)) OrElse (value Is Nothing AndAlso _reportLevel IsNot Nothing) Then
                     _reportLevel = value
-                    OnPropertyChanged("ReportLevel")
                     _items = Nothing
+                    OnPropertyChanged("ReportLevel")
                 End If
             End Set
         End Property
@@ -222,8 +222,8 @@ Namespace CashManagement
                 ' with 1.00 raises no event and keeps the cache.
                 If (CObj(_transactionsTotal) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _transactionsTotal.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionsTotal) IsNot Nothing) Then
                     _transactionsTotal = value
-                    OnPropertyChanged("TransactionsTotal")
                     _items = Nothing
+                    OnPropertyChanged("TransactionsTotal")
                 End If
             End Set
         End Property
@@ -239,8 +239,8 @@ Namespace CashManagement
                 ' event.
                 If (CObj(_transactionsVoid) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _transactionsVoid.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionsVoid) IsNot Nothing) Then
                     _transactionsVoid = value
-                    OnPropertyChanged("TransactionsVoid")
                     _items = Nothing
+                    OnPropertyChanged("TransactionsVoid")
                 End If
             End Set
         End Property
@@ -256,8 +256,8 @@ Namespace CashManagement
                 ' event.
                 If (CObj(_transactionsCancelled) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _transactionsCancelled.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionsCancelled) IsNot Nothing) Then
                     _transactionsCancelled = value
-                    OnPropertyChanged("TransactionsCancelled")
                     _items = Nothing
+                    OnPropertyChanged("TransactionsCancelled")
                 End If
             End Set
         End Property
@@ -277,8 +277,8 @@ Namespace CashManagement
                 ' event.
                 If (CObj(_transactionsVoidPerc) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _transactionsVoidPerc.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionsVoidPerc) IsNot Nothing) Then
                     _transactionsVoidPerc = value
-                    OnPropertyChanged("TransactionsVoidPerc")
                     _items = Nothing
+                    OnPropertyChanged("TransactionsVoidPerc")
                 End If
             End Set
         End Property
@@ -294,8 +294,8 @@ Namespace CashManagement
                 ' event.
                 If (CObj(_transactionsCancelledPerc) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _transactionsCancelledPerc.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionsCancelledPerc) IsNot Nothing) Then
                     _transactionsCancelledPerc = value
-                    OnPropertyChanged("TransactionsCancelledPerc")
                     _items = Nothing
+                    OnPropertyChanged("TransactionsCancelledPerc")
                 End If
             End Set
         End Property
@@ -311,8 +311,8 @@ Namespace CashManagement
                 ' event.
                 If (CObj(_transactionsTotalMonthToDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _transactionsTotalMonthToDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionsTotalMonthToDate) IsNot Nothing) Then
                     _transactionsTotalMonthToDate = value
-                    OnPropertyChanged("TransactionsTotalMonthToDate")
                     _items = Nothing
+                    OnPropertyChanged("TransactionsTotalMonthToDate")
                 End If
             End Set
         End Property
@@ -326,8 +326,8 @@ Namespace CashManagement
             Set(ByVal value As Decimal)
                 If (CObj(_transactionsVoidMonthToDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _transactionsVoidMonthToDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionsVoidMonthToDate) IsNot Nothing) Then
                     _transactionsVoidMonthToDate = value
-                    OnPropertyChanged("TransactionsVoidMonthToDate")
                     _items = Nothing
+                    OnPropertyChanged("TransactionsVoidMonthToDate")
                 End If
             End Set
         End Property
@@ -343,8 +343,8 @@ Namespace CashManagement
                 ' event.
                 If (CObj(_transactionsCancelledMonthToDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _transactionsCancelledMonthToDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionsCancelledMonthToDate) IsNot Nothing) Then
                     _transactionsCancelledMonthToDate = value
-                    OnPropertyChanged("TransactionsCancelledMonthToDate")
                     _items = Nothing
+                    OnPropertyChanged("TransactionsCancelledMonthToDate")
                 End If
             End Set
         End Property
@@ -358,8 +358,8 @@ Namespace CashManagement
             Set(ByVal value As Decimal)
                 If (CObj(_transactionsVoidPercMonthToDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _transactionsVoidPercMonthToDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionsVoidPercMonthToDate) IsNot Nothing) Then
                     _transactionsVoidPercMonthToDate = value
-                    OnPropertyChanged("TransactionsVoidPercMonthToDate")
                     _items = Nothing
+                    OnPropertyChanged("TransactionsVoidPercMonthToDate")
                 End If
             End Set
         End Property
@@ -375,8 +375,8 @@ Namespace CashManagement
                 ' event.
                 If (CObj(_transactionsCancelledPercMonthToDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _transactionsCancelledPercMonthToDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionsCancelledPercMonthToDate) IsNot Nothing) Then
                     _transactionsCancelledPercMonthToDate = value
-                    OnPropertyChanged("TransactionsCancelledPercMonthToDate")
                     _items = Nothing
+                    OnPropertyChanged("TransactionsCancelledPercMonthToDate")
                 End If
             End Set
         End Property
@@ -390,8 +390,8 @@ Namespace CashManagement
             Set(ByVal value As Decimal)
                 If (CObj(_transactionsTotalYearToDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _transactionsTotalYearToDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionsTotalYearToDate) IsNot Nothing) Then
                     _transactionsTotalYearToDate = value
-                    OnPropertyChanged("TransactionsTotalYearToDate")
                     _items = Nothing
+                    OnPropertyChanged("TransactionsTotalYearToDate")
                 End If
             End Set
         End Property
@@ -407,8 +407,8 @@ Namespace CashManagement
                 ' event.
                 If (CObj(_transactionsVoidYearToDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _transactionsVoidYearToDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionsVoidYearToDate) IsNot Nothing) Then
                     _transactionsVoidYearToDate = value
-                    OnPropertyChanged("TransactionsVoidYearToDate")
                     _items = Nothing
+                    OnPropertyChanged("TransactionsVoidYearToDate")
                 End If
             End Set
         End Property
@@ -422,8 +422,8 @@ Namespace CashManagement
             Set(ByVal value As Decimal)
                 If (CObj(_transactionsCancelledYearToDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _transactionsCancelledYearToDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionsCancelledYearToDate) IsNot Nothing) Then
                     _transactionsCancelledYearToDate = value
-                    OnPropertyChanged("TransactionsCancelledYearToDate")
                     _items = Nothing
+                    OnPropertyChanged("TransactionsCancelledYearToDate")
                 End If
             End Set
         End Property
@@ -439,8 +439,8 @@ Namespace CashManagement
                 ' event.
                 If (CObj(_transactionsVoidPercYearToDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _transactionsVoidPercYearToDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionsVoidPercYearToDate) IsNot Nothing) Then
                     _transactionsVoidPercYearToDate = value
-                    OnPropertyChanged("TransactionsVoidPercYearToDate")
                     _items = Nothing
+                    OnPropertyChanged("TransactionsVoidPercYearToDate")
                 End If
             End Set
         End Property
@@ -454,8 +454,8 @@ Namespace CashManagement
             Set(ByVal value As Decimal)
                 If (CObj(_transactionsCancelledPercYearToDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _transactionsCancelledPercYearToDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionsCancelledPercYearToDate) IsNot Nothing) Then
                     _transactionsCancelledPercYearToDate = value
-                    OnPropertyChanged("TransactionsCancelledPercYearToDate")
                     _items = Nothing
+                    OnPropertyChanged("TransactionsCancelledPercYearToDate")
                 End If
             End Set
         End Property

@@ -113,12 +113,11 @@ Public Class TransactionPettyCash
             ' nothing.
             If CObj(_transactionpettyCashId) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _transactionpettyCashId.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_transactionpettyCashId) IsNot Nothing) Then
                 _transactionpettyCashId = value
-                ' The order is field, then event, then cache. If a dictionary was already cached,
-                ' a PropertyChanged handler that reads Items during the event still gets the one
-                ' built before this change, because it is dropped only on the next line. Every
+                ' The order is field, then cache, then event, so a PropertyChanged handler that
+                ' reads Items during the event sees the new value. Every
                 ' setter below follows the same order.
-                OnPropertyChanged("TransactionpettyCashId")
                 _items = Nothing
+                OnPropertyChanged("TransactionpettyCashId")
             End If
         End Set
     End Property
@@ -134,8 +133,8 @@ Public Class TransactionPettyCash
         Set(ByVal value As Long)
             If CObj(_entityId) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _entityId.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_entityId) IsNot Nothing) Then
                 _entityId = value
-                OnPropertyChanged("EntityId")
                 _items = Nothing
+                OnPropertyChanged("EntityId")
             End If
         End Set
     End Property
@@ -151,8 +150,8 @@ Public Class TransactionPettyCash
         Set(ByVal value As Long)
             If CObj(_entityTypeId) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _entityTypeId.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_entityTypeId) IsNot Nothing) Then
                 _entityTypeId = value
-                OnPropertyChanged("EntityTypeId")
                 _items = Nothing
+                OnPropertyChanged("EntityTypeId")
             End If
         End Set
     End Property
@@ -168,8 +167,8 @@ Public Class TransactionPettyCash
         Set(ByVal value As Long)
             If CObj(_ownerEntityId) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _ownerEntityId.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_ownerEntityId) IsNot Nothing) Then
                 _ownerEntityId = value
-                OnPropertyChanged("OwnerEntityId")
                 _items = Nothing
+                OnPropertyChanged("OwnerEntityId")
             End If
         End Set
     End Property
@@ -188,8 +187,8 @@ Public Class TransactionPettyCash
             ' "ABC" raises PropertyChanged.
             If _fiscalYear Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _fiscalYear.Equals(value) OrElse value Is Nothing AndAlso _fiscalYear IsNot Nothing) Then
                 _fiscalYear = value
-                OnPropertyChanged("FiscalYear")
                 _items = Nothing
+                OnPropertyChanged("FiscalYear")
             End If
         End Set
     End Property
@@ -208,8 +207,8 @@ Public Class TransactionPettyCash
             ' field.
             If CObj(_startDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _startDate.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_startDate) IsNot Nothing) Then
                 _startDate = value
-                OnPropertyChanged("StartDate")
                 _items = Nothing
+                OnPropertyChanged("StartDate")
             End If
         End Set
     End Property
@@ -225,8 +224,8 @@ Public Class TransactionPettyCash
         Set(ByVal value As System.DateTime)
             If CObj(_endDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _endDate.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_endDate) IsNot Nothing) Then
                 _endDate = value
-                OnPropertyChanged("EndDate")
                 _items = Nothing
+                OnPropertyChanged("EndDate")
             End If
         End Set
     End Property
@@ -242,8 +241,8 @@ Public Class TransactionPettyCash
         Set(ByVal value As Integer)
             If CObj(_periodNo) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _periodNo.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_periodNo) IsNot Nothing) Then
                 _periodNo = value
-                OnPropertyChanged("PeriodNo")
                 _items = Nothing
+                OnPropertyChanged("PeriodNo")
             End If
         End Set
     End Property
@@ -259,8 +258,8 @@ Public Class TransactionPettyCash
         Set(ByVal value As Long)
             If CObj(_transactioncashDepositId) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _transactioncashDepositId.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_transactioncashDepositId) IsNot Nothing) Then
                 _transactioncashDepositId = value
-                OnPropertyChanged("TransactioncashDepositId")
                 _items = Nothing
+                OnPropertyChanged("TransactioncashDepositId")
             End If
         End Set
     End Property
@@ -276,8 +275,8 @@ Public Class TransactionPettyCash
         Set(ByVal value As String)
             If _supplier Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _supplier.Equals(value) OrElse value Is Nothing AndAlso _supplier IsNot Nothing) Then
                 _supplier = value
-                OnPropertyChanged("Supplier")
                 _items = Nothing
+                OnPropertyChanged("Supplier")
             End If
         End Set
     End Property
@@ -293,8 +292,8 @@ Public Class TransactionPettyCash
         Set(ByVal value As String)
             If _comments Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _comments.Equals(value) OrElse value Is Nothing AndAlso _comments IsNot Nothing) Then
                 _comments = value
-                OnPropertyChanged("Comments")
                 _items = Nothing
+                OnPropertyChanged("Comments")
             End If
         End Set
     End Property
@@ -310,8 +309,8 @@ Public Class TransactionPettyCash
         Set(ByVal value As String)
             If _gLAccountNumber Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _gLAccountNumber.Equals(value) OrElse value Is Nothing AndAlso _gLAccountNumber IsNot Nothing) Then
                 _gLAccountNumber = value
-                OnPropertyChanged("GLAccountNumber")
                 _items = Nothing
+                OnPropertyChanged("GLAccountNumber")
             End If
         End Set
     End Property
@@ -327,8 +326,8 @@ Public Class TransactionPettyCash
         Set(ByVal value As String)
             If _gLAccountName Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _gLAccountName.Equals(value) OrElse value Is Nothing AndAlso _gLAccountName IsNot Nothing) Then
                 _gLAccountName = value
-                OnPropertyChanged("GLAccountName")
                 _items = Nothing
+                OnPropertyChanged("GLAccountName")
             End If
         End Set
     End Property
@@ -344,8 +343,8 @@ Public Class TransactionPettyCash
         Set(ByVal value As System.DateTime)
             If CObj(_transactiondate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _transactiondate.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_transactiondate) IsNot Nothing) Then
                 _transactiondate = value
-                OnPropertyChanged("Transactiondate")
                 _items = Nothing
+                OnPropertyChanged("Transactiondate")
             End If
         End Set
     End Property
@@ -361,8 +360,8 @@ Public Class TransactionPettyCash
         Set(ByVal value As String)
             If _invoiceNumber Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _invoiceNumber.Equals(value) OrElse value Is Nothing AndAlso _invoiceNumber IsNot Nothing) Then
                 _invoiceNumber = value
-                OnPropertyChanged("InvoiceNumber")
                 _items = Nothing
+                OnPropertyChanged("InvoiceNumber")
             End If
         End Set
     End Property
@@ -378,8 +377,8 @@ Public Class TransactionPettyCash
         Set(ByVal value As String)
             If _linkType Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _linkType.Equals(value) OrElse value Is Nothing AndAlso _linkType IsNot Nothing) Then
                 _linkType = value
-                OnPropertyChanged("LinkType")
                 _items = Nothing
+                OnPropertyChanged("LinkType")
             End If
         End Set
     End Property
@@ -395,8 +394,8 @@ Public Class TransactionPettyCash
         Set(ByVal value As Long)
             If CObj(_linkId) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _linkId.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_linkId) IsNot Nothing) Then
                 _linkId = value
-                OnPropertyChanged("LinkId")
                 _items = Nothing
+                OnPropertyChanged("LinkId")
             End If
         End Set
     End Property
@@ -412,8 +411,8 @@ Public Class TransactionPettyCash
         Set(ByVal value As Boolean)
             If CObj(_taxable) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _taxable.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_taxable) IsNot Nothing) Then
                 _taxable = value
-                OnPropertyChanged("Taxable")
                 _items = Nothing
+                OnPropertyChanged("Taxable")
             End If
         End Set
     End Property
@@ -429,8 +428,8 @@ Public Class TransactionPettyCash
         Set(ByVal value As String)
             If _clerkIDName Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _clerkIDName.Equals(value) OrElse value Is Nothing AndAlso _clerkIDName IsNot Nothing) Then
                 _clerkIDName = value
-                OnPropertyChanged("ClerkIDName")
                 _items = Nothing
+                OnPropertyChanged("ClerkIDName")
             End If
         End Set
     End Property
@@ -446,8 +445,8 @@ Public Class TransactionPettyCash
         Set(ByVal value As Integer)
             If CObj(_clerkID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _clerkID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_clerkID) IsNot Nothing) Then
                 _clerkID = value
-                OnPropertyChanged("ClerkID")
                 _items = Nothing
+                OnPropertyChanged("ClerkID")
             End If
         End Set
     End Property
@@ -463,8 +462,8 @@ Public Class TransactionPettyCash
         Set(ByVal value As Integer)
             If CObj(_registerId) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _registerId.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_registerId) IsNot Nothing) Then
                 _registerId = value
-                OnPropertyChanged("RegisterId")
                 _items = Nothing
+                OnPropertyChanged("RegisterId")
             End If
         End Set
     End Property
@@ -480,8 +479,8 @@ Public Class TransactionPettyCash
         Set(ByVal value As Integer)
             If CObj(_pettyCashTypeID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _pettyCashTypeID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_pettyCashTypeID) IsNot Nothing) Then
                 _pettyCashTypeID = value
-                OnPropertyChanged("PettyCashTypeID")
                 _items = Nothing
+                OnPropertyChanged("PettyCashTypeID")
             End If
         End Set
     End Property
@@ -497,8 +496,8 @@ Public Class TransactionPettyCash
         Set(ByVal value As String)
             If _pettyCashType Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _pettyCashType.Equals(value) OrElse value Is Nothing AndAlso _pettyCashType IsNot Nothing) Then
                 _pettyCashType = value
-                OnPropertyChanged("PettyCashType")
                 _items = Nothing
+                OnPropertyChanged("PettyCashType")
             End If
         End Set
     End Property
@@ -517,8 +516,8 @@ Public Class TransactionPettyCash
             ' as a change: 0.1 + 0.2 assigned over 0.3 fires PropertyChanged.
             If CObj(_gST) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _gST.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_gST) IsNot Nothing) Then
                 _gST = value
-                OnPropertyChanged("GST")
                 _items = Nothing
+                OnPropertyChanged("GST")
             End If
         End Set
     End Property
@@ -534,8 +533,8 @@ Public Class TransactionPettyCash
         Set(ByVal value As Double)
             If CObj(_totalAmount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _totalAmount.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_totalAmount) IsNot Nothing) Then
                 _totalAmount = value
-                OnPropertyChanged("TotalAmount")
                 _items = Nothing
+                OnPropertyChanged("TotalAmount")
             End If
         End Set
     End Property
@@ -551,8 +550,8 @@ Public Class TransactionPettyCash
         Set(ByVal value As Integer)
             If CObj(_totalCount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _totalCount.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_totalCount) IsNot Nothing) Then
                 _totalCount = value
-                OnPropertyChanged("TotalCount")
                 _items = Nothing
+                OnPropertyChanged("TotalCount")
             End If
         End Set
     End Property
@@ -568,8 +567,8 @@ Public Class TransactionPettyCash
         Set(ByVal value As Long)
             If CObj(_shiftNumber) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _shiftNumber.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_shiftNumber) IsNot Nothing) Then
                 _shiftNumber = value
-                OnPropertyChanged("ShiftNumber")
                 _items = Nothing
+                OnPropertyChanged("ShiftNumber")
             End If
         End Set
     End Property
@@ -585,8 +584,8 @@ Public Class TransactionPettyCash
         Set(ByVal value As System.DateTime)
             If CObj(_businessDay) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _businessDay.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_businessDay) IsNot Nothing) Then
                 _businessDay = value
-                OnPropertyChanged("BusinessDay")
                 _items = Nothing
+                OnPropertyChanged("BusinessDay")
             End If
         End Set
     End Property
@@ -602,8 +601,8 @@ Public Class TransactionPettyCash
         Set(ByVal value As Long)
             If CObj(_shiftID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _shiftID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_shiftID) IsNot Nothing) Then
                 _shiftID = value
-                OnPropertyChanged("ShiftID")
                 _items = Nothing
+                OnPropertyChanged("ShiftID")
             End If
         End Set
     End Property
@@ -619,8 +618,8 @@ Public Class TransactionPettyCash
         Set(ByVal value As Integer)
             If CObj(_cashierID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _cashierID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_cashierID) IsNot Nothing) Then
                 _cashierID = value
-                OnPropertyChanged("CashierID")
                 _items = Nothing
+                OnPropertyChanged("CashierID")
             End If
         End Set
     End Property
@@ -636,8 +635,8 @@ Public Class TransactionPettyCash
         Set(ByVal value As String)
             If _cashierName Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _cashierName.Equals(value) OrElse value Is Nothing AndAlso _cashierName IsNot Nothing) Then
                 _cashierName = value
-                OnPropertyChanged("CashierName")
                 _items = Nothing
+                OnPropertyChanged("CashierName")
             End If
         End Set
     End Property
@@ -653,8 +652,8 @@ Public Class TransactionPettyCash
         Set(ByVal value As Integer)
             If CObj(_pettyCashSubTypeID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _pettyCashSubTypeID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_pettyCashSubTypeID) IsNot Nothing) Then
                 _pettyCashSubTypeID = value
-                OnPropertyChanged("PettyCashSubTypeID")
                 _items = Nothing
+                OnPropertyChanged("PettyCashSubTypeID")
             End If
         End Set
     End Property

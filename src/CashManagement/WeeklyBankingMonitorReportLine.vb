@@ -321,9 +321,9 @@ Namespace CashManagement
           ' The event is raised before _items is cleared. A handler that reads Items during the
           ' notification gets the dictionary built from the old values, and it keeps that
           ' dictionary after this setter discards it.
-          OnPropertyChanged("Country")
           ' Cause re-generation of items.
           _items = Nothing
+          OnPropertyChanged("Country")
         End If
 			End Set
 		End Property
@@ -335,9 +335,9 @@ Namespace CashManagement
 			Set(ByVal value As String)
         If ((_state Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _state.Equals(value)) OrElse (value Is Nothing AndAlso _state IsNot Nothing)) Then
           _state = value
-          OnPropertyChanged("State")
           ' Cause re-generation of items.
           _items = Nothing
+          OnPropertyChanged("State")
         End If
 			End Set
 		End Property
@@ -350,9 +350,9 @@ Namespace CashManagement
 			Set(ByVal value As String)
         If ((_area Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _area.Equals(value)) OrElse (value Is Nothing AndAlso _area IsNot Nothing)) Then
           _area = value
-          OnPropertyChanged("Area")
           ' Cause re-generation of items.
           _items = Nothing
+          OnPropertyChanged("Area")
         End If
 			End Set
 		End Property
@@ -364,9 +364,9 @@ Namespace CashManagement
 			Set(ByVal value As String)
         If ((_entity Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _entity.Equals(value)) OrElse (value Is Nothing AndAlso _entity IsNot Nothing)) Then
           _entity = value
-          OnPropertyChanged("Entity")
           ' Cause re-generation of items.
           _items = Nothing
+          OnPropertyChanged("Entity")
         End If
 			End Set
 		End Property
@@ -379,9 +379,9 @@ Namespace CashManagement
 			Set(ByVal value As String)
         If ((_reportLevel Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _reportLevel.Equals(value)) OrElse (value Is Nothing AndAlso _reportLevel IsNot Nothing)) Then
           _reportLevel = value
-          OnPropertyChanged("ReportLevel")
           ' Cause re-generation of items.
           _items = Nothing
+          OnPropertyChanged("ReportLevel")
         End If
 			End Set
 		End Property
@@ -396,9 +396,9 @@ Namespace CashManagement
         ' 1.0 is stored and 1.00 is set, no PropertyChanged is raised and the stored 1.0 is kept.
         If ((CObj(_cash) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _cash.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_cash) IsNot Nothing)) Then
           _cash = value
-          OnPropertyChanged("Cash")
           ' Cause re-generation of items.
           _items = Nothing
+          OnPropertyChanged("Cash")
         End If
 			End Set
 		End Property
@@ -414,9 +414,9 @@ Namespace CashManagement
 			Set(ByVal value As Decimal)
         If ((CObj(_eFTPOS) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _eFTPOS.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_eFTPOS) IsNot Nothing)) Then
           _eFTPOS = value
-          OnPropertyChanged("EFTPOS")
           ' Cause re-generation of items.
           _items = Nothing
+          OnPropertyChanged("EFTPOS")
         End If
 			End Set
 		End Property
@@ -428,9 +428,9 @@ Namespace CashManagement
 			Set(ByVal value As Decimal)
         If ((CObj(_amex) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _amex.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_amex) IsNot Nothing)) Then
           _amex = value
-          OnPropertyChanged("Amex")
           ' Cause re-generation of items.
           _items = Nothing
+          OnPropertyChanged("Amex")
         End If
 			End Set
 		End Property
@@ -442,9 +442,9 @@ Namespace CashManagement
 			Set(ByVal value As Decimal)
         If ((CObj(_diners) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _diners.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_diners) IsNot Nothing)) Then
           _diners = value
-          OnPropertyChanged("Diners")
           ' Cause re-generation of items.
           _items = Nothing
+          OnPropertyChanged("Diners")
         End If
 			End Set
 		End Property
@@ -456,9 +456,9 @@ Namespace CashManagement
 			Set(ByVal value As Decimal)
         If ((CObj(_pettyCash) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _pettyCash.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_pettyCash) IsNot Nothing)) Then
           _pettyCash = value
-          OnPropertyChanged("PettyCash")
           ' Cause re-generation of items.
           _items = Nothing
+          OnPropertyChanged("PettyCash")
         End If
 			End Set
 		End Property
@@ -471,9 +471,9 @@ Namespace CashManagement
 			Set(ByVal value As Decimal)
         If ((CObj(_cheque) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _cheque.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_cheque) IsNot Nothing)) Then
           _cheque = value
-          OnPropertyChanged("Cheque")
           ' Cause re-generation of items.
           _items = Nothing
+          OnPropertyChanged("Cheque")
         End If
 			End Set
 		End Property
@@ -485,9 +485,9 @@ Namespace CashManagement
 			Set(ByVal value As Decimal)
         If ((CObj(_vouchers) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _vouchers.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_vouchers) IsNot Nothing)) Then
           _vouchers = value
-          OnPropertyChanged("Vouchers")
           ' Cause re-generation of items.
           _items = Nothing
+          OnPropertyChanged("Vouchers")
         End If
 			End Set
 		End Property
@@ -499,9 +499,9 @@ Namespace CashManagement
 			Set(ByVal value As Decimal)
         If ((CObj(_creditCatering) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _creditCatering.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_creditCatering) IsNot Nothing)) Then
           _creditCatering = value
-          OnPropertyChanged("CreditCatering")
           ' Cause re-generation of items.
           _items = Nothing
+          OnPropertyChanged("CreditCatering")
         End If
 			End Set
 		End Property
@@ -514,9 +514,9 @@ Namespace CashManagement
 			Set(ByVal value As Decimal)
         If ((CObj(_sales) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _sales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_sales) IsNot Nothing)) Then
           _sales = value
-          OnPropertyChanged("Sales")
           ' Cause re-generation of items.
           _items = Nothing
+          OnPropertyChanged("Sales")
         End If
 			End Set
 		End Property
@@ -528,9 +528,9 @@ Namespace CashManagement
 			Set(ByVal value As Decimal)
         If ((CObj(_tenderedTotal) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _tenderedTotal.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_tenderedTotal) IsNot Nothing)) Then
           _tenderedTotal = value
-          OnPropertyChanged("TenderedTotal")
           ' Cause re-generation of items.
           _items = Nothing
+          OnPropertyChanged("TenderedTotal")
         End If
 			End Set
 		End Property
@@ -542,9 +542,9 @@ Namespace CashManagement
 			Set(ByVal value As Decimal)
         If ((CObj(_tenderedStore) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _tenderedStore.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_tenderedStore) IsNot Nothing)) Then
           _tenderedStore = value
-          OnPropertyChanged("TenderedStore")
           ' Cause re-generation of items.
           _items = Nothing
+          OnPropertyChanged("TenderedStore")
         End If
 			End Set
 		End Property
@@ -556,9 +556,9 @@ Namespace CashManagement
 			Set(ByVal value As Decimal)
         If ((CObj(_finalVariance) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _finalVariance.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_finalVariance) IsNot Nothing)) Then
           _finalVariance = value
-          OnPropertyChanged("FinalVariance")
           ' Cause re-generation of items.
           _items = Nothing
+          OnPropertyChanged("FinalVariance")
         End If
 			End Set
 		End Property
@@ -570,9 +570,9 @@ Namespace CashManagement
 			Set(ByVal value As Decimal)
         If ((CObj(_initialVariance) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _initialVariance.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_initialVariance) IsNot Nothing)) Then
           _initialVariance = value
-          OnPropertyChanged("InitialVariance")
           ' Cause re-generation of items.
           _items = Nothing
+          OnPropertyChanged("InitialVariance")
         End If
 			End Set
 		End Property
@@ -584,9 +584,9 @@ Namespace CashManagement
 			Set(ByVal value As Decimal)
         If ((CObj(_finalVariancePeriod1) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _finalVariancePeriod1.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_finalVariancePeriod1) IsNot Nothing)) Then
           _finalVariancePeriod1 = value
-          OnPropertyChanged("FinalVariancePeriod1")
           ' Cause re-generation of items.
           _items = Nothing
+          OnPropertyChanged("FinalVariancePeriod1")
         End If
 			End Set
 		End Property
@@ -598,9 +598,9 @@ Namespace CashManagement
 			Set(ByVal value As Decimal)
         If ((CObj(_finalVariancePeriod2) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _finalVariancePeriod2.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_finalVariancePeriod2) IsNot Nothing)) Then
           _finalVariancePeriod2 = value
-          OnPropertyChanged("FinalVariancePeriod2")
           ' Cause re-generation of items.
           _items = Nothing
+          OnPropertyChanged("FinalVariancePeriod2")
         End If
 			End Set
 		End Property
@@ -612,9 +612,9 @@ Namespace CashManagement
 			Set(ByVal value As Decimal)
         If ((CObj(_finalVariancePeriod3) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _finalVariancePeriod3.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_finalVariancePeriod3) IsNot Nothing)) Then
           _finalVariancePeriod3 = value
-          OnPropertyChanged("FinalVariancePeriod3")
           ' Cause re-generation of items.
           _items = Nothing
+          OnPropertyChanged("FinalVariancePeriod3")
         End If
 			End Set
 		End Property
@@ -626,9 +626,9 @@ Namespace CashManagement
 			Set(ByVal value As Decimal)
         If ((CObj(_finalVariancePeriod4) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _finalVariancePeriod4.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_finalVariancePeriod4) IsNot Nothing)) Then
           _finalVariancePeriod4 = value
-          OnPropertyChanged("FinalVariancePeriod4")
           ' Cause re-generation of items.
           _items = Nothing
+          OnPropertyChanged("FinalVariancePeriod4")
         End If
 			End Set
 		End Property
@@ -640,9 +640,9 @@ Namespace CashManagement
 			Set(ByVal value As Decimal)
         If ((CObj(_finalVariancePeriod5) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _finalVariancePeriod5.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_finalVariancePeriod5) IsNot Nothing)) Then
           _finalVariancePeriod5 = value
-          OnPropertyChanged("FinalVariancePeriod5")
           ' Cause re-generation of items.
           _items = Nothing
+          OnPropertyChanged("FinalVariancePeriod5")
         End If
 			End Set
 		End Property
@@ -654,9 +654,9 @@ Namespace CashManagement
 			Set(ByVal value As Decimal)
         If ((CObj(_finalVarianceMonthToDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _finalVarianceMonthToDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_finalVarianceMonthToDate) IsNot Nothing)) Then
           _finalVarianceMonthToDate = value
-          OnPropertyChanged("FinalVarianceMonthToDate")
           ' Cause re-generation of items.
           _items = Nothing
+          OnPropertyChanged("FinalVarianceMonthToDate")
         End If
 			End Set
 		End Property

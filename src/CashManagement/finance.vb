@@ -198,8 +198,8 @@ Namespace CashManagement
 					Not CObj(value) Is Nothing AndAlso Not _financialGroupID.Equals(value) OrElse _
 					CObj(value) Is Nothing AndAlso Not CObj(_financialGroupID) Is Nothing Then
 					_financialGroupID = value
-					OnPropertyChanged("FinancialGroupID")
 					_items = Nothing
+					OnPropertyChanged("FinancialGroupID")
 				End If
 			End Set
 		End Property
@@ -215,8 +215,8 @@ Namespace CashManagement
 					Not value Is Nothing AndAlso Not _description.Equals(value) OrElse _
 					value Is Nothing AndAlso Not _description Is Nothing Then
 					_description = value
-					OnPropertyChanged("Description")
 					_items = Nothing
+					OnPropertyChanged("Description")
 				End If
 			End Set
 		End Property
@@ -230,8 +230,8 @@ Namespace CashManagement
 					Not CObj(value) Is Nothing AndAlso Not _operationEnum.Equals(value) OrElse _
 					CObj(value) Is Nothing AndAlso Not CObj(_operationEnum) Is Nothing Then
 					_operationEnum = value
-					OnPropertyChanged("OperationEnum")
 					_items = Nothing
+					OnPropertyChanged("OperationEnum")
 				End If
 			End Set
 		End Property
@@ -245,8 +245,8 @@ Namespace CashManagement
 					Not CObj(value) Is Nothing AndAlso Not _sortOrder.Equals(value) OrElse _
 					CObj(value) Is Nothing AndAlso Not CObj(_sortOrder) Is Nothing Then
 					_sortOrder = value
-					OnPropertyChanged("SortOrder")
 					_items = Nothing
+					OnPropertyChanged("SortOrder")
 				End If
 			End Set
 		End Property
@@ -260,8 +260,8 @@ Namespace CashManagement
 					Not CObj(value) Is Nothing AndAlso Not _active.Equals(value) OrElse _
 					CObj(value) Is Nothing AndAlso Not CObj(_active) Is Nothing Then
 					_active = value
-					OnPropertyChanged("Active")
 					_items = Nothing
+					OnPropertyChanged("Active")
 				End If
 			End Set
 		End Property
@@ -275,8 +275,8 @@ Namespace CashManagement
 					Not CObj(value) Is Nothing AndAlso Not _status.Equals(value) OrElse _
 					CObj(value) Is Nothing AndAlso Not CObj(_status) Is Nothing Then
 					_status = value
-					OnPropertyChanged("Status")
 					_items = Nothing
+					OnPropertyChanged("Status")
 				End If
 			End Set
 		End Property
@@ -290,8 +290,8 @@ Namespace CashManagement
 					Not CObj(value) Is Nothing AndAlso Not _functionEnum.Equals(value) OrElse _
 					CObj(value) Is Nothing AndAlso Not CObj(_functionEnum) Is Nothing Then
 					_functionEnum = value
-					OnPropertyChanged("FunctionEnum")
 					_items = Nothing
+					OnPropertyChanged("FunctionEnum")
 				End If
 			End Set
 		End Property
@@ -305,8 +305,8 @@ Namespace CashManagement
 					Not CObj(value) Is Nothing AndAlso Not _zoneID.Equals(value) OrElse _
 					CObj(value) Is Nothing AndAlso Not CObj(_zoneID) Is Nothing Then
 					_zoneID = value
-					OnPropertyChanged("ZoneID")
 					_items = Nothing
+					OnPropertyChanged("ZoneID")
 				End If
 			End Set
 		End Property
@@ -320,8 +320,8 @@ Namespace CashManagement
 					Not CObj(value) Is Nothing AndAlso Not _parentFinancialGroupID.Equals(value) OrElse _
 					CObj(value) Is Nothing AndAlso Not CObj(_parentFinancialGroupID) Is Nothing Then
 					_parentFinancialGroupID = value
-					OnPropertyChanged("ParentFinancialGroupID")
 					_items = Nothing
+					OnPropertyChanged("ParentFinancialGroupID")
 				End If
 			End Set
 		End Property

@@ -198,10 +198,10 @@ Namespace DALSAVEX
             OrElse (Not value Is Nothing AndAlso Not _reportItemType.Equals(value)) _
             OrElse (value Is Nothing AndAlso Not _reportItemType Is Nothing)) Then
                     _reportItemType = value
-                    OnPropertyChanged("ReportItemType")
                     ' Clearing the cache makes the next Items call rebuild from the new field
                     ' values.
                     _items = Nothing
+                    OnPropertyChanged("ReportItemType")
                 End If
             End Set
         End Property
@@ -219,8 +219,8 @@ Namespace DALSAVEX
             OrElse (Not value Is Nothing AndAlso Not _brand.Equals(value)) _
             OrElse (value Is Nothing AndAlso Not _brand Is Nothing)) Then
                     _brand = value
-                    OnPropertyChanged("Brand")
                     _items = Nothing
+                    OnPropertyChanged("Brand")
                 End If
             End Set
         End Property
@@ -237,8 +237,8 @@ Namespace DALSAVEX
            OrElse (Not value Is Nothing AndAlso Not _accountLedgerCode.Equals(value)) _
            OrElse (value Is Nothing AndAlso Not _accountLedgerCode Is Nothing)) Then
                     _accountLedgerCode = value
-                    OnPropertyChanged("AccountLedgerCode")
                     _items = Nothing
+                    OnPropertyChanged("AccountLedgerCode")
                 End If
             End Set
         End Property
@@ -255,8 +255,8 @@ Namespace DALSAVEX
             OrElse (Not value Is Nothing AndAlso Not _itemCode.Equals(value)) _
             OrElse (value Is Nothing AndAlso Not _itemCode Is Nothing)) Then
                     _itemCode = value
-                    OnPropertyChanged("ItemCode")
                     _items = Nothing
+                    OnPropertyChanged("ItemCode")
                 End If
             End Set
         End Property
@@ -273,8 +273,8 @@ Namespace DALSAVEX
             OrElse (Not value Is Nothing AndAlso Not _countCycle.Equals(value)) _
             OrElse (value Is Nothing AndAlso Not _countCycle Is Nothing)) Then
                     _countCycle = value
-                    OnPropertyChanged("CountCycle")
                     _items = Nothing
+                    OnPropertyChanged("CountCycle")
                 End If
             End Set
         End Property
@@ -292,8 +292,8 @@ Namespace DALSAVEX
             OrElse (Not value Is Nothing AndAlso Not _uOM.Equals(value)) _
             OrElse (value Is Nothing AndAlso Not _uOM Is Nothing)) Then
                     _uOM = value
-                    OnPropertyChanged("UOM")
                     _items = Nothing
+                    OnPropertyChanged("UOM")
                 End If
             End Set
         End Property
@@ -313,8 +313,8 @@ Namespace DALSAVEX
             OrElse (Not CObj(value) Is Nothing AndAlso Not _standardCost.Equals(value)) _
             OrElse (CObj(value) Is Nothing AndAlso Not CObj(_standardCost) Is Nothing)) Then
                     _standardCost = value
-                    OnPropertyChanged("StandardCost")
                     _items = Nothing
+                    OnPropertyChanged("StandardCost")
                 End If
             End Set
         End Property
@@ -331,8 +331,8 @@ Namespace DALSAVEX
             OrElse (Not CObj(value) Is Nothing AndAlso Not _averageCost.Equals(value)) _
             OrElse (CObj(value) Is Nothing AndAlso Not CObj(_averageCost) Is Nothing)) Then
                     _averageCost = value
-                    OnPropertyChanged("AverageCost")
                     _items = Nothing
+                    OnPropertyChanged("AverageCost")
                 End If
             End Set
         End Property
@@ -350,8 +350,8 @@ Namespace DALSAVEX
            OrElse (Not CObj(value) Is Nothing AndAlso Not _beginningQty.Equals(value)) _
            OrElse (CObj(value) Is Nothing AndAlso Not CObj(_beginningQty) Is Nothing)) Then
                     _beginningQty = value
-                    OnPropertyChanged("BeginningQty")
                     _items = Nothing
+                    OnPropertyChanged("BeginningQty")
                 End If
             End Set
         End Property
@@ -368,8 +368,8 @@ Namespace DALSAVEX
            OrElse (Not CObj(value) Is Nothing AndAlso Not _beginningValue.Equals(value)) _
            OrElse (CObj(value) Is Nothing AndAlso Not CObj(_beginningValue) Is Nothing)) Then
                     _beginningValue = value
-                    OnPropertyChanged("BeginningValue")
                     _items = Nothing
+                    OnPropertyChanged("BeginningValue")
                 End If
             End Set
         End Property
@@ -386,8 +386,8 @@ Namespace DALSAVEX
             OrElse (Not CObj(value) Is Nothing AndAlso Not _invoiceQty.Equals(value)) _
             OrElse (CObj(value) Is Nothing AndAlso Not CObj(_invoiceQty) Is Nothing)) Then
                     _invoiceQty = value
-                    OnPropertyChanged("InvoiceQty")
                     _items = Nothing
+                    OnPropertyChanged("InvoiceQty")
                 End If
             End Set
         End Property
@@ -404,8 +404,8 @@ Namespace DALSAVEX
             OrElse (Not CObj(value) Is Nothing AndAlso Not _invoiceValue.Equals(value)) _
             OrElse (CObj(value) Is Nothing AndAlso Not CObj(_invoiceValue) Is Nothing)) Then
                     _invoiceValue = value
-                    OnPropertyChanged("InvoiceValue")
                     _items = Nothing
+                    OnPropertyChanged("InvoiceValue")
                 End If
             End Set
         End Property
@@ -422,8 +422,8 @@ Namespace DALSAVEX
            OrElse (Not CObj(value) Is Nothing AndAlso Not _endingQty.Equals(value)) _
            OrElse (CObj(value) Is Nothing AndAlso Not CObj(_endingQty) Is Nothing)) Then
                     _endingQty = value
-                    OnPropertyChanged("EndingQty")
                     _items = Nothing
+                    OnPropertyChanged("EndingQty")
                 End If
             End Set
         End Property
@@ -440,8 +440,8 @@ Namespace DALSAVEX
            OrElse (Not CObj(value) Is Nothing AndAlso Not _endingValue.Equals(value)) _
            OrElse (CObj(value) Is Nothing AndAlso Not CObj(_endingValue) Is Nothing)) Then
                     _endingValue = value
-                    OnPropertyChanged("EndingValue")
                     _items = Nothing
+                    OnPropertyChanged("EndingValue")
                 End If
             End Set
         End Property
@@ -458,8 +458,8 @@ Namespace DALSAVEX
             OrElse (Not CObj(value) Is Nothing AndAlso Not _actualUsageQty.Equals(value)) _
             OrElse (CObj(value) Is Nothing AndAlso Not CObj(_actualUsageQty) Is Nothing)) Then
                     _actualUsageQty = value
-                    OnPropertyChanged("ActualUsageQty")
                     _items = Nothing
+                    OnPropertyChanged("ActualUsageQty")
                 End If
             End Set
         End Property
@@ -477,8 +477,8 @@ Namespace DALSAVEX
             OrElse (Not CObj(value) Is Nothing AndAlso Not _actualUsageValue.Equals(value)) _
             OrElse (CObj(value) Is Nothing AndAlso Not CObj(_actualUsageValue) Is Nothing)) Then
                     _actualUsageValue = value
-                    OnPropertyChanged("ActualUsageValue")
                     _items = Nothing
+                    OnPropertyChanged("ActualUsageValue")
                 End If
             End Set
         End Property
@@ -495,8 +495,8 @@ Namespace DALSAVEX
             OrElse (Not CObj(value) Is Nothing AndAlso Not _theoreticalQty.Equals(value)) _
             OrElse (CObj(value) Is Nothing AndAlso Not CObj(_theoreticalQty) Is Nothing)) Then
                     _theoreticalQty = value
-                    OnPropertyChanged("TheoreticalQty")
                     _items = Nothing
+                    OnPropertyChanged("TheoreticalQty")
                 End If
             End Set
         End Property
@@ -513,8 +513,8 @@ Namespace DALSAVEX
             OrElse (Not CObj(value) Is Nothing AndAlso Not _theoreticalValue.Equals(value)) _
             OrElse (CObj(value) Is Nothing AndAlso Not CObj(_theoreticalValue) Is Nothing)) Then
                     _theoreticalValue = value
-                    OnPropertyChanged("TheoreticalValue")
                     _items = Nothing
+                    OnPropertyChanged("TheoreticalValue")
                 End If
             End Set
         End Property
@@ -531,8 +531,8 @@ Namespace DALSAVEX
             OrElse (Not CObj(value) Is Nothing AndAlso Not _wasteQty.Equals(value)) _
             OrElse (CObj(value) Is Nothing AndAlso Not CObj(_wasteQty) Is Nothing)) Then
                     _wasteQty = value
-                    OnPropertyChanged("WasteQty")
                     _items = Nothing
+                    OnPropertyChanged("WasteQty")
                 End If
             End Set
         End Property
@@ -549,8 +549,8 @@ Namespace DALSAVEX
             OrElse (Not CObj(value) Is Nothing AndAlso Not _wasteValue.Equals(value)) _
             OrElse (CObj(value) Is Nothing AndAlso Not CObj(_wasteValue) Is Nothing)) Then
                     _wasteValue = value
-                    OnPropertyChanged("WasteValue")
                     _items = Nothing
+                    OnPropertyChanged("WasteValue")
                 End If
             End Set
         End Property
@@ -567,8 +567,8 @@ Namespace DALSAVEX
             OrElse (Not CObj(value) Is Nothing AndAlso Not _restagedQty.Equals(value)) _
             OrElse (CObj(value) Is Nothing AndAlso Not CObj(_restagedQty) Is Nothing)) Then
                     _restagedQty = value
-                    OnPropertyChanged("RestagedQty")
                     _items = Nothing
+                    OnPropertyChanged("RestagedQty")
                 End If
             End Set
         End Property
@@ -586,8 +586,8 @@ Namespace DALSAVEX
            OrElse (Not CObj(value) Is Nothing AndAlso Not _restagedValue.Equals(value)) _
            OrElse (CObj(value) Is Nothing AndAlso Not CObj(_restagedValue) Is Nothing)) Then
                     _restagedValue = value
-                    OnPropertyChanged("RestagedValue")
                     _items = Nothing
+                    OnPropertyChanged("RestagedValue")
                 End If
             End Set
         End Property
@@ -604,8 +604,8 @@ Namespace DALSAVEX
           OrElse (Not CObj(value) Is Nothing AndAlso Not _buffetAdjustmentQty.Equals(value)) _
           OrElse (CObj(value) Is Nothing AndAlso Not CObj(_buffetAdjustmentQty) Is Nothing)) Then
                     _buffetAdjustmentQty = value
-                    OnPropertyChanged("BuffetAdjustmentQty")
                     _items = Nothing
+                    OnPropertyChanged("BuffetAdjustmentQty")
                 End If
             End Set
         End Property
@@ -622,8 +622,8 @@ Namespace DALSAVEX
            OrElse (Not CObj(value) Is Nothing AndAlso Not _buffetAdjustmentValue.Equals(value)) _
            OrElse (CObj(value) Is Nothing AndAlso Not CObj(_buffetAdjustmentValue) Is Nothing)) Then
                     _buffetAdjustmentValue = value
-                    OnPropertyChanged("BuffetAdjustmentValue")
                     _items = Nothing
+                    OnPropertyChanged("BuffetAdjustmentValue")
                 End If
             End Set
         End Property
@@ -640,8 +640,8 @@ Namespace DALSAVEX
           OrElse (Not CObj(value) Is Nothing AndAlso Not _idealUsageQty.Equals(value)) _
           OrElse (CObj(value) Is Nothing AndAlso Not CObj(_idealUsageQty) Is Nothing)) Then
                     _idealUsageQty = value
-                    OnPropertyChanged("IdealUsageQty")
                     _items = Nothing
+                    OnPropertyChanged("IdealUsageQty")
                 End If
             End Set
         End Property
@@ -658,10 +658,10 @@ Namespace DALSAVEX
            OrElse (Not CObj(value) Is Nothing AndAlso Not _idealUsageValue.Equals(value)) _
            OrElse (CObj(value) Is Nothing AndAlso Not CObj(_idealUsageValue) Is Nothing)) Then
                     _idealUsageValue = value
-                    OnPropertyChanged("IdealUsageValue")
                     ' Every setter clears the cache the same way. A new property added without
                     ' this line would leave Items showing its old value.
                     _items = Nothing
+                    OnPropertyChanged("IdealUsageValue")
                 End If
             End Set
         End Property

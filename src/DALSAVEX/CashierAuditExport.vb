@@ -14,8 +14,8 @@ Namespace DALSAVEX
 #Region " Public Properties "
 
         ''' <summary>
-        ''' Every property below follows one pattern: compare, store, raise OnPropertyChanged with
-        ''' the property name, then drop the Items cache. A new property needs all four steps, plus
+        ''' Every property below follows one pattern: compare, store, drop the Items cache, then raise
+        ''' OnPropertyChanged with the property name. A new property needs all four steps, plus
         ''' its entry in Items, in PropertyInformation and in the three loading constructors.
         ''' </summary>
         Private _storeNumber As String
@@ -29,14 +29,14 @@ Namespace DALSAVEX
                 ' Nothing to String.Empty counts as well, and so does going back.
                 If _storeNumber Is Nothing AndAlso value IsNot Nothing OrElse ((value IsNot Nothing) AndAlso (Not _storeNumber.Equals(value))) OrElse (value Is Nothing AndAlso _storeNumber IsNot Nothing) Then
                     _storeNumber = value
-                    ' Anything run from OnPropertyChanged that reads Items sees the old cached
-                    ' dictionary, because the cache is dropped only after this call returns. The
+                    ' Anything run from OnPropertyChanged that reads Items sees the new value,
+                    ' because the cache is dropped before that call. The
                     ' name passed must equal the property name, which is also the key used in
                     ' Items.
-                    OnPropertyChanged("StoreNumber")
                     ' Clearing the cache makes Items rebuild from the fields on its next read. A
                     ' setter that skipped this would leave Items reporting the old value.
                     _items = Nothing
+                    OnPropertyChanged("StoreNumber")
                 End If
             End Set
         End Property
@@ -53,8 +53,8 @@ Namespace DALSAVEX
                 ' stored.
                 If CObj(_businessDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _businessDate.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_businessDate) IsNot Nothing) Then
                     _businessDate = value
-                    OnPropertyChanged("BusinessDate")
                     _items = Nothing
+                    OnPropertyChanged("BusinessDate")
                 End If
             End Set
         End Property
@@ -70,8 +70,8 @@ Namespace DALSAVEX
             Set(ByVal value As Long)
                 If CObj(_managerID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _managerID.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_managerID) IsNot Nothing) Then
                     _managerID = value
-                    OnPropertyChanged("ManagerID")
                     _items = Nothing
+                    OnPropertyChanged("ManagerID")
                 End If
             End Set
         End Property
@@ -84,8 +84,8 @@ Namespace DALSAVEX
             Set(ByVal value As String)
                 If _managerFirstName Is Nothing AndAlso value IsNot Nothing OrElse ((value IsNot Nothing) AndAlso (Not _managerFirstName.Equals(value))) OrElse (value Is Nothing AndAlso _managerFirstName IsNot Nothing) Then
                     _managerFirstName = value
-                    OnPropertyChanged("ManagerFirstName")
                     _items = Nothing
+                    OnPropertyChanged("ManagerFirstName")
                 End If
             End Set
         End Property
@@ -98,8 +98,8 @@ Namespace DALSAVEX
             Set(ByVal value As String)
                 If _managerLastName Is Nothing AndAlso value IsNot Nothing OrElse ((value IsNot Nothing) AndAlso (Not _managerLastName.Equals(value))) OrElse (value Is Nothing AndAlso _managerLastName IsNot Nothing) Then
                     _managerLastName = value
-                    OnPropertyChanged("ManagerLastName")
                     _items = Nothing
+                    OnPropertyChanged("ManagerLastName")
                 End If
             End Set
         End Property
@@ -115,8 +115,8 @@ Namespace DALSAVEX
             Set(ByVal value As Long)
                 If CObj(_cashierID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _cashierID.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_cashierID) IsNot Nothing) Then
                     _cashierID = value
-                    OnPropertyChanged("CashierID")
                     _items = Nothing
+                    OnPropertyChanged("CashierID")
                 End If
             End Set
         End Property
@@ -129,8 +129,8 @@ Namespace DALSAVEX
             Set(ByVal value As String)
                 If _cashierFirstName Is Nothing AndAlso value IsNot Nothing OrElse ((value IsNot Nothing) AndAlso (Not _cashierFirstName.Equals(value))) OrElse (value Is Nothing AndAlso _cashierFirstName IsNot Nothing) Then
                     _cashierFirstName = value
-                    OnPropertyChanged("CashierFirstName")
                     _items = Nothing
+                    OnPropertyChanged("CashierFirstName")
                 End If
             End Set
         End Property
@@ -143,8 +143,8 @@ Namespace DALSAVEX
             Set(ByVal value As String)
                 If _cashierLastName Is Nothing AndAlso value IsNot Nothing OrElse ((value IsNot Nothing) AndAlso (Not _cashierLastName.Equals(value))) OrElse (value Is Nothing AndAlso _cashierLastName IsNot Nothing) Then
                     _cashierLastName = value
-                    OnPropertyChanged("CashierLastName")
                     _items = Nothing
+                    OnPropertyChanged("CashierLastName")
                 End If
             End Set
         End Property
@@ -163,8 +163,8 @@ Namespace DALSAVEX
                 ' therefore raises nothing, and the stored value keeps its scale of 12.50.
                 If CObj(_cashCounted) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _cashCounted.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_cashCounted) IsNot Nothing) Then
                     _cashCounted = value
-                    OnPropertyChanged("CashCounted")
                     _items = Nothing
+                    OnPropertyChanged("CashCounted")
                 End If
             End Set
         End Property
@@ -177,8 +177,8 @@ Namespace DALSAVEX
             Set(ByVal value As Decimal)
                 If CObj(_skims) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _skims.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_skims) IsNot Nothing) Then
                     _skims = value
-                    OnPropertyChanged("Skims")
                     _items = Nothing
+                    OnPropertyChanged("Skims")
                 End If
             End Set
         End Property
@@ -191,8 +191,8 @@ Namespace DALSAVEX
             Set(ByVal value As Decimal)
                 If CObj(_startingCash) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _startingCash.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_startingCash) IsNot Nothing) Then
                     _startingCash = value
-                    OnPropertyChanged("StartingCash")
                     _items = Nothing
+                    OnPropertyChanged("StartingCash")
                 End If
             End Set
         End Property
@@ -205,8 +205,8 @@ Namespace DALSAVEX
             Set(ByVal value As Decimal)
                 If CObj(_creditCards) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _creditCards.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_creditCards) IsNot Nothing) Then
                     _creditCards = value
-                    OnPropertyChanged("CreditCards")
                     _items = Nothing
+                    OnPropertyChanged("CreditCards")
                 End If
             End Set
         End Property
@@ -219,8 +219,8 @@ Namespace DALSAVEX
             Set(ByVal value As Decimal)
                 If CObj(_otherTender) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _otherTender.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_otherTender) IsNot Nothing) Then
                     _otherTender = value
-                    OnPropertyChanged("OtherTender")
                     _items = Nothing
+                    OnPropertyChanged("OtherTender")
                 End If
             End Set
         End Property
@@ -233,8 +233,8 @@ Namespace DALSAVEX
             Set(ByVal value As Decimal)
                 If CObj(_paidOut) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _paidOut.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_paidOut) IsNot Nothing) Then
                     _paidOut = value
-                    OnPropertyChanged("PaidOut")
                     _items = Nothing
+                    OnPropertyChanged("PaidOut")
                 End If
             End Set
         End Property
@@ -247,8 +247,8 @@ Namespace DALSAVEX
             Set(ByVal value As Decimal)
                 If CObj(_paidIn) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _paidIn.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_paidIn) IsNot Nothing) Then
                     _paidIn = value
-                    OnPropertyChanged("PaidIn")
                     _items = Nothing
+                    OnPropertyChanged("PaidIn")
                 End If
             End Set
         End Property
@@ -261,8 +261,8 @@ Namespace DALSAVEX
             Set(ByVal value As Decimal)
                 If CObj(_registerSales) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _registerSales.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_registerSales) IsNot Nothing) Then
                     _registerSales = value
-                    OnPropertyChanged("RegisterSales")
                     _items = Nothing
+                    OnPropertyChanged("RegisterSales")
                 End If
             End Set
         End Property
@@ -275,8 +275,8 @@ Namespace DALSAVEX
             Set(ByVal value As Decimal)
                 If CObj(_salesTax) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _salesTax.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesTax) IsNot Nothing) Then
                     _salesTax = value
-                    OnPropertyChanged("SalesTax")
                     _items = Nothing
+                    OnPropertyChanged("SalesTax")
                 End If
             End Set
         End Property
@@ -289,8 +289,8 @@ Namespace DALSAVEX
             Set(ByVal value As Decimal)
                 If CObj(_otherTenderGiftCard) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _otherTenderGiftCard.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_otherTenderGiftCard) IsNot Nothing) Then
                     _otherTenderGiftCard = value
-                    OnPropertyChanged("OtherTenderGiftCard")
                     _items = Nothing
+                    OnPropertyChanged("OtherTenderGiftCard")
                 End If
             End Set
         End Property
@@ -303,8 +303,8 @@ Namespace DALSAVEX
             Set(ByVal value As Decimal)
                 If CObj(_otherTenderGiftCertificate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _otherTenderGiftCertificate.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_otherTenderGiftCertificate) IsNot Nothing) Then
                     _otherTenderGiftCertificate = value
-                    OnPropertyChanged("OtherTenderGiftCertificate")
                     _items = Nothing
+                    OnPropertyChanged("OtherTenderGiftCertificate")
                 End If
             End Set
         End Property
@@ -321,8 +321,8 @@ Namespace DALSAVEX
             Set(ByVal value As Decimal)
                 If CObj(_otherTenderLJSEBT) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _otherTenderLJSEBT.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_otherTenderLJSEBT) IsNot Nothing) Then
                     _otherTenderLJSEBT = value
-                    OnPropertyChanged("OtherTenderLJSEBT")
                     _items = Nothing
+                    OnPropertyChanged("OtherTenderLJSEBT")
                 End If
             End Set
         End Property
@@ -340,8 +340,8 @@ Namespace DALSAVEX
             Set(ByVal value As Integer)
                 If CObj(_driveThruCount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _driveThruCount.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_driveThruCount) IsNot Nothing) Then
                     _driveThruCount = value
-                    OnPropertyChanged("DriveThruCount")
                     _items = Nothing
+                    OnPropertyChanged("DriveThruCount")
                 End If
             End Set
         End Property
@@ -354,8 +354,8 @@ Namespace DALSAVEX
             Set(ByVal value As Decimal)
                 If CObj(_driveThruAmount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _driveThruAmount.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_driveThruAmount) IsNot Nothing) Then
                     _driveThruAmount = value
-                    OnPropertyChanged("DriveThruAmount")
                     _items = Nothing
+                    OnPropertyChanged("DriveThruAmount")
                 End If
             End Set
         End Property
@@ -368,8 +368,8 @@ Namespace DALSAVEX
             Set(ByVal value As Integer)
                 If CObj(_takeOutCount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _takeOutCount.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_takeOutCount) IsNot Nothing) Then
                     _takeOutCount = value
-                    OnPropertyChanged("TakeOutCount")
                     _items = Nothing
+                    OnPropertyChanged("TakeOutCount")
                 End If
             End Set
         End Property
@@ -382,8 +382,8 @@ Namespace DALSAVEX
             Set(ByVal value As Decimal)
                 If CObj(_takeOutAmount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _takeOutAmount.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_takeOutAmount) IsNot Nothing) Then
                     _takeOutAmount = value
-                    OnPropertyChanged("TakeOutAmount")
                     _items = Nothing
+                    OnPropertyChanged("TakeOutAmount")
                 End If
             End Set
         End Property
@@ -396,8 +396,8 @@ Namespace DALSAVEX
             Set(ByVal value As Integer)
                 If CObj(_dineInCount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _dineInCount.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_dineInCount) IsNot Nothing) Then
                     _dineInCount = value
-                    OnPropertyChanged("DineInCount")
                     _items = Nothing
+                    OnPropertyChanged("DineInCount")
                 End If
             End Set
         End Property
@@ -410,8 +410,8 @@ Namespace DALSAVEX
             Set(ByVal value As Decimal)
                 If CObj(_dineInAmount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _dineInAmount.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_dineInAmount) IsNot Nothing) Then
                     _dineInAmount = value
-                    OnPropertyChanged("DineInAmount")
                     _items = Nothing
+                    OnPropertyChanged("DineInAmount")
                 End If
             End Set
         End Property
@@ -430,8 +430,8 @@ Namespace DALSAVEX
                 ' triggers a notification or replaces the stored value.
                 If CObj(_cancelledCount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _cancelledCount.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_cancelledCount) IsNot Nothing) Then
                     _cancelledCount = value
-                    OnPropertyChanged("CancelledCount")
                     _items = Nothing
+                    OnPropertyChanged("CancelledCount")
                 End If
             End Set
         End Property
@@ -444,8 +444,8 @@ Namespace DALSAVEX
             Set(ByVal value As Decimal)
                 If CObj(_cancelledAmount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _cancelledAmount.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_cancelledAmount) IsNot Nothing) Then
                     _cancelledAmount = value
-                    OnPropertyChanged("CancelledAmount")
                     _items = Nothing
+                    OnPropertyChanged("CancelledAmount")
                 End If
             End Set
         End Property
@@ -458,8 +458,8 @@ Namespace DALSAVEX
             Set(ByVal value As Double)
                 If CObj(_clerkVoidsAfterCount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _clerkVoidsAfterCount.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_clerkVoidsAfterCount) IsNot Nothing) Then
                     _clerkVoidsAfterCount = value
-                    OnPropertyChanged("ClerkVoidsAfterCount")
                     _items = Nothing
+                    OnPropertyChanged("ClerkVoidsAfterCount")
                 End If
             End Set
         End Property
@@ -472,8 +472,8 @@ Namespace DALSAVEX
             Set(ByVal value As Decimal)
                 If CObj(_clerkVoidsAfterAmount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _clerkVoidsAfterAmount.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_clerkVoidsAfterAmount) IsNot Nothing) Then
                     _clerkVoidsAfterAmount = value
-                    OnPropertyChanged("ClerkVoidsAfterAmount")
                     _items = Nothing
+                    OnPropertyChanged("ClerkVoidsAfterAmount")
                 End If
             End Set
         End Property
@@ -486,8 +486,8 @@ Namespace DALSAVEX
             Set(ByVal value As Double)
                 If CObj(_clerkVoidsBeforeCount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _clerkVoidsBeforeCount.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_clerkVoidsBeforeCount) IsNot Nothing) Then
                     _clerkVoidsBeforeCount = value
-                    OnPropertyChanged("ClerkVoidsBeforeCount")
                     _items = Nothing
+                    OnPropertyChanged("ClerkVoidsBeforeCount")
                 End If
             End Set
         End Property
@@ -500,8 +500,8 @@ Namespace DALSAVEX
             Set(ByVal value As Decimal)
                 If CObj(_clerkVoidsBeforeAmount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _clerkVoidsBeforeAmount.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_clerkVoidsBeforeAmount) IsNot Nothing) Then
                     _clerkVoidsBeforeAmount = value
-                    OnPropertyChanged("ClerkVoidsBeforeAmount")
                     _items = Nothing
+                    OnPropertyChanged("ClerkVoidsBeforeAmount")
                 End If
             End Set
         End Property
@@ -514,8 +514,8 @@ Namespace DALSAVEX
             Set(ByVal value As Double)
                 If CObj(_couponsCount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _couponsCount.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_couponsCount) IsNot Nothing) Then
                     _couponsCount = value
-                    OnPropertyChanged("CouponsCount")
                     _items = Nothing
+                    OnPropertyChanged("CouponsCount")
                 End If
             End Set
         End Property
@@ -528,8 +528,8 @@ Namespace DALSAVEX
             Set(ByVal value As Decimal)
                 If CObj(_couponsAmount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _couponsAmount.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_couponsAmount) IsNot Nothing) Then
                     _couponsAmount = value
-                    OnPropertyChanged("CouponsAmount")
                     _items = Nothing
+                    OnPropertyChanged("CouponsAmount")
                 End If
             End Set
         End Property
@@ -542,8 +542,8 @@ Namespace DALSAVEX
             Set(ByVal value As Double)
                 If CObj(_discountsCount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _discountsCount.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_discountsCount) IsNot Nothing) Then
                     _discountsCount = value
-                    OnPropertyChanged("DiscountsCount")
                     _items = Nothing
+                    OnPropertyChanged("DiscountsCount")
                 End If
             End Set
         End Property
@@ -556,8 +556,8 @@ Namespace DALSAVEX
             Set(ByVal value As Decimal)
                 If CObj(_discountsAmount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _discountsAmount.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_discountsAmount) IsNot Nothing) Then
                     _discountsAmount = value
-                    OnPropertyChanged("DiscountsAmount")
                     _items = Nothing
+                    OnPropertyChanged("DiscountsAmount")
                 End If
             End Set
         End Property
@@ -570,8 +570,8 @@ Namespace DALSAVEX
             Set(ByVal value As Double)
                 If CObj(_employeeDiscountCount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _employeeDiscountCount.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_employeeDiscountCount) IsNot Nothing) Then
                     _employeeDiscountCount = value
-                    OnPropertyChanged("EmployeeDiscountCount")
                     _items = Nothing
+                    OnPropertyChanged("EmployeeDiscountCount")
                 End If
             End Set
         End Property
@@ -584,8 +584,8 @@ Namespace DALSAVEX
             Set(ByVal value As Decimal)
                 If CObj(_employeeDiscountAmount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _employeeDiscountAmount.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_employeeDiscountAmount) IsNot Nothing) Then
                     _employeeDiscountAmount = value
-                    OnPropertyChanged("EmployeeDiscountAmount")
                     _items = Nothing
+                    OnPropertyChanged("EmployeeDiscountAmount")
                 End If
             End Set
         End Property
@@ -598,8 +598,8 @@ Namespace DALSAVEX
             Set(ByVal value As Double)
                 If CObj(_managerVoidsCount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _managerVoidsCount.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_managerVoidsCount) IsNot Nothing) Then
                     _managerVoidsCount = value
-                    OnPropertyChanged("ManagerVoidsCount")
                     _items = Nothing
+                    OnPropertyChanged("ManagerVoidsCount")
                 End If
             End Set
         End Property
@@ -612,8 +612,8 @@ Namespace DALSAVEX
             Set(ByVal value As Decimal)
                 If CObj(_managerVoidsAmount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _managerVoidsAmount.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_managerVoidsAmount) IsNot Nothing) Then
                     _managerVoidsAmount = value
-                    OnPropertyChanged("ManagerVoidsAmount")
                     _items = Nothing
+                    OnPropertyChanged("ManagerVoidsAmount")
                 End If
             End Set
         End Property
@@ -626,8 +626,8 @@ Namespace DALSAVEX
             Set(ByVal value As Double)
                 If CObj(_promoCounts) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _promoCounts.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_promoCounts) IsNot Nothing) Then
                     _promoCounts = value
-                    OnPropertyChanged("PromoCounts")
                     _items = Nothing
+                    OnPropertyChanged("PromoCounts")
                 End If
             End Set
         End Property
@@ -640,8 +640,8 @@ Namespace DALSAVEX
             Set(ByVal value As Decimal)
                 If CObj(_promoAmounts) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _promoAmounts.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_promoAmounts) IsNot Nothing) Then
                     _promoAmounts = value
-                    OnPropertyChanged("PromoAmounts")
                     _items = Nothing
+                    OnPropertyChanged("PromoAmounts")
                 End If
             End Set
         End Property
@@ -654,8 +654,8 @@ Namespace DALSAVEX
             Set(ByVal value As Double)
                 If CObj(_trainingModeCounts) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _trainingModeCounts.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_trainingModeCounts) IsNot Nothing) Then
                     _trainingModeCounts = value
-                    OnPropertyChanged("TrainingModeCounts")
                     _items = Nothing
+                    OnPropertyChanged("TrainingModeCounts")
                 End If
             End Set
         End Property
@@ -668,8 +668,8 @@ Namespace DALSAVEX
             Set(ByVal value As Decimal)
                 If CObj(_trainingModeAmount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _trainingModeAmount.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_trainingModeAmount) IsNot Nothing) Then
                     _trainingModeAmount = value
-                    OnPropertyChanged("TrainingModeAmount")
                     _items = Nothing
+                    OnPropertyChanged("TrainingModeAmount")
                 End If
             End Set
         End Property

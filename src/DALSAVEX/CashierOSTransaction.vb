@@ -29,9 +29,9 @@ Imports Brinofen.Common.Domain
                 ' NaN as equal to NaN, so assigning NaN twice raises one change.
                 If (CObj(_cashOver) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _cashOver.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_cashOver) IsNot Nothing) Then
                     _cashOver = value
-                    OnPropertyChanged("CashOver")
                     ' Drop the cached Items map so its next read picks up the new amount.
                     _items = Nothing
+                    OnPropertyChanged("CashOver")
                 End If
             End Set
         End Property

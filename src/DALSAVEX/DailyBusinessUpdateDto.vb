@@ -157,10 +157,10 @@ Public Class DailyBusinessUpdateReportData
             ' change is raised. Setting the same ID again raises nothing.
             If CObj(Me._entityID) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse CObj(Value) IsNot Nothing AndAlso Not Me._entityID.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso CObj(Me._entityID) IsNot Nothing Then
                 Me._entityID = Value
-                OnPropertyChanged("EntityID")
                 ' Dropping the cache makes the next Items read rebuild the dictionary from the
                 ' current fields.
                 _Items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -177,8 +177,8 @@ Public Class DailyBusinessUpdateReportData
             ' change.
             If Me._brand Is Nothing AndAlso Value IsNot Nothing OrElse Value IsNot Nothing AndAlso Not Me._brand.Equals(Value) OrElse Value Is Nothing AndAlso Me._brand IsNot Nothing Then
                 Me._brand = Value
-                OnPropertyChanged("Brand")
                 _Items = Nothing
+                OnPropertyChanged("Brand")
             End If
         End Set
     End Property
@@ -193,8 +193,8 @@ Public Class DailyBusinessUpdateReportData
             ' DateTime.Equals compares ticks only, so changing only the Kind raises no change.
             If CObj(Me._date) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse CObj(Value) IsNot Nothing AndAlso Not Me._date.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso CObj(Me._date) IsNot Nothing Then
                 Me._date = Value
-                OnPropertyChanged("Date")
                 _Items = Nothing
+                OnPropertyChanged("Date")
             End If
         End Set
     End Property
@@ -208,8 +208,8 @@ Public Class DailyBusinessUpdateReportData
         Set(ByVal Value As DateTime)
             If CObj(Me._dateLastYear) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse CObj(Value) IsNot Nothing AndAlso Not Me._dateLastYear.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso CObj(Me._dateLastYear) IsNot Nothing Then
                 Me._dateLastYear = Value
-                OnPropertyChanged("DateLastYear")
                 _Items = Nothing
+                OnPropertyChanged("DateLastYear")
             End If
         End Set
     End Property
@@ -226,8 +226,8 @@ Public Class DailyBusinessUpdateReportData
             ' Decimal equality ignores scale, so changing 1.0 to 1.00 raises no event.
             If Not Me._sales.HasValue AndAlso Value.HasValue OrElse Me._sales.HasValue AndAlso Not Me._sales.Value.Equals(CObj(Value)) Then
                 Me._sales = Value
-                OnPropertyChanged("Sales")
                 _Items = Nothing
+                OnPropertyChanged("Sales")
             End If
         End Set
     End Property
@@ -243,8 +243,8 @@ Public Class DailyBusinessUpdateReportData
             ' boxes to Nothing, which is never equal, so clearing a set value raises a change.
             If Not Me._storeDays.HasValue AndAlso Value.HasValue OrElse Me._storeDays.HasValue AndAlso Not Me._storeDays.Value.Equals(CObj(Value)) Then
                 Me._storeDays = Value
-                OnPropertyChanged("StoreDays")
                 _Items = Nothing
+                OnPropertyChanged("StoreDays")
             End If
         End Set
     End Property
@@ -258,8 +258,8 @@ Public Class DailyBusinessUpdateReportData
         Set(ByVal Value As Decimal?)
             If Not Me._transactionCount.HasValue AndAlso Value.HasValue OrElse Me._transactionCount.HasValue AndAlso Not Me._transactionCount.Value.Equals(CObj(Value)) Then
                 Me._transactionCount = Value
-                OnPropertyChanged("TransactionCount")
                 _Items = Nothing
+                OnPropertyChanged("TransactionCount")
             End If
         End Set
     End Property
@@ -273,8 +273,8 @@ Public Class DailyBusinessUpdateReportData
         Set(ByVal Value As Decimal?)
             If Not Me._covers.HasValue AndAlso Value.HasValue OrElse Me._covers.HasValue AndAlso Not Me._covers.Value.Equals(CObj(Value)) Then
                 Me._covers = Value
-                OnPropertyChanged("Covers")
                 _Items = Nothing
+                OnPropertyChanged("Covers")
             End If
         End Set
     End Property
@@ -288,8 +288,8 @@ Public Class DailyBusinessUpdateReportData
         Set(ByVal Value As Decimal?)
             If Not Me._cogs.HasValue AndAlso Value.HasValue OrElse Me._cogs.HasValue AndAlso Not Me._cogs.Value.Equals(CObj(Value)) Then
                 Me._cogs = Value
-                OnPropertyChanged("Cogs")
                 _Items = Nothing
+                OnPropertyChanged("Cogs")
             End If
         End Set
     End Property
@@ -303,8 +303,8 @@ Public Class DailyBusinessUpdateReportData
         Set(ByVal Value As Decimal?)
             If Not Me._salesLastYear.HasValue AndAlso Value.HasValue OrElse Me._salesLastYear.HasValue AndAlso Not Me._salesLastYear.Value.Equals(CObj(Value)) Then
                 Me._salesLastYear = Value
-                OnPropertyChanged("SalesLastYear")
                 _Items = Nothing
+                OnPropertyChanged("SalesLastYear")
             End If
         End Set
     End Property
@@ -318,8 +318,8 @@ Public Class DailyBusinessUpdateReportData
         Set(ByVal Value As Int64?)
             If Not Me._storeDaysLastYear.HasValue AndAlso Value.HasValue OrElse Me._storeDaysLastYear.HasValue AndAlso Not Me._storeDaysLastYear.Value.Equals(CObj(Value)) Then
                 Me._storeDaysLastYear = Value
-                OnPropertyChanged("StoreDaysLastYear")
                 _Items = Nothing
+                OnPropertyChanged("StoreDaysLastYear")
             End If
         End Set
     End Property
@@ -333,8 +333,8 @@ Public Class DailyBusinessUpdateReportData
         Set(ByVal Value As Decimal?)
             If Not Me._transactionCountLastYear.HasValue AndAlso Value.HasValue OrElse Me._transactionCountLastYear.HasValue AndAlso Not Me._transactionCountLastYear.Value.Equals(CObj(Value)) Then
                 Me._transactionCountLastYear = Value
-                OnPropertyChanged("TransactionCountLastYear")
                 _Items = Nothing
+                OnPropertyChanged("TransactionCountLastYear")
             End If
         End Set
     End Property
@@ -348,8 +348,8 @@ Public Class DailyBusinessUpdateReportData
         Set(ByVal Value As Decimal?)
             If Not Me._coversLastYear.HasValue AndAlso Value.HasValue OrElse Me._coversLastYear.HasValue AndAlso Not Me._coversLastYear.Value.Equals(CObj(Value)) Then
                 Me._coversLastYear = Value
-                OnPropertyChanged("CoversLastYear")
                 _Items = Nothing
+                OnPropertyChanged("CoversLastYear")
             End If
         End Set
     End Property
@@ -363,8 +363,8 @@ Public Class DailyBusinessUpdateReportData
         Set(ByVal Value As Decimal?)
             If Not Me._cogsLastYear.HasValue AndAlso Value.HasValue OrElse Me._cogsLastYear.HasValue AndAlso Not Me._cogsLastYear.Value.Equals(CObj(Value)) Then
                 Me._cogsLastYear = Value
-                OnPropertyChanged("CogsLastYear")
                 _Items = Nothing
+                OnPropertyChanged("CogsLastYear")
             End If
         End Set
     End Property

@@ -41,10 +41,10 @@ Namespace DALSAVEX
                 ' as a change.
                 If (_bagID Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _bagID.Equals(value)) OrElse (value Is Nothing AndAlso _bagID IsNot Nothing)) Then
                     _bagID = value
-                    OnPropertyChanged("BagID")
-                    ' The cache is cleared after the event is raised, so a PropertyChanged handler
-                    ' that reads Items still sees the previous values.
+                    ' The cache is cleared before the event is raised, so a PropertyChanged handler
+                    ' that reads Items sees the new values.
                     _items = Nothing
+                    OnPropertyChanged("BagID")
                 End If
             End Set
         End Property
@@ -58,8 +58,8 @@ Namespace DALSAVEX
                 ' equality ignores scale, so setting 1.00 over 1.0 raises no event and keeps 1.0.
                 If (CObj(_amount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _amount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_amount) IsNot Nothing)) Then
                     _amount = value
-                    OnPropertyChanged("Amount")
                     _items = Nothing
+                    OnPropertyChanged("Amount")
                 End If
             End Set
         End Property
@@ -71,8 +71,8 @@ Namespace DALSAVEX
             Set(ByVal value As Long)
                 If (CObj(_shellUser) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _shellUser.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_shellUser) IsNot Nothing)) Then
                     _shellUser = value
-                    OnPropertyChanged("ShellUser")
                     _items = Nothing
+                    OnPropertyChanged("ShellUser")
                 End If
             End Set
         End Property
@@ -84,8 +84,8 @@ Namespace DALSAVEX
             Set(ByVal value As DateTime)
                 If (CObj(_transactionDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _transactionDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionDate) IsNot Nothing)) Then
                     _transactionDate = value
-                    OnPropertyChanged("TransactionDate")
                     _items = Nothing
+                    OnPropertyChanged("TransactionDate")
                 End If
             End Set
         End Property

@@ -43,10 +43,10 @@ Public Class FinancialTransaction
       ' clauses but passes the third.
       If (_entityId = Nothing AndAlso Value <> Nothing) OrElse (Value <> Nothing AndAlso Not _entityId.Equals(Value)) OrElse (Value = Nothing AndAlso _entityId <> Nothing) Then
         _entityId = Value
-        OnPropertyChanged("EntityId")
         ' Clearing the cache makes Items rebuild from the current fields on its next read. Every
         ' setter repeats this, and any new setter must too, or Items keeps old values.
         _items = Nothing
+        OnPropertyChanged("EntityId")
       End If
     End Set
   End Property
@@ -60,8 +60,8 @@ Public Class FinancialTransaction
       ' over Nothing raises PropertyChanged.
       If (_status Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _status.Equals(Value)) OrElse (Value Is Nothing AndAlso _status IsNot Nothing) Then
         _status = Value
-        OnPropertyChanged("Status")
         _items = Nothing
+        OnPropertyChanged("Status")
       End If
     End Set
   End Property
@@ -72,8 +72,8 @@ Public Class FinancialTransaction
     Set(ByVal Value As DateTime)
       If (_beginDateTime = Nothing AndAlso Value <> Nothing) OrElse (Value <> Nothing AndAlso Not _beginDateTime.Equals(Value)) OrElse (Value = Nothing AndAlso _beginDateTime <> Nothing) Then
         _beginDateTime = Value
-        OnPropertyChanged("BeginDateTime")
         _items = Nothing
+        OnPropertyChanged("BeginDateTime")
       End If
     End Set
   End Property
@@ -84,8 +84,8 @@ Public Class FinancialTransaction
     Set(ByVal Value As String)
       If (_destination Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _destination.Equals(Value)) OrElse (Value Is Nothing AndAlso _destination IsNot Nothing) Then
         _destination = Value
-        OnPropertyChanged("Destination")
         _items = Nothing
+        OnPropertyChanged("Destination")
       End If
     End Set
   End Property
@@ -96,8 +96,8 @@ Public Class FinancialTransaction
     Set(ByVal Value As Integer)
       If (_destinationSortOrder = Nothing AndAlso Value <> Nothing) OrElse (Value <> Nothing AndAlso Not _destinationSortOrder.Equals(Value)) OrElse (Value = Nothing AndAlso _destinationSortOrder <> Nothing) Then
         _destinationSortOrder = Value
-        OnPropertyChanged("DestinationSortOrder")
         _items = Nothing
+        OnPropertyChanged("DestinationSortOrder")
       End If
     End Set
   End Property
@@ -108,8 +108,8 @@ Public Class FinancialTransaction
     Set(ByVal Value As DateTime)
       If (_businessDay = Nothing AndAlso Value <> Nothing) OrElse (Value <> Nothing AndAlso Not _businessDay.Equals(Value)) OrElse (Value = Nothing AndAlso _businessDay <> Nothing) Then
         _businessDay = Value
-        OnPropertyChanged("BusinessDay")
         _items = Nothing
+        OnPropertyChanged("BusinessDay")
       End If
     End Set
   End Property
@@ -120,8 +120,8 @@ Public Class FinancialTransaction
     Set(ByVal Value As String)
       If (_category Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _category.Equals(Value)) OrElse (Value Is Nothing AndAlso _category IsNot Nothing) Then
         _category = Value
-        OnPropertyChanged("Category")
         _items = Nothing
+        OnPropertyChanged("Category")
       End If
     End Set
   End Property
@@ -132,8 +132,8 @@ Public Class FinancialTransaction
     Set(ByVal Value As String)
       If (_brand Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _brand.Equals(Value)) OrElse (Value Is Nothing AndAlso _brand IsNot Nothing) Then
         _brand = Value
-        OnPropertyChanged("Brand")
         _items = Nothing
+        OnPropertyChanged("Brand")
       End If
     End Set
   End Property
@@ -144,8 +144,8 @@ Public Class FinancialTransaction
     Set(ByVal Value As Decimal)
       If (_netAmount = Nothing AndAlso Value <> Nothing) OrElse (Value <> Nothing AndAlso Not _netAmount.Equals(Value)) OrElse (Value = Nothing AndAlso _netAmount <> Nothing) Then
         _netAmount = Value
-        OnPropertyChanged("NetAmount")
         _items = Nothing
+        OnPropertyChanged("NetAmount")
       End If
     End Set
   End Property
@@ -156,8 +156,8 @@ Public Class FinancialTransaction
     Set(ByVal Value As Decimal)
       If (_amount = Nothing AndAlso Value <> Nothing) OrElse (Value <> Nothing AndAlso Not _amount.Equals(Value)) OrElse (Value = Nothing AndAlso _amount <> Nothing) Then
         _amount = Value
-        OnPropertyChanged("Amount")
         _items = Nothing
+        OnPropertyChanged("Amount")
       End If
     End Set
   End Property
@@ -168,8 +168,8 @@ Public Class FinancialTransaction
     Set(ByVal Value As Decimal)
       If (_tax = Nothing AndAlso Value <> Nothing) OrElse (Value <> Nothing AndAlso Not _tax.Equals(Value)) OrElse (Value = Nothing AndAlso _tax <> Nothing) Then
         _tax = Value
-        OnPropertyChanged("Tax")
         _items = Nothing
+        OnPropertyChanged("Tax")
       End If
     End Set
   End Property
@@ -180,8 +180,8 @@ Public Class FinancialTransaction
     Set(ByVal Value As Double)
       If (_quantity = Nothing AndAlso Value <> Nothing) OrElse (Value <> Nothing AndAlso Not _quantity.Equals(Value)) OrElse (Value = Nothing AndAlso _quantity <> Nothing) Then
         _quantity = Value
-        OnPropertyChanged("Quantity")
         _items = Nothing
+        OnPropertyChanged("Quantity")
       End If
     End Set
   End Property
@@ -192,8 +192,8 @@ Public Class FinancialTransaction
     Set(ByVal Value As Int64)
       If (_transactionSummaryID = Nothing AndAlso Value <> Nothing) OrElse (Value <> Nothing AndAlso Not _transactionSummaryID.Equals(Value)) OrElse (Value = Nothing AndAlso _transactionSummaryID <> Nothing) Then
         _transactionSummaryID = Value
-        OnPropertyChanged("TransactionSummaryID")
         _items = Nothing
+        OnPropertyChanged("TransactionSummaryID")
       End If
     End Set
   End Property
@@ -204,8 +204,8 @@ Public Class FinancialTransaction
     Set(ByVal Value As Integer)
       If (_transactionCount = Nothing AndAlso Value <> Nothing) OrElse (Value <> Nothing AndAlso Not _transactionCount.Equals(Value)) OrElse (Value = Nothing AndAlso _transactionCount <> Nothing) Then
         _transactionCount = Value
-        OnPropertyChanged("TransactionCount")
         _items = Nothing
+        OnPropertyChanged("TransactionCount")
       End If
     End Set
   End Property
@@ -216,8 +216,8 @@ Public Class FinancialTransaction
     Set(ByVal Value As Integer)
       If (_taxExempt = Nothing AndAlso Value <> Nothing) OrElse (Value <> Nothing AndAlso Not _taxExempt.Equals(Value)) OrElse (Value = Nothing AndAlso _taxExempt <> Nothing) Then
         _taxExempt = Value
-        OnPropertyChanged("TaxExempt")
         _items = Nothing
+        OnPropertyChanged("TaxExempt")
       End If
     End Set
   End Property

@@ -61,10 +61,10 @@ Namespace DALSAVEX
                 ' counts as unchanged and the old Kind is kept.
                 If (CObj(_transferDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _transferDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transferDate) IsNot Nothing)) Then
                     _transferDate = value
-                    OnPropertyChanged("TransferDate")
-                    ' The cache is cleared after the event is raised, so a PropertyChanged handler
-                    ' that reads Items still sees the previous snapshot.
+                    ' The cache is cleared before the event is raised, so a PropertyChanged handler
+                    ' that reads Items sees the new value.
                     _items = Nothing
+                    OnPropertyChanged("TransferDate")
                 End If
             End Set
         End Property
@@ -78,8 +78,8 @@ Namespace DALSAVEX
                 ' Non-null strings compare ordinally and case-sensitively.
                 If (_documentID Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _documentID.Equals(value)) OrElse (value Is Nothing AndAlso _documentID IsNot Nothing)) Then
                     _documentID = value
-                    OnPropertyChanged("DocumentID")
                     _items = Nothing
+                    OnPropertyChanged("DocumentID")
                 End If
             End Set
         End Property
@@ -91,8 +91,8 @@ Namespace DALSAVEX
             Set(ByVal value As String)
                 If (_fromParty Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _fromParty.Equals(value)) OrElse (value Is Nothing AndAlso _fromParty IsNot Nothing)) Then
                     _fromParty = value
-                    OnPropertyChanged("FromParty")
                     _items = Nothing
+                    OnPropertyChanged("FromParty")
                 End If
             End Set
         End Property
@@ -104,8 +104,8 @@ Namespace DALSAVEX
             Set(ByVal value As String)
                 If (_toParty Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _toParty.Equals(value)) OrElse (value Is Nothing AndAlso _toParty IsNot Nothing)) Then
                     _toParty = value
-                    OnPropertyChanged("ToParty")
                     _items = Nothing
+                    OnPropertyChanged("ToParty")
                 End If
             End Set
         End Property
@@ -119,8 +119,8 @@ Namespace DALSAVEX
                 ' plain inequality check.
                 If (CObj(_vendorID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _vendorID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_vendorID) IsNot Nothing)) Then
                     _vendorID = value
-                    OnPropertyChanged("VendorID")
                     _items = Nothing
+                    OnPropertyChanged("VendorID")
                 End If
             End Set
         End Property
@@ -132,8 +132,8 @@ Namespace DALSAVEX
             Set(ByVal value As Long)
                 If (CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing)) Then
                     _entityID = value
-                    OnPropertyChanged("EntityID")
                     _items = Nothing
+                    OnPropertyChanged("EntityID")
                 End If
             End Set
         End Property
@@ -145,8 +145,8 @@ Namespace DALSAVEX
             Set(ByVal value As Long)
                 If (CObj(_itemID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _itemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_itemID) IsNot Nothing)) Then
                     _itemID = value
-                    OnPropertyChanged("ItemID")
                     _items = Nothing
+                    OnPropertyChanged("ItemID")
                 End If
             End Set
         End Property
@@ -158,8 +158,8 @@ Namespace DALSAVEX
             Set(ByVal value As String)
                 If (_itemCode Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso _itemCode IsNot Nothing)) Then
                     _itemCode = value
-                    OnPropertyChanged("ItemCode")
                     _items = Nothing
+                    OnPropertyChanged("ItemCode")
                 End If
             End Set
         End Property
@@ -173,8 +173,8 @@ Namespace DALSAVEX
                 ' pair raises a change event.
                 If (CObj(_quantity) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _quantity.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_quantity) IsNot Nothing)) Then
                     _quantity = value
-                    OnPropertyChanged("Quantity")
                     _items = Nothing
+                    OnPropertyChanged("Quantity")
                 End If
             End Set
         End Property
@@ -192,8 +192,8 @@ Namespace DALSAVEX
                 ' keeps 12.5.
                 If (CObj(_totalCost) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _totalCost.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_totalCost) IsNot Nothing)) Then
                     _totalCost = value
-                    OnPropertyChanged("TotalCost")
                     _items = Nothing
+                    OnPropertyChanged("TotalCost")
                 End If
             End Set
         End Property
@@ -205,8 +205,8 @@ Namespace DALSAVEX
             Set(ByVal value As Decimal)
                 If (CObj(_unitCost) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _unitCost.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_unitCost) IsNot Nothing)) Then
                     _unitCost = value
-                    OnPropertyChanged("UnitCost")
                     _items = Nothing
+                    OnPropertyChanged("UnitCost")
                 End If
             End Set
         End Property
@@ -218,8 +218,8 @@ Namespace DALSAVEX
             Set(ByVal value As String)
                 If (_uOM Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _uOM.Equals(value)) OrElse (value Is Nothing AndAlso _uOM IsNot Nothing)) Then
                     _uOM = value
-                    OnPropertyChanged("UOM")
                     _items = Nothing
+                    OnPropertyChanged("UOM")
                 End If
             End Set
         End Property
@@ -231,8 +231,8 @@ Namespace DALSAVEX
             Set(ByVal value As String)
                 If (_accountNumber Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _accountNumber.Equals(value)) OrElse (value Is Nothing AndAlso _accountNumber IsNot Nothing)) Then
                     _accountNumber = value
-                    OnPropertyChanged("AccountNumber")
                     _items = Nothing
+                    OnPropertyChanged("AccountNumber")
                 End If
             End Set
         End Property

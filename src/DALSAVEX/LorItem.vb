@@ -35,8 +35,8 @@ Namespace DALSAVEX
             Set(ByVal value As Long)
                 If Not _quantity = value Then
                     _quantity = value
-                    OnPropertyChanged("Quantity")
                     _items = Nothing
+                    OnPropertyChanged("Quantity")
                 End If
             End Set
         End Property
@@ -50,8 +50,8 @@ Namespace DALSAVEX
                 ' event and leaves Items holding 1.0.
                 If Not _amount = value Then
                     _amount = value
-                    OnPropertyChanged("Amount")
                     _items = Nothing
+                    OnPropertyChanged("Amount")
                 End If
             End Set
         End Property
@@ -66,8 +66,8 @@ Namespace DALSAVEX
                 ' as a change. The other string properties below use the same test.
                 If (_destination Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _destination.Equals(value)) OrElse (value Is Nothing AndAlso _destination IsNot Nothing) Then
                     _destination = value
-                    OnPropertyChanged("Destination")
                     _items = Nothing
+                    OnPropertyChanged("Destination")
                 End If
             End Set
         End Property
@@ -79,8 +79,8 @@ Namespace DALSAVEX
             Set(ByVal value As String)
                 If (_brand Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _brand.Equals(value)) OrElse (value Is Nothing AndAlso _brand IsNot Nothing) Then
                     _brand = value
-                    OnPropertyChanged("Brand")
                     _items = Nothing
+                    OnPropertyChanged("Brand")
                 End If
             End Set
         End Property
@@ -92,8 +92,8 @@ Namespace DALSAVEX
             Set(ByVal value As String)
                 If (_lORType Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _lORType.Equals(value)) OrElse (value Is Nothing AndAlso _lORType IsNot Nothing) Then
                     _lORType = value
-                    OnPropertyChanged("LORType")
                     _items = Nothing
+                    OnPropertyChanged("LORType")
                 End If
             End Set
         End Property
@@ -105,8 +105,8 @@ Namespace DALSAVEX
             Set(ByVal value As String)
                 If (_lORID Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _lORID.Equals(value)) OrElse (value Is Nothing AndAlso _lORID IsNot Nothing) Then
                     _lORID = value
-                    OnPropertyChanged("LORID")
                     _items = Nothing
+                    OnPropertyChanged("LORID")
                 End If
             End Set
         End Property
@@ -118,8 +118,8 @@ Namespace DALSAVEX
             Set(ByVal value As String)
                 If (_lORDescription Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _lORDescription.Equals(value)) OrElse (value Is Nothing AndAlso _lORDescription IsNot Nothing) Then
                     _lORDescription = value
-                    OnPropertyChanged("LORDescription")
                     _items = Nothing
+                    OnPropertyChanged("LORDescription")
                 End If
             End Set
         End Property
@@ -131,8 +131,8 @@ Namespace DALSAVEX
             Set(ByVal value As String)
                 If (_lORCategoryID Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _lORCategoryID.Equals(value)) OrElse (value Is Nothing AndAlso _lORCategoryID IsNot Nothing) Then
                     _lORCategoryID = value
-                    OnPropertyChanged("LORCategoryID")
                     _items = Nothing
+                    OnPropertyChanged("LORCategoryID")
                 End If
             End Set
         End Property
@@ -144,8 +144,8 @@ Namespace DALSAVEX
             Set(ByVal value As String)
                 If (_lORCategory Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _lORCategory.Equals(value)) OrElse (value Is Nothing AndAlso _lORCategory IsNot Nothing) Then
                     _lORCategory = value
-                    OnPropertyChanged("LORCategory")
                     _items = Nothing
+                    OnPropertyChanged("LORCategory")
                 End If
             End Set
         End Property
@@ -159,8 +159,8 @@ Namespace DALSAVEX
                 ' Utc) raises no event and is not stored.
                 If Not _beginDateTime = value Then
                     _beginDateTime = value
-                    OnPropertyChanged("BeginDateTime")
                     _items = Nothing
+                    OnPropertyChanged("BeginDateTime")
                 End If
             End Set
         End Property
@@ -173,8 +173,8 @@ Namespace DALSAVEX
                 ' Same ticks-only rule as BeginDateTime.
                 If Not _businessDay = value Then
                     _businessDay = value
-                    OnPropertyChanged("BusinessDay")
                     _items = Nothing
+                    OnPropertyChanged("BusinessDay")
                 End If
             End Set
         End Property

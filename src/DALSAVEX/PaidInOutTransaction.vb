@@ -2,8 +2,8 @@ Imports System.Xml.Serialization
 
 Namespace DALSAVEX
     ''' <summary>
-    ''' Petty-cash paid-in or paid-out row. A setter raises a change only when the value really
-    ''' differs, then drops the cached Items dictionary so the next read rebuilds it.
+    ''' Petty-cash paid-in or paid-out row. A setter acts only when the value really differs: it
+    ''' drops the cached Items dictionary so the next read rebuilds it, then raises a change.
     ''' </summary>
     <Serializable()> Public Class PaidInOutTransaction
         Inherits Brinofen.Common.Domain.EntityBase
@@ -28,9 +28,9 @@ Namespace DALSAVEX
                 ' keeps the cached Items.
                 If Not _count = value Then
                     _count = value
-                    OnPropertyChanged("Count")
                     ' Without this reset, Items would keep returning the old count.
                     _items = Nothing
+                    OnPropertyChanged("Count")
                 End If
             End Set
         End Property
@@ -42,8 +42,8 @@ Namespace DALSAVEX
             Set(ByVal value As Int32)
                 If Not _pettyCashTypeID = value Then
                     _pettyCashTypeID = value
-                    OnPropertyChanged("PettyCashTypeID")
                     _items = Nothing
+                    OnPropertyChanged("PettyCashTypeID")
                 End If
             End Set
         End Property
@@ -57,8 +57,8 @@ Namespace DALSAVEX
                 ' event. The = operator would report a change every time.
                 If Not _totalAmount.Equals(value) Then
                     _totalAmount = value
-                    OnPropertyChanged("TotalAmount")
                     _items = Nothing
+                    OnPropertyChanged("TotalAmount")
                 End If
             End Set
         End Property
@@ -73,8 +73,8 @@ Namespace DALSAVEX
                 ' Nothing and an empty string count as different.
                 If (_gLAccountNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _gLAccountNumber.Equals(value)) OrElse (value Is Nothing AndAlso _gLAccountNumber IsNot Nothing) Then
                     _gLAccountNumber = value
-                    OnPropertyChanged("GLAccountNumber")
                     _items = Nothing
+                    OnPropertyChanged("GLAccountNumber")
                 End If
             End Set
         End Property
@@ -86,8 +86,8 @@ Namespace DALSAVEX
             Set(ByVal value As String)
                 If (_reason Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _reason.Equals(value)) OrElse (value Is Nothing AndAlso _reason IsNot Nothing) Then
                     _reason = value
-                    OnPropertyChanged("Reason")
                     _items = Nothing
+                    OnPropertyChanged("Reason")
                 End If
             End Set
         End Property

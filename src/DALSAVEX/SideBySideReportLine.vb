@@ -1394,10 +1394,10 @@ Namespace DALSAVEX
                 ' The field is assigned before OnPropertyChanged runs, so a handler reading
                 ' EntityID sees the new value.
                 _entityID = value
-                OnPropertyChanged("EntityID")
-                ' The cache is dropped after the event is raised. A handler that reads Items while
-                ' handling the event gets the dictionary as it was before this change.
+                ' The cache is dropped before the event is raised. A handler that reads Items while
+                ' handling the event gets a dictionary built with the new value.
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
             End Set
         End Property
@@ -1416,8 +1416,8 @@ Namespace DALSAVEX
                     Not _itemID = Nothing AndAlso Not _itemID.Equals(value) OrElse _
                     value = Nothing AndAlso Not _itemID = Nothing Then
                 _itemID = value
-                OnPropertyChanged("ItemID")
                 _items = Nothing
+                OnPropertyChanged("ItemID")
             End If
             End Set
         End Property
@@ -1439,8 +1439,8 @@ Namespace DALSAVEX
                     value IsNot Nothing AndAlso Not _description.Equals(value) OrElse _
                     value Is Nothing AndAlso _description IsNot Nothing Then
                 _description = value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
             End Set
         End Property
@@ -1459,8 +1459,8 @@ Namespace DALSAVEX
                     value IsNot Nothing AndAlso Not _inventoryUnit.Equals(value) OrElse _
                     value Is Nothing AndAlso _inventoryUnit IsNot Nothing Then
                 _inventoryUnit = value
-                OnPropertyChanged("InventoryUnit")
                 _items = Nothing
+                OnPropertyChanged("InventoryUnit")
             End If
             End Set
         End Property
@@ -1480,8 +1480,8 @@ Namespace DALSAVEX
                     Not _countType = Nothing AndAlso Not _countType.Equals(value) OrElse _
                     value = Nothing AndAlso Not _countType = Nothing Then
                 _countType = value
-                OnPropertyChanged("CountType")
                 _items = Nothing
+                OnPropertyChanged("CountType")
             End If
             End Set
         End Property
@@ -1500,8 +1500,8 @@ Namespace DALSAVEX
                     Not _forInventory = Nothing AndAlso Not _forInventory.Equals(value) OrElse _
                     value = Nothing AndAlso Not _forInventory = Nothing Then
                 _forInventory = value
-                OnPropertyChanged("ForInventory")
                 _items = Nothing
+                OnPropertyChanged("ForInventory")
             End If
             End Set
         End Property
@@ -1519,8 +1519,8 @@ Namespace DALSAVEX
                     Not _isInventoryTotal = Nothing AndAlso Not _isInventoryTotal.Equals(value) OrElse _
                     value = Nothing AndAlso Not _isInventoryTotal = Nothing Then
                 _isInventoryTotal = value
-                OnPropertyChanged("IsInventoryTotal")
                 _items = Nothing
+                OnPropertyChanged("IsInventoryTotal")
             End If
             End Set
         End Property
@@ -1539,8 +1539,8 @@ Namespace DALSAVEX
                     Not _dayNo = Nothing AndAlso Not _dayNo.Equals(value) OrElse _
                     value = Nothing AndAlso Not _dayNo = Nothing Then
                 _dayNo = value
-                OnPropertyChanged("DayNo")
                 _items = Nothing
+                OnPropertyChanged("DayNo")
             End If
             End Set
         End Property
@@ -1557,8 +1557,8 @@ Namespace DALSAVEX
                     Not _weekNo = Nothing AndAlso Not _weekNo.Equals(value) OrElse _
                     value = Nothing AndAlso Not _weekNo = Nothing Then
                 _weekNo = value
-                OnPropertyChanged("WeekNo")
                 _items = Nothing
+                OnPropertyChanged("WeekNo")
             End If
             End Set
         End Property
@@ -1575,8 +1575,8 @@ Namespace DALSAVEX
                     Not _periodNo = Nothing AndAlso Not _periodNo.Equals(value) OrElse _
                     value = Nothing AndAlso Not _periodNo = Nothing Then
                 _periodNo = value
-                OnPropertyChanged("PeriodNo")
                 _items = Nothing
+                OnPropertyChanged("PeriodNo")
             End If
             End Set
         End Property
@@ -1596,8 +1596,8 @@ Namespace DALSAVEX
                     value IsNot Nothing AndAlso Not _locationHeader.Equals(value) OrElse _
                     value Is Nothing AndAlso _locationHeader IsNot Nothing Then
                 _locationHeader = value
-                OnPropertyChanged("LocationHeader")
                 _items = Nothing
+                OnPropertyChanged("LocationHeader")
             End If
             End Set
         End Property
@@ -1614,8 +1614,8 @@ Namespace DALSAVEX
                     value IsNot Nothing AndAlso Not _locationName.Equals(value) OrElse _
                     value Is Nothing AndAlso _locationName IsNot Nothing Then
                 _locationName = value
-                OnPropertyChanged("LocationName")
                 _items = Nothing
+                OnPropertyChanged("LocationName")
             End If
             End Set
         End Property
@@ -1632,8 +1632,8 @@ Namespace DALSAVEX
                     value IsNot Nothing AndAlso Not _franchiseeName.Equals(value) OrElse _
                     value Is Nothing AndAlso _franchiseeName IsNot Nothing Then
                 _franchiseeName = value
-                OnPropertyChanged("FranchiseeName")
                 _items = Nothing
+                OnPropertyChanged("FranchiseeName")
             End If
             End Set
         End Property
@@ -1650,8 +1650,8 @@ Namespace DALSAVEX
                     value IsNot Nothing AndAlso Not _storeName.Equals(value) OrElse _
                     value Is Nothing AndAlso _storeName IsNot Nothing Then
                 _storeName = value
-                OnPropertyChanged("StoreName")
                 _items = Nothing
+                OnPropertyChanged("StoreName")
             End If
             End Set
         End Property
@@ -1668,8 +1668,8 @@ Namespace DALSAVEX
                     value IsNot Nothing AndAlso Not _areaName.Equals(value) OrElse _
                     value Is Nothing AndAlso _areaName IsNot Nothing Then
                 _areaName = value
-                OnPropertyChanged("AreaName")
                 _items = Nothing
+                OnPropertyChanged("AreaName")
             End If
             End Set
         End Property
@@ -1688,8 +1688,8 @@ Namespace DALSAVEX
                     Not _noOfStores = Nothing AndAlso Not _noOfStores.Equals(value) OrElse _
                     value = Nothing AndAlso Not _noOfStores = Nothing Then
                 _noOfStores = value
-                OnPropertyChanged("NoOfStores")
                 _items = Nothing
+                OnPropertyChanged("NoOfStores")
             End If
             End Set
         End Property
@@ -1706,8 +1706,8 @@ Namespace DALSAVEX
                     Not _noOfStoresLY = Nothing AndAlso Not _noOfStoresLY.Equals(value) OrElse _
                     value = Nothing AndAlso Not _noOfStoresLY = Nothing Then
                 _noOfStoresLY = value
-                OnPropertyChanged("NoOfStoresLY")
                 _items = Nothing
+                OnPropertyChanged("NoOfStoresLY")
             End If
             End Set
         End Property
@@ -1724,8 +1724,8 @@ Namespace DALSAVEX
                     Not _noOfSSSStores = Nothing AndAlso Not _noOfSSSStores.Equals(value) OrElse _
                     value = Nothing AndAlso Not _noOfSSSStores = Nothing Then
                 _noOfSSSStores = value
-                OnPropertyChanged("NoOfSSSStores")
                 _items = Nothing
+                OnPropertyChanged("NoOfSSSStores")
             End If
             End Set
         End Property
@@ -1742,8 +1742,8 @@ Namespace DALSAVEX
                     Not _noOfSSSStoresLY = Nothing AndAlso Not _noOfSSSStoresLY.Equals(value) OrElse _
                     value = Nothing AndAlso Not _noOfSSSStoresLY = Nothing Then
                 _noOfSSSStoresLY = value
-                OnPropertyChanged("NoOfSSSStoresLY")
                 _items = Nothing
+                OnPropertyChanged("NoOfSSSStoresLY")
             End If
             End Set
         End Property
@@ -1760,8 +1760,8 @@ Namespace DALSAVEX
                     Not _noOfAreas = Nothing AndAlso Not _noOfAreas.Equals(value) OrElse _
                     value = Nothing AndAlso Not _noOfAreas = Nothing Then
                 _noOfAreas = value
-                OnPropertyChanged("NoOfAreas")
                 _items = Nothing
+                OnPropertyChanged("NoOfAreas")
             End If
             End Set
         End Property
@@ -1780,8 +1780,8 @@ Namespace DALSAVEX
                     Not _noOfDays = Nothing AndAlso Not _noOfDays.Equals(value) OrElse _
                     value = Nothing AndAlso Not _noOfDays = Nothing Then
                 _noOfDays = value
-                OnPropertyChanged("NoOfDays")
                 _items = Nothing
+                OnPropertyChanged("NoOfDays")
             End If
             End Set
         End Property
@@ -1800,8 +1800,8 @@ Namespace DALSAVEX
                     Not _storeDays = Nothing AndAlso Not _storeDays.Equals(value) OrElse _
                     value = Nothing AndAlso Not _storeDays = Nothing Then
                 _storeDays = value
-                OnPropertyChanged("StoreDays")
                 _items = Nothing
+                OnPropertyChanged("StoreDays")
             End If
             End Set
         End Property
@@ -1818,8 +1818,8 @@ Namespace DALSAVEX
                     Not _storeDaysLY = Nothing AndAlso Not _storeDaysLY.Equals(value) OrElse _
                     value = Nothing AndAlso Not _storeDaysLY = Nothing Then
                 _storeDaysLY = value
-                OnPropertyChanged("StoreDaysLY")
                 _items = Nothing
+                OnPropertyChanged("StoreDaysLY")
             End If
             End Set
         End Property
@@ -1838,8 +1838,8 @@ Namespace DALSAVEX
                     Not _itemVarianceQty = Nothing AndAlso Not _itemVarianceQty.Equals(value) OrElse _
                     value = Nothing AndAlso Not _itemVarianceQty = Nothing Then
                 _itemVarianceQty = value
-                OnPropertyChanged("ItemVarianceQty")
                 _items = Nothing
+                OnPropertyChanged("ItemVarianceQty")
             End If
             End Set
         End Property
@@ -1859,8 +1859,8 @@ Namespace DALSAVEX
                 If (_itemVarianceValue Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_itemVarianceValue IsNot Nothing AndAlso Not _itemVarianceValue.Equals(value)) Then
                     _itemVarianceValue = value
-                    OnPropertyChanged("ItemVarianceValue")
                     _items = Nothing
+                    OnPropertyChanged("ItemVarianceValue")
                 End If
             End Set
         End Property
@@ -1877,8 +1877,8 @@ Namespace DALSAVEX
                     Not _isAverage = Nothing AndAlso Not _isAverage.Equals(value) OrElse _
                     value = Nothing AndAlso Not _isAverage = Nothing Then
                 _isAverage = value
-                OnPropertyChanged("IsAverage")
                 _items = Nothing
+                OnPropertyChanged("IsAverage")
             End If
             End Set
         End Property
@@ -1897,8 +1897,8 @@ Namespace DALSAVEX
                 If (_sales Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_sales IsNot Nothing AndAlso Not _sales.Equals(value)) Then
                     _sales = value
-                    OnPropertyChanged("Sales")
                     _items = Nothing
+                    OnPropertyChanged("Sales")
                 End If
             End Set
         End Property
@@ -1914,8 +1914,8 @@ Namespace DALSAVEX
                 If (_wTDSales Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_wTDSales IsNot Nothing AndAlso Not _wTDSales.Equals(value)) Then
                     _wTDSales = value
-                    OnPropertyChanged("WTDSales")
                     _items = Nothing
+                    OnPropertyChanged("WTDSales")
                 End If
             End Set
         End Property
@@ -1931,8 +1931,8 @@ Namespace DALSAVEX
                 If (_pTDSales Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_pTDSales IsNot Nothing AndAlso Not _pTDSales.Equals(value)) Then
                     _pTDSales = value
-                    OnPropertyChanged("PTDSales")
                     _items = Nothing
+                    OnPropertyChanged("PTDSales")
                 End If
             End Set
         End Property
@@ -1948,8 +1948,8 @@ Namespace DALSAVEX
                 If (_salesLY Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_salesLY IsNot Nothing AndAlso Not _salesLY.Equals(value)) Then
                     _salesLY = value
-                    OnPropertyChanged("SalesLY")
                     _items = Nothing
+                    OnPropertyChanged("SalesLY")
                 End If
             End Set
         End Property
@@ -1965,8 +1965,8 @@ Namespace DALSAVEX
                 If (_sSSSales Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_sSSSales IsNot Nothing AndAlso Not _sSSSales.Equals(value)) Then
                     _sSSSales = value
-                    OnPropertyChanged("SSSSales")
                     _items = Nothing
+                    OnPropertyChanged("SSSSales")
                 End If
             End Set
         End Property
@@ -1982,8 +1982,8 @@ Namespace DALSAVEX
                 If (_sSSSalesLY Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_sSSSalesLY IsNot Nothing AndAlso Not _sSSSalesLY.Equals(value)) Then
                     _sSSSalesLY = value
-                    OnPropertyChanged("SSSSalesLY")
                     _items = Nothing
+                    OnPropertyChanged("SSSSalesLY")
                 End If
             End Set
         End Property
@@ -2001,8 +2001,8 @@ Namespace DALSAVEX
                 If (_transactionCount Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_transactionCount IsNot Nothing AndAlso Not _transactionCount.Equals(value)) Then
                     _transactionCount = value
-                    OnPropertyChanged("TransactionCount")
                     _items = Nothing
+                    OnPropertyChanged("TransactionCount")
                 End If
             End Set
         End Property
@@ -2018,8 +2018,8 @@ Namespace DALSAVEX
                 If (_transactionCountLY Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_transactionCountLY IsNot Nothing AndAlso Not _transactionCountLY.Equals(value)) Then
                     _transactionCountLY = value
-                    OnPropertyChanged("TransactionCountLY")
                     _items = Nothing
+                    OnPropertyChanged("TransactionCountLY")
                 End If
             End Set
         End Property
@@ -2035,8 +2035,8 @@ Namespace DALSAVEX
                 If (_sSSTransactionCount Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_sSSTransactionCount IsNot Nothing AndAlso Not _sSSTransactionCount.Equals(value)) Then
                     _sSSTransactionCount = value
-                    OnPropertyChanged("SSSTransactionCount")
                     _items = Nothing
+                    OnPropertyChanged("SSSTransactionCount")
                 End If
             End Set
         End Property
@@ -2052,8 +2052,8 @@ Namespace DALSAVEX
                 If (_sSSTransactionCountLY Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_sSSTransactionCountLY IsNot Nothing AndAlso Not _sSSTransactionCountLY.Equals(value)) Then
                     _sSSTransactionCountLY = value
-                    OnPropertyChanged("SSSTransactionCountLY")
                     _items = Nothing
+                    OnPropertyChanged("SSSTransactionCountLY")
                 End If
             End Set
         End Property
@@ -2071,8 +2071,8 @@ Namespace DALSAVEX
                 If (_customerCount Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_customerCount IsNot Nothing AndAlso Not _customerCount.Equals(value)) Then
                     _customerCount = value
-                    OnPropertyChanged("CustomerCount")
                     _items = Nothing
+                    OnPropertyChanged("CustomerCount")
                 End If
             End Set
         End Property
@@ -2088,8 +2088,8 @@ Namespace DALSAVEX
                 If (_customerCountLY Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_customerCountLY IsNot Nothing AndAlso Not _customerCountLY.Equals(value)) Then
                     _customerCountLY = value
-                    OnPropertyChanged("CustomerCountLY")
                     _items = Nothing
+                    OnPropertyChanged("CustomerCountLY")
                 End If
             End Set
         End Property
@@ -2105,8 +2105,8 @@ Namespace DALSAVEX
                 If (_salesMorning Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_salesMorning IsNot Nothing AndAlso Not _salesMorning.Equals(value)) Then
                     _salesMorning = value
-                    OnPropertyChanged("SalesMorning")
                     _items = Nothing
+                    OnPropertyChanged("SalesMorning")
                 End If
             End Set
         End Property
@@ -2122,8 +2122,8 @@ Namespace DALSAVEX
                 If (_salesMorningLY Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_salesMorningLY IsNot Nothing AndAlso Not _salesMorningLY.Equals(value)) Then
                     _salesMorningLY = value
-                    OnPropertyChanged("SalesMorningLY")
                     _items = Nothing
+                    OnPropertyChanged("SalesMorningLY")
                 End If
             End Set
         End Property
@@ -2139,8 +2139,8 @@ Namespace DALSAVEX
                 If (_salesLunch Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_salesLunch IsNot Nothing AndAlso Not _salesLunch.Equals(value)) Then
                     _salesLunch = value
-                    OnPropertyChanged("SalesLunch")
                     _items = Nothing
+                    OnPropertyChanged("SalesLunch")
                 End If
             End Set
         End Property
@@ -2156,8 +2156,8 @@ Namespace DALSAVEX
                 If (_salesLunchLY Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_salesLunchLY IsNot Nothing AndAlso Not _salesLunchLY.Equals(value)) Then
                     _salesLunchLY = value
-                    OnPropertyChanged("SalesLunchLY")
                     _items = Nothing
+                    OnPropertyChanged("SalesLunchLY")
                 End If
             End Set
         End Property
@@ -2173,8 +2173,8 @@ Namespace DALSAVEX
                 If (_salesAfternoon Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_salesAfternoon IsNot Nothing AndAlso Not _salesAfternoon.Equals(value)) Then
                     _salesAfternoon = value
-                    OnPropertyChanged("SalesAfternoon")
                     _items = Nothing
+                    OnPropertyChanged("SalesAfternoon")
                 End If
             End Set
         End Property
@@ -2190,8 +2190,8 @@ Namespace DALSAVEX
                 If (_salesAfternoonLY Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_salesAfternoonLY IsNot Nothing AndAlso Not _salesAfternoonLY.Equals(value)) Then
                     _salesAfternoonLY = value
-                    OnPropertyChanged("SalesAfternoonLY")
                     _items = Nothing
+                    OnPropertyChanged("SalesAfternoonLY")
                 End If
             End Set
         End Property
@@ -2207,8 +2207,8 @@ Namespace DALSAVEX
                 If (_salesDinner Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_salesDinner IsNot Nothing AndAlso Not _salesDinner.Equals(value)) Then
                     _salesDinner = value
-                    OnPropertyChanged("SalesDinner")
                     _items = Nothing
+                    OnPropertyChanged("SalesDinner")
                 End If
             End Set
         End Property
@@ -2224,8 +2224,8 @@ Namespace DALSAVEX
                 If (_salesDinnerLY Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_salesDinnerLY IsNot Nothing AndAlso Not _salesDinnerLY.Equals(value)) Then
                     _salesDinnerLY = value
-                    OnPropertyChanged("SalesDinnerLY")
                     _items = Nothing
+                    OnPropertyChanged("SalesDinnerLY")
                 End If
             End Set
         End Property
@@ -2241,8 +2241,8 @@ Namespace DALSAVEX
                 If (_salesNight Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_salesNight IsNot Nothing AndAlso Not _salesNight.Equals(value)) Then
                     _salesNight = value
-                    OnPropertyChanged("SalesNight")
                     _items = Nothing
+                    OnPropertyChanged("SalesNight")
                 End If
             End Set
         End Property
@@ -2258,8 +2258,8 @@ Namespace DALSAVEX
                 If (_salesNightLY Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_salesNightLY IsNot Nothing AndAlso Not _salesNightLY.Equals(value)) Then
                     _salesNightLY = value
-                    OnPropertyChanged("SalesNightLY")
                     _items = Nothing
+                    OnPropertyChanged("SalesNightLY")
                 End If
             End Set
         End Property
@@ -2275,8 +2275,8 @@ Namespace DALSAVEX
                 If (_perPersonExpendPRA Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_perPersonExpendPRA IsNot Nothing AndAlso Not _perPersonExpendPRA.Equals(value)) Then
                     _perPersonExpendPRA = value
-                    OnPropertyChanged("PerPersonExpendPRA")
                     _items = Nothing
+                    OnPropertyChanged("PerPersonExpendPRA")
                 End If
             End Set
         End Property
@@ -2292,8 +2292,8 @@ Namespace DALSAVEX
                 If (_perPersonExpendPRALY Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_perPersonExpendPRALY IsNot Nothing AndAlso Not _perPersonExpendPRALY.Equals(value)) Then
                     _perPersonExpendPRALY = value
-                    OnPropertyChanged("PerPersonExpendPRALY")
                     _items = Nothing
+                    OnPropertyChanged("PerPersonExpendPRALY")
                 End If
             End Set
         End Property
@@ -2309,8 +2309,8 @@ Namespace DALSAVEX
                 If (_salesVarianceAreaAvg Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_salesVarianceAreaAvg IsNot Nothing AndAlso Not _salesVarianceAreaAvg.Equals(value)) Then
                     _salesVarianceAreaAvg = value
-                    OnPropertyChanged("SalesVarianceAreaAvg")
                     _items = Nothing
+                    OnPropertyChanged("SalesVarianceAreaAvg")
                 End If
             End Set
         End Property
@@ -2326,8 +2326,8 @@ Namespace DALSAVEX
                 If (_sSSSalesVarianceAreaAvg Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_sSSSalesVarianceAreaAvg IsNot Nothing AndAlso Not _sSSSalesVarianceAreaAvg.Equals(value)) Then
                     _sSSSalesVarianceAreaAvg = value
-                    OnPropertyChanged("SSSSalesVarianceAreaAvg")
                     _items = Nothing
+                    OnPropertyChanged("SSSSalesVarianceAreaAvg")
                 End If
             End Set
         End Property
@@ -2343,8 +2343,8 @@ Namespace DALSAVEX
                 If (_transactionCountVarianceAreaAvg Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_transactionCountVarianceAreaAvg IsNot Nothing AndAlso Not _transactionCountVarianceAreaAvg.Equals(value)) Then
                     _transactionCountVarianceAreaAvg = value
-                    OnPropertyChanged("TransactionCountVarianceAreaAvg")
                     _items = Nothing
+                    OnPropertyChanged("TransactionCountVarianceAreaAvg")
                 End If
             End Set
         End Property
@@ -2360,8 +2360,8 @@ Namespace DALSAVEX
                 If (_sSSTransactionCountVarianceAreaAvg Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_sSSTransactionCountVarianceAreaAvg IsNot Nothing AndAlso Not _sSSTransactionCountVarianceAreaAvg.Equals(value)) Then
                     _sSSTransactionCountVarianceAreaAvg = value
-                    OnPropertyChanged("SSSTransactionCountVarianceAreaAvg")
                     _items = Nothing
+                    OnPropertyChanged("SSSTransactionCountVarianceAreaAvg")
                 End If
             End Set
         End Property
@@ -2378,8 +2378,8 @@ Namespace DALSAVEX
                     Not _lowOrderTimeCount = Nothing AndAlso Not _lowOrderTimeCount.Equals(value) OrElse _
                     value = Nothing AndAlso Not _lowOrderTimeCount = Nothing Then
                 _lowOrderTimeCount = value
-                OnPropertyChanged("LowOrderTimeCount")
                 _items = Nothing
+                OnPropertyChanged("LowOrderTimeCount")
             End If
             End Set
         End Property
@@ -2396,8 +2396,8 @@ Namespace DALSAVEX
                     Not _lowWindowTimeCount = Nothing AndAlso Not _lowWindowTimeCount.Equals(value) OrElse _
                     value = Nothing AndAlso Not _lowWindowTimeCount = Nothing Then
                 _lowWindowTimeCount = value
-                OnPropertyChanged("LowWindowTimeCount")
                 _items = Nothing
+                OnPropertyChanged("LowWindowTimeCount")
             End If
             End Set
         End Property
@@ -2417,8 +2417,8 @@ Namespace DALSAVEX
                     Not _totalServiceTransCount = Nothing AndAlso Not _totalServiceTransCount.Equals(value) OrElse _
                     value = Nothing AndAlso Not _totalServiceTransCount = Nothing Then
                 _totalServiceTransCount = value
-                OnPropertyChanged("TotalServiceTransCount")
                 _items = Nothing
+                OnPropertyChanged("TotalServiceTransCount")
             End If
             End Set
         End Property
@@ -2434,8 +2434,8 @@ Namespace DALSAVEX
                 If (_paidOuts Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_paidOuts IsNot Nothing AndAlso Not _paidOuts.Equals(value)) Then
                     _paidOuts = value
-                    OnPropertyChanged("PaidOuts")
                     _items = Nothing
+                    OnPropertyChanged("PaidOuts")
                 End If
             End Set
         End Property
@@ -2451,8 +2451,8 @@ Namespace DALSAVEX
                 If (_managerVoids Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_managerVoids IsNot Nothing AndAlso Not _managerVoids.Equals(value)) Then
                     _managerVoids = value
-                    OnPropertyChanged("ManagerVoids")
                     _items = Nothing
+                    OnPropertyChanged("ManagerVoids")
                 End If
             End Set
         End Property
@@ -2468,8 +2468,8 @@ Namespace DALSAVEX
                 If (_clerkVoids Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_clerkVoids IsNot Nothing AndAlso Not _clerkVoids.Equals(value)) Then
                     _clerkVoids = value
-                    OnPropertyChanged("ClerkVoids")
                     _items = Nothing
+                    OnPropertyChanged("ClerkVoids")
                 End If
             End Set
         End Property
@@ -2485,8 +2485,8 @@ Namespace DALSAVEX
                 If (_cashUpOver Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_cashUpOver IsNot Nothing AndAlso Not _cashUpOver.Equals(value)) Then
                     _cashUpOver = value
-                    OnPropertyChanged("CashUpOver")
                     _items = Nothing
+                    OnPropertyChanged("CashUpOver")
                 End If
             End Set
         End Property
@@ -2502,8 +2502,8 @@ Namespace DALSAVEX
                 If (_cashUpCards Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_cashUpCards IsNot Nothing AndAlso Not _cashUpCards.Equals(value)) Then
                     _cashUpCards = value
-                    OnPropertyChanged("CashUpCards")
                     _items = Nothing
+                    OnPropertyChanged("CashUpCards")
                 End If
             End Set
         End Property
@@ -2519,8 +2519,8 @@ Namespace DALSAVEX
                 If (_cashUpDeposit Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_cashUpDeposit IsNot Nothing AndAlso Not _cashUpDeposit.Equals(value)) Then
                     _cashUpDeposit = value
-                    OnPropertyChanged("CashUpDeposit")
                     _items = Nothing
+                    OnPropertyChanged("CashUpDeposit")
                 End If
             End Set
         End Property
@@ -2536,8 +2536,8 @@ Namespace DALSAVEX
                 If (_forecastSales Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_forecastSales IsNot Nothing AndAlso Not _forecastSales.Equals(value)) Then
                     _forecastSales = value
-                    OnPropertyChanged("ForecastSales")
                     _items = Nothing
+                    OnPropertyChanged("ForecastSales")
                 End If
             End Set
         End Property
@@ -2553,8 +2553,8 @@ Namespace DALSAVEX
                 If (_planSales Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_planSales IsNot Nothing AndAlso Not _planSales.Equals(value)) Then
                     _planSales = value
-                    OnPropertyChanged("PlanSales")
                     _items = Nothing
+                    OnPropertyChanged("PlanSales")
                 End If
             End Set
         End Property
@@ -2570,8 +2570,8 @@ Namespace DALSAVEX
                 If (_coupons Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_coupons IsNot Nothing AndAlso Not _coupons.Equals(value)) Then
                     _coupons = value
-                    OnPropertyChanged("Coupons")
                     _items = Nothing
+                    OnPropertyChanged("Coupons")
                 End If
             End Set
         End Property
@@ -2587,8 +2587,8 @@ Namespace DALSAVEX
                 If (_discounts Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_discounts IsNot Nothing AndAlso Not _discounts.Equals(value)) Then
                     _discounts = value
-                    OnPropertyChanged("Discounts")
                     _items = Nothing
+                    OnPropertyChanged("Discounts")
                 End If
             End Set
         End Property
@@ -2606,8 +2606,8 @@ Namespace DALSAVEX
                 If (_grossSales Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_grossSales IsNot Nothing AndAlso Not _grossSales.Equals(value)) Then
                     _grossSales = value
-                    OnPropertyChanged("GrossSales")
                     _items = Nothing
+                    OnPropertyChanged("GrossSales")
                 End If
             End Set
         End Property
@@ -2626,8 +2626,8 @@ Namespace DALSAVEX
                     Not _actualCOS = Nothing AndAlso Not _actualCOS.Equals(value) OrElse _
                     value = Nothing AndAlso Not _actualCOS = Nothing Then
                 _actualCOS = value
-                OnPropertyChanged("ActualCOS")
                 _items = Nothing
+                OnPropertyChanged("ActualCOS")
             End If
             End Set
         End Property
@@ -2643,8 +2643,8 @@ Namespace DALSAVEX
                 If (_addOnSalesItemQty Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_addOnSalesItemQty IsNot Nothing AndAlso Not _addOnSalesItemQty.Equals(value)) Then
                     _addOnSalesItemQty = value
-                    OnPropertyChanged("AddOnSalesItemQty")
                     _items = Nothing
+                    OnPropertyChanged("AddOnSalesItemQty")
                 End If
             End Set
         End Property
@@ -2660,8 +2660,8 @@ Namespace DALSAVEX
                 If (_drinkIncidenceItemQty Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_drinkIncidenceItemQty IsNot Nothing AndAlso Not _drinkIncidenceItemQty.Equals(value)) Then
                     _drinkIncidenceItemQty = value
-                    OnPropertyChanged("DrinkIncidenceItemQty")
                     _items = Nothing
+                    OnPropertyChanged("DrinkIncidenceItemQty")
                 End If
             End Set
         End Property
@@ -2677,8 +2677,8 @@ Namespace DALSAVEX
                 If (_laborActualCost Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_laborActualCost IsNot Nothing AndAlso Not _laborActualCost.Equals(value)) Then
                     _laborActualCost = value
-                    OnPropertyChanged("LaborActualCost")
                     _items = Nothing
+                    OnPropertyChanged("LaborActualCost")
                 End If
             End Set
         End Property
@@ -2694,8 +2694,8 @@ Namespace DALSAVEX
                 If (_laborActualHour Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_laborActualHour IsNot Nothing AndAlso Not _laborActualHour.Equals(value)) Then
                     _laborActualHour = value
-                    OnPropertyChanged("LaborActualHour")
                     _items = Nothing
+                    OnPropertyChanged("LaborActualHour")
                 End If
             End Set
         End Property
@@ -2711,8 +2711,8 @@ Namespace DALSAVEX
                 If (_laborTeamPercent Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_laborTeamPercent IsNot Nothing AndAlso Not _laborTeamPercent.Equals(value)) Then
                     _laborTeamPercent = value
-                    OnPropertyChanged("LaborTeamPercent")
                     _items = Nothing
+                    OnPropertyChanged("LaborTeamPercent")
                 End If
             End Set
         End Property
@@ -2728,8 +2728,8 @@ Namespace DALSAVEX
                 If (_laborMgmtActualHour Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_laborMgmtActualHour IsNot Nothing AndAlso Not _laborMgmtActualHour.Equals(value)) Then
                     _laborMgmtActualHour = value
-                    OnPropertyChanged("LaborMgmtActualHour")
                     _items = Nothing
+                    OnPropertyChanged("LaborMgmtActualHour")
                 End If
             End Set
         End Property
@@ -2745,8 +2745,8 @@ Namespace DALSAVEX
                 If (_laborLunchActualHour Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_laborLunchActualHour IsNot Nothing AndAlso Not _laborLunchActualHour.Equals(value)) Then
                     _laborLunchActualHour = value
-                    OnPropertyChanged("LaborLunchActualHour")
                     _items = Nothing
+                    OnPropertyChanged("LaborLunchActualHour")
                 End If
             End Set
         End Property
@@ -2762,8 +2762,8 @@ Namespace DALSAVEX
                 If (_laborDinnerActualHour Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_laborDinnerActualHour IsNot Nothing AndAlso Not _laborDinnerActualHour.Equals(value)) Then
                     _laborDinnerActualHour = value
-                    OnPropertyChanged("LaborDinnerActualHour")
                     _items = Nothing
+                    OnPropertyChanged("LaborDinnerActualHour")
                 End If
             End Set
         End Property
@@ -2779,8 +2779,8 @@ Namespace DALSAVEX
                 If (_laborAverageHourlyRate Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_laborAverageHourlyRate IsNot Nothing AndAlso Not _laborAverageHourlyRate.Equals(value)) Then
                     _laborAverageHourlyRate = value
-                    OnPropertyChanged("LaborAverageHourlyRate")
                     _items = Nothing
+                    OnPropertyChanged("LaborAverageHourlyRate")
                 End If
             End Set
         End Property
@@ -2796,8 +2796,8 @@ Namespace DALSAVEX
                 If (_laborOvertimeHour Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_laborOvertimeHour IsNot Nothing AndAlso Not _laborOvertimeHour.Equals(value)) Then
                     _laborOvertimeHour = value
-                    OnPropertyChanged("LaborOvertimeHour")
                     _items = Nothing
+                    OnPropertyChanged("LaborOvertimeHour")
                 End If
             End Set
         End Property
@@ -2813,8 +2813,8 @@ Namespace DALSAVEX
                 If (_laborOvertimeAverageHourlyRate Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_laborOvertimeAverageHourlyRate IsNot Nothing AndAlso Not _laborOvertimeAverageHourlyRate.Equals(value)) Then
                     _laborOvertimeAverageHourlyRate = value
-                    OnPropertyChanged("LaborOvertimeAverageHourlyRate")
                     _items = Nothing
+                    OnPropertyChanged("LaborOvertimeAverageHourlyRate")
                 End If
             End Set
         End Property
@@ -2830,8 +2830,8 @@ Namespace DALSAVEX
                 If (_laborOvertimePremium Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_laborOvertimePremium IsNot Nothing AndAlso Not _laborOvertimePremium.Equals(value)) Then
                     _laborOvertimePremium = value
-                    OnPropertyChanged("LaborOvertimePremium")
                     _items = Nothing
+                    OnPropertyChanged("LaborOvertimePremium")
                 End If
             End Set
         End Property
@@ -2847,8 +2847,8 @@ Namespace DALSAVEX
                 If (_laborHourlyMgmtOvertimeHour Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_laborHourlyMgmtOvertimeHour IsNot Nothing AndAlso Not _laborHourlyMgmtOvertimeHour.Equals(value)) Then
                     _laborHourlyMgmtOvertimeHour = value
-                    OnPropertyChanged("LaborHourlyMgmtOvertimeHour")
                     _items = Nothing
+                    OnPropertyChanged("LaborHourlyMgmtOvertimeHour")
                 End If
             End Set
         End Property
@@ -2864,8 +2864,8 @@ Namespace DALSAVEX
                 If (_laborUnrecordedMealBreaks Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_laborUnrecordedMealBreaks IsNot Nothing AndAlso Not _laborUnrecordedMealBreaks.Equals(value)) Then
                     _laborUnrecordedMealBreaks = value
-                    OnPropertyChanged("LaborUnrecordedMealBreaks")
                     _items = Nothing
+                    OnPropertyChanged("LaborUnrecordedMealBreaks")
                 End If
             End Set
         End Property
@@ -2882,8 +2882,8 @@ Namespace DALSAVEX
                     Not _lowTotalTimeCount = Nothing AndAlso Not _lowTotalTimeCount.Equals(value) OrElse _
                     value = Nothing AndAlso Not _lowTotalTimeCount = Nothing Then
                 _lowTotalTimeCount = value
-                OnPropertyChanged("LowTotalTimeCount")
                 _items = Nothing
+                OnPropertyChanged("LowTotalTimeCount")
             End If
             End Set
         End Property
@@ -2902,8 +2902,8 @@ Namespace DALSAVEX
                     value IsNot Nothing AndAlso Not _itemGroup.Equals(value) OrElse _
                     value Is Nothing AndAlso _itemGroup IsNot Nothing Then
                 _itemGroup = value
-                OnPropertyChanged("ItemGroup")
                 _items = Nothing
+                OnPropertyChanged("ItemGroup")
             End If
             End Set
         End Property
@@ -2920,8 +2920,8 @@ Namespace DALSAVEX
                     value IsNot Nothing AndAlso Not _itemSortGroup.Equals(value) OrElse _
                     value Is Nothing AndAlso _itemSortGroup IsNot Nothing Then
                 _itemSortGroup = value
-                OnPropertyChanged("ItemSortGroup")
                 _items = Nothing
+                OnPropertyChanged("ItemSortGroup")
             End If
             End Set
         End Property
@@ -2940,8 +2940,8 @@ Namespace DALSAVEX
                     Not _itemSortGroupOrder = Nothing AndAlso Not _itemSortGroupOrder.Equals(value) OrElse _
                     value = Nothing AndAlso Not _itemSortGroupOrder = Nothing Then
                 _itemSortGroupOrder = value
-                OnPropertyChanged("ItemSortGroupOrder")
                 _items = Nothing
+                OnPropertyChanged("ItemSortGroupOrder")
             End If
             End Set
         End Property
@@ -2957,8 +2957,8 @@ Namespace DALSAVEX
                 If (_salesForItemVariance Is Nothing AndAlso Not value Is Nothing) OrElse _
                     (_salesForItemVariance IsNot Nothing AndAlso Not _salesForItemVariance.Equals(value)) Then
                     _salesForItemVariance = value
-                    OnPropertyChanged("SalesForItemVariance")
                     _items = Nothing
+                    OnPropertyChanged("SalesForItemVariance")
                 End If
             End Set
         End Property
@@ -2977,8 +2977,8 @@ Namespace DALSAVEX
                     Not _date = Nothing AndAlso Not _date.Equals(value) OrElse _
                     value = Nothing AndAlso Not _date = Nothing Then
                 _date = value
-                OnPropertyChanged("Date")
                 _items = Nothing
+                OnPropertyChanged("Date")
             End If
             End Set
         End Property

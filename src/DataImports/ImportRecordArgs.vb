@@ -34,8 +34,8 @@ Public Class ImportRecordArgs
         Set(ByVal value As Boolean)
             If _validationMode <> value Then
                 _validationMode = value
-                OnPropertyChanged("ValidationMode")
                 _items = Nothing
+                OnPropertyChanged("ValidationMode")
             End If
         End Set
     End Property
@@ -53,8 +53,8 @@ Public Class ImportRecordArgs
             ' same instance again raises no notification.
             If (_validator Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _validator.Equals(value)) OrElse (value Is Nothing AndAlso _validator IsNot Nothing) Then
                 _validator = value
-                OnPropertyChanged("Validator")
                 _items = Nothing
+                OnPropertyChanged("Validator")
             End If
         End Set
     End Property
@@ -69,8 +69,8 @@ Public Class ImportRecordArgs
         Set(ByVal value As AuditItem)
             If (_masterAudit Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _masterAudit.Equals(value)) OrElse (value Is Nothing AndAlso _masterAudit IsNot Nothing) Then
                 _masterAudit = value
-                OnPropertyChanged("MasterAudit")
                 _items = Nothing
+                OnPropertyChanged("MasterAudit")
             End If
         End Set
     End Property
@@ -85,8 +85,8 @@ Public Class ImportRecordArgs
         Set(ByVal value As AuditDataImportList)
             If (_auditLog Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _auditLog.Equals(value)) OrElse (value Is Nothing AndAlso _auditLog IsNot Nothing) Then
                 _auditLog = value
-                OnPropertyChanged("AuditLog")
                 _items = Nothing
+                OnPropertyChanged("AuditLog")
             End If
         End Set
     End Property
@@ -108,8 +108,8 @@ Public Class ImportRecordArgs
         Set(ByVal value As List(Of String))
             If (_processLog Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _processLog.Equals(value)) OrElse (value Is Nothing AndAlso _processLog IsNot Nothing) Then
                 _processLog = value
-                OnPropertyChanged("ProcessLog")
                 _items = Nothing
+                OnPropertyChanged("ProcessLog")
             End If
         End Set
     End Property
@@ -127,8 +127,8 @@ Public Class ImportRecordArgs
         Set(ByVal value As Byte)
             If _logLevel <> value Then
                 _logLevel = value
-                OnPropertyChanged("LogLevel")
                 _items = Nothing
+                OnPropertyChanged("LogLevel")
             End If
         End Set
     End Property
@@ -142,8 +142,8 @@ Public Class ImportRecordArgs
         Set(ByVal value As ITaskController)
             If (_taskController Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _taskController.Equals(value)) OrElse (value Is Nothing AndAlso _taskController IsNot Nothing) Then
                 _taskController = value
-                OnPropertyChanged("TaskController")
                 _items = Nothing
+                OnPropertyChanged("TaskController")
             End If
         End Set
     End Property
@@ -161,8 +161,8 @@ Public Class ImportRecordArgs
         Set(ByVal value As Integer)
             If _successCount <> value Then
                 _successCount = value
-                OnPropertyChanged("SuccessCount")
                 _items = Nothing
+                OnPropertyChanged("SuccessCount")
             End If
         End Set
     End Property
@@ -176,8 +176,8 @@ Public Class ImportRecordArgs
         Set(ByVal value As Integer)
             If _recordCount <> value Then
                 _recordCount = value
-                OnPropertyChanged("RecordCount")
                 _items = Nothing
+                OnPropertyChanged("RecordCount")
             End If
         End Set
     End Property
@@ -193,8 +193,8 @@ Public Class ImportRecordArgs
             ' raises nothing, even if it is a different string instance.
             If (_importReference Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _importReference.Equals(value)) OrElse (value Is Nothing AndAlso _importReference IsNot Nothing) Then
                 _importReference = value
-                OnPropertyChanged("ImportReference")
                 _items = Nothing
+                OnPropertyChanged("ImportReference")
             End If
         End Set
     End Property
@@ -208,8 +208,8 @@ Public Class ImportRecordArgs
         Set(ByVal value As List(Of IImportable))
             If (_importRecordList Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _importRecordList.Equals(value)) OrElse (value Is Nothing AndAlso _importRecordList IsNot Nothing) Then
                 _importRecordList = value
-                OnPropertyChanged("ImportRecordList")
                 _items = Nothing
+                OnPropertyChanged("ImportRecordList")
             End If
         End Set
     End Property
@@ -227,8 +227,8 @@ Public Class ImportRecordArgs
         Set(ByVal value As Dictionary(Of Long?, List(Of IImportable)))
             If (_successImportRecordDict Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _successImportRecordDict.Equals(value)) OrElse (value Is Nothing AndAlso _successImportRecordDict IsNot Nothing) Then
                 _successImportRecordDict = value
-                OnPropertyChanged("SuccessImportRecordDict")
                 _items = Nothing
+                OnPropertyChanged("SuccessImportRecordDict")
             End If
         End Set
     End Property
@@ -242,8 +242,8 @@ Public Class ImportRecordArgs
         Set(ByVal value As Dictionary(Of Long?, List(Of IImportable)))
             If (_failedImportRecordDict Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _failedImportRecordDict.Equals(value)) OrElse (value Is Nothing AndAlso _failedImportRecordDict IsNot Nothing) Then
                 _failedImportRecordDict = value
-                OnPropertyChanged("FailedImportRecordDict")
                 _items = Nothing
+                OnPropertyChanged("FailedImportRecordDict")
             End If
         End Set
     End Property
@@ -257,8 +257,8 @@ Public Class ImportRecordArgs
         Set(ByVal value As Dictionary(Of Long?, List(Of IImportable)))
             If (_warningImportRecordDict Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _warningImportRecordDict.Equals(value)) OrElse (value Is Nothing AndAlso _warningImportRecordDict IsNot Nothing) Then
                 _warningImportRecordDict = value
-                OnPropertyChanged("WarningImportRecordDict")
                 _items = Nothing
+                OnPropertyChanged("WarningImportRecordDict")
             End If
         End Set
     End Property
@@ -272,8 +272,8 @@ Public Class ImportRecordArgs
         Set(ByVal value As Dictionary(Of Long?, List(Of IImportable)))
             If (_insertedImportRecordDict Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _insertedImportRecordDict.Equals(value)) OrElse (value Is Nothing AndAlso _insertedImportRecordDict IsNot Nothing) Then
                 _insertedImportRecordDict = value
-                OnPropertyChanged("InsertedImportRecordDict")
                 _items = Nothing
+                OnPropertyChanged("InsertedImportRecordDict")
             End If
         End Set
     End Property
@@ -287,8 +287,8 @@ Public Class ImportRecordArgs
         Set(ByVal value As Dictionary(Of Long?, List(Of IImportable)))
             If (_updatedImportRecordDict Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _updatedImportRecordDict.Equals(value)) OrElse (value Is Nothing AndAlso _updatedImportRecordDict IsNot Nothing) Then
                 _updatedImportRecordDict = value
-                OnPropertyChanged("UpdatedImportRecordDict")
                 _items = Nothing
+                OnPropertyChanged("UpdatedImportRecordDict")
             End If
         End Set
     End Property

@@ -27,8 +27,8 @@ Public Class ImportRecordResult
 			' cache reset happen only on a real change.
 			If (CObj(_stopProcessing) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _stopProcessing.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_stopProcessing) IsNot Nothing)) Then
 				_stopProcessing = value
-				OnPropertyChanged("StopProcessing")
 				_items = Nothing
+				OnPropertyChanged("StopProcessing")
 			End If
 		End Set
 	End Property
@@ -40,8 +40,8 @@ Public Class ImportRecordResult
 		Set(ByVal value As Boolean)
 			If (CObj(_importSuccessfull) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _importSuccessfull.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_importSuccessfull) IsNot Nothing)) Then
 				_importSuccessfull = value
-				OnPropertyChanged("ImportSuccessfull")
 				_items = Nothing
+				OnPropertyChanged("ImportSuccessfull")
 			End If
 		End Set
 	End Property

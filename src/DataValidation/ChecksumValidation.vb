@@ -92,12 +92,12 @@ Namespace DataValidation
             End Get
             Set(ByVal value As Long)
                 ' Raises PropertyChanged only when the value really changes. The cache is cleared
-                ' after the event, so a handler that reads Items during the event gets the
-                ' dictionary built before this change.
+                ' before the event, so a handler that reads Items during the event gets the
+                ' new value.
                 If Not _entityID.Equals(value) Then
                     _entityID = value
-                    OnPropertyChanged("EntityID")
                     _items = Nothing
+                    OnPropertyChanged("EntityID")
                 End If
             End Set
         End Property
@@ -109,8 +109,8 @@ Namespace DataValidation
             Set(ByVal value As Date)
                 If Not _businessDay.Equals(value) Then
                     _businessDay = value
-                    OnPropertyChanged("BusinessDay")
                     _items = Nothing
+                    OnPropertyChanged("BusinessDay")
                 End If
             End Set
         End Property
@@ -122,8 +122,8 @@ Namespace DataValidation
             Set(ByVal value As Double)
                 If Not _totalCheckSumCount.Equals(value) Then
                     _totalCheckSumCount = value
-                    OnPropertyChanged("TotalCheckSumCount")
                     _items = Nothing
+                    OnPropertyChanged("TotalCheckSumCount")
                 End If
             End Set
         End Property
@@ -135,8 +135,8 @@ Namespace DataValidation
             Set(ByVal value As Decimal)
                 If Not _totalCheckSumAmount.Equals(value) Then
                     _totalCheckSumAmount = value
-                    OnPropertyChanged("TotalCheckSumAmount")
                     _items = Nothing
+                    OnPropertyChanged("TotalCheckSumAmount")
                 End If
             End Set
         End Property
@@ -148,8 +148,8 @@ Namespace DataValidation
             Set(ByVal value As Decimal)
                 If Not _checksumTranCount.Equals(value) Then
                     _checksumTranCount = value
-                    OnPropertyChanged("ChecksumTranCount")
                     _items = Nothing
+                    OnPropertyChanged("ChecksumTranCount")
                 End If
             End Set
         End Property
@@ -161,8 +161,8 @@ Namespace DataValidation
             Set(ByVal value As Decimal)
                 If Not _checksumDebitTotal.Equals(value) Then
                     _checksumDebitTotal = value
-                    OnPropertyChanged("ChecksumDebitTotal")
                     _items = Nothing
+                    OnPropertyChanged("ChecksumDebitTotal")
                 End If
             End Set
         End Property

@@ -85,12 +85,12 @@ Namespace DataValidation
                 Return _transactionCount
             End Get
             Set(ByVal value As Integer)
-                ' Raises the event only on a real change. The Items cache is cleared after the
-                ' event, so a handler reading Items during the event sees the old values.
+                ' Raises the event only on a real change. The Items cache is cleared before the
+                ' event, so a handler reading Items during the event sees the new values.
                 If Not _transactionCount.Equals(value) Then
                     _transactionCount = value
-                    OnPropertyChanged("TransactionCount")
                     _items = Nothing
+                    OnPropertyChanged("TransactionCount")
                 End If
             End Set
         End Property
@@ -102,8 +102,8 @@ Namespace DataValidation
             Set(ByVal value As Decimal)
                 If Not _grossSales.Equals(value) Then
                     _grossSales = value
-                    OnPropertyChanged("GrossSales")
                     _items = Nothing
+                    OnPropertyChanged("GrossSales")
                 End If
             End Set
         End Property
@@ -115,8 +115,8 @@ Namespace DataValidation
             Set(ByVal value As Decimal)
                 If Not _netSales.Equals(value) Then
                     _netSales = value
-                    OnPropertyChanged("NetSales")
                     _items = Nothing
+                    OnPropertyChanged("NetSales")
                 End If
             End Set
         End Property
@@ -128,8 +128,8 @@ Namespace DataValidation
             Set(ByVal value As Decimal)
                 If Not _tax.Equals(value) Then
                     _tax = value
-                    OnPropertyChanged("Tax")
                     _items = Nothing
+                    OnPropertyChanged("Tax")
                 End If
             End Set
         End Property
@@ -141,8 +141,8 @@ Namespace DataValidation
             Set(ByVal value As Decimal)
                 If Not _giftCardSales.Equals(value) Then
                     _giftCardSales = value
-                    OnPropertyChanged("GiftCardSales")
                     _items = Nothing
+                    OnPropertyChanged("GiftCardSales")
                 End If
             End Set
         End Property
@@ -154,8 +154,8 @@ Namespace DataValidation
             Set(ByVal value As Decimal)
                 If Not _discount.Equals(value) Then
                     _discount = value
-                    OnPropertyChanged("Discount")
                     _items = Nothing
+                    OnPropertyChanged("Discount")
                 End If
             End Set
         End Property

@@ -5,8 +5,8 @@ Imports Brinofen.Common.Domain
 Namespace ElvoLio
     ''' <summary>
     ''' One store's monthly trading figures for one fiscal week and day segment. Every property
-    ''' follows the same pattern: compare, store, raise OnPropertyChanged, then drop the cached
-    ''' Items dictionary. The constructors write the backing fields directly, so no change events
+    ''' follows the same pattern: compare, store, drop the cached Items dictionary, then raise
+    ''' OnPropertyChanged. The constructors write the backing fields directly, so no change events
     ''' are raised while loading.
     ''' </summary>
     <Serializable()> _
@@ -99,12 +99,12 @@ Namespace ElvoLio
                    ((value IsNot Nothing) AndAlso (Not _fiscalWeek.Equals(value))) OrElse _
                    value Is Nothing AndAlso _fiscalWeek IsNot Nothing Then
                     _fiscalWeek = value
-                    ' The event is raised before the cache is cleared. A dictionary already built
-                    ' by Items still holds the old values while OnPropertyChanged runs.
-                    OnPropertyChanged("FiscalWeek")
+                    ' The cache is cleared before the event is raised, so Items read while
+                    ' OnPropertyChanged runs holds the new values.
                     ' Clearing the cache makes the next read of Items rebuild it from the fields.
                     ' A setter that skipped this line would leave Items reporting the old value.
                     _items = Nothing
+                    OnPropertyChanged("FiscalWeek")
                 End If
             End Set
         End Property
@@ -122,8 +122,8 @@ Namespace ElvoLio
                    ((value IsNot Nothing) AndAlso (Not _weekEndingDate.Equals(value))) OrElse _
                    value Is Nothing AndAlso _weekEndingDate IsNot Nothing Then
                     _weekEndingDate = value
-                    OnPropertyChanged("WeekEndingDate")
                     _items = Nothing
+                    OnPropertyChanged("WeekEndingDate")
                 End If
             End Set
         End Property
@@ -137,8 +137,8 @@ Namespace ElvoLio
                    ((value IsNot Nothing) AndAlso (Not _daySegment.Equals(value))) OrElse _
                    value Is Nothing AndAlso _daySegment IsNot Nothing Then
                     _daySegment = value
-                    OnPropertyChanged("DaySegment")
                     _items = Nothing
+                    OnPropertyChanged("DaySegment")
                 End If
             End Set
         End Property
@@ -158,8 +158,8 @@ Namespace ElvoLio
                     ' Nothing below runs when the value is equal to the one already stored.
                     ' Reassigning the same figure is silent and keeps the cached Items.
                     _grossSales = value
-                    OnPropertyChanged("GrossSales")
                     _items = Nothing
+                    OnPropertyChanged("GrossSales")
                 End If
             End Set
         End Property
@@ -173,8 +173,8 @@ Namespace ElvoLio
                    ((CObj(value) IsNot Nothing) AndAlso (Not _netSales.Equals(value))) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_netSales) IsNot Nothing Then
                     _netSales = value
-                    OnPropertyChanged("NetSales")
                     _items = Nothing
+                    OnPropertyChanged("NetSales")
                 End If
             End Set
         End Property
@@ -188,8 +188,8 @@ Namespace ElvoLio
                    ((CObj(value) IsNot Nothing) AndAlso (Not _tax.Equals(value))) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_tax) IsNot Nothing Then
                     _tax = value
-                    OnPropertyChanged("Tax")
                     _items = Nothing
+                    OnPropertyChanged("Tax")
                 End If
             End Set
         End Property
@@ -203,8 +203,8 @@ Namespace ElvoLio
                    ((CObj(value) IsNot Nothing) AndAlso (Not _taxableSales.Equals(value))) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_taxableSales) IsNot Nothing Then
                     _taxableSales = value
-                    OnPropertyChanged("TaxableSales")
                     _items = Nothing
+                    OnPropertyChanged("TaxableSales")
                 End If
             End Set
         End Property
@@ -218,8 +218,8 @@ Namespace ElvoLio
                    ((CObj(value) IsNot Nothing) AndAlso (Not _onlineGrossSales.Equals(value))) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_onlineGrossSales) IsNot Nothing Then
                     _onlineGrossSales = value
-                    OnPropertyChanged("OnlineGrossSales")
                     _items = Nothing
+                    OnPropertyChanged("OnlineGrossSales")
                 End If
             End Set
         End Property
@@ -233,8 +233,8 @@ Namespace ElvoLio
                    ((CObj(value) IsNot Nothing) AndAlso (Not _offlineGrossSales.Equals(value))) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_offlineGrossSales) IsNot Nothing Then
                     _offlineGrossSales = value
-                    OnPropertyChanged("OfflineGrossSales")
                     _items = Nothing
+                    OnPropertyChanged("OfflineGrossSales")
                 End If
             End Set
         End Property
@@ -248,8 +248,8 @@ Namespace ElvoLio
                    ((CObj(value) IsNot Nothing) AndAlso (Not _deliveryGrossSales.Equals(value))) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_deliveryGrossSales) IsNot Nothing Then
                     _deliveryGrossSales = value
-                    OnPropertyChanged("DeliveryGrossSales")
                     _items = Nothing
+                    OnPropertyChanged("DeliveryGrossSales")
                 End If
             End Set
         End Property
@@ -263,8 +263,8 @@ Namespace ElvoLio
                    ((CObj(value) IsNot Nothing) AndAlso (Not _onlineDeliveryGrossSales.Equals(value))) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_onlineDeliveryGrossSales) IsNot Nothing Then
                     _onlineDeliveryGrossSales = value
-                    OnPropertyChanged("OnlineDeliveryGrossSales")
                     _items = Nothing
+                    OnPropertyChanged("OnlineDeliveryGrossSales")
                 End If
             End Set
         End Property
@@ -278,8 +278,8 @@ Namespace ElvoLio
                    ((CObj(value) IsNot Nothing) AndAlso (Not _pickupGrossSales.Equals(value))) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_pickupGrossSales) IsNot Nothing Then
                     _pickupGrossSales = value
-                    OnPropertyChanged("PickupGrossSales")
                     _items = Nothing
+                    OnPropertyChanged("PickupGrossSales")
                 End If
             End Set
         End Property
@@ -293,8 +293,8 @@ Namespace ElvoLio
                    ((CObj(value) IsNot Nothing) AndAlso (Not _onlinePickupGrossSales.Equals(value))) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_onlinePickupGrossSales) IsNot Nothing Then
                     _onlinePickupGrossSales = value
-                    OnPropertyChanged("OnlinePickupGrossSales")
                     _items = Nothing
+                    OnPropertyChanged("OnlinePickupGrossSales")
                 End If
             End Set
         End Property
@@ -308,8 +308,8 @@ Namespace ElvoLio
                    ((CObj(value) IsNot Nothing) AndAlso (Not _counterGrossSales.Equals(value))) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_counterGrossSales) IsNot Nothing Then
                     _counterGrossSales = value
-                    OnPropertyChanged("CounterGrossSales")
                     _items = Nothing
+                    OnPropertyChanged("CounterGrossSales")
                 End If
             End Set
         End Property
@@ -323,8 +323,8 @@ Namespace ElvoLio
                    ((CObj(value) IsNot Nothing) AndAlso (Not _ready2GoGrossSales.Equals(value))) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_ready2GoGrossSales) IsNot Nothing Then
                     _ready2GoGrossSales = value
-                    OnPropertyChanged("Ready2GoGrossSales")
                     _items = Nothing
+                    OnPropertyChanged("Ready2GoGrossSales")
                 End If
             End Set
         End Property
@@ -338,8 +338,8 @@ Namespace ElvoLio
                    ((CObj(value) IsNot Nothing) AndAlso (Not _driveThroughGrossSales.Equals(value))) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_driveThroughGrossSales) IsNot Nothing Then
                     _driveThroughGrossSales = value
-                    OnPropertyChanged("DriveThroughGrossSales")
                     _items = Nothing
+                    OnPropertyChanged("DriveThroughGrossSales")
                 End If
             End Set
         End Property
@@ -358,8 +358,8 @@ Namespace ElvoLio
                    ((CObj(value) IsNot Nothing) AndAlso (Not _deliveryTransactionCount.Equals(value))) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_deliveryTransactionCount) IsNot Nothing Then
                     _deliveryTransactionCount = value
-                    OnPropertyChanged("DeliveryTransactionCount")
                     _items = Nothing
+                    OnPropertyChanged("DeliveryTransactionCount")
                 End If
             End Set
         End Property
@@ -373,8 +373,8 @@ Namespace ElvoLio
                    ((CObj(value) IsNot Nothing) AndAlso (Not _onlineDeliveryTransactionCount.Equals(value))) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_onlineDeliveryTransactionCount) IsNot Nothing Then
                     _onlineDeliveryTransactionCount = value
-                    OnPropertyChanged("OnlineDeliveryTransactionCount")
                     _items = Nothing
+                    OnPropertyChanged("OnlineDeliveryTransactionCount")
                 End If
             End Set
         End Property
@@ -388,8 +388,8 @@ Namespace ElvoLio
                    ((CObj(value) IsNot Nothing) AndAlso (Not _pickupTransactionCount.Equals(value))) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_pickupTransactionCount) IsNot Nothing Then
                     _pickupTransactionCount = value
-                    OnPropertyChanged("PickupTransactionCount")
                     _items = Nothing
+                    OnPropertyChanged("PickupTransactionCount")
                 End If
             End Set
         End Property
@@ -403,8 +403,8 @@ Namespace ElvoLio
                    ((CObj(value) IsNot Nothing) AndAlso (Not _onlinePickupTransactionCount.Equals(value))) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_onlinePickupTransactionCount) IsNot Nothing Then
                     _onlinePickupTransactionCount = value
-                    OnPropertyChanged("OnlinePickupTransactionCount")
                     _items = Nothing
+                    OnPropertyChanged("OnlinePickupTransactionCount")
                 End If
             End Set
         End Property
@@ -418,8 +418,8 @@ Namespace ElvoLio
                    ((CObj(value) IsNot Nothing) AndAlso (Not _counterTransactionCount.Equals(value))) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_counterTransactionCount) IsNot Nothing Then
                     _counterTransactionCount = value
-                    OnPropertyChanged("CounterTransactionCount")
                     _items = Nothing
+                    OnPropertyChanged("CounterTransactionCount")
                 End If
             End Set
         End Property
@@ -433,8 +433,8 @@ Namespace ElvoLio
                    ((CObj(value) IsNot Nothing) AndAlso (Not _ready2GoTransactionCount.Equals(value))) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_ready2GoTransactionCount) IsNot Nothing Then
                     _ready2GoTransactionCount = value
-                    OnPropertyChanged("Ready2GoTransactionCount")
                     _items = Nothing
+                    OnPropertyChanged("Ready2GoTransactionCount")
                 End If
             End Set
         End Property
@@ -448,8 +448,8 @@ Namespace ElvoLio
                    ((CObj(value) IsNot Nothing) AndAlso (Not _driveThroughTransactionCount.Equals(value))) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_driveThroughTransactionCount) IsNot Nothing Then
                     _driveThroughTransactionCount = value
-                    OnPropertyChanged("DriveThroughTransactionCount")
                     _items = Nothing
+                    OnPropertyChanged("DriveThroughTransactionCount")
                 End If
             End Set
         End Property
@@ -463,8 +463,8 @@ Namespace ElvoLio
                    ((CObj(value) IsNot Nothing) AndAlso (Not _cancelledTransactionCount.Equals(value))) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_cancelledTransactionCount) IsNot Nothing Then
                     _cancelledTransactionCount = value
-                    OnPropertyChanged("CancelledTransactionCount")
                     _items = Nothing
+                    OnPropertyChanged("CancelledTransactionCount")
                 End If
             End Set
         End Property
@@ -478,8 +478,8 @@ Namespace ElvoLio
                    ((CObj(value) IsNot Nothing) AndAlso (Not _noSaleTransactionCount.Equals(value))) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_noSaleTransactionCount) IsNot Nothing Then
                     _noSaleTransactionCount = value
-                    OnPropertyChanged("NoSaleTransactionCount")
                     _items = Nothing
+                    OnPropertyChanged("NoSaleTransactionCount")
                 End If
             End Set
         End Property
@@ -493,8 +493,8 @@ Namespace ElvoLio
                    ((CObj(value) IsNot Nothing) AndAlso (Not _managementDollars.Equals(value))) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_managementDollars) IsNot Nothing Then
                     _managementDollars = value
-                    OnPropertyChanged("ManagementDollars")
                     _items = Nothing
+                    OnPropertyChanged("ManagementDollars")
                 End If
             End Set
         End Property
@@ -508,8 +508,8 @@ Namespace ElvoLio
                    ((CObj(value) IsNot Nothing) AndAlso (Not _kitchenDollars.Equals(value))) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_kitchenDollars) IsNot Nothing Then
                     _kitchenDollars = value
-                    OnPropertyChanged("KitchenDollars")
                     _items = Nothing
+                    OnPropertyChanged("KitchenDollars")
                 End If
             End Set
         End Property
@@ -523,8 +523,8 @@ Namespace ElvoLio
                    ((CObj(value) IsNot Nothing) AndAlso (Not _driverDollars.Equals(value))) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_driverDollars) IsNot Nothing Then
                     _driverDollars = value
-                    OnPropertyChanged("DriverDollars")
                     _items = Nothing
+                    OnPropertyChanged("DriverDollars")
                 End If
             End Set
         End Property
@@ -538,8 +538,8 @@ Namespace ElvoLio
                    ((CObj(value) IsNot Nothing) AndAlso (Not _franchiseeDollars.Equals(value))) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_franchiseeDollars) IsNot Nothing Then
                     _franchiseeDollars = value
-                    OnPropertyChanged("FranchiseeDollars")
                     _items = Nothing
+                    OnPropertyChanged("FranchiseeDollars")
                 End If
             End Set
         End Property
@@ -553,8 +553,8 @@ Namespace ElvoLio
                    ((CObj(value) IsNot Nothing) AndAlso (Not _totalHours.Equals(value))) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_totalHours) IsNot Nothing Then
                     _totalHours = value
-                    OnPropertyChanged("TotalHours")
                     _items = Nothing
+                    OnPropertyChanged("TotalHours")
                 End If
             End Set
         End Property
@@ -572,8 +572,8 @@ Namespace ElvoLio
                    ((CObj(value) IsNot Nothing) AndAlso (Not _pizzaCount.Equals(value))) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_pizzaCount) IsNot Nothing Then
                     _pizzaCount = value
-                    OnPropertyChanged("PizzaCount")
                     _items = Nothing
+                    OnPropertyChanged("PizzaCount")
                 End If
             End Set
         End Property
@@ -587,8 +587,8 @@ Namespace ElvoLio
                    ((CObj(value) IsNot Nothing) AndAlso (Not _eagleCar.Equals(value))) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_eagleCar) IsNot Nothing Then
                     _eagleCar = value
-                    OnPropertyChanged("EagleCar")
                     _items = Nothing
+                    OnPropertyChanged("EagleCar")
                 End If
             End Set
         End Property

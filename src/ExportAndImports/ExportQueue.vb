@@ -151,11 +151,10 @@ Public Class ExportQueueParameter
             ' same holds for the other value-type setters below.
             If (CObj(_vendorId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _vendorId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_vendorId) IsNot Nothing)) Then
                 _vendorId = value
-                OnPropertyChanged("VendorId")
-                ' Event handlers should read the properties, not Items. The cache is cleared only
-                ' after the notification returns, so during the event Items can still hold the
-                ' previous values.
+                ' The cache is cleared before the notification, so during the event Items already
+                ' holds the new values.
                 _items = Nothing
+                OnPropertyChanged("VendorId")
             End If
         End Set
     End Property
@@ -167,8 +166,8 @@ Public Class ExportQueueParameter
         Set
             If (CObj(_entityId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _entityId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityId) IsNot Nothing)) Then
                 _entityId = value
-                OnPropertyChanged("EntityId")
                 _items = Nothing
+                OnPropertyChanged("EntityId")
             End If
         End Set
     End Property
@@ -182,8 +181,8 @@ Public Class ExportQueueParameter
             ' raises no notification.
             If (CObj(_businessDay) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _businessDay.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_businessDay) IsNot Nothing)) Then
                 _businessDay = value
-                OnPropertyChanged("BusinessDay")
                 _items = Nothing
+                OnPropertyChanged("BusinessDay")
             End If
         End Set
     End Property
@@ -195,8 +194,8 @@ Public Class ExportQueueParameter
         Set
             If (CObj(_startDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _startDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_startDate) IsNot Nothing)) Then
                 _startDate = value
-                OnPropertyChanged("StartDate")
                 _items = Nothing
+                OnPropertyChanged("StartDate")
             End If
         End Set
     End Property
@@ -208,8 +207,8 @@ Public Class ExportQueueParameter
         Set
             If (CObj(_endDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _endDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_endDate) IsNot Nothing)) Then
                 _endDate = value
-                OnPropertyChanged("EndDate")
                 _items = Nothing
+                OnPropertyChanged("EndDate")
             End If
         End Set
     End Property
@@ -221,8 +220,8 @@ Public Class ExportQueueParameter
         Set
             If (CObj(_entityTypeId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _entityTypeId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityTypeId) IsNot Nothing)) Then
                 _entityTypeId = value
-                OnPropertyChanged("EntityTypeId")
                 _items = Nothing
+                OnPropertyChanged("EntityTypeId")
             End If
         End Set
     End Property
@@ -234,8 +233,8 @@ Public Class ExportQueueParameter
         Set
             If (CObj(_entityOwnershipId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _entityOwnershipId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityOwnershipId) IsNot Nothing)) Then
                 _entityOwnershipId = value
-                OnPropertyChanged("EntityOwnershipId")
                 _items = Nothing
+                OnPropertyChanged("EntityOwnershipId")
             End If
         End Set
     End Property
@@ -247,8 +246,8 @@ Public Class ExportQueueParameter
         Set
             If (CObj(_accSystemID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _accSystemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_accSystemID) IsNot Nothing)) Then
                 _accSystemID = value
-                OnPropertyChanged("AccSystemID")
                 _items = Nothing
+                OnPropertyChanged("AccSystemID")
             End If
         End Set
     End Property
@@ -260,8 +259,8 @@ Public Class ExportQueueParameter
         Set
             If (CObj(_exportEntityId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _exportEntityId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_exportEntityId) IsNot Nothing)) Then
                 _exportEntityId = value
-                OnPropertyChanged("ExportEntityId")
                 _items = Nothing
+                OnPropertyChanged("ExportEntityId")
             End If
         End Set
     End Property
@@ -273,8 +272,8 @@ Public Class ExportQueueParameter
         Set
             If (CObj(_ignoreEntityCheck) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _ignoreEntityCheck.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_ignoreEntityCheck) IsNot Nothing)) Then
                 _ignoreEntityCheck = value
-                OnPropertyChanged("IgnoreEntityCheck")
                 _items = Nothing
+                OnPropertyChanged("IgnoreEntityCheck")
             End If
         End Set
     End Property
@@ -289,8 +288,8 @@ Public Class ExportQueueParameter
             ' through the boxed Integer and are no change.
             If (Not _integerKey.HasValue AndAlso value.HasValue) OrElse (_integerKey.HasValue AndAlso Not _integerKey.Value.Equals(CObj(value))) Then
                 _integerKey = value
-                OnPropertyChanged("IntegerKey")
                 _items = Nothing
+                OnPropertyChanged("IntegerKey")
             End If
         End Set
     End Property
@@ -303,8 +302,8 @@ Public Class ExportQueueParameter
             ' Same rule as IntegerKey, for Long.
             If (Not _longKey.HasValue AndAlso value.HasValue) OrElse (_longKey.HasValue AndAlso Not _longKey.Value.Equals(CObj(value))) Then
                 _longKey = value
-                OnPropertyChanged("LongKey")
                 _items = Nothing
+                OnPropertyChanged("LongKey")
             End If
         End Set
     End Property
@@ -319,8 +318,8 @@ Public Class ExportQueueParameter
             ' notification.
             If (_stringKey Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _stringKey.Equals(value)) OrElse (value Is Nothing AndAlso _stringKey IsNot Nothing)) Then
                 _stringKey = value
-                OnPropertyChanged("StringKey")
                 _items = Nothing
+                OnPropertyChanged("StringKey")
             End If
         End Set
     End Property

@@ -46,8 +46,8 @@ Namespace FuelManagement
                 ' another, or when it is cleared.
                 If (Not _entityPumpID.HasValue AndAlso value.HasValue) OrElse (_entityPumpID.HasValue AndAlso Not _entityPumpID.Equals(value)) Then
                     _entityPumpID = value
-                    OnPropertyChanged("EntityPumpID")
                     _items = Nothing
+                    OnPropertyChanged("EntityPumpID")
                 End If
             End Set
         End Property
@@ -61,8 +61,8 @@ Namespace FuelManagement
                 ' same value keeps the cached Items.
                 If (CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
                     _entityID = value
-                    OnPropertyChanged("EntityID")
                     _items = Nothing
+                    OnPropertyChanged("EntityID")
                 End If
             End Set
         End Property
@@ -75,8 +75,8 @@ Namespace FuelManagement
                 ' Byte limits pump numbers to the range 0 to 255.
                 If (CObj(_pumpNumber) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _pumpNumber.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_pumpNumber) IsNot Nothing) Then
                     _pumpNumber = value
-                    OnPropertyChanged("PumpNumber")
                     _items = Nothing
+                    OnPropertyChanged("PumpNumber")
                 End If
             End Set
         End Property
@@ -90,8 +90,8 @@ Namespace FuelManagement
                 ' Equals is called on it. The comparison is ordinal and case-sensitive.
                 If (_pumpName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _pumpName.Equals(value)) OrElse (value Is Nothing AndAlso _pumpName IsNot Nothing) Then
                     _pumpName = value
-                    OnPropertyChanged("PumpName")
                     _items = Nothing
+                    OnPropertyChanged("PumpName")
                 End If
             End Set
         End Property
@@ -103,8 +103,8 @@ Namespace FuelManagement
             Set(ByVal value As Int64)
                 If (CObj(_entityTankID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _entityTankID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityTankID) IsNot Nothing) Then
                     _entityTankID = value
-                    OnPropertyChanged("EntityTankID")
                     _items = Nothing
+                    OnPropertyChanged("EntityTankID")
                 End If
             End Set
         End Property
@@ -116,8 +116,8 @@ Namespace FuelManagement
             Set(ByVal value As Int64)
                 If (CObj(_salesItemID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _salesItemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesItemID) IsNot Nothing) Then
                     _salesItemID = value
-                    OnPropertyChanged("SalesItemID")
                     _items = Nothing
+                    OnPropertyChanged("SalesItemID")
                 End If
             End Set
         End Property

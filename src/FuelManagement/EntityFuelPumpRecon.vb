@@ -26,8 +26,8 @@ Namespace FuelManagement
                 ' the first clause is what catches the step from no ID to an ID.
                 If (Not _entityFuelPumpReconID.HasValue AndAlso value.HasValue) OrElse (_entityFuelPumpReconID.HasValue AndAlso Not value.HasValue) OrElse _entityFuelPumpReconID <> value Then
                     _entityFuelPumpReconID = value
-                    OnPropertyChanged("EntityFuelPumpReconID")
                     _items = Nothing
+                    OnPropertyChanged("EntityFuelPumpReconID")
                 End If
             End Set
         End Property
@@ -44,11 +44,11 @@ Namespace FuelManagement
                 ' when the new value differs from the current one.
                 If (CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
                     _entityID = value
-                    OnPropertyChanged("EntityID")
                     ' Items is a cached snapshot of the fields, so every setter that changes a
                     ' value must drop it; the next read of Items then rebuilds it with the new
                     ' value.
                     _items = Nothing
+                    OnPropertyChanged("EntityID")
                 End If
             End Set
         End Property
@@ -62,8 +62,8 @@ Namespace FuelManagement
             Set(ByVal value As Long)
                 If (CObj(_entityPumpID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _entityPumpID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityPumpID) IsNot Nothing) Then
                     _entityPumpID = value
-                    OnPropertyChanged("EntityPumpID")
                     _items = Nothing
+                    OnPropertyChanged("EntityPumpID")
                 End If
             End Set
         End Property
@@ -79,8 +79,8 @@ Namespace FuelManagement
                 ' one only in Kind raises no event and leaves the cache in place.
                 If (CObj(_businessDay) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _businessDay.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_businessDay) IsNot Nothing) Then
                     _businessDay = value
-                    OnPropertyChanged("BusinessDay")
                     _items = Nothing
+                    OnPropertyChanged("BusinessDay")
                 End If
             End Set
         End Property
@@ -94,8 +94,8 @@ Namespace FuelManagement
             Set(ByVal value As DateTime)
                 If (CObj(_calendarDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _calendarDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_calendarDate) IsNot Nothing) Then
                     _calendarDate = value
-                    OnPropertyChanged("CalendarDate")
                     _items = Nothing
+                    OnPropertyChanged("CalendarDate")
                 End If
             End Set
         End Property
@@ -111,8 +111,8 @@ Namespace FuelManagement
                 ' raises no event; 0.0 and -0.0 also count as equal here.
                 If (CObj(_openingMeter) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _openingMeter.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_openingMeter) IsNot Nothing) Then
                     _openingMeter = value
-                    OnPropertyChanged("OpeningMeter")
                     _items = Nothing
+                    OnPropertyChanged("OpeningMeter")
                 End If
             End Set
         End Property
@@ -126,8 +126,8 @@ Namespace FuelManagement
             Set(ByVal value As Double)
                 If (CObj(_pumpTest) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _pumpTest.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_pumpTest) IsNot Nothing) Then
                     _pumpTest = value
-                    OnPropertyChanged("PumpTest")
                     _items = Nothing
+                    OnPropertyChanged("PumpTest")
                 End If
             End Set
         End Property
@@ -141,8 +141,8 @@ Namespace FuelManagement
             Set(ByVal value As Double)
                 If (CObj(_sold) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _sold.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_sold) IsNot Nothing) Then
                     _sold = value
-                    OnPropertyChanged("Sold")
                     _items = Nothing
+                    OnPropertyChanged("Sold")
                 End If
             End Set
         End Property
@@ -156,8 +156,8 @@ Namespace FuelManagement
             Set(ByVal value As Double)
                 If (CObj(_tillSales) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _tillSales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_tillSales) IsNot Nothing) Then
                     _tillSales = value
-                    OnPropertyChanged("TillSales")
                     _items = Nothing
+                    OnPropertyChanged("TillSales")
                 End If
             End Set
         End Property
@@ -171,8 +171,8 @@ Namespace FuelManagement
             Set(ByVal value As Double)
                 If (CObj(_expectedReading) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _expectedReading.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_expectedReading) IsNot Nothing) Then
                     _expectedReading = value
-                    OnPropertyChanged("ExpectedReading")
                     _items = Nothing
+                    OnPropertyChanged("ExpectedReading")
                 End If
             End Set
         End Property
@@ -186,8 +186,8 @@ Namespace FuelManagement
             Set(ByVal value As Double)
                 If (CObj(_actualReading) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _actualReading.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_actualReading) IsNot Nothing) Then
                     _actualReading = value
-                    OnPropertyChanged("ActualReading")
                     _items = Nothing
+                    OnPropertyChanged("ActualReading")
                 End If
             End Set
         End Property
@@ -201,8 +201,8 @@ Namespace FuelManagement
             Set(ByVal value As Double)
                 If (CObj(_variance) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _variance.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_variance) IsNot Nothing) Then
                     _variance = value
-                    OnPropertyChanged("Variance")
                     _items = Nothing
+                    OnPropertyChanged("Variance")
                 End If
             End Set
         End Property
@@ -216,8 +216,8 @@ Namespace FuelManagement
             Set(ByVal value As Double)
                 If (CObj(_varianceMTD) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _varianceMTD.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_varianceMTD) IsNot Nothing) Then
                     _varianceMTD = value
-                    OnPropertyChanged("VarianceMTD")
                     _items = Nothing
+                    OnPropertyChanged("VarianceMTD")
                 End If
             End Set
         End Property
@@ -231,8 +231,8 @@ Namespace FuelManagement
             Set(ByVal value As Double)
                 If (CObj(_manualReading) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _manualReading.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_manualReading) IsNot Nothing) Then
                     _manualReading = value
-                    OnPropertyChanged("ManualReading")
                     _items = Nothing
+                    OnPropertyChanged("ManualReading")
                 End If
             End Set
         End Property
@@ -246,8 +246,8 @@ Namespace FuelManagement
             Set(ByVal value As DateTime)
                 If (CObj(_openingReadingTime) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _openingReadingTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_openingReadingTime) IsNot Nothing) Then
                     _openingReadingTime = value
-                    OnPropertyChanged("OpeningReadingTime")
                     _items = Nothing
+                    OnPropertyChanged("OpeningReadingTime")
                 End If
             End Set
         End Property
@@ -261,8 +261,8 @@ Namespace FuelManagement
             Set(ByVal value As DateTime)
                 If (CObj(_lastReadingTime) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _lastReadingTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_lastReadingTime) IsNot Nothing) Then
                     _lastReadingTime = value
-                    OnPropertyChanged("LastReadingTime")
                     _items = Nothing
+                    OnPropertyChanged("LastReadingTime")
                 End If
             End Set
         End Property
@@ -276,8 +276,8 @@ Namespace FuelManagement
             Set(ByVal value As DateTime)
                 If (CObj(_manualReadingTime) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _manualReadingTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_manualReadingTime) IsNot Nothing) Then
                     _manualReadingTime = value
-                    OnPropertyChanged("ManualReadingTime")
                     _items = Nothing
+                    OnPropertyChanged("ManualReadingTime")
                 End If
             End Set
         End Property
@@ -291,8 +291,8 @@ Namespace FuelManagement
             Set(ByVal value As Boolean)
                 If (CObj(_status) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _status.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_status) IsNot Nothing) Then
                     _status = value
-                    OnPropertyChanged("Status")
                     _items = Nothing
+                    OnPropertyChanged("Status")
                 End If
             End Set
         End Property
@@ -306,8 +306,8 @@ Namespace FuelManagement
             Set(ByVal value As Long)
                 If (CObj(_readingEventID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _readingEventID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_readingEventID) IsNot Nothing) Then
                     _readingEventID = value
-                    OnPropertyChanged("ReadingEventID")
                     _items = Nothing
+                    OnPropertyChanged("ReadingEventID")
                 End If
             End Set
         End Property
@@ -321,8 +321,8 @@ Namespace FuelManagement
             Set(ByVal value As Long)
                 If (CObj(_manualReadingEventID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _manualReadingEventID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_manualReadingEventID) IsNot Nothing) Then
                     _manualReadingEventID = value
-                    OnPropertyChanged("ManualReadingEventID")
                     _items = Nothing
+                    OnPropertyChanged("ManualReadingEventID")
                 End If
             End Set
         End Property

@@ -182,8 +182,8 @@ Namespace FuelManagement
                 ' AndAlso binds tighter than OrElse, so each AndAlso pair is tested as one unit.
                 If Me._entityFuelTankReconID.HasValue = False AndAlso Value.HasValue = True OrElse Me._entityFuelTankReconID.HasValue = True AndAlso Not Me._entityFuelTankReconID.Equals(Value) Then
                     Me._entityFuelTankReconID = Value
-                    Me.OnPropertyChanged("EntityFuelTankReconID")
                     _items = Nothing
+                    Me.OnPropertyChanged("EntityFuelTankReconID")
                 End If
             End Set
         End Property
@@ -200,9 +200,9 @@ Namespace FuelManagement
                  ((Value <> Nothing) AndAlso (Not _entityID.Equals(Value))) OrElse _
                 (Value = Nothing AndAlso _entityID <> Nothing) Then
                     Me._entityID = Value
-                    OnPropertyChanged("EntityID")
                     ' Drops the cached Items so the next read reflects the new value.
                     _items = Nothing
+                    OnPropertyChanged("EntityID")
                 End If
             End Set
         End Property
@@ -216,8 +216,8 @@ Namespace FuelManagement
                  ((Value <> Nothing) AndAlso (Not _entityTankID.Equals(Value))) OrElse _
                 (Value = Nothing AndAlso _entityTankID <> Nothing) Then
                     Me._entityTankID = Value
-                    OnPropertyChanged("EntityTankID")
                     _items = Nothing
+                    OnPropertyChanged("EntityTankID")
                 End If
             End Set
         End Property
@@ -233,8 +233,8 @@ Namespace FuelManagement
                  ((Value <> Nothing) AndAlso (Not _businessDay.Equals(Value))) OrElse _
                 (Value = Nothing AndAlso _businessDay <> Nothing) Then
                     Me._businessDay = Value
-                    OnPropertyChanged("BusinessDay")
                     _items = Nothing
+                    OnPropertyChanged("BusinessDay")
                 End If
             End Set
         End Property
@@ -248,8 +248,8 @@ Namespace FuelManagement
                  ((Value <> Nothing) AndAlso (Not _calendarDate.Equals(Value))) OrElse _
                 (Value = Nothing AndAlso _calendarDate <> Nothing) Then
                     Me._calendarDate = Value
-                    OnPropertyChanged("CalendarDate")
                     _items = Nothing
+                    OnPropertyChanged("CalendarDate")
                 End If
             End Set
         End Property
@@ -266,8 +266,8 @@ Namespace FuelManagement
                  ((Value <> Nothing) AndAlso (Not _openingDip.Equals(Value))) OrElse _
                 (Value = Nothing AndAlso _openingDip <> Nothing) Then
                     Me._openingDip = Value
-                    OnPropertyChanged("OpeningDip")
                     _items = Nothing
+                    OnPropertyChanged("OpeningDip")
                 End If
             End Set
         End Property
@@ -281,8 +281,8 @@ Namespace FuelManagement
                  ((Value <> Nothing) AndAlso (Not _delivery.Equals(Value))) OrElse _
                 (Value = Nothing AndAlso _delivery <> Nothing) Then
                     Me._delivery = Value
-                    OnPropertyChanged("Delivery")
                     _items = Nothing
+                    OnPropertyChanged("Delivery")
                 End If
             End Set
         End Property
@@ -296,8 +296,8 @@ Namespace FuelManagement
                  ((Value <> Nothing) AndAlso (Not _sold.Equals(Value))) OrElse _
                 (Value = Nothing AndAlso _sold <> Nothing) Then
                     Me._sold = Value
-                    OnPropertyChanged("Sold")
                     _items = Nothing
+                    OnPropertyChanged("Sold")
                 End If
             End Set
         End Property
@@ -311,8 +311,8 @@ Namespace FuelManagement
                  ((Value <> Nothing) AndAlso (Not _expectedDip.Equals(Value))) OrElse _
                 (Value = Nothing AndAlso _expectedDip <> Nothing) Then
                     Me._expectedDip = Value
-                    OnPropertyChanged("ExpectedDip")
                     _items = Nothing
+                    OnPropertyChanged("ExpectedDip")
                 End If
             End Set
         End Property
@@ -326,8 +326,8 @@ Namespace FuelManagement
                  ((Value <> Nothing) AndAlso (Not _actualDip.Equals(Value))) OrElse _
                 (Value = Nothing AndAlso _actualDip <> Nothing) Then
                     Me._actualDip = Value
-                    OnPropertyChanged("ActualDip")
                     _items = Nothing
+                    OnPropertyChanged("ActualDip")
                 End If
             End Set
         End Property
@@ -341,8 +341,8 @@ Namespace FuelManagement
                  ((Value <> Nothing) AndAlso (Not _variance.Equals(Value))) OrElse _
                 (Value = Nothing AndAlso _variance <> Nothing) Then
                     Me._variance = Value
-                    OnPropertyChanged("Variance")
                     _items = Nothing
+                    OnPropertyChanged("Variance")
                 End If
             End Set
         End Property
@@ -356,8 +356,8 @@ Namespace FuelManagement
                  ((Value <> Nothing) AndAlso (Not _varianceMTD.Equals(Value))) OrElse _
                 (Value = Nothing AndAlso _varianceMTD <> Nothing) Then
                     Me._varianceMTD = Value
-                    OnPropertyChanged("VarianceMTD")
                     _items = Nothing
+                    OnPropertyChanged("VarianceMTD")
                 End If
             End Set
         End Property
@@ -371,8 +371,8 @@ Namespace FuelManagement
                  ((Value <> Nothing) AndAlso (Not _openingReadingTime.Equals(Value))) OrElse _
                 (Value = Nothing AndAlso _openingReadingTime <> Nothing) Then
                     Me._openingReadingTime = Value
-                    OnPropertyChanged("OpeningReadingTime")
                     _items = Nothing
+                    OnPropertyChanged("OpeningReadingTime")
                 End If
             End Set
         End Property
@@ -387,8 +387,8 @@ Namespace FuelManagement
                  ((Value <> Nothing) AndAlso (Not _lastReadingTime.Equals(Value))) OrElse _
                 (Value = Nothing AndAlso _lastReadingTime <> Nothing) Then
                     Me._lastReadingTime = Value
-                    OnPropertyChanged("LastReadingTime")
                     _items = Nothing
+                    OnPropertyChanged("LastReadingTime")
                 End If
             End Set
         End Property
@@ -403,8 +403,8 @@ Namespace FuelManagement
                  ((Value <> Nothing) AndAlso (Not _status.Equals(Value))) OrElse _
                 (Value = Nothing AndAlso _status <> Nothing) Then
                     Me._status = Value
-                    OnPropertyChanged("Status")
                     _items = Nothing
+                    OnPropertyChanged("Status")
                 End If
             End Set
         End Property
@@ -418,8 +418,8 @@ Namespace FuelManagement
                  ((Value <> Nothing) AndAlso (Not _dipEventID.Equals(Value))) OrElse _
                 (Value = Nothing AndAlso _dipEventID <> Nothing) Then
                     Me._dipEventID = Value
-                    OnPropertyChanged("DipEventID")
                     _items = Nothing
+                    OnPropertyChanged("DipEventID")
                 End If
             End Set
         End Property

@@ -43,8 +43,8 @@ Public Class FuelConfigDetail
             ' Nothing to Nothing, or an equal string, raises no notification and keeps the cache.
             If ((_nodeKey Is Nothing) AndAlso Not (value Is Nothing)) OrElse (((Not (value Is Nothing)) AndAlso Not _nodeKey.Equals(value)) OrElse ((value Is Nothing) AndAlso (Not _nodeKey Is Nothing))) Then
                 _nodeKey = value
-                OnPropertyChanged("NodeKey")
                 _items = Nothing
+                OnPropertyChanged("NodeKey")
             End If
         End Set
     End Property
@@ -63,8 +63,8 @@ Public Class FuelConfigDetail
         Set(ByVal value As [String])
             If ((_parentNodeKey Is Nothing) AndAlso Not (value Is Nothing)) OrElse (((Not (value Is Nothing)) AndAlso Not _parentNodeKey.Equals(value)) OrElse ((value Is Nothing) AndAlso (Not _parentNodeKey Is Nothing))) Then
                 _parentNodeKey = value
-                OnPropertyChanged("ParentNodeKey")
                 _items = Nothing
+                OnPropertyChanged("ParentNodeKey")
             End If
         End Set
     End Property
@@ -83,8 +83,8 @@ Public Class FuelConfigDetail
         Set(ByVal value As [String])
             If ((_nodeType Is Nothing) AndAlso Not (value Is Nothing)) OrElse (((Not (value Is Nothing)) AndAlso Not _nodeType.Equals(value)) OrElse ((value Is Nothing) AndAlso (Not _nodeType Is Nothing))) Then
                 _nodeType = value
-                OnPropertyChanged("NodeType")
                 _items = Nothing
+                OnPropertyChanged("NodeType")
             End If
         End Set
     End Property
@@ -106,8 +106,8 @@ Public Class FuelConfigDetail
             ' "NodeID" and clears the cache.
             If (CObj(_nodeID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing AndAlso Not _nodeID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_nodeID) Is Nothing)) Then
                 _nodeID = value
-                OnPropertyChanged("NodeID")
                 _items = Nothing
+                OnPropertyChanged("NodeID")
             End If
         End Set
     End Property
@@ -126,8 +126,8 @@ Public Class FuelConfigDetail
         Set(ByVal value As [String])
             If ((_nodeValue Is Nothing) AndAlso Not (value Is Nothing)) OrElse (((Not (value Is Nothing)) AndAlso Not _nodeValue.Equals(value)) OrElse ((value Is Nothing) AndAlso (Not _nodeValue Is Nothing))) Then
                 _nodeValue = value
-                OnPropertyChanged("NodeValue")
                 _items = Nothing
+                OnPropertyChanged("NodeValue")
             End If
         End Set
     End Property
@@ -146,8 +146,8 @@ Public Class FuelConfigDetail
         Set(ByVal value As [String])
             If ((_nodeDescription Is Nothing) AndAlso Not (value Is Nothing)) OrElse (((Not (value Is Nothing)) AndAlso Not _nodeDescription.Equals(value)) OrElse ((value Is Nothing) AndAlso (Not _nodeDescription Is Nothing))) Then
                 _nodeDescription = value
-                OnPropertyChanged("NodeDescription")
                 _items = Nothing
+                OnPropertyChanged("NodeDescription")
             End If
         End Set
     End Property
@@ -168,8 +168,8 @@ Public Class FuelConfigDetail
             ' the cache.
             If (CObj(_entityID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_entityID) Is Nothing)) Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -191,8 +191,8 @@ Public Class FuelConfigDetail
         Set(ByVal value As Byte)
             If (CObj(_number) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing AndAlso Not _number.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_number) Is Nothing)) Then
                 _number = value
-                OnPropertyChanged("Number")
                 _items = Nothing
+                OnPropertyChanged("Number")
             End If
         End Set
     End Property
@@ -211,8 +211,8 @@ Public Class FuelConfigDetail
         Set(ByVal value As [String])
             If ((_name Is Nothing) AndAlso Not (value Is Nothing)) OrElse (((Not (value Is Nothing)) AndAlso Not _name.Equals(value)) OrElse ((value Is Nothing) AndAlso (Not _name Is Nothing))) Then
                 _name = value
-                OnPropertyChanged("Name")
                 _items = Nothing
+                OnPropertyChanged("Name")
             End If
         End Set
     End Property
@@ -231,8 +231,8 @@ Public Class FuelConfigDetail
         Set(ByVal value As Long)
             If (CObj(_salesItemID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing AndAlso Not _salesItemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_salesItemID) Is Nothing)) Then
                 _salesItemID = value
-                OnPropertyChanged("SalesItemID")
                 _items = Nothing
+                OnPropertyChanged("SalesItemID")
             End If
         End Set
     End Property
@@ -251,8 +251,8 @@ Public Class FuelConfigDetail
         Set(ByVal value As Long)
             If (CObj(_entityTankID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing AndAlso Not _entityTankID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_entityTankID) Is Nothing)) Then
                 _entityTankID = value
-                OnPropertyChanged("EntityTankID")
                 _items = Nothing
+                OnPropertyChanged("EntityTankID")
             End If
         End Set
     End Property

@@ -127,8 +127,8 @@ Namespace FuelManagement
                 ' need their own tests before the comparison.
                 If (_fuelEventTypeID Is Nothing AndAlso value IsNot Nothing) OrElse (value Is Nothing AndAlso _fuelEventTypeID IsNot Nothing) OrElse _fuelEventTypeID <> value Then
                     _fuelEventTypeID = value
-                    OnPropertyChanged("FuelEventTypeID")
                     _items = Nothing
+                    OnPropertyChanged("FuelEventTypeID")
                 End If
             End Set
         End Property
@@ -146,10 +146,10 @@ Namespace FuelManagement
                 ' "diesel" counts as a change.
                 If (_description Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _description.Equals(value)) OrElse (value Is Nothing AndAlso _description IsNot Nothing) Then
                     _description = value
-                    OnPropertyChanged("Description")
                     ' This clears the cached Items dictionary so its next read reflects the new
                     ' value.
                     _items = Nothing
+                    OnPropertyChanged("Description")
                 End If
             End Set
         End Property
@@ -164,8 +164,8 @@ Namespace FuelManagement
             Set(ByVal value As String)
                 If (_category Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _category.Equals(value)) OrElse (value Is Nothing AndAlso _category IsNot Nothing) Then
                     _category = value
-                    OnPropertyChanged("Category")
                     _items = Nothing
+                    OnPropertyChanged("Category")
                 End If
             End Set
         End Property
@@ -180,8 +180,8 @@ Namespace FuelManagement
             Set(ByVal value As Byte)
                 If _fuelEventEnum <> value Then
                     _fuelEventEnum = value
-                    OnPropertyChanged("FuelEventEnum")
                     _items = Nothing
+                    OnPropertyChanged("FuelEventEnum")
                 End If
             End Set
         End Property

@@ -63,12 +63,11 @@ Namespace FuelManagement
                         (value Is Nothing AndAlso Not _nodeKey Is Nothing) Then
 
                     _nodeKey = value
-                    ' The event fires before the cache is cleared. A handler that reads Items
-                    ' while a cached dictionary exists still gets the values from before this
-                    ' change.
-                    OnPropertyChanged("NodeKey")
+                    ' The cache is cleared before the event fires, so a handler that reads Items
+                    ' sees the new value.
                     ' reset items
                     _items = Nothing
+                    OnPropertyChanged("NodeKey")
                 End If
             End Set
         End Property
@@ -84,9 +83,9 @@ Namespace FuelManagement
                         (value Is Nothing AndAlso Not _parentNodeKey Is Nothing) Then
 
                     _parentNodeKey = value
-                    OnPropertyChanged("ParentNodeKey")
                     ' reset items
                     _items = Nothing
+                    OnPropertyChanged("ParentNodeKey")
                 End If
             End Set
         End Property
@@ -102,9 +101,9 @@ Namespace FuelManagement
                         (value Is Nothing AndAlso Not _nodeType Is Nothing) Then
 
                     _nodeType = value
-                    OnPropertyChanged("NodeType")
                     ' reset items
                     _items = Nothing
+                    OnPropertyChanged("NodeType")
                 End If
             End Set
         End Property
@@ -122,9 +121,9 @@ Namespace FuelManagement
                         (CObj(value) Is Nothing AndAlso Not CObj(_nodeID) Is Nothing) Then
 
                     _nodeID = value
-                    OnPropertyChanged("NodeID")
                     ' reset items
                     _items = Nothing
+                    OnPropertyChanged("NodeID")
                 End If
             End Set
         End Property
@@ -140,9 +139,9 @@ Namespace FuelManagement
                         (value Is Nothing AndAlso Not _nodeValue Is Nothing) Then
 
                     _nodeValue = value
-                    OnPropertyChanged("NodeValue")
                     ' reset items
                     _items = Nothing
+                    OnPropertyChanged("NodeValue")
                 End If
             End Set
         End Property
@@ -159,9 +158,9 @@ Namespace FuelManagement
                         (CObj(value) Is Nothing AndAlso Not CObj(_closingMeter) Is Nothing) Then
 
                     _closingMeter = value
-                    OnPropertyChanged("ClosingMeter")
                     ' reset items
                     _items = Nothing
+                    OnPropertyChanged("ClosingMeter")
                 End If
             End Set
         End Property
@@ -177,9 +176,9 @@ Namespace FuelManagement
                         (CObj(value) Is Nothing AndAlso Not CObj(_openningMeter) Is Nothing) Then
 
                     _openningMeter = value
-                    OnPropertyChanged("OpenningMeter")
                     ' reset items
                     _items = Nothing
+                    OnPropertyChanged("OpenningMeter")
                 End If
             End Set
         End Property
@@ -195,9 +194,9 @@ Namespace FuelManagement
                         (CObj(value) Is Nothing AndAlso Not CObj(_tests) Is Nothing) Then
 
                     _tests = value
-                    OnPropertyChanged("Tests")
                     ' reset items
                     _items = Nothing
+                    OnPropertyChanged("Tests")
                 End If
             End Set
         End Property
@@ -213,9 +212,9 @@ Namespace FuelManagement
                         (CObj(value) Is Nothing AndAlso Not CObj(_sold) Is Nothing) Then
 
                     _sold = value
-                    OnPropertyChanged("Sold")
                     ' reset items
                     _items = Nothing
+                    OnPropertyChanged("Sold")
                 End If
             End Set
         End Property
@@ -231,9 +230,9 @@ Namespace FuelManagement
                         (CObj(value) Is Nothing AndAlso Not CObj(_tillSales) Is Nothing) Then
 
                     _tillSales = value
-                    OnPropertyChanged("TillSales")
                     ' reset items
                     _items = Nothing
+                    OnPropertyChanged("TillSales")
                 End If
             End Set
         End Property
@@ -249,9 +248,9 @@ Namespace FuelManagement
                         (CObj(value) Is Nothing AndAlso Not CObj(_variance) Is Nothing) Then
 
                     _variance = value
-                    OnPropertyChanged("Variance")
                     ' reset items
                     _items = Nothing
+                    OnPropertyChanged("Variance")
                 End If
             End Set
         End Property
@@ -267,9 +266,9 @@ Namespace FuelManagement
                         (CObj(value) Is Nothing AndAlso Not CObj(_varianceMTD) Is Nothing) Then
 
                     _varianceMTD = value
-                    OnPropertyChanged("VarianceMTD")
                     ' reset items
                     _items = Nothing
+                    OnPropertyChanged("VarianceMTD")
                 End If
             End Set
         End Property
@@ -284,9 +283,9 @@ Namespace FuelManagement
                         (CObj(value) Is Nothing AndAlso Not CObj(_manualReading) Is Nothing) Then
 
                     _manualReading = value
-                    OnPropertyChanged("ManualReading")
                     ' reset items
                     _items = Nothing
+                    OnPropertyChanged("ManualReading")
                 End If
             End Set
         End Property
@@ -301,9 +300,9 @@ Namespace FuelManagement
                         (CObj(value) Is Nothing AndAlso Not CObj(_varianceToManual) Is Nothing) Then
 
                     _varianceToManual = value
-                    OnPropertyChanged("VarianceToManual")
                     ' reset items
                     _items = Nothing
+                    OnPropertyChanged("VarianceToManual")
                 End If
             End Set
         End Property

@@ -56,11 +56,11 @@ Namespace FuelManagement
                         (value Is Nothing AndAlso Not _nodeKey Is Nothing) Then
 
                     _nodeKey = value
-                    ' The event fires before the cache is cleared. A handler that reads Items
-                    ' during the event may get the dictionary built before this change.
-                    OnPropertyChanged("NodeKey")
+                    ' The cache is cleared before the event fires, so a handler that reads Items
+                    ' during the event sees the new value.
                     ' reset items
                     _items = Nothing
+                    OnPropertyChanged("NodeKey")
                 End If
             End Set
         End Property
@@ -76,9 +76,9 @@ Namespace FuelManagement
                         (value Is Nothing AndAlso Not _parentNodeKey Is Nothing) Then
 
                     _parentNodeKey = value
-                    OnPropertyChanged("ParentNodeKey")
                     ' reset items
                     _items = Nothing
+                    OnPropertyChanged("ParentNodeKey")
                 End If
             End Set
         End Property
@@ -94,9 +94,9 @@ Namespace FuelManagement
                         (value Is Nothing AndAlso Not _nodeType Is Nothing) Then
 
                     _nodeType = value
-                    OnPropertyChanged("NodeType")
                     ' reset items
                     _items = Nothing
+                    OnPropertyChanged("NodeType")
                 End If
             End Set
         End Property
@@ -114,9 +114,9 @@ Namespace FuelManagement
                         (CObj(value) Is Nothing AndAlso Not CObj(_nodeID) Is Nothing) Then
 
                     _nodeID = value
-                    OnPropertyChanged("NodeID")
                     ' reset items
                     _items = Nothing
+                    OnPropertyChanged("NodeID")
                 End If
             End Set
         End Property
@@ -132,9 +132,9 @@ Namespace FuelManagement
                         (value Is Nothing AndAlso Not _nodeValue Is Nothing) Then
 
                     _nodeValue = value
-                    OnPropertyChanged("NodeValue")
                     ' reset items
                     _items = Nothing
+                    OnPropertyChanged("NodeValue")
                 End If
             End Set
         End Property
@@ -153,9 +153,9 @@ Namespace FuelManagement
                         (value Is Nothing AndAlso Not _openingDip Is Nothing) Then
 
                     _openingDip = value
-                    OnPropertyChanged("OpeningDip")
                     ' reset items
                     _items = Nothing
+                    OnPropertyChanged("OpeningDip")
                 End If
             End Set
         End Property
@@ -171,9 +171,9 @@ Namespace FuelManagement
                         (CObj(value) Is Nothing AndAlso Not CObj(_deliveries) Is Nothing) Then
 
                     _deliveries = value
-                    OnPropertyChanged("Deliveries")
                     ' reset items
                     _items = Nothing
+                    OnPropertyChanged("Deliveries")
                 End If
             End Set
         End Property
@@ -189,9 +189,9 @@ Namespace FuelManagement
                         (CObj(value) Is Nothing AndAlso Not CObj(_sales) Is Nothing) Then
 
                     _sales = value
-                    OnPropertyChanged("Sales")
                     ' reset items
                     _items = Nothing
+                    OnPropertyChanged("Sales")
                 End If
             End Set
         End Property
@@ -207,9 +207,9 @@ Namespace FuelManagement
                         (CObj(value) Is Nothing AndAlso Not CObj(_expectedDip) Is Nothing) Then
 
                     _expectedDip = value
-                    OnPropertyChanged("ExpectedDip")
                     ' reset items
                     _items = Nothing
+                    OnPropertyChanged("ExpectedDip")
                 End If
             End Set
         End Property
@@ -228,9 +228,9 @@ Namespace FuelManagement
                         (value Is Nothing AndAlso Not _actualDip Is Nothing) Then
 
                     _actualDip = value
-                    OnPropertyChanged("ActualDip")
                     ' reset items
                     _items = Nothing
+                    OnPropertyChanged("ActualDip")
                 End If
             End Set
         End Property
@@ -246,9 +246,9 @@ Namespace FuelManagement
                         (CObj(value) Is Nothing AndAlso Not CObj(_variance) Is Nothing) Then
 
                     _variance = value
-                    OnPropertyChanged("Variance")
                     ' reset items
                     _items = Nothing
+                    OnPropertyChanged("Variance")
                 End If
             End Set
         End Property
@@ -264,9 +264,9 @@ Namespace FuelManagement
                         (CObj(value) Is Nothing AndAlso Not CObj(_varianceMTD) Is Nothing) Then
 
                     _varianceMTD = value
-                    OnPropertyChanged("VarianceMTD")
                     ' reset items
                     _items = Nothing
+                    OnPropertyChanged("VarianceMTD")
                 End If
             End Set
         End Property

@@ -60,8 +60,8 @@ Namespace FuelManagement
                 If (Not _transactionFuelEventID.HasValue AndAlso value.HasValue) OrElse _
                    (_transactionFuelEventID.HasValue AndAlso (Not value.HasValue OrElse _transactionFuelEventID.Value <> value.Value)) Then
                     _transactionFuelEventID = value
-                    OnPropertyChanged("TransactionFuelEventID")
                     _items = Nothing
+                    OnPropertyChanged("TransactionFuelEventID")
                 End If
             End Set
         End Property
@@ -82,10 +82,10 @@ Namespace FuelManagement
                    (value IsNot Nothing AndAlso Not _eventName.Equals(value)) OrElse _
                    (value Is Nothing AndAlso _eventName IsNot Nothing) Then
                     _eventName = value
-                    OnPropertyChanged("EventName")
                     ' Clearing the cache makes the next read of Items rebuild from the fields.
                     ' Without it, Items would keep returning the old value.
                     _items = Nothing
+                    OnPropertyChanged("EventName")
                 End If
             End Set
         End Property
@@ -104,8 +104,8 @@ Namespace FuelManagement
                    (CObj(value) IsNot Nothing AndAlso Not _eventTypeID.Equals(value)) OrElse _
                    (CObj(value) Is Nothing AndAlso CObj(_eventTypeID) IsNot Nothing) Then
                     _eventTypeID = value
-                    OnPropertyChanged("EventTypeID")
                     _items = Nothing
+                    OnPropertyChanged("EventTypeID")
                 End If
             End Set
         End Property
@@ -122,8 +122,8 @@ Namespace FuelManagement
                    (CObj(value) IsNot Nothing AndAlso Not _eventTypeEnum.Equals(value)) OrElse _
                    (CObj(value) Is Nothing AndAlso CObj(_eventTypeEnum) IsNot Nothing) Then
                     _eventTypeEnum = value
-                    OnPropertyChanged("EventTypeEnum")
                     _items = Nothing
+                    OnPropertyChanged("EventTypeEnum")
                 End If
             End Set
         End Property
@@ -140,8 +140,8 @@ Namespace FuelManagement
                    (value IsNot Nothing AndAlso Not _eventCategory.Equals(value)) OrElse _
                    (value Is Nothing AndAlso _eventCategory IsNot Nothing) Then
                     _eventCategory = value
-                    OnPropertyChanged("EventCategory")
                     _items = Nothing
+                    OnPropertyChanged("EventCategory")
                 End If
             End Set
         End Property
@@ -158,8 +158,8 @@ Namespace FuelManagement
                    (value IsNot Nothing AndAlso Not _fuelType.Equals(value)) OrElse _
                    (value Is Nothing AndAlso _fuelType IsNot Nothing) Then
                     _fuelType = value
-                    OnPropertyChanged("FuelType")
                     _items = Nothing
+                    OnPropertyChanged("FuelType")
                 End If
             End Set
         End Property
@@ -176,8 +176,8 @@ Namespace FuelManagement
                    (CObj(value) IsNot Nothing AndAlso Not _salesItemID.Equals(value)) OrElse _
                    (CObj(value) Is Nothing AndAlso CObj(_salesItemID) IsNot Nothing) Then
                     _salesItemID = value
-                    OnPropertyChanged("SalesItemID")
                     _items = Nothing
+                    OnPropertyChanged("SalesItemID")
                 End If
             End Set
         End Property
@@ -194,8 +194,8 @@ Namespace FuelManagement
                    (value IsNot Nothing AndAlso Not _deviceName.Equals(value)) OrElse _
                    (value Is Nothing AndAlso _deviceName IsNot Nothing) Then
                     _deviceName = value
-                    OnPropertyChanged("DeviceName")
                     _items = Nothing
+                    OnPropertyChanged("DeviceName")
                 End If
             End Set
         End Property
@@ -212,8 +212,8 @@ Namespace FuelManagement
                    (CObj(value) IsNot Nothing AndAlso Not _deviceID.Equals(value)) OrElse _
                    (CObj(value) Is Nothing AndAlso CObj(_deviceID) IsNot Nothing) Then
                     _deviceID = value
-                    OnPropertyChanged("DeviceID")
                     _items = Nothing
+                    OnPropertyChanged("DeviceID")
                 End If
             End Set
         End Property
@@ -230,8 +230,8 @@ Namespace FuelManagement
                    (CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse _
                    (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
                     _entityID = value
-                    OnPropertyChanged("EntityID")
                     _items = Nothing
+                    OnPropertyChanged("EntityID")
                 End If
             End Set
         End Property
@@ -250,8 +250,8 @@ Namespace FuelManagement
                    (CObj(value) IsNot Nothing AndAlso Not _transactionTime.Equals(value)) OrElse _
                    (CObj(value) Is Nothing AndAlso CObj(_transactionTime) IsNot Nothing) Then
                     _transactionTime = value
-                    OnPropertyChanged("TransactionTime")
                     _items = Nothing
+                    OnPropertyChanged("TransactionTime")
                 End If
             End Set
         End Property
@@ -268,8 +268,8 @@ Namespace FuelManagement
                    (CObj(value) IsNot Nothing AndAlso Not _businessDay.Equals(value)) OrElse _
                    (CObj(value) Is Nothing AndAlso CObj(_businessDay) IsNot Nothing) Then
                     _businessDay = value
-                    OnPropertyChanged("BusinessDay")
                     _items = Nothing
+                    OnPropertyChanged("BusinessDay")
                 End If
             End Set
         End Property
@@ -288,8 +288,8 @@ Namespace FuelManagement
                    (CObj(value) IsNot Nothing AndAlso Not _value.Equals(value)) OrElse _
                    (CObj(value) Is Nothing AndAlso CObj(_value) IsNot Nothing) Then
                     _value = value
-                    OnPropertyChanged("Value")
                     _items = Nothing
+                    OnPropertyChanged("Value")
                 End If
             End Set
         End Property
@@ -306,8 +306,8 @@ Namespace FuelManagement
                    (CObj(value) IsNot Nothing AndAlso Not _oldValue.Equals(value)) OrElse _
                    (CObj(value) Is Nothing AndAlso CObj(_oldValue) IsNot Nothing) Then
                     _oldValue = value
-                    OnPropertyChanged("OldValue")
                     _items = Nothing
+                    OnPropertyChanged("OldValue")
                 End If
             End Set
         End Property
@@ -324,8 +324,8 @@ Namespace FuelManagement
                    (value IsNot Nothing AndAlso Not _eventDetail.Equals(value)) OrElse _
                    (value Is Nothing AndAlso _eventDetail IsNot Nothing) Then
                     _eventDetail = value
-                    OnPropertyChanged("EventDetail")
                     _items = Nothing
+                    OnPropertyChanged("EventDetail")
                 End If
             End Set
         End Property
@@ -342,8 +342,8 @@ Namespace FuelManagement
                    (CObj(value) IsNot Nothing AndAlso Not _operatorID.Equals(value)) OrElse _
                    (CObj(value) Is Nothing AndAlso CObj(_operatorID) IsNot Nothing) Then
                     _operatorID = value
-                    OnPropertyChanged("OperatorID")
                     _items = Nothing
+                    OnPropertyChanged("OperatorID")
                 End If
             End Set
         End Property
@@ -709,8 +709,8 @@ Namespace FuelManagement
                 If (Not _entityTankID.HasValue AndAlso value.HasValue) OrElse _
                    (_entityTankID.HasValue AndAlso (Not value.HasValue OrElse _entityTankID.Value <> value.Value)) Then
                     _entityTankID = value
-                    OnPropertyChanged("EntityTankID")
                     _items = Nothing
+                    OnPropertyChanged("EntityTankID")
                 End If
             End Set
         End Property
@@ -727,8 +727,8 @@ Namespace FuelManagement
                    (CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse _
                    (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
                     _entityID = value
-                    OnPropertyChanged("EntityID")
                     _items = Nothing
+                    OnPropertyChanged("EntityID")
                 End If
             End Set
         End Property
@@ -746,8 +746,8 @@ Namespace FuelManagement
                    (CObj(value) IsNot Nothing AndAlso Not _tankNumber.Equals(value)) OrElse _
                    (CObj(value) Is Nothing AndAlso CObj(_tankNumber) IsNot Nothing) Then
                     _tankNumber = value
-                    OnPropertyChanged("TankNumber")
                     _items = Nothing
+                    OnPropertyChanged("TankNumber")
                 End If
             End Set
         End Property
@@ -764,8 +764,8 @@ Namespace FuelManagement
                    (value IsNot Nothing AndAlso Not _tankName.Equals(value)) OrElse _
                    (value Is Nothing AndAlso _tankName IsNot Nothing) Then
                     _tankName = value
-                    OnPropertyChanged("TankName")
                     _items = Nothing
+                    OnPropertyChanged("TankName")
                 End If
             End Set
         End Property
@@ -782,8 +782,8 @@ Namespace FuelManagement
                    (CObj(value) IsNot Nothing AndAlso Not _salesItemID.Equals(value)) OrElse _
                    (CObj(value) Is Nothing AndAlso CObj(_salesItemID) IsNot Nothing) Then
                     _salesItemID = value
-                    OnPropertyChanged("SalesItemID")
                     _items = Nothing
+                    OnPropertyChanged("SalesItemID")
                 End If
             End Set
         End Property

@@ -57,8 +57,8 @@ Namespace FuelManagement
                 ' another, or when it is cleared.
                 If (Not _transactionFuelEventID.HasValue AndAlso value.HasValue) OrElse (_transactionFuelEventID.HasValue AndAlso (Not value.HasValue OrElse _transactionFuelEventID.Value <> value.Value)) Then
                     _transactionFuelEventID = value
-                    OnPropertyChanged("TransactionFuelEventID")
                     _items = Nothing
+                    OnPropertyChanged("TransactionFuelEventID")
                 End If
             End Set
         End Property
@@ -72,10 +72,10 @@ Namespace FuelManagement
                 ' current value raises no event and keeps the cached Items.
                 If (CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
                     _entityID = value
-                    OnPropertyChanged("EntityID")
                     ' Without this reset, Items would keep returning the values from before the
                     ' change.
                     _items = Nothing
+                    OnPropertyChanged("EntityID")
                 End If
             End Set
         End Property
@@ -87,8 +87,8 @@ Namespace FuelManagement
             Set(ByVal value As Int16)
                 If (CObj(_eventTypeID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _eventTypeID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_eventTypeID) IsNot Nothing) Then
                     _eventTypeID = value
-                    OnPropertyChanged("EventTypeID")
                     _items = Nothing
+                    OnPropertyChanged("EventTypeID")
                 End If
             End Set
         End Property
@@ -103,8 +103,8 @@ Namespace FuelManagement
                 ' and case-sensitive, so changing "Diesel" to "DIESEL" counts as a change.
                 If (_category Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _category.Equals(value)) OrElse (value Is Nothing AndAlso _category IsNot Nothing) Then
                     _category = value
-                    OnPropertyChanged("Category")
                     _items = Nothing
+                    OnPropertyChanged("Category")
                 End If
             End Set
         End Property
@@ -116,8 +116,8 @@ Namespace FuelManagement
             Set(ByVal value As Int64)
                 If (CObj(_salesItemID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _salesItemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesItemID) IsNot Nothing) Then
                     _salesItemID = value
-                    OnPropertyChanged("SalesItemID")
                     _items = Nothing
+                    OnPropertyChanged("SalesItemID")
                 End If
             End Set
         End Property
@@ -129,8 +129,8 @@ Namespace FuelManagement
             Set(ByVal value As Int64)
                 If (CObj(_entityTankID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _entityTankID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityTankID) IsNot Nothing) Then
                     _entityTankID = value
-                    OnPropertyChanged("EntityTankID")
                     _items = Nothing
+                    OnPropertyChanged("EntityTankID")
                 End If
             End Set
         End Property
@@ -142,8 +142,8 @@ Namespace FuelManagement
             Set(ByVal value As Int64)
                 If (CObj(_entityPumpID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _entityPumpID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityPumpID) IsNot Nothing) Then
                     _entityPumpID = value
-                    OnPropertyChanged("EntityPumpID")
                     _items = Nothing
+                    OnPropertyChanged("EntityPumpID")
                 End If
             End Set
         End Property
@@ -157,8 +157,8 @@ Namespace FuelManagement
                 ' Kind raises no event and is not stored.
                 If (CObj(_transactionTime) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _transactionTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionTime) IsNot Nothing) Then
                     _transactionTime = value
-                    OnPropertyChanged("TransactionTime")
                     _items = Nothing
+                    OnPropertyChanged("TransactionTime")
                 End If
             End Set
         End Property
@@ -170,8 +170,8 @@ Namespace FuelManagement
             Set(ByVal value As Date)
                 If (CObj(_businessDay) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _businessDay.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_businessDay) IsNot Nothing) Then
                     _businessDay = value
-                    OnPropertyChanged("BusinessDay")
                     _items = Nothing
+                    OnPropertyChanged("BusinessDay")
                 End If
             End Set
         End Property
@@ -185,8 +185,8 @@ Namespace FuelManagement
                 ' 1.00 is not a change, so the stored value keeps scale 1 and no event fires.
                 If (CObj(_value) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _value.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_value) IsNot Nothing) Then
                     _value = value
-                    OnPropertyChanged("Value")
                     _items = Nothing
+                    OnPropertyChanged("Value")
                 End If
             End Set
         End Property
@@ -198,8 +198,8 @@ Namespace FuelManagement
             Set(ByVal value As Decimal)
                 If (CObj(_oldValue) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _oldValue.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_oldValue) IsNot Nothing) Then
                     _oldValue = value
-                    OnPropertyChanged("OldValue")
                     _items = Nothing
+                    OnPropertyChanged("OldValue")
                 End If
             End Set
         End Property
@@ -211,8 +211,8 @@ Namespace FuelManagement
             Set(ByVal value As String)
                 If (_eventDetail Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _eventDetail.Equals(value)) OrElse (value Is Nothing AndAlso _eventDetail IsNot Nothing) Then
                     _eventDetail = value
-                    OnPropertyChanged("EventDetail")
                     _items = Nothing
+                    OnPropertyChanged("EventDetail")
                 End If
             End Set
         End Property
@@ -224,8 +224,8 @@ Namespace FuelManagement
             Set(ByVal value As Int64)
                 If (CObj(_operatorID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _operatorID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_operatorID) IsNot Nothing) Then
                     _operatorID = value
-                    OnPropertyChanged("OperatorID")
                     _items = Nothing
+                    OnPropertyChanged("OperatorID")
                 End If
             End Set
         End Property

@@ -133,8 +133,8 @@ Namespace FuelManagement
                 ' tested on their own first.
                 If (_transactionFuelSummaryID Is Nothing AndAlso value IsNot Nothing) OrElse (value Is Nothing AndAlso _transactionFuelSummaryID IsNot Nothing) OrElse _transactionFuelSummaryID <> value Then
                     _transactionFuelSummaryID = value
-                    OnPropertyChanged("TransactionFuelSummaryID")
                     _items = Nothing
+                    OnPropertyChanged("TransactionFuelSummaryID")
                 End If
             End Set
         End Property
@@ -153,8 +153,8 @@ Namespace FuelManagement
                 ' Clearing _items after a change keeps the Items snapshot in step with the field.
                 If _entityID <> value Then
                     _entityID = value
-                    OnPropertyChanged("EntityID")
                     _items = Nothing
+                    OnPropertyChanged("EntityID")
                 End If
             End Set
         End Property
@@ -174,8 +174,8 @@ Namespace FuelManagement
                 ' Nothing. The comparison is ordinal and case-sensitive.
                 If (_type Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _type.Equals(value)) OrElse (value Is Nothing AndAlso _type IsNot Nothing) Then
                     _type = value
-                    OnPropertyChanged("Type")
                     _items = Nothing
+                    OnPropertyChanged("Type")
                 End If
             End Set
         End Property
@@ -195,8 +195,8 @@ Namespace FuelManagement
                 ' only in Kind raises no change.
                 If _transactionTime <> value Then
                     _transactionTime = value
-                    OnPropertyChanged("TransactionTime")
                     _items = Nothing
+                    OnPropertyChanged("TransactionTime")
                 End If
             End Set
         End Property
@@ -217,8 +217,8 @@ Namespace FuelManagement
                 ' different business day than its time.
                 If _businessDay <> value Then
                     _businessDay = value
-                    OnPropertyChanged("BusinessDay")
                     _items = Nothing
+                    OnPropertyChanged("BusinessDay")
                 End If
             End Set
         End Property
@@ -238,8 +238,8 @@ Namespace FuelManagement
                 ' Nothing.
                 If (_comment Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _comment.Equals(value)) OrElse (value Is Nothing AndAlso _comment IsNot Nothing) Then
                     _comment = value
-                    OnPropertyChanged("Comment")
                     _items = Nothing
+                    OnPropertyChanged("Comment")
                 End If
             End Set
         End Property
@@ -257,8 +257,8 @@ Namespace FuelManagement
             Set(ByVal value As Long)
                 If _operatorID <> value Then
                     _operatorID = value
-                    OnPropertyChanged("OperatorID")
                     _items = Nothing
+                    OnPropertyChanged("OperatorID")
                 End If
             End Set
         End Property
@@ -276,8 +276,8 @@ Namespace FuelManagement
             Set(ByVal value As Long)
                 If _authorisedByUserID <> value Then
                     _authorisedByUserID = value
-                    OnPropertyChanged("AuthorisedByUserID")
                     _items = Nothing
+                    OnPropertyChanged("AuthorisedByUserID")
                 End If
             End Set
         End Property

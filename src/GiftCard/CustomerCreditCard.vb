@@ -171,8 +171,8 @@ Namespace GiftCard
                 ' Setting Nothing over Nothing raises nothing.
                 If (Not _customerCreditCardId.HasValue AndAlso value.HasValue) OrElse (_customerCreditCardId.HasValue AndAlso Not value.HasValue) OrElse (_customerCreditCardId.HasValue AndAlso Not _customerCreditCardId.Value = value) Then
                     _customerCreditCardId = value
-                    OnPropertyChanged("CustomerCreditCardId")
                     _items = Nothing
+                    OnPropertyChanged("CustomerCreditCardId")
                 End If
             End Set
         End Property
@@ -183,8 +183,8 @@ Namespace GiftCard
             Set(ByVal value As System.Nullable(Of Int64))
                 If (Not _entityId.HasValue AndAlso value.HasValue) OrElse (_entityId.HasValue AndAlso Not value.HasValue) OrElse (_entityId.HasValue AndAlso Not _entityId.Value = value) Then
                     _entityId = value
-                    OnPropertyChanged("EntityId")
                     _items = Nothing
+                    OnPropertyChanged("EntityId")
                 End If
             End Set
         End Property
@@ -198,8 +198,8 @@ Namespace GiftCard
                 ' time-of-day part differs.
                 If (CObj(_businessDate) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _businessDate.Equals(value)) OrElse CObj(value) Is Nothing AndAlso Not CObj(_businessDate) Is Nothing Then
                     _businessDate = value
-                    OnPropertyChanged("BusinessDate")
                     _items = Nothing
+                    OnPropertyChanged("BusinessDate")
                 End If
             End Set
         End Property
@@ -210,8 +210,8 @@ Namespace GiftCard
             Set(ByVal value As Date)
                 If (CObj(_time) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _time.Equals(value)) OrElse CObj(value) Is Nothing AndAlso Not CObj(_time) Is Nothing Then
                     _time = value
-                    OnPropertyChanged("Time")
                     _items = Nothing
+                    OnPropertyChanged("Time")
                 End If
             End Set
         End Property
@@ -222,8 +222,8 @@ Namespace GiftCard
             Set(ByVal value As System.Nullable(Of Int32))
                 If (Not _trans.HasValue AndAlso value.HasValue) OrElse (_trans.HasValue AndAlso Not value.HasValue) OrElse (_trans.HasValue AndAlso Not _trans.Value = value) Then
                     _trans = value
-                    OnPropertyChanged("Trans")
                     _items = Nothing
+                    OnPropertyChanged("Trans")
                 End If
             End Set
         End Property
@@ -234,8 +234,8 @@ Namespace GiftCard
             Set(ByVal value As System.Nullable(Of Int16))
                 If (Not _cardType.HasValue AndAlso value.HasValue) OrElse (_cardType.HasValue AndAlso Not value.HasValue) OrElse (_cardType.HasValue AndAlso Not _cardType.Value = value) Then
                     _cardType = value
-                    OnPropertyChanged("CardType")
                     _items = Nothing
+                    OnPropertyChanged("CardType")
                 End If
             End Set
         End Property
@@ -248,8 +248,8 @@ Namespace GiftCard
                 ' Nothing to an empty string also counts as a change.
                 If (_type Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _type.Equals(value)) OrElse value Is Nothing AndAlso Not _type Is Nothing Then
                     _type = value
-                    OnPropertyChanged("Type")
                     _items = Nothing
+                    OnPropertyChanged("Type")
                 End If
             End Set
         End Property
@@ -260,8 +260,8 @@ Namespace GiftCard
             Set(ByVal value As String)
                 If (_cardNumber Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _cardNumber.Equals(value)) OrElse value Is Nothing AndAlso Not _cardNumber Is Nothing Then
                     _cardNumber = value
-                    OnPropertyChanged("CardNumber")
                     _items = Nothing
+                    OnPropertyChanged("CardNumber")
                 End If
             End Set
         End Property
@@ -272,8 +272,8 @@ Namespace GiftCard
             Set(ByVal value As String)
                 If (_customerName Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _customerName.Equals(value)) OrElse value Is Nothing AndAlso Not _customerName Is Nothing Then
                     _customerName = value
-                    OnPropertyChanged("CustomerName")
                     _items = Nothing
+                    OnPropertyChanged("CustomerName")
                 End If
             End Set
         End Property
@@ -284,8 +284,8 @@ Namespace GiftCard
             Set(ByVal value As String)
                 If (_swipe Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _swipe.Equals(value)) OrElse value Is Nothing AndAlso Not _swipe Is Nothing Then
                     _swipe = value
-                    OnPropertyChanged("Swipe")
                     _items = Nothing
+                    OnPropertyChanged("Swipe")
                 End If
             End Set
         End Property
@@ -296,8 +296,8 @@ Namespace GiftCard
             Set(ByVal value As String)
                 If (_action Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _action.Equals(value)) OrElse value Is Nothing AndAlso Not _action Is Nothing Then
                     _action = value
-                    OnPropertyChanged("Action")
                     _items = Nothing
+                    OnPropertyChanged("Action")
                 End If
             End Set
         End Property
@@ -308,8 +308,8 @@ Namespace GiftCard
             Set(ByVal value As String)
                 If (_authCode Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _authCode.Equals(value)) OrElse value Is Nothing AndAlso Not _authCode Is Nothing Then
                     _authCode = value
-                    OnPropertyChanged("AuthCode")
                     _items = Nothing
+                    OnPropertyChanged("AuthCode")
                 End If
             End Set
         End Property
@@ -321,8 +321,8 @@ Namespace GiftCard
                 ' Decimal comparison ignores scale, so changing 1.0 to 1.00 raises no event.
                 If (Not _amount.HasValue AndAlso value.HasValue) OrElse (_amount.HasValue AndAlso Not value.HasValue) OrElse (_amount.HasValue AndAlso _amount.Value <> value) Then
                     _amount = value
-                    OnPropertyChanged("Amount")
                     _items = Nothing
+                    OnPropertyChanged("Amount")
                 End If
             End Set
         End Property
@@ -333,8 +333,8 @@ Namespace GiftCard
             Set(ByVal value As String)
                 If (_batchID Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _batchID.Equals(value)) OrElse value Is Nothing AndAlso Not _batchID Is Nothing Then
                     _batchID = value
-                    OnPropertyChanged("BatchID")
                     _items = Nothing
+                    OnPropertyChanged("BatchID")
                 End If
             End Set
         End Property
@@ -345,8 +345,8 @@ Namespace GiftCard
             Set(ByVal value As Date)
                 If (CObj(_settlementTime) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _settlementTime.Equals(value)) OrElse CObj(value) Is Nothing AndAlso Not CObj(_settlementTime) Is Nothing Then
                     _settlementTime = value
-                    OnPropertyChanged("SettlementTime")
                     _items = Nothing
+                    OnPropertyChanged("SettlementTime")
                 End If
             End Set
         End Property

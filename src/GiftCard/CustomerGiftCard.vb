@@ -229,8 +229,8 @@ Namespace GiftCard
                      _customerGiftCardId.Value <> value.Value OrElse _
                  _customerGiftCardId.HasValue = True AndAlso value.HasValue = False Then
                 _customerGiftCardId = value
-                OnPropertyChanged("CustomerGiftCardId")
                 _items = Nothing
+                OnPropertyChanged("CustomerGiftCardId")
             End If
         End Set
     End Property
@@ -244,8 +244,8 @@ Namespace GiftCard
                      _entityId.Value <> value.Value OrElse _
                  _entityId.HasValue = True AndAlso value.HasValue = False Then
                 _entityId = value
-                OnPropertyChanged("EntityId")
                 _items = Nothing
+                OnPropertyChanged("EntityId")
             End If
         End Set
     End Property
@@ -258,9 +258,9 @@ Namespace GiftCard
             ' unchanged and raises nothing.
             If Not _businessDate.Equals(value) Then
                 _businessDate = value
-                OnPropertyChanged("BusinessDate")
                 ' Drops the Items snapshot so the next read rebuilds it with the new value.
                 _items = Nothing
+                OnPropertyChanged("BusinessDate")
             End If
         End Set
     End Property
@@ -271,8 +271,8 @@ Namespace GiftCard
         Set(ByVal value As Date)
             If Not _timeStamp.Equals(value) Then
                 _timeStamp = value
-                OnPropertyChanged("TimeStamp")
                 _items = Nothing
+                OnPropertyChanged("TimeStamp")
             End If
         End Set
     End Property
@@ -289,8 +289,8 @@ Namespace GiftCard
                     Not _giftCardAction.Equals(value)) OrElse _
                 (value Is Nothing AndAlso _giftCardAction IsNot Nothing) Then
                 _giftCardAction = value
-                OnPropertyChanged("GiftCardAction")
                 _items = Nothing
+                OnPropertyChanged("GiftCardAction")
             End If
         End Set
     End Property
@@ -304,8 +304,8 @@ Namespace GiftCard
                      _transactionID.Value <> value.Value OrElse _
                  _transactionID.HasValue = True AndAlso value.HasValue = False Then
                 _transactionID = value
-                OnPropertyChanged("TransactionID")
                 _items = Nothing
+                OnPropertyChanged("TransactionID")
             End If
         End Set
     End Property
@@ -319,8 +319,8 @@ Namespace GiftCard
                     Not _operatorName.Equals(value)) OrElse _
                 (value Is Nothing AndAlso _operatorName IsNot Nothing) Then
                 _operatorName = value
-                OnPropertyChanged("OperatorName")
                 _items = Nothing
+                OnPropertyChanged("OperatorName")
             End If
         End Set
     End Property
@@ -334,8 +334,8 @@ Namespace GiftCard
                     Not _acquisitionType.Equals(value)) OrElse _
                 (value Is Nothing AndAlso _acquisitionType IsNot Nothing) Then
                 _acquisitionType = value
-                OnPropertyChanged("AcquisitionType")
                 _items = Nothing
+                OnPropertyChanged("AcquisitionType")
             End If
         End Set
     End Property
@@ -349,8 +349,8 @@ Namespace GiftCard
                     Not _approvalReference.Equals(value)) OrElse _
                 (value Is Nothing AndAlso _approvalReference IsNot Nothing) Then
                 _approvalReference = value
-                OnPropertyChanged("ApprovalReference")
                 _items = Nothing
+                OnPropertyChanged("ApprovalReference")
             End If
         End Set
     End Property
@@ -364,8 +364,8 @@ Namespace GiftCard
                      _approvedAmount.Value <> value.Value OrElse _
                  _approvedAmount.HasValue = True AndAlso value.HasValue = False Then
                 _approvedAmount = value
-                OnPropertyChanged("ApprovedAmount")
                 _items = Nothing
+                OnPropertyChanged("ApprovedAmount")
             End If
         End Set
     End Property
@@ -379,8 +379,8 @@ Namespace GiftCard
                      _sortGroup.Value <> value.Value OrElse _
                  _sortGroup.HasValue = True AndAlso value.HasValue = False Then
                 _sortGroup = value
-                OnPropertyChanged("SortGroup")
                 _items = Nothing
+                OnPropertyChanged("SortGroup")
             End If
         End Set
     End Property
@@ -394,8 +394,8 @@ Namespace GiftCard
                     Not _groupName.Equals(value)) OrElse _
                 (value Is Nothing AndAlso _groupName IsNot Nothing) Then
                 _groupName = value
-                OnPropertyChanged("GroupName")
                 _items = Nothing
+                OnPropertyChanged("GroupName")
             End If
         End Set
     End Property
@@ -409,8 +409,8 @@ Namespace GiftCard
                      _sortOrder.Value <> value.Value OrElse _
                  _sortOrder.HasValue = True AndAlso value.HasValue = False Then
                 _sortOrder = value
-                OnPropertyChanged("SortOrder")
                 _items = Nothing
+                OnPropertyChanged("SortOrder")
             End If
         End Set
     End Property

@@ -154,8 +154,8 @@ Namespace GiftCard
                 ' value-to-null changes. When both are Nothing, no event is raised.
                 If (Not _giftCardID.HasValue AndAlso value.HasValue) OrElse (_giftCardID.HasValue AndAlso Not value.HasValue) OrElse _giftCardID <> value Then
                     _giftCardID = value
-                    OnPropertyChanged("GiftCardID")
                     _items = Nothing
+                    OnPropertyChanged("GiftCardID")
                 End If
             End Set
         End Property
@@ -168,10 +168,10 @@ Namespace GiftCard
             Set(ByVal value As Integer)
                 If _giftCardSchemeID <> value Then
                     _giftCardSchemeID = value
-                    OnPropertyChanged("GiftCardSchemeID")
                     ' Clears the cached Items dictionary so the next read rebuilds it with the new
                     ' value.
                     _items = Nothing
+                    OnPropertyChanged("GiftCardSchemeID")
                 End If
             End Set
         End Property
@@ -187,8 +187,8 @@ Namespace GiftCard
                 ' counts as a change.
                 If (_number Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _number.Equals(value)) OrElse (value Is Nothing AndAlso _number IsNot Nothing) Then
                     _number = value
-                    OnPropertyChanged("Number")
                     _items = Nothing
+                    OnPropertyChanged("Number")
                 End If
             End Set
         End Property
@@ -201,8 +201,8 @@ Namespace GiftCard
             Set(ByVal value As Long)
                 If _entityID <> value Then
                     _entityID = value
-                    OnPropertyChanged("EntityID")
                     _items = Nothing
+                    OnPropertyChanged("EntityID")
                 End If
             End Set
         End Property
@@ -215,8 +215,8 @@ Namespace GiftCard
             Set(ByVal value As String)
                 If (_entity Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _entity.Equals(value)) OrElse (value Is Nothing AndAlso _entity IsNot Nothing) Then
                     _entity = value
-                    OnPropertyChanged("Entity")
                     _items = Nothing
+                    OnPropertyChanged("Entity")
                 End If
             End Set
         End Property
@@ -229,8 +229,8 @@ Namespace GiftCard
             Set(ByVal value As Decimal)
                 If _cashValue <> value Then
                     _cashValue = value
-                    OnPropertyChanged("CashValue")
                     _items = Nothing
+                    OnPropertyChanged("CashValue")
                 End If
             End Set
         End Property
@@ -243,8 +243,8 @@ Namespace GiftCard
             Set(ByVal value As Decimal)
                 If _cashBalance <> value Then
                     _cashBalance = value
-                    OnPropertyChanged("CashBalance")
                     _items = Nothing
+                    OnPropertyChanged("CashBalance")
                 End If
             End Set
         End Property
@@ -257,8 +257,8 @@ Namespace GiftCard
             Set(ByVal value As Long?)
                 If (Not _customerInformationID.HasValue AndAlso value.HasValue) OrElse (_customerInformationID.HasValue AndAlso Not value.HasValue) OrElse _customerInformationID <> value Then
                     _customerInformationID = value
-                    OnPropertyChanged("CustomerInformationID")
                     _items = Nothing
+                    OnPropertyChanged("CustomerInformationID")
                 End If
             End Set
         End Property
@@ -271,8 +271,8 @@ Namespace GiftCard
             Set(ByVal value As String)
                 If (_customerName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerName.Equals(value)) OrElse (value Is Nothing AndAlso _customerName IsNot Nothing) Then
                     _customerName = value
-                    OnPropertyChanged("CustomerName")
                     _items = Nothing
+                    OnPropertyChanged("CustomerName")
                 End If
             End Set
         End Property
@@ -285,8 +285,8 @@ Namespace GiftCard
             Set(ByVal value As Date)
                 If _dateIssued <> value Then
                     _dateIssued = value
-                    OnPropertyChanged("DateIssued")
                     _items = Nothing
+                    OnPropertyChanged("DateIssued")
                 End If
             End Set
         End Property
@@ -299,8 +299,8 @@ Namespace GiftCard
             Set(ByVal value As String)
                 If (_message Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _message.Equals(value)) OrElse (value Is Nothing AndAlso _message IsNot Nothing) Then
                     _message = value
-                    OnPropertyChanged("Message")
                     _items = Nothing
+                    OnPropertyChanged("Message")
                 End If
             End Set
         End Property
@@ -313,8 +313,8 @@ Namespace GiftCard
             Set(ByVal value As Date)
                 If _dateExpires <> value Then
                     _dateExpires = value
-                    OnPropertyChanged("DateExpires")
                     _items = Nothing
+                    OnPropertyChanged("DateExpires")
                 End If
             End Set
         End Property
@@ -327,8 +327,8 @@ Namespace GiftCard
             Set(ByVal value As Date?)
                 If (Not _dateRedeemed.HasValue AndAlso value.HasValue) OrElse (_dateRedeemed.HasValue AndAlso Not value.HasValue) OrElse _dateRedeemed <> value Then
                     _dateRedeemed = value
-                    OnPropertyChanged("DateRedeemed")
                     _items = Nothing
+                    OnPropertyChanged("DateRedeemed")
                 End If
             End Set
         End Property
@@ -341,8 +341,8 @@ Namespace GiftCard
             Set(ByVal value As Boolean)
                 If _active <> value Then
                     _active = value
-                    OnPropertyChanged("Active")
                     _items = Nothing
+                    OnPropertyChanged("Active")
                 End If
             End Set
         End Property

@@ -29,8 +29,8 @@ Public Class GiftCardScheme
             ' differs from the new one or is cleared to Nothing.
             If Not _giftCardSchemeID.HasValue AndAlso Value.HasValue OrElse _giftCardSchemeID.HasValue AndAlso Not _giftCardSchemeID.Equals(Value) Then
                 _giftCardSchemeID = Value
-                OnPropertyChanged("GiftCardSchemeID")
                 _items = Nothing
+                OnPropertyChanged("GiftCardSchemeID")
             End If
         End Set
     End Property
@@ -42,8 +42,8 @@ Public Class GiftCardScheme
         Set(ByVal Value As System.Nullable(Of Integer))
             If Not _brandID.HasValue AndAlso Value.HasValue OrElse _brandID.HasValue AndAlso Not _brandID.Equals(Value) Then
                 _brandID = Value
-                OnPropertyChanged("BrandID")
                 _items = Nothing
+                OnPropertyChanged("BrandID")
             End If
         End Set
     End Property
@@ -57,8 +57,8 @@ Public Class GiftCardScheme
             ' case-sensitive, so a change of case alone notifies and clears _items.
             If _name Is Nothing AndAlso Not Value Is Nothing OrElse Not Value Is Nothing AndAlso Not _name.Equals(Value) OrElse Value Is Nothing AndAlso Not _name Is Nothing Then
                 _name = Value
-                OnPropertyChanged("Name")
                 _items = Nothing
+                OnPropertyChanged("Name")
             End If
         End Set
     End Property
@@ -72,8 +72,8 @@ Public Class GiftCardScheme
             ' Items read rebuilds.
             If CObj(_expiresAfterMonths) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse Not CObj(Value) Is Nothing AndAlso Not _expiresAfterMonths.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_expiresAfterMonths) Is Nothing Then
                 _expiresAfterMonths = Value
-                OnPropertyChanged("ExpiresAfterMonths")
                 _items = Nothing
+                OnPropertyChanged("ExpiresAfterMonths")
             End If
         End Set
     End Property

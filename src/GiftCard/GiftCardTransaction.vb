@@ -175,8 +175,8 @@ Public Class GiftCardTransaction
                      _giftCardTransactionID.Value <> value.Value OrElse _
                  _giftCardTransactionID.HasValue = True AndAlso value.HasValue = False Then
                 _giftCardTransactionID = value
-                OnPropertyChanged("GiftCardTransactionID")
                 _items = Nothing
+                OnPropertyChanged("GiftCardTransactionID")
             End If
         End Set
     End Property
@@ -188,9 +188,9 @@ Public Class GiftCardTransaction
             ' Integer.Equals compares values, so assigning the current value raises nothing.
             If Not _giftCardID.Equals(value) Then
                 _giftCardID = value
-                OnPropertyChanged("GiftCardID")
                 ' Drops the Items snapshot so the next read rebuilds it.
                 _items = Nothing
+                OnPropertyChanged("GiftCardID")
             End If
         End Set
     End Property
@@ -201,8 +201,8 @@ Public Class GiftCardTransaction
         Set(ByVal value As Date)
             If Not _transactionDate.Equals(value) Then
                 _transactionDate = value
-                OnPropertyChanged("TransactionDate")
                 _items = Nothing
+                OnPropertyChanged("TransactionDate")
             End If
         End Set
     End Property
@@ -213,8 +213,8 @@ Public Class GiftCardTransaction
         Set(ByVal value As Long)
             If Not _entityID.Equals(value) Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -230,8 +230,8 @@ Public Class GiftCardTransaction
                     Not _entity.Equals(value)) OrElse _
                 (value Is Nothing AndAlso _entity IsNot Nothing) Then
                 _entity = value
-                OnPropertyChanged("Entity")
                 _items = Nothing
+                OnPropertyChanged("Entity")
             End If
         End Set
     End Property
@@ -244,8 +244,8 @@ Public Class GiftCardTransaction
             ' nothing and keeps the old scale.
             If Not _valueUsed.Equals(value) Then
                 _valueUsed = value
-                OnPropertyChanged("ValueUsed")
                 _items = Nothing
+                OnPropertyChanged("ValueUsed")
             End If
         End Set
     End Property
@@ -259,8 +259,8 @@ Public Class GiftCardTransaction
                      _customerInformationID.Value <> value.Value OrElse _
                  _customerInformationID.HasValue = True AndAlso value.HasValue = False Then
                 _customerInformationID = value
-                OnPropertyChanged("CustomerInformationID")
                 _items = Nothing
+                OnPropertyChanged("CustomerInformationID")
             End If
         End Set
     End Property
@@ -276,8 +276,8 @@ Public Class GiftCardTransaction
                     Not _customerName.Equals(value)) OrElse _
                 (value Is Nothing AndAlso _customerName IsNot Nothing) Then
                 _customerName = value
-                OnPropertyChanged("CustomerName")
                 _items = Nothing
+                OnPropertyChanged("CustomerName")
             End If
         End Set
     End Property

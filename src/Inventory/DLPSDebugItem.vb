@@ -8,7 +8,7 @@ Namespace Inventory
 
 ''' <summary>
 ''' Debug record for one item in one planning calculation. Every setter follows one pattern: store
-''' the value, raise a change notice, then drop the cached Items dictionary.
+''' the value, drop the cached Items dictionary, then raise a change notice.
 ''' </summary>
 <Serializable()> _
 Public Class DLPSDebugItem
@@ -59,11 +59,11 @@ Public Class DLPSDebugItem
        OrElse (Not value Is Nothing AndAlso (Not _alias.Equals(value))) _
        OrElse (value Is Nothing AndAlso Not _alias Is Nothing) Then
         _alias = value
-        ' The notice is raised before the cache is cleared. A handler that reads Items during the
-        ' notice still gets the snapshot built before this change.
-        OnPropertyChanged("Alias")
+        ' The cache is cleared before the notice is raised, so a handler that reads Items during the
+        ' notice sees the new value.
         ' Clearing the cache makes the next Items read rebuild it with the new value.
         _items = nothing
+        OnPropertyChanged("Alias")
       End If
     End Set
   End Property
@@ -80,8 +80,8 @@ Public Class DLPSDebugItem
        OrElse (Not CObj(value) Is Nothing AndAlso (Not _interval.Equals(value))) _
        OrElse (CObj(value) Is Nothing AndAlso Not CObj(_interval) Is Nothing) Then
         _interval = value
-        OnPropertyChanged("Interval")
         _items = nothing
+        OnPropertyChanged("Interval")
       End If
     End Set
   End Property
@@ -95,8 +95,8 @@ Public Class DLPSDebugItem
        OrElse (Not value Is Nothing AndAlso (Not _calculationPeriod.Equals(value))) _
        OrElse (value Is Nothing AndAlso Not _calculationPeriod Is Nothing) Then
         _calculationPeriod = value
-        OnPropertyChanged("CalculationPeriod")
         _items = nothing
+        OnPropertyChanged("CalculationPeriod")
       End If
     End Set
   End Property
@@ -110,8 +110,8 @@ Public Class DLPSDebugItem
        OrElse (Not CObj(value) Is Nothing AndAlso (Not _minutesInCalculationPeriod.Equals(value))) _
        OrElse (CObj(value) Is Nothing AndAlso Not CObj(_minutesInCalculationPeriod) Is Nothing) Then
         _minutesInCalculationPeriod = value
-        OnPropertyChanged("MinutesInCalculationPeriod")
         _items = nothing
+        OnPropertyChanged("MinutesInCalculationPeriod")
       End If
     End Set
   End Property
@@ -125,8 +125,8 @@ Public Class DLPSDebugItem
        OrElse (Not value Is Nothing AndAlso (Not _salesItemCode.Equals(value))) _
        OrElse (value Is Nothing AndAlso Not _salesItemCode Is Nothing) Then
         _salesItemCode = value
-        OnPropertyChanged("SalesItemCode")
         _items = nothing
+        OnPropertyChanged("SalesItemCode")
       End If
     End Set
   End Property
@@ -140,8 +140,8 @@ Public Class DLPSDebugItem
        OrElse (Not CObj(value) Is Nothing AndAlso (Not _salesItemId.Equals(value))) _
        OrElse (CObj(value) Is Nothing AndAlso Not CObj(_salesItemId) Is Nothing) Then
         _salesItemId = value
-        OnPropertyChanged("SalesItemId")
         _items = nothing
+        OnPropertyChanged("SalesItemId")
       End If
     End Set
   End Property
@@ -155,8 +155,8 @@ Public Class DLPSDebugItem
        OrElse (Not value Is Nothing AndAlso (Not _salesItem.Equals(value))) _
        OrElse (value Is Nothing AndAlso Not _salesItem Is Nothing) Then
         _salesItem = value
-        OnPropertyChanged("SalesItem")
         _items = nothing
+        OnPropertyChanged("SalesItem")
       End If
     End Set
   End Property
@@ -170,8 +170,8 @@ Public Class DLPSDebugItem
        OrElse (Not CObj(value) Is Nothing AndAlso (Not _salesItemForecast.Equals(value))) _
        OrElse (CObj(value) Is Nothing AndAlso Not CObj(_salesItemForecast) Is Nothing) Then
         _salesItemForecast = value
-        OnPropertyChanged("SalesItemForecast")
         _items = nothing
+        OnPropertyChanged("SalesItemForecast")
       End If
     End Set
   End Property
@@ -185,8 +185,8 @@ Public Class DLPSDebugItem
        OrElse (Not value Is Nothing AndAlso (Not _itemCode.Equals(value))) _
        OrElse (value Is Nothing AndAlso Not _itemCode Is Nothing) Then
         _itemCode = value
-        OnPropertyChanged("ItemCode")
         _items = nothing
+        OnPropertyChanged("ItemCode")
       End If
     End Set
   End Property
@@ -200,8 +200,8 @@ Public Class DLPSDebugItem
        OrElse (Not value Is Nothing AndAlso (Not _item.Equals(value))) _
        OrElse (value Is Nothing AndAlso Not _item Is Nothing) Then
         _item = value
-        OnPropertyChanged("Item")
         _items = nothing
+        OnPropertyChanged("Item")
       End If
     End Set
   End Property
@@ -215,8 +215,8 @@ Public Class DLPSDebugItem
        OrElse (Not CObj(value) Is Nothing AndAlso (Not _conversionRate.Equals(value))) _
        OrElse (CObj(value) Is Nothing AndAlso Not CObj(_conversionRate) Is Nothing) Then
         _conversionRate = value
-        OnPropertyChanged("ConversionRate")
         _items = nothing
+        OnPropertyChanged("ConversionRate")
       End If
     End Set
   End Property
@@ -230,8 +230,8 @@ Public Class DLPSDebugItem
        OrElse (Not CObj(value) Is Nothing AndAlso (Not _calculationPeriodUsage.Equals(value))) _
        OrElse (CObj(value) Is Nothing AndAlso Not CObj(_calculationPeriodUsage) Is Nothing) Then
         _calculationPeriodUsage = value
-        OnPropertyChanged("CalculationPeriodUsage")
         _items = nothing
+        OnPropertyChanged("CalculationPeriodUsage")
       End If
     End Set
   End Property
@@ -245,8 +245,8 @@ Public Class DLPSDebugItem
        OrElse (Not CObj(value) Is Nothing AndAlso (Not _totalCPCU.Equals(value))) _
        OrElse (CObj(value) Is Nothing AndAlso Not CObj(_totalCPCU) Is Nothing) Then
         _totalCPCU = value
-        OnPropertyChanged("TotalCPCU")
         _items = nothing
+        OnPropertyChanged("TotalCPCU")
       End If
     End Set
   End Property
@@ -260,8 +260,8 @@ Public Class DLPSDebugItem
        OrElse (Not CObj(value) Is Nothing AndAlso (Not _pieceCountPerCase.Equals(value))) _
        OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pieceCountPerCase) Is Nothing) Then
         _pieceCountPerCase = value
-        OnPropertyChanged("PieceCountPerCase")
         _items = nothing
+        OnPropertyChanged("PieceCountPerCase")
       End If
     End Set
   End Property
@@ -277,8 +277,8 @@ Public Class DLPSDebugItem
        OrElse (Not CObj(value) Is Nothing AndAlso (Not _minutesInCookCycle.Equals(value))) _
        OrElse (CObj(value) Is Nothing AndAlso Not CObj(_minutesInCookCycle) Is Nothing) Then
         _minutesInCookCycle = value
-        OnPropertyChanged("MinutesInCookCycle")
         _items = nothing
+        OnPropertyChanged("MinutesInCookCycle")
       End If
     End Set
   End Property
@@ -292,8 +292,8 @@ Public Class DLPSDebugItem
        OrElse (Not CObj(value) Is Nothing AndAlso (Not _pieceCountValue.Equals(value))) _
        OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pieceCountValue) Is Nothing) Then
         _pieceCountValue = value
-        OnPropertyChanged("PieceCountValue")
         _items = nothing
+        OnPropertyChanged("PieceCountValue")
       End If
     End Set
   End Property
@@ -307,8 +307,8 @@ Public Class DLPSDebugItem
        OrElse (Not CObj(value) Is Nothing AndAlso (Not _sortOrder.Equals(value))) _
        OrElse (CObj(value) Is Nothing AndAlso Not CObj(_sortOrder) Is Nothing) Then
         _sortOrder = value
-        OnPropertyChanged("SortOrder")
         _items = nothing
+        OnPropertyChanged("SortOrder")
       End If
     End Set
   End Property
@@ -322,8 +322,8 @@ Public Class DLPSDebugItem
        OrElse (Not value Is Nothing AndAlso (Not _displayColor.Equals(value))) _
        OrElse (value Is Nothing AndAlso Not _displayColor Is Nothing) Then
         _displayColor = value
-        OnPropertyChanged("DisplayColor")
         _items = nothing
+        OnPropertyChanged("DisplayColor")
       End If
     End Set
   End Property
@@ -337,8 +337,8 @@ Public Class DLPSDebugItem
        OrElse (Not CObj(value) Is Nothing AndAlso (Not _inventoryItemProductRuleId.Equals(value))) _
        OrElse (CObj(value) Is Nothing AndAlso Not CObj(_inventoryItemProductRuleId) Is Nothing) Then
         _inventoryItemProductRuleId = value
-        OnPropertyChanged("InventoryItemProductRuleId")
         _items = nothing
+        OnPropertyChanged("InventoryItemProductRuleId")
       End If
     End Set
   End Property
@@ -355,8 +355,8 @@ Public Class DLPSDebugItem
        OrElse (Not value Is Nothing AndAlso (Not _panCounts.Equals(value))) _
        OrElse (value Is Nothing AndAlso Not _panCounts Is Nothing) Then
         _panCounts = value
-        OnPropertyChanged("PanCounts")
         _items = nothing
+        OnPropertyChanged("PanCounts")
       End If
     End Set
   End Property
@@ -370,8 +370,8 @@ Public Class DLPSDebugItem
        OrElse (Not value Is Nothing AndAlso (Not _forecastedQuantities.Equals(value))) _
        OrElse (value Is Nothing AndAlso Not _forecastedQuantities Is Nothing) Then
         _forecastedQuantities = value
-        OnPropertyChanged("ForecastedQuantities")
         _items = nothing
+        OnPropertyChanged("ForecastedQuantities")
       End If
     End Set
   End Property

@@ -28,8 +28,8 @@ Namespace Inventory
                 ' nothing, while 0 to 5 and 5 to 0 both notify.
                 If (Me._entityId = Nothing And value <> Nothing) OrElse (value <> Nothing AndAlso Not Me._entityId.Equals(value)) OrElse (value = Nothing AndAlso _entityId <> Nothing) Then
                     Me._entityId = value
-                    OnPropertyChanged("EntityId")
                     _items = Nothing
+                    OnPropertyChanged("EntityId")
                 End If
             End Set
         End Property
@@ -43,8 +43,8 @@ Namespace Inventory
                 ' value actually changes.
                 If (Me._businessDate = Nothing And value <> Nothing) OrElse (value <> Nothing AndAlso Not Me._businessDate.Equals(value)) OrElse (value = Nothing AndAlso _businessDate <> Nothing) Then
                     Me._businessDate = value
-                    OnPropertyChanged("BusinessDate")
                     _items = Nothing
+                    OnPropertyChanged("BusinessDate")
                 End If
             End Set
         End Property
@@ -57,8 +57,8 @@ Namespace Inventory
             Set(ByVal value As Short)
                 If (Me._version = Nothing And value <> Nothing) OrElse (value <> Nothing AndAlso Not Me._version.Equals(value)) OrElse (value = Nothing AndAlso _version <> Nothing) Then
                     Me._version = value
-                    OnPropertyChanged("Version")
                     _items = Nothing
+                    OnPropertyChanged("Version")
                 End If
             End Set
         End Property

@@ -56,8 +56,8 @@ Namespace Inventory
                 ' to 5 raise no event.
                 If (Not _id.HasValue AndAlso value.HasValue) OrElse (_id.HasValue AndAlso Not _id.Value.Equals(value)) Then
                     _id = value
-                    OnPropertyChanged("Id")
                     _items = Nothing
+                    OnPropertyChanged("Id")
                 End If
             End Set
         End Property
@@ -72,8 +72,8 @@ Namespace Inventory
                 ' number actually changes. The other value-type setters follow the same pattern.
                 If (CObj(_entityId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _entityId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityId) IsNot Nothing)) Then
                     _entityId = value
-                    OnPropertyChanged("EntityId")
                     _items = Nothing
+                    OnPropertyChanged("EntityId")
                 End If
             End Set
         End Property
@@ -85,8 +85,8 @@ Namespace Inventory
             Set(ByVal value As DateTime)
                 If (CObj(_businessDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _businessDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_businessDate) IsNot Nothing)) Then
                     _businessDate = value
-                    OnPropertyChanged("BusinessDate")
                     _items = Nothing
+                    OnPropertyChanged("BusinessDate")
                 End If
             End Set
         End Property
@@ -98,8 +98,8 @@ Namespace Inventory
             Set(ByVal value As Integer)
                 If (CObj(_productionItemId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _productionItemId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_productionItemId) IsNot Nothing)) Then
                     _productionItemId = value
-                    OnPropertyChanged("ProductionItemId")
                     _items = Nothing
+                    OnPropertyChanged("ProductionItemId")
                 End If
             End Set
         End Property
@@ -114,8 +114,8 @@ Namespace Inventory
                 ' other also raises the event.
                 If (_alias Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _alias.Equals(value)) OrElse (value Is Nothing AndAlso _alias IsNot Nothing)) Then
                     _alias = value
-                    OnPropertyChanged("Alias")
                     _items = Nothing
+                    OnPropertyChanged("Alias")
                 End If
             End Set
         End Property
@@ -129,8 +129,8 @@ Namespace Inventory
                 ' event; 0.0 and -0.0 compare equal and raise none.
                 If (CObj(_interval) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _interval.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_interval) IsNot Nothing)) Then
                     _interval = value
-                    OnPropertyChanged("Interval")
                     _items = Nothing
+                    OnPropertyChanged("Interval")
                 End If
             End Set
         End Property
@@ -142,8 +142,8 @@ Namespace Inventory
             Set(ByVal value As Double)
                 If (CObj(_pieceCountBatchSize) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _pieceCountBatchSize.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_pieceCountBatchSize) IsNot Nothing)) Then
                     _pieceCountBatchSize = value
-                    OnPropertyChanged("PieceCountBatchSize")
                     _items = Nothing
+                    OnPropertyChanged("PieceCountBatchSize")
                 End If
             End Set
         End Property
@@ -155,8 +155,8 @@ Namespace Inventory
             Set(ByVal value As String)
                 If (_batchValueText Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _batchValueText.Equals(value)) OrElse (value Is Nothing AndAlso _batchValueText IsNot Nothing)) Then
                     _batchValueText = value
-                    OnPropertyChanged("BatchValueText")
                     _items = Nothing
+                    OnPropertyChanged("BatchValueText")
                 End If
             End Set
         End Property
@@ -168,8 +168,8 @@ Namespace Inventory
             Set(ByVal value As String)
                 If (_panCountText Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _panCountText.Equals(value)) OrElse (value Is Nothing AndAlso _panCountText IsNot Nothing)) Then
                     _panCountText = value
-                    OnPropertyChanged("PanCountText")
                     _items = Nothing
+                    OnPropertyChanged("PanCountText")
                 End If
             End Set
         End Property
@@ -181,8 +181,8 @@ Namespace Inventory
             Set(ByVal value As String)
                 If (_preAssemblyValue Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _preAssemblyValue.Equals(value)) OrElse (value Is Nothing AndAlso _preAssemblyValue IsNot Nothing)) Then
                     _preAssemblyValue = value
-                    OnPropertyChanged("PreAssemblyValue")
                     _items = Nothing
+                    OnPropertyChanged("PreAssemblyValue")
                 End If
             End Set
         End Property
@@ -194,8 +194,8 @@ Namespace Inventory
             Set(ByVal value As String)
                 If (_displayColor Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _displayColor.Equals(value)) OrElse (value Is Nothing AndAlso _displayColor IsNot Nothing)) Then
                     _displayColor = value
-                    OnPropertyChanged("DisplayColor")
                     _items = Nothing
+                    OnPropertyChanged("DisplayColor")
                 End If
             End Set
         End Property
@@ -207,8 +207,8 @@ Namespace Inventory
             Set(ByVal value As Integer)
                 If (CObj(_sortOrder) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _sortOrder.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_sortOrder) IsNot Nothing)) Then
                     _sortOrder = value
-                    OnPropertyChanged("SortOrder")
                     _items = Nothing
+                    OnPropertyChanged("SortOrder")
                 End If
             End Set
         End Property
@@ -220,8 +220,8 @@ Namespace Inventory
             Set(ByVal value As Int16)
                 If (CObj(_leadupSeconds) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _leadupSeconds.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_leadupSeconds) IsNot Nothing)) Then
                     _leadupSeconds = value
-                    OnPropertyChanged("LeadupSeconds")
                     _items = Nothing
+                    OnPropertyChanged("LeadupSeconds")
                 End If
             End Set
         End Property
@@ -235,8 +235,8 @@ Namespace Inventory
                 ' still counts as a change.
                 If (Not _timeOnDisplay.HasValue AndAlso value.HasValue) OrElse (_timeOnDisplay.HasValue AndAlso Not _timeOnDisplay.Value.Equals(value)) Then
                     _timeOnDisplay = value
-                    OnPropertyChanged("TimeOnDisplay")
                     _items = Nothing
+                    OnPropertyChanged("TimeOnDisplay")
                 End If
             End Set
         End Property
@@ -248,8 +248,8 @@ Namespace Inventory
             Set(ByVal value As Date?)
                 If (Not _timeOffDisplay.HasValue AndAlso value.HasValue) OrElse (_timeOffDisplay.HasValue AndAlso Not _timeOffDisplay.Value.Equals(value)) Then
                     _timeOffDisplay = value
-                    OnPropertyChanged("TimeOffDisplay")
                     _items = Nothing
+                    OnPropertyChanged("TimeOffDisplay")
                 End If
             End Set
         End Property
@@ -261,8 +261,8 @@ Namespace Inventory
             Set(ByVal value As Int16)
                 If (CObj(_displayItemType) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _displayItemType.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_displayItemType) IsNot Nothing)) Then
                     _displayItemType = value
-                    OnPropertyChanged("DisplayItemType")
                     _items = Nothing
+                    OnPropertyChanged("DisplayItemType")
                 End If
             End Set
         End Property
@@ -274,8 +274,8 @@ Namespace Inventory
             Set(ByVal value As Long?)
                 If (Not _salesItemId.HasValue AndAlso value.HasValue) OrElse (_salesItemId.HasValue AndAlso Not _salesItemId.Value.Equals(value)) Then
                     _salesItemId = value
-                    OnPropertyChanged("SalesItemId")
                     _items = Nothing
+                    OnPropertyChanged("SalesItemId")
                 End If
             End Set
         End Property
@@ -291,8 +291,8 @@ Namespace Inventory
             Set(ByVal value As Boolean)
                 If (CObj(_dirty) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _dirty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_dirty) IsNot Nothing)) Then
                     _dirty = value
-                    OnPropertyChanged("Dirty")
                     _items = Nothing
+                    OnPropertyChanged("Dirty")
                 End If
             End Set
         End Property

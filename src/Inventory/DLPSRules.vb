@@ -84,10 +84,10 @@ public Class DLPSRules
 				(Not value Is Nothing AndAlso Not _productValueRules.Equals(value)) OrElse _
 				(value Is Nothing AndAlso Not _productValueRules Is Nothing) Then
 				_productValueRules = value
-				' The event is raised before the cache below is cleared, so a handler that reads
-				' Items during it still gets the previous dictionary.
-				Me.OnPropertyChanged("ProductValueRules")
+				' The cache below is cleared before the event is raised, so a handler that reads
+				' Items during it sees the new value.
 				_items = Nothing
+				Me.OnPropertyChanged("ProductValueRules")
 			End If
 
 		End Set
@@ -101,8 +101,8 @@ public Class DLPSRules
 				(Not value Is Nothing AndAlso Not _productItemMappings.Equals(value)) OrElse _
 				(value Is Nothing AndAlso Not _productItemMappings Is Nothing) Then
 				_productItemMappings = value
-				Me.OnPropertyChanged("ProductItemMappings")
 				_items = Nothing
+				Me.OnPropertyChanged("ProductItemMappings")
 			End If
 
 		End Set
@@ -116,8 +116,8 @@ public Class DLPSRules
 				(Not value Is Nothing AndAlso Not _mealPeriodRules.Equals(value)) OrElse _
 				(value Is Nothing AndAlso Not _mealPeriodRules Is Nothing) Then
 				_mealPeriodRules = value
-				Me.OnPropertyChanged("MealPeriodRules")
 				_items = Nothing
+				Me.OnPropertyChanged("MealPeriodRules")
 			End If
 
 		End Set
@@ -131,8 +131,8 @@ public Class DLPSRules
 				(Not value Is Nothing AndAlso Not _productMealPeriods.Equals(value)) OrElse _
 				(value Is Nothing AndAlso Not _productMealPeriods Is Nothing) Then
 				_productMealPeriods = value
-				Me.OnPropertyChanged("ProductMealPeriods")
 				_items = Nothing
+				Me.OnPropertyChanged("ProductMealPeriods")
 			End If
 
 		End Set
@@ -146,8 +146,8 @@ public Class DLPSRules
 				(Not value Is Nothing AndAlso Not _intervalRules.Equals(value)) OrElse _
 				(value Is Nothing AndAlso Not _intervalRules Is Nothing) Then
 				_intervalRules = value
-				Me.OnPropertyChanged("IntervalRules")
 				_items = Nothing
+				Me.OnPropertyChanged("IntervalRules")
 			End If
 
 		End Set
@@ -161,8 +161,8 @@ public Class DLPSRules
 				(Not value Is Nothing AndAlso Not _batchCounts.Equals(value)) OrElse _
 				(value Is Nothing AndAlso Not _batchCounts Is Nothing) Then
 				_batchCounts = value
-				Me.OnPropertyChanged("BatchCounts")
 				_items = Nothing
+				Me.OnPropertyChanged("BatchCounts")
 			End If
 
 		End Set
@@ -176,8 +176,8 @@ public Class DLPSRules
 				(Not value Is Nothing AndAlso Not _preAssemblyValues.Equals(value)) OrElse _
 				(value Is Nothing AndAlso Not _preAssemblyValues Is Nothing) Then
 				_preAssemblyValues = value
-				Me.OnPropertyChanged("PreAssemblyValues")
 				_items = Nothing
+				Me.OnPropertyChanged("PreAssemblyValues")
 			End If
 
 		End Set

@@ -91,8 +91,8 @@ Namespace Inventory
 
 
         ''' <summary>
-        ''' Value-type properties share one pattern: compare with Equals, store, call
-        ''' OnPropertyChanged with the property name, then drop the Items cache.
+        ''' Value-type properties share one pattern: compare with Equals, store, drop the
+        ''' Items cache, then call OnPropertyChanged with the property name.
         ''' </summary>
         Public Overridable Property VendorItemID() As Int64
             Get
@@ -103,10 +103,10 @@ Namespace Inventory
                 ' raised and the cache is kept.
                 If Not _vendorItemID.Equals(value) Then
                     _vendorItemID = value
-                    OnPropertyChanged("VendorItemID")
                     ' Items is built from the fields once and kept, so it must be cleared here or
                     ' it would keep returning the old value.
                     _items = Nothing
+                    OnPropertyChanged("VendorItemID")
                 End If
             End Set
         End Property
@@ -118,8 +118,8 @@ Namespace Inventory
             Set(ByVal value As Int64)
                 If Not _vendorID.Equals(value) Then
                     _vendorID = value
-                    OnPropertyChanged("VendorID")
                     _items = Nothing
+                    OnPropertyChanged("VendorID")
                 End If
             End Set
         End Property
@@ -139,8 +139,8 @@ Namespace Inventory
                 ' a change.
                 If _vendorName IsNot value AndAlso (_vendorName Is Nothing OrElse Not _vendorName.Equals(value)) Then
                     _vendorName = value
-                    OnPropertyChanged("VendorName")
                     _items = Nothing
+                    OnPropertyChanged("VendorName")
                 End If
             End Set
         End Property
@@ -153,8 +153,8 @@ Namespace Inventory
             Set(ByVal value As Int64)
                 If Not _itemID.Equals(value) Then
                     _itemID = value
-                    OnPropertyChanged("ItemID")
                     _items = Nothing
+                    OnPropertyChanged("ItemID")
                 End If
             End Set
         End Property
@@ -166,8 +166,8 @@ Namespace Inventory
             Set(ByVal value As String)
                 If _itemCode IsNot value AndAlso (_itemCode Is Nothing OrElse Not _itemCode.Equals(value)) Then
                     _itemCode = value
-                    OnPropertyChanged("ItemCode")
                     _items = Nothing
+                    OnPropertyChanged("ItemCode")
                 End If
             End Set
         End Property
@@ -179,8 +179,8 @@ Namespace Inventory
             Set(ByVal value As Decimal)
                 If Not _vendorPrice.Equals(value) Then
                     _vendorPrice = value
-                    OnPropertyChanged("VendorPrice")
                     _items = Nothing
+                    OnPropertyChanged("VendorPrice")
                 End If
             End Set
         End Property
@@ -192,8 +192,8 @@ Namespace Inventory
             Set(ByVal value As String)
                 If _vendorCode IsNot value AndAlso (_vendorCode Is Nothing OrElse Not _vendorCode.Equals(value)) Then
                     _vendorCode = value
-                    OnPropertyChanged("VendorCode")
                     _items = Nothing
+                    OnPropertyChanged("VendorCode")
                 End If
             End Set
         End Property
@@ -205,8 +205,8 @@ Namespace Inventory
             Set(ByVal value As String)
                 If _vendorBin IsNot value AndAlso (_vendorBin Is Nothing OrElse Not _vendorBin.Equals(value)) Then
                     _vendorBin = value
-                    OnPropertyChanged("VendorBin")
                     _items = Nothing
+                    OnPropertyChanged("VendorBin")
                 End If
             End Set
         End Property
@@ -218,8 +218,8 @@ Namespace Inventory
             Set(ByVal value As String)
                 If _vendorDescription IsNot value AndAlso (_vendorDescription Is Nothing OrElse Not _vendorDescription.Equals(value)) Then
                     _vendorDescription = value
-                    OnPropertyChanged("VendorDescription")
                     _items = Nothing
+                    OnPropertyChanged("VendorDescription")
                 End If
             End Set
         End Property
@@ -231,8 +231,8 @@ Namespace Inventory
             Set(ByVal value As String)
                 If _purchaseUnit IsNot value AndAlso (_purchaseUnit Is Nothing OrElse Not _purchaseUnit.Equals(value)) Then
                     _purchaseUnit = value
-                    OnPropertyChanged("PurchaseUnit")
                     _items = Nothing
+                    OnPropertyChanged("PurchaseUnit")
                 End If
             End Set
         End Property
@@ -244,8 +244,8 @@ Namespace Inventory
             Set(ByVal value As Boolean)
                 If Not _localVendor.Equals(value) Then
                     _localVendor = value
-                    OnPropertyChanged("LocalVendor")
                     _items = Nothing
+                    OnPropertyChanged("LocalVendor")
                 End If
             End Set
         End Property
@@ -257,8 +257,8 @@ Namespace Inventory
             Set(ByVal value As Boolean)
                 If Not _updateStores.Equals(value) Then
                     _updateStores = value
-                    OnPropertyChanged("UpdateStores")
                     _items = Nothing
+                    OnPropertyChanged("UpdateStores")
                 End If
             End Set
         End Property
@@ -270,8 +270,8 @@ Namespace Inventory
             Set(ByVal value As Int64)
                 If Not _itemGroupID.Equals(value) Then
                     _itemGroupID = value
-                    OnPropertyChanged("ItemGroupID")
                     _items = Nothing
+                    OnPropertyChanged("ItemGroupID")
                 End If
             End Set
         End Property
@@ -283,8 +283,8 @@ Namespace Inventory
             Set(ByVal value As String)
                 If _itemGroup IsNot value AndAlso (_itemGroup Is Nothing OrElse Not _itemGroup.Equals(value)) Then
                     _itemGroup = value
-                    OnPropertyChanged("ItemGroup")
                     _items = Nothing
+                    OnPropertyChanged("ItemGroup")
                 End If
             End Set
         End Property
@@ -298,8 +298,8 @@ Namespace Inventory
                 ' change.
                 If Not _minOrderQty.Equals(value) Then
                     _minOrderQty = value
-                    OnPropertyChanged("MinOrderQty")
                     _items = Nothing
+                    OnPropertyChanged("MinOrderQty")
                 End If
             End Set
         End Property
@@ -311,8 +311,8 @@ Namespace Inventory
             Set(ByVal value As Double)
                 If Not _maxOrderQty.Equals(value) Then
                     _maxOrderQty = value
-                    OnPropertyChanged("MaxOrderQty")
                     _items = Nothing
+                    OnPropertyChanged("MaxOrderQty")
                 End If
             End Set
         End Property
@@ -324,8 +324,8 @@ Namespace Inventory
             Set(ByVal value As Boolean)
                 If Not _restrictedOrder.Equals(value) Then
                     _restrictedOrder = value
-                    OnPropertyChanged("RestrictedOrder")
                     _items = Nothing
+                    OnPropertyChanged("RestrictedOrder")
                 End If
             End Set
         End Property
@@ -343,8 +343,8 @@ Namespace Inventory
                 ' to DateTime.MinValue is a change, and Nothing to Nothing is not.
                 If _introductionDate.HasValue = value.HasValue AndAlso _introductionDate.GetValueOrDefault() = value.GetValueOrDefault() Then Exit Property
                 _introductionDate = value
-                OnPropertyChanged("IntroductionDate")
                 _items = Nothing
+                OnPropertyChanged("IntroductionDate")
             End Set
         End Property
 
@@ -355,8 +355,8 @@ Namespace Inventory
             Set(ByVal value As Nullable(Of DateTime))
                 If _discontinueDate.HasValue = value.HasValue AndAlso _discontinueDate.GetValueOrDefault() = value.GetValueOrDefault() Then Exit Property
                 _discontinueDate = value
-                OnPropertyChanged("DiscontinueDate")
                 _items = Nothing
+                OnPropertyChanged("DiscontinueDate")
             End Set
         End Property
 
@@ -371,8 +371,8 @@ Namespace Inventory
             Set(ByVal value As Nullable(Of Int64))
                 If _billingVendorID.HasValue = value.HasValue AndAlso _billingVendorID.GetValueOrDefault() = value.GetValueOrDefault() Then Exit Property
                 _billingVendorID = value
-                OnPropertyChanged("BillingVendorID")
                 _items = Nothing
+                OnPropertyChanged("BillingVendorID")
             End Set
         End Property
 
@@ -383,8 +383,8 @@ Namespace Inventory
             Set(ByVal value As Boolean)
                 If Not _updateEntityPrice.Equals(value) Then
                     _updateEntityPrice = value
-                    OnPropertyChanged("UpdateEntityPrice")
                     _items = Nothing
+                    OnPropertyChanged("UpdateEntityPrice")
                 End If
             End Set
         End Property
@@ -396,8 +396,8 @@ Namespace Inventory
             Set(ByVal value As Boolean)
                 If Not _updateEntityUnit.Equals(value) Then
                     _updateEntityUnit = value
-                    OnPropertyChanged("UpdateEntityUnit")
                     _items = Nothing
+                    OnPropertyChanged("UpdateEntityUnit")
                 End If
             End Set
         End Property
@@ -409,8 +409,8 @@ Namespace Inventory
             Set(ByVal value As Int16)
                 If Not _innerUnitID.Equals(value) Then
                     _innerUnitID = value
-                    OnPropertyChanged("InnerUnitID")
                     _items = Nothing
+                    OnPropertyChanged("InnerUnitID")
                 End If
             End Set
         End Property
@@ -422,8 +422,8 @@ Namespace Inventory
             Set(ByVal value As String)
                 If _itemDescription IsNot value AndAlso (_itemDescription Is Nothing OrElse Not _itemDescription.Equals(value)) Then
                     _itemDescription = value
-                    OnPropertyChanged("ItemDescription")
                     _items = Nothing
+                    OnPropertyChanged("ItemDescription")
                 End If
             End Set
         End Property

@@ -50,10 +50,10 @@ public Class ForecastedQuantity
 				(Not CObj(value) Is Nothing AndAlso Not _interval.Equals(value)) OrElse _
 				(CObj(value) Is Nothing AndAlso Not CObj(_interval) Is Nothing) Then
 				_interval = value
-				Me.OnPropertyChanged("Interval")
 				' Items stores boxed copies of the fields, so without this reset it would keep
 				' returning the old number.
 				_items = Nothing
+				Me.OnPropertyChanged("Interval")
 			End If
 
 		End Set
@@ -69,8 +69,8 @@ public Class ForecastedQuantity
 				(Not CObj(value) Is Nothing AndAlso Not _quantity.Equals(value)) OrElse _
 				(CObj(value) Is Nothing AndAlso Not CObj(_quantity) Is Nothing) Then
 				_quantity = value
-				Me.OnPropertyChanged("Quantity")
 				_items = Nothing
+				Me.OnPropertyChanged("Quantity")
 			End If
 
 		End Set

@@ -44,8 +44,8 @@ Namespace Inventory
                 ' _items, so Items reflects current values after any set.
                 If (CObj(_id) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _id.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_id) IsNot Nothing)) Then
                     _id = value
-                    OnPropertyChanged("Id")
                     _items = Nothing
+                    OnPropertyChanged("Id")
                 End If
             End Set
         End Property
@@ -57,8 +57,8 @@ Namespace Inventory
             Set(ByVal value As Integer)
                 If (CObj(_productRuleId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _productRuleId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_productRuleId) IsNot Nothing)) Then
                     _productRuleId = value
-                    OnPropertyChanged("ProductRuleId")
                     _items = Nothing
+                    OnPropertyChanged("ProductRuleId")
                 End If
             End Set
         End Property
@@ -72,8 +72,8 @@ Namespace Inventory
                 ' event.
                 If (CObj(_intervalStart) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _intervalStart.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_intervalStart) IsNot Nothing)) Then
                     _intervalStart = value
-                    OnPropertyChanged("IntervalStart")
                     _items = Nothing
+                    OnPropertyChanged("IntervalStart")
                 End If
             End Set
         End Property
@@ -85,8 +85,8 @@ Namespace Inventory
             Set(ByVal value As Double)
                 If (CObj(_start) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _start.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_start) IsNot Nothing)) Then
                     _start = value
-                    OnPropertyChanged("Start")
                     _items = Nothing
+                    OnPropertyChanged("Start")
                 End If
             End Set
         End Property
@@ -102,8 +102,8 @@ Namespace Inventory
             Set(ByVal value As Double)
                 If (CObj(_end) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _end.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_end) IsNot Nothing)) Then
                     _end = value
-                    OnPropertyChanged("End")
                     _items = Nothing
+                    OnPropertyChanged("End")
                 End If
             End Set
         End Property
@@ -115,8 +115,8 @@ Namespace Inventory
             Set(ByVal value As Int16)
                 If (CObj(_secondsPriorToDisplay) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _secondsPriorToDisplay.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_secondsPriorToDisplay) IsNot Nothing)) Then
                     _secondsPriorToDisplay = value
-                    OnPropertyChanged("SecondsPriorToDisplay")
                     _items = Nothing
+                    OnPropertyChanged("SecondsPriorToDisplay")
                 End If
             End Set
         End Property

@@ -83,10 +83,10 @@ Public Class InventoryItemPanCount
             Not CObj(value) Is Nothing AndAlso Not _id.Equals(value) _
             OrElse CObj(value) Is Nothing AndAlso Not CObj(_id) Is Nothing Then
                 _id = value
-                OnPropertyChanged("Id")
                 'Manually added code to enable the rule engine to work
                 'appropriately when the object actually changes
                 _items = Nothing
+                OnPropertyChanged("Id")
             End If
         End Set
     End Property
@@ -104,10 +104,10 @@ Public Class InventoryItemPanCount
             Not CObj(value) Is Nothing AndAlso Not _productRuleId.Equals(value) _
             OrElse CObj(value) Is Nothing AndAlso Not CObj(_productRuleId) Is Nothing Then
                 _productRuleId = value
-                OnPropertyChanged("ProductRuleId")
                 'Manually added code to enable the rule engine to work
                 'appropriately when the object actually changes
                 _items = Nothing
+                OnPropertyChanged("ProductRuleId")
             End If
         End Set
     End Property
@@ -126,10 +126,10 @@ Public Class InventoryItemPanCount
             If Not _salesItemId.HasValue AndAlso value.HasValue OrElse _
             _salesItemId.HasValue AndAlso Not _salesItemId.Value.Equals(value) Then
                 _salesItemId = value
-                OnPropertyChanged("SalesItemId")
                 'Manually added code to enable the rule engine to work
                 'appropriately when the object actually changes
                 _items = Nothing
+                OnPropertyChanged("SalesItemId")
             End If
         End Set
     End Property
@@ -147,10 +147,10 @@ Public Class InventoryItemPanCount
             Not value Is Nothing AndAlso Not _salesItemDescription.Equals(value) _
             OrElse value Is Nothing AndAlso Not _salesItemDescription Is Nothing Then
                 _salesItemDescription = value
-                OnPropertyChanged("SalesItemDescription")
                 'Manually added code to enable the rule engine to work
                 'appropriately when the object actually changes
                 _items = Nothing
+                OnPropertyChanged("SalesItemDescription")
             End If
         End Set
     End Property
@@ -170,10 +170,10 @@ Public Class InventoryItemPanCount
             Not CObj(value) Is Nothing AndAlso Not _pieceCount.Equals(value) _
             OrElse CObj(value) Is Nothing AndAlso Not CObj(_pieceCount) Is Nothing Then
                 _pieceCount = value
-                OnPropertyChanged("PieceCount")
                 'Manually added code to enable the rule engine to work
                 'appropriately when the object actually changes
                 _items = Nothing
+                OnPropertyChanged("PieceCount")
             End If
         End Set
     End Property
@@ -191,10 +191,10 @@ Public Class InventoryItemPanCount
             Not value Is Nothing AndAlso Not _batchText.Equals(value) _
             OrElse value Is Nothing AndAlso Not _batchText Is Nothing Then
                 _batchText = value
-                OnPropertyChanged("BatchText")
                 'Manually added code to enable the rule engine to work
                 'appropriately when the object actually changes
                 _items = Nothing
+                OnPropertyChanged("BatchText")
             End If
         End Set
     End Property
@@ -214,10 +214,10 @@ Public Class InventoryItemPanCount
             Not value Is Nothing AndAlso Not _pieceCountCondition.Equals(value) _
             OrElse value Is Nothing AndAlso Not _pieceCountCondition Is Nothing Then
                 _pieceCountCondition = value
-                OnPropertyChanged("PieceCountCondition")
                 'Manually added code to enable the rule engine to work
                 'appropriately when the object actually changes
                 _items = Nothing
+                OnPropertyChanged("PieceCountCondition")
             End If
         End Set
     End Property

@@ -130,10 +130,10 @@ Namespace Inventory
             If (CObj(_inventoryItemProductRuleId) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _inventoryItemProductRuleId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_inventoryItemProductRuleId) Is Nothing) Then
                 ' set the value
                 _inventoryItemProductRuleId = value
-                ' notify the system that the info changed.
-                OnPropertyChanged("InventoryItemProductRuleId")
                 ' set the dictionary to dirty
                 _items = Nothing
+                ' notify the system that the info changed.
+                OnPropertyChanged("InventoryItemProductRuleId")
             End If
         End Set
     End Property
@@ -146,10 +146,10 @@ Namespace Inventory
             If (CObj(_itemId) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _itemId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_itemId) Is Nothing) Then
                 ' set the value
                 _itemId = value
-                ' notify the system that the info changed.
-                OnPropertyChanged("ItemId")
                 ' set the dictionary to dirty
                 _items = Nothing
+                ' notify the system that the info changed.
+                OnPropertyChanged("ItemId")
             End If
         End Set
     End Property
@@ -164,10 +164,10 @@ Namespace Inventory
             If (CObj(_conversionRate) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _conversionRate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_conversionRate) Is Nothing) Then
                 ' set the value
                 _conversionRate = value
-                ' notify the system that the info changed.
-                OnPropertyChanged("ConversionRate")
                 ' set the dictionary to dirty
                 _items = Nothing
+                ' notify the system that the info changed.
+                OnPropertyChanged("ConversionRate")
             End If
         End Set
     End Property
@@ -180,10 +180,10 @@ Namespace Inventory
             If (CObj(_pieceCountPerCase) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pieceCountPerCase.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pieceCountPerCase) Is Nothing) Then
                 ' set the value
                 _pieceCountPerCase = value
-                ' notify the system that the info changed.
-                OnPropertyChanged("PieceCountPerCase")
                 ' set the dictionary to dirty
                 _items = Nothing
+                ' notify the system that the info changed.
+                OnPropertyChanged("PieceCountPerCase")
             End If
         End Set
     End Property
@@ -199,10 +199,10 @@ Namespace Inventory
             If (_pieceCountPerCaseComments Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _pieceCountPerCaseComments.Equals(value)) OrElse (value Is Nothing AndAlso Not _pieceCountPerCaseComments Is Nothing) Then
                 ' set the value
                 _pieceCountPerCaseComments = value
-                ' notify the system that the info changed.
-                OnPropertyChanged("PieceCountPerCaseComments")
                 ' set the dictionary to dirty
                 _items = Nothing
+                ' notify the system that the info changed.
+                OnPropertyChanged("PieceCountPerCaseComments")
             End If
         End Set
     End Property
@@ -215,10 +215,10 @@ Namespace Inventory
             If (CObj(_cookCylceInMinutes) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _cookCylceInMinutes.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_cookCylceInMinutes) Is Nothing) Then
                 ' set the value
                 _cookCylceInMinutes = value
-                ' notify the system that the info changed.
-                OnPropertyChanged("CookCylceInMinutes")
                 ' set the dictionary to dirty
                 _items = Nothing
+                ' notify the system that the info changed.
+                OnPropertyChanged("CookCylceInMinutes")
             End If
         End Set
     End Property
@@ -231,10 +231,10 @@ Namespace Inventory
             If (_alias Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _alias.Equals(value)) OrElse (value Is Nothing AndAlso Not _alias Is Nothing) Then
                 ' set the value
                 _alias = value
-                ' notify the system that the info changed.
-                OnPropertyChanged("Alias")
                 ' set the dictionary to dirty
                 _items = Nothing
+                ' notify the system that the info changed.
+                OnPropertyChanged("Alias")
             End If
         End Set
     End Property
@@ -253,10 +253,10 @@ Namespace Inventory
             If (_panCounts Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _panCounts.Equals(value)) OrElse (value Is Nothing AndAlso Not _panCounts Is Nothing) Then
                 ' set the value
                 _panCounts = value
-                ' notify the system that the info changed.
-                OnPropertyChanged("PanCounts")
                 ' set the dictionary to dirty
                 _items = Nothing
+                ' notify the system that the info changed.
+                OnPropertyChanged("PanCounts")
             End If
         End Set
     End Property
@@ -269,10 +269,10 @@ Namespace Inventory
             If (CObj(_sortOrder) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _sortOrder.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_sortOrder) Is Nothing) Then
                 ' set the value
                 _sortOrder = value
-                ' notify the system that the info changed.
-                OnPropertyChanged("SortOrder")
                 ' set the dictionary to dirty
                 _items = Nothing
+                ' notify the system that the info changed.
+                OnPropertyChanged("SortOrder")
             End If
         End Set
     End Property
@@ -289,10 +289,10 @@ Namespace Inventory
             If (_displayColor Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _displayColor.Equals(value)) OrElse (value Is Nothing AndAlso Not _displayColor Is Nothing) Then
                 ' set the value
                 _displayColor = value
-                ' notify the system that the info changed.
-                OnPropertyChanged("DisplayColor")
                 ' set the dictionary to dirty
                 _items = Nothing
+                ' notify the system that the info changed.
+                OnPropertyChanged("DisplayColor")
             End If
         End Set
     End Property
@@ -305,10 +305,10 @@ Namespace Inventory
             If (CObj(_bulkPrepItem) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _bulkPrepItem.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_bulkPrepItem) Is Nothing) Then
                 ' set the value
                 _bulkPrepItem = value
-                ' notify the system that the info changed.
-                OnPropertyChanged("BulkPrepItem")
                 ' set the dictionary to dirty
                 _items = Nothing
+                ' notify the system that the info changed.
+                OnPropertyChanged("BulkPrepItem")
             End If
         End Set
     End Property
@@ -322,10 +322,10 @@ Namespace Inventory
             If (_generalComments Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _generalComments.Equals(value)) OrElse (value Is Nothing AndAlso Not _generalComments Is Nothing) Then
                 ' set the value
                 _generalComments = value
-                ' notify the system that the info changed.
-                OnPropertyChanged("GeneralComments")
                 ' set the dictionary to dirty
                 _items = Nothing
+                ' notify the system that the info changed.
+                OnPropertyChanged("GeneralComments")
             End If
         End Set
     End Property

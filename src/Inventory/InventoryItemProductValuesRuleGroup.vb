@@ -36,8 +36,8 @@ Public Class InventoryItemProductValuesRuleGroup
             ' not pass through here.
             If (_productValueRules Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _productValueRules.Equals(value)) OrElse (value Is Nothing AndAlso _productValueRules IsNot Nothing) Then
                 _productValueRules = value
-                Me.OnPropertyChanged("ProductValueRules")
                 _items = Nothing
+                Me.OnPropertyChanged("ProductValueRules")
             End If
         End Set
     End Property

@@ -26,10 +26,10 @@ Namespace Inventory
 				If CObj(_id) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse Not CObj(Value) Is Nothing AndAlso Not _id.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_id) Is Nothing Then
 					' value is changing to the Value.
 					_id = Value
-					MyBase.OnPropertyChanged("Id")
 					' Items holds boxed copies of the fields, so it must be rebuilt after every
 					' change or it keeps the old value.
 					_items = Nothing
+					MyBase.OnPropertyChanged("Id")
 				End If
 			End Set
 		End Property
@@ -43,8 +43,8 @@ Namespace Inventory
 				If CObj(_dayOfWeek) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse Not CObj(Value) Is Nothing AndAlso Not _dayOfWeek.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_dayOfWeek) Is Nothing Then
 					' value is changing to the Value.
 					_dayOfWeek = Value
-					MyBase.OnPropertyChanged("DayOfWeek")
 					_items = Nothing
+					MyBase.OnPropertyChanged("DayOfWeek")
 				End If
 			End Set
 		End Property
@@ -60,8 +60,8 @@ Namespace Inventory
 				If CObj(_startTime) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse Not CObj(Value) Is Nothing AndAlso Not _startTime.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_startTime) Is Nothing Then
 					' value is changing to the Value.
 					_startTime = Value
-					MyBase.OnPropertyChanged("StartTime")
 					_items = Nothing
+					MyBase.OnPropertyChanged("StartTime")
 				End If
 			End Set
 		End Property
@@ -75,8 +75,8 @@ Namespace Inventory
 				If CObj(_endTime) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse Not CObj(Value) Is Nothing AndAlso Not _endTime.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_endTime) Is Nothing Then
 					' value is changing to the Value.
 					_endTime = Value
-					MyBase.OnPropertyChanged("EndTime")
 					_items = Nothing
+					MyBase.OnPropertyChanged("EndTime")
 				End If
 			End Set
 		End Property
@@ -232,8 +232,8 @@ Namespace Inventory
 				If CObj(_id) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse Not CObj(Value) Is Nothing AndAlso Not _id.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_id) Is Nothing Then
 					' value is changing to the Value.
 					_id = Value
-					MyBase.OnPropertyChanged("Id")
 					_items = Nothing
+					MyBase.OnPropertyChanged("Id")
 				End If
 			End Set
 		End Property
@@ -249,8 +249,8 @@ Namespace Inventory
 				If _mealPeriodName Is Nothing AndAlso Not Value Is Nothing OrElse Not Value Is Nothing AndAlso Not _mealPeriodName.Equals(Value) OrElse Value Is Nothing AndAlso Not _mealPeriodName Is Nothing Then
 					' value is changing to the Value.
 					_mealPeriodName = Value
-					MyBase.OnPropertyChanged("MealPeriodName")
 					_items = Nothing
+					MyBase.OnPropertyChanged("MealPeriodName")
 				End If
 			End Set
 		End Property
@@ -266,8 +266,8 @@ Namespace Inventory
 				If _mealPeriodDetails Is Nothing AndAlso Not Value Is Nothing OrElse Not Value Is Nothing AndAlso Not _mealPeriodDetails.Equals(Value) OrElse Value Is Nothing AndAlso Not _mealPeriodDetails Is Nothing Then
 					' value is changing to the Value.
 					_mealPeriodDetails = Value
-					MyBase.OnPropertyChanged("MealPeriodDetails")
 					_items = Nothing
+					MyBase.OnPropertyChanged("MealPeriodDetails")
 				End If
 			End Set
 		End Property

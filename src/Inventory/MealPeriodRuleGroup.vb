@@ -36,8 +36,8 @@ Public Class MealPeriodRuleGroup
             ' changes raise no notification.
             If (_mealPeriodRules Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _mealPeriodRules.Equals(value)) OrElse (value Is Nothing AndAlso _mealPeriodRules IsNot Nothing) Then
                 _mealPeriodRules = value
-                Me.OnPropertyChanged("MealPeriodRules")
                 _items = Nothing
+                Me.OnPropertyChanged("MealPeriodRules")
             End If
         End Set
     End Property

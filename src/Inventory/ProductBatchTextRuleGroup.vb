@@ -28,9 +28,9 @@ Namespace Inventory
 				If _batchCounts Is Nothing AndAlso Not Value Is Nothing OrElse Not Value Is Nothing AndAlso Not _batchCounts.Equals(Value) OrElse Value Is Nothing AndAlso Not _batchCounts Is Nothing Then
 					' value is changing to the Value.
 					_batchCounts = Value
-					Me.OnPropertyChanged("BatchCounts")
 					' Clears the cached Items dictionary so the next read picks up the new list.
 					_items = Nothing
+					Me.OnPropertyChanged("BatchCounts")
 				End If
 			End Set
 		End Property

@@ -30,10 +30,10 @@ Namespace Inventory
 				If _intervalRules Is Nothing AndAlso Not Value Is Nothing OrElse Not Value Is Nothing AndAlso Not _intervalRules.Equals(Value) OrElse Value Is Nothing AndAlso Not _intervalRules Is Nothing Then
 					' value is changing to the Value.
 					_intervalRules = Value
-					Me.OnPropertyChanged("IntervalRules")
 					' Clears the cached Items dictionary so the next read rebuilds it from the new
 					' list.
 					_items = Nothing
+					Me.OnPropertyChanged("IntervalRules")
 				End If
 			End Set
 		End Property

@@ -86,10 +86,10 @@ Namespace Inventory
             If (CObj(_ruleId) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _ruleId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_ruleId) Is Nothing) Then
                 ' set the value
                 _ruleId = value
-                ' notify the system that the info changed.
-                OnPropertyChanged("RuleId")
                 ' set the dictionary to dirty
                 _items = Nothing
+                ' notify the system that the info changed.
+                OnPropertyChanged("RuleId")
             End If
         End Set
     End Property
@@ -102,10 +102,10 @@ Namespace Inventory
             If (CObj(_salesItemId) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _salesItemId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_salesItemId) Is Nothing) Then
                 ' set the value
                 _salesItemId = value
-                ' notify the system that the info changed.
-                OnPropertyChanged("SalesItemId")
                 ' set the dictionary to dirty
                 _items = Nothing
+                ' notify the system that the info changed.
+                OnPropertyChanged("SalesItemId")
             End If
         End Set
     End Property
@@ -118,10 +118,10 @@ Namespace Inventory
             If (CObj(_productItemId) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _productItemId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_productItemId) Is Nothing) Then
                 ' set the value
                 _productItemId = value
-                ' notify the system that the info changed.
-                OnPropertyChanged("ProductItemId")
                 ' set the dictionary to dirty
                 _items = Nothing
+                ' notify the system that the info changed.
+                OnPropertyChanged("ProductItemId")
             End If
         End Set
     End Property

@@ -82,10 +82,10 @@ Namespace Inventory
             If (_productItemMappings Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _productItemMappings.Equals(value)) OrElse (value Is Nothing AndAlso Not _productItemMappings Is Nothing) Then
                 ' set the value
                 _productItemMappings = value
-                ' notify the system that the info changed.
-                OnPropertyChanged("ProductItemMappings")
                 ' set the dictionary to dirty
                 _items = Nothing
+                ' notify the system that the info changed.
+                OnPropertyChanged("ProductItemMappings")
             End If
         End Set
     End Property

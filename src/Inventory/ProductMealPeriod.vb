@@ -27,10 +27,10 @@ Namespace Inventory
 				If CObj(_productRuleId) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse Not CObj(Value) Is Nothing AndAlso Not _productRuleId.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_productRuleId) Is Nothing Then
 					' value is changing to the Value.
 					_productRuleId = Value
-					MyBase.OnPropertyChanged("ProductRuleId")
 					' Items holds boxed copies of the Ids, so it must be rebuilt after every
 					' change.
 					_items = Nothing
+					MyBase.OnPropertyChanged("ProductRuleId")
 				End If
 			End Set
 		End Property
@@ -44,8 +44,8 @@ Namespace Inventory
 				If CObj(_mealPeriodId) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse Not CObj(Value) Is Nothing AndAlso Not _mealPeriodId.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso Not CObj(_mealPeriodId) Is Nothing Then
 					' value is changing to the Value.
 					_mealPeriodId = Value
-					MyBase.OnPropertyChanged("MealPeriodId")
 					_items = Nothing
+					MyBase.OnPropertyChanged("MealPeriodId")
 				End If
 			End Set
 		End Property
@@ -186,8 +186,8 @@ Namespace Inventory
 				If _productMealPeriods Is Nothing AndAlso Not Value Is Nothing OrElse Not Value Is Nothing AndAlso Not _productMealPeriods.Equals(Value) OrElse Value Is Nothing AndAlso Not _productMealPeriods Is Nothing Then
 					' value is changing to the Value.
 					_productMealPeriods = Value
-					Me.OnPropertyChanged("ProductMealPeriods")
 					_items = Nothing
+					Me.OnPropertyChanged("ProductMealPeriods")
 				End If
 			End Set
 		End Property

@@ -28,9 +28,9 @@ Namespace Inventory
 				If _preAssemblyValues Is Nothing AndAlso Not Value Is Nothing OrElse Not Value Is Nothing AndAlso Not _preAssemblyValues.Equals(Value) OrElse Value Is Nothing AndAlso Not _preAssemblyValues Is Nothing Then
 					' value is changing to the Value.
 					_preAssemblyValues = Value
-					Me.OnPropertyChanged("PreAssemblyValues")
 					' Clears the cached Items dictionary so the next read rebuilds it.
 					_items = Nothing
+					Me.OnPropertyChanged("PreAssemblyValues")
 				End If
 			End Set
 		End Property

@@ -83,12 +83,12 @@ Public Class RouteMappingRule
             Not CObj(value) Is Nothing AndAlso Not _routeRuleId.Equals(value) _
             OrElse CObj(value) Is Nothing AndAlso Not CObj(_routeRuleId) Is Nothing Then
                 _routeRuleId = value
-                ' _items is cleared after the event, so the next read of Items rebuilds with the
+                ' _items is cleared before the event, so the next read of Items rebuilds with the
                 ' new id instead of returning the cached one.
-                OnPropertyChanged("RouteRuleId")
                 'Manually added code to enable the rule engine to work
                 'appropriately when the object actually changes
                 _items = Nothing
+                OnPropertyChanged("RouteRuleId")
             End If
         End Set
     End Property
@@ -106,10 +106,10 @@ Public Class RouteMappingRule
             Not CObj(value) Is Nothing AndAlso Not _productItemId.Equals(value) _
             OrElse CObj(value) Is Nothing AndAlso Not CObj(_productItemId) Is Nothing Then
                 _productItemId = value
-                OnPropertyChanged("ProductItemId")
                 'Manually added code to enable the rule engine to work
                 'appropriately when the object actually changes
                 _items = Nothing
+                OnPropertyChanged("ProductItemId")
             End If
         End Set
     End Property

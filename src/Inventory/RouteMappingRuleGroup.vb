@@ -46,8 +46,8 @@ Namespace Inventory
 				' another list always raises the change and drops the cached Items.
 				If (_routeMappings Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _routeMappings.Equals(value)) OrElse (value Is Nothing AndAlso _routeMappings IsNot Nothing) Then
 					_routeMappings = value
-					OnPropertyChanged("RouteMappings")
 					_items = Nothing
+					OnPropertyChanged("RouteMappings")
 				End If
 			End Set
 		End Property

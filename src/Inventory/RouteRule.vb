@@ -65,8 +65,8 @@ Public Class RouteRule
         Set(ByVal value As Integer)
             If (CObj(_routeRuleId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _routeRuleId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_routeRuleId) IsNot Nothing) Then
                 _routeRuleId = value
-                OnPropertyChanged("RouteRuleId")
                 _items = Nothing
+                OnPropertyChanged("RouteRuleId")
             End If
         End Set
     End Property
@@ -78,8 +78,8 @@ Public Class RouteRule
         Set(ByVal value As String)
             If (_routeName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _routeName.Equals(value)) OrElse (value Is Nothing AndAlso _routeName IsNot Nothing) Then
                 _routeName = value
-                OnPropertyChanged("RouteName")
                 _items = Nothing
+                OnPropertyChanged("RouteName")
             End If
         End Set
     End Property

@@ -109,10 +109,10 @@ Public Class SafetyStockRule
             Not CObj(value) Is Nothing AndAlso Not _safetyStockRuleId.Equals(value) _
             OrElse CObj(value) Is Nothing AndAlso Not CObj(_safetyStockRuleId) Is Nothing Then
                 _safetyStockRuleId = value
-                OnPropertyChanged("SafetyStockRuleId")
                 'Manually added code to enable the rule engine to work
                 'appropriately when the object actually changes
                 _items = Nothing
+                OnPropertyChanged("SafetyStockRuleId")
             End If
         End Set
     End Property
@@ -132,10 +132,10 @@ Public Class SafetyStockRule
             Not value Is Nothing AndAlso Not _uPTCondition.Equals(value) _
             OrElse value Is Nothing AndAlso Not _uPTCondition Is Nothing Then
                 _uPTCondition = value
-                OnPropertyChanged("UPTCondition")
                 'Manually added code to enable the rule engine to work
                 'appropriately when the object actually changes
                 _items = Nothing
+                OnPropertyChanged("UPTCondition")
             End If
         End Set
     End Property
@@ -155,10 +155,10 @@ Public Class SafetyStockRule
             Not CObj(value) Is Nothing AndAlso Not _uPTQuantity.Equals(value) _
             OrElse CObj(value) Is Nothing AndAlso Not CObj(_uPTQuantity) Is Nothing Then
                 _uPTQuantity = value
-                OnPropertyChanged("UPTQuantity")
                 'Manually added code to enable the rule engine to work
                 'appropriately when the object actually changes
                 _items = Nothing
+                OnPropertyChanged("UPTQuantity")
             End If
         End Set
     End Property
@@ -177,10 +177,10 @@ Public Class SafetyStockRule
             Not CObj(value) Is Nothing AndAlso Not _safetyStockNumber.Equals(value) _
             OrElse CObj(value) Is Nothing AndAlso Not CObj(_safetyStockNumber) Is Nothing Then
                 _safetyStockNumber = value
-                OnPropertyChanged("SafetyStockNumber")
                 'Manually added code to enable the rule engine to work
                 'appropriately when the object actually changes
                 _items = Nothing
+                OnPropertyChanged("SafetyStockNumber")
             End If
         End Set
     End Property
@@ -198,10 +198,10 @@ Public Class SafetyStockRule
             Not value Is Nothing AndAlso Not _safetyStockUnit.Equals(value) _
             OrElse value Is Nothing AndAlso Not _safetyStockUnit Is Nothing Then
                 _safetyStockUnit = value
-                OnPropertyChanged("SafetyStockUnit")
                 'Manually added code to enable the rule engine to work
                 'appropriately when the object actually changes
                 _items = Nothing
+                OnPropertyChanged("SafetyStockUnit")
             End If
         End Set
     End Property

@@ -48,8 +48,8 @@ Namespace Inventory
                 ' rebuild with the new list.
                 If (_safetyStockRules Is Nothing AndAlso not value Is Nothing) OrElse (not value Is Nothing AndAlso Not _safetyStockRules.Equals(value)) OrElse (value Is Nothing AndAlso not _safetyStockRules Is Nothing) Then
                     _safetyStockRules = value
-                    OnPropertyChanged("SafetyStockRules")
-        			_items = Nothing
+                    _items = Nothing
+        			OnPropertyChanged("SafetyStockRules")
                 End If
             End Set
         End Property

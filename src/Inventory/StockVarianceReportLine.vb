@@ -85,11 +85,11 @@ Namespace Inventory
         ' so "uk" to "UK" counts as a change. Assigning the same text again raises nothing.
         If (_country Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _country.Equals(value)) OrElse (value Is Nothing AndAlso _country IsNot Nothing)) Then
           _country = value
-          OnPropertyChanged("Country")
-          ' Clears the cached Items snapshot so the next read rebuilds it. This runs after
-          ' OnPropertyChanged, so a handler that reads Items during the event still gets the old
+          ' Clears the cached Items snapshot so the next read rebuilds it. This runs before
+          ' OnPropertyChanged, so a handler that reads Items during the event gets the new
           ' values.
           _items = Nothing
+          OnPropertyChanged("Country")
         End If
       End Set
     End Property
@@ -100,8 +100,8 @@ Namespace Inventory
       Set(ByVal value As String)
         If (_state Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _state.Equals(value)) OrElse (value Is Nothing AndAlso _state IsNot Nothing)) Then
           _state = value
-          OnPropertyChanged("State")
           _items = Nothing
+          OnPropertyChanged("State")
         End If
       End Set
     End Property
@@ -112,8 +112,8 @@ Namespace Inventory
       Set(ByVal value As String)
         If (_area Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _area.Equals(value)) OrElse (value Is Nothing AndAlso _area IsNot Nothing)) Then
           _area = value
-          OnPropertyChanged("Area")
           _items = Nothing
+          OnPropertyChanged("Area")
         End If
       End Set
     End Property
@@ -124,8 +124,8 @@ Namespace Inventory
       Set(ByVal value As String)
         If (_entity Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _entity.Equals(value)) OrElse (value Is Nothing AndAlso _entity IsNot Nothing)) Then
           _entity = value
-          OnPropertyChanged("Entity")
           _items = Nothing
+          OnPropertyChanged("Entity")
         End If
       End Set
     End Property
@@ -136,8 +136,8 @@ Namespace Inventory
       Set(ByVal value As String)
         If (_reportLevel Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _reportLevel.Equals(value)) OrElse (value Is Nothing AndAlso _reportLevel IsNot Nothing)) Then
           _reportLevel = value
-          OnPropertyChanged("ReportLevel")
           _items = Nothing
+          OnPropertyChanged("ReportLevel")
         End If
       End Set
     End Property
@@ -151,10 +151,10 @@ Namespace Inventory
         ' also raises none, because Decimal.Equals compares value, not scale.
         If (CObj(_waste) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _waste.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_waste) IsNot Nothing)) Then
           _waste = value
-          OnPropertyChanged("Waste")
           ' Cleared for the same reason as in the string setters. Every numeric setter below
           ' follows this same pattern and ordering.
           _items = Nothing
+          OnPropertyChanged("Waste")
         End If
       End Set
     End Property
@@ -165,8 +165,8 @@ Namespace Inventory
       Set(ByVal value As Decimal)
         If (CObj(_variance) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _variance.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_variance) IsNot Nothing)) Then
           _variance = value
-          OnPropertyChanged("Variance")
           _items = Nothing
+          OnPropertyChanged("Variance")
         End If
       End Set
     End Property
@@ -177,8 +177,8 @@ Namespace Inventory
       Set(ByVal value As Decimal)
         If (CObj(_adjust_Amt) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _adjust_Amt.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_adjust_Amt) IsNot Nothing)) Then
           _adjust_Amt = value
-          OnPropertyChanged("Adjust_Amt")
           _items = Nothing
+          OnPropertyChanged("Adjust_Amt")
         End If
       End Set
     End Property
@@ -190,8 +190,8 @@ Namespace Inventory
       Set(ByVal value As Decimal)
         If (CObj(_sales) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _sales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_sales) IsNot Nothing)) Then
           _sales = value
-          OnPropertyChanged("Sales")
           _items = Nothing
+          OnPropertyChanged("Sales")
         End If
       End Set
     End Property
@@ -202,8 +202,8 @@ Namespace Inventory
       Set(ByVal value As Decimal)
         If (CObj(_salesPerc) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _salesPerc.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesPerc) IsNot Nothing)) Then
           _salesPerc = value
-          OnPropertyChanged("SalesPerc")
           _items = Nothing
+          OnPropertyChanged("SalesPerc")
         End If
       End Set
     End Property
@@ -214,8 +214,8 @@ Namespace Inventory
       Set(ByVal value As Decimal)
         If (CObj(_weekLastYear) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _weekLastYear.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_weekLastYear) IsNot Nothing)) Then
           _weekLastYear = value
-          OnPropertyChanged("WeekLastYear")
           _items = Nothing
+          OnPropertyChanged("WeekLastYear")
         End If
       End Set
     End Property
@@ -226,8 +226,8 @@ Namespace Inventory
       Set(ByVal value As Decimal)
         If (CObj(_weekLastYearVar) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _weekLastYearVar.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_weekLastYearVar) IsNot Nothing)) Then
           _weekLastYearVar = value
-          OnPropertyChanged("WeekLastYearVar")
           _items = Nothing
+          OnPropertyChanged("WeekLastYearVar")
         End If
       End Set
     End Property
@@ -238,8 +238,8 @@ Namespace Inventory
       Set(ByVal value As Decimal)
         If (CObj(_monthToDateWaste) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _monthToDateWaste.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_monthToDateWaste) IsNot Nothing)) Then
           _monthToDateWaste = value
-          OnPropertyChanged("MonthToDateWaste")
           _items = Nothing
+          OnPropertyChanged("MonthToDateWaste")
         End If
       End Set
     End Property
@@ -250,8 +250,8 @@ Namespace Inventory
       Set(ByVal value As Decimal)
         If (CObj(_monthToDateVariance) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _monthToDateVariance.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_monthToDateVariance) IsNot Nothing)) Then
           _monthToDateVariance = value
-          OnPropertyChanged("MonthToDateVariance")
           _items = Nothing
+          OnPropertyChanged("MonthToDateVariance")
         End If
       End Set
     End Property
@@ -263,8 +263,8 @@ Namespace Inventory
       Set(ByVal value As Decimal)
         If (CObj(_monthToDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _monthToDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_monthToDate) IsNot Nothing)) Then
           _monthToDate = value
-          OnPropertyChanged("MonthToDate")
           _items = Nothing
+          OnPropertyChanged("MonthToDate")
         End If
       End Set
     End Property
@@ -275,8 +275,8 @@ Namespace Inventory
       Set(ByVal value As Decimal)
         If (CObj(_salesMonthToDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _salesMonthToDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesMonthToDate) IsNot Nothing)) Then
           _salesMonthToDate = value
-          OnPropertyChanged("SalesMonthToDate")
           _items = Nothing
+          OnPropertyChanged("SalesMonthToDate")
         End If
       End Set
     End Property
@@ -287,8 +287,8 @@ Namespace Inventory
       Set(ByVal value As Decimal)
         If (CObj(_salesPercMonthToDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _salesPercMonthToDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesPercMonthToDate) IsNot Nothing)) Then
           _salesPercMonthToDate = value
-          OnPropertyChanged("SalesPercMonthToDate")
           _items = Nothing
+          OnPropertyChanged("SalesPercMonthToDate")
         End If
       End Set
     End Property
@@ -300,8 +300,8 @@ Namespace Inventory
       Set(ByVal value As Decimal)
         If (CObj(_lastYearMonthToDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _lastYearMonthToDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_lastYearMonthToDate) IsNot Nothing)) Then
           _lastYearMonthToDate = value
-          OnPropertyChanged("LastYearMonthToDate")
           _items = Nothing
+          OnPropertyChanged("LastYearMonthToDate")
         End If
       End Set
     End Property
@@ -313,8 +313,8 @@ Namespace Inventory
       Set(ByVal value As Decimal)
         If (CObj(_lastYearMonthVar) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _lastYearMonthVar.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_lastYearMonthVar) IsNot Nothing)) Then
           _lastYearMonthVar = value
-          OnPropertyChanged("LastYearMonthVar")
           _items = Nothing
+          OnPropertyChanged("LastYearMonthVar")
         End If
       End Set
     End Property
@@ -325,8 +325,8 @@ Namespace Inventory
       Set(ByVal value As Decimal)
         If (CObj(_yearToDateWaste) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _yearToDateWaste.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_yearToDateWaste) IsNot Nothing)) Then
           _yearToDateWaste = value
-          OnPropertyChanged("YearToDateWaste")
           _items = Nothing
+          OnPropertyChanged("YearToDateWaste")
         End If
       End Set
     End Property
@@ -337,8 +337,8 @@ Namespace Inventory
       Set(ByVal value As Decimal)
         If (CObj(_yearToDateVariance) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _yearToDateVariance.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_yearToDateVariance) IsNot Nothing)) Then
           _yearToDateVariance = value
-          OnPropertyChanged("YearToDateVariance")
           _items = Nothing
+          OnPropertyChanged("YearToDateVariance")
         End If
       End Set
     End Property
@@ -350,8 +350,8 @@ Namespace Inventory
       Set(ByVal value As Decimal)
         If (CObj(_yearToDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _yearToDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_yearToDate) IsNot Nothing)) Then
           _yearToDate = value
-          OnPropertyChanged("YearToDate")
           _items = Nothing
+          OnPropertyChanged("YearToDate")
         End If
       End Set
     End Property
@@ -362,8 +362,8 @@ Namespace Inventory
       Set(ByVal value As Decimal)
         If (CObj(_salesYearToDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _salesYearToDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesYearToDate) IsNot Nothing)) Then
           _salesYearToDate = value
-          OnPropertyChanged("SalesYearToDate")
           _items = Nothing
+          OnPropertyChanged("SalesYearToDate")
         End If
       End Set
     End Property
@@ -374,8 +374,8 @@ Namespace Inventory
       Set(ByVal value As Decimal)
         If (CObj(_salesPercYearToDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _salesPercYearToDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesPercYearToDate) IsNot Nothing)) Then
           _salesPercYearToDate = value
-          OnPropertyChanged("SalesPercYearToDate")
           _items = Nothing
+          OnPropertyChanged("SalesPercYearToDate")
         End If
       End Set
     End Property
@@ -387,8 +387,8 @@ Namespace Inventory
       Set(ByVal value As Decimal)
         If (CObj(_lastYearToDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _lastYearToDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_lastYearToDate) IsNot Nothing)) Then
           _lastYearToDate = value
-          OnPropertyChanged("LastYearToDate")
           _items = Nothing
+          OnPropertyChanged("LastYearToDate")
         End If
       End Set
     End Property
@@ -400,8 +400,8 @@ Namespace Inventory
       Set(ByVal value As Decimal)
         If (CObj(_lastYearVar) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _lastYearVar.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_lastYearVar) IsNot Nothing)) Then
           _lastYearVar = value
-          OnPropertyChanged("LastYearVar")
           _items = Nothing
+          OnPropertyChanged("LastYearVar")
         End If
       End Set
     End Property

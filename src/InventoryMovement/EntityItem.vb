@@ -32,10 +32,10 @@ Public Class EntityItem
 			' decides. Assigning the same value raises no notification.
 			If (CObj(_itemID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso (Not _itemID.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_itemID) IsNot Nothing)
 				_itemID = value
-				OnPropertyChanged("ItemID")
 				' Clearing the cache makes Items rebuild from the new field values on its next
 				' access.
 				_items = Nothing
+				OnPropertyChanged("ItemID")
 			End If
 		End Set
 	End Property
@@ -47,8 +47,8 @@ Public Class EntityItem
 		Set
 			If (CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso (Not _entityID.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing)
 				_entityID = value
-				OnPropertyChanged("EntityID")
 				_items = Nothing
+				OnPropertyChanged("EntityID")
 			End If
 		End Set
 	End Property
@@ -60,8 +60,8 @@ Public Class EntityItem
 		Set
 			If (CObj(_inventoryUnitCost) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso (Not _inventoryUnitCost.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_inventoryUnitCost) IsNot Nothing)
 				_inventoryUnitCost = value
-				OnPropertyChanged("InventoryUnitCost")
 				_items = Nothing
+				OnPropertyChanged("InventoryUnitCost")
 			End If
 		End Set
 	End Property
@@ -73,8 +73,8 @@ Public Class EntityItem
 		Set
 			If (CObj(_itemState) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso (Not _itemState.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_itemState) IsNot Nothing)
 				_itemState = value
-				OnPropertyChanged("ItemState")
 				_items = Nothing
+				OnPropertyChanged("ItemState")
 			End If
 		End Set
 	End Property
@@ -86,8 +86,8 @@ Public Class EntityItem
 		Set
 			If (CObj(_yieldCorrectionFactor) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso (Not _yieldCorrectionFactor.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_yieldCorrectionFactor) IsNot Nothing)
 				_yieldCorrectionFactor = value
-				OnPropertyChanged("YieldCorrectionFactor")
 				_items = Nothing
+				OnPropertyChanged("YieldCorrectionFactor")
 			End If
 		End Set
 	End Property

@@ -35,8 +35,8 @@ Public Class Item
 		Set
 			If (CObj(_itemID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso (Not _itemID.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_itemID) IsNot Nothing)
 				_itemID = value
-				OnPropertyChanged("ItemID")
 				_items = Nothing
+				OnPropertyChanged("ItemID")
 			End If
 		End Set
 	End Property
@@ -50,8 +50,8 @@ Public Class Item
 			' alone raises a notification. Going from Nothing to Nothing raises none.
 			If (_itemType Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso (Not _itemType.Equals(value))) OrElse (value Is Nothing AndAlso _itemType IsNot Nothing)
 				_itemType = value
-				OnPropertyChanged("ItemType")
 				_items = Nothing
+				OnPropertyChanged("ItemType")
 			End If
 		End Set
 	End Property
@@ -63,8 +63,8 @@ Public Class Item
 		Set
 			If (_inventoryUnit Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso (Not _inventoryUnit.Equals(value))) OrElse (value Is Nothing AndAlso _inventoryUnit IsNot Nothing)
 				_inventoryUnit = value
-				OnPropertyChanged("InventoryUnit")
 				_items = Nothing
+				OnPropertyChanged("InventoryUnit")
 			End If
 		End Set
 	End Property
@@ -76,8 +76,8 @@ Public Class Item
 		Set
 			If (_inventoryUpdateMethod Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso (Not _inventoryUpdateMethod.Equals(value))) OrElse (value Is Nothing AndAlso _inventoryUpdateMethod IsNot Nothing)
 				_inventoryUpdateMethod = value
-				OnPropertyChanged("InventoryUpdateMethod")
 				_items = Nothing
+				OnPropertyChanged("InventoryUpdateMethod")
 			End If
 		End Set
 	End Property
@@ -89,8 +89,8 @@ Public Class Item
 		Set
 			If (_description Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso (Not _description.Equals(value))) OrElse (value Is Nothing AndAlso _description IsNot Nothing)
 				_description = value
-				OnPropertyChanged("Description")
 				_items = Nothing
+				OnPropertyChanged("Description")
 			End If
 		End Set
 	End Property
@@ -102,8 +102,8 @@ Public Class Item
 		Set
 			If (CObj(_bOMQty) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso (Not _bOMQty.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_bOMQty) IsNot Nothing)
 				_bOMQty = value
-				OnPropertyChanged("BOMQty")
 				_items = Nothing
+				OnPropertyChanged("BOMQty")
 			End If
 		End Set
 	End Property
@@ -115,8 +115,8 @@ Public Class Item
 		Set
 			If (CObj(_ingredientTypeID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso (Not _ingredientTypeID.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_ingredientTypeID) IsNot Nothing)
 				_ingredientTypeID = value
-				OnPropertyChanged("IngredientTypeID")
 				_items = Nothing
+				OnPropertyChanged("IngredientTypeID")
 			End If
 		End Set
 	End Property

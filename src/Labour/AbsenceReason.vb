@@ -28,10 +28,10 @@ Namespace Labour
 						((Not (CObj(Value) Is Nothing)) AndAlso (Not _absenceReasonID.Equals(Value))) OrElse _
 						((CObj(Value) Is Nothing) AndAlso (Not CObj(_absenceReasonID) Is Nothing)) Then
 					_absenceReasonID = Value
-					OnPropertyChanged("AbsenceReasonID")
 					' Clearing the cache makes the next Items read rebuild from the current
 					' fields. Every setter must do this, or Items goes stale.
 					_items = Nothing
+					OnPropertyChanged("AbsenceReasonID")
 				End If
 			End Set
 		End Property
@@ -52,8 +52,8 @@ Namespace Labour
 						((Not (Value Is Nothing)) AndAlso (Not _absenceReason.Equals(Value))) OrElse _
 						((Value Is Nothing) AndAlso (Not _absenceReason Is Nothing)) Then
 					_absenceReason = Value
-					OnPropertyChanged("AbsenceReason")
 					_items = Nothing
+					OnPropertyChanged("AbsenceReason")
 				End If
 			End Set
 		End Property
@@ -72,8 +72,8 @@ Namespace Labour
 						((Not (Value Is Nothing)) AndAlso (Not _exportCode.Equals(Value))) OrElse _
 						((Value Is Nothing) AndAlso (Not _exportCode Is Nothing)) Then
 					_exportCode = Value
-					OnPropertyChanged("ExportCode")
 					_items = Nothing
+					OnPropertyChanged("ExportCode")
 				End If
 			End Set
 		End Property
@@ -92,8 +92,8 @@ Namespace Labour
 						((Not (CObj(Value) Is Nothing)) AndAlso (Not _isPaid.Equals(Value))) OrElse _
 						((CObj(Value) Is Nothing) AndAlso (Not CObj(_isPaid) Is Nothing)) Then
 					_isPaid = Value
-					OnPropertyChanged("IsPaid")
 					_items = Nothing
+					OnPropertyChanged("IsPaid")
 				End If
 			End Set
 		End Property
@@ -112,8 +112,8 @@ Namespace Labour
 						((Not (CObj(Value) Is Nothing)) AndAlso (Not _displayInScheduler.Equals(Value))) OrElse _
 						((CObj(Value) Is Nothing) AndAlso (Not CObj(_displayInScheduler) Is Nothing)) Then
 					_displayInScheduler = Value
-					OnPropertyChanged("DisplayInScheduler")
 					_items = Nothing
+					OnPropertyChanged("DisplayInScheduler")
 				End If
 			End Set
 		End Property
@@ -134,8 +134,8 @@ Namespace Labour
 				If _absenceReasonType Is Nothing AndAlso Not Value Is Nothing OrElse _
 						Not _absenceReasonType Is Nothing AndAlso Not _absenceReasonType.Equals(Value) Then
 					_absenceReasonType = Value
-					OnPropertyChanged("AbsenceReasonType")
 					_items = Nothing
+					OnPropertyChanged("AbsenceReasonType")
 				End If
 			End Set
 		End Property
@@ -154,8 +154,8 @@ Namespace Labour
 						((Not (CObj(Value) Is Nothing)) AndAlso (Not _laborVersionType.Equals(Value))) OrElse _
 						((CObj(Value) Is Nothing) AndAlso (Not CObj(_laborVersionType) Is Nothing)) Then
 					_laborVersionType = Value
-					OnPropertyChanged("LaborVersionType")
 					_items = Nothing
+					OnPropertyChanged("LaborVersionType")
 				End If
 			End Set
 		End Property

@@ -52,8 +52,8 @@ Namespace Labour
                CObj(value) Is Nothing AndAlso Not CObj(_payRoundingInterval) Is Nothing Then
 
                _payRoundingInterval = value
-               OnPropertyChanged("PayRoundingInterval")
                _items = Nothing
+               OnPropertyChanged("PayRoundingInterval")
 
             End If
 
@@ -75,8 +75,8 @@ Namespace Labour
                CObj(value) Is Nothing AndAlso Not CObj(_payRoundingLimit) Is Nothing Then
 
                _payRoundingLimit = value
-               OnPropertyChanged("PayRoundingLimit")
                _items = Nothing
+               OnPropertyChanged("PayRoundingLimit")
 
             End If
 
@@ -95,8 +95,8 @@ Namespace Labour
                CObj(value) Is Nothing AndAlso Not CObj(_tradingDayLinking) Is Nothing Then
 
                _tradingDayLinking = value
-               OnPropertyChanged("TradingDayLinking")
                _items = Nothing
+               OnPropertyChanged("TradingDayLinking")
 
             End If
 
@@ -115,8 +115,8 @@ Namespace Labour
                CObj(value) Is Nothing AndAlso Not CObj(_tradingDayShiftThreshold) Is Nothing Then
 
                _tradingDayShiftThreshold = value
-               OnPropertyChanged("TradingDayShiftThreshold")
                _items = Nothing
+               OnPropertyChanged("TradingDayShiftThreshold")
 
             End If
 
@@ -135,8 +135,8 @@ Namespace Labour
                CObj(value) Is Nothing AndAlso Not CObj(_maxLeaveHoursPerDay) Is Nothing Then
 
                _maxLeaveHoursPerDay = value
-               OnPropertyChanged("MaxLeaveHoursPerDay")
                _items = Nothing
+               OnPropertyChanged("MaxLeaveHoursPerDay")
 
             End If
 
@@ -154,8 +154,8 @@ Namespace Labour
                CObj(value) Is Nothing AndAlso Not CObj(_reportingShowScheduledShiftsInAttendanceReport) Is Nothing Then
 
                _reportingShowScheduledShiftsInAttendanceReport = value
-               OnPropertyChanged("ReportingShowScheduledShiftsInAttendanceReport")
                _items = Nothing
+               OnPropertyChanged("ReportingShowScheduledShiftsInAttendanceReport")
 
             End If
 

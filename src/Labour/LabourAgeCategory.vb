@@ -57,10 +57,10 @@ Namespace Labour
             Set(ByVal value As Int32)
                 If _labourAgeCategoryID <> value Then
                     _labourAgeCategoryID = value
-                    OnPropertyChanged("LabourAgeCategoryID")
                     ' Setters drop the cached Items dictionary so that its next read rebuilds it
                     ' from the current fields.
                     _items = Nothing
+                    OnPropertyChanged("LabourAgeCategoryID")
                 End If
             End Set
         End Property
@@ -76,8 +76,8 @@ Namespace Labour
                 ' field.
                 If (_category Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _category.Equals(value)) OrElse (value Is Nothing AndAlso _category IsNot Nothing) Then
                     _category = value
-                    OnPropertyChanged("Category")
                     _items = Nothing
+                    OnPropertyChanged("Category")
                 End If
             End Set
         End Property
@@ -89,8 +89,8 @@ Namespace Labour
             Set(ByVal value As Int32)
                 If _fromAge <> value Then
                     _fromAge = value
-                    OnPropertyChanged("FromAge")
                     _items = Nothing
+                    OnPropertyChanged("FromAge")
                 End If
             End Set
         End Property
@@ -102,8 +102,8 @@ Namespace Labour
             Set(ByVal value As Int32)
                 If _toAge <> value Then
                     _toAge = value
-                    OnPropertyChanged("ToAge")
                     _items = Nothing
+                    OnPropertyChanged("ToAge")
                 End If
             End Set
         End Property
@@ -116,8 +116,8 @@ Namespace Labour
             Set(ByVal value As String)
                 If (_foregroundColour Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _foregroundColour.Equals(value)) OrElse (value Is Nothing AndAlso _foregroundColour IsNot Nothing) Then
                     _foregroundColour = value
-                    OnPropertyChanged("ForegroundColour")
                     _items = Nothing
+                    OnPropertyChanged("ForegroundColour")
                 End If
             End Set
         End Property
@@ -130,8 +130,8 @@ Namespace Labour
             Set(ByVal value As String)
                 If (_backgroundColour Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _backgroundColour.Equals(value)) OrElse (value Is Nothing AndAlso _backgroundColour IsNot Nothing) Then
                     _backgroundColour = value
-                    OnPropertyChanged("BackgroundColour")
                     _items = Nothing
+                    OnPropertyChanged("BackgroundColour")
                 End If
             End Set
         End Property

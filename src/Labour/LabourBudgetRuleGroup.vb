@@ -37,8 +37,8 @@ Namespace Labour
         ' decides this test.
         If (CObj(Me._fixed) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._fixed.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(Me._fixed) Is Nothing) Then
           _fixed = value
-          OnPropertyChanged("Fixed")
           _items = Nothing
+          OnPropertyChanged("Fixed")
         End If
       End Set
     End Property
@@ -53,8 +53,8 @@ Namespace Labour
         ' Double.Equals treats NaN as equal to NaN, so setting NaN over NaN raises no event.
         If (CObj(Me._fixedValue) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._fixedValue.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(Me._fixedValue) Is Nothing) Then
           _fixedValue = value
-          OnPropertyChanged("FixedValue")
           _items = Nothing
+          OnPropertyChanged("FixedValue")
         End If
       End Set
     End Property

@@ -53,10 +53,10 @@ Namespace Labour
             Set(ByVal value As Integer)
                 If _userEventID <> value Then
                     _userEventID = value
-                    MyBase.OnPropertyChanged("UserEventID")
                     ' Drops the cached Items dictionary so the next read rebuilds it from the
                     ' fields. Every setter must do this, or Items would report stale values.
                     _items = Nothing
+                    MyBase.OnPropertyChanged("UserEventID")
                 End If
             End Set
         End Property
@@ -67,8 +67,8 @@ Namespace Labour
             Set(ByVal value As Long)
                 If _userID <> value Then
                     _userID = value
-                    MyBase.OnPropertyChanged("UserID")
                     _items = Nothing
+                    MyBase.OnPropertyChanged("UserID")
                 End If
             End Set
         End Property
@@ -79,8 +79,8 @@ Namespace Labour
             Set(ByVal value As DateTime)
                 If _eventDateTime <> value Then
                     _eventDateTime = value
-                    MyBase.OnPropertyChanged("EventDateTime")
                     _items = Nothing
+                    MyBase.OnPropertyChanged("EventDateTime")
                 End If
             End Set
         End Property
@@ -91,8 +91,8 @@ Namespace Labour
             Set(ByVal value As Short)
                 If _eventEnum <> value Then
                     _eventEnum = value
-                    MyBase.OnPropertyChanged("EventEnum")
                     _items = Nothing
+                    MyBase.OnPropertyChanged("EventEnum")
                 End If
             End Set
         End Property
@@ -107,8 +107,8 @@ Namespace Labour
                 ' as a change.
                 If (_byUserFullName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _byUserFullName.Equals(value)) OrElse (value Is Nothing AndAlso _byUserFullName IsNot Nothing) Then
                     _byUserFullName = value
-                    MyBase.OnPropertyChanged("ByUserFullName")
                     _items = Nothing
+                    MyBase.OnPropertyChanged("ByUserFullName")
                 End If
             End Set
         End Property
@@ -318,8 +318,8 @@ Namespace Labour
             Set(ByVal value As Long)
                 If _labourPayAllocationStatusId <> value Then
                     _labourPayAllocationStatusId = value
-                    MyBase.OnPropertyChanged("LabourPayAllocationStatusId")
                     _items = Nothing
+                    MyBase.OnPropertyChanged("LabourPayAllocationStatusId")
                 End If
             End Set
         End Property
@@ -330,8 +330,8 @@ Namespace Labour
             Set(ByVal value As Long)
                 If _entityId <> value Then
                     _entityId = value
-                    MyBase.OnPropertyChanged("EntityId")
                     _items = Nothing
+                    MyBase.OnPropertyChanged("EntityId")
                 End If
             End Set
         End Property
@@ -342,8 +342,8 @@ Namespace Labour
             Set(ByVal value As Integer)
                 If _payAllocationStatus <> value Then
                     _payAllocationStatus = value
-                    MyBase.OnPropertyChanged("PayAllocationStatus")
                     _items = Nothing
+                    MyBase.OnPropertyChanged("PayAllocationStatus")
                 End If
             End Set
         End Property
@@ -354,8 +354,8 @@ Namespace Labour
             Set(ByVal value As Integer)
                 If _jobID <> value Then
                     _jobID = value
-                    MyBase.OnPropertyChanged("JobID")
                     _items = Nothing
+                    MyBase.OnPropertyChanged("JobID")
                 End If
             End Set
         End Property
@@ -366,8 +366,8 @@ Namespace Labour
             Set(ByVal value As DateTime)
                 If _processTime <> value Then
                     _processTime = value
-                    MyBase.OnPropertyChanged("ProcessTime")
                     _items = Nothing
+                    MyBase.OnPropertyChanged("ProcessTime")
                 End If
             End Set
         End Property
@@ -725,8 +725,8 @@ Namespace Labour
             Set(ByVal value As Byte)
                 If _failedLogonAttempts <> value Then
                     _failedLogonAttempts = value
-                    MyBase.OnPropertyChanged("FailedLogonAttempts")
                     _items = Nothing
+                    MyBase.OnPropertyChanged("FailedLogonAttempts")
                 End If
             End Set
         End Property
@@ -737,8 +737,8 @@ Namespace Labour
             Set(ByVal value As Boolean)
                 If _logonDisabled <> value Then
                     _logonDisabled = value
-                    MyBase.OnPropertyChanged("LogonDisabled")
                     _items = Nothing
+                    MyBase.OnPropertyChanged("LogonDisabled")
                 End If
             End Set
         End Property

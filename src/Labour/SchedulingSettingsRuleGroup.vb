@@ -47,8 +47,8 @@ Namespace Labour
                CObj(value) Is Nothing AndAlso Not CObj(_scheduleTimeframe) Is Nothing Then
 
                _scheduleTimeframe = value
-               OnPropertyChanged("ScheduleTimeframe")
                _items = Nothing
+               OnPropertyChanged("ScheduleTimeframe")
 
             End If
 
@@ -67,8 +67,8 @@ Namespace Labour
                CObj(value) Is Nothing AndAlso Not CObj(_scheduleDeadlineDays) Is Nothing Then
 
                _scheduleDeadlineDays = value
-               OnPropertyChanged("ScheduleDeadlineDays")
                _items = Nothing
+               OnPropertyChanged("ScheduleDeadlineDays")
 
             End If
 
@@ -87,8 +87,8 @@ Namespace Labour
                CObj(value) Is Nothing AndAlso Not CObj(_scheduleHorizonForward) Is Nothing Then
 
                _scheduleHorizonForward = value
-               OnPropertyChanged("ScheduleHorizonForward")
                _items = Nothing
+               OnPropertyChanged("ScheduleHorizonForward")
 
             End If
 
@@ -107,8 +107,8 @@ Namespace Labour
                CObj(value) Is Nothing AndAlso Not CObj(_scheduleHorizonBack) Is Nothing Then
 
                _scheduleHorizonBack = value
-               OnPropertyChanged("ScheduleHorizonBack")
                _items = Nothing
+               OnPropertyChanged("ScheduleHorizonBack")
 
             End If
 
@@ -131,8 +131,8 @@ Namespace Labour
                CObj(value) Is Nothing AndAlso Not CObj(_maxShiftSizeMinutes) Is Nothing Then
 
                _maxShiftSizeMinutes = value
-               OnPropertyChanged("MaxShiftSizeMinutes")
                _items = Nothing
+               OnPropertyChanged("MaxShiftSizeMinutes")
 
             End If
 
@@ -151,8 +151,8 @@ Namespace Labour
                CObj(value) Is Nothing AndAlso Not CObj(_minShiftSizeMinutes) Is Nothing Then
 
                _minShiftSizeMinutes = value
-               OnPropertyChanged("MinShiftSizeMinutes")
                _items = Nothing
+               OnPropertyChanged("MinShiftSizeMinutes")
 
             End If
 
@@ -171,8 +171,8 @@ Namespace Labour
                CObj(value) Is Nothing AndAlso Not CObj(_maxGapSizeMinutes) Is Nothing Then
 
                _maxGapSizeMinutes = value
-               OnPropertyChanged("MaxGapSizeMinutes")
                _items = Nothing
+               OnPropertyChanged("MaxGapSizeMinutes")
 
             End If
 

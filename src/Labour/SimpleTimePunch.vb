@@ -152,8 +152,8 @@ Public Class SimpleTimePunch
             ' Items rebuilds the snapshot.
             If Not _entityId = Value Then
                 _entityId = Value
-                OnPropertyChanged("EntityId")
                 _items = Nothing
+                OnPropertyChanged("EntityId")
             End If
 
         End Set
@@ -175,8 +175,8 @@ Public Class SimpleTimePunch
             ' a non-Nothing _user. The same pattern is used for Employee and Attendance.
             If (_user Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _user.Equals(CType(Value, Object))) OrElse (Value Is Nothing AndAlso _user IsNot Nothing) Then
                 _user = Value
-                OnPropertyChanged("User")
                 _items = Nothing
+                OnPropertyChanged("User")
             End If
 
         End Set
@@ -196,8 +196,8 @@ Public Class SimpleTimePunch
 
             If (_employee Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _employee.Equals(CType(Value, Object))) OrElse (Value Is Nothing AndAlso _employee IsNot Nothing) Then
                 _employee = Value
-                OnPropertyChanged("Employee")
                 _items = Nothing
+                OnPropertyChanged("Employee")
             End If
 
         End Set
@@ -216,8 +216,8 @@ Public Class SimpleTimePunch
 
             If (_attendance Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _attendance.Equals(CType(Value, Object))) OrElse (Value Is Nothing AndAlso _attendance IsNot Nothing) Then
                 _attendance = Value
-                OnPropertyChanged("Attendance")
                 _items = Nothing
+                OnPropertyChanged("Attendance")
             End If
 
         End Set
@@ -236,8 +236,8 @@ Public Class SimpleTimePunch
 
             If Not _time = Value Then
                 _time = Value
-                OnPropertyChanged("Time")
                 _items = Nothing
+                OnPropertyChanged("Time")
             End If
 
         End Set
@@ -258,8 +258,8 @@ Public Class SimpleTimePunch
             ' value comparison.
             If Not CType(_type, Object).Equals(Value) Then
                 _type = Value
-                OnPropertyChanged("Type")
                 _items = Nothing
+                OnPropertyChanged("Type")
             End If
 
         End Set
@@ -278,8 +278,8 @@ Public Class SimpleTimePunch
 
             If Not _jobId = Value Then
                 _jobId = Value
-                OnPropertyChanged("JobId")
                 _items = Nothing
+                OnPropertyChanged("JobId")
             End If
 
         End Set
@@ -295,8 +295,8 @@ Public Class SimpleTimePunch
 
             If Not _currentBreakLength = Value Then
                 _currentBreakLength = Value
-                OnPropertyChanged("CurrentBreakLength")
                 _items = Nothing
+                OnPropertyChanged("CurrentBreakLength")
             End If
 
         End Set
@@ -312,8 +312,8 @@ Public Class SimpleTimePunch
 
             If Not _labourDay = Value Then
                 _labourDay = Value
-                OnPropertyChanged("labourDay")
                 _items = Nothing
+                OnPropertyChanged("labourDay")
             End If
 
         End Set

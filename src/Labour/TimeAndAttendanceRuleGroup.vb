@@ -18,8 +18,8 @@ Namespace Labour
         ' can decide this test.
         If (CObj(Me._useVicinity) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._useVicinity.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(Me._useVicinity) Is Nothing) Then
           _useVicinity = value
-          OnPropertyChanged("UseVicinity")
           _items = Nothing
+          OnPropertyChanged("UseVicinity")
         End If
       End Set
     End Property
@@ -36,8 +36,8 @@ Namespace Labour
       Set(ByVal value As Integer)
         If (CObj(Me._vicinityMinutes) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._vicinityMinutes.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(Me._vicinityMinutes) Is Nothing) Then
           _vicinityMinutes = value
-          OnPropertyChanged("VicinityMinutes")
           _items = Nothing
+          OnPropertyChanged("VicinityMinutes")
         End If
       End Set
     End Property

@@ -174,8 +174,8 @@ Public Class TimePunchValidator
             ' The cast to EntityBase picks that type's Equals for the comparison.
             If (_ruleset Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not CType(_ruleset, EntityBase).Equals(CType(Value, Object))) OrElse (Value Is Nothing AndAlso _ruleset IsNot Nothing) Then
                 _ruleset = Value
-                OnPropertyChanged("Ruleset")
                 _items = Nothing
+                OnPropertyChanged("Ruleset")
             End If
 
         End Set
@@ -194,8 +194,8 @@ Public Class TimePunchValidator
 
             If (_scheduleInfo Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _scheduleInfo.Equals(CType(Value, Object))) OrElse (Value Is Nothing AndAlso _scheduleInfo IsNot Nothing) Then
                 _scheduleInfo = Value
-                OnPropertyChanged("ScheduleInfo")
                 _items = Nothing
+                OnPropertyChanged("ScheduleInfo")
             End If
 
         End Set
@@ -211,8 +211,8 @@ Public Class TimePunchValidator
 
             If Not _labourVersion = Value Then
                 _labourVersion = Value
-                OnPropertyChanged("LabourVersion")
                 _items = Nothing
+                OnPropertyChanged("LabourVersion")
             End If
 
         End Set

@@ -52,10 +52,10 @@ Namespace Labour
         End If
         If isChanged Then
           _minimumHourlyWageForTippedEmployees = value
-          OnPropertyChanged("MinimumHourlyWageForTippedEmployees")
           ' Clearing the cache makes the next Items read rebuild the dictionary from the new
           ' value. Without this, Items would go on reporting the old value.
           _items = Nothing
+          OnPropertyChanged("MinimumHourlyWageForTippedEmployees")
         End If
       End Set
     End Property
@@ -86,8 +86,8 @@ Namespace Labour
         End If
         If isChanged Then
           _tipDefinitionMonthly = value
-          OnPropertyChanged("TipDefinitionMonthly")
           _items = Nothing
+          OnPropertyChanged("TipDefinitionMonthly")
         End If
       End Set
     End Property
@@ -118,8 +118,8 @@ Namespace Labour
         End If
         If isChanged Then
           _tipDefinitionWeekly = value
-          OnPropertyChanged("TipDefinitionWeekly")
           _items = Nothing
+          OnPropertyChanged("TipDefinitionWeekly")
         End If
       End Set
     End Property
@@ -150,8 +150,8 @@ Namespace Labour
         End If
         If isChanged Then
           _tipDefinitionDaily = value
-          OnPropertyChanged("TipDefinitionDaily")
           _items = Nothing
+          OnPropertyChanged("TipDefinitionDaily")
         End If
       End Set
     End Property
@@ -182,8 +182,8 @@ Namespace Labour
         End If
         If isChanged Then
           _maximumTipCreditAllowed = value
-          OnPropertyChanged("MaximumTipCreditAllowed")
           _items = Nothing
+          OnPropertyChanged("MaximumTipCreditAllowed")
         End If
       End Set
     End Property
@@ -198,8 +198,8 @@ Namespace Labour
         ' Nothing, as for an Enum, it reduces to Not _tipCreditUnit.Equals(value).
         If (CObj(Me._tipCreditUnit) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._tipCreditUnit.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(Me._tipCreditUnit) Is Nothing) Then
           _tipCreditUnit = value
-          OnPropertyChanged("TipCreditUnit")
           _items = Nothing
+          OnPropertyChanged("TipCreditUnit")
         End If
       End Set
     End Property

@@ -145,9 +145,9 @@ Public Class LoyaltyMonthlyBenefitScheme
                 (Value IsNot Nothing AndAlso Not _schemeLevel.Equals(Value)) OrElse _
                 Value Is Nothing AndAlso _schemeLevel IsNot Nothing Then
                 _schemeLevel = Value
-                OnPropertyChanged("SchemeLevel")
                 ' Drops the cached Items so that the next read rebuilds it with the new value.
                 _items = Nothing
+                OnPropertyChanged("SchemeLevel")
             End If
         End Set
     End Property
@@ -166,8 +166,8 @@ Public Class LoyaltyMonthlyBenefitScheme
                 (Value IsNot Nothing AndAlso Not _rewardTop.Equals(Value)) OrElse _
                 Value Is Nothing AndAlso _rewardTop IsNot Nothing Then
                 _rewardTop = Value
-                OnPropertyChanged("RewardTop")
                 _items = Nothing
+                OnPropertyChanged("RewardTop")
             End If
         End Set
     End Property
@@ -186,8 +186,8 @@ Public Class LoyaltyMonthlyBenefitScheme
                 (Value IsNot Nothing AndAlso Not _reward.Equals(Value)) OrElse _
                 Value Is Nothing AndAlso _reward IsNot Nothing Then
                 _reward = Value
-                OnPropertyChanged("Reward")
                 _items = Nothing
+                OnPropertyChanged("Reward")
             End If
         End Set
     End Property
@@ -210,8 +210,8 @@ Public Class LoyaltyMonthlyBenefitScheme
                 (CObj(Value) IsNot Nothing AndAlso Not _couponsToBeRedeemed.Equals(Value)) OrElse _
                 CObj(Value) Is Nothing AndAlso CObj(_couponsToBeRedeemed) IsNot Nothing Then
                 _couponsToBeRedeemed = Value
-                OnPropertyChanged("CouponsToBeRedeemed")
                 _items = Nothing
+                OnPropertyChanged("CouponsToBeRedeemed")
             End If
         End Set
     End Property
@@ -233,8 +233,8 @@ Public Class LoyaltyMonthlyBenefitScheme
                 (CObj(Value) IsNot Nothing AndAlso Not _rewardsEarned.Equals(Value)) OrElse _
                 CObj(Value) Is Nothing AndAlso CObj(_rewardsEarned) IsNot Nothing Then
                 _rewardsEarned = Value
-                OnPropertyChanged("RewardsEarned")
                 _items = Nothing
+                OnPropertyChanged("RewardsEarned")
             End If
         End Set
     End Property
@@ -253,8 +253,8 @@ Public Class LoyaltyMonthlyBenefitScheme
                 (CObj(Value) IsNot Nothing AndAlso Not _rewardsExpired.Equals(Value)) OrElse _
                 CObj(Value) Is Nothing AndAlso CObj(_rewardsExpired) IsNot Nothing Then
                 _rewardsExpired = Value
-                OnPropertyChanged("RewardsExpired")
                 _items = Nothing
+                OnPropertyChanged("RewardsExpired")
             End If
         End Set
     End Property
@@ -273,8 +273,8 @@ Public Class LoyaltyMonthlyBenefitScheme
                 (CObj(Value) IsNot Nothing AndAlso Not _rewardsRedeemed.Equals(Value)) OrElse _
                 CObj(Value) Is Nothing AndAlso CObj(_rewardsRedeemed) IsNot Nothing Then
                 _rewardsRedeemed = Value
-                OnPropertyChanged("RewardsRedeemed")
                 _items = Nothing
+                OnPropertyChanged("RewardsRedeemed")
             End If
         End Set
     End Property

@@ -32,8 +32,8 @@ Namespace Loyalty
                 ' from the new value.
                 If _fiscalYear Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _fiscalYear.Equals(value)) OrElse (value Is Nothing AndAlso _fiscalYear IsNot Nothing) Then
                     _fiscalYear = value
-                    MyBase.OnPropertyChanged("FiscalYear")
                     _items = Nothing
+                    MyBase.OnPropertyChanged("FiscalYear")
                 End If
             End Set
         End Property
@@ -47,8 +47,8 @@ Namespace Loyalty
             Set(ByVal value As String)
                 If _fiscalQuarter Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _fiscalQuarter.Equals(value)) OrElse (value Is Nothing AndAlso _fiscalQuarter IsNot Nothing) Then
                     _fiscalQuarter = value
-                    MyBase.OnPropertyChanged("FiscalQuarter")
                     _items = Nothing
+                    MyBase.OnPropertyChanged("FiscalQuarter")
                 End If
             End Set
         End Property
@@ -62,8 +62,8 @@ Namespace Loyalty
             Set(ByVal value As String)
                 If _fiscalYPWD Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _fiscalYPWD.Equals(value)) OrElse (value Is Nothing AndAlso _fiscalYPWD IsNot Nothing) Then
                     _fiscalYPWD = value
-                    MyBase.OnPropertyChanged("FiscalYPWD")
                     _items = Nothing
+                    MyBase.OnPropertyChanged("FiscalYPWD")
                 End If
             End Set
         End Property
@@ -79,8 +79,8 @@ Namespace Loyalty
                 ' equal date raises no event and keeps the cached Items.
                 If CObj(_asOfDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _asOfDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_asOfDate) IsNot Nothing) Then
                     _asOfDate = value
-                    MyBase.OnPropertyChanged("AsOfDate")
                     _items = Nothing
+                    MyBase.OnPropertyChanged("AsOfDate")
                 End If
             End Set
         End Property
@@ -96,8 +96,8 @@ Namespace Loyalty
                 ' same holds for every Long setter below.
                 If CObj(_loyaltyRewardsEarned) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _loyaltyRewardsEarned.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_loyaltyRewardsEarned) IsNot Nothing) Then
                     _loyaltyRewardsEarned = value
-                    MyBase.OnPropertyChanged("LoyaltyRewardsEarned")
                     _items = Nothing
+                    MyBase.OnPropertyChanged("LoyaltyRewardsEarned")
                 End If
             End Set
         End Property
@@ -111,8 +111,8 @@ Namespace Loyalty
             Set(ByVal value As Long)
                 If CObj(_loyaltyRewardsExpired) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _loyaltyRewardsExpired.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_loyaltyRewardsExpired) IsNot Nothing) Then
                     _loyaltyRewardsExpired = value
-                    MyBase.OnPropertyChanged("LoyaltyRewardsExpired")
                     _items = Nothing
+                    MyBase.OnPropertyChanged("LoyaltyRewardsExpired")
                 End If
             End Set
         End Property
@@ -126,8 +126,8 @@ Namespace Loyalty
             Set(ByVal value As Long)
                 If CObj(_loyaltyRewardsRedeemed) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _loyaltyRewardsRedeemed.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_loyaltyRewardsRedeemed) IsNot Nothing) Then
                     _loyaltyRewardsRedeemed = value
-                    MyBase.OnPropertyChanged("LoyaltyRewardsRedeemed")
                     _items = Nothing
+                    MyBase.OnPropertyChanged("LoyaltyRewardsRedeemed")
                 End If
             End Set
         End Property
@@ -141,8 +141,8 @@ Namespace Loyalty
             Set(ByVal value As Long)
                 If CObj(_totalGoldVisits) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _totalGoldVisits.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_totalGoldVisits) IsNot Nothing) Then
                     _totalGoldVisits = value
-                    MyBase.OnPropertyChanged("TotalGoldVisits")
                     _items = Nothing
+                    MyBase.OnPropertyChanged("TotalGoldVisits")
                 End If
             End Set
         End Property
@@ -156,8 +156,8 @@ Namespace Loyalty
             Set(ByVal value As Long)
                 If CObj(_totalGreenVisits) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _totalGreenVisits.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_totalGreenVisits) IsNot Nothing) Then
                     _totalGreenVisits = value
-                    MyBase.OnPropertyChanged("TotalGreenVisits")
                     _items = Nothing
+                    MyBase.OnPropertyChanged("TotalGreenVisits")
                 End If
             End Set
         End Property
@@ -171,8 +171,8 @@ Namespace Loyalty
             Set(ByVal value As Long)
                 If CObj(_totalBlackVisits) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _totalBlackVisits.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_totalBlackVisits) IsNot Nothing) Then
                     _totalBlackVisits = value
-                    MyBase.OnPropertyChanged("TotalBlackVisits")
                     _items = Nothing
+                    MyBase.OnPropertyChanged("TotalBlackVisits")
                 End If
             End Set
         End Property
@@ -189,8 +189,8 @@ Namespace Loyalty
             Set(ByVal value As Long)
                 If CObj(_rewardYetToEarn) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _rewardYetToEarn.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_rewardYetToEarn) IsNot Nothing) Then
                     _rewardYetToEarn = value
-                    MyBase.OnPropertyChanged("RewardYetToEarn")
                     _items = Nothing
+                    MyBase.OnPropertyChanged("RewardYetToEarn")
                 End If
             End Set
         End Property

@@ -29,8 +29,8 @@ Public Class LoyaltyTenVisitYetToBeEarned
             ' Equals. Setting the same value again raises no event.
             If (CObj(_pendingCounter) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _pendingCounter.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_pendingCounter) IsNot Nothing)) Then
                 _pendingCounter = value
-                OnPropertyChanged("PendingCounter")
                 _items = Nothing
+                OnPropertyChanged("PendingCounter")
             End If
         End Set
     End Property
@@ -44,8 +44,8 @@ Public Class LoyaltyTenVisitYetToBeEarned
         Set (ByVal value As Int64)
             If (CObj(_pendingCounterCount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _pendingCounterCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_pendingCounterCount) IsNot Nothing)) Then
                 _pendingCounterCount = value
-                OnPropertyChanged("PendingCounterCount")
                 _items = Nothing
+                OnPropertyChanged("PendingCounterCount")
             End If
         End Set
     End Property
@@ -61,8 +61,8 @@ Public Class LoyaltyTenVisitYetToBeEarned
             ' change, while the same ticks as Local and as Utc do not.
             If (CObj(_iPeriodEnd_dt) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _iPeriodEnd_dt.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_iPeriodEnd_dt) IsNot Nothing)) Then
                 _iPeriodEnd_dt = value
-                OnPropertyChanged("iPeriodEnd_dt")
                 _items = Nothing
+                OnPropertyChanged("iPeriodEnd_dt")
             End If
         End Set
     End Property

@@ -47,8 +47,8 @@ Namespace Mobile
                 ' id raises no PropertyChanged and keeps the cached Items.
                 If (CObj(_userId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _userId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_userId) IsNot Nothing)) Then
                     _userId = value
-                    OnPropertyChanged("UserId")
                     _items = Nothing
+                    OnPropertyChanged("UserId")
                 End If
             End Set
         End Property
@@ -62,8 +62,8 @@ Namespace Mobile
                 ' change and notifies.
                 If (_userName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _userName.Equals(value)) OrElse (value Is Nothing AndAlso _userName IsNot Nothing)) Then
                     _userName = value
-                    OnPropertyChanged("UserName")
                     _items = Nothing
+                    OnPropertyChanged("UserName")
                 End If
             End Set
         End Property
@@ -75,8 +75,8 @@ Namespace Mobile
             Set(ByVal value As Int64)
                 If (CObj(_entityId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _entityId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityId) IsNot Nothing)) Then
                     _entityId = value
-                    OnPropertyChanged("EntityId")
                     _items = Nothing
+                    OnPropertyChanged("EntityId")
                 End If
             End Set
         End Property
@@ -90,8 +90,8 @@ Namespace Mobile
                 ' a different Kind counts as equal and raises nothing.
                 If (CObj(_applyDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _applyDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_applyDate) IsNot Nothing)) Then
                     _applyDate = value
-                    OnPropertyChanged("ApplyDate")
                     _items = Nothing
+                    OnPropertyChanged("ApplyDate")
                 End If
             End Set
         End Property
@@ -103,8 +103,8 @@ Namespace Mobile
             Set(ByVal value As DateTime)
                 If (CObj(_businessDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _businessDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_businessDate) IsNot Nothing)) Then
                     _businessDate = value
-                    OnPropertyChanged("BusinessDate")
                     _items = Nothing
+                    OnPropertyChanged("BusinessDate")
                 End If
             End Set
         End Property
@@ -116,8 +116,8 @@ Namespace Mobile
             Set(ByVal value As Boolean)
                 If (CObj(_fromAPI) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _fromAPI.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_fromAPI) IsNot Nothing)) Then
                     _fromAPI = value
-                    OnPropertyChanged("FromAPI")
                     _items = Nothing
+                    OnPropertyChanged("FromAPI")
                 End If
             End Set
         End Property
@@ -131,8 +131,8 @@ Namespace Mobile
                 ' again raises nothing.
                 If (CObj(_adjustmentType) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _adjustmentType.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_adjustmentType) IsNot Nothing)) Then
                     _adjustmentType = value
-                    OnPropertyChanged("AdjustmentType")
                     _items = Nothing
+                    OnPropertyChanged("AdjustmentType")
                 End If
             End Set
         End Property

@@ -44,10 +44,10 @@ Namespace Mobile
                 ' the cached Items alone.
                 If (CObj(_id) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _id.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_id) IsNot Nothing)) Then
                     _id = value
-                    OnPropertyChanged("Id")
                     ' Items boxes each value when it is built. Without clearing it here, the next
                     ' Items read would still show the old Id.
                     _items = Nothing
+                    OnPropertyChanged("Id")
                 End If
             End Set
         End Property
@@ -60,8 +60,8 @@ Namespace Mobile
                 ' Same rule as Id: only a differing value notifies and clears Items.
                 If (CObj(_isRaw) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _isRaw.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_isRaw) IsNot Nothing)) Then
                     _isRaw = value
-                    OnPropertyChanged("IsRaw")
                     _items = Nothing
+                    OnPropertyChanged("IsRaw")
                 End If
             End Set
         End Property
@@ -76,8 +76,8 @@ Namespace Mobile
                 ' since only one side is Nothing.
                 If (_unitUom Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _unitUom.Equals(value)) OrElse (value Is Nothing AndAlso _unitUom IsNot Nothing)) Then
                     _unitUom = value
-                    OnPropertyChanged("UnitUom")
                     _items = Nothing
+                    OnPropertyChanged("UnitUom")
                 End If
             End Set
         End Property
@@ -91,8 +91,8 @@ Namespace Mobile
                 ' once.
                 If (CObj(_totalUnits) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _totalUnits.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_totalUnits) IsNot Nothing)) Then
                     _totalUnits = value
-                    OnPropertyChanged("TotalUnits")
                     _items = Nothing
+                    OnPropertyChanged("TotalUnits")
                 End If
             End Set
         End Property
@@ -104,8 +104,8 @@ Namespace Mobile
             Set(ByVal value As String)
                 If (_reason Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _reason.Equals(value)) OrElse (value Is Nothing AndAlso _reason IsNot Nothing)) Then
                     _reason = value
-                    OnPropertyChanged("Reason")
                     _items = Nothing
+                    OnPropertyChanged("Reason")
                 End If
             End Set
         End Property

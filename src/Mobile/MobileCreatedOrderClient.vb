@@ -50,11 +50,11 @@ Namespace Mobile
                 ' so the event fires only when the value differs.
                 If (CObj(_mobileCreatedOrderID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _mobileCreatedOrderID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_mobileCreatedOrderID) Is Nothing) Then
                     _mobileCreatedOrderID = value
-                    ' The event is raised before the cache is cleared. A handler that reads Items
-                    ' during the event still sees the previously cached values.
-                    Me.OnPropertyChanged("MobileCreatedOrderID")
+                    ' The cache is cleared before the event is raised, so a handler that reads Items
+                    ' during the event sees the new value.
 
                     _items = Nothing
+                    Me.OnPropertyChanged("MobileCreatedOrderID")
                 End If
             End Set
         End Property
@@ -69,9 +69,9 @@ Namespace Mobile
                 ' on a Nothing field.
                 If (_details Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _details.Equals(value)) OrElse (value Is Nothing AndAlso Not _details Is Nothing) Then
                     _details = value
-                    Me.OnPropertyChanged("Details")
 
                     _items = Nothing
+                    Me.OnPropertyChanged("Details")
                 End If
             End Set
         End Property
@@ -84,9 +84,9 @@ Namespace Mobile
                 ' As with MobileCreatedOrderID, this reduces to an Equals test on the Int64.
                 If (CObj(_vendorID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _vendorID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_vendorID) Is Nothing) Then
                     _vendorID = value
-                    Me.OnPropertyChanged("VendorID")
 
                     _items = Nothing
+                    Me.OnPropertyChanged("VendorID")
                 End If
             End Set
         End Property
@@ -101,9 +101,9 @@ Namespace Mobile
                 ' event.
                 If (_invoice Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _invoice.Equals(value)) OrElse (value Is Nothing AndAlso Not _invoice Is Nothing) Then
                     _invoice = value
-                    Me.OnPropertyChanged("Invoice")
 
                     _items = Nothing
+                    Me.OnPropertyChanged("Invoice")
                 End If
             End Set
         End Property
@@ -117,9 +117,9 @@ Namespace Mobile
                 ' values, so switching between them raises the event.
                 If (_status Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _status.Equals(value)) OrElse (value Is Nothing AndAlso Not _status Is Nothing) Then
                     _status = value
-                    Me.OnPropertyChanged("Status")
 
                     _items = Nothing
+                    Me.OnPropertyChanged("Status")
                 End If
             End Set
         End Property
@@ -132,9 +132,9 @@ Namespace Mobile
                 ' As with the other value types, this reduces to an Equals test on the DateTime.
                 If (CObj(_orderTime) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _orderTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_orderTime) Is Nothing) Then
                     _orderTime = value
-                    Me.OnPropertyChanged("OrderTime")
 
                     _items = Nothing
+                    Me.OnPropertyChanged("OrderTime")
                 End If
             End Set
         End Property
@@ -146,9 +146,9 @@ Namespace Mobile
             Set(ByVal value As Int64)
                 If (CObj(_entityID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_entityID) Is Nothing) Then
                     _entityID = value
-                    Me.OnPropertyChanged("EntityID")
 
                     _items = Nothing
+                    Me.OnPropertyChanged("EntityID")
                 End If
             End Set
         End Property

@@ -48,11 +48,11 @@ Namespace Mobile
                 ' differs.
                 If (CObj(_mobileCreatedOrderDetailsID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _mobileCreatedOrderDetailsID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_mobileCreatedOrderDetailsID) Is Nothing) Then
                     _mobileCreatedOrderDetailsID = value
-                    Me.OnPropertyChanged("MobileCreatedOrderDetailsID")
 
-                    ' The event is raised before the cache is cleared. A handler that reads Items
-                    ' during the event sees the previously cached values.
+                    ' The cache is cleared before the event is raised, so a handler that reads Items
+                    ' during the event sees the new value.
                     _items = Nothing
+                    Me.OnPropertyChanged("MobileCreatedOrderDetailsID")
                 End If
             End Set
         End Property
@@ -64,9 +64,9 @@ Namespace Mobile
             Set(ByVal value As Int32)
                 If (CObj(_mobileCreatedOrderID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _mobileCreatedOrderID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_mobileCreatedOrderID) Is Nothing) Then
                     _mobileCreatedOrderID = value
-                    Me.OnPropertyChanged("MobileCreatedOrderID")
 
                     _items = Nothing
+                    Me.OnPropertyChanged("MobileCreatedOrderID")
                 End If
             End Set
         End Property
@@ -78,9 +78,9 @@ Namespace Mobile
             Set(ByVal value As Int64)
                 If (CObj(_itemID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _itemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_itemID) Is Nothing) Then
                     _itemID = value
-                    Me.OnPropertyChanged("ItemID")
 
                     _items = Nothing
+                    Me.OnPropertyChanged("ItemID")
                 End If
             End Set
         End Property
@@ -95,9 +95,9 @@ Namespace Mobile
                 ' always False.
                 If (CObj(_quantity) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _quantity.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_quantity) Is Nothing) Then
                     _quantity = value
-                    Me.OnPropertyChanged("Quantity")
 
                     _items = Nothing
+                    Me.OnPropertyChanged("Quantity")
                 End If
             End Set
         End Property
@@ -111,9 +111,9 @@ Namespace Mobile
                 ' called on a Nothing field.
                 If (_itemCode Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso Not _itemCode Is Nothing) Then
                     _itemCode = value
-                    Me.OnPropertyChanged("ItemCode")
 
                     _items = Nothing
+                    Me.OnPropertyChanged("ItemCode")
                 End If
             End Set
         End Property
@@ -125,9 +125,9 @@ Namespace Mobile
             Set(ByVal value As String)
                 If (_description Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _description.Equals(value)) OrElse (value Is Nothing AndAlso Not _description Is Nothing) Then
                     _description = value
-                    Me.OnPropertyChanged("Description")
 
                     _items = Nothing
+                    Me.OnPropertyChanged("Description")
                 End If
             End Set
         End Property

@@ -104,8 +104,8 @@ Public Class MobileDelivery
             If ((CObj(_id) Is Nothing And Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _id.Equals(value)) _
                     OrElse (CObj(value) Is Nothing AndAlso Not CObj(_id) Is Nothing)) Then
                 _id = value
-                OnPropertyChanged("Id")
                 _items = Nothing
+                OnPropertyChanged("Id")
             End If
         End Set
     End Property
@@ -119,8 +119,8 @@ Public Class MobileDelivery
             If ((_invoiceNumber Is Nothing And Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _invoiceNumber.Equals(value)) _
                     OrElse (value Is Nothing AndAlso Not _invoiceNumber Is Nothing)) Then
                 _invoiceNumber = value
-                OnPropertyChanged("InvoiceNumber")
                 _items = Nothing
+                OnPropertyChanged("InvoiceNumber")
             End If
         End Set
     End Property
@@ -137,8 +137,8 @@ Public Class MobileDelivery
             If ((CObj(_applyTime) Is Nothing And Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _applyTime.Equals(value)) _
                     OrElse (CObj(value) Is Nothing AndAlso Not CObj(_applyTime) Is Nothing)) Then
                 _applyTime = value
-                OnPropertyChanged("ApplyTime")
                 _items = Nothing
+                OnPropertyChanged("ApplyTime")
             End If
         End Set
     End Property
@@ -153,8 +153,8 @@ Public Class MobileDelivery
             If ((CObj(_requestTime) Is Nothing And Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _requestTime.Equals(value)) _
                     OrElse (CObj(value) Is Nothing AndAlso Not CObj(_requestTime) Is Nothing)) Then
                 _requestTime = value
-                OnPropertyChanged("RequestTime")
                 _items = Nothing
+                OnPropertyChanged("RequestTime")
             End If
         End Set
     End Property
@@ -169,8 +169,8 @@ Public Class MobileDelivery
             If ((_requestUser Is Nothing And Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _requestUser.Equals(value)) _
                     OrElse (value Is Nothing AndAlso Not _requestUser Is Nothing)) Then
                 _requestUser = value
-                OnPropertyChanged("RequestUser")
                 _items = Nothing
+                OnPropertyChanged("RequestUser")
             End If
         End Set
     End Property
@@ -186,8 +186,8 @@ Public Class MobileDelivery
             If ((CObj(_isAdjustment) Is Nothing And Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _isAdjustment.Equals(value)) _
                     OrElse (CObj(value) Is Nothing AndAlso Not CObj(_isAdjustment) Is Nothing)) Then
                 _isAdjustment = value
-                OnPropertyChanged("IsAdjustment")
                 _items = Nothing
+                OnPropertyChanged("IsAdjustment")
             End If
         End Set
     End Property
@@ -204,8 +204,8 @@ Public Class MobileDelivery
             If ((_details Is Nothing And Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _details.Equals(value)) _
                     OrElse (value Is Nothing AndAlso Not _details Is Nothing)) Then
                 _details = value
-                OnPropertyChanged("Details")
                 _items = Nothing
+                OnPropertyChanged("Details")
             End If
         End Set
     End Property

@@ -30,10 +30,10 @@ Public Class MobileDeliveryDetail
             ' Equals decides. Assigning the current value raises no event.
             If (CObj(_id) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _id.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_id) IsNot Nothing)) Then
                 _id = value
-                OnPropertyChanged("Id")
                 ' Clearing the cache makes the next Items read rebuild from the fields. A setter
                 ' that skips this leaves Items returning old values.
                 _items = Nothing
+                OnPropertyChanged("Id")
             End If
         End Set
     End Property
@@ -45,8 +45,8 @@ Public Class MobileDeliveryDetail
         Set(ByVal value As Decimal)
             If (CObj(_price) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _price.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_price) IsNot Nothing)) Then
                 _price = value
-                OnPropertyChanged("Price")
                 _items = Nothing
+                OnPropertyChanged("Price")
             End If
         End Set
     End Property
@@ -58,8 +58,8 @@ Public Class MobileDeliveryDetail
         Set(ByVal value As Decimal)
             If (CObj(_receivedQuantity) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _receivedQuantity.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_receivedQuantity) IsNot Nothing)) Then
                 _receivedQuantity = value
-                OnPropertyChanged("ReceivedQuantity")
                 _items = Nothing
+                OnPropertyChanged("ReceivedQuantity")
             End If
         End Set
     End Property
@@ -71,8 +71,8 @@ Public Class MobileDeliveryDetail
         Set(ByVal value As Decimal)
             If (CObj(_returnedQuantity) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _returnedQuantity.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_returnedQuantity) IsNot Nothing)) Then
                 _returnedQuantity = value
-                OnPropertyChanged("ReturnedQuantity")
                 _items = Nothing
+                OnPropertyChanged("ReturnedQuantity")
             End If
         End Set
     End Property

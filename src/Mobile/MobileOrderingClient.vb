@@ -28,8 +28,8 @@ Namespace Mobile
                 ' place.
                 If (_order Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _order.Equals(Value)) OrElse (Value Is Nothing AndAlso _order IsNot Nothing) Then
                     _order = Value
-                    OnPropertyChanged("Order")
                     _items = Nothing
+                    OnPropertyChanged("Order")
                 End If
             End Set
 		End Property
@@ -40,8 +40,8 @@ Namespace Mobile
             Set(ByVal Value As TransactionSupplyOrderDetailList)
                 If (_orderDetail Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _orderDetail.Equals(Value)) OrElse (Value Is Nothing AndAlso _orderDetail IsNot Nothing) Then
                     _orderDetail = Value
-                    OnPropertyChanged("OrderDetail")
                     _items = Nothing
+                    OnPropertyChanged("OrderDetail")
                 End If
             End Set
         End Property

@@ -46,8 +46,8 @@ Public Class MobileTransferHeader
             ' the current value raises nothing and keeps the cache.
             If (CObj(_id) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _id.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_id) IsNot Nothing)) Then
                 _id = value
-                OnPropertyChanged("Id")
                 _items = Nothing
+                OnPropertyChanged("Id")
             End If
         End Set
     End Property
@@ -59,8 +59,8 @@ Public Class MobileTransferHeader
         Set(ByVal value As Long)
             If (CObj(_fromEntityId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _fromEntityId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_fromEntityId) IsNot Nothing)) Then
                 _fromEntityId = value
-                OnPropertyChanged("FromEntityId")
                 _items = Nothing
+                OnPropertyChanged("FromEntityId")
             End If
         End Set
     End Property
@@ -72,8 +72,8 @@ Public Class MobileTransferHeader
         Set(ByVal value As Long)
             If (CObj(_toEntityId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _toEntityId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_toEntityId) IsNot Nothing)) Then
                 _toEntityId = value
-                OnPropertyChanged("ToEntityId")
                 _items = Nothing
+                OnPropertyChanged("ToEntityId")
             End If
         End Set
     End Property
@@ -87,8 +87,8 @@ Public Class MobileTransferHeader
             ' so it is not stored and no event fires.
             If (CObj(_applyDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _applyDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_applyDate) IsNot Nothing)) Then
                 _applyDate = value
-                OnPropertyChanged("ApplyDate")
                 _items = Nothing
+                OnPropertyChanged("ApplyDate")
             End If
         End Set
     End Property
@@ -100,8 +100,8 @@ Public Class MobileTransferHeader
         Set(ByVal value As Date)
             If (CObj(_transferFromStoreDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _transferFromStoreDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transferFromStoreDate) IsNot Nothing)) Then
                 _transferFromStoreDate = value
-                OnPropertyChanged("TransferFromStoreDate")
                 _items = Nothing
+                OnPropertyChanged("TransferFromStoreDate")
             End If
         End Set
     End Property
@@ -113,8 +113,8 @@ Public Class MobileTransferHeader
         Set(ByVal value As Date)
             If (CObj(_transferToStoreDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _transferToStoreDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transferToStoreDate) IsNot Nothing)) Then
                 _transferToStoreDate = value
-                OnPropertyChanged("TransferToStoreDate")
                 _items = Nothing
+                OnPropertyChanged("TransferToStoreDate")
             End If
         End Set
     End Property
@@ -129,8 +129,8 @@ Public Class MobileTransferHeader
             ' event.
             If (_userName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _userName.Equals(value)) OrElse (value Is Nothing AndAlso _userName IsNot Nothing)) Then
                 _userName = value
-                OnPropertyChanged("UserName")
                 _items = Nothing
+                OnPropertyChanged("UserName")
             End If
         End Set
     End Property
@@ -142,8 +142,8 @@ Public Class MobileTransferHeader
         Set(ByVal value As Long)
             If (CObj(_userId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _userId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_userId) IsNot Nothing)) Then
                 _userId = value
-                OnPropertyChanged("UserId")
                 _items = Nothing
+                OnPropertyChanged("UserId")
             End If
         End Set
     End Property
@@ -157,8 +157,8 @@ Public Class MobileTransferHeader
             ' comment are distinct values.
             If (_comment Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _comment.Equals(value)) OrElse (value Is Nothing AndAlso _comment IsNot Nothing)) Then
                 _comment = value
-                OnPropertyChanged("Comment")
                 _items = Nothing
+                OnPropertyChanged("Comment")
             End If
         End Set
     End Property
@@ -170,8 +170,8 @@ Public Class MobileTransferHeader
         Set(ByVal value As String)
             If (_transferDirection Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _transferDirection.Equals(value)) OrElse (value Is Nothing AndAlso _transferDirection IsNot Nothing)) Then
                 _transferDirection = value
-                OnPropertyChanged("TransferDirection")
                 _items = Nothing
+                OnPropertyChanged("TransferDirection")
             End If
         End Set
     End Property
@@ -183,8 +183,8 @@ Public Class MobileTransferHeader
         Set(ByVal value As String)
             If (_transferStatus Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _transferStatus.Equals(value)) OrElse (value Is Nothing AndAlso _transferStatus IsNot Nothing)) Then
                 _transferStatus = value
-                OnPropertyChanged("TransferStatus")
                 _items = Nothing
+                OnPropertyChanged("TransferStatus")
             End If
         End Set
     End Property
@@ -196,8 +196,8 @@ Public Class MobileTransferHeader
         Set(ByVal value As Date)
             If (CObj(_createDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _createDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_createDate) IsNot Nothing)) Then
                 _createDate = value
-                OnPropertyChanged("CreateDate")
                 _items = Nothing
+                OnPropertyChanged("CreateDate")
             End If
         End Set
     End Property

@@ -24,8 +24,8 @@ Public Class MobileTransferItem
             ' fires and the cache resets.
             If (CObj(_id) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _id.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_id) IsNot Nothing)) Then
                 _id = value
-                OnPropertyChanged("Id")
                 _items = Nothing
+                OnPropertyChanged("Id")
             End If
         End Set
     End Property

@@ -32,8 +32,8 @@ Public Class MobileTransferRequestHeader
             ' value raises no event.
             If (CObj(_id) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _id.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_id) IsNot Nothing)) Then
                 _id = value
-                OnPropertyChanged("Id")
                 _items = Nothing
+                OnPropertyChanged("Id")
             End If
         End Set
     End Property
@@ -45,8 +45,8 @@ Public Class MobileTransferRequestHeader
         Set(ByVal value As Long)
             If (CObj(_fromEntityId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _fromEntityId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_fromEntityId) IsNot Nothing)) Then
                 _fromEntityId = value
-                OnPropertyChanged("FromEntityId")
                 _items = Nothing
+                OnPropertyChanged("FromEntityId")
             End If
         End Set
     End Property
@@ -58,8 +58,8 @@ Public Class MobileTransferRequestHeader
         Set(ByVal value As Long)
             If (CObj(_toEntityId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _toEntityId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_toEntityId) IsNot Nothing)) Then
                 _toEntityId = value
-                OnPropertyChanged("ToEntityId")
                 _items = Nothing
+                OnPropertyChanged("ToEntityId")
             End If
         End Set
     End Property
@@ -73,8 +73,8 @@ Public Class MobileTransferRequestHeader
             ' unchanged and is not stored.
             If (CObj(_applyDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _applyDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_applyDate) IsNot Nothing)) Then
                 _applyDate = value
-                OnPropertyChanged("ApplyDate")
                 _items = Nothing
+                OnPropertyChanged("ApplyDate")
             End If
         End Set
     End Property
@@ -88,8 +88,8 @@ Public Class MobileTransferRequestHeader
             ' comparison is ordinal and case-sensitive.
             If (_transferDirection Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _transferDirection.Equals(value)) OrElse (value Is Nothing AndAlso _transferDirection IsNot Nothing)) Then
                 _transferDirection = value
-                OnPropertyChanged("TransferDirection")
                 _items = Nothing
+                OnPropertyChanged("TransferDirection")
             End If
         End Set
     End Property

@@ -4,8 +4,8 @@ Imports System.Data
 
 Namespace Mobile    
 	''' <summary>
-	''' One staff sign-in record. A setter raises a change only when the value differs and then
-	''' drops the cached Items dictionary. Constructors write fields directly, so loading raises no
+	''' One staff sign-in record. A setter raises a change only when the value differs, after
+	''' dropping the cached Items dictionary. Constructors write fields directly, so loading raises no
 	''' change events.
 	''' </summary>
 	<Serializable()> _
@@ -48,10 +48,10 @@ Namespace Mobile
 				' cached Items.
 				If (CObj(_userID) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not _userID.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(_userID) IsNot Nothing) Then
 					_userID = Value
-					OnPropertyChanged("UserID")
                     ' Clears the Items snapshot so the next read rebuilds it with the new value.
-                    ' Every setter does this after raising the change.
-                    _items = Nothing
+                    ' Every setter does this before raising the change.
+					_items = Nothing
+                    OnPropertyChanged("UserID")
                 End If
             End Set
 		End Property
@@ -65,8 +65,8 @@ Namespace Mobile
                 ' case-sensitive, so changing "Ann" to "ann" counts as a change.
                 If (_userName Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _userName.Equals(Value)) OrElse (Value Is Nothing AndAlso _userName IsNot Nothing) Then
                     _userName = Value
-                    OnPropertyChanged("UserName")
                     _items = Nothing
+                    OnPropertyChanged("UserName")
                 End If
             End Set
         End Property
@@ -77,8 +77,8 @@ Namespace Mobile
             Set(ByVal Value As String)
                 If (_userPassword Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _userPassword.Equals(Value)) OrElse (Value Is Nothing AndAlso _userPassword IsNot Nothing) Then
                     _userPassword = Value
-                    OnPropertyChanged("UserPassword")
                     _items = Nothing
+                    OnPropertyChanged("UserPassword")
                 End If
             End Set
         End Property
@@ -89,8 +89,8 @@ Namespace Mobile
             Set(ByVal Value As Long)
                 If (CObj(_entityID) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not _entityID.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
                     _entityID = Value
-                    OnPropertyChanged("EntityID")
                     _items = Nothing
+                    OnPropertyChanged("EntityID")
                 End If
             End Set
         End Property
@@ -101,8 +101,8 @@ Namespace Mobile
             Set(ByVal Value As Long)
                 If (CObj(_entityTypeID) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not _entityTypeID.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(_entityTypeID) IsNot Nothing) Then
                     _entityTypeID = Value
-                    OnPropertyChanged("EntityTypeID")
                     _items = Nothing
+                    OnPropertyChanged("EntityTypeID")
                 End If
             End Set
         End Property
@@ -113,8 +113,8 @@ Namespace Mobile
             Set(ByVal Value As String)
                 If (_firstName Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _firstName.Equals(Value)) OrElse (Value Is Nothing AndAlso _firstName IsNot Nothing) Then
                     _firstName = Value
-                    OnPropertyChanged("FirstName")
                     _items = Nothing
+                    OnPropertyChanged("FirstName")
                 End If
             End Set
         End Property
@@ -125,8 +125,8 @@ Namespace Mobile
             Set(ByVal Value As String)
                 If (_middleName Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _middleName.Equals(Value)) OrElse (Value Is Nothing AndAlso _middleName IsNot Nothing) Then
                     _middleName = Value
-                    OnPropertyChanged("MiddleName")
                     _items = Nothing
+                    OnPropertyChanged("MiddleName")
                 End If
             End Set
         End Property
@@ -137,8 +137,8 @@ Namespace Mobile
             Set(ByVal Value As String)
                 If (_lastName Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _lastName.Equals(Value)) OrElse (Value Is Nothing AndAlso _lastName IsNot Nothing) Then
                     _lastName = Value
-                    OnPropertyChanged("LastName")
                     _items = Nothing
+                    OnPropertyChanged("LastName")
                 End If
             End Set
         End Property
@@ -149,8 +149,8 @@ Namespace Mobile
             Set(ByVal Value As Long)
                 If (CObj(_employeeID) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not _employeeID.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(_employeeID) IsNot Nothing) Then
                     _employeeID = Value
-                    OnPropertyChanged("EmployeeID")
                     _items = Nothing
+                    OnPropertyChanged("EmployeeID")
                 End If
             End Set
         End Property
@@ -161,8 +161,8 @@ Namespace Mobile
             Set(ByVal Value As String)
                 If (_pOSIDName Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _pOSIDName.Equals(Value)) OrElse (Value Is Nothing AndAlso _pOSIDName IsNot Nothing) Then
                     _pOSIDName = Value
-                    OnPropertyChanged("POSIDName")
                     _items = Nothing
+                    OnPropertyChanged("POSIDName")
                 End If
             End Set
         End Property
@@ -173,8 +173,8 @@ Namespace Mobile
             Set(ByVal Value As String)
                 If (_employeeNumber Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _employeeNumber.Equals(Value)) OrElse (Value Is Nothing AndAlso _employeeNumber IsNot Nothing) Then
                     _employeeNumber = Value
-                    OnPropertyChanged("EmployeeNumber")
                     _items = Nothing
+                    OnPropertyChanged("EmployeeNumber")
                 End If
             End Set
         End Property
@@ -185,8 +185,8 @@ Namespace Mobile
             Set(ByVal Value As String)
                 If (_status Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _status.Equals(Value)) OrElse (Value Is Nothing AndAlso _status IsNot Nothing) Then
                     _status = Value
-                    OnPropertyChanged("Status")
                     _items = Nothing
+                    OnPropertyChanged("Status")
                 End If
             End Set
         End Property
@@ -197,8 +197,8 @@ Namespace Mobile
             Set(ByVal Value As Integer)
                 If (CObj(_languageId) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not _languageId.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(_languageId) IsNot Nothing) Then
                     _languageId = Value
-                    OnPropertyChanged("LanguageId")
                     _items = Nothing
+                    OnPropertyChanged("LanguageId")
                 End If
             End Set
         End Property
@@ -210,8 +210,8 @@ Namespace Mobile
             Set(ByVal Value As Long)
                 If (CObj(_cultureID) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not _cultureID.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(_cultureID) IsNot Nothing) Then
                     _cultureID = Value
-                    OnPropertyChanged("CultureID")
                     _items = Nothing
+                    OnPropertyChanged("CultureID")
                 End If
             End Set
         End Property
@@ -223,8 +223,8 @@ Namespace Mobile
             Set(ByVal Value As Boolean)
                 If (CObj(_hasHandHeldAccess) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not _hasHandHeldAccess.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(_hasHandHeldAccess) IsNot Nothing) Then
                     _hasHandHeldAccess = Value
-                    OnPropertyChanged("HasHandHeldAccess")
                     _items = Nothing
+                    OnPropertyChanged("HasHandHeldAccess")
                 End If
             End Set
         End Property
@@ -236,8 +236,8 @@ Namespace Mobile
             Set(ByVal Value As Boolean)
                 If (CObj(_hasManagerAccess) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not _hasManagerAccess.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(_hasManagerAccess) IsNot Nothing) Then
                     _hasManagerAccess = Value
-                    OnPropertyChanged("HasManagerAccess")
                     _items = Nothing
+                    OnPropertyChanged("HasManagerAccess")
                 End If
             End Set
         End Property

@@ -96,8 +96,8 @@ Public Class MobileVendorItemRuleHeader
             If ((CObj(_id) Is Nothing And Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _id.Equals(value)) _
                     OrElse (CObj(value) Is Nothing AndAlso Not CObj(_id) Is Nothing)) Then
                 _id = value
-                OnPropertyChanged("Id")
                 _items = Nothing
+                OnPropertyChanged("Id")
             End If
         End Set
     End Property
@@ -115,8 +115,8 @@ Public Class MobileVendorItemRuleHeader
             If ((_vendorCodes Is Nothing And Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _vendorCodes.Equals(value)) _
                     OrElse (value Is Nothing AndAlso Not _vendorCodes Is Nothing)) Then
                 _vendorCodes = value
-                OnPropertyChanged("VendorCodes")
                 _items = Nothing
+                OnPropertyChanged("VendorCodes")
             End If
         End Set
     End Property
@@ -131,8 +131,8 @@ Public Class MobileVendorItemRuleHeader
             If ((_currentlyInZoneIds Is Nothing And Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _currentlyInZoneIds.Equals(value)) _
                     OrElse (value Is Nothing AndAlso Not _currentlyInZoneIds Is Nothing)) Then
                 _currentlyInZoneIds = value
-                OnPropertyChanged("CurrentlyInZoneIds")
                 _items = Nothing
+                OnPropertyChanged("CurrentlyInZoneIds")
             End If
         End Set
     End Property
@@ -147,8 +147,8 @@ Public Class MobileVendorItemRuleHeader
             If ((_removedFromZoneIds Is Nothing And Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _removedFromZoneIds.Equals(value)) _
                     OrElse (value Is Nothing AndAlso Not _removedFromZoneIds Is Nothing)) Then
                 _removedFromZoneIds = value
-                OnPropertyChanged("RemovedFromZoneIds")
                 _items = Nothing
+                OnPropertyChanged("RemovedFromZoneIds")
             End If
         End Set
     End Property
@@ -165,8 +165,8 @@ Public Class MobileVendorItemRuleHeader
             If ((CObj(_applyDate) Is Nothing And Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _applyDate.Equals(value)) _
                     OrElse (CObj(value) Is Nothing AndAlso Not CObj(_applyDate) Is Nothing)) Then
                 _applyDate = value
-                OnPropertyChanged("ApplyDate")
                 _items = Nothing
+                OnPropertyChanged("ApplyDate")
             End If
         End Set
     End Property

@@ -9,7 +9,7 @@ Namespace ProductManager
         ''' one already stored, so assigning the current value again raises no event and leaves
         ''' _items alone. The field is written before OnPropertyChanged, so a handler that reads the
         ''' property back sees the new value. Every setter, the nullable-typed ones included,
-        ''' clears _items after the event.
+        ''' clears _items before the event.
         ''' </summary>
         Public Overridable Property NI_Fat() As Double?
             Get
@@ -24,8 +24,8 @@ Namespace ProductManager
                 ' = operator, so NaN set over NaN is not a change.
                 If (Not _nI_Fat.HasValue AndAlso value.HasValue) OrElse (_nI_Fat.HasValue AndAlso Not _nI_Fat.Value.Equals(value)) Then
                     _nI_Fat = value
-                    OnPropertyChanged("NI_Fat")
                     _items = Nothing
+                    OnPropertyChanged("NI_Fat")
                 End If
             End Set
         End Property
@@ -41,8 +41,8 @@ Namespace ProductManager
             Set(ByVal value As Double?)
                 If (Not _nI_SaturatedFat.HasValue AndAlso value.HasValue) OrElse (_nI_SaturatedFat.HasValue AndAlso Not _nI_SaturatedFat.Value.Equals(value)) Then
                     _nI_SaturatedFat = value
-                    OnPropertyChanged("NI_SaturatedFat")
                     _items = Nothing
+                    OnPropertyChanged("NI_SaturatedFat")
                 End If
             End Set
         End Property
@@ -54,8 +54,8 @@ Namespace ProductManager
             Set(ByVal value As Double?)
                 If (Not _nI_DietryFibre.HasValue AndAlso value.HasValue) OrElse (_nI_DietryFibre.HasValue AndAlso Not _nI_DietryFibre.Value.Equals(value)) Then
                     _nI_DietryFibre = value
-                    OnPropertyChanged("NI_DietryFibre")
                     _items = Nothing
+                    OnPropertyChanged("NI_DietryFibre")
                 End If
             End Set
         End Property
@@ -67,8 +67,8 @@ Namespace ProductManager
             Set(ByVal value As Double?)
                 If (Not _nI_Sodium.HasValue AndAlso value.HasValue) OrElse (_nI_Sodium.HasValue AndAlso Not _nI_Sodium.Value.Equals(value)) Then
                     _nI_Sodium = value
-                    OnPropertyChanged("NI_Sodium")
                     _items = Nothing
+                    OnPropertyChanged("NI_Sodium")
                 End If
             End Set
         End Property
@@ -80,8 +80,8 @@ Namespace ProductManager
             Set(ByVal value As Double?)
                 If (Not _nI_Sugar.HasValue AndAlso value.HasValue) OrElse (_nI_Sugar.HasValue AndAlso Not _nI_Sugar.Value.Equals(value)) Then
                     _nI_Sugar = value
-                    OnPropertyChanged("NI_Sugar")
                     _items = Nothing
+                    OnPropertyChanged("NI_Sugar")
                 End If
             End Set
         End Property
@@ -93,15 +93,15 @@ Namespace ProductManager
             Set(ByVal value As Double?)
                 If (Not _nI_Cholesterol.HasValue AndAlso value.HasValue) OrElse (_nI_Cholesterol.HasValue AndAlso Not _nI_Cholesterol.Value.Equals(value)) Then
                     _nI_Cholesterol = value
-                    OnPropertyChanged("NI_Cholesterol")
                     _items = Nothing
+                    OnPropertyChanged("NI_Cholesterol")
                 End If
             End Set
         End Property
 
         ''' <summary>
-        ''' From here on, the non-nullable properties share one shape: change test, store, event,
-        ''' then _items reset. With 0 stored, setting 0 does nothing, and setting 1 does all four
+        ''' From here on, the non-nullable properties share one shape: change test, store, _items
+        ''' reset, then event. With 0 stored, setting 0 does nothing, and setting 1 does all four
         ''' steps.
         ''' </summary>
         Public Overridable Property Web_ListItem() As Int32
@@ -117,11 +117,10 @@ Namespace ProductManager
                     ' This runs after the store so handlers see the new number. The string must
                     ' match the property name exactly, or listeners that match on the name miss
                     ' the change.
-                    OnPropertyChanged("Web_ListItem")
-                    ' The cache is cleared only after OnPropertyChanged returns, so a handler run
-                    ' from that call still finds the old _items. If OnPropertyChanged throws, the
-                    ' new value is already stored but _items is not cleared.
+                    ' The cache is cleared before OnPropertyChanged, so a handler run from that call
+                    ' sees the new value in Items.
                     _items = Nothing
+                    OnPropertyChanged("Web_ListItem")
                 End If
             End Set
         End Property
@@ -133,8 +132,8 @@ Namespace ProductManager
             Set(ByVal value As Int32)
                 If ((CObj(_web_DisplayImage) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _web_DisplayImage.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_web_DisplayImage) IsNot Nothing)) Then
                     _web_DisplayImage = value
-                    OnPropertyChanged("Web_DisplayImage")
                     _items = Nothing
+                    OnPropertyChanged("Web_DisplayImage")
                 End If
             End Set
         End Property
@@ -146,8 +145,8 @@ Namespace ProductManager
             Set(ByVal value As Int32)
                 If ((CObj(_web_NutritionalInfo) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _web_NutritionalInfo.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_web_NutritionalInfo) IsNot Nothing)) Then
                     _web_NutritionalInfo = value
-                    OnPropertyChanged("Web_NutritionalInfo")
                     _items = Nothing
+                    OnPropertyChanged("Web_NutritionalInfo")
                 End If
             End Set
         End Property
@@ -164,8 +163,8 @@ Namespace ProductManager
                 ' strings.
                 If (_type Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _type.Equals(value) OrElse value Is Nothing AndAlso _type IsNot Nothing) Then
                     _type = value
-                    OnPropertyChanged("Type")
                     _items = Nothing
+                    OnPropertyChanged("Type")
                 End If
             End Set
         End Property
@@ -181,8 +180,8 @@ Namespace ProductManager
             Set(ByVal value As String)
                 If (_inventoryLink Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _inventoryLink.Equals(value) OrElse value Is Nothing AndAlso _inventoryLink IsNot Nothing) Then
                     _inventoryLink = value
-                    OnPropertyChanged("InventoryLink")
                     _items = Nothing
+                    OnPropertyChanged("InventoryLink")
                 End If
             End Set
         End Property
@@ -194,8 +193,8 @@ Namespace ProductManager
             Set(ByVal value As Int64)
                 If ((CObj(_inventoryLinkID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _inventoryLinkID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_inventoryLinkID) IsNot Nothing)) Then
                     _inventoryLinkID = value
-                    OnPropertyChanged("InventoryLinkID")
                     _items = Nothing
+                    OnPropertyChanged("InventoryLinkID")
                 End If
             End Set
         End Property
@@ -207,8 +206,8 @@ Namespace ProductManager
             Set(ByVal value As Int64)
                 If ((CObj(_salesCategoryID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _salesCategoryID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_salesCategoryID) IsNot Nothing)) Then
                     _salesCategoryID = value
-                    OnPropertyChanged("SalesCategoryID")
                     _items = Nothing
+                    OnPropertyChanged("SalesCategoryID")
                 End If
             End Set
         End Property
@@ -224,8 +223,8 @@ Namespace ProductManager
             Set(ByVal value As Decimal)
                 If ((CObj(_packagingCost) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _packagingCost.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_packagingCost) IsNot Nothing)) Then
                     _packagingCost = value
-                    OnPropertyChanged("PackagingCost")
                     _items = Nothing
+                    OnPropertyChanged("PackagingCost")
                 End If
             End Set
         End Property
@@ -241,8 +240,8 @@ Namespace ProductManager
             Set(ByVal value As Decimal)
                 If ((CObj(_labourCost) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _labourCost.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_labourCost) IsNot Nothing)) Then
                     _labourCost = value
-                    OnPropertyChanged("LabourCost")
                     _items = Nothing
+                    OnPropertyChanged("LabourCost")
                 End If
             End Set
         End Property
@@ -254,8 +253,8 @@ Namespace ProductManager
             Set(ByVal value As Decimal)
                 If ((CObj(_wastageCost) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _wastageCost.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_wastageCost) IsNot Nothing)) Then
                     _wastageCost = value
-                    OnPropertyChanged("WastageCost")
                     _items = Nothing
+                    OnPropertyChanged("WastageCost")
                 End If
             End Set
         End Property
@@ -271,8 +270,8 @@ Namespace ProductManager
             Set(ByVal value As Decimal)
                 If ((CObj(_baseCost) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _baseCost.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_baseCost) IsNot Nothing)) Then
                     _baseCost = value
-                    OnPropertyChanged("BaseCost")
                     _items = Nothing
+                    OnPropertyChanged("BaseCost")
                 End If
             End Set
         End Property
@@ -284,8 +283,8 @@ Namespace ProductManager
             Set(ByVal value As String)
                 If (_incidenceCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _incidenceCode.Equals(value) OrElse value Is Nothing AndAlso _incidenceCode IsNot Nothing) Then
                     _incidenceCode = value
-                    OnPropertyChanged("IncidenceCode")
                     _items = Nothing
+                    OnPropertyChanged("IncidenceCode")
                 End If
             End Set
         End Property
@@ -297,8 +296,8 @@ Namespace ProductManager
             Set(ByVal value As Int32)
                 If ((CObj(_countsAsItem) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _countsAsItem.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_countsAsItem) IsNot Nothing)) Then
                     _countsAsItem = value
-                    OnPropertyChanged("CountsAsItem")
                     _items = Nothing
+                    OnPropertyChanged("CountsAsItem")
                 End If
             End Set
         End Property
@@ -310,8 +309,8 @@ Namespace ProductManager
             Set(ByVal value As String)
                 If (_costCenterCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _costCenterCode.Equals(value) OrElse value Is Nothing AndAlso _costCenterCode IsNot Nothing) Then
                     _costCenterCode = value
-                    OnPropertyChanged("CostCenterCode")
                     _items = Nothing
+                    OnPropertyChanged("CostCenterCode")
                 End If
             End Set
         End Property
@@ -323,8 +322,8 @@ Namespace ProductManager
             Set(ByVal value As Int64)
                 If ((CObj(_salesItemDeptID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _salesItemDeptID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_salesItemDeptID) IsNot Nothing)) Then
                     _salesItemDeptID = value
-                    OnPropertyChanged("SalesItemDeptID")
                     _items = Nothing
+                    OnPropertyChanged("SalesItemDeptID")
                 End If
             End Set
         End Property
@@ -336,8 +335,8 @@ Namespace ProductManager
             Set(ByVal value As Decimal)
                 If ((CObj(_salesUnitPrice2) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _salesUnitPrice2.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_salesUnitPrice2) IsNot Nothing)) Then
                     _salesUnitPrice2 = value
-                    OnPropertyChanged("SalesUnitPrice2")
                     _items = Nothing
+                    OnPropertyChanged("SalesUnitPrice2")
                 End If
             End Set
         End Property
@@ -349,8 +348,8 @@ Namespace ProductManager
             Set(ByVal value As Decimal)
                 If ((CObj(_salesUnitPrice3) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _salesUnitPrice3.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_salesUnitPrice3) IsNot Nothing)) Then
                     _salesUnitPrice3 = value
-                    OnPropertyChanged("SalesUnitPrice3")
                     _items = Nothing
+                    OnPropertyChanged("SalesUnitPrice3")
                 End If
             End Set
         End Property
@@ -366,8 +365,8 @@ Namespace ProductManager
             Set(ByVal value As Date)
                 If ((CObj(_lastPriceChange) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _lastPriceChange.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_lastPriceChange) IsNot Nothing)) Then
                     _lastPriceChange = value
-                    OnPropertyChanged("LastPriceChange")
                     _items = Nothing
+                    OnPropertyChanged("LastPriceChange")
                 End If
             End Set
         End Property
@@ -383,8 +382,8 @@ Namespace ProductManager
             Set(ByVal value As String)
                 If (_lastPriceChangeUpdatedBy Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _lastPriceChangeUpdatedBy.Equals(value) OrElse value Is Nothing AndAlso _lastPriceChangeUpdatedBy IsNot Nothing) Then
                     _lastPriceChangeUpdatedBy = value
-                    OnPropertyChanged("LastPriceChangeUpdatedBy")
                     _items = Nothing
+                    OnPropertyChanged("LastPriceChangeUpdatedBy")
                 End If
             End Set
         End Property
@@ -396,8 +395,8 @@ Namespace ProductManager
             Set(ByVal value As String)
                 If (_salesItemGroup Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _salesItemGroup.Equals(value) OrElse value Is Nothing AndAlso _salesItemGroup IsNot Nothing) Then
                     _salesItemGroup = value
-                    OnPropertyChanged("SalesItemGroup")
                     _items = Nothing
+                    OnPropertyChanged("SalesItemGroup")
                 End If
             End Set
         End Property
@@ -415,8 +414,8 @@ Namespace ProductManager
                 ' returns False, so clearing the value is announced.
                 If (Not _salesItemTypeID.HasValue AndAlso value.HasValue) OrElse (_salesItemTypeID.HasValue AndAlso Not _salesItemTypeID.Value.Equals(value)) Then
                     _salesItemTypeID = value
-                    OnPropertyChanged("SalesItemTypeID")
                     _items = Nothing
+                    OnPropertyChanged("SalesItemTypeID")
                 End If
             End Set
         End Property
@@ -431,8 +430,8 @@ Namespace ProductManager
             Set(ByVal value As System.Nullable(Of Int32))
                 If (Not _salesItemStyleID.HasValue AndAlso value.HasValue) OrElse (_salesItemStyleID.HasValue AndAlso Not _salesItemStyleID.Value.Equals(value)) Then
                     _salesItemStyleID = value
-                    OnPropertyChanged("SalesItemStyleID")
                     _items = Nothing
+                    OnPropertyChanged("SalesItemStyleID")
                 End If
             End Set
         End Property
@@ -447,8 +446,8 @@ Namespace ProductManager
             Set(ByVal value As [Boolean])
                 If ((CObj(_breakTableUsage) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _breakTableUsage.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_breakTableUsage) IsNot Nothing)) Then
                     _breakTableUsage = value
-                    OnPropertyChanged("BreakTableUsage")
                     _items = Nothing
+                    OnPropertyChanged("BreakTableUsage")
                 End If
             End Set
         End Property
@@ -460,8 +459,8 @@ Namespace ProductManager
             Set(ByVal value As [Boolean])
                 If ((CObj(_includeInForecast) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _includeInForecast.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_includeInForecast) IsNot Nothing)) Then
                     _includeInForecast = value
-                    OnPropertyChanged("IncludeInForecast")
                     _items = Nothing
+                    OnPropertyChanged("IncludeInForecast")
                 End If
             End Set
         End Property
@@ -477,8 +476,8 @@ Namespace ProductManager
             Set(ByVal value As Double)
                 If ((CObj(_noOfCovers) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _noOfCovers.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_noOfCovers) IsNot Nothing)) Then
                     _noOfCovers = value
-                    OnPropertyChanged("NoOfCovers")
                     _items = Nothing
+                    OnPropertyChanged("NoOfCovers")
                 End If
             End Set
         End Property
@@ -493,8 +492,8 @@ Namespace ProductManager
             Set(ByVal value As System.Nullable(Of Int32))
                 If (Not _brandID.HasValue AndAlso value.HasValue) OrElse (_brandID.HasValue AndAlso Not _brandID.Value.Equals(value)) Then
                     _brandID = value
-                    OnPropertyChanged("BrandID")
                     _items = Nothing
+                    OnPropertyChanged("BrandID")
                 End If
             End Set
         End Property
@@ -509,8 +508,8 @@ Namespace ProductManager
             Set(ByVal value As System.Nullable(Of Int32))
                 If (Not _basketCategoryValueId.HasValue AndAlso value.HasValue) OrElse (_basketCategoryValueId.HasValue AndAlso Not _basketCategoryValueId.Value.Equals(value)) Then
                     _basketCategoryValueId = value
-                    OnPropertyChanged("BasketCategoryValueId")
                     _items = Nothing
+                    OnPropertyChanged("BasketCategoryValueId")
                 End If
             End Set
         End Property
@@ -526,8 +525,8 @@ Namespace ProductManager
             Set(ByVal value As System.Nullable(Of DateTime))
                 If (Not _validForSaleFrom.HasValue AndAlso value.HasValue) OrElse (_validForSaleFrom.HasValue AndAlso Not _validForSaleFrom.Value.Equals(value)) Then
                     _validForSaleFrom = value
-                    OnPropertyChanged("ValidForSaleFrom")
                     _items = Nothing
+                    OnPropertyChanged("ValidForSaleFrom")
                 End If
             End Set
         End Property
@@ -543,8 +542,8 @@ Namespace ProductManager
             Set(ByVal value As System.Nullable(Of DateTime))
                 If (Not _validForSaleTo.HasValue AndAlso value.HasValue) OrElse (_validForSaleTo.HasValue AndAlso Not _validForSaleTo.Value.Equals(value)) Then
                     _validForSaleTo = value
-                    OnPropertyChanged("ValidForSaleTo")
                     _items = Nothing
+                    OnPropertyChanged("ValidForSaleTo")
                 End If
             End Set
         End Property
@@ -560,8 +559,8 @@ Namespace ProductManager
             Set(ByVal value As String)
                 If (_onlineName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _onlineName.Equals(value) OrElse value Is Nothing AndAlso _onlineName IsNot Nothing) Then
                     _onlineName = value
-                    OnPropertyChanged("OnlineName")
                     _items = Nothing
+                    OnPropertyChanged("OnlineName")
                 End If
             End Set
         End Property
@@ -573,8 +572,8 @@ Namespace ProductManager
             Set(ByVal value As String)
                 If (_onlineDescription Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _onlineDescription.Equals(value) OrElse value Is Nothing AndAlso _onlineDescription IsNot Nothing) Then
                     _onlineDescription = value
-                    OnPropertyChanged("OnlineDescription")
                     _items = Nothing
+                    OnPropertyChanged("OnlineDescription")
                 End If
             End Set
         End Property
@@ -586,8 +585,8 @@ Namespace ProductManager
             Set(ByVal value As String)
                 If (_onlineSummary Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _onlineSummary.Equals(value) OrElse value Is Nothing AndAlso _onlineSummary IsNot Nothing) Then
                     _onlineSummary = value
-                    OnPropertyChanged("OnlineSummary")
                     _items = Nothing
+                    OnPropertyChanged("OnlineSummary")
                 End If
             End Set
         End Property
@@ -599,8 +598,8 @@ Namespace ProductManager
             Set(ByVal value As Int32)
                 If ((CObj(_inUse) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _inUse.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_inUse) IsNot Nothing)) Then
                     _inUse = value
-                    OnPropertyChanged("InUse")
                     _items = Nothing
+                    OnPropertyChanged("InUse")
                 End If
             End Set
         End Property
@@ -612,8 +611,8 @@ Namespace ProductManager
             Set(ByVal value As Int32)
                 If ((CObj(_gST) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _gST.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_gST) IsNot Nothing)) Then
                     _gST = value
-                    OnPropertyChanged("GST")
                     _items = Nothing
+                    OnPropertyChanged("GST")
                 End If
             End Set
         End Property
@@ -625,8 +624,8 @@ Namespace ProductManager
             Set(ByVal value As Int32)
                 If ((CObj(_waste) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _waste.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_waste) IsNot Nothing)) Then
                     _waste = value
-                    OnPropertyChanged("Waste")
                     _items = Nothing
+                    OnPropertyChanged("Waste")
                 End If
             End Set
         End Property
@@ -638,8 +637,8 @@ Namespace ProductManager
             Set(ByVal value As Int64)
                 If ((CObj(_itemKitID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _itemKitID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_itemKitID) IsNot Nothing)) Then
                     _itemKitID = value
-                    OnPropertyChanged("ItemKitID")
                     _items = Nothing
+                    OnPropertyChanged("ItemKitID")
                 End If
             End Set
         End Property
@@ -651,8 +650,8 @@ Namespace ProductManager
             Set(ByVal value As String)
                 If (_supplier Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _supplier.Equals(value) OrElse value Is Nothing AndAlso _supplier IsNot Nothing) Then
                     _supplier = value
-                    OnPropertyChanged("Supplier")
                     _items = Nothing
+                    OnPropertyChanged("Supplier")
                 End If
             End Set
         End Property
@@ -664,8 +663,8 @@ Namespace ProductManager
             Set(ByVal value As String)
                 If (_purchaseUnit Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _purchaseUnit.Equals(value) OrElse value Is Nothing AndAlso _purchaseUnit IsNot Nothing) Then
                     _purchaseUnit = value
-                    OnPropertyChanged("PurchaseUnit")
                     _items = Nothing
+                    OnPropertyChanged("PurchaseUnit")
                 End If
             End Set
         End Property
@@ -677,8 +676,8 @@ Namespace ProductManager
             Set(ByVal value As String)
                 If (_inventoryUnit Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _inventoryUnit.Equals(value) OrElse value Is Nothing AndAlso _inventoryUnit IsNot Nothing) Then
                     _inventoryUnit = value
-                    OnPropertyChanged("InventoryUnit")
                     _items = Nothing
+                    OnPropertyChanged("InventoryUnit")
                 End If
             End Set
         End Property
@@ -690,8 +689,8 @@ Namespace ProductManager
             Set(ByVal value As Int32)
                 If ((CObj(_performStockTake) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _performStockTake.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_performStockTake) IsNot Nothing)) Then
                     _performStockTake = value
-                    OnPropertyChanged("PerformStockTake")
                     _items = Nothing
+                    OnPropertyChanged("PerformStockTake")
                 End If
             End Set
         End Property
@@ -703,8 +702,8 @@ Namespace ProductManager
             Set(ByVal value As Int32)
                 If ((CObj(_performStockTakeAnalysis) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _performStockTakeAnalysis.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_performStockTakeAnalysis) IsNot Nothing)) Then
                     _performStockTakeAnalysis = value
-                    OnPropertyChanged("PerformStockTakeAnalysis")
                     _items = Nothing
+                    OnPropertyChanged("PerformStockTakeAnalysis")
                 End If
             End Set
         End Property
@@ -716,8 +715,8 @@ Namespace ProductManager
             Set(ByVal value As Int32)
                 If ((CObj(_performSalesAnalysis) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _performSalesAnalysis.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_performSalesAnalysis) IsNot Nothing)) Then
                     _performSalesAnalysis = value
-                    OnPropertyChanged("PerformSalesAnalysis")
                     _items = Nothing
+                    OnPropertyChanged("PerformSalesAnalysis")
                 End If
             End Set
         End Property
@@ -729,8 +728,8 @@ Namespace ProductManager
             Set(ByVal value As Int64)
                 If ((CObj(_itemSalesCategoryID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _itemSalesCategoryID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_itemSalesCategoryID) IsNot Nothing)) Then
                     _itemSalesCategoryID = value
-                    OnPropertyChanged("ItemSalesCategoryID")
                     _items = Nothing
+                    OnPropertyChanged("ItemSalesCategoryID")
                 End If
             End Set
         End Property
@@ -742,8 +741,8 @@ Namespace ProductManager
             Set(ByVal value As Int64)
                 If ((CObj(_subCategoryID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _subCategoryID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_subCategoryID) IsNot Nothing)) Then
                     _subCategoryID = value
-                    OnPropertyChanged("SubCategoryID")
                     _items = Nothing
+                    OnPropertyChanged("SubCategoryID")
                 End If
             End Set
         End Property
@@ -755,8 +754,8 @@ Namespace ProductManager
             Set(ByVal value As String)
                 If (_baseUnit Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _baseUnit.Equals(value) OrElse value Is Nothing AndAlso _baseUnit IsNot Nothing) Then
                     _baseUnit = value
-                    OnPropertyChanged("BaseUnit")
                     _items = Nothing
+                    OnPropertyChanged("BaseUnit")
                 End If
             End Set
         End Property
@@ -768,8 +767,8 @@ Namespace ProductManager
             Set(ByVal value As Int32)
                 If ((CObj(_performForecast) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _performForecast.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_performForecast) IsNot Nothing)) Then
                     _performForecast = value
-                    OnPropertyChanged("PerformForecast")
                     _items = Nothing
+                    OnPropertyChanged("PerformForecast")
                 End If
             End Set
         End Property
@@ -781,8 +780,8 @@ Namespace ProductManager
             Set(ByVal value As String)
                 If (_forecastUnit Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _forecastUnit.Equals(value) OrElse value Is Nothing AndAlso _forecastUnit IsNot Nothing) Then
                     _forecastUnit = value
-                    OnPropertyChanged("ForecastUnit")
                     _items = Nothing
+                    OnPropertyChanged("ForecastUnit")
                 End If
             End Set
         End Property
@@ -794,8 +793,8 @@ Namespace ProductManager
             Set(ByVal value As String)
                 If (_classCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _classCode.Equals(value) OrElse value Is Nothing AndAlso _classCode IsNot Nothing) Then
                     _classCode = value
-                    OnPropertyChanged("ClassCode")
                     _items = Nothing
+                    OnPropertyChanged("ClassCode")
                 End If
             End Set
         End Property
@@ -807,8 +806,8 @@ Namespace ProductManager
             Set(ByVal value As String)
                 If (_itemType Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _itemType.Equals(value) OrElse value Is Nothing AndAlso _itemType IsNot Nothing) Then
                     _itemType = value
-                    OnPropertyChanged("ItemType")
                     _items = Nothing
+                    OnPropertyChanged("ItemType")
                 End If
             End Set
         End Property
@@ -820,8 +819,8 @@ Namespace ProductManager
             Set(ByVal value As Int32)
                 If ((CObj(_taxableFlag) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _taxableFlag.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_taxableFlag) IsNot Nothing)) Then
                     _taxableFlag = value
-                    OnPropertyChanged("TaxableFlag")
                     _items = Nothing
+                    OnPropertyChanged("TaxableFlag")
                 End If
             End Set
         End Property
@@ -833,8 +832,8 @@ Namespace ProductManager
             Set(ByVal value As Int32)
                 If ((CObj(_trackSalesFlag) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _trackSalesFlag.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_trackSalesFlag) IsNot Nothing)) Then
                     _trackSalesFlag = value
-                    OnPropertyChanged("TrackSalesFlag")
                     _items = Nothing
+                    OnPropertyChanged("TrackSalesFlag")
                 End If
             End Set
         End Property
@@ -849,8 +848,8 @@ Namespace ProductManager
             Set(ByVal value As Decimal)
                 If ((CObj(_averageCost) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _averageCost.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_averageCost) IsNot Nothing)) Then
                     _averageCost = value
-                    OnPropertyChanged("AverageCost")
                     _items = Nothing
+                    OnPropertyChanged("AverageCost")
                 End If
             End Set
         End Property
@@ -865,8 +864,8 @@ Namespace ProductManager
             Set(ByVal value As Decimal)
                 If ((CObj(_lastCost) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _lastCost.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_lastCost) IsNot Nothing)) Then
                     _lastCost = value
-                    OnPropertyChanged("LastCost")
                     _items = Nothing
+                    OnPropertyChanged("LastCost")
                 End If
             End Set
         End Property
@@ -882,8 +881,8 @@ Namespace ProductManager
             Set(ByVal value As Date)
                 If ((CObj(_lastSalesDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _lastSalesDate.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_lastSalesDate) IsNot Nothing)) Then
                     _lastSalesDate = value
-                    OnPropertyChanged("LastSalesDate")
                     _items = Nothing
+                    OnPropertyChanged("LastSalesDate")
                 End If
             End Set
         End Property
@@ -895,8 +894,8 @@ Namespace ProductManager
             Set(ByVal value As Date)
                 If ((CObj(_lastSalesReturnDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _lastSalesReturnDate.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_lastSalesReturnDate) IsNot Nothing)) Then
                     _lastSalesReturnDate = value
-                    OnPropertyChanged("LastSalesReturnDate")
                     _items = Nothing
+                    OnPropertyChanged("LastSalesReturnDate")
                 End If
             End Set
         End Property
@@ -912,8 +911,8 @@ Namespace ProductManager
             Set(ByVal value As Date)
                 If ((CObj(_lastPurcahseDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _lastPurcahseDate.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_lastPurcahseDate) IsNot Nothing)) Then
                     _lastPurcahseDate = value
-                    OnPropertyChanged("LastPurcahseDate")
                     _items = Nothing
+                    OnPropertyChanged("LastPurcahseDate")
                 End If
             End Set
         End Property
@@ -925,8 +924,8 @@ Namespace ProductManager
             Set(ByVal value As Date)
                 If ((CObj(_lastPurchaseRetrunDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _lastPurchaseRetrunDate.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_lastPurchaseRetrunDate) IsNot Nothing)) Then
                     _lastPurchaseRetrunDate = value
-                    OnPropertyChanged("LastPurchaseRetrunDate")
                     _items = Nothing
+                    OnPropertyChanged("LastPurchaseRetrunDate")
                 End If
             End Set
         End Property
@@ -938,8 +937,8 @@ Namespace ProductManager
             Set(ByVal value As String)
                 If (_lastVendor Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _lastVendor.Equals(value) OrElse value Is Nothing AndAlso _lastVendor IsNot Nothing) Then
                     _lastVendor = value
-                    OnPropertyChanged("LastVendor")
                     _items = Nothing
+                    OnPropertyChanged("LastVendor")
                 End If
             End Set
         End Property
@@ -951,8 +950,8 @@ Namespace ProductManager
             Set(ByVal value As Int64)
                 If ((CObj(_manufacturerID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _manufacturerID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_manufacturerID) IsNot Nothing)) Then
                     _manufacturerID = value
-                    OnPropertyChanged("ManufacturerID")
                     _items = Nothing
+                    OnPropertyChanged("ManufacturerID")
                 End If
             End Set
         End Property
@@ -964,8 +963,8 @@ Namespace ProductManager
             Set(ByVal value As Int32)
                 If ((CObj(_easyOrderFlag) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _easyOrderFlag.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_easyOrderFlag) IsNot Nothing)) Then
                     _easyOrderFlag = value
-                    OnPropertyChanged("EasyOrderFlag")
                     _items = Nothing
+                    OnPropertyChanged("EasyOrderFlag")
                 End If
             End Set
         End Property
@@ -977,8 +976,8 @@ Namespace ProductManager
             Set(ByVal value As Int64)
                 If ((CObj(_itemRoyaltyGroupID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _itemRoyaltyGroupID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_itemRoyaltyGroupID) IsNot Nothing)) Then
                     _itemRoyaltyGroupID = value
-                    OnPropertyChanged("ItemRoyaltyGroupID")
                     _items = Nothing
+                    OnPropertyChanged("ItemRoyaltyGroupID")
                 End If
             End Set
         End Property
@@ -990,8 +989,8 @@ Namespace ProductManager
             Set(ByVal value As Int64)
                 If ((CObj(_subGroupID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _subGroupID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_subGroupID) IsNot Nothing)) Then
                     _subGroupID = value
-                    OnPropertyChanged("SubGroupID")
                     _items = Nothing
+                    OnPropertyChanged("SubGroupID")
                 End If
             End Set
         End Property
@@ -1007,8 +1006,8 @@ Namespace ProductManager
             Set(ByVal value As String)
                 If (_stocktakeUnit1 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _stocktakeUnit1.Equals(value) OrElse value Is Nothing AndAlso _stocktakeUnit1 IsNot Nothing) Then
                     _stocktakeUnit1 = value
-                    OnPropertyChanged("StocktakeUnit1")
                     _items = Nothing
+                    OnPropertyChanged("StocktakeUnit1")
                 End If
             End Set
         End Property
@@ -1020,8 +1019,8 @@ Namespace ProductManager
             Set(ByVal value As String)
                 If (_stocktakeUnit2 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _stocktakeUnit2.Equals(value) OrElse value Is Nothing AndAlso _stocktakeUnit2 IsNot Nothing) Then
                     _stocktakeUnit2 = value
-                    OnPropertyChanged("StocktakeUnit2")
                     _items = Nothing
+                    OnPropertyChanged("StocktakeUnit2")
                 End If
             End Set
         End Property
@@ -1033,8 +1032,8 @@ Namespace ProductManager
             Set(ByVal value As String)
                 If (_stocktakeUnit4 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _stocktakeUnit4.Equals(value) OrElse value Is Nothing AndAlso _stocktakeUnit4 IsNot Nothing) Then
                     _stocktakeUnit4 = value
-                    OnPropertyChanged("StocktakeUnit4")
                     _items = Nothing
+                    OnPropertyChanged("StocktakeUnit4")
                 End If
             End Set
         End Property
@@ -1046,8 +1045,8 @@ Namespace ProductManager
             Set(ByVal value As Int32)
                 If ((CObj(_trackSales) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _trackSales.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_trackSales) IsNot Nothing)) Then
                     _trackSales = value
-                    OnPropertyChanged("TrackSales")
                     _items = Nothing
+                    OnPropertyChanged("TrackSales")
                 End If
             End Set
         End Property
@@ -1059,8 +1058,8 @@ Namespace ProductManager
             Set(ByVal value As Int32)
                 If ((CObj(_rebate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _rebate.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_rebate) IsNot Nothing)) Then
                     _rebate = value
-                    OnPropertyChanged("Rebate")
                     _items = Nothing
+                    OnPropertyChanged("Rebate")
                 End If
             End Set
         End Property
@@ -1072,8 +1071,8 @@ Namespace ProductManager
             Set(ByVal value As Int64)
                 If ((CObj(_stocktakeGroupID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _stocktakeGroupID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_stocktakeGroupID) IsNot Nothing)) Then
                     _stocktakeGroupID = value
-                    OnPropertyChanged("StocktakeGroupID")
                     _items = Nothing
+                    OnPropertyChanged("StocktakeGroupID")
                 End If
             End Set
         End Property
@@ -1085,8 +1084,8 @@ Namespace ProductManager
             Set(ByVal value As Int64)
                 If ((CObj(_yieldClassID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _yieldClassID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_yieldClassID) IsNot Nothing)) Then
                     _yieldClassID = value
-                    OnPropertyChanged("YieldClassID")
                     _items = Nothing
+                    OnPropertyChanged("YieldClassID")
                 End If
             End Set
         End Property
@@ -1098,8 +1097,8 @@ Namespace ProductManager
             Set(ByVal value As Int32)
                 If ((CObj(_includeInYield) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _includeInYield.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_includeInYield) IsNot Nothing)) Then
                     _includeInYield = value
-                    OnPropertyChanged("IncludeInYield")
                     _items = Nothing
+                    OnPropertyChanged("IncludeInYield")
                 End If
             End Set
         End Property
@@ -1111,8 +1110,8 @@ Namespace ProductManager
             Set(ByVal value As Int64)
                 If ((CObj(_countType) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _countType.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_countType) IsNot Nothing)) Then
                     _countType = value
-                    OnPropertyChanged("CountType")
                     _items = Nothing
+                    OnPropertyChanged("CountType")
                 End If
             End Set
         End Property
@@ -1124,8 +1123,8 @@ Namespace ProductManager
             Set(ByVal value As String)
                 If (_otherID Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _otherID.Equals(value) OrElse value Is Nothing AndAlso _otherID IsNot Nothing) Then
                     _otherID = value
-                    OnPropertyChanged("OtherID")
                     _items = Nothing
+                    OnPropertyChanged("OtherID")
                 End If
             End Set
         End Property
@@ -1137,8 +1136,8 @@ Namespace ProductManager
             Set(ByVal value As String)
                 If (_inventoryUpdateMethod Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _inventoryUpdateMethod.Equals(value) OrElse value Is Nothing AndAlso _inventoryUpdateMethod IsNot Nothing) Then
                     _inventoryUpdateMethod = value
-                    OnPropertyChanged("InventoryUpdateMethod")
                     _items = Nothing
+                    OnPropertyChanged("InventoryUpdateMethod")
                 End If
             End Set
         End Property
@@ -1150,8 +1149,8 @@ Namespace ProductManager
             Set(ByVal value As Int32)
                 If ((CObj(_orderClassID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _orderClassID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_orderClassID) IsNot Nothing)) Then
                     _orderClassID = value
-                    OnPropertyChanged("OrderClassID")
                     _items = Nothing
+                    OnPropertyChanged("OrderClassID")
                 End If
             End Set
         End Property
@@ -1166,8 +1165,8 @@ Namespace ProductManager
             Set(ByVal value As [Byte])
                 If ((CObj(_multiOrder) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _multiOrder.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_multiOrder) IsNot Nothing)) Then
                     _multiOrder = value
-                    OnPropertyChanged("MultiOrder")
                     _items = Nothing
+                    OnPropertyChanged("MultiOrder")
                 End If
             End Set
         End Property
@@ -1179,8 +1178,8 @@ Namespace ProductManager
             Set(ByVal value As Int32)
                 If ((CObj(_expiryTime) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _expiryTime.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_expiryTime) IsNot Nothing)) Then
                     _expiryTime = value
-                    OnPropertyChanged("ExpiryTime")
                     _items = Nothing
+                    OnPropertyChanged("ExpiryTime")
                 End If
             End Set
         End Property
@@ -1192,8 +1191,8 @@ Namespace ProductManager
             Set(ByVal value As Int32)
                 If ((CObj(_orderCategoryID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _orderCategoryID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_orderCategoryID) IsNot Nothing)) Then
                     _orderCategoryID = value
-                    OnPropertyChanged("OrderCategoryID")
                     _items = Nothing
+                    OnPropertyChanged("OrderCategoryID")
                 End If
             End Set
         End Property
@@ -1209,8 +1208,8 @@ Namespace ProductManager
             Set(ByVal value As [Boolean])
                 If ((CObj(_localOrderItem) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _localOrderItem.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_localOrderItem) IsNot Nothing)) Then
                     _localOrderItem = value
-                    OnPropertyChanged("LocalOrderItem")
                     _items = Nothing
+                    OnPropertyChanged("LocalOrderItem")
                 End If
             End Set
         End Property

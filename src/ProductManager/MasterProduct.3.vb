@@ -24,10 +24,9 @@ Partial Public Class MasterProduct
 			If (CObj(_purchasesItemDeptID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _purchasesItemDeptID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_purchasesItemDeptID) IsNot Nothing)) Then
 				_purchasesItemDeptID = value
 				' The field is written before the event so handlers read the new value; _items is
-				' cleared only after all handlers return, so a handler still sees the earlier
-				' cached items.
-				OnPropertyChanged("PurchasesItemDeptID")
+				' cleared before it too, so a handler that reads Items also sees the new value.
 				_items = Nothing
+				OnPropertyChanged("PurchasesItemDeptID")
 			End If
 		End Set
 	End Property
@@ -39,8 +38,8 @@ Partial Public Class MasterProduct
 		Set(ByVal value As Int16)
 			If (CObj(_preparationUnitID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _preparationUnitID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_preparationUnitID) IsNot Nothing)) Then
 				_preparationUnitID = value
-				OnPropertyChanged("PreparationUnitID")
 				_items = Nothing
+				OnPropertyChanged("PreparationUnitID")
 			End If
 		End Set
 	End Property
@@ -52,8 +51,8 @@ Partial Public Class MasterProduct
 		Set(ByVal value As Int64)
 			If (CObj(_preparationGroupID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _preparationGroupID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_preparationGroupID) IsNot Nothing)) Then
 				_preparationGroupID = value
-				OnPropertyChanged("PreparationGroupID")
 				_items = Nothing
+				OnPropertyChanged("PreparationGroupID")
 			End If
 		End Set
 	End Property
@@ -65,8 +64,8 @@ Partial Public Class MasterProduct
 		Set(ByVal value As Int64)
 			If (CObj(_preparationThawGroupID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _preparationThawGroupID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_preparationThawGroupID) IsNot Nothing)) Then
 				_preparationThawGroupID = value
-				OnPropertyChanged("PreparationThawGroupID")
 				_items = Nothing
+				OnPropertyChanged("PreparationThawGroupID")
 			End If
 		End Set
 	End Property
@@ -78,8 +77,8 @@ Partial Public Class MasterProduct
 		Set(ByVal value As Int16)
 			If (CObj(_productionUnitID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _productionUnitID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_productionUnitID) IsNot Nothing)) Then
 				_productionUnitID = value
-				OnPropertyChanged("ProductionUnitID")
 				_items = Nothing
+				OnPropertyChanged("ProductionUnitID")
 			End If
 		End Set
 	End Property
@@ -91,8 +90,8 @@ Partial Public Class MasterProduct
 		Set(ByVal value As Int64)
 			If (CObj(_vendorItemID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _vendorItemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_vendorItemID) IsNot Nothing)) Then
 				_vendorItemID = value
-				OnPropertyChanged("VendorItemID")
 				_items = Nothing
+				OnPropertyChanged("VendorItemID")
 			End If
 		End Set
 	End Property
@@ -104,8 +103,8 @@ Partial Public Class MasterProduct
 		Set(ByVal value As Int64)
 			If (CObj(_vendorID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _vendorID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_vendorID) IsNot Nothing)) Then
 				_vendorID = value
-				OnPropertyChanged("VendorID")
 				_items = Nothing
+				OnPropertyChanged("VendorID")
 			End If
 		End Set
 	End Property
@@ -120,8 +119,8 @@ Partial Public Class MasterProduct
 			' _vendorName is not Nothing, because the first clause short-circuits that case.
 			If (_vendorName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _vendorName.Equals(value)) OrElse (value Is Nothing AndAlso _vendorName IsNot Nothing)) Then
 				_vendorName = value
-				OnPropertyChanged("VendorName")
 				_items = Nothing
+				OnPropertyChanged("VendorName")
 			End If
 		End Set
 	End Property
@@ -135,8 +134,8 @@ Partial Public Class MasterProduct
 			' keeps the stored 1.0.
 			If (CObj(_vendorPrice) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _vendorPrice.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_vendorPrice) IsNot Nothing)) Then
 				_vendorPrice = value
-				OnPropertyChanged("VendorPrice")
 				_items = Nothing
+				OnPropertyChanged("VendorPrice")
 			End If
 		End Set
 	End Property
@@ -148,8 +147,8 @@ Partial Public Class MasterProduct
 		Set(ByVal value As String)
 			If (_vendorCode Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _vendorCode.Equals(value)) OrElse (value Is Nothing AndAlso _vendorCode IsNot Nothing)) Then
 				_vendorCode = value
-				OnPropertyChanged("VendorCode")
 				_items = Nothing
+				OnPropertyChanged("VendorCode")
 			End If
 		End Set
 	End Property
@@ -161,8 +160,8 @@ Partial Public Class MasterProduct
 		Set(ByVal value As String)
 			If (_vendorBin Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _vendorBin.Equals(value)) OrElse (value Is Nothing AndAlso _vendorBin IsNot Nothing)) Then
 				_vendorBin = value
-				OnPropertyChanged("VendorBin")
 				_items = Nothing
+				OnPropertyChanged("VendorBin")
 			End If
 		End Set
 	End Property
@@ -174,8 +173,8 @@ Partial Public Class MasterProduct
 		Set(ByVal value As String)
 			If (_vendorDescription Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _vendorDescription.Equals(value)) OrElse (value Is Nothing AndAlso _vendorDescription IsNot Nothing)) Then
 				_vendorDescription = value
-				OnPropertyChanged("VendorDescription")
 				_items = Nothing
+				OnPropertyChanged("VendorDescription")
 			End If
 		End Set
 	End Property
@@ -187,8 +186,8 @@ Partial Public Class MasterProduct
 		Set(ByVal value As Int16)
 			If (CObj(_purchaseUnitID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _purchaseUnitID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_purchaseUnitID) IsNot Nothing)) Then
 				_purchaseUnitID = value
-				OnPropertyChanged("PurchaseUnitID")
 				_items = Nothing
+				OnPropertyChanged("PurchaseUnitID")
 			End If
 		End Set
 	End Property
@@ -202,8 +201,8 @@ Partial Public Class MasterProduct
 			' notifies once.
 			If (CObj(_localVendor) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _localVendor.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_localVendor) IsNot Nothing)) Then
 				_localVendor = value
-				OnPropertyChanged("LocalVendor")
 				_items = Nothing
+				OnPropertyChanged("LocalVendor")
 			End If
 		End Set
 	End Property
@@ -215,8 +214,8 @@ Partial Public Class MasterProduct
 		Set(ByVal value As Boolean)
 			If (CObj(_updateStores) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _updateStores.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_updateStores) IsNot Nothing)) Then
 				_updateStores = value
-				OnPropertyChanged("UpdateStores")
 				_items = Nothing
+				OnPropertyChanged("UpdateStores")
 			End If
 		End Set
 	End Property
@@ -228,8 +227,8 @@ Partial Public Class MasterProduct
 		Set(ByVal value As Int64)
 			If (CObj(_itemGroupID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _itemGroupID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_itemGroupID) IsNot Nothing)) Then
 				_itemGroupID = value
-				OnPropertyChanged("ItemGroupID")
 				_items = Nothing
+				OnPropertyChanged("ItemGroupID")
 			End If
 		End Set
 	End Property
@@ -241,8 +240,8 @@ Partial Public Class MasterProduct
 		Set(ByVal value As String)
 			If (_itemGroup Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _itemGroup.Equals(value)) OrElse (value Is Nothing AndAlso _itemGroup IsNot Nothing)) Then
 				_itemGroup = value
-				OnPropertyChanged("ItemGroup")
 				_items = Nothing
+				OnPropertyChanged("ItemGroup")
 			End If
 		End Set
 	End Property
@@ -260,8 +259,8 @@ Partial Public Class MasterProduct
 			' those assignments raises an event.
 			If (CObj(_minOrderQty) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _minOrderQty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_minOrderQty) IsNot Nothing)) Then
 				_minOrderQty = value
-				OnPropertyChanged("MinOrderQty")
 				_items = Nothing
+				OnPropertyChanged("MinOrderQty")
 			End If
 		End Set
 	End Property
@@ -275,8 +274,8 @@ Partial Public Class MasterProduct
 			' MinOrderQty.
 			If (CObj(_maxOrderQty) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _maxOrderQty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_maxOrderQty) IsNot Nothing)) Then
 				_maxOrderQty = value
-				OnPropertyChanged("MaxOrderQty")
 				_items = Nothing
+				OnPropertyChanged("MaxOrderQty")
 			End If
 		End Set
 	End Property
@@ -288,8 +287,8 @@ Partial Public Class MasterProduct
 		Set(ByVal value As Boolean)
 			If (CObj(_restrictedOrder) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _restrictedOrder.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_restrictedOrder) IsNot Nothing)) Then
 				_restrictedOrder = value
-				OnPropertyChanged("RestrictedOrder")
 				_items = Nothing
+				OnPropertyChanged("RestrictedOrder")
 			End If
 		End Set
 	End Property
@@ -309,8 +308,8 @@ Partial Public Class MasterProduct
 			' as unchanged.
 			If (Not _introductionDate.HasValue AndAlso value.HasValue) OrElse (_introductionDate.HasValue AndAlso Not _introductionDate.Value.Equals(CObj(value))) Then
 				_introductionDate = value
-				OnPropertyChanged("IntroductionDate")
 				_items = Nothing
+				OnPropertyChanged("IntroductionDate")
 			End If
 		End Set
 	End Property
@@ -324,8 +323,8 @@ Partial Public Class MasterProduct
 			' different Kind does not.
 			If (Not _discontinueDate.HasValue AndAlso value.HasValue) OrElse (_discontinueDate.HasValue AndAlso Not _discontinueDate.Value.Equals(CObj(value))) Then
 				_discontinueDate = value
-				OnPropertyChanged("DiscontinueDate")
 				_items = Nothing
+				OnPropertyChanged("DiscontinueDate")
 			End If
 		End Set
 	End Property
@@ -339,8 +338,8 @@ Partial Public Class MasterProduct
 			' from 5 to 5 does not.
 			If (Not _billingVendorID.HasValue AndAlso value.HasValue) OrElse (_billingVendorID.HasValue AndAlso Not _billingVendorID.Value.Equals(CObj(value))) Then
 				_billingVendorID = value
-				OnPropertyChanged("BillingVendorID")
 				_items = Nothing
+				OnPropertyChanged("BillingVendorID")
 			End If
 		End Set
 	End Property
@@ -353,8 +352,8 @@ Partial Public Class MasterProduct
 			' Setting this flag clears _items like any other non-nullable value.
 			If (CObj(_updateEntityPrice) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _updateEntityPrice.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_updateEntityPrice) IsNot Nothing)) Then
 				_updateEntityPrice = value
-				OnPropertyChanged("UpdateEntityPrice")
 				_items = Nothing
+				OnPropertyChanged("UpdateEntityPrice")
 			End If
 		End Set
 	End Property
@@ -366,8 +365,8 @@ Partial Public Class MasterProduct
 		Set(ByVal value As Boolean)
 			If (CObj(_updateEntityUnit) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _updateEntityUnit.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_updateEntityUnit) IsNot Nothing)) Then
 				_updateEntityUnit = value
-				OnPropertyChanged("UpdateEntityUnit")
 				_items = Nothing
+				OnPropertyChanged("UpdateEntityUnit")
 			End If
 		End Set
 	End Property
@@ -379,8 +378,8 @@ Partial Public Class MasterProduct
 		Set(ByVal value As Int16)
 			If (CObj(_innerUnitID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _innerUnitID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_innerUnitID) IsNot Nothing)) Then
 				_innerUnitID = value
-				OnPropertyChanged("InnerUnitID")
 				_items = Nothing
+				OnPropertyChanged("InnerUnitID")
 			End If
 		End Set
 	End Property

@@ -261,10 +261,10 @@ Partial Public Class MasterProduct
             ' only reached when both values are non-Nothing, so keep the clauses in this order.
             If Me._commandToPerform Is Nothing AndAlso Value IsNot Nothing OrElse (Value IsNot Nothing AndAlso Not Me._commandToPerform.Equals(Value) OrElse Value Is Nothing AndAlso Me._commandToPerform IsNot Nothing) Then
                 Me._commandToPerform = Value
-                OnPropertyChanged("CommandToPerform")
-                ' The cache is dropped after listeners have run, so a handler that reads _items
-                ' still sees the contents from before the change.
+                ' The cache is dropped before listeners run, so a handler that reads Items sees the
+                ' new value.
                 Me._items = Nothing
+                OnPropertyChanged("CommandToPerform")
             End If
         End Set
     End Property
@@ -277,8 +277,8 @@ Partial Public Class MasterProduct
             ' Id is a String here, so an Id that differs only in case raises a change.
             If Me._id Is Nothing AndAlso Value IsNot Nothing OrElse (Value IsNot Nothing AndAlso Not Me._id.Equals(Value) OrElse Value Is Nothing AndAlso Me._id IsNot Nothing) Then
                 Me._id = Value
-                OnPropertyChanged("Id")
                 Me._items = Nothing
+                OnPropertyChanged("Id")
             End If
         End Set
     End Property
@@ -293,8 +293,8 @@ Partial Public Class MasterProduct
             ' raises no event and keeps _items.
             If CObj(Me._salesItemID) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._salesItemID.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso CObj(Me._salesItemID) IsNot Nothing) Then
                 Me._salesItemID = Value
-                OnPropertyChanged("SalesItemID")
                 Me._items = Nothing
+                OnPropertyChanged("SalesItemID")
             End If
         End Set
     End Property
@@ -306,8 +306,8 @@ Partial Public Class MasterProduct
         Set(ByVal Value As String)
             If Me._itemCode Is Nothing AndAlso Value IsNot Nothing OrElse (Value IsNot Nothing AndAlso Not Me._itemCode.Equals(Value) OrElse Value Is Nothing AndAlso Me._itemCode IsNot Nothing) Then
                 Me._itemCode = Value
-                OnPropertyChanged("ItemCode")
                 Me._items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -321,8 +321,8 @@ Partial Public Class MasterProduct
             ' raises nothing.
             If CObj(Me._itemID) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._itemID.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso CObj(Me._itemID) IsNot Nothing) Then
                 Me._itemID = Value
-                OnPropertyChanged("ItemID")
                 Me._items = Nothing
+                OnPropertyChanged("ItemID")
             End If
         End Set
     End Property
@@ -336,8 +336,8 @@ Partial Public Class MasterProduct
             ' Nothing to "" also counts, because one side is Nothing and the other is not.
             If Me._description Is Nothing AndAlso Value IsNot Nothing OrElse (Value IsNot Nothing AndAlso Not Me._description.Equals(Value) OrElse Value Is Nothing AndAlso Me._description IsNot Nothing) Then
                 Me._description = Value
-                OnPropertyChanged("Description")
                 Me._items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -349,8 +349,8 @@ Partial Public Class MasterProduct
         Set(ByVal Value As String)
             If Me._description2 Is Nothing AndAlso Value IsNot Nothing OrElse (Value IsNot Nothing AndAlso Not Me._description2.Equals(Value) OrElse Value Is Nothing AndAlso Me._description2 IsNot Nothing) Then
                 Me._description2 = Value
-                OnPropertyChanged("Description2")
                 Me._items = Nothing
+                OnPropertyChanged("Description2")
             End If
         End Set
     End Property
@@ -364,8 +364,8 @@ Partial Public Class MasterProduct
             ' raises no event.
             If CObj(Me._groupID) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._groupID.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso CObj(Me._groupID) IsNot Nothing) Then
                 Me._groupID = Value
-                OnPropertyChanged("GroupID")
                 Me._items = Nothing
+                OnPropertyChanged("GroupID")
             End If
         End Set
     End Property
@@ -385,8 +385,8 @@ Partial Public Class MasterProduct
             ' this one clears _items.
             If Not Me._itemClassID.HasValue AndAlso Value.HasValue OrElse Me._itemClassID.HasValue AndAlso Not Me._itemClassID.Value.Equals(CObj(Value)) Then
                 Me._itemClassID = Value
-                OnPropertyChanged("ItemClassID")
                 Me._items = Nothing
+                OnPropertyChanged("ItemClassID")
             End If
         End Set
     End Property
@@ -400,8 +400,8 @@ Partial Public Class MasterProduct
             ' and clears _items.
             If Me._salesUnit Is Nothing AndAlso Value IsNot Nothing OrElse (Value IsNot Nothing AndAlso Not Me._salesUnit.Equals(Value) OrElse Value Is Nothing AndAlso Me._salesUnit IsNot Nothing) Then
                 Me._salesUnit = Value
-                OnPropertyChanged("SalesUnit")
                 Me._items = Nothing
+                OnPropertyChanged("SalesUnit")
             End If
         End Set
     End Property
@@ -415,8 +415,8 @@ Partial Public Class MasterProduct
             ' therefore raises no event, even though the stored scale stays 1.0D.
             If CObj(Me._inventoryUnitCost) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._inventoryUnitCost.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso CObj(Me._inventoryUnitCost) IsNot Nothing) Then
                 Me._inventoryUnitCost = Value
-                OnPropertyChanged("InventoryUnitCost")
                 Me._items = Nothing
+                OnPropertyChanged("InventoryUnitCost")
             End If
         End Set
     End Property
@@ -431,8 +431,8 @@ Partial Public Class MasterProduct
             ' replacing 0.3 fires.
             If CObj(Me._salesUnitAmount) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._salesUnitAmount.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso CObj(Me._salesUnitAmount) IsNot Nothing) Then
                 Me._salesUnitAmount = Value
-                OnPropertyChanged("SalesUnitAmount")
                 Me._items = Nothing
+                OnPropertyChanged("SalesUnitAmount")
             End If
         End Set
     End Property
@@ -446,8 +446,8 @@ Partial Public Class MasterProduct
             ' replacing 2.5D is no change.
             If CObj(Me._salesUnitCost) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._salesUnitCost.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso CObj(Me._salesUnitCost) IsNot Nothing) Then
                 Me._salesUnitCost = Value
-                OnPropertyChanged("SalesUnitCost")
                 Me._items = Nothing
+                OnPropertyChanged("SalesUnitCost")
             End If
         End Set
     End Property
@@ -461,8 +461,8 @@ Partial Public Class MasterProduct
             ' is only against the previous price.
             If CObj(Me._salesUnitPrice) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._salesUnitPrice.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso CObj(Me._salesUnitPrice) IsNot Nothing) Then
                 Me._salesUnitPrice = Value
-                OnPropertyChanged("SalesUnitPrice")
                 Me._items = Nothing
+                OnPropertyChanged("SalesUnitPrice")
             End If
         End Set
     End Property
@@ -476,8 +476,8 @@ Partial Public Class MasterProduct
             ' event and clears _items.
             If Not Me._salesItemPackSizeID.HasValue AndAlso Value.HasValue OrElse Me._salesItemPackSizeID.HasValue AndAlso Not Me._salesItemPackSizeID.Value.Equals(CObj(Value)) Then
                 Me._salesItemPackSizeID = Value
-                OnPropertyChanged("SalesItemPackSizeID")
                 Me._items = Nothing
+                OnPropertyChanged("SalesItemPackSizeID")
             End If
         End Set
     End Property
@@ -495,8 +495,8 @@ Partial Public Class MasterProduct
             ' integers.
             If CObj(Me._performVarianceAnalysis) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._performVarianceAnalysis.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso CObj(Me._performVarianceAnalysis) IsNot Nothing) Then
                 Me._performVarianceAnalysis = Value
-                OnPropertyChanged("PerformVarianceAnalysis")
                 Me._items = Nothing
+                OnPropertyChanged("PerformVarianceAnalysis")
             End If
         End Set
     End Property
@@ -508,8 +508,8 @@ Partial Public Class MasterProduct
         Set(ByVal Value As Integer)
             If CObj(Me._performPackSizeAnalysis) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse (CObj(Value) IsNot Nothing AndAlso Not Me._performPackSizeAnalysis.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso CObj(Me._performPackSizeAnalysis) IsNot Nothing) Then
                 Me._performPackSizeAnalysis = Value
-                OnPropertyChanged("PerformPackSizeAnalysis")
                 Me._items = Nothing
+                OnPropertyChanged("PerformPackSizeAnalysis")
             End If
         End Set
     End Property
@@ -521,8 +521,8 @@ Partial Public Class MasterProduct
         Set(ByVal Value As String)
             If Me._brand_Make Is Nothing AndAlso Value IsNot Nothing OrElse (Value IsNot Nothing AndAlso Not Me._brand_Make.Equals(Value) OrElse Value Is Nothing AndAlso Me._brand_Make IsNot Nothing) Then
                 Me._brand_Make = Value
-                OnPropertyChanged("Brand_Make")
                 Me._items = Nothing
+                OnPropertyChanged("Brand_Make")
             End If
         End Set
     End Property
@@ -534,8 +534,8 @@ Partial Public Class MasterProduct
         Set(ByVal Value As String)
             If Me._flavour_Model Is Nothing AndAlso Value IsNot Nothing OrElse (Value IsNot Nothing AndAlso Not Me._flavour_Model.Equals(Value) OrElse Value Is Nothing AndAlso Me._flavour_Model IsNot Nothing) Then
                 Me._flavour_Model = Value
-                OnPropertyChanged("Flavour_Model")
                 Me._items = Nothing
+                OnPropertyChanged("Flavour_Model")
             End If
         End Set
     End Property
@@ -547,8 +547,8 @@ Partial Public Class MasterProduct
         Set(ByVal Value As String)
             If Me._itemSize Is Nothing AndAlso Value IsNot Nothing OrElse (Value IsNot Nothing AndAlso Not Me._itemSize.Equals(Value) OrElse Value Is Nothing AndAlso Me._itemSize IsNot Nothing) Then
                 Me._itemSize = Value
-                OnPropertyChanged("ItemSize")
                 Me._items = Nothing
+                OnPropertyChanged("ItemSize")
             End If
         End Set
     End Property
@@ -560,8 +560,8 @@ Partial Public Class MasterProduct
         Set(ByVal Value As String)
             If Me._barcode Is Nothing AndAlso Value IsNot Nothing OrElse (Value IsNot Nothing AndAlso Not Me._barcode.Equals(Value) OrElse Value Is Nothing AndAlso Me._barcode IsNot Nothing) Then
                 Me._barcode = Value
-                OnPropertyChanged("Barcode")
                 Me._items = Nothing
+                OnPropertyChanged("Barcode")
             End If
         End Set
     End Property
@@ -575,8 +575,8 @@ Partial Public Class MasterProduct
             ' cleared when it changes.
             If Not Me._displayImage.HasValue AndAlso Value.HasValue OrElse Me._displayImage.HasValue AndAlso Not Me._displayImage.Value.Equals(CObj(Value)) Then
                 Me._displayImage = Value
-                OnPropertyChanged("DisplayImage")
                 Me._items = Nothing
+                OnPropertyChanged("DisplayImage")
             End If
         End Set
     End Property
@@ -588,8 +588,8 @@ Partial Public Class MasterProduct
         Set(ByVal Value As Nullable(Of Integer))
             If Not Me._nI_HeartTick.HasValue AndAlso Value.HasValue OrElse Me._nI_HeartTick.HasValue AndAlso Not Me._nI_HeartTick.Value.Equals(CObj(Value)) Then
                 Me._nI_HeartTick = Value
-                OnPropertyChanged("NI_HeartTick")
                 Me._items = Nothing
+                OnPropertyChanged("NI_HeartTick")
             End If
         End Set
     End Property
@@ -603,8 +603,8 @@ Partial Public Class MasterProduct
             ' Nothing differs from 0.0. Clearing a value to Nothing raises the event.
             If Not Me._nI_Calories.HasValue AndAlso Value.HasValue OrElse Me._nI_Calories.HasValue AndAlso Not Me._nI_Calories.Value.Equals(CObj(Value)) Then
                 Me._nI_Calories = Value
-                OnPropertyChanged("NI_Calories")
                 Me._items = Nothing
+                OnPropertyChanged("NI_Calories")
             End If
         End Set
     End Property
@@ -616,8 +616,8 @@ Partial Public Class MasterProduct
         Set(ByVal Value As Nullable(Of Double))
             If Not Me._nI_Protein.HasValue AndAlso Value.HasValue OrElse Me._nI_Protein.HasValue AndAlso Not Me._nI_Protein.Value.Equals(CObj(Value)) Then
                 Me._nI_Protein = Value
-                OnPropertyChanged("NI_Protein")
                 Me._items = Nothing
+                OnPropertyChanged("NI_Protein")
             End If
         End Set
     End Property
@@ -629,8 +629,8 @@ Partial Public Class MasterProduct
         Set(ByVal Value As Nullable(Of Double))
             If Not Me._nI_Carbohydrates.HasValue AndAlso Value.HasValue OrElse Me._nI_Carbohydrates.HasValue AndAlso Not Me._nI_Carbohydrates.Value.Equals(CObj(Value)) Then
                 Me._nI_Carbohydrates = Value
-                OnPropertyChanged("NI_Carbohydrates")
                 Me._items = Nothing
+                OnPropertyChanged("NI_Carbohydrates")
             End If
         End Set
     End Property
@@ -642,8 +642,8 @@ Partial Public Class MasterProduct
         Set(ByVal Value As Nullable(Of Double))
             If Not Me._nI_Energy.HasValue AndAlso Value.HasValue OrElse Me._nI_Energy.HasValue AndAlso Not Me._nI_Energy.Value.Equals(CObj(Value)) Then
                 Me._nI_Energy = Value
-                OnPropertyChanged("NI_Energy")
                 Me._items = Nothing
+                OnPropertyChanged("NI_Energy")
             End If
         End Set
     End Property

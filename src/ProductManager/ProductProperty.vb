@@ -42,8 +42,8 @@ Namespace ProductManager
                 ' first clause.
                 If (Not _productPropertyId.HasValue AndAlso value.HasValue) OrElse _productPropertyId <> value OrElse (_productPropertyId.HasValue AndAlso Not value.HasValue) Then
                     _productPropertyId = value
-                    OnPropertyChanged("ProductPropertyId")
                     _items = Nothing
+                    OnPropertyChanged("ProductPropertyId")
                 End If
             End Set
         End Property
@@ -58,10 +58,10 @@ Namespace ProductManager
                 ' as a change. The other string setters follow the same pattern.
                 If (_fieldName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _fieldName.Equals(value)) OrElse (value Is Nothing AndAlso _fieldName IsNot Nothing) Then
                     _fieldName = value
-                    OnPropertyChanged("FieldName")
                     ' Items is a snapshot of the fields. Clearing it keeps the next read in step
                     ' with this change.
                     _items = Nothing
+                    OnPropertyChanged("FieldName")
                 End If
             End Set
         End Property
@@ -73,8 +73,8 @@ Namespace ProductManager
             Set(ByVal value As String)
                 If (_tableName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _tableName.Equals(value)) OrElse (value Is Nothing AndAlso _tableName IsNot Nothing) Then
                     _tableName = value
-                    OnPropertyChanged("TableName")
                     _items = Nothing
+                    OnPropertyChanged("TableName")
                 End If
             End Set
         End Property
@@ -86,8 +86,8 @@ Namespace ProductManager
             Set(ByVal value As String)
                 If (_displayName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _displayName.Equals(value)) OrElse (value Is Nothing AndAlso _displayName IsNot Nothing) Then
                     _displayName = value
-                    OnPropertyChanged("DisplayName")
                     _items = Nothing
+                    OnPropertyChanged("DisplayName")
                 End If
             End Set
         End Property
@@ -99,8 +99,8 @@ Namespace ProductManager
             Set(ByVal value As String)
                 If (_type Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _type.Equals(value)) OrElse (value Is Nothing AndAlso _type IsNot Nothing) Then
                     _type = value
-                    OnPropertyChanged("Type")
                     _items = Nothing
+                    OnPropertyChanged("Type")
                 End If
             End Set
         End Property
@@ -112,8 +112,8 @@ Namespace ProductManager
             Set(ByVal value As String)
                 If (_defaultValue Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _defaultValue.Equals(value)) OrElse (value Is Nothing AndAlso _defaultValue IsNot Nothing) Then
                     _defaultValue = value
-                    OnPropertyChanged("DefaultValue")
                     _items = Nothing
+                    OnPropertyChanged("DefaultValue")
                 End If
             End Set
         End Property
@@ -125,8 +125,8 @@ Namespace ProductManager
             Set(ByVal value As Boolean)
                 If _required <> value Then
                     _required = value
-                    OnPropertyChanged("Required")
                     _items = Nothing
+                    OnPropertyChanged("Required")
                 End If
             End Set
         End Property
@@ -138,8 +138,8 @@ Namespace ProductManager
             Set(ByVal value As Boolean)
                 If _inline <> value Then
                     _inline = value
-                    OnPropertyChanged("Inline")
                     _items = Nothing
+                    OnPropertyChanged("Inline")
                 End If
             End Set
         End Property
@@ -151,8 +151,8 @@ Namespace ProductManager
             Set(ByVal value As Boolean)
                 If _visible <> value Then
                     _visible = value
-                    OnPropertyChanged("Visible")
                     _items = Nothing
+                    OnPropertyChanged("Visible")
                 End If
             End Set
         End Property
@@ -164,8 +164,8 @@ Namespace ProductManager
             Set(ByVal value As Integer)
                 If _columnWidth <> value Then
                     _columnWidth = value
-                    OnPropertyChanged("ColumnWidth")
                     _items = Nothing
+                    OnPropertyChanged("ColumnWidth")
                 End If
             End Set
         End Property
@@ -177,8 +177,8 @@ Namespace ProductManager
             Set(ByVal value As String)
                 If (_joinTable Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _joinTable.Equals(value)) OrElse (value Is Nothing AndAlso _joinTable IsNot Nothing) Then
                     _joinTable = value
-                    OnPropertyChanged("JoinTable")
                     _items = Nothing
+                    OnPropertyChanged("JoinTable")
                 End If
             End Set
         End Property
@@ -190,8 +190,8 @@ Namespace ProductManager
             Set(ByVal value As String)
                 If (_joinIdField Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _joinIdField.Equals(value)) OrElse (value Is Nothing AndAlso _joinIdField IsNot Nothing) Then
                     _joinIdField = value
-                    OnPropertyChanged("JoinIdField")
                     _items = Nothing
+                    OnPropertyChanged("JoinIdField")
                 End If
             End Set
         End Property
@@ -203,8 +203,8 @@ Namespace ProductManager
             Set(ByVal value As String)
                 If (_joinIdFieldType Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _joinIdFieldType.Equals(value)) OrElse (value Is Nothing AndAlso _joinIdFieldType IsNot Nothing) Then
                     _joinIdFieldType = value
-                    OnPropertyChanged("JoinIdFieldType")
                     _items = Nothing
+                    OnPropertyChanged("JoinIdFieldType")
                 End If
             End Set
         End Property
@@ -216,8 +216,8 @@ Namespace ProductManager
             Set(ByVal value As String)
                 If (_joinDisplayField Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _joinDisplayField.Equals(value)) OrElse (value Is Nothing AndAlso _joinDisplayField IsNot Nothing) Then
                     _joinDisplayField = value
-                    OnPropertyChanged("JoinDisplayField")
                     _items = Nothing
+                    OnPropertyChanged("JoinDisplayField")
                 End If
             End Set
         End Property
@@ -229,8 +229,8 @@ Namespace ProductManager
             Set(ByVal value As Integer)
                 If _displayOrder <> value Then
                     _displayOrder = value
-                    OnPropertyChanged("DisplayOrder")
                     _items = Nothing
+                    OnPropertyChanged("DisplayOrder")
                 End If
             End Set
         End Property

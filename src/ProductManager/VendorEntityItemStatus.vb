@@ -51,11 +51,11 @@ Namespace ProductManager
                 ' string, does nothing.
                 If _itemGroup Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _itemGroup.Equals(value)) OrElse (value Is Nothing AndAlso Not _itemGroup Is Nothing) Then
                     _itemGroup = value
-                    OnPropertyChanged("ItemGroup")
                     ' Drops the cached Items snapshot so the next read rebuilds it from the
                     ' current fields. Every setter must do this after a real change, or Items
                     ' keeps returning old values.
                     _items = Nothing
+                    OnPropertyChanged("ItemGroup")
                 End If
             End Set
         End Property
@@ -67,8 +67,8 @@ Namespace ProductManager
             Set(ByVal value As String)
                 If _vendorCode Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _vendorCode.Equals(value)) OrElse (value Is Nothing AndAlso Not _vendorCode Is Nothing) Then
                     _vendorCode = value
-                    OnPropertyChanged("VendorCode")
                     _items = Nothing
+                    OnPropertyChanged("VendorCode")
                 End If
             End Set
         End Property
@@ -80,8 +80,8 @@ Namespace ProductManager
             Set(ByVal value As String)
                 If _vendorDescription Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _vendorDescription.Equals(value)) OrElse (value Is Nothing AndAlso Not _vendorDescription Is Nothing) Then
                     _vendorDescription = value
-                    OnPropertyChanged("VendorDescription")
                     _items = Nothing
+                    OnPropertyChanged("VendorDescription")
                 End If
             End Set
         End Property
@@ -97,8 +97,8 @@ Namespace ProductManager
                 ' Items dictionary.
                 If CObj(_vendorID) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _vendorID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_vendorID) Is Nothing) Then
                     _vendorID = value
-                    OnPropertyChanged("VendorID")
                     _items = Nothing
+                    OnPropertyChanged("VendorID")
                 End If
             End Set
         End Property
@@ -110,8 +110,8 @@ Namespace ProductManager
             Set(ByVal value As Int64)
                 If CObj(_entityID) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_entityID) Is Nothing) Then
                     _entityID = value
-                    OnPropertyChanged("EntityID")
                     _items = Nothing
+                    OnPropertyChanged("EntityID")
                 End If
             End Set
         End Property
@@ -123,8 +123,8 @@ Namespace ProductManager
             Set(ByVal value As Int64)
                 If CObj(_itemID) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _itemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_itemID) Is Nothing) Then
                     _itemID = value
-                    OnPropertyChanged("ItemID")
                     _items = Nothing
+                    OnPropertyChanged("ItemID")
                 End If
             End Set
         End Property
@@ -136,8 +136,8 @@ Namespace ProductManager
             Set(ByVal value As Int32)
                 If CObj(_inUse) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _inUse.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_inUse) Is Nothing) Then
                     _inUse = value
-                    OnPropertyChanged("InUse")
                     _items = Nothing
+                    OnPropertyChanged("InUse")
                 End If
             End Set
         End Property
@@ -150,8 +150,8 @@ Namespace ProductManager
             Set(ByVal value As Boolean)
                 If CObj(_newITem) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _newITem.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_newITem) Is Nothing) Then
                     _newITem = value
-                    OnPropertyChanged("NewITem")
                     _items = Nothing
+                    OnPropertyChanged("NewITem")
                 End If
             End Set
         End Property
@@ -163,8 +163,8 @@ Namespace ProductManager
             Set(ByVal value As String)
                 If _newVendorItemComment Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _newVendorItemComment.Equals(value)) OrElse (value Is Nothing AndAlso Not _newVendorItemComment Is Nothing) Then
                     _newVendorItemComment = value
-                    OnPropertyChanged("NewVendorItemComment")
                     _items = Nothing
+                    OnPropertyChanged("NewVendorItemComment")
                 End If
             End Set
         End Property
@@ -176,8 +176,8 @@ Namespace ProductManager
             Set(ByVal value As Int32)
                 If CObj(_entityItemStatus) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _entityItemStatus.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_entityItemStatus) Is Nothing) Then
                     _entityItemStatus = value
-                    OnPropertyChanged("EntityItemStatus")
                     _items = Nothing
+                    OnPropertyChanged("EntityItemStatus")
                 End If
             End Set
         End Property
@@ -189,8 +189,8 @@ Namespace ProductManager
             Set(ByVal value As Int32)
                 If CObj(_vendorEntityItemStatus) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _vendorEntityItemStatus.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_vendorEntityItemStatus) Is Nothing) Then
                     _vendorEntityItemStatus = value
-                    OnPropertyChanged("VendorEntityItemStatus")
                     _items = Nothing
+                    OnPropertyChanged("VendorEntityItemStatus")
                 End If
             End Set
         End Property
@@ -202,8 +202,8 @@ Namespace ProductManager
             Set(ByVal value As Date)
                 If CObj(_discontinueDate) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _discontinueDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_discontinueDate) Is Nothing) Then
                     _discontinueDate = value
-                    OnPropertyChanged("DiscontinueDate")
                     _items = Nothing
+                    OnPropertyChanged("DiscontinueDate")
                 End If
             End Set
         End Property
@@ -215,8 +215,8 @@ Namespace ProductManager
             Set(ByVal value As Boolean)
                 If CObj(_discontinueDateOverrideEnabled) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _discontinueDateOverrideEnabled.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_discontinueDateOverrideEnabled) Is Nothing) Then
                     _discontinueDateOverrideEnabled = value
-                    OnPropertyChanged("DiscontinueDateOverrideEnabled")
                     _items = Nothing
+                    OnPropertyChanged("DiscontinueDateOverrideEnabled")
                 End If
             End Set
         End Property
@@ -228,8 +228,8 @@ Namespace ProductManager
             Set(ByVal value As Int16)
                 If CObj(_discontinueDateOverridden) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _discontinueDateOverridden.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_discontinueDateOverridden) Is Nothing) Then
                     _discontinueDateOverridden = value
-                    OnPropertyChanged("DiscontinueDateOverridden")
                     _items = Nothing
+                    OnPropertyChanged("DiscontinueDateOverridden")
                 End If
             End Set
         End Property

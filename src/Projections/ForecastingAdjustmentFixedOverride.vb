@@ -346,10 +346,10 @@ Namespace Projections
         ' value raises no change.
         If (CObj(_forecastingAdjustmentID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _forecastingAdjustmentID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_forecastingAdjustmentID) IsNot Nothing) Then
           _forecastingAdjustmentID = value
-          OnPropertyChanged("ForecastingAdjustmentID")
           ' Drops the cached Items so the next read rebuilds it from the new value. Every setter
           ' must do the same, or Items goes stale.
           _items = Nothing
+          OnPropertyChanged("ForecastingAdjustmentID")
         End If
       End Set
     End Property
@@ -361,8 +361,8 @@ Namespace Projections
       Set(ByVal value As Int64)
         If (CObj(_forecastingAdjustmentSalesItemID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _forecastingAdjustmentSalesItemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_forecastingAdjustmentSalesItemID) IsNot Nothing) Then
           _forecastingAdjustmentSalesItemID = value
-          OnPropertyChanged("ForecastingAdjustmentSalesItemID")
           _items = Nothing
+          OnPropertyChanged("ForecastingAdjustmentSalesItemID")
         End If
       End Set
     End Property
@@ -374,8 +374,8 @@ Namespace Projections
       Set(ByVal value As Int64)
         If (CObj(_forecastingAdjustmentItemID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _forecastingAdjustmentItemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_forecastingAdjustmentItemID) IsNot Nothing) Then
           _forecastingAdjustmentItemID = value
-          OnPropertyChanged("ForecastingAdjustmentItemID")
           _items = Nothing
+          OnPropertyChanged("ForecastingAdjustmentItemID")
         End If
       End Set
     End Property
@@ -387,8 +387,8 @@ Namespace Projections
       Set(ByVal value As Int64)
         If (CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
           _entityID = value
-          OnPropertyChanged("EntityID")
           _items = Nothing
+          OnPropertyChanged("EntityID")
         End If
       End Set
     End Property
@@ -401,8 +401,8 @@ Namespace Projections
         ' String.Equals is case-sensitive, so a change in case alone counts as a change.
         If (_name Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _name.Equals(value)) OrElse (value Is Nothing AndAlso _name IsNot Nothing) Then
           _name = value
-          OnPropertyChanged("Name")
           _items = Nothing
+          OnPropertyChanged("Name")
         End If
       End Set
     End Property
@@ -414,8 +414,8 @@ Namespace Projections
       Set(ByVal value As System.DateTime)
         If (CObj(_date) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _date.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_date) IsNot Nothing) Then
           _date = value
-          OnPropertyChanged("Date")
           _items = Nothing
+          OnPropertyChanged("Date")
         End If
       End Set
     End Property
@@ -427,8 +427,8 @@ Namespace Projections
       Set(ByVal value As Int64)
         If (CObj(_salesItemID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _salesItemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesItemID) IsNot Nothing) Then
           _salesItemID = value
-          OnPropertyChanged("SalesItemID")
           _items = Nothing
+          OnPropertyChanged("SalesItemID")
         End If
       End Set
     End Property
@@ -440,8 +440,8 @@ Namespace Projections
       Set(ByVal value As Int64)
         If (CObj(_itemID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _itemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_itemID) IsNot Nothing) Then
           _itemID = value
-          OnPropertyChanged("ItemID")
           _items = Nothing
+          OnPropertyChanged("ItemID")
         End If
       End Set
     End Property
@@ -453,8 +453,8 @@ Namespace Projections
       Set(ByVal value As Decimal)
         If (CObj(_amountFixed) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _amountFixed.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_amountFixed) IsNot Nothing) Then
           _amountFixed = value
-          OnPropertyChanged("AmountFixed")
           _items = Nothing
+          OnPropertyChanged("AmountFixed")
         End If
       End Set
     End Property
@@ -466,8 +466,8 @@ Namespace Projections
       Set(ByVal value As Decimal)
         If (CObj(_amountOverride) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _amountOverride.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_amountOverride) IsNot Nothing) Then
           _amountOverride = value
-          OnPropertyChanged("AmountOverride")
           _items = Nothing
+          OnPropertyChanged("AmountOverride")
         End If
       End Set
     End Property
@@ -479,8 +479,8 @@ Namespace Projections
       Set(ByVal value As String)
         If (_amountFixedReason Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _amountFixedReason.Equals(value)) OrElse (value Is Nothing AndAlso _amountFixedReason IsNot Nothing) Then
           _amountFixedReason = value
-          OnPropertyChanged("AmountFixedReason")
           _items = Nothing
+          OnPropertyChanged("AmountFixedReason")
         End If
       End Set
     End Property
@@ -492,8 +492,8 @@ Namespace Projections
       Set(ByVal value As String)
         If (_amountOverrideReason Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _amountOverrideReason.Equals(value)) OrElse (value Is Nothing AndAlso _amountOverrideReason IsNot Nothing) Then
           _amountOverrideReason = value
-          OnPropertyChanged("AmountOverrideReason")
           _items = Nothing
+          OnPropertyChanged("AmountOverrideReason")
         End If
       End Set
     End Property
@@ -505,8 +505,8 @@ Namespace Projections
       Set(ByVal value As Double)
         If (CObj(_countFixed) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _countFixed.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_countFixed) IsNot Nothing) Then
           _countFixed = value
-          OnPropertyChanged("CountFixed")
           _items = Nothing
+          OnPropertyChanged("CountFixed")
         End If
       End Set
     End Property
@@ -518,8 +518,8 @@ Namespace Projections
       Set(ByVal value As Double)
         If (CObj(_countOverride) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _countOverride.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_countOverride) IsNot Nothing) Then
           _countOverride = value
-          OnPropertyChanged("CountOverride")
           _items = Nothing
+          OnPropertyChanged("CountOverride")
         End If
       End Set
     End Property
@@ -531,8 +531,8 @@ Namespace Projections
       Set(ByVal value As String)
         If (_countFixedReason Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _countFixedReason.Equals(value)) OrElse (value Is Nothing AndAlso _countFixedReason IsNot Nothing) Then
           _countFixedReason = value
-          OnPropertyChanged("CountFixedReason")
           _items = Nothing
+          OnPropertyChanged("CountFixedReason")
         End If
       End Set
     End Property
@@ -544,8 +544,8 @@ Namespace Projections
       Set(ByVal value As String)
         If (_countOverrideReason Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _countOverrideReason.Equals(value)) OrElse (value Is Nothing AndAlso _countOverrideReason IsNot Nothing) Then
           _countOverrideReason = value
-          OnPropertyChanged("CountOverrideReason")
           _items = Nothing
+          OnPropertyChanged("CountOverrideReason")
         End If
       End Set
     End Property
@@ -557,8 +557,8 @@ Namespace Projections
       Set(ByVal value As Double)
         If (CObj(_periodScaleFixed) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _periodScaleFixed.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_periodScaleFixed) IsNot Nothing) Then
           _periodScaleFixed = value
-          OnPropertyChanged("PeriodScaleFixed")
           _items = Nothing
+          OnPropertyChanged("PeriodScaleFixed")
         End If
       End Set
     End Property
@@ -570,8 +570,8 @@ Namespace Projections
       Set(ByVal value As System.DateTime)
         If (CObj(_fixedStartTime) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _fixedStartTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_fixedStartTime) IsNot Nothing) Then
           _fixedStartTime = value
-          OnPropertyChanged("FixedStartTime")
           _items = Nothing
+          OnPropertyChanged("FixedStartTime")
         End If
       End Set
     End Property
@@ -583,8 +583,8 @@ Namespace Projections
       Set(ByVal value As System.DateTime)
         If (CObj(_fixedEndTime) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _fixedEndTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_fixedEndTime) IsNot Nothing) Then
           _fixedEndTime = value
-          OnPropertyChanged("FixedEndTime")
           _items = Nothing
+          OnPropertyChanged("FixedEndTime")
         End If
       End Set
     End Property
@@ -596,8 +596,8 @@ Namespace Projections
       Set(ByVal value As Int32)
         If (CObj(_overrideActionItemID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _overrideActionItemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_overrideActionItemID) IsNot Nothing) Then
           _overrideActionItemID = value
-          OnPropertyChanged("OverrideActionItemID")
           _items = Nothing
+          OnPropertyChanged("OverrideActionItemID")
         End If
       End Set
     End Property
@@ -609,8 +609,8 @@ Namespace Projections
       Set(ByVal value As Decimal)
         If (CObj(_originalForecastAmount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _originalForecastAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_originalForecastAmount) IsNot Nothing) Then
           _originalForecastAmount = value
-          OnPropertyChanged("OriginalForecastAmount")
           _items = Nothing
+          OnPropertyChanged("OriginalForecastAmount")
         End If
       End Set
     End Property
@@ -622,8 +622,8 @@ Namespace Projections
       Set(ByVal value As Boolean)
         If (CObj(_aboveStoreFixed) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _aboveStoreFixed.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_aboveStoreFixed) IsNot Nothing) Then
           _aboveStoreFixed = value
-          OnPropertyChanged("AboveStoreFixed")
           _items = Nothing
+          OnPropertyChanged("AboveStoreFixed")
         End If
       End Set
     End Property
@@ -635,8 +635,8 @@ Namespace Projections
       Set(ByVal value As Boolean)
         If (CObj(_aboveStoreOverride) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _aboveStoreOverride.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_aboveStoreOverride) IsNot Nothing) Then
           _aboveStoreOverride = value
-          OnPropertyChanged("AboveStoreOverride")
           _items = Nothing
+          OnPropertyChanged("AboveStoreOverride")
         End If
       End Set
     End Property

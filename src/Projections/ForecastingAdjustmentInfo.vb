@@ -1086,8 +1086,8 @@ Public Class ForecastingAdjustmentInfo
                         (CObj(Value) IsNot Nothing AndAlso Not Me._entityID.Equals(Value)) OrElse _
                         (CObj(Value) Is Nothing AndAlso CObj(Me._entityID) IsNot Nothing) Then
                     Me._entityID = Value
-                    OnPropertyChanged("EntityID")
                     Me._items = Nothing
+                    OnPropertyChanged("EntityID")
                 End If
             End Set
         End Property
@@ -1101,8 +1101,8 @@ Public Class ForecastingAdjustmentInfo
                         (CObj(Value) IsNot Nothing AndAlso Not Me._salesItemID.Equals(Value)) OrElse _
                         (CObj(Value) Is Nothing AndAlso CObj(Me._salesItemID) IsNot Nothing) Then
                     Me._salesItemID = Value
-                    OnPropertyChanged("SalesItemID")
                     Me._items = Nothing
+                    OnPropertyChanged("SalesItemID")
                 End If
             End Set
         End Property
@@ -1116,8 +1116,8 @@ Public Class ForecastingAdjustmentInfo
                         (CObj(Value) IsNot Nothing AndAlso Not Me._itemID.Equals(Value)) OrElse _
                         (CObj(Value) Is Nothing AndAlso CObj(Me._itemID) IsNot Nothing) Then
                     Me._itemID = Value
-                    OnPropertyChanged("ItemID")
                     Me._items = Nothing
+                    OnPropertyChanged("ItemID")
                 End If
             End Set
         End Property
@@ -1131,8 +1131,8 @@ Public Class ForecastingAdjustmentInfo
                         (CObj(Value) IsNot Nothing AndAlso Not Me._date.Equals(Value)) OrElse _
                         (CObj(Value) Is Nothing AndAlso CObj(Me._date) IsNot Nothing) Then
                     Me._date = Value
-                    OnPropertyChanged("Date")
                     Me._items = Nothing
+                    OnPropertyChanged("Date")
                 End If
             End Set
         End Property
@@ -1146,8 +1146,8 @@ Public Class ForecastingAdjustmentInfo
                         (CObj(Value) IsNot Nothing AndAlso Not Me._startDate.Equals(Value)) OrElse _
                         (CObj(Value) Is Nothing AndAlso CObj(Me._startDate) IsNot Nothing) Then
                     Me._startDate = Value
-                    OnPropertyChanged("StartDate")
                     Me._items = Nothing
+                    OnPropertyChanged("StartDate")
                 End If
             End Set
         End Property
@@ -1161,8 +1161,8 @@ Public Class ForecastingAdjustmentInfo
                         (CObj(Value) IsNot Nothing AndAlso Not Me._endDate.Equals(Value)) OrElse _
                         (CObj(Value) Is Nothing AndAlso CObj(Me._endDate) IsNot Nothing) Then
                     Me._endDate = Value
-                    OnPropertyChanged("EndDate")
                     Me._items = Nothing
+                    OnPropertyChanged("EndDate")
                 End If
             End Set
         End Property
@@ -1176,8 +1176,8 @@ Public Class ForecastingAdjustmentInfo
                         (CObj(Value) IsNot Nothing AndAlso Not Me._isCacheFinalScale.Equals(Value)) OrElse _
                         (CObj(Value) Is Nothing AndAlso CObj(Me._isCacheFinalScale) IsNot Nothing) Then
                     Me._isCacheFinalScale = Value
-                    OnPropertyChanged("IsCacheFinalScale")
                     Me._items = Nothing
+                    OnPropertyChanged("IsCacheFinalScale")
                 End If
             End Set
         End Property
@@ -1191,8 +1191,8 @@ Public Class ForecastingAdjustmentInfo
                         (CObj(Value) IsNot Nothing AndAlso Not Me._pastAdjustmentsToReverse.Equals(Value)) OrElse _
                         (CObj(Value) Is Nothing AndAlso CObj(Me._pastAdjustmentsToReverse) IsNot Nothing) Then
                     Me._pastAdjustmentsToReverse = Value
-                    OnPropertyChanged("PastAdjustmentsToReverse")
                     Me._items = Nothing
+                    OnPropertyChanged("PastAdjustmentsToReverse")
                 End If
             End Set
         End Property

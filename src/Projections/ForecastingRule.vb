@@ -141,9 +141,9 @@ Namespace Projections
                    OrElse CObj(value) IsNot Nothing AndAlso Not _forecastingRuleID.Equals(value) _
                    OrElse CObj(value) Is Nothing AndAlso CObj(_forecastingRuleID) IsNot Nothing Then
                     _forecastingRuleID = value
-                    OnPropertyChanged("ForecastingRuleID")
                     ' Clearing the cache makes the next Items read pick up the new value.
                     _items = Nothing
+                    OnPropertyChanged("ForecastingRuleID")
                 End If
             End Set
         End Property
@@ -161,8 +161,8 @@ Namespace Projections
                    OrElse value IsNot Nothing AndAlso Not _name.Equals(value) _
                    OrElse value Is Nothing AndAlso _name IsNot Nothing Then
                     _name = value
-                    OnPropertyChanged("Name")
                     _items = Nothing
+                    OnPropertyChanged("Name")
                 End If
             End Set
         End Property
@@ -176,8 +176,8 @@ Namespace Projections
                    OrElse value IsNot Nothing AndAlso Not _description.Equals(value) _
                    OrElse value Is Nothing AndAlso _description IsNot Nothing Then
                     _description = value
-                    OnPropertyChanged("Description")
                     _items = Nothing
+                    OnPropertyChanged("Description")
                 End If
             End Set
         End Property
@@ -191,8 +191,8 @@ Namespace Projections
                    OrElse CObj(value) IsNot Nothing AndAlso Not _interval.Equals(value) _
                    OrElse CObj(value) Is Nothing AndAlso CObj(_interval) IsNot Nothing Then
                     _interval = value
-                    OnPropertyChanged("Interval")
                     _items = Nothing
+                    OnPropertyChanged("Interval")
                 End If
             End Set
         End Property
@@ -206,8 +206,8 @@ Namespace Projections
                    OrElse CObj(value) IsNot Nothing AndAlso Not _intervalGrouping.Equals(value) _
                    OrElse CObj(value) Is Nothing AndAlso CObj(_intervalGrouping) IsNot Nothing Then
                     _intervalGrouping = value
-                    OnPropertyChanged("IntervalGrouping")
                     _items = Nothing
+                    OnPropertyChanged("IntervalGrouping")
                 End If
             End Set
         End Property
@@ -221,8 +221,8 @@ Namespace Projections
                    OrElse CObj(value) IsNot Nothing AndAlso Not _weeks.Equals(value) _
                    OrElse CObj(value) Is Nothing AndAlso CObj(_weeks) IsNot Nothing Then
                     _weeks = value
-                    OnPropertyChanged("Weeks")
                     _items = Nothing
+                    OnPropertyChanged("Weeks")
                 End If
             End Set
         End Property
@@ -236,8 +236,8 @@ Namespace Projections
                    OrElse CObj(value) IsNot Nothing AndAlso Not _removeHighLow.Equals(value) _
                    OrElse CObj(value) Is Nothing AndAlso CObj(_removeHighLow) IsNot Nothing Then
                     _removeHighLow = value
-                    OnPropertyChanged("RemoveHighLow")
                     _items = Nothing
+                    OnPropertyChanged("RemoveHighLow")
                 End If
             End Set
         End Property
@@ -251,8 +251,8 @@ Namespace Projections
                    OrElse CObj(value) IsNot Nothing AndAlso Not _useBudget.Equals(value) _
                    OrElse CObj(value) Is Nothing AndAlso CObj(_useBudget) IsNot Nothing Then
                     _useBudget = value
-                    OnPropertyChanged("UseBudget")
                     _items = Nothing
+                    OnPropertyChanged("UseBudget")
                 End If
             End Set
         End Property
@@ -268,8 +268,8 @@ Namespace Projections
                    OrElse CObj(value) IsNot Nothing AndAlso Not _lastYearWeighting.Equals(value) _
                    OrElse CObj(value) Is Nothing AndAlso CObj(_lastYearWeighting) IsNot Nothing Then
                     _lastYearWeighting = value
-                    OnPropertyChanged("LastYearWeighting")
                     _items = Nothing
+                    OnPropertyChanged("LastYearWeighting")
                 End If
             End Set
         End Property
@@ -458,8 +458,8 @@ Namespace Projections
                    OrElse value IsNot Nothing AndAlso Not _salesItemIds.Equals(value) _
                    OrElse value Is Nothing AndAlso _salesItemIds IsNot Nothing Then
                     _salesItemIds = value
-                    OnPropertyChanged("SalesItemIds")
                     _items = Nothing
+                    OnPropertyChanged("SalesItemIds")
                 End If
             End Set
         End Property
@@ -473,8 +473,8 @@ Namespace Projections
                    OrElse value IsNot Nothing AndAlso Not _itemIds.Equals(value) _
                    OrElse value Is Nothing AndAlso _itemIds IsNot Nothing Then
                     _itemIds = value
-                    OnPropertyChanged("ItemIds")
                     _items = Nothing
+                    OnPropertyChanged("ItemIds")
                 End If
             End Set
         End Property
@@ -490,8 +490,8 @@ Namespace Projections
                    OrElse value IsNot Nothing AndAlso Not _measures.Equals(value) _
                    OrElse value Is Nothing AndAlso _measures IsNot Nothing Then
                     _measures = value
-                    OnPropertyChanged("Measures")
                     _items = Nothing
+                    OnPropertyChanged("Measures")
                 End If
             End Set
         End Property
@@ -505,8 +505,8 @@ Namespace Projections
                    OrElse CObj(value) IsNot Nothing AndAlso Not _forecastOnly.Equals(value) _
                    OrElse CObj(value) Is Nothing AndAlso CObj(_forecastOnly) IsNot Nothing Then
                     _forecastOnly = value
-                    OnPropertyChanged("ForecastOnly")
                     _items = Nothing
+                    OnPropertyChanged("ForecastOnly")
                 End If
             End Set
         End Property
@@ -520,8 +520,8 @@ Namespace Projections
                    OrElse value IsNot Nothing AndAlso Not _prevWeekForAdjustment.Equals(value) _
                    OrElse value Is Nothing AndAlso _prevWeekForAdjustment IsNot Nothing Then
                     _prevWeekForAdjustment = value
-                    OnPropertyChanged("PrevWeekForAdjustment")
                     _items = Nothing
+                    OnPropertyChanged("PrevWeekForAdjustment")
                 End If
             End Set
         End Property
@@ -535,8 +535,8 @@ Namespace Projections
                    OrElse CObj(value) IsNot Nothing AndAlso Not _brandId.Equals(value) _
                    OrElse CObj(value) Is Nothing AndAlso CObj(_brandId) IsNot Nothing Then
                     _brandId = value
-                    OnPropertyChanged("BrandId")
                     _items = Nothing
+                    OnPropertyChanged("BrandId")
                 End If
             End Set
         End Property
@@ -550,8 +550,8 @@ Namespace Projections
                    OrElse CObj(value) IsNot Nothing AndAlso Not _isForecastByServiceType.Equals(value) _
                    OrElse CObj(value) Is Nothing AndAlso CObj(_isForecastByServiceType) IsNot Nothing Then
                     _isForecastByServiceType = value
-                    OnPropertyChanged("IsForecastByServiceType")
                     _items = Nothing
+                    OnPropertyChanged("IsForecastByServiceType")
                 End If
             End Set
         End Property

@@ -94,8 +94,8 @@ Namespace Projections
                 ' really changes. Setting 5 over 5 does nothing.
                 If (CObj(Me._forecastingRuleEntityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not Me._forecastingRuleEntityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._forecastingRuleEntityID) IsNot Nothing) Then
                     Me._forecastingRuleEntityID = value
-                    Me.OnPropertyChanged("ForecastingRuleEntityID")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("ForecastingRuleEntityID")
                 End If
             End Set
         End Property
@@ -109,8 +109,8 @@ Namespace Projections
                 ' change. Nothing to "" also counts as a change.
                 If (Me._name Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._name.Equals(value)) OrElse (value Is Nothing AndAlso Me._name IsNot Nothing) Then
                     Me._name = value
-                    Me.OnPropertyChanged("Name")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("Name")
                 End If
             End Set
         End Property
@@ -122,8 +122,8 @@ Namespace Projections
             Set(ByVal value As Int64)
                 If (CObj(Me._entityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not Me._entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._entityID) IsNot Nothing) Then
                     Me._entityID = value
-                    Me.OnPropertyChanged("EntityID")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("EntityID")
                 End If
             End Set
         End Property
@@ -135,8 +135,8 @@ Namespace Projections
             Set(ByVal value As Int16)
                 If (CObj(Me._forecastingRuleID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not Me._forecastingRuleID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._forecastingRuleID) IsNot Nothing) Then
                     Me._forecastingRuleID = value
-                    Me.OnPropertyChanged("ForecastingRuleID")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("ForecastingRuleID")
                 End If
             End Set
         End Property
@@ -148,8 +148,8 @@ Namespace Projections
             Set(ByVal value As Int64)
                 If (CObj(Me._copyEntityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not Me._copyEntityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._copyEntityID) IsNot Nothing) Then
                     Me._copyEntityID = value
-                    Me.OnPropertyChanged("CopyEntityID")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("CopyEntityID")
                 End If
             End Set
         End Property
@@ -161,8 +161,8 @@ Namespace Projections
             Set(ByVal value As DateTime)
                 If (CObj(Me._copyDateEnd) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not Me._copyDateEnd.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._copyDateEnd) IsNot Nothing) Then
                     Me._copyDateEnd = value
-                    Me.OnPropertyChanged("CopyDateEnd")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("CopyDateEnd")
                 End If
             End Set
         End Property
@@ -174,8 +174,8 @@ Namespace Projections
             Set(ByVal value As Boolean)
                 If (CObj(Me._updateForecastingRuleID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not Me._updateForecastingRuleID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._updateForecastingRuleID) IsNot Nothing) Then
                     Me._updateForecastingRuleID = value
-                    Me.OnPropertyChanged("UpdateForecastingRuleID")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("UpdateForecastingRuleID")
                 End If
             End Set
         End Property
@@ -187,8 +187,8 @@ Namespace Projections
             Set(ByVal value As Boolean)
                 If (CObj(Me._updateCopyEntityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not Me._updateCopyEntityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._updateCopyEntityID) IsNot Nothing) Then
                     Me._updateCopyEntityID = value
-                    Me.OnPropertyChanged("UpdateCopyEntityID")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("UpdateCopyEntityID")
                 End If
             End Set
         End Property
@@ -200,8 +200,8 @@ Namespace Projections
             Set(ByVal value As Boolean)
                 If (CObj(Me._updateCopyDateEnd) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not Me._updateCopyDateEnd.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._updateCopyDateEnd) IsNot Nothing) Then
                     Me._updateCopyDateEnd = value
-                    Me.OnPropertyChanged("UpdateCopyDateEnd")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("UpdateCopyDateEnd")
                 End If
             End Set
         End Property
@@ -213,8 +213,8 @@ Namespace Projections
             Set(ByVal value As Int32)
                 If (CObj(Me._interval) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not Me._interval.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._interval) IsNot Nothing) Then
                     Me._interval = value
-                    Me.OnPropertyChanged("Interval")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("Interval")
                 End If
             End Set
         End Property
@@ -226,8 +226,8 @@ Namespace Projections
             Set(ByVal value As Int32)
                 If (CObj(Me._intervalGrouping) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not Me._intervalGrouping.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._intervalGrouping) IsNot Nothing) Then
                     Me._intervalGrouping = value
-                    Me.OnPropertyChanged("IntervalGrouping")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("IntervalGrouping")
                 End If
             End Set
         End Property
@@ -239,8 +239,8 @@ Namespace Projections
             Set(ByVal value As Int32)
                 If (CObj(Me._weeks) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not Me._weeks.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._weeks) IsNot Nothing) Then
                     Me._weeks = value
-                    Me.OnPropertyChanged("Weeks")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("Weeks")
                 End If
             End Set
         End Property
@@ -254,8 +254,8 @@ Namespace Projections
                 ' event. 0.0 over -0.0 also raises no event.
                 If (CObj(Me._lastYearWeighting) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not Me._lastYearWeighting.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._lastYearWeighting) IsNot Nothing) Then
                     Me._lastYearWeighting = value
-                    Me.OnPropertyChanged("LastYearWeighting")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("LastYearWeighting")
                 End If
             End Set
         End Property

@@ -56,8 +56,8 @@ Public Class ItemSalesItemRelationship
 			OrElse value Is Nothing AndAlso Not _salesItemType Is Nothing _
 			Then
 				_salesItemType = value
-				OnPropertyChanged("SalesItemType")
 				_items = Nothing
+				OnPropertyChanged("SalesItemType")
 			End If
 		End Set
 	End Property
@@ -77,8 +77,8 @@ Public Class ItemSalesItemRelationship
 			OrElse CObj(value) Is Nothing AndAlso Not CObj(_salesItemID) Is Nothing _
 			Then
 				_salesItemID = value
-				OnPropertyChanged("SalesItemID")
 				_items = Nothing
+				OnPropertyChanged("SalesItemID")
 			End If
 		End Set
 	End Property
@@ -96,8 +96,8 @@ Public Class ItemSalesItemRelationship
 			OrElse value Is Nothing AndAlso Not _salesDescription Is Nothing _
 			Then
 				_salesDescription = value
-				OnPropertyChanged("SalesDescription")
 				_items = Nothing
+				OnPropertyChanged("SalesDescription")
 			End If
 		End Set
 	End Property
@@ -117,8 +117,8 @@ Public Class ItemSalesItemRelationship
 			OrElse CObj(value) Is Nothing AndAlso Not CObj(_salesQty) Is Nothing _
 			Then
 				_salesQty = value
-				OnPropertyChanged("SalesQty")
 				_items = Nothing
+				OnPropertyChanged("SalesQty")
 			End If
 		End Set
 	End Property
@@ -136,8 +136,8 @@ Public Class ItemSalesItemRelationship
 			OrElse value Is Nothing AndAlso Not _salesUnit Is Nothing _
 			Then
 				_salesUnit = value
-				OnPropertyChanged("SalesUnit")
 				_items = Nothing
+				OnPropertyChanged("SalesUnit")
 			End If
 		End Set
 	End Property
@@ -155,8 +155,8 @@ Public Class ItemSalesItemRelationship
 			OrElse CObj(value) Is Nothing AndAlso Not CObj(_itemID) Is Nothing _
 			Then
 				_itemID = value
-				OnPropertyChanged("ItemID")
 				_items = Nothing
+				OnPropertyChanged("ItemID")
 			End If
 		End Set
 	End Property
@@ -174,8 +174,8 @@ Public Class ItemSalesItemRelationship
 			OrElse CObj(value) Is Nothing AndAlso Not CObj(_inventoryQty) Is Nothing _
 			Then
 				_inventoryQty = value
-				OnPropertyChanged("InventoryQty")
 				_items = Nothing
+				OnPropertyChanged("InventoryQty")
 			End If
 		End Set
 	End Property
@@ -193,8 +193,8 @@ Public Class ItemSalesItemRelationship
 			OrElse value Is Nothing AndAlso Not _inventoryUnit Is Nothing _
 			Then
 				_inventoryUnit = value
-				OnPropertyChanged("InventoryUnit")
 				_items = Nothing
+				OnPropertyChanged("InventoryUnit")
 			End If
 		End Set
 	End Property

@@ -28,20 +28,19 @@ Namespace Projections
             Set(ByVal value As ProjectionCoverType)
                 ' CObj boxes the value, so the Is Nothing tests never succeed for a value type and
                 ' the check reduces to Not Equals. Setting a value equal to the current one
-                ' changes nothing and raises no event. A different value is stored,
-                ' PropertyChanged is raised with the property name, and the cached Items
-                ' dictionary is dropped so the next read rebuilds it. Every value-type setter
-                ' below follows this rule.
+                ' changes nothing and raises no event. A different value is stored, the cached Items
+                ' dictionary is dropped so the next read rebuilds it, and PropertyChanged is raised
+                ' with the property name. Every value-type setter below follows this rule.
                 If ((CObj(Me._coverType) Is Nothing) AndAlso (Not CObj(value) Is Nothing)) _
                             OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._coverType.Equals(value))) _
                             OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._coverType) Is Nothing))) Then
                     ' The value is stored before notifying, so a handler that reads CoverType
                     ' already sees the new value.
                     Me._coverType = value
-                    Me.OnPropertyChanged("CoverType")
-                    ' Items is cleared only after OnPropertyChanged returns, so anything that
-                    ' reads Items from inside that call still gets the old dictionary.
+                    ' Items is cleared before OnPropertyChanged, so anything that reads Items from
+                    ' inside that call gets the new value.
                     Me._items = Nothing
+                    Me.OnPropertyChanged("CoverType")
                 End If
             End Set
         End Property
@@ -62,8 +61,8 @@ Namespace Projections
                             OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._contentType.Equals(value))) _
                             OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._contentType) Is Nothing))) Then
                     Me._contentType = value
-                    Me.OnPropertyChanged("ContentType")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("ContentType")
                 End If
             End Set
         End Property
@@ -78,8 +77,8 @@ Namespace Projections
                             OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._entityID.Equals(value))) _
                             OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._entityID) Is Nothing))) Then
                     Me._entityID = value
-                    Me.OnPropertyChanged("EntityID")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("EntityID")
                 End If
             End Set
         End Property
@@ -103,8 +102,8 @@ Namespace Projections
                             OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._tradingDate.Equals(value))) _
                             OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._tradingDate) Is Nothing))) Then
                     Me._tradingDate = value
-                    Me.OnPropertyChanged("TradingDate")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("TradingDate")
                 End If
             End Set
         End Property
@@ -119,8 +118,8 @@ Namespace Projections
                             OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._serviceType.Equals(value))) _
                             OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._serviceType) Is Nothing))) Then
                     Me._serviceType = value
-                    Me.OnPropertyChanged("ServiceType")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("ServiceType")
                 End If
             End Set
         End Property
@@ -143,8 +142,8 @@ Namespace Projections
                             OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._calendarDateTime.Equals(value))) _
                             OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._calendarDateTime) Is Nothing))) Then
                     Me._calendarDateTime = value
-                    Me.OnPropertyChanged("CalendarDateTime")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("CalendarDateTime")
                 End If
             End Set
         End Property
@@ -165,8 +164,8 @@ Namespace Projections
                             OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._startDate.Equals(value))) _
                             OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._startDate) Is Nothing))) Then
                     Me._startDate = value
-                    Me.OnPropertyChanged("StartDate")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("StartDate")
                 End If
             End Set
         End Property
@@ -184,8 +183,8 @@ Namespace Projections
                             OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._endDate.Equals(value))) _
                             OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._endDate) Is Nothing))) Then
                     Me._endDate = value
-                    Me.OnPropertyChanged("EndDate")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("EndDate")
                 End If
             End Set
         End Property
@@ -205,8 +204,8 @@ Namespace Projections
                             OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._itemID.Equals(value))) _
                             OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._itemID) Is Nothing))) Then
                     Me._itemID = value
-                    Me.OnPropertyChanged("ItemID")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("ItemID")
                 End If
             End Set
         End Property
@@ -219,8 +218,8 @@ Namespace Projections
                             OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._salesItemID.Equals(value))) _
                             OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._salesItemID) Is Nothing))) Then
                     Me._salesItemID = value
-                    Me.OnPropertyChanged("SalesItemID")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SalesItemID")
                 End If
             End Set
         End Property
@@ -242,8 +241,8 @@ Namespace Projections
                             OrElse ((Not (value) Is Nothing) AndAlso (Not (Me._itemCode.Equals(value))) _
                             OrElse ((value Is Nothing) AndAlso (Not (Me._itemCode) Is Nothing))) Then
                     Me._itemCode = value
-                    Me.OnPropertyChanged("ItemCode")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("ItemCode")
                 End If
             End Set
         End Property
@@ -263,8 +262,8 @@ Namespace Projections
                             OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._actualAmount.Equals(value))) _
                             OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._actualAmount) Is Nothing))) Then
                     Me._actualAmount = value
-                    Me.OnPropertyChanged("ActualAmount")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("ActualAmount")
                 End If
             End Set
         End Property
@@ -282,8 +281,8 @@ Namespace Projections
                             OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._originalForecastAmount.Equals(value))) _
                             OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._originalForecastAmount) Is Nothing))) Then
                     Me._originalForecastAmount = value
-                    Me.OnPropertyChanged("OriginalForecastAmount")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("OriginalForecastAmount")
                 End If
             End Set
         End Property
@@ -304,8 +303,8 @@ Namespace Projections
                             OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._originalForecastAmountNoPastAdjustment.Equals(value))) _
                             OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._originalForecastAmountNoPastAdjustment) Is Nothing))) Then
                     Me._originalForecastAmountNoPastAdjustment = value
-                    Me.OnPropertyChanged("OriginalForecastAmountNoPastAdjustment")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("OriginalForecastAmountNoPastAdjustment")
                 End If
             End Set
         End Property
@@ -323,8 +322,8 @@ Namespace Projections
                             OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._lastYearAmount.Equals(value))) _
                             OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._lastYearAmount) Is Nothing))) Then
                     Me._lastYearAmount = value
-                    Me.OnPropertyChanged("LastYearAmount")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("LastYearAmount")
                 End If
             End Set
         End Property
@@ -342,8 +341,8 @@ Namespace Projections
                             OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._planAmount.Equals(value))) _
                             OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._planAmount) Is Nothing))) Then
                     Me._planAmount = value
-                    Me.OnPropertyChanged("PlanAmount")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("PlanAmount")
                 End If
             End Set
         End Property
@@ -363,8 +362,8 @@ Namespace Projections
                             OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._adjustedForecastAmount.Equals(value))) _
                             OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._adjustedForecastAmount) Is Nothing))) Then
                     Me._adjustedForecastAmount = value
-                    Me.OnPropertyChanged("AdjustedForecastAmount")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("AdjustedForecastAmount")
                 End If
             End Set
         End Property
@@ -384,8 +383,8 @@ Namespace Projections
                             OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._actualTransaction.Equals(value))) _
                             OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._actualTransaction) Is Nothing))) Then
                     Me._actualTransaction = value
-                    Me.OnPropertyChanged("ActualTransaction")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("ActualTransaction")
                 End If
             End Set
         End Property
@@ -403,8 +402,8 @@ Namespace Projections
                             OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._originalForecastTransaction.Equals(value))) _
                             OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._originalForecastTransaction) Is Nothing))) Then
                     Me._originalForecastTransaction = value
-                    Me.OnPropertyChanged("OriginalForecastTransaction")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("OriginalForecastTransaction")
                 End If
             End Set
         End Property
@@ -424,8 +423,8 @@ Namespace Projections
                             OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._originalForecastTransactionNoPastAdjustment.Equals(value))) _
                             OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._originalForecastTransactionNoPastAdjustment) Is Nothing))) Then
                     Me._originalForecastTransactionNoPastAdjustment = value
-                    Me.OnPropertyChanged("OriginalForecastTransactionNoPastAdjustment")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("OriginalForecastTransactionNoPastAdjustment")
                 End If
             End Set
         End Property
@@ -443,8 +442,8 @@ Namespace Projections
                             OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._lastYearTransaction.Equals(value))) _
                             OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._lastYearTransaction) Is Nothing))) Then
                     Me._lastYearTransaction = value
-                    Me.OnPropertyChanged("LastYearTransaction")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("LastYearTransaction")
                 End If
             End Set
         End Property
@@ -462,8 +461,8 @@ Namespace Projections
                             OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._planTransaction.Equals(value))) _
                             OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._planTransaction) Is Nothing))) Then
                     Me._planTransaction = value
-                    Me.OnPropertyChanged("PlanTransaction")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("PlanTransaction")
                 End If
             End Set
         End Property
@@ -483,8 +482,8 @@ Namespace Projections
                             OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._adjustedForecastTransaction.Equals(value))) _
                             OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._adjustedForecastTransaction) Is Nothing))) Then
                     Me._adjustedForecastTransaction = value
-                    Me.OnPropertyChanged("AdjustedForecastTransaction")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("AdjustedForecastTransaction")
                 End If
             End Set
         End Property
@@ -502,8 +501,8 @@ Namespace Projections
                             OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._actualQuantity.Equals(value))) _
                             OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._actualQuantity) Is Nothing))) Then
                     Me._actualQuantity = value
-                    Me.OnPropertyChanged("ActualQuantity")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("ActualQuantity")
                 End If
             End Set
         End Property
@@ -521,8 +520,8 @@ Namespace Projections
                             OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._originalForecastQuantity.Equals(value))) _
                             OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._originalForecastQuantity) Is Nothing))) Then
                     Me._originalForecastQuantity = value
-                    Me.OnPropertyChanged("OriginalForecastQuantity")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("OriginalForecastQuantity")
                 End If
             End Set
         End Property
@@ -540,8 +539,8 @@ Namespace Projections
                             OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._originalForecastQuantityNoPastAdjustment.Equals(value))) _
                             OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._originalForecastQuantityNoPastAdjustment) Is Nothing))) Then
                     Me._originalForecastQuantityNoPastAdjustment = value
-                    Me.OnPropertyChanged("OriginalForecastQuantityNoPastAdjustment")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("OriginalForecastQuantityNoPastAdjustment")
                 End If
             End Set
         End Property
@@ -559,8 +558,8 @@ Namespace Projections
                             OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._lastYearQuantity.Equals(value))) _
                             OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._lastYearQuantity) Is Nothing))) Then
                     Me._lastYearQuantity = value
-                    Me.OnPropertyChanged("LastYearQuantity")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("LastYearQuantity")
                 End If
             End Set
         End Property
@@ -578,8 +577,8 @@ Namespace Projections
                             OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._planQuantity.Equals(value))) _
                             OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._planQuantity) Is Nothing))) Then
                     Me._planQuantity = value
-                    Me.OnPropertyChanged("PlanQuantity")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("PlanQuantity")
                 End If
             End Set
         End Property
@@ -600,8 +599,8 @@ Namespace Projections
                             OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._adjustedForecastQuantity.Equals(value))) _
                             OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._adjustedForecastQuantity) Is Nothing))) Then
                     Me._adjustedForecastQuantity = value
-                    Me.OnPropertyChanged("AdjustedForecastQuantity")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("AdjustedForecastQuantity")
                 End If
             End Set
         End Property
@@ -622,8 +621,8 @@ Namespace Projections
                             OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._minuteStart.Equals(value))) _
                             OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._minuteStart) Is Nothing))) Then
                     Me._minuteStart = value
-                    Me.OnPropertyChanged("MinuteStart")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("MinuteStart")
                 End If
             End Set
         End Property
@@ -643,8 +642,8 @@ Namespace Projections
                             OrElse ((Not CObj(value) Is Nothing) AndAlso (Not (Me._intervalNumber.Equals(value))) _
                             OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._intervalNumber) Is Nothing))) Then
                     Me._intervalNumber = value
-                    Me.OnPropertyChanged("IntervalNumber")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("IntervalNumber")
                 End If
             End Set
         End Property
@@ -664,8 +663,8 @@ Namespace Projections
                             OrElse ((Not (value) Is Nothing) AndAlso (Not (Me._timeFormat.Equals(value))) _
                             OrElse ((value Is Nothing) AndAlso (Not (Me._timeFormat) Is Nothing))) Then
                     Me._timeFormat = value
-                    Me.OnPropertyChanged("TimeFormat")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("TimeFormat")
                 End If
             End Set
         End Property

@@ -25,10 +25,10 @@ Namespace PromotionsManager
 			Set(value As Long)
 				If Not _promotionID = value Then
 					_promotionID = value
-          OnPropertyChanged("PromotionID")
           ' Clears the cached Items snapshot so that the next read rebuilds it from the new value.
           ' Every setter does this, so Items never shows stale data.
           _items = Nothing
+          OnPropertyChanged("PromotionID")
 				End If
 			End Set
     End Property
@@ -45,8 +45,8 @@ Namespace PromotionsManager
 				' on a real change, including a change to or from Nothing.
 				If (_promotionGroup Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _promotionGroup.Equals(value) OrElse value Is Nothing AndAlso _promotionGroup IsNot Nothing) Then
 					_promotionGroup = value
-          OnPropertyChanged("PromotionGroup")
           _items = Nothing
+          OnPropertyChanged("PromotionGroup")
 				End If
 			End Set
     End Property
@@ -61,8 +61,8 @@ Namespace PromotionsManager
 			Set(value As String)
 				If (_promotionTitle Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _promotionTitle.Equals(value) OrElse value Is Nothing AndAlso _promotionTitle IsNot Nothing) Then
 					_promotionTitle = value
-          OnPropertyChanged("PromotionTitle")
           _items = Nothing
+          OnPropertyChanged("PromotionTitle")
 				End If
 			End Set
     End Property
@@ -77,8 +77,8 @@ Namespace PromotionsManager
 			Set(value As Integer)
 				If Not _promotionNumber = value Then
 					_promotionNumber = value
-          OnPropertyChanged("PromotionNumber")
           _items = Nothing
+          OnPropertyChanged("PromotionNumber")
 				End If
 			End Set
     End Property

@@ -93,10 +93,10 @@ Public Class CashReconciliationBanking
                     ((Not value Is Nothing AndAlso Not _Entity.Equals(value)) OrElse _
                      (value Is Nothing AndAlso Not _Entity Is Nothing)) Then
                 _Entity = value
-                OnPropertyChanged("Entity")
                 ' Every setter clears the cache so the next read of Items rebuilds it from the
                 ' current fields. A new property must do the same, or Items goes stale.
                 _Items = Nothing
+                OnPropertyChanged("Entity")
             End If
         End Set
     End Property
@@ -117,8 +117,8 @@ Public Class CashReconciliationBanking
                    ((Not CObj(value) Is Nothing AndAlso Not _SumActualAmount.Equals(value)) OrElse _
                     (CObj(value) Is Nothing AndAlso Not CObj(_SumActualAmount) Is Nothing)) Then
                 _SumActualAmount = value
-                OnPropertyChanged("SumActualAmount")
                 _Items = Nothing
+                OnPropertyChanged("SumActualAmount")
             End If
         End Set
     End Property
@@ -134,8 +134,8 @@ Public Class CashReconciliationBanking
                     ((Not value Is Nothing AndAlso Not _ReceiptNo.Equals(value)) OrElse _
                      (value Is Nothing AndAlso Not _ReceiptNo Is Nothing)) Then
                 _ReceiptNo = value
-                OnPropertyChanged("ReceiptNo")
                 _Items = Nothing
+                OnPropertyChanged("ReceiptNo")
             End If
         End Set
     End Property
@@ -151,8 +151,8 @@ Public Class CashReconciliationBanking
                     ((Not value Is Nothing AndAlso Not _chubbGroup.Equals(value)) OrElse _
                      (value Is Nothing AndAlso Not _chubbGroup Is Nothing)) Then
                 _chubbGroup = value
-                OnPropertyChanged("chubbGroup")
                 _Items = Nothing
+                OnPropertyChanged("chubbGroup")
             End If
         End Set
     End Property
@@ -168,8 +168,8 @@ Public Class CashReconciliationBanking
                     ((Not value Is Nothing AndAlso Not _chubbGroupOrder.Equals(value)) OrElse _
                      (value Is Nothing AndAlso Not _chubbGroupOrder Is Nothing)) Then
                 _chubbGroupOrder = value
-                OnPropertyChanged("chubbGroupOrder")
                 _Items = Nothing
+                OnPropertyChanged("chubbGroupOrder")
             End If
         End Set
     End Property
@@ -189,8 +189,8 @@ Public Class CashReconciliationBanking
                    ((Not CObj(value) Is Nothing AndAlso Not _DropDateTime.Equals(value)) OrElse _
                     (CObj(value) Is Nothing AndAlso Not CObj(_DropDateTime) Is Nothing)) Then
                 _DropDateTime = value
-                OnPropertyChanged("DropDateTime")
                 _Items = Nothing
+                OnPropertyChanged("DropDateTime")
             End If
         End Set
     End Property
@@ -207,8 +207,8 @@ Public Class CashReconciliationBanking
                    ((Not CObj(value) Is Nothing AndAlso Not _TransactionDate.Equals(value)) OrElse _
                     (CObj(value) Is Nothing AndAlso Not CObj(_TransactionDate) Is Nothing)) Then
                 _TransactionDate = value
-                OnPropertyChanged("TransactionDate")
                 _Items = Nothing
+                OnPropertyChanged("TransactionDate")
             End If
         End Set
     End Property
@@ -225,8 +225,8 @@ Public Class CashReconciliationBanking
                    ((Not CObj(value) Is Nothing AndAlso Not _StartWeek.Equals(value)) OrElse _
                     (CObj(value) Is Nothing AndAlso Not CObj(_StartWeek) Is Nothing)) Then
                 _StartWeek = value
-                OnPropertyChanged("StartWeek")
                 _Items = Nothing
+                OnPropertyChanged("StartWeek")
             End If
         End Set
     End Property
@@ -243,8 +243,8 @@ Public Class CashReconciliationBanking
                    ((Not CObj(value) Is Nothing AndAlso Not _EndWeek.Equals(value)) OrElse _
                     (CObj(value) Is Nothing AndAlso Not CObj(_EndWeek) Is Nothing)) Then
                 _EndWeek = value
-                OnPropertyChanged("EndWeek")
                 _Items = Nothing
+                OnPropertyChanged("EndWeek")
             End If
         End Set
     End Property
@@ -261,8 +261,8 @@ Public Class CashReconciliationBanking
                     ((Not value Is Nothing AndAlso Not _DroppedByUserName.Equals(value)) OrElse _
                      (value Is Nothing AndAlso Not _DroppedByUserName Is Nothing)) Then
                 _DroppedByUserName = value
-                OnPropertyChanged("DroppedByUserName")
                 _Items = Nothing
+                OnPropertyChanged("DroppedByUserName")
             End If
         End Set
     End Property
@@ -278,8 +278,8 @@ Public Class CashReconciliationBanking
                     ((Not value Is Nothing AndAlso Not _DroppedByName.Equals(value)) OrElse _
                      (value Is Nothing AndAlso Not _DroppedByName Is Nothing)) Then
                 _DroppedByName = value
-                OnPropertyChanged("DroppedByName")
                 _Items = Nothing
+                OnPropertyChanged("DroppedByName")
             End If
         End Set
     End Property
@@ -295,8 +295,8 @@ Public Class CashReconciliationBanking
                     ((Not value Is Nothing AndAlso Not _WitnessUserName.Equals(value)) OrElse _
                      (value Is Nothing AndAlso Not _WitnessUserName Is Nothing)) Then
                 _WitnessUserName = value
-                OnPropertyChanged("WitnessUserName")
                 _Items = Nothing
+                OnPropertyChanged("WitnessUserName")
             End If
         End Set
     End Property
@@ -312,8 +312,8 @@ Public Class CashReconciliationBanking
                     ((Not value Is Nothing AndAlso Not _WitnessName.Equals(value)) OrElse _
                      (value Is Nothing AndAlso Not _WitnessName Is Nothing)) Then
                 _WitnessName = value
-                OnPropertyChanged("WitnessName")
                 _Items = Nothing
+                OnPropertyChanged("WitnessName")
             End If
         End Set
     End Property

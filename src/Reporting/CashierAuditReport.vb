@@ -77,11 +77,11 @@ Namespace Reporting
 				' current one. The numeric setters below use the same pattern.
 				If CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
 					_entityID = value
-					OnPropertyChanged("EntityID")
 					' Clearing the cache makes the next Items read rebuild its dictionary. Without
 					' this, Items would keep returning the values from before the change. Every
-					' setter does this after it raises PropertyChanged.
+					' setter does this before it raises PropertyChanged.
 					_items = Nothing
+					OnPropertyChanged("EntityID")
 				End If
 			End Set
 		End Property
@@ -97,8 +97,8 @@ Namespace Reporting
 				' setters follow the same rule.
 				If _clerkIdName Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _clerkIdName.Equals(value) OrElse value Is Nothing AndAlso _clerkIdName IsNot Nothing) Then
 					_clerkIdName = value
-					OnPropertyChanged("ClerkIdName")
 					_items = Nothing
+					OnPropertyChanged("ClerkIdName")
 				End If
 			End Set
 		End Property
@@ -110,8 +110,8 @@ Namespace Reporting
 			Set(ByVal value As Int32)
 				If CObj(_serviceTypeID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _serviceTypeID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_serviceTypeID) IsNot Nothing) Then
 					_serviceTypeID = value
-					OnPropertyChanged("ServiceTypeID")
 					_items = Nothing
+					OnPropertyChanged("ServiceTypeID")
 				End If
 			End Set
 		End Property
@@ -123,8 +123,8 @@ Namespace Reporting
 			Set(ByVal value As String)
 				If _serviceType Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _serviceType.Equals(value) OrElse value Is Nothing AndAlso _serviceType IsNot Nothing) Then
 					_serviceType = value
-					OnPropertyChanged("ServiceType")
 					_items = Nothing
+					OnPropertyChanged("ServiceType")
 				End If
 			End Set
 		End Property
@@ -136,8 +136,8 @@ Namespace Reporting
 			Set(ByVal value As Int32)
 				If CObj(_qty) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _qty.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_qty) IsNot Nothing) Then
 					_qty = value
-					OnPropertyChanged("Qty")
 					_items = Nothing
+					OnPropertyChanged("Qty")
 				End If
 			End Set
 		End Property
@@ -149,8 +149,8 @@ Namespace Reporting
 			Set(ByVal value As Decimal)
 				If CObj(_netAmount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _netAmount.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_netAmount) IsNot Nothing) Then
 					_netAmount = value
-					OnPropertyChanged("NetAmount")
 					_items = Nothing
+					OnPropertyChanged("NetAmount")
 				End If
 			End Set
 		End Property
@@ -162,8 +162,8 @@ Namespace Reporting
 			Set(ByVal value As Decimal)
 				If CObj(_grossAmount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _grossAmount.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_grossAmount) IsNot Nothing) Then
 					_grossAmount = value
-					OnPropertyChanged("GrossAmount")
 					_items = Nothing
+					OnPropertyChanged("GrossAmount")
 				End If
 			End Set
 		End Property
@@ -175,8 +175,8 @@ Namespace Reporting
 			Set(ByVal value As Decimal)
 				If CObj(_registerSales) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _registerSales.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_registerSales) IsNot Nothing) Then
 					_registerSales = value
-					OnPropertyChanged("RegisterSales")
 					_items = Nothing
+					OnPropertyChanged("RegisterSales")
 				End If
 			End Set
 		End Property
@@ -190,8 +190,8 @@ Namespace Reporting
 				' event.
 				If CObj(_percentageOverTotal) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _percentageOverTotal.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_percentageOverTotal) IsNot Nothing) Then
 					_percentageOverTotal = value
-					OnPropertyChanged("PercentageOverTotal")
 					_items = Nothing
+					OnPropertyChanged("PercentageOverTotal")
 				End If
 			End Set
 		End Property
@@ -203,8 +203,8 @@ Namespace Reporting
 			Set(ByVal value As Double)
 				If CObj(_percentSales) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _percentSales.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_percentSales) IsNot Nothing) Then
 					_percentSales = value
-					OnPropertyChanged("PercentSales")
 					_items = Nothing
+					OnPropertyChanged("PercentSales")
 				End If
 			End Set
 		End Property
@@ -216,8 +216,8 @@ Namespace Reporting
 			Set(ByVal value As String)
 				If _controlInfo Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _controlInfo.Equals(value) OrElse value Is Nothing AndAlso _controlInfo IsNot Nothing) Then
 					_controlInfo = value
-					OnPropertyChanged("ControlInfo")
 					_items = Nothing
+					OnPropertyChanged("ControlInfo")
 				End If
 			End Set
 		End Property
@@ -229,8 +229,8 @@ Namespace Reporting
 			Set(ByVal value As Double)
 				If CObj(_controlInfoCount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _controlInfoCount.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_controlInfoCount) IsNot Nothing) Then
 					_controlInfoCount = value
-					OnPropertyChanged("ControlInfoCount")
 					_items = Nothing
+					OnPropertyChanged("ControlInfoCount")
 				End If
 			End Set
 		End Property
@@ -242,8 +242,8 @@ Namespace Reporting
 			Set(ByVal value As Decimal)
 				If CObj(_controlInfoAmount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _controlInfoAmount.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_controlInfoAmount) IsNot Nothing) Then
 					_controlInfoAmount = value
-					OnPropertyChanged("ControlInfoAmount")
 					_items = Nothing
+					OnPropertyChanged("ControlInfoAmount")
 				End If
 			End Set
 		End Property
@@ -255,8 +255,8 @@ Namespace Reporting
 			Set(ByVal value As String)
 				If _indicator Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _indicator.Equals(value) OrElse value Is Nothing AndAlso _indicator IsNot Nothing) Then
 					_indicator = value
-					OnPropertyChanged("Indicator")
 					_items = Nothing
+					OnPropertyChanged("Indicator")
 				End If
 			End Set
 		End Property

@@ -90,8 +90,8 @@ Namespace Reporting
 				' read the new value.
 				If (_customerName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerName.Equals(value)) OrElse (value Is Nothing AndAlso _customerName IsNot Nothing) Then
 					_customerName = value
-					OnPropertyChanged("CustomerName")
 					_items = Nothing
+					OnPropertyChanged("CustomerName")
 				End If
 			End Set
 		End Property
@@ -103,8 +103,8 @@ Namespace Reporting
 			Set(ByVal value As String)
 				If (_customerPhone Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerPhone.Equals(value)) OrElse (value Is Nothing AndAlso _customerPhone IsNot Nothing) Then
 					_customerPhone = value
-					OnPropertyChanged("CustomerPhone")
 					_items = Nothing
+					OnPropertyChanged("CustomerPhone")
 				End If
 			End Set
 		End Property
@@ -116,8 +116,8 @@ Namespace Reporting
 			Set(ByVal value As String)
 				If (_customerEmail Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerEmail.Equals(value)) OrElse (value Is Nothing AndAlso _customerEmail IsNot Nothing) Then
 					_customerEmail = value
-					OnPropertyChanged("CustomerEmail")
 					_items = Nothing
+					OnPropertyChanged("CustomerEmail")
 				End If
 			End Set
 		End Property
@@ -129,8 +129,8 @@ Namespace Reporting
 			Set(ByVal value As String)
 				If (_customerFullName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerFullName.Equals(value)) OrElse (value Is Nothing AndAlso _customerFullName IsNot Nothing) Then
 					_customerFullName = value
-					OnPropertyChanged("CustomerFullName")
 					_items = Nothing
+					OnPropertyChanged("CustomerFullName")
 				End If
 			End Set
 		End Property
@@ -142,8 +142,8 @@ Namespace Reporting
 			Set(ByVal value As String)
 				If (_customerCell Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerCell.Equals(value)) OrElse (value Is Nothing AndAlso _customerCell IsNot Nothing) Then
 					_customerCell = value
-					OnPropertyChanged("CustomerCell")
 					_items = Nothing
+					OnPropertyChanged("CustomerCell")
 				End If
 			End Set
 		End Property
@@ -155,8 +155,8 @@ Namespace Reporting
 			Set(ByVal value As String)
 				If (_customerMailAddress1 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerMailAddress1.Equals(value)) OrElse (value Is Nothing AndAlso _customerMailAddress1 IsNot Nothing) Then
 					_customerMailAddress1 = value
-					OnPropertyChanged("CustomerMailAddress1")
 					_items = Nothing
+					OnPropertyChanged("CustomerMailAddress1")
 				End If
 			End Set
 		End Property
@@ -168,8 +168,8 @@ Namespace Reporting
 			Set(ByVal value As String)
 				If (_customerMailAddress2 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerMailAddress2.Equals(value)) OrElse (value Is Nothing AndAlso _customerMailAddress2 IsNot Nothing) Then
 					_customerMailAddress2 = value
-					OnPropertyChanged("CustomerMailAddress2")
 					_items = Nothing
+					OnPropertyChanged("CustomerMailAddress2")
 				End If
 			End Set
 		End Property
@@ -181,8 +181,8 @@ Namespace Reporting
 			Set(ByVal value As String)
 				If (_customerMailAddress3 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerMailAddress3.Equals(value)) OrElse (value Is Nothing AndAlso _customerMailAddress3 IsNot Nothing) Then
 					_customerMailAddress3 = value
-					OnPropertyChanged("CustomerMailAddress3")
 					_items = Nothing
+					OnPropertyChanged("CustomerMailAddress3")
 				End If
 			End Set
 		End Property
@@ -194,8 +194,8 @@ Namespace Reporting
 			Set(ByVal value As String)
 				If (_customerMailCity Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerMailCity.Equals(value)) OrElse (value Is Nothing AndAlso _customerMailCity IsNot Nothing) Then
 					_customerMailCity = value
-					OnPropertyChanged("CustomerMailCity")
 					_items = Nothing
+					OnPropertyChanged("CustomerMailCity")
 				End If
 			End Set
 		End Property
@@ -207,8 +207,8 @@ Namespace Reporting
 			Set(ByVal value As String)
 				If (_customerMailState Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerMailState.Equals(value)) OrElse (value Is Nothing AndAlso _customerMailState IsNot Nothing) Then
 					_customerMailState = value
-					OnPropertyChanged("CustomerMailState")
 					_items = Nothing
+					OnPropertyChanged("CustomerMailState")
 				End If
 			End Set
 		End Property
@@ -220,8 +220,8 @@ Namespace Reporting
 			Set(ByVal value As String)
 				If (_customerMailZip Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerMailZip.Equals(value)) OrElse (value Is Nothing AndAlso _customerMailZip IsNot Nothing) Then
 					_customerMailZip = value
-					OnPropertyChanged("CustomerMailZip")
 					_items = Nothing
+					OnPropertyChanged("CustomerMailZip")
 				End If
 			End Set
 		End Property
@@ -233,8 +233,8 @@ Namespace Reporting
 			Set(ByVal value As String)
 				If (_customerWorkPhone Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerWorkPhone.Equals(value)) OrElse (value Is Nothing AndAlso _customerWorkPhone IsNot Nothing) Then
 					_customerWorkPhone = value
-					OnPropertyChanged("CustomerWorkPhone")
 					_items = Nothing
+					OnPropertyChanged("CustomerWorkPhone")
 				End If
 			End Set
 		End Property
@@ -246,8 +246,8 @@ Namespace Reporting
 			Set(ByVal value As String)
 				If (_organizationName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _organizationName.Equals(value)) OrElse (value Is Nothing AndAlso _organizationName IsNot Nothing) Then
 					_organizationName = value
-					OnPropertyChanged("OrganizationName")
 					_items = Nothing
+					OnPropertyChanged("OrganizationName")
 				End If
 			End Set
 		End Property
@@ -261,8 +261,8 @@ Namespace Reporting
 				' change is raised.
 				If (CObj(_customerStatus) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _customerStatus.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_customerStatus) IsNot Nothing) Then
 					_customerStatus = value
-					OnPropertyChanged("CustomerStatus")
 					_items = Nothing
+					OnPropertyChanged("CustomerStatus")
 				End If
 			End Set
 		End Property
@@ -276,8 +276,8 @@ Namespace Reporting
 				' change is raised.
 				If (CObj(_lastTransactionDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _lastTransactionDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_lastTransactionDate) IsNot Nothing) Then
 					_lastTransactionDate = value
-					OnPropertyChanged("LastTransactionDate")
 					_items = Nothing
+					OnPropertyChanged("LastTransactionDate")
 				End If
 			End Set
 		End Property

@@ -132,10 +132,10 @@ Public Class CustomerSalesReport
             ' as a change. Only a real change raises PropertyChanged and drops the Items cache.
             If _customerName Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _customerName.Equals(value) OrElse value Is Nothing AndAlso _customerName IsNot Nothing) Then
                 _customerName = value
-                OnPropertyChanged("CustomerName")
                 ' Clearing the cache makes the next Items read rebuild it from the fields. A
                 ' setter that skips this leaves Items showing the old value.
                 _items = Nothing
+                OnPropertyChanged("CustomerName")
             End If
         End Set
     End Property
@@ -149,8 +149,8 @@ Public Class CustomerSalesReport
             ' Not _paymentDate.Equals(value). Assigning the current value raises nothing.
             If CObj(_paymentDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _paymentDate.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_paymentDate) IsNot Nothing) Then
                 _paymentDate = value
-                OnPropertyChanged("PaymentDate")
                 _items = Nothing
+                OnPropertyChanged("PaymentDate")
             End If
         End Set
     End Property
@@ -164,8 +164,8 @@ Public Class CustomerSalesReport
             ' change and raises no event.
             If CObj(_amount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _amount.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_amount) IsNot Nothing) Then
                 _amount = value
-                OnPropertyChanged("Amount")
                 _items = Nothing
+                OnPropertyChanged("Amount")
             End If
         End Set
     End Property
@@ -177,8 +177,8 @@ Public Class CustomerSalesReport
         Set(ByVal value As Decimal)
             If CObj(_overPaymentAmount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _overPaymentAmount.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_overPaymentAmount) IsNot Nothing) Then
                 _overPaymentAmount = value
-                OnPropertyChanged("OverPaymentAmount")
                 _items = Nothing
+                OnPropertyChanged("OverPaymentAmount")
             End If
         End Set
     End Property
@@ -190,8 +190,8 @@ Public Class CustomerSalesReport
         Set(ByVal value As Decimal)
             If CObj(_creditUsed) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _creditUsed.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_creditUsed) IsNot Nothing) Then
                 _creditUsed = value
-                OnPropertyChanged("CreditUsed")
                 _items = Nothing
+                OnPropertyChanged("CreditUsed")
             End If
         End Set
     End Property
@@ -203,8 +203,8 @@ Public Class CustomerSalesReport
         Set(ByVal value As DateTime)
             If CObj(_saleDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _saleDate.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_saleDate) IsNot Nothing) Then
                 _saleDate = value
-                OnPropertyChanged("SaleDate")
                 _items = Nothing
+                OnPropertyChanged("SaleDate")
             End If
         End Set
     End Property
@@ -216,8 +216,8 @@ Public Class CustomerSalesReport
         Set(ByVal value As String)
             If _invoiceNumber Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _invoiceNumber.Equals(value) OrElse value Is Nothing AndAlso _invoiceNumber IsNot Nothing) Then
                 _invoiceNumber = value
-                OnPropertyChanged("InvoiceNumber")
                 _items = Nothing
+                OnPropertyChanged("InvoiceNumber")
             End If
         End Set
     End Property
@@ -229,8 +229,8 @@ Public Class CustomerSalesReport
         Set(ByVal value As Decimal)
             If CObj(_saleAmount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _saleAmount.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_saleAmount) IsNot Nothing) Then
                 _saleAmount = value
-                OnPropertyChanged("SaleAmount")
                 _items = Nothing
+                OnPropertyChanged("SaleAmount")
             End If
         End Set
     End Property
@@ -242,8 +242,8 @@ Public Class CustomerSalesReport
         Set(ByVal value As DateTime)
             If CObj(_collectedDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _collectedDate.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_collectedDate) IsNot Nothing) Then
                 _collectedDate = value
-                OnPropertyChanged("CollectedDate")
                 _items = Nothing
+                OnPropertyChanged("CollectedDate")
             End If
         End Set
     End Property
@@ -255,8 +255,8 @@ Public Class CustomerSalesReport
         Set(ByVal value As Decimal)
             If CObj(_collectedAmount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _collectedAmount.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_collectedAmount) IsNot Nothing) Then
                 _collectedAmount = value
-                OnPropertyChanged("CollectedAmount")
                 _items = Nothing
+                OnPropertyChanged("CollectedAmount")
             End If
         End Set
     End Property
@@ -268,8 +268,8 @@ Public Class CustomerSalesReport
         Set(ByVal value As Decimal)
             If CObj(_uncollectable) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _uncollectable.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_uncollectable) IsNot Nothing) Then
                 _uncollectable = value
-                OnPropertyChanged("Uncollectable")
                 _items = Nothing
+                OnPropertyChanged("Uncollectable")
             End If
         End Set
     End Property
@@ -281,8 +281,8 @@ Public Class CustomerSalesReport
         Set(ByVal value As Decimal)
             If CObj(_balanceDue) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _balanceDue.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_balanceDue) IsNot Nothing) Then
                 _balanceDue = value
-                OnPropertyChanged("BalanceDue")
                 _items = Nothing
+                OnPropertyChanged("BalanceDue")
             End If
         End Set
     End Property

@@ -53,8 +53,8 @@ Namespace Reporting
 					value <> nothing AndAlso Not _quantity.Equals(value) OrElse _
 					value = nothing AndAlso _quantity <> nothing then
 					_quantity = value
-					OnPropertyChanged("Quantity")
 					_items = nothing
+					OnPropertyChanged("Quantity")
 				End If
 			End Set
 		End Property
@@ -69,8 +69,8 @@ Namespace Reporting
 					value <> nothing AndAlso Not _amount.Equals(value) OrElse _
 					value = nothing AndAlso _amount <> nothing then
 					_amount = value
-					OnPropertyChanged("Amount")
 					_items = nothing
+					OnPropertyChanged("Amount")
 				End If
 			End Set
 		End Property
@@ -87,8 +87,8 @@ Namespace Reporting
 					value IsNot Nothing AndAlso Not _description.Equals(value) OrElse _
 					value Is Nothing AndAlso _description IsNot Nothing then
 					_description = value
-					OnPropertyChanged("Description")
 					_items = nothing
+					OnPropertyChanged("Description")
 				End If
 			End Set
 		End Property
@@ -102,8 +102,8 @@ Namespace Reporting
 					value <> nothing AndAlso Not _netSales.Equals(value) OrElse _
 					value = nothing AndAlso _netSales <> nothing then
 					_netSales = value
-					OnPropertyChanged("NetSales")
 					_items = nothing
+					OnPropertyChanged("NetSales")
 				End If
 			End Set
 		End Property
@@ -117,8 +117,8 @@ Namespace Reporting
 					value <> nothing AndAlso Not _taxes.Equals(value) OrElse _
 					value = nothing AndAlso _taxes <> nothing then
 					_taxes = value
-					OnPropertyChanged("Taxes")
 					_items = nothing
+					OnPropertyChanged("Taxes")
 				End If
 			End Set
 		End Property
@@ -132,8 +132,8 @@ Namespace Reporting
 					value <> nothing AndAlso Not _discounts.Equals(value) OrElse _
 					value = nothing AndAlso _discounts <> nothing then
 					_discounts = value
-					OnPropertyChanged("Discounts")
 					_items = nothing
+					OnPropertyChanged("Discounts")
 				End If
 			End Set
 		End Property
@@ -147,8 +147,8 @@ Namespace Reporting
 					value <> nothing AndAlso Not _grossSales.Equals(value) OrElse _
 					value = nothing AndAlso _grossSales <> nothing then
 					_grossSales = value
-					OnPropertyChanged("GrossSales")
 					_items = nothing
+					OnPropertyChanged("GrossSales")
 				End If
 			End Set
 		End Property
@@ -162,8 +162,8 @@ Namespace Reporting
 					value <> nothing AndAlso Not _voids.Equals(value) OrElse _
 					value = nothing AndAlso _voids <> nothing then
 					_voids = value
-					OnPropertyChanged("Voids")
 					_items = nothing
+					OnPropertyChanged("Voids")
 				End If
 			End Set
 		End Property
@@ -177,8 +177,8 @@ Namespace Reporting
 					value <> nothing AndAlso Not _tips.Equals(value) OrElse _
 					value = nothing AndAlso _tips <> nothing then
 					_tips = value
-					OnPropertyChanged("Tips")
 					_items = nothing
+					OnPropertyChanged("Tips")
 				End If
 			End Set
 		End Property
@@ -192,8 +192,8 @@ Namespace Reporting
 					value <> nothing AndAlso Not _surcharge.Equals(value) OrElse _
 					value = nothing AndAlso _surcharge <> nothing then
 					_surcharge = value
-					OnPropertyChanged("Surcharge")
 					_items = nothing
+					OnPropertyChanged("Surcharge")
 				End If
 			End Set
 		End Property
@@ -207,8 +207,8 @@ Namespace Reporting
 					value <> nothing AndAlso Not _ord.Equals(value) OrElse _
 					value = nothing AndAlso _ord <> nothing then
 					_ord = value
-					OnPropertyChanged("Ord")
 					_items = nothing
+					OnPropertyChanged("Ord")
 				End If
 			End Set
 		End Property

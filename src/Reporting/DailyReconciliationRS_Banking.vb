@@ -40,10 +40,10 @@ Public Class DailyReconciliationRS_Banking
 			' counts as a change and raises the event.
 			If (_bEDEnvelopeNumber Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _bEDEnvelopeNumber.Equals(value)) OrElse (value Is Nothing AndAlso _bEDEnvelopeNumber IsNot Nothing)) Then
 				_bEDEnvelopeNumber = value
-				OnPropertyChanged("BEDEnvelopeNumber")
 				' Clearing _items drops the cached Items dictionary so its next read rebuilds it
 				' from the fields. Every setter must do this or Items goes stale.
 				_items = Nothing
+				OnPropertyChanged("BEDEnvelopeNumber")
 			End If
 		End Set
 	End Property
@@ -55,8 +55,8 @@ Public Class DailyReconciliationRS_Banking
 		Set(ByVal value As String)
 			If (_preparedByName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _preparedByName.Equals(value)) OrElse (value Is Nothing AndAlso _preparedByName IsNot Nothing)) Then
 				_preparedByName = value
-				OnPropertyChanged("PreparedByName")
 				_items = Nothing
+				OnPropertyChanged("PreparedByName")
 			End If
 		End Set
 	End Property
@@ -68,8 +68,8 @@ Public Class DailyReconciliationRS_Banking
 		Set(ByVal value As String)
 			If (_verifiedByName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _verifiedByName.Equals(value)) OrElse (value Is Nothing AndAlso _verifiedByName IsNot Nothing)) Then
 				_verifiedByName = value
-				OnPropertyChanged("VerifiedByName")
 				_items = Nothing
+				OnPropertyChanged("VerifiedByName")
 			End If
 		End Set
 	End Property
@@ -81,8 +81,8 @@ Public Class DailyReconciliationRS_Banking
 		Set(ByVal value As String)
 			If (_bankedByName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _bankedByName.Equals(value)) OrElse (value Is Nothing AndAlso _bankedByName IsNot Nothing)) Then
 				_bankedByName = value
-				OnPropertyChanged("BankedByName")
 				_items = Nothing
+				OnPropertyChanged("BankedByName")
 			End If
 		End Set
 	End Property
@@ -94,8 +94,8 @@ Public Class DailyReconciliationRS_Banking
 		Set(ByVal value As String)
 			If (_witnessedByName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _witnessedByName.Equals(value)) OrElse (value Is Nothing AndAlso _witnessedByName IsNot Nothing)) Then
 				_witnessedByName = value
-				OnPropertyChanged("WitnessedByName")
 				_items = Nothing
+				OnPropertyChanged("WitnessedByName")
 			End If
 		End Set
 	End Property
@@ -110,8 +110,8 @@ Public Class DailyReconciliationRS_Banking
 			' event.
 			If (CObj(_actualDepositTotal) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _actualDepositTotal.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_actualDepositTotal) IsNot Nothing)) Then
 				_actualDepositTotal = value
-				OnPropertyChanged("actualDepositTotal")
 				_items = Nothing
+				OnPropertyChanged("actualDepositTotal")
 			End If
 		End Set
 	End Property
@@ -123,8 +123,8 @@ Public Class DailyReconciliationRS_Banking
 		Set(ByVal value As Double)
 			If (CObj(_float) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _float.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_float) IsNot Nothing)) Then
 				_float = value
-				OnPropertyChanged("Float")
 				_items = Nothing
+				OnPropertyChanged("Float")
 			End If
 		End Set
 	End Property
@@ -136,8 +136,8 @@ Public Class DailyReconciliationRS_Banking
 		Set(ByVal value As Double)
 			If (CObj(_pettyCash) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _pettyCash.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_pettyCash) IsNot Nothing)) Then
 				_pettyCash = value
-				OnPropertyChanged("PettyCash")
 				_items = Nothing
+				OnPropertyChanged("PettyCash")
 			End If
 		End Set
 	End Property

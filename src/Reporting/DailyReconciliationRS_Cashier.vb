@@ -155,9 +155,9 @@ Namespace Reporting
 				If (_entity Is Nothing AndAlso value IsNot Nothing) OrElse _
 				   ((value IsNot Nothing AndAlso Not _entity.Equals(value)) OrElse (value Is Nothing AndAlso _entity IsNot Nothing)) Then
 					_entity = value
-					OnPropertyChanged("Entity")
 					' Drops the cached Items dictionary so the next read reflects the new value.
 					_items = Nothing
+					OnPropertyChanged("Entity")
 				End If
 			End Set
 		End Property
@@ -176,8 +176,8 @@ Namespace Reporting
 				If (CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse _
 				   ((CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing)) Then
 					_entityID = value
-					OnPropertyChanged("EntityID")
 					_items = Nothing
+					OnPropertyChanged("EntityID")
 				End If
 			End Set
 		End Property
@@ -194,8 +194,8 @@ Namespace Reporting
 				If (CObj(_date) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse _
 				   ((CObj(value) IsNot Nothing AndAlso Not _date.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_date) IsNot Nothing)) Then
 					_date = value
-					OnPropertyChanged("Date")
 					_items = Nothing
+					OnPropertyChanged("Date")
 				End If
 			End Set
 		End Property
@@ -212,8 +212,8 @@ Namespace Reporting
 				If (_operatorName Is Nothing AndAlso value IsNot Nothing) OrElse _
 				   ((value IsNot Nothing AndAlso Not _operatorName.Equals(value)) OrElse (value Is Nothing AndAlso _operatorName IsNot Nothing)) Then
 					_operatorName = value
-					OnPropertyChanged("OperatorName")
 					_items = Nothing
+					OnPropertyChanged("OperatorName")
 				End If
 			End Set
 		End Property
@@ -232,8 +232,8 @@ Namespace Reporting
 				If (CObj(_netSales) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse _
 				   ((CObj(value) IsNot Nothing AndAlso Not _netSales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_netSales) IsNot Nothing)) Then
 					_netSales = value
-					OnPropertyChanged("NetSales")
 					_items = Nothing
+					OnPropertyChanged("NetSales")
 				End If
 			End Set
 		End Property
@@ -250,8 +250,8 @@ Namespace Reporting
 				If (CObj(_cashOver) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse _
 				   ((CObj(value) IsNot Nothing AndAlso Not _cashOver.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_cashOver) IsNot Nothing)) Then
 					_cashOver = value
-					OnPropertyChanged("CashOver")
 					_items = Nothing
+					OnPropertyChanged("CashOver")
 				End If
 			End Set
 		End Property

@@ -145,8 +145,8 @@ Namespace Reporting
 				If (CObj(_orderBy) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse _
 				   ((CObj(value) IsNot Nothing AndAlso Not _orderBy.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_orderBy) IsNot Nothing)) Then
 					_orderBy = value
-					OnPropertyChanged("orderBy")
 					_items = Nothing
+					OnPropertyChanged("orderBy")
 				End If
 			End Set
 		End Property
@@ -163,8 +163,8 @@ Namespace Reporting
 				If (CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse _
 				   ((CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing)) Then
 					_entityID = value
-					OnPropertyChanged("EntityID")
 					_items = Nothing
+					OnPropertyChanged("EntityID")
 				End If
 			End Set
 		End Property
@@ -183,8 +183,8 @@ Namespace Reporting
 				If (_title Is Nothing AndAlso value IsNot Nothing) OrElse _
 				   ((value IsNot Nothing AndAlso Not _title.Equals(value)) OrElse (value Is Nothing AndAlso _title IsNot Nothing)) Then
 					_title = value
-					OnPropertyChanged("Title")
 					_items = Nothing
+					OnPropertyChanged("Title")
 				End If
 			End Set
 		End Property
@@ -201,8 +201,8 @@ Namespace Reporting
 				If (CObj(_amount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse _
 				   ((CObj(value) IsNot Nothing AndAlso Not _amount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_amount) IsNot Nothing)) Then
 					_amount = value
-					OnPropertyChanged("Amount")
 					_items = Nothing
+					OnPropertyChanged("Amount")
 				End If
 			End Set
 		End Property
@@ -221,8 +221,8 @@ Namespace Reporting
 				If (CObj(_salesGST) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse _
 				   ((CObj(value) IsNot Nothing AndAlso Not _salesGST.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesGST) IsNot Nothing)) Then
 					_salesGST = value
-					OnPropertyChanged("SalesGST")
 					_items = Nothing
+					OnPropertyChanged("SalesGST")
 				End If
 			End Set
 		End Property

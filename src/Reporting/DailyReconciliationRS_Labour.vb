@@ -134,10 +134,10 @@ Namespace Reporting
             Set(ByVal value As Long)
                 If CObj(_entityID) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_entityID) Is Nothing) Then
                     _entityID = value
-                    OnPropertyChanged("EntityID")
-                    ' PropertyChanged handlers run before the cache is dropped, so a handler that
-                    ' reads Items sees the previously cached values.
+                    ' The cache is dropped before PropertyChanged handlers run, so a handler that
+                    ' reads Items sees the new value.
                     _items = Nothing
+                    OnPropertyChanged("EntityID")
                 End If
             End Set
         End Property
@@ -152,8 +152,8 @@ Namespace Reporting
                 ' from running on Nothing.
                 If _entity Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _entity.Equals(value)) OrElse (value Is Nothing AndAlso Not _entity Is Nothing) Then
                     _entity = value
-                    OnPropertyChanged("Entity")
                     _items = Nothing
+                    OnPropertyChanged("Entity")
                 End If
             End Set
         End Property
@@ -169,8 +169,8 @@ Namespace Reporting
             Set(ByVal value As DateTime)
                 If CObj(_date) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _date.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_date) Is Nothing) Then
                     _date = value
-                    OnPropertyChanged("Date")
                     _items = Nothing
+                    OnPropertyChanged("Date")
                 End If
             End Set
         End Property
@@ -185,8 +185,8 @@ Namespace Reporting
                 ' assignments raises a notification.
                 If CObj(_crewHours) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _crewHours.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_crewHours) Is Nothing) Then
                     _crewHours = value
-                    OnPropertyChanged("CrewHours")
                     _items = Nothing
+                    OnPropertyChanged("CrewHours")
                 End If
             End Set
         End Property
@@ -198,8 +198,8 @@ Namespace Reporting
             Set(ByVal value As Double)
                 If CObj(_crewValue) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _crewValue.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_crewValue) Is Nothing) Then
                     _crewValue = value
-                    OnPropertyChanged("CrewValue")
                     _items = Nothing
+                    OnPropertyChanged("CrewValue")
                 End If
             End Set
         End Property
@@ -211,8 +211,8 @@ Namespace Reporting
             Set(ByVal value As Double)
                 If CObj(_supervisorHours) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _supervisorHours.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_supervisorHours) Is Nothing) Then
                     _supervisorHours = value
-                    OnPropertyChanged("SupervisorHours")
                     _items = Nothing
+                    OnPropertyChanged("SupervisorHours")
                 End If
             End Set
         End Property
@@ -224,8 +224,8 @@ Namespace Reporting
             Set(ByVal value As Double)
                 If CObj(_netSales) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _netSales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_netSales) Is Nothing) Then
                     _netSales = value
-                    OnPropertyChanged("NetSales")
                     _items = Nothing
+                    OnPropertyChanged("NetSales")
                 End If
             End Set
         End Property
@@ -237,8 +237,8 @@ Namespace Reporting
             Set(ByVal value As Double)
                 If CObj(_targetSPH) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _targetSPH.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_targetSPH) Is Nothing) Then
                     _targetSPH = value
-                    OnPropertyChanged("TargetSPH")
                     _items = Nothing
+                    OnPropertyChanged("TargetSPH")
                 End If
             End Set
         End Property
@@ -250,8 +250,8 @@ Namespace Reporting
             Set(ByVal value As Double)
                 If CObj(_actualSPH) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _actualSPH.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_actualSPH) Is Nothing) Then
                     _actualSPH = value
-                    OnPropertyChanged("ActualSPH")
                     _items = Nothing
+                    OnPropertyChanged("ActualSPH")
                 End If
             End Set
         End Property
@@ -263,8 +263,8 @@ Namespace Reporting
             Set(ByVal value As Double)
                 If CObj(_percentSales) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _percentSales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_percentSales) Is Nothing) Then
                     _percentSales = value
-                    OnPropertyChanged("PercentSales")
                     _items = Nothing
+                    OnPropertyChanged("PercentSales")
                 End If
             End Set
         End Property

@@ -391,8 +391,8 @@ Namespace Reporting
 #Region " Properties "
 
     ''' <summary>
-    ''' All setters follow one pattern: compare, and only on a real change store the value, call
-    ''' OnPropertyChanged with the property name, then clear the Items cache. Setting the current
+    ''' All setters follow one pattern: compare, and only on a real change store the value, clear
+    ''' the Items cache, then call OnPropertyChanged with the property name. Setting the current
     ''' value again does nothing.
     ''' </summary>
     Public Overridable Property [EntityID] As Long
@@ -408,11 +408,10 @@ Namespace Reporting
 					_entityID = value
 					' The name passed must match the property name exactly. The compiler does not
 					' check this string.
-					OnPropertyChanged("EntityID")
-					' The cache is cleared only after OnPropertyChanged returns. Code that reads
-					' Items during that call gets the snapshot from before this change, if one was
-					' already built.
+					' The cache is cleared before OnPropertyChanged, so code that reads Items
+					' during that call sees the new value.
 					_items = Nothing
+					OnPropertyChanged("EntityID")
 				End If
 			End Set   
 			End Property
@@ -426,8 +425,8 @@ Namespace Reporting
 				If CObj(_date) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
 					(Not CObj(value) Is Nothing AndAlso Not _date.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_date) Is Nothing) Then
 					_date = value
-					OnPropertyChanged("Date")
 					_items = Nothing
+					OnPropertyChanged("Date")
 				End If
 			End Set   
 			End Property
@@ -444,8 +443,8 @@ Namespace Reporting
 				If _registerSalesSign Is Nothing AndAlso Not value Is Nothing OrElse _
 					(Not value Is Nothing AndAlso Not _registerSalesSign.Equals(value)) OrElse (value Is Nothing AndAlso Not _registerSalesSign Is Nothing) Then
 					_registerSalesSign = value
-					OnPropertyChanged("RegisterSalesSign")
 					_items = Nothing
+					OnPropertyChanged("RegisterSalesSign")
 				End If
 			End Set   
 			End Property
@@ -459,8 +458,8 @@ Namespace Reporting
 				If CObj(_registerSales) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
 					(Not CObj(value) Is Nothing AndAlso Not _registerSales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_registerSales) Is Nothing) Then
 					_registerSales = value
-					OnPropertyChanged("RegisterSales")
 					_items = Nothing
+					OnPropertyChanged("RegisterSales")
 				End If
 			End Set   
 			End Property
@@ -472,8 +471,8 @@ Namespace Reporting
 				If CObj(_wTDRegisterSales) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
 					(Not CObj(value) Is Nothing AndAlso Not _wTDRegisterSales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_wTDRegisterSales) Is Nothing) Then
 					_wTDRegisterSales = value
-					OnPropertyChanged("WTDRegisterSales")
 					_items = Nothing
+					OnPropertyChanged("WTDRegisterSales")
 				End If
 			End Set   
 			End Property
@@ -485,8 +484,8 @@ Namespace Reporting
 				If _voidSign Is Nothing AndAlso Not value Is Nothing OrElse _
 					(Not value Is Nothing AndAlso Not _voidSign.Equals(value)) OrElse (value Is Nothing AndAlso Not _voidSign Is Nothing) Then
 					_voidSign = value
-					OnPropertyChanged("VoidSign")
 					_items = Nothing
+					OnPropertyChanged("VoidSign")
 				End If
 			End Set   
 			End Property
@@ -498,8 +497,8 @@ Namespace Reporting
 				If CObj(_void) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
 					(Not CObj(value) Is Nothing AndAlso Not _void.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_void) Is Nothing) Then
 					_void = value
-					OnPropertyChanged("Void")
 					_items = Nothing
+					OnPropertyChanged("Void")
 				End If
 			End Set   
 			End Property
@@ -511,8 +510,8 @@ Namespace Reporting
 				If CObj(_wTDVoid) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
 					(Not CObj(value) Is Nothing AndAlso Not _wTDVoid.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_wTDVoid) Is Nothing) Then
 					_wTDVoid = value
-					OnPropertyChanged("WTDVoid")
 					_items = Nothing
+					OnPropertyChanged("WTDVoid")
 				End If
 			End Set   
 			End Property
@@ -524,8 +523,8 @@ Namespace Reporting
 				If _promoFreeSign Is Nothing AndAlso Not value Is Nothing OrElse _
 					(Not value Is Nothing AndAlso Not _promoFreeSign.Equals(value)) OrElse (value Is Nothing AndAlso Not _promoFreeSign Is Nothing) Then
 					_promoFreeSign = value
-					OnPropertyChanged("PromoFreeSign")
 					_items = Nothing
+					OnPropertyChanged("PromoFreeSign")
 				End If
 			End Set   
 			End Property
@@ -537,8 +536,8 @@ Namespace Reporting
 				If CObj(_promoFree) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
 					(Not CObj(value) Is Nothing AndAlso Not _promoFree.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_promoFree) Is Nothing) Then
 					_promoFree = value
-					OnPropertyChanged("PromoFree")
 					_items = Nothing
+					OnPropertyChanged("PromoFree")
 				End If
 			End Set   
 			End Property
@@ -550,8 +549,8 @@ Namespace Reporting
 				If CObj(_wTDPromoFree) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
 					(Not CObj(value) Is Nothing AndAlso Not _wTDPromoFree.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_wTDPromoFree) Is Nothing) Then
 					_wTDPromoFree = value
-					OnPropertyChanged("WTDPromoFree")
 					_items = Nothing
+					OnPropertyChanged("WTDPromoFree")
 				End If
 			End Set   
 			End Property
@@ -563,8 +562,8 @@ Namespace Reporting
 				If _discountCouponSign Is Nothing AndAlso Not value Is Nothing OrElse _
 					(Not value Is Nothing AndAlso Not _discountCouponSign.Equals(value)) OrElse (value Is Nothing AndAlso Not _discountCouponSign Is Nothing) Then
 					_discountCouponSign = value
-					OnPropertyChanged("DiscountCouponSign")
 					_items = Nothing
+					OnPropertyChanged("DiscountCouponSign")
 				End If
 			End Set   
 			End Property
@@ -576,8 +575,8 @@ Namespace Reporting
 				If CObj(_discountCoupons) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
 					(Not CObj(value) Is Nothing AndAlso Not _discountCoupons.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_discountCoupons) Is Nothing) Then
 					_discountCoupons = value
-					OnPropertyChanged("DiscountCoupons")
 					_items = Nothing
+					OnPropertyChanged("DiscountCoupons")
 				End If
 			End Set   
 			End Property
@@ -589,8 +588,8 @@ Namespace Reporting
 				If CObj(_wTDDiscountCoupons) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
 					(Not CObj(value) Is Nothing AndAlso Not _wTDDiscountCoupons.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_wTDDiscountCoupons) Is Nothing) Then
 					_wTDDiscountCoupons = value
-					OnPropertyChanged("WTDDiscountCoupons")
 					_items = Nothing
+					OnPropertyChanged("WTDDiscountCoupons")
 				End If
 			End Set   
 			End Property
@@ -602,8 +601,8 @@ Namespace Reporting
 				If _netSalesInclTaxSign Is Nothing AndAlso Not value Is Nothing OrElse _
 					(Not value Is Nothing AndAlso Not _netSalesInclTaxSign.Equals(value)) OrElse (value Is Nothing AndAlso Not _netSalesInclTaxSign Is Nothing) Then
 					_netSalesInclTaxSign = value
-					OnPropertyChanged("NetSalesInclTaxSign")
 					_items = Nothing
+					OnPropertyChanged("NetSalesInclTaxSign")
 				End If
 			End Set   
 			End Property
@@ -615,8 +614,8 @@ Namespace Reporting
 				If CObj(_netSalesInclTax) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
 					(Not CObj(value) Is Nothing AndAlso Not _netSalesInclTax.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_netSalesInclTax) Is Nothing) Then
 					_netSalesInclTax = value
-					OnPropertyChanged("NetSalesInclTax")
 					_items = Nothing
+					OnPropertyChanged("NetSalesInclTax")
 				End If
 			End Set   
 			End Property
@@ -628,8 +627,8 @@ Namespace Reporting
 				If CObj(_wTDNetSalesInclTax) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
 					(Not CObj(value) Is Nothing AndAlso Not _wTDNetSalesInclTax.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_wTDNetSalesInclTax) Is Nothing) Then
 					_wTDNetSalesInclTax = value
-					OnPropertyChanged("WTDNetSalesInclTax")
 					_items = Nothing
+					OnPropertyChanged("WTDNetSalesInclTax")
 				End If
 			End Set   
 			End Property
@@ -641,8 +640,8 @@ Namespace Reporting
 				If _netSalesSign Is Nothing AndAlso Not value Is Nothing OrElse _
 					(Not value Is Nothing AndAlso Not _netSalesSign.Equals(value)) OrElse (value Is Nothing AndAlso Not _netSalesSign Is Nothing) Then
 					_netSalesSign = value
-					OnPropertyChanged("NetSalesSign")
 					_items = Nothing
+					OnPropertyChanged("NetSalesSign")
 				End If
 			End Set   
 			End Property
@@ -654,8 +653,8 @@ Namespace Reporting
 				If CObj(_netSales) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
 					(Not CObj(value) Is Nothing AndAlso Not _netSales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_netSales) Is Nothing) Then
 					_netSales = value
-					OnPropertyChanged("NetSales")
 					_items = Nothing
+					OnPropertyChanged("NetSales")
 				End If
 			End Set   
 			End Property
@@ -667,8 +666,8 @@ Namespace Reporting
 				If CObj(_wTDNetSales) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
 					(Not CObj(value) Is Nothing AndAlso Not _wTDNetSales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_wTDNetSales) Is Nothing) Then
 					_wTDNetSales = value
-					OnPropertyChanged("WTDNetSales")
 					_items = Nothing
+					OnPropertyChanged("WTDNetSales")
 				End If
 			End Set   
 			End Property
@@ -680,8 +679,8 @@ Namespace Reporting
 				If _taxSign Is Nothing AndAlso Not value Is Nothing OrElse _
 					(Not value Is Nothing AndAlso Not _taxSign.Equals(value)) OrElse (value Is Nothing AndAlso Not _taxSign Is Nothing) Then
 					_taxSign = value
-					OnPropertyChanged("TaxSign")
 					_items = Nothing
+					OnPropertyChanged("TaxSign")
 				End If
 			End Set   
 			End Property
@@ -693,8 +692,8 @@ Namespace Reporting
 				If CObj(_tax) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
 					(Not CObj(value) Is Nothing AndAlso Not _tax.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_tax) Is Nothing) Then
 					_tax = value
-					OnPropertyChanged("Tax")
 					_items = Nothing
+					OnPropertyChanged("Tax")
 				End If
 			End Set   
 			End Property
@@ -706,8 +705,8 @@ Namespace Reporting
 				If CObj(_wTDTax) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
 					(Not CObj(value) Is Nothing AndAlso Not _wTDTax.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_wTDTax) Is Nothing) Then
 					_wTDTax = value
-					OnPropertyChanged("WTDTax")
 					_items = Nothing
+					OnPropertyChanged("WTDTax")
 				End If
 			End Set   
 			End Property
@@ -719,8 +718,8 @@ Namespace Reporting
 				If _eFTPOSSign Is Nothing AndAlso Not value Is Nothing OrElse _
 					(Not value Is Nothing AndAlso Not _eFTPOSSign.Equals(value)) OrElse (value Is Nothing AndAlso Not _eFTPOSSign Is Nothing) Then
 					_eFTPOSSign = value
-					OnPropertyChanged("EFTPOSSign")
 					_items = Nothing
+					OnPropertyChanged("EFTPOSSign")
 				End If
 			End Set   
 			End Property
@@ -735,8 +734,8 @@ Namespace Reporting
 				If CObj(_eFTPOS) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
 					(Not CObj(value) Is Nothing AndAlso Not _eFTPOS.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_eFTPOS) Is Nothing) Then
 					_eFTPOS = value
-					OnPropertyChanged("EFTPOS")
 					_items = Nothing
+					OnPropertyChanged("EFTPOS")
 				End If
 			End Set   
 			End Property
@@ -748,8 +747,8 @@ Namespace Reporting
 				If CObj(_wTDEFTPOS) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
 					(Not CObj(value) Is Nothing AndAlso Not _wTDEFTPOS.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_wTDEFTPOS) Is Nothing) Then
 					_wTDEFTPOS = value
-					OnPropertyChanged("WTDEFTPOS")
 					_items = Nothing
+					OnPropertyChanged("WTDEFTPOS")
 				End If
 			End Set   
 			End Property
@@ -761,8 +760,8 @@ Namespace Reporting
 				If _cashOutSign Is Nothing AndAlso Not value Is Nothing OrElse _
 					(Not value Is Nothing AndAlso Not _cashOutSign.Equals(value)) OrElse (value Is Nothing AndAlso Not _cashOutSign Is Nothing) Then
 					_cashOutSign = value
-					OnPropertyChanged("CashOutSign")
 					_items = Nothing
+					OnPropertyChanged("CashOutSign")
 				End If
 			End Set   
 			End Property
@@ -774,8 +773,8 @@ Namespace Reporting
 				If CObj(_cashOut) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
 					(Not CObj(value) Is Nothing AndAlso Not _cashOut.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_cashOut) Is Nothing) Then
 					_cashOut = value
-					OnPropertyChanged("CashOut")
 					_items = Nothing
+					OnPropertyChanged("CashOut")
 				End If
 			End Set   
 			End Property
@@ -787,8 +786,8 @@ Namespace Reporting
 				If CObj(_wTDCashOut) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
 					(Not CObj(value) Is Nothing AndAlso Not _wTDCashOut.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_wTDCashOut) Is Nothing) Then
 					_wTDCashOut = value
-					OnPropertyChanged("WTDCashOut")
 					_items = Nothing
+					OnPropertyChanged("WTDCashOut")
 				End If
 			End Set   
 			End Property
@@ -800,8 +799,8 @@ Namespace Reporting
 				If _actualDepositSign Is Nothing AndAlso Not value Is Nothing OrElse _
 					(Not value Is Nothing AndAlso Not _actualDepositSign.Equals(value)) OrElse (value Is Nothing AndAlso Not _actualDepositSign Is Nothing) Then
 					_actualDepositSign = value
-					OnPropertyChanged("ActualDepositSign")
 					_items = Nothing
+					OnPropertyChanged("ActualDepositSign")
 				End If
 			End Set   
 			End Property
@@ -813,8 +812,8 @@ Namespace Reporting
 				If CObj(_actualDepositAM) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
 					(Not CObj(value) Is Nothing AndAlso Not _actualDepositAM.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_actualDepositAM) Is Nothing) Then
 					_actualDepositAM = value
-					OnPropertyChanged("ActualDepositAM")
 					_items = Nothing
+					OnPropertyChanged("ActualDepositAM")
 				End If
 			End Set   
 			End Property
@@ -826,8 +825,8 @@ Namespace Reporting
 				If CObj(_wTDActualDepositAM) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
 					(Not CObj(value) Is Nothing AndAlso Not _wTDActualDepositAM.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_wTDActualDepositAM) Is Nothing) Then
 					_wTDActualDepositAM = value
-					OnPropertyChanged("WTDActualDepositAM")
 					_items = Nothing
+					OnPropertyChanged("WTDActualDepositAM")
 				End If
 			End Set   
 			End Property
@@ -839,8 +838,8 @@ Namespace Reporting
 				If CObj(_actualDepositPM) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
 					(Not CObj(value) Is Nothing AndAlso Not _actualDepositPM.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_actualDepositPM) Is Nothing) Then
 					_actualDepositPM = value
-					OnPropertyChanged("ActualDepositPM")
 					_items = Nothing
+					OnPropertyChanged("ActualDepositPM")
 				End If
 			End Set   
 			End Property
@@ -852,8 +851,8 @@ Namespace Reporting
 				If CObj(_wTDActualDepositPM) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
 					(Not CObj(value) Is Nothing AndAlso Not _wTDActualDepositPM.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_wTDActualDepositPM) Is Nothing) Then
 					_wTDActualDepositPM = value
-					OnPropertyChanged("WTDActualDepositPM")
 					_items = Nothing
+					OnPropertyChanged("WTDActualDepositPM")
 				End If
 			End Set   
 			End Property
@@ -865,8 +864,8 @@ Namespace Reporting
 				If _expectedDepositSign Is Nothing AndAlso Not value Is Nothing OrElse _
 					(Not value Is Nothing AndAlso Not _expectedDepositSign.Equals(value)) OrElse (value Is Nothing AndAlso Not _expectedDepositSign Is Nothing) Then
 					_expectedDepositSign = value
-					OnPropertyChanged("ExpectedDepositSign")
 					_items = Nothing
+					OnPropertyChanged("ExpectedDepositSign")
 				End If
 			End Set   
 			End Property
@@ -878,8 +877,8 @@ Namespace Reporting
 				If CObj(_expectedDepositPM) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
 					(Not CObj(value) Is Nothing AndAlso Not _expectedDepositPM.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_expectedDepositPM) Is Nothing) Then
 					_expectedDepositPM = value
-					OnPropertyChanged("ExpectedDepositPM")
 					_items = Nothing
+					OnPropertyChanged("ExpectedDepositPM")
 				End If
 			End Set   
 			End Property
@@ -891,8 +890,8 @@ Namespace Reporting
 				If CObj(_wTDExpectedDepositPM) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
 					(Not CObj(value) Is Nothing AndAlso Not _wTDExpectedDepositPM.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_wTDExpectedDepositPM) Is Nothing) Then
 					_wTDExpectedDepositPM = value
-					OnPropertyChanged("WTDExpectedDepositPM")
 					_items = Nothing
+					OnPropertyChanged("WTDExpectedDepositPM")
 				End If
 			End Set   
 			End Property
@@ -904,8 +903,8 @@ Namespace Reporting
 				If _withholdSign Is Nothing AndAlso Not value Is Nothing OrElse _
 					(Not value Is Nothing AndAlso Not _withholdSign.Equals(value)) OrElse (value Is Nothing AndAlso Not _withholdSign Is Nothing) Then
 					_withholdSign = value
-					OnPropertyChanged("WithholdSign")
 					_items = Nothing
+					OnPropertyChanged("WithholdSign")
 				End If
 			End Set   
 			End Property
@@ -917,8 +916,8 @@ Namespace Reporting
 				If CObj(_withhold) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
 					(Not CObj(value) Is Nothing AndAlso Not _withhold.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_withhold) Is Nothing) Then
 					_withhold = value
-					OnPropertyChanged("Withhold")
 					_items = Nothing
+					OnPropertyChanged("Withhold")
 				End If
 			End Set   
 			End Property
@@ -930,8 +929,8 @@ Namespace Reporting
 				If CObj(_wTDWithhold) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
 					(Not CObj(value) Is Nothing AndAlso Not _wTDWithhold.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_wTDWithhold) Is Nothing) Then
 					_wTDWithhold = value
-					OnPropertyChanged("WTDWithhold")
 					_items = Nothing
+					OnPropertyChanged("WTDWithhold")
 				End If
 			End Set   
 			End Property
@@ -943,8 +942,8 @@ Namespace Reporting
 				If _rebankSign Is Nothing AndAlso Not value Is Nothing OrElse _
 					(Not value Is Nothing AndAlso Not _rebankSign.Equals(value)) OrElse (value Is Nothing AndAlso Not _rebankSign Is Nothing) Then
 					_rebankSign = value
-					OnPropertyChanged("RebankSign")
 					_items = Nothing
+					OnPropertyChanged("RebankSign")
 				End If
 			End Set   
 			End Property
@@ -956,8 +955,8 @@ Namespace Reporting
 				If CObj(_rebank) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
 					(Not CObj(value) Is Nothing AndAlso Not _rebank.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_rebank) Is Nothing) Then
 					_rebank = value
-					OnPropertyChanged("Rebank")
 					_items = Nothing
+					OnPropertyChanged("Rebank")
 				End If
 			End Set   
 			End Property
@@ -969,8 +968,8 @@ Namespace Reporting
 				If CObj(_wTDRebank) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
 					(Not CObj(value) Is Nothing AndAlso Not _wTDRebank.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_wTDRebank) Is Nothing) Then
 					_wTDRebank = value
-					OnPropertyChanged("WTDRebank")
 					_items = Nothing
+					OnPropertyChanged("WTDRebank")
 				End If
 			End Set   
 			End Property
@@ -982,8 +981,8 @@ Namespace Reporting
 				If _cashShortOverSign Is Nothing AndAlso Not value Is Nothing OrElse _
 					(Not value Is Nothing AndAlso Not _cashShortOverSign.Equals(value)) OrElse (value Is Nothing AndAlso Not _cashShortOverSign Is Nothing) Then
 					_cashShortOverSign = value
-					OnPropertyChanged("CashShortOverSign")
 					_items = Nothing
+					OnPropertyChanged("CashShortOverSign")
 				End If
 			End Set   
 			End Property
@@ -995,8 +994,8 @@ Namespace Reporting
 				If CObj(_cashShortOver) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
 					(Not CObj(value) Is Nothing AndAlso Not _cashShortOver.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_cashShortOver) Is Nothing) Then
 					_cashShortOver = value
-					OnPropertyChanged("CashShortOver")
 					_items = Nothing
+					OnPropertyChanged("CashShortOver")
 				End If
 			End Set   
 			End Property
@@ -1008,8 +1007,8 @@ Namespace Reporting
 				If CObj(_wTDCashShortOver) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
 					(Not CObj(value) Is Nothing AndAlso Not _wTDCashShortOver.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_wTDCashShortOver) Is Nothing) Then
 					_wTDCashShortOver = value
-					OnPropertyChanged("WTDCashShortOver")
 					_items = Nothing
+					OnPropertyChanged("WTDCashShortOver")
 				End If
 			End Set   
 			End Property

@@ -125,8 +125,8 @@ Namespace Reporting
 				If (CObj(_salesTotal) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse _
 				   ((CObj(value) IsNot Nothing AndAlso Not _salesTotal.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesTotal) IsNot Nothing)) Then
 					_salesTotal = value
-					OnPropertyChanged("SalesTotal")
 					_items = Nothing
+					OnPropertyChanged("SalesTotal")
 				End If
 			End Set
 		End Property
@@ -143,8 +143,8 @@ Namespace Reporting
 				If (CObj(_salesTotal_LY) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse _
 				   ((CObj(value) IsNot Nothing AndAlso Not _salesTotal_LY.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesTotal_LY) IsNot Nothing)) Then
 					_salesTotal_LY = value
-					OnPropertyChanged("SalesTotal_LY")
 					_items = Nothing
+					OnPropertyChanged("SalesTotal_LY")
 				End If
 			End Set
 		End Property
@@ -162,8 +162,8 @@ Namespace Reporting
 				If (CObj(_tGP) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse _
 				   ((CObj(value) IsNot Nothing AndAlso Not _tGP.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_tGP) IsNot Nothing)) Then
 					_tGP = value
-					OnPropertyChanged("TGP")
 					_items = Nothing
+					OnPropertyChanged("TGP")
 				End If
 			End Set
 		End Property

@@ -31,8 +31,8 @@ Public Class DailyReconciliationRS_ServType
 			' value raises no event.
 			If (CObj(_inOutDel) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _inOutDel.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_inOutDel) IsNot Nothing)) Then
 				_inOutDel = value
-				OnPropertyChanged("InOutDel")
 				_items = Nothing
+				OnPropertyChanged("InOutDel")
 			End If
 		End Set
 	End Property
@@ -46,8 +46,8 @@ Public Class DailyReconciliationRS_ServType
 			' case-sensitive.
 			If (_title Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _title.Equals(value)) OrElse (value Is Nothing AndAlso _title IsNot Nothing)) Then
 				_title = value
-				OnPropertyChanged("Title")
 				_items = Nothing
+				OnPropertyChanged("Title")
 			End If
 		End Set
 	End Property
@@ -61,8 +61,8 @@ Public Class DailyReconciliationRS_ServType
 			' though the scale differs.
 			If (CObj(_salesValue) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _salesValue.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesValue) IsNot Nothing)) Then
 				_salesValue = value
-				OnPropertyChanged("SalesValue")
 				_items = Nothing
+				OnPropertyChanged("SalesValue")
 			End If
 		End Set
 	End Property
@@ -74,8 +74,8 @@ Public Class DailyReconciliationRS_ServType
 		Set(ByVal value As Integer)
 			If (CObj(_transactionCount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _transactionCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionCount) IsNot Nothing)) Then
 				_transactionCount = value
-				OnPropertyChanged("TransactionCount")
 				_items = Nothing
+				OnPropertyChanged("TransactionCount")
 			End If
 		End Set
 	End Property

@@ -117,8 +117,8 @@ Namespace Reporting
 				If (CObj(_sales) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse _
 				   ((CObj(value) IsNot Nothing AndAlso Not _sales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_sales) IsNot Nothing)) Then
 					_sales = value
-					OnPropertyChanged("Sales")
 					_items = Nothing
+					OnPropertyChanged("Sales")
 				End If
 			End Set
 		End Property
@@ -137,8 +137,8 @@ Namespace Reporting
 				If (CObj(_transactionCount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse _
 				   ((CObj(value) IsNot Nothing AndAlso Not _transactionCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionCount) IsNot Nothing)) Then
 					_transactionCount = value
-					OnPropertyChanged("TransactionCount")
 					_items = Nothing
+					OnPropertyChanged("TransactionCount")
 				End If
 			End Set
 		End Property

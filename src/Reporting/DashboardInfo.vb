@@ -649,12 +649,12 @@ Namespace Reporting
         If CObj(_cashDepositDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _cashDepositDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_cashDepositDate) IsNot Nothing) Then
           _cashDepositDate = value
 
-          ' The event is raised before Items is cleared. A handler that reads Items in response
-          ' can still get the dictionary built before this change.
-          OnPropertyChanged("CashDepositDate")
+          ' Items is cleared before the event is raised, so a handler that reads Items in response
+          ' sees the new value.
 
           ' Reset Private Items Collection
           _items = Nothing
+          OnPropertyChanged("CashDepositDate")
         End If
       End Set
     End Property
@@ -673,10 +673,10 @@ Namespace Reporting
         If _cashierName Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _cashierName.Equals(value)) OrElse (value Is Nothing AndAlso _cashierName IsNot Nothing) Then
           _cashierName = value
 
-          OnPropertyChanged("CashierName")
 
           ' Reset Private Items Collection
           _items = Nothing
+          OnPropertyChanged("CashierName")
         End If
       End Set
     End Property
@@ -692,10 +692,10 @@ Namespace Reporting
         If _auditField Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _auditField.Equals(value)) OrElse (value Is Nothing AndAlso _auditField IsNot Nothing) Then
           _auditField = value
 
-          OnPropertyChanged("AuditField")
 
           ' Reset Private Items Collection
           _items = Nothing
+          OnPropertyChanged("AuditField")
         End If
       End Set
     End Property
@@ -711,10 +711,10 @@ Namespace Reporting
         If _oldValue Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _oldValue.Equals(value)) OrElse (value Is Nothing AndAlso _oldValue IsNot Nothing) Then
           _oldValue = value
 
-          OnPropertyChanged("OldValue")
 
           ' Reset Private Items Collection
           _items = Nothing
+          OnPropertyChanged("OldValue")
         End If
       End Set
     End Property
@@ -730,10 +730,10 @@ Namespace Reporting
         If _newValue Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _newValue.Equals(value)) OrElse (value Is Nothing AndAlso _newValue IsNot Nothing) Then
           _newValue = value
 
-          OnPropertyChanged("NewValue")
 
           ' Reset Private Items Collection
           _items = Nothing
+          OnPropertyChanged("NewValue")
         End If
       End Set
     End Property
@@ -749,10 +749,10 @@ Namespace Reporting
         If _userName Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _userName.Equals(value)) OrElse (value Is Nothing AndAlso _userName IsNot Nothing) Then
           _userName = value
 
-          OnPropertyChanged("UserName")
 
           ' Reset Private Items Collection
           _items = Nothing
+          OnPropertyChanged("UserName")
         End If
       End Set
     End Property
@@ -768,10 +768,10 @@ Namespace Reporting
         If _auditDetails Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _auditDetails.Equals(value)) OrElse (value Is Nothing AndAlso _auditDetails IsNot Nothing) Then
           _auditDetails = value
 
-          OnPropertyChanged("AuditDetails")
 
           ' Reset Private Items Collection
           _items = Nothing
+          OnPropertyChanged("AuditDetails")
         End If
       End Set
     End Property
@@ -788,10 +788,10 @@ Namespace Reporting
         If CObj(_eventEntityLocalDateTime) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _eventEntityLocalDateTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_eventEntityLocalDateTime) IsNot Nothing) Then
           _eventEntityLocalDateTime = value
 
-          OnPropertyChanged("EventEntityLocalDateTime")
 
           ' Reset Private Items Collection
           _items = Nothing
+          OnPropertyChanged("EventEntityLocalDateTime")
         End If
       End Set
     End Property

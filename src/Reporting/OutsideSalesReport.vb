@@ -88,10 +88,10 @@ Namespace Reporting
                 ' no notification.
                 If _customerName Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _customerName.Equals(value)) OrElse (value Is Nothing AndAlso Not _customerName Is Nothing) Then
                     _customerName = value
-                    OnPropertyChanged("CustomerName")
-                    ' PropertyChanged handlers run before the cache is dropped, so a handler that
-                    ' reads Items sees the previously cached values.
+                    ' The cache is dropped before PropertyChanged handlers run, so a handler that
+                    ' reads Items sees the new value.
                     _items = Nothing
+                    OnPropertyChanged("CustomerName")
                 End If
             End Set
         End Property
@@ -106,8 +106,8 @@ Namespace Reporting
                 ' nothing.
                 If CObj(_saleAmount) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _saleAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_saleAmount) Is Nothing) Then
                     _saleAmount = value
-                    OnPropertyChanged("SaleAmount")
                     _items = Nothing
+                    OnPropertyChanged("SaleAmount")
                 End If
             End Set
         End Property
@@ -119,8 +119,8 @@ Namespace Reporting
             Set(ByVal value As DateTime)
                 If CObj(_saleDate) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _saleDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_saleDate) Is Nothing) Then
                     _saleDate = value
-                    OnPropertyChanged("SaleDate")
                     _items = Nothing
+                    OnPropertyChanged("SaleDate")
                 End If
             End Set
         End Property
@@ -132,8 +132,8 @@ Namespace Reporting
             Set(ByVal value As String)
                 If _invoiceNumber Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _invoiceNumber.Equals(value)) OrElse (value Is Nothing AndAlso Not _invoiceNumber Is Nothing) Then
                     _invoiceNumber = value
-                    OnPropertyChanged("InvoiceNumber")
                     _items = Nothing
+                    OnPropertyChanged("InvoiceNumber")
                 End If
             End Set
         End Property
@@ -145,8 +145,8 @@ Namespace Reporting
             Set(ByVal value As Boolean)
                 If CObj(_taxExempt) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _taxExempt.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_taxExempt) Is Nothing) Then
                     _taxExempt = value
-                    OnPropertyChanged("TaxExempt")
                     _items = Nothing
+                    OnPropertyChanged("TaxExempt")
                 End If
             End Set
         End Property
@@ -158,8 +158,8 @@ Namespace Reporting
             Set(ByVal value As Long)
                 If CObj(_pOSTransactionID) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _pOSTransactionID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pOSTransactionID) Is Nothing) Then
                     _pOSTransactionID = value
-                    OnPropertyChanged("POSTransactionID")
                     _items = Nothing
+                    OnPropertyChanged("POSTransactionID")
                 End If
             End Set
         End Property
@@ -171,8 +171,8 @@ Namespace Reporting
             Set(ByVal value As String)
                 If _tenderType Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _tenderType.Equals(value)) OrElse (value Is Nothing AndAlso Not _tenderType Is Nothing) Then
                     _tenderType = value
-                    OnPropertyChanged("TenderType")
                     _items = Nothing
+                    OnPropertyChanged("TenderType")
                 End If
             End Set
         End Property

@@ -106,11 +106,11 @@ Namespace Reporting
                 ' setter below follows the same pattern.
                 If CObj(_pettyCashTypeID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _pettyCashTypeID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_pettyCashTypeID) IsNot Nothing) Then
                     _pettyCashTypeID = value
-                    ' The event is raised before the cache is cleared. A handler that reads Items
-                    ' during the event still gets the dictionary built from the earlier values.
+                    ' The cache is cleared before the event is raised, so a handler that reads Items
+                    ' during the event sees the new value.
                     ' Every setter uses this order.
-                    OnPropertyChanged("PettyCashTypeID")
                     _items = Nothing
+                    OnPropertyChanged("PettyCashTypeID")
                 End If
             End Set
         End Property
@@ -125,8 +125,8 @@ Namespace Reporting
                 ' alone counts as a change and raises the event.
                 If _pettyCashType Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _pettyCashType.Equals(value) OrElse value Is Nothing AndAlso _pettyCashType IsNot Nothing) Then
                     _pettyCashType = value
-                    OnPropertyChanged("PettyCashType")
                     _items = Nothing
+                    OnPropertyChanged("PettyCashType")
                 End If
             End Set
         End Property
@@ -138,8 +138,8 @@ Namespace Reporting
             Set(ByVal value As String)
                 If _gLAccountNumber Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _gLAccountNumber.Equals(value) OrElse value Is Nothing AndAlso _gLAccountNumber IsNot Nothing) Then
                     _gLAccountNumber = value
-                    OnPropertyChanged("GLAccountNumber")
                     _items = Nothing
+                    OnPropertyChanged("GLAccountNumber")
                 End If
             End Set
         End Property
@@ -151,8 +151,8 @@ Namespace Reporting
             Set(ByVal value As String)
                 If _gLAccountName Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _gLAccountName.Equals(value) OrElse value Is Nothing AndAlso _gLAccountName IsNot Nothing) Then
                     _gLAccountName = value
-                    OnPropertyChanged("GLAccountName")
                     _items = Nothing
+                    OnPropertyChanged("GLAccountName")
                 End If
             End Set
         End Property
@@ -164,8 +164,8 @@ Namespace Reporting
             Set(ByVal value As String)
                 If _comments Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _comments.Equals(value) OrElse value Is Nothing AndAlso _comments IsNot Nothing) Then
                     _comments = value
-                    OnPropertyChanged("Comments")
                     _items = Nothing
+                    OnPropertyChanged("Comments")
                 End If
             End Set
         End Property
@@ -179,8 +179,8 @@ Namespace Reporting
                 ' unchanged and is not stored; the same holds for TradingDate.
                 If CObj(_transactionDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _transactionDate.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_transactionDate) IsNot Nothing) Then
                     _transactionDate = value
-                    OnPropertyChanged("TransactionDate")
                     _items = Nothing
+                    OnPropertyChanged("TransactionDate")
                 End If
             End Set
         End Property
@@ -192,8 +192,8 @@ Namespace Reporting
             Set(ByVal value As String)
                 If _invoiceNumber Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _invoiceNumber.Equals(value) OrElse value Is Nothing AndAlso _invoiceNumber IsNot Nothing) Then
                     _invoiceNumber = value
-                    OnPropertyChanged("InvoiceNumber")
                     _items = Nothing
+                    OnPropertyChanged("InvoiceNumber")
                 End If
             End Set
         End Property
@@ -207,8 +207,8 @@ Namespace Reporting
                 ' event only once. The same holds for GST.
                 If CObj(_totalAmount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _totalAmount.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_totalAmount) IsNot Nothing) Then
                     _totalAmount = value
-                    OnPropertyChanged("TotalAmount")
                     _items = Nothing
+                    OnPropertyChanged("TotalAmount")
                 End If
             End Set
         End Property
@@ -220,8 +220,8 @@ Namespace Reporting
             Set(ByVal value As Boolean)
                 If CObj(_taxable) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _taxable.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_taxable) IsNot Nothing) Then
                     _taxable = value
-                    OnPropertyChanged("Taxable")
                     _items = Nothing
+                    OnPropertyChanged("Taxable")
                 End If
             End Set
         End Property
@@ -233,8 +233,8 @@ Namespace Reporting
             Set(ByVal value As Double)
                 If CObj(_gST) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _gST.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_gST) IsNot Nothing) Then
                     _gST = value
-                    OnPropertyChanged("GST")
                     _items = Nothing
+                    OnPropertyChanged("GST")
                 End If
             End Set
         End Property
@@ -246,8 +246,8 @@ Namespace Reporting
             Set(ByVal value As String)
                 If _clerkIDName Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _clerkIDName.Equals(value) OrElse value Is Nothing AndAlso _clerkIDName IsNot Nothing) Then
                     _clerkIDName = value
-                    OnPropertyChanged("ClerkIDName")
                     _items = Nothing
+                    OnPropertyChanged("ClerkIDName")
                 End If
             End Set
         End Property
@@ -259,8 +259,8 @@ Namespace Reporting
             Set(ByVal value As Long)
                 If CObj(_shiftNumber) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _shiftNumber.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_shiftNumber) IsNot Nothing) Then
                     _shiftNumber = value
-                    OnPropertyChanged("ShiftNumber")
                     _items = Nothing
+                    OnPropertyChanged("ShiftNumber")
                 End If
             End Set
         End Property
@@ -272,8 +272,8 @@ Namespace Reporting
             Set(ByVal value As Boolean)
                 If CObj(_showType) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _showType.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_showType) IsNot Nothing) Then
                     _showType = value
-                    OnPropertyChanged("ShowType")
                     _items = Nothing
+                    OnPropertyChanged("ShowType")
                 End If
             End Set
         End Property
@@ -285,8 +285,8 @@ Namespace Reporting
             Set(ByVal value As Boolean)
                 If CObj(_showAccount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _showAccount.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_showAccount) IsNot Nothing) Then
                     _showAccount = value
-                    OnPropertyChanged("ShowAccount")
                     _items = Nothing
+                    OnPropertyChanged("ShowAccount")
                 End If
             End Set
         End Property
@@ -298,8 +298,8 @@ Namespace Reporting
             Set(ByVal value As Boolean)
                 If CObj(_showTransactionDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _showTransactionDate.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_showTransactionDate) IsNot Nothing) Then
                     _showTransactionDate = value
-                    OnPropertyChanged("ShowTransactionDate")
                     _items = Nothing
+                    OnPropertyChanged("ShowTransactionDate")
                 End If
             End Set
         End Property
@@ -311,8 +311,8 @@ Namespace Reporting
             Set(ByVal value As Boolean)
                 If CObj(_showInvoice) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _showInvoice.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_showInvoice) IsNot Nothing) Then
                     _showInvoice = value
-                    OnPropertyChanged("ShowInvoice")
                     _items = Nothing
+                    OnPropertyChanged("ShowInvoice")
                 End If
             End Set
         End Property
@@ -324,8 +324,8 @@ Namespace Reporting
             Set(ByVal value As Boolean)
                 If CObj(_showAmount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _showAmount.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_showAmount) IsNot Nothing) Then
                     _showAmount = value
-                    OnPropertyChanged("ShowAmount")
                     _items = Nothing
+                    OnPropertyChanged("ShowAmount")
                 End If
             End Set
         End Property
@@ -337,8 +337,8 @@ Namespace Reporting
             Set(ByVal value As Boolean)
                 If CObj(_showTaxable) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _showTaxable.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_showTaxable) IsNot Nothing) Then
                     _showTaxable = value
-                    OnPropertyChanged("ShowTaxable")
                     _items = Nothing
+                    OnPropertyChanged("ShowTaxable")
                 End If
             End Set
         End Property
@@ -350,8 +350,8 @@ Namespace Reporting
             Set(ByVal value As Boolean)
                 If CObj(_showTax) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _showTax.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_showTax) IsNot Nothing) Then
                     _showTax = value
-                    OnPropertyChanged("ShowTax")
                     _items = Nothing
+                    OnPropertyChanged("ShowTax")
                 End If
             End Set
         End Property
@@ -363,8 +363,8 @@ Namespace Reporting
             Set(ByVal value As Boolean)
                 If CObj(_showCashier) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _showCashier.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_showCashier) IsNot Nothing) Then
                     _showCashier = value
-                    OnPropertyChanged("ShowCashier")
                     _items = Nothing
+                    OnPropertyChanged("ShowCashier")
                 End If
             End Set
         End Property
@@ -376,8 +376,8 @@ Namespace Reporting
             Set(ByVal value As Boolean)
                 If CObj(_showComment) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _showComment.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_showComment) IsNot Nothing) Then
                     _showComment = value
-                    OnPropertyChanged("ShowComment")
                     _items = Nothing
+                    OnPropertyChanged("ShowComment")
                 End If
             End Set
         End Property
@@ -389,8 +389,8 @@ Namespace Reporting
             Set(ByVal value As Boolean)
                 If CObj(_showShiftNumber) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _showShiftNumber.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_showShiftNumber) IsNot Nothing) Then
                     _showShiftNumber = value
-                    OnPropertyChanged("ShowShiftNumber")
                     _items = Nothing
+                    OnPropertyChanged("ShowShiftNumber")
                 End If
             End Set
         End Property
@@ -402,8 +402,8 @@ Namespace Reporting
             Set(ByVal value As Date)
                 If CObj(_tradingDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _tradingDate.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_tradingDate) IsNot Nothing) Then
                     _tradingDate = value
-                    OnPropertyChanged("TradingDate")
                     _items = Nothing
+                    OnPropertyChanged("TradingDate")
                 End If
             End Set
         End Property

@@ -56,8 +56,8 @@ Public Class ReportCommonData
             ' differ by ordinal, case-sensitive String.Equals.
             If _entityName Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _entityName.Equals(value) OrElse value Is Nothing AndAlso _entityName IsNot Nothing) Then
                 _entityName = value
-                OnPropertyChanged("EntityName")
                 _items = Nothing
+                OnPropertyChanged("EntityName")
             End If
         End Set
     End Property
@@ -71,8 +71,8 @@ Public Class ReportCommonData
             ' time raises no event and keeps the Items cache.
             If CObj(_storeTime) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _storeTime.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_storeTime) IsNot Nothing) Then
                 _storeTime = value
-                OnPropertyChanged("StoreTime")
                 _items = Nothing
+                OnPropertyChanged("StoreTime")
             End If
         End Set
     End Property
@@ -84,8 +84,8 @@ Public Class ReportCommonData
         Set(ByVal value As DateTime)
             If CObj(_openTime) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _openTime.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_openTime) IsNot Nothing) Then
                 _openTime = value
-                OnPropertyChanged("OpenTime")
                 _items = Nothing
+                OnPropertyChanged("OpenTime")
             End If
         End Set
     End Property
@@ -97,8 +97,8 @@ Public Class ReportCommonData
         Set(ByVal value As DateTime)
             If CObj(_closeTime) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _closeTime.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_closeTime) IsNot Nothing) Then
                 _closeTime = value
-                OnPropertyChanged("CloseTime")
                 _items = Nothing
+                OnPropertyChanged("CloseTime")
             End If
         End Set
     End Property

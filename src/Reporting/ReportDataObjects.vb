@@ -59,10 +59,10 @@ Namespace Reporting
 				If _orderBy <> value OrElse _
 				  (Not EqualityComparer(Of Int32).Default.Equals(_orderBy, value)) Then
 					_orderBy = value
-					OnPropertyChanged("OrderBy")
 					' Every setter must clear _items. Otherwise Items keeps returning the values
 					' captured before this change.
 					_items = Nothing
+					OnPropertyChanged("OrderBy")
 				End If
 			End Set
 		End Property
@@ -77,8 +77,8 @@ Namespace Reporting
 				If _entity <> value OrElse _
 				  (Not EqualityComparer(Of String).Default.Equals(_entity, value)) Then
 					_entity = value
-					OnPropertyChanged("Entity")
 					_items = Nothing
+					OnPropertyChanged("Entity")
 				End If
 			End Set
 		End Property
@@ -90,8 +90,8 @@ Namespace Reporting
 				If _teamMember <> value OrElse _
 				  (Not EqualityComparer(Of String).Default.Equals(_teamMember, value)) Then
 					_teamMember = value
-					OnPropertyChanged("TeamMember")
 					_items = Nothing
+					OnPropertyChanged("TeamMember")
 				End If
 			End Set
 		End Property
@@ -103,8 +103,8 @@ Namespace Reporting
 				If _teamMemberID <> value OrElse _
 				  (Not EqualityComparer(Of Int64).Default.Equals(_teamMemberID, value)) Then
 					_teamMemberID = value
-					OnPropertyChanged("TeamMemberID")
 					_items = Nothing
+					OnPropertyChanged("TeamMemberID")
 				End If
 			End Set
 		End Property
@@ -116,8 +116,8 @@ Namespace Reporting
 				If _teamMemberFirstName <> value OrElse _
 				  (Not EqualityComparer(Of String).Default.Equals(_teamMemberFirstName, value)) Then
 					_teamMemberFirstName = value
-					OnPropertyChanged("TeamMemberFirstName")
 					_items = Nothing
+					OnPropertyChanged("TeamMemberFirstName")
 				End If
 			End Set
 		End Property
@@ -129,8 +129,8 @@ Namespace Reporting
 				If _teamMemberLastName <> value OrElse _
 				  (Not EqualityComparer(Of String).Default.Equals(_teamMemberLastName, value)) Then
 					_teamMemberLastName = value
-					OnPropertyChanged("TeamMemberLastName")
 					_items = Nothing
+					OnPropertyChanged("TeamMemberLastName")
 				End If
 			End Set
 		End Property
@@ -142,8 +142,8 @@ Namespace Reporting
 				If _cashDepositDate <> value OrElse _
 				  (Not EqualityComparer(Of DateTime).Default.Equals(_cashDepositDate, value)) Then
 					_cashDepositDate = value
-					OnPropertyChanged("CashDepositDate")
 					_items = Nothing
+					OnPropertyChanged("CashDepositDate")
 				End If
 			End Set
 		End Property
@@ -155,8 +155,8 @@ Namespace Reporting
 				If _manager <> value OrElse _
 				  (Not EqualityComparer(Of String).Default.Equals(_manager, value)) Then
 					_manager = value
-					OnPropertyChanged("Manager")
 					_items = Nothing
+					OnPropertyChanged("Manager")
 				End If
 			End Set
 		End Property
@@ -168,8 +168,8 @@ Namespace Reporting
 				If _managerID <> value OrElse _
 				  (Not EqualityComparer(Of Int64).Default.Equals(_managerID, value)) Then
 					_managerID = value
-					OnPropertyChanged("ManagerID")
 					_items = Nothing
+					OnPropertyChanged("ManagerID")
 				End If
 			End Set
 		End Property
@@ -181,8 +181,8 @@ Namespace Reporting
 				If _managerFirstName <> value OrElse _
 				  (Not EqualityComparer(Of String).Default.Equals(_managerFirstName, value)) Then
 					_managerFirstName = value
-					OnPropertyChanged("ManagerFirstName")
 					_items = Nothing
+					OnPropertyChanged("ManagerFirstName")
 				End If
 			End Set
 		End Property
@@ -194,8 +194,8 @@ Namespace Reporting
 				If _managerLastName <> value OrElse _
 				  (Not EqualityComparer(Of String).Default.Equals(_managerLastName, value)) Then
 					_managerLastName = value
-					OnPropertyChanged("ManagerLastName")
 					_items = Nothing
+					OnPropertyChanged("ManagerLastName")
 				End If
 			End Set
 		End Property
@@ -207,8 +207,8 @@ Namespace Reporting
 				If _explainVariance <> value OrElse _
 				  (Not EqualityComparer(Of String).Default.Equals(_explainVariance, value)) Then
 					_explainVariance = value
-					OnPropertyChanged("ExplainVariance")
 					_items = Nothing
+					OnPropertyChanged("ExplainVariance")
 				End If
 			End Set
 		End Property
@@ -220,8 +220,8 @@ Namespace Reporting
 				If _registerNumber <> value OrElse _
 				  (Not EqualityComparer(Of Int32).Default.Equals(_registerNumber, value)) Then
 					_registerNumber = value
-					OnPropertyChanged("RegisterNumber")
 					_items = Nothing
+					OnPropertyChanged("RegisterNumber")
 				End If
 			End Set
 		End Property
@@ -233,8 +233,8 @@ Namespace Reporting
 				If _normalBalance <> value OrElse _
 				  (Not EqualityComparer(Of String).Default.Equals(_normalBalance, value)) Then
 					_normalBalance = value
-					OnPropertyChanged("NormalBalance")
 					_items = Nothing
+					OnPropertyChanged("NormalBalance")
 				End If
 			End Set
 		End Property
@@ -246,8 +246,8 @@ Namespace Reporting
 				If _totalDescription <> value OrElse _
 				  (Not EqualityComparer(Of String).Default.Equals(_totalDescription, value)) Then
 					_totalDescription = value
-					OnPropertyChanged("TotalDescription")
 					_items = Nothing
+					OnPropertyChanged("TotalDescription")
 				End If
 			End Set
 		End Property
@@ -259,8 +259,8 @@ Namespace Reporting
 				If _originalDesc <> value OrElse _
 				  (Not EqualityComparer(Of String).Default.Equals(_originalDesc, value)) Then
 					_originalDesc = value
-					OnPropertyChanged("OriginalDesc")
 					_items = Nothing
+					OnPropertyChanged("OriginalDesc")
 				End If
 			End Set
 		End Property
@@ -272,8 +272,8 @@ Namespace Reporting
 				If _amount <> value OrElse _
 				  (Not EqualityComparer(Of Decimal).Default.Equals(_amount, value)) Then
 					_amount = value
-					OnPropertyChanged("Amount")
 					_items = Nothing
+					OnPropertyChanged("Amount")
 				End If
 			End Set
 		End Property
@@ -285,8 +285,8 @@ Namespace Reporting
 				If _amountToCalculate <> value OrElse _
 				  (Not EqualityComparer(Of Decimal).Default.Equals(_amountToCalculate, value)) Then
 					_amountToCalculate = value
-					OnPropertyChanged("AmountToCalculate")
 					_items = Nothing
+					OnPropertyChanged("AmountToCalculate")
 				End If
 			End Set
 		End Property
@@ -298,8 +298,8 @@ Namespace Reporting
 				If _cultureCode <> value OrElse _
 				  (Not EqualityComparer(Of String).Default.Equals(_cultureCode, value)) Then
 					_cultureCode = value
-					OnPropertyChanged("CultureCode")
 					_items = Nothing
+					OnPropertyChanged("CultureCode")
 				End If
 			End Set
 		End Property
@@ -311,8 +311,8 @@ Namespace Reporting
 				If _openTime <> value OrElse _
 				  (Not EqualityComparer(Of DateTime).Default.Equals(_openTime, value)) Then
 					_openTime = value
-					OnPropertyChanged("OpenTime")
 					_items = Nothing
+					OnPropertyChanged("OpenTime")
 				End If
 			End Set
 		End Property
@@ -324,8 +324,8 @@ Namespace Reporting
 				If _closeTime <> value OrElse _
 				  (Not EqualityComparer(Of DateTime).Default.Equals(_closeTime, value)) Then
 					_closeTime = value
-					OnPropertyChanged("CloseTime")
 					_items = Nothing
+					OnPropertyChanged("CloseTime")
 				End If
 			End Set
 		End Property
@@ -337,8 +337,8 @@ Namespace Reporting
 				If _netSales <> value OrElse _
 				  (Not EqualityComparer(Of Decimal).Default.Equals(_netSales, value)) Then
 					_netSales = value
-					OnPropertyChanged("NetSales")
 					_items = Nothing
+					OnPropertyChanged("NetSales")
 				End If
 			End Set
 		End Property
@@ -350,8 +350,8 @@ Namespace Reporting
 				If _tax <> value OrElse _
 				  (Not EqualityComparer(Of Decimal).Default.Equals(_tax, value)) Then
 					_tax = value
-					OnPropertyChanged("Tax")
 					_items = Nothing
+					OnPropertyChanged("Tax")
 				End If
 			End Set
 		End Property

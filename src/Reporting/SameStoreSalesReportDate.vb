@@ -159,12 +159,12 @@ Public Class SameStoreSalesReportDate
 			   (Not CObj(value) Is Nothing AndAlso Not _currentDate.Equals(value)) OrElse _
 			   (CObj(value) Is Nothing AndAlso Not CObj(_currentDate) Is Nothing) Then
 				_currentDate = value
-				' Handlers run before the cache is cleared, so a handler that reads Items here can
-				' still get the previous value.
-				OnPropertyChanged("CurrentDate")
+				' The cache is cleared before handlers run, so a handler that reads Items here gets
+				' the new value.
 				' Without this, Items would keep returning the value that was cached before the
 				' change.
 				_items = Nothing
+				OnPropertyChanged("CurrentDate")
 			End If 
 		End Set
 	End Property
@@ -178,8 +178,8 @@ Public Class SameStoreSalesReportDate
 			   (Not CObj(value) Is Nothing AndAlso Not _lYCurrentDate.Equals(value)) OrElse _
 			   (CObj(value) Is Nothing AndAlso Not CObj(_lYCurrentDate) Is Nothing) Then
 				_lYCurrentDate = value
-				OnPropertyChanged("LYCurrentDate")
 				_items = Nothing
+				OnPropertyChanged("LYCurrentDate")
 			End If 
 		End Set
 	End Property
@@ -193,8 +193,8 @@ Public Class SameStoreSalesReportDate
 			   (Not CObj(value) Is Nothing AndAlso Not _weekStartDate.Equals(value)) OrElse _
 			   (CObj(value) Is Nothing AndAlso Not CObj(_weekStartDate) Is Nothing) Then
 				_weekStartDate = value
-				OnPropertyChanged("WeekStartDate")
 				_items = Nothing
+				OnPropertyChanged("WeekStartDate")
 			End If 
 		End Set
 	End Property
@@ -208,8 +208,8 @@ Public Class SameStoreSalesReportDate
 			   (Not CObj(value) Is Nothing AndAlso Not _lYWeekStartDate.Equals(value)) OrElse _
 			   (CObj(value) Is Nothing AndAlso Not CObj(_lYWeekStartDate) Is Nothing) Then
 				_lYWeekStartDate = value
-				OnPropertyChanged("LYWeekStartDate")
 				_items = Nothing
+				OnPropertyChanged("LYWeekStartDate")
 			End If 
 		End Set
 	End Property
@@ -223,8 +223,8 @@ Public Class SameStoreSalesReportDate
 			   (Not CObj(value) Is Nothing AndAlso Not _periodStartDate.Equals(value)) OrElse _
 			   (CObj(value) Is Nothing AndAlso Not CObj(_periodStartDate) Is Nothing) Then
 				_periodStartDate = value
-				OnPropertyChanged("PeriodStartDate")
 				_items = Nothing
+				OnPropertyChanged("PeriodStartDate")
 			End If 
 		End Set
 	End Property
@@ -238,8 +238,8 @@ Public Class SameStoreSalesReportDate
 			   (Not CObj(value) Is Nothing AndAlso Not _lYPeriodStartDate.Equals(value)) OrElse _
 			   (CObj(value) Is Nothing AndAlso Not CObj(_lYPeriodStartDate) Is Nothing) Then
 				_lYPeriodStartDate = value
-				OnPropertyChanged("LYPeriodStartDate")
 				_items = Nothing
+				OnPropertyChanged("LYPeriodStartDate")
 			End If 
 		End Set
 	End Property
@@ -253,8 +253,8 @@ Public Class SameStoreSalesReportDate
 			   (Not CObj(value) Is Nothing AndAlso Not _yearStartDate.Equals(value)) OrElse _
 			   (CObj(value) Is Nothing AndAlso Not CObj(_yearStartDate) Is Nothing) Then
 				_yearStartDate = value
-				OnPropertyChanged("YearStartDate")
 				_items = Nothing
+				OnPropertyChanged("YearStartDate")
 			End If 
 		End Set
 	End Property
@@ -268,8 +268,8 @@ Public Class SameStoreSalesReportDate
 			   (Not CObj(value) Is Nothing AndAlso Not _lYYearStartDate.Equals(value)) OrElse _
 			   (CObj(value) Is Nothing AndAlso Not CObj(_lYYearStartDate) Is Nothing) Then
 				_lYYearStartDate = value
-				OnPropertyChanged("LYYearStartDate")
 				_items = Nothing
+				OnPropertyChanged("LYYearStartDate")
 			End If 
 		End Set
 	End Property
@@ -283,8 +283,8 @@ Public Class SameStoreSalesReportDate
 			   (Not CObj(value) Is Nothing AndAlso Not _lastPeriodStartDate.Equals(value)) OrElse _
 			   (CObj(value) Is Nothing AndAlso Not CObj(_lastPeriodStartDate) Is Nothing) Then
 				_lastPeriodStartDate = value
-				OnPropertyChanged("LastPeriodStartDate")
 				_items = Nothing
+				OnPropertyChanged("LastPeriodStartDate")
 			End If 
 		End Set
 	End Property
@@ -298,8 +298,8 @@ Public Class SameStoreSalesReportDate
 			   (Not CObj(value) Is Nothing AndAlso Not _lYLastPeriodStartDate.Equals(value)) OrElse _
 			   (CObj(value) Is Nothing AndAlso Not CObj(_lYLastPeriodStartDate) Is Nothing) Then
 				_lYLastPeriodStartDate = value
-				OnPropertyChanged("LYLastPeriodStartDate")
 				_items = Nothing
+				OnPropertyChanged("LYLastPeriodStartDate")
 			End If 
 		End Set
 	End Property
@@ -313,8 +313,8 @@ Public Class SameStoreSalesReportDate
 			   (Not CObj(value) Is Nothing AndAlso Not _calendarWeekStartDayOfWeek.Equals(value)) OrElse _
 			   (CObj(value) Is Nothing AndAlso Not CObj(_calendarWeekStartDayOfWeek) Is Nothing) Then
 				_calendarWeekStartDayOfWeek = value
-				OnPropertyChanged("CalendarWeekStartDayOfWeek")
 				_items = Nothing
+				OnPropertyChanged("CalendarWeekStartDayOfWeek")
 			End If 
 		End Set
 	End Property
@@ -328,8 +328,8 @@ Public Class SameStoreSalesReportDate
 			   (Not CObj(value) Is Nothing AndAlso Not _monthNo.Equals(value)) OrElse _
 			   (CObj(value) Is Nothing AndAlso Not CObj(_monthNo) Is Nothing) Then
 				_monthNo = value
-				OnPropertyChanged("MonthNo")
 				_items = Nothing
+				OnPropertyChanged("MonthNo")
 			End If 
 		End Set
 	End Property
@@ -343,8 +343,8 @@ Public Class SameStoreSalesReportDate
 			   (Not CObj(value) Is Nothing AndAlso Not _weekNo.Equals(value)) OrElse _
 			   (CObj(value) Is Nothing AndAlso Not CObj(_weekNo) Is Nothing) Then
 				_weekNo = value
-				OnPropertyChanged("WeekNo")
 				_items = Nothing
+				OnPropertyChanged("WeekNo")
 			End If 
 		End Set
 	End Property

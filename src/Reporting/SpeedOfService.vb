@@ -58,8 +58,8 @@ Public Class SpeedOfService2
         Set(ByVal value As Long)
             If CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -73,8 +73,8 @@ Public Class SpeedOfService2
             ' over NaN raises no event. Other values compare exactly, with no tolerance.
             If CObj(_averageOrderTime) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _averageOrderTime.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_averageOrderTime) IsNot Nothing) Then
                 _averageOrderTime = value
-                OnPropertyChanged("AverageOrderTime")
                 _items = Nothing
+                OnPropertyChanged("AverageOrderTime")
             End If
         End Set
     End Property
@@ -86,8 +86,8 @@ Public Class SpeedOfService2
         Set(ByVal value As Double)
             If CObj(_averageServiceTime) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _averageServiceTime.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_averageServiceTime) IsNot Nothing) Then
                 _averageServiceTime = value
-                OnPropertyChanged("AverageServiceTime")
                 _items = Nothing
+                OnPropertyChanged("AverageServiceTime")
             End If
         End Set
     End Property

@@ -68,8 +68,8 @@ Public Class StoreControlInfo
                    ((Not CObj(value) Is Nothing AndAlso Not _OrderBy.Equals(value)) OrElse _
                     (CObj(value) Is Nothing AndAlso Not CObj(_OrderBy) Is Nothing)) Then
                 _OrderBy = value
-                OnPropertyChanged("OrderBy")
                 _Items = Nothing
+                OnPropertyChanged("OrderBy")
             End If
         End Set
     End Property
@@ -88,8 +88,8 @@ Public Class StoreControlInfo
                    ((Not CObj(value) Is Nothing AndAlso Not _CtrlAmount.Equals(value)) OrElse _
                     (CObj(value) Is Nothing AndAlso Not CObj(_CtrlAmount) Is Nothing)) Then
                 _CtrlAmount = value
-                OnPropertyChanged("CtrlAmount")
                 _Items = Nothing
+                OnPropertyChanged("CtrlAmount")
             End If
         End Set
     End Property
@@ -108,8 +108,8 @@ Public Class StoreControlInfo
                    ((Not CObj(value) Is Nothing AndAlso Not _CtrlCount.Equals(value)) OrElse _
                     (CObj(value) Is Nothing AndAlso Not CObj(_CtrlCount) Is Nothing)) Then
                 _CtrlCount = value
-                OnPropertyChanged("CtrlCount")
                 _Items = Nothing
+                OnPropertyChanged("CtrlCount")
             End If
         End Set
     End Property
@@ -128,8 +128,8 @@ Public Class StoreControlInfo
                    ((Not value Is Nothing AndAlso Not _ControlInfo.Equals(value)) OrElse _
                     (value Is Nothing AndAlso Not _ControlInfo Is Nothing)) Then
                 _ControlInfo = value
-                OnPropertyChanged("ControlInfo")
                 _Items = Nothing
+                OnPropertyChanged("ControlInfo")
             End If
         End Set
     End Property
@@ -145,8 +145,8 @@ Public Class StoreControlInfo
                    ((Not value Is Nothing AndAlso Not _Entity.Equals(value)) OrElse _
                     (value Is Nothing AndAlso Not _Entity Is Nothing)) Then
                 _Entity = value
-                OnPropertyChanged("Entity")
                 _Items = Nothing
+                OnPropertyChanged("Entity")
             End If
         End Set
     End Property
@@ -163,8 +163,8 @@ Public Class StoreControlInfo
                    ((Not CObj(value) Is Nothing AndAlso Not _EntityID.Equals(value)) OrElse _
                     (CObj(value) Is Nothing AndAlso Not CObj(_EntityID) Is Nothing)) Then
                 _EntityID = value
-                OnPropertyChanged("EntityID")
                 _Items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property

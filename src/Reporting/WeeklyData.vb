@@ -54,13 +54,13 @@ Namespace Reporting
             Set(ByVal Value As Long)
                 If Not _entityID.Equals(Value) Then
                     _entityID = Value
-                    OnPropertyChanged("EntityID")
 
                     ' Clearing the cache makes the next read of Items rebuild from the current
                     ' fields. Without this, Items keeps returning the values boxed before the
                     ' change. Every setter below does the same, and the check above means an
                     ' unchanged value leaves the cache in place.
                     _items = Nothing
+                    OnPropertyChanged("EntityID")
                 End If
             End Set
         End Property
@@ -72,9 +72,9 @@ Namespace Reporting
             Set(ByVal value As Integer)
                 If Not _periodNo.Equals(value) Then
                     _periodNo = value
-                    OnPropertyChanged("PeriodNo")
 
                     _items = Nothing
+                    OnPropertyChanged("PeriodNo")
                 End If
             End Set
         End Property
@@ -89,9 +89,9 @@ Namespace Reporting
                 ' and case-sensitive, so changing "a" to "A" raises a change.
                 If (_fiscalYear Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _fiscalYear.Equals(value)) OrElse (value Is Nothing AndAlso _fiscalYear IsNot Nothing) Then
                     _fiscalYear = value
-                    OnPropertyChanged("FiscalYear")
 
                     _items = Nothing
+                    OnPropertyChanged("FiscalYear")
                 End If
             End Set
         End Property
@@ -104,9 +104,9 @@ Namespace Reporting
                 ' The stored scale and any text formatting then stay at 1.0.
                 If Not _totalPay.Equals(value) Then
                     _totalPay = value
-                    OnPropertyChanged("TotalPay")
 
                     _items = Nothing
+                    OnPropertyChanged("TotalPay")
                 End If
             End Set
         End Property
@@ -117,9 +117,9 @@ Namespace Reporting
             Set(ByVal value As Decimal)
                 If Not _overTimePay.Equals(value) Then
                     _overTimePay = value
-                    OnPropertyChanged("OverTimePay")
 
                     _items = Nothing
+                    OnPropertyChanged("OverTimePay")
                 End If
             End Set
         End Property
@@ -130,9 +130,9 @@ Namespace Reporting
             Set(ByVal value As Decimal)
                 If Not _amount.Equals(value) Then
                     _amount = value
-                    OnPropertyChanged("Amount")
 
                     _items = Nothing
+                    OnPropertyChanged("Amount")
                 End If
             End Set
         End Property
@@ -143,9 +143,9 @@ Namespace Reporting
             Set(ByVal value As String)
                 If (_stockTakeGroup Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _stockTakeGroup.Equals(value)) OrElse (value Is Nothing AndAlso _stockTakeGroup IsNot Nothing) Then
                     _stockTakeGroup = value
-                    OnPropertyChanged("StockTakeGroup")
 
                     _items = Nothing
+                    OnPropertyChanged("StockTakeGroup")
                 End If
             End Set
         End Property
@@ -159,9 +159,9 @@ Namespace Reporting
                 ' equal.
                 If Not _openingCost.Equals(value) Then
                     _openingCost = value
-                    OnPropertyChanged("OpeningCost")
 
                     _items = Nothing
+                    OnPropertyChanged("OpeningCost")
                 End If
             End Set
         End Property
@@ -172,9 +172,9 @@ Namespace Reporting
             Set(ByVal value As Double)
                 If Not _purchaseCost.Equals(value) Then
                     _purchaseCost = value
-                    OnPropertyChanged("PurchaseCost")
 
                     _items = Nothing
+                    OnPropertyChanged("PurchaseCost")
                 End If
             End Set
         End Property
@@ -185,9 +185,9 @@ Namespace Reporting
             Set(ByVal value As Double)
                 If Not _closingCost.Equals(value) Then
                     _closingCost = value
-                    OnPropertyChanged("ClosingCost")
 
                     _items = Nothing
+                    OnPropertyChanged("ClosingCost")
                 End If
             End Set
         End Property
@@ -198,9 +198,9 @@ Namespace Reporting
             Set(ByVal value As Integer)
                 If Not _sortOrder.Equals(value) Then
                     _sortOrder = value
-                    OnPropertyChanged("SortOrder")
 
                     _items = Nothing
+                    OnPropertyChanged("SortOrder")
                 End If
             End Set
         End Property
@@ -213,9 +213,9 @@ Namespace Reporting
                 ' on the same ticks is therefore not treated as a change.
                 If Not _transactionDate.Equals(value) Then
                     _transactionDate = value
-                    OnPropertyChanged("TransactionDate")
 
                     _items = Nothing
+                    OnPropertyChanged("TransactionDate")
                 End If
             End Set
         End Property
@@ -226,9 +226,9 @@ Namespace Reporting
             Set(ByVal value As Decimal)
                 If Not _royaltySales.Equals(value) Then
                     _royaltySales = value
-                    OnPropertyChanged("RoyaltySales")
 
                     _items = Nothing
+                    OnPropertyChanged("RoyaltySales")
                 End If
             End Set
         End Property
@@ -239,9 +239,9 @@ Namespace Reporting
             Set(ByVal value As Decimal)
                 If Not _netSales.Equals(value) Then
                     _netSales = value
-                    OnPropertyChanged("NetSales")
 
                     _items = Nothing
+                    OnPropertyChanged("NetSales")
                 End If
             End Set
         End Property

@@ -351,14 +351,13 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				If ((_country Is Nothing) AndAlso Not (value Is Nothing)) OrElse _
 				   ((Not value Is Nothing) AndAlso Not _country.Equals(value)) OrElse _
 				   ((value Is Nothing) AndAlso Not _country Is Nothing) Then
-					' The field is written before the notification and the cache is cleared after
-					' it. Anything run from OnPropertyChanged that reads Items, while a cache
-					' exists, still gets the dictionary built from the earlier values.
+					' The field is written and the cache is cleared before the notification. Anything
+					' run from OnPropertyChanged that reads Items gets the new value.
 					_country = value
-					OnPropertyChanged("Country")
 					' Dropping the cache makes the next read of Items rebuild it from the fields.
 					' Every setter must do this, or Items goes on returning the old value.
 					_items = Nothing
+					OnPropertyChanged("Country")
 				End If
 			End Set
 		End Property
@@ -376,8 +375,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not value Is Nothing) AndAlso Not _state.Equals(value)) OrElse _
 				   ((value Is Nothing) AndAlso Not _state Is Nothing) Then
 					_state = value
-					OnPropertyChanged("State")
 					_items = Nothing
+					OnPropertyChanged("State")
 				End If
 			End Set
 		End Property
@@ -395,8 +394,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not value Is Nothing) AndAlso Not _area.Equals(value)) OrElse _
 				   ((value Is Nothing) AndAlso Not _area Is Nothing) Then
 					_area = value
-					OnPropertyChanged("Area")
 					_items = Nothing
+					OnPropertyChanged("Area")
 				End If
 			End Set
 		End Property
@@ -414,8 +413,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not value Is Nothing) AndAlso Not _entity.Equals(value)) OrElse _
 				   ((value Is Nothing) AndAlso Not _entity Is Nothing) Then
 					_entity = value
-					OnPropertyChanged("Entity")
 					_items = Nothing
+					OnPropertyChanged("Entity")
 				End If
 			End Set
 		End Property
@@ -436,8 +435,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not CObj(value) Is Nothing) AndAlso Not _reportLevel.Equals(value)) OrElse _
 				   ((CObj(value) Is Nothing) AndAlso Not CObj(_reportLevel) Is Nothing) Then
 					_reportLevel = value
-					OnPropertyChanged("ReportLevel")
 					_items = Nothing
+					OnPropertyChanged("ReportLevel")
 				End If
 			End Set
 		End Property
@@ -454,8 +453,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not CObj(value) Is Nothing) AndAlso Not _sales.Equals(value)) OrElse _
 				   ((CObj(value) Is Nothing) AndAlso Not CObj(_sales) Is Nothing) Then
 					_sales = value
-					OnPropertyChanged("Sales")
 					_items = Nothing
+					OnPropertyChanged("Sales")
 				End If
 			End Set
 		End Property
@@ -469,8 +468,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not CObj(value) Is Nothing) AndAlso Not _budget.Equals(value)) OrElse _
 				   ((CObj(value) Is Nothing) AndAlso Not CObj(_budget) Is Nothing) Then
 					_budget = value
-					OnPropertyChanged("Budget")
 					_items = Nothing
+					OnPropertyChanged("Budget")
 				End If
 			End Set
 		End Property
@@ -484,8 +483,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not CObj(value) Is Nothing) AndAlso Not _budgetValueVar.Equals(value)) OrElse _
 				   ((CObj(value) Is Nothing) AndAlso Not CObj(_budgetValueVar) Is Nothing) Then
 					_budgetValueVar = value
-					OnPropertyChanged("BudgetValueVar")
 					_items = Nothing
+					OnPropertyChanged("BudgetValueVar")
 				End If
 			End Set
 		End Property
@@ -501,8 +500,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not CObj(value) Is Nothing) AndAlso Not _budgetPercVar.Equals(value)) OrElse _
 				   ((CObj(value) Is Nothing) AndAlso Not CObj(_budgetPercVar) Is Nothing) Then
 					_budgetPercVar = value
-					OnPropertyChanged("BudgetPercVar")
 					_items = Nothing
+					OnPropertyChanged("BudgetPercVar")
 				End If
 			End Set
 		End Property
@@ -516,8 +515,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not CObj(value) Is Nothing) AndAlso Not _salesMonthToDate.Equals(value)) OrElse _
 				   ((CObj(value) Is Nothing) AndAlso Not CObj(_salesMonthToDate) Is Nothing) Then
 					_salesMonthToDate = value
-					OnPropertyChanged("SalesMonthToDate")
 					_items = Nothing
+					OnPropertyChanged("SalesMonthToDate")
 				End If
 			End Set
 		End Property
@@ -531,8 +530,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not CObj(value) Is Nothing) AndAlso Not _budgetMonthToDate.Equals(value)) OrElse _
 				   ((CObj(value) Is Nothing) AndAlso Not CObj(_budgetMonthToDate) Is Nothing) Then
 					_budgetMonthToDate = value
-					OnPropertyChanged("BudgetMonthToDate")
 					_items = Nothing
+					OnPropertyChanged("BudgetMonthToDate")
 				End If
 			End Set
 		End Property
@@ -546,8 +545,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not CObj(value) Is Nothing) AndAlso Not _budgetMonthToDateValueVar.Equals(value)) OrElse _
 				   ((CObj(value) Is Nothing) AndAlso Not CObj(_budgetMonthToDateValueVar) Is Nothing) Then
 					_budgetMonthToDateValueVar = value
-					OnPropertyChanged("BudgetMonthToDateValueVar")
 					_items = Nothing
+					OnPropertyChanged("BudgetMonthToDateValueVar")
 				End If
 			End Set
 		End Property
@@ -566,8 +565,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not CObj(value) Is Nothing) AndAlso Not _budgetMonthToDatePercVar.Equals(value)) OrElse _
 				   ((CObj(value) Is Nothing) AndAlso Not CObj(_budgetMonthToDatePercVar) Is Nothing) Then
 					_budgetMonthToDatePercVar = value
-					OnPropertyChanged("BudgetMonthToDatePercVar")
 					_items = Nothing
+					OnPropertyChanged("BudgetMonthToDatePercVar")
 				End If
 			End Set
 		End Property
@@ -581,8 +580,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not CObj(value) Is Nothing) AndAlso Not _crewAmountPaid.Equals(value)) OrElse _
 				   ((CObj(value) Is Nothing) AndAlso Not CObj(_crewAmountPaid) Is Nothing) Then
 					_crewAmountPaid = value
-					OnPropertyChanged("CrewAmountPaid")
 					_items = Nothing
+					OnPropertyChanged("CrewAmountPaid")
 				End If
 			End Set
 		End Property
@@ -596,8 +595,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not CObj(value) Is Nothing) AndAlso Not _crewHours.Equals(value)) OrElse _
 				   ((CObj(value) Is Nothing) AndAlso Not CObj(_crewHours) Is Nothing) Then
 					_crewHours = value
-					OnPropertyChanged("CrewHours")
 					_items = Nothing
+					OnPropertyChanged("CrewHours")
 				End If
 			End Set
 		End Property
@@ -611,8 +610,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not CObj(value) Is Nothing) AndAlso Not _crewVsRR.Equals(value)) OrElse _
 				   ((CObj(value) Is Nothing) AndAlso Not CObj(_crewVsRR) Is Nothing) Then
 					_crewVsRR = value
-					OnPropertyChanged("CrewVsRR")
 					_items = Nothing
+					OnPropertyChanged("CrewVsRR")
 				End If
 			End Set
 		End Property
@@ -626,8 +625,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not CObj(value) Is Nothing) AndAlso Not _crewAvgRate.Equals(value)) OrElse _
 				   ((CObj(value) Is Nothing) AndAlso Not CObj(_crewAvgRate) Is Nothing) Then
 					_crewAvgRate = value
-					OnPropertyChanged("CrewAvgRate")
 					_items = Nothing
+					OnPropertyChanged("CrewAvgRate")
 				End If
 			End Set
 		End Property
@@ -641,8 +640,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not CObj(value) Is Nothing) AndAlso Not _crewAmountPaidMonthToDate.Equals(value)) OrElse _
 				   ((CObj(value) Is Nothing) AndAlso Not CObj(_crewAmountPaidMonthToDate) Is Nothing) Then
 					_crewAmountPaidMonthToDate = value
-					OnPropertyChanged("CrewAmountPaidMonthToDate")
 					_items = Nothing
+					OnPropertyChanged("CrewAmountPaidMonthToDate")
 				End If
 			End Set
 		End Property
@@ -656,8 +655,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not CObj(value) Is Nothing) AndAlso Not _crewHoursMonthToDate.Equals(value)) OrElse _
 				   ((CObj(value) Is Nothing) AndAlso Not CObj(_crewHoursMonthToDate) Is Nothing) Then
 					_crewHoursMonthToDate = value
-					OnPropertyChanged("CrewHoursMonthToDate")
 					_items = Nothing
+					OnPropertyChanged("CrewHoursMonthToDate")
 				End If
 			End Set
 		End Property
@@ -671,8 +670,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not CObj(value) Is Nothing) AndAlso Not _crewVsRRMonthToDate.Equals(value)) OrElse _
 				   ((CObj(value) Is Nothing) AndAlso Not CObj(_crewVsRRMonthToDate) Is Nothing) Then
 					_crewVsRRMonthToDate = value
-					OnPropertyChanged("CrewVsRRMonthToDate")
 					_items = Nothing
+					OnPropertyChanged("CrewVsRRMonthToDate")
 				End If
 			End Set
 		End Property
@@ -686,8 +685,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not CObj(value) Is Nothing) AndAlso Not _crewAvgRateMonthToDate.Equals(value)) OrElse _
 				   ((CObj(value) Is Nothing) AndAlso Not CObj(_crewAvgRateMonthToDate) Is Nothing) Then
 					_crewAvgRateMonthToDate = value
-					OnPropertyChanged("CrewAvgRateMonthToDate")
 					_items = Nothing
+					OnPropertyChanged("CrewAvgRateMonthToDate")
 				End If
 			End Set
 		End Property
@@ -701,8 +700,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not CObj(value) Is Nothing) AndAlso Not _mgtAmountPaid.Equals(value)) OrElse _
 				   ((CObj(value) Is Nothing) AndAlso Not CObj(_mgtAmountPaid) Is Nothing) Then
 					_mgtAmountPaid = value
-					OnPropertyChanged("MgtAmountPaid")
 					_items = Nothing
+					OnPropertyChanged("MgtAmountPaid")
 				End If
 			End Set
 		End Property
@@ -716,8 +715,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not CObj(value) Is Nothing) AndAlso Not _mgtHours.Equals(value)) OrElse _
 				   ((CObj(value) Is Nothing) AndAlso Not CObj(_mgtHours) Is Nothing) Then
 					_mgtHours = value
-					OnPropertyChanged("MgtHours")
 					_items = Nothing
+					OnPropertyChanged("MgtHours")
 				End If
 			End Set
 		End Property
@@ -731,8 +730,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not CObj(value) Is Nothing) AndAlso Not _mgtVsRR.Equals(value)) OrElse _
 				   ((CObj(value) Is Nothing) AndAlso Not CObj(_mgtVsRR) Is Nothing) Then
 					_mgtVsRR = value
-					OnPropertyChanged("MgtVsRR")
 					_items = Nothing
+					OnPropertyChanged("MgtVsRR")
 				End If
 			End Set
 		End Property
@@ -746,8 +745,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not CObj(value) Is Nothing) AndAlso Not _mgtAvgRate.Equals(value)) OrElse _
 				   ((CObj(value) Is Nothing) AndAlso Not CObj(_mgtAvgRate) Is Nothing) Then
 					_mgtAvgRate = value
-					OnPropertyChanged("MgtAvgRate")
 					_items = Nothing
+					OnPropertyChanged("MgtAvgRate")
 				End If
 			End Set
 		End Property
@@ -761,8 +760,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not CObj(value) Is Nothing) AndAlso Not _mgtAmountPaidMonthToDate.Equals(value)) OrElse _
 				   ((CObj(value) Is Nothing) AndAlso Not CObj(_mgtAmountPaidMonthToDate) Is Nothing) Then
 					_mgtAmountPaidMonthToDate = value
-					OnPropertyChanged("MgtAmountPaidMonthToDate")
 					_items = Nothing
+					OnPropertyChanged("MgtAmountPaidMonthToDate")
 				End If
 			End Set
 		End Property
@@ -776,8 +775,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not CObj(value) Is Nothing) AndAlso Not _mgtHoursMonthToDate.Equals(value)) OrElse _
 				   ((CObj(value) Is Nothing) AndAlso Not CObj(_mgtHoursMonthToDate) Is Nothing) Then
 					_mgtHoursMonthToDate = value
-					OnPropertyChanged("MgtHoursMonthToDate")
 					_items = Nothing
+					OnPropertyChanged("MgtHoursMonthToDate")
 				End If
 			End Set
 		End Property
@@ -791,8 +790,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not CObj(value) Is Nothing) AndAlso Not _mgtVsRRMonthToDate.Equals(value)) OrElse _
 				   ((CObj(value) Is Nothing) AndAlso Not CObj(_mgtVsRRMonthToDate) Is Nothing) Then
 					_mgtVsRRMonthToDate = value
-					OnPropertyChanged("MgtVsRRMonthToDate")
 					_items = Nothing
+					OnPropertyChanged("MgtVsRRMonthToDate")
 				End If
 			End Set
 		End Property
@@ -806,8 +805,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not CObj(value) Is Nothing) AndAlso Not _mgtAvgRateMonthToDate.Equals(value)) OrElse _
 				   ((CObj(value) Is Nothing) AndAlso Not CObj(_mgtAvgRateMonthToDate) Is Nothing) Then
 					_mgtAvgRateMonthToDate = value
-					OnPropertyChanged("MgtAvgRateMonthToDate")
 					_items = Nothing
+					OnPropertyChanged("MgtAvgRateMonthToDate")
 				End If
 			End Set
 		End Property
@@ -821,8 +820,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not CObj(value) Is Nothing) AndAlso Not _totalAmountPaid.Equals(value)) OrElse _
 				   ((CObj(value) Is Nothing) AndAlso Not CObj(_totalAmountPaid) Is Nothing) Then
 					_totalAmountPaid = value
-					OnPropertyChanged("TotalAmountPaid")
 					_items = Nothing
+					OnPropertyChanged("TotalAmountPaid")
 				End If
 			End Set
 		End Property
@@ -836,8 +835,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not CObj(value) Is Nothing) AndAlso Not _totalBudgetAmount.Equals(value)) OrElse _
 				   ((CObj(value) Is Nothing) AndAlso Not CObj(_totalBudgetAmount) Is Nothing) Then
 					_totalBudgetAmount = value
-					OnPropertyChanged("TotalBudgetAmount")
 					_items = Nothing
+					OnPropertyChanged("TotalBudgetAmount")
 				End If
 			End Set
 		End Property
@@ -851,8 +850,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not CObj(value) Is Nothing) AndAlso Not _totalBudgetValueVar.Equals(value)) OrElse _
 				   ((CObj(value) Is Nothing) AndAlso Not CObj(_totalBudgetValueVar) Is Nothing) Then
 					_totalBudgetValueVar = value
-					OnPropertyChanged("TotalBudgetValueVar")
 					_items = Nothing
+					OnPropertyChanged("TotalBudgetValueVar")
 				End If
 			End Set
 		End Property
@@ -866,8 +865,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not CObj(value) Is Nothing) AndAlso Not _totalRemPerc.Equals(value)) OrElse _
 				   ((CObj(value) Is Nothing) AndAlso Not CObj(_totalRemPerc) Is Nothing) Then
 					_totalRemPerc = value
-					OnPropertyChanged("TotalRemPerc")
 					_items = Nothing
+					OnPropertyChanged("TotalRemPerc")
 				End If
 			End Set
 		End Property
@@ -881,8 +880,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not CObj(value) Is Nothing) AndAlso Not _totalRemBudgetPerc.Equals(value)) OrElse _
 				   ((CObj(value) Is Nothing) AndAlso Not CObj(_totalRemBudgetPerc) Is Nothing) Then
 					_totalRemBudgetPerc = value
-					OnPropertyChanged("TotalRemBudgetPerc")
 					_items = Nothing
+					OnPropertyChanged("TotalRemBudgetPerc")
 				End If
 			End Set
 		End Property
@@ -896,8 +895,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not CObj(value) Is Nothing) AndAlso Not _totalBudgetPercVar.Equals(value)) OrElse _
 				   ((CObj(value) Is Nothing) AndAlso Not CObj(_totalBudgetPercVar) Is Nothing) Then
 					_totalBudgetPercVar = value
-					OnPropertyChanged("TotalBudgetPercVar")
 					_items = Nothing
+					OnPropertyChanged("TotalBudgetPercVar")
 				End If
 			End Set
 		End Property
@@ -911,8 +910,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not CObj(value) Is Nothing) AndAlso Not _totalAmountPaidMonthToDate.Equals(value)) OrElse _
 				   ((CObj(value) Is Nothing) AndAlso Not CObj(_totalAmountPaidMonthToDate) Is Nothing) Then
 					_totalAmountPaidMonthToDate = value
-					OnPropertyChanged("TotalAmountPaidMonthToDate")
 					_items = Nothing
+					OnPropertyChanged("TotalAmountPaidMonthToDate")
 				End If
 			End Set
 		End Property
@@ -926,8 +925,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not CObj(value) Is Nothing) AndAlso Not _totalBudgetAmountPaidMonthToDate.Equals(value)) OrElse _
 				   ((CObj(value) Is Nothing) AndAlso Not CObj(_totalBudgetAmountPaidMonthToDate) Is Nothing) Then
 					_totalBudgetAmountPaidMonthToDate = value
-					OnPropertyChanged("TotalBudgetAmountPaidMonthToDate")
 					_items = Nothing
+					OnPropertyChanged("TotalBudgetAmountPaidMonthToDate")
 				End If
 			End Set
 		End Property
@@ -941,8 +940,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not CObj(value) Is Nothing) AndAlso Not _totalBudgetValueVarMonthToDate.Equals(value)) OrElse _
 				   ((CObj(value) Is Nothing) AndAlso Not CObj(_totalBudgetValueVarMonthToDate) Is Nothing) Then
 					_totalBudgetValueVarMonthToDate = value
-					OnPropertyChanged("TotalBudgetValueVarMonthToDate")
 					_items = Nothing
+					OnPropertyChanged("TotalBudgetValueVarMonthToDate")
 				End If
 			End Set
 		End Property
@@ -956,8 +955,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not CObj(value) Is Nothing) AndAlso Not _totalRemPercMonthToDate.Equals(value)) OrElse _
 				   ((CObj(value) Is Nothing) AndAlso Not CObj(_totalRemPercMonthToDate) Is Nothing) Then
 					_totalRemPercMonthToDate = value
-					OnPropertyChanged("TotalRemPercMonthToDate")
 					_items = Nothing
+					OnPropertyChanged("TotalRemPercMonthToDate")
 				End If
 			End Set
 		End Property
@@ -971,8 +970,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not CObj(value) Is Nothing) AndAlso Not _totalRemBudgetPercMonthToDate.Equals(value)) OrElse _
 				   ((CObj(value) Is Nothing) AndAlso Not CObj(_totalRemBudgetPercMonthToDate) Is Nothing) Then
 					_totalRemBudgetPercMonthToDate = value
-					OnPropertyChanged("TotalRemBudgetPercMonthToDate")
 					_items = Nothing
+					OnPropertyChanged("TotalRemBudgetPercMonthToDate")
 				End If
 			End Set
 		End Property
@@ -986,8 +985,8 @@ ByVal country As String, ByVal state As String, ByVal area As String, ByVal enti
 				   ((Not CObj(value) Is Nothing) AndAlso Not _totalBudgetPercVarMonthToDate.Equals(value)) OrElse _
 				   ((CObj(value) Is Nothing) AndAlso Not CObj(_totalBudgetPercVarMonthToDate) Is Nothing) Then
 					_totalBudgetPercVarMonthToDate = value
-					OnPropertyChanged("TotalBudgetPercVarMonthToDate")
 					_items = Nothing
+					OnPropertyChanged("TotalBudgetPercVarMonthToDate")
 				End If
 			End Set
 		End Property

@@ -345,9 +345,9 @@ Public Class WeeklySales
             ' OnPropertyChanged, so handlers read the updated property.
             If Not _entityID = value Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 ' Clearing the cache makes the next read of Items rebuild it with the new value.
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -358,8 +358,8 @@ Public Class WeeklySales
         Set(ByVal value As Integer)
             If Not _groupID = value Then
                 _groupID = value
-                OnPropertyChanged("GroupID")
                 _items = Nothing
+                OnPropertyChanged("GroupID")
             End If
         End Set
     End Property
@@ -370,8 +370,8 @@ Public Class WeeklySales
         Set(ByVal value As Integer)
             If Not _order = value Then
                 _order = value
-                OnPropertyChanged("Order")
                 _items = Nothing
+                OnPropertyChanged("Order")
             End If
         End Set
     End Property
@@ -382,8 +382,8 @@ Public Class WeeklySales
         Set(ByVal value As Integer)
             If Not _sectionOrder = value Then
                 _sectionOrder = value
-                OnPropertyChanged("SectionOrder")
                 _items = Nothing
+                OnPropertyChanged("SectionOrder")
             End If
         End Set
     End Property
@@ -394,8 +394,8 @@ Public Class WeeklySales
         Set(ByVal value As Integer)
             If Not _format = value Then
                 _format = value
-                OnPropertyChanged("Format")
                 _items = Nothing
+                OnPropertyChanged("Format")
             End If
         End Set
     End Property
@@ -406,8 +406,8 @@ Public Class WeeklySales
         Set(ByVal value As Integer)
             If Not _showQuantity = value Then
                 _showQuantity = value
-                OnPropertyChanged("ShowQuantity")
                 _items = Nothing
+                OnPropertyChanged("ShowQuantity")
             End If
         End Set
     End Property
@@ -421,8 +421,8 @@ Public Class WeeklySales
             ' them raises a change.
             If Not String.Equals(_description, value) Then
                 _description = value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -433,8 +433,8 @@ Public Class WeeklySales
         Set(ByVal value As String)
             If Not String.Equals(_total, value) Then
                 _total = value
-                OnPropertyChanged("Total")
                 _items = Nothing
+                OnPropertyChanged("Total")
             End If
         End Set
     End Property
@@ -445,8 +445,8 @@ Public Class WeeklySales
         Set(ByVal value As Integer)
             If Not _quantity = value Then
                 _quantity = value
-                OnPropertyChanged("Quantity")
                 _items = Nothing
+                OnPropertyChanged("Quantity")
             End If
         End Set
     End Property
@@ -457,8 +457,8 @@ Public Class WeeklySales
         Set(ByVal value As String)
             If Not String.Equals(_wedAM, value) Then
                 _wedAM = value
-                OnPropertyChanged("WedAM")
                 _items = Nothing
+                OnPropertyChanged("WedAM")
             End If
         End Set
     End Property
@@ -469,8 +469,8 @@ Public Class WeeklySales
         Set(ByVal value As String)
             If Not String.Equals(_wedPM, value) Then
                 _wedPM = value
-                OnPropertyChanged("WedPM")
                 _items = Nothing
+                OnPropertyChanged("WedPM")
             End If
         End Set
     End Property
@@ -481,8 +481,8 @@ Public Class WeeklySales
         Set(ByVal value As String)
             If Not String.Equals(_thuAM, value) Then
                 _thuAM = value
-                OnPropertyChanged("ThuAM")
                 _items = Nothing
+                OnPropertyChanged("ThuAM")
             End If
         End Set
     End Property
@@ -493,8 +493,8 @@ Public Class WeeklySales
         Set(ByVal value As String)
             If Not String.Equals(_thuPM, value) Then
                 _thuPM = value
-                OnPropertyChanged("ThuPM")
                 _items = Nothing
+                OnPropertyChanged("ThuPM")
             End If
         End Set
     End Property
@@ -505,8 +505,8 @@ Public Class WeeklySales
         Set(ByVal value As String)
             If Not String.Equals(_friAM, value) Then
                 _friAM = value
-                OnPropertyChanged("FriAM")
                 _items = Nothing
+                OnPropertyChanged("FriAM")
             End If
         End Set
     End Property
@@ -517,8 +517,8 @@ Public Class WeeklySales
         Set(ByVal value As String)
             If Not String.Equals(_friPM, value) Then
                 _friPM = value
-                OnPropertyChanged("FriPM")
                 _items = Nothing
+                OnPropertyChanged("FriPM")
             End If
         End Set
     End Property
@@ -529,8 +529,8 @@ Public Class WeeklySales
         Set(ByVal value As String)
             If Not String.Equals(_satAM, value) Then
                 _satAM = value
-                OnPropertyChanged("SatAM")
                 _items = Nothing
+                OnPropertyChanged("SatAM")
             End If
         End Set
     End Property
@@ -541,8 +541,8 @@ Public Class WeeklySales
         Set(ByVal value As String)
             If Not String.Equals(_satPM, value) Then
                 _satPM = value
-                OnPropertyChanged("SatPM")
                 _items = Nothing
+                OnPropertyChanged("SatPM")
             End If
         End Set
     End Property
@@ -553,8 +553,8 @@ Public Class WeeklySales
         Set(ByVal value As String)
             If Not String.Equals(_sunAM, value) Then
                 _sunAM = value
-                OnPropertyChanged("SunAM")
                 _items = Nothing
+                OnPropertyChanged("SunAM")
             End If
         End Set
     End Property
@@ -565,8 +565,8 @@ Public Class WeeklySales
         Set(ByVal value As String)
             If Not String.Equals(_sunPM, value) Then
                 _sunPM = value
-                OnPropertyChanged("SunPM")
                 _items = Nothing
+                OnPropertyChanged("SunPM")
             End If
         End Set
     End Property
@@ -577,8 +577,8 @@ Public Class WeeklySales
         Set(ByVal value As String)
             If Not String.Equals(_monAM, value) Then
                 _monAM = value
-                OnPropertyChanged("MonAM")
                 _items = Nothing
+                OnPropertyChanged("MonAM")
             End If
         End Set
     End Property
@@ -589,8 +589,8 @@ Public Class WeeklySales
         Set(ByVal value As String)
             If Not String.Equals(_monPM, value) Then
                 _monPM = value
-                OnPropertyChanged("MonPM")
                 _items = Nothing
+                OnPropertyChanged("MonPM")
             End If
         End Set
     End Property
@@ -601,8 +601,8 @@ Public Class WeeklySales
         Set(ByVal value As String)
             If Not String.Equals(_tueAM, value) Then
                 _tueAM = value
-                OnPropertyChanged("TueAM")
                 _items = Nothing
+                OnPropertyChanged("TueAM")
             End If
         End Set
     End Property
@@ -613,8 +613,8 @@ Public Class WeeklySales
         Set(ByVal value As String)
             If Not String.Equals(_tuePM, value) Then
                 _tuePM = value
-                OnPropertyChanged("TuePM")
                 _items = Nothing
+                OnPropertyChanged("TuePM")
             End If
         End Set
     End Property
@@ -625,8 +625,8 @@ Public Class WeeklySales
         Set(ByVal value As Long)
             If Not _mXDayShiftID = value Then
                 _mXDayShiftID = value
-                OnPropertyChanged("MXDayShiftID")
                 _items = Nothing
+                OnPropertyChanged("MXDayShiftID")
             End If
         End Set
     End Property
@@ -640,8 +640,8 @@ Public Class WeeklySales
             ' nothing.
             If Not _totalPay.Equals(value) Then
                 _totalPay = value
-                OnPropertyChanged("TotalPay")
                 _items = Nothing
+                OnPropertyChanged("TotalPay")
             End If
         End Set
     End Property
@@ -652,8 +652,8 @@ Public Class WeeklySales
         Set(ByVal value As Double)
             If Not _overTimePay.Equals(value) Then
                 _overTimePay = value
-                OnPropertyChanged("OverTimePay")
                 _items = Nothing
+                OnPropertyChanged("OverTimePay")
             End If
         End Set
     End Property
@@ -664,8 +664,8 @@ Public Class WeeklySales
         Set(ByVal value As Double)
             If Not _totalOverTimePay.Equals(value) Then
                 _totalOverTimePay = value
-                OnPropertyChanged("TotalOverTimePay")
                 _items = Nothing
+                OnPropertyChanged("TotalOverTimePay")
             End If
         End Set
     End Property
@@ -676,8 +676,8 @@ Public Class WeeklySales
         Set(ByVal value As Double)
             If Not _minTotalPay.Equals(value) Then
                 _minTotalPay = value
-                OnPropertyChanged("MinTotalPay")
                 _items = Nothing
+                OnPropertyChanged("MinTotalPay")
             End If
         End Set
     End Property
@@ -688,8 +688,8 @@ Public Class WeeklySales
         Set(ByVal value As Double)
             If Not _minOverTimePay.Equals(value) Then
                 _minOverTimePay = value
-                OnPropertyChanged("MinOverTimePay")
                 _items = Nothing
+                OnPropertyChanged("MinOverTimePay")
             End If
         End Set
     End Property
@@ -700,8 +700,8 @@ Public Class WeeklySales
         Set(ByVal value As Double)
             If Not _minTotalOverTimePay.Equals(value) Then
                 _minTotalOverTimePay = value
-                OnPropertyChanged("MinTotalOverTimePay")
                 _items = Nothing
+                OnPropertyChanged("MinTotalOverTimePay")
             End If
         End Set
     End Property
@@ -712,8 +712,8 @@ Public Class WeeklySales
         Set(ByVal value As Double)
             If Not _totalTips.Equals(value) Then
                 _totalTips = value
-                OnPropertyChanged("TotalTips")
                 _items = Nothing
+                OnPropertyChanged("TotalTips")
             End If
         End Set
     End Property
@@ -724,8 +724,8 @@ Public Class WeeklySales
         Set(ByVal value As String)
             If Not String.Equals(_dayDescription, value) Then
                 _dayDescription = value
-                OnPropertyChanged("DayDescription")
                 _items = Nothing
+                OnPropertyChanged("DayDescription")
             End If
         End Set
     End Property

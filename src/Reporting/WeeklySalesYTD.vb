@@ -334,11 +334,11 @@ Namespace Reporting
             ' setter below.
             If (CObj(Me._entityID) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not Me._entityID.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._entityID) Is Nothing) Then
                 Me._entityID = Value
-                OnPropertyChanged("EntityID")
                 ' Clearing the cache makes the next Items read rebuild from the fields. Every
                 ' setter does this, so a new property must do it too or Items will hold the old
                 ' value.
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -355,8 +355,8 @@ Namespace Reporting
         Set(ByVal Value As DateTime)
             If (CObj(Me._endDate) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not Me._endDate.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._endDate) Is Nothing) Then
                 Me._endDate = Value
-                OnPropertyChanged("EndDate")
                 _items = Nothing
+                OnPropertyChanged("EndDate")
             End If
         End Set
     End Property
@@ -369,8 +369,8 @@ Namespace Reporting
         Set(ByVal Value As Decimal)
             If (CObj(Me._total_Sales) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not Me._total_Sales.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._total_Sales) Is Nothing) Then
                 Me._total_Sales = Value
-                OnPropertyChanged("Total_Sales")
                 _items = Nothing
+                OnPropertyChanged("Total_Sales")
             End If
         End Set
     End Property
@@ -383,8 +383,8 @@ Namespace Reporting
         Set(ByVal Value As Decimal)
             If (CObj(Me._prev_Total_Sales) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not Me._prev_Total_Sales.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._prev_Total_Sales) Is Nothing) Then
                 Me._prev_Total_Sales = Value
-                OnPropertyChanged("Prev_Total_Sales")
                 _items = Nothing
+                OnPropertyChanged("Prev_Total_Sales")
             End If
         End Set
     End Property
@@ -400,8 +400,8 @@ Namespace Reporting
             ' Nothing to text, or text to Nothing, is a change.
             If (Me._entity Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not Me._entity.Equals(Value)) OrElse (Value Is Nothing AndAlso Not Me._entity Is Nothing) Then
                 Me._entity = Value
-                OnPropertyChanged("Entity")
                 _items = Nothing
+                OnPropertyChanged("Entity")
             End If
         End Set
     End Property
@@ -414,8 +414,8 @@ Namespace Reporting
         Set(ByVal Value As Int32)
             If (CObj(Me._periodNo) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not Me._periodNo.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._periodNo) Is Nothing) Then
                 Me._periodNo = Value
-                OnPropertyChanged("PeriodNo")
                 _items = Nothing
+                OnPropertyChanged("PeriodNo")
             End If
         End Set
     End Property
@@ -428,8 +428,8 @@ Namespace Reporting
         Set(ByVal Value As String)
             If (Me._fiscalYear Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not Me._fiscalYear.Equals(Value)) OrElse (Value Is Nothing AndAlso Not Me._fiscalYear Is Nothing) Then
                 Me._fiscalYear = Value
-                OnPropertyChanged("FiscalYear")
                 _items = Nothing
+                OnPropertyChanged("FiscalYear")
             End If
         End Set
     End Property
@@ -442,8 +442,8 @@ Namespace Reporting
         Set(ByVal Value As String)
             If (Me._prev_FiscalYear Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not Me._prev_FiscalYear.Equals(Value)) OrElse (Value Is Nothing AndAlso Not Me._prev_FiscalYear Is Nothing) Then
                 Me._prev_FiscalYear = Value
-                OnPropertyChanged("Prev_FiscalYear")
                 _items = Nothing
+                OnPropertyChanged("Prev_FiscalYear")
             End If
         End Set
     End Property
@@ -456,8 +456,8 @@ Namespace Reporting
         Set(ByVal Value As String)
             If (Me._currencyCode Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not Me._currencyCode.Equals(Value)) OrElse (Value Is Nothing AndAlso Not Me._currencyCode Is Nothing) Then
                 Me._currencyCode = Value
-                OnPropertyChanged("CurrencyCode")
                 _items = Nothing
+                OnPropertyChanged("CurrencyCode")
             End If
         End Set
     End Property
@@ -470,8 +470,8 @@ Namespace Reporting
         Set(ByVal Value As Double)
             If (CObj(Me._reportingRate) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not Me._reportingRate.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._reportingRate) Is Nothing) Then
                 Me._reportingRate = Value
-                OnPropertyChanged("ReportingRate")
                 _items = Nothing
+                OnPropertyChanged("ReportingRate")
             End If
         End Set
     End Property
@@ -484,8 +484,8 @@ Namespace Reporting
         Set(ByVal Value As String)
             If (Me._symbol Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not Me._symbol.Equals(Value)) OrElse (Value Is Nothing AndAlso Not Me._symbol Is Nothing) Then
                 Me._symbol = Value
-                OnPropertyChanged("Symbol")
                 _items = Nothing
+                OnPropertyChanged("Symbol")
             End If
         End Set
     End Property
@@ -498,8 +498,8 @@ Namespace Reporting
         Set(ByVal Value As Decimal)
             If (CObj(Me._laborCostYTD) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not Me._laborCostYTD.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._laborCostYTD) Is Nothing) Then
                 Me._laborCostYTD = Value
-                OnPropertyChanged("LaborCostYTD")
                 _items = Nothing
+                OnPropertyChanged("LaborCostYTD")
             End If
         End Set
     End Property
@@ -512,8 +512,8 @@ Namespace Reporting
         Set(ByVal Value As Decimal)
             If (CObj(Me._prev_LaborCost) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not Me._prev_LaborCost.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._prev_LaborCost) Is Nothing) Then
                 Me._prev_LaborCost = Value
-                OnPropertyChanged("Prev_LaborCost")
                 _items = Nothing
+                OnPropertyChanged("Prev_LaborCost")
             End If
         End Set
     End Property
@@ -526,8 +526,8 @@ Namespace Reporting
         Set(ByVal Value As Decimal)
             If (CObj(Me._cashOverUnderYTD) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not Me._cashOverUnderYTD.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._cashOverUnderYTD) Is Nothing) Then
                 Me._cashOverUnderYTD = Value
-                OnPropertyChanged("CashOverUnderYTD")
                 _items = Nothing
+                OnPropertyChanged("CashOverUnderYTD")
             End If
         End Set
     End Property
@@ -540,8 +540,8 @@ Namespace Reporting
         Set(ByVal Value As Int32)
             If (CObj(Me._monthNo) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not Me._monthNo.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._monthNo) Is Nothing) Then
                 Me._monthNo = Value
-                OnPropertyChanged("MonthNo")
                 _items = Nothing
+                OnPropertyChanged("MonthNo")
             End If
         End Set
     End Property
@@ -554,8 +554,8 @@ Namespace Reporting
         Set(ByVal Value As Decimal)
             If (CObj(Me._breadCost) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not Me._breadCost.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._breadCost) Is Nothing) Then
                 Me._breadCost = Value
-                OnPropertyChanged("BreadCost")
                 _items = Nothing
+                OnPropertyChanged("BreadCost")
             End If
         End Set
     End Property
@@ -568,8 +568,8 @@ Namespace Reporting
         Set(ByVal Value As Decimal)
             If (CObj(Me._foodCost) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not Me._foodCost.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._foodCost) Is Nothing) Then
                 Me._foodCost = Value
-                OnPropertyChanged("FoodCost")
                 _items = Nothing
+                OnPropertyChanged("FoodCost")
             End If
         End Set
     End Property
@@ -582,8 +582,8 @@ Namespace Reporting
         Set(ByVal Value As Decimal)
             If (CObj(Me._sidesCost) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not Me._sidesCost.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._sidesCost) Is Nothing) Then
                 Me._sidesCost = Value
-                OnPropertyChanged("SidesCost")
                 _items = Nothing
+                OnPropertyChanged("SidesCost")
             End If
         End Set
     End Property
@@ -596,8 +596,8 @@ Namespace Reporting
         Set(ByVal Value As Decimal)
             If (CObj(Me._paperCost) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not Me._paperCost.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._paperCost) Is Nothing) Then
                 Me._paperCost = Value
-                OnPropertyChanged("PaperCost")
                 _items = Nothing
+                OnPropertyChanged("PaperCost")
             End If
         End Set
     End Property
@@ -610,8 +610,8 @@ Namespace Reporting
         Set(ByVal Value As Decimal)
             If (CObj(Me._produceCost) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not Me._produceCost.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._produceCost) Is Nothing) Then
                 Me._produceCost = Value
-                OnPropertyChanged("ProduceCost")
                 _items = Nothing
+                OnPropertyChanged("ProduceCost")
             End If
         End Set
     End Property
@@ -624,8 +624,8 @@ Namespace Reporting
         Set(ByVal Value As Decimal)
             If (CObj(Me._beverageCost) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not Me._beverageCost.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._beverageCost) Is Nothing) Then
                 Me._beverageCost = Value
-                OnPropertyChanged("BeverageCost")
                 _items = Nothing
+                OnPropertyChanged("BeverageCost")
             End If
         End Set
     End Property
@@ -638,8 +638,8 @@ Namespace Reporting
         Set(ByVal Value As Decimal)
             If (CObj(Me._cateringCost) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not Me._cateringCost.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._cateringCost) Is Nothing) Then
                 Me._cateringCost = Value
-                OnPropertyChanged("CateringCost")
                 _items = Nothing
+                OnPropertyChanged("CateringCost")
             End If
         End Set
     End Property
@@ -652,8 +652,8 @@ Namespace Reporting
         Set(ByVal Value As Decimal)
             If (CObj(Me._cOGSSales) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not Me._cOGSSales.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._cOGSSales) Is Nothing) Then
                 Me._cOGSSales = Value
-                OnPropertyChanged("COGSSales")
                 _items = Nothing
+                OnPropertyChanged("COGSSales")
             End If
         End Set
     End Property
@@ -666,8 +666,8 @@ Namespace Reporting
         Set(ByVal Value As Decimal)
             If (CObj(Me._adjustedSales) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not Me._adjustedSales.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._adjustedSales) Is Nothing) Then
                 Me._adjustedSales = Value
-                OnPropertyChanged("AdjustedSales")
                 _items = Nothing
+                OnPropertyChanged("AdjustedSales")
             End If
         End Set
     End Property
@@ -680,8 +680,8 @@ Namespace Reporting
         Set(ByVal Value As Decimal)
             If (CObj(Me._previousYearAdjustedSales) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not Me._previousYearAdjustedSales.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._previousYearAdjustedSales) Is Nothing) Then
                 Me._previousYearAdjustedSales = Value
-                OnPropertyChanged("PreviousYearAdjustedSales")
                 _items = Nothing
+                OnPropertyChanged("PreviousYearAdjustedSales")
             End If
         End Set
     End Property
@@ -694,8 +694,8 @@ Namespace Reporting
         Set(ByVal Value As Decimal)
             If (CObj(Me._royaltySales) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not Me._royaltySales.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._royaltySales) Is Nothing) Then
                 Me._royaltySales = Value
-                OnPropertyChanged("RoyaltySales")
                 _items = Nothing
+                OnPropertyChanged("RoyaltySales")
             End If
         End Set
     End Property
@@ -708,8 +708,8 @@ Namespace Reporting
         Set(ByVal Value As Decimal)
             If (CObj(Me._previousYearRoyaltySales) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse (Not CObj(Value) Is Nothing AndAlso Not Me._previousYearRoyaltySales.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._previousYearRoyaltySales) Is Nothing) Then
                 Me._previousYearRoyaltySales = Value
-                OnPropertyChanged("PreviousYearRoyaltySales")
                 _items = Nothing
+                OnPropertyChanged("PreviousYearRoyaltySales")
             End If
         End Set
     End Property
@@ -722,8 +722,8 @@ Namespace Reporting
         Set(ByVal Value As String)
             If (Me._weekNumber Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not Me._weekNumber.Equals(Value)) OrElse (Value Is Nothing AndAlso Not Me._weekNumber Is Nothing) Then
                 Me._weekNumber = Value
-                OnPropertyChanged("WeekNumber")
                 _items = Nothing
+                OnPropertyChanged("WeekNumber")
             End If
         End Set
     End Property

@@ -135,10 +135,10 @@ Namespace Sales
 					Me._country = value
 					' Notifications are raised only for real changes. Setting the same text twice
 					' raises one event, not two.
-					Me.OnPropertyChanged("Country")
 					' Clearing the cache here makes the next read of Items rebuild from the new
 					' field values.
 					Me._items = Nothing
+					Me.OnPropertyChanged("Country")
 				End If
 			End Set
 		End Property
@@ -150,8 +150,8 @@ Namespace Sales
 			Set(ByVal value As String)
 				If (Me._state Is Nothing AndAlso Not value Is Nothing OrElse Not value Is Nothing AndAlso Not Me._state.Equals(value) OrElse value Is Nothing AndAlso Not Me._state Is Nothing) Then
 					Me._state = value
-					Me.OnPropertyChanged("State")
 					Me._items = Nothing
+					Me.OnPropertyChanged("State")
 				End If
 			End Set
 		End Property
@@ -163,8 +163,8 @@ Namespace Sales
 			Set(ByVal value As String)
 				If (Me._area Is Nothing AndAlso Not value Is Nothing OrElse Not value Is Nothing AndAlso Not Me._area.Equals(value) OrElse value Is Nothing AndAlso Not Me._area Is Nothing) Then
 					Me._area = value
-					Me.OnPropertyChanged("Area")
 					Me._items = Nothing
+					Me.OnPropertyChanged("Area")
 				End If
 			End Set
 		End Property
@@ -176,8 +176,8 @@ Namespace Sales
 			Set(ByVal value As String)
 				If (Me._entity Is Nothing AndAlso Not value Is Nothing OrElse Not value Is Nothing AndAlso Not Me._entity.Equals(value) OrElse value Is Nothing AndAlso Not Me._entity Is Nothing) Then
 					Me._entity = value
-					Me.OnPropertyChanged("Entity")
 					Me._items = Nothing
+					Me.OnPropertyChanged("Entity")
 				End If
 			End Set
 		End Property
@@ -189,8 +189,8 @@ Namespace Sales
 			Set(ByVal value As String)
 				If (Me._reportLevel Is Nothing AndAlso Not value Is Nothing OrElse Not value Is Nothing AndAlso Not Me._reportLevel.Equals(value) OrElse value Is Nothing AndAlso Not Me._reportLevel Is Nothing) Then
 					Me._reportLevel = value
-					Me.OnPropertyChanged("ReportLevel")
 					Me._items = Nothing
+					Me.OnPropertyChanged("ReportLevel")
 				End If
 			End Set
 		End Property
@@ -213,8 +213,8 @@ Namespace Sales
 					' The string passed here must match the property name exactly. It is also the
 					' key in Items and the name looked up in PropertyInformation, so renaming a
 					' property means changing all of these together.
-					Me.OnPropertyChanged("Sales")
 					Me._items = Nothing
+					Me.OnPropertyChanged("Sales")
 				End If
 			End Set
 		End Property
@@ -226,8 +226,8 @@ Namespace Sales
 			Set(ByVal value As Decimal)
 				If ((CObj(Me._margin) Is Nothing) AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing) AndAlso Not Me._margin.Equals(value) OrElse (CObj(value) Is Nothing) AndAlso Not CObj(Me._margin) Is Nothing) Then
 					Me._margin = value
-					Me.OnPropertyChanged("Margin")
 					Me._items = Nothing
+					Me.OnPropertyChanged("Margin")
 				End If
 			End Set
 		End Property
@@ -239,8 +239,8 @@ Namespace Sales
 			Set(ByVal value As Decimal)
 				If ((CObj(Me._salesLastYear) Is Nothing) AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing) AndAlso Not Me._salesLastYear.Equals(value) OrElse (CObj(value) Is Nothing) AndAlso Not CObj(Me._salesLastYear) Is Nothing) Then
 					Me._salesLastYear = value
-					Me.OnPropertyChanged("SalesLastYear")
 					Me._items = Nothing
+					Me.OnPropertyChanged("SalesLastYear")
 				End If
 			End Set
 		End Property
@@ -252,8 +252,8 @@ Namespace Sales
 			Set(ByVal value As Decimal)
 				If ((CObj(Me._marginLastYear) Is Nothing) AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing) AndAlso Not Me._marginLastYear.Equals(value) OrElse (CObj(value) Is Nothing) AndAlso Not CObj(Me._marginLastYear) Is Nothing) Then
 					Me._marginLastYear = value
-					Me.OnPropertyChanged("MarginLastYear")
 					Me._items = Nothing
+					Me.OnPropertyChanged("MarginLastYear")
 				End If
 			End Set
 		End Property
@@ -265,8 +265,8 @@ Namespace Sales
 			Set(ByVal value As Decimal)
 				If ((CObj(Me._salesMonthToDate) Is Nothing) AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing) AndAlso Not Me._salesMonthToDate.Equals(value) OrElse (CObj(value) Is Nothing) AndAlso Not CObj(Me._salesMonthToDate) Is Nothing) Then
 					Me._salesMonthToDate = value
-					Me.OnPropertyChanged("SalesMonthToDate")
 					Me._items = Nothing
+					Me.OnPropertyChanged("SalesMonthToDate")
 				End If
 			End Set
 		End Property
@@ -278,8 +278,8 @@ Namespace Sales
 			Set(ByVal value As Decimal)
 				If ((CObj(Me._marginMonthToDate) Is Nothing) AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing) AndAlso Not Me._marginMonthToDate.Equals(value) OrElse (CObj(value) Is Nothing) AndAlso Not CObj(Me._marginMonthToDate) Is Nothing) Then
 					Me._marginMonthToDate = value
-					Me.OnPropertyChanged("MarginMonthToDate")
 					Me._items = Nothing
+					Me.OnPropertyChanged("MarginMonthToDate")
 				End If
 			End Set
 		End Property
@@ -291,8 +291,8 @@ Namespace Sales
 			Set(ByVal value As Decimal)
 				If ((CObj(Me._salesMonthToDateLastYear) Is Nothing) AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing) AndAlso Not Me._salesMonthToDateLastYear.Equals(value) OrElse (CObj(value) Is Nothing) AndAlso Not CObj(Me._salesMonthToDateLastYear) Is Nothing) Then
 					Me._salesMonthToDateLastYear = value
-					Me.OnPropertyChanged("SalesMonthToDateLastYear")
 					Me._items = Nothing
+					Me.OnPropertyChanged("SalesMonthToDateLastYear")
 				End If
 			End Set
 		End Property
@@ -304,8 +304,8 @@ Namespace Sales
 			Set(ByVal value As Decimal)
 				If ((CObj(Me._marginMonthToDateLastYear) Is Nothing) AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing) AndAlso Not Me._marginMonthToDateLastYear.Equals(value) OrElse (CObj(value) Is Nothing) AndAlso Not CObj(Me._marginMonthToDateLastYear) Is Nothing) Then
 					Me._marginMonthToDateLastYear = value
-					Me.OnPropertyChanged("MarginMonthToDateLastYear")
 					Me._items = Nothing
+					Me.OnPropertyChanged("MarginMonthToDateLastYear")
 				End If
 			End Set
 		End Property
@@ -317,8 +317,8 @@ Namespace Sales
 			Set(ByVal value As Decimal)
 				If ((CObj(Me._salesYearToDate) Is Nothing) AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing) AndAlso Not Me._salesYearToDate.Equals(value) OrElse (CObj(value) Is Nothing) AndAlso Not CObj(Me._salesYearToDate) Is Nothing) Then
 					Me._salesYearToDate = value
-					Me.OnPropertyChanged("SalesYearToDate")
 					Me._items = Nothing
+					Me.OnPropertyChanged("SalesYearToDate")
 				End If
 			End Set
 		End Property
@@ -330,8 +330,8 @@ Namespace Sales
 			Set(ByVal value As Decimal)
 				If ((CObj(Me._marginYearToDate) Is Nothing) AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing) AndAlso Not Me._marginYearToDate.Equals(value) OrElse (CObj(value) Is Nothing) AndAlso Not CObj(Me._marginYearToDate) Is Nothing) Then
 					Me._marginYearToDate = value
-					Me.OnPropertyChanged("MarginYearToDate")
 					Me._items = Nothing
+					Me.OnPropertyChanged("MarginYearToDate")
 				End If
 			End Set
 		End Property
@@ -343,8 +343,8 @@ Namespace Sales
 			Set(ByVal value As Decimal)
 				If ((CObj(Me._salesYearToDateLastYear) Is Nothing) AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing) AndAlso Not Me._salesYearToDateLastYear.Equals(value) OrElse (CObj(value) Is Nothing) AndAlso Not CObj(Me._salesYearToDateLastYear) Is Nothing) Then
 					Me._salesYearToDateLastYear = value
-					Me.OnPropertyChanged("SalesYearToDateLastYear")
 					Me._items = Nothing
+					Me.OnPropertyChanged("SalesYearToDateLastYear")
 				End If
 			End Set
 		End Property
@@ -356,8 +356,8 @@ Namespace Sales
 			Set(ByVal value As Decimal)
 				If ((CObj(Me._marginYearToDateLastYear) Is Nothing) AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing) AndAlso Not Me._marginYearToDateLastYear.Equals(value) OrElse (CObj(value) Is Nothing) AndAlso Not CObj(Me._marginYearToDateLastYear) Is Nothing) Then
 					Me._marginYearToDateLastYear = value
-					Me.OnPropertyChanged("MarginYearToDateLastYear")
 					Me._items = Nothing
+					Me.OnPropertyChanged("MarginYearToDateLastYear")
 				End If
 			End Set
 		End Property
@@ -369,8 +369,8 @@ Namespace Sales
 			Set(ByVal value As Decimal)
 				If ((CObj(Me._sales_LikeTotal) Is Nothing) AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing) AndAlso Not Me._sales_LikeTotal.Equals(value) OrElse (CObj(value) Is Nothing) AndAlso Not CObj(Me._sales_LikeTotal) Is Nothing) Then
 					Me._sales_LikeTotal = value
-					Me.OnPropertyChanged("Sales_LikeTotal")
 					Me._items = Nothing
+					Me.OnPropertyChanged("Sales_LikeTotal")
 				End If
 			End Set
 		End Property
@@ -382,8 +382,8 @@ Namespace Sales
 			Set(ByVal value As Decimal)
 				If ((CObj(Me._margin_LikeTotal) Is Nothing) AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing) AndAlso Not Me._margin_LikeTotal.Equals(value) OrElse (CObj(value) Is Nothing) AndAlso Not CObj(Me._margin_LikeTotal) Is Nothing) Then
 					Me._margin_LikeTotal = value
-					Me.OnPropertyChanged("Margin_LikeTotal")
 					Me._items = Nothing
+					Me.OnPropertyChanged("Margin_LikeTotal")
 				End If
 			End Set
 		End Property
@@ -395,8 +395,8 @@ Namespace Sales
 			Set(ByVal value As Decimal)
 				If ((CObj(Me._salesLastYear_LikeTotal) Is Nothing) AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing) AndAlso Not Me._salesLastYear_LikeTotal.Equals(value) OrElse (CObj(value) Is Nothing) AndAlso Not CObj(Me._salesLastYear_LikeTotal) Is Nothing) Then
 					Me._salesLastYear_LikeTotal = value
-					Me.OnPropertyChanged("SalesLastYear_LikeTotal")
 					Me._items = Nothing
+					Me.OnPropertyChanged("SalesLastYear_LikeTotal")
 				End If
 			End Set
 		End Property
@@ -408,8 +408,8 @@ Namespace Sales
 			Set(ByVal value As Decimal)
 				If ((CObj(Me._marginLastYear_LikeTotal) Is Nothing) AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing) AndAlso Not Me._marginLastYear_LikeTotal.Equals(value) OrElse (CObj(value) Is Nothing) AndAlso Not CObj(Me._marginLastYear_LikeTotal) Is Nothing) Then
 					Me._marginLastYear_LikeTotal = value
-					Me.OnPropertyChanged("MarginLastYear_LikeTotal")
 					Me._items = Nothing
+					Me.OnPropertyChanged("MarginLastYear_LikeTotal")
 				End If
 			End Set
 		End Property
@@ -421,8 +421,8 @@ Namespace Sales
 			Set(ByVal value As Decimal)
 				If ((CObj(Me._salesMonthToDate_LikeTotal) Is Nothing) AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing) AndAlso Not Me._salesMonthToDate_LikeTotal.Equals(value) OrElse (CObj(value) Is Nothing) AndAlso Not CObj(Me._salesMonthToDate_LikeTotal) Is Nothing) Then
 					Me._salesMonthToDate_LikeTotal = value
-					Me.OnPropertyChanged("SalesMonthToDate_LikeTotal")
 					Me._items = Nothing
+					Me.OnPropertyChanged("SalesMonthToDate_LikeTotal")
 				End If
 			End Set
 		End Property
@@ -434,8 +434,8 @@ Namespace Sales
 			Set(ByVal value As Decimal)
 				If ((CObj(Me._marginMonthToDate_LikeTotal) Is Nothing) AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing) AndAlso Not Me._marginMonthToDate_LikeTotal.Equals(value) OrElse (CObj(value) Is Nothing) AndAlso Not CObj(Me._marginMonthToDate_LikeTotal) Is Nothing) Then
 					Me._marginMonthToDate_LikeTotal = value
-					Me.OnPropertyChanged("MarginMonthToDate_LikeTotal")
 					Me._items = Nothing
+					Me.OnPropertyChanged("MarginMonthToDate_LikeTotal")
 				End If
 			End Set
 		End Property
@@ -447,8 +447,8 @@ Namespace Sales
 			Set(ByVal value As Decimal)
 				If ((CObj(Me._salesMonthToDateLastYear_LikeTotal) Is Nothing) AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing) AndAlso Not Me._salesMonthToDateLastYear_LikeTotal.Equals(value) OrElse (CObj(value) Is Nothing) AndAlso Not CObj(Me._salesMonthToDateLastYear_LikeTotal) Is Nothing) Then
 					Me._salesMonthToDateLastYear_LikeTotal = value
-					Me.OnPropertyChanged("SalesMonthToDateLastYear_LikeTotal")
 					Me._items = Nothing
+					Me.OnPropertyChanged("SalesMonthToDateLastYear_LikeTotal")
 				End If
 			End Set
 		End Property
@@ -460,8 +460,8 @@ Namespace Sales
 			Set(ByVal value As Decimal)
 				If ((CObj(Me._marginMonthToDateLastYear_LikeTotal) Is Nothing) AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing) AndAlso Not Me._marginMonthToDateLastYear_LikeTotal.Equals(value) OrElse (CObj(value) Is Nothing) AndAlso Not CObj(Me._marginMonthToDateLastYear_LikeTotal) Is Nothing) Then
 					Me._marginMonthToDateLastYear_LikeTotal = value
-					Me.OnPropertyChanged("MarginMonthToDateLastYear_LikeTotal")
 					Me._items = Nothing
+					Me.OnPropertyChanged("MarginMonthToDateLastYear_LikeTotal")
 				End If
 			End Set
 		End Property
@@ -473,8 +473,8 @@ Namespace Sales
 			Set(ByVal value As Decimal)
 				If ((CObj(Me._salesYearToDate_LikeTotal) Is Nothing) AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing) AndAlso Not Me._salesYearToDate_LikeTotal.Equals(value) OrElse (CObj(value) Is Nothing) AndAlso Not CObj(Me._salesYearToDate_LikeTotal) Is Nothing) Then
 					Me._salesYearToDate_LikeTotal = value
-					Me.OnPropertyChanged("SalesYearToDate_LikeTotal")
 					Me._items = Nothing
+					Me.OnPropertyChanged("SalesYearToDate_LikeTotal")
 				End If
 			End Set
 		End Property
@@ -486,8 +486,8 @@ Namespace Sales
 			Set(ByVal value As Decimal)
 				If ((CObj(Me._marginYearToDate_LikeTotal) Is Nothing) AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing) AndAlso Not Me._marginYearToDate_LikeTotal.Equals(value) OrElse (CObj(value) Is Nothing) AndAlso Not CObj(Me._marginYearToDate_LikeTotal) Is Nothing) Then
 					Me._marginYearToDate_LikeTotal = value
-					Me.OnPropertyChanged("MarginYearToDate_LikeTotal")
 					Me._items = Nothing
+					Me.OnPropertyChanged("MarginYearToDate_LikeTotal")
 				End If
 			End Set
 		End Property
@@ -499,8 +499,8 @@ Namespace Sales
 			Set(ByVal value As Decimal)
 				If ((CObj(Me._salesYearToDateLastYear_LikeTotal) Is Nothing) AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing) AndAlso Not Me._salesYearToDateLastYear_LikeTotal.Equals(value) OrElse (CObj(value) Is Nothing) AndAlso Not CObj(Me._salesYearToDateLastYear_LikeTotal) Is Nothing) Then
 					Me._salesYearToDateLastYear_LikeTotal = value
-					Me.OnPropertyChanged("SalesYearToDateLastYear_LikeTotal")
 					Me._items = Nothing
+					Me.OnPropertyChanged("SalesYearToDateLastYear_LikeTotal")
 				End If
 			End Set
 		End Property
@@ -512,8 +512,8 @@ Namespace Sales
 			Set(ByVal value As Decimal)
 				If ((CObj(Me._marginYearToDateLastYear_LikeTotal) Is Nothing) AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing) AndAlso Not Me._marginYearToDateLastYear_LikeTotal.Equals(value) OrElse (CObj(value) Is Nothing) AndAlso Not CObj(Me._marginYearToDateLastYear_LikeTotal) Is Nothing) Then
 					Me._marginYearToDateLastYear_LikeTotal = value
-					Me.OnPropertyChanged("MarginYearToDateLastYear_LikeTotal")
 					Me._items = Nothing
+					Me.OnPropertyChanged("MarginYearToDateLastYear_LikeTotal")
 				End If
 			End Set
 		End Property

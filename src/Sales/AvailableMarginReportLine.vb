@@ -107,11 +107,11 @@ Public Class AvailableMarginReportLine
             ' "North" counts as a change. Setting the same text raises nothing.
             If _country Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _country.Equals(value) OrElse value Is Nothing AndAlso _country IsNot Nothing) Then
                 _country = value
-                ' The event fires before the cache is cleared. A handler that reads Items during
-                ' this call still gets the snapshot holding the old value.
-                OnPropertyChanged("Country")
+                ' The cache is cleared before the event fires, so a handler that reads Items during
+                ' this call gets the new value.
                 ' Without this reset Items would keep returning the values from before the change.
                 _items = Nothing
+                OnPropertyChanged("Country")
             End If
         End Set
     End Property
@@ -123,8 +123,8 @@ Public Class AvailableMarginReportLine
         Set(value As String)
             If _state Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _state.Equals(value) OrElse value Is Nothing AndAlso _state IsNot Nothing) Then
                 _state = value
-                OnPropertyChanged("State")
                 _items = Nothing
+                OnPropertyChanged("State")
             End If
         End Set
     End Property
@@ -136,8 +136,8 @@ Public Class AvailableMarginReportLine
         Set(value As String)
             If _area Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _area.Equals(value) OrElse value Is Nothing AndAlso _area IsNot Nothing) Then
                 _area = value
-                OnPropertyChanged("Area")
                 _items = Nothing
+                OnPropertyChanged("Area")
             End If
         End Set
     End Property
@@ -149,8 +149,8 @@ Public Class AvailableMarginReportLine
         Set(value As String)
             If _entity Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _entity.Equals(value) OrElse value Is Nothing AndAlso _entity IsNot Nothing) Then
                 _entity = value
-                OnPropertyChanged("Entity")
                 _items = Nothing
+                OnPropertyChanged("Entity")
             End If
         End Set
     End Property
@@ -162,8 +162,8 @@ Public Class AvailableMarginReportLine
         Set(value As String)
             If _reportLevel Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _reportLevel.Equals(value) OrElse value Is Nothing AndAlso _reportLevel IsNot Nothing) Then
                 _reportLevel = value
-                OnPropertyChanged("ReportLevel")
                 _items = Nothing
+                OnPropertyChanged("ReportLevel")
             End If
         End Set
     End Property
@@ -178,8 +178,8 @@ Public Class AvailableMarginReportLine
             ' does. The other Decimal setters below follow the same rule.
             If CObj(_sales) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _sales.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_sales) IsNot Nothing) Then
                 _sales = value
-                OnPropertyChanged("Sales")
                 _items = Nothing
+                OnPropertyChanged("Sales")
             End If
         End Set
     End Property
@@ -191,8 +191,8 @@ Public Class AvailableMarginReportLine
         Set(value As Decimal)
             If CObj(_margin) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _margin.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_margin) IsNot Nothing) Then
                 _margin = value
-                OnPropertyChanged("Margin")
                 _items = Nothing
+                OnPropertyChanged("Margin")
             End If
         End Set
     End Property
@@ -204,8 +204,8 @@ Public Class AvailableMarginReportLine
         Set(value As Decimal)
             If CObj(_salesLastYear) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _salesLastYear.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_salesLastYear) IsNot Nothing) Then
                 _salesLastYear = value
-                OnPropertyChanged("SalesLastYear")
                 _items = Nothing
+                OnPropertyChanged("SalesLastYear")
             End If
         End Set
     End Property
@@ -217,8 +217,8 @@ Public Class AvailableMarginReportLine
         Set(value As Decimal)
             If CObj(_marginLastYear) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _marginLastYear.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_marginLastYear) IsNot Nothing) Then
                 _marginLastYear = value
-                OnPropertyChanged("MarginLastYear")
                 _items = Nothing
+                OnPropertyChanged("MarginLastYear")
             End If
         End Set
     End Property
@@ -230,8 +230,8 @@ Public Class AvailableMarginReportLine
         Set(value As Decimal)
             If CObj(_salesMonthToDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _salesMonthToDate.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_salesMonthToDate) IsNot Nothing) Then
                 _salesMonthToDate = value
-                OnPropertyChanged("SalesMonthToDate")
                 _items = Nothing
+                OnPropertyChanged("SalesMonthToDate")
             End If
         End Set
     End Property
@@ -243,8 +243,8 @@ Public Class AvailableMarginReportLine
         Set(value As Decimal)
             If CObj(_marginMonthToDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _marginMonthToDate.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_marginMonthToDate) IsNot Nothing) Then
                 _marginMonthToDate = value
-                OnPropertyChanged("MarginMonthToDate")
                 _items = Nothing
+                OnPropertyChanged("MarginMonthToDate")
             End If
         End Set
     End Property
@@ -256,8 +256,8 @@ Public Class AvailableMarginReportLine
         Set(value As Decimal)
             If CObj(_salesMonthToDateLastYear) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _salesMonthToDateLastYear.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_salesMonthToDateLastYear) IsNot Nothing) Then
                 _salesMonthToDateLastYear = value
-                OnPropertyChanged("SalesMonthToDateLastYear")
                 _items = Nothing
+                OnPropertyChanged("SalesMonthToDateLastYear")
             End If
         End Set
     End Property
@@ -269,8 +269,8 @@ Public Class AvailableMarginReportLine
         Set(value As Decimal)
             If CObj(_marginMonthToDateLastYear) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _marginMonthToDateLastYear.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_marginMonthToDateLastYear) IsNot Nothing) Then
                 _marginMonthToDateLastYear = value
-                OnPropertyChanged("MarginMonthToDateLastYear")
                 _items = Nothing
+                OnPropertyChanged("MarginMonthToDateLastYear")
             End If
         End Set
     End Property
@@ -282,8 +282,8 @@ Public Class AvailableMarginReportLine
         Set(value As Decimal)
             If CObj(_salesYearToDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _salesYearToDate.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_salesYearToDate) IsNot Nothing) Then
                 _salesYearToDate = value
-                OnPropertyChanged("SalesYearToDate")
                 _items = Nothing
+                OnPropertyChanged("SalesYearToDate")
             End If
         End Set
     End Property
@@ -295,8 +295,8 @@ Public Class AvailableMarginReportLine
         Set(value As Decimal)
             If CObj(_marginYearToDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _marginYearToDate.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_marginYearToDate) IsNot Nothing) Then
                 _marginYearToDate = value
-                OnPropertyChanged("MarginYearToDate")
                 _items = Nothing
+                OnPropertyChanged("MarginYearToDate")
             End If
         End Set
     End Property
@@ -308,8 +308,8 @@ Public Class AvailableMarginReportLine
         Set(value As Decimal)
             If CObj(_salesYearToDateLastYear) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _salesYearToDateLastYear.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_salesYearToDateLastYear) IsNot Nothing) Then
                 _salesYearToDateLastYear = value
-                OnPropertyChanged("SalesYearToDateLastYear")
                 _items = Nothing
+                OnPropertyChanged("SalesYearToDateLastYear")
             End If
         End Set
     End Property
@@ -321,8 +321,8 @@ Public Class AvailableMarginReportLine
         Set(value As Decimal)
             If CObj(_marginYearToDateLastYear) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _marginYearToDateLastYear.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_marginYearToDateLastYear) IsNot Nothing) Then
                 _marginYearToDateLastYear = value
-                OnPropertyChanged("MarginYearToDateLastYear")
                 _items = Nothing
+                OnPropertyChanged("MarginYearToDateLastYear")
             End If
         End Set
     End Property
@@ -334,8 +334,8 @@ Public Class AvailableMarginReportLine
         Set(value As Decimal)
             If CObj(_sales_LikeTotal) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _sales_LikeTotal.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_sales_LikeTotal) IsNot Nothing) Then
                 _sales_LikeTotal = value
-                OnPropertyChanged("Sales_LikeTotal")
                 _items = Nothing
+                OnPropertyChanged("Sales_LikeTotal")
             End If
         End Set
     End Property
@@ -347,8 +347,8 @@ Public Class AvailableMarginReportLine
         Set(value As Decimal)
             If CObj(_margin_LikeTotal) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _margin_LikeTotal.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_margin_LikeTotal) IsNot Nothing) Then
                 _margin_LikeTotal = value
-                OnPropertyChanged("Margin_LikeTotal")
                 _items = Nothing
+                OnPropertyChanged("Margin_LikeTotal")
             End If
         End Set
     End Property
@@ -360,8 +360,8 @@ Public Class AvailableMarginReportLine
         Set(value As Decimal)
             If CObj(_salesLastYear_LikeTotal) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _salesLastYear_LikeTotal.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_salesLastYear_LikeTotal) IsNot Nothing) Then
                 _salesLastYear_LikeTotal = value
-                OnPropertyChanged("SalesLastYear_LikeTotal")
                 _items = Nothing
+                OnPropertyChanged("SalesLastYear_LikeTotal")
             End If
         End Set
     End Property
@@ -373,8 +373,8 @@ Public Class AvailableMarginReportLine
         Set(value As Decimal)
             If CObj(_marginLastYear_LikeTotal) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _marginLastYear_LikeTotal.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_marginLastYear_LikeTotal) IsNot Nothing) Then
                 _marginLastYear_LikeTotal = value
-                OnPropertyChanged("MarginLastYear_LikeTotal")
                 _items = Nothing
+                OnPropertyChanged("MarginLastYear_LikeTotal")
             End If
         End Set
     End Property
@@ -386,8 +386,8 @@ Public Class AvailableMarginReportLine
         Set(value As Decimal)
             If CObj(_salesMonthToDate_LikeTotal) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _salesMonthToDate_LikeTotal.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_salesMonthToDate_LikeTotal) IsNot Nothing) Then
                 _salesMonthToDate_LikeTotal = value
-                OnPropertyChanged("SalesMonthToDate_LikeTotal")
                 _items = Nothing
+                OnPropertyChanged("SalesMonthToDate_LikeTotal")
             End If
         End Set
     End Property
@@ -399,8 +399,8 @@ Public Class AvailableMarginReportLine
         Set(value As Decimal)
             If CObj(_marginMonthToDate_LikeTotal) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _marginMonthToDate_LikeTotal.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_marginMonthToDate_LikeTotal) IsNot Nothing) Then
                 _marginMonthToDate_LikeTotal = value
-                OnPropertyChanged("MarginMonthToDate_LikeTotal")
                 _items = Nothing
+                OnPropertyChanged("MarginMonthToDate_LikeTotal")
             End If
         End Set
     End Property
@@ -412,8 +412,8 @@ Public Class AvailableMarginReportLine
         Set(value As Decimal)
             If CObj(_salesMonthToDateLastYear_LikeTotal) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _salesMonthToDateLastYear_LikeTotal.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_salesMonthToDateLastYear_LikeTotal) IsNot Nothing) Then
                 _salesMonthToDateLastYear_LikeTotal = value
-                OnPropertyChanged("SalesMonthToDateLastYear_LikeTotal")
                 _items = Nothing
+                OnPropertyChanged("SalesMonthToDateLastYear_LikeTotal")
             End If
         End Set
     End Property
@@ -425,8 +425,8 @@ Public Class AvailableMarginReportLine
         Set(value As Decimal)
             If CObj(_marginMonthToDateLastYear_LikeTotal) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _marginMonthToDateLastYear_LikeTotal.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_marginMonthToDateLastYear_LikeTotal) IsNot Nothing) Then
                 _marginMonthToDateLastYear_LikeTotal = value
-                OnPropertyChanged("MarginMonthToDateLastYear_LikeTotal")
                 _items = Nothing
+                OnPropertyChanged("MarginMonthToDateLastYear_LikeTotal")
             End If
         End Set
     End Property
@@ -438,8 +438,8 @@ Public Class AvailableMarginReportLine
         Set(value As Decimal)
             If CObj(_salesYearToDate_LikeTotal) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _salesYearToDate_LikeTotal.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_salesYearToDate_LikeTotal) IsNot Nothing) Then
                 _salesYearToDate_LikeTotal = value
-                OnPropertyChanged("SalesYearToDate_LikeTotal")
                 _items = Nothing
+                OnPropertyChanged("SalesYearToDate_LikeTotal")
             End If
         End Set
     End Property
@@ -451,8 +451,8 @@ Public Class AvailableMarginReportLine
         Set(value As Decimal)
             If CObj(_marginYearToDate_LikeTotal) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _marginYearToDate_LikeTotal.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_marginYearToDate_LikeTotal) IsNot Nothing) Then
                 _marginYearToDate_LikeTotal = value
-                OnPropertyChanged("MarginYearToDate_LikeTotal")
                 _items = Nothing
+                OnPropertyChanged("MarginYearToDate_LikeTotal")
             End If
         End Set
     End Property
@@ -464,8 +464,8 @@ Public Class AvailableMarginReportLine
         Set(value As Decimal)
             If CObj(_salesYearToDateLastYear_LikeTotal) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _salesYearToDateLastYear_LikeTotal.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_salesYearToDateLastYear_LikeTotal) IsNot Nothing) Then
                 _salesYearToDateLastYear_LikeTotal = value
-                OnPropertyChanged("SalesYearToDateLastYear_LikeTotal")
                 _items = Nothing
+                OnPropertyChanged("SalesYearToDateLastYear_LikeTotal")
             End If
         End Set
     End Property
@@ -477,8 +477,8 @@ Public Class AvailableMarginReportLine
         Set(value As Decimal)
             If CObj(_marginYearToDateLastYear_LikeTotal) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _marginYearToDateLastYear_LikeTotal.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_marginYearToDateLastYear_LikeTotal) IsNot Nothing) Then
                 _marginYearToDateLastYear_LikeTotal = value
-                OnPropertyChanged("MarginYearToDateLastYear_LikeTotal")
                 _items = Nothing
+                OnPropertyChanged("MarginYearToDateLastYear_LikeTotal")
             End If
         End Set
     End Property

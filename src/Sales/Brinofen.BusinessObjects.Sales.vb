@@ -69,8 +69,8 @@ Public Class FoodOpportunity
                 ' Only a real change raises a notice and clears the cached Items dictionary, so
                 ' setting the same value again does nothing.
                 _productName = Value
-                OnPropertyChanged("ProductName")
                 _items = Nothing
+                OnPropertyChanged("ProductName")
             End If
         End Set
     End Property
@@ -86,10 +86,10 @@ Public Class FoodOpportunity
                (Not CObj(Value) Is Nothing AndAlso Not _salesItemQuantity.Equals(Value)) OrElse _
                (CObj(Value) Is Nothing AndAlso Not CObj(_salesItemQuantity) Is Nothing) Then
                 _salesItemQuantity = Value
-                OnPropertyChanged("SalesItemQuantity")
                 ' Every setter clears the cache so the next read of Items rebuilds it from the
                 ' current field values.
                 _items = Nothing
+                OnPropertyChanged("SalesItemQuantity")
             End If
         End Set
 	End Property
@@ -105,8 +105,8 @@ Public Class FoodOpportunity
                (Not CObj(Value) Is Nothing AndAlso Not _netItemSales.Equals(Value)) OrElse _
                (CObj(Value) Is Nothing AndAlso Not CObj(_netItemSales) Is Nothing) Then
                 _netItemSales = Value
-                OnPropertyChanged("NetItemSales")
                 _items = Nothing
+                OnPropertyChanged("NetItemSales")
             End If
         End Set
 	End Property
@@ -122,8 +122,8 @@ Public Class FoodOpportunity
                (Not CObj(Value) Is Nothing AndAlso Not _grossItemSales.Equals(Value)) OrElse _
                (CObj(Value) Is Nothing AndAlso Not CObj(_grossItemSales) Is Nothing) Then
                 _grossItemSales = Value
-                OnPropertyChanged("GrossItemSales")
                 _items = Nothing
+                OnPropertyChanged("GrossItemSales")
             End If
         End Set
 	End Property
@@ -139,8 +139,8 @@ Public Class FoodOpportunity
                (Not CObj(Value) Is Nothing AndAlso Not _isSales.Equals(Value)) OrElse _
                (CObj(Value) Is Nothing AndAlso Not CObj(_isSales) Is Nothing) Then
                 _isSales = Value
-                OnPropertyChanged("IsSales")
                 _items = Nothing
+                OnPropertyChanged("IsSales")
             End If
         End Set
 	End Property
@@ -156,8 +156,8 @@ Public Class FoodOpportunity
                (Not CObj(Value) Is Nothing AndAlso Not _markoutUnits.Equals(Value)) OrElse _
                (CObj(Value) Is Nothing AndAlso Not CObj(_markoutUnits) Is Nothing) Then
                 _markoutUnits = Value
-                OnPropertyChanged("MarkoutUnits")
                 _items = Nothing
+                OnPropertyChanged("MarkoutUnits")
             End If
         End Set
 	End Property
@@ -173,8 +173,8 @@ Public Class FoodOpportunity
                (Not CObj(Value) Is Nothing AndAlso Not _markoutDays.Equals(Value)) OrElse _
                (CObj(Value) Is Nothing AndAlso Not CObj(_markoutDays) Is Nothing) Then
                 _markoutDays = Value
-                OnPropertyChanged("MarkoutDays")
                 _items = Nothing
+                OnPropertyChanged("MarkoutDays")
             End If
         End Set
 	End Property

@@ -599,12 +599,12 @@ Namespace Sales
                 ' notification and keeps the cached Items.
                 If (_entityName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _entityName.Equals(value)) OrElse (value Is Nothing AndAlso _entityName IsNot Nothing)) Then
                     _entityName = value
-                    OnPropertyChanged("EntityName")
                     ' Items holds a snapshot of the field values taken when it was first read.
                     ' Clearing it here makes the next read rebuild the snapshot with the new
                     ' value. Any new setter needs this line too, or Items will keep reporting the
                     ' old value.
                     _items = Nothing
+                    OnPropertyChanged("EntityName")
                 End If
             End Set
         End Property
@@ -620,8 +620,8 @@ Namespace Sales
                 ' below.
                 If (CObj(_liveLinkLastSale) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _liveLinkLastSale.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_liveLinkLastSale) IsNot Nothing)) Then
                     _liveLinkLastSale = value
-                    OnPropertyChanged("LiveLinkLastSale")
                     _items = Nothing
+                    OnPropertyChanged("LiveLinkLastSale")
                 End If
             End Set
         End Property
@@ -635,8 +635,8 @@ Namespace Sales
                 ' exactly, because listeners match on it.
                 If (CObj(_wTDGrossSales) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _wTDGrossSales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_wTDGrossSales) IsNot Nothing)) Then
                     _wTDGrossSales = value
-                    OnPropertyChanged("WTDGrossSales")
                     _items = Nothing
+                    OnPropertyChanged("WTDGrossSales")
                 End If
             End Set
         End Property
@@ -648,8 +648,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(_wTDNetSales) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _wTDNetSales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_wTDNetSales) IsNot Nothing)) Then
                     _wTDNetSales = value
-                    OnPropertyChanged("WTDNetSales")
                     _items = Nothing
+                    OnPropertyChanged("WTDNetSales")
                 End If
             End Set
         End Property
@@ -661,8 +661,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(_wTDTarget) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _wTDTarget.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_wTDTarget) IsNot Nothing)) Then
                     _wTDTarget = value
-                    OnPropertyChanged("WTDTarget")
                     _items = Nothing
+                    OnPropertyChanged("WTDTarget")
                 End If
             End Set
         End Property
@@ -674,8 +674,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(_yTDGrossSales) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _yTDGrossSales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_yTDGrossSales) IsNot Nothing)) Then
                     _yTDGrossSales = value
-                    OnPropertyChanged("YTDGrossSales")
                     _items = Nothing
+                    OnPropertyChanged("YTDGrossSales")
                 End If
             End Set
         End Property
@@ -687,8 +687,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(_yTDNetSales) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _yTDNetSales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_yTDNetSales) IsNot Nothing)) Then
                     _yTDNetSales = value
-                    OnPropertyChanged("YTDNetSales")
                     _items = Nothing
+                    OnPropertyChanged("YTDNetSales")
                 End If
             End Set
         End Property
@@ -700,8 +700,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(_yTDTarget) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _yTDTarget.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_yTDTarget) IsNot Nothing)) Then
                     _yTDTarget = value
-                    OnPropertyChanged("YTDTarget")
                     _items = Nothing
+                    OnPropertyChanged("YTDTarget")
                 End If
             End Set
         End Property
@@ -713,8 +713,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(_lYWTDGrossSales) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _lYWTDGrossSales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_lYWTDGrossSales) IsNot Nothing)) Then
                     _lYWTDGrossSales = value
-                    OnPropertyChanged("LYWTDGrossSales")
                     _items = Nothing
+                    OnPropertyChanged("LYWTDGrossSales")
                 End If
             End Set
         End Property
@@ -726,8 +726,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(_lYWTDNetSales) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _lYWTDNetSales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_lYWTDNetSales) IsNot Nothing)) Then
                     _lYWTDNetSales = value
-                    OnPropertyChanged("LYWTDNetSales")
                     _items = Nothing
+                    OnPropertyChanged("LYWTDNetSales")
                 End If
             End Set
         End Property
@@ -739,8 +739,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(_lYWTDTarget) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _lYWTDTarget.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_lYWTDTarget) IsNot Nothing)) Then
                     _lYWTDTarget = value
-                    OnPropertyChanged("LYWTDTarget")
                     _items = Nothing
+                    OnPropertyChanged("LYWTDTarget")
                 End If
             End Set
         End Property
@@ -752,8 +752,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(_lYYTDGrossSales) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _lYYTDGrossSales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_lYYTDGrossSales) IsNot Nothing)) Then
                     _lYYTDGrossSales = value
-                    OnPropertyChanged("LYYTDGrossSales")
                     _items = Nothing
+                    OnPropertyChanged("LYYTDGrossSales")
                 End If
             End Set
         End Property
@@ -765,8 +765,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(_lYYTDNetSales) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _lYYTDNetSales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_lYYTDNetSales) IsNot Nothing)) Then
                     _lYYTDNetSales = value
-                    OnPropertyChanged("LYYTDNetSales")
                     _items = Nothing
+                    OnPropertyChanged("LYYTDNetSales")
                 End If
             End Set
         End Property
@@ -778,8 +778,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(_lYYTDTarget) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _lYYTDTarget.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_lYYTDTarget) IsNot Nothing)) Then
                     _lYYTDTarget = value
-                    OnPropertyChanged("LYYTDTarget")
                     _items = Nothing
+                    OnPropertyChanged("LYYTDTarget")
                 End If
             End Set
         End Property
@@ -791,8 +791,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(_labourCost) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _labourCost.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_labourCost) IsNot Nothing)) Then
                     _labourCost = value
-                    OnPropertyChanged("LabourCost")
                     _items = Nothing
+                    OnPropertyChanged("LabourCost")
                 End If
             End Set
         End Property
@@ -804,8 +804,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(_labourCostLW) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _labourCostLW.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_labourCostLW) IsNot Nothing)) Then
                     _labourCostLW = value
-                    OnPropertyChanged("LabourCostLW")
                     _items = Nothing
+                    OnPropertyChanged("LabourCostLW")
                 End If
             End Set
         End Property
@@ -817,8 +817,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(_labourCostLY) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _labourCostLY.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_labourCostLY) IsNot Nothing)) Then
                     _labourCostLY = value
-                    OnPropertyChanged("LabourCostLY")
                     _items = Nothing
+                    OnPropertyChanged("LabourCostLY")
                 End If
             End Set
         End Property
@@ -830,8 +830,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(_grossSales) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _grossSales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_grossSales) IsNot Nothing)) Then
                     _grossSales = value
-                    OnPropertyChanged("GrossSales")
                     _items = Nothing
+                    OnPropertyChanged("GrossSales")
                 End If
             End Set
         End Property
@@ -843,8 +843,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(_netSales) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _netSales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_netSales) IsNot Nothing)) Then
                     _netSales = value
-                    OnPropertyChanged("NetSales")
                     _items = Nothing
+                    OnPropertyChanged("NetSales")
                 End If
             End Set
         End Property
@@ -856,8 +856,8 @@ Namespace Sales
             Set(ByVal value As Integer)
                 If (CObj(_transactions) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _transactions.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactions) IsNot Nothing)) Then
                     _transactions = value
-                    OnPropertyChanged("Transactions")
                     _items = Nothing
+                    OnPropertyChanged("Transactions")
                 End If
             End Set
         End Property
@@ -869,8 +869,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(_averageTicket) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _averageTicket.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_averageTicket) IsNot Nothing)) Then
                     _averageTicket = value
-                    OnPropertyChanged("AverageTicket")
                     _items = Nothing
+                    OnPropertyChanged("AverageTicket")
                 End If
             End Set
         End Property
@@ -882,8 +882,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(_averageTicketNet) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _averageTicketNet.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_averageTicketNet) IsNot Nothing)) Then
                     _averageTicketNet = value
-                    OnPropertyChanged("AverageTicketNet")
                     _items = Nothing
+                    OnPropertyChanged("AverageTicketNet")
                 End If
             End Set
         End Property
@@ -895,8 +895,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(_grossSalesLW) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _grossSalesLW.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_grossSalesLW) IsNot Nothing)) Then
                     _grossSalesLW = value
-                    OnPropertyChanged("GrossSalesLW")
                     _items = Nothing
+                    OnPropertyChanged("GrossSalesLW")
                 End If
             End Set
         End Property
@@ -908,8 +908,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(_grossSalesLY) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _grossSalesLY.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_grossSalesLY) IsNot Nothing)) Then
                     _grossSalesLY = value
-                    OnPropertyChanged("GrossSalesLY")
                     _items = Nothing
+                    OnPropertyChanged("GrossSalesLY")
                 End If
             End Set
         End Property
@@ -921,8 +921,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(_netSalesLW) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _netSalesLW.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_netSalesLW) IsNot Nothing)) Then
                     _netSalesLW = value
-                    OnPropertyChanged("NetSalesLW")
                     _items = Nothing
+                    OnPropertyChanged("NetSalesLW")
                 End If
             End Set
         End Property
@@ -934,8 +934,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(_netSalesLY) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _netSalesLY.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_netSalesLY) IsNot Nothing)) Then
                     _netSalesLY = value
-                    OnPropertyChanged("NetSalesLY")
                     _items = Nothing
+                    OnPropertyChanged("NetSalesLY")
                 End If
             End Set
         End Property
@@ -947,8 +947,8 @@ Namespace Sales
             Set(ByVal value As Integer)
                 If (CObj(_transactionsLW) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _transactionsLW.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionsLW) IsNot Nothing)) Then
                     _transactionsLW = value
-                    OnPropertyChanged("TransactionsLW")
                     _items = Nothing
+                    OnPropertyChanged("TransactionsLW")
                 End If
             End Set
         End Property
@@ -960,8 +960,8 @@ Namespace Sales
             Set(ByVal value As Integer)
                 If (CObj(_transactionsLY) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _transactionsLY.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionsLY) IsNot Nothing)) Then
                     _transactionsLY = value
-                    OnPropertyChanged("TransactionsLY")
                     _items = Nothing
+                    OnPropertyChanged("TransactionsLY")
                 End If
             End Set
         End Property
@@ -973,8 +973,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(_averageTicketLW) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _averageTicketLW.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_averageTicketLW) IsNot Nothing)) Then
                     _averageTicketLW = value
-                    OnPropertyChanged("AverageTicketLW")
                     _items = Nothing
+                    OnPropertyChanged("AverageTicketLW")
                 End If
             End Set
         End Property
@@ -986,8 +986,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(_averageTicketLY) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _averageTicketLY.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_averageTicketLY) IsNot Nothing)) Then
                     _averageTicketLY = value
-                    OnPropertyChanged("AverageTicketLY")
                     _items = Nothing
+                    OnPropertyChanged("AverageTicketLY")
                 End If
             End Set
         End Property
@@ -999,8 +999,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(_averageTicketNetLW) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _averageTicketNetLW.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_averageTicketNetLW) IsNot Nothing)) Then
                     _averageTicketNetLW = value
-                    OnPropertyChanged("AverageTicketNetLW")
                     _items = Nothing
+                    OnPropertyChanged("AverageTicketNetLW")
                 End If
             End Set
         End Property
@@ -1012,8 +1012,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(_averageTicketNetLY) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _averageTicketNetLY.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_averageTicketNetLY) IsNot Nothing)) Then
                     _averageTicketNetLY = value
-                    OnPropertyChanged("AverageTicketNetLY")
                     _items = Nothing
+                    OnPropertyChanged("AverageTicketNetLY")
                 End If
             End Set
         End Property
@@ -1025,8 +1025,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(_cashOverUnder) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _cashOverUnder.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_cashOverUnder) IsNot Nothing)) Then
                     _cashOverUnder = value
-                    OnPropertyChanged("CashOverUnder")
                     _items = Nothing
+                    OnPropertyChanged("CashOverUnder")
                 End If
             End Set
         End Property
@@ -1038,8 +1038,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(_cashOverUnderLW) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _cashOverUnderLW.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_cashOverUnderLW) IsNot Nothing)) Then
                     _cashOverUnderLW = value
-                    OnPropertyChanged("CashOverUnderLW")
                     _items = Nothing
+                    OnPropertyChanged("CashOverUnderLW")
                 End If
             End Set
         End Property
@@ -1051,8 +1051,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(_cashOverUnderLY) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _cashOverUnderLY.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_cashOverUnderLY) IsNot Nothing)) Then
                     _cashOverUnderLY = value
-                    OnPropertyChanged("CashOverUnderLY")
                     _items = Nothing
+                    OnPropertyChanged("CashOverUnderLY")
                 End If
             End Set
         End Property
@@ -1064,8 +1064,8 @@ Namespace Sales
             Set(ByVal value As Integer)
                 If (CObj(_periodNo) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _periodNo.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_periodNo) IsNot Nothing)) Then
                     _periodNo = value
-                    OnPropertyChanged("PeriodNo")
                     _items = Nothing
+                    OnPropertyChanged("PeriodNo")
                 End If
             End Set
         End Property
@@ -1077,8 +1077,8 @@ Namespace Sales
             Set(ByVal value As DateTime)
                 If (CObj(_reportDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _reportDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_reportDate) IsNot Nothing)) Then
                     _reportDate = value
-                    OnPropertyChanged("ReportDate")
                     _items = Nothing
+                    OnPropertyChanged("ReportDate")
                 End If
             End Set
         End Property

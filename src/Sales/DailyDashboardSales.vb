@@ -237,10 +237,10 @@ Namespace Sales
                     value IsNot Nothing AndAlso Not _rowHeading.Equals(value) OrElse _
                     value Is Nothing AndAlso _rowHeading IsNot Nothing Then
                     _rowHeading = value
-                    OnPropertyChanged("RowHeading")
-                    ' The cache is cleared only after OnPropertyChanged returns, so reading Items
-                    ' from within that call still gives the snapshot from before this change.
+                    ' The cache is cleared before OnPropertyChanged, so reading Items from within
+                    ' that call gives the new value.
                     _items = Nothing
+                    OnPropertyChanged("RowHeading")
                 End If
             End Set
         End Property
@@ -260,8 +260,8 @@ Namespace Sales
                     CObj(value) IsNot Nothing AndAlso Not _grossSales.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_grossSales) IsNot Nothing Then
                     _grossSales = value
-                    OnPropertyChanged("GrossSales")
                     _items = Nothing
+                    OnPropertyChanged("GrossSales")
                 End If
             End Set
         End Property
@@ -277,8 +277,8 @@ Namespace Sales
                     CObj(value) IsNot Nothing AndAlso Not _netSales.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_netSales) IsNot Nothing Then
                     _netSales = value
-                    OnPropertyChanged("NetSales")
                     _items = Nothing
+                    OnPropertyChanged("NetSales")
                 End If
             End Set
         End Property
@@ -294,8 +294,8 @@ Namespace Sales
                     CObj(value) IsNot Nothing AndAlso Not _budget.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_budget) IsNot Nothing Then
                     _budget = value
-                    OnPropertyChanged("Budget")
                     _items = Nothing
+                    OnPropertyChanged("Budget")
                 End If
             End Set
         End Property
@@ -311,8 +311,8 @@ Namespace Sales
                     CObj(value) IsNot Nothing AndAlso Not _salesLW.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_salesLW) IsNot Nothing Then
                     _salesLW = value
-                    OnPropertyChanged("SalesLW")
                     _items = Nothing
+                    OnPropertyChanged("SalesLW")
                 End If
             End Set
         End Property
@@ -328,8 +328,8 @@ Namespace Sales
                     CObj(value) IsNot Nothing AndAlso Not _salesLY.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_salesLY) IsNot Nothing Then
                     _salesLY = value
-                    OnPropertyChanged("SalesLY")
                     _items = Nothing
+                    OnPropertyChanged("SalesLY")
                 End If
             End Set
         End Property
@@ -345,8 +345,8 @@ Namespace Sales
                     CObj(value) IsNot Nothing AndAlso Not _salesLWNet.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_salesLWNet) IsNot Nothing Then
                     _salesLWNet = value
-                    OnPropertyChanged("SalesLWNet")
                     _items = Nothing
+                    OnPropertyChanged("SalesLWNet")
                 End If
             End Set
         End Property
@@ -362,8 +362,8 @@ Namespace Sales
                     CObj(value) IsNot Nothing AndAlso Not _salesLYNet.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_salesLYNet) IsNot Nothing Then
                     _salesLYNet = value
-                    OnPropertyChanged("SalesLYNet")
                     _items = Nothing
+                    OnPropertyChanged("SalesLYNet")
                 End If
             End Set
         End Property
@@ -379,8 +379,8 @@ Namespace Sales
                     CObj(value) IsNot Nothing AndAlso Not _target.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_target) IsNot Nothing Then
                     _target = value
-                    OnPropertyChanged("Target")
                     _items = Nothing
+                    OnPropertyChanged("Target")
                 End If
             End Set
         End Property
@@ -396,8 +396,8 @@ Namespace Sales
                     CObj(value) IsNot Nothing AndAlso Not _forecast.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_forecast) IsNot Nothing Then
                     _forecast = value
-                    OnPropertyChanged("Forecast")
                     _items = Nothing
+                    OnPropertyChanged("Forecast")
                 End If
             End Set
         End Property
@@ -413,8 +413,8 @@ Namespace Sales
                     CObj(value) IsNot Nothing AndAlso Not _transactionCount.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_transactionCount) IsNot Nothing Then
                     _transactionCount = value
-                    OnPropertyChanged("TransactionCount")
                     _items = Nothing
+                    OnPropertyChanged("TransactionCount")
                 End If
             End Set
         End Property
@@ -430,8 +430,8 @@ Namespace Sales
                     CObj(value) IsNot Nothing AndAlso Not _transLW.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_transLW) IsNot Nothing Then
                     _transLW = value
-                    OnPropertyChanged("TransLW")
                     _items = Nothing
+                    OnPropertyChanged("TransLW")
                 End If
             End Set
         End Property
@@ -447,8 +447,8 @@ Namespace Sales
                     CObj(value) IsNot Nothing AndAlso Not _transLY.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_transLY) IsNot Nothing Then
                     _transLY = value
-                    OnPropertyChanged("TransLY")
                     _items = Nothing
+                    OnPropertyChanged("TransLY")
                 End If
             End Set
         End Property
@@ -697,8 +697,8 @@ Namespace Sales
                     value IsNot Nothing AndAlso Not _storeName.Equals(value) OrElse _
                     value Is Nothing AndAlso _storeName IsNot Nothing Then
                     _storeName = value
-                    OnPropertyChanged("StoreName")
                     _items = Nothing
+                    OnPropertyChanged("StoreName")
                 End If
             End Set
         End Property
@@ -716,8 +716,8 @@ Namespace Sales
                     CObj(value) IsNot Nothing AndAlso Not _periodNo.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_periodNo) IsNot Nothing Then
                     _periodNo = value
-                    OnPropertyChanged("PeriodNo")
                     _items = Nothing
+                    OnPropertyChanged("PeriodNo")
                 End If
             End Set
         End Property
@@ -735,8 +735,8 @@ Namespace Sales
                     CObj(value) IsNot Nothing AndAlso Not _reportDate.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_reportDate) IsNot Nothing Then
                     _reportDate = value
-                    OnPropertyChanged("ReportDate")
                     _items = Nothing
+                    OnPropertyChanged("ReportDate")
                 End If
             End Set
         End Property

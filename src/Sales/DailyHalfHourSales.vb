@@ -86,8 +86,8 @@ Namespace Sales
                 ' a change and raises a notification.
                 If ((_deliveryType Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _deliveryType.Equals(value)) OrElse (value Is Nothing AndAlso _deliveryType IsNot Nothing)) Then
                     _deliveryType = value
-                    OnPropertyChanged("DeliveryType")
                     _items = Nothing
+                    OnPropertyChanged("DeliveryType")
                 End If
             End Set
         End Property
@@ -98,8 +98,8 @@ Namespace Sales
             Set(ByVal value As String)
                 If ((_halfHour Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _halfHour.Equals(value)) OrElse (value Is Nothing AndAlso _halfHour IsNot Nothing)) Then
                     _halfHour = value
-                    OnPropertyChanged("HalfHour")
                     _items = Nothing
+                    OnPropertyChanged("HalfHour")
                 End If
             End Set
         End Property
@@ -112,10 +112,10 @@ Namespace Sales
                 ' Assigning the current value raises no notification and keeps the Items cache.
                 If ((CObj(_sales) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _sales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_sales) IsNot Nothing)) Then
                     _sales = value
-                    OnPropertyChanged("Sales")
                     ' Items is a snapshot taken when first read, so it must be dropped whenever a
                     ' field changes.
                     _items = Nothing
+                    OnPropertyChanged("Sales")
                 End If
             End Set
         End Property
@@ -126,8 +126,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If ((CObj(_salesNet) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _salesNet.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesNet) IsNot Nothing)) Then
                     _salesNet = value
-                    OnPropertyChanged("SalesNet")
                     _items = Nothing
+                    OnPropertyChanged("SalesNet")
                 End If
             End Set
         End Property
@@ -138,8 +138,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If ((CObj(_cumulativeSales) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _cumulativeSales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_cumulativeSales) IsNot Nothing)) Then
                     _cumulativeSales = value
-                    OnPropertyChanged("CumulativeSales")
                     _items = Nothing
+                    OnPropertyChanged("CumulativeSales")
                 End If
             End Set
         End Property
@@ -150,8 +150,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If ((CObj(_cumulativeSalesNet) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _cumulativeSalesNet.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_cumulativeSalesNet) IsNot Nothing)) Then
                     _cumulativeSalesNet = value
-                    OnPropertyChanged("CumulativeSalesNet")
                     _items = Nothing
+                    OnPropertyChanged("CumulativeSalesNet")
                 End If
             End Set
         End Property
@@ -162,8 +162,8 @@ Namespace Sales
             Set(ByVal value As Double)
                 If ((CObj(_transactions) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _transactions.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactions) IsNot Nothing)) Then
                     _transactions = value
-                    OnPropertyChanged("Transactions")
                     _items = Nothing
+                    OnPropertyChanged("Transactions")
                 End If
             End Set
         End Property
@@ -174,8 +174,8 @@ Namespace Sales
             Set(ByVal value As Double)
                 If ((CObj(_cumulativetransactions) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _cumulativetransactions.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_cumulativetransactions) IsNot Nothing)) Then
                     _cumulativetransactions = value
-                    OnPropertyChanged("Cumulativetransactions")
                     _items = Nothing
+                    OnPropertyChanged("Cumulativetransactions")
                 End If
             End Set
         End Property
@@ -186,8 +186,8 @@ Namespace Sales
             Set(ByVal value As String)
                 If ((_entityName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _entityName.Equals(value)) OrElse (value Is Nothing AndAlso _entityName IsNot Nothing)) Then
                     _entityName = value
-                    OnPropertyChanged("EntityName")
                     _items = Nothing
+                    OnPropertyChanged("EntityName")
                 End If
             End Set
         End Property
@@ -199,8 +199,8 @@ Namespace Sales
             Set(ByVal value As Integer)
                 If ((CObj(_periodNo) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _periodNo.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_periodNo) IsNot Nothing)) Then
                     _periodNo = value
-                    OnPropertyChanged("PeriodNo")
                     _items = Nothing
+                    OnPropertyChanged("PeriodNo")
                 End If
             End Set
         End Property
@@ -214,8 +214,8 @@ Namespace Sales
                 ' as a change.
                 If ((CObj(_calendarDay) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _calendarDay.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_calendarDay) IsNot Nothing)) Then
                     _calendarDay = value
-                    OnPropertyChanged("CalendarDay")
                     _items = Nothing
+                    OnPropertyChanged("CalendarDay")
                 End If
             End Set
         End Property
@@ -226,8 +226,8 @@ Namespace Sales
             Set(ByVal value As Integer)
                 If ((CObj(_count) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _count.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_count) IsNot Nothing)) Then
                     _count = value
-                    OnPropertyChanged("Count")
                     _items = Nothing
+                    OnPropertyChanged("Count")
                 End If
             End Set
         End Property

@@ -211,11 +211,11 @@ Namespace Sales
             ' field.
             If Me._rowHeading Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso Not Me._rowHeading.Equals(value) OrElse value Is Nothing AndAlso Me._rowHeading IsNot Nothing Then
                 Me._rowHeading = value
-                OnPropertyChanged("RowHeading")
 
                 ' Clearing the cache makes the next Items read rebuild from current field values.
                 ' Every setter must keep this step, or Items returns stale figures.
                 Me._items = Nothing
+                OnPropertyChanged("RowHeading")
             End If
         End Set
     End Property
@@ -226,9 +226,9 @@ Namespace Sales
         Set(ByVal value As String)
             If Me._columnHeading Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso Not Me._columnHeading.Equals(value) OrElse value Is Nothing AndAlso Me._columnHeading IsNot Nothing Then
                 Me._columnHeading = value
-                OnPropertyChanged("ColumnHeading")
 
                 Me._items = Nothing
+                OnPropertyChanged("ColumnHeading")
             End If
         End Set
     End Property
@@ -242,9 +242,9 @@ Namespace Sales
             ' raise nothing.
             If CObj(Me._weekEnding) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso Not Me._weekEnding.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(Me._weekEnding) IsNot Nothing Then
                 Me._weekEnding = value
-                OnPropertyChanged("WeekEnding")
 
                 Me._items = Nothing
+                OnPropertyChanged("WeekEnding")
             End If
         End Set
     End Property
@@ -255,9 +255,9 @@ Namespace Sales
         Set(ByVal value As String)
             If Me._weekDay Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso Not Me._weekDay.Equals(value) OrElse value Is Nothing AndAlso Me._weekDay IsNot Nothing Then
                 Me._weekDay = value
-                OnPropertyChanged("WeekDay")
 
                 Me._items = Nothing
+                OnPropertyChanged("WeekDay")
             End If
         End Set
     End Property
@@ -268,9 +268,9 @@ Namespace Sales
         Set(ByVal value As Decimal)
             If CObj(Me._netItemSales) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso Not Me._netItemSales.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(Me._netItemSales) IsNot Nothing Then
                 Me._netItemSales = value
-                OnPropertyChanged("NetItemSales")
 
                 Me._items = Nothing
+                OnPropertyChanged("NetItemSales")
             End If
         End Set
     End Property
@@ -281,9 +281,9 @@ Namespace Sales
         Set(ByVal value As Decimal)
             If CObj(Me._netItemSalesLY) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso Not Me._netItemSalesLY.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(Me._netItemSalesLY) IsNot Nothing Then
                 Me._netItemSalesLY = value
-                OnPropertyChanged("NetItemSalesLY")
 
                 Me._items = Nothing
+                OnPropertyChanged("NetItemSalesLY")
             End If
         End Set
     End Property
@@ -294,9 +294,9 @@ Namespace Sales
         Set(ByVal value As Decimal)
             If CObj(Me._grossItemSales) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso Not Me._grossItemSales.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(Me._grossItemSales) IsNot Nothing Then
                 Me._grossItemSales = value
-                OnPropertyChanged("GrossItemSales")
 
                 Me._items = Nothing
+                OnPropertyChanged("GrossItemSales")
             End If
         End Set
     End Property
@@ -307,9 +307,9 @@ Namespace Sales
         Set(ByVal value As Decimal)
             If CObj(Me._grossItemSalesLY) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso Not Me._grossItemSalesLY.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(Me._grossItemSalesLY) IsNot Nothing Then
                 Me._grossItemSalesLY = value
-                OnPropertyChanged("GrossItemSalesLY")
 
                 Me._items = Nothing
+                OnPropertyChanged("GrossItemSalesLY")
             End If
         End Set
     End Property
@@ -320,9 +320,9 @@ Namespace Sales
         Set(ByVal value As Decimal)
             If CObj(Me._salesItemQty) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso Not Me._salesItemQty.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(Me._salesItemQty) IsNot Nothing Then
                 Me._salesItemQty = value
-                OnPropertyChanged("SalesItemQty")
 
                 Me._items = Nothing
+                OnPropertyChanged("SalesItemQty")
             End If
         End Set
     End Property
@@ -333,9 +333,9 @@ Namespace Sales
         Set(ByVal value As Decimal)
             If CObj(Me._salesItemQtyLY) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso Not Me._salesItemQtyLY.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(Me._salesItemQtyLY) IsNot Nothing Then
                 Me._salesItemQtyLY = value
-                OnPropertyChanged("SalesItemQtyLY")
 
                 Me._items = Nothing
+                OnPropertyChanged("SalesItemQtyLY")
             End If
         End Set
     End Property
@@ -346,9 +346,9 @@ Namespace Sales
         Set(ByVal value As Decimal)
             If CObj(Me._salesItemQtyLW) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso Not Me._salesItemQtyLW.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(Me._salesItemQtyLW) IsNot Nothing Then
                 Me._salesItemQtyLW = value
-                OnPropertyChanged("SalesItemQtyLW")
 
                 Me._items = Nothing
+                OnPropertyChanged("SalesItemQtyLW")
             End If
         End Set
     End Property
@@ -359,9 +359,9 @@ Namespace Sales
         Set(ByVal value As Decimal)
             If CObj(Me._sIPH) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso Not Me._sIPH.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(Me._sIPH) IsNot Nothing Then
                 Me._sIPH = value
-                OnPropertyChanged("SIPH")
 
                 Me._items = Nothing
+                OnPropertyChanged("SIPH")
             End If
         End Set
     End Property
@@ -372,9 +372,9 @@ Namespace Sales
         Set(ByVal value As String)
             If Me._entityName Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso Not Me._entityName.Equals(value) OrElse value Is Nothing AndAlso Me._entityName IsNot Nothing Then
                 Me._entityName = value
-                OnPropertyChanged("EntityName")
 
                 Me._items = Nothing
+                OnPropertyChanged("EntityName")
             End If
         End Set
     End Property
@@ -385,9 +385,9 @@ Namespace Sales
         Set(ByVal value As Decimal)
             If CObj(Me._sIPTLY) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso Not Me._sIPTLY.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(Me._sIPTLY) IsNot Nothing Then
                 Me._sIPTLY = value
-                OnPropertyChanged("SIPTLY")
 
                 Me._items = Nothing
+                OnPropertyChanged("SIPTLY")
             End If
         End Set
     End Property
@@ -398,9 +398,9 @@ Namespace Sales
         Set(ByVal value As Decimal)
             If CObj(Me._sIPT) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso Not Me._sIPT.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(Me._sIPT) IsNot Nothing Then
                 Me._sIPT = value
-                OnPropertyChanged("SIPT")
 
                 Me._items = Nothing
+                OnPropertyChanged("SIPT")
             End If
         End Set
     End Property
@@ -411,9 +411,9 @@ Namespace Sales
         Set(ByVal value As Double)
             If CObj(Me._salesMixPercentage) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso Not Me._salesMixPercentage.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(Me._salesMixPercentage) IsNot Nothing Then
                 Me._salesMixPercentage = value
-                OnPropertyChanged("SalesMixPercentage")
 
                 Me._items = Nothing
+                OnPropertyChanged("SalesMixPercentage")
             End If
         End Set
     End Property
@@ -424,9 +424,9 @@ Namespace Sales
         Set(ByVal value As Double)
             If CObj(Me._salesMixPercentageLY) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso Not Me._salesMixPercentageLY.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(Me._salesMixPercentageLY) IsNot Nothing Then
                 Me._salesMixPercentageLY = value
-                OnPropertyChanged("SalesMixPercentageLY")
 
                 Me._items = Nothing
+                OnPropertyChanged("SalesMixPercentageLY")
             End If
         End Set
     End Property
@@ -437,9 +437,9 @@ Namespace Sales
         Set(ByVal value As Integer)
             If CObj(Me._sortOrder) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso Not Me._sortOrder.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(Me._sortOrder) IsNot Nothing Then
                 Me._sortOrder = value
-                OnPropertyChanged("SortOrder")
 
                 Me._items = Nothing
+                OnPropertyChanged("SortOrder")
             End If
         End Set
     End Property

@@ -300,11 +300,11 @@ Public Class DiscountsReportLine
             OrElse (value IsNot Nothing AndAlso Not _country.Equals(value)) _
             OrElse (value Is Nothing AndAlso _country IsNot Nothing) Then
                 ' The field is set before OnPropertyChanged, so handlers read the new value.
-                ' _items is cleared only after the event, so a handler that reads Items during the
-                ' event still gets the dictionary built before this change.
+                ' _items is cleared before the event too, so a handler that reads Items during the
+                ' event also sees the new value.
                 _country = value
-                OnPropertyChanged("Country")
                 _items = Nothing
+                OnPropertyChanged("Country")
             End If
         End Set
     End Property
@@ -319,8 +319,8 @@ Public Class DiscountsReportLine
             OrElse (value IsNot Nothing AndAlso Not _state.Equals(value)) _
             OrElse (value Is Nothing AndAlso _state IsNot Nothing) Then
                 _state = value
-                OnPropertyChanged("State")
                 _items = Nothing
+                OnPropertyChanged("State")
             End If
         End Set
     End Property
@@ -335,8 +335,8 @@ Public Class DiscountsReportLine
             OrElse (value IsNot Nothing AndAlso Not _area.Equals(value)) _
             OrElse (value Is Nothing AndAlso _area IsNot Nothing) Then
                 _area = value
-                OnPropertyChanged("Area")
                 _items = Nothing
+                OnPropertyChanged("Area")
             End If
         End Set
     End Property
@@ -351,8 +351,8 @@ Public Class DiscountsReportLine
             OrElse (value IsNot Nothing AndAlso Not _entity.Equals(value)) _
             OrElse (value Is Nothing AndAlso _entity IsNot Nothing) Then
                 _entity = value
-                OnPropertyChanged("Entity")
                 _items = Nothing
+                OnPropertyChanged("Entity")
             End If
         End Set
     End Property
@@ -367,8 +367,8 @@ Public Class DiscountsReportLine
             OrElse (value IsNot Nothing AndAlso Not _reportLevel.Equals(value)) _
             OrElse (value Is Nothing AndAlso _reportLevel IsNot Nothing) Then
                 _reportLevel = value
-                OnPropertyChanged("ReportLevel")
                 _items = Nothing
+                OnPropertyChanged("ReportLevel")
             End If
         End Set
     End Property
@@ -387,8 +387,8 @@ Public Class DiscountsReportLine
             OrElse (CObj(value) IsNot Nothing AndAlso Not _discount1.Equals(value)) _
             OrElse (CObj(value) Is Nothing AndAlso CObj(_discount1) IsNot Nothing) Then
                 _discount1 = value
-                OnPropertyChanged("Discount1")
                 _items = Nothing
+                OnPropertyChanged("Discount1")
             End If
         End Set
     End Property
@@ -404,8 +404,8 @@ Public Class DiscountsReportLine
             OrElse (CObj(value) IsNot Nothing AndAlso Not _discount2.Equals(value)) _
             OrElse (CObj(value) Is Nothing AndAlso CObj(_discount2) IsNot Nothing) Then
                 _discount2 = value
-                OnPropertyChanged("Discount2")
                 _items = Nothing
+                OnPropertyChanged("Discount2")
             End If
         End Set
     End Property
@@ -421,8 +421,8 @@ Public Class DiscountsReportLine
             OrElse (CObj(value) IsNot Nothing AndAlso Not _discount3.Equals(value)) _
             OrElse (CObj(value) Is Nothing AndAlso CObj(_discount3) IsNot Nothing) Then
                 _discount3 = value
-                OnPropertyChanged("Discount3")
                 _items = Nothing
+                OnPropertyChanged("Discount3")
             End If
         End Set
     End Property
@@ -438,8 +438,8 @@ Public Class DiscountsReportLine
             OrElse (CObj(value) IsNot Nothing AndAlso Not _discountTotal.Equals(value)) _
             OrElse (CObj(value) Is Nothing AndAlso CObj(_discountTotal) IsNot Nothing) Then
                 _discountTotal = value
-                OnPropertyChanged("DiscountTotal")
                 _items = Nothing
+                OnPropertyChanged("DiscountTotal")
             End If
         End Set
     End Property
@@ -455,8 +455,8 @@ Public Class DiscountsReportLine
             OrElse (CObj(value) IsNot Nothing AndAlso Not _sales.Equals(value)) _
             OrElse (CObj(value) Is Nothing AndAlso CObj(_sales) IsNot Nothing) Then
                 _sales = value
-                OnPropertyChanged("Sales")
                 _items = Nothing
+                OnPropertyChanged("Sales")
             End If
         End Set
     End Property
@@ -471,8 +471,8 @@ Public Class DiscountsReportLine
             OrElse (CObj(value) IsNot Nothing AndAlso Not _salesPerc.Equals(value)) _
             OrElse (CObj(value) Is Nothing AndAlso CObj(_salesPerc) IsNot Nothing) Then
                 _salesPerc = value
-                OnPropertyChanged("SalesPerc")
                 _items = Nothing
+                OnPropertyChanged("SalesPerc")
             End If
         End Set
     End Property
@@ -488,8 +488,8 @@ Public Class DiscountsReportLine
             OrElse (CObj(value) IsNot Nothing AndAlso Not _discount1MonthToDate.Equals(value)) _
             OrElse (CObj(value) Is Nothing AndAlso CObj(_discount1MonthToDate) IsNot Nothing) Then
                 _discount1MonthToDate = value
-                OnPropertyChanged("Discount1MonthToDate")
                 _items = Nothing
+                OnPropertyChanged("Discount1MonthToDate")
             End If
         End Set
     End Property
@@ -505,8 +505,8 @@ Public Class DiscountsReportLine
             OrElse (CObj(value) IsNot Nothing AndAlso Not _discount2MonthToDate.Equals(value)) _
             OrElse (CObj(value) Is Nothing AndAlso CObj(_discount2MonthToDate) IsNot Nothing) Then
                 _discount2MonthToDate = value
-                OnPropertyChanged("Discount2MonthToDate")
                 _items = Nothing
+                OnPropertyChanged("Discount2MonthToDate")
             End If
         End Set
     End Property
@@ -521,8 +521,8 @@ Public Class DiscountsReportLine
             OrElse (CObj(value) IsNot Nothing AndAlso Not _discount3MonthToDate.Equals(value)) _
             OrElse (CObj(value) Is Nothing AndAlso CObj(_discount3MonthToDate) IsNot Nothing) Then
                 _discount3MonthToDate = value
-                OnPropertyChanged("Discount3MonthToDate")
                 _items = Nothing
+                OnPropertyChanged("Discount3MonthToDate")
             End If
         End Set
     End Property
@@ -538,8 +538,8 @@ Public Class DiscountsReportLine
             OrElse (CObj(value) IsNot Nothing AndAlso Not _discountTotalMonthToDate.Equals(value)) _
             OrElse (CObj(value) Is Nothing AndAlso CObj(_discountTotalMonthToDate) IsNot Nothing) Then
                 _discountTotalMonthToDate = value
-                OnPropertyChanged("DiscountTotalMonthToDate")
                 _items = Nothing
+                OnPropertyChanged("DiscountTotalMonthToDate")
             End If
         End Set
     End Property
@@ -555,8 +555,8 @@ Public Class DiscountsReportLine
             OrElse (CObj(value) IsNot Nothing AndAlso Not _salesMonthToDate.Equals(value)) _
             OrElse (CObj(value) Is Nothing AndAlso CObj(_salesMonthToDate) IsNot Nothing) Then
                 _salesMonthToDate = value
-                OnPropertyChanged("SalesMonthToDate")
                 _items = Nothing
+                OnPropertyChanged("SalesMonthToDate")
             End If
         End Set
     End Property
@@ -572,8 +572,8 @@ Public Class DiscountsReportLine
             OrElse (CObj(value) IsNot Nothing AndAlso Not _salesPercMonthToDate.Equals(value)) _
             OrElse (CObj(value) Is Nothing AndAlso CObj(_salesPercMonthToDate) IsNot Nothing) Then
                 _salesPercMonthToDate = value
-                OnPropertyChanged("SalesPercMonthToDate")
                 _items = Nothing
+                OnPropertyChanged("SalesPercMonthToDate")
             End If
         End Set
     End Property
@@ -589,8 +589,8 @@ Public Class DiscountsReportLine
             OrElse (CObj(value) IsNot Nothing AndAlso Not _discount1YearToDate.Equals(value)) _
             OrElse (CObj(value) Is Nothing AndAlso CObj(_discount1YearToDate) IsNot Nothing) Then
                 _discount1YearToDate = value
-                OnPropertyChanged("Discount1YearToDate")
                 _items = Nothing
+                OnPropertyChanged("Discount1YearToDate")
             End If
         End Set
     End Property
@@ -606,8 +606,8 @@ Public Class DiscountsReportLine
             OrElse (CObj(value) IsNot Nothing AndAlso Not _discount2YearToDate.Equals(value)) _
             OrElse (CObj(value) Is Nothing AndAlso CObj(_discount2YearToDate) IsNot Nothing) Then
                 _discount2YearToDate = value
-                OnPropertyChanged("Discount2YearToDate")
                 _items = Nothing
+                OnPropertyChanged("Discount2YearToDate")
             End If
         End Set
     End Property
@@ -622,8 +622,8 @@ Public Class DiscountsReportLine
             OrElse (CObj(value) IsNot Nothing AndAlso Not _discount3YearToDate.Equals(value)) _
             OrElse (CObj(value) Is Nothing AndAlso CObj(_discount3YearToDate) IsNot Nothing) Then
                 _discount3YearToDate = value
-                OnPropertyChanged("Discount3YearToDate")
                 _items = Nothing
+                OnPropertyChanged("Discount3YearToDate")
             End If
         End Set
     End Property
@@ -639,8 +639,8 @@ Public Class DiscountsReportLine
             OrElse (CObj(value) IsNot Nothing AndAlso Not _discountTotalYearToDate.Equals(value)) _
             OrElse (CObj(value) Is Nothing AndAlso CObj(_discountTotalYearToDate) IsNot Nothing) Then
                 _discountTotalYearToDate = value
-                OnPropertyChanged("DiscountTotalYearToDate")
                 _items = Nothing
+                OnPropertyChanged("DiscountTotalYearToDate")
             End If
         End Set
     End Property
@@ -656,8 +656,8 @@ Public Class DiscountsReportLine
             OrElse (CObj(value) IsNot Nothing AndAlso Not _salesYearToDate.Equals(value)) _
             OrElse (CObj(value) Is Nothing AndAlso CObj(_salesYearToDate) IsNot Nothing) Then
                 _salesYearToDate = value
-                OnPropertyChanged("SalesYearToDate")
                 _items = Nothing
+                OnPropertyChanged("SalesYearToDate")
             End If
         End Set
     End Property
@@ -673,8 +673,8 @@ Public Class DiscountsReportLine
             OrElse (CObj(value) IsNot Nothing AndAlso Not _salesPercYearToDate.Equals(value)) _
             OrElse (CObj(value) Is Nothing AndAlso CObj(_salesPercYearToDate) IsNot Nothing) Then
                 _salesPercYearToDate = value
-                OnPropertyChanged("SalesPercYearToDate")
                 _items = Nothing
+                OnPropertyChanged("SalesPercYearToDate")
             End If
         End Set
     End Property

@@ -113,8 +113,8 @@ Namespace Sales
             Set(ByVal Value As String)
                 If (_daySegment Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not _daySegment.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _daySegment Is Nothing) Then
                     _daySegment = Value
-                    OnPropertyChanged("DaySegment")
                     _items = Nothing
+                    OnPropertyChanged("DaySegment")
                 End If
             End Set
         End Property
@@ -126,8 +126,8 @@ Namespace Sales
             Set(ByVal Value As Integer)
                 If Not _daySegmentID = Value Then
                     _daySegmentID = Value
-                    OnPropertyChanged("DaySegmentID")
                     _items = Nothing
+                    OnPropertyChanged("DaySegmentID")
                 End If
             End Set
         End Property
@@ -139,8 +139,8 @@ Namespace Sales
             Set(ByVal Value As String)
                 If (_firstTitle Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not _firstTitle.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _firstTitle Is Nothing) Then
                     _firstTitle = Value
-                    OnPropertyChanged("FirstTitle")
                     _items = Nothing
+                    OnPropertyChanged("FirstTitle")
                 End If
             End Set
         End Property
@@ -152,8 +152,8 @@ Namespace Sales
             Set(ByVal Value As String)
                 If (_secondTitle Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not _secondTitle.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _secondTitle Is Nothing) Then
                     _secondTitle = Value
-                    OnPropertyChanged("SecondTitle")
                     _items = Nothing
+                    OnPropertyChanged("SecondTitle")
                 End If
             End Set
         End Property
@@ -167,8 +167,8 @@ Namespace Sales
                 ' property. So _value.Equals(Value) compares the stored text with the new text.
                 If (_value Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not _value.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _value Is Nothing) Then
                     _value = Value
-                    OnPropertyChanged("Value")
                     _items = Nothing
+                    OnPropertyChanged("Value")
                 End If
             End Set
         End Property

@@ -78,10 +78,10 @@ Namespace Sales
                 ' ordinal and case-sensitive, so "abc" to "ABC" counts as a change.
                 If (Me._country Is Nothing AndAlso Not value Is Nothing) OrElse ((Not value Is Nothing) AndAlso (Not Me._country.Equals(value))) OrElse ((value Is Nothing) AndAlso (Not Me._country Is Nothing)) Then
                     Me._country = value
-                    Me.OnPropertyChanged("Country")
                     ' Every setter must clear _items after a change. A setter that skips this
                     ' leaves Items returning the old boxed values.
                     _items = Nothing
+                    Me.OnPropertyChanged("Country")
                 End If
             End Set
         End Property
@@ -93,8 +93,8 @@ Namespace Sales
             Set(ByVal value As String)
                 If (Me._state Is Nothing AndAlso Not value Is Nothing) OrElse ((Not value Is Nothing) AndAlso (Not Me._state.Equals(value))) OrElse ((value Is Nothing) AndAlso (Not Me._state Is Nothing)) Then
                     Me._state = value
-                    Me.OnPropertyChanged("State")
                     _items = Nothing
+                    Me.OnPropertyChanged("State")
                 End If
             End Set
         End Property
@@ -106,8 +106,8 @@ Namespace Sales
             Set(ByVal value As String)
                 If (Me._area Is Nothing AndAlso Not value Is Nothing) OrElse ((Not value Is Nothing) AndAlso (Not Me._area.Equals(value))) OrElse ((value Is Nothing) AndAlso (Not Me._area Is Nothing)) Then
                     Me._area = value
-                    Me.OnPropertyChanged("Area")
                     _items = Nothing
+                    Me.OnPropertyChanged("Area")
                 End If
             End Set
         End Property
@@ -119,8 +119,8 @@ Namespace Sales
             Set(ByVal value As String)
                 If (Me._entity Is Nothing AndAlso Not value Is Nothing) OrElse ((Not value Is Nothing) AndAlso (Not Me._entity.Equals(value))) OrElse ((value Is Nothing) AndAlso (Not Me._entity Is Nothing)) Then
                     Me._entity = value
-                    Me.OnPropertyChanged("Entity")
                     _items = Nothing
+                    Me.OnPropertyChanged("Entity")
                 End If
             End Set
         End Property
@@ -135,8 +135,8 @@ Namespace Sales
                 ' the cached Items.
                 If (CObj(Me._reportLevel) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not Me._reportLevel.Equals(value))) OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._reportLevel) Is Nothing)) Then
                     Me._reportLevel = value
-                    Me.OnPropertyChanged("ReportLevel")
                     _items = Nothing
+                    Me.OnPropertyChanged("ReportLevel")
                 End If
             End Set
         End Property
@@ -151,8 +151,8 @@ Namespace Sales
                 ' stays.
                 If (CObj(Me._netSales) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not Me._netSales.Equals(value))) OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._netSales) Is Nothing)) Then
                     Me._netSales = value
-                    Me.OnPropertyChanged("NetSales")
                     _items = Nothing
+                    Me.OnPropertyChanged("NetSales")
                 End If
             End Set
         End Property
@@ -164,8 +164,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(Me._totalWaste) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not Me._totalWaste.Equals(value))) OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._totalWaste) Is Nothing)) Then
                     Me._totalWaste = value
-                    Me.OnPropertyChanged("TotalWaste")
                     _items = Nothing
+                    Me.OnPropertyChanged("TotalWaste")
                 End If
             End Set
         End Property
@@ -177,8 +177,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(Me._notKnown) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not Me._notKnown.Equals(value))) OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._notKnown) Is Nothing)) Then
                     Me._notKnown = value
-                    Me.OnPropertyChanged("NotKnown")
                     _items = Nothing
+                    Me.OnPropertyChanged("NotKnown")
                 End If
             End Set
         End Property
@@ -190,8 +190,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(Me._contaminated) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not Me._contaminated.Equals(value))) OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._contaminated) Is Nothing)) Then
                     Me._contaminated = value
-                    Me.OnPropertyChanged("Contaminated")
                     _items = Nothing
+                    Me.OnPropertyChanged("Contaminated")
                 End If
             End Set
         End Property
@@ -203,8 +203,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(Me._damaged) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not Me._damaged.Equals(value))) OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._damaged) Is Nothing)) Then
                     Me._damaged = value
-                    Me.OnPropertyChanged("Damaged")
                     _items = Nothing
+                    Me.OnPropertyChanged("Damaged")
                 End If
             End Set
         End Property
@@ -216,8 +216,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(Me._dropped) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not Me._dropped.Equals(value))) OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._dropped) Is Nothing)) Then
                     Me._dropped = value
-                    Me.OnPropertyChanged("Dropped")
                     _items = Nothing
+                    Me.OnPropertyChanged("Dropped")
                 End If
             End Set
         End Property
@@ -229,8 +229,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(Me._expired) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not Me._expired.Equals(value))) OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._expired) Is Nothing)) Then
                     Me._expired = value
-                    Me.OnPropertyChanged("Expired")
                     _items = Nothing
+                    Me.OnPropertyChanged("Expired")
                 End If
             End Set
         End Property
@@ -242,8 +242,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(Me._theft) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not Me._theft.Equals(value))) OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._theft) Is Nothing)) Then
                     Me._theft = value
-                    Me.OnPropertyChanged("Theft")
                     _items = Nothing
+                    Me.OnPropertyChanged("Theft")
                 End If
             End Set
         End Property
@@ -255,8 +255,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(Me._totalWasteMonthToDate) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not Me._totalWasteMonthToDate.Equals(value))) OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._totalWasteMonthToDate) Is Nothing)) Then
                     Me._totalWasteMonthToDate = value
-                    Me.OnPropertyChanged("TotalWasteMonthToDate")
                     _items = Nothing
+                    Me.OnPropertyChanged("TotalWasteMonthToDate")
                 End If
             End Set
         End Property
@@ -268,8 +268,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(Me._netSalesMonthToDate) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not Me._netSalesMonthToDate.Equals(value))) OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._netSalesMonthToDate) Is Nothing)) Then
                     Me._netSalesMonthToDate = value
-                    Me.OnPropertyChanged("NetSalesMonthToDate")
                     _items = Nothing
+                    Me.OnPropertyChanged("NetSalesMonthToDate")
                 End If
             End Set
         End Property
@@ -281,8 +281,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(Me._totalWasteYearToDate) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not Me._totalWasteYearToDate.Equals(value))) OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._totalWasteYearToDate) Is Nothing)) Then
                     Me._totalWasteYearToDate = value
-                    Me.OnPropertyChanged("TotalWasteYearToDate")
                     _items = Nothing
+                    Me.OnPropertyChanged("TotalWasteYearToDate")
                 End If
             End Set
         End Property
@@ -294,8 +294,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(Me._netSalesYearToDate) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not Me._netSalesYearToDate.Equals(value))) OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._netSalesYearToDate) Is Nothing)) Then
                     Me._netSalesYearToDate = value
-                    Me.OnPropertyChanged("NetSalesYearToDate")
                     _items = Nothing
+                    Me.OnPropertyChanged("NetSalesYearToDate")
                 End If
             End Set
         End Property
@@ -307,8 +307,8 @@ Namespace Sales
             Set(ByVal value As DateTime)
                 If (CObj(Me._extraHeaderTextDate) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not Me._extraHeaderTextDate.Equals(value))) OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._extraHeaderTextDate) Is Nothing)) Then
                     Me._extraHeaderTextDate = value
-                    Me.OnPropertyChanged("ExtraHeaderTextDate")
                     _items = Nothing
+                    Me.OnPropertyChanged("ExtraHeaderTextDate")
                 End If
             End Set
         End Property
@@ -320,8 +320,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(Me._rawWaste) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not Me._rawWaste.Equals(value))) OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._rawWaste) Is Nothing)) Then
                     Me._rawWaste = value
-                    Me.OnPropertyChanged("RawWaste")
                     _items = Nothing
+                    Me.OnPropertyChanged("RawWaste")
                 End If
             End Set
         End Property
@@ -333,8 +333,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(Me._finishedWaste) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not Me._finishedWaste.Equals(value))) OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._finishedWaste) Is Nothing)) Then
                     Me._finishedWaste = value
-                    Me.OnPropertyChanged("FinishedWaste")
                     _items = Nothing
+                    Me.OnPropertyChanged("FinishedWaste")
                 End If
             End Set
         End Property
@@ -346,8 +346,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(Me._rawWasteMonthToDate) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not Me._rawWasteMonthToDate.Equals(value))) OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._rawWasteMonthToDate) Is Nothing)) Then
                     Me._rawWasteMonthToDate = value
-                    Me.OnPropertyChanged("RawWasteMonthToDate")
                     _items = Nothing
+                    Me.OnPropertyChanged("RawWasteMonthToDate")
                 End If
             End Set
         End Property
@@ -359,8 +359,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If (CObj(Me._finishedWasteMonthToDate) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse ((Not CObj(value) Is Nothing) AndAlso (Not Me._finishedWasteMonthToDate.Equals(value))) OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._finishedWasteMonthToDate) Is Nothing)) Then
                     Me._finishedWasteMonthToDate = value
-                    Me.OnPropertyChanged("FinishedWasteMonthToDate")
                     _items = Nothing
+                    Me.OnPropertyChanged("FinishedWasteMonthToDate")
                 End If
             End Set
         End Property

@@ -117,11 +117,10 @@ Namespace Sales
                 _country = value
                 ' The field is assigned before the event is raised, so handlers that read Country
                 ' already see the new value.
-                OnPropertyChanged("Country")
-                ' The cache is dropped only after the event returns. A handler that reads Items
-                ' inside the event can therefore get the dictionary built before this change, if
-                ' one already existed.
+                ' The cache is dropped before the event is raised, so a handler that reads Items
+                ' inside the event gets the new value.
                 _items = Nothing
+                OnPropertyChanged("Country")
             End If
         End Set
     End Property
@@ -138,8 +137,8 @@ Namespace Sales
             ' Only change the value if different
             If _state Is Nothing AndAlso (Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _state.Equals(value)) OrElse (value Is Nothing AndAlso Not _state Is Nothing) Then
                 _state = value
-                OnPropertyChanged("State")
                 _items = Nothing
+                OnPropertyChanged("State")
             End If
         End Set
     End Property
@@ -156,8 +155,8 @@ Namespace Sales
             ' Only change the value if different
             If _area Is Nothing AndAlso (Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _area.Equals(value)) OrElse (value Is Nothing AndAlso Not _area Is Nothing) Then
                 _area = value
-                OnPropertyChanged("Area")
                 _items = Nothing
+                OnPropertyChanged("Area")
             End If
         End Set
     End Property
@@ -174,8 +173,8 @@ Namespace Sales
             ' Only change the value if different
             If _entity Is Nothing AndAlso (Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _entity.Equals(value)) OrElse (value Is Nothing AndAlso Not _entity Is Nothing) Then
                 _entity = value
-                OnPropertyChanged("Entity")
                 _items = Nothing
+                OnPropertyChanged("Entity")
             End If
         End Set
     End Property
@@ -191,8 +190,8 @@ Namespace Sales
             ' Only change the value if different
             If _reportLevel Is Nothing AndAlso (Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _reportLevel.Equals(value)) OrElse (value Is Nothing AndAlso Not _reportLevel Is Nothing) Then
                 _reportLevel = value
-                OnPropertyChanged("ReportLevel")
                 _items = Nothing
+                OnPropertyChanged("ReportLevel")
             End If
         End Set
     End Property
@@ -212,8 +211,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSA) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSA.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSA) Is Nothing) Then
                 _pSA = value
-                OnPropertyChanged("PSA")
                 _items = Nothing
+                OnPropertyChanged("PSA")
             End If
         End Set
     End Property
@@ -230,8 +229,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSA_LikeStore) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSA_LikeStore.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSA_LikeStore) Is Nothing) Then
                 _pSA_LikeStore = value
-                OnPropertyChanged("PSA_LikeStore")
                 _items = Nothing
+                OnPropertyChanged("PSA_LikeStore")
             End If
         End Set
     End Property
@@ -248,8 +247,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSALastYear) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSALastYear.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSALastYear) Is Nothing) Then
                 _pSALastYear = value
-                OnPropertyChanged("PSALastYear")
                 _items = Nothing
+                OnPropertyChanged("PSALastYear")
             End If
         End Set
     End Property
@@ -266,8 +265,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSALastYear_LikeStore) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSALastYear_LikeStore.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSALastYear_LikeStore) Is Nothing) Then
                 _pSALastYear_LikeStore = value
-                OnPropertyChanged("PSALastYear_LikeStore")
                 _items = Nothing
+                OnPropertyChanged("PSALastYear_LikeStore")
             End If
         End Set
     End Property
@@ -285,8 +284,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSALastYearVar) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSALastYearVar.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSALastYearVar) Is Nothing) Then
                 _pSALastYearVar = value
-                OnPropertyChanged("PSALastYearVar")
                 _items = Nothing
+                OnPropertyChanged("PSALastYearVar")
             End If
         End Set
     End Property
@@ -303,8 +302,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSALastYearVar_LikeStore) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSALastYearVar_LikeStore.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSALastYearVar_LikeStore) Is Nothing) Then
                 _pSALastYearVar_LikeStore = value
-                OnPropertyChanged("PSALastYearVar_LikeStore")
                 _items = Nothing
+                OnPropertyChanged("PSALastYearVar_LikeStore")
             End If
         End Set
     End Property
@@ -322,8 +321,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAMonthToDate) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAMonthToDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAMonthToDate) Is Nothing) Then
                 _pSAMonthToDate = value
-                OnPropertyChanged("PSAMonthToDate")
                 _items = Nothing
+                OnPropertyChanged("PSAMonthToDate")
             End If
         End Set
     End Property
@@ -340,8 +339,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAMonthToDate_LikeStore) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAMonthToDate_LikeStore.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAMonthToDate_LikeStore) Is Nothing) Then
                 _pSAMonthToDate_LikeStore = value
-                OnPropertyChanged("PSAMonthToDate_LikeStore")
                 _items = Nothing
+                OnPropertyChanged("PSAMonthToDate_LikeStore")
             End If
         End Set
     End Property
@@ -357,8 +356,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAMonthToDateLastYear) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAMonthToDateLastYear.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAMonthToDateLastYear) Is Nothing) Then
                 _pSAMonthToDateLastYear = value
-                OnPropertyChanged("PSAMonthToDateLastYear")
                 _items = Nothing
+                OnPropertyChanged("PSAMonthToDateLastYear")
             End If
         End Set
     End Property
@@ -375,8 +374,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAMonthToDateLastYear_LikeStore) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAMonthToDateLastYear_LikeStore.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAMonthToDateLastYear_LikeStore) Is Nothing) Then
                 _pSAMonthToDateLastYear_LikeStore = value
-                OnPropertyChanged("PSAMonthToDateLastYear_LikeStore")
                 _items = Nothing
+                OnPropertyChanged("PSAMonthToDateLastYear_LikeStore")
             End If
         End Set
     End Property
@@ -393,8 +392,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAMonthToDateLastYearVar) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAMonthToDateLastYearVar.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAMonthToDateLastYearVar) Is Nothing) Then
                 _pSAMonthToDateLastYearVar = value
-                OnPropertyChanged("PSAMonthToDateLastYearVar")
                 _items = Nothing
+                OnPropertyChanged("PSAMonthToDateLastYearVar")
             End If
         End Set
     End Property
@@ -411,8 +410,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAMonthToDateLastYearVar_LikeStore) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAMonthToDateLastYearVar_LikeStore.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAMonthToDateLastYearVar_LikeStore) Is Nothing) Then
                 _pSAMonthToDateLastYearVar_LikeStore = value
-                OnPropertyChanged("PSAMonthToDateLastYearVar_LikeStore")
                 _items = Nothing
+                OnPropertyChanged("PSAMonthToDateLastYearVar_LikeStore")
             End If
         End Set
     End Property
@@ -429,8 +428,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAYearToDate) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAYearToDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAYearToDate) Is Nothing) Then
                 _pSAYearToDate = value
-                OnPropertyChanged("PSAYearToDate")
                 _items = Nothing
+                OnPropertyChanged("PSAYearToDate")
             End If
         End Set
     End Property
@@ -446,8 +445,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAYearToDate_LikeStore) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAYearToDate_LikeStore.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAYearToDate_LikeStore) Is Nothing) Then
                 _pSAYearToDate_LikeStore = value
-                OnPropertyChanged("PSAYearToDate_LikeStore")
                 _items = Nothing
+                OnPropertyChanged("PSAYearToDate_LikeStore")
             End If
         End Set
     End Property
@@ -464,8 +463,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAYearToDateLastYear) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAYearToDateLastYear.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAYearToDateLastYear) Is Nothing) Then
                 _pSAYearToDateLastYear = value
-                OnPropertyChanged("PSAYearToDateLastYear")
                 _items = Nothing
+                OnPropertyChanged("PSAYearToDateLastYear")
             End If
         End Set
     End Property
@@ -481,8 +480,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAYearToDateLastYear_LikeStore) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAYearToDateLastYear_LikeStore.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAYearToDateLastYear_LikeStore) Is Nothing) Then
                 _pSAYearToDateLastYear_LikeStore = value
-                OnPropertyChanged("PSAYearToDateLastYear_LikeStore")
                 _items = Nothing
+                OnPropertyChanged("PSAYearToDateLastYear_LikeStore")
             End If
         End Set
     End Property
@@ -499,8 +498,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAYearToDateLastYearVar) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAYearToDateLastYearVar.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAYearToDateLastYearVar) Is Nothing) Then
                 _pSAYearToDateLastYearVar = value
-                OnPropertyChanged("PSAYearToDateLastYearVar")
                 _items = Nothing
+                OnPropertyChanged("PSAYearToDateLastYearVar")
             End If
         End Set
     End Property
@@ -516,8 +515,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAYearToDateLastYearVar_LikeStore) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAYearToDateLastYearVar_LikeStore.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAYearToDateLastYearVar_LikeStore) Is Nothing) Then
                 _pSAYearToDateLastYearVar_LikeStore = value
-                OnPropertyChanged("PSAYearToDateLastYearVar_LikeStore")
                 _items = Nothing
+                OnPropertyChanged("PSAYearToDateLastYearVar_LikeStore")
             End If
         End Set
     End Property
@@ -535,8 +534,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAPeriod1) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAPeriod1.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAPeriod1) Is Nothing) Then
                 _pSAPeriod1 = value
-                OnPropertyChanged("PSAPeriod1")
                 _items = Nothing
+                OnPropertyChanged("PSAPeriod1")
             End If
         End Set
     End Property
@@ -552,8 +551,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAPeriod1_LikeStore) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAPeriod1_LikeStore.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAPeriod1_LikeStore) Is Nothing) Then
                 _pSAPeriod1_LikeStore = value
-                OnPropertyChanged("PSAPeriod1_LikeStore")
                 _items = Nothing
+                OnPropertyChanged("PSAPeriod1_LikeStore")
             End If
         End Set
     End Property
@@ -569,8 +568,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAPeriod1LY) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAPeriod1LY.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAPeriod1LY) Is Nothing) Then
                 _pSAPeriod1LY = value
-                OnPropertyChanged("PSAPeriod1LY")
                 _items = Nothing
+                OnPropertyChanged("PSAPeriod1LY")
             End If
         End Set
     End Property
@@ -586,8 +585,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAPeriod1LY_LikeStore) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAPeriod1LY_LikeStore.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAPeriod1LY_LikeStore) Is Nothing) Then
                 _pSAPeriod1LY_LikeStore = value
-                OnPropertyChanged("PSAPeriod1LY_LikeStore")
                 _items = Nothing
+                OnPropertyChanged("PSAPeriod1LY_LikeStore")
             End If
         End Set
     End Property
@@ -604,8 +603,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAPeriod1LYVar) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAPeriod1LYVar.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAPeriod1LYVar) Is Nothing) Then
                 _pSAPeriod1LYVar = value
-                OnPropertyChanged("PSAPeriod1LYVar")
                 _items = Nothing
+                OnPropertyChanged("PSAPeriod1LYVar")
             End If
         End Set
     End Property
@@ -621,8 +620,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAPeriod1LYVar_LikeStore) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAPeriod1LYVar_LikeStore.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAPeriod1LYVar_LikeStore) Is Nothing) Then
                 _pSAPeriod1LYVar_LikeStore = value
-                OnPropertyChanged("PSAPeriod1LYVar_LikeStore")
                 _items = Nothing
+                OnPropertyChanged("PSAPeriod1LYVar_LikeStore")
             End If
         End Set
     End Property
@@ -639,8 +638,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAPeriod2) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAPeriod2.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAPeriod2) Is Nothing) Then
                 _pSAPeriod2 = value
-                OnPropertyChanged("PSAPeriod2")
                 _items = Nothing
+                OnPropertyChanged("PSAPeriod2")
             End If
         End Set
     End Property
@@ -653,8 +652,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAPeriod2_LikeStore) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAPeriod2_LikeStore.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAPeriod2_LikeStore) Is Nothing) Then
                 _pSAPeriod2_LikeStore = value
-                OnPropertyChanged("PSAPeriod2_LikeStore")
                 _items = Nothing
+                OnPropertyChanged("PSAPeriod2_LikeStore")
             End If
         End Set
     End Property
@@ -667,8 +666,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAPeriod2LY) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAPeriod2LY.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAPeriod2LY) Is Nothing) Then
                 _pSAPeriod2LY = value
-                OnPropertyChanged("PSAPeriod2LY")
                 _items = Nothing
+                OnPropertyChanged("PSAPeriod2LY")
             End If
         End Set
     End Property
@@ -681,8 +680,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAPeriod2LY_LikeStore) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAPeriod2LY_LikeStore.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAPeriod2LY_LikeStore) Is Nothing) Then
                 _pSAPeriod2LY_LikeStore = value
-                OnPropertyChanged("PSAPeriod2LY_LikeStore")
                 _items = Nothing
+                OnPropertyChanged("PSAPeriod2LY_LikeStore")
             End If
         End Set
     End Property
@@ -698,8 +697,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAPeriod2LYVar) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAPeriod2LYVar.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAPeriod2LYVar) Is Nothing) Then
                 _pSAPeriod2LYVar = value
-                OnPropertyChanged("PSAPeriod2LYVar")
                 _items = Nothing
+                OnPropertyChanged("PSAPeriod2LYVar")
             End If
         End Set
     End Property
@@ -712,8 +711,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAPeriod2LYVar_LikeStore) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAPeriod2LYVar_LikeStore.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAPeriod2LYVar_LikeStore) Is Nothing) Then
                 _pSAPeriod2LYVar_LikeStore = value
-                OnPropertyChanged("PSAPeriod2LYVar_LikeStore")
                 _items = Nothing
+                OnPropertyChanged("PSAPeriod2LYVar_LikeStore")
             End If
         End Set
     End Property
@@ -729,8 +728,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAPeriod3) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAPeriod3.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAPeriod3) Is Nothing) Then
                 _pSAPeriod3 = value
-                OnPropertyChanged("PSAPeriod3")
                 _items = Nothing
+                OnPropertyChanged("PSAPeriod3")
             End If
         End Set
     End Property
@@ -743,8 +742,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAPeriod3_LikeStore) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAPeriod3_LikeStore.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAPeriod3_LikeStore) Is Nothing) Then
                 _pSAPeriod3_LikeStore = value
-                OnPropertyChanged("PSAPeriod3_LikeStore")
                 _items = Nothing
+                OnPropertyChanged("PSAPeriod3_LikeStore")
             End If
         End Set
     End Property
@@ -757,8 +756,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAPeriod3LY) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAPeriod3LY.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAPeriod3LY) Is Nothing) Then
                 _pSAPeriod3LY = value
-                OnPropertyChanged("PSAPeriod3LY")
                 _items = Nothing
+                OnPropertyChanged("PSAPeriod3LY")
             End If
         End Set
     End Property
@@ -771,8 +770,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAPeriod3LY_LikeStore) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAPeriod3LY_LikeStore.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAPeriod3LY_LikeStore) Is Nothing) Then
                 _pSAPeriod3LY_LikeStore = value
-                OnPropertyChanged("PSAPeriod3LY_LikeStore")
                 _items = Nothing
+                OnPropertyChanged("PSAPeriod3LY_LikeStore")
             End If
         End Set
     End Property
@@ -788,8 +787,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAPeriod3LYVar) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAPeriod3LYVar.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAPeriod3LYVar) Is Nothing) Then
                 _pSAPeriod3LYVar = value
-                OnPropertyChanged("PSAPeriod3LYVar")
                 _items = Nothing
+                OnPropertyChanged("PSAPeriod3LYVar")
             End If
         End Set
     End Property
@@ -802,8 +801,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAPeriod3LYVar_LikeStore) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAPeriod3LYVar_LikeStore.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAPeriod3LYVar_LikeStore) Is Nothing) Then
                 _pSAPeriod3LYVar_LikeStore = value
-                OnPropertyChanged("PSAPeriod3LYVar_LikeStore")
                 _items = Nothing
+                OnPropertyChanged("PSAPeriod3LYVar_LikeStore")
             End If
         End Set
     End Property
@@ -819,8 +818,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAPeriod4) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAPeriod4.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAPeriod4) Is Nothing) Then
                 _pSAPeriod4 = value
-                OnPropertyChanged("PSAPeriod4")
                 _items = Nothing
+                OnPropertyChanged("PSAPeriod4")
             End If
         End Set
     End Property
@@ -833,8 +832,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAPeriod4_LikeStore) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAPeriod4_LikeStore.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAPeriod4_LikeStore) Is Nothing) Then
                 _pSAPeriod4_LikeStore = value
-                OnPropertyChanged("PSAPeriod4_LikeStore")
                 _items = Nothing
+                OnPropertyChanged("PSAPeriod4_LikeStore")
             End If
         End Set
     End Property
@@ -847,8 +846,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAPeriod4LY) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAPeriod4LY.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAPeriod4LY) Is Nothing) Then
                 _pSAPeriod4LY = value
-                OnPropertyChanged("PSAPeriod4LY")
                 _items = Nothing
+                OnPropertyChanged("PSAPeriod4LY")
             End If
         End Set
     End Property
@@ -861,8 +860,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAPeriod4LY_LikeStore) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAPeriod4LY_LikeStore.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAPeriod4LY_LikeStore) Is Nothing) Then
                 _pSAPeriod4LY_LikeStore = value
-                OnPropertyChanged("PSAPeriod4LY_LikeStore")
                 _items = Nothing
+                OnPropertyChanged("PSAPeriod4LY_LikeStore")
             End If
         End Set
     End Property
@@ -878,8 +877,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAPeriod4LYVar) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAPeriod4LYVar.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAPeriod4LYVar) Is Nothing) Then
                 _pSAPeriod4LYVar = value
-                OnPropertyChanged("PSAPeriod4LYVar")
                 _items = Nothing
+                OnPropertyChanged("PSAPeriod4LYVar")
             End If
         End Set
     End Property
@@ -892,8 +891,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAPeriod4LYVar_LikeStore) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAPeriod4LYVar_LikeStore.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAPeriod4LYVar_LikeStore) Is Nothing) Then
                 _pSAPeriod4LYVar_LikeStore = value
-                OnPropertyChanged("PSAPeriod4LYVar_LikeStore")
                 _items = Nothing
+                OnPropertyChanged("PSAPeriod4LYVar_LikeStore")
             End If
         End Set
     End Property
@@ -909,8 +908,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAPeriod5) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAPeriod5.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAPeriod5) Is Nothing) Then
                 _pSAPeriod5 = value
-                OnPropertyChanged("PSAPeriod5")
                 _items = Nothing
+                OnPropertyChanged("PSAPeriod5")
             End If
         End Set
     End Property
@@ -923,8 +922,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAPeriod5_LikeStore) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAPeriod5_LikeStore.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAPeriod5_LikeStore) Is Nothing) Then
                 _pSAPeriod5_LikeStore = value
-                OnPropertyChanged("PSAPeriod5_LikeStore")
                 _items = Nothing
+                OnPropertyChanged("PSAPeriod5_LikeStore")
             End If
         End Set
     End Property
@@ -937,8 +936,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAPeriod5LY) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAPeriod5LY.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAPeriod5LY) Is Nothing) Then
                 _pSAPeriod5LY = value
-                OnPropertyChanged("PSAPeriod5LY")
                 _items = Nothing
+                OnPropertyChanged("PSAPeriod5LY")
             End If
         End Set
     End Property
@@ -951,8 +950,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAPeriod5LY_LikeStore) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAPeriod5LY_LikeStore.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAPeriod5LY_LikeStore) Is Nothing) Then
                 _pSAPeriod5LY_LikeStore = value
-                OnPropertyChanged("PSAPeriod5LY_LikeStore")
                 _items = Nothing
+                OnPropertyChanged("PSAPeriod5LY_LikeStore")
             End If
         End Set
     End Property
@@ -968,8 +967,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAPeriod5LYVar) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAPeriod5LYVar.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAPeriod5LYVar) Is Nothing) Then
                 _pSAPeriod5LYVar = value
-                OnPropertyChanged("PSAPeriod5LYVar")
                 _items = Nothing
+                OnPropertyChanged("PSAPeriod5LYVar")
             End If
         End Set
     End Property
@@ -982,8 +981,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAPeriod5LYVar_LikeStore) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAPeriod5LYVar_LikeStore.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAPeriod5LYVar_LikeStore) Is Nothing) Then
                 _pSAPeriod5LYVar_LikeStore = value
-                OnPropertyChanged("PSAPeriod5LYVar_LikeStore")
                 _items = Nothing
+                OnPropertyChanged("PSAPeriod5LYVar_LikeStore")
             End If
         End Set
     End Property
@@ -1000,8 +999,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAPeriod6) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAPeriod6.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAPeriod6) Is Nothing) Then
                 _pSAPeriod6 = value
-                OnPropertyChanged("PSAPeriod6")
                 _items = Nothing
+                OnPropertyChanged("PSAPeriod6")
             End If
         End Set
     End Property
@@ -1014,8 +1013,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAPeriod6_LikeStore) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAPeriod6_LikeStore.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAPeriod6_LikeStore) Is Nothing) Then
                 _pSAPeriod6_LikeStore = value
-                OnPropertyChanged("PSAPeriod6_LikeStore")
                 _items = Nothing
+                OnPropertyChanged("PSAPeriod6_LikeStore")
             End If
         End Set
     End Property
@@ -1028,8 +1027,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAPeriod6LY) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAPeriod6LY.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAPeriod6LY) Is Nothing) Then
                 _pSAPeriod6LY = value
-                OnPropertyChanged("PSAPeriod6LY")
                 _items = Nothing
+                OnPropertyChanged("PSAPeriod6LY")
             End If
         End Set
     End Property
@@ -1042,8 +1041,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAPeriod6LY_LikeStore) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAPeriod6LY_LikeStore.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAPeriod6LY_LikeStore) Is Nothing) Then
                 _pSAPeriod6LY_LikeStore = value
-                OnPropertyChanged("PSAPeriod6LY_LikeStore")
                 _items = Nothing
+                OnPropertyChanged("PSAPeriod6LY_LikeStore")
             End If
         End Set
     End Property
@@ -1059,8 +1058,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAPeriod6LYVar) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAPeriod6LYVar.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAPeriod6LYVar) Is Nothing) Then
                 _pSAPeriod6LYVar = value
-                OnPropertyChanged("PSAPeriod6LYVar")
                 _items = Nothing
+                OnPropertyChanged("PSAPeriod6LYVar")
             End If
         End Set
     End Property
@@ -1073,8 +1072,8 @@ Namespace Sales
             ' Only change the value if different
             If CObj(_pSAPeriod6LYVar_LikeStore) Is Nothing AndAlso (Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _pSAPeriod6LYVar_LikeStore.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pSAPeriod6LYVar_LikeStore) Is Nothing) Then
                 _pSAPeriod6LYVar_LikeStore = value
-                OnPropertyChanged("PSAPeriod6LYVar_LikeStore")
                 _items = Nothing
+                OnPropertyChanged("PSAPeriod6LYVar_LikeStore")
             End If
         End Set
     End Property

@@ -123,8 +123,8 @@ Namespace Sales
             Set(ByVal Value As Integer)
                 If Not _pettyCashSubTypeID = Value Then
                     _pettyCashSubTypeID = Value
-                    OnPropertyChanged("PettyCashSubTypeID")
                     _items = Nothing
+                    OnPropertyChanged("PettyCashSubTypeID")
                 End If
             End Set
         End Property
@@ -136,8 +136,8 @@ Namespace Sales
             Set(ByVal Value As Integer)
                 If Not _pettyCashTypeID = Value Then
                     _pettyCashTypeID = Value
-                    OnPropertyChanged("PettyCashTypeID")
                     _items = Nothing
+                    OnPropertyChanged("PettyCashTypeID")
                 End If
             End Set
         End Property
@@ -149,8 +149,8 @@ Namespace Sales
             Set(ByVal Value As Long)
                 If Not _pollPOSID = Value Then
                     _pollPOSID = Value
-                    OnPropertyChanged("PollPOSID")
                     _items = Nothing
+                    OnPropertyChanged("PollPOSID")
                 End If
             End Set
         End Property
@@ -164,8 +164,8 @@ Namespace Sales
                 ' case-sensitive, so "abc" to "ABC" counts as a change and raises the event.
                 If (_code Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not _code.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _code Is Nothing) Then
                     _code = Value
-                    OnPropertyChanged("Code")
                     _items = Nothing
+                    OnPropertyChanged("Code")
                 End If
             End Set
         End Property
@@ -177,8 +177,8 @@ Namespace Sales
             Set(ByVal Value As String)
                 If (_description Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not _description.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _description Is Nothing) Then
                     _description = Value
-                    OnPropertyChanged("Description")
                     _items = Nothing
+                    OnPropertyChanged("Description")
                 End If
             End Set
         End Property
@@ -190,8 +190,8 @@ Namespace Sales
             Set(ByVal Value As DateTime)
                 If Not _dateAdded = Value Then
                     _dateAdded = Value
-                    OnPropertyChanged("DateAdded")
                     _items = Nothing
+                    OnPropertyChanged("DateAdded")
                 End If
             End Set
         End Property

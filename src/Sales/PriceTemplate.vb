@@ -46,8 +46,8 @@ Public Class PriceTemplate
                     CObj(value) Is Nothing AndAlso CObj(_priceTemplateID) IsNot Nothing Then
 
                 _priceTemplateID = value
-                OnPropertyChanged("PriceTemplateID")
                 _items = Nothing
+                OnPropertyChanged("PriceTemplateID")
             End If
         End Set
     End Property
@@ -64,8 +64,8 @@ Public Class PriceTemplate
                     value Is Nothing AndAlso _title IsNot Nothing Then
 
                 _title = value
-                OnPropertyChanged("Title")
                 _items = Nothing
+                OnPropertyChanged("Title")
             End If
         End Set
     End Property
@@ -80,8 +80,8 @@ Public Class PriceTemplate
                     value Is Nothing AndAlso _description IsNot Nothing Then
 
                 _description = value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -96,8 +96,8 @@ Public Class PriceTemplate
                     CObj(value) Is Nothing AndAlso CObj(_active) IsNot Nothing Then
 
                 _active = value
-                OnPropertyChanged("Active")
                 _items = Nothing
+                OnPropertyChanged("Active")
             End If
         End Set
     End Property
@@ -112,8 +112,8 @@ Public Class PriceTemplate
                     CObj(value) Is Nothing AndAlso CObj(_targetPromotion) IsNot Nothing Then
 
                 _targetPromotion = value
-                OnPropertyChanged("TargetPromotion")
                 _items = Nothing
+                OnPropertyChanged("TargetPromotion")
             End If
         End Set
     End Property
@@ -128,8 +128,8 @@ Public Class PriceTemplate
                     CObj(value) Is Nothing AndAlso CObj(_promotionID) IsNot Nothing Then
 
                 _promotionID = value
-                OnPropertyChanged("PromotionID")
                 _items = Nothing
+                OnPropertyChanged("PromotionID")
             End If
         End Set
     End Property
@@ -144,8 +144,8 @@ Public Class PriceTemplate
                     value Is Nothing AndAlso _promotionTitle IsNot Nothing Then
 
                 _promotionTitle = value
-                OnPropertyChanged("PromotionTitle")
                 _items = Nothing
+                OnPropertyChanged("PromotionTitle")
             End If
         End Set
     End Property
@@ -160,8 +160,8 @@ Public Class PriceTemplate
                     CObj(value) Is Nothing AndAlso CObj(_promotionNumber) IsNot Nothing Then
 
                 _promotionNumber = value
-                OnPropertyChanged("PromotionNumber")
                 _items = Nothing
+                OnPropertyChanged("PromotionNumber")
             End If
         End Set
     End Property
@@ -176,8 +176,8 @@ Public Class PriceTemplate
                     CObj(value) Is Nothing AndAlso CObj(_copyFromPriceTemplateID) IsNot Nothing Then
 
                 _copyFromPriceTemplateID = value
-                OnPropertyChanged("CopyFromPriceTemplateID")
                 _items = Nothing
+                OnPropertyChanged("CopyFromPriceTemplateID")
             End If
         End Set
     End Property
@@ -192,8 +192,8 @@ Public Class PriceTemplate
                     value Is Nothing AndAlso _daysOfWeek IsNot Nothing Then
 
                 _daysOfWeek = value
-                OnPropertyChanged("DaysOfWeek")
                 _items = Nothing
+                OnPropertyChanged("DaysOfWeek")
             End If
         End Set
     End Property
@@ -208,8 +208,8 @@ Public Class PriceTemplate
                     value Is Nothing AndAlso _timesOfDay IsNot Nothing Then
 
                 _timesOfDay = value
-                OnPropertyChanged("TimesOfDay")
                 _items = Nothing
+                OnPropertyChanged("TimesOfDay")
             End If
         End Set
     End Property
@@ -226,8 +226,8 @@ Public Class PriceTemplate
                     value Is Nothing AndAlso _orderChannelIDs IsNot Nothing Then
 
                 _orderChannelIDs = value
-                OnPropertyChanged("OrderChannelIDs")
                 _items = Nothing
+                OnPropertyChanged("OrderChannelIDs")
             End If
         End Set
     End Property
@@ -242,8 +242,8 @@ Public Class PriceTemplate
                     CObj(value) Is Nothing AndAlso CObj(_isDeal) IsNot Nothing Then
 
                 _isDeal = value
-                OnPropertyChanged("IsDeal")
                 _items = Nothing
+                OnPropertyChanged("IsDeal")
             End If
         End Set
     End Property

@@ -82,8 +82,8 @@ Public Class PriceTemplateDeliveryChannelType
 			' Boxing an Int16 never gives Nothing, so only Equals decides whether the ID changed.
 			If CObj(_deliveryChannelTypeID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _deliveryChannelTypeID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_deliveryChannelTypeID) IsNot Nothing) Then
 				_deliveryChannelTypeID = value
-				OnPropertyChanged("DeliveryChannelTypeID")
 				_items = Nothing
+				OnPropertyChanged("DeliveryChannelTypeID")
 			End If
 		End Set
 	End Property
@@ -97,8 +97,8 @@ Public Class PriceTemplateDeliveryChannelType
 		Set(value As String)
 			If _name Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _name.Equals(value)) OrElse (value Is Nothing AndAlso _name IsNot Nothing) Then
 				_name = value
-				OnPropertyChanged("Name")
 				_items = Nothing
+				OnPropertyChanged("Name")
 			End If
 		End Set
 	End Property
@@ -112,8 +112,8 @@ Public Class PriceTemplateDeliveryChannelType
 		Set(value As String)
 			If _description Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _description.Equals(value)) OrElse (value Is Nothing AndAlso _description IsNot Nothing) Then
 				_description = value
-				OnPropertyChanged("Description")
 				_items = Nothing
+				OnPropertyChanged("Description")
 			End If
 		End Set
 	End Property

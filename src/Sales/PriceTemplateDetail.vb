@@ -146,8 +146,8 @@ Namespace Sales
 		Set(ByVal value As Integer)
 			If _priceTemplateID <> value Then
 				_priceTemplateID = value
-				OnPropertyChanged("PriceTemplateID")
 				_items = Nothing
+				OnPropertyChanged("PriceTemplateID")
 			End If
 		End Set
 	End Property
@@ -160,8 +160,8 @@ Namespace Sales
 		Set(ByVal value As Long)
 			If _salesItemID <> value Then
 				_salesItemID = value
-				OnPropertyChanged("SalesItemID")
 				_items = Nothing
+				OnPropertyChanged("SalesItemID")
 			End If
 		End Set
 	End Property
@@ -174,8 +174,8 @@ Namespace Sales
 		Set(ByVal value As Short)
 			If _deliveryChannelTypeID <> value Then
 				_deliveryChannelTypeID = value
-				OnPropertyChanged("DeliveryChannelTypeID")
 				_items = Nothing
+				OnPropertyChanged("DeliveryChannelTypeID")
 			End If
 		End Set
 	End Property
@@ -188,8 +188,8 @@ Namespace Sales
 		Set(ByVal value As Long)
 			If _groupID <> value Then
 				_groupID = value
-				OnPropertyChanged("GroupID")
 				_items = Nothing
+				OnPropertyChanged("GroupID")
 			End If
 		End Set
 	End Property
@@ -204,8 +204,8 @@ Namespace Sales
 			' string difference. Only these cases count as a change and raise the event.
 			If (_salesItemGroup Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _salesItemGroup.Equals(value)) OrElse (value Is Nothing AndAlso _salesItemGroup IsNot Nothing) Then
 				_salesItemGroup = value
-				OnPropertyChanged("SalesItemGroup")
 				_items = Nothing
+				OnPropertyChanged("SalesItemGroup")
 			End If
 		End Set
 	End Property
@@ -218,8 +218,8 @@ Namespace Sales
 		Set(ByVal value As String)
 			If (_itemCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso _itemCode IsNot Nothing) Then
 				_itemCode = value
-				OnPropertyChanged("ItemCode")
 				_items = Nothing
+				OnPropertyChanged("ItemCode")
 			End If
 		End Set
 	End Property
@@ -232,8 +232,8 @@ Namespace Sales
 		Set(ByVal value As String)
 			If (_description Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _description.Equals(value)) OrElse (value Is Nothing AndAlso _description IsNot Nothing) Then
 				_description = value
-				OnPropertyChanged("Description")
 				_items = Nothing
+				OnPropertyChanged("Description")
 			End If
 		End Set
 	End Property
@@ -246,8 +246,8 @@ Namespace Sales
 		Set(ByVal value As Decimal)
 			If _price <> value Then
 				_price = value
-				OnPropertyChanged("Price")
 				_items = Nothing
+				OnPropertyChanged("Price")
 			End If
 		End Set
 	End Property
@@ -260,8 +260,8 @@ Namespace Sales
 		Set(ByVal value As String)
 			If (_title Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _title.Equals(value)) OrElse (value Is Nothing AndAlso _title IsNot Nothing) Then
 				_title = value
-				OnPropertyChanged("Title")
 				_items = Nothing
+				OnPropertyChanged("Title")
 			End If
 		End Set
 	End Property
@@ -277,8 +277,8 @@ Namespace Sales
 			' current dictionary raises nothing.
 			If (_priceByChannel Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _priceByChannel.Equals(value)) OrElse (value Is Nothing AndAlso _priceByChannel IsNot Nothing) Then
 				_priceByChannel = value
-				OnPropertyChanged("PriceByChannel")
 				_items = Nothing
+				OnPropertyChanged("PriceByChannel")
 			End If
 		End Set
 	End Property

@@ -136,8 +136,8 @@ Namespace Sales
                    (CObj(Value) Is Nothing AndAlso CObj(_priceTemplateEntityID) IsNot Nothing) Then
 
                     _priceTemplateEntityID = Value
-                    OnPropertyChanged("PriceTemplateEntityID")
                     _items = Nothing
+                    OnPropertyChanged("PriceTemplateEntityID")
                 End If
             End Set
         End Property
@@ -152,8 +152,8 @@ Namespace Sales
                    (CObj(Value) Is Nothing AndAlso CObj(_priceTemplateID) IsNot Nothing) Then
 
                     _priceTemplateID = Value
-                    OnPropertyChanged("PriceTemplateID")
                     _items = Nothing
+                    OnPropertyChanged("PriceTemplateID")
                 End If
             End Set
         End Property
@@ -170,8 +170,8 @@ Namespace Sales
                    (Value Is Nothing AndAlso _title IsNot Nothing) Then
 
                     _title = Value
-                    OnPropertyChanged("Title")
                     _items = Nothing
+                    OnPropertyChanged("Title")
                 End If
             End Set
         End Property
@@ -186,8 +186,8 @@ Namespace Sales
                    (CObj(Value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
 
                     _entityID = Value
-                    OnPropertyChanged("EntityID")
                     _items = Nothing
+                    OnPropertyChanged("EntityID")
                 End If
             End Set
         End Property
@@ -202,8 +202,8 @@ Namespace Sales
                    (CObj(Value) Is Nothing AndAlso CObj(_zoneID) IsNot Nothing) Then
 
                     _zoneID = Value
-                    OnPropertyChanged("ZoneID")
                     _items = Nothing
+                    OnPropertyChanged("ZoneID")
                 End If
             End Set
         End Property
@@ -218,8 +218,8 @@ Namespace Sales
                    (CObj(Value) Is Nothing AndAlso CObj(_applySequence) IsNot Nothing) Then
 
                     _applySequence = Value
-                    OnPropertyChanged("ApplySequence")
                     _items = Nothing
+                    OnPropertyChanged("ApplySequence")
                 End If
             End Set
         End Property
@@ -234,8 +234,8 @@ Namespace Sales
                    (CObj(Value) Is Nothing AndAlso CObj(_startDate) IsNot Nothing) Then
 
                     _startDate = Value
-                    OnPropertyChanged("StartDate")
                     _items = Nothing
+                    OnPropertyChanged("StartDate")
                 End If
             End Set
         End Property
@@ -250,8 +250,8 @@ Namespace Sales
                    (CObj(Value) Is Nothing AndAlso CObj(_endDate) IsNot Nothing) Then
 
                     _endDate = Value
-                    OnPropertyChanged("EndDate")
                     _items = Nothing
+                    OnPropertyChanged("EndDate")
                 End If
             End Set
         End Property
@@ -266,8 +266,8 @@ Namespace Sales
                    (CObj(Value) Is Nothing AndAlso CObj(_scheduleID) IsNot Nothing) Then
 
                     _scheduleID = Value
-                    OnPropertyChanged("ScheduleID")
                     _items = Nothing
+                    OnPropertyChanged("ScheduleID")
                 End If
             End Set
         End Property
@@ -282,8 +282,8 @@ Namespace Sales
                    (CObj(Value) Is Nothing AndAlso CObj(_isPromotionActive) IsNot Nothing) Then
 
                     _isPromotionActive = Value
-                    OnPropertyChanged("IsPromotionActive")
                     _items = Nothing
+                    OnPropertyChanged("IsPromotionActive")
                 End If
             End Set
         End Property
@@ -298,8 +298,8 @@ Namespace Sales
                    (Value Is Nothing AndAlso _linkedPriceTemplate IsNot Nothing) Then
 
                     _linkedPriceTemplate = Value
-                    OnPropertyChanged("LinkedPriceTemplate")
                     _items = Nothing
+                    OnPropertyChanged("LinkedPriceTemplate")
                 End If
             End Set
         End Property

@@ -99,8 +99,8 @@ Public Class PriceTemplateExport
 			' Boxing a Long never gives Nothing, so only Equals decides whether the ID changed.
 			If CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
 				_entityID = value
-				OnPropertyChanged("EntityID")
 				_items = Nothing
+				OnPropertyChanged("EntityID")
 			End If
 		End Set
 	End Property
@@ -114,8 +114,8 @@ Public Class PriceTemplateExport
 		Set(value As String)
 			If _storeNumber Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _storeNumber.Equals(value)) OrElse (value Is Nothing AndAlso _storeNumber IsNot Nothing) Then
 				_storeNumber = value
-				OnPropertyChanged("StoreNumber")
 				_items = Nothing
+				OnPropertyChanged("StoreNumber")
 			End If
 		End Set
 	End Property
@@ -129,8 +129,8 @@ Public Class PriceTemplateExport
 		Set(value As String)
 			If _deliveryChannel Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _deliveryChannel.Equals(value)) OrElse (value Is Nothing AndAlso _deliveryChannel IsNot Nothing) Then
 				_deliveryChannel = value
-				OnPropertyChanged("DeliveryChannel")
 				_items = Nothing
+				OnPropertyChanged("DeliveryChannel")
 			End If
 		End Set
 	End Property
@@ -146,8 +146,8 @@ Public Class PriceTemplateExport
 			' different Kind count as equal and raise no event.
 			If CObj(_startDateTime) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _startDateTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_startDateTime) IsNot Nothing) Then
 				_startDateTime = value
-				OnPropertyChanged("StartDateTime")
 				_items = Nothing
+				OnPropertyChanged("StartDateTime")
 			End If
 		End Set
 	End Property
@@ -161,8 +161,8 @@ Public Class PriceTemplateExport
 		Set(value As DateTime)
 			If CObj(_endDateTime) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _endDateTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_endDateTime) IsNot Nothing) Then
 				_endDateTime = value
-				OnPropertyChanged("EndDateTime")
 				_items = Nothing
+				OnPropertyChanged("EndDateTime")
 			End If
 		End Set
 	End Property
@@ -179,8 +179,8 @@ Public Class PriceTemplateExport
 			' raises nothing.
 			If _salesItemPrices Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _salesItemPrices.Equals(value)) OrElse (value Is Nothing AndAlso _salesItemPrices IsNot Nothing) Then
 				_salesItemPrices = value
-				OnPropertyChanged("SalesItemPrices")
 				_items = Nothing
+				OnPropertyChanged("SalesItemPrices")
 			End If
 		End Set
 	End Property

@@ -93,8 +93,8 @@ Public Class ProductGPByStoreReportLine
 			' Clearing _items makes Items rebuild with the new value on its next read.
 			If _entity Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _entity.Equals(value)) OrElse (value Is Nothing AndAlso _entity IsNot Nothing) Then
 				_entity = value
-				OnPropertyChanged("Entity")
 				_items = Nothing
+				OnPropertyChanged("Entity")
 			End If
 		End Set
 	End Property
@@ -108,8 +108,8 @@ Public Class ProductGPByStoreReportLine
 		Set(value As String)
 			If _state Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _state.Equals(value)) OrElse (value Is Nothing AndAlso _state IsNot Nothing) Then
 				_state = value
-				OnPropertyChanged("State")
 				_items = Nothing
+				OnPropertyChanged("State")
 			End If
 		End Set
 	End Property
@@ -126,8 +126,8 @@ Public Class ProductGPByStoreReportLine
 			' alone raises no event.
 			If CObj(_sales) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _sales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_sales) IsNot Nothing) Then
 				_sales = value
-				OnPropertyChanged("Sales")
 				_items = Nothing
+				OnPropertyChanged("Sales")
 			End If
 		End Set
 	End Property
@@ -141,8 +141,8 @@ Public Class ProductGPByStoreReportLine
 		Set(value As Decimal)
 			If CObj(_qty) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _qty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_qty) IsNot Nothing) Then
 				_qty = value
-				OnPropertyChanged("Qty")
 				_items = Nothing
+				OnPropertyChanged("Qty")
 			End If
 		End Set
 	End Property
@@ -156,8 +156,8 @@ Public Class ProductGPByStoreReportLine
 		Set(value As Decimal)
 			If CObj(_sellingPrice) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _sellingPrice.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_sellingPrice) IsNot Nothing) Then
 				_sellingPrice = value
-				OnPropertyChanged("SellingPrice")
 				_items = Nothing
+				OnPropertyChanged("SellingPrice")
 			End If
 		End Set
 	End Property
@@ -171,8 +171,8 @@ Public Class ProductGPByStoreReportLine
 		Set(value As Decimal)
 			If CObj(_costOfSales) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _costOfSales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_costOfSales) IsNot Nothing) Then
 				_costOfSales = value
-				OnPropertyChanged("CostOfSales")
 				_items = Nothing
+				OnPropertyChanged("CostOfSales")
 			End If
 		End Set
 	End Property
@@ -186,8 +186,8 @@ Public Class ProductGPByStoreReportLine
 		Set(value As Decimal)
 			If CObj(_grossProfit) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _grossProfit.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_grossProfit) IsNot Nothing) Then
 				_grossProfit = value
-				OnPropertyChanged("GrossProfit")
 				_items = Nothing
+				OnPropertyChanged("GrossProfit")
 			End If
 		End Set
 	End Property
@@ -201,8 +201,8 @@ Public Class ProductGPByStoreReportLine
 		Set(value As Decimal)
 			If CObj(_gPPercentage) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _gPPercentage.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_gPPercentage) IsNot Nothing) Then
 				_gPPercentage = value
-				OnPropertyChanged("GPPercentage")
 				_items = Nothing
+				OnPropertyChanged("GPPercentage")
 			End If
 		End Set
 	End Property

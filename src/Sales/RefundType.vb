@@ -28,9 +28,9 @@ Public Class RefundType
                 (CObj(value) Is Nothing AndAlso Not CObj(_refundTypeID) Is Nothing) Then
 
                 _refundTypeID = value
-                OnPropertyChanged("RefundTypeID")
                 ' clear the items cache
                 _items = Nothing
+                OnPropertyChanged("RefundTypeID")
             End If
         End Set
     End Property
@@ -47,9 +47,9 @@ Public Class RefundType
                 (CObj(value) Is Nothing AndAlso Not CObj(_pollPOSID) Is Nothing) Then
 
                 _pollPOSID = value
-                OnPropertyChanged("PollPOSID")
                 ' clear the items cache
                 _items = Nothing
+                OnPropertyChanged("PollPOSID")
             End If
         End Set
     End Property
@@ -67,9 +67,9 @@ Public Class RefundType
                 (value Is Nothing AndAlso Not _code Is Nothing) Then
 
                 _code = value
-                OnPropertyChanged("Code")
                 ' clear the items cache
                 _items = Nothing
+                OnPropertyChanged("Code")
             End If
         End Set
     End Property
@@ -86,9 +86,9 @@ Public Class RefundType
                 (value Is Nothing AndAlso Not _description Is Nothing) Then
 
                 _description = value
-                OnPropertyChanged("Description")
                 ' clear the items cache
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -107,9 +107,9 @@ Public Class RefundType
                 (CObj(value) Is Nothing AndAlso Not CObj(_dateAdded) Is Nothing) Then
 
                 _dateAdded = value
-                OnPropertyChanged("DateAdded")
                 ' clear the items cache
                 _items = Nothing
+                OnPropertyChanged("DateAdded")
             End If
         End Set
     End Property

@@ -173,10 +173,10 @@ Namespace Sales
             Set(ByVal Value As Integer)
                 If (CObj(_productLevel) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not _productLevel.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(_productLevel) IsNot Nothing) Then
                     _productLevel = Value
-                    OnPropertyChanged("ProductLevel")
-                    ' The cache is cleared after OnPropertyChanged. A handler that reads Items
-                    ' during the event still gets the dictionary built before this change.
+                    ' The cache is cleared before OnPropertyChanged, so a handler that reads Items
+                    ' during the event gets the new value.
                     _items = Nothing
+                    OnPropertyChanged("ProductLevel")
                 End If
             End Set
         End Property
@@ -187,8 +187,8 @@ Namespace Sales
             Set(ByVal Value As DateTime)
                 If (CObj(_tradingDate) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not _tradingDate.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(_tradingDate) IsNot Nothing) Then
                     _tradingDate = Value
-                    OnPropertyChanged("TradingDate")
                     _items = Nothing
+                    OnPropertyChanged("TradingDate")
                 End If
             End Set
         End Property
@@ -202,8 +202,8 @@ Namespace Sales
                 ' The first test short-circuits, so Equals is never called on a Nothing field.
                 If (_dayOfWeek Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _dayOfWeek.Equals(Value)) OrElse (Value Is Nothing AndAlso _dayOfWeek IsNot Nothing) Then
                     _dayOfWeek = Value
-                    OnPropertyChanged("DayOfWeek")
                     _items = Nothing
+                    OnPropertyChanged("DayOfWeek")
                 End If
             End Set
         End Property
@@ -216,8 +216,8 @@ Namespace Sales
                 ' replacement raises a change.
                 If (CObj(_usd) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not _usd.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(_usd) IsNot Nothing) Then
                     _usd = Value
-                    OnPropertyChanged("Usd")
                     _items = Nothing
+                    OnPropertyChanged("Usd")
                 End If
             End Set
         End Property
@@ -228,8 +228,8 @@ Namespace Sales
             Set(ByVal Value As Double)
                 If (CObj(_markoutUnits) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not _markoutUnits.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(_markoutUnits) IsNot Nothing) Then
                     _markoutUnits = Value
-                    OnPropertyChanged("MarkoutUnits")
                     _items = Nothing
+                    OnPropertyChanged("MarkoutUnits")
                 End If
             End Set
         End Property
@@ -242,8 +242,8 @@ Namespace Sales
                 ' and the stored scale stays 1.0.
                 If (CObj(_netItemSales) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not _netItemSales.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(_netItemSales) IsNot Nothing) Then
                     _netItemSales = Value
-                    OnPropertyChanged("NetItemSales")
                     _items = Nothing
+                    OnPropertyChanged("NetItemSales")
                 End If
             End Set
         End Property
@@ -254,8 +254,8 @@ Namespace Sales
             Set(ByVal Value As DateTime)
                 If (CObj(_timeOut) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not _timeOut.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(_timeOut) IsNot Nothing) Then
                     _timeOut = Value
-                    OnPropertyChanged("TimeOut")
                     _items = Nothing
+                    OnPropertyChanged("TimeOut")
                 End If
             End Set
         End Property
@@ -266,8 +266,8 @@ Namespace Sales
             Set(ByVal Value As String)
                 If (_itemCode Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _itemCode.Equals(Value)) OrElse (Value Is Nothing AndAlso _itemCode IsNot Nothing) Then
                     _itemCode = Value
-                    OnPropertyChanged("ItemCode")
                     _items = Nothing
+                    OnPropertyChanged("ItemCode")
                 End If
             End Set
         End Property
@@ -278,8 +278,8 @@ Namespace Sales
             Set(ByVal Value As String)
                 If (_department Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _department.Equals(Value)) OrElse (Value Is Nothing AndAlso _department IsNot Nothing) Then
                     _department = Value
-                    OnPropertyChanged("Department")
                     _items = Nothing
+                    OnPropertyChanged("Department")
                 End If
             End Set
         End Property
@@ -290,8 +290,8 @@ Namespace Sales
             Set(ByVal Value As String)
                 If (_itemSalesCategory Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _itemSalesCategory.Equals(Value)) OrElse (Value Is Nothing AndAlso _itemSalesCategory IsNot Nothing) Then
                     _itemSalesCategory = Value
-                    OnPropertyChanged("ItemSalesCategory")
                     _items = Nothing
+                    OnPropertyChanged("ItemSalesCategory")
                 End If
             End Set
         End Property
@@ -302,8 +302,8 @@ Namespace Sales
             Set(ByVal Value As String)
                 If (_product Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _product.Equals(Value)) OrElse (Value Is Nothing AndAlso _product IsNot Nothing) Then
                     _product = Value
-                    OnPropertyChanged("Product")
                     _items = Nothing
+                    OnPropertyChanged("Product")
                 End If
             End Set
         End Property
@@ -314,8 +314,8 @@ Namespace Sales
             Set(ByVal Value As String)
                 If (_entity Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _entity.Equals(Value)) OrElse (Value Is Nothing AndAlso _entity IsNot Nothing) Then
                     _entity = Value
-                    OnPropertyChanged("Entity")
                     _items = Nothing
+                    OnPropertyChanged("Entity")
                 End If
             End Set
         End Property
@@ -326,8 +326,8 @@ Namespace Sales
             Set(ByVal Value As Double)
                 If (CObj(_samplingUnits) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not _samplingUnits.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(_samplingUnits) IsNot Nothing) Then
                     _samplingUnits = Value
-                    OnPropertyChanged("SamplingUnits")
                     _items = Nothing
+                    OnPropertyChanged("SamplingUnits")
                 End If
             End Set
         End Property
@@ -338,8 +338,8 @@ Namespace Sales
             Set(ByVal Value As Decimal)
                 If (CObj(_itemCost) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not _itemCost.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(_itemCost) IsNot Nothing) Then
                     _itemCost = Value
-                    OnPropertyChanged("ItemCost")
                     _items = Nothing
+                    OnPropertyChanged("ItemCost")
                 End If
             End Set
         End Property
@@ -350,8 +350,8 @@ Namespace Sales
             Set(ByVal Value As String)
                 If (_rowHeading Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _rowHeading.Equals(Value)) OrElse (Value Is Nothing AndAlso _rowHeading IsNot Nothing) Then
                     _rowHeading = Value
-                    OnPropertyChanged("RowHeading")
                     _items = Nothing
+                    OnPropertyChanged("RowHeading")
                 End If
             End Set
         End Property
@@ -362,8 +362,8 @@ Namespace Sales
             Set(ByVal Value As Integer)
                 If (CObj(_periodNo) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not _periodNo.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(_periodNo) IsNot Nothing) Then
                     _periodNo = Value
-                    OnPropertyChanged("PeriodNo")
                     _items = Nothing
+                    OnPropertyChanged("PeriodNo")
                 End If
             End Set
         End Property
@@ -374,8 +374,8 @@ Namespace Sales
             Set(ByVal Value As Double)
                 If (CObj(_markOutPercentGross) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not _markOutPercentGross.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(_markOutPercentGross) IsNot Nothing) Then
                     _markOutPercentGross = Value
-                    OnPropertyChanged("MarkOutPercentGross")
                     _items = Nothing
+                    OnPropertyChanged("MarkOutPercentGross")
                 End If
             End Set
         End Property
@@ -386,8 +386,8 @@ Namespace Sales
             Set(ByVal Value As Decimal)
                 If (CObj(_markout) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not _markout.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(_markout) IsNot Nothing) Then
                     _markout = Value
-                    OnPropertyChanged("Markout")
                     _items = Nothing
+                    OnPropertyChanged("Markout")
                 End If
             End Set
         End Property
@@ -398,8 +398,8 @@ Namespace Sales
             Set(ByVal Value As Decimal)
                 If (CObj(_grossItemSales) Is Nothing AndAlso CObj(Value) IsNot Nothing) OrElse (CObj(Value) IsNot Nothing AndAlso Not _grossItemSales.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso CObj(_grossItemSales) IsNot Nothing) Then
                     _grossItemSales = Value
-                    OnPropertyChanged("GrossItemSales")
                     _items = Nothing
+                    OnPropertyChanged("GrossItemSales")
                 End If
             End Set
         End Property

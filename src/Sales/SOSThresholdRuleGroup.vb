@@ -22,8 +22,8 @@ Namespace Sales
                 ' PropertyChanged.
                 If (_sOSThresholdSettings Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not _sOSThresholdSettings.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _sOSThresholdSettings Is Nothing) Then
                     _sOSThresholdSettings = Value
-                    OnPropertyChanged("SOSThresholdSettings")
                     _items = Nothing
+                    OnPropertyChanged("SOSThresholdSettings")
                 End If
             End Set
         End Property

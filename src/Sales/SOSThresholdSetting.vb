@@ -101,9 +101,9 @@ Namespace Sales
                     (value Is Nothing AndAlso _sOSThresholdSettingID IsNot Nothing) _
                 Then
                     _sOSThresholdSettingID = value
-                    OnPropertyChanged("SOSThresholdSettingID")
                     ' Drops the cached Items dictionary so the next read reflects the new value.
                     _items = Nothing
+                    OnPropertyChanged("SOSThresholdSettingID")
                 End If
             End Set
         End Property
@@ -117,8 +117,8 @@ Namespace Sales
                     (value Is Nothing AndAlso _transactionType IsNot Nothing) _
                 Then
                     _transactionType = value
-                    OnPropertyChanged("TransactionType")
                     _items = Nothing
+                    OnPropertyChanged("TransactionType")
                 End If
             End Set
         End Property
@@ -132,8 +132,8 @@ Namespace Sales
                     (value Is Nothing AndAlso _serviceEvent IsNot Nothing) _
                 Then
                     _serviceEvent = value
-                    OnPropertyChanged("ServiceEvent")
                     _items = Nothing
+                    OnPropertyChanged("ServiceEvent")
                 End If
             End Set
         End Property
@@ -149,8 +149,8 @@ Namespace Sales
                     (CObj(value) Is Nothing AndAlso CObj(_lower) IsNot Nothing) _
                 Then
                     _lower = value
-                    OnPropertyChanged("Lower")
                     _items = Nothing
+                    OnPropertyChanged("Lower")
                 End If
             End Set
         End Property
@@ -164,8 +164,8 @@ Namespace Sales
                     (CObj(value) Is Nothing AndAlso CObj(_upper) IsNot Nothing) _
                 Then
                     _upper = value
-                    OnPropertyChanged("Upper")
                     _items = Nothing
+                    OnPropertyChanged("Upper")
                 End If
             End Set
         End Property
@@ -179,8 +179,8 @@ Namespace Sales
                     (CObj(value) Is Nothing AndAlso CObj(_maxDuration) IsNot Nothing) _
                 Then
                     _maxDuration = value
-                    OnPropertyChanged("MaxDuration")
                     _items = Nothing
+                    OnPropertyChanged("MaxDuration")
                 End If
             End Set
         End Property
@@ -194,8 +194,8 @@ Namespace Sales
                     (CObj(value) Is Nothing AndAlso CObj(_targetPercent) IsNot Nothing) _
                 Then
                     _targetPercent = value
-                    OnPropertyChanged("TargetPercent")
                     _items = Nothing
+                    OnPropertyChanged("TargetPercent")
                 End If
             End Set
         End Property
@@ -209,8 +209,8 @@ Namespace Sales
                     (CObj(value) Is Nothing AndAlso CObj(_targetAverage) IsNot Nothing) _
                 Then
                     _targetAverage = value
-                    OnPropertyChanged("TargetAverage")
                     _items = Nothing
+                    OnPropertyChanged("TargetAverage")
                 End If
             End Set
         End Property

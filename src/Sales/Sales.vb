@@ -61,8 +61,8 @@ Namespace Sales
       ' cache so it is rebuilt.
       If (_accountingPeriod Is Nothing AndAlso Not (value Is Nothing)) OrElse ((Not (value Is Nothing) AndAlso Not _accountingPeriod.Equals(value)) OrElse (value Is Nothing AndAlso Not (_accountingPeriod Is Nothing))) Then
         _accountingPeriod = value
-        OnPropertyChanged("AccountingPeriod")
         _items = Nothing
+        OnPropertyChanged("AccountingPeriod")
       End If
     End Set
   End Property
@@ -75,8 +75,8 @@ Namespace Sales
 
       If (_salesItemCategory Is Nothing AndAlso Not (value Is Nothing)) OrElse ((Not (value Is Nothing) AndAlso Not _salesItemCategory.Equals(value)) OrElse (value Is Nothing AndAlso Not (_salesItemCategory Is Nothing))) Then
         _salesItemCategory = value
-        OnPropertyChanged("SalesItemCategory")
         _items = Nothing
+        OnPropertyChanged("SalesItemCategory")
       End If
     End Set
   End Property
@@ -91,8 +91,8 @@ Namespace Sales
       ' Setting the same amount raises no event and keeps the Items cache.
       If (CObj(_salesItemQuantity) Is Nothing AndAlso Not (CObj(value) Is Nothing)) OrElse ((Not (CObj(value) Is Nothing) AndAlso Not _salesItemQuantity.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not (CObj(_salesItemQuantity) Is Nothing))) Then
         _salesItemQuantity = value
-        OnPropertyChanged("SalesItemQuantity")
         _items = Nothing
+        OnPropertyChanged("SalesItemQuantity")
       End If
     End Set
   End Property
@@ -105,8 +105,8 @@ Namespace Sales
 
       If (CObj(_sUPLY) Is Nothing AndAlso Not (CObj(value) Is Nothing)) OrElse ((Not (CObj(value) Is Nothing) AndAlso Not _sUPLY.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not (CObj(_sUPLY) Is Nothing))) Then
         _sUPLY = value
-        OnPropertyChanged("SUPLY")
         _items = Nothing
+        OnPropertyChanged("SUPLY")
       End If
     End Set
   End Property
@@ -119,8 +119,8 @@ Namespace Sales
 
       If (CObj(_sIPH) Is Nothing AndAlso Not (CObj(value) Is Nothing)) OrElse ((Not (CObj(value) Is Nothing) AndAlso Not _sIPH.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not (CObj(_sIPH) Is Nothing))) Then
         _sIPH = value
-        OnPropertyChanged("SIPH")
         _items = Nothing
+        OnPropertyChanged("SIPH")
       End If
     End Set
   End Property
@@ -133,8 +133,8 @@ Namespace Sales
 
       If (CObj(_uPT) Is Nothing AndAlso Not (CObj(value) Is Nothing)) OrElse ((Not (CObj(value) Is Nothing) AndAlso Not _uPT.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not (CObj(_uPT) Is Nothing))) Then
         _uPT = value
-        OnPropertyChanged("UPT")
         _items = Nothing
+        OnPropertyChanged("UPT")
       End If
     End Set
   End Property
@@ -147,8 +147,8 @@ Namespace Sales
 
       If (CObj(_salesMixPercentage) Is Nothing AndAlso Not (CObj(value) Is Nothing)) OrElse ((Not (CObj(value) Is Nothing) AndAlso Not _salesMixPercentage.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not (CObj(_salesMixPercentage) Is Nothing))) Then
         _salesMixPercentage = value
-        OnPropertyChanged("SalesMixPercentage")
         _items = Nothing
+        OnPropertyChanged("SalesMixPercentage")
       End If
     End Set
   End Property
@@ -161,8 +161,8 @@ Namespace Sales
 
       If (CObj(_salesMixPercentageGross) Is Nothing AndAlso Not (CObj(value) Is Nothing)) OrElse ((Not (CObj(value) Is Nothing) AndAlso Not _salesMixPercentageGross.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not (CObj(_salesMixPercentageGross) Is Nothing))) Then
         _salesMixPercentageGross = value
-        OnPropertyChanged("SalesMixPercentageGross")
         _items = Nothing
+        OnPropertyChanged("SalesMixPercentageGross")
       End If
     End Set
   End Property
@@ -176,8 +176,8 @@ Namespace Sales
 
       If (CObj(_sales) Is Nothing AndAlso Not (CObj(value) Is Nothing)) OrElse ((Not (CObj(value) Is Nothing) AndAlso Not _sales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not (CObj(_sales) Is Nothing))) Then
         _sales = value
-        OnPropertyChanged("Sales")
         _items = Nothing
+        OnPropertyChanged("Sales")
       End If
     End Set
   End Property
@@ -191,8 +191,8 @@ Namespace Sales
 
       If (CObj(_salesGross) Is Nothing AndAlso Not (CObj(value) Is Nothing)) OrElse ((Not (CObj(value) Is Nothing) AndAlso Not _salesGross.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not (CObj(_salesGross) Is Nothing))) Then
         _salesGross = value
-        OnPropertyChanged("SalesGross")
         _items = Nothing
+        OnPropertyChanged("SalesGross")
       End If
     End Set
   End Property
@@ -485,8 +485,8 @@ End Class
       ' raises PropertyChanged and clears the Items cache.
       If (CObj(_wtdGrossSales) Is Nothing AndAlso Not (CObj(value) Is Nothing)) OrElse ((Not (CObj(value) Is Nothing) AndAlso Not _wtdGrossSales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not (CObj(_wtdGrossSales) Is Nothing))) Then
         _wtdGrossSales = value
-        OnPropertyChanged("WtdGrossSales")
         _items = Nothing
+        OnPropertyChanged("WtdGrossSales")
       End If
     End Set
   End Property
@@ -499,8 +499,8 @@ End Class
 
       If (CObj(_wtdNetSales) Is Nothing AndAlso Not (CObj(value) Is Nothing)) OrElse ((Not (CObj(value) Is Nothing) AndAlso Not _wtdNetSales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not (CObj(_wtdNetSales) Is Nothing))) Then
         _wtdNetSales = value
-        OnPropertyChanged("WtdNetSales")
         _items = Nothing
+        OnPropertyChanged("WtdNetSales")
       End If
     End Set
   End Property
@@ -513,8 +513,8 @@ End Class
 
       If (CObj(_wtdTarget) Is Nothing AndAlso Not (CObj(value) Is Nothing)) OrElse ((Not (CObj(value) Is Nothing) AndAlso Not _wtdTarget.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not (CObj(_wtdTarget) Is Nothing))) Then
         _wtdTarget = value
-        OnPropertyChanged("WtdTarget")
         _items = Nothing
+        OnPropertyChanged("WtdTarget")
       End If
     End Set
   End Property
@@ -527,8 +527,8 @@ End Class
 
       If (CObj(_sPLYGrossSales) Is Nothing AndAlso Not (CObj(value) Is Nothing)) OrElse ((Not (CObj(value) Is Nothing) AndAlso Not _sPLYGrossSales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not (CObj(_sPLYGrossSales) Is Nothing))) Then
         _sPLYGrossSales = value
-        OnPropertyChanged("SPLYGrossSales")
         _items = Nothing
+        OnPropertyChanged("SPLYGrossSales")
       End If
     End Set
   End Property
@@ -541,8 +541,8 @@ End Class
 
       If (CObj(_sPLYNetSales) Is Nothing AndAlso Not (CObj(value) Is Nothing)) OrElse ((Not (CObj(value) Is Nothing) AndAlso Not _sPLYNetSales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not (CObj(_sPLYNetSales) Is Nothing))) Then
         _sPLYNetSales = value
-        OnPropertyChanged("SPLYNetSales")
         _items = Nothing
+        OnPropertyChanged("SPLYNetSales")
       End If
     End Set
   End Property
@@ -555,8 +555,8 @@ End Class
 
       If (CObj(_sPLYTarget) Is Nothing AndAlso Not (CObj(value) Is Nothing)) OrElse ((Not (CObj(value) Is Nothing) AndAlso Not _sPLYTarget.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not (CObj(_sPLYTarget) Is Nothing))) Then
         _sPLYTarget = value
-        OnPropertyChanged("SPLYTarget")
         _items = Nothing
+        OnPropertyChanged("SPLYTarget")
       End If
     End Set
   End Property

@@ -88,8 +88,8 @@ Namespace Sales
             Set(ByVal Value As String)
                 If (_entityName Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not _entityName.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _entityName Is Nothing) Then
                     _entityName = Value
-                    OnPropertyChanged("EntityName")
                     _items = Nothing
+                    OnPropertyChanged("EntityName")
                 End If
             End Set
         End Property
@@ -101,8 +101,8 @@ Namespace Sales
             Set(ByVal Value As Date)
                 If Not _tradingDate = Value Then
                     _tradingDate = Value
-                    OnPropertyChanged("TradingDate")
                     _items = Nothing
+                    OnPropertyChanged("TradingDate")
                 End If
             End Set
         End Property
@@ -114,8 +114,8 @@ Namespace Sales
             Set(ByVal Value As Decimal)
                 If Not _netSales = Value Then
                     _netSales = Value
-                    OnPropertyChanged("NetSales")
                     _items = Nothing
+                    OnPropertyChanged("NetSales")
                 End If
             End Set
         End Property

@@ -252,10 +252,10 @@ Namespace Sales
                     Me._country = value
                     ' The event name is a string and must match the property name exactly;
                     ' renaming the property does not update it.
-                    Me.OnPropertyChanged("Country")
                     ' Clearing the cache keeps Items in step with the fields. Without it, Items
                     ' would go on showing the old value.
                     Me._items = Nothing
+                    Me.OnPropertyChanged("Country")
                 End If
             End Set
         End Property
@@ -268,8 +268,8 @@ Namespace Sales
                 ' values, so moving between them raises PropertyChanged.
                 If Me._state Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not Me._state.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._state Is Nothing) Then
                     Me._state = value
-                    Me.OnPropertyChanged("State")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("State")
                 End If
             End Set
         End Property
@@ -281,8 +281,8 @@ Namespace Sales
                 ' Same test as Country; the comparison is case-sensitive.
                 If Me._area Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not Me._area.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._area Is Nothing) Then
                     Me._area = value
-                    Me.OnPropertyChanged("Area")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("Area")
                 End If
             End Set
         End Property
@@ -295,8 +295,8 @@ Namespace Sales
                 ' set.
                 If Me._entity Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not Me._entity.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._entity Is Nothing) Then
                     Me._entity = value
-                    Me.OnPropertyChanged("Entity")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("Entity")
                 End If
             End Set
         End Property
@@ -311,8 +311,8 @@ Namespace Sales
                 ' Same three-case test as Country.
                 If Me._reportLevel Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not Me._reportLevel.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._reportLevel Is Nothing) Then
                     Me._reportLevel = value
-                    Me.OnPropertyChanged("ReportLevel")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("ReportLevel")
                 End If
             End Set
         End Property
@@ -331,8 +331,8 @@ Namespace Sales
                 ' raises PropertyChanged.
                 If CObj(Me._sales) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not Me._sales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._sales) Is Nothing) Then
                     Me._sales = value
-                    Me.OnPropertyChanged("Sales")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("Sales")
                 End If
             End Set
         End Property
@@ -347,8 +347,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(Me._sales_LikeTotal) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not Me._sales_LikeTotal.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._sales_LikeTotal) Is Nothing) Then
                     Me._sales_LikeTotal = value
-                    Me.OnPropertyChanged("Sales_LikeTotal")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("Sales_LikeTotal")
                 End If
             End Set
         End Property
@@ -362,8 +362,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(Me._budget) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not Me._budget.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._budget) Is Nothing) Then
                     Me._budget = value
-                    Me.OnPropertyChanged("Budget")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("Budget")
                 End If
             End Set
         End Property
@@ -377,8 +377,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(Me._budget_LikeTotal) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not Me._budget_LikeTotal.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._budget_LikeTotal) Is Nothing) Then
                     Me._budget_LikeTotal = value
-                    Me.OnPropertyChanged("Budget_LikeTotal")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("Budget_LikeTotal")
                 End If
             End Set
         End Property
@@ -392,8 +392,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(Me._salesLastYear) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not Me._salesLastYear.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._salesLastYear) Is Nothing) Then
                     Me._salesLastYear = value
-                    Me.OnPropertyChanged("SalesLastYear")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SalesLastYear")
                 End If
             End Set
         End Property
@@ -407,8 +407,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(Me._salesLastYear_LikeTotal) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not Me._salesLastYear_LikeTotal.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._salesLastYear_LikeTotal) Is Nothing) Then
                     Me._salesLastYear_LikeTotal = value
-                    Me.OnPropertyChanged("SalesLastYear_LikeTotal")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SalesLastYear_LikeTotal")
                 End If
             End Set
         End Property
@@ -423,8 +423,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(Me._budgetVar) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not Me._budgetVar.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._budgetVar) Is Nothing) Then
                     Me._budgetVar = value
-                    Me.OnPropertyChanged("BudgetVar")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("BudgetVar")
                 End If
             End Set
         End Property
@@ -438,8 +438,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(Me._budgetVar_LikeTotal) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not Me._budgetVar_LikeTotal.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._budgetVar_LikeTotal) Is Nothing) Then
                     Me._budgetVar_LikeTotal = value
-                    Me.OnPropertyChanged("BudgetVar_LikeTotal")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("BudgetVar_LikeTotal")
                 End If
             End Set
         End Property
@@ -453,8 +453,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(Me._salesLastYearVar) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not Me._salesLastYearVar.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._salesLastYearVar) Is Nothing) Then
                     Me._salesLastYearVar = value
-                    Me.OnPropertyChanged("SalesLastYearVar")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SalesLastYearVar")
                 End If
             End Set
         End Property
@@ -468,8 +468,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(Me._salesLastYearVar_LikeTotal) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not Me._salesLastYearVar_LikeTotal.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._salesLastYearVar_LikeTotal) Is Nothing) Then
                     Me._salesLastYearVar_LikeTotal = value
-                    Me.OnPropertyChanged("SalesLastYearVar_LikeTotal")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SalesLastYearVar_LikeTotal")
                 End If
             End Set
         End Property
@@ -484,8 +484,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(Me._salesMonthtoDate) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not Me._salesMonthtoDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._salesMonthtoDate) Is Nothing) Then
                     Me._salesMonthtoDate = value
-                    Me.OnPropertyChanged("SalesMonthtoDate")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SalesMonthtoDate")
                 End If
             End Set
         End Property
@@ -499,8 +499,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(Me._salesMonthtoDate_LikeTotal) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not Me._salesMonthtoDate_LikeTotal.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._salesMonthtoDate_LikeTotal) Is Nothing) Then
                     Me._salesMonthtoDate_LikeTotal = value
-                    Me.OnPropertyChanged("SalesMonthtoDate_LikeTotal")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SalesMonthtoDate_LikeTotal")
                 End If
             End Set
         End Property
@@ -514,8 +514,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(Me._budgetMonthtoDate) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not Me._budgetMonthtoDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._budgetMonthtoDate) Is Nothing) Then
                     Me._budgetMonthtoDate = value
-                    Me.OnPropertyChanged("BudgetMonthtoDate")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("BudgetMonthtoDate")
                 End If
             End Set
         End Property
@@ -529,8 +529,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(Me._budgetMonthtoDate_LikeTotal) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not Me._budgetMonthtoDate_LikeTotal.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._budgetMonthtoDate_LikeTotal) Is Nothing) Then
                     Me._budgetMonthtoDate_LikeTotal = value
-                    Me.OnPropertyChanged("BudgetMonthtoDate_LikeTotal")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("BudgetMonthtoDate_LikeTotal")
                 End If
             End Set
         End Property
@@ -545,8 +545,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(Me._salesMonthToDateLastYear) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not Me._salesMonthToDateLastYear.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._salesMonthToDateLastYear) Is Nothing) Then
                     Me._salesMonthToDateLastYear = value
-                    Me.OnPropertyChanged("SalesMonthToDateLastYear")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SalesMonthToDateLastYear")
                 End If
             End Set
         End Property
@@ -557,8 +557,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(Me._salesMonthToDateLastYear_LikeTotal) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not Me._salesMonthToDateLastYear_LikeTotal.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._salesMonthToDateLastYear_LikeTotal) Is Nothing) Then
                     Me._salesMonthToDateLastYear_LikeTotal = value
-                    Me.OnPropertyChanged("SalesMonthToDateLastYear_LikeTotal")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SalesMonthToDateLastYear_LikeTotal")
                 End If
             End Set
         End Property
@@ -572,8 +572,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(Me._budgetMonthToDateVar) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not Me._budgetMonthToDateVar.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._budgetMonthToDateVar) Is Nothing) Then
                     Me._budgetMonthToDateVar = value
-                    Me.OnPropertyChanged("BudgetMonthToDateVar")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("BudgetMonthToDateVar")
                 End If
             End Set
         End Property
@@ -584,8 +584,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(Me._budgetMonthToDateVar_LikeTotal) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not Me._budgetMonthToDateVar_LikeTotal.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._budgetMonthToDateVar_LikeTotal) Is Nothing) Then
                     Me._budgetMonthToDateVar_LikeTotal = value
-                    Me.OnPropertyChanged("BudgetMonthToDateVar_LikeTotal")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("BudgetMonthToDateVar_LikeTotal")
                 End If
             End Set
         End Property
@@ -599,8 +599,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(Me._salesMonthToDateLastYearVar) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not Me._salesMonthToDateLastYearVar.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._salesMonthToDateLastYearVar) Is Nothing) Then
                     Me._salesMonthToDateLastYearVar = value
-                    Me.OnPropertyChanged("SalesMonthToDateLastYearVar")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SalesMonthToDateLastYearVar")
                 End If
             End Set
         End Property
@@ -611,8 +611,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(Me._salesMonthToDateLastYearVar_LikeTotal) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not Me._salesMonthToDateLastYearVar_LikeTotal.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._salesMonthToDateLastYearVar_LikeTotal) Is Nothing) Then
                     Me._salesMonthToDateLastYearVar_LikeTotal = value
-                    Me.OnPropertyChanged("SalesMonthToDateLastYearVar_LikeTotal")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SalesMonthToDateLastYearVar_LikeTotal")
                 End If
             End Set
         End Property
@@ -627,8 +627,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(Me._salesYearToDate) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not Me._salesYearToDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._salesYearToDate) Is Nothing) Then
                     Me._salesYearToDate = value
-                    Me.OnPropertyChanged("SalesYearToDate")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SalesYearToDate")
                 End If
             End Set
         End Property
@@ -639,8 +639,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(Me._salesYearToDate_LikeTotal) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not Me._salesYearToDate_LikeTotal.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._salesYearToDate_LikeTotal) Is Nothing) Then
                     Me._salesYearToDate_LikeTotal = value
-                    Me.OnPropertyChanged("SalesYearToDate_LikeTotal")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SalesYearToDate_LikeTotal")
                 End If
             End Set
         End Property
@@ -654,8 +654,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(Me._budgetYearToDate) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not Me._budgetYearToDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._budgetYearToDate) Is Nothing) Then
                     Me._budgetYearToDate = value
-                    Me.OnPropertyChanged("BudgetYearToDate")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("BudgetYearToDate")
                 End If
             End Set
         End Property
@@ -666,8 +666,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(Me._budgetYearToDate_LikeTotal) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not Me._budgetYearToDate_LikeTotal.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._budgetYearToDate_LikeTotal) Is Nothing) Then
                     Me._budgetYearToDate_LikeTotal = value
-                    Me.OnPropertyChanged("BudgetYearToDate_LikeTotal")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("BudgetYearToDate_LikeTotal")
                 End If
             End Set
         End Property
@@ -681,8 +681,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(Me._salesYearToDateLastYear) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not Me._salesYearToDateLastYear.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._salesYearToDateLastYear) Is Nothing) Then
                     Me._salesYearToDateLastYear = value
-                    Me.OnPropertyChanged("SalesYearToDateLastYear")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SalesYearToDateLastYear")
                 End If
             End Set
         End Property
@@ -693,8 +693,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(Me._salesYearToDateLastYear_LikeTotal) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not Me._salesYearToDateLastYear_LikeTotal.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._salesYearToDateLastYear_LikeTotal) Is Nothing) Then
                     Me._salesYearToDateLastYear_LikeTotal = value
-                    Me.OnPropertyChanged("SalesYearToDateLastYear_LikeTotal")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SalesYearToDateLastYear_LikeTotal")
                 End If
             End Set
         End Property
@@ -708,8 +708,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(Me._budgetYearToDateVar) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not Me._budgetYearToDateVar.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._budgetYearToDateVar) Is Nothing) Then
                     Me._budgetYearToDateVar = value
-                    Me.OnPropertyChanged("BudgetYearToDateVar")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("BudgetYearToDateVar")
                 End If
             End Set
         End Property
@@ -720,8 +720,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(Me._budgetYearToDateVar_LikeTotal) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not Me._budgetYearToDateVar_LikeTotal.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._budgetYearToDateVar_LikeTotal) Is Nothing) Then
                     Me._budgetYearToDateVar_LikeTotal = value
-                    Me.OnPropertyChanged("BudgetYearToDateVar_LikeTotal")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("BudgetYearToDateVar_LikeTotal")
                 End If
             End Set
         End Property
@@ -735,8 +735,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(Me._salesYearToDateLastYearVar) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not Me._salesYearToDateLastYearVar.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._salesYearToDateLastYearVar) Is Nothing) Then
                     Me._salesYearToDateLastYearVar = value
-                    Me.OnPropertyChanged("SalesYearToDateLastYearVar")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SalesYearToDateLastYearVar")
                 End If
             End Set
         End Property
@@ -747,8 +747,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(Me._salesYearToDateLastYearVar_LikeTotal) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not Me._salesYearToDateLastYearVar_LikeTotal.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._salesYearToDateLastYearVar_LikeTotal) Is Nothing) Then
                     Me._salesYearToDateLastYearVar_LikeTotal = value
-                    Me.OnPropertyChanged("SalesYearToDateLastYearVar_LikeTotal")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SalesYearToDateLastYearVar_LikeTotal")
                 End If
             End Set
         End Property

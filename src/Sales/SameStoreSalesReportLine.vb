@@ -645,10 +645,10 @@ Namespace Sales
                 End If
 
                 _entity = value
-                OnPropertyChanged("Entity")
                 ' Clearing the cached dictionary makes the next Items read rebuild it with the new
                 ' value.
                 _items = Nothing
+                OnPropertyChanged("Entity")
             End Set
         End Property
         Public Overridable Property TradingDate() As DateTime
@@ -667,8 +667,8 @@ Namespace Sales
                 End If
 
                 _tradingDate = value
-                OnPropertyChanged("TradingDate")
                 _items = Nothing
+                OnPropertyChanged("TradingDate")
             End Set
         End Property
         Public Overridable Property DateDesc() As String
@@ -684,8 +684,8 @@ Namespace Sales
                 End If
 
                 _dateDesc = value
-                OnPropertyChanged("DateDesc")
                 _items = Nothing
+                OnPropertyChanged("DateDesc")
             End Set
         End Property
         Public Overridable Property DateGroup() As String
@@ -701,8 +701,8 @@ Namespace Sales
                 End If
 
                 _dateGroup = value
-                OnPropertyChanged("DateGroup")
                 _items = Nothing
+                OnPropertyChanged("DateGroup")
             End Set
         End Property
         Public Overridable Property DayName() As String
@@ -718,8 +718,8 @@ Namespace Sales
                 End If
 
                 _dayName = value
-                OnPropertyChanged("DayName")
                 _items = Nothing
+                OnPropertyChanged("DayName")
             End Set
         End Property
         Public Overridable Property WeekName() As String
@@ -735,8 +735,8 @@ Namespace Sales
                 End If
 
                 _weekName = value
-                OnPropertyChanged("WeekName")
                 _items = Nothing
+                OnPropertyChanged("WeekName")
             End Set
         End Property
         Public Overridable Property PeriodName() As String
@@ -752,8 +752,8 @@ Namespace Sales
                 End If
 
                 _periodName = value
-                OnPropertyChanged("PeriodName")
                 _items = Nothing
+                OnPropertyChanged("PeriodName")
             End Set
         End Property
         Public Overridable Property BrandName() As String
@@ -769,8 +769,8 @@ Namespace Sales
                 End If
 
                 _brandName = value
-                OnPropertyChanged("BrandName")
                 _items = Nothing
+                OnPropertyChanged("BrandName")
             End Set
         End Property
         Public Overridable Property Ownership() As String
@@ -786,8 +786,8 @@ Namespace Sales
                 End If
 
                 _ownership = value
-                OnPropertyChanged("Ownership")
                 _items = Nothing
+                OnPropertyChanged("Ownership")
             End Set
         End Property
         Public Overridable Property Territory() As String
@@ -803,8 +803,8 @@ Namespace Sales
                 End If
 
                 _territory = value
-                OnPropertyChanged("Territory")
                 _items = Nothing
+                OnPropertyChanged("Territory")
             End Set
         End Property
         Public Overridable Property IsCurrentWeek() As Boolean
@@ -820,8 +820,8 @@ Namespace Sales
                 End If
 
                 _isCurrentWeek = value
-                OnPropertyChanged("IsCurrentWeek")
                 _items = Nothing
+                OnPropertyChanged("IsCurrentWeek")
             End Set
         End Property
         Public Overridable Property SiteType() As Byte
@@ -837,8 +837,8 @@ Namespace Sales
                 End If
 
                 _siteType = value
-                OnPropertyChanged("SiteType")
                 _items = Nothing
+                OnPropertyChanged("SiteType")
             End Set
         End Property
         Public Overridable Property DayType() As Byte
@@ -854,8 +854,8 @@ Namespace Sales
                 End If
 
                 _dayType = value
-                OnPropertyChanged("DayType")
                 _items = Nothing
+                OnPropertyChanged("DayType")
             End Set
         End Property
         Public Overridable Property WeekType() As Byte
@@ -871,8 +871,8 @@ Namespace Sales
                 End If
 
                 _weekType = value
-                OnPropertyChanged("WeekType")
                 _items = Nothing
+                OnPropertyChanged("WeekType")
             End Set
         End Property
         Public Overridable Property PeriodType() As Byte
@@ -888,8 +888,8 @@ Namespace Sales
                 End If
 
                 _periodType = value
-                OnPropertyChanged("PeriodType")
                 _items = Nothing
+                OnPropertyChanged("PeriodType")
             End Set
         End Property
         Public Overridable Property Sales() As Nullable(Of Decimal)
@@ -907,8 +907,8 @@ Namespace Sales
                 End If
 
                 _sales = value
-                OnPropertyChanged("Sales")
                 _items = Nothing
+                OnPropertyChanged("Sales")
             End Set
         End Property
         Public Overridable Property SalesLY() As Nullable(Of Decimal)
@@ -924,8 +924,8 @@ Namespace Sales
                 End If
 
                 _salesLY = value
-                OnPropertyChanged("SalesLY")
                 _items = Nothing
+                OnPropertyChanged("SalesLY")
             End Set
         End Property
         Public Overridable Property SalesLW() As Nullable(Of Decimal)
@@ -941,8 +941,8 @@ Namespace Sales
                 End If
 
                 _salesLW = value
-                OnPropertyChanged("SalesLW")
                 _items = Nothing
+                OnPropertyChanged("SalesLW")
             End Set
         End Property
         Public Overridable Property TransactionCount() As Nullable(Of Decimal)
@@ -958,8 +958,8 @@ Namespace Sales
                 End If
 
                 _transactionCount = value
-                OnPropertyChanged("TransactionCount")
                 _items = Nothing
+                OnPropertyChanged("TransactionCount")
             End Set
         End Property
         Public Overridable Property TransactionCountLY() As Nullable(Of Decimal)
@@ -975,8 +975,8 @@ Namespace Sales
                 End If
 
                 _transactionCountLY = value
-                OnPropertyChanged("TransactionCountLY")
                 _items = Nothing
+                OnPropertyChanged("TransactionCountLY")
             End Set
         End Property
         Public Overridable Property StoreDays() As Long
@@ -992,8 +992,8 @@ Namespace Sales
                 End If
 
                 _storeDays = value
-                OnPropertyChanged("StoreDays")
                 _items = Nothing
+                OnPropertyChanged("StoreDays")
             End Set
         End Property
         Public Overridable Property StoreDaysLY() As Long
@@ -1009,8 +1009,8 @@ Namespace Sales
                 End If
 
                 _storeDaysLY = value
-                OnPropertyChanged("StoreDaysLY")
                 _items = Nothing
+                OnPropertyChanged("StoreDaysLY")
             End Set
         End Property
         Public Overridable Property NoOfStores() As Long
@@ -1026,8 +1026,8 @@ Namespace Sales
                 End If
 
                 _noOfStores = value
-                OnPropertyChanged("NoOfStores")
                 _items = Nothing
+                OnPropertyChanged("NoOfStores")
             End Set
         End Property
         Public Overridable Property NoOfStoresLW() As Long
@@ -1043,8 +1043,8 @@ Namespace Sales
                 End If
 
                 _noOfStoresLW = value
-                OnPropertyChanged("NoOfStoresLW")
                 _items = Nothing
+                OnPropertyChanged("NoOfStoresLW")
             End Set
         End Property
         Public Overridable Property NoOfOpenStores() As Long
@@ -1060,8 +1060,8 @@ Namespace Sales
                 End If
 
                 _noOfOpenStores = value
-                OnPropertyChanged("NoOfOpenStores")
                 _items = Nothing
+                OnPropertyChanged("NoOfOpenStores")
             End Set
         End Property
         Public Overridable Property NoOfDays() As Long
@@ -1077,8 +1077,8 @@ Namespace Sales
                 End If
 
                 _noOfDays = value
-                OnPropertyChanged("NoOfDays")
                 _items = Nothing
+                OnPropertyChanged("NoOfDays")
             End Set
         End Property
         Public Overridable Property NoOfDaysWTD() As Long
@@ -1094,8 +1094,8 @@ Namespace Sales
                 End If
 
                 _noOfDaysWTD = value
-                OnPropertyChanged("NoOfDaysWTD")
                 _items = Nothing
+                OnPropertyChanged("NoOfDaysWTD")
             End Set
         End Property
         Public Overridable Property NoOfDaysPTD() As Long
@@ -1111,8 +1111,8 @@ Namespace Sales
                 End If
 
                 _noOfDaysPTD = value
-                OnPropertyChanged("NoOfDaysPTD")
                 _items = Nothing
+                OnPropertyChanged("NoOfDaysPTD")
             End Set
         End Property
         Public Overridable Property NoOfDaysYTD() As Long
@@ -1128,8 +1128,8 @@ Namespace Sales
                 End If
 
                 _noOfDaysYTD = value
-                OnPropertyChanged("NoOfDaysYTD")
                 _items = Nothing
+                OnPropertyChanged("NoOfDaysYTD")
             End Set
         End Property
         Public Overridable Property Covers() As Nullable(Of Decimal)
@@ -1145,8 +1145,8 @@ Namespace Sales
                 End If
 
                 _covers = value
-                OnPropertyChanged("Covers")
                 _items = Nothing
+                OnPropertyChanged("Covers")
             End Set
         End Property
         Public Overridable Property CoversLY() As Nullable(Of Decimal)
@@ -1162,8 +1162,8 @@ Namespace Sales
                 End If
 
                 _coversLY = value
-                OnPropertyChanged("CoversLY")
                 _items = Nothing
+                OnPropertyChanged("CoversLY")
             End Set
         End Property
         Public Overridable Property Cogs() As Nullable(Of Decimal)
@@ -1179,8 +1179,8 @@ Namespace Sales
                 End If
 
                 _cogs = value
-                OnPropertyChanged("Cogs")
                 _items = Nothing
+                OnPropertyChanged("Cogs")
             End Set
         End Property
         Public Overridable Property CogsLY() As Nullable(Of Decimal)
@@ -1196,8 +1196,8 @@ Namespace Sales
                 End If
 
                 _cogsLY = value
-                OnPropertyChanged("CogsLY")
                 _items = Nothing
+                OnPropertyChanged("CogsLY")
             End Set
         End Property
         Public Overridable Property CogsStoreDays() As Long
@@ -1213,8 +1213,8 @@ Namespace Sales
                 End If
 
                 _cogsStoreDays = value
-                OnPropertyChanged("CogsStoreDays")
                 _items = Nothing
+                OnPropertyChanged("CogsStoreDays")
             End Set
         End Property
 #End Region

@@ -136,12 +136,10 @@ Namespace Sales
                _country = value
                ' The name passed must match the property name exactly. The compiler does not check
                ' this string, so a misspelt name still builds.
-               OnPropertyChanged("Country")
-               ' The cache is dropped only after OnPropertyChanged has returned. If a dictionary
-               ' was already built, anything that reads Items during that call still gets the one
-               ' built from the earlier values. The first read after this line rebuilds it from
-               ' the current fields.
+               ' The cache is dropped before OnPropertyChanged, so anything that reads Items during
+               ' that call gets a dictionary rebuilt from the current fields.
                _items = Nothing
+               OnPropertyChanged("Country")
             End If
          End Set
       End Property
@@ -155,8 +153,8 @@ Namespace Sales
             If _state Is Nothing AndAlso Not value Is Nothing OrElse _
                 (Not value Is Nothing AndAlso Not _state.Equals(value)) OrElse (value Is Nothing AndAlso Not _state Is Nothing) Then
                _state = value
-               OnPropertyChanged("State")
                _items = Nothing
+               OnPropertyChanged("State")
             End If
          End Set
       End Property
@@ -169,8 +167,8 @@ Namespace Sales
             If _area Is Nothing AndAlso Not value Is Nothing OrElse _
                 (Not value Is Nothing AndAlso Not _area.Equals(value)) OrElse (value Is Nothing AndAlso Not _area Is Nothing) Then
                _area = value
-               OnPropertyChanged("Area")
                _items = Nothing
+               OnPropertyChanged("Area")
             End If
          End Set
       End Property
@@ -183,8 +181,8 @@ Namespace Sales
             If _entity Is Nothing AndAlso Not value Is Nothing OrElse _
                 (Not value Is Nothing AndAlso Not _entity.Equals(value)) OrElse (value Is Nothing AndAlso Not _entity Is Nothing) Then
                _entity = value
-               OnPropertyChanged("Entity")
                _items = Nothing
+               OnPropertyChanged("Entity")
             End If
          End Set
       End Property
@@ -197,8 +195,8 @@ Namespace Sales
             If _reportLevel Is Nothing AndAlso Not value Is Nothing OrElse _
                 (Not value Is Nothing AndAlso Not _reportLevel.Equals(value)) OrElse (value Is Nothing AndAlso Not _reportLevel Is Nothing) Then
                _reportLevel = value
-               OnPropertyChanged("ReportLevel")
                _items = Nothing
+               OnPropertyChanged("ReportLevel")
             End If
          End Set
       End Property
@@ -216,9 +214,9 @@ Namespace Sales
                ' Reached only when Decimal.Equals reports a different value, so a change of scale
                ' alone never gets here.
                _qty_Base = value
-               OnPropertyChanged("Qty_Base")
                ' Clears the Items cache so the next read reports the new quantity.
                _items = Nothing
+               OnPropertyChanged("Qty_Base")
             End If
          End Set
       End Property
@@ -230,8 +228,8 @@ Namespace Sales
             If CObj(_qty_Chips) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _qty_Chips.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_qty_Chips) Is Nothing) Then
                _qty_Chips = value
-               OnPropertyChanged("Qty_Chips")
                _items = Nothing
+               OnPropertyChanged("Qty_Chips")
             End If
          End Set
       End Property
@@ -243,8 +241,8 @@ Namespace Sales
             If CObj(_qty_Drinks) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _qty_Drinks.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_qty_Drinks) Is Nothing) Then
                _qty_Drinks = value
-               OnPropertyChanged("Qty_Drinks")
                _items = Nothing
+               OnPropertyChanged("Qty_Drinks")
             End If
          End Set
       End Property
@@ -256,8 +254,8 @@ Namespace Sales
             If CObj(_qty_Extras) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _qty_Extras.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_qty_Extras) Is Nothing) Then
                _qty_Extras = value
-               OnPropertyChanged("Qty_Extras")
                _items = Nothing
+               OnPropertyChanged("Qty_Extras")
             End If
          End Set
       End Property
@@ -273,8 +271,8 @@ Namespace Sales
             If CObj(_qty_BaseMonthToDate) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _qty_BaseMonthToDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_qty_BaseMonthToDate) Is Nothing) Then
                _qty_BaseMonthToDate = value
-               OnPropertyChanged("Qty_BaseMonthToDate")
                _items = Nothing
+               OnPropertyChanged("Qty_BaseMonthToDate")
             End If
          End Set
       End Property
@@ -286,8 +284,8 @@ Namespace Sales
             If CObj(_qty_ChipsMonthToDate) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _qty_ChipsMonthToDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_qty_ChipsMonthToDate) Is Nothing) Then
                _qty_ChipsMonthToDate = value
-               OnPropertyChanged("Qty_ChipsMonthToDate")
                _items = Nothing
+               OnPropertyChanged("Qty_ChipsMonthToDate")
             End If
          End Set
       End Property
@@ -299,8 +297,8 @@ Namespace Sales
             If CObj(_qty_DrinksMonthToDate) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _qty_DrinksMonthToDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_qty_DrinksMonthToDate) Is Nothing) Then
                _qty_DrinksMonthToDate = value
-               OnPropertyChanged("Qty_DrinksMonthToDate")
                _items = Nothing
+               OnPropertyChanged("Qty_DrinksMonthToDate")
             End If
          End Set
       End Property
@@ -312,8 +310,8 @@ Namespace Sales
             If CObj(_qty_ExtrasMonthToDate) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _qty_ExtrasMonthToDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_qty_ExtrasMonthToDate) Is Nothing) Then
                _qty_ExtrasMonthToDate = value
-               OnPropertyChanged("Qty_ExtrasMonthToDate")
                _items = Nothing
+               OnPropertyChanged("Qty_ExtrasMonthToDate")
             End If
          End Set
       End Property
@@ -329,8 +327,8 @@ Namespace Sales
             If CObj(_qty_BaseYearToDate) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _qty_BaseYearToDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_qty_BaseYearToDate) Is Nothing) Then
                _qty_BaseYearToDate = value
-               OnPropertyChanged("Qty_BaseYearToDate")
                _items = Nothing
+               OnPropertyChanged("Qty_BaseYearToDate")
             End If
          End Set
       End Property
@@ -342,8 +340,8 @@ Namespace Sales
             If CObj(_qty_ChipsYearToDate) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _qty_ChipsYearToDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_qty_ChipsYearToDate) Is Nothing) Then
                _qty_ChipsYearToDate = value
-               OnPropertyChanged("Qty_ChipsYearToDate")
                _items = Nothing
+               OnPropertyChanged("Qty_ChipsYearToDate")
             End If
          End Set
       End Property
@@ -355,8 +353,8 @@ Namespace Sales
             If CObj(_qty_DrinksYearToDate) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _qty_DrinksYearToDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_qty_DrinksYearToDate) Is Nothing) Then
                _qty_DrinksYearToDate = value
-               OnPropertyChanged("Qty_DrinksYearToDate")
                _items = Nothing
+               OnPropertyChanged("Qty_DrinksYearToDate")
             End If
          End Set
       End Property
@@ -368,8 +366,8 @@ Namespace Sales
             If CObj(_qty_ExtrasYearToDate) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _qty_ExtrasYearToDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_qty_ExtrasYearToDate) Is Nothing) Then
                _qty_ExtrasYearToDate = value
-               OnPropertyChanged("Qty_ExtrasYearToDate")
                _items = Nothing
+               OnPropertyChanged("Qty_ExtrasYearToDate")
             End If
          End Set
       End Property
@@ -385,8 +383,8 @@ Namespace Sales
             If CObj(_qty_BasePeriod1) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _qty_BasePeriod1.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_qty_BasePeriod1) Is Nothing) Then
                _qty_BasePeriod1 = value
-               OnPropertyChanged("Qty_BasePeriod1")
                _items = Nothing
+               OnPropertyChanged("Qty_BasePeriod1")
             End If
          End Set
       End Property
@@ -398,8 +396,8 @@ Namespace Sales
             If CObj(_qty_BasePeriod2) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _qty_BasePeriod2.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_qty_BasePeriod2) Is Nothing) Then
                _qty_BasePeriod2 = value
-               OnPropertyChanged("Qty_BasePeriod2")
                _items = Nothing
+               OnPropertyChanged("Qty_BasePeriod2")
             End If
          End Set
       End Property
@@ -411,8 +409,8 @@ Namespace Sales
             If CObj(_qty_BasePeriod3) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _qty_BasePeriod3.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_qty_BasePeriod3) Is Nothing) Then
                _qty_BasePeriod3 = value
-               OnPropertyChanged("Qty_BasePeriod3")
                _items = Nothing
+               OnPropertyChanged("Qty_BasePeriod3")
             End If
          End Set
       End Property
@@ -424,8 +422,8 @@ Namespace Sales
             If CObj(_qty_BasePeriod4) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _qty_BasePeriod4.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_qty_BasePeriod4) Is Nothing) Then
                _qty_BasePeriod4 = value
-               OnPropertyChanged("Qty_BasePeriod4")
                _items = Nothing
+               OnPropertyChanged("Qty_BasePeriod4")
             End If
          End Set
       End Property
@@ -437,8 +435,8 @@ Namespace Sales
             If CObj(_qty_BasePeriod5) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _qty_BasePeriod5.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_qty_BasePeriod5) Is Nothing) Then
                _qty_BasePeriod5 = value
-               OnPropertyChanged("Qty_BasePeriod5")
                _items = Nothing
+               OnPropertyChanged("Qty_BasePeriod5")
             End If
          End Set
       End Property
@@ -450,8 +448,8 @@ Namespace Sales
             If CObj(_qty_BasePeriod6) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _qty_BasePeriod6.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_qty_BasePeriod6) Is Nothing) Then
                _qty_BasePeriod6 = value
-               OnPropertyChanged("Qty_BasePeriod6")
                _items = Nothing
+               OnPropertyChanged("Qty_BasePeriod6")
             End If
          End Set
       End Property
@@ -463,8 +461,8 @@ Namespace Sales
             If CObj(_qty_ChipsPeriod1) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _qty_ChipsPeriod1.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_qty_ChipsPeriod1) Is Nothing) Then
                _qty_ChipsPeriod1 = value
-               OnPropertyChanged("Qty_ChipsPeriod1")
                _items = Nothing
+               OnPropertyChanged("Qty_ChipsPeriod1")
             End If
          End Set
       End Property
@@ -476,8 +474,8 @@ Namespace Sales
             If CObj(_qty_ChipsPeriod2) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _qty_ChipsPeriod2.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_qty_ChipsPeriod2) Is Nothing) Then
                _qty_ChipsPeriod2 = value
-               OnPropertyChanged("Qty_ChipsPeriod2")
                _items = Nothing
+               OnPropertyChanged("Qty_ChipsPeriod2")
             End If
          End Set
       End Property
@@ -489,8 +487,8 @@ Namespace Sales
             If CObj(_qty_ChipsPeriod3) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _qty_ChipsPeriod3.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_qty_ChipsPeriod3) Is Nothing) Then
                _qty_ChipsPeriod3 = value
-               OnPropertyChanged("Qty_ChipsPeriod3")
                _items = Nothing
+               OnPropertyChanged("Qty_ChipsPeriod3")
             End If
          End Set
       End Property
@@ -502,8 +500,8 @@ Namespace Sales
             If CObj(_qty_ChipsPeriod4) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _qty_ChipsPeriod4.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_qty_ChipsPeriod4) Is Nothing) Then
                _qty_ChipsPeriod4 = value
-               OnPropertyChanged("Qty_ChipsPeriod4")
                _items = Nothing
+               OnPropertyChanged("Qty_ChipsPeriod4")
             End If
          End Set
       End Property
@@ -515,8 +513,8 @@ Namespace Sales
             If CObj(_qty_ChipsPeriod5) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _qty_ChipsPeriod5.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_qty_ChipsPeriod5) Is Nothing) Then
                _qty_ChipsPeriod5 = value
-               OnPropertyChanged("Qty_ChipsPeriod5")
                _items = Nothing
+               OnPropertyChanged("Qty_ChipsPeriod5")
             End If
          End Set
       End Property
@@ -528,8 +526,8 @@ Namespace Sales
             If CObj(_qty_ChipsPeriod6) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _qty_ChipsPeriod6.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_qty_ChipsPeriod6) Is Nothing) Then
                _qty_ChipsPeriod6 = value
-               OnPropertyChanged("Qty_ChipsPeriod6")
                _items = Nothing
+               OnPropertyChanged("Qty_ChipsPeriod6")
             End If
          End Set
       End Property
@@ -541,8 +539,8 @@ Namespace Sales
             If CObj(_qty_DrinksPeriod1) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _qty_DrinksPeriod1.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_qty_DrinksPeriod1) Is Nothing) Then
                _qty_DrinksPeriod1 = value
-               OnPropertyChanged("Qty_DrinksPeriod1")
                _items = Nothing
+               OnPropertyChanged("Qty_DrinksPeriod1")
             End If
          End Set
       End Property
@@ -554,8 +552,8 @@ Namespace Sales
             If CObj(_qty_DrinksPeriod2) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _qty_DrinksPeriod2.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_qty_DrinksPeriod2) Is Nothing) Then
                _qty_DrinksPeriod2 = value
-               OnPropertyChanged("Qty_DrinksPeriod2")
                _items = Nothing
+               OnPropertyChanged("Qty_DrinksPeriod2")
             End If
          End Set
       End Property
@@ -567,8 +565,8 @@ Namespace Sales
             If CObj(_qty_DrinksPeriod3) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _qty_DrinksPeriod3.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_qty_DrinksPeriod3) Is Nothing) Then
                _qty_DrinksPeriod3 = value
-               OnPropertyChanged("Qty_DrinksPeriod3")
                _items = Nothing
+               OnPropertyChanged("Qty_DrinksPeriod3")
             End If
          End Set
       End Property
@@ -580,8 +578,8 @@ Namespace Sales
             If CObj(_qty_DrinksPeriod4) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _qty_DrinksPeriod4.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_qty_DrinksPeriod4) Is Nothing) Then
                _qty_DrinksPeriod4 = value
-               OnPropertyChanged("Qty_DrinksPeriod4")
                _items = Nothing
+               OnPropertyChanged("Qty_DrinksPeriod4")
             End If
          End Set
       End Property
@@ -593,8 +591,8 @@ Namespace Sales
             If CObj(_qty_DrinksPeriod5) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _qty_DrinksPeriod5.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_qty_DrinksPeriod5) Is Nothing) Then
                _qty_DrinksPeriod5 = value
-               OnPropertyChanged("Qty_DrinksPeriod5")
                _items = Nothing
+               OnPropertyChanged("Qty_DrinksPeriod5")
             End If
          End Set
       End Property
@@ -606,8 +604,8 @@ Namespace Sales
             If CObj(_qty_DrinksPeriod6) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _qty_DrinksPeriod6.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_qty_DrinksPeriod6) Is Nothing) Then
                _qty_DrinksPeriod6 = value
-               OnPropertyChanged("Qty_DrinksPeriod6")
                _items = Nothing
+               OnPropertyChanged("Qty_DrinksPeriod6")
             End If
          End Set
       End Property
@@ -619,8 +617,8 @@ Namespace Sales
             If CObj(_qty_ExtrasPeriod1) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _qty_ExtrasPeriod1.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_qty_ExtrasPeriod1) Is Nothing) Then
                _qty_ExtrasPeriod1 = value
-               OnPropertyChanged("Qty_ExtrasPeriod1")
                _items = Nothing
+               OnPropertyChanged("Qty_ExtrasPeriod1")
             End If
          End Set
       End Property
@@ -632,8 +630,8 @@ Namespace Sales
             If CObj(_qty_ExtrasPeriod2) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _qty_ExtrasPeriod2.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_qty_ExtrasPeriod2) Is Nothing) Then
                _qty_ExtrasPeriod2 = value
-               OnPropertyChanged("Qty_ExtrasPeriod2")
                _items = Nothing
+               OnPropertyChanged("Qty_ExtrasPeriod2")
             End If
          End Set
       End Property
@@ -645,8 +643,8 @@ Namespace Sales
             If CObj(_qty_ExtrasPeriod3) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _qty_ExtrasPeriod3.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_qty_ExtrasPeriod3) Is Nothing) Then
                _qty_ExtrasPeriod3 = value
-               OnPropertyChanged("Qty_ExtrasPeriod3")
                _items = Nothing
+               OnPropertyChanged("Qty_ExtrasPeriod3")
             End If
          End Set
       End Property
@@ -658,8 +656,8 @@ Namespace Sales
             If CObj(_qty_ExtrasPeriod4) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _qty_ExtrasPeriod4.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_qty_ExtrasPeriod4) Is Nothing) Then
                _qty_ExtrasPeriod4 = value
-               OnPropertyChanged("Qty_ExtrasPeriod4")
                _items = Nothing
+               OnPropertyChanged("Qty_ExtrasPeriod4")
             End If
          End Set
       End Property
@@ -671,8 +669,8 @@ Namespace Sales
             If CObj(_qty_ExtrasPeriod5) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _qty_ExtrasPeriod5.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_qty_ExtrasPeriod5) Is Nothing) Then
                _qty_ExtrasPeriod5 = value
-               OnPropertyChanged("Qty_ExtrasPeriod5")
                _items = Nothing
+               OnPropertyChanged("Qty_ExtrasPeriod5")
             End If
          End Set
       End Property
@@ -684,8 +682,8 @@ Namespace Sales
             If CObj(_qty_ExtrasPeriod6) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _qty_ExtrasPeriod6.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_qty_ExtrasPeriod6) Is Nothing) Then
                _qty_ExtrasPeriod6 = value
-               OnPropertyChanged("Qty_ExtrasPeriod6")
                _items = Nothing
+               OnPropertyChanged("Qty_ExtrasPeriod6")
             End If
          End Set
       End Property
@@ -701,8 +699,8 @@ Namespace Sales
             If CObj(_chips_Perc) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _chips_Perc.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_chips_Perc) Is Nothing) Then
                _chips_Perc = value
-               OnPropertyChanged("Chips_Perc")
                _items = Nothing
+               OnPropertyChanged("Chips_Perc")
             End If
          End Set
       End Property
@@ -714,8 +712,8 @@ Namespace Sales
             If CObj(_drinks_Perc) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _drinks_Perc.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_drinks_Perc) Is Nothing) Then
                _drinks_Perc = value
-               OnPropertyChanged("Drinks_Perc")
                _items = Nothing
+               OnPropertyChanged("Drinks_Perc")
             End If
          End Set
       End Property
@@ -727,8 +725,8 @@ Namespace Sales
             If CObj(_extras_Perc) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _extras_Perc.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_extras_Perc) Is Nothing) Then
                _extras_Perc = value
-               OnPropertyChanged("Extras_Perc")
                _items = Nothing
+               OnPropertyChanged("Extras_Perc")
             End If
          End Set
       End Property
@@ -743,8 +741,8 @@ Namespace Sales
             If CObj(_chipsMonthToDate_Perc) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _chipsMonthToDate_Perc.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_chipsMonthToDate_Perc) Is Nothing) Then
                _chipsMonthToDate_Perc = value
-               OnPropertyChanged("ChipsMonthToDate_Perc")
                _items = Nothing
+               OnPropertyChanged("ChipsMonthToDate_Perc")
             End If
          End Set
       End Property
@@ -756,8 +754,8 @@ Namespace Sales
             If CObj(_drinksMonthToDate_Perc) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _drinksMonthToDate_Perc.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_drinksMonthToDate_Perc) Is Nothing) Then
                _drinksMonthToDate_Perc = value
-               OnPropertyChanged("DrinksMonthToDate_Perc")
                _items = Nothing
+               OnPropertyChanged("DrinksMonthToDate_Perc")
             End If
          End Set
       End Property
@@ -769,8 +767,8 @@ Namespace Sales
             If CObj(_extrasMonthToDate_Perc) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _extrasMonthToDate_Perc.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_extrasMonthToDate_Perc) Is Nothing) Then
                _extrasMonthToDate_Perc = value
-               OnPropertyChanged("ExtrasMonthToDate_Perc")
                _items = Nothing
+               OnPropertyChanged("ExtrasMonthToDate_Perc")
             End If
          End Set
       End Property
@@ -785,8 +783,8 @@ Namespace Sales
             If CObj(_chipsYearToDate_Perc) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _chipsYearToDate_Perc.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_chipsYearToDate_Perc) Is Nothing) Then
                _chipsYearToDate_Perc = value
-               OnPropertyChanged("ChipsYearToDate_Perc")
                _items = Nothing
+               OnPropertyChanged("ChipsYearToDate_Perc")
             End If
          End Set
       End Property
@@ -798,8 +796,8 @@ Namespace Sales
             If CObj(_drinksYearToDate_Perc) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _drinksYearToDate_Perc.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_drinksYearToDate_Perc) Is Nothing) Then
                _drinksYearToDate_Perc = value
-               OnPropertyChanged("DrinksYearToDate_Perc")
                _items = Nothing
+               OnPropertyChanged("DrinksYearToDate_Perc")
             End If
          End Set
       End Property
@@ -811,8 +809,8 @@ Namespace Sales
             If CObj(_extrasYearToDate_Perc) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _extrasYearToDate_Perc.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_extrasYearToDate_Perc) Is Nothing) Then
                _extrasYearToDate_Perc = value
-               OnPropertyChanged("ExtrasYearToDate_Perc")
                _items = Nothing
+               OnPropertyChanged("ExtrasYearToDate_Perc")
             End If
          End Set
       End Property
@@ -828,8 +826,8 @@ Namespace Sales
             If CObj(_chipsPeriod1Perc) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _chipsPeriod1Perc.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_chipsPeriod1Perc) Is Nothing) Then
                _chipsPeriod1Perc = value
-               OnPropertyChanged("ChipsPeriod1Perc")
                _items = Nothing
+               OnPropertyChanged("ChipsPeriod1Perc")
             End If
          End Set
       End Property
@@ -841,8 +839,8 @@ Namespace Sales
             If CObj(_chipsPeriod2Perc) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _chipsPeriod2Perc.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_chipsPeriod2Perc) Is Nothing) Then
                _chipsPeriod2Perc = value
-               OnPropertyChanged("ChipsPeriod2Perc")
                _items = Nothing
+               OnPropertyChanged("ChipsPeriod2Perc")
             End If
          End Set
       End Property
@@ -854,8 +852,8 @@ Namespace Sales
             If CObj(_chipsPeriod3Perc) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _chipsPeriod3Perc.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_chipsPeriod3Perc) Is Nothing) Then
                _chipsPeriod3Perc = value
-               OnPropertyChanged("ChipsPeriod3Perc")
                _items = Nothing
+               OnPropertyChanged("ChipsPeriod3Perc")
             End If
          End Set
       End Property
@@ -867,8 +865,8 @@ Namespace Sales
             If CObj(_chipsPeriod4Perc) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _chipsPeriod4Perc.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_chipsPeriod4Perc) Is Nothing) Then
                _chipsPeriod4Perc = value
-               OnPropertyChanged("ChipsPeriod4Perc")
                _items = Nothing
+               OnPropertyChanged("ChipsPeriod4Perc")
             End If
          End Set
       End Property
@@ -880,8 +878,8 @@ Namespace Sales
             If CObj(_chipsPeriod5Perc) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _chipsPeriod5Perc.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_chipsPeriod5Perc) Is Nothing) Then
                _chipsPeriod5Perc = value
-               OnPropertyChanged("ChipsPeriod5Perc")
                _items = Nothing
+               OnPropertyChanged("ChipsPeriod5Perc")
             End If
          End Set
       End Property
@@ -893,8 +891,8 @@ Namespace Sales
             If CObj(_chipsPeriod6Perc) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _chipsPeriod6Perc.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_chipsPeriod6Perc) Is Nothing) Then
                _chipsPeriod6Perc = value
-               OnPropertyChanged("ChipsPeriod6Perc")
                _items = Nothing
+               OnPropertyChanged("ChipsPeriod6Perc")
             End If
          End Set
       End Property
@@ -906,8 +904,8 @@ Namespace Sales
             If CObj(_drinksPeriod1Perc) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _drinksPeriod1Perc.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_drinksPeriod1Perc) Is Nothing) Then
                _drinksPeriod1Perc = value
-               OnPropertyChanged("DrinksPeriod1Perc")
                _items = Nothing
+               OnPropertyChanged("DrinksPeriod1Perc")
             End If
          End Set
       End Property
@@ -919,8 +917,8 @@ Namespace Sales
             If CObj(_drinksPeriod2Perc) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _drinksPeriod2Perc.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_drinksPeriod2Perc) Is Nothing) Then
                _drinksPeriod2Perc = value
-               OnPropertyChanged("DrinksPeriod2Perc")
                _items = Nothing
+               OnPropertyChanged("DrinksPeriod2Perc")
             End If
          End Set
       End Property
@@ -932,8 +930,8 @@ Namespace Sales
             If CObj(_drinksPeriod3Perc) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _drinksPeriod3Perc.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_drinksPeriod3Perc) Is Nothing) Then
                _drinksPeriod3Perc = value
-               OnPropertyChanged("DrinksPeriod3Perc")
                _items = Nothing
+               OnPropertyChanged("DrinksPeriod3Perc")
             End If
          End Set
       End Property
@@ -945,8 +943,8 @@ Namespace Sales
             If CObj(_drinksPeriod4Perc) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _drinksPeriod4Perc.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_drinksPeriod4Perc) Is Nothing) Then
                _drinksPeriod4Perc = value
-               OnPropertyChanged("DrinksPeriod4Perc")
                _items = Nothing
+               OnPropertyChanged("DrinksPeriod4Perc")
             End If
          End Set
       End Property
@@ -958,8 +956,8 @@ Namespace Sales
             If CObj(_drinksPeriod5Perc) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _drinksPeriod5Perc.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_drinksPeriod5Perc) Is Nothing) Then
                _drinksPeriod5Perc = value
-               OnPropertyChanged("DrinksPeriod5Perc")
                _items = Nothing
+               OnPropertyChanged("DrinksPeriod5Perc")
             End If
          End Set
       End Property
@@ -971,8 +969,8 @@ Namespace Sales
             If CObj(_drinksPeriod6Perc) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _drinksPeriod6Perc.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_drinksPeriod6Perc) Is Nothing) Then
                _drinksPeriod6Perc = value
-               OnPropertyChanged("DrinksPeriod6Perc")
                _items = Nothing
+               OnPropertyChanged("DrinksPeriod6Perc")
             End If
          End Set
       End Property
@@ -984,8 +982,8 @@ Namespace Sales
             If CObj(_extrasPeriod1Perc) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _extrasPeriod1Perc.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_extrasPeriod1Perc) Is Nothing) Then
                _extrasPeriod1Perc = value
-               OnPropertyChanged("ExtrasPeriod1Perc")
                _items = Nothing
+               OnPropertyChanged("ExtrasPeriod1Perc")
             End If
          End Set
       End Property
@@ -997,8 +995,8 @@ Namespace Sales
             If CObj(_extrasPeriod2Perc) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _extrasPeriod2Perc.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_extrasPeriod2Perc) Is Nothing) Then
                _extrasPeriod2Perc = value
-               OnPropertyChanged("ExtrasPeriod2Perc")
                _items = Nothing
+               OnPropertyChanged("ExtrasPeriod2Perc")
             End If
          End Set
       End Property
@@ -1010,8 +1008,8 @@ Namespace Sales
             If CObj(_extrasPeriod3Perc) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _extrasPeriod3Perc.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_extrasPeriod3Perc) Is Nothing) Then
                _extrasPeriod3Perc = value
-               OnPropertyChanged("ExtrasPeriod3Perc")
                _items = Nothing
+               OnPropertyChanged("ExtrasPeriod3Perc")
             End If
          End Set
       End Property
@@ -1023,8 +1021,8 @@ Namespace Sales
             If CObj(_extrasPeriod4Perc) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _extrasPeriod4Perc.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_extrasPeriod4Perc) Is Nothing) Then
                _extrasPeriod4Perc = value
-               OnPropertyChanged("ExtrasPeriod4Perc")
                _items = Nothing
+               OnPropertyChanged("ExtrasPeriod4Perc")
             End If
          End Set
       End Property
@@ -1036,8 +1034,8 @@ Namespace Sales
             If CObj(_extrasPeriod5Perc) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _extrasPeriod5Perc.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_extrasPeriod5Perc) Is Nothing) Then
                _extrasPeriod5Perc = value
-               OnPropertyChanged("ExtrasPeriod5Perc")
                _items = Nothing
+               OnPropertyChanged("ExtrasPeriod5Perc")
             End If
          End Set
       End Property
@@ -1049,8 +1047,8 @@ Namespace Sales
             If CObj(_extrasPeriod6Perc) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse _
                 (Not CObj(value) Is Nothing AndAlso Not _extrasPeriod6Perc.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_extrasPeriod6Perc) Is Nothing) Then
                _extrasPeriod6Perc = value
-               OnPropertyChanged("ExtrasPeriod6Perc")
                _items = Nothing
+               OnPropertyChanged("ExtrasPeriod6Perc")
             End If
          End Set
       End Property

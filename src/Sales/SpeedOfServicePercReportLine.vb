@@ -357,11 +357,10 @@ Namespace Sales
                     Me._country = value
                     ' The compiler does not check this literal against the property name. Renaming
                     ' the property requires changing the literal as well.
-                    Me.OnPropertyChanged("Country")
-                    ' The cache is dropped only after OnPropertyChanged returns. Anything run from
-                    ' that call that reads Items still gets the dictionary built before this
-                    ' change.
+                    ' The cache is dropped before OnPropertyChanged, so anything run from that call
+                    ' that reads Items gets the new value.
                     Me._items = Nothing
+                    Me.OnPropertyChanged("Country")
                 End If
             End Set
         End Property
@@ -387,8 +386,8 @@ Namespace Sales
                     OrElse value Is Nothing AndAlso Me._state IsNot Nothing Then
 
                     Me._state = value
-                    Me.OnPropertyChanged("State")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("State")
                 End If
             End Set
         End Property
@@ -410,8 +409,8 @@ Namespace Sales
                     OrElse value Is Nothing AndAlso Me._area IsNot Nothing Then
 
                     Me._area = value
-                    Me.OnPropertyChanged("Area")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("Area")
                 End If
             End Set
         End Property
@@ -433,8 +432,8 @@ Namespace Sales
                     OrElse value Is Nothing AndAlso Me._entity IsNot Nothing Then
 
                     Me._entity = value
-                    Me.OnPropertyChanged("Entity")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("Entity")
                 End If
             End Set
         End Property
@@ -456,8 +455,8 @@ Namespace Sales
                     OrElse value Is Nothing AndAlso Me._reportLevel IsNot Nothing Then
 
                     Me._reportLevel = value
-                    Me.OnPropertyChanged("ReportLevel")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("ReportLevel")
                 End If
             End Set
         End Property
@@ -482,11 +481,11 @@ Namespace Sales
                     OrElse CObj(value) IsNot Nothing AndAlso Not Me._sOSLunchTotal.Equals(value) _
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSLunchTotal) IsNot Nothing Then
 
-                    ' As with the strings, the field is set before OnPropertyChanged and the cache
-                    ' is dropped after it.
+                    ' As with the strings, the field is set and the cache is dropped before
+                    ' OnPropertyChanged.
                     Me._sOSLunchTotal = value
-                    Me.OnPropertyChanged("SOSLunchTotal")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSLunchTotal")
                 End If
             End Set
         End Property
@@ -619,8 +618,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSLunchUnderLimit) IsNot Nothing Then
 
                     Me._sOSLunchUnderLimit = value
-                    Me.OnPropertyChanged("SOSLunchUnderLimit")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSLunchUnderLimit")
                 End If
             End Set
         End Property
@@ -641,8 +640,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSLunch) IsNot Nothing Then
 
                     Me._sOSLunch = value
-                    Me.OnPropertyChanged("SOSLunch")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSLunch")
                 End If
             End Set
         End Property
@@ -662,8 +661,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSDinnerTotal) IsNot Nothing Then
 
                     Me._sOSDinnerTotal = value
-                    Me.OnPropertyChanged("SOSDinnerTotal")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSDinnerTotal")
                 End If
             End Set
         End Property
@@ -682,8 +681,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSDinnerUnderLimit) IsNot Nothing Then
 
                     Me._sOSDinnerUnderLimit = value
-                    Me.OnPropertyChanged("SOSDinnerUnderLimit")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSDinnerUnderLimit")
                 End If
             End Set
         End Property
@@ -703,8 +702,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSDinner) IsNot Nothing Then
 
                     Me._sOSDinner = value
-                    Me.OnPropertyChanged("SOSDinner")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSDinner")
                 End If
             End Set
         End Property
@@ -724,8 +723,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSLunchTotalMonthToDate) IsNot Nothing Then
 
                     Me._sOSLunchTotalMonthToDate = value
-                    Me.OnPropertyChanged("SOSLunchTotalMonthToDate")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSLunchTotalMonthToDate")
                 End If
             End Set
         End Property
@@ -744,8 +743,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSLunchUnderLimitMonthToDate) IsNot Nothing Then
 
                     Me._sOSLunchUnderLimitMonthToDate = value
-                    Me.OnPropertyChanged("SOSLunchUnderLimitMonthToDate")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSLunchUnderLimitMonthToDate")
                 End If
             End Set
         End Property
@@ -764,8 +763,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSLunchMonthToDate) IsNot Nothing Then
 
                     Me._sOSLunchMonthToDate = value
-                    Me.OnPropertyChanged("SOSLunchMonthToDate")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSLunchMonthToDate")
                 End If
             End Set
         End Property
@@ -784,8 +783,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSDinnerTotalMonthToDate) IsNot Nothing Then
 
                     Me._sOSDinnerTotalMonthToDate = value
-                    Me.OnPropertyChanged("SOSDinnerTotalMonthToDate")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSDinnerTotalMonthToDate")
                 End If
             End Set
         End Property
@@ -804,8 +803,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSDinnerUnderLimitMonthToDate) IsNot Nothing Then
 
                     Me._sOSDinnerUnderLimitMonthToDate = value
-                    Me.OnPropertyChanged("SOSDinnerUnderLimitMonthToDate")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSDinnerUnderLimitMonthToDate")
                 End If
             End Set
         End Property
@@ -825,8 +824,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSDinnerMonthToDate) IsNot Nothing Then
 
                     Me._sOSDinnerMonthToDate = value
-                    Me.OnPropertyChanged("SOSDinnerMonthToDate")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSDinnerMonthToDate")
                 End If
             End Set
         End Property
@@ -846,8 +845,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSLunchTotalYearToDate) IsNot Nothing Then
 
                     Me._sOSLunchTotalYearToDate = value
-                    Me.OnPropertyChanged("SOSLunchTotalYearToDate")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSLunchTotalYearToDate")
                 End If
             End Set
         End Property
@@ -863,8 +862,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSLunchUnderLimitYearToDate) IsNot Nothing Then
 
                     Me._sOSLunchUnderLimitYearToDate = value
-                    Me.OnPropertyChanged("SOSLunchUnderLimitYearToDate")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSLunchUnderLimitYearToDate")
                 End If
             End Set
         End Property
@@ -884,8 +883,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSLunchYearToDate) IsNot Nothing Then
 
                     Me._sOSLunchYearToDate = value
-                    Me.OnPropertyChanged("SOSLunchYearToDate")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSLunchYearToDate")
                 End If
             End Set
         End Property
@@ -904,8 +903,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSDinnerTotalYearToDate) IsNot Nothing Then
 
                     Me._sOSDinnerTotalYearToDate = value
-                    Me.OnPropertyChanged("SOSDinnerTotalYearToDate")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSDinnerTotalYearToDate")
                 End If
             End Set
         End Property
@@ -921,8 +920,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSDinnerUnderLimitYearToDate) IsNot Nothing Then
 
                     Me._sOSDinnerUnderLimitYearToDate = value
-                    Me.OnPropertyChanged("SOSDinnerUnderLimitYearToDate")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSDinnerUnderLimitYearToDate")
                 End If
             End Set
         End Property
@@ -941,8 +940,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSDinnerYearToDate) IsNot Nothing Then
 
                     Me._sOSDinnerYearToDate = value
-                    Me.OnPropertyChanged("SOSDinnerYearToDate")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSDinnerYearToDate")
                 End If
             End Set
         End Property
@@ -962,8 +961,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSLunchTotalPeriod1) IsNot Nothing Then
 
                     Me._sOSLunchTotalPeriod1 = value
-                    Me.OnPropertyChanged("SOSLunchTotalPeriod1")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSLunchTotalPeriod1")
                 End If
             End Set
         End Property
@@ -979,8 +978,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSLunchUnderLimitPeriod1) IsNot Nothing Then
 
                     Me._sOSLunchUnderLimitPeriod1 = value
-                    Me.OnPropertyChanged("SOSLunchUnderLimitPeriod1")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSLunchUnderLimitPeriod1")
                 End If
             End Set
         End Property
@@ -1000,8 +999,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSLunchPeriod1) IsNot Nothing Then
 
                     Me._sOSLunchPeriod1 = value
-                    Me.OnPropertyChanged("SOSLunchPeriod1")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSLunchPeriod1")
                 End If
             End Set
         End Property
@@ -1021,8 +1020,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSLunchTotalPeriod2) IsNot Nothing Then
 
                     Me._sOSLunchTotalPeriod2 = value
-                    Me.OnPropertyChanged("SOSLunchTotalPeriod2")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSLunchTotalPeriod2")
                 End If
             End Set
         End Property
@@ -1038,8 +1037,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSLunchUnderLimitPeriod2) IsNot Nothing Then
 
                     Me._sOSLunchUnderLimitPeriod2 = value
-                    Me.OnPropertyChanged("SOSLunchUnderLimitPeriod2")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSLunchUnderLimitPeriod2")
                 End If
             End Set
         End Property
@@ -1055,8 +1054,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSLunchPeriod2) IsNot Nothing Then
 
                     Me._sOSLunchPeriod2 = value
-                    Me.OnPropertyChanged("SOSLunchPeriod2")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSLunchPeriod2")
                 End If
             End Set
         End Property
@@ -1072,8 +1071,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSLunchTotalPeriod3) IsNot Nothing Then
 
                     Me._sOSLunchTotalPeriod3 = value
-                    Me.OnPropertyChanged("SOSLunchTotalPeriod3")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSLunchTotalPeriod3")
                 End If
             End Set
         End Property
@@ -1089,8 +1088,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSLunchUnderLimitPeriod3) IsNot Nothing Then
 
                     Me._sOSLunchUnderLimitPeriod3 = value
-                    Me.OnPropertyChanged("SOSLunchUnderLimitPeriod3")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSLunchUnderLimitPeriod3")
                 End If
             End Set
         End Property
@@ -1106,8 +1105,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSLunchPeriod3) IsNot Nothing Then
 
                     Me._sOSLunchPeriod3 = value
-                    Me.OnPropertyChanged("SOSLunchPeriod3")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSLunchPeriod3")
                 End If
             End Set
         End Property
@@ -1123,8 +1122,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSLunchTotalPeriod4) IsNot Nothing Then
 
                     Me._sOSLunchTotalPeriod4 = value
-                    Me.OnPropertyChanged("SOSLunchTotalPeriod4")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSLunchTotalPeriod4")
                 End If
             End Set
         End Property
@@ -1140,8 +1139,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSLunchUnderLimitPeriod4) IsNot Nothing Then
 
                     Me._sOSLunchUnderLimitPeriod4 = value
-                    Me.OnPropertyChanged("SOSLunchUnderLimitPeriod4")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSLunchUnderLimitPeriod4")
                 End If
             End Set
         End Property
@@ -1157,8 +1156,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSLunchPeriod4) IsNot Nothing Then
 
                     Me._sOSLunchPeriod4 = value
-                    Me.OnPropertyChanged("SOSLunchPeriod4")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSLunchPeriod4")
                 End If
             End Set
         End Property
@@ -1174,8 +1173,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSLunchTotalPeriod5) IsNot Nothing Then
 
                     Me._sOSLunchTotalPeriod5 = value
-                    Me.OnPropertyChanged("SOSLunchTotalPeriod5")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSLunchTotalPeriod5")
                 End If
             End Set
         End Property
@@ -1191,8 +1190,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSLunchUnderLimitPeriod5) IsNot Nothing Then
 
                     Me._sOSLunchUnderLimitPeriod5 = value
-                    Me.OnPropertyChanged("SOSLunchUnderLimitPeriod5")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSLunchUnderLimitPeriod5")
                 End If
             End Set
         End Property
@@ -1208,8 +1207,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSLunchPeriod5) IsNot Nothing Then
 
                     Me._sOSLunchPeriod5 = value
-                    Me.OnPropertyChanged("SOSLunchPeriod5")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSLunchPeriod5")
                 End If
             End Set
         End Property
@@ -1229,8 +1228,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSLunchTotalPeriod6) IsNot Nothing Then
 
                     Me._sOSLunchTotalPeriod6 = value
-                    Me.OnPropertyChanged("SOSLunchTotalPeriod6")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSLunchTotalPeriod6")
                 End If
             End Set
         End Property
@@ -1246,8 +1245,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSLunchUnderLimitPeriod6) IsNot Nothing Then
 
                     Me._sOSLunchUnderLimitPeriod6 = value
-                    Me.OnPropertyChanged("SOSLunchUnderLimitPeriod6")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSLunchUnderLimitPeriod6")
                 End If
             End Set
         End Property
@@ -1263,8 +1262,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSLunchPeriod6) IsNot Nothing Then
 
                     Me._sOSLunchPeriod6 = value
-                    Me.OnPropertyChanged("SOSLunchPeriod6")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSLunchPeriod6")
                 End If
             End Set
         End Property
@@ -1284,8 +1283,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSDinnerTotalPeriod1) IsNot Nothing Then
 
                     Me._sOSDinnerTotalPeriod1 = value
-                    Me.OnPropertyChanged("SOSDinnerTotalPeriod1")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSDinnerTotalPeriod1")
                 End If
             End Set
         End Property
@@ -1301,8 +1300,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSDinnerUnderLimitPeriod1) IsNot Nothing Then
 
                     Me._sOSDinnerUnderLimitPeriod1 = value
-                    Me.OnPropertyChanged("SOSDinnerUnderLimitPeriod1")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSDinnerUnderLimitPeriod1")
                 End If
             End Set
         End Property
@@ -1322,8 +1321,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSDinnerPeriod1) IsNot Nothing Then
 
                     Me._sOSDinnerPeriod1 = value
-                    Me.OnPropertyChanged("SOSDinnerPeriod1")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSDinnerPeriod1")
                 End If
             End Set
         End Property
@@ -1339,8 +1338,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSDinnerTotalPeriod2) IsNot Nothing Then
 
                     Me._sOSDinnerTotalPeriod2 = value
-                    Me.OnPropertyChanged("SOSDinnerTotalPeriod2")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSDinnerTotalPeriod2")
                 End If
             End Set
         End Property
@@ -1356,8 +1355,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSDinnerUnderLimitPeriod2) IsNot Nothing Then
 
                     Me._sOSDinnerUnderLimitPeriod2 = value
-                    Me.OnPropertyChanged("SOSDinnerUnderLimitPeriod2")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSDinnerUnderLimitPeriod2")
                 End If
             End Set
         End Property
@@ -1373,8 +1372,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSDinnerPeriod2) IsNot Nothing Then
 
                     Me._sOSDinnerPeriod2 = value
-                    Me.OnPropertyChanged("SOSDinnerPeriod2")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSDinnerPeriod2")
                 End If
             End Set
         End Property
@@ -1390,8 +1389,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSDinnerTotalPeriod3) IsNot Nothing Then
 
                     Me._sOSDinnerTotalPeriod3 = value
-                    Me.OnPropertyChanged("SOSDinnerTotalPeriod3")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSDinnerTotalPeriod3")
                 End If
             End Set
         End Property
@@ -1407,8 +1406,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSDinnerUnderLimitPeriod3) IsNot Nothing Then
 
                     Me._sOSDinnerUnderLimitPeriod3 = value
-                    Me.OnPropertyChanged("SOSDinnerUnderLimitPeriod3")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSDinnerUnderLimitPeriod3")
                 End If
             End Set
         End Property
@@ -1424,8 +1423,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSDinnerPeriod3) IsNot Nothing Then
 
                     Me._sOSDinnerPeriod3 = value
-                    Me.OnPropertyChanged("SOSDinnerPeriod3")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSDinnerPeriod3")
                 End If
             End Set
         End Property
@@ -1441,8 +1440,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSDinnerTotalPeriod4) IsNot Nothing Then
 
                     Me._sOSDinnerTotalPeriod4 = value
-                    Me.OnPropertyChanged("SOSDinnerTotalPeriod4")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSDinnerTotalPeriod4")
                 End If
             End Set
         End Property
@@ -1458,8 +1457,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSDinnerUnderLimitPeriod4) IsNot Nothing Then
 
                     Me._sOSDinnerUnderLimitPeriod4 = value
-                    Me.OnPropertyChanged("SOSDinnerUnderLimitPeriod4")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSDinnerUnderLimitPeriod4")
                 End If
             End Set
         End Property
@@ -1475,8 +1474,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSDinnerPeriod4) IsNot Nothing Then
 
                     Me._sOSDinnerPeriod4 = value
-                    Me.OnPropertyChanged("SOSDinnerPeriod4")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSDinnerPeriod4")
                 End If
             End Set
         End Property
@@ -1492,8 +1491,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSDinnerTotalPeriod5) IsNot Nothing Then
 
                     Me._sOSDinnerTotalPeriod5 = value
-                    Me.OnPropertyChanged("SOSDinnerTotalPeriod5")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSDinnerTotalPeriod5")
                 End If
             End Set
         End Property
@@ -1509,8 +1508,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSDinnerUnderLimitPeriod5) IsNot Nothing Then
 
                     Me._sOSDinnerUnderLimitPeriod5 = value
-                    Me.OnPropertyChanged("SOSDinnerUnderLimitPeriod5")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSDinnerUnderLimitPeriod5")
                 End If
             End Set
         End Property
@@ -1526,8 +1525,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSDinnerPeriod5) IsNot Nothing Then
 
                     Me._sOSDinnerPeriod5 = value
-                    Me.OnPropertyChanged("SOSDinnerPeriod5")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSDinnerPeriod5")
                 End If
             End Set
         End Property
@@ -1543,8 +1542,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSDinnerTotalPeriod6) IsNot Nothing Then
 
                     Me._sOSDinnerTotalPeriod6 = value
-                    Me.OnPropertyChanged("SOSDinnerTotalPeriod6")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSDinnerTotalPeriod6")
                 End If
             End Set
         End Property
@@ -1560,8 +1559,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSDinnerUnderLimitPeriod6) IsNot Nothing Then
 
                     Me._sOSDinnerUnderLimitPeriod6 = value
-                    Me.OnPropertyChanged("SOSDinnerUnderLimitPeriod6")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSDinnerUnderLimitPeriod6")
                 End If
             End Set
         End Property
@@ -1581,8 +1580,8 @@ Namespace Sales
                     OrElse CObj(value) Is Nothing AndAlso CObj(Me._sOSDinnerPeriod6) IsNot Nothing Then
 
                     Me._sOSDinnerPeriod6 = value
-                    Me.OnPropertyChanged("SOSDinnerPeriod6")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SOSDinnerPeriod6")
                 End If
             End Set
         End Property

@@ -112,13 +112,12 @@ Namespace Sales
 						value IsNot Nothing AndAlso Not _country.Equals(value) OrElse _
 						value Is Nothing AndAlso _country IsNot Nothing Then
 					_country = value
-					' The event is raised before _items is cleared. A handler that reads Items
-					' during the event gets the dictionary built before this change. Every setter
-					' in the class uses this order.
-					OnPropertyChanged("Country")
+					' _items is cleared before the event is raised, so a handler that reads Items
+					' during the event gets the new value. Every setter in the class uses this order.
 					' Clearing the cache makes the next Items read rebuild with the new value.
 					' Without this line, Items would keep reporting the old one.
 					_items = Nothing
+					OnPropertyChanged("Country")
 				End If
 			End Set
 		End Property
@@ -135,8 +134,8 @@ Namespace Sales
 						value IsNot Nothing AndAlso Not _state.Equals(value) OrElse _
 						value Is Nothing AndAlso _state IsNot Nothing Then
 					_state = value
-					OnPropertyChanged("State")
 					_items = Nothing
+					OnPropertyChanged("State")
 				End If
 			End Set
 		End Property
@@ -153,8 +152,8 @@ Namespace Sales
 						value IsNot Nothing AndAlso Not _area.Equals(value) OrElse _
 						value Is Nothing AndAlso _area IsNot Nothing Then
 					_area = value
-					OnPropertyChanged("Area")
 					_items = Nothing
+					OnPropertyChanged("Area")
 				End If
 			End Set
 		End Property
@@ -171,8 +170,8 @@ Namespace Sales
 						value IsNot Nothing AndAlso Not _entity.Equals(value) OrElse _
 						value Is Nothing AndAlso _entity IsNot Nothing Then
 					_entity = value
-					OnPropertyChanged("Entity")
 					_items = Nothing
+					OnPropertyChanged("Entity")
 				End If
 			End Set
 		End Property
@@ -189,8 +188,8 @@ Namespace Sales
 						value IsNot Nothing AndAlso Not _reportLevel.Equals(value) OrElse _
 						value Is Nothing AndAlso _reportLevel IsNot Nothing Then
 					_reportLevel = value
-					OnPropertyChanged("ReportLevel")
 					_items = Nothing
+					OnPropertyChanged("ReportLevel")
 				End If
 			End Set
 		End Property
@@ -211,8 +210,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSLunchCount.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSLunchCount) IsNot Nothing Then
 					_sOSLunchCount = value
-					OnPropertyChanged("SOSLunchCount")
 					_items = Nothing
+					OnPropertyChanged("SOSLunchCount")
 				End If
 			End Set
 		End Property
@@ -226,8 +225,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSLunchTotalSeconds.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSLunchTotalSeconds) IsNot Nothing Then
 					_sOSLunchTotalSeconds = value
-					OnPropertyChanged("SOSLunchTotalSeconds")
 					_items = Nothing
+					OnPropertyChanged("SOSLunchTotalSeconds")
 				End If
 			End Set
 		End Property
@@ -241,8 +240,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSLunch.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSLunch) IsNot Nothing Then
 					_sOSLunch = value
-					OnPropertyChanged("SOSLunch")
 					_items = Nothing
+					OnPropertyChanged("SOSLunch")
 				End If
 			End Set
 		End Property
@@ -256,8 +255,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSDinnerCount.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSDinnerCount) IsNot Nothing Then
 					_sOSDinnerCount = value
-					OnPropertyChanged("SOSDinnerCount")
 					_items = Nothing
+					OnPropertyChanged("SOSDinnerCount")
 				End If
 			End Set
 		End Property
@@ -271,8 +270,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSDinnerTotalSeconds.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSDinnerTotalSeconds) IsNot Nothing Then
 					_sOSDinnerTotalSeconds = value
-					OnPropertyChanged("SOSDinnerTotalSeconds")
 					_items = Nothing
+					OnPropertyChanged("SOSDinnerTotalSeconds")
 				End If
 			End Set
 		End Property
@@ -286,8 +285,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSDinner.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSDinner) IsNot Nothing Then
 					_sOSDinner = value
-					OnPropertyChanged("SOSDinner")
 					_items = Nothing
+					OnPropertyChanged("SOSDinner")
 				End If
 			End Set
 		End Property
@@ -304,8 +303,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSLunchCountMonthToDate.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSLunchCountMonthToDate) IsNot Nothing Then
 					_sOSLunchCountMonthToDate = value
-					OnPropertyChanged("SOSLunchCountMonthToDate")
 					_items = Nothing
+					OnPropertyChanged("SOSLunchCountMonthToDate")
 				End If
 			End Set
 		End Property
@@ -319,8 +318,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSLunchTotalSecondsMonthToDate.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSLunchTotalSecondsMonthToDate) IsNot Nothing Then
 					_sOSLunchTotalSecondsMonthToDate = value
-					OnPropertyChanged("SOSLunchTotalSecondsMonthToDate")
 					_items = Nothing
+					OnPropertyChanged("SOSLunchTotalSecondsMonthToDate")
 				End If
 			End Set
 		End Property
@@ -334,8 +333,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSLunchMonthToDate.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSLunchMonthToDate) IsNot Nothing Then
 					_sOSLunchMonthToDate = value
-					OnPropertyChanged("SOSLunchMonthToDate")
 					_items = Nothing
+					OnPropertyChanged("SOSLunchMonthToDate")
 				End If
 			End Set
 		End Property
@@ -349,8 +348,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSDinnerCountMonthToDate.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSDinnerCountMonthToDate) IsNot Nothing Then
 					_sOSDinnerCountMonthToDate = value
-					OnPropertyChanged("SOSDinnerCountMonthToDate")
 					_items = Nothing
+					OnPropertyChanged("SOSDinnerCountMonthToDate")
 				End If
 			End Set
 		End Property
@@ -364,8 +363,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSDinnerTotalSecondsMonthToDate.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSDinnerTotalSecondsMonthToDate) IsNot Nothing Then
 					_sOSDinnerTotalSecondsMonthToDate = value
-					OnPropertyChanged("SOSDinnerTotalSecondsMonthToDate")
 					_items = Nothing
+					OnPropertyChanged("SOSDinnerTotalSecondsMonthToDate")
 				End If
 			End Set
 		End Property
@@ -379,8 +378,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSDinnerMonthToDate.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSDinnerMonthToDate) IsNot Nothing Then
 					_sOSDinnerMonthToDate = value
-					OnPropertyChanged("SOSDinnerMonthToDate")
 					_items = Nothing
+					OnPropertyChanged("SOSDinnerMonthToDate")
 				End If
 			End Set
 		End Property
@@ -397,8 +396,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSLunchCountYearToDate.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSLunchCountYearToDate) IsNot Nothing Then
 					_sOSLunchCountYearToDate = value
-					OnPropertyChanged("SOSLunchCountYearToDate")
 					_items = Nothing
+					OnPropertyChanged("SOSLunchCountYearToDate")
 				End If
 			End Set
 		End Property
@@ -412,8 +411,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSLunchTotalSecondsYearToDate.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSLunchTotalSecondsYearToDate) IsNot Nothing Then
 					_sOSLunchTotalSecondsYearToDate = value
-					OnPropertyChanged("SOSLunchTotalSecondsYearToDate")
 					_items = Nothing
+					OnPropertyChanged("SOSLunchTotalSecondsYearToDate")
 				End If
 			End Set
 		End Property
@@ -427,8 +426,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSLunchYearToDate.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSLunchYearToDate) IsNot Nothing Then
 					_sOSLunchYearToDate = value
-					OnPropertyChanged("SOSLunchYearToDate")
 					_items = Nothing
+					OnPropertyChanged("SOSLunchYearToDate")
 				End If
 			End Set
 		End Property
@@ -442,8 +441,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSDinnerCountYearToDate.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSDinnerCountYearToDate) IsNot Nothing Then
 					_sOSDinnerCountYearToDate = value
-					OnPropertyChanged("SOSDinnerCountYearToDate")
 					_items = Nothing
+					OnPropertyChanged("SOSDinnerCountYearToDate")
 				End If
 			End Set
 		End Property
@@ -457,8 +456,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSDinnerTotalSecondsYearToDate.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSDinnerTotalSecondsYearToDate) IsNot Nothing Then
 					_sOSDinnerTotalSecondsYearToDate = value
-					OnPropertyChanged("SOSDinnerTotalSecondsYearToDate")
 					_items = Nothing
+					OnPropertyChanged("SOSDinnerTotalSecondsYearToDate")
 				End If
 			End Set
 		End Property
@@ -472,8 +471,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSDinnerYearToDate.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSDinnerYearToDate) IsNot Nothing Then
 					_sOSDinnerYearToDate = value
-					OnPropertyChanged("SOSDinnerYearToDate")
 					_items = Nothing
+					OnPropertyChanged("SOSDinnerYearToDate")
 				End If
 			End Set
 		End Property
@@ -490,8 +489,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSLunchCountPeriod1.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSLunchCountPeriod1) IsNot Nothing Then
 					_sOSLunchCountPeriod1 = value
-					OnPropertyChanged("SOSLunchCountPeriod1")
 					_items = Nothing
+					OnPropertyChanged("SOSLunchCountPeriod1")
 				End If
 			End Set
 		End Property
@@ -505,8 +504,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSLunchTotalSecondsPeriod1.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSLunchTotalSecondsPeriod1) IsNot Nothing Then
 					_sOSLunchTotalSecondsPeriod1 = value
-					OnPropertyChanged("SOSLunchTotalSecondsPeriod1")
 					_items = Nothing
+					OnPropertyChanged("SOSLunchTotalSecondsPeriod1")
 				End If
 			End Set
 		End Property
@@ -520,8 +519,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSLunchPeriod1.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSLunchPeriod1) IsNot Nothing Then
 					_sOSLunchPeriod1 = value
-					OnPropertyChanged("SOSLunchPeriod1")
 					_items = Nothing
+					OnPropertyChanged("SOSLunchPeriod1")
 				End If
 			End Set
 		End Property
@@ -535,8 +534,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSLunchCountPeriod2.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSLunchCountPeriod2) IsNot Nothing Then
 					_sOSLunchCountPeriod2 = value
-					OnPropertyChanged("SOSLunchCountPeriod2")
 					_items = Nothing
+					OnPropertyChanged("SOSLunchCountPeriod2")
 				End If
 			End Set
 		End Property
@@ -550,8 +549,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSLunchTotalSecondsPeriod2.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSLunchTotalSecondsPeriod2) IsNot Nothing Then
 					_sOSLunchTotalSecondsPeriod2 = value
-					OnPropertyChanged("SOSLunchTotalSecondsPeriod2")
 					_items = Nothing
+					OnPropertyChanged("SOSLunchTotalSecondsPeriod2")
 				End If
 			End Set
 		End Property
@@ -565,8 +564,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSLunchPeriod2.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSLunchPeriod2) IsNot Nothing Then
 					_sOSLunchPeriod2 = value
-					OnPropertyChanged("SOSLunchPeriod2")
 					_items = Nothing
+					OnPropertyChanged("SOSLunchPeriod2")
 				End If
 			End Set
 		End Property
@@ -580,8 +579,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSLunchCountPeriod3.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSLunchCountPeriod3) IsNot Nothing Then
 					_sOSLunchCountPeriod3 = value
-					OnPropertyChanged("SOSLunchCountPeriod3")
 					_items = Nothing
+					OnPropertyChanged("SOSLunchCountPeriod3")
 				End If
 			End Set
 		End Property
@@ -595,8 +594,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSLunchTotalSecondsPeriod3.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSLunchTotalSecondsPeriod3) IsNot Nothing Then
 					_sOSLunchTotalSecondsPeriod3 = value
-					OnPropertyChanged("SOSLunchTotalSecondsPeriod3")
 					_items = Nothing
+					OnPropertyChanged("SOSLunchTotalSecondsPeriod3")
 				End If
 			End Set
 		End Property
@@ -610,8 +609,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSLunchPeriod3.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSLunchPeriod3) IsNot Nothing Then
 					_sOSLunchPeriod3 = value
-					OnPropertyChanged("SOSLunchPeriod3")
 					_items = Nothing
+					OnPropertyChanged("SOSLunchPeriod3")
 				End If
 			End Set
 		End Property
@@ -625,8 +624,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSLunchCountPeriod4.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSLunchCountPeriod4) IsNot Nothing Then
 					_sOSLunchCountPeriod4 = value
-					OnPropertyChanged("SOSLunchCountPeriod4")
 					_items = Nothing
+					OnPropertyChanged("SOSLunchCountPeriod4")
 				End If
 			End Set
 		End Property
@@ -640,8 +639,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSLunchTotalSecondsPeriod4.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSLunchTotalSecondsPeriod4) IsNot Nothing Then
 					_sOSLunchTotalSecondsPeriod4 = value
-					OnPropertyChanged("SOSLunchTotalSecondsPeriod4")
 					_items = Nothing
+					OnPropertyChanged("SOSLunchTotalSecondsPeriod4")
 				End If
 			End Set
 		End Property
@@ -655,8 +654,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSLunchPeriod4.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSLunchPeriod4) IsNot Nothing Then
 					_sOSLunchPeriod4 = value
-					OnPropertyChanged("SOSLunchPeriod4")
 					_items = Nothing
+					OnPropertyChanged("SOSLunchPeriod4")
 				End If
 			End Set
 		End Property
@@ -670,8 +669,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSLunchCountPeriod5.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSLunchCountPeriod5) IsNot Nothing Then
 					_sOSLunchCountPeriod5 = value
-					OnPropertyChanged("SOSLunchCountPeriod5")
 					_items = Nothing
+					OnPropertyChanged("SOSLunchCountPeriod5")
 				End If
 			End Set
 		End Property
@@ -685,8 +684,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSLunchTotalSecondsPeriod5.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSLunchTotalSecondsPeriod5) IsNot Nothing Then
 					_sOSLunchTotalSecondsPeriod5 = value
-					OnPropertyChanged("SOSLunchTotalSecondsPeriod5")
 					_items = Nothing
+					OnPropertyChanged("SOSLunchTotalSecondsPeriod5")
 				End If
 			End Set
 		End Property
@@ -700,8 +699,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSLunchPeriod5.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSLunchPeriod5) IsNot Nothing Then
 					_sOSLunchPeriod5 = value
-					OnPropertyChanged("SOSLunchPeriod5")
 					_items = Nothing
+					OnPropertyChanged("SOSLunchPeriod5")
 				End If
 			End Set
 		End Property
@@ -715,8 +714,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSLunchCountPeriod6.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSLunchCountPeriod6) IsNot Nothing Then
 					_sOSLunchCountPeriod6 = value
-					OnPropertyChanged("SOSLunchCountPeriod6")
 					_items = Nothing
+					OnPropertyChanged("SOSLunchCountPeriod6")
 				End If
 			End Set
 		End Property
@@ -730,8 +729,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSLunchTotalSecondsPeriod6.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSLunchTotalSecondsPeriod6) IsNot Nothing Then
 					_sOSLunchTotalSecondsPeriod6 = value
-					OnPropertyChanged("SOSLunchTotalSecondsPeriod6")
 					_items = Nothing
+					OnPropertyChanged("SOSLunchTotalSecondsPeriod6")
 				End If
 			End Set
 		End Property
@@ -745,8 +744,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSLunchPeriod6.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSLunchPeriod6) IsNot Nothing Then
 					_sOSLunchPeriod6 = value
-					OnPropertyChanged("SOSLunchPeriod6")
 					_items = Nothing
+					OnPropertyChanged("SOSLunchPeriod6")
 				End If
 			End Set
 		End Property
@@ -763,8 +762,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSDinnerCountPeriod1.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSDinnerCountPeriod1) IsNot Nothing Then
 					_sOSDinnerCountPeriod1 = value
-					OnPropertyChanged("SOSDinnerCountPeriod1")
 					_items = Nothing
+					OnPropertyChanged("SOSDinnerCountPeriod1")
 				End If
 			End Set
 		End Property
@@ -778,8 +777,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSDinnerTotalSecondsPeriod1.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSDinnerTotalSecondsPeriod1) IsNot Nothing Then
 					_sOSDinnerTotalSecondsPeriod1 = value
-					OnPropertyChanged("SOSDinnerTotalSecondsPeriod1")
 					_items = Nothing
+					OnPropertyChanged("SOSDinnerTotalSecondsPeriod1")
 				End If
 			End Set
 		End Property
@@ -793,8 +792,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSDinnerPeriod1.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSDinnerPeriod1) IsNot Nothing Then
 					_sOSDinnerPeriod1 = value
-					OnPropertyChanged("SOSDinnerPeriod1")
 					_items = Nothing
+					OnPropertyChanged("SOSDinnerPeriod1")
 				End If
 			End Set
 		End Property
@@ -808,8 +807,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSDinnerCountPeriod2.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSDinnerCountPeriod2) IsNot Nothing Then
 					_sOSDinnerCountPeriod2 = value
-					OnPropertyChanged("SOSDinnerCountPeriod2")
 					_items = Nothing
+					OnPropertyChanged("SOSDinnerCountPeriod2")
 				End If
 			End Set
 		End Property
@@ -823,8 +822,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSDinnerTotalSecondsPeriod2.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSDinnerTotalSecondsPeriod2) IsNot Nothing Then
 					_sOSDinnerTotalSecondsPeriod2 = value
-					OnPropertyChanged("SOSDinnerTotalSecondsPeriod2")
 					_items = Nothing
+					OnPropertyChanged("SOSDinnerTotalSecondsPeriod2")
 				End If
 			End Set
 		End Property
@@ -838,8 +837,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSDinnerPeriod2.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSDinnerPeriod2) IsNot Nothing Then
 					_sOSDinnerPeriod2 = value
-					OnPropertyChanged("SOSDinnerPeriod2")
 					_items = Nothing
+					OnPropertyChanged("SOSDinnerPeriod2")
 				End If
 			End Set
 		End Property
@@ -853,8 +852,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSDinnerCountPeriod3.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSDinnerCountPeriod3) IsNot Nothing Then
 					_sOSDinnerCountPeriod3 = value
-					OnPropertyChanged("SOSDinnerCountPeriod3")
 					_items = Nothing
+					OnPropertyChanged("SOSDinnerCountPeriod3")
 				End If
 			End Set
 		End Property
@@ -868,8 +867,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSDinnerTotalSecondsPeriod3.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSDinnerTotalSecondsPeriod3) IsNot Nothing Then
 					_sOSDinnerTotalSecondsPeriod3 = value
-					OnPropertyChanged("SOSDinnerTotalSecondsPeriod3")
 					_items = Nothing
+					OnPropertyChanged("SOSDinnerTotalSecondsPeriod3")
 				End If
 			End Set
 		End Property
@@ -883,8 +882,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSDinnerPeriod3.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSDinnerPeriod3) IsNot Nothing Then
 					_sOSDinnerPeriod3 = value
-					OnPropertyChanged("SOSDinnerPeriod3")
 					_items = Nothing
+					OnPropertyChanged("SOSDinnerPeriod3")
 				End If
 			End Set
 		End Property
@@ -898,8 +897,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSDinnerCountPeriod4.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSDinnerCountPeriod4) IsNot Nothing Then
 					_sOSDinnerCountPeriod4 = value
-					OnPropertyChanged("SOSDinnerCountPeriod4")
 					_items = Nothing
+					OnPropertyChanged("SOSDinnerCountPeriod4")
 				End If
 			End Set
 		End Property
@@ -913,8 +912,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSDinnerTotalSecondsPeriod4.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSDinnerTotalSecondsPeriod4) IsNot Nothing Then
 					_sOSDinnerTotalSecondsPeriod4 = value
-					OnPropertyChanged("SOSDinnerTotalSecondsPeriod4")
 					_items = Nothing
+					OnPropertyChanged("SOSDinnerTotalSecondsPeriod4")
 				End If
 			End Set
 		End Property
@@ -928,8 +927,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSDinnerPeriod4.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSDinnerPeriod4) IsNot Nothing Then
 					_sOSDinnerPeriod4 = value
-					OnPropertyChanged("SOSDinnerPeriod4")
 					_items = Nothing
+					OnPropertyChanged("SOSDinnerPeriod4")
 				End If
 			End Set
 		End Property
@@ -943,8 +942,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSDinnerCountPeriod5.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSDinnerCountPeriod5) IsNot Nothing Then
 					_sOSDinnerCountPeriod5 = value
-					OnPropertyChanged("SOSDinnerCountPeriod5")
 					_items = Nothing
+					OnPropertyChanged("SOSDinnerCountPeriod5")
 				End If
 			End Set
 		End Property
@@ -958,8 +957,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSDinnerTotalSecondsPeriod5.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSDinnerTotalSecondsPeriod5) IsNot Nothing Then
 					_sOSDinnerTotalSecondsPeriod5 = value
-					OnPropertyChanged("SOSDinnerTotalSecondsPeriod5")
 					_items = Nothing
+					OnPropertyChanged("SOSDinnerTotalSecondsPeriod5")
 				End If
 			End Set
 		End Property
@@ -973,8 +972,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSDinnerPeriod5.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSDinnerPeriod5) IsNot Nothing Then
 					_sOSDinnerPeriod5 = value
-					OnPropertyChanged("SOSDinnerPeriod5")
 					_items = Nothing
+					OnPropertyChanged("SOSDinnerPeriod5")
 				End If
 			End Set
 		End Property
@@ -988,8 +987,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSDinnerCountPeriod6.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSDinnerCountPeriod6) IsNot Nothing Then
 					_sOSDinnerCountPeriod6 = value
-					OnPropertyChanged("SOSDinnerCountPeriod6")
 					_items = Nothing
+					OnPropertyChanged("SOSDinnerCountPeriod6")
 				End If
 			End Set
 		End Property
@@ -1003,8 +1002,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSDinnerTotalSecondsPeriod6.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSDinnerTotalSecondsPeriod6) IsNot Nothing Then
 					_sOSDinnerTotalSecondsPeriod6 = value
-					OnPropertyChanged("SOSDinnerTotalSecondsPeriod6")
 					_items = Nothing
+					OnPropertyChanged("SOSDinnerTotalSecondsPeriod6")
 				End If
 			End Set
 		End Property
@@ -1018,8 +1017,8 @@ Namespace Sales
 						CObj(value) IsNot Nothing AndAlso Not _sOSDinnerPeriod6.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso CObj(_sOSDinnerPeriod6) IsNot Nothing Then
 					_sOSDinnerPeriod6 = value
-					OnPropertyChanged("SOSDinnerPeriod6")
 					_items = Nothing
+					OnPropertyChanged("SOSDinnerPeriod6")
 				End If
 			End Set
 		End Property

@@ -29,9 +29,9 @@ Public Class TaxDetailType
                 (CObj(value) Is Nothing AndAlso Not CObj(_transactionTaxDetailID) Is Nothing) Then
 
                 _transactionTaxDetailID = value
-                OnPropertyChanged("TransactionTaxDetailID")
                 ' clear the items cache
                 _items = Nothing
+                OnPropertyChanged("TransactionTaxDetailID")
             End If
         End Set
     End Property
@@ -48,9 +48,9 @@ Public Class TaxDetailType
                 (CObj(value) Is Nothing AndAlso Not CObj(_transactionSummaryID) Is Nothing) Then
 
                 _transactionSummaryID = value
-                OnPropertyChanged("TransactionSummaryID")
                 ' clear the items cache
                 _items = Nothing
+                OnPropertyChanged("TransactionSummaryID")
             End If
         End Set
     End Property
@@ -67,9 +67,9 @@ Public Class TaxDetailType
                 (CObj(value) Is Nothing AndAlso Not CObj(_taxDetailTypeID) Is Nothing) Then
 
                 _taxDetailTypeID = value
-                OnPropertyChanged("TaxDetailTypeID")
                 ' clear the items cache
                 _items = Nothing
+                OnPropertyChanged("TaxDetailTypeID")
             End If
         End Set
     End Property
@@ -88,9 +88,9 @@ Public Class TaxDetailType
                 (CObj(value) Is Nothing AndAlso Not CObj(_amount) Is Nothing) Then
 
                 _amount = value
-                OnPropertyChanged("Amount")
                 ' clear the items cache
                 _items = Nothing
+                OnPropertyChanged("Amount")
             End If
         End Set
     End Property
@@ -109,9 +109,9 @@ Public Class TaxDetailType
                 (value Is Nothing AndAlso Not _code Is Nothing) Then
 
                 _code = value
-                OnPropertyChanged("Code")
                 ' clear the items cache
                 _items = Nothing
+                OnPropertyChanged("Code")
             End If
         End Set
     End Property
@@ -128,9 +128,9 @@ Public Class TaxDetailType
                 (value Is Nothing AndAlso Not _description Is Nothing) Then
 
                 _description = value
-                OnPropertyChanged("Description")
                 ' clear the items cache
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property

@@ -64,10 +64,10 @@ Namespace Sales
 				(CObj(value) IsNot Nothing AndAlso Not _transactionDiscountID.Equals(value)) OrElse _
 				(CObj(value) Is Nothing AndAlso CObj(_transactionDiscountID) IsNot Nothing) Then
 					_transactionDiscountID = value
-					OnPropertyChanged("TransactionDiscountID")
 
 					'reset the items collection in case something has changed
 					_items = Nothing
+					OnPropertyChanged("TransactionDiscountID")
 				End If
 			End Set
 		End Property
@@ -81,10 +81,10 @@ Namespace Sales
 				(CObj(value) IsNot Nothing AndAlso Not _transactionSummaryID.Equals(value)) OrElse _
 				(CObj(value) Is Nothing AndAlso CObj(_transactionSummaryID) IsNot Nothing) Then
 					_transactionSummaryID = value
-					OnPropertyChanged("TransactionSummaryID")
 
 					'reset the items collection in case something has changed
 					_items = Nothing
+					OnPropertyChanged("TransactionSummaryID")
 				End If
 			End Set
 		End Property
@@ -98,10 +98,10 @@ Namespace Sales
 				(CObj(value) IsNot Nothing AndAlso Not _discountTypeID.Equals(value)) OrElse _
 				(CObj(value) Is Nothing AndAlso CObj(_discountTypeID) IsNot Nothing) Then
 					_discountTypeID = value
-					OnPropertyChanged("DiscountTypeID")
 
 					'reset the items collection in case something has changed
 					_items = Nothing
+					OnPropertyChanged("DiscountTypeID")
 				End If
 			End Set
 		End Property
@@ -117,10 +117,10 @@ Namespace Sales
 				(CObj(value) IsNot Nothing AndAlso Not _amount.Equals(value)) OrElse _
 				(CObj(value) Is Nothing AndAlso CObj(_amount) IsNot Nothing) Then
 					_amount = value
-					OnPropertyChanged("Amount")
 
 					'reset the items collection in case something has changed
 					_items = Nothing
+					OnPropertyChanged("Amount")
 				End If
 			End Set
 		End Property
@@ -136,10 +136,10 @@ Namespace Sales
 				(CObj(value) IsNot Nothing AndAlso Not _quantity.Equals(value)) OrElse _
 				(CObj(value) Is Nothing AndAlso CObj(_quantity) IsNot Nothing) Then
 					_quantity = value
-					OnPropertyChanged("Quantity")
 
 					'reset the items collection in case something has changed
 					_items = Nothing
+					OnPropertyChanged("Quantity")
 				End If
 			End Set
 		End Property
@@ -153,10 +153,10 @@ Namespace Sales
 				(CObj(value) IsNot Nothing AndAlso Not _sequenceNo.Equals(value)) OrElse _
 				(CObj(value) Is Nothing AndAlso CObj(_sequenceNo) IsNot Nothing) Then
 					_sequenceNo = value
-					OnPropertyChanged("SequenceNo")
 
 					'reset the items collection in case something has changed
 					_items = Nothing
+					OnPropertyChanged("SequenceNo")
 				End If
 			End Set
 		End Property
@@ -172,10 +172,10 @@ Namespace Sales
 				If (Not _transactionSalesItemID.HasValue AndAlso value.HasValue) OrElse _
 					(_transactionSalesItemID.HasValue AndAlso Not _transactionSalesItemID.Value.Equals(CObj(value))) Then
 					_transactionSalesItemID = value
-					OnPropertyChanged("TransactionSalesItemID")
 
 					'reset the items collection in case something has changed
 					_items = Nothing
+					OnPropertyChanged("TransactionSalesItemID")
 				End If
 			End Set
 		End Property
@@ -188,10 +188,10 @@ Namespace Sales
 				If (Not _tax.HasValue AndAlso value.HasValue) OrElse _
 					(_tax.HasValue AndAlso Not _tax.Value.Equals(CObj(value))) Then
 					_tax = value
-					OnPropertyChanged("Tax")
 
 					'reset the items collection in case something has changed
 					_items = Nothing
+					OnPropertyChanged("Tax")
 				End If
 			End Set
 		End Property
@@ -207,10 +207,10 @@ Namespace Sales
 				(value IsNot Nothing AndAlso Not _code.Equals(value)) OrElse _
 				(value Is Nothing AndAlso _code IsNot Nothing) Then
 					_code = value
-					OnPropertyChanged("Code")
 
 					'reset the items collection in case something has changed
 					_items = Nothing
+					OnPropertyChanged("Code")
 				End If
 			End Set
 		End Property
@@ -224,10 +224,10 @@ Namespace Sales
 				(value IsNot Nothing AndAlso Not _description.Equals(value)) OrElse _
 				(value Is Nothing AndAlso _description IsNot Nothing) Then
 					_description = value
-					OnPropertyChanged("Description")
 
 					'reset the items collection in case something has changed
 					_items = Nothing
+					OnPropertyChanged("Description")
 				End If
 			End Set
 		End Property
@@ -241,10 +241,10 @@ Namespace Sales
 				(value IsNot Nothing AndAlso Not _comment.Equals(value)) OrElse _
 				(value Is Nothing AndAlso _comment IsNot Nothing) Then
 					_comment = value
-					OnPropertyChanged("Comment")
 
 					'reset the items collection in case something has changed
 					_items = Nothing
+					OnPropertyChanged("Comment")
 				End If
 			End Set
 		End Property
@@ -257,10 +257,10 @@ Namespace Sales
 				If (Not _authoriserID.HasValue AndAlso value.HasValue) OrElse _
 					(_authoriserID.HasValue AndAlso Not _authoriserID.Value.Equals(CObj(value))) Then
 					_authoriserID = value
-					OnPropertyChanged("AuthoriserID")
 
 					'reset the items collection in case something has changed
 					_items = Nothing
+					OnPropertyChanged("AuthoriserID")
 				End If
 			End Set
 		End Property
@@ -274,10 +274,10 @@ Namespace Sales
 				(value IsNot Nothing AndAlso Not _authoriserName.Equals(value)) OrElse _
 				(value Is Nothing AndAlso _authoriserName IsNot Nothing) Then
 					_authoriserName = value
-					OnPropertyChanged("AuthoriserName")
 
 					'reset the items collection in case something has changed
 					_items = Nothing
+					OnPropertyChanged("AuthoriserName")
 				End If
 			End Set
 		End Property

@@ -55,10 +55,10 @@ Namespace Sales
 				(CObj(value) IsNot Nothing AndAlso Not _transactionPaymentID.Equals(value)) OrElse _
 				(CObj(value) Is Nothing AndAlso CObj(_transactionPaymentID) IsNot Nothing) Then
 					_transactionPaymentID = value
-					OnPropertyChanged("TransactionPaymentID")
 
 					'reset the items collection in case something has changed
 					_items = Nothing
+					OnPropertyChanged("TransactionPaymentID")
 				End If
 			End Set
 		End Property
@@ -72,10 +72,10 @@ Namespace Sales
 				(CObj(value) IsNot Nothing AndAlso Not _transactionSummaryID.Equals(value)) OrElse _
 				(CObj(value) Is Nothing AndAlso CObj(_transactionSummaryID) IsNot Nothing) Then
 					_transactionSummaryID = value
-					OnPropertyChanged("TransactionSummaryID")
 
 					'reset the items collection in case something has changed
 					_items = Nothing
+					OnPropertyChanged("TransactionSummaryID")
 				End If
 			End Set
 		End Property
@@ -89,10 +89,10 @@ Namespace Sales
 				(CObj(value) IsNot Nothing AndAlso Not _paymentTypeID.Equals(value)) OrElse _
 				(CObj(value) Is Nothing AndAlso CObj(_paymentTypeID) IsNot Nothing) Then
 					_paymentTypeID = value
-					OnPropertyChanged("PaymentTypeID")
 
 					'reset the items collection in case something has changed
 					_items = Nothing
+					OnPropertyChanged("PaymentTypeID")
 				End If
 			End Set
 		End Property
@@ -107,10 +107,10 @@ Namespace Sales
 				(CObj(value) IsNot Nothing AndAlso Not _amount.Equals(value)) OrElse _
 				(CObj(value) Is Nothing AndAlso CObj(_amount) IsNot Nothing) Then
 					_amount = value
-					OnPropertyChanged("Amount")
 
 					'reset the items collection in case something has changed
 					_items = Nothing
+					OnPropertyChanged("Amount")
 				End If
 			End Set
 		End Property
@@ -124,10 +124,10 @@ Namespace Sales
 				(CObj(value) IsNot Nothing AndAlso Not _quantity.Equals(value)) OrElse _
 				(CObj(value) Is Nothing AndAlso CObj(_quantity) IsNot Nothing) Then
 					_quantity = value
-					OnPropertyChanged("Quantity")
 
 					'reset the items collection in case something has changed
 					_items = Nothing
+					OnPropertyChanged("Quantity")
 				End If
 			End Set
 		End Property
@@ -141,10 +141,10 @@ Namespace Sales
 				(CObj(value) IsNot Nothing AndAlso Not _sequenceNo.Equals(value)) OrElse _
 				(CObj(value) Is Nothing AndAlso CObj(_sequenceNo) IsNot Nothing) Then
 					_sequenceNo = value
-					OnPropertyChanged("SequenceNo")
 
 					'reset the items collection in case something has changed
 					_items = Nothing
+					OnPropertyChanged("SequenceNo")
 				End If
 			End Set
 		End Property
@@ -160,10 +160,10 @@ Namespace Sales
 				(value IsNot Nothing AndAlso Not _code.Equals(value)) OrElse _
 				(value Is Nothing AndAlso _code IsNot Nothing) Then
 					_code = value
-					OnPropertyChanged("Code")
 
 					'reset the items collection in case something has changed
 					_items = Nothing
+					OnPropertyChanged("Code")
 				End If
 			End Set
 		End Property
@@ -177,10 +177,10 @@ Namespace Sales
 				(value IsNot Nothing AndAlso Not _description.Equals(value)) OrElse _
 				(value Is Nothing AndAlso _description IsNot Nothing) Then
 					_description = value
-					OnPropertyChanged("Description")
 
 					'reset the items collection in case something has changed
 					_items = Nothing
+					OnPropertyChanged("Description")
 				End If
 			End Set
 		End Property
@@ -194,10 +194,10 @@ Namespace Sales
 				(value IsNot Nothing AndAlso Not _cardNumber.Equals(value)) OrElse _
 				(value Is Nothing AndAlso _cardNumber IsNot Nothing) Then
 					_cardNumber = value
-					OnPropertyChanged("CardNumber")
 
 					'reset the items collection in case something has changed
 					_items = Nothing
+					OnPropertyChanged("CardNumber")
 				End If
 			End Set
 		End Property

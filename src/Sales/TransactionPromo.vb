@@ -28,11 +28,11 @@ Namespace Sales
         Set(ByVal Value As Long)
             If Not _transactionPromoID = Value Then
                 _transactionPromoID = Value
-                OnPropertyChanged("TransactionPromoID")
                 ' Every setter clears _items so the next read of Items rebuilds the snapshot.
                 ' Items stores values as they were when built, so a setter that skips this would
                 ' leave stale values for persistence.
                 _items = Nothing
+                OnPropertyChanged("TransactionPromoID")
             End If
         End Set
     End Property
@@ -45,8 +45,8 @@ Namespace Sales
         Set(ByVal Value As Long)
             If Not _transactionSummaryID = Value Then
                 _transactionSummaryID = Value
-                OnPropertyChanged("TransactionSummaryID")
                 _items = Nothing
+                OnPropertyChanged("TransactionSummaryID")
             End If
         End Set
     End Property
@@ -59,8 +59,8 @@ Namespace Sales
         Set(ByVal Value As Short)
             If Not _promoTypeID = Value Then
                 _promoTypeID = Value
-                OnPropertyChanged("PromoTypeID")
                 _items = Nothing
+                OnPropertyChanged("PromoTypeID")
             End If
         End Set
     End Property
@@ -73,8 +73,8 @@ Namespace Sales
         Set(ByVal Value As Decimal)
             If Not _amount = Value Then
                 _amount = Value
-                OnPropertyChanged("Amount")
                 _items = Nothing
+                OnPropertyChanged("Amount")
             End If
         End Set
     End Property
@@ -89,8 +89,8 @@ Namespace Sales
             ' notification. With = it would count as a change every time.
             If Not _quantity.Equals(Value) Then
                 _quantity = Value
-                OnPropertyChanged("Quantity")
                 _items = Nothing
+                OnPropertyChanged("Quantity")
             End If
         End Set
     End Property
@@ -103,8 +103,8 @@ Namespace Sales
         Set(ByVal Value As Integer)
             If Not _sequenceNo = Value Then
                 _sequenceNo = Value
-                OnPropertyChanged("SequenceNo")
                 _items = Nothing
+                OnPropertyChanged("SequenceNo")
             End If
         End Set
     End Property
@@ -119,8 +119,8 @@ Namespace Sales
             ' nulls count as no change.
             If (_transactionSalesItemID.HasValue <> Value.HasValue OrElse (_transactionSalesItemID.HasValue AndAlso Not _transactionSalesItemID.Value.Equals(Value))) Then
                 _transactionSalesItemID = Value
-                OnPropertyChanged("TransactionSalesItemID")
                 _items = Nothing
+                OnPropertyChanged("TransactionSalesItemID")
             End If
         End Set
     End Property
@@ -136,8 +136,8 @@ Namespace Sales
             ' Nothings raise none.
             If _code Is Nothing AndAlso Value IsNot Nothing OrElse (Value IsNot Nothing AndAlso Not _code.Equals(Value)) OrElse Value Is Nothing AndAlso _code IsNot Nothing Then
                 _code = Value
-                OnPropertyChanged("Code")
                 _items = Nothing
+                OnPropertyChanged("Code")
             End If
         End Set
     End Property
@@ -150,8 +150,8 @@ Namespace Sales
         Set(ByVal Value As String)
             If _description Is Nothing AndAlso Value IsNot Nothing OrElse (Value IsNot Nothing AndAlso Not _description.Equals(Value)) OrElse Value Is Nothing AndAlso _description IsNot Nothing Then
                 _description = Value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -164,8 +164,8 @@ Namespace Sales
         Set(ByVal Value As Nullable(Of Integer))
             If (_authoriserID.HasValue <> Value.HasValue OrElse (_authoriserID.HasValue AndAlso Not _authoriserID.Value.Equals(Value))) Then
                 _authoriserID = Value
-                OnPropertyChanged("AuthoriserID")
                 _items = Nothing
+                OnPropertyChanged("AuthoriserID")
             End If
         End Set
     End Property
@@ -178,8 +178,8 @@ Namespace Sales
         Set(ByVal Value As String)
             If _authoriserName Is Nothing AndAlso Value IsNot Nothing OrElse (Value IsNot Nothing AndAlso Not _authoriserName.Equals(Value)) OrElse Value Is Nothing AndAlso _authoriserName IsNot Nothing Then
                 _authoriserName = Value
-                OnPropertyChanged("AuthoriserName")
                 _items = Nothing
+                OnPropertyChanged("AuthoriserName")
             End If
         End Set
     End Property

@@ -117,8 +117,8 @@ Namespace Sales
                   _transactionRefundID.Value <> value) OrElse _
                  (value Is Nothing AndAlso _transactionRefundID IsNot Nothing) Then
                     _transactionRefundID = value
-                    OnPropertyChanged("TransactionRefundID")
                     _items = Nothing
+                    OnPropertyChanged("TransactionRefundID")
                 End If
             End Set
         End Property
@@ -135,8 +135,8 @@ Namespace Sales
                   Not _transactionSummaryID.Equals(value)) OrElse _
                  (CObj(value) Is Nothing AndAlso CObj(_transactionSummaryID) IsNot Nothing) Then
                     _transactionSummaryID = value
-                    OnPropertyChanged("TransactionSummaryID")
                     _items = Nothing
+                    OnPropertyChanged("TransactionSummaryID")
                 End If
             End Set
         End Property
@@ -152,8 +152,8 @@ Namespace Sales
                   Not _refundTypeID.Equals(value)) OrElse _
                  (CObj(value) Is Nothing AndAlso CObj(_refundTypeID) IsNot Nothing) Then
                     _refundTypeID = value
-                    OnPropertyChanged("RefundTypeID")
                     _items = Nothing
+                    OnPropertyChanged("RefundTypeID")
                 End If
             End Set
         End Property
@@ -170,8 +170,8 @@ Namespace Sales
                   _authoriserID.Value <> value) OrElse _
                  (value Is Nothing AndAlso _authoriserID IsNot Nothing) Then
                     _authoriserID = value
-                    OnPropertyChanged("AuthoriserID")
                     _items = Nothing
+                    OnPropertyChanged("AuthoriserID")
                 End If
             End Set
         End Property
@@ -187,8 +187,8 @@ Namespace Sales
                   Not _authoriserName.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _authoriserName IsNot Nothing) Then
                     _authoriserName = value
-                    OnPropertyChanged("AuthoriserName")
                     _items = Nothing
+                    OnPropertyChanged("AuthoriserName")
                 End If
             End Set
         End Property
@@ -203,8 +203,8 @@ Namespace Sales
                   _parentPOSTransactionID.Value <> value) OrElse _
                  (value Is Nothing AndAlso _parentPOSTransactionID IsNot Nothing) Then
                     _parentPOSTransactionID = value
-                    OnPropertyChanged("ParentPOSTransactionID")
                     _items = Nothing
+                    OnPropertyChanged("ParentPOSTransactionID")
                 End If
             End Set
         End Property

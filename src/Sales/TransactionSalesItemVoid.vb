@@ -59,9 +59,9 @@ Value.HasValue = True AndAlso _
 _transactionSalesItemVoidID.Value.Equals(Value) = False) Then
 
                     _TransactionSalesItemVoidID = Value
-                    OnPropertyChanged("TransactionSalesItemVoidID")
 
                     _items = Nothing
+                    OnPropertyChanged("TransactionSalesItemVoidID")
                 End If
             End Set
         End Property
@@ -75,11 +75,11 @@ _transactionSalesItemVoidID.Value.Equals(Value) = False) Then
                 ' same number raises no event and keeps the Items cache.
                 If ((CObj(_transactionSummaryID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso _transactionSummaryID.Equals(value) = False) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_transactionSummaryID) Is Nothing)) Then
                     _TransactionSummaryID = Value
-                    OnPropertyChanged("TransactionSummaryID")
 
                     ' Dropping the cache makes the next Items read rebuild from the current field
                     ' values.
                     _items = Nothing
+                    OnPropertyChanged("TransactionSummaryID")
                 End If
             End Set
         End Property
@@ -91,9 +91,9 @@ _transactionSalesItemVoidID.Value.Equals(Value) = False) Then
             Set(ByVal Value As Long)
                 If ((CObj(_salesItemID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso _salesItemID.Equals(value) = False) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_salesItemID) Is Nothing)) Then
                     _SalesItemID = Value
-                    OnPropertyChanged("SalesItemID")
 
                     _items = Nothing
+                    OnPropertyChanged("SalesItemID")
                 End If
             End Set
         End Property
@@ -105,9 +105,9 @@ _transactionSalesItemVoidID.Value.Equals(Value) = False) Then
             Set(ByVal Value As Short)
                 If (CObj(_voidTypeID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso _voidTypeID.Equals(value) = False) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_voidTypeID) Is Nothing) Then
                     _VoidTypeID = Value
-                    OnPropertyChanged("VoidTypeID")
 
                     _items = Nothing
+                    OnPropertyChanged("VoidTypeID")
                 End If
             End Set
         End Property
@@ -121,9 +121,9 @@ _transactionSalesItemVoidID.Value.Equals(Value) = False) Then
                 ' fires.
                 If (CObj(_amount) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso _amount.Equals(value) = False) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_amount) Is Nothing) Then
                     _Amount = Value
-                    OnPropertyChanged("Amount")
 
                     _items = Nothing
+                    OnPropertyChanged("Amount")
                 End If
             End Set
         End Property
@@ -137,9 +137,9 @@ _transactionSalesItemVoidID.Value.Equals(Value) = False) Then
                 ' only once.
                 If (CObj(_quantity) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso _quantity.Equals(value) = False) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_quantity) Is Nothing) Then
                     _Quantity = Value
-                    OnPropertyChanged("Quantity")
 
                     _items = Nothing
+                    OnPropertyChanged("Quantity")
                 End If
             End Set
         End Property
@@ -156,9 +156,9 @@ Value.HasValue = True AndAlso _
 _sequenceNo.Value.Equals(Value) = False) Then
 
                     _SequenceNo = Value
-                    OnPropertyChanged("SequenceNo")
 
                     _items = Nothing
+                    OnPropertyChanged("SequenceNo")
                 End If
             End Set
         End Property
@@ -175,9 +175,9 @@ Value.HasValue = True AndAlso _
 _transactionSalesItemID.Value.Equals(Value) = False) Then
 
                     _TransactionSalesItemID = Value
-                    OnPropertyChanged("TransactionSalesItemID")
 
                     _items = Nothing
+                    OnPropertyChanged("TransactionSalesItemID")
                 End If
             End Set
         End Property
@@ -194,9 +194,9 @@ Value.HasValue = True AndAlso _
 _voidedTransactionSalesItemId.Value.Equals(Value) = False) Then
 
                     _VoidedTransactionSalesItemId = Value
-                    OnPropertyChanged("VoidedTransactionSalesItemId")
 
                     _items = Nothing
+                    OnPropertyChanged("VoidedTransactionSalesItemId")
                 End If
             End Set
         End Property

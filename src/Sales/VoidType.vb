@@ -45,9 +45,9 @@ Namespace Sales
                 ' same number raises no event and keeps the Items cache.
                 If (CObj(_voidTypeID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso _voidTypeID.Equals(value) = False) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_voidTypeID) Is Nothing) Then
                     _VoidTypeID = Value
-                    OnPropertyChanged("VoidTypeID")
 
                     _items = Nothing
+                    OnPropertyChanged("VoidTypeID")
                 End If
             End Set
         End Property
@@ -59,9 +59,9 @@ Namespace Sales
             Set(ByVal Value As Long)
                 If (CObj(_pollPOSID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso _pollPOSID.Equals(value) = False) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_pollPOSID) Is Nothing) Then
                     _PollPOSID = Value
-                    OnPropertyChanged("PollPOSID")
 
                     _items = Nothing
+                    OnPropertyChanged("PollPOSID")
                 End If
             End Set
         End Property
@@ -76,9 +76,9 @@ Namespace Sales
                 ' change.
                 If (_code Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso _code.Equals(value) = False) OrElse (value Is Nothing AndAlso Not _code Is Nothing) Then
                     _Code = Value
-                    OnPropertyChanged("Code")
 
                     _items = Nothing
+                    OnPropertyChanged("Code")
                 End If
             End Set
         End Property
@@ -90,9 +90,9 @@ Namespace Sales
             Set(ByVal Value As String)
                 If (_description Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso _description.Equals(value) = False) OrElse (value Is Nothing AndAlso Not _description Is Nothing) Then
                     _Description = Value
-                    OnPropertyChanged("Description")
 
                     _items = Nothing
+                    OnPropertyChanged("Description")
                 End If
             End Set
         End Property
@@ -106,9 +106,9 @@ Namespace Sales
                 ' treated as unchanged and raises no event.
                 If (CObj(_dateAdded) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso _dateAdded.Equals(value) = False) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_dateAdded) Is Nothing) Then
                     _DateAdded = Value
-                    OnPropertyChanged("DateAdded")
 
                     _items = Nothing
+                    OnPropertyChanged("DateAdded")
                 End If
             End Set
         End Property

@@ -202,8 +202,8 @@ Namespace Sales
                 ' case-sensitive, so a change of case alone counts as a change.
                 If _rowHeading Is Nothing AndAlso value IsNot Nothing OrElse ((value IsNot Nothing) AndAlso (Not _rowHeading.Equals(value)) OrElse (value Is Nothing) AndAlso (_rowHeading IsNot Nothing)) Then
                     _rowHeading = value
-                    OnPropertyChanged("RowHeading")
                     _items = Nothing
+                    OnPropertyChanged("RowHeading")
                 End If
             End Set
         End Property
@@ -223,11 +223,11 @@ Namespace Sales
                 ' change notification and keeps the cached Items dictionary.
                 If CObj(_grossSales) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _grossSales.Equals(value)) OrElse (CObj(value) Is Nothing) AndAlso (CObj(_grossSales) IsNot Nothing)) Then
                     _grossSales = value
-                    OnPropertyChanged("GrossSales")
                     ' Clearing the cache makes the next read of Items rebuild it from the fields.
                     ' A setter that skips this line leaves Items returning old values. Every
                     ' setter in this class does the same.
                     _items = Nothing
+                    OnPropertyChanged("GrossSales")
                 End If
             End Set
         End Property
@@ -244,8 +244,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(_netSales) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _netSales.Equals(value)) OrElse (CObj(value) Is Nothing) AndAlso (CObj(_netSales) IsNot Nothing)) Then
                     _netSales = value
-                    OnPropertyChanged("NetSales")
                     _items = Nothing
+                    OnPropertyChanged("NetSales")
                 End If
             End Set
         End Property
@@ -263,8 +263,8 @@ Namespace Sales
                 ' For Long the test likewise reduces to a plain inequality check.
                 If CObj(_transactionCount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _transactionCount.Equals(value)) OrElse (CObj(value) Is Nothing) AndAlso (CObj(_transactionCount) IsNot Nothing)) Then
                     _transactionCount = value
-                    OnPropertyChanged("TransactionCount")
                     _items = Nothing
+                    OnPropertyChanged("TransactionCount")
                 End If
             End Set
         End Property
@@ -281,8 +281,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(_target) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _target.Equals(value)) OrElse (CObj(value) Is Nothing) AndAlso (CObj(_target) IsNot Nothing)) Then
                     _target = value
-                    OnPropertyChanged("Target")
                     _items = Nothing
+                    OnPropertyChanged("Target")
                 End If
             End Set
         End Property
@@ -299,8 +299,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(_avgTicket) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _avgTicket.Equals(value)) OrElse (CObj(value) Is Nothing) AndAlso (CObj(_avgTicket) IsNot Nothing)) Then
                     _avgTicket = value
-                    OnPropertyChanged("AvgTicket")
                     _items = Nothing
+                    OnPropertyChanged("AvgTicket")
                 End If
             End Set
         End Property
@@ -317,8 +317,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(_avgTicketNet) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _avgTicketNet.Equals(value)) OrElse (CObj(value) Is Nothing) AndAlso (CObj(_avgTicketNet) IsNot Nothing)) Then
                     _avgTicketNet = value
-                    OnPropertyChanged("AvgTicketNet")
                     _items = Nothing
+                    OnPropertyChanged("AvgTicketNet")
                 End If
             End Set
         End Property
@@ -335,8 +335,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(_budget) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _budget.Equals(value)) OrElse (CObj(value) Is Nothing) AndAlso (CObj(_budget) IsNot Nothing)) Then
                     _budget = value
-                    OnPropertyChanged("Budget")
                     _items = Nothing
+                    OnPropertyChanged("Budget")
                 End If
             End Set
         End Property
@@ -353,8 +353,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(_salesLW) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _salesLW.Equals(value)) OrElse (CObj(value) Is Nothing) AndAlso (CObj(_salesLW) IsNot Nothing)) Then
                     _salesLW = value
-                    OnPropertyChanged("SalesLW")
                     _items = Nothing
+                    OnPropertyChanged("SalesLW")
                 End If
             End Set
         End Property
@@ -371,8 +371,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(_salesLY) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _salesLY.Equals(value)) OrElse (CObj(value) Is Nothing) AndAlso (CObj(_salesLY) IsNot Nothing)) Then
                     _salesLY = value
-                    OnPropertyChanged("SalesLY")
                     _items = Nothing
+                    OnPropertyChanged("SalesLY")
                 End If
             End Set
         End Property
@@ -389,8 +389,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(_salesLWNet) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _salesLWNet.Equals(value)) OrElse (CObj(value) Is Nothing) AndAlso (CObj(_salesLWNet) IsNot Nothing)) Then
                     _salesLWNet = value
-                    OnPropertyChanged("SalesLWNet")
                     _items = Nothing
+                    OnPropertyChanged("SalesLWNet")
                 End If
             End Set
         End Property
@@ -407,8 +407,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(_salesLYNet) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _salesLYNet.Equals(value)) OrElse (CObj(value) Is Nothing) AndAlso (CObj(_salesLYNet) IsNot Nothing)) Then
                     _salesLYNet = value
-                    OnPropertyChanged("SalesLYNet")
                     _items = Nothing
+                    OnPropertyChanged("SalesLYNet")
                 End If
             End Set
         End Property
@@ -425,8 +425,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(_transLW) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _transLW.Equals(value)) OrElse (CObj(value) Is Nothing) AndAlso (CObj(_transLW) IsNot Nothing)) Then
                     _transLW = value
-                    OnPropertyChanged("TransLW")
                     _items = Nothing
+                    OnPropertyChanged("TransLW")
                 End If
             End Set
         End Property
@@ -443,8 +443,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(_transLY) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _transLY.Equals(value)) OrElse (CObj(value) Is Nothing) AndAlso (CObj(_transLY) IsNot Nothing)) Then
                     _transLY = value
-                    OnPropertyChanged("TransLY")
                     _items = Nothing
+                    OnPropertyChanged("TransLY")
                 End If
             End Set
         End Property
@@ -461,8 +461,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(_ticketLW) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _ticketLW.Equals(value)) OrElse (CObj(value) Is Nothing) AndAlso (CObj(_ticketLW) IsNot Nothing)) Then
                     _ticketLW = value
-                    OnPropertyChanged("TicketLW")
                     _items = Nothing
+                    OnPropertyChanged("TicketLW")
                 End If
             End Set
         End Property
@@ -479,8 +479,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(_ticketLY) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _ticketLY.Equals(value)) OrElse (CObj(value) Is Nothing) AndAlso (CObj(_ticketLY) IsNot Nothing)) Then
                     _ticketLY = value
-                    OnPropertyChanged("TicketLY")
                     _items = Nothing
+                    OnPropertyChanged("TicketLY")
                 End If
             End Set
         End Property
@@ -497,8 +497,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(_ticketLWNet) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _ticketLWNet.Equals(value)) OrElse (CObj(value) Is Nothing) AndAlso (CObj(_ticketLWNet) IsNot Nothing)) Then
                     _ticketLWNet = value
-                    OnPropertyChanged("TicketLWNet")
                     _items = Nothing
+                    OnPropertyChanged("TicketLWNet")
                 End If
             End Set
         End Property
@@ -515,8 +515,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(_ticketLYNet) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _ticketLYNet.Equals(value)) OrElse (CObj(value) Is Nothing) AndAlso (CObj(_ticketLYNet) IsNot Nothing)) Then
                     _ticketLYNet = value
-                    OnPropertyChanged("TicketLYNet")
                     _items = Nothing
+                    OnPropertyChanged("TicketLYNet")
                 End If
             End Set
         End Property
@@ -530,8 +530,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(_forecast) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _forecast.Equals(value)) OrElse (CObj(value) Is Nothing) AndAlso (CObj(_forecast) IsNot Nothing)) Then
                     _forecast = value
-                    OnPropertyChanged("Forecast")
                     _items = Nothing
+                    OnPropertyChanged("Forecast")
                 End If
             End Set
         End Property
@@ -548,8 +548,8 @@ Namespace Sales
             Set(ByVal value As String)
                 If _storeName Is Nothing AndAlso value IsNot Nothing OrElse ((value IsNot Nothing) AndAlso (Not _storeName.Equals(value)) OrElse (value Is Nothing) AndAlso (_storeName IsNot Nothing)) Then
                     _storeName = value
-                    OnPropertyChanged("StoreName")
                     _items = Nothing
+                    OnPropertyChanged("StoreName")
                 End If
             End Set
         End Property
@@ -569,8 +569,8 @@ Namespace Sales
                 ' as unchanged and raises nothing.
                 If CObj(_weekEndingDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse ((CObj(value) IsNot Nothing) AndAlso (Not _weekEndingDate.Equals(value)) OrElse (CObj(value) Is Nothing) AndAlso (CObj(_weekEndingDate) IsNot Nothing)) Then
                     _weekEndingDate = value
-                    OnPropertyChanged("WeekEndingDate")
                     _items = Nothing
+                    OnPropertyChanged("WeekEndingDate")
                 End If
             End Set
         End Property

@@ -19,8 +19,8 @@ Namespace Sales
 #Region "WeeklyProductDetail class"
 
     ''' <summary>
-    ''' One product category's figures for one week. Every property setter raises PropertyChanged
-    ''' only when the new value differs, then drops the cached Items dictionary.
+    ''' One product category's figures for one week. Every property setter drops the cached Items
+    ''' dictionary and raises PropertyChanged only when the new value differs.
     ''' </summary>
     <Serializable()> _
     Public Class WeeklyProductDetail
@@ -162,9 +162,9 @@ Namespace Sales
                 ' no event and is not stored.
                 If CObj(_weekEnding) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not _weekEnding.Equals(value)) OrElse CObj(value) Is Nothing AndAlso CObj(_weekEnding) IsNot Nothing) Then
                     _weekEnding = value
-                    OnPropertyChanged("WeekEnding")
-                    ' Cleared after the event so the next Items read reflects the new value.
+                    ' Cleared before the event so the next Items read reflects the new value.
                     _items = Nothing
+                    OnPropertyChanged("WeekEnding")
                 End If
             End Set
         End Property
@@ -180,8 +180,8 @@ Namespace Sales
                 ' the same number raises no event.
                 If CObj(_netItemSales) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not _netItemSales.Equals(value)) OrElse CObj(value) Is Nothing AndAlso CObj(_netItemSales) IsNot Nothing) Then
                     _netItemSales = value
-                    OnPropertyChanged("NetItemSales")
                     _items = Nothing
+                    OnPropertyChanged("NetItemSales")
                 End If
             End Set
         End Property
@@ -195,8 +195,8 @@ Namespace Sales
             Set(ByVal value As Int32)
                 If CObj(_grossItemSales) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not _grossItemSales.Equals(value)) OrElse CObj(value) Is Nothing AndAlso CObj(_grossItemSales) IsNot Nothing) Then
                     _grossItemSales = value
-                    OnPropertyChanged("GrossItemSales")
                     _items = Nothing
+                    OnPropertyChanged("GrossItemSales")
                 End If
             End Set
         End Property
@@ -210,8 +210,8 @@ Namespace Sales
             Set(ByVal value As Int32)
                 If CObj(_salesItemQuantity) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not _salesItemQuantity.Equals(value)) OrElse CObj(value) Is Nothing AndAlso CObj(_salesItemQuantity) IsNot Nothing) Then
                     _salesItemQuantity = value
-                    OnPropertyChanged("SalesItemQuantity")
                     _items = Nothing
+                    OnPropertyChanged("SalesItemQuantity")
                 End If
             End Set
         End Property
@@ -227,8 +227,8 @@ Namespace Sales
                 ' either of these over its counterpart raises no event.
                 If CObj(_uPT) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not _uPT.Equals(value)) OrElse CObj(value) Is Nothing AndAlso CObj(_uPT) IsNot Nothing) Then
                     _uPT = value
-                    OnPropertyChanged("UPT")
                     _items = Nothing
+                    OnPropertyChanged("UPT")
                 End If
             End Set
         End Property
@@ -245,8 +245,8 @@ Namespace Sales
                 ' "SHOES" counts as a change.
                 If _category Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso (Not _category.Equals(value)) OrElse value Is Nothing AndAlso _category IsNot Nothing) Then
                     _category = value
-                    OnPropertyChanged("Category")
                     _items = Nothing
+                    OnPropertyChanged("Category")
                 End If
             End Set
         End Property
@@ -260,8 +260,8 @@ Namespace Sales
             Set(ByVal value As String)
                 If _entityName Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso (Not _entityName.Equals(value)) OrElse value Is Nothing AndAlso _entityName IsNot Nothing) Then
                     _entityName = value
-                    OnPropertyChanged("EntityName")
                     _items = Nothing
+                    OnPropertyChanged("EntityName")
                 End If
             End Set
         End Property
@@ -275,8 +275,8 @@ Namespace Sales
             Set(ByVal value As Int32)
                 If CObj(_sortOrder) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not _sortOrder.Equals(value)) OrElse CObj(value) Is Nothing AndAlso CObj(_sortOrder) IsNot Nothing) Then
                     _sortOrder = value
-                    OnPropertyChanged("SortOrder")
                     _items = Nothing
+                    OnPropertyChanged("SortOrder")
                 End If
             End Set
         End Property
@@ -291,8 +291,8 @@ Namespace Sales
                 ' Same Double rules as UPT: NaN over NaN, or -0.0 over 0.0, is not a change.
                 If CObj(_salesMixPercentage) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not _salesMixPercentage.Equals(value)) OrElse CObj(value) Is Nothing AndAlso CObj(_salesMixPercentage) IsNot Nothing) Then
                     _salesMixPercentage = value
-                    OnPropertyChanged("SalesMixPercentage")
                     _items = Nothing
+                    OnPropertyChanged("SalesMixPercentage")
                 End If
             End Set
         End Property
@@ -306,8 +306,8 @@ Namespace Sales
             Set(ByVal value As DateTime)
                 If CObj(_weekEndDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not _weekEndDate.Equals(value)) OrElse CObj(value) Is Nothing AndAlso CObj(_weekEndDate) IsNot Nothing) Then
                     _weekEndDate = value
-                    OnPropertyChanged("WeekEndDate")
                     _items = Nothing
+                    OnPropertyChanged("WeekEndDate")
                 End If
             End Set
         End Property

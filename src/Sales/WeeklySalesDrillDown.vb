@@ -174,8 +174,8 @@ Namespace Sales
                 ' only, so a change of Kind alone raises no event and is not stored.
                 If CObj(_tradingDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not _tradingDate.Equals(value)) OrElse CObj(value) Is Nothing AndAlso CObj(_tradingDate) IsNot Nothing) Then
                     _tradingDate = value
-                    OnPropertyChanged("TradingDate")
                     _items = Nothing
+                    OnPropertyChanged("TradingDate")
                 End If
             End Set
         End Property
@@ -191,8 +191,8 @@ Namespace Sales
                 ' are set. The comparison is ordinal and case-sensitive.
                 If _dayOfWeek Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso (Not _dayOfWeek.Equals(value)) OrElse value Is Nothing AndAlso _dayOfWeek IsNot Nothing) Then
                     _dayOfWeek = value
-                    OnPropertyChanged("DayOfWeek")
                     _items = Nothing
+                    OnPropertyChanged("DayOfWeek")
                 End If
             End Set
         End Property
@@ -209,8 +209,8 @@ Namespace Sales
                 ' a format string. The same applies to every Decimal property below.
                 If CObj(_sales) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not _sales.Equals(value)) OrElse CObj(value) Is Nothing AndAlso CObj(_sales) IsNot Nothing) Then
                     _sales = value
-                    OnPropertyChanged("Sales")
                     _items = Nothing
+                    OnPropertyChanged("Sales")
                 End If
             End Set
         End Property
@@ -226,8 +226,8 @@ Namespace Sales
                 ' event.
                 If CObj(_transactionCount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not _transactionCount.Equals(value)) OrElse CObj(value) Is Nothing AndAlso CObj(_transactionCount) IsNot Nothing) Then
                     _transactionCount = value
-                    OnPropertyChanged("TransactionCount")
                     _items = Nothing
+                    OnPropertyChanged("TransactionCount")
                 End If
             End Set
         End Property
@@ -243,8 +243,8 @@ Namespace Sales
                 ' case counts as a change.
                 If CObj(_transactionAvg) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not _transactionAvg.Equals(value)) OrElse CObj(value) Is Nothing AndAlso CObj(_transactionAvg) IsNot Nothing) Then
                     _transactionAvg = value
-                    OnPropertyChanged("TransactionAvg")
                     _items = Nothing
+                    OnPropertyChanged("TransactionAvg")
                 End If
             End Set
         End Property
@@ -258,8 +258,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(_salesLY) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not _salesLY.Equals(value)) OrElse CObj(value) Is Nothing AndAlso CObj(_salesLY) IsNot Nothing) Then
                     _salesLY = value
-                    OnPropertyChanged("SalesLY")
                     _items = Nothing
+                    OnPropertyChanged("SalesLY")
                 End If
             End Set
         End Property
@@ -273,8 +273,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(_salesLW) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not _salesLW.Equals(value)) OrElse CObj(value) Is Nothing AndAlso CObj(_salesLW) IsNot Nothing) Then
                     _salesLW = value
-                    OnPropertyChanged("SalesLW")
                     _items = Nothing
+                    OnPropertyChanged("SalesLW")
                 End If
             End Set
         End Property
@@ -288,8 +288,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(_transLY) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not _transLY.Equals(value)) OrElse CObj(value) Is Nothing AndAlso CObj(_transLY) IsNot Nothing) Then
                     _transLY = value
-                    OnPropertyChanged("TransLY")
                     _items = Nothing
+                    OnPropertyChanged("TransLY")
                 End If
             End Set
         End Property
@@ -303,8 +303,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(_transLW) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not _transLW.Equals(value)) OrElse CObj(value) Is Nothing AndAlso CObj(_transLW) IsNot Nothing) Then
                     _transLW = value
-                    OnPropertyChanged("TransLW")
                     _items = Nothing
+                    OnPropertyChanged("TransLW")
                 End If
             End Set
         End Property
@@ -318,8 +318,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(_ticketLY) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not _ticketLY.Equals(value)) OrElse CObj(value) Is Nothing AndAlso CObj(_ticketLY) IsNot Nothing) Then
                     _ticketLY = value
-                    OnPropertyChanged("TicketLY")
                     _items = Nothing
+                    OnPropertyChanged("TicketLY")
                 End If
             End Set
         End Property
@@ -333,8 +333,8 @@ Namespace Sales
             Set(ByVal value As Decimal)
                 If CObj(_ticketLW) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not _ticketLW.Equals(value)) OrElse CObj(value) Is Nothing AndAlso CObj(_ticketLW) IsNot Nothing) Then
                     _ticketLW = value
-                    OnPropertyChanged("TicketLW")
                     _items = Nothing
+                    OnPropertyChanged("TicketLW")
                 End If
             End Set
         End Property
@@ -350,8 +350,8 @@ Namespace Sales
                 ' name raises PropertyChanged.
                 If _storeName Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso (Not _storeName.Equals(value)) OrElse value Is Nothing AndAlso _storeName IsNot Nothing) Then
                     _storeName = value
-                    OnPropertyChanged("StoreName")
                     _items = Nothing
+                    OnPropertyChanged("StoreName")
                 End If
             End Set
         End Property
@@ -365,8 +365,8 @@ Namespace Sales
             Set(ByVal value As DateTime)
                 If CObj(_weekEndingDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso (Not _weekEndingDate.Equals(value)) OrElse CObj(value) Is Nothing AndAlso CObj(_weekEndingDate) IsNot Nothing) Then
                     _weekEndingDate = value
-                    OnPropertyChanged("WeekEndingDate")
                     _items = Nothing
+                    OnPropertyChanged("WeekEndingDate")
                 End If
             End Set
         End Property

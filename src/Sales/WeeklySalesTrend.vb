@@ -29,8 +29,8 @@ Namespace Sales
 		Set(ByVal value As Date)
 			If (CObj(_weekEnding) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _weekEnding.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_weekEnding) IsNot Nothing) Then
 				_weekEnding = value
-				OnPropertyChanged("WeekEnding")
 				_items = Nothing
+				OnPropertyChanged("WeekEnding")
 			End If
 		End Set
 	End Property
@@ -45,8 +45,8 @@ Namespace Sales
 		Set(ByVal value As Decimal)
 			If (CObj(_sales) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _sales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_sales) IsNot Nothing) Then
 				_sales = value
-				OnPropertyChanged("Sales")
 				_items = Nothing
+				OnPropertyChanged("Sales")
 			End If
 		End Set
 	End Property
@@ -58,8 +58,8 @@ Namespace Sales
 		Set(ByVal value As Long)
 			If (CObj(_transactionCount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _transactionCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionCount) IsNot Nothing) Then
 				_transactionCount = value
-				OnPropertyChanged("TransactionCount")
 				_items = Nothing
+				OnPropertyChanged("TransactionCount")
 			End If
 		End Set
 	End Property
@@ -74,8 +74,8 @@ Namespace Sales
 		Set(ByVal value As Double)
 			If (CObj(_transactionAvg) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _transactionAvg.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionAvg) IsNot Nothing) Then
 				_transactionAvg = value
-				OnPropertyChanged("TransactionAvg")
 				_items = Nothing
+				OnPropertyChanged("TransactionAvg")
 			End If
 		End Set
 	End Property
@@ -87,8 +87,8 @@ Namespace Sales
 		Set(ByVal value As Decimal)
 			If (CObj(_salesLY) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _salesLY.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesLY) IsNot Nothing) Then
 				_salesLY = value
-				OnPropertyChanged("SalesLY")
 				_items = Nothing
+				OnPropertyChanged("SalesLY")
 			End If
 		End Set
 	End Property
@@ -100,8 +100,8 @@ Namespace Sales
 		Set(ByVal value As Decimal)
 			If (CObj(_transLY) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _transLY.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transLY) IsNot Nothing) Then
 				_transLY = value
-				OnPropertyChanged("TransLY")
 				_items = Nothing
+				OnPropertyChanged("TransLY")
 			End If
 		End Set
 	End Property
@@ -113,8 +113,8 @@ Namespace Sales
 		Set(ByVal value As Decimal)
 			If (CObj(_ticketLY) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _ticketLY.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_ticketLY) IsNot Nothing) Then
 				_ticketLY = value
-				OnPropertyChanged("TicketLY")
 				_items = Nothing
+				OnPropertyChanged("TicketLY")
 			End If
 		End Set
 	End Property

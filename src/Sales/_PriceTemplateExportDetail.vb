@@ -37,8 +37,8 @@ Namespace Sales
 				' current fields.
 				If (CObj(_salesItemID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _salesItemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesItemID) IsNot Nothing) Then
 					_salesItemID = value
-					OnPropertyChanged("SalesItemID")
 					_items = Nothing
+					OnPropertyChanged("SalesItemID")
 				End If
 			End Set
 		End Property
@@ -50,8 +50,8 @@ Namespace Sales
 			Set(ByVal value As Integer)
 				If (CObj(_posKey) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _posKey.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_posKey) IsNot Nothing) Then
 					_posKey = value
-					OnPropertyChanged("PosKey")
 					_items = Nothing
+					OnPropertyChanged("PosKey")
 				End If
 			End Set
 		End Property
@@ -63,8 +63,8 @@ Namespace Sales
 			Set(ByVal value As Decimal)
 				If (CObj(_price) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _price.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_price) IsNot Nothing) Then
 					_price = value
-					OnPropertyChanged("Price")
 					_items = Nothing
+					OnPropertyChanged("Price")
 				End If
 			End Set
 		End Property
@@ -76,8 +76,8 @@ Namespace Sales
 			Set(ByVal value As Boolean)
 				If (CObj(_isPromotion) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _isPromotion.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_isPromotion) IsNot Nothing) Then
 					_isPromotion = value
-					OnPropertyChanged("IsPromotion")
 					_items = Nothing
+					OnPropertyChanged("IsPromotion")
 				End If
 			End Set
 		End Property
@@ -89,8 +89,8 @@ Namespace Sales
 			Set(ByVal value As Integer)
 				If (CObj(_promotionNumber) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _promotionNumber.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_promotionNumber) IsNot Nothing) Then
 					_promotionNumber = value
-					OnPropertyChanged("PromotionNumber")
 					_items = Nothing
+					OnPropertyChanged("PromotionNumber")
 				End If
 			End Set
 		End Property
@@ -105,8 +105,8 @@ Namespace Sales
 				' between them raises PropertyChanged.
 				If (_footNote Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _footNote.Equals(value)) OrElse (value Is Nothing AndAlso _footNote IsNot Nothing) Then
 					_footNote = value
-					OnPropertyChanged("FootNote")
 					_items = Nothing
+					OnPropertyChanged("FootNote")
 				End If
 			End Set
 		End Property
@@ -118,8 +118,8 @@ Namespace Sales
 			Set(ByVal value As Boolean)
 				If (CObj(_isDeal) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _isDeal.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_isDeal) IsNot Nothing) Then
 					_isDeal = value
-					OnPropertyChanged("IsDeal")
 					_items = Nothing
+					OnPropertyChanged("IsDeal")
 				End If
 			End Set
 		End Property

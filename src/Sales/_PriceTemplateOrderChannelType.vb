@@ -27,8 +27,8 @@ Namespace Sales
 				' value. Clearing _items forces Items to rebuild from the fields.
 				If (CObj(_orderChannelTypeID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _orderChannelTypeID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_orderChannelTypeID) IsNot Nothing) Then
 					_orderChannelTypeID = value
-					OnPropertyChanged("OrderChannelTypeID")
 					_items = Nothing
+					OnPropertyChanged("OrderChannelTypeID")
 				End If
 			End Set
 		End Property
@@ -42,8 +42,8 @@ Namespace Sales
 				' String.Empty raises PropertyChanged.
 				If (_name Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _name.Equals(value)) OrElse (value Is Nothing AndAlso _name IsNot Nothing) Then
 					_name = value
-					OnPropertyChanged("Name")
 					_items = Nothing
+					OnPropertyChanged("Name")
 				End If
 			End Set
 		End Property
@@ -55,8 +55,8 @@ Namespace Sales
 			Set(ByVal value As String)
 				If (_description Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _description.Equals(value)) OrElse (value Is Nothing AndAlso _description IsNot Nothing) Then
 					_description = value
-					OnPropertyChanged("Description")
 					_items = Nothing
+					OnPropertyChanged("Description")
 				End If
 			End Set
 		End Property

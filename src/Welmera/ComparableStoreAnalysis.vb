@@ -174,8 +174,8 @@ Namespace Welmera
 				' rebuild from the new period key.
 				If (_periodNo Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _periodNo.Equals(value)) OrElse (value Is Nothing AndAlso Not _periodNo Is Nothing) Then
 					_periodNo = value
-					OnPropertyChanged("PeriodNo")
 					_items = Nothing
+					OnPropertyChanged("PeriodNo")
 				End If
 			End Set
 		End Property
@@ -187,8 +187,8 @@ Namespace Welmera
 			Set (ByVal value As System.Nullable(Of DateTime))
 				If (Not _tradingDate.HasValue AndAlso value.HasValue) OrElse (_tradingDate.HasValue AndAlso Not _tradingDate.Value.Equals(value)) Then
 					_tradingDate = value
-					OnPropertyChanged("TradingDate")
 					_items = Nothing
+					OnPropertyChanged("TradingDate")
 				End If
 			End Set
 		End Property
@@ -203,8 +203,8 @@ Namespace Welmera
 				' Nothing, so clearing a value is detected.
 				If (Not _compSales.HasValue AndAlso value.HasValue) OrElse (_compSales.HasValue AndAlso Not _compSales.Value.Equals(value)) Then
 					_compSales = value
-					OnPropertyChanged("CompSales")
 					_items = Nothing
+					OnPropertyChanged("CompSales")
 				End If
 			End Set
 		End Property
@@ -216,8 +216,8 @@ Namespace Welmera
 			Set (ByVal value As System.Nullable(Of Double))
 				If (Not _nonCompSales.HasValue AndAlso value.HasValue) OrElse (_nonCompSales.HasValue AndAlso Not _nonCompSales.Value.Equals(value)) Then
 					_nonCompSales = value
-					OnPropertyChanged("NonCompSales")
 					_items = Nothing
+					OnPropertyChanged("NonCompSales")
 				End If
 			End Set
 		End Property
@@ -229,8 +229,8 @@ Namespace Welmera
 			Set (ByVal value As System.Nullable(Of Double))
 				If (Not _compSalesLY.HasValue AndAlso value.HasValue) OrElse (_compSalesLY.HasValue AndAlso Not _compSalesLY.Value.Equals(value)) Then
 					_compSalesLY = value
-					OnPropertyChanged("CompSalesLY")
 					_items = Nothing
+					OnPropertyChanged("CompSalesLY")
 				End If
 			End Set
 		End Property
@@ -242,8 +242,8 @@ Namespace Welmera
 			Set (ByVal value As System.Nullable(Of Double))
 				If (Not _compTrans.HasValue AndAlso value.HasValue) OrElse (_compTrans.HasValue AndAlso Not _compTrans.Value.Equals(value)) Then
 					_compTrans = value
-					OnPropertyChanged("CompTrans")
 					_items = Nothing
+					OnPropertyChanged("CompTrans")
 				End If
 			End Set
 		End Property
@@ -255,8 +255,8 @@ Namespace Welmera
 			Set (ByVal value As System.Nullable(Of Double))
 				If (Not _nonCompTrans.HasValue AndAlso value.HasValue) OrElse (_nonCompTrans.HasValue AndAlso Not _nonCompTrans.Value.Equals(value)) Then
 					_nonCompTrans = value
-					OnPropertyChanged("NonCompTrans")
 					_items = Nothing
+					OnPropertyChanged("NonCompTrans")
 				End If
 			End Set
 		End Property
@@ -268,8 +268,8 @@ Namespace Welmera
 			Set (ByVal value As System.Nullable(Of Double))
 				If (Not _compTransLY.HasValue AndAlso value.HasValue) OrElse (_compTransLY.HasValue AndAlso Not _compTransLY.Value.Equals(value)) Then
 					_compTransLY = value
-					OnPropertyChanged("CompTransLY")
 					_items = Nothing
+					OnPropertyChanged("CompTransLY")
 				End If
 			End Set
 		End Property
@@ -281,8 +281,8 @@ Namespace Welmera
 			Set (ByVal value As System.Nullable(Of Double))
 				If (Not _compDays.HasValue AndAlso value.HasValue) OrElse (_compDays.HasValue AndAlso Not _compDays.Value.Equals(value)) Then
 					_compDays = value
-					OnPropertyChanged("CompDays")
 					_items = Nothing
+					OnPropertyChanged("CompDays")
 				End If
 			End Set
 		End Property
@@ -294,8 +294,8 @@ Namespace Welmera
 			Set (ByVal value As System.Nullable(Of Double))
 				If (Not _nonCompDays.HasValue AndAlso value.HasValue) OrElse (_nonCompDays.HasValue AndAlso Not _nonCompDays.Value.Equals(value)) Then
 					_nonCompDays = value
-					OnPropertyChanged("NonCompDays")
 					_items = Nothing
+					OnPropertyChanged("NonCompDays")
 				End If
 			End Set
 		End Property
@@ -307,8 +307,8 @@ Namespace Welmera
 			Set (ByVal value As System.Nullable(Of Double))
 				If (Not _totalSales.HasValue AndAlso value.HasValue) OrElse (_totalSales.HasValue AndAlso Not _totalSales.Value.Equals(value)) Then
 					_totalSales = value
-					OnPropertyChanged("TotalSales")
 					_items = Nothing
+					OnPropertyChanged("TotalSales")
 				End If
 			End Set
 		End Property
@@ -320,8 +320,8 @@ Namespace Welmera
 			Set (ByVal value As System.Nullable(Of Double))
 				If (Not _totalTrans.HasValue AndAlso value.HasValue) OrElse (_totalTrans.HasValue AndAlso Not _totalTrans.Value.Equals(value)) Then
 					_totalTrans = value
-					OnPropertyChanged("TotalTrans")
 					_items = Nothing
+					OnPropertyChanged("TotalTrans")
 				End If
 			End Set
 		End Property
@@ -333,8 +333,8 @@ Namespace Welmera
 			Set (ByVal value As System.Nullable(Of Double))
 				If (Not _totalDays.HasValue AndAlso value.HasValue) OrElse (_totalDays.HasValue AndAlso Not _totalDays.Value.Equals(value)) Then
 					_totalDays = value
-					OnPropertyChanged("TotalDays")
 					_items = Nothing
+					OnPropertyChanged("TotalDays")
 				End If
 			End Set
 		End Property

@@ -130,10 +130,10 @@ Public Class ComparableStoreAnalysisChart
             (Value IsNot Nothing AndAlso _
             (Not Me._chartCategoryX.Equals(Value))) OrElse (Value Is Nothing AndAlso Me._chartCategoryX IsNot Nothing)) Then
                 Me._chartCategoryX = Value
-                OnPropertyChanged("ChartCategoryX")
-                ' Cleared after the notification, so a handler that reads Items during
-                ' OnPropertyChanged still sees the old snapshot.
+                ' Cleared before the notification, so a handler that reads Items during
+                ' OnPropertyChanged sees the new value.
                 Me._items = Nothing
+                OnPropertyChanged("ChartCategoryX")
             End If
         End Set
     End Property
@@ -146,8 +146,8 @@ Public Class ComparableStoreAnalysisChart
             (Value IsNot Nothing AndAlso _
             (Not Me._chartCategoryY.Equals(Value))) OrElse (Value Is Nothing AndAlso Me._chartCategoryY IsNot Nothing)) Then
                 Me._chartCategoryY = Value
-                OnPropertyChanged("ChartCategoryY")
                 Me._items = Nothing
+                OnPropertyChanged("ChartCategoryY")
             End If
         End Set
     End Property
@@ -162,8 +162,8 @@ Public Class ComparableStoreAnalysisChart
             (CObj(Value) IsNot Nothing AndAlso _
             (Not Me._chartValue.Equals(Value))) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._chartValue) IsNot Nothing)) Then
                 Me._chartValue = Value
-                OnPropertyChanged("ChartValue")
                 Me._items = Nothing
+                OnPropertyChanged("ChartValue")
             End If
         End Set
     End Property

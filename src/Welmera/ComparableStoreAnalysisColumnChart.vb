@@ -161,10 +161,10 @@ Public Class ComparableStoreAnalysisColumnChart
             (Value IsNot Nothing AndAlso _
             (Not Me._chartCategoryX.Equals(Value))) OrElse (Value Is Nothing AndAlso Me._chartCategoryX IsNot Nothing)) Then
                 Me._chartCategoryX = Value
-                OnPropertyChanged("ChartCategoryX")
-                ' Cleared after the notification, so a handler that reads Items inside
-                ' OnPropertyChanged still sees the previous snapshot.
+                ' Cleared before the notification, so a handler that reads Items inside
+                ' OnPropertyChanged sees the new value.
                 Me._items = Nothing
+                OnPropertyChanged("ChartCategoryX")
             End If
         End Set
     End Property
@@ -180,8 +180,8 @@ Public Class ComparableStoreAnalysisColumnChart
             (CObj(Value) IsNot Nothing AndAlso _
             (Not Me._compTick.Equals(Value))) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._compTick) IsNot Nothing)) Then
                 Me._compTick = Value
-                OnPropertyChanged("CompTick")
                 Me._items = Nothing
+                OnPropertyChanged("CompTick")
             End If
         End Set
     End Property
@@ -194,8 +194,8 @@ Public Class ComparableStoreAnalysisColumnChart
             (CObj(Value) IsNot Nothing AndAlso _
             (Not Me._compTrans.Equals(Value))) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._compTrans) IsNot Nothing)) Then
                 Me._compTrans = Value
-                OnPropertyChanged("CompTrans")
                 Me._items = Nothing
+                OnPropertyChanged("CompTrans")
             End If
         End Set
     End Property
@@ -208,8 +208,8 @@ Public Class ComparableStoreAnalysisColumnChart
             (CObj(Value) IsNot Nothing AndAlso _
             (Not Me._pCSTCompPercent.Equals(Value))) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._pCSTCompPercent) IsNot Nothing)) Then
                 Me._pCSTCompPercent = Value
-                OnPropertyChanged("PCSTCompPercent")
                 Me._items = Nothing
+                OnPropertyChanged("PCSTCompPercent")
             End If
         End Set
     End Property
@@ -222,8 +222,8 @@ Public Class ComparableStoreAnalysisColumnChart
             (CObj(Value) IsNot Nothing AndAlso _
             (Not Me._pYCompTick.Equals(Value))) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._pYCompTick) IsNot Nothing)) Then
                 Me._pYCompTick = Value
-                OnPropertyChanged("PYCompTick")
                 Me._items = Nothing
+                OnPropertyChanged("PYCompTick")
             End If
         End Set
     End Property
@@ -236,8 +236,8 @@ Public Class ComparableStoreAnalysisColumnChart
             (CObj(Value) IsNot Nothing AndAlso _
             (Not Me._pYCompTrans.Equals(Value))) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._pYCompTrans) IsNot Nothing)) Then
                 Me._pYCompTrans = Value
-                OnPropertyChanged("PYCompTrans")
                 Me._items = Nothing
+                OnPropertyChanged("PYCompTrans")
             End If
         End Set
     End Property

@@ -99,13 +99,13 @@ Public Class ComparableStoreAnalysisReport
 		End Get
 		Set(ByVal Value As Integer)
 			' Assigning the current value again raises no notification and keeps the cached Items.
-			' The cache is cleared only after OnPropertyChanged returns. A handler that reads
-			' Items during the notification therefore still sees the previous values. Every setter
+			' The cache is cleared before OnPropertyChanged runs. A handler that reads
+			' Items during the notification therefore sees the new values. Every setter
 			' in this region uses the same order.
 			If Not _sequence = value Then
 				_sequence = value
-				OnPropertyChanged("Sequence")
 				_items = Nothing
+				OnPropertyChanged("Sequence")
 			End If
 		End Set
 	End Property
@@ -121,8 +121,8 @@ Public Class ComparableStoreAnalysisReport
 			' case-sensitively, and Nothing and an empty string count as different.
 			If (_fiscalYear Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _fiscalYear.Equals(value)) OrElse (value Is Nothing AndAlso _fiscalYear IsNot Nothing) Then
 				_fiscalYear = value
-				OnPropertyChanged("FiscalYear")
 				_items = Nothing
+				OnPropertyChanged("FiscalYear")
 			End If
 		End Set
 	End Property
@@ -133,8 +133,8 @@ Public Class ComparableStoreAnalysisReport
 		Set(ByVal Value As DateTime)
 			If Not _businessDay = value Then
 				_businessDay = value
-				OnPropertyChanged("BusinessDay")
 				_items = Nothing
+				OnPropertyChanged("BusinessDay")
 			End If
 		End Set
 	End Property
@@ -145,8 +145,8 @@ Public Class ComparableStoreAnalysisReport
 		Set(ByVal Value As String)
 			If (_rowMessageType Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _rowMessageType.Equals(value)) OrElse (value Is Nothing AndAlso _rowMessageType IsNot Nothing) Then
 				_rowMessageType = value
-				OnPropertyChanged("RowMessageType")
 				_items = Nothing
+				OnPropertyChanged("RowMessageType")
 			End If
 		End Set
 	End Property
@@ -157,8 +157,8 @@ Public Class ComparableStoreAnalysisReport
 		Set(ByVal Value As String)
 			If (_rowFormat Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _rowFormat.Equals(value)) OrElse (value Is Nothing AndAlso _rowFormat IsNot Nothing) Then
 				_rowFormat = value
-				OnPropertyChanged("RowFormat")
 				_items = Nothing
+				OnPropertyChanged("RowFormat")
 			End If
 		End Set
 	End Property
@@ -174,8 +174,8 @@ Public Class ComparableStoreAnalysisReport
 		Set(ByVal Value As String)
 			If (_last20 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _last20.Equals(value)) OrElse (value Is Nothing AndAlso _last20 IsNot Nothing) Then
 				_last20 = value
-				OnPropertyChanged("Last20")
 				_items = Nothing
+				OnPropertyChanged("Last20")
 			End If
 		End Set
 	End Property
@@ -186,8 +186,8 @@ Public Class ComparableStoreAnalysisReport
 		Set(ByVal Value As String)
 			If (_last19 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _last19.Equals(value)) OrElse (value Is Nothing AndAlso _last19 IsNot Nothing) Then
 				_last19 = value
-				OnPropertyChanged("Last19")
 				_items = Nothing
+				OnPropertyChanged("Last19")
 			End If
 		End Set
 	End Property
@@ -198,8 +198,8 @@ Public Class ComparableStoreAnalysisReport
 		Set(ByVal Value As String)
 			If (_last18 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _last18.Equals(value)) OrElse (value Is Nothing AndAlso _last18 IsNot Nothing) Then
 				_last18 = value
-				OnPropertyChanged("Last18")
 				_items = Nothing
+				OnPropertyChanged("Last18")
 			End If
 		End Set
 	End Property
@@ -210,8 +210,8 @@ Public Class ComparableStoreAnalysisReport
 		Set(ByVal Value As String)
 			If (_last17 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _last17.Equals(value)) OrElse (value Is Nothing AndAlso _last17 IsNot Nothing) Then
 				_last17 = value
-				OnPropertyChanged("Last17")
 				_items = Nothing
+				OnPropertyChanged("Last17")
 			End If
 		End Set
 	End Property
@@ -222,8 +222,8 @@ Public Class ComparableStoreAnalysisReport
 		Set(ByVal Value As String)
 			If (_last16 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _last16.Equals(value)) OrElse (value Is Nothing AndAlso _last16 IsNot Nothing) Then
 				_last16 = value
-				OnPropertyChanged("Last16")
 				_items = Nothing
+				OnPropertyChanged("Last16")
 			End If
 		End Set
 	End Property
@@ -234,8 +234,8 @@ Public Class ComparableStoreAnalysisReport
 		Set(ByVal Value As String)
 			If (_last15 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _last15.Equals(value)) OrElse (value Is Nothing AndAlso _last15 IsNot Nothing) Then
 				_last15 = value
-				OnPropertyChanged("Last15")
 				_items = Nothing
+				OnPropertyChanged("Last15")
 			End If
 		End Set
 	End Property
@@ -246,8 +246,8 @@ Public Class ComparableStoreAnalysisReport
 		Set(ByVal Value As String)
 			If (_last14 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _last14.Equals(value)) OrElse (value Is Nothing AndAlso _last14 IsNot Nothing) Then
 				_last14 = value
-				OnPropertyChanged("Last14")
 				_items = Nothing
+				OnPropertyChanged("Last14")
 			End If
 		End Set
 	End Property
@@ -258,8 +258,8 @@ Public Class ComparableStoreAnalysisReport
 		Set(ByVal Value As String)
 			If (_last13 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _last13.Equals(value)) OrElse (value Is Nothing AndAlso _last13 IsNot Nothing) Then
 				_last13 = value
-				OnPropertyChanged("Last13")
 				_items = Nothing
+				OnPropertyChanged("Last13")
 			End If
 		End Set
 	End Property
@@ -270,8 +270,8 @@ Public Class ComparableStoreAnalysisReport
 		Set(ByVal Value As String)
 			If (_last12 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _last12.Equals(value)) OrElse (value Is Nothing AndAlso _last12 IsNot Nothing) Then
 				_last12 = value
-				OnPropertyChanged("Last12")
 				_items = Nothing
+				OnPropertyChanged("Last12")
 			End If
 		End Set
 	End Property
@@ -282,8 +282,8 @@ Public Class ComparableStoreAnalysisReport
 		Set(ByVal Value As String)
 			If (_last11 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _last11.Equals(value)) OrElse (value Is Nothing AndAlso _last11 IsNot Nothing) Then
 				_last11 = value
-				OnPropertyChanged("Last11")
 				_items = Nothing
+				OnPropertyChanged("Last11")
 			End If
 		End Set
 	End Property
@@ -294,8 +294,8 @@ Public Class ComparableStoreAnalysisReport
 		Set(ByVal Value As String)
 			If (_last10 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _last10.Equals(value)) OrElse (value Is Nothing AndAlso _last10 IsNot Nothing) Then
 				_last10 = value
-				OnPropertyChanged("Last10")
 				_items = Nothing
+				OnPropertyChanged("Last10")
 			End If
 		End Set
 	End Property
@@ -306,8 +306,8 @@ Public Class ComparableStoreAnalysisReport
 		Set(ByVal Value As String)
 			If (_last09 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _last09.Equals(value)) OrElse (value Is Nothing AndAlso _last09 IsNot Nothing) Then
 				_last09 = value
-				OnPropertyChanged("Last09")
 				_items = Nothing
+				OnPropertyChanged("Last09")
 			End If
 		End Set
 	End Property
@@ -318,8 +318,8 @@ Public Class ComparableStoreAnalysisReport
 		Set(ByVal Value As String)
 			If (_last08 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _last08.Equals(value)) OrElse (value Is Nothing AndAlso _last08 IsNot Nothing) Then
 				_last08 = value
-				OnPropertyChanged("Last08")
 				_items = Nothing
+				OnPropertyChanged("Last08")
 			End If
 		End Set
 	End Property
@@ -330,8 +330,8 @@ Public Class ComparableStoreAnalysisReport
 		Set(ByVal Value As String)
 			If (_last07 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _last07.Equals(value)) OrElse (value Is Nothing AndAlso _last07 IsNot Nothing) Then
 				_last07 = value
-				OnPropertyChanged("Last07")
 				_items = Nothing
+				OnPropertyChanged("Last07")
 			End If
 		End Set
 	End Property
@@ -342,8 +342,8 @@ Public Class ComparableStoreAnalysisReport
 		Set(ByVal Value As String)
 			If (_last06 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _last06.Equals(value)) OrElse (value Is Nothing AndAlso _last06 IsNot Nothing) Then
 				_last06 = value
-				OnPropertyChanged("Last06")
 				_items = Nothing
+				OnPropertyChanged("Last06")
 			End If
 		End Set
 	End Property
@@ -354,8 +354,8 @@ Public Class ComparableStoreAnalysisReport
 		Set(ByVal Value As String)
 			If (_last05 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _last05.Equals(value)) OrElse (value Is Nothing AndAlso _last05 IsNot Nothing) Then
 				_last05 = value
-				OnPropertyChanged("Last05")
 				_items = Nothing
+				OnPropertyChanged("Last05")
 			End If
 		End Set
 	End Property
@@ -366,8 +366,8 @@ Public Class ComparableStoreAnalysisReport
 		Set(ByVal Value As String)
 			If (_last04 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _last04.Equals(value)) OrElse (value Is Nothing AndAlso _last04 IsNot Nothing) Then
 				_last04 = value
-				OnPropertyChanged("Last04")
 				_items = Nothing
+				OnPropertyChanged("Last04")
 			End If
 		End Set
 	End Property
@@ -378,8 +378,8 @@ Public Class ComparableStoreAnalysisReport
 		Set(ByVal Value As String)
 			If (_last03 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _last03.Equals(value)) OrElse (value Is Nothing AndAlso _last03 IsNot Nothing) Then
 				_last03 = value
-				OnPropertyChanged("Last03")
 				_items = Nothing
+				OnPropertyChanged("Last03")
 			End If
 		End Set
 	End Property
@@ -390,8 +390,8 @@ Public Class ComparableStoreAnalysisReport
 		Set(ByVal Value As String)
 			If (_last02 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _last02.Equals(value)) OrElse (value Is Nothing AndAlso _last02 IsNot Nothing) Then
 				_last02 = value
-				OnPropertyChanged("Last02")
 				_items = Nothing
+				OnPropertyChanged("Last02")
 			End If
 		End Set
 	End Property
@@ -402,8 +402,8 @@ Public Class ComparableStoreAnalysisReport
 		Set(ByVal Value As String)
 			If (_last01 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _last01.Equals(value)) OrElse (value Is Nothing AndAlso _last01 IsNot Nothing) Then
 				_last01 = value
-				OnPropertyChanged("Last01")
 				_items = Nothing
+				OnPropertyChanged("Last01")
 			End If
 		End Set
 	End Property
@@ -414,8 +414,8 @@ Public Class ComparableStoreAnalysisReport
 		Set(ByVal Value As String)
 			If (_current Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _current.Equals(value)) OrElse (value Is Nothing AndAlso _current IsNot Nothing) Then
 				_current = value
-				OnPropertyChanged("Current")
 				_items = Nothing
+				OnPropertyChanged("Current")
 			End If
 		End Set
 	End Property

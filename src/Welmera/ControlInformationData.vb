@@ -124,8 +124,8 @@ Namespace Welmera
         ' Items.
         If _Store Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso Not _Store.Equals(value) OrElse value Is Nothing AndAlso _Store IsNot Nothing Then
           _Store = value
-          OnPropertyChanged("Store")
           _Items = Nothing
+          OnPropertyChanged("Store")
         End If
       End Set
     End Property
@@ -144,8 +144,8 @@ Namespace Welmera
         ' _BusinessDate".
         If _BusinessDate = Nothing AndAlso value <> Nothing OrElse value <> Nothing AndAlso Not _BusinessDate.Equals(value) OrElse value = Nothing AndAlso _BusinessDate <> Nothing Then
           _BusinessDate = value
-          OnPropertyChanged("BusinessDate")
           _Items = Nothing
+          OnPropertyChanged("BusinessDate")
         End If
       End Set
     End Property
@@ -164,8 +164,8 @@ Namespace Welmera
         ' the sentinel is handled by the second clause.
         If _TransTypeID = Nothing AndAlso value <> Nothing OrElse value <> Nothing AndAlso Not _TransTypeID.Equals(value) OrElse value = Nothing AndAlso _TransTypeID <> Nothing Then
           _TransTypeID = value
-          OnPropertyChanged("TransTypeID")
           _Items = Nothing
+          OnPropertyChanged("TransTypeID")
         End If
       End Set
     End Property
@@ -181,8 +181,8 @@ Namespace Welmera
       Set(ByVal value As String)
         If _ControlType Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso Not _ControlType.Equals(value) OrElse value Is Nothing AndAlso _ControlType IsNot Nothing Then
           _ControlType = value
-          OnPropertyChanged("ControlType")
           _Items = Nothing
+          OnPropertyChanged("ControlType")
         End If
       End Set
     End Property
@@ -198,8 +198,8 @@ Namespace Welmera
       Set(ByVal value As Int64)
         If _Amount = Nothing AndAlso value <> Nothing OrElse value <> Nothing AndAlso Not _Amount.Equals(value) OrElse value = Nothing AndAlso _Amount <> Nothing Then
           _Amount = value
-          OnPropertyChanged("Amount")
           _Items = Nothing
+          OnPropertyChanged("Amount")
         End If
       End Set
     End Property
@@ -215,8 +215,8 @@ Namespace Welmera
       Set(ByVal value As Int64)
         If _Qty = Nothing AndAlso value <> Nothing OrElse value <> Nothing AndAlso Not _Qty.Equals(value) OrElse value = Nothing AndAlso _Qty <> Nothing Then
           _Qty = value
-          OnPropertyChanged("Qty")
           _Items = Nothing
+          OnPropertyChanged("Qty")
         End If
       End Set
     End Property

@@ -29,8 +29,8 @@ Public Class CostingExport
             ' keeps the cache.
             If _FiscalPeriod Is Nothing AndAlso Value IsNot Nothing OrElse (Value IsNot Nothing AndAlso Not _FiscalPeriod.Equals(Value) OrElse Value Is Nothing AndAlso _FiscalPeriod IsNot Nothing) Then
                 _FiscalPeriod = Value
-                OnPropertyChanged("FiscalPeriod")
                 _Items = Nothing
+                OnPropertyChanged("FiscalPeriod")
             End If
         End Set
     End Property
@@ -46,8 +46,8 @@ Public Class CostingExport
             ' clause has ruled out a null old value.
             If _RevenueCentre Is Nothing AndAlso Value IsNot Nothing OrElse (Value IsNot Nothing AndAlso Not _RevenueCentre.Equals(Value) OrElse Value Is Nothing AndAlso _RevenueCentre IsNot Nothing) Then
                 _RevenueCentre = Value
-                OnPropertyChanged("RevenueCentre")
                 _Items = Nothing
+                OnPropertyChanged("RevenueCentre")
             End If
         End Set
     End Property
@@ -61,8 +61,8 @@ Public Class CostingExport
         Set(ByVal Value As String)
             If _StoreNumber Is Nothing AndAlso Value IsNot Nothing OrElse (Value IsNot Nothing AndAlso Not _StoreNumber.Equals(Value) OrElse Value Is Nothing AndAlso _StoreNumber IsNot Nothing) Then
                 _StoreNumber = Value
-                OnPropertyChanged("StoreNumber")
                 _Items = Nothing
+                OnPropertyChanged("StoreNumber")
             End If
         End Set
     End Property
@@ -80,8 +80,8 @@ Public Class CostingExport
         Set(ByVal value As String)
             If _GlobalStoreNumber Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _GlobalStoreNumber.Equals(value) OrElse value Is Nothing AndAlso _GlobalStoreNumber IsNot Nothing) Then
                 _GlobalStoreNumber = value
-                OnPropertyChanged("GlobalStoreNumber")
                 _Items = Nothing
+                OnPropertyChanged("GlobalStoreNumber")
             End If
         End Set
     End Property
@@ -95,8 +95,8 @@ Public Class CostingExport
         Set(ByVal Value As String)
             If _City Is Nothing AndAlso Value IsNot Nothing OrElse (Value IsNot Nothing AndAlso Not _City.Equals(Value) OrElse Value Is Nothing AndAlso _City IsNot Nothing) Then
                 _City = Value
-                OnPropertyChanged("City")
                 _Items = Nothing
+                OnPropertyChanged("City")
             End If
         End Set
     End Property
@@ -110,8 +110,8 @@ Public Class CostingExport
         Set(ByVal Value As String)
             If _Ownership Is Nothing AndAlso Value IsNot Nothing OrElse (Value IsNot Nothing AndAlso Not _Ownership.Equals(Value) OrElse Value Is Nothing AndAlso _Ownership IsNot Nothing) Then
                 _Ownership = Value
-                OnPropertyChanged("Ownership")
                 _Items = Nothing
+                OnPropertyChanged("Ownership")
             End If
         End Set
     End Property
@@ -125,8 +125,8 @@ Public Class CostingExport
         Set(ByVal Value As String)
             If _SubGroup Is Nothing AndAlso Value IsNot Nothing OrElse (Value IsNot Nothing AndAlso Not _SubGroup.Equals(Value) OrElse Value Is Nothing AndAlso _SubGroup IsNot Nothing) Then
                 _SubGroup = Value
-                OnPropertyChanged("SubGroup")
                 _Items = Nothing
+                OnPropertyChanged("SubGroup")
             End If
         End Set
     End Property
@@ -140,8 +140,8 @@ Public Class CostingExport
         Set(ByVal Value As String)
             If _Department Is Nothing AndAlso Value IsNot Nothing OrElse (Value IsNot Nothing AndAlso Not _Department.Equals(Value) OrElse Value Is Nothing AndAlso _Department IsNot Nothing) Then
                 _Department = Value
-                OnPropertyChanged("Department")
                 _Items = Nothing
+                OnPropertyChanged("Department")
             End If
         End Set
     End Property
@@ -155,8 +155,8 @@ Public Class CostingExport
         Set(ByVal Value As String)
             If _AccountCode Is Nothing AndAlso Value IsNot Nothing OrElse (Value IsNot Nothing AndAlso Not _AccountCode.Equals(Value) OrElse Value Is Nothing AndAlso _AccountCode IsNot Nothing) Then
                 _AccountCode = Value
-                OnPropertyChanged("AccountCode")
                 _Items = Nothing
+                OnPropertyChanged("AccountCode")
             End If
         End Set
     End Property
@@ -170,8 +170,8 @@ Public Class CostingExport
         Set(ByVal Value As String)
             If _AccountName Is Nothing AndAlso Value IsNot Nothing OrElse (Value IsNot Nothing AndAlso Not _AccountName.Equals(Value) OrElse Value Is Nothing AndAlso _AccountName IsNot Nothing) Then
                 _AccountName = Value
-                OnPropertyChanged("AccountName")
                 _Items = Nothing
+                OnPropertyChanged("AccountName")
             End If
         End Set
     End Property
@@ -188,8 +188,8 @@ Public Class CostingExport
             ' event.
             If Not _Amount.HasValue AndAlso Value.HasValue OrElse _Amount.HasValue AndAlso Not _Amount.Value.Equals(CObj(Value)) Then
                 _Amount = Value
-                OnPropertyChanged("Amount")
                 _Items = Nothing
+                OnPropertyChanged("Amount")
             End If
         End Set
     End Property
@@ -205,8 +205,8 @@ Public Class CostingExport
             ' From 0 to 5 raises; from 5 to 5 does not.
             If CObj(_SortOrder) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse (CObj(Value) IsNot Nothing AndAlso Not _SortOrder.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso CObj(_SortOrder) IsNot Nothing) Then
                 _SortOrder = Value
-                OnPropertyChanged("SortOrder")
                 _Items = Nothing
+                OnPropertyChanged("SortOrder")
             End If
         End Set
     End Property
@@ -221,8 +221,8 @@ Public Class CostingExport
             ' Same reduction as SortOrder: only a different integer raises MonthNo.
             If CObj(_MonthNo) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse (CObj(Value) IsNot Nothing AndAlso Not _MonthNo.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso CObj(_MonthNo) IsNot Nothing) Then
                 _MonthNo = Value
-                OnPropertyChanged("MonthNo")
                 _Items = Nothing
+                OnPropertyChanged("MonthNo")
             End If
         End Set
     End Property
@@ -237,8 +237,8 @@ Public Class CostingExport
             ' Same reduction: only a flip between True and False raises IsInventory.
             If CObj(_IsInventory) Is Nothing AndAlso CObj(Value) IsNot Nothing OrElse (CObj(Value) IsNot Nothing AndAlso Not _IsInventory.Equals(Value) OrElse CObj(Value) Is Nothing AndAlso CObj(_IsInventory) IsNot Nothing) Then
                 _IsInventory = Value
-                OnPropertyChanged("IsInventory")
                 _Items = Nothing
+                OnPropertyChanged("IsInventory")
             End If
         End Set
     End Property

@@ -79,8 +79,8 @@ Public Class CustomerCardExport
                 (value <> Nothing AndAlso Not _customerInformationID.Equals(value)) OrElse _
                 (value = Nothing AndAlso _customerInformationID <> Nothing) Then
                     _customerInformationID = value
-                    OnPropertyChanged("CustomerInformationID")
                     _items = Nothing
+                    OnPropertyChanged("CustomerInformationID")
             End If
         End Set
     End Property
@@ -96,8 +96,8 @@ Public Class CustomerCardExport
                 (value IsNot Nothing AndAlso Not _cardNumber.Equals(value)) OrElse _
                 (value Is Nothing AndAlso _cardNumber IsNot Nothing) Then
                     _cardNumber = value
-                    OnPropertyChanged("CardNumber")
                     _items = Nothing
+                    OnPropertyChanged("CardNumber")
             End If
         End Set
     End Property
@@ -111,8 +111,8 @@ Public Class CustomerCardExport
                 (value IsNot Nothing AndAlso Not _cardStatus.Equals(value)) OrElse _
                 (value Is Nothing AndAlso _cardStatus IsNot Nothing) Then
                     _cardStatus = value
-                    OnPropertyChanged("CardStatus")
                     _items = Nothing
+                    OnPropertyChanged("CardStatus")
             End If
         End Set
     End Property

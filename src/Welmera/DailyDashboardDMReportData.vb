@@ -537,10 +537,10 @@ Public Class DailyDashboardDMReportData
 						(value IsNot Nothing AndAlso Not _entityName.Equals(value)) OrElse _
 						(value Is Nothing AndAlso _entityName IsNot Nothing)) Then
         _entityName = value
-        OnPropertyChanged("EntityName")
-        ' The cache is cleared only after OnPropertyChanged returns. A handler that reads Items
-        ' during the event still gets the dictionary built before this change.
+        ' The cache is cleared before OnPropertyChanged runs. A handler that reads Items
+        ' during the event therefore gets the new value.
         _items = Nothing
+        OnPropertyChanged("EntityName")
       End If
     End Set
   End Property
@@ -554,8 +554,8 @@ Public Class DailyDashboardDMReportData
 						(value IsNot Nothing AndAlso Not _ownerEntityName.Equals(value)) OrElse _
 						(value Is Nothing AndAlso _ownerEntityName IsNot Nothing)) Then
         _ownerEntityName = value
-        OnPropertyChanged("OwnerEntityName")
         _items = Nothing
+        OnPropertyChanged("OwnerEntityName")
       End If
     End Set
   End Property
@@ -569,8 +569,8 @@ Public Class DailyDashboardDMReportData
 						(value IsNot Nothing AndAlso Not _areaName.Equals(value)) OrElse _
 						(value Is Nothing AndAlso _areaName IsNot Nothing)) Then
         _areaName = value
-        OnPropertyChanged("AreaName")
         _items = Nothing
+        OnPropertyChanged("AreaName")
       End If
     End Set
   End Property
@@ -584,8 +584,8 @@ Public Class DailyDashboardDMReportData
 						(value IsNot Nothing AndAlso Not _fiscalWeek.Equals(value)) OrElse _
 						(value Is Nothing AndAlso _fiscalWeek IsNot Nothing)) Then
         _fiscalWeek = value
-        OnPropertyChanged("FiscalWeek")
         _items = Nothing
+        OnPropertyChanged("FiscalWeek")
       End If
     End Set
   End Property
@@ -603,8 +603,8 @@ Public Class DailyDashboardDMReportData
 						(Not value = Nothing AndAlso Not _dayTrxCount.Equals(value)) OrElse _
 						(value = Nothing And Not _dayTrxCount = Nothing)) Then
         _dayTrxCount = value
-        OnPropertyChanged("DayTrxCount")
         _items = Nothing
+        OnPropertyChanged("DayTrxCount")
       End If
     End Set
   End Property
@@ -621,8 +621,8 @@ Public Class DailyDashboardDMReportData
 						(Not value = Nothing AndAlso Not _daySales.Equals(value)) OrElse _
 						(value = Nothing And Not _daySales = Nothing)) Then
         _daySales = value
-        OnPropertyChanged("DaySales")
         _items = Nothing
+        OnPropertyChanged("DaySales")
       End If
     End Set
   End Property
@@ -636,8 +636,8 @@ Public Class DailyDashboardDMReportData
 						(Not value = Nothing AndAlso Not _daySalesGross.Equals(value)) OrElse _
 						(value = Nothing And Not _daySalesGross = Nothing)) Then
         _daySalesGross = value
-        OnPropertyChanged("DaySalesGross")
         _items = Nothing
+        OnPropertyChanged("DaySalesGross")
       End If
     End Set
   End Property
@@ -651,8 +651,8 @@ Public Class DailyDashboardDMReportData
 						(Not value = Nothing AndAlso Not _transactionAvg.Equals(value)) OrElse _
 						(value = Nothing And Not _transactionAvg = Nothing)) Then
         _transactionAvg = value
-        OnPropertyChanged("TransactionAvg")
         _items = Nothing
+        OnPropertyChanged("TransactionAvg")
       End If
     End Set
   End Property
@@ -666,8 +666,8 @@ Public Class DailyDashboardDMReportData
 						(Not value = Nothing AndAlso Not _dayBudget.Equals(value)) OrElse _
 						(value = Nothing And Not _dayBudget = Nothing)) Then
         _dayBudget = value
-        OnPropertyChanged("DayBudget")
         _items = Nothing
+        OnPropertyChanged("DayBudget")
       End If
     End Set
   End Property
@@ -681,8 +681,8 @@ Public Class DailyDashboardDMReportData
 						(Not value = Nothing AndAlso Not _daysSoFar.Equals(value)) OrElse _
 						(value = Nothing And Not _daysSoFar = Nothing)) Then
         _daysSoFar = value
-        OnPropertyChanged("DaysSoFar")
         _items = Nothing
+        OnPropertyChanged("DaysSoFar")
       End If
     End Set
   End Property
@@ -696,8 +696,8 @@ Public Class DailyDashboardDMReportData
 						(Not value = Nothing AndAlso Not _wTDSales.Equals(value)) OrElse _
 						(value = Nothing And Not _wTDSales = Nothing)) Then
         _wTDSales = value
-        OnPropertyChanged("WTDSales")
         _items = Nothing
+        OnPropertyChanged("WTDSales")
       End If
     End Set
   End Property
@@ -711,8 +711,8 @@ Public Class DailyDashboardDMReportData
 						(Not value = Nothing AndAlso Not _wTDSalesGross.Equals(value)) OrElse _
 						(value = Nothing And Not _wTDSalesGross = Nothing)) Then
         _wTDSalesGross = value
-        OnPropertyChanged("WTDSalesGross")
         _items = Nothing
+        OnPropertyChanged("WTDSalesGross")
       End If
     End Set
   End Property
@@ -726,8 +726,8 @@ Public Class DailyDashboardDMReportData
 						(Not value = Nothing AndAlso Not _wTDBudget.Equals(value)) OrElse _
 						(value = Nothing And Not _wTDBudget = Nothing)) Then
         _wTDBudget = value
-        OnPropertyChanged("WTDBudget")
         _items = Nothing
+        OnPropertyChanged("WTDBudget")
       End If
     End Set
   End Property
@@ -741,8 +741,8 @@ Public Class DailyDashboardDMReportData
 						(Not value = Nothing AndAlso Not _weekBudget.Equals(value)) OrElse _
 						(value = Nothing And Not _weekBudget = Nothing)) Then
         _weekBudget = value
-        OnPropertyChanged("WeekBudget")
         _items = Nothing
+        OnPropertyChanged("WeekBudget")
       End If
     End Set
   End Property
@@ -756,8 +756,8 @@ Public Class DailyDashboardDMReportData
 						(Not value = Nothing AndAlso Not _daySalesLY.Equals(value)) OrElse _
 						(value = Nothing And Not _daySalesLY = Nothing)) Then
         _daySalesLY = value
-        OnPropertyChanged("DaySalesLY")
         _items = Nothing
+        OnPropertyChanged("DaySalesLY")
       End If
     End Set
   End Property
@@ -771,8 +771,8 @@ Public Class DailyDashboardDMReportData
 						(Not value = Nothing AndAlso Not _daySalesLYGross.Equals(value)) OrElse _
 						(value = Nothing And Not _daySalesLYGross = Nothing)) Then
         _daySalesLYGross = value
-        OnPropertyChanged("DaySalesLYGross")
         _items = Nothing
+        OnPropertyChanged("DaySalesLYGross")
       End If
     End Set
   End Property
@@ -786,8 +786,8 @@ Public Class DailyDashboardDMReportData
 						(Not value = Nothing AndAlso Not _dayTrxCountLY.Equals(value)) OrElse _
 						(value = Nothing And Not _dayTrxCountLY = Nothing)) Then
         _dayTrxCountLY = value
-        OnPropertyChanged("DayTrxCountLY")
         _items = Nothing
+        OnPropertyChanged("DayTrxCountLY")
       End If
     End Set
   End Property
@@ -801,8 +801,8 @@ Public Class DailyDashboardDMReportData
 						(Not value = Nothing AndAlso Not _wTDSalesLY.Equals(value)) OrElse _
 						(value = Nothing And Not _wTDSalesLY = Nothing)) Then
         _wTDSalesLY = value
-        OnPropertyChanged("WTDSalesLY")
         _items = Nothing
+        OnPropertyChanged("WTDSalesLY")
       End If
     End Set
   End Property
@@ -816,8 +816,8 @@ Public Class DailyDashboardDMReportData
 						(Not value = Nothing AndAlso Not _wTDSalesLYGross.Equals(value)) OrElse _
 						(value = Nothing And Not _wTDSalesLYGross = Nothing)) Then
         _wTDSalesLYGross = value
-        OnPropertyChanged("WTDSalesLYGross")
         _items = Nothing
+        OnPropertyChanged("WTDSalesLYGross")
       End If
     End Set
   End Property
@@ -831,8 +831,8 @@ Public Class DailyDashboardDMReportData
 						(Not value = Nothing AndAlso Not _wTDTrxCountLY.Equals(value)) OrElse _
 						(value = Nothing And Not _wTDTrxCountLY = Nothing)) Then
         _wTDTrxCountLY = value
-        OnPropertyChanged("WTDTrxCountLY")
         _items = Nothing
+        OnPropertyChanged("WTDTrxCountLY")
       End If
     End Set
   End Property
@@ -846,8 +846,8 @@ Public Class DailyDashboardDMReportData
 						(Not value = Nothing AndAlso Not _foodDaySales.Equals(value)) OrElse _
 						(value = Nothing And Not _foodDaySales = Nothing)) Then
         _foodDaySales = value
-        OnPropertyChanged("FoodDaySales")
         _items = Nothing
+        OnPropertyChanged("FoodDaySales")
       End If
     End Set
   End Property
@@ -861,8 +861,8 @@ Public Class DailyDashboardDMReportData
 						(Not value = Nothing AndAlso Not _foodDaySalesGross.Equals(value)) OrElse _
 						(value = Nothing And Not _foodDaySalesGross = Nothing)) Then
         _foodDaySalesGross = value
-        OnPropertyChanged("FoodDaySalesGross")
         _items = Nothing
+        OnPropertyChanged("FoodDaySalesGross")
       End If
     End Set
   End Property
@@ -876,8 +876,8 @@ Public Class DailyDashboardDMReportData
 						(Not value = Nothing AndAlso Not _foodDaySalesQty.Equals(value)) OrElse _
 						(value = Nothing And Not _foodDaySalesQty = Nothing)) Then
         _foodDaySalesQty = value
-        OnPropertyChanged("FoodDaySalesQty")
         _items = Nothing
+        OnPropertyChanged("FoodDaySalesQty")
       End If
     End Set
   End Property
@@ -891,8 +891,8 @@ Public Class DailyDashboardDMReportData
 						(Not value = Nothing AndAlso Not _foodDayUPT.Equals(value)) OrElse _
 						(value = Nothing And Not _foodDayUPT = Nothing)) Then
         _foodDayUPT = value
-        OnPropertyChanged("FoodDayUPT")
         _items = Nothing
+        OnPropertyChanged("FoodDayUPT")
       End If
     End Set
   End Property
@@ -906,8 +906,8 @@ Public Class DailyDashboardDMReportData
 						(Not value = Nothing AndAlso Not _foodWTDSales.Equals(value)) OrElse _
 						(value = Nothing And Not _foodWTDSales = Nothing)) Then
         _foodWTDSales = value
-        OnPropertyChanged("FoodWTDSales")
         _items = Nothing
+        OnPropertyChanged("FoodWTDSales")
       End If
     End Set
   End Property
@@ -921,8 +921,8 @@ Public Class DailyDashboardDMReportData
 						(Not value = Nothing AndAlso Not _foodWTDSalesGross.Equals(value)) OrElse _
 						(value = Nothing And Not _foodWTDSalesGross = Nothing)) Then
         _foodWTDSalesGross = value
-        OnPropertyChanged("FoodWTDSalesGross")
         _items = Nothing
+        OnPropertyChanged("FoodWTDSalesGross")
       End If
     End Set
   End Property
@@ -936,8 +936,8 @@ Public Class DailyDashboardDMReportData
 						(Not value = Nothing AndAlso Not _foodWTDSalesQty.Equals(value)) OrElse _
 						(value = Nothing And Not _foodWTDSalesQty = Nothing)) Then
         _foodWTDSalesQty = value
-        OnPropertyChanged("FoodWTDSalesQty")
         _items = Nothing
+        OnPropertyChanged("FoodWTDSalesQty")
       End If
     End Set
   End Property
@@ -951,8 +951,8 @@ Public Class DailyDashboardDMReportData
 						(Not value = Nothing AndAlso Not _foodMarkoutQty.Equals(value)) OrElse _
 						(value = Nothing And Not _foodMarkoutQty = Nothing)) Then
         _foodMarkoutQty = value
-        OnPropertyChanged("FoodMarkoutQty")
         _items = Nothing
+        OnPropertyChanged("FoodMarkoutQty")
       End If
     End Set
   End Property
@@ -966,8 +966,8 @@ Public Class DailyDashboardDMReportData
 						(Not value = Nothing AndAlso Not _foodMarkoutAndSampleCOGS.Equals(value)) OrElse _
 						(value = Nothing And Not _foodMarkoutAndSampleCOGS = Nothing)) Then
         _foodMarkoutAndSampleCOGS = value
-        OnPropertyChanged("FoodMarkoutAndSampleCOGS")
         _items = Nothing
+        OnPropertyChanged("FoodMarkoutAndSampleCOGS")
       End If
     End Set
   End Property
@@ -981,8 +981,8 @@ Public Class DailyDashboardDMReportData
 						(Not value = Nothing AndAlso Not _foodWTDMarkoutQty.Equals(value)) OrElse _
 						(value = Nothing And Not _foodWTDMarkoutQty = Nothing)) Then
         _foodWTDMarkoutQty = value
-        OnPropertyChanged("FoodWTDMarkoutQty")
         _items = Nothing
+        OnPropertyChanged("FoodWTDMarkoutQty")
       End If
     End Set
   End Property
@@ -996,8 +996,8 @@ Public Class DailyDashboardDMReportData
 						(Not value = Nothing AndAlso Not _foodWTDMarkoutAndSampleCOGS.Equals(value)) OrElse _
 						(value = Nothing And Not _foodWTDMarkoutAndSampleCOGS = Nothing)) Then
         _foodWTDMarkoutAndSampleCOGS = value
-        OnPropertyChanged("FoodWTDMarkoutAndSampleCOGS")
         _items = Nothing
+        OnPropertyChanged("FoodWTDMarkoutAndSampleCOGS")
       End If
     End Set
   End Property
@@ -1011,8 +1011,8 @@ Public Class DailyDashboardDMReportData
 						(Not value = Nothing AndAlso Not _compDayStore.Equals(value)) OrElse _
 						(value = Nothing And Not _compDayStore = Nothing)) Then
         _compDayStore = value
-        OnPropertyChanged("CompDayStore")
         _items = Nothing
+        OnPropertyChanged("CompDayStore")
       End If
     End Set
   End Property
@@ -1026,8 +1026,8 @@ Public Class DailyDashboardDMReportData
 						(Not value = Nothing AndAlso Not _compDaySales.Equals(value)) OrElse _
 						(value = Nothing And Not _compDaySales = Nothing)) Then
         _compDaySales = value
-        OnPropertyChanged("CompDaySales")
         _items = Nothing
+        OnPropertyChanged("CompDaySales")
       End If
     End Set
   End Property
@@ -1041,8 +1041,8 @@ Public Class DailyDashboardDMReportData
 						(Not value = Nothing AndAlso Not _compDaySalesGross.Equals(value)) OrElse _
 						(value = Nothing And Not _compDaySalesGross = Nothing)) Then
         _compDaySalesGross = value
-        OnPropertyChanged("CompDaySalesGross")
         _items = Nothing
+        OnPropertyChanged("CompDaySalesGross")
       End If
     End Set
   End Property
@@ -1056,8 +1056,8 @@ Public Class DailyDashboardDMReportData
 						(Not value = Nothing AndAlso Not _compDayTrxCount.Equals(value)) OrElse _
 						(value = Nothing And Not _compDayTrxCount = Nothing)) Then
         _compDayTrxCount = value
-        OnPropertyChanged("CompDayTrxCount")
         _items = Nothing
+        OnPropertyChanged("CompDayTrxCount")
       End If
     End Set
   End Property
@@ -1071,8 +1071,8 @@ Public Class DailyDashboardDMReportData
 						(Not value = Nothing AndAlso Not _compWTDStore.Equals(value)) OrElse _
 						(value = Nothing And Not _compWTDStore = Nothing)) Then
         _compWTDStore = value
-        OnPropertyChanged("CompWTDStore")
         _items = Nothing
+        OnPropertyChanged("CompWTDStore")
       End If
     End Set
   End Property
@@ -1086,8 +1086,8 @@ Public Class DailyDashboardDMReportData
 						(Not value = Nothing AndAlso Not _compWTDSales.Equals(value)) OrElse _
 						(value = Nothing And Not _compWTDSales = Nothing)) Then
         _compWTDSales = value
-        OnPropertyChanged("CompWTDSales")
         _items = Nothing
+        OnPropertyChanged("CompWTDSales")
       End If
     End Set
   End Property
@@ -1101,8 +1101,8 @@ Public Class DailyDashboardDMReportData
 						(Not value = Nothing AndAlso Not _compWTDSalesGross.Equals(value)) OrElse _
 						(value = Nothing And Not _compWTDSalesGross = Nothing)) Then
         _compWTDSalesGross = value
-        OnPropertyChanged("CompWTDSalesGross")
         _items = Nothing
+        OnPropertyChanged("CompWTDSalesGross")
       End If
     End Set
   End Property
@@ -1116,8 +1116,8 @@ Public Class DailyDashboardDMReportData
 						(Not value = Nothing AndAlso Not _compWTDTrxCount.Equals(value)) OrElse _
 						(value = Nothing And Not _compWTDTrxCount = Nothing)) Then
         _compWTDTrxCount = value
-        OnPropertyChanged("CompWTDTrxCount")
         _items = Nothing
+        OnPropertyChanged("CompWTDTrxCount")
       End If
     End Set
   End Property

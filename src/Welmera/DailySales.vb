@@ -79,8 +79,8 @@ Namespace Welmera
             Set(ByVal value As Date)
                 If (CObj(_businessDay) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _businessDay.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_businessDay) IsNot Nothing)) Then
                     _businessDay = value
-                    OnPropertyChanged("BusinessDay")
                     _items = Nothing
+                    OnPropertyChanged("BusinessDay")
                 End If
             End Set
         End Property
@@ -95,8 +95,8 @@ Namespace Welmera
             Set(ByVal value As String)
                 If (_revenueCentre Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _revenueCentre.Equals(value)) OrElse (value Is Nothing AndAlso _revenueCentre IsNot Nothing)) Then
                     _revenueCentre = value
-                    OnPropertyChanged("RevenueCentre")
                     _items = Nothing
+                    OnPropertyChanged("RevenueCentre")
                 End If
             End Set
         End Property
@@ -107,8 +107,8 @@ Namespace Welmera
             Set(ByVal value As Nullable(Of Decimal))
                 If (Not _sales.HasValue AndAlso value.HasValue) OrElse (_sales.HasValue AndAlso Not _sales.Equals(value)) Then
                     _sales = value
-                    OnPropertyChanged("Sales")
                     _items = Nothing
+                    OnPropertyChanged("Sales")
                 End If
             End Set
         End Property
@@ -119,8 +119,8 @@ Namespace Welmera
             Set(ByVal value As Nullable(Of Long))
                 If (Not _quantity.HasValue AndAlso value.HasValue) OrElse (_quantity.HasValue AndAlso Not _quantity.Equals(value)) Then
                     _quantity = value
-                    OnPropertyChanged("Quantity")
                     _items = Nothing
+                    OnPropertyChanged("Quantity")
                 End If
             End Set
         End Property
@@ -131,8 +131,8 @@ Namespace Welmera
             Set(ByVal value As Nullable(Of Decimal))
                 If (Not _grossSales.HasValue AndAlso value.HasValue) OrElse (_grossSales.HasValue AndAlso Not _grossSales.Equals(value)) Then
                     _grossSales = value
-                    OnPropertyChanged("GrossSales")
                     _items = Nothing
+                    OnPropertyChanged("GrossSales")
                 End If
             End Set
         End Property

@@ -32,10 +32,10 @@ Public Class ExportInventoryItemUsage
                 Me._startDate = value
                 ' This is raised after the field is assigned, so a handler that reads StartDate
                 ' sees the new date.
-                Me.OnPropertyChanged("StartDate")
                 ' Dropping the cache makes the next read of Items rebuild from the fields. Without
                 ' it, Items would keep reporting the value from before this change.
                 Me._items = Nothing
+                Me.OnPropertyChanged("StartDate")
             End If
         End Set
     End Property
@@ -55,8 +55,8 @@ Public Class ExportInventoryItemUsage
                 ((CObj(value) IsNot Nothing) AndAlso (Not Me._endDate.Equals(value))) OrElse _
                 CObj(value) Is Nothing AndAlso CObj(Me._endDate) IsNot Nothing Then
                 Me._endDate = value
-                Me.OnPropertyChanged("EndDate")
                 Me._items = Nothing
+                Me.OnPropertyChanged("EndDate")
             End If
         End Set
     End Property
@@ -80,8 +80,8 @@ Public Class ExportInventoryItemUsage
                 ((value IsNot Nothing) AndAlso (Not Me._ownership.Equals(value))) OrElse _
                 value Is Nothing AndAlso Me._ownership IsNot Nothing Then
                 Me._ownership = value
-                Me.OnPropertyChanged("Ownership")
                 Me._items = Nothing
+                Me.OnPropertyChanged("Ownership")
             End If
         End Set
     End Property
@@ -101,8 +101,8 @@ Public Class ExportInventoryItemUsage
                 ((value IsNot Nothing) AndAlso (Not Me._storeNumber.Equals(value))) OrElse _
                 value Is Nothing AndAlso Me._storeNumber IsNot Nothing Then
                 Me._storeNumber = value
-                Me.OnPropertyChanged("StoreNumber")
                 Me._items = Nothing
+                Me.OnPropertyChanged("StoreNumber")
             End If
         End Set
     End Property
@@ -122,8 +122,8 @@ Public Class ExportInventoryItemUsage
                 ((value IsNot Nothing) AndAlso (Not Me._entity.Equals(value))) OrElse _
                 value Is Nothing AndAlso Me._entity IsNot Nothing Then
                 Me._entity = value
-                Me.OnPropertyChanged("Entity")
                 Me._items = Nothing
+                Me.OnPropertyChanged("Entity")
             End If
         End Set
     End Property
@@ -143,8 +143,8 @@ Public Class ExportInventoryItemUsage
                 ((value IsNot Nothing) AndAlso (Not Me._transType.Equals(value))) OrElse _
                 value Is Nothing AndAlso Me._transType IsNot Nothing Then
                 Me._transType = value
-                Me.OnPropertyChanged("TransType")
                 Me._items = Nothing
+                Me.OnPropertyChanged("TransType")
             End If
         End Set
     End Property
@@ -164,8 +164,8 @@ Public Class ExportInventoryItemUsage
                 ((value IsNot Nothing) AndAlso (Not Me._category.Equals(value))) OrElse _
                 value Is Nothing AndAlso Me._category IsNot Nothing Then
                 Me._category = value
-                Me.OnPropertyChanged("Category")
                 Me._items = Nothing
+                Me.OnPropertyChanged("Category")
             End If
         End Set
     End Property
@@ -185,8 +185,8 @@ Public Class ExportInventoryItemUsage
                 ((value IsNot Nothing) AndAlso (Not Me._subGroup.Equals(value))) OrElse _
                 value Is Nothing AndAlso Me._subGroup IsNot Nothing Then
                 Me._subGroup = value
-                Me.OnPropertyChanged("SubGroup")
                 Me._items = Nothing
+                Me.OnPropertyChanged("SubGroup")
             End If
         End Set
     End Property
@@ -207,8 +207,8 @@ Public Class ExportInventoryItemUsage
                 ((CObj(value) IsNot Nothing) AndAlso (Not Me._itemID.Equals(value))) OrElse _
                 CObj(value) Is Nothing AndAlso CObj(Me._itemID) IsNot Nothing Then
                 Me._itemID = value
-                Me.OnPropertyChanged("ItemID")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ItemID")
             End If
         End Set
     End Property
@@ -228,8 +228,8 @@ Public Class ExportInventoryItemUsage
                 ((value IsNot Nothing) AndAlso (Not Me._itemCode.Equals(value))) OrElse _
                 value Is Nothing AndAlso Me._itemCode IsNot Nothing Then
                 Me._itemCode = value
-                Me.OnPropertyChanged("ItemCode")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -249,8 +249,8 @@ Public Class ExportInventoryItemUsage
                 ((value IsNot Nothing) AndAlso (Not Me._description.Equals(value))) OrElse _
                 value Is Nothing AndAlso Me._description IsNot Nothing Then
                 Me._description = value
-                Me.OnPropertyChanged("Description")
                 Me._items = Nothing
+                Me.OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -270,8 +270,8 @@ Public Class ExportInventoryItemUsage
                 ((value IsNot Nothing) AndAlso (Not Me._inventoryUnit.Equals(value))) OrElse _
                 value Is Nothing AndAlso Me._inventoryUnit IsNot Nothing Then
                 Me._inventoryUnit = value
-                Me.OnPropertyChanged("InventoryUnit")
                 Me._items = Nothing
+                Me.OnPropertyChanged("InventoryUnit")
             End If
         End Set
     End Property
@@ -293,8 +293,8 @@ Public Class ExportInventoryItemUsage
                 ((CObj(value) IsNot Nothing) AndAlso (Not Me._inventoryQty.Equals(value))) OrElse _
                 CObj(value) Is Nothing AndAlso CObj(Me._inventoryQty) IsNot Nothing Then
                 Me._inventoryQty = value
-                Me.OnPropertyChanged("InventoryQty")
                 Me._items = Nothing
+                Me.OnPropertyChanged("InventoryQty")
             End If
         End Set
     End Property
@@ -314,8 +314,8 @@ Public Class ExportInventoryItemUsage
                 ((CObj(value) IsNot Nothing) AndAlso (Not Me._inventoryAmt.Equals(value))) OrElse _
                 CObj(value) Is Nothing AndAlso CObj(Me._inventoryAmt) IsNot Nothing Then
                 Me._inventoryAmt = value
-                Me.OnPropertyChanged("InventoryAmt")
                 Me._items = Nothing
+                Me.OnPropertyChanged("InventoryAmt")
             End If
         End Set
     End Property
@@ -335,8 +335,8 @@ Public Class ExportInventoryItemUsage
                 ((value IsNot Nothing) AndAlso (Not Me._accountName.Equals(value))) OrElse _
                 value Is Nothing AndAlso Me._accountName IsNot Nothing Then
                 Me._accountName = value
-                Me.OnPropertyChanged("AccountName")
                 Me._items = Nothing
+                Me.OnPropertyChanged("AccountName")
             End If
         End Set
     End Property
@@ -356,8 +356,8 @@ Public Class ExportInventoryItemUsage
                 ((value IsNot Nothing) AndAlso (Not Me._accountCode.Equals(value))) OrElse _
                 value Is Nothing AndAlso Me._accountCode IsNot Nothing Then
                 Me._accountCode = value
-                Me.OnPropertyChanged("AccountCode")
                 Me._items = Nothing
+                Me.OnPropertyChanged("AccountCode")
             End If
 
         End Set

@@ -164,9 +164,9 @@ Namespace Welmera
         ' current value does nothing.
         If (_reportLevel Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _reportLevel.Equals(value)) OrElse (value Is Nothing AndAlso _reportLevel IsNot Nothing) Then
           _reportLevel = value
-          OnPropertyChanged("ReportLevel")
           ' Drops the cached dictionary so Items picks up the new value on its next read.
           _items = Nothing
+          OnPropertyChanged("ReportLevel")
         End If
       End Set
     End Property
@@ -180,8 +180,8 @@ Namespace Welmera
         ' cache.
         If (_reportLevelName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _reportLevelName.Equals(value)) OrElse (value Is Nothing AndAlso _reportLevelName IsNot Nothing) Then
           _reportLevelName = value
-          OnPropertyChanged("ReportLevelName")
           _items = Nothing
+          OnPropertyChanged("ReportLevelName")
         End If
       End Set
     End Property
@@ -195,8 +195,8 @@ Namespace Welmera
         ' here, and the null clauses never match for value types.
         If (CObj(_entityId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _entityId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityId) IsNot Nothing) Then
           _entityId = value
-          OnPropertyChanged("EntityId")
           _items = Nothing
+          OnPropertyChanged("EntityId")
         End If
       End Set
     End Property
@@ -208,8 +208,8 @@ Namespace Welmera
       Set(value As String)
         If (_entity1 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _entity1.Equals(value)) OrElse (value Is Nothing AndAlso _entity1 IsNot Nothing) Then
           _entity1 = value
-          OnPropertyChanged("Entity1")
           _items = Nothing
+          OnPropertyChanged("Entity1")
         End If
       End Set
     End Property
@@ -221,8 +221,8 @@ Namespace Welmera
       Set(value As String)
         If (_entity2 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _entity2.Equals(value)) OrElse (value Is Nothing AndAlso _entity2 IsNot Nothing) Then
           _entity2 = value
-          OnPropertyChanged("Entity2")
           _items = Nothing
+          OnPropertyChanged("Entity2")
         End If
       End Set
     End Property
@@ -234,8 +234,8 @@ Namespace Welmera
       Set(value As String)
         If (_entity3 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _entity3.Equals(value)) OrElse (value Is Nothing AndAlso _entity3 IsNot Nothing) Then
           _entity3 = value
-          OnPropertyChanged("Entity3")
           _items = Nothing
+          OnPropertyChanged("Entity3")
         End If
       End Set
     End Property
@@ -247,8 +247,8 @@ Namespace Welmera
       Set(value As String)
         If (_entity4 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _entity4.Equals(value)) OrElse (value Is Nothing AndAlso _entity4 IsNot Nothing) Then
           _entity4 = value
-          OnPropertyChanged("Entity4")
           _items = Nothing
+          OnPropertyChanged("Entity4")
         End If
       End Set
     End Property
@@ -260,8 +260,8 @@ Namespace Welmera
       Set(value As String)
         If (_storeNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _storeNumber.Equals(value)) OrElse (value Is Nothing AndAlso _storeNumber IsNot Nothing) Then
           _storeNumber = value
-          OnPropertyChanged("StoreNumber")
           _items = Nothing
+          OnPropertyChanged("StoreNumber")
         End If
       End Set
     End Property
@@ -273,8 +273,8 @@ Namespace Welmera
       Set(value As String)
         If (_areaManager Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _areaManager.Equals(value)) OrElse (value Is Nothing AndAlso _areaManager IsNot Nothing) Then
           _areaManager = value
-          OnPropertyChanged("AreaManager")
           _items = Nothing
+          OnPropertyChanged("AreaManager")
         End If
       End Set
     End Property
@@ -288,8 +288,8 @@ Namespace Welmera
         ' and the stored scale stays 1.0.
         If (CObj(_sales) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _sales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_sales) IsNot Nothing) Then
           _sales = value
-          OnPropertyChanged("Sales")
           _items = Nothing
+          OnPropertyChanged("Sales")
         End If
       End Set
     End Property
@@ -301,8 +301,8 @@ Namespace Welmera
       Set(value As Decimal)
         If (CObj(_foodSales) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _foodSales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_foodSales) IsNot Nothing) Then
           _foodSales = value
-          OnPropertyChanged("FoodSales")
           _items = Nothing
+          OnPropertyChanged("FoodSales")
         End If
       End Set
     End Property
@@ -314,8 +314,8 @@ Namespace Welmera
       Set(value As Decimal)
         If (CObj(_foodMarkout) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _foodMarkout.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_foodMarkout) IsNot Nothing) Then
           _foodMarkout = value
-          OnPropertyChanged("FoodMarkout")
           _items = Nothing
+          OnPropertyChanged("FoodMarkout")
         End If
       End Set
     End Property
@@ -327,8 +327,8 @@ Namespace Welmera
       Set(value As Int32)
         If (CObj(_storeLevel) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _storeLevel.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_storeLevel) IsNot Nothing) Then
           _storeLevel = value
-          OnPropertyChanged("StoreLevel")
           _items = Nothing
+          OnPropertyChanged("StoreLevel")
         End If
       End Set
     End Property
@@ -340,8 +340,8 @@ Namespace Welmera
       Set(value As Int32)
         If (CObj(_storeDays) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _storeDays.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_storeDays) IsNot Nothing) Then
           _storeDays = value
-          OnPropertyChanged("StoreDays")
           _items = Nothing
+          OnPropertyChanged("StoreDays")
         End If
       End Set
     End Property
@@ -353,8 +353,8 @@ Namespace Welmera
       Set(value As Int32)
         If (CObj(_storeClosedDays) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _storeClosedDays.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_storeClosedDays) IsNot Nothing) Then
           _storeClosedDays = value
-          OnPropertyChanged("StoreClosedDays")
           _items = Nothing
+          OnPropertyChanged("StoreClosedDays")
         End If
       End Set
     End Property
@@ -366,8 +366,8 @@ Namespace Welmera
       Set(value As Int32)
         If (CObj(_supplyOrder) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _supplyOrder.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_supplyOrder) IsNot Nothing) Then
           _supplyOrder = value
-          OnPropertyChanged("SupplyOrder")
           _items = Nothing
+          OnPropertyChanged("SupplyOrder")
         End If
       End Set
     End Property
@@ -379,8 +379,8 @@ Namespace Welmera
       Set(value As Int32)
         If (CObj(_supplyOrderCreditNotes) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _supplyOrderCreditNotes.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_supplyOrderCreditNotes) IsNot Nothing) Then
           _supplyOrderCreditNotes = value
-          OnPropertyChanged("SupplyOrderCreditNotes")
           _items = Nothing
+          OnPropertyChanged("SupplyOrderCreditNotes")
         End If
       End Set
     End Property
@@ -392,8 +392,8 @@ Namespace Welmera
       Set(value As Int32)
         If (CObj(_supplyOrderAutoReceive) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _supplyOrderAutoReceive.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_supplyOrderAutoReceive) IsNot Nothing) Then
           _supplyOrderAutoReceive = value
-          OnPropertyChanged("SupplyOrderAutoReceive")
           _items = Nothing
+          OnPropertyChanged("SupplyOrderAutoReceive")
         End If
       End Set
     End Property
@@ -405,8 +405,8 @@ Namespace Welmera
       Set(value As Int32)
         If (CObj(_supplyOrderAutoSubmit) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _supplyOrderAutoSubmit.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_supplyOrderAutoSubmit) IsNot Nothing) Then
           _supplyOrderAutoSubmit = value
-          OnPropertyChanged("SupplyOrderAutoSubmit")
           _items = Nothing
+          OnPropertyChanged("SupplyOrderAutoSubmit")
         End If
       End Set
     End Property
@@ -418,8 +418,8 @@ Namespace Welmera
       Set(value As Int32)
         If (CObj(_supplyOrderDeclined) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _supplyOrderDeclined.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_supplyOrderDeclined) IsNot Nothing) Then
           _supplyOrderDeclined = value
-          OnPropertyChanged("SupplyOrderDeclined")
           _items = Nothing
+          OnPropertyChanged("SupplyOrderDeclined")
         End If
       End Set
     End Property
@@ -431,8 +431,8 @@ Namespace Welmera
       Set(value As Int32)
         If (CObj(_supplyOrderPastCutOff) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _supplyOrderPastCutOff.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_supplyOrderPastCutOff) IsNot Nothing) Then
           _supplyOrderPastCutOff = value
-          OnPropertyChanged("SupplyOrderPastCutOff")
           _items = Nothing
+          OnPropertyChanged("SupplyOrderPastCutOff")
         End If
       End Set
     End Property
@@ -444,8 +444,8 @@ Namespace Welmera
       Set(value As Int32)
         If (CObj(_transferIn) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _transferIn.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transferIn) IsNot Nothing) Then
           _transferIn = value
-          OnPropertyChanged("TransferIn")
           _items = Nothing
+          OnPropertyChanged("TransferIn")
         End If
       End Set
     End Property
@@ -457,8 +457,8 @@ Namespace Welmera
       Set(value As Int32)
         If (CObj(_transferOut) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _transferOut.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transferOut) IsNot Nothing) Then
           _transferOut = value
-          OnPropertyChanged("TransferOut")
           _items = Nothing
+          OnPropertyChanged("TransferOut")
         End If
       End Set
     End Property
@@ -472,8 +472,8 @@ Namespace Welmera
         ' Kind is not treated as a change, and the old Kind is kept.
         If (CObj(_startDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _startDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_startDate) IsNot Nothing) Then
           _startDate = value
-          OnPropertyChanged("StartDate")
           _items = Nothing
+          OnPropertyChanged("StartDate")
         End If
       End Set
     End Property
@@ -485,8 +485,8 @@ Namespace Welmera
       Set(value As DateTime)
         If (CObj(_endDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _endDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_endDate) IsNot Nothing) Then
           _endDate = value
-          OnPropertyChanged("EndDate")
           _items = Nothing
+          OnPropertyChanged("EndDate")
         End If
       End Set
     End Property

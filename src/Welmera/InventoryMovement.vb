@@ -60,11 +60,11 @@ Namespace Welmera
                     ' The field is stored before OnPropertyChanged, so handlers that read City
                     ' back see the new value.
                     _city = value
-                    OnPropertyChanged("City")
                     ' Dropping the cached map forces Items to rebuild with the new value on its
                     ' next read. Every setter here does the same, and any new property needs this
                     ' line too.
                     _items = Nothing
+                    OnPropertyChanged("City")
                 End If
             End Set
         End Property 'City 
@@ -85,8 +85,8 @@ Namespace Welmera
                    value IsNot Nothing AndAlso Not _storeOwnerShip.Equals(value) OrElse _
                    value Is Nothing AndAlso _storeOwnerShip IsNot Nothing Then
                     _storeOwnerShip = value
-                    OnPropertyChanged("StoreOwnerShip")
                     _items = Nothing
+                    OnPropertyChanged("StoreOwnerShip")
                 End If
             End Set
         End Property 'StoreOwnerShip 
@@ -107,8 +107,8 @@ Namespace Welmera
                    value IsNot Nothing AndAlso Not _store.Equals(value) OrElse _
                    value Is Nothing AndAlso _store IsNot Nothing Then
                     _store = value
-                    OnPropertyChanged("Store")
                     _items = Nothing
+                    OnPropertyChanged("Store")
                 End If
             End Set
         End Property 'Store 
@@ -129,8 +129,8 @@ Namespace Welmera
                    value IsNot Nothing AndAlso Not _itemSubGroup.Equals(value) OrElse _
                    value Is Nothing AndAlso _itemSubGroup IsNot Nothing Then
                     _itemSubGroup = value
-                    OnPropertyChanged("ItemSubGroup")
                     _items = Nothing
+                    OnPropertyChanged("ItemSubGroup")
                 End If
             End Set
         End Property 'ItemSubGroup 
@@ -151,8 +151,8 @@ Namespace Welmera
                    value IsNot Nothing AndAlso Not _classCode.Equals(value) OrElse _
                    value Is Nothing AndAlso _classCode IsNot Nothing Then
                     _classCode = value
-                    OnPropertyChanged("ClassCode")
                     _items = Nothing
+                    OnPropertyChanged("ClassCode")
                 End If
             End Set
         End Property 'ClassCode 
@@ -173,8 +173,8 @@ Namespace Welmera
                    value IsNot Nothing AndAlso Not _itemCode.Equals(value) OrElse _
                    value Is Nothing AndAlso _itemCode IsNot Nothing Then
                     _itemCode = value
-                    OnPropertyChanged("ItemCode")
                     _items = Nothing
+                    OnPropertyChanged("ItemCode")
                 End If
             End Set
         End Property 'ItemCode 
@@ -195,8 +195,8 @@ Namespace Welmera
                    value IsNot Nothing AndAlso Not _description.Equals(value) OrElse _
                    value Is Nothing AndAlso _description IsNot Nothing Then
                     _description = value
-                    OnPropertyChanged("Description")
                     _items = Nothing
+                    OnPropertyChanged("Description")
                 End If
             End Set
         End Property 'Description 
@@ -217,8 +217,8 @@ Namespace Welmera
                    value IsNot Nothing AndAlso Not _inventoryUnit.Equals(value) OrElse _
                    value Is Nothing AndAlso _inventoryUnit IsNot Nothing Then
                     _inventoryUnit = value
-                    OnPropertyChanged("InventoryUnit")
                     _items = Nothing
+                    OnPropertyChanged("InventoryUnit")
                 End If
             End Set
         End Property 'InventoryUnit 
@@ -243,8 +243,8 @@ Namespace Welmera
                    CObj(value) IsNot Nothing AndAlso Not _beginInventoryAmount.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_beginInventoryAmount) IsNot Nothing Then
                     _beginInventoryAmount = value
-                    OnPropertyChanged("BeginInventoryAmount")
                     _items = Nothing
+                    OnPropertyChanged("BeginInventoryAmount")
                 End If
             End Set
         End Property 'BeginInventoryAmount 
@@ -265,8 +265,8 @@ Namespace Welmera
                    CObj(value) IsNot Nothing AndAlso Not _beginInventoryQty.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_beginInventoryQty) IsNot Nothing Then
                     _beginInventoryQty = value
-                    OnPropertyChanged("BeginInventoryQty")
                     _items = Nothing
+                    OnPropertyChanged("BeginInventoryQty")
                 End If
             End Set
         End Property 'BeginInventoryQty 
@@ -287,8 +287,8 @@ Namespace Welmera
                    CObj(value) IsNot Nothing AndAlso Not _purchaseQty.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_purchaseQty) IsNot Nothing Then
                     _purchaseQty = value
-                    OnPropertyChanged("PurchaseQty")
                     _items = Nothing
+                    OnPropertyChanged("PurchaseQty")
                 End If
             End Set
         End Property 'PurchaseQty 
@@ -309,8 +309,8 @@ Namespace Welmera
                    CObj(value) IsNot Nothing AndAlso Not _purchaseAmount.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_purchaseAmount) IsNot Nothing Then
                     _purchaseAmount = value
-                    OnPropertyChanged("PurchaseAmount")
                     _items = Nothing
+                    OnPropertyChanged("PurchaseAmount")
                 End If
             End Set
         End Property 'PurchaseAmount 
@@ -331,8 +331,8 @@ Namespace Welmera
                    CObj(value) IsNot Nothing AndAlso Not _wasteQty.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_wasteQty) IsNot Nothing Then
                     _wasteQty = value
-                    OnPropertyChanged("WasteQty")
                     _items = Nothing
+                    OnPropertyChanged("WasteQty")
                 End If
             End Set
         End Property 'WasteQty 
@@ -353,8 +353,8 @@ Namespace Welmera
                    CObj(value) IsNot Nothing AndAlso Not _wasteAmount.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_wasteAmount) IsNot Nothing Then
                     _wasteAmount = value
-                    OnPropertyChanged("WasteAmount")
                     _items = Nothing
+                    OnPropertyChanged("WasteAmount")
                 End If
             End Set
         End Property 'WasteAmount 
@@ -375,8 +375,8 @@ Namespace Welmera
                    CObj(value) IsNot Nothing AndAlso Not _transferInQty.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_transferInQty) IsNot Nothing Then
                     _transferInQty = value
-                    OnPropertyChanged("TransferInQty")
                     _items = Nothing
+                    OnPropertyChanged("TransferInQty")
                 End If
             End Set
         End Property 'TransferInQty 
@@ -397,8 +397,8 @@ Namespace Welmera
                    CObj(value) IsNot Nothing AndAlso Not _transferInAmount.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_transferInAmount) IsNot Nothing Then
                     _transferInAmount = value
-                    OnPropertyChanged("TransferInAmount")
                     _items = Nothing
+                    OnPropertyChanged("TransferInAmount")
                 End If
             End Set
         End Property 'TransferInAmount 
@@ -419,8 +419,8 @@ Namespace Welmera
                    CObj(value) IsNot Nothing AndAlso Not _transferOutQty.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_transferOutQty) IsNot Nothing Then
                     _transferOutQty = value
-                    OnPropertyChanged("TransferOutQty")
                     _items = Nothing
+                    OnPropertyChanged("TransferOutQty")
                 End If
             End Set
         End Property 'TransferOutQty 
@@ -441,8 +441,8 @@ Namespace Welmera
                    CObj(value) IsNot Nothing AndAlso Not _transferOutAmount.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_transferOutAmount) IsNot Nothing Then
                     _transferOutAmount = value
-                    OnPropertyChanged("TransferOutAmount")
                     _items = Nothing
+                    OnPropertyChanged("TransferOutAmount")
                 End If
             End Set
         End Property 'TransferOutAmount 
@@ -463,8 +463,8 @@ Namespace Welmera
                    CObj(value) IsNot Nothing AndAlso Not _endInventoryQty.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_endInventoryQty) IsNot Nothing Then
                     _endInventoryQty = value
-                    OnPropertyChanged("EndInventoryQty")
                     _items = Nothing
+                    OnPropertyChanged("EndInventoryQty")
                 End If
             End Set
         End Property 'EndInventoryQty 
@@ -485,8 +485,8 @@ Namespace Welmera
                    CObj(value) IsNot Nothing AndAlso Not _endInventoryAmount.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_endInventoryAmount) IsNot Nothing Then
                     _endInventoryAmount = value
-                    OnPropertyChanged("EndInventoryAmount")
                     _items = Nothing
+                    OnPropertyChanged("EndInventoryAmount")
                 End If
             End Set
         End Property 'EndInventoryAmount 
@@ -507,8 +507,8 @@ Namespace Welmera
                    CObj(value) IsNot Nothing AndAlso Not _usedQty.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_usedQty) IsNot Nothing Then
                     _usedQty = value
-                    OnPropertyChanged("UsedQty")
                     _items = Nothing
+                    OnPropertyChanged("UsedQty")
                 End If
             End Set
         End Property 'UsedQty 
@@ -531,8 +531,8 @@ Namespace Welmera
                    CObj(value) IsNot Nothing AndAlso Not _usedAmount.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_usedAmount) IsNot Nothing Then
                     _usedAmount = value
-                    OnPropertyChanged("UsedAmount")
                     _items = Nothing
+                    OnPropertyChanged("UsedAmount")
                 End If
             End Set
         End Property 'UsedAmount 
@@ -553,8 +553,8 @@ Namespace Welmera
                    CObj(value) IsNot Nothing AndAlso Not _soldQty.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_soldQty) IsNot Nothing Then
                     _soldQty = value
-                    OnPropertyChanged("SoldQty")
                     _items = Nothing
+                    OnPropertyChanged("SoldQty")
                 End If
             End Set
         End Property 'SoldQty 
@@ -575,8 +575,8 @@ Namespace Welmera
                    CObj(value) IsNot Nothing AndAlso Not _soldAmount.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_soldAmount) IsNot Nothing Then
                     _soldAmount = value
-                    OnPropertyChanged("SoldAmount")
                     _items = Nothing
+                    OnPropertyChanged("SoldAmount")
                 End If
             End Set
         End Property 'SoldAmount 
@@ -597,8 +597,8 @@ Namespace Welmera
                    CObj(value) IsNot Nothing AndAlso Not _soldQtyRalvefen.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_soldQtyRalvefen) IsNot Nothing Then
                     _soldQtyRalvefen = value
-                    OnPropertyChanged("SoldQtyRalvefen")
                     _items = Nothing
+                    OnPropertyChanged("SoldQtyRalvefen")
                 End If
             End Set
         End Property 'SoldQtyRalvefen 
@@ -619,8 +619,8 @@ Namespace Welmera
                    CObj(value) IsNot Nothing AndAlso Not _soldAmountRalvefen.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_soldAmountRalvefen) IsNot Nothing Then
                     _soldAmountRalvefen = value
-                    OnPropertyChanged("SoldAmountRalvefen")
                     _items = Nothing
+                    OnPropertyChanged("SoldAmountRalvefen")
                 End If
             End Set
         End Property 'SoldAmountRalvefen 
@@ -641,8 +641,8 @@ Namespace Welmera
                    CObj(value) IsNot Nothing AndAlso Not _soldQtyMarkout.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_soldQtyMarkout) IsNot Nothing Then
                     _soldQtyMarkout = value
-                    OnPropertyChanged("SoldQtyMarkout")
                     _items = Nothing
+                    OnPropertyChanged("SoldQtyMarkout")
                 End If
             End Set
         End Property 'SoldQtyMarkout 
@@ -663,8 +663,8 @@ Namespace Welmera
                    CObj(value) IsNot Nothing AndAlso Not _soldAmountMarkout.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_soldAmountMarkout) IsNot Nothing Then
                     _soldAmountMarkout = value
-                    OnPropertyChanged("SoldAmountMarkout")
                     _items = Nothing
+                    OnPropertyChanged("SoldAmountMarkout")
                 End If
             End Set
         End Property 'SoldAmountMarkout 
@@ -685,8 +685,8 @@ Namespace Welmera
                    CObj(value) IsNot Nothing AndAlso Not _soldQtyPartner.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_soldQtyPartner) IsNot Nothing Then
                     _soldQtyPartner = value
-                    OnPropertyChanged("SoldQtyPartner")
                     _items = Nothing
+                    OnPropertyChanged("SoldQtyPartner")
                 End If
             End Set
         End Property 'SoldQtyPartner 
@@ -707,8 +707,8 @@ Namespace Welmera
                    CObj(value) IsNot Nothing AndAlso Not _soldAmountPartner.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_soldAmountPartner) IsNot Nothing Then
                     _soldAmountPartner = value
-                    OnPropertyChanged("SoldAmountPartner")
                     _items = Nothing
+                    OnPropertyChanged("SoldAmountPartner")
                 End If
             End Set
         End Property 'SoldAmountPartner 
@@ -729,8 +729,8 @@ Namespace Welmera
                    CObj(value) IsNot Nothing AndAlso Not _soldQtySampling.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_soldQtySampling) IsNot Nothing Then
                     _soldQtySampling = value
-                    OnPropertyChanged("SoldQtySampling")
                     _items = Nothing
+                    OnPropertyChanged("SoldQtySampling")
                 End If
             End Set
         End Property 'SoldQtySampling 
@@ -751,8 +751,8 @@ Namespace Welmera
                    CObj(value) IsNot Nothing AndAlso Not _soldAmountSampling.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_soldAmountSampling) IsNot Nothing Then
                     _soldAmountSampling = value
-                    OnPropertyChanged("SoldAmountSampling")
                     _items = Nothing
+                    OnPropertyChanged("SoldAmountSampling")
                 End If
             End Set
         End Property 'SoldAmountSampling 
@@ -773,8 +773,8 @@ Namespace Welmera
                    CObj(value) IsNot Nothing AndAlso Not _varianceQty.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_varianceQty) IsNot Nothing Then
                     _varianceQty = value
-                    OnPropertyChanged("VarianceQty")
                     _items = Nothing
+                    OnPropertyChanged("VarianceQty")
                 End If
             End Set
         End Property 'VarianceQty 
@@ -797,8 +797,8 @@ Namespace Welmera
                    CObj(value) IsNot Nothing AndAlso Not _varianceAmount.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_varianceAmount) IsNot Nothing Then
                     _varianceAmount = value
-                    OnPropertyChanged("VarianceAmount")
                     _items = Nothing
+                    OnPropertyChanged("VarianceAmount")
                 End If
             End Set
         End Property 'VarianceAmount 
@@ -821,8 +821,8 @@ Namespace Welmera
                    CObj(value) IsNot Nothing AndAlso Not _groupId.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_groupId) IsNot Nothing Then
                     _groupId = value
-                    OnPropertyChanged("GroupId")
                     _items = Nothing
+                    OnPropertyChanged("GroupId")
                 End If
             End Set
         End Property 'GroupId 
@@ -846,8 +846,8 @@ Namespace Welmera
                    value IsNot Nothing AndAlso Not _itemGroup.Equals(value) OrElse _
                    value Is Nothing AndAlso _itemGroup IsNot Nothing Then
                     _itemGroup = value
-                    OnPropertyChanged("ItemGroup")
                     _items = Nothing
+                    OnPropertyChanged("ItemGroup")
                 End If
             End Set
         End Property 'ItemGroup 

@@ -133,11 +133,11 @@ Public Class InventoryMovementExport
 				_entityId = value
 		        ' The text passed is the property's own name, and nothing checks the two against
 		        ' each other. Renaming the property means renaming this text as well.
-		        OnPropertyChanged("EntityId")
                 ' Items builds its dictionary once and keeps it. Clearing the cache here is what
                 ' makes the next read of Items pick up the new value. A setter without this line
                 ' would leave Items returning the old value until some other property changed.
-                _items = Nothing
+		        _items = Nothing
+                OnPropertyChanged("EntityId")
 			End If
 		End Set
 	End Property
@@ -156,8 +156,8 @@ Public Class InventoryMovementExport
 			' counts as well.
 			If String.Equals(_entity, value) = False Then
 				_entity = value
-		        OnPropertyChanged("Entity")
-                _items = Nothing
+		        _items = Nothing
+                OnPropertyChanged("Entity")
 			End If
 		End Set
 	End Property
@@ -172,8 +172,8 @@ Public Class InventoryMovementExport
 		Set(ByVal value As String)
 			If String.Equals(_storeNumber, value) = False Then
 				_storeNumber = value
-		        OnPropertyChanged("StoreNumber")
-                _items = Nothing
+		        _items = Nothing
+                OnPropertyChanged("StoreNumber")
 			End If
 		End Set
 	End Property
@@ -188,8 +188,8 @@ Public Class InventoryMovementExport
 		Set(ByVal value As String)
 			If String.Equals(_city, value) = False Then
 				_city = value
-		        OnPropertyChanged("City")
-                _items = Nothing
+		        _items = Nothing
+                OnPropertyChanged("City")
 			End If
 		End Set
 	End Property
@@ -204,8 +204,8 @@ Public Class InventoryMovementExport
 		Set(ByVal value As String)
 			If String.Equals(_ownership, value) = False Then
 				_ownership = value
-		        OnPropertyChanged("Ownership")
-                _items = Nothing
+		        _items = Nothing
+                OnPropertyChanged("Ownership")
 			End If
 		End Set
 	End Property
@@ -224,8 +224,8 @@ Public Class InventoryMovementExport
 			' Every Decimal setter below behaves the same way.
 			If Nullable.Equals(_openingStock, value) = False Then
 				_openingStock = value
-		        OnPropertyChanged("OpeningStock")
-                _items = Nothing
+		        _items = Nothing
+                OnPropertyChanged("OpeningStock")
 			End If
 		End Set
 	End Property
@@ -240,8 +240,8 @@ Public Class InventoryMovementExport
 		Set(ByVal value As Decimal)
 			If Nullable.Equals(_openingStockValue, value) = False Then
 				_openingStockValue = value
-		        OnPropertyChanged("OpeningStockValue")
-                _items = Nothing
+		        _items = Nothing
+                OnPropertyChanged("OpeningStockValue")
 			End If
 		End Set
 	End Property
@@ -256,8 +256,8 @@ Public Class InventoryMovementExport
 		Set(ByVal value As Decimal)
 			If Nullable.Equals(_openingStockMAC, value) = False Then
 				_openingStockMAC = value
-		        OnPropertyChanged("OpeningStockMAC")
-                _items = Nothing
+		        _items = Nothing
+                OnPropertyChanged("OpeningStockMAC")
 			End If
 		End Set
 	End Property
@@ -272,8 +272,8 @@ Public Class InventoryMovementExport
 		Set(ByVal value As Decimal)
 			If Nullable.Equals(_openingStockDBMAC, value) = False Then
 				_openingStockDBMAC = value
-		        OnPropertyChanged("OpeningStockDBMAC")
-                _items = Nothing
+		        _items = Nothing
+                OnPropertyChanged("OpeningStockDBMAC")
 			End If
 		End Set
 	End Property
@@ -288,8 +288,8 @@ Public Class InventoryMovementExport
 		Set(ByVal value As Decimal)
 			If Nullable.Equals(_openingStockDBCalValue, value) = False Then
 				_openingStockDBCalValue = value
-		        OnPropertyChanged("OpeningStockDBCalValue")
-                _items = Nothing
+		        _items = Nothing
+                OnPropertyChanged("OpeningStockDBCalValue")
 			End If
 		End Set
 	End Property
@@ -304,8 +304,8 @@ Public Class InventoryMovementExport
 		Set(ByVal value As Decimal)
 			If Nullable.Equals(_purchase, value) = False Then
 				_purchase = value
-		        OnPropertyChanged("Purchase")
-                _items = Nothing
+		        _items = Nothing
+                OnPropertyChanged("Purchase")
 			End If
 		End Set
 	End Property
@@ -320,8 +320,8 @@ Public Class InventoryMovementExport
 		Set(ByVal value As Decimal)
 			If Nullable.Equals(_purchaseValue, value) = False Then
 				_purchaseValue = value
-		        OnPropertyChanged("PurchaseValue")
-                _items = Nothing
+		        _items = Nothing
+                OnPropertyChanged("PurchaseValue")
 			End If
 		End Set
 	End Property
@@ -336,8 +336,8 @@ Public Class InventoryMovementExport
 		Set(ByVal value As Decimal)
 			If Nullable.Equals(_waste, value) = False Then
 				_waste = value
-		        OnPropertyChanged("Waste")
-                _items = Nothing
+		        _items = Nothing
+                OnPropertyChanged("Waste")
 			End If
 		End Set
 	End Property
@@ -352,8 +352,8 @@ Public Class InventoryMovementExport
 		Set(ByVal value As Decimal)
 			If Nullable.Equals(_wasteValue, value) = False Then
 				_wasteValue = value
-		        OnPropertyChanged("WasteValue")
-                _items = Nothing
+		        _items = Nothing
+                OnPropertyChanged("WasteValue")
 			End If
 		End Set
 	End Property
@@ -368,8 +368,8 @@ Public Class InventoryMovementExport
 		Set(ByVal value As Decimal)
 			If Nullable.Equals(_transferIn, value) = False Then
 				_transferIn = value
-		        OnPropertyChanged("TransferIn")
-                _items = Nothing
+		        _items = Nothing
+                OnPropertyChanged("TransferIn")
 			End If
 		End Set
 	End Property
@@ -384,8 +384,8 @@ Public Class InventoryMovementExport
 		Set(ByVal value As Decimal)
 			If Nullable.Equals(_transferInValue, value) = False Then
 				_transferInValue = value
-		        OnPropertyChanged("TransferInValue")
-                _items = Nothing
+		        _items = Nothing
+                OnPropertyChanged("TransferInValue")
 			End If
 		End Set
 	End Property
@@ -400,8 +400,8 @@ Public Class InventoryMovementExport
 		Set(ByVal value As Decimal)
 			If Nullable.Equals(_transferOut, value) = False Then
 				_transferOut = value
-		        OnPropertyChanged("TransferOut")
-                _items = Nothing
+		        _items = Nothing
+                OnPropertyChanged("TransferOut")
 			End If
 		End Set
 	End Property
@@ -416,8 +416,8 @@ Public Class InventoryMovementExport
 		Set(ByVal value As Decimal)
 			If Nullable.Equals(_transferOutValue, value) = False Then
 				_transferOutValue = value
-		        OnPropertyChanged("TransferOutValue")
-                _items = Nothing
+		        _items = Nothing
+                OnPropertyChanged("TransferOutValue")
 			End If
 		End Set
 	End Property
@@ -432,8 +432,8 @@ Public Class InventoryMovementExport
 		Set(ByVal value As Decimal)
 			If Nullable.Equals(_closingStock, value) = False Then
 				_closingStock = value
-		        OnPropertyChanged("ClosingStock")
-                _items = Nothing
+		        _items = Nothing
+                OnPropertyChanged("ClosingStock")
 			End If
 		End Set
 	End Property
@@ -448,8 +448,8 @@ Public Class InventoryMovementExport
 		Set(ByVal value As Decimal)
 			If Nullable.Equals(_closingStockValue, value) = False Then
 				_closingStockValue = value
-		        OnPropertyChanged("ClosingStockValue")
-                _items = Nothing
+		        _items = Nothing
+                OnPropertyChanged("ClosingStockValue")
 			End If
 		End Set
 	End Property
@@ -464,8 +464,8 @@ Public Class InventoryMovementExport
 		Set(ByVal value As Decimal)
 			If Nullable.Equals(_closingStockMAC, value) = False Then
 				_closingStockMAC = value
-		        OnPropertyChanged("ClosingStockMAC")
-                _items = Nothing
+		        _items = Nothing
+                OnPropertyChanged("ClosingStockMAC")
 			End If
 		End Set
 	End Property
@@ -480,8 +480,8 @@ Public Class InventoryMovementExport
 		Set(ByVal value As Decimal)
 			If Nullable.Equals(_closingStockDBMAC, value) = False Then
 				_closingStockDBMAC = value
-		        OnPropertyChanged("ClosingStockDBMAC")
-                _items = Nothing
+		        _items = Nothing
+                OnPropertyChanged("ClosingStockDBMAC")
 			End If
 		End Set
 	End Property
@@ -496,8 +496,8 @@ Public Class InventoryMovementExport
         Set(ByVal value As Decimal)
             If Nullable.Equals(_closingStockDBCalValue, value) = False Then
                 _closingStockDBCalValue = value
-                OnPropertyChanged("ClosingStockDBCalValue")
                 _items = Nothing
+                OnPropertyChanged("ClosingStockDBCalValue")
             End If
         End Set
     End Property
@@ -512,8 +512,8 @@ Public Class InventoryMovementExport
         Set(ByVal value As Decimal)
             If Nullable.Equals(_used, value) = False Then
                 _used = value
-                OnPropertyChanged("Used")
                 _items = Nothing
+                OnPropertyChanged("Used")
             End If
         End Set
     End Property
@@ -528,8 +528,8 @@ Public Class InventoryMovementExport
         Set(ByVal value As Decimal)
             If Nullable.Equals(_usedValue, value) = False Then
                 _usedValue = value
-                OnPropertyChanged("UsedValue")
                 _items = Nothing
+                OnPropertyChanged("UsedValue")
             End If
         End Set
     End Property
@@ -544,8 +544,8 @@ Public Class InventoryMovementExport
         Set(ByVal value As Decimal)
             If Nullable.Equals(_sold, value) = False Then
                 _sold = value
-                OnPropertyChanged("Sold")
                 _items = Nothing
+                OnPropertyChanged("Sold")
             End If
         End Set
     End Property
@@ -560,8 +560,8 @@ Public Class InventoryMovementExport
         Set(ByVal value As Decimal)
             If Nullable.Equals(_soldValue, value) = False Then
                 _soldValue = value
-                OnPropertyChanged("SoldValue")
                 _items = Nothing
+                OnPropertyChanged("SoldValue")
             End If
         End Set
     End Property
@@ -576,8 +576,8 @@ Public Class InventoryMovementExport
         Set(ByVal value As Decimal)
             If Nullable.Equals(_soldQtyRalvefen, value) = False Then
                 _soldQtyRalvefen = value
-                OnPropertyChanged("SoldQtyRalvefen")
                 _items = Nothing
+                OnPropertyChanged("SoldQtyRalvefen")
             End If
         End Set
     End Property
@@ -592,8 +592,8 @@ Public Class InventoryMovementExport
         Set(ByVal value As Decimal)
             If Nullable.Equals(_soldAmountRalvefen, value) = False Then
                 _soldAmountRalvefen = value
-                OnPropertyChanged("SoldAmountRalvefen")
                 _items = Nothing
+                OnPropertyChanged("SoldAmountRalvefen")
             End If
         End Set
     End Property
@@ -608,8 +608,8 @@ Public Class InventoryMovementExport
         Set(ByVal value As Decimal)
             If Nullable.Equals(_soldQtyMarkout, value) = False Then
                 _soldQtyMarkout = value
-                OnPropertyChanged("SoldQtyMarkout")
                 _items = Nothing
+                OnPropertyChanged("SoldQtyMarkout")
             End If
         End Set
     End Property
@@ -624,8 +624,8 @@ Public Class InventoryMovementExport
         Set(ByVal value As Decimal)
             If Nullable.Equals(_soldAmountMarkout, value) = False Then
                 _soldAmountMarkout = value
-                OnPropertyChanged("SoldAmountMarkout")
                 _items = Nothing
+                OnPropertyChanged("SoldAmountMarkout")
             End If
         End Set
     End Property
@@ -640,8 +640,8 @@ Public Class InventoryMovementExport
         Set(ByVal value As Decimal)
             If Nullable.Equals(_soldQtyPartner, value) = False Then
                 _soldQtyPartner = value
-                OnPropertyChanged("SoldQtyPartner")
                 _items = Nothing
+                OnPropertyChanged("SoldQtyPartner")
             End If
         End Set
     End Property
@@ -656,8 +656,8 @@ Public Class InventoryMovementExport
         Set(ByVal value As Decimal)
             If Nullable.Equals(_soldAmountPartner, value) = False Then
                 _soldAmountPartner = value
-                OnPropertyChanged("SoldAmountPartner")
                 _items = Nothing
+                OnPropertyChanged("SoldAmountPartner")
             End If
         End Set
     End Property
@@ -672,8 +672,8 @@ Public Class InventoryMovementExport
         Set(ByVal value As Decimal)
             If Nullable.Equals(_soldQtySampling, value) = False Then
                 _soldQtySampling = value
-                OnPropertyChanged("SoldQtySampling")
                 _items = Nothing
+                OnPropertyChanged("SoldQtySampling")
             End If
         End Set
     End Property
@@ -688,8 +688,8 @@ Public Class InventoryMovementExport
         Set(ByVal value As Decimal)
             If Nullable.Equals(_soldAmountSampling, value) = False Then
                 _soldAmountSampling = value
-                OnPropertyChanged("SoldAmountSampling")
                 _items = Nothing
+                OnPropertyChanged("SoldAmountSampling")
             End If
         End Set
     End Property
@@ -704,8 +704,8 @@ Public Class InventoryMovementExport
         Set(ByVal value As Decimal)
             If Nullable.Equals(_variance, value) = False Then
                 _variance = value
-                OnPropertyChanged("Variance")
                 _items = Nothing
+                OnPropertyChanged("Variance")
             End If
         End Set
     End Property
@@ -720,8 +720,8 @@ Public Class InventoryMovementExport
         Set(ByVal value As Decimal)
             If Nullable.Equals(_varianceValue, value) = False Then
                 _varianceValue = value
-                OnPropertyChanged("VarianceValue")
                 _items = Nothing
+                OnPropertyChanged("VarianceValue")
             End If
         End Set
     End Property
@@ -737,8 +737,8 @@ Public Class InventoryMovementExport
 		Set(ByVal value As Decimal)
 			If Nullable.Equals(_shippedAmt, value) = False Then
 				_shippedAmt = value
-		        OnPropertyChanged("ShippedAmt")
-                _items = Nothing
+		        _items = Nothing
+                OnPropertyChanged("ShippedAmt")
 			End If
 		End Set
 	End Property
@@ -753,8 +753,8 @@ Public Class InventoryMovementExport
 		Set(ByVal value As Decimal)
 			If Nullable.Equals(_netAmount, value) = False Then
 				_netAmount = value
-		        OnPropertyChanged("NetAmount")
-                _items = Nothing
+		        _items = Nothing
+                OnPropertyChanged("NetAmount")
 			End If
 		End Set
 	End Property
@@ -771,8 +771,8 @@ Public Class InventoryMovementExport
             ' kept.
             If Nullable.Equals(_groupId, value) = False Then
                 _groupId = value
-                OnPropertyChanged("GroupId")
                 _items = Nothing
+                OnPropertyChanged("GroupId")
             End If
         End Set
     End Property
@@ -789,8 +789,8 @@ Public Class InventoryMovementExport
             ' and "" count as different group names.
             If String.Equals(_itemGroup, value) = False Then
                 _itemGroup = value
-                OnPropertyChanged("ItemGroup")
                 _items = Nothing
+                OnPropertyChanged("ItemGroup")
             End If
         End Set
     End Property

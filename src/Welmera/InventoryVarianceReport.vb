@@ -852,11 +852,10 @@ Namespace Welmera
                 ' ordinal and case-sensitive, so "abc" to "ABC" counts as a change.
                 If _reportLevel Is Nothing AndAlso Not Value Is Nothing OrElse (Not Value Is Nothing AndAlso Not _reportLevel.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _reportLevel Is Nothing) Then
                     _reportLevel = Value
-                    OnPropertyChanged("ReportLevel")
-                    ' The cached dictionary is cleared only after OnPropertyChanged has run.
-                    ' Anything reached from that call that reads Items still gets the dictionary
-                    ' built before this change, if one was cached.
+                    ' The cached dictionary is cleared before OnPropertyChanged runs.
+                    ' Anything reached from that call that reads Items gets the new value.
                     _items = Nothing
+                    OnPropertyChanged("ReportLevel")
                 End If
 
             End Set
@@ -873,8 +872,8 @@ Namespace Welmera
                 ' OnPropertyChanged.
                 If _reportLevelName Is Nothing AndAlso Not Value Is Nothing OrElse (Not Value Is Nothing AndAlso Not _reportLevelName.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _reportLevelName Is Nothing) Then
                     _reportLevelName = Value
-                    OnPropertyChanged("ReportLevelName")
                     _items = Nothing
+                    OnPropertyChanged("ReportLevelName")
                 End If
 
             End Set
@@ -891,8 +890,8 @@ Namespace Welmera
                 ' value over Nothing.
                 If _corporate Is Nothing AndAlso Not Value Is Nothing OrElse (Not Value Is Nothing AndAlso Not _corporate.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _corporate Is Nothing) Then
                     _corporate = Value
-                    OnPropertyChanged("Corporate")
                     _items = Nothing
+                    OnPropertyChanged("Corporate")
                 End If
 
             End Set
@@ -909,8 +908,8 @@ Namespace Welmera
                 ' known not to be Nothing.
                 If _area Is Nothing AndAlso Not Value Is Nothing OrElse (Not Value Is Nothing AndAlso Not _area.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _area Is Nothing) Then
                     _area = Value
-                    OnPropertyChanged("Area")
                     _items = Nothing
+                    OnPropertyChanged("Area")
                 End If
 
             End Set
@@ -927,8 +926,8 @@ Namespace Welmera
                 ' Items untouched.
                 If _district Is Nothing AndAlso Not Value Is Nothing OrElse (Not Value Is Nothing AndAlso Not _district.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _district Is Nothing) Then
                     _district = Value
-                    OnPropertyChanged("District")
                     _items = Nothing
+                    OnPropertyChanged("District")
                 End If
 
             End Set
@@ -946,8 +945,8 @@ Namespace Welmera
                 ' down to Equals on the two values.
                 If CObj(_entityId) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _entityId.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_entityId) Is Nothing) Then
                     _entityId = Value
-                    OnPropertyChanged("EntityId")
                     _items = Nothing
+                    OnPropertyChanged("EntityId")
                 End If
 
             End Set
@@ -963,8 +962,8 @@ Namespace Welmera
                 ' Ordinal comparison means a change in case alone is treated as a new value.
                 If _store Is Nothing AndAlso Not Value Is Nothing OrElse (Not Value Is Nothing AndAlso Not _store.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _store Is Nothing) Then
                     _store = Value
-                    OnPropertyChanged("Store")
                     _items = Nothing
+                    OnPropertyChanged("Store")
                 End If
 
             End Set
@@ -980,8 +979,8 @@ Namespace Welmera
                 ' The store number is held as text, so "0012" and "12" are different values.
                 If _storeNumber Is Nothing AndAlso Not Value Is Nothing OrElse (Not Value Is Nothing AndAlso Not _storeNumber.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _storeNumber Is Nothing) Then
                     _storeNumber = Value
-                    OnPropertyChanged("StoreNumber")
                     _items = Nothing
+                    OnPropertyChanged("StoreNumber")
                 End If
 
             End Set
@@ -994,12 +993,12 @@ Namespace Welmera
             End Get
             Set(ByVal Value As String)
 
-                ' As with the other text properties, a new value clears the Items cache after
+                ' As with the other text properties, a new value clears the Items cache before
                 ' OnPropertyChanged.
                 If _areaManager Is Nothing AndAlso Not Value Is Nothing OrElse (Not Value Is Nothing AndAlso Not _areaManager.Equals(Value)) OrElse (Value Is Nothing AndAlso Not _areaManager Is Nothing) Then
                     _areaManager = Value
-                    OnPropertyChanged("AreaManager")
                     _items = Nothing
+                    OnPropertyChanged("AreaManager")
                 End If
 
             End Set
@@ -1016,8 +1015,8 @@ Namespace Welmera
                 ' nothing.
                 If CObj(_storeLevel) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _storeLevel.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_storeLevel) Is Nothing) Then
                     _storeLevel = Value
-                    OnPropertyChanged("StoreLevel")
                     _items = Nothing
+                    OnPropertyChanged("StoreLevel")
                 End If
 
             End Set
@@ -1034,8 +1033,8 @@ Namespace Welmera
                 ' on.
                 If CObj(_storeDays) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _storeDays.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_storeDays) Is Nothing) Then
                     _storeDays = Value
-                    OnPropertyChanged("StoreDays")
                     _items = Nothing
+                    OnPropertyChanged("StoreDays")
                 End If
 
             End Set
@@ -1051,8 +1050,8 @@ Namespace Welmera
                 ' Same rule as StoreDays: only a different value reaches OnPropertyChanged.
                 If CObj(_storeClosedDays) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _storeClosedDays.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_storeClosedDays) Is Nothing) Then
                     _storeClosedDays = Value
-                    OnPropertyChanged("StoreClosedDays")
                     _items = Nothing
+                    OnPropertyChanged("StoreClosedDays")
                 End If
 
             End Set
@@ -1069,8 +1068,8 @@ Namespace Welmera
                 ' with another Kind does not count as a change, and the field keeps its old Kind.
                 If CObj(_startDate) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _startDate.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_startDate) Is Nothing) Then
                     _startDate = Value
-                    OnPropertyChanged("StartDate")
                     _items = Nothing
+                    OnPropertyChanged("StartDate")
                 End If
 
             End Set
@@ -1086,8 +1085,8 @@ Namespace Welmera
                 ' As with StartDate, a value equal in ticks but different in Kind is not stored.
                 If CObj(_endDate) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _endDate.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_endDate) Is Nothing) Then
                     _endDate = Value
-                    OnPropertyChanged("EndDate")
                     _items = Nothing
+                    OnPropertyChanged("EndDate")
                 End If
 
             End Set
@@ -1107,8 +1106,8 @@ Namespace Welmera
                 ' change: the field keeps 1.0 and OnPropertyChanged is not called.
                 If CObj(_beginStockCount) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _beginStockCount.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_beginStockCount) Is Nothing) Then
                     _beginStockCount = Value
-                    OnPropertyChanged("BeginStockCount")
                     _items = Nothing
+                    OnPropertyChanged("BeginStockCount")
                 End If
 
             End Set
@@ -1130,8 +1129,8 @@ Namespace Welmera
                     ' VariancePercentage all change with the opening count, but no call names
                     ' them, because they are worked out on read and have nothing stored to
                     ' refresh.
-                    OnPropertyChanged("StockCountOpening")
                     _items = Nothing
+                    OnPropertyChanged("StockCountOpening")
                 End If
 
             End Set
@@ -1151,8 +1150,8 @@ Namespace Welmera
                 ' next read.
                 If CObj(_stockCountClosing) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _stockCountClosing.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_stockCountClosing) Is Nothing) Then
                     _stockCountClosing = Value
-                    OnPropertyChanged("StockCountClosing")
                     _items = Nothing
+                    OnPropertyChanged("StockCountClosing")
                 End If
 
             End Set
@@ -1172,8 +1171,8 @@ Namespace Welmera
                 ' variance.
                 If CObj(_purchase) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _purchase.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_purchase) Is Nothing) Then
                     _purchase = Value
-                    OnPropertyChanged("Purchase")
                     _items = Nothing
+                    OnPropertyChanged("Purchase")
                 End If
 
             End Set
@@ -1192,8 +1191,8 @@ Namespace Welmera
                 ' Transfer in is added to Used on the next read.
                 If CObj(_transferIn) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _transferIn.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_transferIn) Is Nothing) Then
                     _transferIn = Value
-                    OnPropertyChanged("TransferIn")
                     _items = Nothing
+                    OnPropertyChanged("TransferIn")
                 End If
 
             End Set
@@ -1212,8 +1211,8 @@ Namespace Welmera
                 ' Transfer out enters Used on the next read through CalculateUsedAmount.
                 If CObj(_transferOut) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _transferOut.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_transferOut) Is Nothing) Then
                     _transferOut = Value
-                    OnPropertyChanged("TransferOut")
                     _items = Nothing
+                    OnPropertyChanged("TransferOut")
                 End If
 
             End Set
@@ -1232,8 +1231,8 @@ Namespace Welmera
                 ' Wastage is taken off Used, so more waste lowers the variance.
                 If CObj(_wastage) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _wastage.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_wastage) Is Nothing) Then
                     _wastage = Value
-                    OnPropertyChanged("Wastage")
                     _items = Nothing
+                    OnPropertyChanged("Wastage")
                 End If
 
             End Set
@@ -1254,8 +1253,8 @@ Namespace Welmera
                     ' Changing the sold figure moves Variance and VariancePercentage but not Used.
                     ' As with the stock fields, only this property's own name is passed to
                     ' OnPropertyChanged.
-                    OnPropertyChanged("Sold")
                     _items = Nothing
+                    OnPropertyChanged("Sold")
                 End If
 
             End Set
@@ -1275,8 +1274,8 @@ Namespace Welmera
                 ' anything happens.
                 If CObj(_stockCountOpeningBEVERAGE) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _stockCountOpeningBEVERAGE.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_stockCountOpeningBEVERAGE) Is Nothing) Then
                     _stockCountOpeningBEVERAGE = Value
-                    OnPropertyChanged("StockCountOpeningBEVERAGE")
                     _items = Nothing
+                    OnPropertyChanged("StockCountOpeningBEVERAGE")
                 End If
 
             End Set
@@ -1294,8 +1293,8 @@ Namespace Welmera
 
                 If CObj(_stockCountClosingBEVERAGE) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _stockCountClosingBEVERAGE.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_stockCountClosingBEVERAGE) Is Nothing) Then
                     _stockCountClosingBEVERAGE = Value
-                    OnPropertyChanged("StockCountClosingBEVERAGE")
                     _items = Nothing
+                    OnPropertyChanged("StockCountClosingBEVERAGE")
                 End If
 
             End Set
@@ -1313,8 +1312,8 @@ Namespace Welmera
 
                 If CObj(_purchaseBEVERAGE) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _purchaseBEVERAGE.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_purchaseBEVERAGE) Is Nothing) Then
                     _purchaseBEVERAGE = Value
-                    OnPropertyChanged("PurchaseBEVERAGE")
                     _items = Nothing
+                    OnPropertyChanged("PurchaseBEVERAGE")
                 End If
 
             End Set
@@ -1332,8 +1331,8 @@ Namespace Welmera
 
                 If CObj(_transferInBEVERAGE) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _transferInBEVERAGE.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_transferInBEVERAGE) Is Nothing) Then
                     _transferInBEVERAGE = Value
-                    OnPropertyChanged("TransferInBEVERAGE")
                     _items = Nothing
+                    OnPropertyChanged("TransferInBEVERAGE")
                 End If
 
             End Set
@@ -1351,8 +1350,8 @@ Namespace Welmera
 
                 If CObj(_transferOutBEVERAGE) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _transferOutBEVERAGE.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_transferOutBEVERAGE) Is Nothing) Then
                     _transferOutBEVERAGE = Value
-                    OnPropertyChanged("TransferOutBEVERAGE")
                     _items = Nothing
+                    OnPropertyChanged("TransferOutBEVERAGE")
                 End If
 
             End Set
@@ -1370,8 +1369,8 @@ Namespace Welmera
 
                 If CObj(_wastageBEVERAGE) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _wastageBEVERAGE.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_wastageBEVERAGE) Is Nothing) Then
                     _wastageBEVERAGE = Value
-                    OnPropertyChanged("WastageBEVERAGE")
                     _items = Nothing
+                    OnPropertyChanged("WastageBEVERAGE")
                 End If
 
             End Set
@@ -1389,8 +1388,8 @@ Namespace Welmera
 
                 If CObj(_soldBEVERAGE) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _soldBEVERAGE.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_soldBEVERAGE) Is Nothing) Then
                     _soldBEVERAGE = Value
-                    OnPropertyChanged("SoldBEVERAGE")
                     _items = Nothing
+                    OnPropertyChanged("SoldBEVERAGE")
                 End If
 
             End Set
@@ -1408,8 +1407,8 @@ Namespace Welmera
 
                 If CObj(_stockCountOpeningBLENDEDBEVERAGEMIX) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _stockCountOpeningBLENDEDBEVERAGEMIX.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_stockCountOpeningBLENDEDBEVERAGEMIX) Is Nothing) Then
                     _stockCountOpeningBLENDEDBEVERAGEMIX = Value
-                    OnPropertyChanged("StockCountOpeningBLENDEDBEVERAGEMIX")
                     _items = Nothing
+                    OnPropertyChanged("StockCountOpeningBLENDEDBEVERAGEMIX")
                 End If
 
             End Set
@@ -1427,8 +1426,8 @@ Namespace Welmera
 
                 If CObj(_stockCountClosingBLENDEDBEVERAGEMIX) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _stockCountClosingBLENDEDBEVERAGEMIX.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_stockCountClosingBLENDEDBEVERAGEMIX) Is Nothing) Then
                     _stockCountClosingBLENDEDBEVERAGEMIX = Value
-                    OnPropertyChanged("StockCountClosingBLENDEDBEVERAGEMIX")
                     _items = Nothing
+                    OnPropertyChanged("StockCountClosingBLENDEDBEVERAGEMIX")
                 End If
 
             End Set
@@ -1446,8 +1445,8 @@ Namespace Welmera
 
                 If CObj(_purchaseBLENDEDBEVERAGEMIX) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _purchaseBLENDEDBEVERAGEMIX.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_purchaseBLENDEDBEVERAGEMIX) Is Nothing) Then
                     _purchaseBLENDEDBEVERAGEMIX = Value
-                    OnPropertyChanged("PurchaseBLENDEDBEVERAGEMIX")
                     _items = Nothing
+                    OnPropertyChanged("PurchaseBLENDEDBEVERAGEMIX")
                 End If
 
             End Set
@@ -1465,8 +1464,8 @@ Namespace Welmera
 
                 If CObj(_transferInBLENDEDBEVERAGEMIX) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _transferInBLENDEDBEVERAGEMIX.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_transferInBLENDEDBEVERAGEMIX) Is Nothing) Then
                     _transferInBLENDEDBEVERAGEMIX = Value
-                    OnPropertyChanged("TransferInBLENDEDBEVERAGEMIX")
                     _items = Nothing
+                    OnPropertyChanged("TransferInBLENDEDBEVERAGEMIX")
                 End If
 
             End Set
@@ -1484,8 +1483,8 @@ Namespace Welmera
 
                 If CObj(_transferOutBLENDEDBEVERAGEMIX) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _transferOutBLENDEDBEVERAGEMIX.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_transferOutBLENDEDBEVERAGEMIX) Is Nothing) Then
                     _transferOutBLENDEDBEVERAGEMIX = Value
-                    OnPropertyChanged("TransferOutBLENDEDBEVERAGEMIX")
                     _items = Nothing
+                    OnPropertyChanged("TransferOutBLENDEDBEVERAGEMIX")
                 End If
 
             End Set
@@ -1503,8 +1502,8 @@ Namespace Welmera
 
                 If CObj(_wastageBLENDEDBEVERAGEMIX) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _wastageBLENDEDBEVERAGEMIX.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_wastageBLENDEDBEVERAGEMIX) Is Nothing) Then
                     _wastageBLENDEDBEVERAGEMIX = Value
-                    OnPropertyChanged("WastageBLENDEDBEVERAGEMIX")
                     _items = Nothing
+                    OnPropertyChanged("WastageBLENDEDBEVERAGEMIX")
                 End If
 
             End Set
@@ -1522,8 +1521,8 @@ Namespace Welmera
 
                 If CObj(_soldBLENDEDBEVERAGEMIX) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _soldBLENDEDBEVERAGEMIX.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_soldBLENDEDBEVERAGEMIX) Is Nothing) Then
                     _soldBLENDEDBEVERAGEMIX = Value
-                    OnPropertyChanged("SoldBLENDEDBEVERAGEMIX")
                     _items = Nothing
+                    OnPropertyChanged("SoldBLENDEDBEVERAGEMIX")
                 End If
 
             End Set
@@ -1541,8 +1540,8 @@ Namespace Welmera
 
                 If CObj(_stockCountOpeningBREWING) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _stockCountOpeningBREWING.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_stockCountOpeningBREWING) Is Nothing) Then
                     _stockCountOpeningBREWING = Value
-                    OnPropertyChanged("StockCountOpeningBREWING")
                     _items = Nothing
+                    OnPropertyChanged("StockCountOpeningBREWING")
                 End If
 
             End Set
@@ -1560,8 +1559,8 @@ Namespace Welmera
 
                 If CObj(_stockCountClosingBREWING) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _stockCountClosingBREWING.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_stockCountClosingBREWING) Is Nothing) Then
                     _stockCountClosingBREWING = Value
-                    OnPropertyChanged("StockCountClosingBREWING")
                     _items = Nothing
+                    OnPropertyChanged("StockCountClosingBREWING")
                 End If
 
             End Set
@@ -1579,8 +1578,8 @@ Namespace Welmera
 
                 If CObj(_purchaseBREWING) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _purchaseBREWING.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_purchaseBREWING) Is Nothing) Then
                     _purchaseBREWING = Value
-                    OnPropertyChanged("PurchaseBREWING")
                     _items = Nothing
+                    OnPropertyChanged("PurchaseBREWING")
                 End If
 
             End Set
@@ -1598,8 +1597,8 @@ Namespace Welmera
 
                 If CObj(_transferInBREWING) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _transferInBREWING.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_transferInBREWING) Is Nothing) Then
                     _transferInBREWING = Value
-                    OnPropertyChanged("TransferInBREWING")
                     _items = Nothing
+                    OnPropertyChanged("TransferInBREWING")
                 End If
 
             End Set
@@ -1617,8 +1616,8 @@ Namespace Welmera
 
                 If CObj(_transferOutBREWING) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _transferOutBREWING.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_transferOutBREWING) Is Nothing) Then
                     _transferOutBREWING = Value
-                    OnPropertyChanged("TransferOutBREWING")
                     _items = Nothing
+                    OnPropertyChanged("TransferOutBREWING")
                 End If
 
             End Set
@@ -1636,8 +1635,8 @@ Namespace Welmera
 
                 If CObj(_wastageBREWING) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _wastageBREWING.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_wastageBREWING) Is Nothing) Then
                     _wastageBREWING = Value
-                    OnPropertyChanged("WastageBREWING")
                     _items = Nothing
+                    OnPropertyChanged("WastageBREWING")
                 End If
 
             End Set
@@ -1655,8 +1654,8 @@ Namespace Welmera
 
                 If CObj(_soldBREWING) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _soldBREWING.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_soldBREWING) Is Nothing) Then
                     _soldBREWING = Value
-                    OnPropertyChanged("SoldBREWING")
                     _items = Nothing
+                    OnPropertyChanged("SoldBREWING")
                 End If
 
             End Set
@@ -1674,8 +1673,8 @@ Namespace Welmera
 
                 If CObj(_stockCountOpeningFOOD) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _stockCountOpeningFOOD.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_stockCountOpeningFOOD) Is Nothing) Then
                     _stockCountOpeningFOOD = Value
-                    OnPropertyChanged("StockCountOpeningFOOD")
                     _items = Nothing
+                    OnPropertyChanged("StockCountOpeningFOOD")
                 End If
 
             End Set
@@ -1693,8 +1692,8 @@ Namespace Welmera
 
                 If CObj(_stockCountClosingFOOD) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _stockCountClosingFOOD.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_stockCountClosingFOOD) Is Nothing) Then
                     _stockCountClosingFOOD = Value
-                    OnPropertyChanged("StockCountClosingFOOD")
                     _items = Nothing
+                    OnPropertyChanged("StockCountClosingFOOD")
                 End If
 
             End Set
@@ -1712,8 +1711,8 @@ Namespace Welmera
 
                 If CObj(_purchaseFOOD) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _purchaseFOOD.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_purchaseFOOD) Is Nothing) Then
                     _purchaseFOOD = Value
-                    OnPropertyChanged("PurchaseFOOD")
                     _items = Nothing
+                    OnPropertyChanged("PurchaseFOOD")
                 End If
 
             End Set
@@ -1731,8 +1730,8 @@ Namespace Welmera
 
                 If CObj(_transferInFOOD) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _transferInFOOD.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_transferInFOOD) Is Nothing) Then
                     _transferInFOOD = Value
-                    OnPropertyChanged("TransferInFOOD")
                     _items = Nothing
+                    OnPropertyChanged("TransferInFOOD")
                 End If
 
             End Set
@@ -1750,8 +1749,8 @@ Namespace Welmera
 
                 If CObj(_transferOutFOOD) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _transferOutFOOD.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_transferOutFOOD) Is Nothing) Then
                     _transferOutFOOD = Value
-                    OnPropertyChanged("TransferOutFOOD")
                     _items = Nothing
+                    OnPropertyChanged("TransferOutFOOD")
                 End If
 
             End Set
@@ -1769,8 +1768,8 @@ Namespace Welmera
 
                 If CObj(_wastageFOOD) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _wastageFOOD.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_wastageFOOD) Is Nothing) Then
                     _wastageFOOD = Value
-                    OnPropertyChanged("WastageFOOD")
                     _items = Nothing
+                    OnPropertyChanged("WastageFOOD")
                 End If
 
             End Set
@@ -1788,8 +1787,8 @@ Namespace Welmera
 
                 If CObj(_soldFOOD) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _soldFOOD.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_soldFOOD) Is Nothing) Then
                     _soldFOOD = Value
-                    OnPropertyChanged("SoldFOOD")
                     _items = Nothing
+                    OnPropertyChanged("SoldFOOD")
                 End If
 
             End Set
@@ -1807,8 +1806,8 @@ Namespace Welmera
 
                 If CObj(_stockCountOpeningPACKAGEDFOOD) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _stockCountOpeningPACKAGEDFOOD.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_stockCountOpeningPACKAGEDFOOD) Is Nothing) Then
                     _stockCountOpeningPACKAGEDFOOD = Value
-                    OnPropertyChanged("StockCountOpeningPACKAGEDFOOD")
                     _items = Nothing
+                    OnPropertyChanged("StockCountOpeningPACKAGEDFOOD")
                 End If
 
             End Set
@@ -1826,8 +1825,8 @@ Namespace Welmera
 
                 If CObj(_stockCountClosingPACKAGEDFOOD) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _stockCountClosingPACKAGEDFOOD.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_stockCountClosingPACKAGEDFOOD) Is Nothing) Then
                     _stockCountClosingPACKAGEDFOOD = Value
-                    OnPropertyChanged("StockCountClosingPACKAGEDFOOD")
                     _items = Nothing
+                    OnPropertyChanged("StockCountClosingPACKAGEDFOOD")
                 End If
 
             End Set
@@ -1845,8 +1844,8 @@ Namespace Welmera
 
                 If CObj(_purchasePACKAGEDFOOD) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _purchasePACKAGEDFOOD.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_purchasePACKAGEDFOOD) Is Nothing) Then
                     _purchasePACKAGEDFOOD = Value
-                    OnPropertyChanged("PurchasePACKAGEDFOOD")
                     _items = Nothing
+                    OnPropertyChanged("PurchasePACKAGEDFOOD")
                 End If
 
             End Set
@@ -1864,8 +1863,8 @@ Namespace Welmera
 
                 If CObj(_transferInPACKAGEDFOOD) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _transferInPACKAGEDFOOD.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_transferInPACKAGEDFOOD) Is Nothing) Then
                     _transferInPACKAGEDFOOD = Value
-                    OnPropertyChanged("TransferInPACKAGEDFOOD")
                     _items = Nothing
+                    OnPropertyChanged("TransferInPACKAGEDFOOD")
                 End If
 
             End Set
@@ -1883,8 +1882,8 @@ Namespace Welmera
 
                 If CObj(_transferOutPACKAGEDFOOD) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _transferOutPACKAGEDFOOD.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_transferOutPACKAGEDFOOD) Is Nothing) Then
                     _transferOutPACKAGEDFOOD = Value
-                    OnPropertyChanged("TransferOutPACKAGEDFOOD")
                     _items = Nothing
+                    OnPropertyChanged("TransferOutPACKAGEDFOOD")
                 End If
 
             End Set
@@ -1902,8 +1901,8 @@ Namespace Welmera
 
                 If CObj(_wastagePACKAGEDFOOD) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _wastagePACKAGEDFOOD.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_wastagePACKAGEDFOOD) Is Nothing) Then
                     _wastagePACKAGEDFOOD = Value
-                    OnPropertyChanged("WastagePACKAGEDFOOD")
                     _items = Nothing
+                    OnPropertyChanged("WastagePACKAGEDFOOD")
                 End If
 
             End Set
@@ -1921,8 +1920,8 @@ Namespace Welmera
 
                 If CObj(_soldPACKAGEDFOOD) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _soldPACKAGEDFOOD.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_soldPACKAGEDFOOD) Is Nothing) Then
                     _soldPACKAGEDFOOD = Value
-                    OnPropertyChanged("SoldPACKAGEDFOOD")
                     _items = Nothing
+                    OnPropertyChanged("SoldPACKAGEDFOOD")
                 End If
 
             End Set
@@ -1940,8 +1939,8 @@ Namespace Welmera
 
                 If CObj(_stockCountOpeningPAPERPACKAGING) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _stockCountOpeningPAPERPACKAGING.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_stockCountOpeningPAPERPACKAGING) Is Nothing) Then
                     _stockCountOpeningPAPERPACKAGING = Value
-                    OnPropertyChanged("StockCountOpeningPAPERPACKAGING")
                     _items = Nothing
+                    OnPropertyChanged("StockCountOpeningPAPERPACKAGING")
                 End If
 
             End Set
@@ -1959,8 +1958,8 @@ Namespace Welmera
 
                 If CObj(_stockCountClosingPAPERPACKAGING) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _stockCountClosingPAPERPACKAGING.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_stockCountClosingPAPERPACKAGING) Is Nothing) Then
                     _stockCountClosingPAPERPACKAGING = Value
-                    OnPropertyChanged("StockCountClosingPAPERPACKAGING")
                     _items = Nothing
+                    OnPropertyChanged("StockCountClosingPAPERPACKAGING")
                 End If
 
             End Set
@@ -1978,8 +1977,8 @@ Namespace Welmera
 
                 If CObj(_purchasePAPERPACKAGING) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _purchasePAPERPACKAGING.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_purchasePAPERPACKAGING) Is Nothing) Then
                     _purchasePAPERPACKAGING = Value
-                    OnPropertyChanged("PurchasePAPERPACKAGING")
                     _items = Nothing
+                    OnPropertyChanged("PurchasePAPERPACKAGING")
                 End If
 
             End Set
@@ -1997,8 +1996,8 @@ Namespace Welmera
 
                 If CObj(_transferInPAPERPACKAGING) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _transferInPAPERPACKAGING.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_transferInPAPERPACKAGING) Is Nothing) Then
                     _transferInPAPERPACKAGING = Value
-                    OnPropertyChanged("TransferInPAPERPACKAGING")
                     _items = Nothing
+                    OnPropertyChanged("TransferInPAPERPACKAGING")
                 End If
 
             End Set
@@ -2016,8 +2015,8 @@ Namespace Welmera
 
                 If CObj(_transferOutPAPERPACKAGING) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _transferOutPAPERPACKAGING.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_transferOutPAPERPACKAGING) Is Nothing) Then
                     _transferOutPAPERPACKAGING = Value
-                    OnPropertyChanged("TransferOutPAPERPACKAGING")
                     _items = Nothing
+                    OnPropertyChanged("TransferOutPAPERPACKAGING")
                 End If
 
             End Set
@@ -2035,8 +2034,8 @@ Namespace Welmera
 
                 If CObj(_wastagePAPERPACKAGING) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _wastagePAPERPACKAGING.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_wastagePAPERPACKAGING) Is Nothing) Then
                     _wastagePAPERPACKAGING = Value
-                    OnPropertyChanged("WastagePAPERPACKAGING")
                     _items = Nothing
+                    OnPropertyChanged("WastagePAPERPACKAGING")
                 End If
 
             End Set
@@ -2054,8 +2053,8 @@ Namespace Welmera
 
                 If CObj(_soldPAPERPACKAGING) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _soldPAPERPACKAGING.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_soldPAPERPACKAGING) Is Nothing) Then
                     _soldPAPERPACKAGING = Value
-                    OnPropertyChanged("SoldPAPERPACKAGING")
                     _items = Nothing
+                    OnPropertyChanged("SoldPAPERPACKAGING")
                 End If
 
             End Set
@@ -2073,8 +2072,8 @@ Namespace Welmera
 
                 If CObj(_stockCountOpeningROASTEDCOFFEE) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _stockCountOpeningROASTEDCOFFEE.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_stockCountOpeningROASTEDCOFFEE) Is Nothing) Then
                     _stockCountOpeningROASTEDCOFFEE = Value
-                    OnPropertyChanged("StockCountOpeningROASTEDCOFFEE")
                     _items = Nothing
+                    OnPropertyChanged("StockCountOpeningROASTEDCOFFEE")
                 End If
 
             End Set
@@ -2092,8 +2091,8 @@ Namespace Welmera
 
                 If CObj(_stockCountClosingROASTEDCOFFEE) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _stockCountClosingROASTEDCOFFEE.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_stockCountClosingROASTEDCOFFEE) Is Nothing) Then
                     _stockCountClosingROASTEDCOFFEE = Value
-                    OnPropertyChanged("StockCountClosingROASTEDCOFFEE")
                     _items = Nothing
+                    OnPropertyChanged("StockCountClosingROASTEDCOFFEE")
                 End If
 
             End Set
@@ -2111,8 +2110,8 @@ Namespace Welmera
 
                 If CObj(_purchaseROASTEDCOFFEE) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _purchaseROASTEDCOFFEE.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_purchaseROASTEDCOFFEE) Is Nothing) Then
                     _purchaseROASTEDCOFFEE = Value
-                    OnPropertyChanged("PurchaseROASTEDCOFFEE")
                     _items = Nothing
+                    OnPropertyChanged("PurchaseROASTEDCOFFEE")
                 End If
 
             End Set
@@ -2130,8 +2129,8 @@ Namespace Welmera
 
                 If CObj(_transferInROASTEDCOFFEE) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _transferInROASTEDCOFFEE.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_transferInROASTEDCOFFEE) Is Nothing) Then
                     _transferInROASTEDCOFFEE = Value
-                    OnPropertyChanged("TransferInROASTEDCOFFEE")
                     _items = Nothing
+                    OnPropertyChanged("TransferInROASTEDCOFFEE")
                 End If
 
             End Set
@@ -2149,8 +2148,8 @@ Namespace Welmera
 
                 If CObj(_transferOutROASTEDCOFFEE) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _transferOutROASTEDCOFFEE.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_transferOutROASTEDCOFFEE) Is Nothing) Then
                     _transferOutROASTEDCOFFEE = Value
-                    OnPropertyChanged("TransferOutROASTEDCOFFEE")
                     _items = Nothing
+                    OnPropertyChanged("TransferOutROASTEDCOFFEE")
                 End If
 
             End Set
@@ -2168,8 +2167,8 @@ Namespace Welmera
 
                 If CObj(_wastageROASTEDCOFFEE) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _wastageROASTEDCOFFEE.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_wastageROASTEDCOFFEE) Is Nothing) Then
                     _wastageROASTEDCOFFEE = Value
-                    OnPropertyChanged("WastageROASTEDCOFFEE")
                     _items = Nothing
+                    OnPropertyChanged("WastageROASTEDCOFFEE")
                 End If
 
             End Set
@@ -2187,8 +2186,8 @@ Namespace Welmera
 
                 If CObj(_soldROASTEDCOFFEE) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _soldROASTEDCOFFEE.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_soldROASTEDCOFFEE) Is Nothing) Then
                     _soldROASTEDCOFFEE = Value
-                    OnPropertyChanged("SoldROASTEDCOFFEE")
                     _items = Nothing
+                    OnPropertyChanged("SoldROASTEDCOFFEE")
                 End If
 
             End Set
@@ -2206,8 +2205,8 @@ Namespace Welmera
 
                 If CObj(_stockCountOpeningSERVEWARE) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _stockCountOpeningSERVEWARE.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_stockCountOpeningSERVEWARE) Is Nothing) Then
                     _stockCountOpeningSERVEWARE = Value
-                    OnPropertyChanged("StockCountOpeningSERVEWARE")
                     _items = Nothing
+                    OnPropertyChanged("StockCountOpeningSERVEWARE")
                 End If
 
             End Set
@@ -2225,8 +2224,8 @@ Namespace Welmera
 
                 If CObj(_stockCountClosingSERVEWARE) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _stockCountClosingSERVEWARE.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_stockCountClosingSERVEWARE) Is Nothing) Then
                     _stockCountClosingSERVEWARE = Value
-                    OnPropertyChanged("StockCountClosingSERVEWARE")
                     _items = Nothing
+                    OnPropertyChanged("StockCountClosingSERVEWARE")
                 End If
 
             End Set
@@ -2244,8 +2243,8 @@ Namespace Welmera
 
                 If CObj(_purchaseSERVEWARE) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _purchaseSERVEWARE.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_purchaseSERVEWARE) Is Nothing) Then
                     _purchaseSERVEWARE = Value
-                    OnPropertyChanged("PurchaseSERVEWARE")
                     _items = Nothing
+                    OnPropertyChanged("PurchaseSERVEWARE")
                 End If
 
             End Set
@@ -2263,8 +2262,8 @@ Namespace Welmera
 
                 If CObj(_transferInSERVEWARE) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _transferInSERVEWARE.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_transferInSERVEWARE) Is Nothing) Then
                     _transferInSERVEWARE = Value
-                    OnPropertyChanged("TransferInSERVEWARE")
                     _items = Nothing
+                    OnPropertyChanged("TransferInSERVEWARE")
                 End If
 
             End Set
@@ -2282,8 +2281,8 @@ Namespace Welmera
 
                 If CObj(_transferOutSERVEWARE) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _transferOutSERVEWARE.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_transferOutSERVEWARE) Is Nothing) Then
                     _transferOutSERVEWARE = Value
-                    OnPropertyChanged("TransferOutSERVEWARE")
                     _items = Nothing
+                    OnPropertyChanged("TransferOutSERVEWARE")
                 End If
 
             End Set
@@ -2301,8 +2300,8 @@ Namespace Welmera
 
                 If CObj(_wastageSERVEWARE) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _wastageSERVEWARE.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_wastageSERVEWARE) Is Nothing) Then
                     _wastageSERVEWARE = Value
-                    OnPropertyChanged("WastageSERVEWARE")
                     _items = Nothing
+                    OnPropertyChanged("WastageSERVEWARE")
                 End If
 
             End Set
@@ -2320,8 +2319,8 @@ Namespace Welmera
 
                 If CObj(_soldSERVEWARE) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _soldSERVEWARE.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_soldSERVEWARE) Is Nothing) Then
                     _soldSERVEWARE = Value
-                    OnPropertyChanged("SoldSERVEWARE")
                     _items = Nothing
+                    OnPropertyChanged("SoldSERVEWARE")
                 End If
 
             End Set
@@ -2339,8 +2338,8 @@ Namespace Welmera
 
                 If CObj(_stockCountOpeningSUPPLIES) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _stockCountOpeningSUPPLIES.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_stockCountOpeningSUPPLIES) Is Nothing) Then
                     _stockCountOpeningSUPPLIES = Value
-                    OnPropertyChanged("StockCountOpeningSUPPLIES")
                     _items = Nothing
+                    OnPropertyChanged("StockCountOpeningSUPPLIES")
                 End If
 
             End Set
@@ -2358,8 +2357,8 @@ Namespace Welmera
 
                 If CObj(_stockCountClosingSUPPLIES) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _stockCountClosingSUPPLIES.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_stockCountClosingSUPPLIES) Is Nothing) Then
                     _stockCountClosingSUPPLIES = Value
-                    OnPropertyChanged("StockCountClosingSUPPLIES")
                     _items = Nothing
+                    OnPropertyChanged("StockCountClosingSUPPLIES")
                 End If
 
             End Set
@@ -2377,8 +2376,8 @@ Namespace Welmera
 
                 If CObj(_purchaseSUPPLIES) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _purchaseSUPPLIES.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_purchaseSUPPLIES) Is Nothing) Then
                     _purchaseSUPPLIES = Value
-                    OnPropertyChanged("PurchaseSUPPLIES")
                     _items = Nothing
+                    OnPropertyChanged("PurchaseSUPPLIES")
                 End If
 
             End Set
@@ -2396,8 +2395,8 @@ Namespace Welmera
 
                 If CObj(_transferInSUPPLIES) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _transferInSUPPLIES.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_transferInSUPPLIES) Is Nothing) Then
                     _transferInSUPPLIES = Value
-                    OnPropertyChanged("TransferInSUPPLIES")
                     _items = Nothing
+                    OnPropertyChanged("TransferInSUPPLIES")
                 End If
 
             End Set
@@ -2415,8 +2414,8 @@ Namespace Welmera
 
                 If CObj(_transferOutSUPPLIES) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _transferOutSUPPLIES.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_transferOutSUPPLIES) Is Nothing) Then
                     _transferOutSUPPLIES = Value
-                    OnPropertyChanged("TransferOutSUPPLIES")
                     _items = Nothing
+                    OnPropertyChanged("TransferOutSUPPLIES")
                 End If
 
             End Set
@@ -2434,8 +2433,8 @@ Namespace Welmera
 
                 If CObj(_wastageSUPPLIES) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _wastageSUPPLIES.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_wastageSUPPLIES) Is Nothing) Then
                     _wastageSUPPLIES = Value
-                    OnPropertyChanged("WastageSUPPLIES")
                     _items = Nothing
+                    OnPropertyChanged("WastageSUPPLIES")
                 End If
 
             End Set
@@ -2453,8 +2452,8 @@ Namespace Welmera
 
                 If CObj(_soldSUPPLIES) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not _soldSUPPLIES.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(_soldSUPPLIES) Is Nothing) Then
                     _soldSUPPLIES = Value
-                    OnPropertyChanged("SoldSUPPLIES")
                     _items = Nothing
+                    OnPropertyChanged("SoldSUPPLIES")
                 End If
 
             End Set

@@ -177,16 +177,16 @@ Namespace Welmera
         ' counts as a change. Equals is ordinal, so "A" to "a" is a change.
         If Not ((Me._inventoryAccountCode Is Nothing) AndAlso (value Is Nothing)) Then
           If ((Me._inventoryAccountCode Is Nothing) OrElse (value Is Nothing)) OrElse (Not Me._inventoryAccountCode.Equals(value)) Then
-            ' The event fires before _items is cleared. A handler that reads Items during the
-            ' event can still get the old snapshot.
+            ' The event fires after _items is cleared. A handler that reads Items during the
+            ' event gets the new value.
             Me._inventoryAccountCode = value
+
+            ' Reset the property objects collection
+            Me._items = Nothing
 
             ' Notify OnPropertyChanged
 
             Me.OnPropertyChanged("InventoryAccountCode")
-
-            ' Reset the property objects collection
-            Me._items = Nothing
           End If
         End If
             End Set
@@ -202,12 +202,12 @@ Namespace Welmera
           If ((Me._inventoryAccountName Is Nothing) OrElse (value Is Nothing)) OrElse (Not Me._inventoryAccountName.Equals(value)) Then
             Me._inventoryAccountName = value
 
+            ' Reset the property objects collection
+            Me._items = Nothing
+
             ' Notify OnPropertyChanged
 
             Me.OnPropertyChanged("InventoryAccountName")
-
-            ' Reset the property objects collection
-            Me._items = Nothing
           End If
         End If
             End Set
@@ -223,12 +223,12 @@ Namespace Welmera
           If ((Me._inventoryTaxAccountCode Is Nothing) OrElse (value Is Nothing)) OrElse (Not Me._inventoryTaxAccountCode.Equals(value)) Then
             Me._inventoryTaxAccountCode = value
 
+            ' Reset the property objects collection
+            Me._items = Nothing
+
             ' Notify OnPropertyChanged
 
             Me.OnPropertyChanged("InventoryTaxAccountCode")
-
-            ' Reset the property objects collection
-            Me._items = Nothing
           End If
         End If
             End Set
@@ -244,12 +244,12 @@ Namespace Welmera
           If ((Me._inventoryTaxAccountName Is Nothing) OrElse (value Is Nothing)) OrElse (Not Me._inventoryTaxAccountName.Equals(value)) Then
             Me._inventoryTaxAccountName = value
 
+            ' Reset the property objects collection
+            Me._items = Nothing
+
             ' Notify OnPropertyChanged
 
             Me.OnPropertyChanged("InventoryTaxAccountName")
-
-            ' Reset the property objects collection
-            Me._items = Nothing
           End If
         End If
             End Set
@@ -267,12 +267,12 @@ Namespace Welmera
           If ((CObj(Me._vendorID) Is Nothing) OrElse (CObj(value) Is Nothing)) OrElse (Not Me._vendorID.Equals(value)) Then
             Me._vendorID = value
 
+            ' Reset the property objects collection
+            Me._items = Nothing
+
             ' Notify OnPropertyChanged
 
             Me.OnPropertyChanged("VendorID")
-
-            ' Reset the property objects collection
-            Me._items = Nothing
           End If
         End If
             End Set
@@ -288,12 +288,12 @@ Namespace Welmera
           If ((CObj(Me._subGroupId) Is Nothing) OrElse (CObj(value) Is Nothing)) OrElse (Not Me._subGroupId.Equals(value)) Then
             Me._subGroupId = value
 
+            ' Reset the property objects collection
+            Me._items = Nothing
+
             ' Notify OnPropertyChanged
 
             Me.OnPropertyChanged("SubGroupId")
-
-            ' Reset the property objects collection
-            Me._items = Nothing
           End If
         End If
             End Set
@@ -311,12 +311,12 @@ Namespace Welmera
           If ((CObj(Me._amount) Is Nothing) OrElse (CObj(value) Is Nothing)) OrElse (Not Me._amount.Equals(value)) Then
             Me._amount = value
 
+            ' Reset the property objects collection
+            Me._items = Nothing
+
             ' Notify OnPropertyChanged
 
             Me.OnPropertyChanged("Amount")
-
-            ' Reset the property objects collection
-            Me._items = Nothing
           End If
         End If
             End Set
@@ -332,12 +332,12 @@ Namespace Welmera
           If ((CObj(Me._taxAmount) Is Nothing) OrElse (CObj(value) Is Nothing)) OrElse (Not Me._taxAmount.Equals(value)) Then
             Me._taxAmount = value
 
+            ' Reset the property objects collection
+            Me._items = Nothing
+
             ' Notify OnPropertyChanged
 
             Me.OnPropertyChanged("TaxAmount")
-
-            ' Reset the property objects collection
-            Me._items = Nothing
           End If
         End If
             End Set
@@ -353,12 +353,12 @@ Namespace Welmera
           If ((CObj(Me._netAmount) Is Nothing) OrElse (CObj(value) Is Nothing)) OrElse (Not Me._netAmount.Equals(value)) Then
             Me._netAmount = value
 
+            ' Reset the property objects collection
+            Me._items = Nothing
+
             ' Notify OnPropertyChanged
 
             Me.OnPropertyChanged("NetAmount")
-
-            ' Reset the property objects collection
-            Me._items = Nothing
           End If
         End If
             End Set
@@ -376,12 +376,12 @@ Namespace Welmera
           If ((Me._storeCode Is Nothing) OrElse (value Is Nothing)) OrElse (Not Me._storeCode.Equals(value)) Then
             Me._storeCode = value
 
+            ' Reset the property objects collection
+            Me._items = Nothing
+
             ' Notify OnPropertyChanged
 
             Me.OnPropertyChanged("StoreCode")
-
-            ' Reset the property objects collection
-            Me._items = Nothing
           End If
         End If
             End Set
@@ -398,12 +398,12 @@ Namespace Welmera
           If ((CObj(Me._sortOrder) Is Nothing) OrElse (CObj(value) Is Nothing)) OrElse (Not Me._sortOrder.Equals(value)) Then
             Me._sortOrder = value
 
+            ' Reset the property objects collection
+            Me._items = Nothing
+
             ' Notify OnPropertyChanged
 
             Me.OnPropertyChanged("SortOrder")
-
-            ' Reset the property objects collection
-            Me._items = Nothing
           End If
         End If
             End Set
@@ -419,12 +419,12 @@ Namespace Welmera
           If ((CObj(Me._recordType) Is Nothing) OrElse (CObj(value) Is Nothing)) OrElse (Not Me._recordType.Equals(value)) Then
             Me._recordType = value
 
+            ' Reset the property objects collection
+            Me._items = Nothing
+
             ' Notify OnPropertyChanged
 
             Me.OnPropertyChanged("RecordType")
-
-            ' Reset the property objects collection
-            Me._items = Nothing
           End If
         End If
             End Set
@@ -440,12 +440,12 @@ Namespace Welmera
           If ((Me._globalStoreNumber Is Nothing) OrElse (value Is Nothing)) OrElse (Not Me._globalStoreNumber.Equals(value)) Then
             Me._globalStoreNumber = value
 
+            ' Reset the property objects collection
+            Me._items = Nothing
+
             ' Notify OnPropertyChanged
 
             Me.OnPropertyChanged("GlobalStoreNumber")
-
-            ' Reset the property objects collection
-            Me._items = Nothing
           End If
         End If
             End Set

@@ -108,16 +108,16 @@ Namespace Welmera
         ' counts as a change. Equals is ordinal, so "A" to "a" is a change.
         If Not ((Me._storeRegistered Is Nothing) AndAlso (value Is Nothing)) Then
           If ((Me._storeRegistered Is Nothing) OrElse (value Is Nothing)) OrElse (Not Me._storeRegistered.Equals(value)) Then
-            ' The event fires before _items is cleared. A handler that reads Items during the
-            ' event can still get the old snapshot.
+            ' The event fires after _items is cleared. A handler that reads Items during the
+            ' event gets the new value.
             Me._storeRegistered = value
+
+            ' Reset the property objects collection
+            Me._items = Nothing
 
             ' Notify OnPropertyChanged
 
             Me.OnPropertyChanged("StoreRegistered")
-
-            ' Reset the property objects collection
-            Me._items = Nothing
           End If
         End If
             End Set
@@ -133,12 +133,12 @@ Namespace Welmera
           If ((Me._reward Is Nothing) OrElse (value Is Nothing)) OrElse (Not Me._reward.Equals(value)) Then
             Me._reward = value
 
+            ' Reset the property objects collection
+            Me._items = Nothing
+
             ' Notify OnPropertyChanged
 
             Me.OnPropertyChanged("Reward")
-
-            ' Reset the property objects collection
-            Me._items = Nothing
           End If
         End If
             End Set
@@ -154,12 +154,12 @@ Namespace Welmera
           If ((Me._storeRedeemed Is Nothing) OrElse (value Is Nothing)) OrElse (Not Me._storeRedeemed.Equals(value)) Then
             Me._storeRedeemed = value
 
+            ' Reset the property objects collection
+            Me._items = Nothing
+
             ' Notify OnPropertyChanged
 
             Me.OnPropertyChanged("StoreRedeemed")
-
-            ' Reset the property objects collection
-            Me._items = Nothing
           End If
         End If
             End Set
@@ -177,12 +177,12 @@ Namespace Welmera
           If ((CObj(Me._redeems) Is Nothing) OrElse (CObj(value) Is Nothing)) OrElse (Not Me._redeems.Equals(value)) Then
             Me._redeems = value
 
+            ' Reset the property objects collection
+            Me._items = Nothing
+
             ' Notify OnPropertyChanged
 
             Me.OnPropertyChanged("Redeems")
-
-            ' Reset the property objects collection
-            Me._items = Nothing
           End If
         End If
             End Set

@@ -73,11 +73,11 @@ Public Class OracleLedgerExport
             ' but a different Kind is neither stored nor reported.
             If CObj(_mdExtractDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _mdExtractDate.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_mdExtractDate) IsNot Nothing) Then
                 _mdExtractDate = value
-                OnPropertyChanged("MdExtractDate")
                 ' Clears the cached Items dictionary so the next read rebuilds it with the new
                 ' value. Any setter added later needs this line as well, or Items keeps returning
                 ' the old values.
                 _items = Nothing
+                OnPropertyChanged("MdExtractDate")
             End If
         End Set
     End Property
@@ -89,8 +89,8 @@ Public Class OracleLedgerExport
         Set(ByVal value As Long)
             If CObj(_mdGroupCount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _mdGroupCount.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_mdGroupCount) IsNot Nothing) Then
                 _mdGroupCount = value
-                OnPropertyChanged("MdGroupCount")
                 _items = Nothing
+                OnPropertyChanged("MdGroupCount")
             End If
         End Set
     End Property
@@ -105,8 +105,8 @@ Public Class OracleLedgerExport
             ' is ordinal and case-sensitive, so "abc" to "ABC" counts as a change.
             If _mdGroupID Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _mdGroupID.Equals(value) OrElse value Is Nothing AndAlso _mdGroupID IsNot Nothing) Then
                 _mdGroupID = value
-                OnPropertyChanged("MdGroupID")
                 _items = Nothing
+                OnPropertyChanged("MdGroupID")
             End If
         End Set
     End Property
@@ -118,8 +118,8 @@ Public Class OracleLedgerExport
         Set(ByVal value As Integer)
             If CObj(_mdExtractId) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _mdExtractId.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_mdExtractId) IsNot Nothing) Then
                 _mdExtractId = value
-                OnPropertyChanged("MdExtractId")
                 _items = Nothing
+                OnPropertyChanged("MdExtractId")
             End If
         End Set
     End Property
@@ -131,8 +131,8 @@ Public Class OracleLedgerExport
         Set(ByVal value As String)
             If _accountNum Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _accountNum.Equals(value) OrElse value Is Nothing AndAlso _accountNum IsNot Nothing) Then
                 _accountNum = value
-                OnPropertyChanged("AccountNum")
                 _items = Nothing
+                OnPropertyChanged("AccountNum")
             End If
         End Set
     End Property
@@ -144,8 +144,8 @@ Public Class OracleLedgerExport
         Set(ByVal value As String)
             If _batchId Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _batchId.Equals(value) OrElse value Is Nothing AndAlso _batchId IsNot Nothing) Then
                 _batchId = value
-                OnPropertyChanged("BatchId")
                 _items = Nothing
+                OnPropertyChanged("BatchId")
             End If
         End Set
     End Property
@@ -157,8 +157,8 @@ Public Class OracleLedgerExport
         Set(ByVal value As String)
             If _category Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _category.Equals(value) OrElse value Is Nothing AndAlso _category IsNot Nothing) Then
                 _category = value
-                OnPropertyChanged("Category")
                 _items = Nothing
+                OnPropertyChanged("Category")
             End If
         End Set
     End Property
@@ -172,8 +172,8 @@ Public Class OracleLedgerExport
             ' change. The CObj checks on this value type are never Nothing.
             If CObj(_creditAmt) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _creditAmt.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_creditAmt) IsNot Nothing) Then
                 _creditAmt = value
-                OnPropertyChanged("CreditAmt")
                 _items = Nothing
+                OnPropertyChanged("CreditAmt")
             End If
         End Set
     End Property
@@ -185,8 +185,8 @@ Public Class OracleLedgerExport
         Set(ByVal value As String)
             If _currencyCode Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _currencyCode.Equals(value) OrElse value Is Nothing AndAlso _currencyCode IsNot Nothing) Then
                 _currencyCode = value
-                OnPropertyChanged("CurrencyCode")
                 _items = Nothing
+                OnPropertyChanged("CurrencyCode")
             End If
         End Set
     End Property
@@ -199,8 +199,8 @@ Public Class OracleLedgerExport
             ' As with CreditAmt, a value equal in amount but with a different scale is not stored.
             If CObj(_debitAmt) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _debitAmt.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_debitAmt) IsNot Nothing) Then
                 _debitAmt = value
-                OnPropertyChanged("DebitAmt")
                 _items = Nothing
+                OnPropertyChanged("DebitAmt")
             End If
         End Set
     End Property
@@ -214,8 +214,8 @@ Public Class OracleLedgerExport
             ' value as it was.
             If CObj(_entryDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _entryDate.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_entryDate) IsNot Nothing) Then
                 _entryDate = value
-                OnPropertyChanged("EntryDate")
                 _items = Nothing
+                OnPropertyChanged("EntryDate")
             End If
         End Set
     End Property
@@ -227,8 +227,8 @@ Public Class OracleLedgerExport
         Set(ByVal value As String)
             If _entryDescr Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _entryDescr.Equals(value) OrElse value Is Nothing AndAlso _entryDescr IsNot Nothing) Then
                 _entryDescr = value
-                OnPropertyChanged("EntryDescr")
                 _items = Nothing
+                OnPropertyChanged("EntryDescr")
             End If
         End Set
     End Property
@@ -240,8 +240,8 @@ Public Class OracleLedgerExport
         Set(ByVal value As String)
             If _entryLineDescr Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _entryLineDescr.Equals(value) OrElse value Is Nothing AndAlso _entryLineDescr IsNot Nothing) Then
                 _entryLineDescr = value
-                OnPropertyChanged("EntryLineDescr")
                 _items = Nothing
+                OnPropertyChanged("EntryLineDescr")
             End If
         End Set
     End Property
@@ -253,8 +253,8 @@ Public Class OracleLedgerExport
         Set(ByVal value As String)
             If _fiscalPeriod Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _fiscalPeriod.Equals(value) OrElse value Is Nothing AndAlso _fiscalPeriod IsNot Nothing) Then
                 _fiscalPeriod = value
-                OnPropertyChanged("FiscalPeriod")
                 _items = Nothing
+                OnPropertyChanged("FiscalPeriod")
             End If
         End Set
     End Property
@@ -266,8 +266,8 @@ Public Class OracleLedgerExport
         Set(ByVal value As String)
             If _fiscalYear Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _fiscalYear.Equals(value) OrElse value Is Nothing AndAlso _fiscalYear IsNot Nothing) Then
                 _fiscalYear = value
-                OnPropertyChanged("FiscalYear")
                 _items = Nothing
+                OnPropertyChanged("FiscalYear")
             End If
         End Set
     End Property
@@ -279,8 +279,8 @@ Public Class OracleLedgerExport
         Set(ByVal value As String)
             If _future Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _future.Equals(value) OrElse value Is Nothing AndAlso _future IsNot Nothing) Then
                 _future = value
-                OnPropertyChanged("Future")
                 _items = Nothing
+                OnPropertyChanged("Future")
             End If
         End Set
     End Property
@@ -292,8 +292,8 @@ Public Class OracleLedgerExport
         Set(ByVal value As String)
             If _globalRegionCode Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _globalRegionCode.Equals(value) OrElse value Is Nothing AndAlso _globalRegionCode IsNot Nothing) Then
                 _globalRegionCode = value
-                OnPropertyChanged("GlobalRegionCode")
                 _items = Nothing
+                OnPropertyChanged("GlobalRegionCode")
             End If
         End Set
     End Property
@@ -305,8 +305,8 @@ Public Class OracleLedgerExport
         Set(ByVal value As String)
             If _interCompany Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _interCompany.Equals(value) OrElse value Is Nothing AndAlso _interCompany IsNot Nothing) Then
                 _interCompany = value
-                OnPropertyChanged("InterCompany")
                 _items = Nothing
+                OnPropertyChanged("InterCompany")
             End If
         End Set
     End Property
@@ -318,8 +318,8 @@ Public Class OracleLedgerExport
         Set(ByVal value As String)
             If _legalEntityNum Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _legalEntityNum.Equals(value) OrElse value Is Nothing AndAlso _legalEntityNum IsNot Nothing) Then
                 _legalEntityNum = value
-                OnPropertyChanged("LegalEntityNum")
                 _items = Nothing
+                OnPropertyChanged("LegalEntityNum")
             End If
         End Set
     End Property
@@ -331,8 +331,8 @@ Public Class OracleLedgerExport
         Set(ByVal value As String)
             If _responsibilityCenter Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _responsibilityCenter.Equals(value) OrElse value Is Nothing AndAlso _responsibilityCenter IsNot Nothing) Then
                 _responsibilityCenter = value
-                OnPropertyChanged("ResponsibilityCenter")
                 _items = Nothing
+                OnPropertyChanged("ResponsibilityCenter")
             End If
         End Set
     End Property
@@ -346,8 +346,8 @@ Public Class OracleLedgerExport
             ' record raises nothing, because the field already starts False.
             If CObj(_autoBalance) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _autoBalance.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_autoBalance) IsNot Nothing) Then
                 _autoBalance = value
-                OnPropertyChanged("AutoBalance")
                 _items = Nothing
+                OnPropertyChanged("AutoBalance")
             End If
         End Set
     End Property

@@ -12,7 +12,7 @@ Namespace Welmera
 
 ''' <summary>
 ''' Record for one line of a goods receipt against a supplier order. Each property setter calls
-''' OnPropertyChanged only when the value really changes, then drops the Items cache. The
+''' OnPropertyChanged only when the value really changes, after dropping the Items cache. The
 ''' constructors write the fields directly, so building a record raises no events. The data
 ''' constructors fall back to Int32.MinValue, Decimal.MinValue and MxConstants.DATETIME_NULL, the
 ''' same markers Empty uses.
@@ -86,14 +86,13 @@ Public Class PreReceiveDetailItem
             If _fiscalPeriod Is Nothing AndAlso Not value Is Nothing OrElse _
                 (Not value Is Nothing AndAlso Not _fiscalPeriod.Equals(value) OrElse value Is Nothing AndAlso Not _fiscalPeriod Is Nothing) Then
                 _fiscalPeriod = value
-                ' The event is raised before _items is cleared. A handler that reads Items during
-                ' the notification therefore gets the dictionary built before this change, if one
-                ' had been built.
-                OnPropertyChanged("FiscalPeriod")
+                ' The event is raised after _items is cleared. A handler that reads Items during
+                ' the notification therefore gets the new value.
                 ' Clearing the cache makes the next read of Items rebuild it from the fields. A
                 ' setter that skipped this step would leave Items showing the old value for that
                 ' property.
                 _items = Nothing
+                OnPropertyChanged("FiscalPeriod")
             End If
         End Set
     End Property
@@ -110,8 +109,8 @@ Public Class PreReceiveDetailItem
             If DirectCast(_entityId, Object) Is Nothing AndAlso Not DirectCast(value, Object) Is Nothing OrElse _
                 (Not DirectCast(value, Object) Is Nothing AndAlso Not _entityId.Equals(value) OrElse DirectCast(value, Object) Is Nothing AndAlso Not DirectCast(_entityId, Object) Is Nothing) Then
                 _entityId = value
-                OnPropertyChanged("EntityId")
                 _items = Nothing
+                OnPropertyChanged("EntityId")
             End If
         End Set
     End Property
@@ -124,8 +123,8 @@ Public Class PreReceiveDetailItem
             If _storeNumber Is Nothing AndAlso Not value Is Nothing OrElse _
                 (Not value Is Nothing AndAlso Not _storeNumber.Equals(value) OrElse value Is Nothing AndAlso Not _storeNumber Is Nothing) Then
                 _storeNumber = value
-                OnPropertyChanged("StoreNumber")
                 _items = Nothing
+                OnPropertyChanged("StoreNumber")
             End If
         End Set
     End Property
@@ -138,8 +137,8 @@ Public Class PreReceiveDetailItem
             If _globalStoreNumber Is Nothing AndAlso Not value Is Nothing OrElse _
                 (Not value Is Nothing AndAlso Not _globalStoreNumber.Equals(value) OrElse value Is Nothing AndAlso Not _globalStoreNumber Is Nothing) Then
                 _globalStoreNumber = value
-                OnPropertyChanged("GlobalStoreNumber")
                 _items = Nothing
+                OnPropertyChanged("GlobalStoreNumber")
             End If
         End Set
     End Property
@@ -152,8 +151,8 @@ Public Class PreReceiveDetailItem
             If _vendorAccountName Is Nothing AndAlso Not value Is Nothing OrElse _
                 (Not value Is Nothing AndAlso Not _vendorAccountName.Equals(value) OrElse value Is Nothing AndAlso Not _vendorAccountName Is Nothing) Then
                 _vendorAccountName = value
-                OnPropertyChanged("VendorAccountName")
                 _items = Nothing
+                OnPropertyChanged("VendorAccountName")
             End If
         End Set
     End Property
@@ -166,8 +165,8 @@ Public Class PreReceiveDetailItem
             If _vendorAccountCode Is Nothing AndAlso Not value Is Nothing OrElse _
                 (Not value Is Nothing AndAlso Not _vendorAccountCode.Equals(value) OrElse value Is Nothing AndAlso Not _vendorAccountCode Is Nothing) Then
                 _vendorAccountCode = value
-                OnPropertyChanged("VendorAccountCode")
                 _items = Nothing
+                OnPropertyChanged("VendorAccountCode")
             End If
         End Set
     End Property
@@ -183,8 +182,8 @@ Public Class PreReceiveDetailItem
             If DirectCast(_shippedAmt, Object) Is Nothing AndAlso Not DirectCast(value, Object) Is Nothing OrElse _
                 (Not DirectCast(value, Object) Is Nothing AndAlso Not _shippedAmt.Equals(value) OrElse DirectCast(value, Object) Is Nothing AndAlso Not DirectCast(_shippedAmt, Object) Is Nothing) Then
                 _shippedAmt = value
-                OnPropertyChanged("ShippedAmt")
                 _items = Nothing
+                OnPropertyChanged("ShippedAmt")
             End If
         End Set
     End Property
@@ -197,8 +196,8 @@ Public Class PreReceiveDetailItem
             If DirectCast(_shippedQty, Object) Is Nothing AndAlso Not DirectCast(value, Object) Is Nothing OrElse _
                 (Not DirectCast(value, Object) Is Nothing AndAlso Not _shippedQty.Equals(value) OrElse DirectCast(value, Object) Is Nothing AndAlso Not DirectCast(_shippedQty, Object) Is Nothing) Then
                 _shippedQty = value
-                OnPropertyChanged("ShippedQty")
                 _items = Nothing
+                OnPropertyChanged("ShippedQty")
             End If
         End Set
     End Property
@@ -211,8 +210,8 @@ Public Class PreReceiveDetailItem
             If DirectCast(_vendorID, Object) Is Nothing AndAlso Not DirectCast(value, Object) Is Nothing OrElse _
                 (Not DirectCast(value, Object) Is Nothing AndAlso Not _vendorID.Equals(value) OrElse DirectCast(value, Object) Is Nothing AndAlso Not DirectCast(_vendorID, Object) Is Nothing) Then
                 _vendorID = value
-                OnPropertyChanged("VendorID")
                 _items = Nothing
+                OnPropertyChanged("VendorID")
             End If
         End Set
     End Property
@@ -225,8 +224,8 @@ Public Class PreReceiveDetailItem
             If _vendorName Is Nothing AndAlso Not value Is Nothing OrElse _
                 (Not value Is Nothing AndAlso Not _vendorName.Equals(value) OrElse value Is Nothing AndAlso Not _vendorName Is Nothing) Then
                 _vendorName = value
-                OnPropertyChanged("VendorName")
                 _items = Nothing
+                OnPropertyChanged("VendorName")
             End If
         End Set
     End Property
@@ -239,8 +238,8 @@ Public Class PreReceiveDetailItem
             If _orderNumber Is Nothing AndAlso Not value Is Nothing OrElse _
                 (Not value Is Nothing AndAlso Not _orderNumber.Equals(value) OrElse value Is Nothing AndAlso Not _orderNumber Is Nothing) Then
                 _orderNumber = value
-                OnPropertyChanged("OrderNumber")
                 _items = Nothing
+                OnPropertyChanged("OrderNumber")
             End If
         End Set
     End Property
@@ -253,8 +252,8 @@ Public Class PreReceiveDetailItem
             If _shipmentNumber Is Nothing AndAlso Not value Is Nothing OrElse _
                 (Not value Is Nothing AndAlso Not _shipmentNumber.Equals(value) OrElse value Is Nothing AndAlso Not _shipmentNumber Is Nothing) Then
                 _shipmentNumber = value
-                OnPropertyChanged("ShipmentNumber")
                 _items = Nothing
+                OnPropertyChanged("ShipmentNumber")
             End If
         End Set
     End Property
@@ -267,8 +266,8 @@ Public Class PreReceiveDetailItem
             If _city Is Nothing AndAlso Not value Is Nothing OrElse _
                 (Not value Is Nothing AndAlso Not _city.Equals(value) OrElse value Is Nothing AndAlso Not _city Is Nothing) Then
                 _city = value
-                OnPropertyChanged("City")
                 _items = Nothing
+                OnPropertyChanged("City")
             End If
         End Set
     End Property
@@ -281,8 +280,8 @@ Public Class PreReceiveDetailItem
             If _ownership Is Nothing AndAlso Not value Is Nothing OrElse _
                 (Not value Is Nothing AndAlso Not _ownership.Equals(value) OrElse value Is Nothing AndAlso Not _ownership Is Nothing) Then
                 _ownership = value
-                OnPropertyChanged("Ownership")
                 _items = Nothing
+                OnPropertyChanged("Ownership")
             End If
         End Set
     End Property
@@ -295,8 +294,8 @@ Public Class PreReceiveDetailItem
             If _storeCode Is Nothing AndAlso Not value Is Nothing OrElse _
                 (Not value Is Nothing AndAlso Not _storeCode.Equals(value) OrElse value Is Nothing AndAlso Not _storeCode Is Nothing) Then
                 _storeCode = value
-                OnPropertyChanged("StoreCode")
                 _items = Nothing
+                OnPropertyChanged("StoreCode")
             End If
         End Set
     End Property
@@ -312,8 +311,8 @@ Public Class PreReceiveDetailItem
             If DirectCast(_orderDate, Object) Is Nothing AndAlso Not DirectCast(value, Object) Is Nothing OrElse _
                 (Not DirectCast(value, Object) Is Nothing AndAlso Not _orderDate.Equals(value) OrElse DirectCast(value, Object) Is Nothing AndAlso Not DirectCast(_orderDate, Object) Is Nothing) Then
                 _orderDate = value
-                OnPropertyChanged("OrderDate")
                 _items = Nothing
+                OnPropertyChanged("OrderDate")
             End If
         End Set
     End Property
@@ -326,8 +325,8 @@ Public Class PreReceiveDetailItem
             If DirectCast(_shippedDate, Object) Is Nothing AndAlso Not DirectCast(value, Object) Is Nothing OrElse _
                 (Not DirectCast(value, Object) Is Nothing AndAlso Not _shippedDate.Equals(value) OrElse DirectCast(value, Object) Is Nothing AndAlso Not DirectCast(_shippedDate, Object) Is Nothing) Then
                 _shippedDate = value
-                OnPropertyChanged("ShippedDate")
                 _items = Nothing
+                OnPropertyChanged("ShippedDate")
             End If
         End Set
     End Property
@@ -340,8 +339,8 @@ Public Class PreReceiveDetailItem
             If DirectCast(_receivedDateTime, Object) Is Nothing AndAlso Not DirectCast(value, Object) Is Nothing OrElse _
                 (Not DirectCast(value, Object) Is Nothing AndAlso Not _receivedDateTime.Equals(value) OrElse DirectCast(value, Object) Is Nothing AndAlso Not DirectCast(_receivedDateTime, Object) Is Nothing) Then
                 _receivedDateTime = value
-                OnPropertyChanged("ReceivedDateTime")
                 _items = Nothing
+                OnPropertyChanged("ReceivedDateTime")
             End If
         End Set
     End Property
@@ -354,8 +353,8 @@ Public Class PreReceiveDetailItem
             If _orderStatus Is Nothing AndAlso Not value Is Nothing OrElse _
                 (Not value Is Nothing AndAlso Not _orderStatus.Equals(value) OrElse value Is Nothing AndAlso Not _orderStatus Is Nothing) Then
                 _orderStatus = value
-                OnPropertyChanged("OrderStatus")
                 _items = Nothing
+                OnPropertyChanged("OrderStatus")
             End If
         End Set
     End Property
@@ -368,8 +367,8 @@ Public Class PreReceiveDetailItem
             If _itemCode Is Nothing AndAlso Not value Is Nothing OrElse _
                 (Not value Is Nothing AndAlso Not _itemCode.Equals(value) OrElse value Is Nothing AndAlso Not _itemCode Is Nothing) Then
                 _itemCode = value
-                OnPropertyChanged("ItemCode")
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -382,8 +381,8 @@ Public Class PreReceiveDetailItem
             If DirectCast(_orderQty, Object) Is Nothing AndAlso Not DirectCast(value, Object) Is Nothing OrElse _
                 (Not DirectCast(value, Object) Is Nothing AndAlso Not _orderQty.Equals(value) OrElse DirectCast(value, Object) Is Nothing AndAlso Not DirectCast(_orderQty, Object) Is Nothing) Then
                 _orderQty = value
-                OnPropertyChanged("OrderQty")
                 _items = Nothing
+                OnPropertyChanged("OrderQty")
             End If
         End Set
     End Property
@@ -396,8 +395,8 @@ Public Class PreReceiveDetailItem
             If DirectCast(_receivedQty, Object) Is Nothing AndAlso Not DirectCast(value, Object) Is Nothing OrElse _
                 (Not DirectCast(value, Object) Is Nothing AndAlso Not _receivedQty.Equals(value) OrElse DirectCast(value, Object) Is Nothing AndAlso Not DirectCast(_receivedQty, Object) Is Nothing) Then
                 _receivedQty = value
-                OnPropertyChanged("ReceivedQty")
                 _items = Nothing
+                OnPropertyChanged("ReceivedQty")
             End If
         End Set
     End Property
@@ -410,8 +409,8 @@ Public Class PreReceiveDetailItem
             If DirectCast(_receivedAmt, Object) Is Nothing AndAlso Not DirectCast(value, Object) Is Nothing OrElse _
                 (Not DirectCast(value, Object) Is Nothing AndAlso Not _receivedAmt.Equals(value) OrElse DirectCast(value, Object) Is Nothing AndAlso Not DirectCast(_receivedAmt, Object) Is Nothing) Then
                 _receivedAmt = value
-                OnPropertyChanged("ReceivedAmt")
                 _items = Nothing
+                OnPropertyChanged("ReceivedAmt")
             End If
         End Set
     End Property
@@ -424,8 +423,8 @@ Public Class PreReceiveDetailItem
             If DirectCast(_unitPrice, Object) Is Nothing AndAlso Not DirectCast(value, Object) Is Nothing OrElse _
                 (Not DirectCast(value, Object) Is Nothing AndAlso Not _unitPrice.Equals(value) OrElse DirectCast(value, Object) Is Nothing AndAlso Not DirectCast(_unitPrice, Object) Is Nothing) Then
                 _unitPrice = value
-                OnPropertyChanged("UnitPrice")
                 _items = Nothing
+                OnPropertyChanged("UnitPrice")
             End If
         End Set
     End Property
@@ -438,8 +437,8 @@ Public Class PreReceiveDetailItem
             If _description Is Nothing AndAlso Not value Is Nothing OrElse _
                 (Not value Is Nothing AndAlso Not _description.Equals(value) OrElse value Is Nothing AndAlso Not _description Is Nothing) Then
                 _description = value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -452,8 +451,8 @@ Public Class PreReceiveDetailItem
             If DirectCast(_subGroupID, Object) Is Nothing AndAlso Not DirectCast(value, Object) Is Nothing OrElse _
                 (Not DirectCast(value, Object) Is Nothing AndAlso Not _subGroupID.Equals(value) OrElse DirectCast(value, Object) Is Nothing AndAlso Not DirectCast(_subGroupID, Object) Is Nothing) Then
                 _subGroupID = value
-                OnPropertyChanged("SubGroupID")
                 _items = Nothing
+                OnPropertyChanged("SubGroupID")
             End If
         End Set
     End Property
@@ -466,8 +465,8 @@ Public Class PreReceiveDetailItem
             If DirectCast(_recShipDiffAmt, Object) Is Nothing AndAlso Not DirectCast(value, Object) Is Nothing OrElse _
                 (Not DirectCast(value, Object) Is Nothing AndAlso Not _recShipDiffAmt.Equals(value) OrElse DirectCast(value, Object) Is Nothing AndAlso Not DirectCast(_recShipDiffAmt, Object) Is Nothing) Then
                 _recShipDiffAmt = value
-                OnPropertyChanged("RecShipDiffAmt")
                 _items = Nothing
+                OnPropertyChanged("RecShipDiffAmt")
             End If
         End Set
     End Property
@@ -480,8 +479,8 @@ Public Class PreReceiveDetailItem
             If _subGroupAccountCode Is Nothing AndAlso Not value Is Nothing OrElse _
                 (Not value Is Nothing AndAlso Not _subGroupAccountCode.Equals(value) OrElse value Is Nothing AndAlso Not _subGroupAccountCode Is Nothing) Then
                 _subGroupAccountCode = value
-                OnPropertyChanged("SubGroupAccountCode")
                 _items = Nothing
+                OnPropertyChanged("SubGroupAccountCode")
             End If
         End Set
     End Property
@@ -494,8 +493,8 @@ Public Class PreReceiveDetailItem
             If DirectCast(_vATFlag, Object) Is Nothing AndAlso Not DirectCast(value, Object) Is Nothing OrElse _
                 (Not DirectCast(value, Object) Is Nothing AndAlso Not _vATFlag.Equals(value) OrElse DirectCast(value, Object) Is Nothing AndAlso Not DirectCast(_vATFlag, Object) Is Nothing) Then
                 _vATFlag = value
-                OnPropertyChanged("VATFlag")
                 _items = Nothing
+                OnPropertyChanged("VATFlag")
             End If
         End Set
     End Property
@@ -508,8 +507,8 @@ Public Class PreReceiveDetailItem
             If DirectCast(_vATUnitPrice, Object) Is Nothing AndAlso Not DirectCast(value, Object) Is Nothing OrElse _
                 (Not DirectCast(value, Object) Is Nothing AndAlso Not _vATUnitPrice.Equals(value) OrElse DirectCast(value, Object) Is Nothing AndAlso Not DirectCast(_vATUnitPrice, Object) Is Nothing) Then
                 _vATUnitPrice = value
-                OnPropertyChanged("VATUnitPrice")
                 _items = Nothing
+                OnPropertyChanged("VATUnitPrice")
             End If
         End Set
     End Property
@@ -522,8 +521,8 @@ Public Class PreReceiveDetailItem
             If DirectCast(_billingVendorID, Object) Is Nothing AndAlso Not DirectCast(value, Object) Is Nothing OrElse _
                 (Not DirectCast(value, Object) Is Nothing AndAlso Not _billingVendorID.Equals(value) OrElse DirectCast(value, Object) Is Nothing AndAlso Not DirectCast(_billingVendorID, Object) Is Nothing) Then
                 _billingVendorID = value
-                OnPropertyChanged("BillingVendorID")
                 _items = Nothing
+                OnPropertyChanged("BillingVendorID")
             End If
         End Set
     End Property

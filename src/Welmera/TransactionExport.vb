@@ -33,10 +33,10 @@ Namespace Welmera
         ' again raises no change event, but "abc" over "ABC" does.
         If _storeNumber Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _storeNumber.Equals(value)) OrElse (value Is Nothing AndAlso Not _storeNumber Is Nothing) Then
             _storeNumber = value
-            OnPropertyChanged("StoreNumber")
             ' Clearing the cache makes the next read of Items rebuild it from the fields. Without
             ' this line Items would keep returning the old value.
             _items = Nothing
+            OnPropertyChanged("StoreNumber")
         End If
     End Set
     End Property
@@ -48,8 +48,8 @@ Namespace Welmera
     Set(ByVal value As String)
         If _paymentType Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _paymentType.Equals(value)) OrElse (value Is Nothing AndAlso Not _paymentType Is Nothing) Then
             _paymentType = value
-            OnPropertyChanged("PaymentType")
             _items = Nothing
+            OnPropertyChanged("PaymentType")
         End If
     End Set
     End Property
@@ -61,8 +61,8 @@ Namespace Welmera
     Set(ByVal value As String)
         If _discountType Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _discountType.Equals(value)) OrElse (value Is Nothing AndAlso Not _discountType Is Nothing) Then
             _discountType = value
-            OnPropertyChanged("DiscountType")
             _items = Nothing
+            OnPropertyChanged("DiscountType")
         End If
     End Set
     End Property
@@ -74,8 +74,8 @@ Namespace Welmera
     Set(ByVal value As String)
         If _pettySubType Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _pettySubType.Equals(value)) OrElse (value Is Nothing AndAlso Not _pettySubType Is Nothing) Then
             _pettySubType = value
-            OnPropertyChanged("PettySubType")
             _items = Nothing
+            OnPropertyChanged("PettySubType")
         End If
     End Set
     End Property
@@ -87,8 +87,8 @@ Namespace Welmera
     Set(ByVal value As String)
         If _itemDepartment Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _itemDepartment.Equals(value)) OrElse (value Is Nothing AndAlso Not _itemDepartment Is Nothing) Then
             _itemDepartment = value
-            OnPropertyChanged("ItemDepartment")
             _items = Nothing
+            OnPropertyChanged("ItemDepartment")
         End If
     End Set
     End Property
@@ -100,8 +100,8 @@ Namespace Welmera
     Set(ByVal value As String)
         If _revenueCentre Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _revenueCentre.Equals(value)) OrElse (value Is Nothing AndAlso Not _revenueCentre Is Nothing) Then
             _revenueCentre = value
-            OnPropertyChanged("RevenueCentre")
             _items = Nothing
+            OnPropertyChanged("RevenueCentre")
         End If
     End Set
     End Property
@@ -116,8 +116,8 @@ Namespace Welmera
         ' ignores scale, so setting 1.00 over 1.0 keeps 1.0 and raises nothing.
         If CObj(_amount) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _amount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_amount) Is Nothing) Then
             _amount = value
-            OnPropertyChanged("Amount")
             _items = Nothing
+            OnPropertyChanged("Amount")
         End If
     End Set
     End Property
@@ -131,8 +131,8 @@ Namespace Welmera
         ' and raises the change.
         If CObj(_transactionCount) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _transactionCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_transactionCount) Is Nothing) Then
             _transactionCount = value
-            OnPropertyChanged("TransactionCount")
             _items = Nothing
+            OnPropertyChanged("TransactionCount")
         End If
     End Set
     End Property

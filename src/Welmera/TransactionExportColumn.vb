@@ -29,9 +29,9 @@ Public Class TransactionExportColumn
                 ((value IsNot Nothing) AndAlso (Not Me._columnName.Equals(value))) OrElse _
                 value Is Nothing AndAlso Me._columnName IsNot Nothing Then
                 Me._columnName = value
-                Me.OnPropertyChanged("ColumnName")
                 ' Dropping the cache makes the next read of Items rebuild from the current fields.
                 Me._items = Nothing
+                Me.OnPropertyChanged("ColumnName")
             End If
         End Set
     End Property
@@ -51,8 +51,8 @@ Public Class TransactionExportColumn
                 ((value IsNot Nothing) AndAlso (Not Me._exportColumnName.Equals(value))) OrElse _
                 value Is Nothing AndAlso Me._exportColumnName IsNot Nothing Then
                 Me._exportColumnName = value
-                Me.OnPropertyChanged("ExportColumnName")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ExportColumnName")
             End If
         End Set
     End Property
@@ -72,8 +72,8 @@ Public Class TransactionExportColumn
                 ((value IsNot Nothing) AndAlso (Not Me._exportType.Equals(value))) OrElse _
                 value Is Nothing AndAlso Me._exportType IsNot Nothing Then
                 Me._exportType = value
-                Me.OnPropertyChanged("ExportType")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ExportType")
             End If
         End Set
     End Property
@@ -95,8 +95,8 @@ Public Class TransactionExportColumn
                 ((CObj(value) IsNot Nothing) AndAlso (Not Me._accountType.Equals(value))) OrElse _
                 CObj(value) Is Nothing AndAlso CObj(Me._accountType) IsNot Nothing Then
                 Me._accountType = value
-                Me.OnPropertyChanged("AccountType")
                 Me._items = Nothing
+                Me.OnPropertyChanged("AccountType")
             End If
         End Set
     End Property

@@ -213,8 +213,8 @@ Public Class TransactionSalesItemCost
             ' boxes to Nothing, which Int64.Equals treats as unequal.
             If ((Me._salesItemId Is Nothing) AndAlso (Value IsNot Nothing)) OrElse ((Me._salesItemId IsNot Nothing) AndAlso (Not Me._salesItemId.Value.Equals(CObj(Value)))) Then
                 Me._salesItemId = Value
-                OnPropertyChanged("SalesItemId")
                 Me._items = Nothing
+                OnPropertyChanged("SalesItemId")
             End If
         End Set
     End Property
@@ -229,10 +229,10 @@ Public Class TransactionSalesItemCost
             (Value IsNot Nothing AndAlso _
             (Not Me._description.Equals(Value))) OrElse (Value Is Nothing AndAlso Me._description IsNot Nothing)) Then
                 Me._description = Value
-                OnPropertyChanged("Description")
-                ' Cleared after the notification, so handlers that read Items inside
-                ' OnPropertyChanged see the previous values.
+                ' Cleared before the notification, so handlers that read Items inside
+                ' OnPropertyChanged see the new values.
                 Me._items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -245,8 +245,8 @@ Public Class TransactionSalesItemCost
             (Value IsNot Nothing AndAlso _
             (Not Me._itemCode.Equals(Value))) OrElse (Value Is Nothing AndAlso Me._itemCode IsNot Nothing)) Then
                 Me._itemCode = Value
-                OnPropertyChanged("ItemCode")
                 Me._items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -261,8 +261,8 @@ Public Class TransactionSalesItemCost
             (CObj(Value) IsNot Nothing AndAlso _
             (Not Me._salesItemGroupID.Equals(Value))) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._salesItemGroupID) IsNot Nothing)) Then
                 Me._salesItemGroupID = Value
-                OnPropertyChanged("SalesItemGroupID")
                 Me._items = Nothing
+                OnPropertyChanged("SalesItemGroupID")
             End If
         End Set
     End Property
@@ -275,8 +275,8 @@ Public Class TransactionSalesItemCost
             (Value IsNot Nothing AndAlso _
             (Not Me._salesItemGroup.Equals(Value))) OrElse (Value Is Nothing AndAlso Me._salesItemGroup IsNot Nothing)) Then
                 Me._salesItemGroup = Value
-                OnPropertyChanged("SalesItemGroup")
                 Me._items = Nothing
+                OnPropertyChanged("SalesItemGroup")
             End If
         End Set
     End Property
@@ -291,8 +291,8 @@ Public Class TransactionSalesItemCost
             (CObj(Value) IsNot Nothing AndAlso _
             (Not Me._salesAmt.Equals(Value))) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._salesAmt) IsNot Nothing)) Then
                 Me._salesAmt = Value
-                OnPropertyChanged("SalesAmt")
                 Me._items = Nothing
+                OnPropertyChanged("SalesAmt")
             End If
         End Set
     End Property
@@ -305,8 +305,8 @@ Public Class TransactionSalesItemCost
             (CObj(Value) IsNot Nothing AndAlso _
             (Not Me._markoutQty.Equals(Value))) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._markoutQty) IsNot Nothing)) Then
                 Me._markoutQty = Value
-                OnPropertyChanged("MarkoutQty")
                 Me._items = Nothing
+                OnPropertyChanged("MarkoutQty")
             End If
         End Set
     End Property
@@ -319,8 +319,8 @@ Public Class TransactionSalesItemCost
             (CObj(Value) IsNot Nothing AndAlso _
             (Not Me._markoutSalesCost.Equals(Value))) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._markoutSalesCost) IsNot Nothing)) Then
                 Me._markoutSalesCost = Value
-                OnPropertyChanged("MarkoutSalesCost")
                 Me._items = Nothing
+                OnPropertyChanged("MarkoutSalesCost")
             End If
         End Set
     End Property
@@ -333,8 +333,8 @@ Public Class TransactionSalesItemCost
             (CObj(Value) IsNot Nothing AndAlso _
             (Not Me._salesItemGroupSales.Equals(Value))) OrElse (CObj(Value) Is Nothing AndAlso CObj(Me._salesItemGroupSales) IsNot Nothing)) Then
                 Me._salesItemGroupSales = Value
-                OnPropertyChanged("SalesItemGroupSales")
                 Me._items = Nothing
+                OnPropertyChanged("SalesItemGroupSales")
             End If
         End Set
     End Property

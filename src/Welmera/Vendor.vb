@@ -36,8 +36,8 @@ Namespace Welmera
         ' assigned and raises the change.
         If CObj(_vendorID) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _vendorID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_vendorID) Is Nothing) Then
             _vendorID = value
-            OnPropertyChanged("VendorID")
             _items = Nothing
+            OnPropertyChanged("VendorID")
         End If
     End Set
     End Property
@@ -51,9 +51,9 @@ Namespace Welmera
         ' equal text raises nothing, and a change of letter case does raise a change.
         If _vendorName Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _vendorName.Equals(value)) OrElse (value Is Nothing AndAlso Not _vendorName Is Nothing) Then
             _vendorName = value
-            OnPropertyChanged("vendorName")
             ' This drops the cached Items so that the next read reflects the new name.
             _items = Nothing
+            OnPropertyChanged("vendorName")
         End If
     End Set
     End Property
@@ -65,8 +65,8 @@ Namespace Welmera
     Set(ByVal value As String)
         If _vendorType Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _vendorType.Equals(value)) OrElse (value Is Nothing AndAlso Not _vendorType Is Nothing) Then
             _vendorType = value
-            OnPropertyChanged("vendorType")
             _items = Nothing
+            OnPropertyChanged("vendorType")
         End If
     End Set
     End Property
@@ -78,8 +78,8 @@ Namespace Welmera
     Set(ByVal value As String)
         If _phone1 Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _phone1.Equals(value)) OrElse (value Is Nothing AndAlso Not _phone1 Is Nothing) Then
             _phone1 = value
-            OnPropertyChanged("Phone1")
             _items = Nothing
+            OnPropertyChanged("Phone1")
         End If
     End Set
     End Property
@@ -91,8 +91,8 @@ Namespace Welmera
     Set(ByVal value As String)
         If _attentionName Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _attentionName.Equals(value)) OrElse (value Is Nothing AndAlso Not _attentionName Is Nothing) Then
             _attentionName = value
-            OnPropertyChanged("AttentionName")
             _items = Nothing
+            OnPropertyChanged("AttentionName")
         End If
     End Set
     End Property
@@ -104,8 +104,8 @@ Namespace Welmera
     Set(ByVal value As String)
         If _orderEmail Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _orderEmail.Equals(value)) OrElse (value Is Nothing AndAlso Not _orderEmail Is Nothing) Then
             _orderEmail = value
-            OnPropertyChanged("orderEmail")
             _items = Nothing
+            OnPropertyChanged("orderEmail")
         End If
     End Set
     End Property
@@ -117,8 +117,8 @@ Namespace Welmera
     Set(ByVal value As String)
         If _accountsEmail Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _accountsEmail.Equals(value)) OrElse (value Is Nothing AndAlso Not _accountsEmail Is Nothing) Then
             _accountsEmail = value
-            OnPropertyChanged("accountsEmail")
             _items = Nothing
+            OnPropertyChanged("accountsEmail")
         End If
     End Set
     End Property
@@ -130,8 +130,8 @@ Namespace Welmera
     Set(ByVal value As String)
         If _address1 Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _address1.Equals(value)) OrElse (value Is Nothing AndAlso Not _address1 Is Nothing) Then
             _address1 = value
-            OnPropertyChanged("Address1")
             _items = Nothing
+            OnPropertyChanged("Address1")
         End If
     End Set
     End Property
@@ -143,8 +143,8 @@ Namespace Welmera
     Set(ByVal value As String)
         If _address2 Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _address2.Equals(value)) OrElse (value Is Nothing AndAlso Not _address2 Is Nothing) Then
             _address2 = value
-            OnPropertyChanged("Address2")
             _items = Nothing
+            OnPropertyChanged("Address2")
         End If
     End Set
     End Property
@@ -156,8 +156,8 @@ Namespace Welmera
     Set(ByVal value As String)
         If _city Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _city.Equals(value)) OrElse (value Is Nothing AndAlso Not _city Is Nothing) Then
             _city = value
-            OnPropertyChanged("city")
             _items = Nothing
+            OnPropertyChanged("city")
         End If
     End Set
     End Property
@@ -169,8 +169,8 @@ Namespace Welmera
     Set(ByVal value As String)
         If _state Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _state.Equals(value)) OrElse (value Is Nothing AndAlso Not _state Is Nothing) Then
             _state = value
-            OnPropertyChanged("state")
             _items = Nothing
+            OnPropertyChanged("state")
         End If
     End Set
     End Property
@@ -182,8 +182,8 @@ Namespace Welmera
     Set(ByVal value As String)
         If _zipCode Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _zipCode.Equals(value)) OrElse (value Is Nothing AndAlso Not _zipCode Is Nothing) Then
             _zipCode = value
-            OnPropertyChanged("zipCode")
             _items = Nothing
+            OnPropertyChanged("zipCode")
         End If
     End Set
     End Property

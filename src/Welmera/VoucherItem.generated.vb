@@ -94,8 +94,8 @@ Namespace Welmera
 					' The field is set before the notification, so handlers read the new property
 					' value.
 					Me._fiscalPeriod = value
-					Me.OnPropertyChanged("FiscalPeriod")
 					Me._items = Nothing
+					Me.OnPropertyChanged("FiscalPeriod")
 				End If
 			End Set
 		End Property
@@ -110,8 +110,8 @@ Namespace Welmera
 							AndAlso (Not (value) Is Nothing)) OrElse ((Not (value) Is Nothing)  _
 							AndAlso Not Me._storeNumber.Equals(value)) OrElse ((value Is Nothing) AndAlso (Not Me._storeNumber Is Nothing)) Then
 					Me._storeNumber = value
-					Me.OnPropertyChanged("StoreNumber")
 					Me._items = Nothing
+					Me.OnPropertyChanged("StoreNumber")
 				End If
 			End Set
 		End Property
@@ -128,8 +128,8 @@ Namespace Welmera
 							AndAlso (Not CObj(value) Is Nothing)) OrElse ((Not CObj(value) Is Nothing)  _
 							AndAlso Not Me._entityId.Equals(value)) OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._entityId) Is Nothing)) Then
 					Me._entityId = value
-					Me.OnPropertyChanged("EntityId")
 					Me._items = Nothing
+					Me.OnPropertyChanged("EntityId")
 				End If
 			End Set
 		End Property
@@ -143,8 +143,8 @@ Namespace Welmera
 							AndAlso (Not (value) Is Nothing)) OrElse ((Not (value) Is Nothing)  _
 							AndAlso Not Me._city.Equals(value)) OrElse ((value Is Nothing) AndAlso (Not Me._city Is Nothing)) Then
 					Me._city = value
-					Me.OnPropertyChanged("City")
 					Me._items = Nothing
+					Me.OnPropertyChanged("City")
 				End If
 			End Set
 		End Property
@@ -159,8 +159,8 @@ Namespace Welmera
 							AndAlso (Not CObj(value) Is Nothing)) OrElse ((Not CObj(value) Is Nothing)  _
 							AndAlso Not Me._categoryID.Equals(value)) OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._categoryID) Is Nothing)) Then
 					Me._categoryID = value
-					Me.OnPropertyChanged("CategoryID")
 					Me._items = Nothing
+					Me.OnPropertyChanged("CategoryID")
 				End If
 			End Set
 		End Property
@@ -174,8 +174,8 @@ Namespace Welmera
 							AndAlso (Not (value) Is Nothing)) OrElse ((Not (value) Is Nothing)  _
 							AndAlso Not Me._accountCode.Equals(value)) OrElse ((value Is Nothing) AndAlso (Not Me._accountCode Is Nothing)) Then
 					Me._accountCode = value
-					Me.OnPropertyChanged("AccountCode")
 					Me._items = Nothing
+					Me.OnPropertyChanged("AccountCode")
 				End If
 			End Set
 		End Property
@@ -189,8 +189,8 @@ Namespace Welmera
 							AndAlso (Not (value) Is Nothing)) OrElse ((Not (value) Is Nothing)  _
 							AndAlso Not Me._accountName.Equals(value)) OrElse ((value Is Nothing) AndAlso (Not Me._accountName Is Nothing)) Then
 					Me._accountName = value
-					Me.OnPropertyChanged("AccountName")
 					Me._items = Nothing
+					Me.OnPropertyChanged("AccountName")
 				End If
 			End Set
 		End Property
@@ -206,8 +206,8 @@ Namespace Welmera
 							AndAlso (Not CObj(value) Is Nothing)) OrElse ((Not CObj(value) Is Nothing)  _
 							AndAlso Not Me._quantity.Equals(value)) OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._quantity) Is Nothing)) Then
 					Me._quantity = value
-					Me.OnPropertyChanged("Quantity")
 					Me._items = Nothing
+					Me.OnPropertyChanged("Quantity")
 				End If
 			End Set
 		End Property
@@ -221,8 +221,8 @@ Namespace Welmera
 							AndAlso (Not CObj(value) Is Nothing)) OrElse ((Not CObj(value) Is Nothing)  _
 							AndAlso Not Me._amount.Equals(value)) OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._amount) Is Nothing)) Then
 					Me._amount = value
-					Me.OnPropertyChanged("Amount")
 					Me._items = Nothing
+					Me.OnPropertyChanged("Amount")
 				End If
 			End Set
 		End Property
@@ -236,8 +236,8 @@ Namespace Welmera
 							AndAlso (Not CObj(value) Is Nothing)) OrElse ((Not CObj(value) Is Nothing)  _
 							AndAlso Not Me._netAmount.Equals(value)) OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._netAmount) Is Nothing)) Then
 					Me._netAmount = value
-					Me.OnPropertyChanged("NetAmount")
 					Me._items = Nothing
+					Me.OnPropertyChanged("NetAmount")
 				End If
 			End Set
 		End Property
@@ -251,8 +251,8 @@ Namespace Welmera
 							AndAlso (Not (value) Is Nothing)) OrElse ((Not (value) Is Nothing)  _
 							AndAlso Not Me._globalStoreNumber.Equals(value)) OrElse ((value Is Nothing) AndAlso (Not Me._globalStoreNumber Is Nothing)) Then
 					Me._globalStoreNumber = value
-					Me.OnPropertyChanged("GlobalStoreNumber")
 					Me._items = Nothing
+					Me.OnPropertyChanged("GlobalStoreNumber")
 				End If
 			End Set
 		End Property
@@ -266,8 +266,8 @@ Namespace Welmera
 							AndAlso (Not (value) Is Nothing)) OrElse ((Not (value) Is Nothing)  _
 							AndAlso Not Me._vendorAccountName.Equals(value)) OrElse ((value Is Nothing) AndAlso (Not Me._vendorAccountName Is Nothing)) Then
 					Me._vendorAccountName = value
-					Me.OnPropertyChanged("VendorAccountName")
 					Me._items = Nothing
+					Me.OnPropertyChanged("VendorAccountName")
 				End If
 			End Set
 		End Property
@@ -281,8 +281,8 @@ Namespace Welmera
 							AndAlso (Not (value) Is Nothing)) OrElse ((Not (value) Is Nothing)  _
 							AndAlso Not Me._vendorAccountNumber.Equals(value)) OrElse ((value Is Nothing) AndAlso (Not Me._vendorAccountNumber Is Nothing)) Then
 					Me._vendorAccountNumber = value
-					Me.OnPropertyChanged("VendorAccountNumber")
 					Me._items = Nothing
+					Me.OnPropertyChanged("VendorAccountNumber")
 				End If
 			End Set
 		End Property
@@ -296,8 +296,8 @@ Namespace Welmera
 							AndAlso (Not (value) Is Nothing)) OrElse ((Not (value) Is Nothing)  _
 							AndAlso Not Me._vendorAccountNameAdditional.Equals(value)) OrElse ((value Is Nothing) AndAlso (Not Me._vendorAccountNameAdditional Is Nothing)) Then
 					Me._vendorAccountNameAdditional = value
-					Me.OnPropertyChanged("VendorAccountNameAdditional")
 					Me._items = Nothing
+					Me.OnPropertyChanged("VendorAccountNameAdditional")
 				End If
 			End Set
 		End Property
@@ -311,8 +311,8 @@ Namespace Welmera
 							AndAlso (Not (value) Is Nothing)) OrElse ((Not (value) Is Nothing)  _
 							AndAlso Not Me._vendorAccountNumberAdditional.Equals(value)) OrElse ((value Is Nothing) AndAlso (Not Me._vendorAccountNumberAdditional Is Nothing)) Then
 					Me._vendorAccountNumberAdditional = value
-					Me.OnPropertyChanged("VendorAccountNumberAdditional")
 					Me._items = Nothing
+					Me.OnPropertyChanged("VendorAccountNumberAdditional")
 				End If
 			End Set
 		End Property
@@ -326,8 +326,8 @@ Namespace Welmera
 							AndAlso (Not CObj(value) Is Nothing)) OrElse ((Not CObj(value) Is Nothing)  _
 							AndAlso Not Me._accountingType.Equals(value)) OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._accountingType) Is Nothing)) Then
 					Me._accountingType = value
-					Me.OnPropertyChanged("AccountingType")
 					Me._items = Nothing
+					Me.OnPropertyChanged("AccountingType")
 				End If
 			End Set
 		End Property
@@ -341,8 +341,8 @@ Namespace Welmera
 							AndAlso (Not CObj(value) Is Nothing)) OrElse ((Not CObj(value) Is Nothing)  _
 							AndAlso Not Me._taxAmount.Equals(value)) OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._taxAmount) Is Nothing)) Then
 					Me._taxAmount = value
-					Me.OnPropertyChanged("TaxAmount")
 					Me._items = Nothing
+					Me.OnPropertyChanged("TaxAmount")
 				End If
 			End Set
 		End Property
@@ -357,8 +357,8 @@ Namespace Welmera
 							AndAlso (Not CObj(value) Is Nothing)) OrElse ((Not CObj(value) Is Nothing)  _
 							AndAlso Not Me._recordType.Equals(value)) OrElse ((CObj(value) Is Nothing) AndAlso (Not CObj(Me._recordType) Is Nothing)) Then
 					Me._recordType = value
-					Me.OnPropertyChanged("RecordType")
 					Me._items = Nothing
+					Me.OnPropertyChanged("RecordType")
 				End If
 			End Set
 		End Property
@@ -372,8 +372,8 @@ Namespace Welmera
 							AndAlso (Not (value) Is Nothing)) OrElse ((Not (value) Is Nothing)  _
 							AndAlso Not Me._storeCode.Equals(value)) OrElse ((value Is Nothing) AndAlso (Not Me._storeCode Is Nothing)) Then
 					Me._storeCode = value
-					Me.OnPropertyChanged("StoreCode")
 					Me._items = Nothing
+					Me.OnPropertyChanged("StoreCode")
 				End If
 			End Set
 		End Property

@@ -6,7 +6,7 @@ Namespace Welmera
 
 ''' <summary>
 ''' Flat record of one area's weekly, month-to-date and quarter-to-date figures. Each setter raises
-''' a notification only when the value really changes, and then drops the cached Items dictionary.
+''' a notification only when the value really changes, after dropping the cached Items dictionary.
 ''' The constructors fill fields directly without either step.
 ''' </summary>
 <Serializable()> _
@@ -106,12 +106,11 @@ Public Class WeeklyDashboardDMReportData
                 _entityName = value
                 ' Raised after the field is assigned, so a handler reading the property gets the
                 ' new value.
-                OnPropertyChanged("EntityName")
                 ' Clears the cached dictionary so the next read of Items rebuilds it from the
-                ' fields. This runs after OnPropertyChanged. A handler that reads Items during the
-                ' notification therefore gets the dictionary as built before this change, if one
-                ' had been built.
+                ' fields. This runs before OnPropertyChanged. A handler that reads Items during the
+                ' notification therefore gets the new value.
                 _items = Nothing
+                OnPropertyChanged("EntityName")
             End If
         End Set
     End Property
@@ -125,8 +124,8 @@ Public Class WeeklyDashboardDMReportData
              (value IsNot Nothing AndAlso Not _ownerEntityName.Equals(value)) OrElse _
              (value Is Nothing AndAlso _ownerEntityName IsNot Nothing) Then
                 _ownerEntityName = value
-                OnPropertyChanged("OwnerEntityName")
                 _items = Nothing
+                OnPropertyChanged("OwnerEntityName")
             End If
         End Set
     End Property
@@ -140,8 +139,8 @@ Public Class WeeklyDashboardDMReportData
              (value IsNot Nothing AndAlso Not _areaName.Equals(value)) OrElse _
              (value Is Nothing AndAlso _areaName IsNot Nothing) Then
                 _areaName = value
-                OnPropertyChanged("AreaName")
                 _items = Nothing
+                OnPropertyChanged("AreaName")
             End If
         End Set
     End Property
@@ -155,8 +154,8 @@ Public Class WeeklyDashboardDMReportData
              (value IsNot Nothing AndAlso Not _fiscalWeek.Equals(value)) OrElse _
              (value Is Nothing AndAlso _fiscalWeek IsNot Nothing) Then
                 _fiscalWeek = value
-                OnPropertyChanged("FiscalWeek")
                 _items = Nothing
+                OnPropertyChanged("FiscalWeek")
             End If
         End Set
     End Property
@@ -174,8 +173,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _fiscalWeekEndDate.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_fiscalWeekEndDate) IsNot Nothing) Then
                 _fiscalWeekEndDate = value
-                OnPropertyChanged("FiscalWeekEndDate")
                 _items = Nothing
+                OnPropertyChanged("FiscalWeekEndDate")
             End If
         End Set
     End Property
@@ -191,8 +190,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _weekTrxCount.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_weekTrxCount) IsNot Nothing) Then
                 _weekTrxCount = value
-                OnPropertyChanged("WeekTrxCount")
                 _items = Nothing
+                OnPropertyChanged("WeekTrxCount")
             End If
         End Set
     End Property
@@ -209,8 +208,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _weekSales.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_weekSales) IsNot Nothing) Then
                 _weekSales = value
-                OnPropertyChanged("WeekSales")
                 _items = Nothing
+                OnPropertyChanged("WeekSales")
             End If
         End Set
     End Property
@@ -224,8 +223,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _weekSalesGross.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_weekSalesGross) IsNot Nothing) Then
                 _weekSalesGross = value
-                OnPropertyChanged("WeekSalesGross")
                 _items = Nothing
+                OnPropertyChanged("WeekSalesGross")
             End If
         End Set
     End Property
@@ -242,8 +241,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _transactionAvg.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_transactionAvg) IsNot Nothing) Then
                 _transactionAvg = value
-                OnPropertyChanged("TransactionAvg")
                 _items = Nothing
+                OnPropertyChanged("TransactionAvg")
             End If
         End Set
     End Property
@@ -257,8 +256,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _weekBudget.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_weekBudget) IsNot Nothing) Then
                 _weekBudget = value
-                OnPropertyChanged("WeekBudget")
                 _items = Nothing
+                OnPropertyChanged("WeekBudget")
             End If
         End Set
     End Property
@@ -272,8 +271,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _daysInWeek.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_daysInWeek) IsNot Nothing) Then
                 _daysInWeek = value
-                OnPropertyChanged("DaysInWeek")
                 _items = Nothing
+                OnPropertyChanged("DaysInWeek")
             End If
         End Set
     End Property
@@ -287,8 +286,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _weeksSoFar.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_weeksSoFar) IsNot Nothing) Then
                 _weeksSoFar = value
-                OnPropertyChanged("WeeksSoFar")
                 _items = Nothing
+                OnPropertyChanged("WeeksSoFar")
             End If
         End Set
     End Property
@@ -302,8 +301,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _mTDDayCount.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_mTDDayCount) IsNot Nothing) Then
                 _mTDDayCount = value
-                OnPropertyChanged("MTDDayCount")
                 _items = Nothing
+                OnPropertyChanged("MTDDayCount")
             End If
         End Set
     End Property
@@ -317,8 +316,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _mTDSales.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_mTDSales) IsNot Nothing) Then
                 _mTDSales = value
-                OnPropertyChanged("MTDSales")
                 _items = Nothing
+                OnPropertyChanged("MTDSales")
             End If
         End Set
     End Property
@@ -332,8 +331,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _mTDSalesGross.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_mTDSalesGross) IsNot Nothing) Then
                 _mTDSalesGross = value
-                OnPropertyChanged("MTDSalesGross")
                 _items = Nothing
+                OnPropertyChanged("MTDSalesGross")
             End If
         End Set
     End Property
@@ -347,8 +346,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _mTDBudget.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_mTDBudget) IsNot Nothing) Then
                 _mTDBudget = value
-                OnPropertyChanged("MTDBudget")
                 _items = Nothing
+                OnPropertyChanged("MTDBudget")
             End If
         End Set
     End Property
@@ -362,8 +361,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _monthBudget.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_monthBudget) IsNot Nothing) Then
                 _monthBudget = value
-                OnPropertyChanged("MonthBudget")
                 _items = Nothing
+                OnPropertyChanged("MonthBudget")
             End If
         End Set
     End Property
@@ -377,8 +376,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _qTDSales.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_qTDSales) IsNot Nothing) Then
                 _qTDSales = value
-                OnPropertyChanged("QTDSales")
                 _items = Nothing
+                OnPropertyChanged("QTDSales")
             End If
         End Set
     End Property
@@ -392,8 +391,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _qTDSalesGross.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_qTDSalesGross) IsNot Nothing) Then
                 _qTDSalesGross = value
-                OnPropertyChanged("QTDSalesGross")
                 _items = Nothing
+                OnPropertyChanged("QTDSalesGross")
             End If
         End Set
     End Property
@@ -407,8 +406,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _qTDBudget.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_qTDBudget) IsNot Nothing) Then
                 _qTDBudget = value
-                OnPropertyChanged("QTDBudget")
                 _items = Nothing
+                OnPropertyChanged("QTDBudget")
             End If
         End Set
     End Property
@@ -422,8 +421,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _qtrBudget.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_qtrBudget) IsNot Nothing) Then
                 _qtrBudget = value
-                OnPropertyChanged("QtrBudget")
                 _items = Nothing
+                OnPropertyChanged("QtrBudget")
             End If
         End Set
     End Property
@@ -437,8 +436,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _weekSalesLY.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_weekSalesLY) IsNot Nothing) Then
                 _weekSalesLY = value
-                OnPropertyChanged("WeekSalesLY")
                 _items = Nothing
+                OnPropertyChanged("WeekSalesLY")
             End If
         End Set
     End Property
@@ -452,8 +451,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _weekSalesLYGross.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_weekSalesLYGross) IsNot Nothing) Then
                 _weekSalesLYGross = value
-                OnPropertyChanged("WeekSalesLYGross")
                 _items = Nothing
+                OnPropertyChanged("WeekSalesLYGross")
             End If
         End Set
     End Property
@@ -467,8 +466,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _weekTrxCountLY.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_weekTrxCountLY) IsNot Nothing) Then
                 _weekTrxCountLY = value
-                OnPropertyChanged("WeekTrxCountLY")
                 _items = Nothing
+                OnPropertyChanged("WeekTrxCountLY")
             End If
         End Set
     End Property
@@ -482,8 +481,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _mTDSalesLY.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_mTDSalesLY) IsNot Nothing) Then
                 _mTDSalesLY = value
-                OnPropertyChanged("MTDSalesLY")
                 _items = Nothing
+                OnPropertyChanged("MTDSalesLY")
             End If
         End Set
     End Property
@@ -497,8 +496,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _mTDSalesLYGross.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_mTDSalesLYGross) IsNot Nothing) Then
                 _mTDSalesLYGross = value
-                OnPropertyChanged("MTDSalesLYGross")
                 _items = Nothing
+                OnPropertyChanged("MTDSalesLYGross")
             End If
         End Set
     End Property
@@ -512,8 +511,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _mTDTrxCountLY.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_mTDTrxCountLY) IsNot Nothing) Then
                 _mTDTrxCountLY = value
-                OnPropertyChanged("MTDTrxCountLY")
                 _items = Nothing
+                OnPropertyChanged("MTDTrxCountLY")
             End If
         End Set
     End Property
@@ -527,8 +526,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _qTDSalesLY.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_qTDSalesLY) IsNot Nothing) Then
                 _qTDSalesLY = value
-                OnPropertyChanged("QTDSalesLY")
                 _items = Nothing
+                OnPropertyChanged("QTDSalesLY")
             End If
         End Set
     End Property
@@ -542,8 +541,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _qTDSalesLYGross.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_qTDSalesLYGross) IsNot Nothing) Then
                 _qTDSalesLYGross = value
-                OnPropertyChanged("QTDSalesLYGross")
                 _items = Nothing
+                OnPropertyChanged("QTDSalesLYGross")
             End If
         End Set
     End Property
@@ -557,8 +556,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _foodWeekSales.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_foodWeekSales) IsNot Nothing) Then
                 _foodWeekSales = value
-                OnPropertyChanged("FoodWeekSales")
                 _items = Nothing
+                OnPropertyChanged("FoodWeekSales")
             End If
         End Set
     End Property
@@ -572,8 +571,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _foodWeekSalesGross.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_foodWeekSalesGross) IsNot Nothing) Then
                 _foodWeekSalesGross = value
-                OnPropertyChanged("FoodWeekSalesGross")
                 _items = Nothing
+                OnPropertyChanged("FoodWeekSalesGross")
             End If
         End Set
     End Property
@@ -587,8 +586,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _foodWeekSalesQty.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_foodWeekSalesQty) IsNot Nothing) Then
                 _foodWeekSalesQty = value
-                OnPropertyChanged("FoodWeekSalesQty")
                 _items = Nothing
+                OnPropertyChanged("FoodWeekSalesQty")
             End If
         End Set
     End Property
@@ -605,8 +604,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _foodWeekUPT.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_foodWeekUPT) IsNot Nothing) Then
                 _foodWeekUPT = value
-                OnPropertyChanged("FoodWeekUPT")
                 _items = Nothing
+                OnPropertyChanged("FoodWeekUPT")
             End If
         End Set
     End Property
@@ -620,8 +619,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _foodMTDSales.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_foodMTDSales) IsNot Nothing) Then
                 _foodMTDSales = value
-                OnPropertyChanged("FoodMTDSales")
                 _items = Nothing
+                OnPropertyChanged("FoodMTDSales")
             End If
         End Set
     End Property
@@ -635,8 +634,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _foodMTDSalesGross.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_foodMTDSalesGross) IsNot Nothing) Then
                 _foodMTDSalesGross = value
-                OnPropertyChanged("FoodMTDSalesGross")
                 _items = Nothing
+                OnPropertyChanged("FoodMTDSalesGross")
             End If
         End Set
     End Property
@@ -650,8 +649,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _foodMTDSalesQty.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_foodMTDSalesQty) IsNot Nothing) Then
                 _foodMTDSalesQty = value
-                OnPropertyChanged("FoodMTDSalesQty")
                 _items = Nothing
+                OnPropertyChanged("FoodMTDSalesQty")
             End If
         End Set
     End Property
@@ -665,8 +664,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _foodMarkoutQty.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_foodMarkoutQty) IsNot Nothing) Then
                 _foodMarkoutQty = value
-                OnPropertyChanged("FoodMarkoutQty")
                 _items = Nothing
+                OnPropertyChanged("FoodMarkoutQty")
             End If
         End Set
     End Property
@@ -680,8 +679,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _foodMarkoutAndSampleCOGS.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_foodMarkoutAndSampleCOGS) IsNot Nothing) Then
                 _foodMarkoutAndSampleCOGS = value
-                OnPropertyChanged("FoodMarkoutAndSampleCOGS")
                 _items = Nothing
+                OnPropertyChanged("FoodMarkoutAndSampleCOGS")
             End If
         End Set
     End Property
@@ -695,8 +694,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _foodMTDMarkoutQty.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_foodMTDMarkoutQty) IsNot Nothing) Then
                 _foodMTDMarkoutQty = value
-                OnPropertyChanged("FoodMTDMarkoutQty")
                 _items = Nothing
+                OnPropertyChanged("FoodMTDMarkoutQty")
             End If
         End Set
     End Property
@@ -710,8 +709,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _foodMTDMarkoutAndSampleCOGS.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_foodMTDMarkoutAndSampleCOGS) IsNot Nothing) Then
                 _foodMTDMarkoutAndSampleCOGS = value
-                OnPropertyChanged("FoodMTDMarkoutAndSampleCOGS")
                 _items = Nothing
+                OnPropertyChanged("FoodMTDMarkoutAndSampleCOGS")
             End If
         End Set
     End Property
@@ -725,8 +724,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _compWeekStore.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_compWeekStore) IsNot Nothing) Then
                 _compWeekStore = value
-                OnPropertyChanged("CompWeekStore")
                 _items = Nothing
+                OnPropertyChanged("CompWeekStore")
             End If
         End Set
     End Property
@@ -740,8 +739,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _compWeekSales.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_compWeekSales) IsNot Nothing) Then
                 _compWeekSales = value
-                OnPropertyChanged("CompWeekSales")
                 _items = Nothing
+                OnPropertyChanged("CompWeekSales")
             End If
         End Set
     End Property
@@ -755,8 +754,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _compWeekSalesGross.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_compWeekSalesGross) IsNot Nothing) Then
                 _compWeekSalesGross = value
-                OnPropertyChanged("CompWeekSalesGross")
                 _items = Nothing
+                OnPropertyChanged("CompWeekSalesGross")
             End If
         End Set
     End Property
@@ -770,8 +769,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _compWeekTrxCount.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_compWeekTrxCount) IsNot Nothing) Then
                 _compWeekTrxCount = value
-                OnPropertyChanged("CompWeekTrxCount")
                 _items = Nothing
+                OnPropertyChanged("CompWeekTrxCount")
             End If
         End Set
     End Property
@@ -785,8 +784,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _compMTDStore.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_compMTDStore) IsNot Nothing) Then
                 _compMTDStore = value
-                OnPropertyChanged("CompMTDStore")
                 _items = Nothing
+                OnPropertyChanged("CompMTDStore")
             End If
         End Set
     End Property
@@ -800,8 +799,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _compMTDSales.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_compMTDSales) IsNot Nothing) Then
                 _compMTDSales = value
-                OnPropertyChanged("CompMTDSales")
                 _items = Nothing
+                OnPropertyChanged("CompMTDSales")
             End If
         End Set
     End Property
@@ -815,8 +814,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _compMTDSalesGross.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_compMTDSalesGross) IsNot Nothing) Then
                 _compMTDSalesGross = value
-                OnPropertyChanged("CompMTDSalesGross")
                 _items = Nothing
+                OnPropertyChanged("CompMTDSalesGross")
             End If
         End Set
     End Property
@@ -830,8 +829,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _compMTDTrxCount.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_compMTDTrxCount) IsNot Nothing) Then
                 _compMTDTrxCount = value
-                OnPropertyChanged("CompMTDTrxCount")
                 _items = Nothing
+                OnPropertyChanged("CompMTDTrxCount")
             End If
         End Set
     End Property
@@ -845,8 +844,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _compQTDStore.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_compQTDStore) IsNot Nothing) Then
                 _compQTDStore = value
-                OnPropertyChanged("CompQTDStore")
                 _items = Nothing
+                OnPropertyChanged("CompQTDStore")
             End If
         End Set
     End Property
@@ -860,8 +859,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _compQTDSales.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_compQTDSales) IsNot Nothing) Then
                 _compQTDSales = value
-                OnPropertyChanged("CompQTDSales")
                 _items = Nothing
+                OnPropertyChanged("CompQTDSales")
             End If
         End Set
     End Property
@@ -875,8 +874,8 @@ Public Class WeeklyDashboardDMReportData
              (CObj(value) IsNot Nothing AndAlso Not _compQTDSalesGross.Equals(value)) OrElse _
              (CObj(value) Is Nothing AndAlso CObj(_compQTDSalesGross) IsNot Nothing) Then
                 _compQTDSalesGross = value
-                OnPropertyChanged("CompQTDSalesGross")
                 _items = Nothing
+                OnPropertyChanged("CompQTDSalesGross")
             End If
         End Set
     End Property

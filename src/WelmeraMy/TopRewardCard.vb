@@ -45,8 +45,8 @@ Namespace WelmeraMy
                 ' An unchanged value raises nothing and leaves the cache intact.
                 If Not _rank.Equals(value) Then
                     _rank = value
-                    OnPropertyChanged("Rank")
                     _items = Nothing
+                    OnPropertyChanged("Rank")
                 End If
             End Set
         End Property
@@ -60,10 +60,10 @@ Namespace WelmeraMy
                 ' changed.
                 If (_cardNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _cardNumber.Equals(value)) OrElse (value Is Nothing AndAlso _cardNumber IsNot Nothing) Then
                     _cardNumber = value
-                    ' A handler that reads Items during this event gets the snapshot from before
-                    ' the change, because the cache is cleared afterwards.
-                    OnPropertyChanged("CardNumber")
+                    ' A handler that reads Items during this event gets the new value,
+                    ' because the cache is cleared first.
                     _items = Nothing
+                    OnPropertyChanged("CardNumber")
                 End If
             End Set
         End Property
@@ -74,8 +74,8 @@ Namespace WelmeraMy
             Set(ByVal value As String)
                 If (_customerName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerName.Equals(value)) OrElse (value Is Nothing AndAlso _customerName IsNot Nothing) Then
                     _customerName = value
-                    OnPropertyChanged("CustomerName")
                     _items = Nothing
+                    OnPropertyChanged("CustomerName")
                 End If
             End Set
         End Property
@@ -86,8 +86,8 @@ Namespace WelmeraMy
             Set(ByVal value As String)
                 If (_customerEmail Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerEmail.Equals(value)) OrElse (value Is Nothing AndAlso _customerEmail IsNot Nothing) Then
                     _customerEmail = value
-                    OnPropertyChanged("CustomerEmail")
                     _items = Nothing
+                    OnPropertyChanged("CustomerEmail")
                 End If
             End Set
         End Property
@@ -98,8 +98,8 @@ Namespace WelmeraMy
             Set(ByVal value As String)
                 If (_customerCell Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _customerCell.Equals(value)) OrElse (value Is Nothing AndAlso _customerCell IsNot Nothing) Then
                     _customerCell = value
-                    OnPropertyChanged("CustomerCell")
                     _items = Nothing
+                    OnPropertyChanged("CustomerCell")
                 End If
             End Set
         End Property
@@ -112,8 +112,8 @@ Namespace WelmeraMy
                 ' ticks count as the same.
                 If Not _dateJoined.Equals(value) Then
                     _dateJoined = value
-                    OnPropertyChanged("DateJoined")
                     _items = Nothing
+                    OnPropertyChanged("DateJoined")
                 End If
             End Set
         End Property
@@ -125,8 +125,8 @@ Namespace WelmeraMy
                 ' Scale is ignored, so 10.5 and 10.50 are equal and raise no event.
                 If Not _reloadedAmount.Equals(value) Then
                     _reloadedAmount = value
-                    OnPropertyChanged("ReloadedAmount")
                     _items = Nothing
+                    OnPropertyChanged("ReloadedAmount")
                 End If
             End Set
         End Property
@@ -137,8 +137,8 @@ Namespace WelmeraMy
             Set(ByVal value As Decimal)
                 If Not _redeemedAmount.Equals(value) Then
                     _redeemedAmount = value
-                    OnPropertyChanged("RedeemedAmount")
                     _items = Nothing
+                    OnPropertyChanged("RedeemedAmount")
                 End If
             End Set
         End Property

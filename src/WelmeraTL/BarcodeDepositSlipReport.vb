@@ -30,8 +30,8 @@ Public Class BarcodeDepositSlipReport
       ' Nothing and String.Empty count as different values.
       If (_storeNumber Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _storeNumber.Equals(Value)) OrElse (Value Is Nothing AndAlso _storeNumber IsNot Nothing) Then
         _storeNumber = Value
-        OnPropertyChanged("StoreNumber")
         _items = Nothing
+        OnPropertyChanged("StoreNumber")
       End If
     End Set
   End Property
@@ -44,8 +44,8 @@ Public Class BarcodeDepositSlipReport
       ' going from Double.MinValue to 0.0 passes the third clause.
       If (_depositAmount = Nothing AndAlso Value <> Nothing) OrElse (Value <> Nothing AndAlso Not _depositAmount.Equals(Value)) OrElse (Value = Nothing AndAlso _depositAmount <> Nothing) Then
         _depositAmount = Value
-        OnPropertyChanged("DepositAmount")
         _items = Nothing
+        OnPropertyChanged("DepositAmount")
       End If
     End Set
   End Property
@@ -56,8 +56,8 @@ Public Class BarcodeDepositSlipReport
     Set(ByVal Value As String)
       If (_depositAmountDollarText Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _depositAmountDollarText.Equals(Value)) OrElse (Value Is Nothing AndAlso _depositAmountDollarText IsNot Nothing) Then
         _depositAmountDollarText = Value
-        OnPropertyChanged("DepositAmountDollarText")
         _items = Nothing
+        OnPropertyChanged("DepositAmountDollarText")
       End If
     End Set
   End Property
@@ -68,8 +68,8 @@ Public Class BarcodeDepositSlipReport
     Set(ByVal Value As String)
       If (_depositAmountCentText Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _depositAmountCentText.Equals(Value)) OrElse (Value Is Nothing AndAlso _depositAmountCentText IsNot Nothing) Then
         _depositAmountCentText = Value
-        OnPropertyChanged("DepositAmountCentText")
         _items = Nothing
+        OnPropertyChanged("DepositAmountCentText")
       End If
     End Set
   End Property

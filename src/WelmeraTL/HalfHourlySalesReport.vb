@@ -50,10 +50,10 @@ Namespace WelmeraTL
                 ' ordinal and case-sensitive, so changing "a" to "A" counts as a change.
                 If (_timeBlock Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _timeBlock.Equals(value)) OrElse (value Is Nothing AndAlso _timeBlock IsNot Nothing) Then
                     _timeBlock = value
-                    ' The cache is cleared only after the event. A handler that reads Items here
-                    ' still sees the old snapshot if one was already built.
-                    OnPropertyChanged("TimeBlock")
+                    ' The cache is cleared before the event, so a handler that reads Items here
+                    ' sees the new value.
                     _items = Nothing
+                    OnPropertyChanged("TimeBlock")
                 End If
             End Set
         End Property
@@ -65,8 +65,8 @@ Namespace WelmeraTL
                 ' Setting the same value raises no event and keeps the cache.
                 If Not _customerCount.Equals(value) Then
                     _customerCount = value
-                    OnPropertyChanged("CustomerCount")
                     _items = Nothing
+                    OnPropertyChanged("CustomerCount")
                 End If
             End Set
         End Property
@@ -79,8 +79,8 @@ Namespace WelmeraTL
                 ' CustomerCount does not update this one. Callers keep the two consistent.
                 If Not _cumulativeCustomerCount.Equals(value) Then
                     _cumulativeCustomerCount = value
-                    OnPropertyChanged("CumulativeCustomerCount")
                     _items = Nothing
+                    OnPropertyChanged("CumulativeCustomerCount")
                 End If
             End Set
         End Property
@@ -91,8 +91,8 @@ Namespace WelmeraTL
             Set(ByVal value As Int32)
                 If Not _itemCount.Equals(value) Then
                     _itemCount = value
-                    OnPropertyChanged("ItemCount")
                     _items = Nothing
+                    OnPropertyChanged("ItemCount")
                 End If
             End Set
         End Property
@@ -103,8 +103,8 @@ Namespace WelmeraTL
             Set(ByVal value As Int32)
                 If Not _cumulativeItemCount.Equals(value) Then
                     _cumulativeItemCount = value
-                    OnPropertyChanged("CumulativeItemCount")
                     _items = Nothing
+                    OnPropertyChanged("CumulativeItemCount")
                 End If
             End Set
         End Property
@@ -117,8 +117,8 @@ Namespace WelmeraTL
                 ' and raises no event.
                 If Not _netSalesExclDiscount.Equals(value) Then
                     _netSalesExclDiscount = value
-                    OnPropertyChanged("NetSalesExclDiscount")
                     _items = Nothing
+                    OnPropertyChanged("NetSalesExclDiscount")
                 End If
             End Set
         End Property
@@ -129,8 +129,8 @@ Namespace WelmeraTL
             Set(ByVal value As Decimal)
                 If Not _cumulativeNetSalesExclDiscount.Equals(value) Then
                     _cumulativeNetSalesExclDiscount = value
-                    OnPropertyChanged("CumulativeNetSalesExclDiscount")
                     _items = Nothing
+                    OnPropertyChanged("CumulativeNetSalesExclDiscount")
                 End If
             End Set
         End Property
@@ -143,8 +143,8 @@ Namespace WelmeraTL
                 ' one only in Kind raises no event.
                 If Not _startTime.Equals(value) Then
                     _startTime = value
-                    OnPropertyChanged("StartTime")
                     _items = Nothing
+                    OnPropertyChanged("StartTime")
                 End If
             End Set
         End Property
@@ -155,8 +155,8 @@ Namespace WelmeraTL
             Set(ByVal value As DateTime)
                 If Not _endTime.Equals(value) Then
                     _endTime = value
-                    OnPropertyChanged("EndTime")
                     _items = Nothing
+                    OnPropertyChanged("EndTime")
                 End If
             End Set
         End Property

@@ -37,10 +37,10 @@ Namespace ZallaNor
                 ' value again is silent. Every setter below follows this pattern.
                 If Not _surveyID.Equals(value) Then
                     _surveyID = value
-                    OnPropertyChanged("SurveyID")
                     ' Clearing _items makes the next Items read rebuild from the new field values.
                     ' Without this step, Items would keep returning the old snapshot.
                     _items = Nothing
+                    OnPropertyChanged("SurveyID")
                 End If
             End Set
         End Property
@@ -58,8 +58,8 @@ Namespace ZallaNor
             Set(ByVal value As Int64)
                 If Not _entityID.Equals(value) Then
                     _entityID = value
-                    OnPropertyChanged("EntityID")
                     _items = Nothing
+                    OnPropertyChanged("EntityID")
                 End If
             End Set
         End Property
@@ -77,8 +77,8 @@ Namespace ZallaNor
             Set(ByVal value As DateTime)
                 If Not _storeVisitTime.Equals(value) Then
                     _storeVisitTime = value
-                    OnPropertyChanged("StoreVisitTime")
                     _items = Nothing
+                    OnPropertyChanged("StoreVisitTime")
                 End If
             End Set
         End Property
@@ -102,8 +102,8 @@ Namespace ZallaNor
                    (value IsNot Nothing AndAlso Not _destinationType.Equals(value)) OrElse _
                    (value Is Nothing AndAlso _destinationType IsNot Nothing) Then
                     _destinationType = value
-                    OnPropertyChanged("DestinationType")
                     _items = Nothing
+                    OnPropertyChanged("DestinationType")
                 End If
             End Set
         End Property
@@ -121,8 +121,8 @@ Namespace ZallaNor
             Set(ByVal value As DateTime)
                 If Not _surveyTime.Equals(value) Then
                     _surveyTime = value
-                    OnPropertyChanged("SurveyTime")
                     _items = Nothing
+                    OnPropertyChanged("SurveyTime")
                 End If
             End Set
         End Property
@@ -148,8 +148,8 @@ Namespace ZallaNor
                    Not _recommended Is Nothing AndAlso value Is Nothing OrElse _
                    Not _recommended Is Nothing AndAlso value IsNot Nothing AndAlso Not _recommended.Value.Equals(value.Value) Then
                     _recommended = value
-                    OnPropertyChanged("Recommended")
                     _items = Nothing
+                    OnPropertyChanged("Recommended")
                 End If
             End Set
         End Property
@@ -169,8 +169,8 @@ Namespace ZallaNor
                    (value IsNot Nothing AndAlso Not _comments.Equals(value)) OrElse _
                    (value Is Nothing AndAlso _comments IsNot Nothing) Then
                     _comments = value
-                    OnPropertyChanged("Comments")
                     _items = Nothing
+                    OnPropertyChanged("Comments")
                 End If
             End Set
         End Property
@@ -192,8 +192,8 @@ Namespace ZallaNor
             Set(ByVal value As Int32)
                 If Not _answer1.Equals(value) Then
                     _answer1 = value
-                    OnPropertyChanged("Answer1")
                     _items = Nothing
+                    OnPropertyChanged("Answer1")
                 End If
             End Set
         End Property
@@ -211,8 +211,8 @@ Namespace ZallaNor
             Set(ByVal value As Int32)
                 If Not _answer2.Equals(value) Then
                     _answer2 = value
-                    OnPropertyChanged("Answer2")
                     _items = Nothing
+                    OnPropertyChanged("Answer2")
                 End If
             End Set
         End Property
@@ -230,8 +230,8 @@ Namespace ZallaNor
             Set(ByVal value As Int32)
                 If Not _answer3.Equals(value) Then
                     _answer3 = value
-                    OnPropertyChanged("Answer3")
                     _items = Nothing
+                    OnPropertyChanged("Answer3")
                 End If
             End Set
         End Property
@@ -249,8 +249,8 @@ Namespace ZallaNor
             Set(ByVal value As Int32)
                 If Not _answer4.Equals(value) Then
                     _answer4 = value
-                    OnPropertyChanged("Answer4")
                     _items = Nothing
+                    OnPropertyChanged("Answer4")
                 End If
             End Set
         End Property
@@ -268,8 +268,8 @@ Namespace ZallaNor
             Set(ByVal value As Int32)
                 If Not _answer5.Equals(value) Then
                     _answer5 = value
-                    OnPropertyChanged("Answer5")
                     _items = Nothing
+                    OnPropertyChanged("Answer5")
                 End If
             End Set
         End Property
@@ -287,8 +287,8 @@ Namespace ZallaNor
             Set(ByVal value As Int32)
                 If Not _answer6.Equals(value) Then
                     _answer6 = value
-                    OnPropertyChanged("Answer6")
                     _items = Nothing
+                    OnPropertyChanged("Answer6")
                 End If
             End Set
         End Property
@@ -308,8 +308,8 @@ Namespace ZallaNor
                    (value IsNot Nothing AndAlso Not _customerName.Equals(value)) OrElse _
                    (value Is Nothing AndAlso _customerName IsNot Nothing) Then
                     _customerName = value
-                    OnPropertyChanged("CustomerName")
                     _items = Nothing
+                    OnPropertyChanged("CustomerName")
                 End If
             End Set
         End Property
@@ -329,8 +329,8 @@ Namespace ZallaNor
                    (value IsNot Nothing AndAlso Not _phoneNumber.Equals(value)) OrElse _
                    (value Is Nothing AndAlso _phoneNumber IsNot Nothing) Then
                     _phoneNumber = value
-                    OnPropertyChanged("PhoneNumber")
                     _items = Nothing
+                    OnPropertyChanged("PhoneNumber")
                 End If
             End Set
         End Property
@@ -350,8 +350,8 @@ Namespace ZallaNor
                    (value IsNot Nothing AndAlso Not _emailAddress.Equals(value)) OrElse _
                    (value Is Nothing AndAlso _emailAddress IsNot Nothing) Then
                     _emailAddress = value
-                    OnPropertyChanged("EmailAddress")
                     _items = Nothing
+                    OnPropertyChanged("EmailAddress")
                 End If
             End Set
         End Property

@@ -38,10 +38,10 @@ Public Class DaySegment
 			' raises no change.
 			If CObj(_daySegmentID) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _daySegmentID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_daySegmentID) Is Nothing) Then
 				_daySegmentID = value
-				OnPropertyChanged("DaySegmentID")
 				' Clearing the cache makes Items rebuild from the new field values on the next
 				' read.
 				_items = Nothing
+				OnPropertyChanged("DaySegmentID")
 			End If
 		End Set
 	End Property
@@ -55,8 +55,8 @@ Public Class DaySegment
 			' so a Local and a Utc value with equal ticks are treated as unchanged.
 			If CObj(_startTime) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _startTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_startTime) Is Nothing) Then
 				_startTime = value
-				OnPropertyChanged("StartTime")
 				_items = Nothing
+				OnPropertyChanged("StartTime")
 			End If
 		End Set
 	End Property
@@ -68,8 +68,8 @@ Public Class DaySegment
 		Set(ByVal value As System.DateTime)
 			If CObj(_endTime) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _endTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_endTime) Is Nothing) Then
 				_endTime = value
-				OnPropertyChanged("EndTime")
 				_items = Nothing
+				OnPropertyChanged("EndTime")
 			End If
 		End Set
 	End Property

@@ -114,10 +114,10 @@ Namespace BaseSystem.AutoNotification
         ' Notify and invalidate only on a real change, so assigning the same value does nothing.
         If _alertID <> value Then
           _alertID = value
-          OnPropertyChanged("AlertID")
 
           ' Forces Items to be rebuilt on its next read instead of returning the old values.
           _items = Nothing
+          OnPropertyChanged("AlertID")
         End If
       End Set
     End Property
@@ -131,9 +131,9 @@ Namespace BaseSystem.AutoNotification
       Set(value As Long)
         If _createdByUser <> value Then
           _createdByUser = value
-          OnPropertyChanged("CreatedByUser")
 
           _items = Nothing
+          OnPropertyChanged("CreatedByUser")
         End If
       End Set
     End Property
@@ -147,9 +147,9 @@ Namespace BaseSystem.AutoNotification
       Set(value As DateTime)
         If _dateCreated <> value Then
           _dateCreated = value
-          OnPropertyChanged("DateCreated")
 
           _items = Nothing
+          OnPropertyChanged("DateCreated")
         End If
       End Set
     End Property
@@ -166,9 +166,9 @@ Namespace BaseSystem.AutoNotification
         ' change.
         If (_subject Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _subject.Equals(value)) OrElse (value Is Nothing AndAlso _subject IsNot Nothing) Then
           _subject = value
-          OnPropertyChanged("Subject")
 
           _items = Nothing
+          OnPropertyChanged("Subject")
         End If
       End Set
     End Property
@@ -182,9 +182,9 @@ Namespace BaseSystem.AutoNotification
       Set(value As String)
         If (_description Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _description.Equals(value)) OrElse (value Is Nothing AndAlso _description IsNot Nothing) Then
           _description = value
-          OnPropertyChanged("Description")
 
           _items = Nothing
+          OnPropertyChanged("Description")
         End If
       End Set
     End Property
@@ -198,9 +198,9 @@ Namespace BaseSystem.AutoNotification
       Set(value As String)
         If (_sentTo Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _sentTo.Equals(value)) OrElse (value Is Nothing AndAlso _sentTo IsNot Nothing) Then
           _sentTo = value
-          OnPropertyChanged("SentTo")
 
           _items = Nothing
+          OnPropertyChanged("SentTo")
         End If
       End Set
     End Property
@@ -214,9 +214,9 @@ Namespace BaseSystem.AutoNotification
       Set(value As DateTime)
         If _startDate <> value Then
           _startDate = value
-          OnPropertyChanged("StartDate")
 
           _items = Nothing
+          OnPropertyChanged("StartDate")
         End If
       End Set
     End Property
@@ -230,9 +230,9 @@ Namespace BaseSystem.AutoNotification
       Set(value As DateTime)
         If _endDate <> value Then
           _endDate = value
-          OnPropertyChanged("EndDate")
 
           _items = Nothing
+          OnPropertyChanged("EndDate")
         End If
       End Set
     End Property
@@ -246,9 +246,9 @@ Namespace BaseSystem.AutoNotification
       Set(value As Byte)
         If _frequency <> value Then
           _frequency = value
-          OnPropertyChanged("Frequency")
 
           _items = Nothing
+          OnPropertyChanged("Frequency")
         End If
       End Set
     End Property
@@ -262,9 +262,9 @@ Namespace BaseSystem.AutoNotification
       Set(value As Boolean)
         If _autoOpen <> value Then
           _autoOpen = value
-          OnPropertyChanged("AutoOpen")
 
           _items = Nothing
+          OnPropertyChanged("AutoOpen")
         End If
       End Set
     End Property
@@ -278,9 +278,9 @@ Namespace BaseSystem.AutoNotification
       Set(value As Byte)
         If _type <> value Then
           _type = value
-          OnPropertyChanged("Type")
 
           _items = Nothing
+          OnPropertyChanged("Type")
         End If
       End Set
     End Property
@@ -296,9 +296,9 @@ Namespace BaseSystem.AutoNotification
         ' from Nothing to 5 counts as a change; Nothing to Nothing and 5 to 5 do not.
         If (Not _entityId.HasValue AndAlso value.HasValue) OrElse (_entityId.HasValue AndAlso Not _entityId.Value.Equals(CObj(value))) Then
           _entityId = value
-          OnPropertyChanged("EntityId")
 
           _items = Nothing
+          OnPropertyChanged("EntityId")
         End If
       End Set
     End Property

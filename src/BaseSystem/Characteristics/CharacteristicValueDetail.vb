@@ -59,8 +59,8 @@ Namespace BaseSystem.Characteristics
                         (Not value Is Nothing AndAlso Not _attribute.Equals(value)) OrElse _
                         (value Is Nothing AndAlso Not _attribute Is Nothing) Then
                     _attribute = value
-                    OnPropertyChanged("Attribute")
                     _items = Nothing
+                    OnPropertyChanged("Attribute")
                 End If
             End Set
         End Property
@@ -74,8 +74,8 @@ Namespace BaseSystem.Characteristics
                         (Not value Is Nothing AndAlso Not _value.Equals(value)) OrElse _
                         (value Is Nothing AndAlso Not _value Is Nothing) Then
                     _value = value
-                    OnPropertyChanged("Value")
                     _items = Nothing
+                    OnPropertyChanged("Value")
                 End If
             End Set
         End Property
@@ -91,8 +91,8 @@ Namespace BaseSystem.Characteristics
                         (Not CObj(value) Is Nothing AndAlso Not _isCustomisable.Equals(value)) OrElse _
                         (CObj(value) Is Nothing AndAlso Not CObj(_isCustomisable) Is Nothing) Then
                     _isCustomisable = value
-                    OnPropertyChanged("IsCustomisable")
                     _items = Nothing
+                    OnPropertyChanged("IsCustomisable")
                 End If
             End Set
         End Property

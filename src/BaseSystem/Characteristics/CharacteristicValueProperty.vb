@@ -35,8 +35,8 @@ Namespace BaseSystem.Characteristics
                        (CObj(value) Is Nothing AndAlso CObj(_characteristicValueId) IsNot Nothing) Then
 
                     _characteristicValueId = value
-                    OnPropertyChanged("CharacteristicValueId")
                     _items = Nothing
+                    OnPropertyChanged("CharacteristicValueId")
                 End If
             End Set
         End Property
@@ -52,8 +52,8 @@ Namespace BaseSystem.Characteristics
                        (CObj(value) Is Nothing AndAlso CObj(_propertyType) IsNot Nothing) Then
 
                     _propertyType = value
-                    OnPropertyChanged("PropertyType")
                     _items = Nothing
+                    OnPropertyChanged("PropertyType")
                 End If
             End Set
         End Property
@@ -68,8 +68,8 @@ Namespace BaseSystem.Characteristics
                        (CObj(value) Is Nothing AndAlso CObj(_isCustomisable) IsNot Nothing) Then
 
                     _isCustomisable = value
-                    OnPropertyChanged("IsCustomisable")
                     _items = Nothing
+                    OnPropertyChanged("IsCustomisable")
                 End If
             End Set
         End Property
@@ -84,8 +84,8 @@ Namespace BaseSystem.Characteristics
                        (CObj(value) Is Nothing AndAlso CObj(_isMenuCategory) IsNot Nothing) Then
 
                     _isMenuCategory = value
-                    OnPropertyChanged("IsMenuCategory")
                     _items = Nothing
+                    OnPropertyChanged("IsMenuCategory")
                 End If
             End Set
         End Property
@@ -100,8 +100,8 @@ Namespace BaseSystem.Characteristics
                        (CObj(value) Is Nothing AndAlso CObj(_minTotal) IsNot Nothing) Then
 
                     _minTotal = value
-                    OnPropertyChanged("MinTotal")
                     _items = Nothing
+                    OnPropertyChanged("MinTotal")
                 End If
             End Set
         End Property
@@ -116,8 +116,8 @@ Namespace BaseSystem.Characteristics
                        (CObj(value) Is Nothing AndAlso CObj(_maxTotal) IsNot Nothing) Then
 
                     _maxTotal = value
-                    OnPropertyChanged("MaxTotal")
                     _items = Nothing
+                    OnPropertyChanged("MaxTotal")
                 End If
             End Set
         End Property
@@ -132,8 +132,8 @@ Namespace BaseSystem.Characteristics
                        (CObj(value) Is Nothing AndAlso CObj(_isAutoZone) IsNot Nothing) Then
 
                     _isAutoZone = value
-                    OnPropertyChanged("IsAutoZone")
                     _items = Nothing
+                    OnPropertyChanged("IsAutoZone")
                 End If
             End Set
         End Property

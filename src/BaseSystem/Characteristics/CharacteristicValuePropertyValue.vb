@@ -26,9 +26,9 @@ Namespace BaseSystem.Characteristics
                        (CObj(value) Is Nothing AndAlso CObj(_propertyID) IsNot Nothing) Then
 
                     _propertyID = value
-                    OnPropertyChanged("PropertyID")
                     ' Cleared so the next Items read shows the new PropertyID.
                     _items = Nothing
+                    OnPropertyChanged("PropertyID")
                 End If
             End Set
         End Property
@@ -43,8 +43,8 @@ Namespace BaseSystem.Characteristics
                        (CObj(value) Is Nothing AndAlso CObj(_valueID) IsNot Nothing) Then
 
                     _valueID = value
-                    OnPropertyChanged("ValueID")
                     _items = Nothing
+                    OnPropertyChanged("ValueID")
                 End If
             End Set
         End Property

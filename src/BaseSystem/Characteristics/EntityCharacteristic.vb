@@ -24,8 +24,8 @@ Namespace BaseSystem.Characteristics
                        (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
 
                     _entityID = value
-                    OnPropertyChanged("EntityID")
                     _items = Nothing
+                    OnPropertyChanged("EntityID")
                 End If
             End Set
         End Property
@@ -40,8 +40,8 @@ Namespace BaseSystem.Characteristics
                        (CObj(value) Is Nothing AndAlso CObj(_characteristicValueID) IsNot Nothing) Then
 
                     _characteristicValueID = value
-                    OnPropertyChanged("CharacteristicValueID")
                     _items = Nothing
+                    OnPropertyChanged("CharacteristicValueID")
                 End If
             End Set
         End Property

@@ -36,8 +36,8 @@ Namespace BaseSystem.Characteristics
                         (Not CObj(value) Is Nothing AndAlso Not _salesItemID.Equals(value)) OrElse _
                         (CObj(value) Is Nothing AndAlso Not CObj(_salesItemID) Is Nothing) Then
                     _salesItemID = value
-                    OnPropertyChanged("SalesItemID")
                     _items = Nothing
+                    OnPropertyChanged("SalesItemID")
                 End If
             End Set
         End Property
@@ -51,8 +51,8 @@ Namespace BaseSystem.Characteristics
                         (Not CObj(value) Is Nothing AndAlso Not _characteristicValueID.Equals(value)) OrElse _
                         (CObj(value) Is Nothing AndAlso Not CObj(_characteristicValueID) Is Nothing) Then
                     _characteristicValueID = value
-                    OnPropertyChanged("CharacteristicValueID")
                     _items = Nothing
+                    OnPropertyChanged("CharacteristicValueID")
                 End If
             End Set
         End Property
@@ -66,8 +66,8 @@ Namespace BaseSystem.Characteristics
                         (Not CObj(value) Is Nothing AndAlso Not _characteristicID.Equals(value)) OrElse _
                         (CObj(value) Is Nothing AndAlso Not CObj(_characteristicID) Is Nothing) Then
                     _characteristicID = value
-                    OnPropertyChanged("CharacteristicID")
                     _items = Nothing
+                    OnPropertyChanged("CharacteristicID")
                 End If
             End Set
         End Property
@@ -81,8 +81,8 @@ Namespace BaseSystem.Characteristics
                         (Not CObj(value) Is Nothing AndAlso Not _isTopLevel.Equals(value)) OrElse _
                         (CObj(value) Is Nothing AndAlso Not CObj(_isTopLevel) Is Nothing) Then
                     _isTopLevel = value
-                    OnPropertyChanged("IsTopLevel")
                     _items = Nothing
+                    OnPropertyChanged("IsTopLevel")
                 End If
             End Set
         End Property
@@ -96,8 +96,8 @@ Namespace BaseSystem.Characteristics
                         (Not CObj(value) Is Nothing AndAlso Not _posProductKey.Equals(value)) OrElse _
                         (CObj(value) Is Nothing AndAlso Not CObj(_posProductKey) Is Nothing) Then
                     _posProductKey = value
-                    OnPropertyChanged("PosProductKey")
                     _items = Nothing
+                    OnPropertyChanged("PosProductKey")
                 End If
             End Set
         End Property
@@ -114,8 +114,8 @@ Namespace BaseSystem.Characteristics
                         (Not value Is Nothing AndAlso Not _value.Equals(value)) OrElse _
                         (value Is Nothing AndAlso Not _value Is Nothing) Then
                     _value = value
-                    OnPropertyChanged("Value")
                     _items = Nothing
+                    OnPropertyChanged("Value")
                 End If
             End Set
         End Property

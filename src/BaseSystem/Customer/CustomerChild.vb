@@ -40,14 +40,14 @@ Namespace BaseSystem.Customer
                     If _customerChildID.HasValue AndAlso value.HasValue AndAlso _customerChildID.Value <> value.GetValueOrDefault() Then
                         _customerChildID = value
 
-                        OnPropertyChanged("CustomerChildID")
                         _items = Nothing
+                        OnPropertyChanged("CustomerChildID")
                     End If
                 Else
                     _customerChildID = value
 
-                    OnPropertyChanged("CustomerChildID")
                     _items = Nothing
+                    OnPropertyChanged("CustomerChildID")
                 End If
             End Set
         End Property
@@ -67,8 +67,8 @@ Namespace BaseSystem.Customer
                 If CObj(_customerInformationID) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse Not CObj(value) Is Nothing AndAlso Not _customerInformationID.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_customerInformationID) Is Nothing Then
                     _customerInformationID = value
 
-                    OnPropertyChanged("CustomerInformationID")
                     _items = Nothing
+                    OnPropertyChanged("CustomerInformationID")
                 End If
             End Set
         End Property
@@ -89,8 +89,8 @@ Namespace BaseSystem.Customer
                 If _firstName Is Nothing AndAlso Not value Is Nothing OrElse Not value Is Nothing AndAlso Not _firstName.Equals(value) OrElse value Is Nothing AndAlso Not _firstName Is Nothing Then
                     _firstName = value
 
-                    OnPropertyChanged("FirstName")
                     _items = Nothing
+                    OnPropertyChanged("FirstName")
                 End If
             End Set
         End Property
@@ -109,8 +109,8 @@ Namespace BaseSystem.Customer
                 If _lastName Is Nothing AndAlso Not value Is Nothing OrElse Not value Is Nothing AndAlso Not _lastName.Equals(value) OrElse value Is Nothing AndAlso Not _lastName Is Nothing Then
                     _lastName = value
 
-                    OnPropertyChanged("LastName")
                     _items = Nothing
+                    OnPropertyChanged("LastName")
                 End If
             End Set
         End Property
@@ -129,8 +129,8 @@ Namespace BaseSystem.Customer
                 If CObj(_birthday) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse Not CObj(value) Is Nothing AndAlso Not _birthday.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_birthday) Is Nothing Then
                     _birthday = value
 
-                    OnPropertyChanged("Birthday")
                     _items = Nothing
+                    OnPropertyChanged("Birthday")
                 End If
             End Set
         End Property
@@ -150,8 +150,8 @@ Namespace BaseSystem.Customer
                 If _gender Is Nothing AndAlso Not value Is Nothing OrElse Not value Is Nothing AndAlso Not _gender.Equals(value) OrElse value Is Nothing AndAlso Not _gender Is Nothing Then
                     _gender = value
 
-                    OnPropertyChanged("Gender")
                     _items = Nothing
+                    OnPropertyChanged("Gender")
                 End If
             End Set
         End Property

@@ -63,14 +63,14 @@ Namespace BaseSystem.Customer
                     If _customerCommunicationID.HasValue AndAlso value.HasValue AndAlso _customerCommunicationID.Value <> value.GetValueOrDefault() Then
                         _customerCommunicationID = value
 
-                        OnPropertyChanged("CustomerCommunicationID")
                         _items = Nothing
+                        OnPropertyChanged("CustomerCommunicationID")
                     End If
                 Else
                     _customerCommunicationID = value
 
-                    OnPropertyChanged("CustomerCommunicationID")
                     _items = Nothing
+                    OnPropertyChanged("CustomerCommunicationID")
                 End If
             End Set
         End Property
@@ -91,8 +91,8 @@ Namespace BaseSystem.Customer
                 If CObj(_customerInformationID) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse Not CObj(value) Is Nothing AndAlso Not _customerInformationID.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_customerInformationID) Is Nothing Then
                     _customerInformationID = value
 
-                    OnPropertyChanged("CustomerInformationID")
                     _items = Nothing
+                    OnPropertyChanged("CustomerInformationID")
                 End If
             End Set
         End Property
@@ -112,8 +112,8 @@ Namespace BaseSystem.Customer
                 If CObj(_communicationDate) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse Not CObj(value) Is Nothing AndAlso Not _communicationDate.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_communicationDate) Is Nothing Then
                     _communicationDate = value
 
-                    OnPropertyChanged("CommunicationDate")
                     _items = Nothing
+                    OnPropertyChanged("CommunicationDate")
                 End If
             End Set
         End Property
@@ -133,8 +133,8 @@ Namespace BaseSystem.Customer
                 If CObj(_type) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse Not CObj(value) Is Nothing AndAlso Not _type.Equals(value) OrElse CObj(value) Is Nothing AndAlso Not CObj(_type) Is Nothing Then
                     _type = value
 
-                    OnPropertyChanged("Type")
                     _items = Nothing
+                    OnPropertyChanged("Type")
                 End If
             End Set
         End Property
@@ -156,8 +156,8 @@ Namespace BaseSystem.Customer
                 If _notes Is Nothing AndAlso Not value Is Nothing OrElse Not value Is Nothing AndAlso Not _notes.Equals(value) OrElse value Is Nothing AndAlso Not _notes Is Nothing Then
                     _notes = value
 
-                    OnPropertyChanged("Notes")
                     _items = Nothing
+                    OnPropertyChanged("Notes")
                 End If
             End Set
         End Property
@@ -177,8 +177,8 @@ Namespace BaseSystem.Customer
                 If _userName Is Nothing AndAlso Not value Is Nothing OrElse Not value Is Nothing AndAlso Not _userName.Equals(value) OrElse value Is Nothing AndAlso Not _userName Is Nothing Then
                     _userName = value
 
-                    OnPropertyChanged("UserName")
                     _items = Nothing
+                    OnPropertyChanged("UserName")
                 End If
             End Set
         End Property
@@ -197,8 +197,8 @@ Namespace BaseSystem.Customer
                 If _customerName Is Nothing AndAlso Not value Is Nothing OrElse Not value Is Nothing AndAlso Not _customerName.Equals(value) OrElse value Is Nothing AndAlso Not _customerName Is Nothing Then
                     _customerName = value
 
-                    OnPropertyChanged("CustomerName")
                     _items = Nothing
+                    OnPropertyChanged("CustomerName")
                 End If
             End Set
         End Property

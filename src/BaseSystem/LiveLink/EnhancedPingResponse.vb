@@ -29,8 +29,8 @@ Namespace BaseSystem.LiveLink
                 ' changed. An unchanged value keeps the cached Items.
                 If (CObj(_pingStatus) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _pingStatus.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_pingStatus) IsNot Nothing)) Then
                     _pingStatus = value
-                    OnPropertyChanged("PingStatus")
                     _items = Nothing
+                    OnPropertyChanged("PingStatus")
                 End If
             End Set
         End Property
@@ -44,8 +44,8 @@ Namespace BaseSystem.LiveLink
                 ' limits the value to 0 or 1.
                 If (CObj(_queueSizeExceeded) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _queueSizeExceeded.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_queueSizeExceeded) IsNot Nothing)) Then
                     _queueSizeExceeded = value
-                    OnPropertyChanged("QueueSizeExceeded")
                     _items = Nothing
+                    OnPropertyChanged("QueueSizeExceeded")
                 End If
             End Set
         End Property

@@ -166,8 +166,8 @@ Namespace BaseSystem.Polling
 				' returns False.
 				If Not _entityID.HasValue AndAlso value.HasValue OrElse _entityID.HasValue AndAlso Not _entityID.Value.Equals(value) Then
 					_entityID = value
-					Me.OnPropertyChanged("EntityID")
 					_items = Nothing
+					Me.OnPropertyChanged("EntityID")
 				End If
 			End Set
 		End Property
@@ -179,8 +179,8 @@ Namespace BaseSystem.Polling
 			Set(ByVal value As Nullable(Of Integer))
 				If Not _sessionCommandID.HasValue AndAlso value.HasValue OrElse _sessionCommandID.HasValue AndAlso Not _sessionCommandID.Value.Equals(value) Then
 					_sessionCommandID = value
-					Me.OnPropertyChanged("SessionCommandID")
 					_items = Nothing
+					Me.OnPropertyChanged("SessionCommandID")
 				End If
 			End Set
 		End Property
@@ -196,8 +196,8 @@ Namespace BaseSystem.Polling
 				' next read.
 				If _entity Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _entity.Equals(value)) OrElse value Is Nothing AndAlso _entity IsNot Nothing Then
 					_entity = value
-					Me.OnPropertyChanged("Entity")
 					_items = Nothing
+					Me.OnPropertyChanged("Entity")
 				End If
 			End Set
 		End Property
@@ -209,8 +209,8 @@ Namespace BaseSystem.Polling
 			Set(ByVal value As String)
 				If _commandText Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _commandText.Equals(value)) OrElse value Is Nothing AndAlso _commandText IsNot Nothing Then
 					_commandText = value
-					Me.OnPropertyChanged("CommandText")
 					_items = Nothing
+					Me.OnPropertyChanged("CommandText")
 				End If
 			End Set
 		End Property
@@ -222,8 +222,8 @@ Namespace BaseSystem.Polling
 			Set(ByVal value As Nullable(Of DateTime))
 				If Not _dateAdded.HasValue AndAlso value.HasValue OrElse _dateAdded.HasValue AndAlso Not _dateAdded.Value.Equals(value) Then
 					_dateAdded = value
-					Me.OnPropertyChanged("DateAdded")
 					_items = Nothing
+					Me.OnPropertyChanged("DateAdded")
 				End If
 			End Set
 		End Property
@@ -237,8 +237,8 @@ Namespace BaseSystem.Polling
 				' effect this raises PropertyChanged whenever the value differs.
 				If CObj(_status) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _status.Equals(value)) OrElse CObj(value) Is Nothing AndAlso CObj(_status) IsNot Nothing Then
 					_status = value
-					Me.OnPropertyChanged("Status")
 					_items = Nothing
+					Me.OnPropertyChanged("Status")
 				End If
 			End Set
 		End Property
@@ -250,8 +250,8 @@ Namespace BaseSystem.Polling
 			Set(ByVal value As Nullable(Of DateTime))
 				If Not _responseDate.HasValue AndAlso value.HasValue OrElse _responseDate.HasValue AndAlso Not _responseDate.Value.Equals(value) Then
 					_responseDate = value
-					Me.OnPropertyChanged("ResponseDate")
 					_items = Nothing
+					Me.OnPropertyChanged("ResponseDate")
 				End If
 			End Set
 		End Property
@@ -263,8 +263,8 @@ Namespace BaseSystem.Polling
 			Set(ByVal value As String)
 				If _response Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _response.Equals(value)) OrElse value Is Nothing AndAlso _response IsNot Nothing Then
 					_response = value
-					Me.OnPropertyChanged("Response")
 					_items = Nothing
+					Me.OnPropertyChanged("Response")
 				End If
 			End Set
 		End Property
@@ -276,8 +276,8 @@ Namespace BaseSystem.Polling
 			Set(ByVal value As String)
 				If _packageID Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _packageID.Equals(value)) OrElse value Is Nothing AndAlso _packageID IsNot Nothing Then
 					_packageID = value
-					Me.OnPropertyChanged("PackageID")
 					_items = Nothing
+					Me.OnPropertyChanged("PackageID")
 				End If
 			End Set
 		End Property
@@ -289,8 +289,8 @@ Namespace BaseSystem.Polling
 			Set(ByVal value As String)
 				If _pricingZone Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _pricingZone.Equals(value)) OrElse value Is Nothing AndAlso _pricingZone IsNot Nothing Then
 					_pricingZone = value
-					Me.OnPropertyChanged("PricingZone")
 					_items = Nothing
+					Me.OnPropertyChanged("PricingZone")
 				End If
 			End Set
 		End Property
@@ -302,8 +302,8 @@ Namespace BaseSystem.Polling
 			Set(ByVal value As String)
 				If _responseText Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _responseText.Equals(value)) OrElse value Is Nothing AndAlso _responseText IsNot Nothing Then
 					_responseText = value
-					Me.OnPropertyChanged("ResponseText")
 					_items = Nothing
+					Me.OnPropertyChanged("ResponseText")
 				End If
 			End Set
 		End Property
@@ -315,8 +315,8 @@ Namespace BaseSystem.Polling
             Set(ByVal value As Nullable(Of Long))
                 If Not _totalStores.HasValue AndAlso value.HasValue OrElse _totalStores.HasValue AndAlso Not _totalStores.Value.Equals(value) Then
                     _totalStores = value
-                    Me.OnPropertyChanged("TotalStores")
                     _items = Nothing
+                    Me.OnPropertyChanged("TotalStores")
                 End If
             End Set
         End Property
@@ -328,8 +328,8 @@ Namespace BaseSystem.Polling
             Set(ByVal value As Nullable(Of Long))
                 If Not _totalSuccess.HasValue AndAlso value.HasValue OrElse _totalSuccess.HasValue AndAlso Not _totalSuccess.Value.Equals(value) Then
                     _totalSuccess = value
-                    Me.OnPropertyChanged("TotalSuccess")
                     _items = Nothing
+                    Me.OnPropertyChanged("TotalSuccess")
                 End If
             End Set
         End Property
@@ -341,8 +341,8 @@ Namespace BaseSystem.Polling
             Set(ByVal value As Nullable(Of Long))
                 If Not _totalErrors.HasValue AndAlso value.HasValue OrElse _totalErrors.HasValue AndAlso Not _totalErrors.Value.Equals(value) Then
                     _totalErrors = value
-                    Me.OnPropertyChanged("TotalErrors")
                     _items = Nothing
+                    Me.OnPropertyChanged("TotalErrors")
                 End If
             End Set
         End Property
@@ -354,8 +354,8 @@ Namespace BaseSystem.Polling
             Set(ByVal value As Nullable(Of Long))
                 If Not _totalPending.HasValue AndAlso value.HasValue OrElse _totalPending.HasValue AndAlso Not _totalPending.Value.Equals(value) Then
                     _totalPending = value
-                    Me.OnPropertyChanged("TotalPending")
                     _items = Nothing
+                    Me.OnPropertyChanged("TotalPending")
                 End If
             End Set
         End Property

@@ -35,8 +35,8 @@ Public Class EmployeePromotionHistory
             ' _items makes Items rebuild with the new value.
             If (CObj(Me._employeePromotionHistoryID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._employeePromotionHistoryID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._employeePromotionHistoryID) Is Nothing) Then
                 Me._employeePromotionHistoryID = value
-                OnPropertyChanged("EmployeePromotionHistoryID")
-				_items = Nothing
+                _items = Nothing
+				OnPropertyChanged("EmployeePromotionHistoryID")
             End If
         End Set
     End Property
@@ -54,8 +54,8 @@ Public Class EmployeePromotionHistory
         Set(ByVal value As System.Int64)
             If (CObj(Me._systemEmployeeID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._systemEmployeeID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._systemEmployeeID) Is Nothing) Then
                 Me._systemEmployeeID = value
-                OnPropertyChanged("SystemEmployeeID")
-				_items = Nothing
+                _items = Nothing
+				OnPropertyChanged("SystemEmployeeID")
             End If
         End Set
     End Property
@@ -75,8 +75,8 @@ Public Class EmployeePromotionHistory
             ' unchanged and raises nothing.
             If (CObj(Me._effectiveDate) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._effectiveDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._effectiveDate) Is Nothing) Then
                 Me._effectiveDate = value
-                OnPropertyChanged("EffectiveDate")
-				_items = Nothing
+                _items = Nothing
+				OnPropertyChanged("EffectiveDate")
             End If
         End Set
     End Property
@@ -96,8 +96,8 @@ Public Class EmployeePromotionHistory
             ' of the PromotionPathJobAction values 1 to 3.
             If (CObj(Me._action) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._action.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._action) Is Nothing) Then
                 Me._action = value
-                OnPropertyChanged("Action")
-				_items = Nothing
+                _items = Nothing
+				OnPropertyChanged("Action")
             End If
         End Set
     End Property
@@ -114,8 +114,8 @@ Public Class EmployeePromotionHistory
             ' alone counts as a change and is raised.
             If (Me._actionName Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._actionName.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._actionName Is Nothing) Then
                 Me._actionName = value
-                OnPropertyChanged("ActionName")
-				_items = Nothing
+                _items = Nothing
+				OnPropertyChanged("ActionName")
             End If
         End Set
     End Property
@@ -130,8 +130,8 @@ Public Class EmployeePromotionHistory
         Set(ByVal value As System.Int32)
             If (CObj(Me._toJobID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._toJobID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._toJobID) Is Nothing) Then
                 Me._toJobID = value
-                OnPropertyChanged("ToJobID")
-				_items = Nothing
+                _items = Nothing
+				OnPropertyChanged("ToJobID")
             End If
         End Set
     End Property
@@ -146,8 +146,8 @@ Public Class EmployeePromotionHistory
         Set(ByVal value As System.String)
             If (Me._jobName Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._jobName.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._jobName Is Nothing) Then
                 Me._jobName = value
-                OnPropertyChanged("JobName")
-				_items = Nothing
+                _items = Nothing
+				OnPropertyChanged("JobName")
             End If
         End Set
     End Property
@@ -165,8 +165,8 @@ Public Class EmployeePromotionHistory
         Set(ByVal value As System.String)
             If (Me._notes Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._notes.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._notes Is Nothing) Then
                 Me._notes = value
-                OnPropertyChanged("Notes")
-				_items = Nothing
+                _items = Nothing
+				OnPropertyChanged("Notes")
             End If
         End Set
     End Property
@@ -184,8 +184,8 @@ Public Class EmployeePromotionHistory
         Set(ByVal value As System.Int32)
             If (CObj(Me._authorisedBy) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._authorisedBy.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._authorisedBy) Is Nothing) Then
                 Me._authorisedBy = value
-                OnPropertyChanged("AuthorisedBy")
-				_items = Nothing
+                _items = Nothing
+				OnPropertyChanged("AuthorisedBy")
             End If
         End Set
     End Property
@@ -200,8 +200,8 @@ Public Class EmployeePromotionHistory
         Set(ByVal value As System.String)
             If (Me._authorisedByName Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not Me._authorisedByName.Equals(value)) OrElse (value Is Nothing AndAlso Not Me._authorisedByName Is Nothing) Then
                 Me._authorisedByName = value
-                OnPropertyChanged("AuthorisedByName")
-				_items = Nothing
+                _items = Nothing
+				OnPropertyChanged("AuthorisedByName")
             End If
         End Set
     End Property

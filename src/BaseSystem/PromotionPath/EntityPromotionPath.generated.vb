@@ -33,8 +33,8 @@ Public Class EntityPromotionPath
             ' told, and the Items cache is dropped, only on a real change.
             If (CObj(Me._promotionPathID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._promotionPathID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._promotionPathID) Is Nothing) Then
                 Me._promotionPathID = value
-                OnPropertyChanged("PromotionPathID")
-				_items = Nothing
+                _items = Nothing
+				OnPropertyChanged("PromotionPathID")
             End If
         End Set
     End Property
@@ -49,8 +49,8 @@ Public Class EntityPromotionPath
         Set(ByVal value As System.Int64)
             If (CObj(Me._entityID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._entityID) Is Nothing) Then
                 Me._entityID = value
-                OnPropertyChanged("EntityID")
-				_items = Nothing
+                _items = Nothing
+				OnPropertyChanged("EntityID")
             End If
         End Set
     End Property

@@ -30,8 +30,8 @@ Public Class PromotionPath
                 (Not CObj(value) Is Nothing AndAlso Not Me._promotionPathID.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso Not CObj(Me._promotionPathID) Is Nothing) Then
                 Me._promotionPathID = value
-                OnPropertyChanged("PromotionPathID")
                 _items = Nothing
+                OnPropertyChanged("PromotionPathID")
             End If
         End Set
     End Property
@@ -50,8 +50,8 @@ Public Class PromotionPath
                 (Not value Is Nothing AndAlso Not Me._promotionPathName.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not Me._promotionPathName Is Nothing) Then
                 Me._promotionPathName = value
-                OnPropertyChanged("PromotionPathName")
                 _items = Nothing
+                OnPropertyChanged("PromotionPathName")
             End If
         End Set
     End Property

@@ -39,10 +39,10 @@ Namespace BaseSystem.PromotionPath
                                 ' no notification and keeps the cached Items.
                                 If (CObj(_promotionPathJobActionId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _promotionPathJobActionId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_promotionPathJobActionId) IsNot Nothing)) Then
                                         _promotionPathJobActionId = value
-                                        OnPropertyChanged("PromotionPathJobActionId")
                                         ' Clearing the cache makes Items rebuild from the new
                                         ' field values the next time it is read.
                                         _items = Nothing
+                                        OnPropertyChanged("PromotionPathJobActionId")
                                 End If
                         End Set
                 End Property
@@ -54,8 +54,8 @@ Namespace BaseSystem.PromotionPath
                         Set(ByVal value As Long)
                                 If (CObj(_promotionPathJobID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _promotionPathJobID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_promotionPathJobID) IsNot Nothing)) Then
                                         _promotionPathJobID = value
-                                        OnPropertyChanged("PromotionPathJobID")
                                         _items = Nothing
+                                        OnPropertyChanged("PromotionPathJobID")
                                 End If
                         End Set
                 End Property
@@ -67,8 +67,8 @@ Namespace BaseSystem.PromotionPath
                         Set(ByVal value As Integer)
                                 If (CObj(_toJobID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _toJobID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_toJobID) IsNot Nothing)) Then
                                         _toJobID = value
-                                        OnPropertyChanged("ToJobID")
                                         _items = Nothing
+                                        OnPropertyChanged("ToJobID")
                                 End If
                         End Set
                 End Property
@@ -80,8 +80,8 @@ Namespace BaseSystem.PromotionPath
                         Set(ByVal value As Int16)
                                 If (CObj(_jobAction) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _jobAction.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_jobAction) IsNot Nothing)) Then
                                         _jobAction = value
-                                        OnPropertyChanged("JobAction")
                                         _items = Nothing
+                                        OnPropertyChanged("JobAction")
                                 End If
                         End Set
                 End Property

@@ -78,8 +78,8 @@ Public Class PromotionPathJobs
             ' notifies listeners and drops the Items cache.
             If (CObj(Me._promotionPathJobID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._promotionPathJobID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._promotionPathJobID) Is Nothing) Then
                 Me._promotionPathJobID = value
-                OnPropertyChanged("PromotionPathJobID")
                 _items = Nothing
+                OnPropertyChanged("PromotionPathJobID")
             End If
         End Set
     End Property
@@ -94,8 +94,8 @@ Public Class PromotionPathJobs
         Set(ByVal value As Long)
             If (CObj(Me._promotionPathID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._promotionPathID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._promotionPathID) Is Nothing) Then
                 Me._promotionPathID = value
-                OnPropertyChanged("PromotionPathID")
                 _items = Nothing
+                OnPropertyChanged("PromotionPathID")
             End If
         End Set
     End Property
@@ -110,8 +110,8 @@ Public Class PromotionPathJobs
         Set(ByVal value As Integer)
             If (CObj(Me._jobID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not Me._jobID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(Me._jobID) Is Nothing) Then
                 Me._jobID = value
-                OnPropertyChanged("JobID")
                 _items = Nothing
+                OnPropertyChanged("JobID")
             End If
         End Set
     End Property
@@ -131,8 +131,8 @@ Public Class PromotionPathJobs
             ' alone counts as a change.
             If (Me._name Is Nothing AndAlso Not Value Is Nothing) OrElse (Not Value Is Nothing AndAlso Not Me._name.Equals(Value)) OrElse (Value Is Nothing AndAlso Not Me._name Is Nothing) Then
                 Me._name = Value
-                OnPropertyChanged("Name")
                 _items = Nothing
+                OnPropertyChanged("Name")
             End If
         End Set
     End Property

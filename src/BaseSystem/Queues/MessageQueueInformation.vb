@@ -152,8 +152,8 @@ Namespace BaseSystem.Queues
                 ' comparison is ordinal and case-sensitive.
                 If (_queueName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _queueName.Equals(value)) OrElse (value Is Nothing AndAlso _queueName IsNot Nothing)) Then
                     _queueName = value
-                    OnPropertyChanged("QueueName")
                     _items = Nothing
+                    OnPropertyChanged("QueueName")
                 End If
             End Set
         End Property

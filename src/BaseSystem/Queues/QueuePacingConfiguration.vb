@@ -83,8 +83,8 @@ Namespace BaseSystem.Queues
                 ' therefore reduces to "value differs from the current one".
                 If (CObj(_queueProcessingConfigurationId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _queueProcessingConfigurationId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_queueProcessingConfigurationId) IsNot Nothing)) Then
                     _queueProcessingConfigurationId = value
-                    OnPropertyChanged("QueueProcessingConfigurationId")
                     _items = Nothing
+                    OnPropertyChanged("QueueProcessingConfigurationId")
                 End If
             End Set
         End Property
@@ -98,8 +98,8 @@ Namespace BaseSystem.Queues
                 ' String.Equals is ordinal, so "Orders" to "orders" counts as a change.
                 If (_queueName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _queueName.Equals(value)) OrElse (value Is Nothing AndAlso _queueName IsNot Nothing)) Then
                     _queueName = value
-                    OnPropertyChanged("QueueName")
                     _items = Nothing
+                    OnPropertyChanged("QueueName")
                 End If
             End Set
         End Property
@@ -113,8 +113,8 @@ Namespace BaseSystem.Queues
                 ' value raises PropertyChanged.
                 If (CObj(_dailyDeadline) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _dailyDeadline.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_dailyDeadline) IsNot Nothing)) Then
                     _dailyDeadline = value
-                    OnPropertyChanged("DailyDeadline")
                     _items = Nothing
+                    OnPropertyChanged("DailyDeadline")
                 End If
             End Set
         End Property
@@ -126,8 +126,8 @@ Namespace BaseSystem.Queues
             Set(ByVal value As Int32)
                 If (CObj(_pacingThreshold) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _pacingThreshold.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_pacingThreshold) IsNot Nothing)) Then
                     _pacingThreshold = value
-                    OnPropertyChanged("PacingThreshold")
                     _items = Nothing
+                    OnPropertyChanged("PacingThreshold")
                 End If
             End Set
         End Property
@@ -139,8 +139,8 @@ Namespace BaseSystem.Queues
             Set(ByVal value As Int32)
                 If (CObj(_pollingDelay) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _pollingDelay.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_pollingDelay) IsNot Nothing)) Then
                     _pollingDelay = value
-                    OnPropertyChanged("PollingDelay")
                     _items = Nothing
+                    OnPropertyChanged("PollingDelay")
                 End If
             End Set
         End Property

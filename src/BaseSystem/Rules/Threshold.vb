@@ -43,8 +43,8 @@ Namespace BaseSystem.Rules
                 ' counts as a change.
                 If _id Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _id.Equals(value) OrElse value Is Nothing AndAlso _id IsNot Nothing) Then
                     _id = value
-                    OnPropertyChanged("Id")
                     _items = Nothing
+                    OnPropertyChanged("Id")
                 End If
             End Set
         End Property
@@ -56,8 +56,8 @@ Namespace BaseSystem.Rules
             Set(ByVal value As String)
                 If _parentKey Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _parentKey.Equals(value) OrElse value Is Nothing AndAlso _parentKey IsNot Nothing) Then
                     _parentKey = value
-                    OnPropertyChanged("ParentKey")
                     _items = Nothing
+                    OnPropertyChanged("ParentKey")
                 End If
             End Set
         End Property
@@ -69,8 +69,8 @@ Namespace BaseSystem.Rules
             Set(ByVal value As String)
                 If _name Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _name.Equals(value) OrElse value Is Nothing AndAlso _name IsNot Nothing) Then
                     _name = value
-                    OnPropertyChanged("Name")
                     _items = Nothing
+                    OnPropertyChanged("Name")
                 End If
             End Set
         End Property
@@ -82,8 +82,8 @@ Namespace BaseSystem.Rules
             Set(ByVal value As String)
                 If _message Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _message.Equals(value) OrElse value Is Nothing AndAlso _message IsNot Nothing) Then
                     _message = value
-                    OnPropertyChanged("Message")
                     _items = Nothing
+                    OnPropertyChanged("Message")
                 End If
             End Set
         End Property
@@ -97,8 +97,8 @@ Namespace BaseSystem.Rules
                 ' current unit raises no event.
                 If CObj(_unit) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _unit.Equals(CObj(value)) OrElse CObj(value) Is Nothing AndAlso CObj(_unit) IsNot Nothing) Then
                     _unit = value
-                    OnPropertyChanged("Unit")
                     _items = Nothing
+                    OnPropertyChanged("Unit")
                 End If
             End Set
         End Property
@@ -112,8 +112,8 @@ Namespace BaseSystem.Rules
                 ' NaN as equal to NaN, so assigning NaN over NaN raises no event.
                 If CObj(_value) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _value.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_value) IsNot Nothing) Then
                     _value = value
-                    OnPropertyChanged("Value")
                     _items = Nothing
+                    OnPropertyChanged("Value")
                 End If
             End Set
         End Property

@@ -233,9 +233,9 @@ Public Overridable Property SalesItemId () As Long
 	If (CObj(Me._salesItemId) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse _
 	  ((Not CObj(Value) Is Nothing AndAlso Not Me._salesItemId.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._salesItemId) Is Nothing)) Then
 		Me._salesItemId = Value
-		OnPropertyChanged("SalesItemId")
 		' Drops the cached Items so the next read picks up the new value.
 		Me._items = Nothing
+		OnPropertyChanged("SalesItemId")
 	End If
   End Set
 End Property
@@ -250,8 +250,8 @@ Public Overridable Property SalesItemCode () As String
 	If (Me._salesItemCode Is Nothing AndAlso Not Value Is Nothing) OrElse _
 	  ((Not Value Is Nothing AndAlso Not Me._salesItemCode.Equals(Value)) OrElse (Value Is Nothing AndAlso Not Me._salesItemCode Is Nothing)) Then
 		Me._salesItemCode = Value
-		OnPropertyChanged("SalesItemCode")
 		Me._items = Nothing
+		OnPropertyChanged("SalesItemCode")
 	End If
   End Set
 End Property
@@ -264,8 +264,8 @@ Public Overridable Property NonSalesItem () As Boolean
 	If (CObj(Me._nonSalesItem) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse _
 	  ((Not CObj(Value) Is Nothing AndAlso Not Me._nonSalesItem.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._nonSalesItem) Is Nothing)) Then
 		Me._nonSalesItem = Value
-		OnPropertyChanged("NonSalesItem")
 		Me._items = Nothing
+		OnPropertyChanged("NonSalesItem")
 	End If
   End Set
 End Property
@@ -278,8 +278,8 @@ Public Overridable Property IsUndefinedSalesItem () As Boolean
 	If (CObj(Me._isUndefinedSalesItem) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse _
 	  ((Not CObj(Value) Is Nothing AndAlso Not Me._isUndefinedSalesItem.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._isUndefinedSalesItem) Is Nothing)) Then
 		Me._isUndefinedSalesItem = Value
-		OnPropertyChanged("IsUndefinedSalesItem")
 		Me._items = Nothing
+		OnPropertyChanged("IsUndefinedSalesItem")
 	End If
   End Set
 End Property
@@ -295,8 +295,8 @@ Public Overridable Property AdjItemSales_Incl () As Decimal
 	If (CObj(Me._adjItemSales_Incl) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse _
 	  ((Not CObj(Value) Is Nothing AndAlso Not Me._adjItemSales_Incl.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._adjItemSales_Incl) Is Nothing)) Then
 		Me._adjItemSales_Incl = Value
-		OnPropertyChanged("AdjItemSales_Incl")
 		Me._items = Nothing
+		OnPropertyChanged("AdjItemSales_Incl")
 	End If
   End Set
 End Property
@@ -309,8 +309,8 @@ Public Overridable Property AdjItemSales_Excl () As Decimal
 	If (CObj(Me._adjItemSales_Excl) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse _
 	  ((Not CObj(Value) Is Nothing AndAlso Not Me._adjItemSales_Excl.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._adjItemSales_Excl) Is Nothing)) Then
 		Me._adjItemSales_Excl = Value
-		OnPropertyChanged("AdjItemSales_Excl")
 		Me._items = Nothing
+		OnPropertyChanged("AdjItemSales_Excl")
 	End If
   End Set
 End Property
@@ -323,8 +323,8 @@ Public Overridable Property OrgItemSales_Incl () As Decimal
 	If (CObj(Me._orgItemSales_Incl) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse _
 	  ((Not CObj(Value) Is Nothing AndAlso Not Me._orgItemSales_Incl.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._orgItemSales_Incl) Is Nothing)) Then
 		Me._orgItemSales_Incl = Value
-		OnPropertyChanged("OrgItemSales_Incl")
 		Me._items = Nothing
+		OnPropertyChanged("OrgItemSales_Incl")
 	End If
   End Set
 End Property
@@ -337,8 +337,8 @@ Public Overridable Property OrgItemSales_Excl () As Decimal
 	If (CObj(Me._orgItemSales_Excl) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse _
 	  ((Not CObj(Value) Is Nothing AndAlso Not Me._orgItemSales_Excl.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._orgItemSales_Excl) Is Nothing)) Then
 		Me._orgItemSales_Excl = Value
-		OnPropertyChanged("OrgItemSales_Excl")
 		Me._items = Nothing
+		OnPropertyChanged("OrgItemSales_Excl")
 	End If
   End Set
 End Property
@@ -355,8 +355,8 @@ Public Overridable Property TaxRate () As Double
 	If (CObj(Me._taxRate) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse _
 	  ((Not CObj(Value) Is Nothing AndAlso Not Me._taxRate.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._taxRate) Is Nothing)) Then
 		Me._taxRate = Value
-		OnPropertyChanged("TaxRate")
 		Me._items = Nothing
+		OnPropertyChanged("TaxRate")
 	End If
   End Set
 End Property
@@ -369,8 +369,8 @@ Public Overridable Property ItemDiscount () As Decimal
 	If (CObj(Me._itemDiscount) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse _
 	  ((Not CObj(Value) Is Nothing AndAlso Not Me._itemDiscount.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._itemDiscount) Is Nothing)) Then
 		Me._itemDiscount = Value
-		OnPropertyChanged("ItemDiscount")
 		Me._items = Nothing
+		OnPropertyChanged("ItemDiscount")
 	End If
   End Set
 End Property
@@ -383,8 +383,8 @@ Public Overridable Property ApplyGST () As Integer
 	If (CObj(Me._applyGST) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse _
 	  ((Not CObj(Value) Is Nothing AndAlso Not Me._applyGST.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._applyGST) Is Nothing)) Then
 		Me._applyGST = Value
-		OnPropertyChanged("ApplyGST")
 		Me._items = Nothing
+		OnPropertyChanged("ApplyGST")
 	End If
   End Set
 End Property
@@ -397,8 +397,8 @@ Public Overridable Property SalesItemType () As String
 	If (Me._salesItemType Is Nothing AndAlso Not Value Is Nothing) OrElse _
 	  ((Not Value Is Nothing AndAlso Not Me._salesItemType.Equals(Value)) OrElse (Value Is Nothing AndAlso Not Me._salesItemType Is Nothing)) Then
 		Me._salesItemType = Value
-		OnPropertyChanged("SalesItemType")
 		Me._items = Nothing
+		OnPropertyChanged("SalesItemType")
 	End If
   End Set
 End Property
@@ -411,8 +411,8 @@ Public Overridable Property InventoryLink () As String
 	If (Me._inventoryLink Is Nothing AndAlso Not Value Is Nothing) OrElse _
 	  ((Not Value Is Nothing AndAlso Not Me._inventoryLink.Equals(Value)) OrElse (Value Is Nothing AndAlso Not Me._inventoryLink Is Nothing)) Then
 		Me._inventoryLink = Value
-		OnPropertyChanged("InventoryLink")
 		Me._items = Nothing
+		OnPropertyChanged("InventoryLink")
 	End If
   End Set
 End Property
@@ -425,8 +425,8 @@ Public Overridable Property InventoryLinkID () As Long
 	If (CObj(Me._inventoryLinkID) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse _
 	  ((Not CObj(Value) Is Nothing AndAlso Not Me._inventoryLinkID.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._inventoryLinkID) Is Nothing)) Then
 		Me._inventoryLinkID = Value
-		OnPropertyChanged("InventoryLinkID")
 		Me._items = Nothing
+		OnPropertyChanged("InventoryLinkID")
 	End If
   End Set
 End Property
@@ -439,8 +439,8 @@ Public Overridable Property SalesItemCategoryID () As Long
 	If (CObj(Me._salesItemCategoryID) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse _
 	  ((Not CObj(Value) Is Nothing AndAlso Not Me._salesItemCategoryID.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._salesItemCategoryID) Is Nothing)) Then
 		Me._salesItemCategoryID = Value
-		OnPropertyChanged("SalesItemCategoryID")
 		Me._items = Nothing
+		OnPropertyChanged("SalesItemCategoryID")
 	End If
   End Set
 End Property
@@ -457,8 +457,8 @@ Public Overridable Property SequenceNo () As Nullable (Of Int32)
 	If (Not Me._sequenceNo.HasValue AndAlso Value.HasValue) OrElse _
 		(Me._sequenceNo.HasValue AndAlso Not Me._sequenceNo.Value.Equals(CObj(Value))) Then
 		Me._sequenceNo = Value
-		OnPropertyChanged("SequenceNo")
 		Me._items = Nothing
+		OnPropertyChanged("SequenceNo")
 	End If
   End Set
 End Property
@@ -475,8 +475,8 @@ Public Overridable Property LocationNumber () As Nullable (Of Byte)
 	If (Not Me._locationNumber.HasValue AndAlso Value.HasValue) OrElse _
 		(Me._locationNumber.HasValue AndAlso Not Me._locationNumber.Value.Equals(CObj(Value))) Then
 		Me._locationNumber = Value
-		OnPropertyChanged("LocationNumber")
 		Me._items = Nothing
+		OnPropertyChanged("LocationNumber")
 	End If
   End Set
 End Property
@@ -489,8 +489,8 @@ Public Overridable Property TaxCodeID () As Nullable (Of Int16)
 	If (Not Me._taxCodeID.HasValue AndAlso Value.HasValue) OrElse _
 		(Me._taxCodeID.HasValue AndAlso Not Me._taxCodeID.Value.Equals(CObj(Value))) Then
 		Me._taxCodeID = Value
-		OnPropertyChanged("TaxCodeID")
 		Me._items = Nothing
+		OnPropertyChanged("TaxCodeID")
 	End If
   End Set
 End Property
@@ -503,8 +503,8 @@ Public Overridable Property TransactionSalesItemID () As Long
 	If (CObj(Me._transactionSalesItemID) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse _
 	  ((Not CObj(Value) Is Nothing AndAlso Not Me._transactionSalesItemID.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._transactionSalesItemID) Is Nothing)) Then
 		Me._transactionSalesItemID = Value
-		OnPropertyChanged("TransactionSalesItemID")
 		Me._items = Nothing
+		OnPropertyChanged("TransactionSalesItemID")
 	End If
   End Set
 End Property
@@ -517,8 +517,8 @@ Public Overridable Property PollCount () As Double
 	If (CObj(Me._pollCount) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse _
 	  ((Not CObj(Value) Is Nothing AndAlso Not Me._pollCount.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._pollCount) Is Nothing)) Then
 		Me._pollCount = Value
-		OnPropertyChanged("PollCount")
 		Me._items = Nothing
+		OnPropertyChanged("PollCount")
 	End If
   End Set
 End Property
@@ -531,8 +531,8 @@ Public Overridable Property PollAmount () As Double
 	If (CObj(Me._pollAmount) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse _
 	  ((Not CObj(Value) Is Nothing AndAlso Not Me._pollAmount.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._pollAmount) Is Nothing)) Then
 		Me._pollAmount = Value
-		OnPropertyChanged("PollAmount")
 		Me._items = Nothing
+		OnPropertyChanged("PollAmount")
 	End If
   End Set
 End Property
@@ -545,8 +545,8 @@ Public Overridable Property PollItemPLUCode () As String
 	If (Me._pollItemPLUCode Is Nothing AndAlso Not Value Is Nothing) OrElse _
 	  ((Not Value Is Nothing AndAlso Not Me._pollItemPLUCode.Equals(Value)) OrElse (Value Is Nothing AndAlso Not Me._pollItemPLUCode Is Nothing)) Then
 		Me._pollItemPLUCode = Value
-		OnPropertyChanged("PollItemPLUCode")
 		Me._items = Nothing
+		OnPropertyChanged("PollItemPLUCode")
 	End If
   End Set
 End Property
@@ -559,8 +559,8 @@ Public Overridable Property PollItemID () As Long
 	If (CObj(Me._pollItemID) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse _
 	  ((Not CObj(Value) Is Nothing AndAlso Not Me._pollItemID.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._pollItemID) Is Nothing)) Then
 		Me._pollItemID = Value
-		OnPropertyChanged("PollItemID")
 		Me._items = Nothing
+		OnPropertyChanged("PollItemID")
 	End If
   End Set
 End Property
@@ -573,8 +573,8 @@ Public Overridable Property SalesMainId () As Long
 	If (CObj(Me._salesMainId) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse _
 	  ((Not CObj(Value) Is Nothing AndAlso Not Me._salesMainId.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._salesMainId) Is Nothing)) Then
 		Me._salesMainId = Value
-		OnPropertyChanged("SalesMainId")
 		Me._items = Nothing
+		OnPropertyChanged("SalesMainId")
 	End If
   End Set
 End Property
@@ -587,8 +587,8 @@ Public Overridable Property ItemParentId () As Long
 	If (CObj(Me._itemParentId) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse _
 	  ((Not CObj(Value) Is Nothing AndAlso Not Me._itemParentId.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._itemParentId) Is Nothing)) Then
 		Me._itemParentId = Value
-		OnPropertyChanged("ItemParentId")
 		Me._items = Nothing
+		OnPropertyChanged("ItemParentId")
 	End If
   End Set
 End Property
@@ -604,8 +604,8 @@ Public Overridable Property CalculatedSalesUnitPrice () As Nullable (Of Decimal)
 	If (Not Me._calculatedSalesUnitPrice.HasValue AndAlso Value.HasValue) OrElse _
 		(Me._calculatedSalesUnitPrice.HasValue AndAlso Not Me._calculatedSalesUnitPrice.Value.Equals(CObj(Value))) Then
 		Me._calculatedSalesUnitPrice = Value
-		OnPropertyChanged("CalculatedSalesUnitPrice")
 		Me._items = Nothing
+		OnPropertyChanged("CalculatedSalesUnitPrice")
 	End If
   End Set
 End Property
@@ -618,8 +618,8 @@ Public Overridable Property OrgSalesUnitPrice () As Decimal
 	If (CObj(Me._orgSalesUnitPrice) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse _
 	  ((Not CObj(Value) Is Nothing AndAlso Not Me._orgSalesUnitPrice.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._orgSalesUnitPrice) Is Nothing)) Then
 		Me._orgSalesUnitPrice = Value
-		OnPropertyChanged("OrgSalesUnitPrice")
 		Me._items = Nothing
+		OnPropertyChanged("OrgSalesUnitPrice")
 	End If
   End Set
 End Property
@@ -632,8 +632,8 @@ Public Overridable Property PriceLevel () As String
 	If (Me._priceLevel Is Nothing AndAlso Not Value Is Nothing) OrElse _
 	  ((Not Value Is Nothing AndAlso Not Me._priceLevel.Equals(Value)) OrElse (Value Is Nothing AndAlso Not Me._priceLevel Is Nothing)) Then
 		Me._priceLevel = Value
-		OnPropertyChanged("PriceLevel")
 		Me._items = Nothing
+		OnPropertyChanged("PriceLevel")
 	End If
   End Set
 End Property
@@ -646,8 +646,8 @@ Public Overridable Property UsageQuantity () As Nullable (Of Double)
 	If (Not Me._usageQuantity.HasValue AndAlso Value.HasValue) OrElse _
 		(Me._usageQuantity.HasValue AndAlso Not Me._usageQuantity.Value.Equals(CObj(Value))) Then
 		Me._usageQuantity = Value
-		OnPropertyChanged("UsageQuantity")
 		Me._items = Nothing
+		OnPropertyChanged("UsageQuantity")
 	End If
   End Set
 End Property
@@ -660,8 +660,8 @@ Public Overridable Property NoOfCovers () As Double
 	If (CObj(Me._noOfCovers) Is Nothing AndAlso Not CObj(Value) Is Nothing) OrElse _
 	  ((Not CObj(Value) Is Nothing AndAlso Not Me._noOfCovers.Equals(Value)) OrElse (CObj(Value) Is Nothing AndAlso Not CObj(Me._noOfCovers) Is Nothing)) Then
 		Me._noOfCovers = Value
-		OnPropertyChanged("NoOfCovers")
 		Me._items = Nothing
+		OnPropertyChanged("NoOfCovers")
 	End If
   End Set
 End Property
@@ -674,8 +674,8 @@ Public Overridable Property RefundQuantity () As Nullable (Of Int32)
 	If (Not Me._refundQuantity.HasValue AndAlso Value.HasValue) OrElse _
 		(Me._refundQuantity.HasValue AndAlso Not Me._refundQuantity.Value.Equals(CObj(Value))) Then
 		Me._refundQuantity = Value
-		OnPropertyChanged("RefundQuantity")
 		Me._items = Nothing
+		OnPropertyChanged("RefundQuantity")
 	End If
   End Set
 End Property

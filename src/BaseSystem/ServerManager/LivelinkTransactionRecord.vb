@@ -204,8 +204,8 @@ Namespace BaseSystem.ServerManager
         ' same order holds in every setter below.
         If (_recordType Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _recordType.Equals(value)) OrElse (value Is Nothing AndAlso _recordType IsNot Nothing)) Then
           _recordType = value
-          OnPropertyChanged("RecordType")
           _items = Nothing
+          OnPropertyChanged("RecordType")
         End If
       End Set
     End Property
@@ -221,8 +221,8 @@ Namespace BaseSystem.ServerManager
         ' as a change.
         If (_livelinkDataRow Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _livelinkDataRow.Equals(value)) OrElse (value Is Nothing AndAlso _livelinkDataRow IsNot Nothing)) Then
           _livelinkDataRow = value
-          OnPropertyChanged("LivelinkDataRow")
           _items = Nothing
+          OnPropertyChanged("LivelinkDataRow")
         End If
       End Set
     End Property
@@ -236,8 +236,8 @@ Namespace BaseSystem.ServerManager
       Set(ByVal value As String)
         If (_pollItem Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _pollItem.Equals(value)) OrElse (value Is Nothing AndAlso _pollItem IsNot Nothing)) Then
           _pollItem = value
-          OnPropertyChanged("PollItem")
           _items = Nothing
+          OnPropertyChanged("PollItem")
         End If
       End Set
     End Property
@@ -253,8 +253,8 @@ Namespace BaseSystem.ServerManager
         ' only Equals decides. The same holds for the other value-type setters.
         If (CObj(_pollId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _pollId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_pollId) IsNot Nothing)) Then
           _pollId = value
-          OnPropertyChanged("PollId")
           _items = Nothing
+          OnPropertyChanged("PollId")
         End If
       End Set
     End Property
@@ -268,8 +268,8 @@ Namespace BaseSystem.ServerManager
       Set(ByVal value As String)
         If (_category Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _category.Equals(value)) OrElse (value Is Nothing AndAlso _category IsNot Nothing)) Then
           _category = value
-          OnPropertyChanged("Category")
           _items = Nothing
+          OnPropertyChanged("Category")
         End If
       End Set
     End Property
@@ -283,8 +283,8 @@ Namespace BaseSystem.ServerManager
       Set(ByVal value As String)
         If (_otherInfo1 Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _otherInfo1.Equals(value)) OrElse (value Is Nothing AndAlso _otherInfo1 IsNot Nothing)) Then
           _otherInfo1 = value
-          OnPropertyChanged("OtherInfo1")
           _items = Nothing
+          OnPropertyChanged("OtherInfo1")
         End If
       End Set
     End Property
@@ -298,8 +298,8 @@ Namespace BaseSystem.ServerManager
       Set(ByVal value As String)
         If (_otherInfo2 Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _otherInfo2.Equals(value)) OrElse (value Is Nothing AndAlso _otherInfo2 IsNot Nothing)) Then
           _otherInfo2 = value
-          OnPropertyChanged("OtherInfo2")
           _items = Nothing
+          OnPropertyChanged("OtherInfo2")
         End If
       End Set
     End Property
@@ -313,8 +313,8 @@ Namespace BaseSystem.ServerManager
       Set(ByVal value As String)
         If (_otherInfo3 Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _otherInfo3.Equals(value)) OrElse (value Is Nothing AndAlso _otherInfo3 IsNot Nothing)) Then
           _otherInfo3 = value
-          OnPropertyChanged("OtherInfo3")
           _items = Nothing
+          OnPropertyChanged("OtherInfo3")
         End If
       End Set
     End Property
@@ -328,8 +328,8 @@ Namespace BaseSystem.ServerManager
       Set(ByVal value As String)
         If (_reportType Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _reportType.Equals(value)) OrElse (value Is Nothing AndAlso _reportType IsNot Nothing)) Then
           _reportType = value
-          OnPropertyChanged("ReportType")
           _items = Nothing
+          OnPropertyChanged("ReportType")
         End If
       End Set
     End Property
@@ -343,8 +343,8 @@ Namespace BaseSystem.ServerManager
       Set(ByVal value As String)
         If (_exceptionType Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _exceptionType.Equals(value)) OrElse (value Is Nothing AndAlso _exceptionType IsNot Nothing)) Then
           _exceptionType = value
-          OnPropertyChanged("ExceptionType")
           _items = Nothing
+          OnPropertyChanged("ExceptionType")
         End If
       End Set
     End Property
@@ -358,8 +358,8 @@ Namespace BaseSystem.ServerManager
       Set(ByVal value As Int64)
         If (CObj(_controlInfoId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _controlInfoId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_controlInfoId) IsNot Nothing)) Then
           _controlInfoId = value
-          OnPropertyChanged("ControlInfoId")
           _items = Nothing
+          OnPropertyChanged("ControlInfoId")
         End If
       End Set
     End Property
@@ -375,8 +375,8 @@ Namespace BaseSystem.ServerManager
         ' though the scale differs.
         If (CObj(_orgPollAmount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _orgPollAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_orgPollAmount) IsNot Nothing)) Then
           _orgPollAmount = value
-          OnPropertyChanged("OrgPollAmount")
           _items = Nothing
+          OnPropertyChanged("OrgPollAmount")
         End If
       End Set
     End Property
@@ -390,8 +390,8 @@ Namespace BaseSystem.ServerManager
       Set(ByVal value As Decimal)
         If (CObj(_adjustedPollAmount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _adjustedPollAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_adjustedPollAmount) IsNot Nothing)) Then
           _adjustedPollAmount = value
-          OnPropertyChanged("AdjustedPollAmount")
           _items = Nothing
+          OnPropertyChanged("AdjustedPollAmount")
         End If
       End Set
     End Property
@@ -407,8 +407,8 @@ Namespace BaseSystem.ServerManager
         ' raises only one change.
         If (CObj(_orgPollCount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _orgPollCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_orgPollCount) IsNot Nothing)) Then
           _orgPollCount = value
-          OnPropertyChanged("OrgPollCount")
           _items = Nothing
+          OnPropertyChanged("OrgPollCount")
         End If
       End Set
     End Property
@@ -422,8 +422,8 @@ Namespace BaseSystem.ServerManager
       Set(ByVal value As Double)
         If (CObj(_adjustedPollCount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _adjustedPollCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_adjustedPollCount) IsNot Nothing)) Then
           _adjustedPollCount = value
-          OnPropertyChanged("AdjustedPollCount")
           _items = Nothing
+          OnPropertyChanged("AdjustedPollCount")
         End If
       End Set
     End Property
@@ -437,8 +437,8 @@ Namespace BaseSystem.ServerManager
       Set(ByVal value As LivelinkPosItem)
         If (_posItem Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _posItem.Equals(value)) OrElse (value Is Nothing AndAlso _posItem IsNot Nothing)) Then
           _posItem = value
-          OnPropertyChanged("PosItem")
           _items = Nothing
+          OnPropertyChanged("PosItem")
         End If
       End Set
     End Property
@@ -454,8 +454,8 @@ Namespace BaseSystem.ServerManager
         ' date raises no change.
         If (CObj(_serviceTransactionDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _serviceTransactionDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_serviceTransactionDate) IsNot Nothing)) Then
           _serviceTransactionDate = value
-          OnPropertyChanged("ServiceTransactionDate")
           _items = Nothing
+          OnPropertyChanged("ServiceTransactionDate")
         End If
       End Set
     End Property
@@ -469,8 +469,8 @@ Namespace BaseSystem.ServerManager
       Set(ByVal value As String)
         If (_serviceCategory Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _serviceCategory.Equals(value)) OrElse (value Is Nothing AndAlso _serviceCategory IsNot Nothing)) Then
           _serviceCategory = value
-          OnPropertyChanged("ServiceCategory")
           _items = Nothing
+          OnPropertyChanged("ServiceCategory")
         End If
       End Set
     End Property

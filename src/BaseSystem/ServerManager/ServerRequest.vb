@@ -44,8 +44,8 @@ Namespace BaseSystem.ServerManager
                 If (_serverRequestID.HasValue = True Or Value.HasValue = True) AndAlso _
                  (_serverRequestID.HasValue = False OrElse Value.HasValue = False OrElse Not _serverRequestID.Value = Value.GetValueOrDefault()) Then
                     _serverRequestID = Value
-                    OnPropertyChanged("ServerRequestID")
                     _items = Nothing
+                    OnPropertyChanged("ServerRequestID")
                 End If
             End Set
         End Property
@@ -62,8 +62,8 @@ Namespace BaseSystem.ServerManager
                    (Not Value Is Nothing AndAlso Not _requestID.Equals(Value)) OrElse _
                    (Value Is Nothing AndAlso Not _RequestID Is Nothing) Then
                     _requestID = Value
-                    OnPropertyChanged("RequestID")
                     _items = Nothing
+                    OnPropertyChanged("RequestID")
                 End If
             End Set
         End Property
@@ -79,8 +79,8 @@ Namespace BaseSystem.ServerManager
                    (Not CObj(Value) Is Nothing AndAlso Not _requestTime.Equals(Value)) OrElse _
                    (CObj(Value) Is Nothing AndAlso Not CObj(_RequestTime) Is Nothing) Then
                     _requestTime = Value
-                    OnPropertyChanged("RequestTime")
                     _items = Nothing
+                    OnPropertyChanged("RequestTime")
                 End If
             End Set
         End Property
@@ -94,8 +94,8 @@ Namespace BaseSystem.ServerManager
                    (Not Value Is Nothing AndAlso Not _parameter1.Equals(Value)) OrElse _
                    (Value Is Nothing AndAlso Not _Parameter1 Is Nothing) Then
                     _parameter1 = Value
-                    OnPropertyChanged("Parameter1")
                     _items = Nothing
+                    OnPropertyChanged("Parameter1")
                 End If
             End Set
         End Property
@@ -109,8 +109,8 @@ Namespace BaseSystem.ServerManager
                    (Not Value Is Nothing AndAlso Not _parameter2.Equals(Value)) OrElse _
                    (Value Is Nothing AndAlso Not _Parameter2 Is Nothing) Then
                     _parameter2 = Value
-                    OnPropertyChanged("Parameter2")
                     _items = Nothing
+                    OnPropertyChanged("Parameter2")
                 End If
             End Set
         End Property
@@ -124,8 +124,8 @@ Namespace BaseSystem.ServerManager
                    (Not Value Is Nothing AndAlso Not _parameter3.Equals(Value)) OrElse _
                    (Value Is Nothing AndAlso Not _Parameter3 Is Nothing) Then
                     _parameter3 = Value
-                    OnPropertyChanged("Parameter3")
                     _items = Nothing
+                    OnPropertyChanged("Parameter3")
                 End If
             End Set
         End Property
@@ -139,8 +139,8 @@ Namespace BaseSystem.ServerManager
                    (Not Value Is Nothing AndAlso Not _parameter4.Equals(Value)) OrElse _
                    (Value Is Nothing AndAlso Not _Parameter4 Is Nothing) Then
                     _parameter4 = Value
-                    OnPropertyChanged("Parameter4")
                     _items = Nothing
+                    OnPropertyChanged("Parameter4")
                 End If
             End Set
         End Property
@@ -154,8 +154,8 @@ Namespace BaseSystem.ServerManager
                    (Not Value Is Nothing AndAlso Not _parameter5.Equals(Value)) OrElse _
                    (Value Is Nothing AndAlso Not _Parameter5 Is Nothing) Then
                     _parameter5 = Value
-                    OnPropertyChanged("Parameter5")
                     _items = Nothing
+                    OnPropertyChanged("Parameter5")
                 End If
             End Set
         End Property
@@ -169,8 +169,8 @@ Namespace BaseSystem.ServerManager
                    (Not Value Is Nothing AndAlso Not _parameter6.Equals(Value)) OrElse _
                    (Value Is Nothing AndAlso Not _Parameter6 Is Nothing) Then
                     _parameter6 = Value
-                    OnPropertyChanged("Parameter6")
                     _items = Nothing
+                    OnPropertyChanged("Parameter6")
                 End If
             End Set
         End Property
@@ -184,8 +184,8 @@ Namespace BaseSystem.ServerManager
                    (Not Value Is Nothing AndAlso Not _parameter7.Equals(Value)) OrElse _
                    (Value Is Nothing AndAlso Not _Parameter7 Is Nothing) Then
                     _parameter7 = Value
-                    OnPropertyChanged("Parameter7")
                     _items = Nothing
+                    OnPropertyChanged("Parameter7")
                 End If
             End Set
         End Property
@@ -199,8 +199,8 @@ Namespace BaseSystem.ServerManager
                    (Not Value Is Nothing AndAlso Not _parameter8.Equals(Value)) OrElse _
                    (Value Is Nothing AndAlso Not _Parameter8 Is Nothing) Then
                     _parameter8 = Value
-                    OnPropertyChanged("Parameter8")
                     _items = Nothing
+                    OnPropertyChanged("Parameter8")
                 End If
             End Set
         End Property
@@ -214,8 +214,8 @@ Namespace BaseSystem.ServerManager
                    (Not Value Is Nothing AndAlso Not _parameter9.Equals(Value)) OrElse _
                    (Value Is Nothing AndAlso Not _Parameter9 Is Nothing) Then
                     _parameter9 = Value
-                    OnPropertyChanged("Parameter9")
                     _items = Nothing
+                    OnPropertyChanged("Parameter9")
                 End If
             End Set
         End Property
@@ -229,8 +229,8 @@ Namespace BaseSystem.ServerManager
                    (Not Value Is Nothing AndAlso Not _parameter10.Equals(Value)) OrElse _
                    (Value Is Nothing AndAlso Not _Parameter10 Is Nothing) Then
                     _parameter10 = Value
-                    OnPropertyChanged("Parameter10")
                     _items = Nothing
+                    OnPropertyChanged("Parameter10")
                 End If
             End Set
         End Property
@@ -246,8 +246,8 @@ Namespace BaseSystem.ServerManager
                    (Not CObj(Value) Is Nothing AndAlso Not _requestStatus.Equals(Value)) OrElse _
                    (CObj(Value) Is Nothing AndAlso Not CObj(_RequestStatus) Is Nothing) Then
                     _requestStatus = Value
-                    OnPropertyChanged("RequestStatus")
                     _items = Nothing
+                    OnPropertyChanged("RequestStatus")
                 End If
             End Set
         End Property
@@ -263,8 +263,8 @@ Namespace BaseSystem.ServerManager
                    (Not CObj(Value) Is Nothing AndAlso Not _entityID.Equals(Value)) OrElse _
                    (CObj(Value) Is Nothing AndAlso Not CObj(_EntityID) Is Nothing) Then
                     _entityID = Value
-                    OnPropertyChanged("EntityID")
                     _items = Nothing
+                    OnPropertyChanged("EntityID")
                 End If
             End Set
         End Property
@@ -278,8 +278,8 @@ Namespace BaseSystem.ServerManager
                    (Not CObj(Value) Is Nothing AndAlso Not _processDate.Equals(Value)) OrElse _
                    (CObj(Value) Is Nothing AndAlso Not CObj(_ProcessDate) Is Nothing) Then
                     _processDate = Value
-                    OnPropertyChanged("ProcessDate")
                     _items = Nothing
+                    OnPropertyChanged("ProcessDate")
                 End If
             End Set
         End Property
@@ -293,8 +293,8 @@ Namespace BaseSystem.ServerManager
                    (Not Value Is Nothing AndAlso Not _sessionUserID.Equals(Value)) OrElse _
                    (Value Is Nothing AndAlso Not _SessionUserID Is Nothing) Then
                     _sessionUserID = Value
-                    OnPropertyChanged("SessionUserID")
                     _items = Nothing
+                    OnPropertyChanged("SessionUserID")
                 End If
             End Set
         End Property
@@ -308,8 +308,8 @@ Namespace BaseSystem.ServerManager
                    (Not Value Is Nothing AndAlso Not _sessionUserName.Equals(Value)) OrElse _
                    (Value Is Nothing AndAlso Not _SessionUserName Is Nothing) Then
                     _sessionUserName = Value
-                    OnPropertyChanged("SessionUserName")
                     _items = Nothing
+                    OnPropertyChanged("SessionUserName")
                 End If
             End Set
         End Property

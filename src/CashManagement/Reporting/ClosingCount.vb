@@ -146,8 +146,8 @@ Public Class ClosingCount
             ' Assigning the same value raises no event and keeps the cache.
             If (Me._cashier Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._cashier.Equals(value)) OrElse (value Is Nothing AndAlso Me._cashier IsNot Nothing) Then
                 Me._cashier = value
-                Me.OnPropertyChanged("Cashier")
                 Me._items = Nothing
+                Me.OnPropertyChanged("Cashier")
             End If
         End Set
     End Property
@@ -162,8 +162,8 @@ Public Class ClosingCount
             ' no event and leaves the stored scale unchanged.
             If (CObj(Me._cashOverShort) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not Me._cashOverShort.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._cashOverShort) IsNot Nothing) Then
                 Me._cashOverShort = value
-                Me.OnPropertyChanged("CashOverShort")
                 Me._items = Nothing
+                Me.OnPropertyChanged("CashOverShort")
             End If
         End Set
     End Property
@@ -175,8 +175,8 @@ Public Class ClosingCount
         Set(ByVal value As Decimal)
             If (CObj(Me._counted) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not Me._counted.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._counted) IsNot Nothing) Then
                 Me._counted = value
-                Me.OnPropertyChanged("Counted")
                 Me._items = Nothing
+                Me.OnPropertyChanged("Counted")
             End If
         End Set
     End Property
@@ -188,8 +188,8 @@ Public Class ClosingCount
         Set(ByVal value As Decimal)
             If (CObj(Me._startingFloat) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not Me._startingFloat.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._startingFloat) IsNot Nothing) Then
                 Me._startingFloat = value
-                Me.OnPropertyChanged("StartingFloat")
                 Me._items = Nothing
+                Me.OnPropertyChanged("StartingFloat")
             End If
         End Set
     End Property
@@ -201,8 +201,8 @@ Public Class ClosingCount
         Set(ByVal value As Decimal)
             If (CObj(Me._cards) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not Me._cards.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._cards) IsNot Nothing) Then
                 Me._cards = value
-                Me.OnPropertyChanged("Cards")
                 Me._items = Nothing
+                Me.OnPropertyChanged("Cards")
             End If
         End Set
     End Property
@@ -214,8 +214,8 @@ Public Class ClosingCount
         Set(ByVal value As Decimal)
             If (CObj(Me._luncheonVouchers) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not Me._luncheonVouchers.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._luncheonVouchers) IsNot Nothing) Then
                 Me._luncheonVouchers = value
-                Me.OnPropertyChanged("LuncheonVouchers")
                 Me._items = Nothing
+                Me.OnPropertyChanged("LuncheonVouchers")
             End If
         End Set
     End Property
@@ -227,8 +227,8 @@ Public Class ClosingCount
         Set(ByVal value As Decimal)
             If (CObj(Me._chickenCheques) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not Me._chickenCheques.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._chickenCheques) IsNot Nothing) Then
                 Me._chickenCheques = value
-                Me.OnPropertyChanged("ChickenCheques")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ChickenCheques")
             End If
         End Set
     End Property
@@ -240,8 +240,8 @@ Public Class ClosingCount
         Set(ByVal value As Decimal)
             If (CObj(Me._paidOut) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not Me._paidOut.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._paidOut) IsNot Nothing) Then
                 Me._paidOut = value
-                Me.OnPropertyChanged("PaidOut")
                 Me._items = Nothing
+                Me.OnPropertyChanged("PaidOut")
             End If
         End Set
     End Property
@@ -253,8 +253,8 @@ Public Class ClosingCount
         Set(ByVal value As Decimal)
             If (CObj(Me._totalTendered) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not Me._totalTendered.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._totalTendered) IsNot Nothing) Then
                 Me._totalTendered = value
-                Me.OnPropertyChanged("TotalTendered")
                 Me._items = Nothing
+                Me.OnPropertyChanged("TotalTendered")
             End If
         End Set
     End Property
@@ -266,8 +266,8 @@ Public Class ClosingCount
         Set(ByVal value As Decimal)
             If (CObj(Me._registerSales) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not Me._registerSales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._registerSales) IsNot Nothing) Then
                 Me._registerSales = value
-                Me.OnPropertyChanged("RegisterSales")
                 Me._items = Nothing
+                Me.OnPropertyChanged("RegisterSales")
             End If
         End Set
     End Property
@@ -279,8 +279,8 @@ Public Class ClosingCount
         Set(ByVal value As Decimal)
             If (CObj(Me._deposit) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not Me._deposit.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._deposit) IsNot Nothing) Then
                 Me._deposit = value
-                Me.OnPropertyChanged("Deposit")
                 Me._items = Nothing
+                Me.OnPropertyChanged("Deposit")
             End If
         End Set
     End Property
@@ -292,8 +292,8 @@ Public Class ClosingCount
         Set(ByVal value As Decimal)
             If (CObj(Me._closingFloat) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not Me._closingFloat.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._closingFloat) IsNot Nothing) Then
                 Me._closingFloat = value
-                Me.OnPropertyChanged("ClosingFloat")
                 Me._items = Nothing
+                Me.OnPropertyChanged("ClosingFloat")
             End If
         End Set
     End Property
@@ -305,8 +305,8 @@ Public Class ClosingCount
         Set(ByVal value As String)
             If (Me._floatNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._floatNumber.Equals(value)) OrElse (value Is Nothing AndAlso Me._floatNumber IsNot Nothing) Then
                 Me._floatNumber = value
-                Me.OnPropertyChanged("FloatNumber")
                 Me._items = Nothing
+                Me.OnPropertyChanged("FloatNumber")
             End If
         End Set
     End Property
@@ -318,8 +318,8 @@ Public Class ClosingCount
         Set(ByVal value As String)
             If (Me._manager Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._manager.Equals(value)) OrElse (value Is Nothing AndAlso Me._manager IsNot Nothing) Then
                 Me._manager = value
-                Me.OnPropertyChanged("Manager")
                 Me._items = Nothing
+                Me.OnPropertyChanged("Manager")
             End If
         End Set
     End Property
@@ -337,8 +337,8 @@ Public Class ClosingCount
             ' Unspecified) of the same instant raises no event and keeps the old Kind.
             If (CObj(Me._timeStamp) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not Me._timeStamp.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(Me._timeStamp) IsNot Nothing) Then
                 Me._timeStamp = value
-                Me.OnPropertyChanged("TimeStamp")
                 Me._items = Nothing
+                Me.OnPropertyChanged("TimeStamp")
             End If
         End Set
     End Property

@@ -33,10 +33,10 @@ Namespace CashManagement.Reporting
                     (value IsNot Nothing AndAlso Not _entity.Equals(value)) OrElse _
                     (Value Is Nothing AndAlso _entity IsNot Nothing) Then
                     _entity = value
-                    OnPropertyChanged("Entity")
                     ' Clearing the cache makes the next Items read rebuild it from the fields. A
                     ' dictionary a caller already holds keeps the values it was built with.
                     _items = Nothing
+                    OnPropertyChanged("Entity")
                 End If
             End Set
         End Property
@@ -57,8 +57,8 @@ Namespace CashManagement.Reporting
                     (CObj(value) IsNot Nothing AndAlso Not _deposit.Equals(value)) OrElse _
                     (CObj(Value) Is Nothing AndAlso CObj(_deposit) IsNot Nothing) Then
                     _deposit = value
-                    OnPropertyChanged("Deposit")
                     _items = Nothing
+                    OnPropertyChanged("Deposit")
                 End If
             End Set
         End Property
@@ -75,8 +75,8 @@ Namespace CashManagement.Reporting
                     (CObj(value) IsNot Nothing AndAlso Not _expectedDeposit.Equals(value)) OrElse _
                     (CObj(Value) Is Nothing AndAlso CObj(_expectedDeposit) IsNot Nothing) Then
                     _expectedDeposit = value
-                    OnPropertyChanged("ExpectedDeposit")
                     _items = Nothing
+                    OnPropertyChanged("ExpectedDeposit")
                 End If
             End Set
         End Property
@@ -93,8 +93,8 @@ Namespace CashManagement.Reporting
                     (CObj(value) IsNot Nothing AndAlso Not _variance.Equals(value)) OrElse _
                     (CObj(Value) Is Nothing AndAlso CObj(_variance) IsNot Nothing) Then
                     _variance = value
-                    OnPropertyChanged("Variance")
                     _items = Nothing
+                    OnPropertyChanged("Variance")
                 End If
             End Set
         End Property
@@ -111,8 +111,8 @@ Namespace CashManagement.Reporting
                     (value IsNot Nothing AndAlso Not _giroNo.Equals(value)) OrElse _
                     (Value Is Nothing AndAlso _giroNo IsNot Nothing) Then
                     _giroNo = value
-                    OnPropertyChanged("GiroNo")
                     _items = Nothing
+                    OnPropertyChanged("GiroNo")
                 End If
             End Set
         End Property
@@ -129,8 +129,8 @@ Namespace CashManagement.Reporting
                     (value IsNot Nothing AndAlso Not _bagNo.Equals(value)) OrElse _
                     (Value Is Nothing AndAlso _bagNo IsNot Nothing) Then
                     _bagNo = value
-                    OnPropertyChanged("BagNo")
                     _items = Nothing
+                    OnPropertyChanged("BagNo")
                 End If
             End Set
         End Property
@@ -147,8 +147,8 @@ Namespace CashManagement.Reporting
                     (value IsNot Nothing AndAlso Not _manager1.Equals(value)) OrElse _
                     (Value Is Nothing AndAlso _manager1 IsNot Nothing) Then
                     _manager1 = value
-                    OnPropertyChanged("Manager1")
                     _items = Nothing
+                    OnPropertyChanged("Manager1")
                 End If
             End Set
         End Property
@@ -165,8 +165,8 @@ Namespace CashManagement.Reporting
                     (value IsNot Nothing AndAlso Not _witness1.Equals(value)) OrElse _
                     (Value Is Nothing AndAlso _witness1 IsNot Nothing) Then
                     _witness1 = value
-                    OnPropertyChanged("Witness1")
                     _items = Nothing
+                    OnPropertyChanged("Witness1")
                 End If
             End Set
         End Property
@@ -183,8 +183,8 @@ Namespace CashManagement.Reporting
                     (value IsNot Nothing AndAlso Not _outerBagNo.Equals(value)) OrElse _
                     (Value Is Nothing AndAlso _outerBagNo IsNot Nothing) Then
                     _outerBagNo = value
-                    OnPropertyChanged("OuterBagNo")
                     _items = Nothing
+                    OnPropertyChanged("OuterBagNo")
                 End If
             End Set
         End Property
@@ -204,8 +204,8 @@ Namespace CashManagement.Reporting
                     (CObj(value) IsNot Nothing AndAlso Not _dateCollected.Equals(value)) OrElse _
                     (CObj(Value) Is Nothing AndAlso CObj(_dateCollected) IsNot Nothing) Then
                     _dateCollected = value
-                    OnPropertyChanged("DateCollected")
                     _items = Nothing
+                    OnPropertyChanged("DateCollected")
                 End If
             End Set
         End Property
@@ -222,8 +222,8 @@ Namespace CashManagement.Reporting
                     (value IsNot Nothing AndAlso Not _manager2.Equals(value)) OrElse _
                     (Value Is Nothing AndAlso _manager2 IsNot Nothing) Then
                     _manager2 = value
-                    OnPropertyChanged("Manager2")
                     _items = Nothing
+                    OnPropertyChanged("Manager2")
                 End If
             End Set
         End Property
@@ -240,8 +240,8 @@ Namespace CashManagement.Reporting
                     (value IsNot Nothing AndAlso Not _witness2.Equals(value)) OrElse _
                     (Value Is Nothing AndAlso _witness2 IsNot Nothing) Then
                     _witness2 = value
-                    OnPropertyChanged("Witness2")
                     _items = Nothing
+                    OnPropertyChanged("Witness2")
                 End If
             End Set
         End Property
@@ -554,8 +554,8 @@ Namespace CashManagement.Reporting
                     (value IsNot Nothing AndAlso Not _floatNumber.Equals(value)) OrElse _
                     (Value Is Nothing AndAlso _floatNumber IsNot Nothing) Then
                     _floatNumber = value
-                    OnPropertyChanged("FloatNumber")
                     _items = Nothing
+                    OnPropertyChanged("FloatNumber")
                 End If
             End Set
         End Property
@@ -575,8 +575,8 @@ Namespace CashManagement.Reporting
                     (CObj(value) IsNot Nothing AndAlso Not _cashOverShort.Equals(value)) OrElse _
                     (CObj(Value) Is Nothing AndAlso CObj(_cashOverShort) IsNot Nothing) Then
                     _cashOverShort = value
-                    OnPropertyChanged("CashOverShort")
                     _items = Nothing
+                    OnPropertyChanged("CashOverShort")
                 End If
             End Set
         End Property
@@ -593,8 +593,8 @@ Namespace CashManagement.Reporting
                     (CObj(value) IsNot Nothing AndAlso Not _lastClosingCount.Equals(value)) OrElse _
                     (CObj(Value) Is Nothing AndAlso CObj(_lastClosingCount) IsNot Nothing) Then
                     _lastClosingCount = value
-                    OnPropertyChanged("LastClosingCount")
                     _items = Nothing
+                    OnPropertyChanged("LastClosingCount")
                 End If
             End Set
         End Property
@@ -613,8 +613,8 @@ Namespace CashManagement.Reporting
                     (CObj(value) IsNot Nothing AndAlso Not _lastUsed.Equals(value)) OrElse _
                     (CObj(Value) Is Nothing AndAlso CObj(_lastUsed) IsNot Nothing) Then
                     _lastUsed = value
-                    OnPropertyChanged("LastUsed")
                     _items = Nothing
+                    OnPropertyChanged("LastUsed")
                 End If
             End Set
         End Property
@@ -631,8 +631,8 @@ Namespace CashManagement.Reporting
                     (CObj(value) IsNot Nothing AndAlso Not _openingCount.Equals(value)) OrElse _
                     (CObj(Value) Is Nothing AndAlso CObj(_openingCount) IsNot Nothing) Then
                     _openingCount = value
-                    OnPropertyChanged("OpeningCount")
                     _items = Nothing
+                    OnPropertyChanged("OpeningCount")
                 End If
             End Set
         End Property
@@ -649,8 +649,8 @@ Namespace CashManagement.Reporting
                     (CObj(value) IsNot Nothing AndAlso Not _topup.Equals(value)) OrElse _
                     (CObj(Value) Is Nothing AndAlso CObj(_topup) IsNot Nothing) Then
                     _topup = value
-                    OnPropertyChanged("Topup")
                     _items = Nothing
+                    OnPropertyChanged("Topup")
                 End If
             End Set
         End Property
@@ -667,8 +667,8 @@ Namespace CashManagement.Reporting
                     (CObj(value) IsNot Nothing AndAlso Not _skim.Equals(value)) OrElse _
                     (CObj(Value) Is Nothing AndAlso CObj(_skim) IsNot Nothing) Then
                     _skim = value
-                    OnPropertyChanged("Skim")
                     _items = Nothing
+                    OnPropertyChanged("Skim")
                 End If
             End Set
         End Property
@@ -685,8 +685,8 @@ Namespace CashManagement.Reporting
                     (CObj(value) IsNot Nothing AndAlso Not _startingFloat.Equals(value)) OrElse _
                     (CObj(Value) Is Nothing AndAlso CObj(_startingFloat) IsNot Nothing) Then
                     _startingFloat = value
-                    OnPropertyChanged("StartingFloat")
                     _items = Nothing
+                    OnPropertyChanged("StartingFloat")
                 End If
             End Set
         End Property
@@ -703,8 +703,8 @@ Namespace CashManagement.Reporting
                     (CObj(value) IsNot Nothing AndAlso Not _closingCount.Equals(value)) OrElse _
                     (CObj(Value) Is Nothing AndAlso CObj(_closingCount) IsNot Nothing) Then
                     _closingCount = value
-                    OnPropertyChanged("ClosingCount")
                     _items = Nothing
+                    OnPropertyChanged("ClosingCount")
                 End If
             End Set
         End Property
@@ -721,8 +721,8 @@ Namespace CashManagement.Reporting
                     (CObj(value) IsNot Nothing AndAlso Not _movement.Equals(value)) OrElse _
                     (CObj(Value) Is Nothing AndAlso CObj(_movement) IsNot Nothing) Then
                     _movement = value
-                    OnPropertyChanged("Movement")
                     _items = Nothing
+                    OnPropertyChanged("Movement")
                 End If
             End Set
         End Property
@@ -739,8 +739,8 @@ Namespace CashManagement.Reporting
                     (value IsNot Nothing AndAlso Not _shiftRunner.Equals(value)) OrElse _
                     (Value Is Nothing AndAlso _shiftRunner IsNot Nothing) Then
                     _shiftRunner = value
-                    OnPropertyChanged("ShiftRunner")
                     _items = Nothing
+                    OnPropertyChanged("ShiftRunner")
                 End If
             End Set
         End Property
@@ -757,8 +757,8 @@ Namespace CashManagement.Reporting
                     (value IsNot Nothing AndAlso Not _witness.Equals(value)) OrElse _
                     (Value Is Nothing AndAlso _witness IsNot Nothing) Then
                     _witness = value
-                    OnPropertyChanged("Witness")
                     _items = Nothing
+                    OnPropertyChanged("Witness")
                 End If
             End Set
         End Property

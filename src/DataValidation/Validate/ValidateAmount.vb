@@ -72,8 +72,8 @@ Namespace DataValidation.Validate
             Set(ByVal value As Long)
                 If Not _entityID.Equals(value) Then
                     _entityID = value
-                    OnPropertyChanged("EntityID")
                     _items = Nothing
+                    OnPropertyChanged("EntityID")
                 End If
             End Set
         End Property
@@ -85,8 +85,8 @@ Namespace DataValidation.Validate
             Set(ByVal value As Date)
                 If Not _businessDay.Equals(value) Then
                     _businessDay = value
-                    OnPropertyChanged("BusinessDay")
                     _items = Nothing
+                    OnPropertyChanged("BusinessDay")
                 End If
             End Set
         End Property
@@ -100,8 +100,8 @@ Namespace DataValidation.Validate
                 ' to 0 raises the event, 5 to 5 does not, and Nothing to Nothing does not.
                 If _amount.HasValue <> value.HasValue OrElse (_amount.HasValue AndAlso _amount.Value <> value.Value) Then
                     _amount = value
-                    OnPropertyChanged("Amount")
                     _items = Nothing
+                    OnPropertyChanged("Amount")
                 End If
             End Set
         End Property
@@ -115,8 +115,8 @@ Namespace DataValidation.Validate
                 ' raises the event every time.
                 If _quantity.HasValue <> value.HasValue OrElse (_quantity.HasValue AndAlso _quantity.Value <> value.Value) Then
                     _quantity = value
-                    OnPropertyChanged("Quantity")
                     _items = Nothing
+                    OnPropertyChanged("Quantity")
                 End If
             End Set
         End Property

@@ -51,8 +51,8 @@ Namespace Inventory.InventoryItems
                     ' An equal non-null value raises no change event.
                     If Not _vendorEntityItemSubstituteID.HasValue OrElse Not Value.HasValue OrElse _vendorEntityItemSubstituteID.Value <> Value.GetValueOrDefault() Then
                         _vendorEntityItemSubstituteID = Value
-                        OnPropertyChanged("VendorEntityItemSubstituteID")
                         _items = Nothing
+                        OnPropertyChanged("VendorEntityItemSubstituteID")
                     End If
                 End If
             End Set
@@ -66,8 +66,8 @@ Namespace Inventory.InventoryItems
                 If _vendorID.HasValue OrElse Value.HasValue Then
                     If Not _vendorID.HasValue OrElse Not Value.HasValue OrElse _vendorID.Value <> Value.GetValueOrDefault() Then
                         _vendorID = Value
-                        OnPropertyChanged("VendorID")
                         _items = Nothing
+                        OnPropertyChanged("VendorID")
                     End If
                 End If
             End Set
@@ -81,8 +81,8 @@ Namespace Inventory.InventoryItems
                 If _entityID.HasValue OrElse Value.HasValue Then
                     If Not _entityID.HasValue OrElse Not Value.HasValue OrElse _entityID.Value <> Value.GetValueOrDefault() Then
                         _entityID = Value
-                        OnPropertyChanged("EntityID")
                         _items = Nothing
+                        OnPropertyChanged("EntityID")
                     End If
                 End If
             End Set
@@ -96,8 +96,8 @@ Namespace Inventory.InventoryItems
                 If _itemID.HasValue OrElse Value.HasValue Then
                     If Not _itemID.HasValue OrElse Not Value.HasValue OrElse _itemID.Value <> Value.GetValueOrDefault() Then
                         _itemID = Value
-                        OnPropertyChanged("ItemID")
                         _items = Nothing
+                        OnPropertyChanged("ItemID")
                     End If
                 End If
             End Set
@@ -111,8 +111,8 @@ Namespace Inventory.InventoryItems
                 If _substituteItemID.HasValue OrElse Value.HasValue Then
                     If Not _substituteItemID.HasValue OrElse Not Value.HasValue OrElse _substituteItemID.Value <> Value.GetValueOrDefault() Then
                         _substituteItemID = Value
-                        OnPropertyChanged("SubstituteItemID")
                         _items = Nothing
+                        OnPropertyChanged("SubstituteItemID")
                     End If
                 End If
             End Set
@@ -125,9 +125,9 @@ Namespace Inventory.InventoryItems
             Set(ByVal Value As String)
                 If _ItemCode Is Nothing And Value IsNot Nothing OrElse Value IsNot Nothing AndAlso Not _ItemCode.Equals(Value) OrElse Value Is Nothing AndAlso _ItemCode IsNot Nothing Then
                     _ItemCode = Value
-                    OnPropertyChanged("ItemCode")
 					' Clearing the cache makes Items rebuild with the new text on its next read.
-					_items = Nothing
+                    _items = Nothing
+					OnPropertyChanged("ItemCode")
 				End If
 			End Set
 		End Property
@@ -138,8 +138,8 @@ Namespace Inventory.InventoryItems
 			Set(ByVal Value As String)
 				If _Description Is Nothing And Value IsNot Nothing OrElse Value IsNot Nothing AndAlso Not _Description.Equals(Value) OrElse Value Is Nothing AndAlso _Description IsNot Nothing Then
 					_Description = Value
-                    OnPropertyChanged("Description")
-					_items = Nothing
+                    _items = Nothing
+					OnPropertyChanged("Description")
 				End If
 			End Set
 		End Property

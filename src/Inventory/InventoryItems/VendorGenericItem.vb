@@ -95,8 +95,8 @@ public Class VendorGenericItem
 				(Not CObj(value) Is Nothing AndAlso Not _vendorItemId.Equals(value)) OrElse _
 				(CObj(value) Is Nothing AndAlso Not CObj(_vendorItemId) Is Nothing) Then
 				_vendorItemId = value
-				Me.OnPropertyChanged("VendorItemId")
 				_items = Nothing
+				Me.OnPropertyChanged("VendorItemId")
 			End If
 
 		End Set
@@ -112,8 +112,8 @@ public Class VendorGenericItem
 				(Not value Is Nothing AndAlso Not _vendorCode.Equals(value)) OrElse _
 				(value Is Nothing AndAlso Not _vendorCode Is Nothing) Then
 				_vendorCode = value
-				Me.OnPropertyChanged("VendorCode")
 				_items = Nothing
+				Me.OnPropertyChanged("VendorCode")
 			End If
 
 		End Set
@@ -127,8 +127,8 @@ public Class VendorGenericItem
 				(Not value Is Nothing AndAlso Not _vendorDescription.Equals(value)) OrElse _
 				(value Is Nothing AndAlso Not _vendorDescription Is Nothing) Then
 				_vendorDescription = value
-				Me.OnPropertyChanged("VendorDescription")
 				_items = Nothing
+				Me.OnPropertyChanged("VendorDescription")
 			End If
 
 		End Set
@@ -142,8 +142,8 @@ public Class VendorGenericItem
 				(Not CObj(value) Is Nothing AndAlso Not _genericVendorItemId.Equals(value)) OrElse _
 				(CObj(value) Is Nothing AndAlso Not CObj(_genericVendorItemId) Is Nothing) Then
 				_genericVendorItemId = value
-				Me.OnPropertyChanged("GenericVendorItemId")
 				_items = Nothing
+				Me.OnPropertyChanged("GenericVendorItemId")
 			End If
 
 		End Set
@@ -157,8 +157,8 @@ public Class VendorGenericItem
 				(Not value Is Nothing AndAlso Not _genericVendorCode.Equals(value)) OrElse _
 				(value Is Nothing AndAlso Not _genericVendorCode Is Nothing) Then
 				_genericVendorCode = value
-				Me.OnPropertyChanged("GenericVendorCode")
 				_items = Nothing
+				Me.OnPropertyChanged("GenericVendorCode")
 			End If
 
 		End Set
@@ -172,8 +172,8 @@ public Class VendorGenericItem
 				(Not value Is Nothing AndAlso Not _genericVendorDescription.Equals(value)) OrElse _
 				(value Is Nothing AndAlso Not _genericVendorDescription Is Nothing) Then
 				_genericVendorDescription = value
-				Me.OnPropertyChanged("GenericVendorDescription")
 				_items = Nothing
+				Me.OnPropertyChanged("GenericVendorDescription")
 			End If
 
 		End Set

@@ -43,9 +43,9 @@ Public Class PurchaseOrderGuide
             ' a change.
             If (_entity Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _entity.Equals(value)) OrElse (value Is Nothing AndAlso _entity IsNot Nothing) Then
                 _entity = value
-                OnPropertyChanged("Entity")
                 ' Forces Items to be rebuilt on its next read.
                 _items = Nothing
+                OnPropertyChanged("Entity")
             End If
         End Set
     End Property
@@ -57,8 +57,8 @@ Public Class PurchaseOrderGuide
         Set(ByVal value As String)
             If (_headerTitle Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _headerTitle.Equals(value)) OrElse (value Is Nothing AndAlso _headerTitle IsNot Nothing) Then
                 _headerTitle = value
-                OnPropertyChanged("HeaderTitle")
                 _items = Nothing
+                OnPropertyChanged("HeaderTitle")
             End If
         End Set
     End Property
@@ -70,8 +70,8 @@ Public Class PurchaseOrderGuide
         Set(ByVal value As String)
             If (_itemCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso _itemCode IsNot Nothing) Then
                 _itemCode = value
-                OnPropertyChanged("ItemCode")
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -83,8 +83,8 @@ Public Class PurchaseOrderGuide
         Set(ByVal value As String)
             If (_description Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _description.Equals(value)) OrElse (value Is Nothing AndAlso _description IsNot Nothing) Then
                 _description = value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -96,8 +96,8 @@ Public Class PurchaseOrderGuide
         Set(ByVal value As String)
             If (_purchaseUnit Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _purchaseUnit.Equals(value)) OrElse (value Is Nothing AndAlso _purchaseUnit IsNot Nothing) Then
                 _purchaseUnit = value
-                OnPropertyChanged("PurchaseUnit")
                 _items = Nothing
+                OnPropertyChanged("PurchaseUnit")
             End If
         End Set
     End Property
@@ -112,8 +112,8 @@ Public Class PurchaseOrderGuide
             ' notification.
             If (CObj(_standardOrderQty) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _standardOrderQty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_standardOrderQty) IsNot Nothing) Then
                 _standardOrderQty = value
-                OnPropertyChanged("StandardOrderQty")
                 _items = Nothing
+                OnPropertyChanged("StandardOrderQty")
             End If
         End Set
     End Property
@@ -125,8 +125,8 @@ Public Class PurchaseOrderGuide
         Set(ByVal value As String)
             If (_sortField Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _sortField.Equals(value)) OrElse (value Is Nothing AndAlso _sortField IsNot Nothing) Then
                 _sortField = value
-                OnPropertyChanged("SortField")
                 _items = Nothing
+                OnPropertyChanged("SortField")
             End If
         End Set
     End Property

@@ -45,8 +45,8 @@ Public Class PurchaseOrderGuideNonStandard
             ' Nothing. The comparison is ordinal and case-sensitive.
             If (_entity Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _entity.Equals(value)) OrElse (value Is Nothing AndAlso _entity IsNot Nothing) Then
                 _entity = value
-                OnPropertyChanged("Entity")
                 _items = Nothing
+                OnPropertyChanged("Entity")
             End If
         End Set
     End Property
@@ -58,8 +58,8 @@ Public Class PurchaseOrderGuideNonStandard
         Set(ByVal value As String)
             If (_headerTitle Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _headerTitle.Equals(value)) OrElse (value Is Nothing AndAlso _headerTitle IsNot Nothing) Then
                 _headerTitle = value
-                OnPropertyChanged("HeaderTitle")
                 _items = Nothing
+                OnPropertyChanged("HeaderTitle")
             End If
         End Set
     End Property
@@ -71,8 +71,8 @@ Public Class PurchaseOrderGuideNonStandard
         Set(ByVal value As String)
             If (_itemCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso _itemCode IsNot Nothing) Then
                 _itemCode = value
-                OnPropertyChanged("ItemCode")
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -84,8 +84,8 @@ Public Class PurchaseOrderGuideNonStandard
         Set(ByVal value As String)
             If (_description Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _description.Equals(value)) OrElse (value Is Nothing AndAlso _description IsNot Nothing) Then
                 _description = value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -97,8 +97,8 @@ Public Class PurchaseOrderGuideNonStandard
         Set(ByVal value As String)
             If (_purchaseUnit Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _purchaseUnit.Equals(value)) OrElse (value Is Nothing AndAlso _purchaseUnit IsNot Nothing) Then
                 _purchaseUnit = value
-                OnPropertyChanged("PurchaseUnit")
                 _items = Nothing
+                OnPropertyChanged("PurchaseUnit")
             End If
         End Set
     End Property
@@ -110,8 +110,8 @@ Public Class PurchaseOrderGuideNonStandard
         Set(ByVal value As String)
             If (_location Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _location.Equals(value)) OrElse (value Is Nothing AndAlso _location IsNot Nothing) Then
                 _location = value
-                OnPropertyChanged("Location")
                 _items = Nothing
+                OnPropertyChanged("Location")
             End If
         End Set
     End Property
@@ -125,8 +125,8 @@ Public Class PurchaseOrderGuideNonStandard
             ' whether a change is raised.
             If (CObj(_entityLocationID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _entityLocationID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityLocationID) IsNot Nothing) Then
                 _entityLocationID = value
-                OnPropertyChanged("EntityLocationID")
                 _items = Nothing
+                OnPropertyChanged("EntityLocationID")
             End If
         End Set
     End Property
@@ -138,8 +138,8 @@ Public Class PurchaseOrderGuideNonStandard
         Set(ByVal value As Integer)
             If (CObj(_locationSortOrder) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _locationSortOrder.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_locationSortOrder) IsNot Nothing) Then
                 _locationSortOrder = value
-                OnPropertyChanged("LocationSortOrder")
                 _items = Nothing
+                OnPropertyChanged("LocationSortOrder")
             End If
         End Set
     End Property
@@ -151,8 +151,8 @@ Public Class PurchaseOrderGuideNonStandard
         Set(ByVal value As Integer)
             If (CObj(_travelPath) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _travelPath.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_travelPath) IsNot Nothing) Then
                 _travelPath = value
-                OnPropertyChanged("TravelPath")
                 _items = Nothing
+                OnPropertyChanged("TravelPath")
             End If
         End Set
     End Property

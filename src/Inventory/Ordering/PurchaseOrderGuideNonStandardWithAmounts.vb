@@ -172,11 +172,11 @@ Namespace Inventory.Ordering
                 ' as "ea" to "EA", counts as a change.
                 If (Me._entity Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._entity.Equals(value)) OrElse (value Is Nothing AndAlso Me._entity IsNot Nothing) Then
                     Me._entity = value
-                    Me.OnPropertyChanged("Entity")
                     ' Clearing _items makes the next Items call rebuild from the fields. Any new
                     ' setter must also clear it, or Items keeps returning the old value after the
                     ' property changes.
                     Me._items = Nothing
+                    Me.OnPropertyChanged("Entity")
                 End If
             End Set
         End Property
@@ -188,8 +188,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As String)
                 If (Me._headerTitle Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._headerTitle.Equals(value)) OrElse (value Is Nothing AndAlso Me._headerTitle IsNot Nothing) Then
                     Me._headerTitle = value
-                    Me.OnPropertyChanged("HeaderTitle")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("HeaderTitle")
                 End If
             End Set
         End Property
@@ -201,8 +201,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As String)
                 If (Me._itemCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._itemCode.Equals(value)) OrElse (value Is Nothing AndAlso Me._itemCode IsNot Nothing) Then
                     Me._itemCode = value
-                    Me.OnPropertyChanged("ItemCode")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("ItemCode")
                 End If
             End Set
         End Property
@@ -214,8 +214,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As String)
                 If (Me._description Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._description.Equals(value)) OrElse (value Is Nothing AndAlso Me._description IsNot Nothing) Then
                     Me._description = value
-                    Me.OnPropertyChanged("Description")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("Description")
                 End If
             End Set
         End Property
@@ -227,8 +227,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As String)
                 If (Me._purchaseUnit Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._purchaseUnit.Equals(value)) OrElse (value Is Nothing AndAlso Me._purchaseUnit IsNot Nothing) Then
                     Me._purchaseUnit = value
-                    Me.OnPropertyChanged("PurchaseUnit")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("PurchaseUnit")
                 End If
             End Set
         End Property
@@ -240,8 +240,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As String)
                 If (Me._location Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not Me._location.Equals(value)) OrElse (value Is Nothing AndAlso Me._location IsNot Nothing) Then
                     Me._location = value
-                    Me.OnPropertyChanged("Location")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("Location")
                 End If
             End Set
         End Property
@@ -255,8 +255,8 @@ Namespace Inventory.Ordering
                 ' raises no event and keeps the cached Items.
                 If Not Me._entityLocationID.Equals(value) Then
                     Me._entityLocationID = value
-                    Me.OnPropertyChanged("EntityLocationID")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("EntityLocationID")
                 End If
             End Set
         End Property
@@ -268,8 +268,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Integer)
                 If Not Me._locationSortOrder.Equals(value) Then
                     Me._locationSortOrder = value
-                    Me.OnPropertyChanged("LocationSortOrder")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("LocationSortOrder")
                 End If
             End Set
         End Property
@@ -281,8 +281,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Integer)
                 If Not Me._travelPath.Equals(value) Then
                     Me._travelPath = value
-                    Me.OnPropertyChanged("TravelPath")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("TravelPath")
                 End If
             End Set
         End Property
@@ -296,8 +296,8 @@ Namespace Inventory.Ordering
                 ' twice raises one event, and setting -0.0 over 0.0 raises none.
                 If Not Me._onHandAmount.Equals(value) Then
                     Me._onHandAmount = value
-                    Me.OnPropertyChanged("OnHandAmount")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("OnHandAmount")
                 End If
             End Set
         End Property
@@ -309,8 +309,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Double)
                 If Not Me._onOrderAmount.Equals(value) Then
                     Me._onOrderAmount = value
-                    Me.OnPropertyChanged("OnOrderAmount")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("OnOrderAmount")
                 End If
             End Set
         End Property
@@ -322,8 +322,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Double)
                 If Not Me._lastOrderAmount.Equals(value) Then
                     Me._lastOrderAmount = value
-                    Me.OnPropertyChanged("LastOrderAmount")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("LastOrderAmount")
                 End If
             End Set
         End Property
@@ -335,8 +335,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Double)
                 If Not Me._projectedAmount.Equals(value) Then
                     Me._projectedAmount = value
-                    Me.OnPropertyChanged("ProjectedAmount")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("ProjectedAmount")
                 End If
             End Set
         End Property
@@ -348,8 +348,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Double)
                 If Not Me._buildToLevelQty.Equals(value) Then
                     Me._buildToLevelQty = value
-                    Me.OnPropertyChanged("BuildToLevelQty")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("BuildToLevelQty")
                 End If
             End Set
         End Property
@@ -361,8 +361,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Double)
                 If Not Me._usage.Equals(value) Then
                     Me._usage = value
-                    Me.OnPropertyChanged("Usage")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("Usage")
                 End If
             End Set
         End Property
@@ -374,8 +374,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Double)
                 If Not Me._safetyStock.Equals(value) Then
                     Me._safetyStock = value
-                    Me.OnPropertyChanged("SafetyStock")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SafetyStock")
                 End If
             End Set
         End Property
@@ -387,8 +387,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Integer)
                 If Not Me._safetyStockUnit.Equals(value) Then
                     Me._safetyStockUnit = value
-                    Me.OnPropertyChanged("SafetyStockUnit")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("SafetyStockUnit")
                 End If
             End Set
         End Property
@@ -400,8 +400,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Double)
                 If Not Me._uPTQuantity.Equals(value) Then
                     Me._uPTQuantity = value
-                    Me.OnPropertyChanged("UPTQuantity")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("UPTQuantity")
                 End If
             End Set
         End Property
@@ -413,8 +413,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Boolean)
                 If Not Me._showPurchaseUnit.Equals(value) Then
                     Me._showPurchaseUnit = value
-                    Me.OnPropertyChanged("ShowPurchaseUnit")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("ShowPurchaseUnit")
                 End If
             End Set
         End Property
@@ -426,8 +426,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Boolean)
                 If Not Me._showBuildToLevelQty.Equals(value) Then
                     Me._showBuildToLevelQty = value
-                    Me.OnPropertyChanged("ShowBuildToLevelQty")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("ShowBuildToLevelQty")
                 End If
             End Set
         End Property
@@ -439,8 +439,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Boolean)
                 If Not Me._showOnHandQty.Equals(value) Then
                     Me._showOnHandQty = value
-                    Me.OnPropertyChanged("ShowOnHandQty")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("ShowOnHandQty")
                 End If
             End Set
         End Property
@@ -452,8 +452,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Boolean)
                 If Not Me._showOnOrderQty.Equals(value) Then
                     Me._showOnOrderQty = value
-                    Me.OnPropertyChanged("ShowOnOrderQty")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("ShowOnOrderQty")
                 End If
             End Set
         End Property
@@ -465,8 +465,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Boolean)
                 If Not Me._showCount.Equals(value) Then
                     Me._showCount = value
-                    Me.OnPropertyChanged("ShowCount")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("ShowCount")
                 End If
             End Set
         End Property
@@ -478,8 +478,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Boolean)
                 If Not Me._showLastOrder.Equals(value) Then
                     Me._showLastOrder = value
-                    Me.OnPropertyChanged("ShowLastOrder")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("ShowLastOrder")
                 End If
             End Set
         End Property
@@ -491,8 +491,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Boolean)
                 If Not Me._showOrderAmount.Equals(value) Then
                     Me._showOrderAmount = value
-                    Me.OnPropertyChanged("ShowOrderAmount")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("ShowOrderAmount")
                 End If
             End Set
         End Property
@@ -504,8 +504,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Boolean)
                 If Not Me._showUsageQty.Equals(value) Then
                     Me._showUsageQty = value
-                    Me.OnPropertyChanged("ShowUsageQty")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("ShowUsageQty")
                 End If
             End Set
         End Property
@@ -517,8 +517,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Boolean)
                 If Not Me._showProjectedQty.Equals(value) Then
                     Me._showProjectedQty = value
-                    Me.OnPropertyChanged("ShowProjectedQty")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("ShowProjectedQty")
                 End If
             End Set
         End Property
@@ -530,8 +530,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Boolean)
                 If Not Me._showSafetyStock.Equals(value) Then
                     Me._showSafetyStock = value
-                    Me.OnPropertyChanged("ShowSafetyStock")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("ShowSafetyStock")
                 End If
             End Set
         End Property
@@ -543,8 +543,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Boolean)
                 If Not Me._showUPTQuantity.Equals(value) Then
                     Me._showUPTQuantity = value
-                    Me.OnPropertyChanged("ShowUPTQuantity")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("ShowUPTQuantity")
                 End If
             End Set
         End Property

@@ -154,14 +154,14 @@ Namespace Inventory.Ordering
             Set(ByVal value As Long)
                 If Not _transactionSupplyOrderDetailID.Equals(value) Then
                     _transactionSupplyOrderDetailID = value
-                    ' The event is raised before the cache is cleared, so a handler that reads
-                    ' Items while handling it gets the dictionary built before this change. Every
+                    ' The cache is cleared before the event is raised, so a handler that reads
+                    ' Items while handling it sees the new value. Every
                     ' setter below uses the same order.
-                    OnPropertyChanged("TransactionSupplyOrderDetailID")
                     ' Dropping the cached dictionary makes the next read of Items rebuild it from
                     ' the current fields. Every setter does this, and only when the value actually
                     ' changed.
                     _items = Nothing
+                    OnPropertyChanged("TransactionSupplyOrderDetailID")
                 End If
             End Set
         End Property
@@ -173,8 +173,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Integer)
                 If Not _iTransaction_num.Equals(value) Then
                     _iTransaction_num = value
-                    OnPropertyChanged("iTransaction_num")
                     _items = Nothing
+                    OnPropertyChanged("iTransaction_num")
                 End If
             End Set
         End Property
@@ -186,8 +186,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Long)
                 If Not _vendorID.Equals(value) Then
                     _vendorID = value
-                    OnPropertyChanged("VendorID")
                     _items = Nothing
+                    OnPropertyChanged("VendorID")
                 End If
             End Set
         End Property
@@ -199,8 +199,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Long)
                 If Not _entityID.Equals(value) Then
                     _entityID = value
-                    OnPropertyChanged("EntityID")
                     _items = Nothing
+                    OnPropertyChanged("EntityID")
                 End If
             End Set
         End Property
@@ -212,8 +212,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Long)
                 If Not _itemID.Equals(value) Then
                     _itemID = value
-                    OnPropertyChanged("ItemID")
                     _items = Nothing
+                    OnPropertyChanged("ItemID")
                 End If
             End Set
         End Property
@@ -229,8 +229,8 @@ Namespace Inventory.Ordering
                 ' as a change. Every String property below uses the same test.
                 If (_sItem_cd Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _sItem_cd.Equals(value) OrElse value Is Nothing AndAlso _sItem_cd IsNot Nothing) Then
                     _sItem_cd = value
-                    OnPropertyChanged("sItem_cd")
                     _items = Nothing
+                    OnPropertyChanged("sItem_cd")
                 End If
             End Set
         End Property
@@ -242,8 +242,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As String)
                 If (_sDescription Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _sDescription.Equals(value) OrElse value Is Nothing AndAlso _sDescription IsNot Nothing) Then
                     _sDescription = value
-                    OnPropertyChanged("sDescription")
                     _items = Nothing
+                    OnPropertyChanged("sDescription")
                 End If
             End Set
         End Property
@@ -255,8 +255,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As String)
                 If (_sUnit_cd Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _sUnit_cd.Equals(value) OrElse value Is Nothing AndAlso _sUnit_cd IsNot Nothing) Then
                     _sUnit_cd = value
-                    OnPropertyChanged("sUnit_cd")
                     _items = Nothing
+                    OnPropertyChanged("sUnit_cd")
                 End If
             End Set
         End Property
@@ -271,8 +271,8 @@ Namespace Inventory.Ordering
                 ' number.
                 If Not _fOrdered_qty.Equals(value) Then
                     _fOrdered_qty = value
-                    OnPropertyChanged("fOrdered_qty")
                     _items = Nothing
+                    OnPropertyChanged("fOrdered_qty")
                 End If
             End Set
         End Property
@@ -284,8 +284,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Double)
                 If Not _fToReceive_qty.Equals(value) Then
                     _fToReceive_qty = value
-                    OnPropertyChanged("fToReceive_qty")
                     _items = Nothing
+                    OnPropertyChanged("fToReceive_qty")
                 End If
             End Set
         End Property
@@ -297,8 +297,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Double)
                 If Not _fVendorShipped_qty.Equals(value) Then
                     _fVendorShipped_qty = value
-                    OnPropertyChanged("fVendorShipped_qty")
                     _items = Nothing
+                    OnPropertyChanged("fVendorShipped_qty")
                 End If
             End Set
         End Property
@@ -310,8 +310,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Double)
                 If Not _fOriginalOrder_qty.Equals(value) Then
                     _fOriginalOrder_qty = value
-                    OnPropertyChanged("fOriginalOrder_qty")
                     _items = Nothing
+                    OnPropertyChanged("fOriginalOrder_qty")
                 End If
             End Set
         End Property
@@ -323,8 +323,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Double)
                 If Not _fShipped_qty.Equals(value) Then
                     _fShipped_qty = value
-                    OnPropertyChanged("fShipped_qty")
                     _items = Nothing
+                    OnPropertyChanged("fShipped_qty")
                 End If
             End Set
         End Property
@@ -336,8 +336,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Integer)
                 If Not _overReceive.Equals(value) Then
                     _overReceive = value
-                    OnPropertyChanged("OverReceive")
                     _items = Nothing
+                    OnPropertyChanged("OverReceive")
                 End If
             End Set
         End Property
@@ -349,8 +349,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Double)
                 If Not _fBackorder_qty.Equals(value) Then
                     _fBackorder_qty = value
-                    OnPropertyChanged("fBackorder_qty")
                     _items = Nothing
+                    OnPropertyChanged("fBackorder_qty")
                 End If
             End Set
         End Property
@@ -362,8 +362,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Double)
                 If Not _fInIVUnit_qty.Equals(value) Then
                     _fInIVUnit_qty = value
-                    OnPropertyChanged("fInIVUnit_qty")
                     _items = Nothing
+                    OnPropertyChanged("fInIVUnit_qty")
                 End If
             End Set
         End Property
@@ -378,8 +378,8 @@ Namespace Inventory.Ordering
                 ' single decimal digit.
                 If Not _mSellUnitPrice_amt.Equals(value) Then
                     _mSellUnitPrice_amt = value
-                    OnPropertyChanged("mSellUnitPrice_amt")
                     _items = Nothing
+                    OnPropertyChanged("mSellUnitPrice_amt")
                 End If
             End Set
         End Property
@@ -391,8 +391,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Double)
                 If Not _returnedQty.Equals(value) Then
                     _returnedQty = value
-                    OnPropertyChanged("ReturnedQty")
                     _items = Nothing
+                    OnPropertyChanged("ReturnedQty")
                 End If
             End Set
         End Property
@@ -404,8 +404,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Integer)
                 If Not _alreadyShipped.Equals(value) Then
                     _alreadyShipped = value
-                    OnPropertyChanged("AlreadyShipped")
                     _items = Nothing
+                    OnPropertyChanged("AlreadyShipped")
                 End If
             End Set
         End Property
@@ -417,8 +417,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Integer)
                 If Not _enablePurchasePrice.Equals(value) Then
                     _enablePurchasePrice = value
-                    OnPropertyChanged("EnablePurchasePrice")
                     _items = Nothing
+                    OnPropertyChanged("EnablePurchasePrice")
                 End If
             End Set
         End Property
@@ -430,8 +430,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Integer)
                 If Not _iTaxableFlag.Equals(value) Then
                     _iTaxableFlag = value
-                    OnPropertyChanged("iTaxableFlag")
                     _items = Nothing
+                    OnPropertyChanged("iTaxableFlag")
                 End If
             End Set
         End Property
@@ -443,8 +443,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As String)
                 If (_sIVUnit_cd Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _sIVUnit_cd.Equals(value) OrElse value Is Nothing AndAlso _sIVUnit_cd IsNot Nothing) Then
                     _sIVUnit_cd = value
-                    OnPropertyChanged("sIVUnit_cd")
                     _items = Nothing
+                    OnPropertyChanged("sIVUnit_cd")
                 End If
             End Set
         End Property
@@ -456,8 +456,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As String)
                 If (_lotNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _lotNumber.Equals(value) OrElse value Is Nothing AndAlso _lotNumber IsNot Nothing) Then
                     _lotNumber = value
-                    OnPropertyChanged("LotNumber")
                     _items = Nothing
+                    OnPropertyChanged("LotNumber")
                 End If
             End Set
         End Property
@@ -469,8 +469,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Double)
                 If Not _fTax_pc.Equals(value) Then
                     _fTax_pc = value
-                    OnPropertyChanged("fTax_pc")
                     _items = Nothing
+                    OnPropertyChanged("fTax_pc")
                 End If
             End Set
         End Property
@@ -485,8 +485,8 @@ Namespace Inventory.Ordering
                 ' HasSubstititeItems.
                 If Not _genericItem.Equals(value) Then
                     _genericItem = value
-                    OnPropertyChanged("GenericItem")
                     _items = Nothing
+                    OnPropertyChanged("GenericItem")
                 End If
             End Set
         End Property
@@ -498,8 +498,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Boolean)
                 If Not _replacementItem.Equals(value) Then
                     _replacementItem = value
-                    OnPropertyChanged("ReplacementItem")
                     _items = Nothing
+                    OnPropertyChanged("ReplacementItem")
                 End If
             End Set
         End Property
@@ -511,8 +511,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Boolean)
                 If Not _hasSubstititeItems.Equals(value) Then
                     _hasSubstititeItems = value
-                    OnPropertyChanged("HasSubstititeItems")
                     _items = Nothing
+                    OnPropertyChanged("HasSubstititeItems")
                 End If
             End Set
         End Property
@@ -524,8 +524,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Decimal)
                 If Not _mExtended_amt.Equals(value) Then
                     _mExtended_amt = value
-                    OnPropertyChanged("mExtended_amt")
                     _items = Nothing
+                    OnPropertyChanged("mExtended_amt")
                 End If
             End Set
         End Property
@@ -537,8 +537,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As String)
                 If (_displayUnit Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _displayUnit.Equals(value) OrElse value Is Nothing AndAlso _displayUnit IsNot Nothing) Then
                     _displayUnit = value
-                    OnPropertyChanged("DisplayUnit")
                     _items = Nothing
+                    OnPropertyChanged("DisplayUnit")
                 End If
             End Set
         End Property
@@ -550,8 +550,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Double)
                 If Not _displayConversionRate.Equals(value) Then
                     _displayConversionRate = value
-                    OnPropertyChanged("DisplayConversionRate")
                     _items = Nothing
+                    OnPropertyChanged("DisplayConversionRate")
                 End If
             End Set
         End Property
@@ -563,8 +563,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Short)
                 If Not _receiveUnitID.Equals(value) Then
                     _receiveUnitID = value
-                    OnPropertyChanged("ReceiveUnitID")
                     _items = Nothing
+                    OnPropertyChanged("ReceiveUnitID")
                 End If
             End Set
         End Property
@@ -576,8 +576,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As String)
                 If (_receiveUnit Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _receiveUnit.Equals(value) OrElse value Is Nothing AndAlso _receiveUnit IsNot Nothing) Then
                     _receiveUnit = value
-                    OnPropertyChanged("ReceiveUnit")
                     _items = Nothing
+                    OnPropertyChanged("ReceiveUnit")
                 End If
             End Set
         End Property
@@ -589,8 +589,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As String)
                 If (_inventoryUnit Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _inventoryUnit.Equals(value) OrElse value Is Nothing AndAlso _inventoryUnit IsNot Nothing) Then
                     _inventoryUnit = value
-                    OnPropertyChanged("InventoryUnit")
                     _items = Nothing
+                    OnPropertyChanged("InventoryUnit")
                 End If
             End Set
         End Property
@@ -602,8 +602,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Double)
                 If Not _inventoryUnitConversionRate.Equals(value) Then
                     _inventoryUnitConversionRate = value
-                    OnPropertyChanged("InventoryUnitConversionRate")
                     _items = Nothing
+                    OnPropertyChanged("InventoryUnitConversionRate")
                 End If
             End Set
         End Property
@@ -615,8 +615,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Double)
                 If Not _receiveUnitConversionRate.Equals(value) Then
                     _receiveUnitConversionRate = value
-                    OnPropertyChanged("ReceiveUnitConversionRate")
                     _items = Nothing
+                    OnPropertyChanged("ReceiveUnitConversionRate")
                 End If
             End Set
         End Property
@@ -628,8 +628,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As String)
                 If (_itemCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _itemCode.Equals(value) OrElse value Is Nothing AndAlso _itemCode IsNot Nothing) Then
                     _itemCode = value
-                    OnPropertyChanged("ItemCode")
                     _items = Nothing
+                    OnPropertyChanged("ItemCode")
                 End If
             End Set
         End Property
@@ -641,8 +641,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As String)
                 If (_description Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _description.Equals(value) OrElse value Is Nothing AndAlso _description IsNot Nothing) Then
                     _description = value
-                    OnPropertyChanged("Description")
                     _items = Nothing
+                    OnPropertyChanged("Description")
                 End If
             End Set
         End Property
@@ -654,8 +654,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Long)
                 If Not _locationSortOrder.Equals(value) Then
                     _locationSortOrder = value
-                    OnPropertyChanged("LocationSortOrder")
                     _items = Nothing
+                    OnPropertyChanged("LocationSortOrder")
                 End If
             End Set
         End Property
@@ -667,8 +667,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Long)
                 If Not _travelPath.Equals(value) Then
                     _travelPath = value
-                    OnPropertyChanged("TravelPath")
                     _items = Nothing
+                    OnPropertyChanged("TravelPath")
                 End If
             End Set
         End Property
@@ -680,8 +680,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As String)
                 If (_group Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _group.Equals(value) OrElse value Is Nothing AndAlso _group IsNot Nothing) Then
                     _group = value
-                    OnPropertyChanged("Group")
                     _items = Nothing
+                    OnPropertyChanged("Group")
                 End If
             End Set
         End Property
@@ -693,8 +693,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As String)
                 If (_subGroup Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _subGroup.Equals(value) OrElse value Is Nothing AndAlso _subGroup IsNot Nothing) Then
                     _subGroup = value
-                    OnPropertyChanged("SubGroup")
                     _items = Nothing
+                    OnPropertyChanged("SubGroup")
                 End If
             End Set
         End Property
@@ -706,8 +706,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Long)
                 If Not _vendorItemSortOrder.Equals(value) Then
                     _vendorItemSortOrder = value
-                    OnPropertyChanged("VendorItemSortOrder")
                     _items = Nothing
+                    OnPropertyChanged("VendorItemSortOrder")
                 End If
             End Set
         End Property

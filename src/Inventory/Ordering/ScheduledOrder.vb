@@ -73,8 +73,8 @@ Namespace Inventory.Ordering
                     ((Not CObj(value) Is Nothing) AndAlso (Not _vendorID.Equals(value))) OrElse _
                     ((CObj(value) Is Nothing) AndAlso Not CObj(_vendorID) Is Nothing) Then
                     _vendorID = value
-                    OnPropertyChanged("VendorID")
                     _Items = Nothing
+                    OnPropertyChanged("VendorID")
                 End If
             End Set
         End Property
@@ -91,8 +91,8 @@ Namespace Inventory.Ordering
                     ((Not value Is Nothing) AndAlso (Not _Vendor.Equals(value))) OrElse _
                     ((value Is Nothing) AndAlso Not _Vendor Is Nothing) Then
                     _Vendor = value
-                    OnPropertyChanged("Vendor")
                     _Items = Nothing
+                    OnPropertyChanged("Vendor")
                 End If
             End Set
         End Property
@@ -106,8 +106,8 @@ Namespace Inventory.Ordering
                     ((Not CObj(value) Is Nothing) AndAlso (Not _EntityID.Equals(value))) OrElse _
                     ((CObj(value) Is Nothing) AndAlso Not CObj(_EntityID) Is Nothing) Then
                     _EntityID = value
-                    OnPropertyChanged("EntityID")
                     _Items = Nothing
+                    OnPropertyChanged("EntityID")
                 End If
             End Set
         End Property
@@ -121,8 +121,8 @@ Namespace Inventory.Ordering
                     ((Not value Is Nothing) AndAlso (Not _Entity.Equals(value))) OrElse _
                     ((value Is Nothing) AndAlso Not _Entity Is Nothing) Then
                     _Entity = value
-                    OnPropertyChanged("Entity")
                     _Items = Nothing
+                    OnPropertyChanged("Entity")
                 End If
             End Set
         End Property
@@ -136,8 +136,8 @@ Namespace Inventory.Ordering
                     ((Not value Is Nothing) AndAlso (Not _StoreCode.Equals(value))) OrElse _
                     ((value Is Nothing) AndAlso Not _StoreCode Is Nothing) Then
                     _StoreCode = value
-                    OnPropertyChanged("StoreCode")
                     _Items = Nothing
+                    OnPropertyChanged("StoreCode")
                 End If
             End Set
         End Property
@@ -151,8 +151,8 @@ Namespace Inventory.Ordering
                     ((Not value Is Nothing) AndAlso (Not _City.Equals(value))) OrElse _
                     ((value Is Nothing) AndAlso Not _City Is Nothing) Then
                     _City = value
-                    OnPropertyChanged("City")
                     _Items = Nothing
+                    OnPropertyChanged("City")
                 End If
             End Set
         End Property
@@ -168,8 +168,8 @@ Namespace Inventory.Ordering
                     ((Not CObj(value) Is Nothing) AndAlso (Not _OrderDay.Equals(value))) OrElse _
                     ((CObj(value) Is Nothing) AndAlso Not CObj(_OrderDay) Is Nothing) Then
                     _OrderDay = value
-                    OnPropertyChanged("OrderDay")
                     _Items = Nothing
+                    OnPropertyChanged("OrderDay")
                 End If
             End Set
         End Property
@@ -185,8 +185,8 @@ Namespace Inventory.Ordering
                     ((Not CObj(value) Is Nothing) AndAlso (Not _OrderDate.Equals(value))) OrElse _
                     ((CObj(value) Is Nothing) AndAlso Not CObj(_OrderDate) Is Nothing) Then
                     _OrderDate = value
-                    OnPropertyChanged("OrderDate")
                     _Items = Nothing
+                    OnPropertyChanged("OrderDate")
                 End If
             End Set
         End Property
@@ -200,8 +200,8 @@ Namespace Inventory.Ordering
                     ((Not value Is Nothing) AndAlso (Not _Frequency.Equals(value))) OrElse _
                     ((value Is Nothing) AndAlso Not _Frequency Is Nothing) Then
                     _Frequency = value
-                    OnPropertyChanged("Frequency")
                     _Items = Nothing
+                    OnPropertyChanged("Frequency")
                 End If
             End Set
         End Property
@@ -215,8 +215,8 @@ Namespace Inventory.Ordering
                     ((Not CObj(value) Is Nothing) AndAlso (Not _OrderCount.Equals(value))) OrElse _
                     ((CObj(value) Is Nothing) AndAlso Not CObj(_OrderCount) Is Nothing) Then
                     _OrderCount = value
-                    OnPropertyChanged("OrderCount")
                     _Items = Nothing
+                    OnPropertyChanged("OrderCount")
                 End If
             End Set
         End Property
@@ -230,8 +230,8 @@ Namespace Inventory.Ordering
                     ((Not CObj(value) Is Nothing) AndAlso (Not _DeliveryDate.Equals(value))) OrElse _
                     ((CObj(value) Is Nothing) AndAlso Not CObj(_DeliveryDate) Is Nothing) Then
                     _DeliveryDate = value
-                    OnPropertyChanged("DeliveryDate")
                     _Items = Nothing
+                    OnPropertyChanged("DeliveryDate")
                 End If
             End Set
         End Property
@@ -245,8 +245,8 @@ Namespace Inventory.Ordering
                     ((Not CObj(value) Is Nothing) AndAlso (Not _DeliveryCutoff.Equals(value))) OrElse _
                     ((CObj(value) Is Nothing) AndAlso Not CObj(_DeliveryCutoff) Is Nothing) Then
                     _DeliveryCutoff = value
-                    OnPropertyChanged("DeliveryCutoff")
                     _Items = Nothing
+                    OnPropertyChanged("DeliveryCutoff")
                 End If
             End Set
         End Property

@@ -82,8 +82,8 @@ Namespace Inventory.Ordering
                         AndAlso _id IsNot Nothing) _
                 Then
                     _id = value
-                    OnPropertyChanged("Id")
                     _items = Nothing
+                    OnPropertyChanged("Id")
                 End If
             End Set
         End Property
@@ -109,8 +109,8 @@ Namespace Inventory.Ordering
                         AndAlso CObj(_columnNameId) IsNot Nothing) _
                 Then
                     _columnNameId = value
-                    OnPropertyChanged("ColumnNameId")
                     _items = Nothing
+                    OnPropertyChanged("ColumnNameId")
                 End If
             End Set
         End Property
@@ -136,8 +136,8 @@ Namespace Inventory.Ordering
                         AndAlso CObj(_sortAsc) IsNot Nothing) _
                 Then
                     _sortAsc = value
-                    OnPropertyChanged("SortAsc")
                     _items = Nothing
+                    OnPropertyChanged("SortAsc")
                 End If
             End Set
         End Property
@@ -161,8 +161,8 @@ Namespace Inventory.Ordering
                         AndAlso CObj(_sequence) IsNot Nothing) _
                 Then
                     _sequence = value
-                    OnPropertyChanged("Sequence")
                     _items = Nothing
+                    OnPropertyChanged("Sequence")
                 End If
             End Set
         End Property

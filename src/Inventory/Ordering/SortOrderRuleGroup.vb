@@ -203,8 +203,8 @@ Namespace Inventory.Ordering
                     Not _sortOrderCollection.Equals(value) OrElse _
                     value Is Nothing AndAlso _sortOrderCollection IsNot Nothing) Then
                     _sortOrderCollection = value
-                    Me.OnPropertyChanged("SortOrderCollection")
                     _items = Nothing
+                    Me.OnPropertyChanged("SortOrderCollection")
                 End If
             End Set
         End Property
@@ -220,8 +220,8 @@ Namespace Inventory.Ordering
                     Not _defaultSort.Equals(value) OrElse _
                     value Is Nothing AndAlso _defaultSort IsNot Nothing) Then
                     _defaultSort = value
-                    Me.OnPropertyChanged("DefaultSort")
                     _items = Nothing
+                    Me.OnPropertyChanged("DefaultSort")
                 End If
             End Set
         End Property

@@ -72,10 +72,10 @@ Namespace Inventory.Ordering
                     ((Not CObj(value) Is Nothing) AndAlso (Not _entityId.Equals(value))) OrElse _
                     ((CObj(value) Is Nothing) AndAlso Not CObj(_entityId) Is Nothing) Then
                     _entityId = value
-                    OnPropertyChanged("EntityId")
-                    ' The cache is cleared only after OnPropertyChanged returns, so a handler that
-                    ' reads Items during the event may still get the previous values.
+                    ' The cache is cleared before OnPropertyChanged is called, so a handler that
+                    ' reads Items during the event sees the new value.
                     _Items = Nothing
+                    OnPropertyChanged("EntityId")
                 End If
             End Set
         End Property
@@ -91,8 +91,8 @@ Namespace Inventory.Ordering
                     ((Not CObj(value) Is Nothing) AndAlso (Not _salesOrderId.Equals(value))) OrElse _
                     ((CObj(value) Is Nothing) AndAlso Not CObj(_salesOrderId) Is Nothing) Then
                     _salesOrderId = value
-                    OnPropertyChanged("SalesOrderId")
                     _Items = Nothing
+                    OnPropertyChanged("SalesOrderId")
                 End If
             End Set
         End Property
@@ -108,8 +108,8 @@ Namespace Inventory.Ordering
                     ((Not CObj(value) Is Nothing) AndAlso (Not _supplyOrderId.Equals(value))) OrElse _
                     ((CObj(value) Is Nothing) AndAlso Not CObj(_supplyOrderId) Is Nothing) Then
                     _supplyOrderId = value
-                    OnPropertyChanged("SupplyOrderId")
                     _Items = Nothing
+                    OnPropertyChanged("SupplyOrderId")
                 End If
             End Set
         End Property
@@ -129,8 +129,8 @@ Namespace Inventory.Ordering
                     ((Not value Is Nothing) AndAlso (Not _userName.Equals(value))) OrElse _
                     ((value Is Nothing) AndAlso Not _userName Is Nothing) Then
                     _userName = value
-                    OnPropertyChanged("UserName")
                     _Items = Nothing
+                    OnPropertyChanged("UserName")
                 End If
             End Set
         End Property
@@ -146,8 +146,8 @@ Namespace Inventory.Ordering
                     ((Not CObj(value) Is Nothing) AndAlso (Not _userId.Equals(value))) OrElse _
                     ((CObj(value) Is Nothing) AndAlso Not CObj(_userId) Is Nothing) Then
                     _userId = value
-                    OnPropertyChanged("UserId")
                     _Items = Nothing
+                    OnPropertyChanged("UserId")
                 End If
             End Set
         End Property
@@ -163,8 +163,8 @@ Namespace Inventory.Ordering
                     ((Not CObj(value) Is Nothing) AndAlso (Not _vendorId.Equals(value))) OrElse _
                     ((CObj(value) Is Nothing) AndAlso Not CObj(_vendorId) Is Nothing) Then
                     _vendorId = value
-                    OnPropertyChanged("VendorId")
                     _Items = Nothing
+                    OnPropertyChanged("VendorId")
                 End If
             End Set
         End Property
@@ -182,8 +182,8 @@ Namespace Inventory.Ordering
                     ((Not CObj(value) Is Nothing) AndAlso (Not _sendOrderFailureNotification.Equals(value))) OrElse _
                     ((CObj(value) Is Nothing) AndAlso Not CObj(_sendOrderFailureNotification) Is Nothing) Then
                     _sendOrderFailureNotification = value
-                    OnPropertyChanged("SendOrderFailureNotification")
                     _Items = Nothing
+                    OnPropertyChanged("SendOrderFailureNotification")
                 End If
             End Set
         End Property
@@ -199,8 +199,8 @@ Namespace Inventory.Ordering
                     ((Not CObj(value) Is Nothing) AndAlso (Not _sendOrderAsEmailAttachment.Equals(value))) OrElse _
                     ((CObj(value) Is Nothing) AndAlso Not CObj(_sendOrderAsEmailAttachment) Is Nothing) Then
                     _sendOrderAsEmailAttachment = value
-                    OnPropertyChanged("SendOrderAsEmailAttachment")
                     _Items = Nothing
+                    OnPropertyChanged("SendOrderAsEmailAttachment")
                 End If
             End Set
         End Property
@@ -216,8 +216,8 @@ Namespace Inventory.Ordering
                     ((Not value Is Nothing) AndAlso (Not _failureNotificationMessage.Equals(value))) OrElse _
                     ((value Is Nothing) AndAlso Not _failureNotificationMessage Is Nothing) Then
                     _failureNotificationMessage = value
-                    OnPropertyChanged("FailureNotificationMessage")
                     _Items = Nothing
+                    OnPropertyChanged("FailureNotificationMessage")
                 End If
             End Set
         End Property
@@ -233,8 +233,8 @@ Namespace Inventory.Ordering
                     ((Not CObj(value) Is Nothing) AndAlso (Not _autoReceive.Equals(value))) OrElse _
                     ((CObj(value) Is Nothing) AndAlso Not CObj(_autoReceive) Is Nothing) Then
                     _autoReceive = value
-                    OnPropertyChanged("AutoReceive")
                     _Items = Nothing
+                    OnPropertyChanged("AutoReceive")
                 End If
             End Set
         End Property

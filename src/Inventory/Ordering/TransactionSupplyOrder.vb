@@ -99,12 +99,12 @@ Namespace Inventory.Ordering
 					(Not CObj(value) Is Nothing AndAlso Not _transactionSupplyOrderDetailID.Equals(value) OrElse _
 					(CObj(value) Is Nothing AndAlso Not CObj(_transactionSupplyOrderDetailID) Is Nothing)) Then
 					_transactionSupplyOrderDetailID = value
-					OnPropertyChanged("TransactionSupplyOrderDetailID")
 					' Items holds a copy of the field values made when it was built. Dropping it
 					' on every real change makes the next read of Items rebuild from the current
 					' fields. A setter that skips this line would leave Items reporting the old
 					' value.
 					_items = Nothing
+					OnPropertyChanged("TransactionSupplyOrderDetailID")
 				End If
 			End Set
 		End Property
@@ -117,8 +117,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _iTransaction_typ.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_iTransaction_typ) Is Nothing)) Then
 					_iTransaction_typ = Value
-					OnPropertyChanged("iTransaction_typ")
 					_items = Nothing
+					OnPropertyChanged("iTransaction_typ")
 				End If
 			End Set
 		End Property
@@ -131,8 +131,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _iTransaction_num.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_iTransaction_num) Is Nothing)) Then
 					_iTransaction_num = Value
-					OnPropertyChanged("iTransaction_num")
 					_items = Nothing
+					OnPropertyChanged("iTransaction_num")
 				End If
 			End Set
 		End Property
@@ -145,8 +145,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _iDetail_num.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_iDetail_num) Is Nothing)) Then
 					_iDetail_num = Value
-					OnPropertyChanged("iDetail_num")
 					_items = Nothing
+					OnPropertyChanged("iDetail_num")
 				End If
 			End Set
 		End Property
@@ -159,8 +159,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _iStatus_typ.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_iStatus_typ) Is Nothing)) Then
 					_iStatus_typ = Value
-					OnPropertyChanged("iStatus_typ")
 					_items = Nothing
+					OnPropertyChanged("iStatus_typ")
 				End If
 			End Set
 		End Property
@@ -177,8 +177,8 @@ Namespace Inventory.Ordering
 					(Not Value Is Nothing AndAlso Not _sItem_cd.Equals(Value) OrElse _
 					(Value Is Nothing AndAlso Not _sItem_cd Is Nothing)) Then
 					_sItem_cd = Value
-					OnPropertyChanged("sItem_cd")
 					_items = Nothing
+					OnPropertyChanged("sItem_cd")
 				End If
 			End Set
 		End Property
@@ -191,8 +191,8 @@ Namespace Inventory.Ordering
 					(Not Value Is Nothing AndAlso Not _sLocation_cd.Equals(Value) OrElse _
 					(Value Is Nothing AndAlso Not _sLocation_cd Is Nothing)) Then
 					_sLocation_cd = Value
-					OnPropertyChanged("sLocation_cd")
 					_items = Nothing
+					OnPropertyChanged("sLocation_cd")
 				End If
 			End Set
 		End Property
@@ -209,8 +209,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _iApply_dt.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_iApply_dt) Is Nothing)) Then
 					_iApply_dt = Value
-					OnPropertyChanged("iApply_dt")
 					_items = Nothing
+					OnPropertyChanged("iApply_dt")
 				End If
 			End Set
 		End Property
@@ -223,8 +223,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _iEntry_dt.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_iEntry_dt) Is Nothing)) Then
 					_iEntry_dt = Value
-					OnPropertyChanged("iEntry_dt")
 					_items = Nothing
+					OnPropertyChanged("iEntry_dt")
 				End If
 			End Set
 		End Property
@@ -237,8 +237,8 @@ Namespace Inventory.Ordering
 					(Not Value Is Nothing AndAlso Not _sDescription.Equals(Value) OrElse _
 					(Value Is Nothing AndAlso Not _sDescription Is Nothing)) Then
 					_sDescription = Value
-					OnPropertyChanged("sDescription")
 					_items = Nothing
+					OnPropertyChanged("sDescription")
 				End If
 			End Set
 		End Property
@@ -255,8 +255,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _fOrdered_qty.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_fOrdered_qty) Is Nothing)) Then
 					_fOrdered_qty = Value
-					OnPropertyChanged("fOrdered_qty")
 					_items = Nothing
+					OnPropertyChanged("fOrdered_qty")
 				End If
 			End Set
 		End Property
@@ -269,8 +269,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _fShipped_qty.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_fShipped_qty) Is Nothing)) Then
 					_fShipped_qty = Value
-					OnPropertyChanged("fShipped_qty")
 					_items = Nothing
+					OnPropertyChanged("fShipped_qty")
 				End If
 			End Set
 		End Property
@@ -283,8 +283,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _fBackorder_qty.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_fBackorder_qty) Is Nothing)) Then
 					_fBackorder_qty = Value
-					OnPropertyChanged("fBackorder_qty")
 					_items = Nothing
+					OnPropertyChanged("fBackorder_qty")
 				End If
 			End Set
 		End Property
@@ -297,8 +297,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _fReturned_qty.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_fReturned_qty) Is Nothing)) Then
 					_fReturned_qty = Value
-					OnPropertyChanged("fReturned_qty")
 					_items = Nothing
+					OnPropertyChanged("fReturned_qty")
 				End If
 			End Set
 		End Property
@@ -311,8 +311,8 @@ Namespace Inventory.Ordering
 					(Not Value Is Nothing AndAlso Not _sSellUnit_cd.Equals(Value) OrElse _
 					(Value Is Nothing AndAlso Not _sSellUnit_cd Is Nothing)) Then
 					_sSellUnit_cd = Value
-					OnPropertyChanged("sSellUnit_cd")
 					_items = Nothing
+					OnPropertyChanged("sSellUnit_cd")
 				End If
 			End Set
 		End Property
@@ -329,8 +329,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _mSellUnitPrice_amt.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_mSellUnitPrice_amt) Is Nothing)) Then
 					_mSellUnitPrice_amt = Value
-					OnPropertyChanged("mSellUnitPrice_amt")
 					_items = Nothing
+					OnPropertyChanged("mSellUnitPrice_amt")
 				End If
 			End Set
 		End Property
@@ -343,8 +343,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _mSellUnitExtended_amt.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_mSellUnitExtended_amt) Is Nothing)) Then
 					_mSellUnitExtended_amt = Value
-					OnPropertyChanged("mSellUnitExtended_amt")
 					_items = Nothing
+					OnPropertyChanged("mSellUnitExtended_amt")
 				End If
 			End Set
 		End Property
@@ -357,8 +357,8 @@ Namespace Inventory.Ordering
 					(Not Value Is Nothing AndAlso Not _sUnit_cd.Equals(Value) OrElse _
 					(Value Is Nothing AndAlso Not _sUnit_cd Is Nothing)) Then
 					_sUnit_cd = Value
-					OnPropertyChanged("sUnit_cd")
 					_items = Nothing
+					OnPropertyChanged("sUnit_cd")
 				End If
 			End Set
 		End Property
@@ -371,8 +371,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _mUnitPrice_amt.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_mUnitPrice_amt) Is Nothing)) Then
 					_mUnitPrice_amt = Value
-					OnPropertyChanged("mUnitPrice_amt")
 					_items = Nothing
+					OnPropertyChanged("mUnitPrice_amt")
 				End If
 			End Set
 		End Property
@@ -385,8 +385,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _mExtended_amt.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_mExtended_amt) Is Nothing)) Then
 					_mExtended_amt = Value
-					OnPropertyChanged("mExtended_amt")
 					_items = Nothing
+					OnPropertyChanged("mExtended_amt")
 				End If
 			End Set
 		End Property
@@ -399,8 +399,8 @@ Namespace Inventory.Ordering
 					(Not Value Is Nothing AndAlso Not _sTax_cd.Equals(Value) OrElse _
 					(Value Is Nothing AndAlso Not _sTax_cd Is Nothing)) Then
 					_sTax_cd = Value
-					OnPropertyChanged("sTax_cd")
 					_items = Nothing
+					OnPropertyChanged("sTax_cd")
 				End If
 			End Set
 		End Property
@@ -413,8 +413,8 @@ Namespace Inventory.Ordering
 					(Not Value Is Nothing AndAlso Not _sJob_cd.Equals(Value) OrElse _
 					(Value Is Nothing AndAlso Not _sJob_cd Is Nothing)) Then
 					_sJob_cd = Value
-					OnPropertyChanged("sJob_cd")
 					_items = Nothing
+					OnPropertyChanged("sJob_cd")
 				End If
 			End Set
 		End Property
@@ -427,8 +427,8 @@ Namespace Inventory.Ordering
 					(Not Value Is Nothing AndAlso Not _sRevenueAcct_cd.Equals(Value) OrElse _
 					(Value Is Nothing AndAlso Not _sRevenueAcct_cd Is Nothing)) Then
 					_sRevenueAcct_cd = Value
-					OnPropertyChanged("sRevenueAcct_cd")
 					_items = Nothing
+					OnPropertyChanged("sRevenueAcct_cd")
 				End If
 			End Set
 		End Property
@@ -441,8 +441,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _mCost_amt.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_mCost_amt) Is Nothing)) Then
 					_mCost_amt = Value
-					OnPropertyChanged("mCost_amt")
 					_items = Nothing
+					OnPropertyChanged("mCost_amt")
 				End If
 			End Set
 		End Property
@@ -455,8 +455,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _mTax_amt.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_mTax_amt) Is Nothing)) Then
 					_mTax_amt = Value
-					OnPropertyChanged("mTax_amt")
 					_items = Nothing
+					OnPropertyChanged("mTax_amt")
 				End If
 			End Set
 		End Property
@@ -469,8 +469,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _fTax_pc.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_fTax_pc) Is Nothing)) Then
 					_fTax_pc = Value
-					OnPropertyChanged("fTax_pc")
 					_items = Nothing
+					OnPropertyChanged("fTax_pc")
 				End If
 			End Set
 		End Property
@@ -483,8 +483,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _mDiscount_amt.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_mDiscount_amt) Is Nothing)) Then
 					_mDiscount_amt = Value
-					OnPropertyChanged("mDiscount_amt")
 					_items = Nothing
+					OnPropertyChanged("mDiscount_amt")
 				End If
 			End Set
 		End Property
@@ -497,8 +497,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _fDiscount_pc.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_fDiscount_pc) Is Nothing)) Then
 					_fDiscount_pc = Value
-					OnPropertyChanged("fDiscount_pc")
 					_items = Nothing
+					OnPropertyChanged("fDiscount_pc")
 				End If
 			End Set
 		End Property
@@ -511,8 +511,8 @@ Namespace Inventory.Ordering
 					(Not Value Is Nothing AndAlso Not _sIVUnit_cd.Equals(Value) OrElse _
 					(Value Is Nothing AndAlso Not _sIVUnit_cd Is Nothing)) Then
 					_sIVUnit_cd = Value
-					OnPropertyChanged("sIVUnit_cd")
 					_items = Nothing
+					OnPropertyChanged("sIVUnit_cd")
 				End If
 			End Set
 		End Property
@@ -525,8 +525,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _fInIVUnit_qty.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_fInIVUnit_qty) Is Nothing)) Then
 					_fInIVUnit_qty = Value
-					OnPropertyChanged("fInIVUnit_qty")
 					_items = Nothing
+					OnPropertyChanged("fInIVUnit_qty")
 				End If
 			End Set
 		End Property
@@ -539,8 +539,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _iItem_typ.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_iItem_typ) Is Nothing)) Then
 					_iItem_typ = Value
-					OnPropertyChanged("iItem_typ")
 					_items = Nothing
+					OnPropertyChanged("iItem_typ")
 				End If
 			End Set
 		End Property
@@ -553,8 +553,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _fConversionRate.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_fConversionRate) Is Nothing)) Then
 					_fConversionRate = Value
-					OnPropertyChanged("fConversionRate")
 					_items = Nothing
+					OnPropertyChanged("fConversionRate")
 				End If
 			End Set
 		End Property
@@ -567,8 +567,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _iLine_id.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_iLine_id) Is Nothing)) Then
 					_iLine_id = Value
-					OnPropertyChanged("iLine_id")
 					_items = Nothing
+					OnPropertyChanged("iLine_id")
 				End If
 			End Set
 		End Property
@@ -581,8 +581,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _iKit_id.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_iKit_id) Is Nothing)) Then
 					_iKit_id = Value
-					OnPropertyChanged("iKit_id")
 					_items = Nothing
+					OnPropertyChanged("iKit_id")
 				End If
 			End Set
 		End Property
@@ -595,8 +595,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _iSourceDetail_num.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_iSourceDetail_num) Is Nothing)) Then
 					_iSourceDetail_num = Value
-					OnPropertyChanged("iSourceDetail_num")
 					_items = Nothing
+					OnPropertyChanged("iSourceDetail_num")
 				End If
 			End Set
 		End Property
@@ -609,8 +609,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _entityID.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_entityID) Is Nothing)) Then
 					_entityID = Value
-					OnPropertyChanged("EntityID")
 					_items = Nothing
+					OnPropertyChanged("EntityID")
 				End If
 			End Set
 		End Property
@@ -623,8 +623,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _itemID.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_itemID) Is Nothing)) Then
 					_itemID = Value
-					OnPropertyChanged("ItemID")
 					_items = Nothing
+					OnPropertyChanged("ItemID")
 				End If
 			End Set
 		End Property
@@ -637,8 +637,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _supplyOrderDate.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_supplyOrderDate) Is Nothing)) Then
 					_supplyOrderDate = Value
-					OnPropertyChanged("SupplyOrderDate")
 					_items = Nothing
+					OnPropertyChanged("SupplyOrderDate")
 				End If
 			End Set
 		End Property
@@ -651,8 +651,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _iTaxableFlag.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_iTaxableFlag) Is Nothing)) Then
 					_iTaxableFlag = Value
-					OnPropertyChanged("iTaxableFlag")
 					_items = Nothing
+					OnPropertyChanged("iTaxableFlag")
 				End If
 			End Set
 		End Property
@@ -665,8 +665,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _sortOrder.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_sortOrder) Is Nothing)) Then
 					_sortOrder = Value
-					OnPropertyChanged("SortOrder")
 					_items = Nothing
+					OnPropertyChanged("SortOrder")
 				End If
 			End Set
 		End Property
@@ -679,8 +679,8 @@ Namespace Inventory.Ordering
 					(Not Value Is Nothing AndAlso Not _lotNumber.Equals(Value) OrElse _
 					(Value Is Nothing AndAlso Not _lotNumber Is Nothing)) Then
 					_lotNumber = Value
-					OnPropertyChanged("LotNumber")
 					_items = Nothing
+					OnPropertyChanged("LotNumber")
 				End If
 			End Set
 		End Property
@@ -693,8 +693,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _vendorShippedQty.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_vendorShippedQty) Is Nothing)) Then
 					_vendorShippedQty = Value
-					OnPropertyChanged("VendorShippedQty")
 					_items = Nothing
+					OnPropertyChanged("VendorShippedQty")
 				End If
 			End Set
 		End Property
@@ -707,8 +707,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _authorisedOrderQty.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_authorisedOrderQty) Is Nothing)) Then
 					_authorisedOrderQty = Value
-					OnPropertyChanged("AuthorisedOrderQty")
 					_items = Nothing
+					OnPropertyChanged("AuthorisedOrderQty")
 				End If
 			End Set
 		End Property
@@ -721,8 +721,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _overReceive.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_overReceive) Is Nothing)) Then
 					_overReceive = Value
-					OnPropertyChanged("OverReceive")
 					_items = Nothing
+					OnPropertyChanged("OverReceive")
 				End If
 			End Set
 		End Property
@@ -739,8 +739,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _short.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_short) Is Nothing)) Then
 					_short = Value
-					OnPropertyChanged("Short")
 					_items = Nothing
+					OnPropertyChanged("Short")
 				End If
 			End Set
 		End Property
@@ -753,8 +753,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _damaged.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_damaged) Is Nothing)) Then
 					_damaged = Value
-					OnPropertyChanged("Damaged")
 					_items = Nothing
+					OnPropertyChanged("Damaged")
 				End If
 			End Set
 		End Property
@@ -767,8 +767,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _lowQuality.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_lowQuality) Is Nothing)) Then
 					_lowQuality = Value
-					OnPropertyChanged("LowQuality")
 					_items = Nothing
+					OnPropertyChanged("LowQuality")
 				End If
 			End Set
 		End Property
@@ -781,8 +781,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _overShelf.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_overShelf) Is Nothing)) Then
 					_overShelf = Value
-					OnPropertyChanged("OverShelf")
 					_items = Nothing
+					OnPropertyChanged("OverShelf")
 				End If
 			End Set
 		End Property
@@ -795,8 +795,8 @@ Namespace Inventory.Ordering
 					(Not Value Is Nothing AndAlso Not _comments.Equals(Value) OrElse _
 					(Value Is Nothing AndAlso Not _comments Is Nothing)) Then
 					_comments = Value
-					OnPropertyChanged("Comments")
 					_items = Nothing
+					OnPropertyChanged("Comments")
 				End If
 			End Set
 		End Property
@@ -813,8 +813,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _addedOnReceive.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_addedOnReceive) Is Nothing)) Then
 					_addedOnReceive = Value
-					OnPropertyChanged("AddedOnReceive")
 					_items = Nothing
+					OnPropertyChanged("AddedOnReceive")
 				End If
 			End Set
 		End Property
@@ -827,8 +827,8 @@ Namespace Inventory.Ordering
 					(Not Value Is Nothing AndAlso Not _displayReceiveUnit.Equals(Value) OrElse _
 					(Value Is Nothing AndAlso Not _displayReceiveUnit Is Nothing)) Then
 					_displayReceiveUnit = Value
-					OnPropertyChanged("DisplayReceiveUnit")
 					_items = Nothing
+					OnPropertyChanged("DisplayReceiveUnit")
 				End If
 			End Set
 		End Property
@@ -841,8 +841,8 @@ Namespace Inventory.Ordering
 					(Not Value Is Nothing AndAlso Not _receiveUnit.Equals(Value) OrElse _
 					(Value Is Nothing AndAlso Not _receiveUnit Is Nothing)) Then
 					_receiveUnit = Value
-					OnPropertyChanged("ReceiveUnit")
 					_items = Nothing
+					OnPropertyChanged("ReceiveUnit")
 				End If
 			End Set
 		End Property
@@ -855,8 +855,8 @@ Namespace Inventory.Ordering
 					(Not Value Is Nothing AndAlso Not _itemCode.Equals(Value) OrElse _
 					(Value Is Nothing AndAlso Not _itemCode Is Nothing)) Then
 					_itemCode = Value
-					OnPropertyChanged("ItemCode")
 					_items = Nothing
+					OnPropertyChanged("ItemCode")
 				End If
 			End Set
 		End Property
@@ -869,8 +869,8 @@ Namespace Inventory.Ordering
 					(Not Value Is Nothing AndAlso Not _description.Equals(Value) OrElse _
 					(Value Is Nothing AndAlso Not _description Is Nothing)) Then
 					_description = Value
-					OnPropertyChanged("Description")
 					_items = Nothing
+					OnPropertyChanged("Description")
 				End If
 			End Set
 		End Property
@@ -883,8 +883,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _locationSortOrder.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_locationSortOrder) Is Nothing)) Then
 					_locationSortOrder = Value
-					OnPropertyChanged("LocationSortOrder")
 					_items = Nothing
+					OnPropertyChanged("LocationSortOrder")
 				End If
 			End Set
 		End Property
@@ -897,8 +897,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _travelPath.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_travelPath) Is Nothing)) Then
 					_travelPath = Value
-					OnPropertyChanged("TravelPath")
 					_items = Nothing
+					OnPropertyChanged("TravelPath")
 				End If
 			End Set
 		End Property
@@ -911,8 +911,8 @@ Namespace Inventory.Ordering
 					(Not Value Is Nothing AndAlso Not _group.Equals(Value) OrElse _
 					(Value Is Nothing AndAlso Not _group Is Nothing)) Then
 					_group = Value
-					OnPropertyChanged("Group")
 					_items = Nothing
+					OnPropertyChanged("Group")
 				End If
 			End Set
 		End Property
@@ -925,8 +925,8 @@ Namespace Inventory.Ordering
 					(Not Value Is Nothing AndAlso Not _subGroup.Equals(Value) OrElse _
 					(Value Is Nothing AndAlso Not _subGroup Is Nothing)) Then
 					_subGroup = Value
-					OnPropertyChanged("SubGroup")
 					_items = Nothing
+					OnPropertyChanged("SubGroup")
 				End If
 			End Set
 		End Property
@@ -939,8 +939,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _vendorItemSortOrder.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_vendorItemSortOrder) Is Nothing)) Then
 					_vendorItemSortOrder = Value
-					OnPropertyChanged("VendorItemSortOrder")
 					_items = Nothing
+					OnPropertyChanged("VendorItemSortOrder")
 				End If
 			End Set
 		End Property
@@ -953,8 +953,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _capturedReceiveQty.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_capturedReceiveQty) Is Nothing)) Then
 					_capturedReceiveQty = Value
-					OnPropertyChanged("CapturedReceiveQty")
 					_items = Nothing
+					OnPropertyChanged("CapturedReceiveQty")
 				End If
 			End Set
 		End Property
@@ -967,8 +967,8 @@ Namespace Inventory.Ordering
 					(Not CObj(Value) Is Nothing AndAlso Not _capturedReturnQty.Equals(Value) OrElse _
 					(CObj(Value) Is Nothing AndAlso Not CObj(_capturedReturnQty) Is Nothing)) Then
 					_capturedReturnQty = Value
-					OnPropertyChanged("CapturedReturnQty")
 					_items = Nothing
+					OnPropertyChanged("CapturedReturnQty")
 				End If
 			End Set
 		End Property

@@ -367,11 +367,11 @@ Namespace Inventory.Ordering
                     (CObj(value) IsNot Nothing AndAlso Not _subHeading.Equals(value)) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_subHeading) IsNot Nothing Then
                     _subHeading = value
-                    OnPropertyChanged("SubHeading")
                     ' Drops the cached Items snapshot so the next read of Items rebuilds it with
                     ' the new value. Every setter must do this, or Items keeps reporting the old
                     ' value.
                     _items = Nothing
+                    OnPropertyChanged("SubHeading")
                 End If
             End Set
         End Property
@@ -388,8 +388,8 @@ Namespace Inventory.Ordering
                     (value IsNot Nothing AndAlso Not _sDescription.Equals(value)) OrElse _
                     value Is Nothing AndAlso _sDescription IsNot Nothing Then
                     _sDescription = value
-                    OnPropertyChanged("sDescription")
                     _items = Nothing
+                    OnPropertyChanged("sDescription")
                 End If
             End Set
         End Property
@@ -405,8 +405,8 @@ Namespace Inventory.Ordering
                     (CObj(value) IsNot Nothing AndAlso Not _fOrdered_qty.Equals(value)) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_fOrdered_qty) IsNot Nothing Then
                     _fOrdered_qty = value
-                    OnPropertyChanged("fOrdered_qty")
                     _items = Nothing
+                    OnPropertyChanged("fOrdered_qty")
                 End If
             End Set
         End Property
@@ -420,8 +420,8 @@ Namespace Inventory.Ordering
                     (CObj(value) IsNot Nothing AndAlso Not _fShipped_qty.Equals(value)) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_fShipped_qty) IsNot Nothing Then
                     _fShipped_qty = value
-                    OnPropertyChanged("fShipped_qty")
                     _items = Nothing
+                    OnPropertyChanged("fShipped_qty")
                 End If
             End Set
         End Property
@@ -435,8 +435,8 @@ Namespace Inventory.Ordering
                     (CObj(value) IsNot Nothing AndAlso Not _fBackorder_qty.Equals(value)) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_fBackorder_qty) IsNot Nothing Then
                     _fBackorder_qty = value
-                    OnPropertyChanged("fBackorder_qty")
                     _items = Nothing
+                    OnPropertyChanged("fBackorder_qty")
                 End If
             End Set
         End Property
@@ -450,8 +450,8 @@ Namespace Inventory.Ordering
                     (CObj(value) IsNot Nothing AndAlso Not _fReturned_qty.Equals(value)) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_fReturned_qty) IsNot Nothing Then
                     _fReturned_qty = value
-                    OnPropertyChanged("fReturned_qty")
                     _items = Nothing
+                    OnPropertyChanged("fReturned_qty")
                 End If
             End Set
         End Property
@@ -465,8 +465,8 @@ Namespace Inventory.Ordering
                     (value IsNot Nothing AndAlso Not _headerTitle.Equals(value)) OrElse _
                     value Is Nothing AndAlso _headerTitle IsNot Nothing Then
                     _headerTitle = value
-                    OnPropertyChanged("HeaderTitle")
                     _items = Nothing
+                    OnPropertyChanged("HeaderTitle")
                 End If
             End Set
         End Property
@@ -480,8 +480,8 @@ Namespace Inventory.Ordering
                     (value IsNot Nothing AndAlso Not _headerColour.Equals(value)) OrElse _
                     value Is Nothing AndAlso _headerColour IsNot Nothing Then
                     _headerColour = value
-                    OnPropertyChanged("HeaderColour")
                     _items = Nothing
+                    OnPropertyChanged("HeaderColour")
                 End If
             End Set
         End Property
@@ -495,8 +495,8 @@ Namespace Inventory.Ordering
                     (CObj(value) IsNot Nothing AndAlso Not _headerType.Equals(value)) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_headerType) IsNot Nothing Then
                     _headerType = value
-                    OnPropertyChanged("HeaderType")
                     _items = Nothing
+                    OnPropertyChanged("HeaderType")
                 End If
             End Set
         End Property
@@ -510,8 +510,8 @@ Namespace Inventory.Ordering
                     (CObj(value) IsNot Nothing AndAlso Not _iTaxableFlag.Equals(value)) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_iTaxableFlag) IsNot Nothing Then
                     _iTaxableFlag = value
-                    OnPropertyChanged("iTaxableFlag")
                     _items = Nothing
+                    OnPropertyChanged("iTaxableFlag")
                 End If
             End Set
         End Property
@@ -525,8 +525,8 @@ Namespace Inventory.Ordering
                     (value IsNot Nothing AndAlso Not _headerFontSize.Equals(value)) OrElse _
                     value Is Nothing AndAlso _headerFontSize IsNot Nothing Then
                     _headerFontSize = value
-                    OnPropertyChanged("HeaderFontSize")
                     _items = Nothing
+                    OnPropertyChanged("HeaderFontSize")
                 End If
             End Set
         End Property
@@ -540,8 +540,8 @@ Namespace Inventory.Ordering
                     (CObj(value) IsNot Nothing AndAlso Not _headerVisible.Equals(value)) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_headerVisible) IsNot Nothing Then
                     _headerVisible = value
-                    OnPropertyChanged("HeaderVisible")
                     _items = Nothing
+                    OnPropertyChanged("HeaderVisible")
                 End If
             End Set
         End Property
@@ -555,8 +555,8 @@ Namespace Inventory.Ordering
                     (CObj(value) IsNot Nothing AndAlso Not _sales_Qty.Equals(value)) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_sales_Qty) IsNot Nothing Then
                     _sales_Qty = value
-                    OnPropertyChanged("Sales_Qty")
                     _items = Nothing
+                    OnPropertyChanged("Sales_Qty")
                 End If
             End Set
         End Property
@@ -570,8 +570,8 @@ Namespace Inventory.Ordering
                     (CObj(value) IsNot Nothing AndAlso Not _fOnHand_qty.Equals(value)) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_fOnHand_qty) IsNot Nothing Then
                     _fOnHand_qty = value
-                    OnPropertyChanged("fOnHand_qty")
                     _items = Nothing
+                    OnPropertyChanged("fOnHand_qty")
                 End If
             End Set
         End Property
@@ -585,8 +585,8 @@ Namespace Inventory.Ordering
                     (CObj(value) IsNot Nothing AndAlso Not _fOnOrder_qty.Equals(value)) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_fOnOrder_qty) IsNot Nothing Then
                     _fOnOrder_qty = value
-                    OnPropertyChanged("fOnOrder_qty")
                     _items = Nothing
+                    OnPropertyChanged("fOnOrder_qty")
                 End If
             End Set
         End Property
@@ -600,8 +600,8 @@ Namespace Inventory.Ordering
                     (CObj(value) IsNot Nothing AndAlso Not _onOrder_PU.Equals(value)) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_onOrder_PU) IsNot Nothing Then
                     _onOrder_PU = value
-                    OnPropertyChanged("OnOrder_PU")
                     _items = Nothing
+                    OnPropertyChanged("OnOrder_PU")
                 End If
             End Set
         End Property
@@ -615,8 +615,8 @@ Namespace Inventory.Ordering
                     (CObj(value) IsNot Nothing AndAlso Not _onHand_PU.Equals(value)) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_onHand_PU) IsNot Nothing Then
                     _onHand_PU = value
-                    OnPropertyChanged("OnHand_PU")
                     _items = Nothing
+                    OnPropertyChanged("OnHand_PU")
                 End If
             End Set
         End Property
@@ -630,8 +630,8 @@ Namespace Inventory.Ordering
                     (CObj(value) IsNot Nothing AndAlso Not _sales_Qty_PU.Equals(value)) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_sales_Qty_PU) IsNot Nothing Then
                     _sales_Qty_PU = value
-                    OnPropertyChanged("Sales_Qty_PU")
                     _items = Nothing
+                    OnPropertyChanged("Sales_Qty_PU")
                 End If
             End Set
         End Property
@@ -645,8 +645,8 @@ Namespace Inventory.Ordering
                     (CObj(value) IsNot Nothing AndAlso Not _sortOrder.Equals(value)) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_sortOrder) IsNot Nothing Then
                     _sortOrder = value
-                    OnPropertyChanged("SortOrder")
                     _items = Nothing
+                    OnPropertyChanged("SortOrder")
                 End If
             End Set
         End Property
@@ -660,8 +660,8 @@ Namespace Inventory.Ordering
                     (CObj(value) IsNot Nothing AndAlso Not _vendorID.Equals(value)) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_vendorID) IsNot Nothing Then
                     _vendorID = value
-                    OnPropertyChanged("VendorID")
                     _items = Nothing
+                    OnPropertyChanged("VendorID")
                 End If
             End Set
         End Property
@@ -675,8 +675,8 @@ Namespace Inventory.Ordering
                     (value IsNot Nothing AndAlso Not _lastOrder_PU.Equals(value)) OrElse _
                     value Is Nothing AndAlso _lastOrder_PU IsNot Nothing Then
                     _lastOrder_PU = value
-                    OnPropertyChanged("LastOrder_PU")
                     _items = Nothing
+                    OnPropertyChanged("LastOrder_PU")
                 End If
             End Set
         End Property
@@ -690,8 +690,8 @@ Namespace Inventory.Ordering
                     (value IsNot Nothing AndAlso Not _weekEndingDate.Equals(value)) OrElse _
                     value Is Nothing AndAlso _weekEndingDate IsNot Nothing Then
                     _weekEndingDate = value
-                    OnPropertyChanged("WeekEndingDate")
                     _items = Nothing
+                    OnPropertyChanged("WeekEndingDate")
                 End If
             End Set
         End Property
@@ -705,8 +705,8 @@ Namespace Inventory.Ordering
                     (CObj(value) IsNot Nothing AndAlso Not _iTransaction_num.Equals(value)) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_iTransaction_num) IsNot Nothing Then
                     _iTransaction_num = value
-                    OnPropertyChanged("iTransaction_num")
                     _items = Nothing
+                    OnPropertyChanged("iTransaction_num")
                 End If
             End Set
         End Property
@@ -722,8 +722,8 @@ Namespace Inventory.Ordering
                     (value IsNot Nothing AndAlso Not _sItem_cd.Equals(value)) OrElse _
                     value Is Nothing AndAlso _sItem_cd IsNot Nothing Then
                     _sItem_cd = value
-                    OnPropertyChanged("sItem_cd")
                     _items = Nothing
+                    OnPropertyChanged("sItem_cd")
                 End If
             End Set
         End Property
@@ -737,8 +737,8 @@ Namespace Inventory.Ordering
                     (value IsNot Nothing AndAlso Not _sSellUnit_cd.Equals(value)) OrElse _
                     value Is Nothing AndAlso _sSellUnit_cd IsNot Nothing Then
                     _sSellUnit_cd = value
-                    OnPropertyChanged("sSellUnit_cd")
                     _items = Nothing
+                    OnPropertyChanged("sSellUnit_cd")
                 End If
             End Set
         End Property
@@ -754,8 +754,8 @@ Namespace Inventory.Ordering
                     (CObj(value) IsNot Nothing AndAlso Not _mSellUnitPrice_amt.Equals(value)) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_mSellUnitPrice_amt) IsNot Nothing Then
                     _mSellUnitPrice_amt = value
-                    OnPropertyChanged("mSellUnitPrice_amt")
                     _items = Nothing
+                    OnPropertyChanged("mSellUnitPrice_amt")
                 End If
             End Set
         End Property
@@ -771,8 +771,8 @@ Namespace Inventory.Ordering
                     (CObj(value) IsNot Nothing AndAlso Not _mSellUnitExtended_amt.Equals(value)) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_mSellUnitExtended_amt) IsNot Nothing Then
                     _mSellUnitExtended_amt = value
-                    OnPropertyChanged("mSellUnitExtended_amt")
                     _items = Nothing
+                    OnPropertyChanged("mSellUnitExtended_amt")
                 End If
             End Set
         End Property
@@ -786,8 +786,8 @@ Namespace Inventory.Ordering
                     (CObj(value) IsNot Nothing AndAlso Not _itemID.Equals(value)) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_itemID) IsNot Nothing Then
                     _itemID = value
-                    OnPropertyChanged("ItemID")
                     _items = Nothing
+                    OnPropertyChanged("ItemID")
                 End If
             End Set
         End Property
@@ -801,8 +801,8 @@ Namespace Inventory.Ordering
                     (CObj(value) IsNot Nothing AndAlso Not _transactionSalesOrderDetailID.Equals(value)) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_transactionSalesOrderDetailID) IsNot Nothing Then
                     _transactionSalesOrderDetailID = value
-                    OnPropertyChanged("TransactionSalesOrderDetailID")
                     _items = Nothing
+                    OnPropertyChanged("TransactionSalesOrderDetailID")
                 End If
             End Set
         End Property
@@ -816,8 +816,8 @@ Namespace Inventory.Ordering
                     (value IsNot Nothing AndAlso Not _sIVUnit_cd.Equals(value)) OrElse _
                     value Is Nothing AndAlso _sIVUnit_cd IsNot Nothing Then
                     _sIVUnit_cd = value
-                    OnPropertyChanged("sIVUnit_cd")
                     _items = Nothing
+                    OnPropertyChanged("sIVUnit_cd")
                 End If
             End Set
         End Property
@@ -834,8 +834,8 @@ Namespace Inventory.Ordering
                     (CObj(value) IsNot Nothing AndAlso Not _multiOrder.Equals(value)) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_multiOrder) IsNot Nothing Then
                     _multiOrder = value
-                    OnPropertyChanged("MultiOrder")
                     _items = Nothing
+                    OnPropertyChanged("MultiOrder")
                 End If
             End Set
         End Property
@@ -849,8 +849,8 @@ Namespace Inventory.Ordering
                     (value IsNot Nothing AndAlso Not _genericDescription.Equals(value)) OrElse _
                     value Is Nothing AndAlso _genericDescription IsNot Nothing Then
                     _genericDescription = value
-                    OnPropertyChanged("genericDescription")
                     _items = Nothing
+                    OnPropertyChanged("genericDescription")
                 End If
             End Set
         End Property
@@ -864,8 +864,8 @@ Namespace Inventory.Ordering
                     (CObj(value) IsNot Nothing AndAlso Not _firstItemInstance.Equals(value)) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_firstItemInstance) IsNot Nothing Then
                     _firstItemInstance = value
-                    OnPropertyChanged("firstItemInstance")
                     _items = Nothing
+                    OnPropertyChanged("firstItemInstance")
                 End If
             End Set
         End Property
@@ -879,8 +879,8 @@ Namespace Inventory.Ordering
                     (CObj(value) IsNot Nothing AndAlso Not _originalOrderQty.Equals(value)) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_originalOrderQty) IsNot Nothing Then
                     _originalOrderQty = value
-                    OnPropertyChanged("OriginalOrderQty")
                     _items = Nothing
+                    OnPropertyChanged("OriginalOrderQty")
                 End If
             End Set
         End Property
@@ -894,8 +894,8 @@ Namespace Inventory.Ordering
                     (CObj(value) IsNot Nothing AndAlso Not _minOrderQty.Equals(value)) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_minOrderQty) IsNot Nothing Then
                     _minOrderQty = value
-                    OnPropertyChanged("MinOrderQty")
                     _items = Nothing
+                    OnPropertyChanged("MinOrderQty")
                 End If
             End Set
         End Property
@@ -909,8 +909,8 @@ Namespace Inventory.Ordering
                     (CObj(value) IsNot Nothing AndAlso Not _maxOrderQty.Equals(value)) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_maxOrderQty) IsNot Nothing Then
                     _maxOrderQty = value
-                    OnPropertyChanged("MaxOrderQty")
                     _items = Nothing
+                    OnPropertyChanged("MaxOrderQty")
                 End If
             End Set
         End Property
@@ -924,8 +924,8 @@ Namespace Inventory.Ordering
                     (CObj(value) IsNot Nothing AndAlso Not _vendorShippedQty.Equals(value)) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_vendorShippedQty) IsNot Nothing Then
                     _vendorShippedQty = value
-                    OnPropertyChanged("VendorShippedQty")
                     _items = Nothing
+                    OnPropertyChanged("VendorShippedQty")
                 End If
             End Set
         End Property
@@ -941,8 +941,8 @@ Namespace Inventory.Ordering
                     (CObj(value) IsNot Nothing AndAlso Not _orderByMultipleMinQty.Equals(value)) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_orderByMultipleMinQty) IsNot Nothing Then
                     _orderByMultipleMinQty = value
-                    OnPropertyChanged("OrderByMultipleMinQty")
                     _items = Nothing
+                    OnPropertyChanged("OrderByMultipleMinQty")
                 End If
             End Set
         End Property
@@ -956,8 +956,8 @@ Namespace Inventory.Ordering
                     (value IsNot Nothing AndAlso Not _sortField.Equals(value)) OrElse _
                     value Is Nothing AndAlso _sortField IsNot Nothing Then
                     _sortField = value
-                    OnPropertyChanged("SortField")
                     _items = Nothing
+                    OnPropertyChanged("SortField")
                 End If
             End Set
         End Property
@@ -971,8 +971,8 @@ Namespace Inventory.Ordering
                     (CObj(value) IsNot Nothing AndAlso Not _buildToLevelQty.Equals(value)) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_buildToLevelQty) IsNot Nothing Then
                     _buildToLevelQty = value
-                    OnPropertyChanged("BuildToLevelQty")
                     _items = Nothing
+                    OnPropertyChanged("BuildToLevelQty")
                 End If
             End Set
         End Property
@@ -986,8 +986,8 @@ Namespace Inventory.Ordering
                     (CObj(value) IsNot Nothing AndAlso Not _usage.Equals(value)) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_usage) IsNot Nothing Then
                     _usage = value
-                    OnPropertyChanged("Usage")
                     _items = Nothing
+                    OnPropertyChanged("Usage")
                 End If
             End Set
         End Property
@@ -1003,8 +1003,8 @@ Namespace Inventory.Ordering
                     ' This field is also written by NewExtended during loading. A value set here
                     ' stays only until the record is reloaded from a row or reader.
                     _itemCode = value
-                    OnPropertyChanged("ItemCode")
                     _items = Nothing
+                    OnPropertyChanged("ItemCode")
                 End If
             End Set
         End Property
@@ -1020,8 +1020,8 @@ Namespace Inventory.Ordering
                     ' Like ItemCode, this field is overwritten from sDescription by NewExtended
                     ' when the record comes from a row or reader.
                     _description = value
-                    OnPropertyChanged("Description")
                     _items = Nothing
+                    OnPropertyChanged("Description")
                 End If
             End Set
         End Property
@@ -1035,8 +1035,8 @@ Namespace Inventory.Ordering
                     (CObj(value) IsNot Nothing AndAlso Not _locationSortOrder.Equals(value)) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_locationSortOrder) IsNot Nothing Then
                     _locationSortOrder = value
-                    OnPropertyChanged("LocationSortOrder")
                     _items = Nothing
+                    OnPropertyChanged("LocationSortOrder")
                 End If
             End Set
         End Property
@@ -1050,8 +1050,8 @@ Namespace Inventory.Ordering
                     (CObj(value) IsNot Nothing AndAlso Not _travelPath.Equals(value)) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_travelPath) IsNot Nothing Then
                     _travelPath = value
-                    OnPropertyChanged("TravelPath")
                     _items = Nothing
+                    OnPropertyChanged("TravelPath")
                 End If
             End Set
         End Property
@@ -1065,8 +1065,8 @@ Namespace Inventory.Ordering
                     (value IsNot Nothing AndAlso Not _group.Equals(value)) OrElse _
                     value Is Nothing AndAlso _group IsNot Nothing Then
                     _group = value
-                    OnPropertyChanged("Group")
                     _items = Nothing
+                    OnPropertyChanged("Group")
                 End If
             End Set
         End Property
@@ -1080,8 +1080,8 @@ Namespace Inventory.Ordering
                     (value IsNot Nothing AndAlso Not _subGroup.Equals(value)) OrElse _
                     value Is Nothing AndAlso _subGroup IsNot Nothing Then
                     _subGroup = value
-                    OnPropertyChanged("SubGroup")
                     _items = Nothing
+                    OnPropertyChanged("SubGroup")
                 End If
             End Set
         End Property
@@ -1097,8 +1097,8 @@ Namespace Inventory.Ordering
                     (CObj(value) IsNot Nothing AndAlso Not _vendorItemSortOrder.Equals(value)) OrElse _
                     CObj(value) Is Nothing AndAlso CObj(_vendorItemSortOrder) IsNot Nothing Then
                     _vendorItemSortOrder = value
-                    OnPropertyChanged("VendorItemSortOrder")
                     _items = Nothing
+                    OnPropertyChanged("VendorItemSortOrder")
                 End If
             End Set
         End Property

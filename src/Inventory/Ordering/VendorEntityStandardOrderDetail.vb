@@ -61,9 +61,9 @@ Namespace Inventory.Ordering
                 ' fires.
                 If (CObj(_vendorEntityStandardOrderDetailID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _vendorEntityStandardOrderDetailID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_vendorEntityStandardOrderDetailID) IsNot Nothing) Then
                     _vendorEntityStandardOrderDetailID = value
-                    OnPropertyChanged("VendorEntityStandardOrderDetailID")
                     ' Drop the cached Items so the next read rebuilds it with the new value.
                     _items = Nothing
+                    OnPropertyChanged("VendorEntityStandardOrderDetailID")
                 End If
             End Set
         End Property
@@ -75,8 +75,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Long)
                 If (CObj(_vendorEntityStandardOrderID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _vendorEntityStandardOrderID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_vendorEntityStandardOrderID) IsNot Nothing) Then
                     _vendorEntityStandardOrderID = value
-                    OnPropertyChanged("VendorEntityStandardOrderID")
                     _items = Nothing
+                    OnPropertyChanged("VendorEntityStandardOrderID")
                 End If
             End Set
         End Property
@@ -88,8 +88,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Long)
                 If (CObj(_vendorID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _vendorID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_vendorID) IsNot Nothing) Then
                     _vendorID = value
-                    OnPropertyChanged("VendorID")
                     _items = Nothing
+                    OnPropertyChanged("VendorID")
                 End If
             End Set
         End Property
@@ -101,8 +101,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Long)
                 If (CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
                     _entityID = value
-                    OnPropertyChanged("EntityID")
                     _items = Nothing
+                    OnPropertyChanged("EntityID")
                 End If
             End Set
         End Property
@@ -114,8 +114,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Long)
                 If (CObj(_itemID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _itemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_itemID) IsNot Nothing) Then
                     _itemID = value
-                    OnPropertyChanged("ItemID")
                     _items = Nothing
+                    OnPropertyChanged("ItemID")
                 End If
             End Set
         End Property
@@ -129,8 +129,8 @@ Namespace Inventory.Ordering
                 ' twice, or swapping 0.0 for -0.0, raises no notification.
                 If (CObj(_standardOrderQty) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _standardOrderQty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_standardOrderQty) IsNot Nothing) Then
                     _standardOrderQty = value
-                    OnPropertyChanged("StandardOrderQty")
                     _items = Nothing
+                    OnPropertyChanged("StandardOrderQty")
                 End If
             End Set
         End Property
@@ -142,8 +142,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As Integer)
                 If (CObj(_sortOrder) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _sortOrder.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_sortOrder) IsNot Nothing) Then
                     _sortOrder = value
-                    OnPropertyChanged("SortOrder")
                     _items = Nothing
+                    OnPropertyChanged("SortOrder")
                 End If
             End Set
         End Property
@@ -159,8 +159,8 @@ Namespace Inventory.Ordering
                 ' change.
                 If (_itemCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso _itemCode IsNot Nothing) Then
                     _itemCode = value
-                    OnPropertyChanged("ItemCode")
                     _items = Nothing
+                    OnPropertyChanged("ItemCode")
                 End If
             End Set
         End Property
@@ -172,8 +172,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As String)
                 If (_description Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _description.Equals(value)) OrElse (value Is Nothing AndAlso _description IsNot Nothing) Then
                     _description = value
-                    OnPropertyChanged("Description")
                     _items = Nothing
+                    OnPropertyChanged("Description")
                 End If
             End Set
         End Property
@@ -185,8 +185,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As String)
                 If (_purchaseUnit Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _purchaseUnit.Equals(value)) OrElse (value Is Nothing AndAlso _purchaseUnit IsNot Nothing) Then
                     _purchaseUnit = value
-                    OnPropertyChanged("PurchaseUnit")
                     _items = Nothing
+                    OnPropertyChanged("PurchaseUnit")
                 End If
             End Set
         End Property

@@ -93,8 +93,8 @@ Namespace Inventory.Ordering
                 ' including a change to or from Nothing.
                 If _vendorId Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso _vendorId IsNot Nothing AndAlso Not _vendorId.Equals(value) OrElse value Is Nothing AndAlso _vendorId IsNot Nothing) Then
                     _vendorId = value
-                    Me.OnPropertyChanged("VendorId")
                     _items = Nothing
+                    Me.OnPropertyChanged("VendorId")
                 End If
             End Set
         End Property
@@ -107,8 +107,8 @@ Namespace Inventory.Ordering
             Set(ByVal value As SortOrderList)
                 If _sortRule Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso _sortRule IsNot Nothing AndAlso Not _sortRule.Equals(value) OrElse value Is Nothing AndAlso _sortRule IsNot Nothing) Then
                     _sortRule = value
-                    Me.OnPropertyChanged("SortRule")
                     _items = Nothing
+                    Me.OnPropertyChanged("SortRule")
                 End If
             End Set
         End Property

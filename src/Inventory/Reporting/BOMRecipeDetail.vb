@@ -70,8 +70,8 @@ Namespace Inventory.Reporting
                 If Nullable.Equals(_headerItemID, value) = False Then
                     _headerItemID = value
                     ' The field is written before the notification so handlers read the new value.
-                    OnPropertyChanged("HeaderItemID")
                     _items = Nothing
+                    OnPropertyChanged("HeaderItemID")
                 End If
             End Set
         End Property
@@ -86,8 +86,8 @@ Namespace Inventory.Reporting
                 ' them raises a change.
                 If String.Equals(_headerItemCode, value) = False Then
                     _headerItemCode = value
-                    OnPropertyChanged("HeaderItemCode")
                     _items = Nothing
+                    OnPropertyChanged("HeaderItemCode")
                 End If
             End Set
         End Property
@@ -99,8 +99,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As String)
                 If String.Equals(_headerDescription, value) = False Then
                     _headerDescription = value
-                    OnPropertyChanged("HeaderDescription")
                     _items = Nothing
+                    OnPropertyChanged("HeaderDescription")
                 End If
             End Set
         End Property
@@ -112,8 +112,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As String)
                 If String.Equals(_headerInventoryUnit, value) = False Then
                     _headerInventoryUnit = value
-                    OnPropertyChanged("HeaderInventoryUnit")
                     _items = Nothing
+                    OnPropertyChanged("HeaderInventoryUnit")
                 End If
             End Set
         End Property
@@ -127,8 +127,8 @@ Namespace Inventory.Reporting
                 ' either of these pairs in turn raises no change.
                 If Nullable.Equals(_headerBOMQty, value) = False Then
                     _headerBOMQty = value
-                    OnPropertyChanged("HeaderBOMQty")
                     _items = Nothing
+                    OnPropertyChanged("HeaderBOMQty")
                 End If
             End Set
         End Property
@@ -140,8 +140,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Integer)
                 If Nullable.Equals(_childItemBOMID, value) = False Then
                     _childItemBOMID = value
-                    OnPropertyChanged("ChildItemBOMID")
                     _items = Nothing
+                    OnPropertyChanged("ChildItemBOMID")
                 End If
             End Set
         End Property
@@ -153,8 +153,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Long)
                 If Nullable.Equals(_childItemID, value) = False Then
                     _childItemID = value
-                    OnPropertyChanged("ChildItemID")
                     _items = Nothing
+                    OnPropertyChanged("ChildItemID")
                 End If
             End Set
         End Property
@@ -166,8 +166,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As String)
                 If String.Equals(_childItemType, value) = False Then
                     _childItemType = value
-                    OnPropertyChanged("ChildItemType")
                     _items = Nothing
+                    OnPropertyChanged("ChildItemType")
                 End If
             End Set
         End Property
@@ -179,8 +179,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As String)
                 If String.Equals(_childItemCode, value) = False Then
                     _childItemCode = value
-                    OnPropertyChanged("ChildItemCode")
                     _items = Nothing
+                    OnPropertyChanged("ChildItemCode")
                 End If
             End Set
         End Property
@@ -192,8 +192,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As String)
                 If String.Equals(_childDescription, value) = False Then
                     _childDescription = value
-                    OnPropertyChanged("ChildDescription")
                     _items = Nothing
+                    OnPropertyChanged("ChildDescription")
                 End If
             End Set
         End Property
@@ -205,8 +205,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Double)
                 If Nullable.Equals(_childQuantity, value) = False Then
                     _childQuantity = value
-                    OnPropertyChanged("ChildQuantity")
                     _items = Nothing
+                    OnPropertyChanged("ChildQuantity")
                 End If
             End Set
         End Property
@@ -218,8 +218,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As String)
                 If String.Equals(_childUnit, value) = False Then
                     _childUnit = value
-                    OnPropertyChanged("ChildUnit")
                     _items = Nothing
+                    OnPropertyChanged("ChildUnit")
                 End If
             End Set
         End Property
@@ -231,8 +231,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Integer)
                 If Nullable.Equals(_childZoneID, value) = False Then
                     _childZoneID = value
-                    OnPropertyChanged("ChildZoneID")
                     _items = Nothing
+                    OnPropertyChanged("ChildZoneID")
                 End If
             End Set
         End Property
@@ -244,8 +244,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As String)
                 If String.Equals(_childZone, value) = False Then
                     _childZone = value
-                    OnPropertyChanged("ChildZone")
                     _items = Nothing
+                    OnPropertyChanged("ChildZone")
                 End If
             End Set
         End Property
@@ -257,8 +257,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Integer)
                 If Nullable.Equals(_childServiceTypeID, value) = False Then
                     _childServiceTypeID = value
-                    OnPropertyChanged("ChildServiceTypeID")
                     _items = Nothing
+                    OnPropertyChanged("ChildServiceTypeID")
                 End If
             End Set
         End Property
@@ -270,8 +270,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As String)
                 If String.Equals(_childClassification, value) = False Then
                     _childClassification = value
-                    OnPropertyChanged("ChildClassification")
                     _items = Nothing
+                    OnPropertyChanged("ChildClassification")
                 End If
             End Set
         End Property

@@ -384,8 +384,8 @@ Namespace Inventory.Reporting
                 ' dropped only when the value really changes.
                 If CObj(_itemID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _itemID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_itemID) IsNot Nothing) Then
                     _itemID = value
-                    OnPropertyChanged("ItemID")
                     _items = Nothing
+                    OnPropertyChanged("ItemID")
                 End If
             End Set
         End Property
@@ -400,8 +400,8 @@ Namespace Inventory.Reporting
                 ' String.Empty count as different values.
                 If _itemType Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _itemType.Equals(value) OrElse value Is Nothing AndAlso _itemType IsNot Nothing) Then
                     _itemType = value
-                    OnPropertyChanged("ItemType")
                     _items = Nothing
+                    OnPropertyChanged("ItemType")
                 End If
             End Set
         End Property
@@ -413,8 +413,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As String)
                 If _withinPeriod Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _withinPeriod.Equals(value) OrElse value Is Nothing AndAlso _withinPeriod IsNot Nothing) Then
                     _withinPeriod = value
-                    OnPropertyChanged("WithinPeriod")
                     _items = Nothing
+                    OnPropertyChanged("WithinPeriod")
                 End If
             End Set
         End Property
@@ -426,8 +426,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As String)
                 If _entity Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _entity.Equals(value) OrElse value Is Nothing AndAlso _entity IsNot Nothing) Then
                     _entity = value
-                    OnPropertyChanged("Entity")
                     _items = Nothing
+                    OnPropertyChanged("Entity")
                 End If
             End Set
         End Property
@@ -439,8 +439,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As String)
                 If _stockTakeGroup Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _stockTakeGroup.Equals(value) OrElse value Is Nothing AndAlso _stockTakeGroup IsNot Nothing) Then
                     _stockTakeGroup = value
-                    OnPropertyChanged("StockTakeGroup")
                     _items = Nothing
+                    OnPropertyChanged("StockTakeGroup")
                 End If
             End Set
         End Property
@@ -452,8 +452,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As String)
                 If _itemSubGroup Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _itemSubGroup.Equals(value) OrElse value Is Nothing AndAlso _itemSubGroup IsNot Nothing) Then
                     _itemSubGroup = value
-                    OnPropertyChanged("ItemSubGroup")
                     _items = Nothing
+                    OnPropertyChanged("ItemSubGroup")
                 End If
             End Set
         End Property
@@ -465,8 +465,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As String)
                 If _item Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _item.Equals(value) OrElse value Is Nothing AndAlso _item IsNot Nothing) Then
                     _item = value
-                    OnPropertyChanged("Item")
                     _items = Nothing
+                    OnPropertyChanged("Item")
                 End If
             End Set
         End Property
@@ -478,8 +478,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As String)
                 If _inventoryUnit Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _inventoryUnit.Equals(value) OrElse value Is Nothing AndAlso _inventoryUnit IsNot Nothing) Then
                     _inventoryUnit = value
-                    OnPropertyChanged("InventoryUnit")
                     _items = Nothing
+                    OnPropertyChanged("InventoryUnit")
                 End If
             End Set
         End Property
@@ -491,8 +491,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Date)
                 If CObj(_applyDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _applyDate.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_applyDate) IsNot Nothing) Then
                     _applyDate = value
-                    OnPropertyChanged("ApplyDate")
                     _items = Nothing
+                    OnPropertyChanged("ApplyDate")
                 End If
             End Set
         End Property
@@ -507,8 +507,8 @@ Namespace Inventory.Reporting
                 ' raises no event.
                 If CObj(_stockOnHand1) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _stockOnHand1.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_stockOnHand1) IsNot Nothing) Then
                     _stockOnHand1 = value
-                    OnPropertyChanged("StockOnHand1")
                     _items = Nothing
+                    OnPropertyChanged("StockOnHand1")
                 End If
             End Set
         End Property
@@ -520,8 +520,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Double)
                 If CObj(_stockOnHand2) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _stockOnHand2.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_stockOnHand2) IsNot Nothing) Then
                     _stockOnHand2 = value
-                    OnPropertyChanged("StockOnHand2")
                     _items = Nothing
+                    OnPropertyChanged("StockOnHand2")
                 End If
             End Set
         End Property
@@ -533,8 +533,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Double)
                 If CObj(_stockOnHand3) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _stockOnHand3.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_stockOnHand3) IsNot Nothing) Then
                     _stockOnHand3 = value
-                    OnPropertyChanged("StockOnHand3")
                     _items = Nothing
+                    OnPropertyChanged("StockOnHand3")
                 End If
             End Set
         End Property
@@ -546,8 +546,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Double)
                 If CObj(_stockOnHand4) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _stockOnHand4.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_stockOnHand4) IsNot Nothing) Then
                     _stockOnHand4 = value
-                    OnPropertyChanged("StockOnHand4")
                     _items = Nothing
+                    OnPropertyChanged("StockOnHand4")
                 End If
             End Set
         End Property
@@ -559,8 +559,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Double)
                 If CObj(_closingStock) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _closingStock.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_closingStock) IsNot Nothing) Then
                     _closingStock = value
-                    OnPropertyChanged("ClosingStock")
                     _items = Nothing
+                    OnPropertyChanged("ClosingStock")
                 End If
             End Set
         End Property
@@ -572,8 +572,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Decimal)
                 If CObj(_closing_Value) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _closing_Value.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_closing_Value) IsNot Nothing) Then
                     _closing_Value = value
-                    OnPropertyChanged("Closing_Value")
                     _items = Nothing
+                    OnPropertyChanged("Closing_Value")
                 End If
             End Set
         End Property
@@ -585,8 +585,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Decimal)
                 If CObj(_closing_Quantity) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _closing_Quantity.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_closing_Quantity) IsNot Nothing) Then
                     _closing_Quantity = value
-                    OnPropertyChanged("Closing_Quantity")
                     _items = Nothing
+                    OnPropertyChanged("Closing_Quantity")
                 End If
             End Set
         End Property
@@ -598,8 +598,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As String)
                 If _reportingUnit Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _reportingUnit.Equals(value) OrElse value Is Nothing AndAlso _reportingUnit IsNot Nothing) Then
                     _reportingUnit = value
-                    OnPropertyChanged("ReportingUnit")
                     _items = Nothing
+                    OnPropertyChanged("ReportingUnit")
                 End If
             End Set
         End Property
@@ -611,8 +611,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Decimal)
                 If CObj(_invUnitCost) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _invUnitCost.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_invUnitCost) IsNot Nothing) Then
                     _invUnitCost = value
-                    OnPropertyChanged("InvUnitCost")
                     _items = Nothing
+                    OnPropertyChanged("InvUnitCost")
                 End If
             End Set
         End Property

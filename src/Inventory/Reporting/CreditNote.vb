@@ -225,11 +225,11 @@ Public Class CreditNote
                 ' The field is set before the notice so handlers reading the property get the new
                 ' value.
                 _vendorName = value
-                OnPropertyChanged("VendorName")
                 ' Clearing the cached Items dictionary makes its next read rebuild from the
                 ' fields. Every setter does this after a real change. A new property needs the
                 ' same line, or Items will keep serving its old value.
                 _items = Nothing
+                OnPropertyChanged("VendorName")
             End If
         End Set
     End Property
@@ -241,8 +241,8 @@ Public Class CreditNote
         Set(ByVal value As String)
             If (_entityAccountCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _entityAccountCode.Equals(value)) OrElse (value Is Nothing AndAlso _entityAccountCode IsNot Nothing) Then
                 _entityAccountCode = value
-                OnPropertyChanged("EntityAccountCode")
                 _items = Nothing
+                OnPropertyChanged("EntityAccountCode")
             End If
         End Set
     End Property
@@ -254,8 +254,8 @@ Public Class CreditNote
         Set(ByVal value As String)
             If (_vendorCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _vendorCode.Equals(value)) OrElse (value Is Nothing AndAlso _vendorCode IsNot Nothing) Then
                 _vendorCode = value
-                OnPropertyChanged("VendorCode")
                 _items = Nothing
+                OnPropertyChanged("VendorCode")
             End If
         End Set
     End Property
@@ -267,8 +267,8 @@ Public Class CreditNote
         Set(ByVal value As String)
             If (_reason Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _reason.Equals(value)) OrElse (value Is Nothing AndAlso _reason IsNot Nothing) Then
                 _reason = value
-                OnPropertyChanged("Reason")
                 _items = Nothing
+                OnPropertyChanged("Reason")
             End If
         End Set
     End Property
@@ -280,8 +280,8 @@ Public Class CreditNote
         Set(ByVal value As Long)
             If Not _transactionSupplyOrderCreditNoteID.Equals(value) Then
                 _transactionSupplyOrderCreditNoteID = value
-                OnPropertyChanged("TransactionSupplyOrderCreditNoteID")
                 _items = Nothing
+                OnPropertyChanged("TransactionSupplyOrderCreditNoteID")
             End If
         End Set
     End Property
@@ -295,8 +295,8 @@ Public Class CreditNote
             ' change and raises no notice.
             If Not _creditQty.Equals(value) Then
                 _creditQty = value
-                OnPropertyChanged("creditQty")
                 _items = Nothing
+                OnPropertyChanged("creditQty")
             End If
         End Set
     End Property
@@ -308,8 +308,8 @@ Public Class CreditNote
         Set(ByVal value As String)
             If (_sDescription Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _sDescription.Equals(value)) OrElse (value Is Nothing AndAlso _sDescription IsNot Nothing) Then
                 _sDescription = value
-                OnPropertyChanged("sDescription")
                 _items = Nothing
+                OnPropertyChanged("sDescription")
             End If
         End Set
     End Property
@@ -321,8 +321,8 @@ Public Class CreditNote
         Set(ByVal value As String)
             If (_sItem_cd Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _sItem_cd.Equals(value)) OrElse (value Is Nothing AndAlso _sItem_cd IsNot Nothing) Then
                 _sItem_cd = value
-                OnPropertyChanged("sItem_cd")
                 _items = Nothing
+                OnPropertyChanged("sItem_cd")
             End If
         End Set
     End Property
@@ -336,8 +336,8 @@ Public Class CreditNote
             ' reassignment raises a notice.
             If Not _mUnitPrice_amt.Equals(value) Then
                 _mUnitPrice_amt = value
-                OnPropertyChanged("mUnitPrice_amt")
                 _items = Nothing
+                OnPropertyChanged("mUnitPrice_amt")
             End If
         End Set
     End Property
@@ -349,8 +349,8 @@ Public Class CreditNote
         Set(ByVal value As String)
             If (_sUnit_cd Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _sUnit_cd.Equals(value)) OrElse (value Is Nothing AndAlso _sUnit_cd IsNot Nothing) Then
                 _sUnit_cd = value
-                OnPropertyChanged("sUnit_cd")
                 _items = Nothing
+                OnPropertyChanged("sUnit_cd")
             End If
         End Set
     End Property
@@ -362,8 +362,8 @@ Public Class CreditNote
         Set(ByVal value As Double)
             If Not _mExtended_amt.Equals(value) Then
                 _mExtended_amt = value
-                OnPropertyChanged("mExtended_amt")
                 _items = Nothing
+                OnPropertyChanged("mExtended_amt")
             End If
         End Set
     End Property
@@ -377,8 +377,8 @@ Public Class CreditNote
             ' is not seen as a change.
             If Not _iEntry_dt.Equals(value) Then
                 _iEntry_dt = value
-                OnPropertyChanged("iEntry_dt")
                 _items = Nothing
+                OnPropertyChanged("iEntry_dt")
             End If
         End Set
     End Property
@@ -390,8 +390,8 @@ Public Class CreditNote
         Set(ByVal value As Long)
             If Not _iTransaction_num.Equals(value) Then
                 _iTransaction_num = value
-                OnPropertyChanged("iTransaction_num")
                 _items = Nothing
+                OnPropertyChanged("iTransaction_num")
             End If
         End Set
     End Property
@@ -403,8 +403,8 @@ Public Class CreditNote
         Set(ByVal value As Long)
             If Not _transactionSalesOrderID.Equals(value) Then
                 _transactionSalesOrderID = value
-                OnPropertyChanged("TransactionSalesOrderID")
                 _items = Nothing
+                OnPropertyChanged("TransactionSalesOrderID")
             End If
         End Set
     End Property
@@ -416,8 +416,8 @@ Public Class CreditNote
         Set(ByVal value As Double)
             If Not _mTaxable_amt.Equals(value) Then
                 _mTaxable_amt = value
-                OnPropertyChanged("mTaxable_amt")
                 _items = Nothing
+                OnPropertyChanged("mTaxable_amt")
             End If
         End Set
     End Property
@@ -429,8 +429,8 @@ Public Class CreditNote
         Set(ByVal value As Double)
             If Not _mNonTaxable_amt.Equals(value) Then
                 _mNonTaxable_amt = value
-                OnPropertyChanged("mNonTaxable_amt")
                 _items = Nothing
+                OnPropertyChanged("mNonTaxable_amt")
             End If
         End Set
     End Property
@@ -442,8 +442,8 @@ Public Class CreditNote
         Set(ByVal value As Double)
             If Not _mTax_amt.Equals(value) Then
                 _mTax_amt = value
-                OnPropertyChanged("mTax_amt")
                 _items = Nothing
+                OnPropertyChanged("mTax_amt")
             End If
         End Set
     End Property
@@ -455,8 +455,8 @@ Public Class CreditNote
         Set(ByVal value As String)
             If (_sOrderNote Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _sOrderNote.Equals(value)) OrElse (value Is Nothing AndAlso _sOrderNote IsNot Nothing) Then
                 _sOrderNote = value
-                OnPropertyChanged("sOrderNote")
                 _items = Nothing
+                OnPropertyChanged("sOrderNote")
             End If
         End Set
     End Property
@@ -468,8 +468,8 @@ Public Class CreditNote
         Set(ByVal value As Integer)
             If Not _iStatus_tye.Equals(value) Then
                 _iStatus_tye = value
-                OnPropertyChanged("iStatus_tye")
                 _items = Nothing
+                OnPropertyChanged("iStatus_tye")
             End If
         End Set
     End Property
@@ -481,8 +481,8 @@ Public Class CreditNote
         Set(ByVal value As Double)
             If Not _closing_Amt.Equals(value) Then
                 _closing_Amt = value
-                OnPropertyChanged("Closing_Amt")
                 _items = Nothing
+                OnPropertyChanged("Closing_Amt")
             End If
         End Set
     End Property
@@ -494,8 +494,8 @@ Public Class CreditNote
         Set(ByVal value As String)
             If (_reference Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _reference.Equals(value)) OrElse (value Is Nothing AndAlso _reference IsNot Nothing) Then
                 _reference = value
-                OnPropertyChanged("Reference")
                 _items = Nothing
+                OnPropertyChanged("Reference")
             End If
         End Set
     End Property
@@ -507,8 +507,8 @@ Public Class CreditNote
         Set(ByVal value As String)
             If (_itemGroup Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _itemGroup.Equals(value)) OrElse (value Is Nothing AndAlso _itemGroup IsNot Nothing) Then
                 _itemGroup = value
-                OnPropertyChanged("ItemGroup")
                 _items = Nothing
+                OnPropertyChanged("ItemGroup")
             End If
         End Set
     End Property
@@ -520,8 +520,8 @@ Public Class CreditNote
         Set(ByVal value As String)
             If (_itemSubGroup Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _itemSubGroup.Equals(value)) OrElse (value Is Nothing AndAlso _itemSubGroup IsNot Nothing) Then
                 _itemSubGroup = value
-                OnPropertyChanged("ItemSubGroup")
                 _items = Nothing
+                OnPropertyChanged("ItemSubGroup")
             End If
         End Set
     End Property
@@ -533,8 +533,8 @@ Public Class CreditNote
         Set(ByVal value As String)
             If (_sYourReference Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _sYourReference.Equals(value)) OrElse (value Is Nothing AndAlso _sYourReference IsNot Nothing) Then
                 _sYourReference = value
-                OnPropertyChanged("sYourReference")
                 _items = Nothing
+                OnPropertyChanged("sYourReference")
             End If
         End Set
     End Property

@@ -40,9 +40,9 @@ Namespace Inventory.Reporting
                 ' Items view.
                 If (CObj(_businessDay) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _businessDay.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_businessDay) IsNot Nothing) Then
                     _businessDay = value
-                    OnPropertyChanged("BusinessDay")
                     ' Clearing the cache makes Items rebuild with the new value on next read.
                     _items = Nothing
+                    OnPropertyChanged("BusinessDay")
                 End If
             End Set
         End Property
@@ -54,8 +54,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Double)
                 If (CObj(_quantity) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _quantity.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_quantity) IsNot Nothing) Then
                     _quantity = value
-                    OnPropertyChanged("Quantity")
                     _items = Nothing
+                    OnPropertyChanged("Quantity")
                 End If
             End Set
         End Property

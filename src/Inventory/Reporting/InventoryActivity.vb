@@ -210,10 +210,10 @@ Namespace Inventory.Reporting
                             AndAlso ((Not value = Nothing) OrElse (Not _entityID = Nothing)) _
                     Then
                     Me._entityID = value
-                    OnPropertyChanged("EntityID")
                     ' This line keeps Items in step with the fields. A setter that skips it leaves
                     ' Items returning the old value until some other property changes.
                     _items = Nothing
+                    OnPropertyChanged("EntityID")
                 End If
             End Set
         End Property
@@ -234,8 +234,8 @@ Namespace Inventory.Reporting
                             OrElse (value Is Nothing AndAlso _entity IsNot Nothing)) _
                     Then
                     Me._entity = value
-                    OnPropertyChanged("Entity")
                     _items = Nothing
+                    OnPropertyChanged("Entity")
                 End If
             End Set
         End Property
@@ -251,8 +251,8 @@ Namespace Inventory.Reporting
                             AndAlso ((Not value = Nothing) OrElse (Not _itemID = Nothing)) _
                     Then
                     Me._itemID = value
-                    OnPropertyChanged("ItemID")
                     _items = Nothing
+                    OnPropertyChanged("ItemID")
                 End If
             End Set
         End Property
@@ -268,8 +268,8 @@ Namespace Inventory.Reporting
                             AndAlso ((Not value = Nothing) OrElse (Not _unitCost = Nothing)) _
                     Then
                     Me._unitCost = value
-                    OnPropertyChanged("UnitCost")
                     _items = Nothing
+                    OnPropertyChanged("UnitCost")
                 End If
             End Set
         End Property
@@ -285,8 +285,8 @@ Namespace Inventory.Reporting
                             AndAlso ((Not value = Nothing) OrElse (Not _itemGroupID = Nothing)) _
                     Then
                     Me._itemGroupID = value
-                    OnPropertyChanged("ItemGroupID")
                     _items = Nothing
+                    OnPropertyChanged("ItemGroupID")
                 End If
             End Set
         End Property
@@ -302,8 +302,8 @@ Namespace Inventory.Reporting
                             OrElse (value Is Nothing AndAlso _itemGroup IsNot Nothing)) _
                     Then
                     Me._itemGroup = value
-                    OnPropertyChanged("ItemGroup")
                     _items = Nothing
+                    OnPropertyChanged("ItemGroup")
                 End If
             End Set
         End Property
@@ -319,8 +319,8 @@ Namespace Inventory.Reporting
                             OrElse (value Is Nothing AndAlso _itemCode IsNot Nothing)) _
                     Then
                     Me._itemCode = value
-                    OnPropertyChanged("ItemCode")
                     _items = Nothing
+                    OnPropertyChanged("ItemCode")
                 End If
             End Set
         End Property
@@ -336,8 +336,8 @@ Namespace Inventory.Reporting
                             OrElse (value Is Nothing AndAlso _inventoryUnit IsNot Nothing)) _
                     Then
                     Me._inventoryUnit = value
-                    OnPropertyChanged("InventoryUnit")
                     _items = Nothing
+                    OnPropertyChanged("InventoryUnit")
                 End If
             End Set
         End Property
@@ -353,8 +353,8 @@ Namespace Inventory.Reporting
                             OrElse (value Is Nothing AndAlso _reportingUnit IsNot Nothing)) _
                     Then
                     Me._reportingUnit = value
-                    OnPropertyChanged("ReportingUnit")
                     _items = Nothing
+                    OnPropertyChanged("ReportingUnit")
                 End If
             End Set
         End Property
@@ -370,8 +370,8 @@ Namespace Inventory.Reporting
                             OrElse (value Is Nothing AndAlso _description IsNot Nothing)) _
                     Then
                     Me._description = value
-                    OnPropertyChanged("Description")
                     _items = Nothing
+                    OnPropertyChanged("Description")
                 End If
             End Set
         End Property
@@ -387,8 +387,8 @@ Namespace Inventory.Reporting
                             AndAlso ((Not value = Nothing) OrElse (Not _openingStock = Nothing)) _
                     Then
                     Me._openingStock = value
-                    OnPropertyChanged("OpeningStock")
                     _items = Nothing
+                    OnPropertyChanged("OpeningStock")
                 End If
             End Set
         End Property
@@ -404,8 +404,8 @@ Namespace Inventory.Reporting
                             AndAlso ((Not value = Nothing) OrElse (Not _purchase = Nothing)) _
                     Then
                     Me._purchase = value
-                    OnPropertyChanged("Purchase")
                     _items = Nothing
+                    OnPropertyChanged("Purchase")
                 End If
             End Set
         End Property
@@ -421,8 +421,8 @@ Namespace Inventory.Reporting
                             AndAlso ((Not value = Nothing) OrElse (Not _transferIn = Nothing)) _
                     Then
                     Me._transferIn = value
-                    OnPropertyChanged("TransferIn")
                     _items = Nothing
+                    OnPropertyChanged("TransferIn")
                 End If
             End Set
         End Property
@@ -438,8 +438,8 @@ Namespace Inventory.Reporting
                             AndAlso ((Not value = Nothing) OrElse (Not _transferOut = Nothing)) _
                     Then
                     Me._transferOut = value
-                    OnPropertyChanged("TransferOut")
                     _items = Nothing
+                    OnPropertyChanged("TransferOut")
                 End If
             End Set
         End Property
@@ -455,8 +455,8 @@ Namespace Inventory.Reporting
                             AndAlso ((Not value = Nothing) OrElse (Not Me._closingStock = Nothing)) _
                     Then
                     Me._closingStock = value
-                    OnPropertyChanged("ClosingStock")
                     _items = Nothing
+                    OnPropertyChanged("ClosingStock")
                 End If
             End Set
         End Property
@@ -472,8 +472,8 @@ Namespace Inventory.Reporting
                             AndAlso ((Not value = Nothing) OrElse (Not _used = Nothing)) _
                     Then
                     Me._used = value
-                    OnPropertyChanged("Used")
                     _items = Nothing
+                    OnPropertyChanged("Used")
                 End If
             End Set
         End Property
@@ -489,8 +489,8 @@ Namespace Inventory.Reporting
                             AndAlso ((Not value = Nothing) OrElse (Not _usedCost = Nothing)) _
                     Then
                     Me._usedCost = value
-                    OnPropertyChanged("UsedCost")
                     _items = Nothing
+                    OnPropertyChanged("UsedCost")
                 End If
             End Set
         End Property
@@ -510,8 +510,8 @@ Namespace Inventory.Reporting
                             AndAlso ((Not value = Nothing) OrElse (Not _sold = Nothing)) _
                     Then
                     Me._sold = value
-                    OnPropertyChanged("Sold")
                     _items = Nothing
+                    OnPropertyChanged("Sold")
                 End If
             End Set
         End Property
@@ -527,8 +527,8 @@ Namespace Inventory.Reporting
                             AndAlso ((Not value = Nothing) OrElse (Not _soldCost = Nothing)) _
                     Then
                     Me._soldCost = value
-                    OnPropertyChanged("SoldCost")
                     _items = Nothing
+                    OnPropertyChanged("SoldCost")
                 End If
             End Set
         End Property
@@ -544,8 +544,8 @@ Namespace Inventory.Reporting
                             AndAlso ((Not value = Nothing) OrElse (Not _waste = Nothing)) _
                     Then
                     Me._waste = value
-                    OnPropertyChanged("Waste")
                     _items = Nothing
+                    OnPropertyChanged("Waste")
                 End If
             End Set
         End Property
@@ -561,8 +561,8 @@ Namespace Inventory.Reporting
                             AndAlso ((Not value = Nothing) OrElse (Not _wasteCost = Nothing)) _
                     Then
                     Me._wasteCost = value
-                    OnPropertyChanged("WasteCost")
                     _items = Nothing
+                    OnPropertyChanged("WasteCost")
                 End If
             End Set
         End Property
@@ -578,8 +578,8 @@ Namespace Inventory.Reporting
                             AndAlso ((Not value = Nothing) OrElse (Not _sortOrder = Nothing)) _
                     Then
                     Me._sortOrder = value
-                    OnPropertyChanged("sortOrder")
                     _items = Nothing
+                    OnPropertyChanged("sortOrder")
                 End If
             End Set
         End Property
@@ -595,8 +595,8 @@ Namespace Inventory.Reporting
                             OrElse (value Is Nothing AndAlso _sortByField IsNot Nothing)) _
                     Then
                     Me._sortByField = value
-                    OnPropertyChanged("sortByField")
                     _items = Nothing
+                    OnPropertyChanged("sortByField")
                 End If
             End Set
         End Property
@@ -612,8 +612,8 @@ Namespace Inventory.Reporting
                             AndAlso ((Not value = Nothing) OrElse (Not _netSales = Nothing)) _
                     Then
                     Me._netSales = value
-                    OnPropertyChanged("NetSales")
                     _items = Nothing
+                    OnPropertyChanged("NetSales")
                 End If
             End Set
         End Property
@@ -629,8 +629,8 @@ Namespace Inventory.Reporting
                             OrElse (value Is Nothing AndAlso _purchaseUnit IsNot Nothing)) _
                     Then
                     Me._purchaseUnit = value
-                    OnPropertyChanged("PurchaseUnit")
                     _items = Nothing
+                    OnPropertyChanged("PurchaseUnit")
                 End If
             End Set
         End Property
@@ -646,8 +646,8 @@ Namespace Inventory.Reporting
                             AndAlso ((Not value = Nothing) OrElse (Not _purchaseReturnsValue = Nothing)) _
                     Then
                     Me._purchaseReturnsValue = value
-                    OnPropertyChanged("PurchaseReturnsValue")
                     _items = Nothing
+                    OnPropertyChanged("PurchaseReturnsValue")
                 End If
             End Set
         End Property
@@ -663,8 +663,8 @@ Namespace Inventory.Reporting
                             AndAlso ((Not value = Nothing) OrElse (Not _purchaseReturnsCount = Nothing)) _
                     Then
                     Me._purchaseReturnsCount = value
-                    OnPropertyChanged("PurchaseReturnsCount")
                     _items = Nothing
+                    OnPropertyChanged("PurchaseReturnsCount")
                 End If
             End Set
         End Property
@@ -680,8 +680,8 @@ Namespace Inventory.Reporting
                             AndAlso ((Not value = Nothing) OrElse (Not _includedInOpeningStockCount = Nothing)) _
                     Then
                     Me._includedInOpeningStockCount = value
-                    OnPropertyChanged("IncludedInOpeningStockCount")
                     _items = Nothing
+                    OnPropertyChanged("IncludedInOpeningStockCount")
                 End If
             End Set
         End Property
@@ -697,8 +697,8 @@ Namespace Inventory.Reporting
                             AndAlso ((Not value = Nothing) OrElse (Not _includedInClosingStockCount = Nothing)) _
                     Then
                     Me._includedInClosingStockCount = value
-                    OnPropertyChanged("IncludedInClosingStockCount")
                     _items = Nothing
+                    OnPropertyChanged("IncludedInClosingStockCount")
                 End If
             End Set
         End Property
@@ -714,8 +714,8 @@ Namespace Inventory.Reporting
                             OrElse (value Is Nothing AndAlso _subgroup IsNot Nothing)) _
                     Then
                     Me._subgroup = value
-                    OnPropertyChanged("SubGroup")
                     _items = Nothing
+                    OnPropertyChanged("SubGroup")
                 End If
             End Set
         End Property

@@ -219,11 +219,10 @@ Namespace Inventory.Reporting
                         (Not value = Nothing AndAlso Not _itemID.Equals(value)) OrElse _
                         (value = Nothing AndAlso Not _itemID = Nothing) Then
                     _itemID = value
-                    ' In every setter the change event is raised before the cache is cleared. A
-                    ' handler that reads Items during the event still gets the dictionary built
-                    ' from the old values.
-                    OnPropertyChanged("ItemID")
+                    ' In every setter the cache is cleared before the change event is raised, so a
+                    ' handler that reads Items during the event sees the new value.
                     _items = Nothing
+                    OnPropertyChanged("ItemID")
                 Else
                     Return 'Value has not changed
                 End If
@@ -241,8 +240,8 @@ Namespace Inventory.Reporting
                         (Not value Is Nothing AndAlso Not _entity.Equals(value)) OrElse _
                         (value Is Nothing AndAlso Not _entity Is Nothing) Then
                     _entity = value
-                    OnPropertyChanged("Entity")
                     _items = Nothing
+                    OnPropertyChanged("Entity")
                 Else
                     Return 'Value has not changed
                 End If
@@ -258,8 +257,8 @@ Namespace Inventory.Reporting
                         (Not value Is Nothing AndAlso Not _stockTakeGroup.Equals(value)) OrElse _
                         (value Is Nothing AndAlso Not _stockTakeGroup Is Nothing) Then
                     _stockTakeGroup = value
-                    OnPropertyChanged("StockTakeGroup")
                     _items = Nothing
+                    OnPropertyChanged("StockTakeGroup")
                 Else
                     Return 'Value has not changed
                 End If
@@ -275,8 +274,8 @@ Namespace Inventory.Reporting
                         (Not value Is Nothing AndAlso Not _itemSubGroup.Equals(value)) OrElse _
                         (value Is Nothing AndAlso Not _itemSubGroup Is Nothing) Then
                     _itemSubGroup = value
-                    OnPropertyChanged("ItemSubGroup")
                     _items = Nothing
+                    OnPropertyChanged("ItemSubGroup")
                 Else
                     Return 'Value has not changed
                 End If
@@ -292,8 +291,8 @@ Namespace Inventory.Reporting
                         (Not value Is Nothing AndAlso Not _item.Equals(value)) OrElse _
                         (value Is Nothing AndAlso Not _item Is Nothing) Then
                     _item = value
-                    OnPropertyChanged("Item")
                     _items = Nothing
+                    OnPropertyChanged("Item")
                 Else
                     Return 'Value has not changed
                 End If
@@ -309,8 +308,8 @@ Namespace Inventory.Reporting
                         (Not value Is Nothing AndAlso Not _inventoryUnit.Equals(value)) OrElse _
                         (value Is Nothing AndAlso Not _inventoryUnit Is Nothing) Then
                     _inventoryUnit = value
-                    OnPropertyChanged("InventoryUnit")
                     _items = Nothing
+                    OnPropertyChanged("InventoryUnit")
                 Else
                     Return 'Value has not changed
                 End If
@@ -326,8 +325,8 @@ Namespace Inventory.Reporting
                         (Not value Is Nothing AndAlso Not _reportingUnit.Equals(value)) OrElse _
                         (value Is Nothing AndAlso Not _reportingUnit Is Nothing) Then
                     _reportingUnit = value
-                    OnPropertyChanged("ReportingUnit")
                     _items = Nothing
+                    OnPropertyChanged("ReportingUnit")
                 Else
                     Return 'Value has not changed
                 End If
@@ -345,8 +344,8 @@ Namespace Inventory.Reporting
                         (Not value = Nothing AndAlso Not _onHandStock.Equals(value)) OrElse _
                         (value = Nothing AndAlso Not _onHandStock = Nothing) Then
                     _onHandStock = value
-                    OnPropertyChanged("OnHandStock")
                     _items = Nothing
+                    OnPropertyChanged("OnHandStock")
                 Else
                     Return 'Value has not changed
                 End If
@@ -362,8 +361,8 @@ Namespace Inventory.Reporting
                         (Not value = Nothing AndAlso Not _onHandValue.Equals(value)) OrElse _
                         (value = Nothing AndAlso Not _onHandValue = Nothing) Then
                     _onHandValue = value
-                    OnPropertyChanged("OnHandValue")
                     _items = Nothing
+                    OnPropertyChanged("OnHandValue")
                 Else
                     Return 'Value has not changed
                 End If
@@ -379,8 +378,8 @@ Namespace Inventory.Reporting
                         (Not value = Nothing AndAlso Not _stockCountValue.Equals(value)) OrElse _
                         (value = Nothing AndAlso Not _stockCountValue = Nothing) Then
                     _stockCountValue = value
-                    OnPropertyChanged("StockCountValue")
                     _items = Nothing
+                    OnPropertyChanged("StockCountValue")
                 Else
                     Return 'Value has not changed
                 End If
@@ -396,8 +395,8 @@ Namespace Inventory.Reporting
                         (Not value = Nothing AndAlso Not _stockCountQuantity.Equals(value)) OrElse _
                         (value = Nothing AndAlso Not _stockCountQuantity = Nothing) Then
                     _stockCountQuantity = value
-                    OnPropertyChanged("StockCountQuantity")
                     _items = Nothing
+                    OnPropertyChanged("StockCountQuantity")
                 Else
                     Return 'Value has not changed
                 End If
@@ -415,8 +414,8 @@ Namespace Inventory.Reporting
                         (Not value = Nothing AndAlso Not _applyDate.Equals(value)) OrElse _
                         (value = Nothing AndAlso Not _applyDate = Nothing) Then
                     _applyDate = value
-                    OnPropertyChanged("ApplyDate")
                     _items = Nothing
+                    OnPropertyChanged("ApplyDate")
                 Else
                     Return 'Value has not changed
                 End If

@@ -243,8 +243,8 @@ Namespace Inventory.Reporting
                 ' change clears the cache so Items rebuilds from the new field values.
                 If CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
                     _entityID = value
-                    OnPropertyChanged("EntityID")
                     _items = Nothing
+                    OnPropertyChanged("EntityID")
                 End If
             End Set
         End Property
@@ -258,8 +258,8 @@ Namespace Inventory.Reporting
                 ' and case-sensitive, so a change of case also raises PropertyChanged.
                 If _entity Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _entity.Equals(value)) OrElse (value Is Nothing AndAlso _entity IsNot Nothing) Then
                     _entity = value
-                    OnPropertyChanged("Entity")
                     _items = Nothing
+                    OnPropertyChanged("Entity")
                 End If
             End Set
         End Property
@@ -271,8 +271,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Int64)
                 If CObj(_itemID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _itemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_itemID) IsNot Nothing) Then
                     _itemID = value
-                    OnPropertyChanged("ItemID")
                     _items = Nothing
+                    OnPropertyChanged("ItemID")
                 End If
             End Set
         End Property
@@ -284,8 +284,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As String)
                 If _itemCode Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso _itemCode IsNot Nothing) Then
                     _itemCode = value
-                    OnPropertyChanged("ItemCode")
                     _items = Nothing
+                    OnPropertyChanged("ItemCode")
                 End If
             End Set
         End Property
@@ -297,8 +297,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As String)
                 If _inventoryUnit Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _inventoryUnit.Equals(value)) OrElse (value Is Nothing AndAlso _inventoryUnit IsNot Nothing) Then
                     _inventoryUnit = value
-                    OnPropertyChanged("InventoryUnit")
                     _items = Nothing
+                    OnPropertyChanged("InventoryUnit")
                 End If
             End Set
         End Property
@@ -310,8 +310,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As String)
                 If _description Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _description.Equals(value)) OrElse (value Is Nothing AndAlso _description IsNot Nothing) Then
                     _description = value
-                    OnPropertyChanged("Description")
                     _items = Nothing
+                    OnPropertyChanged("Description")
                 End If
             End Set
         End Property
@@ -323,8 +323,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As String)
                 If _stocktakeGroup Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _stocktakeGroup.Equals(value)) OrElse (value Is Nothing AndAlso _stocktakeGroup IsNot Nothing) Then
                     _stocktakeGroup = value
-                    OnPropertyChanged("StocktakeGroup")
                     _items = Nothing
+                    OnPropertyChanged("StocktakeGroup")
                 End If
             End Set
         End Property
@@ -338,8 +338,8 @@ Namespace Inventory.Reporting
                 ' assignments count as no change and raise no event.
                 If CObj(_openingStock) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _openingStock.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_openingStock) IsNot Nothing) Then
                     _openingStock = value
-                    OnPropertyChanged("OpeningStock")
                     _items = Nothing
+                    OnPropertyChanged("OpeningStock")
                 End If
             End Set
         End Property
@@ -351,8 +351,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Double)
                 If CObj(_purchase) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _purchase.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_purchase) IsNot Nothing) Then
                     _purchase = value
-                    OnPropertyChanged("Purchase")
                     _items = Nothing
+                    OnPropertyChanged("Purchase")
                 End If
             End Set
         End Property
@@ -364,8 +364,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Double)
                 If CObj(_transferIn) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _transferIn.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transferIn) IsNot Nothing) Then
                     _transferIn = value
-                    OnPropertyChanged("TransferIn")
                     _items = Nothing
+                    OnPropertyChanged("TransferIn")
                 End If
             End Set
         End Property
@@ -377,8 +377,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Double)
                 If CObj(_transferOut) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _transferOut.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transferOut) IsNot Nothing) Then
                     _transferOut = value
-                    OnPropertyChanged("TransferOut")
                     _items = Nothing
+                    OnPropertyChanged("TransferOut")
                 End If
             End Set
         End Property
@@ -390,8 +390,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Double)
                 If CObj(_closingStock) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _closingStock.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_closingStock) IsNot Nothing) Then
                     _closingStock = value
-                    OnPropertyChanged("ClosingStock")
                     _items = Nothing
+                    OnPropertyChanged("ClosingStock")
                 End If
             End Set
         End Property
@@ -403,8 +403,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Double)
                 If CObj(_used) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _used.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_used) IsNot Nothing) Then
                     _used = value
-                    OnPropertyChanged("Used")
                     _items = Nothing
+                    OnPropertyChanged("Used")
                 End If
             End Set
         End Property
@@ -416,8 +416,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Double)
                 If CObj(_sold) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _sold.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_sold) IsNot Nothing) Then
                     _sold = value
-                    OnPropertyChanged("Sold")
                     _items = Nothing
+                    OnPropertyChanged("Sold")
                 End If
             End Set
         End Property
@@ -429,8 +429,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Double)
                 If CObj(_waste) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _waste.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_waste) IsNot Nothing) Then
                     _waste = value
-                    OnPropertyChanged("Waste")
                     _items = Nothing
+                    OnPropertyChanged("Waste")
                 End If
             End Set
         End Property

@@ -51,8 +51,8 @@ Namespace Inventory.Reporting
 				' raises a change.
 				If _itemGroup Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _itemGroup.Equals(value) OrElse value Is Nothing AndAlso _itemGroup IsNot Nothing) Then
 					_itemGroup = value
-					OnPropertyChanged("ItemGroup")
 					_items = Nothing
+					OnPropertyChanged("ItemGroup")
 				End If
 			End Set
 		End Property
@@ -64,8 +64,8 @@ Namespace Inventory.Reporting
 			Set(ByVal value As String)
 				If _description Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _description.Equals(value) OrElse value Is Nothing AndAlso _description IsNot Nothing) Then
 					_description = value
-					OnPropertyChanged("Description")
 					_items = Nothing
+					OnPropertyChanged("Description")
 				End If
 			End Set
 		End Property
@@ -79,8 +79,8 @@ Namespace Inventory.Reporting
 				' Setting the same date again raises no notification.
 				If CObj(_appliedDeliveryDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _appliedDeliveryDate.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_appliedDeliveryDate) IsNot Nothing) Then
 					_appliedDeliveryDate = value
-					OnPropertyChanged("AppliedDeliveryDate")
 					_items = Nothing
+					OnPropertyChanged("AppliedDeliveryDate")
 				End If
 			End Set
 		End Property
@@ -92,8 +92,8 @@ Namespace Inventory.Reporting
 			Set(ByVal value As String)
 				If _invoiceNumber Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _invoiceNumber.Equals(value) OrElse value Is Nothing AndAlso _invoiceNumber IsNot Nothing) Then
 					_invoiceNumber = value
-					OnPropertyChanged("InvoiceNumber")
 					_items = Nothing
+					OnPropertyChanged("InvoiceNumber")
 				End If
 			End Set
 		End Property
@@ -105,8 +105,8 @@ Namespace Inventory.Reporting
 			Set(ByVal value As String)
 				If _status Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _status.Equals(value) OrElse value Is Nothing AndAlso _status IsNot Nothing) Then
 					_status = value
-					OnPropertyChanged("Status")
 					_items = Nothing
+					OnPropertyChanged("Status")
 				End If
 			End Set
 		End Property
@@ -118,8 +118,8 @@ Namespace Inventory.Reporting
 			Set(ByVal value As String)
 				If _vendorNumber Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _vendorNumber.Equals(value) OrElse value Is Nothing AndAlso _vendorNumber IsNot Nothing) Then
 					_vendorNumber = value
-					OnPropertyChanged("VendorNumber")
 					_items = Nothing
+					OnPropertyChanged("VendorNumber")
 				End If
 			End Set
 		End Property
@@ -131,8 +131,8 @@ Namespace Inventory.Reporting
 			Set(ByVal value As String)
 				If _vendorName Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _vendorName.Equals(value) OrElse value Is Nothing AndAlso _vendorName IsNot Nothing) Then
 					_vendorName = value
-					OnPropertyChanged("VendorName")
 					_items = Nothing
+					OnPropertyChanged("VendorName")
 				End If
 			End Set
 		End Property
@@ -146,8 +146,8 @@ Namespace Inventory.Reporting
 				' notification and keeps the old scale.
 				If CObj(_price) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _price.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_price) IsNot Nothing) Then
 					_price = value
-					OnPropertyChanged("Price")
 					_items = Nothing
+					OnPropertyChanged("Price")
 				End If
 			End Set
 		End Property
@@ -159,8 +159,8 @@ Namespace Inventory.Reporting
 			Set(ByVal value As String)
 				If _entity Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _entity.Equals(value) OrElse value Is Nothing AndAlso _entity IsNot Nothing) Then
 					_entity = value
-					OnPropertyChanged("Entity")
 					_items = Nothing
+					OnPropertyChanged("Entity")
 				End If
 			End Set
 		End Property
@@ -172,8 +172,8 @@ Namespace Inventory.Reporting
 			Set(ByVal value As Long)
 				If CObj(_entityiD) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _entityiD.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_entityiD) IsNot Nothing) Then
 					_entityiD = value
-					OnPropertyChanged("EntityiD")
 					_items = Nothing
+					OnPropertyChanged("EntityiD")
 				End If
 			End Set
 		End Property

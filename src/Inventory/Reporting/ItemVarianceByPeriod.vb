@@ -191,10 +191,10 @@ Namespace Inventory.Reporting
                 ' the cached Items.
                 If CObj(_itemID) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _itemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_itemID) Is Nothing) Then
                     _itemID = value
-                    OnPropertyChanged("ItemID")
                     ' Clearing the cache makes the next read of Items rebuild it from the current
                     ' field values.
                     _items = Nothing
+                    OnPropertyChanged("ItemID")
                 End If
             End Set
         End Property
@@ -213,8 +213,8 @@ Namespace Inventory.Reporting
                 ' case-sensitive, so "a" to "A" is a change. "" to Nothing is a change as well.
                 If _entity Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _entity.Equals(value)) OrElse (value Is Nothing AndAlso Not _entity Is Nothing) Then
                     _entity = value
-                    OnPropertyChanged("Entity")
                     _items = Nothing
+                    OnPropertyChanged("Entity")
                 End If
             End Set
         End Property
@@ -226,8 +226,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As String)
                 If _stockTakeGroup Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _stockTakeGroup.Equals(value)) OrElse (value Is Nothing AndAlso Not _stockTakeGroup Is Nothing) Then
                     _stockTakeGroup = value
-                    OnPropertyChanged("StockTakeGroup")
                     _items = Nothing
+                    OnPropertyChanged("StockTakeGroup")
                 End If
             End Set
         End Property
@@ -239,8 +239,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As String)
                 If _itemSubGroup Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _itemSubGroup.Equals(value)) OrElse (value Is Nothing AndAlso Not _itemSubGroup Is Nothing) Then
                     _itemSubGroup = value
-                    OnPropertyChanged("ItemSubGroup")
                     _items = Nothing
+                    OnPropertyChanged("ItemSubGroup")
                 End If
             End Set
         End Property
@@ -252,8 +252,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As String)
                 If _itemDescription Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _itemDescription.Equals(value)) OrElse (value Is Nothing AndAlso Not _itemDescription Is Nothing) Then
                     _itemDescription = value
-                    OnPropertyChanged("ItemDescription")
                     _items = Nothing
+                    OnPropertyChanged("ItemDescription")
                 End If
             End Set
         End Property
@@ -269,8 +269,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As String)
                 If _inventoryUnit Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _inventoryUnit.Equals(value)) OrElse (value Is Nothing AndAlso Not _inventoryUnit Is Nothing) Then
                     _inventoryUnit = value
-                    OnPropertyChanged("InventoryUnit")
                     _items = Nothing
+                    OnPropertyChanged("InventoryUnit")
                 End If
             End Set
         End Property
@@ -282,8 +282,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As String)
                 If _purchaseUnit Is Nothing AndAlso Not value Is Nothing OrElse (Not value Is Nothing AndAlso Not _purchaseUnit.Equals(value)) OrElse (value Is Nothing AndAlso Not _purchaseUnit Is Nothing) Then
                     _purchaseUnit = value
-                    OnPropertyChanged("PurchaseUnit")
                     _items = Nothing
+                    OnPropertyChanged("PurchaseUnit")
                 End If
             End Set
         End Property
@@ -297,8 +297,8 @@ Namespace Inventory.Reporting
                 ' Kind counts as unchanged.
                 If CObj(_openDate) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _openDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_openDate) Is Nothing) Then
                     _openDate = value
-                    OnPropertyChanged("OpenDate")
                     _items = Nothing
+                    OnPropertyChanged("OpenDate")
                 End If
             End Set
         End Property
@@ -312,8 +312,8 @@ Namespace Inventory.Reporting
                 ' nothing. Assigning 0 over -0 also counts as unchanged.
                 If CObj(_opening_Qty) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _opening_Qty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_opening_Qty) Is Nothing) Then
                     _opening_Qty = value
-                    OnPropertyChanged("Opening_Qty")
                     _items = Nothing
+                    OnPropertyChanged("Opening_Qty")
                 End If
             End Set
         End Property
@@ -325,8 +325,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Double)
                 If CObj(_opening_Amt) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _opening_Amt.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_opening_Amt) Is Nothing) Then
                     _opening_Amt = value
-                    OnPropertyChanged("Opening_Amt")
                     _items = Nothing
+                    OnPropertyChanged("Opening_Amt")
                 End If
             End Set
         End Property
@@ -338,8 +338,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Double)
                 If CObj(_purchase_Qty) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _purchase_Qty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_purchase_Qty) Is Nothing) Then
                     _purchase_Qty = value
-                    OnPropertyChanged("Purchase_Qty")
                     _items = Nothing
+                    OnPropertyChanged("Purchase_Qty")
                 End If
             End Set
         End Property
@@ -351,8 +351,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Double)
                 If CObj(_purchase_Amt) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _purchase_Amt.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_purchase_Amt) Is Nothing) Then
                     _purchase_Amt = value
-                    OnPropertyChanged("Purchase_Amt")
                     _items = Nothing
+                    OnPropertyChanged("Purchase_Amt")
                 End If
             End Set
         End Property
@@ -364,8 +364,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Double)
                 If CObj(_sales_Qty) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _sales_Qty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_sales_Qty) Is Nothing) Then
                     _sales_Qty = value
-                    OnPropertyChanged("Sales_Qty")
                     _items = Nothing
+                    OnPropertyChanged("Sales_Qty")
                 End If
             End Set
         End Property
@@ -377,8 +377,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Double)
                 If CObj(_sales_Amt) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _sales_Amt.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_sales_Amt) Is Nothing) Then
                     _sales_Amt = value
-                    OnPropertyChanged("Sales_Amt")
                     _items = Nothing
+                    OnPropertyChanged("Sales_Amt")
                 End If
             End Set
         End Property
@@ -390,8 +390,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Double)
                 If CObj(_waste_Qty) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _waste_Qty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_waste_Qty) Is Nothing) Then
                     _waste_Qty = value
-                    OnPropertyChanged("Waste_Qty")
                     _items = Nothing
+                    OnPropertyChanged("Waste_Qty")
                 End If
             End Set
         End Property
@@ -403,8 +403,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Double)
                 If CObj(_waste_Amt) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _waste_Amt.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_waste_Amt) Is Nothing) Then
                     _waste_Amt = value
-                    OnPropertyChanged("Waste_Amt")
                     _items = Nothing
+                    OnPropertyChanged("Waste_Amt")
                 End If
             End Set
         End Property
@@ -416,8 +416,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Double)
                 If CObj(_otherAdjust_Qty) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _otherAdjust_Qty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_otherAdjust_Qty) Is Nothing) Then
                     _otherAdjust_Qty = value
-                    OnPropertyChanged("OtherAdjust_Qty")
                     _items = Nothing
+                    OnPropertyChanged("OtherAdjust_Qty")
                 End If
             End Set
         End Property
@@ -429,8 +429,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Double)
                 If CObj(_otherAdjust_Amt) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _otherAdjust_Amt.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_otherAdjust_Amt) Is Nothing) Then
                     _otherAdjust_Amt = value
-                    OnPropertyChanged("OtherAdjust_Amt")
                     _items = Nothing
+                    OnPropertyChanged("OtherAdjust_Amt")
                 End If
             End Set
         End Property
@@ -442,8 +442,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Double)
                 If CObj(_transferIN_Qty) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _transferIN_Qty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_transferIN_Qty) Is Nothing) Then
                     _transferIN_Qty = value
-                    OnPropertyChanged("TransferIN_Qty")
                     _items = Nothing
+                    OnPropertyChanged("TransferIN_Qty")
                 End If
             End Set
         End Property
@@ -455,8 +455,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Double)
                 If CObj(_transferIN_Amt) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _transferIN_Amt.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_transferIN_Amt) Is Nothing) Then
                     _transferIN_Amt = value
-                    OnPropertyChanged("TransferIN_Amt")
                     _items = Nothing
+                    OnPropertyChanged("TransferIN_Amt")
                 End If
             End Set
         End Property
@@ -468,8 +468,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Double)
                 If CObj(_transferOUT_Qty) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _transferOUT_Qty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_transferOUT_Qty) Is Nothing) Then
                     _transferOUT_Qty = value
-                    OnPropertyChanged("TransferOUT_Qty")
                     _items = Nothing
+                    OnPropertyChanged("TransferOUT_Qty")
                 End If
             End Set
         End Property
@@ -481,8 +481,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Double)
                 If CObj(_transferOUT_Amt) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _transferOUT_Amt.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_transferOUT_Amt) Is Nothing) Then
                     _transferOUT_Amt = value
-                    OnPropertyChanged("TransferOUT_Amt")
                     _items = Nothing
+                    OnPropertyChanged("TransferOUT_Amt")
                 End If
             End Set
         End Property
@@ -494,8 +494,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Double)
                 If CObj(_expected_Qty) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _expected_Qty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_expected_Qty) Is Nothing) Then
                     _expected_Qty = value
-                    OnPropertyChanged("Expected_Qty")
                     _items = Nothing
+                    OnPropertyChanged("Expected_Qty")
                 End If
             End Set
         End Property
@@ -507,8 +507,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Double)
                 If CObj(_expected_Amt) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _expected_Amt.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_expected_Amt) Is Nothing) Then
                     _expected_Amt = value
-                    OnPropertyChanged("Expected_Amt")
                     _items = Nothing
+                    OnPropertyChanged("Expected_Amt")
                 End If
             End Set
         End Property
@@ -520,8 +520,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Date)
                 If CObj(_closeDate) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _closeDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_closeDate) Is Nothing) Then
                     _closeDate = value
-                    OnPropertyChanged("CloseDate")
                     _items = Nothing
+                    OnPropertyChanged("CloseDate")
                 End If
             End Set
         End Property
@@ -533,8 +533,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Double)
                 If CObj(_closing_Qty) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _closing_Qty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_closing_Qty) Is Nothing) Then
                     _closing_Qty = value
-                    OnPropertyChanged("Closing_Qty")
                     _items = Nothing
+                    OnPropertyChanged("Closing_Qty")
                 End If
             End Set
         End Property
@@ -546,8 +546,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Double)
                 If CObj(_closing_Amt) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _closing_Amt.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_closing_Amt) Is Nothing) Then
                     _closing_Amt = value
-                    OnPropertyChanged("Closing_Amt")
                     _items = Nothing
+                    OnPropertyChanged("Closing_Amt")
                 End If
             End Set
         End Property
@@ -559,8 +559,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Double)
                 If CObj(_variance_Qty) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _variance_Qty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_variance_Qty) Is Nothing) Then
                     _variance_Qty = value
-                    OnPropertyChanged("Variance_Qty")
                     _items = Nothing
+                    OnPropertyChanged("Variance_Qty")
                 End If
             End Set
         End Property
@@ -572,8 +572,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Double)
                 If CObj(_variance_Amt) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _variance_Amt.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_variance_Amt) Is Nothing) Then
                     _variance_Amt = value
-                    OnPropertyChanged("Variance_Amt")
                     _items = Nothing
+                    OnPropertyChanged("Variance_Amt")
                 End If
             End Set
         End Property
@@ -586,8 +586,8 @@ Namespace Inventory.Reporting
                 ' Same boxing rule as ItemID; only Equals on the Int16 decides.
                 If CObj(_stockTakeUnit1ID) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _stockTakeUnit1ID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_stockTakeUnit1ID) Is Nothing) Then
                     _stockTakeUnit1ID = value
-                    OnPropertyChanged("StockTakeUnit1ID")
                     _items = Nothing
+                    OnPropertyChanged("StockTakeUnit1ID")
                 End If
             End Set
         End Property
@@ -599,8 +599,8 @@ Namespace Inventory.Reporting
             Set(ByVal value As Int16)
                 If CObj(_reportingUnitID) Is Nothing AndAlso Not CObj(value) Is Nothing OrElse (Not CObj(value) Is Nothing AndAlso Not _reportingUnitID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_reportingUnitID) Is Nothing) Then
                     _reportingUnitID = value
-                    OnPropertyChanged("ReportingUnitID")
                     _items = Nothing
+                    OnPropertyChanged("ReportingUnitID")
                 End If
             End Set
         End Property

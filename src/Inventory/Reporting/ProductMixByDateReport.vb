@@ -89,11 +89,11 @@ Namespace Inventory.Reporting
             ' raises nothing.
             If _entityId <> value OrElse (Not _entityId.Equals(Nothing) AndAlso value.Equals(Nothing)) OrElse (_entityId.Equals(Nothing) AndAlso Not value.Equals(Nothing)) Then
                 _entityId = value
-                OnPropertyChanged("EntityId")
                 ' Clearing the cached dictionary makes the next Items read rebuild it with the new
                 ' value; without this, Items would keep reporting the old one. Every setter does
                 ' this.
                 _items = Nothing
+                OnPropertyChanged("EntityId")
             End If
         End Set
     End Property
@@ -108,8 +108,8 @@ Namespace Inventory.Reporting
             ' and clears the cached Items. The other string setters follow the same rule.
             If _entity <> value OrElse (Not _entity Is Nothing AndAlso value Is Nothing) OrElse (_entity Is Nothing AndAlso Not value Is Nothing) Then
                 _entity = value
-                OnPropertyChanged("Entity")
                 _items = Nothing
+                OnPropertyChanged("Entity")
             End If
         End Set
     End Property
@@ -121,8 +121,8 @@ Namespace Inventory.Reporting
         Set(ByVal value As String)
             If _itemDescription <> value OrElse (Not _itemDescription Is Nothing AndAlso value Is Nothing) OrElse (_itemDescription Is Nothing AndAlso Not value Is Nothing) Then
                 _itemDescription = value
-                OnPropertyChanged("ItemDescription")
                 _items = Nothing
+                OnPropertyChanged("ItemDescription")
             End If
         End Set
     End Property
@@ -134,8 +134,8 @@ Namespace Inventory.Reporting
         Set(ByVal value As String)
             If _salesItemDept <> value OrElse (Not _salesItemDept Is Nothing AndAlso value Is Nothing) OrElse (_salesItemDept Is Nothing AndAlso Not value Is Nothing) Then
                 _salesItemDept = value
-                OnPropertyChanged("SalesItemDept")
                 _items = Nothing
+                OnPropertyChanged("SalesItemDept")
             End If
         End Set
     End Property
@@ -147,8 +147,8 @@ Namespace Inventory.Reporting
         Set(ByVal value As String)
             If _itemSalesCategory <> value OrElse (Not _itemSalesCategory Is Nothing AndAlso value Is Nothing) OrElse (_itemSalesCategory Is Nothing AndAlso Not value Is Nothing) Then
                 _itemSalesCategory = value
-                OnPropertyChanged("ItemSalesCategory")
                 _items = Nothing
+                OnPropertyChanged("ItemSalesCategory")
             End If
         End Set
     End Property
@@ -160,8 +160,8 @@ Namespace Inventory.Reporting
         Set(ByVal value As Decimal)
             If _mon_Units <> value OrElse (Not _mon_Units.Equals(Nothing) AndAlso value.Equals(Nothing)) OrElse (_mon_Units.Equals(Nothing) AndAlso Not value.Equals(Nothing)) Then
                 _mon_Units = value
-                OnPropertyChanged("Mon_Units")
                 _items = Nothing
+                OnPropertyChanged("Mon_Units")
             End If
         End Set
     End Property
@@ -173,8 +173,8 @@ Namespace Inventory.Reporting
         Set(ByVal value As Decimal)
             If _tue_Units <> value OrElse (Not _tue_Units.Equals(Nothing) AndAlso value.Equals(Nothing)) OrElse (_tue_Units.Equals(Nothing) AndAlso Not value.Equals(Nothing)) Then
                 _tue_Units = value
-                OnPropertyChanged("Tue_Units")
                 _items = Nothing
+                OnPropertyChanged("Tue_Units")
             End If
         End Set
     End Property
@@ -186,8 +186,8 @@ Namespace Inventory.Reporting
         Set(ByVal value As Decimal)
             If _wed_Units <> value OrElse (Not _wed_Units.Equals(Nothing) AndAlso value.Equals(Nothing)) OrElse (_wed_Units.Equals(Nothing) AndAlso Not value.Equals(Nothing)) Then
                 _wed_Units = value
-                OnPropertyChanged("Wed_Units")
                 _items = Nothing
+                OnPropertyChanged("Wed_Units")
             End If
         End Set
     End Property
@@ -199,8 +199,8 @@ Namespace Inventory.Reporting
         Set(ByVal value As Decimal)
             If _thu_Units <> value OrElse (Not _thu_Units.Equals(Nothing) AndAlso value.Equals(Nothing)) OrElse (_thu_Units.Equals(Nothing) AndAlso Not value.Equals(Nothing)) Then
                 _thu_Units = value
-                OnPropertyChanged("Thu_Units")
                 _items = Nothing
+                OnPropertyChanged("Thu_Units")
             End If
         End Set
     End Property
@@ -212,8 +212,8 @@ Namespace Inventory.Reporting
         Set(ByVal value As Decimal)
             If _fri_Units <> value OrElse (Not _fri_Units.Equals(Nothing) AndAlso value.Equals(Nothing)) OrElse (_fri_Units.Equals(Nothing) AndAlso Not value.Equals(Nothing)) Then
                 _fri_Units = value
-                OnPropertyChanged("Fri_Units")
                 _items = Nothing
+                OnPropertyChanged("Fri_Units")
             End If
         End Set
     End Property
@@ -225,8 +225,8 @@ Namespace Inventory.Reporting
         Set(ByVal value As Decimal)
             If _sat_Units <> value OrElse (Not _sat_Units.Equals(Nothing) AndAlso value.Equals(Nothing)) OrElse (_sat_Units.Equals(Nothing) AndAlso Not value.Equals(Nothing)) Then
                 _sat_Units = value
-                OnPropertyChanged("Sat_Units")
                 _items = Nothing
+                OnPropertyChanged("Sat_Units")
             End If
         End Set
     End Property
@@ -238,8 +238,8 @@ Namespace Inventory.Reporting
         Set(ByVal value As Decimal)
             If _sun_Units <> value OrElse (Not _sun_Units.Equals(Nothing) AndAlso value.Equals(Nothing)) OrElse (_sun_Units.Equals(Nothing) AndAlso Not value.Equals(Nothing)) Then
                 _sun_Units = value
-                OnPropertyChanged("Sun_Units")
                 _items = Nothing
+                OnPropertyChanged("Sun_Units")
             End If
         End Set
     End Property
@@ -255,8 +255,8 @@ Namespace Inventory.Reporting
         Set(ByVal value As Decimal)
             If _week_Units <> value OrElse (Not _week_Units.Equals(Nothing) AndAlso value.Equals(Nothing)) OrElse (_week_Units.Equals(Nothing) AndAlso Not value.Equals(Nothing)) Then
                 _week_Units = value
-                OnPropertyChanged("Week_Units")
                 _items = Nothing
+                OnPropertyChanged("Week_Units")
             End If
         End Set
     End Property
@@ -268,8 +268,8 @@ Namespace Inventory.Reporting
         Set(ByVal value As Decimal)
             If _mon_Sales <> value OrElse (Not _mon_Sales.Equals(Nothing) AndAlso value.Equals(Nothing)) OrElse (_mon_Sales.Equals(Nothing) AndAlso Not value.Equals(Nothing)) Then
                 _mon_Sales = value
-                OnPropertyChanged("Mon_Sales")
                 _items = Nothing
+                OnPropertyChanged("Mon_Sales")
             End If
         End Set
     End Property
@@ -281,8 +281,8 @@ Namespace Inventory.Reporting
         Set(ByVal value As Decimal)
             If _tue_Sales <> value OrElse (Not _tue_Sales.Equals(Nothing) AndAlso value.Equals(Nothing)) OrElse (_tue_Sales.Equals(Nothing) AndAlso Not value.Equals(Nothing)) Then
                 _tue_Sales = value
-                OnPropertyChanged("Tue_Sales")
                 _items = Nothing
+                OnPropertyChanged("Tue_Sales")
             End If
         End Set
     End Property
@@ -294,8 +294,8 @@ Namespace Inventory.Reporting
         Set(ByVal value As Decimal)
             If _wed_Sales <> value OrElse (Not _wed_Sales.Equals(Nothing) AndAlso value.Equals(Nothing)) OrElse (_wed_Sales.Equals(Nothing) AndAlso Not value.Equals(Nothing)) Then
                 _wed_Sales = value
-                OnPropertyChanged("Wed_Sales")
                 _items = Nothing
+                OnPropertyChanged("Wed_Sales")
             End If
         End Set
     End Property
@@ -307,8 +307,8 @@ Namespace Inventory.Reporting
         Set(ByVal value As Decimal)
             If _thu_Sales <> value OrElse (Not _thu_Sales.Equals(Nothing) AndAlso value.Equals(Nothing)) OrElse (_thu_Sales.Equals(Nothing) AndAlso Not value.Equals(Nothing)) Then
                 _thu_Sales = value
-                OnPropertyChanged("Thu_Sales")
                 _items = Nothing
+                OnPropertyChanged("Thu_Sales")
             End If
         End Set
     End Property
@@ -320,8 +320,8 @@ Namespace Inventory.Reporting
         Set(ByVal value As Decimal)
             If _fri_Sales <> value OrElse (Not _fri_Sales.Equals(Nothing) AndAlso value.Equals(Nothing)) OrElse (_fri_Sales.Equals(Nothing) AndAlso Not value.Equals(Nothing)) Then
                 _fri_Sales = value
-                OnPropertyChanged("Fri_Sales")
                 _items = Nothing
+                OnPropertyChanged("Fri_Sales")
             End If
         End Set
     End Property
@@ -333,8 +333,8 @@ Namespace Inventory.Reporting
         Set(ByVal value As Decimal)
             If _sat_Sales <> value OrElse (Not _sat_Sales.Equals(Nothing) AndAlso value.Equals(Nothing)) OrElse (_sat_Sales.Equals(Nothing) AndAlso Not value.Equals(Nothing)) Then
                 _sat_Sales = value
-                OnPropertyChanged("Sat_Sales")
                 _items = Nothing
+                OnPropertyChanged("Sat_Sales")
             End If
         End Set
     End Property
@@ -346,8 +346,8 @@ Namespace Inventory.Reporting
         Set(ByVal value As Decimal)
             If _sun_Sales <> value OrElse (Not _sun_Sales.Equals(Nothing) AndAlso value.Equals(Nothing)) OrElse (_sun_Sales.Equals(Nothing) AndAlso Not value.Equals(Nothing)) Then
                 _sun_Sales = value
-                OnPropertyChanged("Sun_Sales")
                 _items = Nothing
+                OnPropertyChanged("Sun_Sales")
             End If
         End Set
     End Property
@@ -359,8 +359,8 @@ Namespace Inventory.Reporting
         Set(ByVal value As Decimal)
             If _week_Sales <> value OrElse (Not _week_Sales.Equals(Nothing) AndAlso value.Equals(Nothing)) OrElse (_week_Sales.Equals(Nothing) AndAlso Not value.Equals(Nothing)) Then
                 _week_Sales = value
-                OnPropertyChanged("Week_Sales")
                 _items = Nothing
+                OnPropertyChanged("Week_Sales")
             End If
         End Set
     End Property

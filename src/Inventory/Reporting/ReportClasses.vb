@@ -95,12 +95,12 @@ Namespace Inventory.Reporting
                     (value Is Nothing AndAlso _salesItemDescription IsNot Nothing) Then
                     _salesItemDescription = value
                     ' The field is set before the event is raised, so handlers read the new value.
-                    ' The cached Items is cleared only afterwards, so a handler that reads Items
-                    ' during the event still gets the snapshot built before the change.
-                    OnPropertyChanged("SalesItemDescription")
+                    ' The cached Items is cleared before it too, so a handler that reads Items
+                    ' during the event also sees the new value.
                     ' Clearing the cache makes the next Items read rebuild it from the current
                     ' fields.
                     _items = Nothing
+                    OnPropertyChanged("SalesItemDescription")
                 End If
             End Set
         End Property
@@ -114,8 +114,8 @@ Namespace Inventory.Reporting
                     (value IsNot Nothing AndAlso Not _salesItemCode.Equals(value)) OrElse _
                     (value Is Nothing AndAlso _salesItemCode IsNot Nothing) Then
                     _salesItemCode = value
-                    OnPropertyChanged("SalesItemCode")
                     _items = Nothing
+                    OnPropertyChanged("SalesItemCode")
                 End If
             End Set
         End Property
@@ -132,8 +132,8 @@ Namespace Inventory.Reporting
                     (CObj(value) IsNot Nothing AndAlso Not _promoQuantity.Equals(value)) OrElse _
                     (CObj(value) Is Nothing AndAlso CObj(_promoQuantity) IsNot Nothing) Then
                     _promoQuantity = value
-                    OnPropertyChanged("PromoQuantity")
                     _items = Nothing
+                    OnPropertyChanged("PromoQuantity")
                 End If
             End Set
         End Property
@@ -149,8 +149,8 @@ Namespace Inventory.Reporting
                     (CObj(value) IsNot Nothing AndAlso Not _promoFoodCost.Equals(value)) OrElse _
                     (CObj(value) Is Nothing AndAlso CObj(_promoFoodCost) IsNot Nothing) Then
                     _promoFoodCost = value
-                    OnPropertyChanged("PromoFoodCost")
                     _items = Nothing
+                    OnPropertyChanged("PromoFoodCost")
                 End If
             End Set
         End Property
@@ -164,8 +164,8 @@ Namespace Inventory.Reporting
                     (CObj(value) IsNot Nothing AndAlso Not _promoPaperCost.Equals(value)) OrElse _
                     (CObj(value) Is Nothing AndAlso CObj(_promoPaperCost) IsNot Nothing) Then
                     _promoPaperCost = value
-                    OnPropertyChanged("PromoPaperCost")
                     _items = Nothing
+                    OnPropertyChanged("PromoPaperCost")
                 End If
             End Set
         End Property
@@ -424,8 +424,8 @@ Namespace Inventory.Reporting
                     (CObj(value) IsNot Nothing AndAlso Not _grossTotal.Equals(value)) OrElse _
                     (CObj(value) Is Nothing AndAlso CObj(_grossTotal) IsNot Nothing) Then
                     _grossTotal = value
-                    OnPropertyChanged("GrossTotal")
                     _items = Nothing
+                    OnPropertyChanged("GrossTotal")
                 End If
             End Set
         End Property
@@ -439,8 +439,8 @@ Namespace Inventory.Reporting
                     (CObj(value) IsNot Nothing AndAlso Not _employeeMeals.Equals(value)) OrElse _
                     (CObj(value) Is Nothing AndAlso CObj(_employeeMeals) IsNot Nothing) Then
                     _employeeMeals = value
-                    OnPropertyChanged("EmployeeMeals")
                     _items = Nothing
+                    OnPropertyChanged("EmployeeMeals")
                 End If
             End Set
         End Property
@@ -454,8 +454,8 @@ Namespace Inventory.Reporting
                     (CObj(value) IsNot Nothing AndAlso Not _paperCostPercentOfNet.Equals(value)) OrElse _
                     (CObj(value) Is Nothing AndAlso CObj(_paperCostPercentOfNet) IsNot Nothing) Then
                     _paperCostPercentOfNet = value
-                    OnPropertyChanged("PaperCostPercentOfNet")
                     _items = Nothing
+                    OnPropertyChanged("PaperCostPercentOfNet")
                 End If
             End Set
         End Property
@@ -469,8 +469,8 @@ Namespace Inventory.Reporting
                     (CObj(value) IsNot Nothing AndAlso Not _foodCostPercentOfNet.Equals(value)) OrElse _
                     (CObj(value) Is Nothing AndAlso CObj(_foodCostPercentOfNet) IsNot Nothing) Then
                     _foodCostPercentOfNet = value
-                    OnPropertyChanged("FoodCostPercentOfNet")
                     _items = Nothing
+                    OnPropertyChanged("FoodCostPercentOfNet")
                 End If
             End Set
         End Property
@@ -674,8 +674,8 @@ Namespace Inventory.Reporting
                     (CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse _
                     (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
                     _entityID = value
-                    OnPropertyChanged("EntityID")
                     _items = Nothing
+                    OnPropertyChanged("EntityID")
                 End If
             End Set
         End Property
@@ -689,8 +689,8 @@ Namespace Inventory.Reporting
                     (value IsNot Nothing AndAlso Not _itemGroup.Equals(value)) OrElse _
                     (value Is Nothing AndAlso _itemGroup IsNot Nothing) Then
                     _itemGroup = value
-                    OnPropertyChanged("ItemGroup")
                     _items = Nothing
+                    OnPropertyChanged("ItemGroup")
                 End If
             End Set
         End Property
@@ -704,8 +704,8 @@ Namespace Inventory.Reporting
                     (value IsNot Nothing AndAlso Not _itemSubGroup.Equals(value)) OrElse _
                     (value Is Nothing AndAlso _itemSubGroup IsNot Nothing) Then
                     _itemSubGroup = value
-                    OnPropertyChanged("ItemSubGroup")
                     _items = Nothing
+                    OnPropertyChanged("ItemSubGroup")
                 End If
             End Set
         End Property
@@ -719,8 +719,8 @@ Namespace Inventory.Reporting
                     (CObj(value) IsNot Nothing AndAlso Not _openingStockValue.Equals(value)) OrElse _
                     (CObj(value) Is Nothing AndAlso CObj(_openingStockValue) IsNot Nothing) Then
                     _openingStockValue = value
-                    OnPropertyChanged("OpeningStockValue")
                     _items = Nothing
+                    OnPropertyChanged("OpeningStockValue")
                 End If
             End Set
         End Property
@@ -734,8 +734,8 @@ Namespace Inventory.Reporting
                     (CObj(value) IsNot Nothing AndAlso Not _purchases.Equals(value)) OrElse _
                     (CObj(value) Is Nothing AndAlso CObj(_purchases) IsNot Nothing) Then
                     _purchases = value
-                    OnPropertyChanged("Purchases")
                     _items = Nothing
+                    OnPropertyChanged("Purchases")
                 End If
             End Set
         End Property
@@ -749,8 +749,8 @@ Namespace Inventory.Reporting
                     (CObj(value) IsNot Nothing AndAlso Not _transferInCost.Equals(value)) OrElse _
                     (CObj(value) Is Nothing AndAlso CObj(_transferInCost) IsNot Nothing) Then
                     _transferInCost = value
-                    OnPropertyChanged("TransferInCost")
                     _items = Nothing
+                    OnPropertyChanged("TransferInCost")
                 End If
             End Set
         End Property
@@ -764,8 +764,8 @@ Namespace Inventory.Reporting
                     (CObj(value) IsNot Nothing AndAlso Not _transferOutCost.Equals(value)) OrElse _
                     (CObj(value) Is Nothing AndAlso CObj(_transferOutCost) IsNot Nothing) Then
                     _transferOutCost = value
-                    OnPropertyChanged("TransferOutCost")
                     _items = Nothing
+                    OnPropertyChanged("TransferOutCost")
                 End If
             End Set
         End Property
@@ -779,8 +779,8 @@ Namespace Inventory.Reporting
                     (CObj(value) IsNot Nothing AndAlso Not _closingStockValue.Equals(value)) OrElse _
                     (CObj(value) Is Nothing AndAlso CObj(_closingStockValue) IsNot Nothing) Then
                     _closingStockValue = value
-                    OnPropertyChanged("ClosingStockValue")
                     _items = Nothing
+                    OnPropertyChanged("ClosingStockValue")
                 End If
             End Set
         End Property

@@ -154,10 +154,10 @@ Public Class SampleSummary
                 (Not value Is Nothing AndAlso Not _description.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not _description Is Nothing) Then
                 _description = value
-                OnPropertyChanged("Description")
                 ' Every change clears the cached Items dictionary so it is rebuilt from the
                 ' current fields on next read.
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -172,8 +172,8 @@ Public Class SampleSummary
                 (Not value Is Nothing AndAlso Not _category.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not _category Is Nothing) Then
                 _category = value
-                OnPropertyChanged("Category")
                 _items = Nothing
+                OnPropertyChanged("Category")
             End If
         End Set
     End Property
@@ -190,8 +190,8 @@ Public Class SampleSummary
                 (Not CObj(value) Is Nothing AndAlso Not _registerCount.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso Not CObj(_registerCount) Is Nothing) Then
                 _registerCount = value
-                OnPropertyChanged("RegisterCount")
                 _items = Nothing
+                OnPropertyChanged("RegisterCount")
             End If
         End Set
     End Property
@@ -206,8 +206,8 @@ Public Class SampleSummary
                 (Not CObj(value) Is Nothing AndAlso Not _adjustedCount.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso Not CObj(_adjustedCount) Is Nothing) Then
                 _adjustedCount = value
-                OnPropertyChanged("AdjustedCount")
                 _items = Nothing
+                OnPropertyChanged("AdjustedCount")
             End If
         End Set
     End Property
@@ -222,8 +222,8 @@ Public Class SampleSummary
                 (Not CObj(value) Is Nothing AndAlso Not _foodCost.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso Not CObj(_foodCost) Is Nothing) Then
                 _foodCost = value
-                OnPropertyChanged("FoodCost")
                 _items = Nothing
+                OnPropertyChanged("FoodCost")
             End If
         End Set
     End Property
@@ -238,8 +238,8 @@ Public Class SampleSummary
                 (Not CObj(value) Is Nothing AndAlso Not _paperCost.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso Not CObj(_paperCost) Is Nothing) Then
                 _paperCost = value
-                OnPropertyChanged("PaperCost")
                 _items = Nothing
+                OnPropertyChanged("PaperCost")
             End If
         End Set
     End Property
@@ -257,8 +257,8 @@ Public Class SampleSummary
                 (Not CObj(value) Is Nothing AndAlso Not _corporateFoodCost.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso Not CObj(_corporateFoodCost) Is Nothing) Then
                 _corporateFoodCost = value
-                OnPropertyChanged("CorporateFoodCost")
                 _items = Nothing
+                OnPropertyChanged("CorporateFoodCost")
             End If
         End Set
     End Property
@@ -272,8 +272,8 @@ Public Class SampleSummary
                 (Not CObj(value) Is Nothing AndAlso Not _corporatePaperCost.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso Not CObj(_corporatePaperCost) Is Nothing) Then
                 _corporatePaperCost = value
-                OnPropertyChanged("CorporatePaperCost")
                 _items = Nothing
+                OnPropertyChanged("CorporatePaperCost")
             End If
         End Set
     End Property
@@ -287,8 +287,8 @@ Public Class SampleSummary
                 (Not value Is Nothing AndAlso Not _itemCode.Equals(value)) OrElse _
                 (value Is Nothing AndAlso Not _itemCode Is Nothing) Then
                 _itemCode = value
-                OnPropertyChanged("ItemCode")
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -303,8 +303,8 @@ Public Class SampleSummary
                 (Not CObj(value) Is Nothing AndAlso Not _netSales.Equals(value)) OrElse _
                 (CObj(value) Is Nothing AndAlso Not CObj(_netSales) Is Nothing) Then
                 _netSales = value
-                OnPropertyChanged("NetSales")
                 _items = Nothing
+                OnPropertyChanged("NetSales")
             End If
         End Set
     End Property

@@ -23,11 +23,11 @@ Public Class StockCountBatchWorksheet
                 ' The event fires before the cache is cleared. A handler that reads Items during
                 ' PropertyChanged gets the old dictionary when one was already cached. The
                 ' property itself already returns the new value.
-                OnPropertyChanged("EntityLocationSortOrder")
                 ' Clearing the cache makes the next Items call rebuild it from the fields. Every
                 ' setter does this; a new setter without it would leave Items showing the previous
                 ' value.
                 _items = Nothing
+                OnPropertyChanged("EntityLocationSortOrder")
             End If
         End Set
         Get
@@ -45,8 +45,8 @@ Public Class StockCountBatchWorksheet
         Set(value As Integer)
             If Not _stockTakeGroupSortOrder = value Then
                 _stockTakeGroupSortOrder = value
-                OnPropertyChanged("StockTakeGroupSortOrder")
                 _items = Nothing
+                OnPropertyChanged("StockTakeGroupSortOrder")
             End If
         End Set
         Get
@@ -66,8 +66,8 @@ Public Class StockCountBatchWorksheet
             ' change, and so does Nothing to "".
             If (_stockTakeGroup Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _stockTakeGroup.Equals(value)) OrElse (value Is Nothing AndAlso _stockTakeGroup IsNot Nothing) Then
                 _stockTakeGroup = value
-                OnPropertyChanged("StockTakeGroup")
                 _items = Nothing
+                OnPropertyChanged("StockTakeGroup")
             End If
         End Set
         Get
@@ -82,8 +82,8 @@ Public Class StockCountBatchWorksheet
         Set(value As Integer)
             If Not _travelPath = value Then
                 _travelPath = value
-                OnPropertyChanged("TravelPath")
                 _items = Nothing
+                OnPropertyChanged("TravelPath")
             End If
         End Set
         Get
@@ -98,8 +98,8 @@ Public Class StockCountBatchWorksheet
         Set(value As String)
             If (_itemGroup Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _itemGroup.Equals(value)) OrElse (value Is Nothing AndAlso _itemGroup IsNot Nothing) Then
                 _itemGroup = value
-                OnPropertyChanged("ItemGroup")
                 _items = Nothing
+                OnPropertyChanged("ItemGroup")
             End If
         End Set
         Get
@@ -114,8 +114,8 @@ Public Class StockCountBatchWorksheet
         Set(value As String)
             If (_location Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _location.Equals(value)) OrElse (value Is Nothing AndAlso _location IsNot Nothing) Then
                 _location = value
-                OnPropertyChanged("Location")
                 _items = Nothing
+                OnPropertyChanged("Location")
             End If
         End Set
         Get
@@ -132,8 +132,8 @@ Public Class StockCountBatchWorksheet
             ' independently, and nothing here keeps them in step.
             If (_entity Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _entity.Equals(value)) OrElse (value Is Nothing AndAlso _entity IsNot Nothing) Then
                 _entity = value
-                OnPropertyChanged("Entity")
                 _items = Nothing
+                OnPropertyChanged("Entity")
             End If
         End Set
         Get
@@ -152,8 +152,8 @@ Public Class StockCountBatchWorksheet
         Set(value As Long)
             If Not _entityID = value Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
         Get
@@ -168,8 +168,8 @@ Public Class StockCountBatchWorksheet
         Set(value As Long)
             If Not _entityLocationID = value Then
                 _entityLocationID = value
-                OnPropertyChanged("EntityLocationID")
                 _items = Nothing
+                OnPropertyChanged("EntityLocationID")
             End If
         End Set
         Get
@@ -184,8 +184,8 @@ Public Class StockCountBatchWorksheet
         Set(value As Long)
             If Not _itemID = value Then
                 _itemID = value
-                OnPropertyChanged("ItemID")
                 _items = Nothing
+                OnPropertyChanged("ItemID")
             End If
         End Set
         Get
@@ -200,8 +200,8 @@ Public Class StockCountBatchWorksheet
         Set(value As String)
             If (_inventoryUnit Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _inventoryUnit.Equals(value)) OrElse (value Is Nothing AndAlso _inventoryUnit IsNot Nothing) Then
                 _inventoryUnit = value
-                OnPropertyChanged("InventoryUnit")
                 _items = Nothing
+                OnPropertyChanged("InventoryUnit")
             End If
         End Set
         Get
@@ -216,8 +216,8 @@ Public Class StockCountBatchWorksheet
         Set(value As String)
             If (_itemCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso _itemCode IsNot Nothing) Then
                 _itemCode = value
-                OnPropertyChanged("ItemCode")
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
         Get
@@ -232,8 +232,8 @@ Public Class StockCountBatchWorksheet
         Set(value As String)
             If (_description Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _description.Equals(value)) OrElse (value Is Nothing AndAlso _description IsNot Nothing) Then
                 _description = value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
         Get
@@ -248,8 +248,8 @@ Public Class StockCountBatchWorksheet
         Set(value As String)
             If (_stockTakeUnit1 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _stockTakeUnit1.Equals(value)) OrElse (value Is Nothing AndAlso _stockTakeUnit1 IsNot Nothing) Then
                 _stockTakeUnit1 = value
-                OnPropertyChanged("StockTakeUnit1")
                 _items = Nothing
+                OnPropertyChanged("StockTakeUnit1")
             End If
         End Set
         Get
@@ -264,8 +264,8 @@ Public Class StockCountBatchWorksheet
         Set(value As String)
             If (_stockTakeUnit2 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _stockTakeUnit2.Equals(value)) OrElse (value Is Nothing AndAlso _stockTakeUnit2 IsNot Nothing) Then
                 _stockTakeUnit2 = value
-                OnPropertyChanged("StockTakeUnit2")
                 _items = Nothing
+                OnPropertyChanged("StockTakeUnit2")
             End If
         End Set
         Get
@@ -280,8 +280,8 @@ Public Class StockCountBatchWorksheet
         Set(value As String)
             If (_stockTakeUnit4 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _stockTakeUnit4.Equals(value)) OrElse (value Is Nothing AndAlso _stockTakeUnit4 IsNot Nothing) Then
                 _stockTakeUnit4 = value
-                OnPropertyChanged("StockTakeUnit4")
                 _items = Nothing
+                OnPropertyChanged("StockTakeUnit4")
             End If
         End Set
         Get
@@ -300,8 +300,8 @@ Public Class StockCountBatchWorksheet
         Set(value As Integer)
             If Not _stockOnHand = value Then
                 _stockOnHand = value
-                OnPropertyChanged("StockOnHand")
                 _items = Nothing
+                OnPropertyChanged("StockOnHand")
             End If
         End Set
         Get
@@ -316,8 +316,8 @@ Public Class StockCountBatchWorksheet
         Set(value As Integer)
             If Not _stockOnHand1 = value Then
                 _stockOnHand1 = value
-                OnPropertyChanged("StockOnHand1")
                 _items = Nothing
+                OnPropertyChanged("StockOnHand1")
             End If
         End Set
         Get
@@ -332,8 +332,8 @@ Public Class StockCountBatchWorksheet
         Set(value As Integer)
             If Not _stockOnHand2 = value Then
                 _stockOnHand2 = value
-                OnPropertyChanged("StockOnHand2")
                 _items = Nothing
+                OnPropertyChanged("StockOnHand2")
             End If
         End Set
         Get
@@ -348,8 +348,8 @@ Public Class StockCountBatchWorksheet
         Set(value As Integer)
             If Not _stockOnHand3 = value Then
                 _stockOnHand3 = value
-                OnPropertyChanged("StockOnHand3")
                 _items = Nothing
+                OnPropertyChanged("StockOnHand3")
             End If
         End Set
         Get
@@ -364,8 +364,8 @@ Public Class StockCountBatchWorksheet
         Set(value As Integer)
             If Not _stockOnHand4 = value Then
                 _stockOnHand4 = value
-                OnPropertyChanged("StockOnHand4")
                 _items = Nothing
+                OnPropertyChanged("StockOnHand4")
             End If
         End Set
         Get
@@ -384,8 +384,8 @@ Public Class StockCountBatchWorksheet
         Set(value As String)
             If (_stockTakeUnit1ReadOnly Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _stockTakeUnit1ReadOnly.Equals(value)) OrElse (value Is Nothing AndAlso _stockTakeUnit1ReadOnly IsNot Nothing) Then
                 _stockTakeUnit1ReadOnly = value
-                OnPropertyChanged("StockTakeUnit1ReadOnly")
                 _items = Nothing
+                OnPropertyChanged("StockTakeUnit1ReadOnly")
             End If
         End Set
         Get
@@ -400,8 +400,8 @@ Public Class StockCountBatchWorksheet
         Set(value As String)
             If (_stockTakeUnit2ReadOnly Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _stockTakeUnit2ReadOnly.Equals(value)) OrElse (value Is Nothing AndAlso _stockTakeUnit2ReadOnly IsNot Nothing) Then
                 _stockTakeUnit2ReadOnly = value
-                OnPropertyChanged("StockTakeUnit2ReadOnly")
                 _items = Nothing
+                OnPropertyChanged("StockTakeUnit2ReadOnly")
             End If
         End Set
         Get
@@ -416,8 +416,8 @@ Public Class StockCountBatchWorksheet
         Set(value As String)
             If (_stockTakeUnit4ReadOnly Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _stockTakeUnit4ReadOnly.Equals(value)) OrElse (value Is Nothing AndAlso _stockTakeUnit4ReadOnly IsNot Nothing) Then
                 _stockTakeUnit4ReadOnly = value
-                OnPropertyChanged("StockTakeUnit4ReadOnly")
                 _items = Nothing
+                OnPropertyChanged("StockTakeUnit4ReadOnly")
             End If
         End Set
         Get
@@ -436,8 +436,8 @@ Public Class StockCountBatchWorksheet
         Set(value As Integer)
             If Not _splitCategories = value Then
                 _splitCategories = value
-                OnPropertyChanged("SplitCategories")
                 _items = Nothing
+                OnPropertyChanged("SplitCategories")
             End If
         End Set
         Get
@@ -452,8 +452,8 @@ Public Class StockCountBatchWorksheet
         Set(value As Boolean)
             If Not _showStockTakeUnit1 = value Then
                 _showStockTakeUnit1 = value
-                OnPropertyChanged("ShowStockTakeUnit1")
                 _items = Nothing
+                OnPropertyChanged("ShowStockTakeUnit1")
             End If
         End Set
         Get
@@ -468,8 +468,8 @@ Public Class StockCountBatchWorksheet
         Set(value As Boolean)
             If Not _showStockTakeUnit2 = value Then
                 _showStockTakeUnit2 = value
-                OnPropertyChanged("ShowStockTakeUnit2")
                 _items = Nothing
+                OnPropertyChanged("ShowStockTakeUnit2")
             End If
         End Set
         Get
@@ -484,8 +484,8 @@ Public Class StockCountBatchWorksheet
         Set(value As Boolean)
             If Not _showInventoryUnit = value Then
                 _showInventoryUnit = value
-                OnPropertyChanged("ShowInventoryUnit")
                 _items = Nothing
+                OnPropertyChanged("ShowInventoryUnit")
             End If
         End Set
         Get
@@ -500,8 +500,8 @@ Public Class StockCountBatchWorksheet
         Set(value As Boolean)
             If Not _showStockTakeUnit4 = value Then
                 _showStockTakeUnit4 = value
-                OnPropertyChanged("ShowStockTakeUnit4")
                 _items = Nothing
+                OnPropertyChanged("ShowStockTakeUnit4")
             End If
         End Set
         Get
@@ -516,8 +516,8 @@ Public Class StockCountBatchWorksheet
         Set(value As String)
             If (_vendorNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _vendorNumber.Equals(value)) OrElse (value Is Nothing AndAlso _vendorNumber IsNot Nothing) Then
                 _vendorNumber = value
-                OnPropertyChanged("VendorNumber")
                 _items = Nothing
+                OnPropertyChanged("VendorNumber")
             End If
         End Set
         Get
@@ -532,8 +532,8 @@ Public Class StockCountBatchWorksheet
         Set(value As Boolean)
             If Not _showVendorNumber = value Then
                 _showVendorNumber = value
-                OnPropertyChanged("ShowVendorNumber")
                 _items = Nothing
+                OnPropertyChanged("ShowVendorNumber")
             End If
         End Set
         Get
@@ -556,8 +556,8 @@ Public Class StockCountBatchWorksheet
             ' event.
             If Not _stockCount.Equals(value) Then
                 _stockCount = value
-                OnPropertyChanged("StockCount")
                 _items = Nothing
+                OnPropertyChanged("StockCount")
             End If
         End Set
         Get
@@ -572,8 +572,8 @@ Public Class StockCountBatchWorksheet
         Set(value As Boolean)
             If Not _allowGroupByItemGroup = value Then
                 _allowGroupByItemGroup = value
-                OnPropertyChanged("AllowGroupByItemGroup")
                 _items = Nothing
+                OnPropertyChanged("AllowGroupByItemGroup")
             End If
         End Set
         Get
@@ -588,8 +588,8 @@ Public Class StockCountBatchWorksheet
         Set(value As Boolean)
             If Not _showUseByDate = value Then
                 _showUseByDate = value
-                OnPropertyChanged("ShowUseByDate")
                 _items = Nothing
+                OnPropertyChanged("ShowUseByDate")
             End If
         End Set
         Get
@@ -604,8 +604,8 @@ Public Class StockCountBatchWorksheet
         Set(value As Boolean)
             If Not _disableCountStkUnit1 = value Then
                 _disableCountStkUnit1 = value
-                OnPropertyChanged("DisableCountStkUnit1")
                 _items = Nothing
+                OnPropertyChanged("DisableCountStkUnit1")
             End If
         End Set
         Get
@@ -620,8 +620,8 @@ Public Class StockCountBatchWorksheet
         Set(value As Boolean)
             If Not _disableCountStkUnit2 = value Then
                 _disableCountStkUnit2 = value
-                OnPropertyChanged("DisableCountStkUnit2")
                 _items = Nothing
+                OnPropertyChanged("DisableCountStkUnit2")
             End If
         End Set
         Get
@@ -636,8 +636,8 @@ Public Class StockCountBatchWorksheet
         Set(value As Boolean)
             If Not _disableCountStkInvUnit = value Then
                 _disableCountStkInvUnit = value
-                OnPropertyChanged("DisableCountStkInvUnit")
                 _items = Nothing
+                OnPropertyChanged("DisableCountStkInvUnit")
             End If
         End Set
         Get
@@ -652,8 +652,8 @@ Public Class StockCountBatchWorksheet
         Set(value As Boolean)
             If Not _disableCountStkUnit4 = value Then
                 _disableCountStkUnit4 = value
-                OnPropertyChanged("DisableCountStkUnit4")
                 _items = Nothing
+                OnPropertyChanged("DisableCountStkUnit4")
             End If
         End Set
         Get

@@ -35,10 +35,10 @@ Namespace Inventory.Reporting
                     ' PropertyChanged handlers run before _items is cleared, so a handler that
                     ' reads Items during the event may still get the dictionary built from earlier
                     ' values.
-                    OnPropertyChanged("ItemID")
                     ' Clearing the cache is what keeps Items in step with the fields. A setter
                     ' without this line would leave Items reporting the old value.
                     _items = Nothing
+                    OnPropertyChanged("ItemID")
                 End If
             End Set
         End Property
@@ -57,8 +57,8 @@ Namespace Inventory.Reporting
                    value IsNot Nothing AndAlso Not _withinPeriod.Equals(value) OrElse _
                    value Is Nothing AndAlso _withinPeriod IsNot Nothing Then
                     _withinPeriod = value
-                    OnPropertyChanged("WithinPeriod")
                     _items = Nothing
+                    OnPropertyChanged("WithinPeriod")
                 End If
             End Set
         End Property
@@ -73,8 +73,8 @@ Namespace Inventory.Reporting
                    value IsNot Nothing AndAlso Not _entity.Equals(value) OrElse _
                    value Is Nothing AndAlso _entity IsNot Nothing Then
                     _entity = value
-                    OnPropertyChanged("Entity")
                     _items = Nothing
+                    OnPropertyChanged("Entity")
                 End If
             End Set
         End Property
@@ -89,8 +89,8 @@ Namespace Inventory.Reporting
                    value IsNot Nothing AndAlso Not _stockTakeGroup.Equals(value) OrElse _
                    value Is Nothing AndAlso _stockTakeGroup IsNot Nothing Then
                     _stockTakeGroup = value
-                    OnPropertyChanged("StockTakeGroup")
                     _items = Nothing
+                    OnPropertyChanged("StockTakeGroup")
                 End If
             End Set
         End Property
@@ -105,8 +105,8 @@ Namespace Inventory.Reporting
                    value IsNot Nothing AndAlso Not _itemSubGroup.Equals(value) OrElse _
                    value Is Nothing AndAlso _itemSubGroup IsNot Nothing Then
                     _itemSubGroup = value
-                    OnPropertyChanged("ItemSubGroup")
                     _items = Nothing
+                    OnPropertyChanged("ItemSubGroup")
                 End If
             End Set
         End Property
@@ -121,8 +121,8 @@ Namespace Inventory.Reporting
                    value IsNot Nothing AndAlso Not _itemCode.Equals(value) OrElse _
                    value Is Nothing AndAlso _itemCode IsNot Nothing Then
                     _itemCode = value
-                    OnPropertyChanged("ItemCode")
                     _items = Nothing
+                    OnPropertyChanged("ItemCode")
                 End If
             End Set
         End Property
@@ -137,8 +137,8 @@ Namespace Inventory.Reporting
                    value IsNot Nothing AndAlso Not _itemName.Equals(value) OrElse _
                    value Is Nothing AndAlso _itemName IsNot Nothing Then
                     _itemName = value
-                    OnPropertyChanged("ItemName")
                     _items = Nothing
+                    OnPropertyChanged("ItemName")
                 End If
             End Set
         End Property
@@ -153,8 +153,8 @@ Namespace Inventory.Reporting
                    value IsNot Nothing AndAlso Not _inventoryUnit.Equals(value) OrElse _
                    value Is Nothing AndAlso _inventoryUnit IsNot Nothing Then
                     _inventoryUnit = value
-                    OnPropertyChanged("InventoryUnit")
                     _items = Nothing
+                    OnPropertyChanged("InventoryUnit")
                 End If
             End Set
         End Property
@@ -169,8 +169,8 @@ Namespace Inventory.Reporting
                    value IsNot Nothing AndAlso Not _reportingUnit.Equals(value) OrElse _
                    value Is Nothing AndAlso _reportingUnit IsNot Nothing Then
                     _reportingUnit = value
-                    OnPropertyChanged("ReportingUnit")
                     _items = Nothing
+                    OnPropertyChanged("ReportingUnit")
                 End If
             End Set
         End Property
@@ -187,8 +187,8 @@ Namespace Inventory.Reporting
                    CObj(value) IsNot Nothing AndAlso Not _applyDate.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_applyDate) IsNot Nothing Then
                     _applyDate = value
-                    OnPropertyChanged("ApplyDate")
                     _items = Nothing
+                    OnPropertyChanged("ApplyDate")
                 End If
             End Set
         End Property
@@ -205,8 +205,8 @@ Namespace Inventory.Reporting
                    CObj(value) IsNot Nothing AndAlso Not _stockOnHand1.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_stockOnHand1) IsNot Nothing Then
                     _stockOnHand1 = value
-                    OnPropertyChanged("StockOnHand1")
                     _items = Nothing
+                    OnPropertyChanged("StockOnHand1")
                 End If
             End Set
         End Property
@@ -221,8 +221,8 @@ Namespace Inventory.Reporting
                    value IsNot Nothing AndAlso Not _stockUnit1.Equals(value) OrElse _
                    value Is Nothing AndAlso _stockUnit1 IsNot Nothing Then
                     _stockUnit1 = value
-                    OnPropertyChanged("StockUnit1")
                     _items = Nothing
+                    OnPropertyChanged("StockUnit1")
                 End If
             End Set
         End Property
@@ -237,8 +237,8 @@ Namespace Inventory.Reporting
                    CObj(value) IsNot Nothing AndAlso Not _stockOnHand2.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_stockOnHand2) IsNot Nothing Then
                     _stockOnHand2 = value
-                    OnPropertyChanged("StockOnHand2")
                     _items = Nothing
+                    OnPropertyChanged("StockOnHand2")
                 End If
             End Set
         End Property
@@ -253,8 +253,8 @@ Namespace Inventory.Reporting
                    value IsNot Nothing AndAlso Not _stockUnit2.Equals(value) OrElse _
                    value Is Nothing AndAlso _stockUnit2 IsNot Nothing Then
                     _stockUnit2 = value
-                    OnPropertyChanged("StockUnit2")
                     _items = Nothing
+                    OnPropertyChanged("StockUnit2")
                 End If
             End Set
         End Property
@@ -269,8 +269,8 @@ Namespace Inventory.Reporting
                    CObj(value) IsNot Nothing AndAlso Not _stockOnHand3.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_stockOnHand3) IsNot Nothing Then
                     _stockOnHand3 = value
-                    OnPropertyChanged("StockOnHand3")
                     _items = Nothing
+                    OnPropertyChanged("StockOnHand3")
                 End If
             End Set
         End Property
@@ -285,8 +285,8 @@ Namespace Inventory.Reporting
                    value IsNot Nothing AndAlso Not _stockUnit3.Equals(value) OrElse _
                    value Is Nothing AndAlso _stockUnit3 IsNot Nothing Then
                     _stockUnit3 = value
-                    OnPropertyChanged("StockUnit3")
                     _items = Nothing
+                    OnPropertyChanged("StockUnit3")
                 End If
             End Set
         End Property
@@ -301,8 +301,8 @@ Namespace Inventory.Reporting
                    CObj(value) IsNot Nothing AndAlso Not _stockOnHand4.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_stockOnHand4) IsNot Nothing Then
                     _stockOnHand4 = value
-                    OnPropertyChanged("StockOnHand4")
                     _items = Nothing
+                    OnPropertyChanged("StockOnHand4")
                 End If
             End Set
         End Property
@@ -317,8 +317,8 @@ Namespace Inventory.Reporting
                    value IsNot Nothing AndAlso Not _stockUnit4.Equals(value) OrElse _
                    value Is Nothing AndAlso _stockUnit4 IsNot Nothing Then
                     _stockUnit4 = value
-                    OnPropertyChanged("StockUnit4")
                     _items = Nothing
+                    OnPropertyChanged("StockUnit4")
                 End If
             End Set
         End Property
@@ -333,8 +333,8 @@ Namespace Inventory.Reporting
                    CObj(value) IsNot Nothing AndAlso Not _closingStock.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_closingStock) IsNot Nothing Then
                     _closingStock = value
-                    OnPropertyChanged("ClosingStock")
                     _items = Nothing
+                    OnPropertyChanged("ClosingStock")
                 End If
             End Set
         End Property
@@ -349,8 +349,8 @@ Namespace Inventory.Reporting
                    CObj(value) IsNot Nothing AndAlso Not _closing_Value.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_closing_Value) IsNot Nothing Then
                     _closing_Value = value
-                    OnPropertyChanged("Closing_Value")
                     _items = Nothing
+                    OnPropertyChanged("Closing_Value")
                 End If
             End Set
         End Property
@@ -365,8 +365,8 @@ Namespace Inventory.Reporting
                    CObj(value) IsNot Nothing AndAlso Not _closing_Quantity.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_closing_Quantity) IsNot Nothing Then
                     _closing_Quantity = value
-                    OnPropertyChanged("Closing_Quantity")
                     _items = Nothing
+                    OnPropertyChanged("Closing_Quantity")
                 End If
             End Set
         End Property
@@ -381,8 +381,8 @@ Namespace Inventory.Reporting
                    CObj(value) IsNot Nothing AndAlso Not _modified.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_modified) IsNot Nothing Then
                     _modified = value
-                    OnPropertyChanged("Modified")
                     _items = Nothing
+                    OnPropertyChanged("Modified")
                 End If
             End Set
         End Property
@@ -397,8 +397,8 @@ Namespace Inventory.Reporting
                    CObj(value) IsNot Nothing AndAlso Not _invUnitCost.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_invUnitCost) IsNot Nothing Then
                     _invUnitCost = value
-                    OnPropertyChanged("InvUnitCost")
                     _items = Nothing
+                    OnPropertyChanged("InvUnitCost")
                 End If
             End Set
         End Property
@@ -413,8 +413,8 @@ Namespace Inventory.Reporting
                    value IsNot Nothing AndAlso Not _baseUnits.Equals(value) OrElse _
                    value Is Nothing AndAlso _baseUnits IsNot Nothing Then
                     _baseUnits = value
-                    OnPropertyChanged("BaseUnits")
                     _items = Nothing
+                    OnPropertyChanged("BaseUnits")
                 End If
             End Set
         End Property
@@ -429,8 +429,8 @@ Namespace Inventory.Reporting
                    CObj(value) IsNot Nothing AndAlso Not _units.Equals(value) OrElse _
                    CObj(value) Is Nothing AndAlso CObj(_units) IsNot Nothing Then
                     _units = value
-                    OnPropertyChanged("Units")
                     _items = Nothing
+                    OnPropertyChanged("Units")
                 End If
             End Set
         End Property

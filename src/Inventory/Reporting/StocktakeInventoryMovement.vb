@@ -334,8 +334,8 @@ Public Class StocktakeInventoryMovement
             ' raises nothing.
             If (CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing)) Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -349,8 +349,8 @@ Public Class StocktakeInventoryMovement
             ' counts as a change and raises the event.
             If (_entity Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _entity.Equals(value)) OrElse (value Is Nothing AndAlso _entity IsNot Nothing)) Then
                 _entity = value
-                OnPropertyChanged("Entity")
                 _items = Nothing
+                OnPropertyChanged("Entity")
             End If
         End Set
     End Property
@@ -362,8 +362,8 @@ Public Class StocktakeInventoryMovement
         Set(ByVal value As Long)
             If (CObj(_itemID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _itemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_itemID) IsNot Nothing)) Then
                 _itemID = value
-                OnPropertyChanged("ItemID")
                 _items = Nothing
+                OnPropertyChanged("ItemID")
             End If
         End Set
     End Property
@@ -375,8 +375,8 @@ Public Class StocktakeInventoryMovement
         Set(ByVal value As String)
             If (_itemCode Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso _itemCode IsNot Nothing)) Then
                 _itemCode = value
-                OnPropertyChanged("ItemCode")
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -388,8 +388,8 @@ Public Class StocktakeInventoryMovement
         Set(ByVal value As String)
             If (_inventoryUnit Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _inventoryUnit.Equals(value)) OrElse (value Is Nothing AndAlso _inventoryUnit IsNot Nothing)) Then
                 _inventoryUnit = value
-                OnPropertyChanged("InventoryUnit")
                 _items = Nothing
+                OnPropertyChanged("InventoryUnit")
             End If
         End Set
     End Property
@@ -401,8 +401,8 @@ Public Class StocktakeInventoryMovement
         Set(ByVal value As String)
             If (_reportingUnit Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _reportingUnit.Equals(value)) OrElse (value Is Nothing AndAlso _reportingUnit IsNot Nothing)) Then
                 _reportingUnit = value
-                OnPropertyChanged("ReportingUnit")
                 _items = Nothing
+                OnPropertyChanged("ReportingUnit")
             End If
         End Set
     End Property
@@ -414,8 +414,8 @@ Public Class StocktakeInventoryMovement
         Set(ByVal value As String)
             If (_description Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _description.Equals(value)) OrElse (value Is Nothing AndAlso _description IsNot Nothing)) Then
                 _description = value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -427,8 +427,8 @@ Public Class StocktakeInventoryMovement
         Set(ByVal value As String)
             If (_itemGroup Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _itemGroup.Equals(value)) OrElse (value Is Nothing AndAlso _itemGroup IsNot Nothing)) Then
                 _itemGroup = value
-                OnPropertyChanged("ItemGroup")
                 _items = Nothing
+                OnPropertyChanged("ItemGroup")
             End If
         End Set
     End Property
@@ -440,8 +440,8 @@ Public Class StocktakeInventoryMovement
         Set(ByVal value As Double)
             If (CObj(_openingStock) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _openingStock.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_openingStock) IsNot Nothing)) Then
                 _openingStock = value
-                OnPropertyChanged("OpeningStock")
                 _items = Nothing
+                OnPropertyChanged("OpeningStock")
             End If
         End Set
     End Property
@@ -453,8 +453,8 @@ Public Class StocktakeInventoryMovement
         Set(ByVal value As Double)
             If (CObj(_purchaseExclReturns) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _purchaseExclReturns.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_purchaseExclReturns) IsNot Nothing)) Then
                 _purchaseExclReturns = value
-                OnPropertyChanged("PurchaseExclReturns")
                 _items = Nothing
+                OnPropertyChanged("PurchaseExclReturns")
             End If
         End Set
     End Property
@@ -466,8 +466,8 @@ Public Class StocktakeInventoryMovement
         Set(ByVal value As Double)
             If (CObj(_purchaseReturns) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _purchaseReturns.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_purchaseReturns) IsNot Nothing)) Then
                 _purchaseReturns = value
-                OnPropertyChanged("PurchaseReturns")
                 _items = Nothing
+                OnPropertyChanged("PurchaseReturns")
             End If
         End Set
     End Property
@@ -479,8 +479,8 @@ Public Class StocktakeInventoryMovement
         Set(ByVal value As Double)
             If (CObj(_transferIn) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _transferIn.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transferIn) IsNot Nothing)) Then
                 _transferIn = value
-                OnPropertyChanged("TransferIn")
                 _items = Nothing
+                OnPropertyChanged("TransferIn")
             End If
         End Set
     End Property
@@ -492,8 +492,8 @@ Public Class StocktakeInventoryMovement
         Set(ByVal value As Double)
             If (CObj(_transferOut) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _transferOut.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transferOut) IsNot Nothing)) Then
                 _transferOut = value
-                OnPropertyChanged("TransferOut")
                 _items = Nothing
+                OnPropertyChanged("TransferOut")
             End If
         End Set
     End Property
@@ -505,8 +505,8 @@ Public Class StocktakeInventoryMovement
         Set(ByVal value As Double)
             If (CObj(_closingStock) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _closingStock.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_closingStock) IsNot Nothing)) Then
                 _closingStock = value
-                OnPropertyChanged("ClosingStock")
                 _items = Nothing
+                OnPropertyChanged("ClosingStock")
             End If
         End Set
     End Property
@@ -518,8 +518,8 @@ Public Class StocktakeInventoryMovement
         Set(ByVal value As Double)
             If (CObj(_used) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _used.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_used) IsNot Nothing)) Then
                 _used = value
-                OnPropertyChanged("Used")
                 _items = Nothing
+                OnPropertyChanged("Used")
             End If
         End Set
     End Property
@@ -531,8 +531,8 @@ Public Class StocktakeInventoryMovement
         Set(ByVal value As Decimal)
             If (CObj(_usedValue) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _usedValue.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_usedValue) IsNot Nothing)) Then
                 _usedValue = value
-                OnPropertyChanged("UsedValue")
                 _items = Nothing
+                OnPropertyChanged("UsedValue")
             End If
         End Set
     End Property
@@ -544,8 +544,8 @@ Public Class StocktakeInventoryMovement
         Set(ByVal value As Double)
             If (CObj(_sold) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _sold.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_sold) IsNot Nothing)) Then
                 _sold = value
-                OnPropertyChanged("Sold")
                 _items = Nothing
+                OnPropertyChanged("Sold")
             End If
         End Set
     End Property
@@ -557,8 +557,8 @@ Public Class StocktakeInventoryMovement
         Set(ByVal value As Decimal)
             If (CObj(_soldValue) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _soldValue.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_soldValue) IsNot Nothing)) Then
                 _soldValue = value
-                OnPropertyChanged("SoldValue")
                 _items = Nothing
+                OnPropertyChanged("SoldValue")
             End If
         End Set
     End Property
@@ -570,8 +570,8 @@ Public Class StocktakeInventoryMovement
         Set(ByVal value As Decimal)
             If (CObj(_varValue) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _varValue.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_varValue) IsNot Nothing)) Then
                 _varValue = value
-                OnPropertyChanged("VarValue")
                 _items = Nothing
+                OnPropertyChanged("VarValue")
             End If
         End Set
     End Property
@@ -583,8 +583,8 @@ Public Class StocktakeInventoryMovement
         Set(ByVal value As Decimal)
             If (CObj(_varianceSoldUsed) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _varianceSoldUsed.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_varianceSoldUsed) IsNot Nothing)) Then
                 _varianceSoldUsed = value
-                OnPropertyChanged("VarianceSoldUsed")
                 _items = Nothing
+                OnPropertyChanged("VarianceSoldUsed")
             End If
         End Set
     End Property
@@ -596,8 +596,8 @@ Public Class StocktakeInventoryMovement
         Set(ByVal value As Decimal)
             If (CObj(_unitCost) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _unitCost.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_unitCost) IsNot Nothing)) Then
                 _unitCost = value
-                OnPropertyChanged("UnitCost")
                 _items = Nothing
+                OnPropertyChanged("UnitCost")
             End If
         End Set
     End Property
@@ -609,8 +609,8 @@ Public Class StocktakeInventoryMovement
         Set(ByVal value As Decimal)
             If (CObj(_waste) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _waste.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_waste) IsNot Nothing)) Then
                 _waste = value
-                OnPropertyChanged("Waste")
                 _items = Nothing
+                OnPropertyChanged("Waste")
             End If
         End Set
     End Property
@@ -622,8 +622,8 @@ Public Class StocktakeInventoryMovement
         Set(ByVal value As String)
             If (_cOGS Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _cOGS.Equals(value)) OrElse (value Is Nothing AndAlso _cOGS IsNot Nothing)) Then
                 _cOGS = value
-                OnPropertyChanged("COGS")
                 _items = Nothing
+                OnPropertyChanged("COGS")
             End If
         End Set
     End Property
@@ -635,8 +635,8 @@ Public Class StocktakeInventoryMovement
         Set(ByVal value As Decimal)
             If (CObj(_storeNetSales) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _storeNetSales.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_storeNetSales) IsNot Nothing)) Then
                 _storeNetSales = value
-                OnPropertyChanged("StoreNetSales")
                 _items = Nothing
+                OnPropertyChanged("StoreNetSales")
             End If
         End Set
     End Property
@@ -648,8 +648,8 @@ Public Class StocktakeInventoryMovement
         Set(ByVal value As Integer)
             If (CObj(_sortOrder) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _sortOrder.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_sortOrder) IsNot Nothing)) Then
                 _sortOrder = value
-                OnPropertyChanged("sortOrder")
                 _items = Nothing
+                OnPropertyChanged("sortOrder")
             End If
         End Set
     End Property

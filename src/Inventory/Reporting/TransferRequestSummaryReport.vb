@@ -25,10 +25,10 @@ Public Class TransferRequestSummaryReport
             ' "ABC" is a change. Every text setter below follows this rule.
             If (_transferType Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _transferType.Equals(value)) OrElse (value Is Nothing AndAlso _transferType IsNot Nothing) Then
                 _transferType = value
-                OnPropertyChanged("TransferType")
                 ' Clearing the cache makes the next Items read rebuild from the current fields.
                 ' Any setter that skips this leaves Items reporting the old value.
                 _items = Nothing
+                OnPropertyChanged("TransferType")
             End If
         End Set
     End Property
@@ -45,8 +45,8 @@ Public Class TransferRequestSummaryReport
             ' Decimal and Date setter below.
             If CObj(_transactionTransferID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _transactionTransferID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionTransferID) IsNot Nothing) Then
                 _transactionTransferID = value
-                OnPropertyChanged("TransactionTransferID")
                 _items = Nothing
+                OnPropertyChanged("TransactionTransferID")
             End If
         End Set
     End Property
@@ -60,8 +60,8 @@ Public Class TransferRequestSummaryReport
         Set(ByVal value As String)
             If (_entity Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _entity.Equals(value)) OrElse (value Is Nothing AndAlso _entity IsNot Nothing) Then
                 _entity = value
-                OnPropertyChanged("Entity")
                 _items = Nothing
+                OnPropertyChanged("Entity")
             End If
         End Set
     End Property
@@ -75,8 +75,8 @@ Public Class TransferRequestSummaryReport
         Set(ByVal value As String)
             If (_fromStore Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _fromStore.Equals(value)) OrElse (value Is Nothing AndAlso _fromStore IsNot Nothing) Then
                 _fromStore = value
-                OnPropertyChanged("FromStore")
                 _items = Nothing
+                OnPropertyChanged("FromStore")
             End If
         End Set
     End Property
@@ -90,8 +90,8 @@ Public Class TransferRequestSummaryReport
         Set(ByVal value As String)
             If (_toStore Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _toStore.Equals(value)) OrElse (value Is Nothing AndAlso _toStore IsNot Nothing) Then
                 _toStore = value
-                OnPropertyChanged("ToStore")
                 _items = Nothing
+                OnPropertyChanged("ToStore")
             End If
         End Set
     End Property
@@ -105,8 +105,8 @@ Public Class TransferRequestSummaryReport
         Set(ByVal value As String)
             If (_transferStatus Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _transferStatus.Equals(value)) OrElse (value Is Nothing AndAlso _transferStatus IsNot Nothing) Then
                 _transferStatus = value
-                OnPropertyChanged("TransferStatus")
                 _items = Nothing
+                OnPropertyChanged("TransferStatus")
             End If
         End Set
     End Property
@@ -120,8 +120,8 @@ Public Class TransferRequestSummaryReport
         Set(ByVal value As String)
             If (_itemCode Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso _itemCode IsNot Nothing) Then
                 _itemCode = value
-                OnPropertyChanged("ItemCode")
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -135,8 +135,8 @@ Public Class TransferRequestSummaryReport
         Set(ByVal value As String)
             If (_description Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _description.Equals(value)) OrElse (value Is Nothing AndAlso _description IsNot Nothing) Then
                 _description = value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -152,8 +152,8 @@ Public Class TransferRequestSummaryReport
             ' stored value keeps the old scale and no notification fires.
             If CObj(_transferQty) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _transferQty.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transferQty) IsNot Nothing) Then
                 _transferQty = value
-                OnPropertyChanged("TransferQty")
                 _items = Nothing
+                OnPropertyChanged("TransferQty")
             End If
         End Set
     End Property
@@ -167,8 +167,8 @@ Public Class TransferRequestSummaryReport
         Set(ByVal value As Decimal)
             If CObj(_transferCost) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _transferCost.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transferCost) IsNot Nothing) Then
                 _transferCost = value
-                OnPropertyChanged("TransferCost")
                 _items = Nothing
+                OnPropertyChanged("TransferCost")
             End If
         End Set
     End Property
@@ -182,8 +182,8 @@ Public Class TransferRequestSummaryReport
         Set(ByVal value As String)
             If (_transferUnit3 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _transferUnit3.Equals(value)) OrElse (value Is Nothing AndAlso _transferUnit3 IsNot Nothing) Then
                 _transferUnit3 = value
-                OnPropertyChanged("TransferUnit3")
                 _items = Nothing
+                OnPropertyChanged("TransferUnit3")
             End If
         End Set
     End Property
@@ -199,8 +199,8 @@ Public Class TransferRequestSummaryReport
             ' ticks is not treated as a change.
             If CObj(_transferDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _transferDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transferDate) IsNot Nothing) Then
                 _transferDate = value
-                OnPropertyChanged("TransferDate")
                 _items = Nothing
+                OnPropertyChanged("TransferDate")
             End If
         End Set
     End Property
@@ -217,8 +217,8 @@ Public Class TransferRequestSummaryReport
             ' and compares ticks only, so two values that differ only in Kind count as equal.
             If _receiveDate.HasValue <> value.HasValue OrElse (_receiveDate.HasValue AndAlso value.HasValue AndAlso Not _receiveDate.Value.Equals(value)) Then
                 _receiveDate = value
-                OnPropertyChanged("ReceiveDate")
                 _items = Nothing
+                OnPropertyChanged("ReceiveDate")
             End If
         End Set
     End Property
@@ -232,8 +232,8 @@ Public Class TransferRequestSummaryReport
         Set(ByVal value As String)
             If (_transferedBy Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _transferedBy.Equals(value)) OrElse (value Is Nothing AndAlso _transferedBy IsNot Nothing) Then
                 _transferedBy = value
-                OnPropertyChanged("TransferedBy")
                 _items = Nothing
+                OnPropertyChanged("TransferedBy")
             End If
         End Set
     End Property
@@ -247,8 +247,8 @@ Public Class TransferRequestSummaryReport
         Set(ByVal value As String)
             If (_receivedBy Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _receivedBy.Equals(value)) OrElse (value Is Nothing AndAlso _receivedBy IsNot Nothing) Then
                 _receivedBy = value
-                OnPropertyChanged("ReceivedBy")
                 _items = Nothing
+                OnPropertyChanged("ReceivedBy")
             End If
         End Set
     End Property
@@ -262,8 +262,8 @@ Public Class TransferRequestSummaryReport
         Set(ByVal value As DateTime)
             If CObj(_startDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _startDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_startDate) IsNot Nothing) Then
                 _startDate = value
-                OnPropertyChanged("StartDate")
                 _items = Nothing
+                OnPropertyChanged("StartDate")
             End If
         End Set
     End Property
@@ -276,8 +276,8 @@ Public Class TransferRequestSummaryReport
         Set(ByVal value As DateTime)
             If CObj(_endDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _endDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_endDate) IsNot Nothing) Then
                 _endDate = value
-                OnPropertyChanged("EndDate")
                 _items = Nothing
+                OnPropertyChanged("EndDate")
             End If
         End Set
     End Property
@@ -292,8 +292,8 @@ Public Class TransferRequestSummaryReport
             ' Same rule as ReceiveDate. Clearing to Nothing when already Nothing raises nothing.
             If _returnStoreDateTime.HasValue <> value.HasValue OrElse (_returnStoreDateTime.HasValue AndAlso value.HasValue AndAlso Not _returnStoreDateTime.Value.Equals(value)) Then
                 _returnStoreDateTime = value
-                OnPropertyChanged("ReturnStoreDateTime")
                 _items = Nothing
+                OnPropertyChanged("ReturnStoreDateTime")
             End If
         End Set
     End Property
@@ -307,8 +307,8 @@ Public Class TransferRequestSummaryReport
         Set(ByVal value As DateTime?)
             If _cancelStoreDateTime.HasValue <> value.HasValue OrElse (_cancelStoreDateTime.HasValue AndAlso value.HasValue AndAlso Not _cancelStoreDateTime.Value.Equals(value)) Then
                 _cancelStoreDateTime = value
-                OnPropertyChanged("CancelStoreDateTime")
                 _items = Nothing
+                OnPropertyChanged("CancelStoreDateTime")
             End If
         End Set
     End Property
@@ -322,8 +322,8 @@ Public Class TransferRequestSummaryReport
         Set(ByVal value As String)
             If (_category Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _category.Equals(value)) OrElse (value Is Nothing AndAlso _category IsNot Nothing) Then
                 _category = value
-                OnPropertyChanged("Category")
                 _items = Nothing
+                OnPropertyChanged("Category")
             End If
         End Set
     End Property
@@ -337,8 +337,8 @@ Public Class TransferRequestSummaryReport
         Set(ByVal value As String)
             If (_itemName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _itemName.Equals(value)) OrElse (value Is Nothing AndAlso _itemName IsNot Nothing) Then
                 _itemName = value
-                OnPropertyChanged("ItemName")
                 _items = Nothing
+                OnPropertyChanged("ItemName")
             End If
         End Set
     End Property
@@ -352,8 +352,8 @@ Public Class TransferRequestSummaryReport
         Set(ByVal value As String)
             If (_unit Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _unit.Equals(value)) OrElse (value Is Nothing AndAlso _unit IsNot Nothing) Then
                 _unit = value
-                OnPropertyChanged("Unit")
                 _items = Nothing
+                OnPropertyChanged("Unit")
             End If
         End Set
     End Property
@@ -367,8 +367,8 @@ Public Class TransferRequestSummaryReport
         Set(ByVal value As Decimal)
             If CObj(_transferInQuantity) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _transferInQuantity.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transferInQuantity) IsNot Nothing) Then
                 _transferInQuantity = value
-                OnPropertyChanged("TransferInQuantity")
                 _items = Nothing
+                OnPropertyChanged("TransferInQuantity")
             End If
         End Set
     End Property
@@ -382,8 +382,8 @@ Public Class TransferRequestSummaryReport
         Set(ByVal value As Decimal)
             If CObj(_transferOutQuantity) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _transferOutQuantity.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transferOutQuantity) IsNot Nothing) Then
                 _transferOutQuantity = value
-                OnPropertyChanged("TransferOutQuantity")
                 _items = Nothing
+                OnPropertyChanged("TransferOutQuantity")
             End If
         End Set
     End Property
@@ -397,8 +397,8 @@ Public Class TransferRequestSummaryReport
         Set(ByVal value As String)
             If (_entityName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _entityName.Equals(value)) OrElse (value Is Nothing AndAlso _entityName IsNot Nothing) Then
                 _entityName = value
-                OnPropertyChanged("EntityName")
                 _items = Nothing
+                OnPropertyChanged("EntityName")
             End If
         End Set
     End Property
@@ -412,8 +412,8 @@ Public Class TransferRequestSummaryReport
         Set(ByVal value As String)
             If (_transferUnit2 Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _transferUnit2.Equals(value)) OrElse (value Is Nothing AndAlso _transferUnit2 IsNot Nothing) Then
                 _transferUnit2 = value
-                OnPropertyChanged("TransferUnit2")
                 _items = Nothing
+                OnPropertyChanged("TransferUnit2")
             End If
         End Set
     End Property

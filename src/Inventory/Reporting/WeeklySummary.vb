@@ -287,10 +287,10 @@ Public Overridable Property ManagerFreebies() As Double
              (CObj(Value) Is Nothing AndAlso Not CObj(_managerFreebies) Is Nothing) Then
 
 				_managerFreebies = Value
-				OnPropertyChanged("ManagerFreebies")
 			' Clearing the cache after every real change keeps Items in step with the fields. A
 			' new setter must do the same, or Items keeps returning old values.
-			_items = Nothing
+				_items = Nothing
+			OnPropertyChanged("ManagerFreebies")
          End If
       End Set
    End Property
@@ -305,8 +305,8 @@ Public Overridable Property EmployeeFreebies() As Double
              (CObj(Value) Is Nothing AndAlso Not CObj(_employeeFreebies) Is Nothing) Then
 
 				_employeeFreebies = Value
-				OnPropertyChanged("EmployeeFreebies")
-			_items = Nothing
+				_items = Nothing
+			OnPropertyChanged("EmployeeFreebies")
          End If
       End Set
    End Property
@@ -321,8 +321,8 @@ Public Overridable Property Promo() As Double
              (CObj(Value) Is Nothing AndAlso Not CObj(_promo) Is Nothing) Then
 
 				_promo = Value
-				OnPropertyChanged("Promo")
-			_items = Nothing
+				_items = Nothing
+			OnPropertyChanged("Promo")
          End If
       End Set
    End Property
@@ -337,8 +337,8 @@ Public Overridable Property Waste() As Double
              (CObj(Value) Is Nothing AndAlso Not CObj(_waste) Is Nothing) Then
 
 				_waste = Value
-				OnPropertyChanged("Waste")
-			_items = Nothing
+				_items = Nothing
+			OnPropertyChanged("Waste")
          End If
       End Set
    End Property
@@ -353,8 +353,8 @@ Public Overridable Property Total_Sales() As Double
              (CObj(Value) Is Nothing AndAlso Not CObj(_total_Sales) Is Nothing) Then
 
 				_total_Sales = Value
-				OnPropertyChanged("Total_Sales")
-			_items = Nothing
+				_items = Nothing
+			OnPropertyChanged("Total_Sales")
          End If
       End Set
    End Property
@@ -369,8 +369,8 @@ Public Overridable Property Missing_Delivery_Tickets() As Double
              (CObj(Value) Is Nothing AndAlso Not CObj(_missing_Delivery_Tickets) Is Nothing) Then
 
 				_missing_Delivery_Tickets = Value
-				OnPropertyChanged("Missing_Delivery_Tickets")
-			_items = Nothing
+				_items = Nothing
+			OnPropertyChanged("Missing_Delivery_Tickets")
          End If
       End Set
    End Property
@@ -385,8 +385,8 @@ Public Overridable Property Manager() As Double
              (CObj(Value) Is Nothing AndAlso Not CObj(_manager) Is Nothing) Then
 
 				_manager = Value
-				OnPropertyChanged("Manager")
-			_items = Nothing
+				_items = Nothing
+			OnPropertyChanged("Manager")
          End If
       End Set
    End Property
@@ -401,8 +401,8 @@ Public Overridable Property InShop() As Double
              (CObj(Value) Is Nothing AndAlso Not CObj(_inShop) Is Nothing) Then
 
 				_inShop = Value
-				OnPropertyChanged("InShop")
-			_items = Nothing
+				_items = Nothing
+			OnPropertyChanged("InShop")
          End If
       End Set
    End Property
@@ -417,8 +417,8 @@ Public Overridable Property Driver() As Double
              (CObj(Value) Is Nothing AndAlso Not CObj(_driver) Is Nothing) Then
 
 				_driver = Value
-				OnPropertyChanged("Driver")
-			_items = Nothing
+				_items = Nothing
+			OnPropertyChanged("Driver")
          End If
       End Set
    End Property
@@ -433,8 +433,8 @@ Public Overridable Property Tax1() As Double
              (CObj(Value) Is Nothing AndAlso Not CObj(_tax1) Is Nothing) Then
 
 				_tax1 = Value
-				OnPropertyChanged("Tax1")
-			_items = Nothing
+				_items = Nothing
+			OnPropertyChanged("Tax1")
          End If
       End Set
    End Property
@@ -449,8 +449,8 @@ Public Overridable Property DMR() As Double
              (CObj(Value) Is Nothing AndAlso Not CObj(_dMR) Is Nothing) Then
 
 				_dMR = Value
-				OnPropertyChanged("DMR")
-			_items = Nothing
+				_items = Nothing
+			OnPropertyChanged("DMR")
          End If
       End Set
    End Property
@@ -465,8 +465,8 @@ Public Overridable Property Vacation() As Double
              (CObj(Value) Is Nothing AndAlso Not CObj(_vacation) Is Nothing) Then
 
 				_vacation = Value
-				OnPropertyChanged("Vacation")
-			_items = Nothing
+				_items = Nothing
+			OnPropertyChanged("Vacation")
          End If
       End Set
    End Property
@@ -481,8 +481,8 @@ Public Overridable Property Training_Pay() As Double
              (CObj(Value) Is Nothing AndAlso Not CObj(_training_Pay) Is Nothing) Then
 
 				_training_Pay = Value
-				OnPropertyChanged("Training_Pay")
-			_items = Nothing
+				_items = Nothing
+			OnPropertyChanged("Training_Pay")
          End If
       End Set
    End Property
@@ -497,8 +497,8 @@ Public Overridable Property Tax2() As Double
              (CObj(Value) Is Nothing AndAlso Not CObj(_tax2) Is Nothing) Then
 
 				_tax2 = Value
-				OnPropertyChanged("Tax2")
-			_items = Nothing
+				_items = Nothing
+			OnPropertyChanged("Tax2")
          End If
       End Set
    End Property
@@ -513,8 +513,8 @@ Public Overridable Property VacationTax() As Double
              (CObj(Value) Is Nothing AndAlso Not CObj(_vacationTax) Is Nothing) Then
 
 				_vacationTax = Value
-				OnPropertyChanged("VacationTax")
-			_items = Nothing
+				_items = Nothing
+			OnPropertyChanged("VacationTax")
          End If
       End Set
    End Property
@@ -529,8 +529,8 @@ Public Overridable Property TrainingTax() As Double
              (CObj(Value) Is Nothing AndAlso Not CObj(_trainingTax) Is Nothing) Then
 
 				_trainingTax = Value
-				OnPropertyChanged("TrainingTax")
-			_items = Nothing
+				_items = Nothing
+			OnPropertyChanged("TrainingTax")
          End If
       End Set
    End Property
@@ -545,8 +545,8 @@ Public Overridable Property EntityID() As Int64
              (CObj(Value) Is Nothing AndAlso Not CObj(_entityID) Is Nothing) Then
 
 				_entityID = Value
-				OnPropertyChanged("EntityID")
-			_items = Nothing
+				_items = Nothing
+			OnPropertyChanged("EntityID")
          End If
       End Set
    End Property
@@ -564,8 +564,8 @@ Public Overridable Property Entity() As String
              (Value Is Nothing AndAlso Not _entity Is Nothing) Then
 
 				_entity = Value
-				OnPropertyChanged("Entity")
-			_items = Nothing
+				_items = Nothing
+			OnPropertyChanged("Entity")
          End If
       End Set
    End Property
@@ -580,8 +580,8 @@ Public Overridable Property StartDate() As DateTime
              (CObj(Value) Is Nothing AndAlso Not CObj(_startDate) Is Nothing) Then
 
 				_startDate = Value
-				OnPropertyChanged("StartDate")
-			_items = Nothing
+				_items = Nothing
+			OnPropertyChanged("StartDate")
          End If
       End Set
    End Property
@@ -596,8 +596,8 @@ Public Overridable Property EndDate() As DateTime
              (CObj(Value) Is Nothing AndAlso Not CObj(_endDate) Is Nothing) Then
 
 				_endDate = Value
-				OnPropertyChanged("EndDate")
-			_items = Nothing
+				_items = Nothing
+			OnPropertyChanged("EndDate")
          End If
       End Set
    End Property
@@ -614,8 +614,8 @@ Public Overridable Property StockTakeGroup() As String
              (Value Is Nothing AndAlso Not _stockTakeGroup Is Nothing) Then
 
 				_stockTakeGroup = Value
-				OnPropertyChanged("StockTakeGroup")
-			_items = Nothing
+				_items = Nothing
+			OnPropertyChanged("StockTakeGroup")
          End If
       End Set
    End Property
@@ -630,8 +630,8 @@ Public Overridable Property Opening_Amt() As Double
              (CObj(Value) Is Nothing AndAlso Not CObj(_opening_Amt) Is Nothing) Then
 
 				_opening_Amt = Value
-				OnPropertyChanged("Opening_Amt")
-			_items = Nothing
+				_items = Nothing
+			OnPropertyChanged("Opening_Amt")
          End If
       End Set
    End Property
@@ -646,8 +646,8 @@ Public Overridable Property Purchase_Amt() As Double
              (CObj(Value) Is Nothing AndAlso Not CObj(_purchase_Amt) Is Nothing) Then
 
 				_purchase_Amt = Value
-				OnPropertyChanged("Purchase_Amt")
-			_items = Nothing
+				_items = Nothing
+			OnPropertyChanged("Purchase_Amt")
          End If
       End Set
    End Property
@@ -662,8 +662,8 @@ Public Overridable Property Sales_Amt() As Double
              (CObj(Value) Is Nothing AndAlso Not CObj(_sales_Amt) Is Nothing) Then
 
 				_sales_Amt = Value
-				OnPropertyChanged("Sales_Amt")
-			_items = Nothing
+				_items = Nothing
+			OnPropertyChanged("Sales_Amt")
          End If
       End Set
    End Property
@@ -678,8 +678,8 @@ Public Overridable Property Closing_Amt() As Double
              (CObj(Value) Is Nothing AndAlso Not CObj(_closing_Amt) Is Nothing) Then
 
 				_closing_Amt = Value
-				OnPropertyChanged("Closing_Amt")
-			_items = Nothing
+				_items = Nothing
+			OnPropertyChanged("Closing_Amt")
          End If
       End Set
    End Property
@@ -694,8 +694,8 @@ Public Overridable Property SortOrder() As Int32
              (CObj(Value) Is Nothing AndAlso Not CObj(_sortOrder) Is Nothing) Then
 
 				_sortOrder = Value
-				OnPropertyChanged("SortOrder")
-			_items = Nothing
+				_items = Nothing
+			OnPropertyChanged("SortOrder")
          End If
       End Set
    End Property
@@ -710,8 +710,8 @@ Public Overridable Property TotalDiscounts() As Double
              (CObj(Value) Is Nothing AndAlso Not CObj(_totalDiscounts) Is Nothing) Then
 
 				_totalDiscounts = Value
-				OnPropertyChanged("TotalDiscounts")
-			_items = Nothing
+				_items = Nothing
+			OnPropertyChanged("TotalDiscounts")
          End If
       End Set
    End Property
@@ -726,8 +726,8 @@ Public Overridable Property TotalCashOver() As Double
              (CObj(Value) Is Nothing AndAlso Not CObj(_totalCashOver) Is Nothing) Then
 
 				_totalCashOver = Value
-				OnPropertyChanged("TotalCashOver")
-			_items = Nothing
+				_items = Nothing
+			OnPropertyChanged("TotalCashOver")
          End If
       End Set
    End Property
@@ -742,8 +742,8 @@ Public Overridable Property Royalty_Sales_Amt() As Double
              (CObj(Value) Is Nothing AndAlso Not CObj(_royalty_Sales_Amt) Is Nothing) Then
 
 				_royalty_Sales_Amt = Value
-				OnPropertyChanged("Royalty_Sales_Amt")
-			_items = Nothing
+				_items = Nothing
+			OnPropertyChanged("Royalty_Sales_Amt")
          End If
       End Set
    End Property
@@ -758,8 +758,8 @@ Public Overridable Property TheoreticalUsage() As Double
              (CObj(Value) Is Nothing AndAlso Not CObj(_theoreticalUsage) Is Nothing) Then
 
 				_theoreticalUsage = Value
-				OnPropertyChanged("TheoreticalUsage")
-			_items = Nothing
+				_items = Nothing
+			OnPropertyChanged("TheoreticalUsage")
          End If
       End Set
    End Property
@@ -774,8 +774,8 @@ Public Overridable Property TheoreticalEIAmount() As Double
              (CObj(Value) Is Nothing AndAlso Not CObj(_theoreticalEIAmount) Is Nothing) Then
 
 				_theoreticalEIAmount = Value
-				OnPropertyChanged("TheoreticalEIAmount")
-			_items = Nothing
+				_items = Nothing
+			OnPropertyChanged("TheoreticalEIAmount")
          End If
       End Set
    End Property

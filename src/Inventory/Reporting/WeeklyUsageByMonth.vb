@@ -154,9 +154,9 @@ Namespace Inventory.Reporting
 				' Setting the same value raises no event.
 				If CObj(Me._entityID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not Me._entityID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(Me._entityID) IsNot Nothing) Then
 					Me._entityID = value
-					Me.OnPropertyChanged("EntityID")
 					'Any code to reset calculated properties goes here.
 					Me._items = Nothing
+					Me.OnPropertyChanged("EntityID")
 				End If
 
 			End Set
@@ -170,9 +170,9 @@ Namespace Inventory.Reporting
 				' The Nothing checks come first so that Equals is only called on a non-null field.
 				If Me._entity Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not Me._entity.Equals(value) OrElse value Is Nothing AndAlso Me._entity IsNot Nothing) Then
 					Me._entity = value
-					Me.OnPropertyChanged("Entity")
 					'Any code to reset calculated properties goes here.
 					Me._items = Nothing
+					Me.OnPropertyChanged("Entity")
 				End If
 
 			End Set
@@ -185,9 +185,9 @@ Namespace Inventory.Reporting
 
 				If CObj(Me._periodNo) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not Me._periodNo.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(Me._periodNo) IsNot Nothing) Then
 					Me._periodNo = value
-					Me.OnPropertyChanged("PeriodNo")
 					'Any code to reset calculated properties goes here.
 					Me._items = Nothing
+					Me.OnPropertyChanged("PeriodNo")
 				End If
 
 			End Set
@@ -200,9 +200,9 @@ Namespace Inventory.Reporting
 
 				If CObj(Me._periodEnd) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not Me._periodEnd.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(Me._periodEnd) IsNot Nothing) Then
 					Me._periodEnd = value
-					Me.OnPropertyChanged("PeriodEnd")
 					'Any code to reset calculated properties goes here.
 					Me._items = Nothing
+					Me.OnPropertyChanged("PeriodEnd")
 				End If
 
 			End Set
@@ -215,9 +215,9 @@ Namespace Inventory.Reporting
 
 				If CObj(Me._sales) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not Me._sales.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(Me._sales) IsNot Nothing) Then
 					Me._sales = value
-					Me.OnPropertyChanged("Sales")
 					'Any code to reset calculated properties goes here.
 					Me._items = Nothing
+					Me.OnPropertyChanged("Sales")
 				End If
 
 			End Set
@@ -230,9 +230,9 @@ Namespace Inventory.Reporting
 
 				If Me._itemGroup Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not Me._itemGroup.Equals(value) OrElse value Is Nothing AndAlso Me._itemGroup IsNot Nothing) Then
 					Me._itemGroup = value
-					Me.OnPropertyChanged("ItemGroup")
 					'Any code to reset calculated properties goes here.
 					Me._items = Nothing
+					Me.OnPropertyChanged("ItemGroup")
 				End If
 
 			End Set
@@ -245,9 +245,9 @@ Namespace Inventory.Reporting
 
 				If CObj(Me._groupSortOrder) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not Me._groupSortOrder.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(Me._groupSortOrder) IsNot Nothing) Then
 					Me._groupSortOrder = value
-					Me.OnPropertyChanged("GroupSortOrder")
 					'Any code to reset calculated properties goes here.
 					Me._items = Nothing
+					Me.OnPropertyChanged("GroupSortOrder")
 				End If
 
 			End Set
@@ -260,9 +260,9 @@ Namespace Inventory.Reporting
 
 				If CObj(Me._locationSortOrder) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not Me._locationSortOrder.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(Me._locationSortOrder) IsNot Nothing) Then
 					Me._locationSortOrder = value
-					Me.OnPropertyChanged("LocationSortOrder")
 					'Any code to reset calculated properties goes here.
 					Me._items = Nothing
+					Me.OnPropertyChanged("LocationSortOrder")
 				End If
 
 			End Set
@@ -275,9 +275,9 @@ Namespace Inventory.Reporting
 
 				If CObj(Me._travelPath) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not Me._travelPath.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(Me._travelPath) IsNot Nothing) Then
 					Me._travelPath = value
-					Me.OnPropertyChanged("TravelPath")
 					'Any code to reset calculated properties goes here.
 					Me._items = Nothing
+					Me.OnPropertyChanged("TravelPath")
 				End If
 
 			End Set
@@ -290,9 +290,9 @@ Namespace Inventory.Reporting
 
 				If Me._description Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not Me._description.Equals(value) OrElse value Is Nothing AndAlso Me._description IsNot Nothing) Then
 					Me._description = value
-					Me.OnPropertyChanged("Description")
 					'Any code to reset calculated properties goes here.
 					Me._items = Nothing
+					Me.OnPropertyChanged("Description")
 				End If
 
 			End Set
@@ -305,9 +305,9 @@ Namespace Inventory.Reporting
 
 				If Me._inventoryUnit Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not Me._inventoryUnit.Equals(value) OrElse value Is Nothing AndAlso Me._inventoryUnit IsNot Nothing) Then
 					Me._inventoryUnit = value
-					Me.OnPropertyChanged("InventoryUnit")
 					'Any code to reset calculated properties goes here.
 					Me._items = Nothing
+					Me.OnPropertyChanged("InventoryUnit")
 				End If
 
 			End Set
@@ -320,9 +320,9 @@ Namespace Inventory.Reporting
 
 				If CObj(Me._used) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not Me._used.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(Me._used) IsNot Nothing) Then
 					Me._used = value
-					Me.OnPropertyChanged("Used")
 					'Any code to reset calculated properties goes here.
 					Me._items = Nothing
+					Me.OnPropertyChanged("Used")
 				End If
 
 			End Set

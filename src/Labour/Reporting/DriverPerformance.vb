@@ -76,10 +76,10 @@ Namespace Labour.Reporting
                    (CObj(Value) IsNot Nothing AndAlso Me._entityID.Equals(Value) = False OrElse _
                     CObj(Value) Is Nothing AndAlso CObj(Me._entityID) IsNot Nothing) Then
                     Me._entityID = Value
-                    Me.OnPropertyChanged("EntityID")
                     ' This drops the Items snapshot so the next read of Items rebuilds it with the
                     ' new value. Every setter must do the same, or Items goes stale.
                     Me._items = Nothing
+                    Me.OnPropertyChanged("EntityID")
                 End If
             End Set
         End Property
@@ -96,8 +96,8 @@ Namespace Labour.Reporting
                    (Value IsNot Nothing AndAlso Me._entityName.Equals(Value) = False OrElse _
                     Value Is Nothing AndAlso Me._entityName IsNot Nothing) Then
                     Me._entityName = Value
-                    Me.OnPropertyChanged("EntityName")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("EntityName")
                 End If
             End Set
         End Property
@@ -111,8 +111,8 @@ Namespace Labour.Reporting
                    (Value IsNot Nothing AndAlso Me._firstName.Equals(Value) = False OrElse _
                     Value Is Nothing AndAlso Me._firstName IsNot Nothing) Then
                     Me._firstName = Value
-                    Me.OnPropertyChanged("FirstName")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("FirstName")
                 End If
             End Set
         End Property
@@ -126,8 +126,8 @@ Namespace Labour.Reporting
                    (Value IsNot Nothing AndAlso Me._lastName.Equals(Value) = False OrElse _
                     Value Is Nothing AndAlso Me._lastName IsNot Nothing) Then
                     Me._lastName = Value
-                    Me.OnPropertyChanged("LastName")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("LastName")
                 End If
             End Set
         End Property
@@ -141,8 +141,8 @@ Namespace Labour.Reporting
                    (CObj(Value) IsNot Nothing AndAlso Me._employeeID.Equals(Value) = False OrElse _
                     CObj(Value) Is Nothing AndAlso CObj(Me._employeeID) IsNot Nothing) Then
                     Me._employeeID = Value
-                    Me.OnPropertyChanged("EmployeeID")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("EmployeeID")
                 End If
             End Set
         End Property
@@ -156,8 +156,8 @@ Namespace Labour.Reporting
                    (CObj(Value) IsNot Nothing AndAlso Me._runs.Equals(Value) = False OrElse _
                     CObj(Value) Is Nothing AndAlso CObj(Me._runs) IsNot Nothing) Then
                     Me._runs = Value
-                    Me.OnPropertyChanged("Runs")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("Runs")
                 End If
             End Set
         End Property
@@ -171,8 +171,8 @@ Namespace Labour.Reporting
                    (CObj(Value) IsNot Nothing AndAlso Me._delivered.Equals(Value) = False OrElse _
                     CObj(Value) Is Nothing AndAlso CObj(Me._delivered) IsNot Nothing) Then
                     Me._delivered = Value
-                    Me.OnPropertyChanged("Delivered")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("Delivered")
                 End If
             End Set
         End Property
@@ -186,8 +186,8 @@ Namespace Labour.Reporting
                    (CObj(Value) IsNot Nothing AndAlso Me._late.Equals(Value) = False OrElse _
                     CObj(Value) Is Nothing AndAlso CObj(Me._late) IsNot Nothing) Then
                     Me._late = Value
-                    Me.OnPropertyChanged("Late")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("Late")
                 End If
             End Set
         End Property
@@ -201,8 +201,8 @@ Namespace Labour.Reporting
                    (CObj(Value) IsNot Nothing AndAlso Me._timeOnRoad.Equals(Value) = False OrElse _
                     CObj(Value) Is Nothing AndAlso CObj(Me._timeOnRoad) IsNot Nothing) Then
                     Me._timeOnRoad = Value
-                    Me.OnPropertyChanged("TimeOnRoad")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("TimeOnRoad")
                 End If
             End Set
         End Property
@@ -216,8 +216,8 @@ Namespace Labour.Reporting
                    (CObj(Value) IsNot Nothing AndAlso Me._totalHours.Equals(Value) = False OrElse _
                     CObj(Value) Is Nothing AndAlso CObj(Me._totalHours) IsNot Nothing) Then
                     Me._totalHours = Value
-                    Me.OnPropertyChanged("TotalHours")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("TotalHours")
                 End If
             End Set
         End Property
@@ -231,8 +231,8 @@ Namespace Labour.Reporting
                    (CObj(Value) IsNot Nothing AndAlso Me._sales.Equals(Value) = False OrElse _
                     CObj(Value) Is Nothing AndAlso CObj(Me._sales) IsNot Nothing) Then
                     Me._sales = Value
-                    Me.OnPropertyChanged("Sales")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("Sales")
                 End If
             End Set
         End Property
@@ -246,8 +246,8 @@ Namespace Labour.Reporting
                    (CObj(Value) IsNot Nothing AndAlso Me._cCTips.Equals(Value) = False OrElse _
                     CObj(Value) Is Nothing AndAlso CObj(Me._cCTips) IsNot Nothing) Then
                     Me._cCTips = Value
-                    Me.OnPropertyChanged("CCTips")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("CCTips")
                 End If
             End Set
         End Property
@@ -261,8 +261,8 @@ Namespace Labour.Reporting
                    (CObj(Value) IsNot Nothing AndAlso Me._cashTips.Equals(Value) = False OrElse _
                     CObj(Value) Is Nothing AndAlso CObj(Me._cashTips) IsNot Nothing) Then
                     Me._cashTips = Value
-                    Me.OnPropertyChanged("CashTips")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("CashTips")
                 End If
             End Set
         End Property
@@ -276,8 +276,8 @@ Namespace Labour.Reporting
                    (CObj(Value) IsNot Nothing AndAlso Me._dMR.Equals(Value) = False OrElse _
                     CObj(Value) Is Nothing AndAlso CObj(Me._dMR) IsNot Nothing) Then
                     Me._dMR = Value
-                    Me.OnPropertyChanged("DMR")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("DMR")
                 End If
             End Set
         End Property

@@ -51,8 +51,8 @@ Namespace Reporting.Exports
         Set(ByVal value As Long)
             If CObj(_transactionSalesItemID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _transactionSalesItemID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_transactionSalesItemID) IsNot Nothing) Then
                 _transactionSalesItemID = value
-                OnPropertyChanged("TransactionSalesItemID")
                 _items = Nothing
+                OnPropertyChanged("TransactionSalesItemID")
             End If
         End Set
     End Property
@@ -64,8 +64,8 @@ Namespace Reporting.Exports
         Set(ByVal value As Long)
             If CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -77,8 +77,8 @@ Namespace Reporting.Exports
         Set(ByVal value As Long)
             If CObj(_salesItemID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _salesItemID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_salesItemID) IsNot Nothing) Then
                 _salesItemID = value
-                OnPropertyChanged("SalesItemID")
                 _items = Nothing
+                OnPropertyChanged("SalesItemID")
             End If
         End Set
     End Property
@@ -90,8 +90,8 @@ Namespace Reporting.Exports
         Set(ByVal value As Double)
             If CObj(_quantity) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _quantity.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_quantity) IsNot Nothing) Then
                 _quantity = value
-                OnPropertyChanged("Quantity")
                 _items = Nothing
+                OnPropertyChanged("Quantity")
             End If
         End Set
     End Property
@@ -103,8 +103,8 @@ Namespace Reporting.Exports
         Set(ByVal value As Decimal)
             If CObj(_sales_Incl_GST) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _sales_Incl_GST.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_sales_Incl_GST) IsNot Nothing) Then
                 _sales_Incl_GST = value
-                OnPropertyChanged("Sales_Incl_GST")
                 _items = Nothing
+                OnPropertyChanged("Sales_Incl_GST")
             End If
         End Set
     End Property
@@ -116,8 +116,8 @@ Namespace Reporting.Exports
         Set(ByVal value As Decimal)
             If CObj(_sales_Excl_GST) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _sales_Excl_GST.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_sales_Excl_GST) IsNot Nothing) Then
                 _sales_Excl_GST = value
-                OnPropertyChanged("Sales_Excl_GST")
                 _items = Nothing
+                OnPropertyChanged("Sales_Excl_GST")
             End If
         End Set
     End Property
@@ -129,8 +129,8 @@ Namespace Reporting.Exports
         Set(ByVal value As DateTime)
             If CObj(_transactionTime) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _transactionTime.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_transactionTime) IsNot Nothing) Then
                 _transactionTime = value
-                OnPropertyChanged("TransactionTime")
                 _items = Nothing
+                OnPropertyChanged("TransactionTime")
             End If
         End Set
     End Property
@@ -142,8 +142,8 @@ Namespace Reporting.Exports
         Set(ByVal value As Long)
             If CObj(_systemTransactionID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _systemTransactionID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_systemTransactionID) IsNot Nothing) Then
                 _systemTransactionID = value
-                OnPropertyChanged("SystemTransactionID")
                 _items = Nothing
+                OnPropertyChanged("SystemTransactionID")
             End If
         End Set
     End Property
@@ -155,8 +155,8 @@ Namespace Reporting.Exports
         Set(ByVal value As Long)
             If CObj(_pOSTransactionID) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _pOSTransactionID.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_pOSTransactionID) IsNot Nothing) Then
                 _pOSTransactionID = value
-                OnPropertyChanged("POSTransactionID")
                 _items = Nothing
+                OnPropertyChanged("POSTransactionID")
             End If
         End Set
     End Property
@@ -168,8 +168,8 @@ Namespace Reporting.Exports
         Set(ByVal value As String)
             If _clerkIDName Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _clerkIDName.Equals(value) OrElse value Is Nothing AndAlso _clerkIDName IsNot Nothing) Then
                 _clerkIDName = value
-                OnPropertyChanged("ClerkIDName")
                 _items = Nothing
+                OnPropertyChanged("ClerkIDName")
             End If
         End Set
     End Property
@@ -181,8 +181,8 @@ Namespace Reporting.Exports
         Set(ByVal value As Int32)
             If CObj(_registerNumber) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _registerNumber.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_registerNumber) IsNot Nothing) Then
                 _registerNumber = value
-                OnPropertyChanged("RegisterNumber")
                 _items = Nothing
+                OnPropertyChanged("RegisterNumber")
             End If
         End Set
     End Property
@@ -194,8 +194,8 @@ Namespace Reporting.Exports
         Set(ByVal value As Long?)
             If Not _parentID.HasValue AndAlso value.HasValue OrElse _parentID.HasValue AndAlso Not _parentID.Value.Equals(CObj(value)) Then
                 _parentID = value
-                OnPropertyChanged("ParentID")
                 _items = Nothing
+                OnPropertyChanged("ParentID")
             End If
         End Set
     End Property
@@ -207,8 +207,8 @@ Namespace Reporting.Exports
         Set(ByVal value As Long?)
             If Not _childID.HasValue AndAlso value.HasValue OrElse _childID.HasValue AndAlso Not _childID.Value.Equals(CObj(value)) Then
                 _childID = value
-                OnPropertyChanged("ChildID")
                 _items = Nothing
+                OnPropertyChanged("ChildID")
             End If
         End Set
     End Property
@@ -220,8 +220,8 @@ Namespace Reporting.Exports
         Set(ByVal value As String)
             If _description Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _description.Equals(value) OrElse value Is Nothing AndAlso _description IsNot Nothing) Then
                 _description = value
-                OnPropertyChanged("Description")
                 _items = Nothing
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -233,8 +233,8 @@ Namespace Reporting.Exports
         Set(ByVal value As String)
             If _itemCode Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _itemCode.Equals(value) OrElse value Is Nothing AndAlso _itemCode IsNot Nothing) Then
                 _itemCode = value
-                OnPropertyChanged("ItemCode")
                 _items = Nothing
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -246,8 +246,8 @@ Namespace Reporting.Exports
         Set(ByVal value As Double)
             If CObj(_taxRate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _taxRate.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_taxRate) IsNot Nothing) Then
                 _taxRate = value
-                OnPropertyChanged("TaxRate")
                 _items = Nothing
+                OnPropertyChanged("TaxRate")
             End If
         End Set
     End Property
@@ -259,8 +259,8 @@ Namespace Reporting.Exports
         Set(ByVal value As String)
             If _taxDescription Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _taxDescription.Equals(value) OrElse value Is Nothing AndAlso _taxDescription IsNot Nothing) Then
                 _taxDescription = value
-                OnPropertyChanged("TaxDescription")
                 _items = Nothing
+                OnPropertyChanged("TaxDescription")
             End If
         End Set
     End Property
@@ -272,8 +272,8 @@ Namespace Reporting.Exports
         Set(ByVal value As String)
             If _lineItemStatus Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _lineItemStatus.Equals(value) OrElse value Is Nothing AndAlso _lineItemStatus IsNot Nothing) Then
                 _lineItemStatus = value
-                OnPropertyChanged("LineItemStatus")
                 _items = Nothing
+                OnPropertyChanged("LineItemStatus")
             End If
         End Set
     End Property
@@ -285,8 +285,8 @@ Namespace Reporting.Exports
         Set(ByVal value As String)
             If _lineItemVoidType Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not _lineItemVoidType.Equals(value) OrElse value Is Nothing AndAlso _lineItemVoidType IsNot Nothing) Then
                 _lineItemVoidType = value
-                OnPropertyChanged("LineItemVoidType")
                 _items = Nothing
+                OnPropertyChanged("LineItemVoidType")
             End If
         End Set
     End Property
@@ -298,8 +298,8 @@ Namespace Reporting.Exports
         Set(ByVal value As Long?)
             If Not _modifierParentID.HasValue AndAlso value.HasValue OrElse _modifierParentID.HasValue AndAlso Not _modifierParentID.Value.Equals(CObj(value)) Then
                 _modifierParentID = value
-                OnPropertyChanged("ModifierParentID")
                 _items = Nothing
+                OnPropertyChanged("ModifierParentID")
             End If
         End Set
     End Property
@@ -311,8 +311,8 @@ Namespace Reporting.Exports
         Set(ByVal value As Long?)
             If Not _modifierId.HasValue AndAlso value.HasValue OrElse _modifierId.HasValue AndAlso Not _modifierId.Value.Equals(CObj(value)) Then
                 _modifierId = value
-                OnPropertyChanged("ModifierId")
                 _items = Nothing
+                OnPropertyChanged("ModifierId")
             End If
         End Set
     End Property
@@ -324,8 +324,8 @@ Namespace Reporting.Exports
         Set(ByVal value As Decimal)
             If CObj(_extendedSalesUnitCost) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not _extendedSalesUnitCost.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_extendedSalesUnitCost) IsNot Nothing) Then
                 _extendedSalesUnitCost = value
-                OnPropertyChanged("ExtendedSalesUnitCost")
                 _items = Nothing
+                OnPropertyChanged("ExtendedSalesUnitCost")
             End If
         End Set
     End Property

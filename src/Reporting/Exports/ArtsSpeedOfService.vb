@@ -55,9 +55,9 @@ Public Class ArtsSpeedOfService
         Set(ByVal Value As Int64)
             If Me._transactionServiceTimeID <> Value Then
                 Me._transactionServiceTimeID = Value
-                OnPropertyChanged("TransactionServiceTimeID")
                 ' Drops the cached Items map so the next read picks up the new value.
                 _items = Nothing
+                OnPropertyChanged("TransactionServiceTimeID")
             End If
         End Set
     End Property
@@ -69,8 +69,8 @@ Public Class ArtsSpeedOfService
         Set(ByVal Value As Int64)
             If Me._entityID <> Value Then
                 Me._entityID = Value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -84,8 +84,8 @@ Public Class ArtsSpeedOfService
             ' change. Nothing to Nothing does not, and 5 to 5 does not, since both box as Int64.
             If (Not _driverID.HasValue AndAlso Value.HasValue) OrElse (_driverID.HasValue AndAlso Not _driverID.Value.Equals(CObj(Value))) Then
                 Me._driverID = Value
-                OnPropertyChanged("DriverID")
                 _items = Nothing
+                OnPropertyChanged("DriverID")
             End If
         End Set
     End Property
@@ -99,8 +99,8 @@ Public Class ArtsSpeedOfService
             ' The last handles text cleared to Nothing. Equals is ordinal and case-sensitive.
             If (_driverName Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _driverName.Equals(Value)) OrElse (Value Is Nothing AndAlso _driverName IsNot Nothing) Then
                 Me._driverName = Value
-                OnPropertyChanged("DriverName")
                 _items = Nothing
+                OnPropertyChanged("DriverName")
             End If
         End Set
     End Property
@@ -112,8 +112,8 @@ Public Class ArtsSpeedOfService
         Set(ByVal Value As Date)
             If Me._serviceTime <> Value Then
                 Me._serviceTime = Value
-                OnPropertyChanged("ServiceTime")
                 _items = Nothing
+                OnPropertyChanged("ServiceTime")
             End If
         End Set
     End Property
@@ -125,8 +125,8 @@ Public Class ArtsSpeedOfService
         Set(ByVal Value As String)
             If (_serviceEvent Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _serviceEvent.Equals(Value)) OrElse (Value Is Nothing AndAlso _serviceEvent IsNot Nothing) Then
                 Me._serviceEvent = Value
-                OnPropertyChanged("ServiceEvent")
                 _items = Nothing
+                OnPropertyChanged("ServiceEvent")
             End If
         End Set
     End Property
@@ -138,8 +138,8 @@ Public Class ArtsSpeedOfService
         Set(ByVal Value As Int64)
             If Me._transactionSummaryID <> Value Then
                 Me._transactionSummaryID = Value
-                OnPropertyChanged("TransactionSummaryID")
                 _items = Nothing
+                OnPropertyChanged("TransactionSummaryID")
             End If
         End Set
     End Property
@@ -152,8 +152,8 @@ Public Class ArtsSpeedOfService
             ' Same rule as DriverID: a cleared value is a change, and equal decimals are not.
             If (Not _value.HasValue AndAlso Value.HasValue) OrElse (_value.HasValue AndAlso Not _value.Value.Equals(CObj(Value))) Then
                 Me._value = Value
-                OnPropertyChanged("Value")
                 _items = Nothing
+                OnPropertyChanged("Value")
             End If
         End Set
     End Property
@@ -165,8 +165,8 @@ Public Class ArtsSpeedOfService
         Set(ByVal Value As System.Nullable(Of Integer))
             If (Not _clerkID.HasValue AndAlso Value.HasValue) OrElse (_clerkID.HasValue AndAlso Not _clerkID.Value.Equals(CObj(Value))) Then
                 Me._clerkID = Value
-                OnPropertyChanged("ClerkID")
                 _items = Nothing
+                OnPropertyChanged("ClerkID")
             End If
         End Set
     End Property
@@ -178,8 +178,8 @@ Public Class ArtsSpeedOfService
         Set(ByVal Value As String)
             If (_clerkName Is Nothing AndAlso Value IsNot Nothing) OrElse (Value IsNot Nothing AndAlso Not _clerkName.Equals(Value)) OrElse (Value Is Nothing AndAlso _clerkName IsNot Nothing) Then
                 Me._clerkName = Value
-                OnPropertyChanged("ClerkName")
                 _items = Nothing
+                OnPropertyChanged("ClerkName")
             End If
         End Set
     End Property

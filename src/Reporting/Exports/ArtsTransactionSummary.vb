@@ -70,13 +70,12 @@ Public Class ArtsTransactionSummary
             ' For a value type, CObj always boxes to an object that is not Nothing, so the Nothing
             ' tests here never hold. The condition reduces to Not
             ' _transactionSummaryID.Equals(value), and assigning the current value raises no event
-            ' and keeps the cache. OnPropertyChanged runs before _items is cleared. Anything it
-            ' reaches through Items therefore still sees the dictionary built before this
-            ' assignment.
+            ' and keeps the cache. _items is cleared before OnPropertyChanged runs, so anything it
+            ' reaches through Items sees the new value.
             If (CObj(_transactionSummaryID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _transactionSummaryID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionSummaryID) IsNot Nothing)) Then
                 _transactionSummaryID = value
-                OnPropertyChanged("TransactionSummaryID")
                 _items = Nothing
+                OnPropertyChanged("TransactionSummaryID")
             End If
         End Set
     End Property
@@ -88,8 +87,8 @@ Public Class ArtsTransactionSummary
         Set(ByVal value As Long)
             If (CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing)) Then
                 _entityID = value
-                OnPropertyChanged("EntityID")
                 _items = Nothing
+                OnPropertyChanged("EntityID")
             End If
         End Set
     End Property
@@ -101,8 +100,8 @@ Public Class ArtsTransactionSummary
         Set(ByVal value As Long)
             If (CObj(_entityTypeID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _entityTypeID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityTypeID) IsNot Nothing)) Then
                 _entityTypeID = value
-                OnPropertyChanged("EntityTypeID")
                 _items = Nothing
+                OnPropertyChanged("EntityTypeID")
             End If
         End Set
     End Property
@@ -114,8 +113,8 @@ Public Class ArtsTransactionSummary
         Set(ByVal value As Long)
             If (CObj(_ownerEntityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _ownerEntityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_ownerEntityID) IsNot Nothing)) Then
                 _ownerEntityID = value
-                OnPropertyChanged("OwnerEntityID")
                 _items = Nothing
+                OnPropertyChanged("OwnerEntityID")
             End If
         End Set
     End Property
@@ -130,8 +129,8 @@ Public Class ArtsTransactionSummary
             ' digit.
             If (CObj(_sales_Incl_GST_INCL) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _sales_Incl_GST_INCL.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_sales_Incl_GST_INCL) IsNot Nothing)) Then
                 _sales_Incl_GST_INCL = value
-                OnPropertyChanged("Sales_Incl_GST_INCL")
                 _items = Nothing
+                OnPropertyChanged("Sales_Incl_GST_INCL")
             End If
         End Set
     End Property
@@ -143,8 +142,8 @@ Public Class ArtsTransactionSummary
         Set(ByVal value As Decimal)
             If (CObj(_sales_Excl_GST_INCL) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _sales_Excl_GST_INCL.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_sales_Excl_GST_INCL) IsNot Nothing)) Then
                 _sales_Excl_GST_INCL = value
-                OnPropertyChanged("Sales_Excl_GST_INCL")
                 _items = Nothing
+                OnPropertyChanged("Sales_Excl_GST_INCL")
             End If
         End Set
     End Property
@@ -156,8 +155,8 @@ Public Class ArtsTransactionSummary
         Set(ByVal value As Decimal)
             If (CObj(_gSTAmount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _gSTAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_gSTAmount) IsNot Nothing)) Then
                 _gSTAmount = value
-                OnPropertyChanged("GSTAmount")
                 _items = Nothing
+                OnPropertyChanged("GSTAmount")
             End If
         End Set
     End Property
@@ -171,8 +170,8 @@ Public Class ArtsTransactionSummary
             ' of the same ticks raises no event and leaves the old Kind in the field.
             If (CObj(_transactionDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _transactionDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionDate) IsNot Nothing)) Then
                 _transactionDate = value
-                OnPropertyChanged("TransactionDate")
                 _items = Nothing
+                OnPropertyChanged("TransactionDate")
             End If
         End Set
     End Property
@@ -184,8 +183,8 @@ Public Class ArtsTransactionSummary
         Set(ByVal value As Decimal)
             If (CObj(_discount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _discount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_discount) IsNot Nothing)) Then
                 _discount = value
-                OnPropertyChanged("Discount")
                 _items = Nothing
+                OnPropertyChanged("Discount")
             End If
         End Set
     End Property
@@ -197,8 +196,8 @@ Public Class ArtsTransactionSummary
         Set(ByVal value As Long)
             If (CObj(_pOSTransactionID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _pOSTransactionID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_pOSTransactionID) IsNot Nothing)) Then
                 _pOSTransactionID = value
-                OnPropertyChanged("POSTransactionID")
                 _items = Nothing
+                OnPropertyChanged("POSTransactionID")
             End If
         End Set
     End Property
@@ -215,8 +214,8 @@ Public Class ArtsTransactionSummary
             ' raises one each time.
             If (_clerkIDName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _clerkIDName.Equals(value)) OrElse (value Is Nothing AndAlso _clerkIDName IsNot Nothing)) Then
                 _clerkIDName = value
-                OnPropertyChanged("ClerkIDName")
                 _items = Nothing
+                OnPropertyChanged("ClerkIDName")
             End If
         End Set
     End Property
@@ -228,8 +227,8 @@ Public Class ArtsTransactionSummary
         Set(ByVal value As Int32)
             If (CObj(_registerNumber) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _registerNumber.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_registerNumber) IsNot Nothing)) Then
                 _registerNumber = value
-                OnPropertyChanged("RegisterNumber")
                 _items = Nothing
+                OnPropertyChanged("RegisterNumber")
             End If
         End Set
     End Property
@@ -241,8 +240,8 @@ Public Class ArtsTransactionSummary
         Set(ByVal value As Date)
             If (CObj(_dateAdded) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _dateAdded.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_dateAdded) IsNot Nothing)) Then
                 _dateAdded = value
-                OnPropertyChanged("DateAdded")
                 _items = Nothing
+                OnPropertyChanged("DateAdded")
             End If
         End Set
     End Property
@@ -254,8 +253,8 @@ Public Class ArtsTransactionSummary
         Set(ByVal value As Long)
             If (CObj(_pollPOSID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _pollPOSID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_pollPOSID) IsNot Nothing)) Then
                 _pollPOSID = value
-                OnPropertyChanged("PollPOSID")
                 _items = Nothing
+                OnPropertyChanged("PollPOSID")
             End If
         End Set
     End Property
@@ -267,8 +266,8 @@ Public Class ArtsTransactionSummary
         Set(ByVal value As Decimal)
             If (CObj(_sales_Incl_GST_EXCL) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _sales_Incl_GST_EXCL.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_sales_Incl_GST_EXCL) IsNot Nothing)) Then
                 _sales_Incl_GST_EXCL = value
-                OnPropertyChanged("Sales_Incl_GST_EXCL")
                 _items = Nothing
+                OnPropertyChanged("Sales_Incl_GST_EXCL")
             End If
         End Set
     End Property
@@ -280,8 +279,8 @@ Public Class ArtsTransactionSummary
         Set(ByVal value As Decimal)
             If (CObj(_sales_Excl_GST_EXCL) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _sales_Excl_GST_EXCL.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_sales_Excl_GST_EXCL) IsNot Nothing)) Then
                 _sales_Excl_GST_EXCL = value
-                OnPropertyChanged("Sales_Excl_GST_EXCL")
                 _items = Nothing
+                OnPropertyChanged("Sales_Excl_GST_EXCL")
             End If
         End Set
     End Property
@@ -293,8 +292,8 @@ Public Class ArtsTransactionSummary
         Set(ByVal value As String)
             If (_otherInfo1 Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _otherInfo1.Equals(value)) OrElse (value Is Nothing AndAlso _otherInfo1 IsNot Nothing)) Then
                 _otherInfo1 = value
-                OnPropertyChanged("OtherInfo1")
                 _items = Nothing
+                OnPropertyChanged("OtherInfo1")
             End If
         End Set
     End Property
@@ -306,8 +305,8 @@ Public Class ArtsTransactionSummary
         Set(ByVal value As String)
             If (_otherInfo2 Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _otherInfo2.Equals(value)) OrElse (value Is Nothing AndAlso _otherInfo2 IsNot Nothing)) Then
                 _otherInfo2 = value
-                OnPropertyChanged("OtherInfo2")
                 _items = Nothing
+                OnPropertyChanged("OtherInfo2")
             End If
         End Set
     End Property
@@ -319,8 +318,8 @@ Public Class ArtsTransactionSummary
         Set(ByVal value As String)
             If (_otherInfo3 Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _otherInfo3.Equals(value)) OrElse (value Is Nothing AndAlso _otherInfo3 IsNot Nothing)) Then
                 _otherInfo3 = value
-                OnPropertyChanged("OtherInfo3")
                 _items = Nothing
+                OnPropertyChanged("OtherInfo3")
             End If
         End Set
     End Property
@@ -332,8 +331,8 @@ Public Class ArtsTransactionSummary
         Set(ByVal value As Int32)
             If (CObj(_inOutDel) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _inOutDel.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_inOutDel) IsNot Nothing)) Then
                 _inOutDel = value
-                OnPropertyChanged("InOutDel")
                 _items = Nothing
+                OnPropertyChanged("InOutDel")
             End If
         End Set
     End Property
@@ -345,8 +344,8 @@ Public Class ArtsTransactionSummary
         Set(ByVal value As Int16)
             If (CObj(_transactionCount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _transactionCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionCount) IsNot Nothing)) Then
                 _transactionCount = value
-                OnPropertyChanged("TransactionCount")
                 _items = Nothing
+                OnPropertyChanged("TransactionCount")
             End If
         End Set
     End Property
@@ -362,8 +361,8 @@ Public Class ArtsTransactionSummary
             ' counts as a change.
             If (Not _businessDay.HasValue AndAlso value.HasValue) OrElse (_businessDay.HasValue AndAlso Not _businessDay.Value.Equals(CObj(value))) Then
                 _businessDay = value
-                OnPropertyChanged("BusinessDay")
                 _items = Nothing
+                OnPropertyChanged("BusinessDay")
             End If
         End Set
     End Property
@@ -375,8 +374,8 @@ Public Class ArtsTransactionSummary
         Set(ByVal value As Nullable(Of Int32))
             If (Not _clerkID.HasValue AndAlso value.HasValue) OrElse (_clerkID.HasValue AndAlso Not _clerkID.Value.Equals(CObj(value))) Then
                 _clerkID = value
-                OnPropertyChanged("ClerkID")
                 _items = Nothing
+                OnPropertyChanged("ClerkID")
             End If
         End Set
     End Property
@@ -388,8 +387,8 @@ Public Class ArtsTransactionSummary
         Set(ByVal value As Nullable(Of Int16))
             If (Not _transactionVersion.HasValue AndAlso value.HasValue) OrElse (_transactionVersion.HasValue AndAlso Not _transactionVersion.Value.Equals(CObj(value))) Then
                 _transactionVersion = value
-                OnPropertyChanged("TransactionVersion")
                 _items = Nothing
+                OnPropertyChanged("TransactionVersion")
             End If
         End Set
     End Property
@@ -401,8 +400,8 @@ Public Class ArtsTransactionSummary
         Set(ByVal value As Int32)
             If (CObj(_transactions) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _transactions.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactions) IsNot Nothing)) Then
                 _transactions = value
-                OnPropertyChanged("Transactions")
                 _items = Nothing
+                OnPropertyChanged("Transactions")
             End If
         End Set
     End Property
@@ -414,8 +413,8 @@ Public Class ArtsTransactionSummary
         Set(ByVal value As String)
             If (_refundCode Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _refundCode.Equals(value)) OrElse (value Is Nothing AndAlso _refundCode IsNot Nothing)) Then
                 _refundCode = value
-                OnPropertyChanged("RefundCode")
                 _items = Nothing
+                OnPropertyChanged("RefundCode")
             End If
         End Set
     End Property
@@ -427,8 +426,8 @@ Public Class ArtsTransactionSummary
         Set(ByVal value As Nullable(Of Long))
             If (Not _transactionRefundID.HasValue AndAlso value.HasValue) OrElse (_transactionRefundID.HasValue AndAlso Not _transactionRefundID.Value.Equals(CObj(value))) Then
                 _transactionRefundID = value
-                OnPropertyChanged("TransactionRefundID")
                 _items = Nothing
+                OnPropertyChanged("TransactionRefundID")
             End If
         End Set
     End Property
@@ -440,8 +439,8 @@ Public Class ArtsTransactionSummary
         Set(ByVal value As String)
             If (_controlTransaction Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _controlTransaction.Equals(value)) OrElse (value Is Nothing AndAlso _controlTransaction IsNot Nothing)) Then
                 _controlTransaction = value
-                OnPropertyChanged("ControlTransaction")
                 _items = Nothing
+                OnPropertyChanged("ControlTransaction")
             End If
         End Set
     End Property
@@ -453,8 +452,8 @@ Public Class ArtsTransactionSummary
         Set(ByVal value As Nullable(Of Long))
             If (Not _parentPOSTransactionId.HasValue AndAlso value.HasValue) OrElse (_parentPOSTransactionId.HasValue AndAlso Not _parentPOSTransactionId.Value.Equals(CObj(value))) Then
                 _parentPOSTransactionId = value
-                OnPropertyChanged("ParentPOSTransactionId")
                 _items = Nothing
+                OnPropertyChanged("ParentPOSTransactionId")
             End If
         End Set
     End Property
@@ -466,8 +465,8 @@ Public Class ArtsTransactionSummary
         Set(ByVal value As Nullable(Of Int32))
             If (Not _authoriserID.HasValue AndAlso value.HasValue) OrElse (_authoriserID.HasValue AndAlso Not _authoriserID.Value.Equals(CObj(value))) Then
                 _authoriserID = value
-                OnPropertyChanged("AuthoriserID")
                 _items = Nothing
+                OnPropertyChanged("AuthoriserID")
             End If
         End Set
     End Property
@@ -479,8 +478,8 @@ Public Class ArtsTransactionSummary
         Set(ByVal value As String)
             If (_authoriserName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _authoriserName.Equals(value)) OrElse (value Is Nothing AndAlso _authoriserName IsNot Nothing)) Then
                 _authoriserName = value
-                OnPropertyChanged("AuthoriserName")
                 _items = Nothing
+                OnPropertyChanged("AuthoriserName")
             End If
         End Set
     End Property
@@ -494,8 +493,8 @@ Public Class ArtsTransactionSummary
             ' event.
             If (Not _nonSales.HasValue AndAlso value.HasValue) OrElse (_nonSales.HasValue AndAlso Not _nonSales.Value.Equals(CObj(value))) Then
                 _nonSales = value
-                OnPropertyChanged("NonSales")
                 _items = Nothing
+                OnPropertyChanged("NonSales")
             End If
         End Set
     End Property

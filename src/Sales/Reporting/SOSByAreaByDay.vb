@@ -143,8 +143,8 @@ Namespace Sales.Reporting
 				' and PropertyChanged is raised.
 				If (CObj(_serviceEvents) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _serviceEvents.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_serviceEvents) Is Nothing) Then 'only set if the value has changed
 					_serviceEvents = value
-					OnPropertyChanged("ServiceEvents")
 					_items = Nothing
+					OnPropertyChanged("ServiceEvents")
 				End If 
 			End Set
 		End Property
@@ -160,8 +160,8 @@ Namespace Sales.Reporting
 			Set(ByVal value As Long)
 				If (CObj(_serviceTime) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _serviceTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_serviceTime) Is Nothing) Then 'only set if the value has changed
 					_serviceTime = value
-					OnPropertyChanged("ServiceTime")
 					_items = Nothing
+					OnPropertyChanged("ServiceTime")
 				End If 
 			End Set
 		End Property
@@ -177,8 +177,8 @@ Namespace Sales.Reporting
 			Set(ByVal value As Integer)
 				If (CObj(_registerID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _registerID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_registerID) Is Nothing) Then 'only set if the value has changed
 					_registerID = value
-					OnPropertyChanged("RegisterID")
 					_items = Nothing
+					OnPropertyChanged("RegisterID")
 				End If 
 			End Set
 		End Property
@@ -196,9 +196,9 @@ Namespace Sales.Reporting
 				' called on a Nothing _entity.
 				If (_entity Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _entity.Equals(value)) OrElse (value Is Nothing AndAlso Not _entity Is Nothing) Then 'only set if the value has changed
 					_entity = value
-					OnPropertyChanged("Entity")
 					' Clearing the cache makes Items rebuild with the new value.
 					_items = Nothing
+					OnPropertyChanged("Entity")
 				End If 
 			End Set
 		End Property
@@ -214,8 +214,8 @@ Namespace Sales.Reporting
 			Set(ByVal value As Date)
 				If (CObj(_tradingDate) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _tradingDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_tradingDate) Is Nothing) Then 'only set if the value has changed
 					_tradingDate = value
-					OnPropertyChanged("TradingDate")
 					_items = Nothing
+					OnPropertyChanged("TradingDate")
 				End If 
 			End Set
 		End Property
@@ -231,8 +231,8 @@ Namespace Sales.Reporting
 			Set(ByVal value As String)
 				If (_tradingDayOfWeek Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _tradingDayOfWeek.Equals(value)) OrElse (value Is Nothing AndAlso Not _tradingDayOfWeek Is Nothing) Then 'only set if the value has changed
 					_tradingDayOfWeek = value
-					OnPropertyChanged("TradingDayOfWeek")
 					_items = Nothing
+					OnPropertyChanged("TradingDayOfWeek")
 				End If 
 			End Set
 		End Property

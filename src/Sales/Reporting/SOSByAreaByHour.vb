@@ -61,9 +61,9 @@ Public Class SOSByAreaByHour
             ' count twice notifies once.
             If Not _serviceEvents.Equals(value) Then
                 _serviceEvents = value
-                OnPropertyChanged("ServiceEvents")
                 ' Without this the next read of Items would still return the old value.
                 _items = Nothing
+                OnPropertyChanged("ServiceEvents")
             End If
         End Set
     End Property
@@ -78,8 +78,8 @@ Public Class SOSByAreaByHour
         Set(ByVal value As Long)
             If Not _serviceTime.Equals(value) Then
                 _serviceTime = value
-                OnPropertyChanged("ServiceTime")
                 _items = Nothing
+                OnPropertyChanged("ServiceTime")
             End If
         End Set
     End Property
@@ -97,8 +97,8 @@ Public Class SOSByAreaByHour
             ' case-sensitive, so "Bar" to "bar" counts as a change.
             If (_entity Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _entity.Equals(value)) OrElse (value Is Nothing AndAlso _entity IsNot Nothing) Then
                 _entity = value
-                OnPropertyChanged("Entity")
                 _items = Nothing
+                OnPropertyChanged("Entity")
             End If
         End Set
     End Property
@@ -115,8 +115,8 @@ Public Class SOSByAreaByHour
             ' no change.
             If Not _tradingDate.Equals(value) Then
                 _tradingDate = value
-                OnPropertyChanged("TradingDate")
                 _items = Nothing
+                OnPropertyChanged("TradingDate")
             End If
         End Set
     End Property
@@ -132,8 +132,8 @@ Public Class SOSByAreaByHour
             ' Same null-aware, case-sensitive comparison as Entity.
             If (_daySegment Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _daySegment.Equals(value)) OrElse (value Is Nothing AndAlso _daySegment IsNot Nothing) Then
                 _daySegment = value
-                OnPropertyChanged("DaySegment")
                 _items = Nothing
+                OnPropertyChanged("DaySegment")
             End If
         End Set
     End Property
@@ -148,8 +148,8 @@ Public Class SOSByAreaByHour
         Set(ByVal value As String)
             If (_hourPart Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _hourPart.Equals(value)) OrElse (value Is Nothing AndAlso _hourPart IsNot Nothing) Then
                 _hourPart = value
-                OnPropertyChanged("HourPart")
                 _items = Nothing
+                OnPropertyChanged("HourPart")
             End If
         End Set
     End Property

@@ -56,9 +56,9 @@ Public Class SOSByAreaByTimeAndRegister
             ' Equal values are ignored, so no notification fires and the cache survives.
             If Not _serviceEvents.Equals(value) Then
                 _serviceEvents = value
-                OnPropertyChanged("ServiceEvents")
                 ' Dropping the cache forces Items to pick up the new value.
                 _items = Nothing
+                OnPropertyChanged("ServiceEvents")
             End If
         End Set
     End Property
@@ -73,8 +73,8 @@ Public Class SOSByAreaByTimeAndRegister
         Set(ByVal value As Long)
             If Not _serviceTime.Equals(value) Then
                 _serviceTime = value
-                OnPropertyChanged("ServiceTime")
                 _items = Nothing
+                OnPropertyChanged("ServiceTime")
             End If
         End Set
     End Property
@@ -90,8 +90,8 @@ Public Class SOSByAreaByTimeAndRegister
             ' A register change clears the cache like every other property.
             If Not _registerID.Equals(value) Then
                 _registerID = value
-                OnPropertyChanged("RegisterID")
                 _items = Nothing
+                OnPropertyChanged("RegisterID")
             End If
         End Set
     End Property
@@ -108,8 +108,8 @@ Public Class SOSByAreaByTimeAndRegister
             ' case-sensitive.
             If (_entity Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _entity.Equals(value)) OrElse (value Is Nothing AndAlso _entity IsNot Nothing) Then
                 _entity = value
-                OnPropertyChanged("Entity")
                 _items = Nothing
+                OnPropertyChanged("Entity")
             End If
         End Set
     End Property
@@ -125,8 +125,8 @@ Public Class SOSByAreaByTimeAndRegister
             ' DateTime equality ignores Kind and compares ticks only.
             If Not _tradingDate.Equals(value) Then
                 _tradingDate = value
-                OnPropertyChanged("TradingDate")
                 _items = Nothing
+                OnPropertyChanged("TradingDate")
             End If
         End Set
     End Property

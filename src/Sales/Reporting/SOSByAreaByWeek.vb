@@ -56,9 +56,9 @@ Public Class SOSByAreaByWeek
             ' An unchanged value neither notifies nor clears the cache.
             If Not _serviceEvents.Equals(value) Then
                 _serviceEvents = value
-                OnPropertyChanged("ServiceEvents")
                 ' Clearing the cache is what lets Items show the new count.
                 _items = Nothing
+                OnPropertyChanged("ServiceEvents")
             End If
         End Set
     End Property
@@ -73,8 +73,8 @@ Public Class SOSByAreaByWeek
         Set(ByVal value As Long)
             If Not _serviceTime.Equals(value) Then
                 _serviceTime = value
-                OnPropertyChanged("ServiceTime")
                 _items = Nothing
+                OnPropertyChanged("ServiceTime")
             End If
         End Set
     End Property
@@ -90,8 +90,8 @@ Public Class SOSByAreaByWeek
             ' Same change test and cache clearing as the other properties.
             If Not _registerID.Equals(value) Then
                 _registerID = value
-                OnPropertyChanged("RegisterID")
                 _items = Nothing
+                OnPropertyChanged("RegisterID")
             End If
         End Set
     End Property
@@ -108,8 +108,8 @@ Public Class SOSByAreaByWeek
             ' case-sensitive.
             If (_entity Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _entity.Equals(value)) OrElse (value Is Nothing AndAlso _entity IsNot Nothing) Then
                 _entity = value
-                OnPropertyChanged("Entity")
                 _items = Nothing
+                OnPropertyChanged("Entity")
             End If
         End Set
     End Property
@@ -126,8 +126,8 @@ Public Class SOSByAreaByWeek
             ' change.
             If (_fiscalWeekOfYear Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _fiscalWeekOfYear.Equals(value)) OrElse (value Is Nothing AndAlso _fiscalWeekOfYear IsNot Nothing) Then
                 _fiscalWeekOfYear = value
-                OnPropertyChanged("FiscalWeekOfYear")
                 _items = Nothing
+                OnPropertyChanged("FiscalWeekOfYear")
             End If
         End Set
     End Property

@@ -56,10 +56,10 @@ Namespace Sales.Reporting
         ' decides. PropertyChanged fires only when the value actually differs.
         If (CObj(_serviceEvents) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _serviceEvents.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_serviceEvents) IsNot Nothing)) Then
           _serviceEvents = value
-          OnPropertyChanged("ServiceEvents")
-          ' The snapshot is dropped after the change is raised, so Items rebuilds from the current
+          ' The snapshot is dropped before the change is raised, so Items rebuilds from the current
           ' fields.
           _items = Nothing
+          OnPropertyChanged("ServiceEvents")
         End If
       End Set
     End Property
@@ -71,8 +71,8 @@ Namespace Sales.Reporting
       Set(ByVal value As Int64)
         If (CObj(_serviceTime) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _serviceTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_serviceTime) IsNot Nothing)) Then
           _serviceTime = value
-          OnPropertyChanged("ServiceTime")
           _items = Nothing
+          OnPropertyChanged("ServiceTime")
         End If
       End Set
     End Property
@@ -87,8 +87,8 @@ Namespace Sales.Reporting
         ' to "a" counts as a change.
         If (_entity Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _entity.Equals(value)) OrElse (value Is Nothing AndAlso _entity IsNot Nothing)) Then
           _entity = value
-          OnPropertyChanged("Entity")
           _items = Nothing
+          OnPropertyChanged("Entity")
         End If
       End Set
     End Property
@@ -100,8 +100,8 @@ Namespace Sales.Reporting
       Set(ByVal value As Int32)
         If (CObj(_registerID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _registerID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_registerID) IsNot Nothing)) Then
           _registerID = value
-          OnPropertyChanged("RegisterID")
           _items = Nothing
+          OnPropertyChanged("RegisterID")
         End If
       End Set
     End Property
@@ -113,8 +113,8 @@ Namespace Sales.Reporting
       Set(ByVal value As String)
         If (_cashierName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _cashierName.Equals(value)) OrElse (value Is Nothing AndAlso _cashierName IsNot Nothing)) Then
           _cashierName = value
-          OnPropertyChanged("CashierName")
           _items = Nothing
+          OnPropertyChanged("CashierName")
         End If
       End Set
     End Property
@@ -126,8 +126,8 @@ Namespace Sales.Reporting
       Set(ByVal value As DateTime)
         If (CObj(_tradingDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _tradingDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_tradingDate) IsNot Nothing)) Then
           _tradingDate = value
-          OnPropertyChanged("TradingDate")
           _items = Nothing
+          OnPropertyChanged("TradingDate")
         End If
       End Set
     End Property
@@ -139,8 +139,8 @@ Namespace Sales.Reporting
       Set(ByVal value As String)
         If (_daySegment Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _daySegment.Equals(value)) OrElse (value Is Nothing AndAlso _daySegment IsNot Nothing)) Then
           _daySegment = value
-          OnPropertyChanged("DaySegment")
           _items = Nothing
+          OnPropertyChanged("DaySegment")
         End If
       End Set
     End Property
@@ -152,8 +152,8 @@ Namespace Sales.Reporting
       Set(ByVal value As String)
         If (_tradingDayOfWeek Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _tradingDayOfWeek.Equals(value)) OrElse (value Is Nothing AndAlso _tradingDayOfWeek IsNot Nothing)) Then
           _tradingDayOfWeek = value
-          OnPropertyChanged("TradingDayOfWeek")
           _items = Nothing
+          OnPropertyChanged("TradingDayOfWeek")
         End If
       End Set
     End Property

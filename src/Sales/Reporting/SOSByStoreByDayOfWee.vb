@@ -138,8 +138,8 @@ Namespace Sales.Reporting
                   Not _serviceEvents.Equals(value)) OrElse _
                  (CObj(value) Is Nothing AndAlso CObj(_serviceEvents) IsNot Nothing) Then
                     _serviceEvents = value
-                    OnPropertyChanged("ServiceEvents")
                     _items = Nothing
+                    OnPropertyChanged("ServiceEvents")
                 End If
             End Set
         End Property
@@ -154,8 +154,8 @@ Namespace Sales.Reporting
                   Not _serviceTime.Equals(value)) OrElse _
                  (CObj(value) Is Nothing AndAlso CObj(_serviceTime) IsNot Nothing) Then
                     _serviceTime = value
-                    OnPropertyChanged("ServiceTime")
                     _items = Nothing
+                    OnPropertyChanged("ServiceTime")
                 End If
             End Set
         End Property
@@ -173,8 +173,8 @@ Namespace Sales.Reporting
                   Not _entity.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _entity IsNot Nothing) Then
                     _entity = value
-                    OnPropertyChanged("Entity")
                     _items = Nothing
+                    OnPropertyChanged("Entity")
                 End If
             End Set
         End Property
@@ -189,8 +189,8 @@ Namespace Sales.Reporting
                   Not _registerID.Equals(value)) OrElse _
                  (CObj(value) Is Nothing AndAlso CObj(_registerID) IsNot Nothing) Then
                     _registerID = value
-                    OnPropertyChanged("RegisterID")
                     _items = Nothing
+                    OnPropertyChanged("RegisterID")
                 End If
             End Set
         End Property
@@ -205,8 +205,8 @@ Namespace Sales.Reporting
                   Not _cashierName.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _cashierName IsNot Nothing) Then
                     _cashierName = value
-                    OnPropertyChanged("CashierName")
                     _items = Nothing
+                    OnPropertyChanged("CashierName")
                 End If
             End Set
         End Property
@@ -221,8 +221,8 @@ Namespace Sales.Reporting
                   Not _fiscalWeekOfYear.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _fiscalWeekOfYear IsNot Nothing) Then
                     _fiscalWeekOfYear = value
-                    OnPropertyChanged("FiscalWeekOfYear")
                     _items = Nothing
+                    OnPropertyChanged("FiscalWeekOfYear")
                 End If
             End Set
         End Property

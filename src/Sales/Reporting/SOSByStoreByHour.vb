@@ -65,8 +65,8 @@ Namespace Sales.Reporting
         ' Equals does. An unchanged value raises no event and keeps the cache.
         If (CObj(_serviceEvents) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _serviceEvents.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_serviceEvents) IsNot Nothing)) Then
           _serviceEvents = value
-          OnPropertyChanged("ServiceEvents")
           _items = Nothing
+          OnPropertyChanged("ServiceEvents")
         End If
       End Set
     End Property
@@ -78,8 +78,8 @@ Namespace Sales.Reporting
       Set(ByVal value As Int64)
         If (CObj(_serviceTime) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _serviceTime.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_serviceTime) IsNot Nothing)) Then
           _serviceTime = value
-          OnPropertyChanged("ServiceTime")
           _items = Nothing
+          OnPropertyChanged("ServiceTime")
         End If
       End Set
     End Property
@@ -94,8 +94,8 @@ Namespace Sales.Reporting
         ' is Nothing. The comparison is ordinal and case-sensitive.
         If (_entity Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _entity.Equals(value)) OrElse (value Is Nothing AndAlso _entity IsNot Nothing)) Then
           _entity = value
-          OnPropertyChanged("Entity")
           _items = Nothing
+          OnPropertyChanged("Entity")
         End If
       End Set
     End Property
@@ -107,8 +107,8 @@ Namespace Sales.Reporting
       Set(ByVal value As Int32)
         If (CObj(_registerID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _registerID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_registerID) IsNot Nothing)) Then
           _registerID = value
-          OnPropertyChanged("RegisterID")
           _items = Nothing
+          OnPropertyChanged("RegisterID")
         End If
       End Set
     End Property
@@ -120,8 +120,8 @@ Namespace Sales.Reporting
       Set(ByVal value As String)
         If (_cashierName Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _cashierName.Equals(value)) OrElse (value Is Nothing AndAlso _cashierName IsNot Nothing)) Then
           _cashierName = value
-          OnPropertyChanged("CashierName")
           _items = Nothing
+          OnPropertyChanged("CashierName")
         End If
       End Set
     End Property
@@ -133,8 +133,8 @@ Namespace Sales.Reporting
       Set(ByVal value As String)
         If (_fiscalWeek Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _fiscalWeek.Equals(value)) OrElse (value Is Nothing AndAlso _fiscalWeek IsNot Nothing)) Then
           _fiscalWeek = value
-          OnPropertyChanged("FiscalWeek")
           _items = Nothing
+          OnPropertyChanged("FiscalWeek")
         End If
       End Set
     End Property
@@ -146,8 +146,8 @@ Namespace Sales.Reporting
       Set(ByVal value As String)
         If (_fiscalYear Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _fiscalYear.Equals(value)) OrElse (value Is Nothing AndAlso _fiscalYear IsNot Nothing)) Then
           _fiscalYear = value
-          OnPropertyChanged("FiscalYear")
           _items = Nothing
+          OnPropertyChanged("FiscalYear")
         End If
       End Set
     End Property
@@ -159,8 +159,8 @@ Namespace Sales.Reporting
       Set(ByVal value As DateTime)
         If (CObj(_tradingDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _tradingDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_tradingDate) IsNot Nothing)) Then
           _tradingDate = value
-          OnPropertyChanged("TradingDate")
           _items = Nothing
+          OnPropertyChanged("TradingDate")
         End If
       End Set
     End Property
@@ -172,8 +172,8 @@ Namespace Sales.Reporting
       Set(ByVal value As String)
         If (_daySegment Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _daySegment.Equals(value)) OrElse (value Is Nothing AndAlso _daySegment IsNot Nothing)) Then
           _daySegment = value
-          OnPropertyChanged("DaySegment")
           _items = Nothing
+          OnPropertyChanged("DaySegment")
         End If
       End Set
     End Property
@@ -185,8 +185,8 @@ Namespace Sales.Reporting
       Set(ByVal value As String)
         If (_hourPart Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _hourPart.Equals(value)) OrElse (value Is Nothing AndAlso _hourPart IsNot Nothing)) Then
           _hourPart = value
-          OnPropertyChanged("HourPart")
           _items = Nothing
+          OnPropertyChanged("HourPart")
         End If
       End Set
     End Property

@@ -185,10 +185,10 @@ Namespace Sales.Reporting
 				' counts as a change.
 				If (_entity Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _entity.Equals(value)) OrElse (value Is Nothing AndAlso Not _entity Is Nothing) Then 'only set if the value has changed
 					_entity = value
-					OnPropertyChanged("Entity")
 					' Dropping the cache makes the next Items call rebuild it from the current
 					' fields, not return values from before this set.
 					_items = Nothing
+					OnPropertyChanged("Entity")
 				End If 
 			End Set
 		End Property
@@ -206,8 +206,8 @@ Namespace Sales.Reporting
 				' the current value raises no PropertyChanged.
 				If (CObj(_entityID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_entityID) Is Nothing) Then 'only set if the value has changed
 					_entityID = value
-					OnPropertyChanged("EntityID")
 					_items = Nothing
+					OnPropertyChanged("EntityID")
 				End If 
 			End Set
 		End Property
@@ -223,8 +223,8 @@ Namespace Sales.Reporting
 			Set(ByVal value As Date)
 				If (CObj(_startDate) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _startDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_startDate) Is Nothing) Then 'only set if the value has changed
 					_startDate = value
-					OnPropertyChanged("StartDate")
 					_items = Nothing
+					OnPropertyChanged("StartDate")
 				End If 
 			End Set
 		End Property
@@ -240,8 +240,8 @@ Namespace Sales.Reporting
 			Set(ByVal value As Date)
 				If (CObj(_endDate) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _endDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_endDate) Is Nothing) Then 'only set if the value has changed
 					_endDate = value
-					OnPropertyChanged("EndDate")
 					_items = Nothing
+					OnPropertyChanged("EndDate")
 				End If 
 			End Set
 		End Property
@@ -257,8 +257,8 @@ Namespace Sales.Reporting
 			Set(ByVal value As Decimal)
 				If (CObj(_budget) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _budget.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_budget) Is Nothing) Then 'only set if the value has changed
 					_budget = value
-					OnPropertyChanged("Budget")
 					_items = Nothing
+					OnPropertyChanged("Budget")
 				End If 
 			End Set
 		End Property
@@ -274,8 +274,8 @@ Namespace Sales.Reporting
 			Set(ByVal value As Decimal)
 				If (CObj(_prevBudge) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _prevBudge.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_prevBudge) Is Nothing) Then 'only set if the value has changed
 					_prevBudge = value
-					OnPropertyChanged("PrevBudge")
 					_items = Nothing
+					OnPropertyChanged("PrevBudge")
 				End If 
 			End Set
 		End Property
@@ -291,8 +291,8 @@ Namespace Sales.Reporting
 			Set(ByVal value As String)
 				If (_fiscalYear Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _fiscalYear.Equals(value)) OrElse (value Is Nothing AndAlso Not _fiscalYear Is Nothing) Then 'only set if the value has changed
 					_fiscalYear = value
-					OnPropertyChanged("FiscalYear")
 					_items = Nothing
+					OnPropertyChanged("FiscalYear")
 				End If 
 			End Set
 		End Property
@@ -308,8 +308,8 @@ Namespace Sales.Reporting
 			Set(ByVal value As Integer)
 				If (CObj(_periodNo) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _periodNo.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_periodNo) Is Nothing) Then 'only set if the value has changed
 					_periodNo = value
-					OnPropertyChanged("PeriodNo")
 					_items = Nothing
+					OnPropertyChanged("PeriodNo")
 				End If 
 			End Set
 		End Property
@@ -325,8 +325,8 @@ Namespace Sales.Reporting
 			Set(ByVal value As Decimal)
 				If (CObj(_sales_Current) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _sales_Current.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_sales_Current) Is Nothing) Then 'only set if the value has changed
 					_sales_Current = value
-					OnPropertyChanged("Sales_Current")
 					_items = Nothing
+					OnPropertyChanged("Sales_Current")
 				End If 
 			End Set
 		End Property
@@ -342,8 +342,8 @@ Namespace Sales.Reporting
 			Set(ByVal value As Decimal)
 				If (CObj(_sales_prev1) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _sales_prev1.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_sales_prev1) Is Nothing) Then 'only set if the value has changed
 					_sales_prev1 = value
-					OnPropertyChanged("Sales_prev1")
 					_items = Nothing
+					OnPropertyChanged("Sales_prev1")
 				End If 
 			End Set
 		End Property
@@ -359,8 +359,8 @@ Namespace Sales.Reporting
 			Set(ByVal value As Decimal)
 				If (CObj(_varianceBudget) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _varianceBudget.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_varianceBudget) Is Nothing) Then 'only set if the value has changed
 					_varianceBudget = value
-					OnPropertyChanged("VarianceBudget")
 					_items = Nothing
+					OnPropertyChanged("VarianceBudget")
 				End If 
 			End Set
 		End Property

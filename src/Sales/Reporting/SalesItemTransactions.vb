@@ -191,10 +191,10 @@ Namespace Sales.Reporting
     ' decides whether anything changes.
     If CObj(_sortOrder) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not (_sortOrder.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_sortOrder) IsNot Nothing) Then
      _sortOrder = value
-     ' The event is raised before _items is cleared. A handler that reads Items during the event
-     ' still sees the old snapshot.
-     Me.OnPropertyChanged("SortOrder")
+     ' _items is cleared before the event is raised, so a handler that reads Items during the
+     ' event sees the new value.
      _items = Nothing
+     Me.OnPropertyChanged("SortOrder")
     End If
    End Set
   End Property
@@ -209,8 +209,8 @@ Namespace Sales.Reporting
     ' "sales" counts as a change.
     If _reportType Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not (_reportType.Equals(value))) OrElse (value Is Nothing AndAlso _reportType IsNot Nothing) Then
      _reportType = value
-     Me.OnPropertyChanged("ReportType")
      _items = Nothing
+     Me.OnPropertyChanged("ReportType")
     End If
    End Set
   End Property
@@ -222,8 +222,8 @@ Namespace Sales.Reporting
    Set(ByVal value As String)
     If _entity Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not (_entity.Equals(value))) OrElse (value Is Nothing AndAlso _entity IsNot Nothing) Then
      _entity = value
-     Me.OnPropertyChanged("Entity")
      _items = Nothing
+     Me.OnPropertyChanged("Entity")
     End If
    End Set
   End Property
@@ -235,8 +235,8 @@ Namespace Sales.Reporting
    Set(ByVal value As String)
     If _salesItemDept Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not (_salesItemDept.Equals(value))) OrElse (value Is Nothing AndAlso _salesItemDept IsNot Nothing) Then
      _salesItemDept = value
-     Me.OnPropertyChanged("SalesItemDept")
      _items = Nothing
+     Me.OnPropertyChanged("SalesItemDept")
     End If
    End Set
   End Property
@@ -248,8 +248,8 @@ Namespace Sales.Reporting
    Set(ByVal value As String)
     If _salesItemReportDept Is Nothing AndAlso value IsNot Nothing OrElse (value IsNot Nothing AndAlso Not (_salesItemReportDept.Equals(value))) OrElse (value Is Nothing AndAlso _salesItemReportDept IsNot Nothing) Then
      _salesItemReportDept = value
-     Me.OnPropertyChanged("SalesItemReportDept")
      _items = Nothing
+     Me.OnPropertyChanged("SalesItemReportDept")
     End If
    End Set
   End Property
@@ -262,8 +262,8 @@ Namespace Sales.Reporting
     ' Double.Equals treats NaN as equal to NaN, so setting NaN twice raises only one change event.
     If CObj(_quantity) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not (_quantity.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_quantity) IsNot Nothing) Then
      _quantity = value
-     Me.OnPropertyChanged("Quantity")
      _items = Nothing
+     Me.OnPropertyChanged("Quantity")
     End If
    End Set
   End Property
@@ -275,8 +275,8 @@ Namespace Sales.Reporting
    Set(ByVal value As Double)
     If CObj(_grossSales) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not (_grossSales.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_grossSales) IsNot Nothing) Then
      _grossSales = value
-     Me.OnPropertyChanged("GrossSales")
      _items = Nothing
+     Me.OnPropertyChanged("GrossSales")
     End If
    End Set
   End Property
@@ -288,8 +288,8 @@ Namespace Sales.Reporting
    Set(ByVal value As Double)
     If CObj(_discount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not (_discount.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_discount) IsNot Nothing) Then
      _discount = value
-     Me.OnPropertyChanged("Discount")
      _items = Nothing
+     Me.OnPropertyChanged("Discount")
     End If
    End Set
   End Property
@@ -301,8 +301,8 @@ Namespace Sales.Reporting
    Set(ByVal value As Double)
     If CObj(_netSales) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not (_netSales.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_netSales) IsNot Nothing) Then
      _netSales = value
-     Me.OnPropertyChanged("NetSales")
      _items = Nothing
+     Me.OnPropertyChanged("NetSales")
     End If
    End Set
   End Property
@@ -314,8 +314,8 @@ Namespace Sales.Reporting
    Set(ByVal value As Int32)
     If CObj(_showNetSales) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not (_showNetSales.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_showNetSales) IsNot Nothing) Then
      _showNetSales = value
-     Me.OnPropertyChanged("ShowNetSales")
      _items = Nothing
+     Me.OnPropertyChanged("ShowNetSales")
     End If
    End Set
   End Property
@@ -327,8 +327,8 @@ Namespace Sales.Reporting
    Set(ByVal value As Int32)
     If CObj(_showGrossSales) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not (_showGrossSales.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_showGrossSales) IsNot Nothing) Then
      _showGrossSales = value
-     Me.OnPropertyChanged("ShowGrossSales")
      _items = Nothing
+     Me.OnPropertyChanged("ShowGrossSales")
     End If
    End Set
   End Property
@@ -340,8 +340,8 @@ Namespace Sales.Reporting
    Set(ByVal value As Int32)
     If CObj(_showQuantity) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not (_showQuantity.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_showQuantity) IsNot Nothing) Then
      _showQuantity = value
-     Me.OnPropertyChanged("ShowQuantity")
      _items = Nothing
+     Me.OnPropertyChanged("ShowQuantity")
     End If
    End Set
   End Property
@@ -353,8 +353,8 @@ Namespace Sales.Reporting
    Set(ByVal value As Int32)
     If CObj(_showDiscount) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not (_showDiscount.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_showDiscount) IsNot Nothing) Then
      _showDiscount = value
-     Me.OnPropertyChanged("ShowDiscount")
      _items = Nothing
+     Me.OnPropertyChanged("ShowDiscount")
     End If
    End Set
   End Property
@@ -366,8 +366,8 @@ Namespace Sales.Reporting
    Set(ByVal value As Double)
     If CObj(_totalSales) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse (CObj(value) IsNot Nothing AndAlso Not (_totalSales.Equals(value))) OrElse (CObj(value) Is Nothing AndAlso CObj(_totalSales) IsNot Nothing) Then
      _totalSales = value
-     Me.OnPropertyChanged("TotalSales")
      _items = Nothing
+     Me.OnPropertyChanged("TotalSales")
     End If
    End Set
   End Property

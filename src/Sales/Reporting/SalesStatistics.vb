@@ -163,10 +163,10 @@ Namespace Sales.Reporting
                        CObj(value) Is Nothing AndAlso Not CObj(Me._totalCheck) Is Nothing Then
 
                     Me._totalCheck = value
-                    Me.OnPropertyChanged("TotalCheck")
                     ' Clearing the cache makes the next read of Items rebuild it with the new
                     ' value.
                     Me._items = Nothing
+                    Me.OnPropertyChanged("TotalCheck")
 
                 End If
             End Set
@@ -186,8 +186,8 @@ Namespace Sales.Reporting
                        CObj(value) Is Nothing AndAlso Not CObj(Me._activateReload) Is Nothing Then
 
                     Me._activateReload = value
-                    Me.OnPropertyChanged("ActivateReload")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("ActivateReload")
 
                 End If
             End Set
@@ -207,8 +207,8 @@ Namespace Sales.Reporting
                        CObj(value) Is Nothing AndAlso Not CObj(Me._zeroSaleChecks) Is Nothing Then
 
                     Me._zeroSaleChecks = value
-                    Me.OnPropertyChanged("ZeroSaleChecks")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("ZeroSaleChecks")
 
                 End If
             End Set
@@ -228,8 +228,8 @@ Namespace Sales.Reporting
                        CObj(value) Is Nothing AndAlso Not CObj(Me._voidClosedChecks) Is Nothing Then
 
                     Me._voidClosedChecks = value
-                    Me.OnPropertyChanged("VoidClosedChecks")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("VoidClosedChecks")
 
                 End If
             End Set
@@ -249,8 +249,8 @@ Namespace Sales.Reporting
                        CObj(value) Is Nothing AndAlso Not CObj(Me._uncountedChecks) Is Nothing Then
 
                     Me._uncountedChecks = value
-                    Me.OnPropertyChanged("UncountedChecks")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("UncountedChecks")
 
                 End If
             End Set
@@ -270,8 +270,8 @@ Namespace Sales.Reporting
                        CObj(value) Is Nothing AndAlso Not CObj(Me._returnedChecks) Is Nothing Then
 
                     Me._returnedChecks = value
-                    Me.OnPropertyChanged("ReturnedChecks")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("ReturnedChecks")
 
                 End If
             End Set
@@ -291,8 +291,8 @@ Namespace Sales.Reporting
                        CObj(value) Is Nothing AndAlso Not CObj(Me._withdrawalChecks) Is Nothing Then
 
                     Me._withdrawalChecks = value
-                    Me.OnPropertyChanged("WithdrawalChecks")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("WithdrawalChecks")
 
                 End If
             End Set
@@ -312,8 +312,8 @@ Namespace Sales.Reporting
                        CObj(value) Is Nothing AndAlso Not CObj(Me._countedChecks) Is Nothing Then
 
                     Me._countedChecks = value
-                    Me.OnPropertyChanged("CountedChecks")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("CountedChecks")
 
                 End If
             End Set
@@ -333,8 +333,8 @@ Namespace Sales.Reporting
                        CObj(value) Is Nothing AndAlso Not CObj(Me._netQuantitySales) Is Nothing Then
 
                     Me._netQuantitySales = value
-                    Me.OnPropertyChanged("NetQuantitySales")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("NetQuantitySales")
 
                 End If
             End Set
@@ -354,8 +354,8 @@ Namespace Sales.Reporting
                        CObj(value) Is Nothing AndAlso Not CObj(Me._aTNet) Is Nothing Then
 
                     Me._aTNet = value
-                    Me.OnPropertyChanged("ATNet")
                     Me._items = Nothing
+                    Me.OnPropertyChanged("ATNet")
 
                 End If
             End Set

@@ -125,8 +125,8 @@ Namespace Sales.Reporting
                   Not _entityID.Equals(value)) OrElse _
                  (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
                     _entityID = value
-                    OnPropertyChanged("EntityID")
                     _items = Nothing
+                    OnPropertyChanged("EntityID")
                 End If
             End Set
         End Property
@@ -143,8 +143,8 @@ Namespace Sales.Reporting
                   Not _transactionDate.Equals(value)) OrElse _
                  (CObj(value) Is Nothing AndAlso CObj(_transactionDate) IsNot Nothing) Then
                     _transactionDate = value
-                    OnPropertyChanged("TransactionDate")
                     _items = Nothing
+                    OnPropertyChanged("TransactionDate")
                 End If
             End Set
         End Property
@@ -159,8 +159,8 @@ Namespace Sales.Reporting
                   Not _customerName.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _customerName IsNot Nothing) Then
                     _customerName = value
-                    OnPropertyChanged("CustomerName")
                     _items = Nothing
+                    OnPropertyChanged("CustomerName")
                 End If
             End Set
         End Property
@@ -177,8 +177,8 @@ Namespace Sales.Reporting
                   Not _taxExemptID.Equals(value)) OrElse _
                  (value Is Nothing AndAlso _taxExemptID IsNot Nothing) Then
                     _taxExemptID = value
-                    OnPropertyChanged("TaxExemptID")
                     _items = Nothing
+                    OnPropertyChanged("TaxExemptID")
                 End If
             End Set
         End Property
@@ -195,8 +195,8 @@ Namespace Sales.Reporting
                   Not _amount.Equals(value)) OrElse _
                  (CObj(value) Is Nothing AndAlso CObj(_amount) IsNot Nothing) Then
                     _amount = value
-                    OnPropertyChanged("Amount")
                     _items = Nothing
+                    OnPropertyChanged("Amount")
                 End If
             End Set
         End Property
@@ -211,8 +211,8 @@ Namespace Sales.Reporting
                   Not _inOutDel.Equals(value)) OrElse _
                  (CObj(value) Is Nothing AndAlso CObj(_inOutDel) IsNot Nothing) Then
                     _inOutDel = value
-                    OnPropertyChanged("InOutDel")
                     _items = Nothing
+                    OnPropertyChanged("InOutDel")
                 End If
             End Set
         End Property

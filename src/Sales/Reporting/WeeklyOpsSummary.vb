@@ -50,10 +50,10 @@ Namespace Sales.Reporting
             Set(ByVal value As Int64)
                 If _entityID <> value Then
                     _entityID = value
-                    OnPropertyChanged("EntityID")
                     ' Clearing _items makes the next read of Items rebuild the snapshot. Every
                     ' setter must do this or Items goes stale.
                     _items = Nothing
+                    OnPropertyChanged("EntityID")
                 End If
             End Set
         End Property
@@ -66,8 +66,8 @@ Namespace Sales.Reporting
             Set(ByVal value As Date)
                 If _tradingDay <> value Then
                     _tradingDay = value
-                    OnPropertyChanged("TradingDay")
                     _items = Nothing
+                    OnPropertyChanged("TradingDay")
                 End If
             End Set
         End Property
@@ -80,8 +80,8 @@ Namespace Sales.Reporting
             Set(ByVal value As Decimal)
                 If _budget <> value Then
                     _budget = value
-                    OnPropertyChanged("Budget")
                     _items = Nothing
+                    OnPropertyChanged("Budget")
                 End If
             End Set
         End Property
@@ -94,8 +94,8 @@ Namespace Sales.Reporting
             Set(ByVal value As Decimal)
                 If _netSales <> value Then
                     _netSales = value
-                    OnPropertyChanged("NetSales")
                     _items = Nothing
+                    OnPropertyChanged("NetSales")
                 End If
             End Set
         End Property
@@ -108,8 +108,8 @@ Namespace Sales.Reporting
             Set(ByVal value As Decimal)
                 If _staffMeals <> value Then
                     _staffMeals = value
-                    OnPropertyChanged("StaffMeals")
                     _items = Nothing
+                    OnPropertyChanged("StaffMeals")
                 End If
             End Set
         End Property
@@ -122,8 +122,8 @@ Namespace Sales.Reporting
             Set(ByVal value As Decimal)
                 If _promoMeals <> value Then
                     _promoMeals = value
-                    OnPropertyChanged("PromoMeals")
                     _items = Nothing
+                    OnPropertyChanged("PromoMeals")
                 End If
             End Set
         End Property
@@ -136,8 +136,8 @@ Namespace Sales.Reporting
             Set(ByVal value As Int32)
                 If _customerCount <> value Then
                     _customerCount = value
-                    OnPropertyChanged("CustomerCount")
                     _items = Nothing
+                    OnPropertyChanged("CustomerCount")
                 End If
             End Set
         End Property
@@ -150,8 +150,8 @@ Namespace Sales.Reporting
             Set(ByVal value As Decimal)
                 If _waste <> value Then
                     _waste = value
-                    OnPropertyChanged("Waste")
                     _items = Nothing
+                    OnPropertyChanged("Waste")
                 End If
             End Set
         End Property
@@ -166,8 +166,8 @@ Namespace Sales.Reporting
                 ' change and raises no notification.
                 If Not _rosteredHours.Equals(value) Then
                     _rosteredHours = value
-                    OnPropertyChanged("RosteredHours")
                     _items = Nothing
+                    OnPropertyChanged("RosteredHours")
                 End If
             End Set
         End Property
@@ -180,8 +180,8 @@ Namespace Sales.Reporting
             Set(ByVal value As Double)
                 If Not _actualHours.Equals(value) Then
                     _actualHours = value
-                    OnPropertyChanged("ActualHours")
                     _items = Nothing
+                    OnPropertyChanged("ActualHours")
                 End If
             End Set
         End Property
@@ -194,8 +194,8 @@ Namespace Sales.Reporting
             Set(ByVal value As Double)
                 If Not _directLabour.Equals(value) Then
                     _directLabour = value
-                    OnPropertyChanged("DirectLabour")
                     _items = Nothing
+                    OnPropertyChanged("DirectLabour")
                 End If
             End Set
         End Property
@@ -211,8 +211,8 @@ Namespace Sales.Reporting
                 ' is ordinal and case-sensitive, so a change of case alone counts as a change.
                 If (_registerType Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _registerType.Equals(value)) OrElse (value Is Nothing AndAlso _registerType IsNot Nothing) Then
                     _registerType = value
-                    OnPropertyChanged("RegisterType")
                     _items = Nothing
+                    OnPropertyChanged("RegisterType")
                 End If
             End Set
         End Property
@@ -225,8 +225,8 @@ Namespace Sales.Reporting
             Set(ByVal value As Double)
                 If Not _cashOverShort.Equals(value) Then
                     _cashOverShort = value
-                    OnPropertyChanged("CashOverShort")
                     _items = Nothing
+                    OnPropertyChanged("CashOverShort")
                 End If
             End Set
         End Property

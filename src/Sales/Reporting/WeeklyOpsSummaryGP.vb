@@ -120,11 +120,11 @@ Namespace Sales.Reporting
             Set(ByVal value As Long)
                 If Me._entityID <> value Then
                     Me._entityID = value
-                    OnPropertyChanged("EntityID")
                     ' Every setter that changes a value drops the cached Items so the next read
                     ' rebuilds it. A new property needs the same line or Items keeps its old
                     ' value.
                     Me._items = Nothing
+                    OnPropertyChanged("EntityID")
                 End If
             End Set
         End Property
@@ -138,8 +138,8 @@ Namespace Sales.Reporting
                 ' again.
                 If Not Me._openingStock.Equals(value) Then
                     Me._openingStock = value
-                    OnPropertyChanged("OpeningStock")
                     Me._items = Nothing
+                    OnPropertyChanged("OpeningStock")
                 End If
             End Set
         End Property
@@ -150,8 +150,8 @@ Namespace Sales.Reporting
             Set(ByVal value As Double)
                 If Not Me._purchases.Equals(value) Then
                     Me._purchases = value
-                    OnPropertyChanged("Purchases")
                     Me._items = Nothing
+                    OnPropertyChanged("Purchases")
                 End If
             End Set
         End Property
@@ -162,8 +162,8 @@ Namespace Sales.Reporting
             Set(ByVal value As Double)
                 If Not Me._transferIn.Equals(value) Then
                     Me._transferIn = value
-                    OnPropertyChanged("TransferIn")
                     Me._items = Nothing
+                    OnPropertyChanged("TransferIn")
                 End If
             End Set
         End Property
@@ -174,8 +174,8 @@ Namespace Sales.Reporting
             Set(ByVal value As Double)
                 If Not Me._transferOut.Equals(value) Then
                     Me._transferOut = value
-                    OnPropertyChanged("TransferOut")
                     Me._items = Nothing
+                    OnPropertyChanged("TransferOut")
                 End If
             End Set
         End Property
@@ -186,8 +186,8 @@ Namespace Sales.Reporting
             Set(ByVal value As Double)
                 If Not Me._closingStock.Equals(value) Then
                     Me._closingStock = value
-                    OnPropertyChanged("ClosingStock")
                     Me._items = Nothing
+                    OnPropertyChanged("ClosingStock")
                 End If
             End Set
         End Property
@@ -198,8 +198,8 @@ Namespace Sales.Reporting
             Set(ByVal value As Double)
                 If Not Me._waste.Equals(value) Then
                     Me._waste = value
-                    OnPropertyChanged("Waste")
                     Me._items = Nothing
+                    OnPropertyChanged("Waste")
                 End If
             End Set
         End Property
@@ -210,8 +210,8 @@ Namespace Sales.Reporting
             Set(ByVal value As Double)
                 If Not Me._internalUse.Equals(value) Then
                     Me._internalUse = value
-                    OnPropertyChanged("InternalUse")
                     Me._items = Nothing
+                    OnPropertyChanged("InternalUse")
                 End If
             End Set
         End Property
@@ -223,8 +223,8 @@ Namespace Sales.Reporting
                 ' Decimal has no NaN, so the plain <> comparison is enough here.
                 If Me._salesCost <> value Then
                     Me._salesCost = value
-                    OnPropertyChanged("SalesCost")
                     Me._items = Nothing
+                    OnPropertyChanged("SalesCost")
                 End If
             End Set
         End Property
@@ -235,8 +235,8 @@ Namespace Sales.Reporting
             Set(ByVal value As Decimal)
                 If Me._salesExclGST <> value Then
                     Me._salesExclGST = value
-                    OnPropertyChanged("SalesExclGST")
                     Me._items = Nothing
+                    OnPropertyChanged("SalesExclGST")
                 End If
             End Set
         End Property

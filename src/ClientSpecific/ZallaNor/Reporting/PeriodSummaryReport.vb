@@ -30,10 +30,10 @@ Public Class PeriodSummaryReport_1
             ' called on Nothing.
             If (_period Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _period.Equals(value)) OrElse (value Is Nothing AndAlso _period IsNot Nothing) Then
                 _period = value
-                OnPropertyChanged("Period")
                 ' Clearing the cache makes the next read of Items rebuild it from the new value;
                 ' without this Items would keep returning the old Period.
                 _items = Nothing
+                OnPropertyChanged("Period")
             End If
         End Set
     End Property
@@ -49,8 +49,8 @@ Public Class PeriodSummaryReport_1
             ' decides. Assigning the same number again raises no notice.
             If (CObj(_surveyCount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _surveyCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_surveyCount) IsNot Nothing) Then
                 _surveyCount = value
-                OnPropertyChanged("SurveyCount")
                 _items = Nothing
+                OnPropertyChanged("SurveyCount")
             End If
         End Set
     End Property
@@ -66,8 +66,8 @@ Public Class PeriodSummaryReport_1
             ' to NaN and 0.0 as equal to -0.0, so neither of those assignments raises a notice.
             If (CObj(_averageScore) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _averageScore.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_averageScore) IsNot Nothing) Then
                 _averageScore = value
-                OnPropertyChanged("AverageScore")
                 _items = Nothing
+                OnPropertyChanged("AverageScore")
             End If
         End Set
     End Property
@@ -81,8 +81,8 @@ Public Class PeriodSummaryReport_1
         Set(ByVal value As Double)
             If (CObj(_recommended) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _recommended.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_recommended) IsNot Nothing) Then
                 _recommended = value
-                OnPropertyChanged("Recommended")
                 _items = Nothing
+                OnPropertyChanged("Recommended")
             End If
         End Set
     End Property
@@ -100,8 +100,8 @@ Public Class PeriodSummaryReport_1
         Set(ByVal value As Double)
             If (CObj(_c) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _c.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_c) IsNot Nothing) Then
                 _c = value
-                OnPropertyChanged("C")
                 _items = Nothing
+                OnPropertyChanged("C")
             End If
         End Set
     End Property
@@ -115,8 +115,8 @@ Public Class PeriodSummaryReport_1
         Set(ByVal value As Double)
             If (CObj(_h) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _h.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_h) IsNot Nothing) Then
                 _h = value
-                OnPropertyChanged("H")
                 _items = Nothing
+                OnPropertyChanged("H")
             End If
         End Set
     End Property
@@ -130,8 +130,8 @@ Public Class PeriodSummaryReport_1
         Set(ByVal value As Double)
             If (CObj(_a) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _a.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_a) IsNot Nothing) Then
                 _a = value
-                OnPropertyChanged("A")
                 _items = Nothing
+                OnPropertyChanged("A")
             End If
         End Set
     End Property
@@ -145,8 +145,8 @@ Public Class PeriodSummaryReport_1
         Set(ByVal value As Double)
             If (CObj(_m) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _m.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_m) IsNot Nothing) Then
                 _m = value
-                OnPropertyChanged("M")
                 _items = Nothing
+                OnPropertyChanged("M")
             End If
         End Set
     End Property
@@ -160,8 +160,8 @@ Public Class PeriodSummaryReport_1
         Set(ByVal value As Double)
             If (CObj(_p) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _p.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_p) IsNot Nothing) Then
                 _p = value
-                OnPropertyChanged("P")
                 _items = Nothing
+                OnPropertyChanged("P")
             End If
         End Set
     End Property
@@ -175,8 +175,8 @@ Public Class PeriodSummaryReport_1
         Set(ByVal value As Double)
             If (CObj(_s) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _s.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_s) IsNot Nothing) Then
                 _s = value
-                OnPropertyChanged("S")
                 _items = Nothing
+                OnPropertyChanged("S")
             End If
         End Set
     End Property

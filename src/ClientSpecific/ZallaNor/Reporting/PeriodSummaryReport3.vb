@@ -71,11 +71,11 @@ Namespace ClientSpecific.ZallaNor.Reporting
                     _destinationType = value
 					' The field is set before the event, so handlers that read the property see
 					' the new value.
-					OnPropertyChanged("DestinationType")
                     ' Drops the cached Items dictionary so the next read rebuilds it from the
                     ' current fields. A setter that did not clear it would leave Items showing old
                     ' values.
-                    _items = Nothing
+					_items = Nothing
+                    OnPropertyChanged("DestinationType")
    		        End If
             End Set
         End Property
@@ -92,8 +92,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
 		        ' current value raises no event and keeps the Items cache.
 		        If (CObj(_storeCount) Is Nothing And CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _storeCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_storeCount) IsNot Nothing) Then
                     _storeCount = value
-					OnPropertyChanged("StoreCount")
-                    _items = Nothing
+					_items = Nothing
+                    OnPropertyChanged("StoreCount")
    		        End If
             End Set
         End Property
@@ -110,8 +110,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
 		        ' either of those again raises no event.
 		        If (CObj(_averageScore) Is Nothing And CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _averageScore.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_averageScore) IsNot Nothing) Then
                     _averageScore = value
-					OnPropertyChanged("AverageScore")
-                    _items = Nothing
+					_items = Nothing
+                    OnPropertyChanged("AverageScore")
    		        End If
             End Set
         End Property
@@ -126,8 +126,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
             Set(ByVal value As Double)
 		        If (CObj(_recommended) Is Nothing And CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _recommended.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_recommended) IsNot Nothing) Then
                     _recommended = value
-					OnPropertyChanged("Recommended")
-                    _items = Nothing
+					_items = Nothing
+                    OnPropertyChanged("Recommended")
    		        End If
             End Set
         End Property
@@ -142,8 +142,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
             Set(ByVal value As Double)
 		        If (CObj(_c) Is Nothing And CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _c.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_c) IsNot Nothing) Then
                     _c = value
-					OnPropertyChanged("C")
-                    _items = Nothing
+					_items = Nothing
+                    OnPropertyChanged("C")
    		        End If
             End Set
         End Property
@@ -158,8 +158,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
             Set(ByVal value As Double)
 		        If (CObj(_h) Is Nothing And CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _h.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_h) IsNot Nothing) Then
                     _h = value
-					OnPropertyChanged("H")
-                    _items = Nothing
+					_items = Nothing
+                    OnPropertyChanged("H")
    		        End If
             End Set
         End Property
@@ -174,8 +174,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
             Set(ByVal value As Double)
 		        If (CObj(_a) Is Nothing And CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _a.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_a) IsNot Nothing) Then
                     _a = value
-					OnPropertyChanged("A")
-                    _items = Nothing
+					_items = Nothing
+                    OnPropertyChanged("A")
    		        End If
             End Set
         End Property
@@ -190,8 +190,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
             Set(ByVal value As Double)
 		        If (CObj(_m) Is Nothing And CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _m.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_m) IsNot Nothing) Then
                     _m = value
-					OnPropertyChanged("M")
-                    _items = Nothing
+					_items = Nothing
+                    OnPropertyChanged("M")
    		        End If
             End Set
         End Property
@@ -206,8 +206,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
             Set(ByVal value As Double)
 		        If (CObj(_p) Is Nothing And CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _p.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_p) IsNot Nothing) Then
                     _p = value
-					OnPropertyChanged("P")
-                    _items = Nothing
+					_items = Nothing
+                    OnPropertyChanged("P")
    		        End If
             End Set
         End Property
@@ -222,8 +222,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
             Set(ByVal value As Double)
 		        If (CObj(_s) Is Nothing And CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _s.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_s) IsNot Nothing) Then
                     _s = value
-					OnPropertyChanged("S")
-                    _items = Nothing
+					_items = Nothing
+                    OnPropertyChanged("S")
    		        End If
             End Set
         End Property
@@ -478,9 +478,9 @@ Namespace ClientSpecific.ZallaNor.Reporting
 		        If (_dayOfTheWeek Is Nothing And value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _dayOfTheWeek.Equals(value)) OrElse (value Is Nothing AndAlso _dayOfTheWeek IsNot Nothing) Then
                     _dayOfTheWeek = value
 					' The field is set before the event so handlers see the new value.
-					OnPropertyChanged("DayOfTheWeek")
                     ' Forces Items to be rebuilt on its next read.
-                    _items = Nothing
+					_items = Nothing
+                    OnPropertyChanged("DayOfTheWeek")
    		        End If
             End Set
         End Property
@@ -497,8 +497,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
 		        ' value is a no-op with no event.
 		        If (CObj(_storeCount) Is Nothing And CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _storeCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_storeCount) IsNot Nothing) Then
                     _storeCount = value
-					OnPropertyChanged("StoreCount")
-                    _items = Nothing
+					_items = Nothing
+                    OnPropertyChanged("StoreCount")
    		        End If
             End Set
         End Property
@@ -515,8 +515,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
 		        ' event.
 		        If (CObj(_averageScore) Is Nothing And CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _averageScore.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_averageScore) IsNot Nothing) Then
                     _averageScore = value
-					OnPropertyChanged("AverageScore")
-                    _items = Nothing
+					_items = Nothing
+                    OnPropertyChanged("AverageScore")
    		        End If
             End Set
         End Property
@@ -531,8 +531,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
             Set(ByVal value As Double)
 		        If (CObj(_recommended) Is Nothing And CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _recommended.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_recommended) IsNot Nothing) Then
                     _recommended = value
-					OnPropertyChanged("Recommended")
-                    _items = Nothing
+					_items = Nothing
+                    OnPropertyChanged("Recommended")
    		        End If
             End Set
         End Property
@@ -547,8 +547,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
             Set(ByVal value As Double)
 		        If (CObj(_c) Is Nothing And CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _c.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_c) IsNot Nothing) Then
                     _c = value
-					OnPropertyChanged("C")
-                    _items = Nothing
+					_items = Nothing
+                    OnPropertyChanged("C")
    		        End If
             End Set
         End Property
@@ -563,8 +563,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
             Set(ByVal value As Double)
 		        If (CObj(_h) Is Nothing And CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _h.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_h) IsNot Nothing) Then
                     _h = value
-					OnPropertyChanged("H")
-                    _items = Nothing
+					_items = Nothing
+                    OnPropertyChanged("H")
    		        End If
             End Set
         End Property
@@ -579,8 +579,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
             Set(ByVal value As Double)
 		        If (CObj(_a) Is Nothing And CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _a.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_a) IsNot Nothing) Then
                     _a = value
-					OnPropertyChanged("A")
-                    _items = Nothing
+					_items = Nothing
+                    OnPropertyChanged("A")
    		        End If
             End Set
         End Property
@@ -595,8 +595,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
             Set(ByVal value As Double)
 		        If (CObj(_m) Is Nothing And CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _m.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_m) IsNot Nothing) Then
                     _m = value
-					OnPropertyChanged("M")
-                    _items = Nothing
+					_items = Nothing
+                    OnPropertyChanged("M")
    		        End If
             End Set
         End Property
@@ -611,8 +611,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
             Set(ByVal value As Double)
 		        If (CObj(_p) Is Nothing And CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _p.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_p) IsNot Nothing) Then
                     _p = value
-					OnPropertyChanged("P")
-                    _items = Nothing
+					_items = Nothing
+                    OnPropertyChanged("P")
    		        End If
             End Set
         End Property
@@ -627,8 +627,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
             Set(ByVal value As Double)
 		        If (CObj(_s) Is Nothing And CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _s.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_s) IsNot Nothing) Then
                     _s = value
-					OnPropertyChanged("S")
-                    _items = Nothing
+					_items = Nothing
+                    OnPropertyChanged("S")
    		        End If
             End Set
         End Property

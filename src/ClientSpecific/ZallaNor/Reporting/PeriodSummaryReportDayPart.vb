@@ -31,9 +31,9 @@ Public Class PeriodSummaryReport_2
             ' Nothing.
             If (_storeNumber Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _storeNumber.Equals(value)) OrElse (value Is Nothing AndAlso _storeNumber IsNot Nothing) Then
                 _storeNumber = value
-                OnPropertyChanged("StoreNumber")
                 ' Without this reset Items would go on returning the old StoreNumber.
                 _items = Nothing
+                OnPropertyChanged("StoreNumber")
             End If
         End Set
     End Property
@@ -49,8 +49,8 @@ Public Class PeriodSummaryReport_2
             ' same ID again raises no notice.
             If (CObj(_surveyID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _surveyID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_surveyID) IsNot Nothing) Then
                 _surveyID = value
-                OnPropertyChanged("SurveyID")
                 _items = Nothing
+                OnPropertyChanged("SurveyID")
             End If
         End Set
     End Property
@@ -66,8 +66,8 @@ Public Class PeriodSummaryReport_2
             ' directions.
             If (_dayPart Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _dayPart.Equals(value)) OrElse (value Is Nothing AndAlso _dayPart IsNot Nothing) Then
                 _dayPart = value
-                OnPropertyChanged("DayPart")
                 _items = Nothing
+                OnPropertyChanged("DayPart")
             End If
         End Set
     End Property
@@ -82,8 +82,8 @@ Public Class PeriodSummaryReport_2
             ' Same rule as StoreNumber.
             If (_destinationType Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _destinationType.Equals(value)) OrElse (value Is Nothing AndAlso _destinationType IsNot Nothing) Then
                 _destinationType = value
-                OnPropertyChanged("DestinationType")
                 _items = Nothing
+                OnPropertyChanged("DestinationType")
             End If
         End Set
     End Property
@@ -104,8 +104,8 @@ Public Class PeriodSummaryReport_2
             ' different Kind count as equal and raise no notice.
             If (CObj(_orderDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _orderDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_orderDate) IsNot Nothing) Then
                 _orderDate = value
-                OnPropertyChanged("OrderDate")
                 _items = Nothing
+                OnPropertyChanged("OrderDate")
             End If
         End Set
     End Property
@@ -121,8 +121,8 @@ Public Class PeriodSummaryReport_2
             ' equal to -0.0, so neither raises a notice.
             If (CObj(_averageScore) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _averageScore.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_averageScore) IsNot Nothing) Then
                 _averageScore = value
-                OnPropertyChanged("AverageScore")
                 _items = Nothing
+                OnPropertyChanged("AverageScore")
             End If
         End Set
     End Property
@@ -137,8 +137,8 @@ Public Class PeriodSummaryReport_2
             ' Compared ordinally as text, with the same Nothing handling as StoreNumber.
             If (_recommended Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _recommended.Equals(value)) OrElse (value Is Nothing AndAlso _recommended IsNot Nothing) Then
                 _recommended = value
-                OnPropertyChanged("Recommended")
                 _items = Nothing
+                OnPropertyChanged("Recommended")
             End If
         End Set
     End Property
@@ -156,8 +156,8 @@ Public Class PeriodSummaryReport_2
         Set(ByVal value As Double)
             If (CObj(_c) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _c.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_c) IsNot Nothing) Then
                 _c = value
-                OnPropertyChanged("C")
                 _items = Nothing
+                OnPropertyChanged("C")
             End If
         End Set
     End Property
@@ -171,8 +171,8 @@ Public Class PeriodSummaryReport_2
         Set(ByVal value As Double)
             If (CObj(_h) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _h.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_h) IsNot Nothing) Then
                 _h = value
-                OnPropertyChanged("H")
                 _items = Nothing
+                OnPropertyChanged("H")
             End If
         End Set
     End Property
@@ -186,8 +186,8 @@ Public Class PeriodSummaryReport_2
         Set(ByVal value As Double)
             If (CObj(_a) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _a.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_a) IsNot Nothing) Then
                 _a = value
-                OnPropertyChanged("A")
                 _items = Nothing
+                OnPropertyChanged("A")
             End If
         End Set
     End Property
@@ -201,8 +201,8 @@ Public Class PeriodSummaryReport_2
         Set(ByVal value As Double)
             If (CObj(_m) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _m.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_m) IsNot Nothing) Then
                 _m = value
-                OnPropertyChanged("M")
                 _items = Nothing
+                OnPropertyChanged("M")
             End If
         End Set
     End Property
@@ -216,8 +216,8 @@ Public Class PeriodSummaryReport_2
         Set(ByVal value As Double)
             If (CObj(_p) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _p.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_p) IsNot Nothing) Then
                 _p = value
-                OnPropertyChanged("P")
                 _items = Nothing
+                OnPropertyChanged("P")
             End If
         End Set
     End Property
@@ -231,8 +231,8 @@ Public Class PeriodSummaryReport_2
         Set(ByVal value As Double)
             If (CObj(_s) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _s.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_s) IsNot Nothing) Then
                 _s = value
-                OnPropertyChanged("S")
                 _items = Nothing
+                OnPropertyChanged("S")
             End If
         End Set
     End Property

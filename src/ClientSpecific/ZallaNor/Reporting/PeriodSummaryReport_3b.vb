@@ -35,8 +35,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
         ' and keeps the cache.
         If _dayPart Is Nothing AndAlso Not Value Is Nothing OrElse (Not Value Is Nothing AndAlso Not (_dayPart.Equals(Value))) OrElse (Value Is Nothing AndAlso Not (_dayPart Is Nothing)) Then
           _dayPart = Value
-          OnPropertyChanged("DayPart")
           _items = Nothing
+          OnPropertyChanged("DayPart")
         End If
       End Set
     End Property
@@ -52,8 +52,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
         ' decides. Setting the current value again does nothing.
         If CObj(_storeCount) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not (_storeCount.Equals(Value))) OrElse (CObj(Value) Is Nothing AndAlso Not (CObj(_storeCount) Is Nothing)) Then
           _storeCount = Value
-          OnPropertyChanged("StoreCount")
           _items = Nothing
+          OnPropertyChanged("StoreCount")
         End If
       End Set
     End Property
@@ -68,8 +68,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
         ' Double.Equals treats NaN as equal to NaN, so assigning NaN over NaN raises no event.
         If CObj(_averageScore) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not (_averageScore.Equals(Value))) OrElse (CObj(Value) Is Nothing AndAlso Not (CObj(_averageScore) Is Nothing)) Then
           _averageScore = Value
-          OnPropertyChanged("AverageScore")
           _items = Nothing
+          OnPropertyChanged("AverageScore")
         End If
       End Set
     End Property
@@ -83,8 +83,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
 
         If CObj(_recommended) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not (_recommended.Equals(Value))) OrElse (CObj(Value) Is Nothing AndAlso Not (CObj(_recommended) Is Nothing)) Then
           _recommended = Value
-          OnPropertyChanged("Recommended")
           _items = Nothing
+          OnPropertyChanged("Recommended")
         End If
       End Set
     End Property
@@ -98,8 +98,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
 
         If CObj(_c) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not (_c.Equals(Value))) OrElse (CObj(Value) Is Nothing AndAlso Not (CObj(_c) Is Nothing)) Then
           _c = Value
-          OnPropertyChanged("C")
           _items = Nothing
+          OnPropertyChanged("C")
         End If
       End Set
     End Property
@@ -113,8 +113,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
 
         If CObj(_h) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not (_h.Equals(Value))) OrElse (CObj(Value) Is Nothing AndAlso Not (CObj(_h) Is Nothing)) Then
           _h = Value
-          OnPropertyChanged("H")
           _items = Nothing
+          OnPropertyChanged("H")
         End If
       End Set
     End Property
@@ -128,8 +128,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
 
         If CObj(_a) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not (_a.Equals(Value))) OrElse (CObj(Value) Is Nothing AndAlso Not (CObj(_a) Is Nothing)) Then
           _a = Value
-          OnPropertyChanged("A")
           _items = Nothing
+          OnPropertyChanged("A")
         End If
       End Set
     End Property
@@ -143,8 +143,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
 
         If CObj(_m) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not (_m.Equals(Value))) OrElse (CObj(Value) Is Nothing AndAlso Not (CObj(_m) Is Nothing)) Then
           _m = Value
-          OnPropertyChanged("M")
           _items = Nothing
+          OnPropertyChanged("M")
         End If
       End Set
     End Property
@@ -158,8 +158,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
 
         If CObj(_p) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not (_p.Equals(Value))) OrElse (CObj(Value) Is Nothing AndAlso Not (CObj(_p) Is Nothing)) Then
           _p = Value
-          OnPropertyChanged("P")
           _items = Nothing
+          OnPropertyChanged("P")
         End If
       End Set
     End Property
@@ -173,8 +173,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
 
         If CObj(_s) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not (_s.Equals(Value))) OrElse (CObj(Value) Is Nothing AndAlso Not (CObj(_s) Is Nothing)) Then
           _s = Value
-          OnPropertyChanged("S")
           _items = Nothing
+          OnPropertyChanged("S")
         End If
       End Set
     End Property

@@ -48,10 +48,10 @@ Public Class PeriodSummaryReport_3d
                 ' so "a" to "A" counts as a change.
                 If ((_recordKey Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _recordKey.Equals(value)) OrElse (value Is Nothing AndAlso Not _recordKey Is Nothing)) Then
                     _recordKey = value
-                    OnPropertyChanged("RecordKey")
                     ' Clearing the cache makes the next Items read rebuild from the fields.
                     ' Without this, Items keeps returning the old value.
                     _items = Nothing
+                    OnPropertyChanged("RecordKey")
                 End If
 
             End Set
@@ -69,8 +69,8 @@ Public Class PeriodSummaryReport_3d
                 ' again raises no event.
                 If ((CObj(_storeCount) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _storeCount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_storeCount) Is Nothing)) Then
                     _storeCount = value
-                    OnPropertyChanged("StoreCount")
                     _items = Nothing
+                    OnPropertyChanged("StoreCount")
                 End If
 
             End Set
@@ -87,8 +87,8 @@ Public Class PeriodSummaryReport_3d
                 ' change, even though NaN = NaN is False.
                 If ((CObj(_averageScore) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _averageScore.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_averageScore) Is Nothing)) Then
                     _averageScore = value
-                    OnPropertyChanged("AverageScore")
                     _items = Nothing
+                    OnPropertyChanged("AverageScore")
                 End If
 
             End Set
@@ -103,8 +103,8 @@ Public Class PeriodSummaryReport_3d
 
                 If ((CObj(_recommended) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _recommended.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_recommended) Is Nothing)) Then
                     _recommended = value
-                    OnPropertyChanged("Recommended")
                     _items = Nothing
+                    OnPropertyChanged("Recommended")
                 End If
 
             End Set
@@ -119,8 +119,8 @@ Public Class PeriodSummaryReport_3d
 
                 If ((CObj(_c) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _c.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_c) Is Nothing)) Then
                     _c = value
-                    OnPropertyChanged("C")
                     _items = Nothing
+                    OnPropertyChanged("C")
                 End If
 
             End Set
@@ -135,8 +135,8 @@ Public Class PeriodSummaryReport_3d
 
                 If ((CObj(_h) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _h.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_h) Is Nothing)) Then
                     _h = value
-                    OnPropertyChanged("H")
                     _items = Nothing
+                    OnPropertyChanged("H")
                 End If
 
             End Set
@@ -151,8 +151,8 @@ Public Class PeriodSummaryReport_3d
 
                 If ((CObj(_a) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _a.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_a) Is Nothing)) Then
                     _a = value
-                    OnPropertyChanged("A")
                     _items = Nothing
+                    OnPropertyChanged("A")
                 End If
 
             End Set
@@ -167,8 +167,8 @@ Public Class PeriodSummaryReport_3d
 
                 If ((CObj(_m) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _m.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_m) Is Nothing)) Then
                     _m = value
-                    OnPropertyChanged("M")
                     _items = Nothing
+                    OnPropertyChanged("M")
                 End If
 
             End Set
@@ -183,8 +183,8 @@ Public Class PeriodSummaryReport_3d
 
                 If ((CObj(_p) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _p.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_p) Is Nothing)) Then
                     _p = value
-                    OnPropertyChanged("P")
                     _items = Nothing
+                    OnPropertyChanged("P")
                 End If
 
             End Set
@@ -199,8 +199,8 @@ Public Class PeriodSummaryReport_3d
 
                 If ((CObj(_s) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _s.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_s) Is Nothing)) Then
                     _s = value
-                    OnPropertyChanged("S")
                     _items = Nothing
+                    OnPropertyChanged("S")
                 End If
 
             End Set

@@ -45,9 +45,9 @@ Public Class PeriodSummaryreport_4
                 ' ordinal and case-sensitive.
                 If ((_storeNumber Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _storeNumber.Equals(value)) OrElse (value Is Nothing AndAlso Not _storeNumber Is Nothing)) Then
                     _storeNumber = value
-                    OnPropertyChanged("StoreNumber")
                     ' Clears the cache so Items rebuilds with the new value.
                     _items = Nothing
+                    OnPropertyChanged("StoreNumber")
                 End If
 
             End Set
@@ -64,8 +64,8 @@ Public Class PeriodSummaryreport_4
                 ' same number raises no event.
                 If ((CObj(_surveyID) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _surveyID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_surveyID) Is Nothing)) Then
                     _surveyID = value
-                    OnPropertyChanged("SurveyID")
                     _items = Nothing
+                    OnPropertyChanged("SurveyID")
                 End If
 
             End Set
@@ -80,8 +80,8 @@ Public Class PeriodSummaryreport_4
 
                 If ((_dayPart Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _dayPart.Equals(value)) OrElse (value Is Nothing AndAlso Not _dayPart Is Nothing)) Then
                     _dayPart = value
-                    OnPropertyChanged("DayPart")
                     _items = Nothing
+                    OnPropertyChanged("DayPart")
                 End If
 
             End Set
@@ -96,8 +96,8 @@ Public Class PeriodSummaryreport_4
 
                 If ((_destinationType Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _destinationType.Equals(value)) OrElse (value Is Nothing AndAlso Not _destinationType Is Nothing)) Then
                     _destinationType = value
-                    OnPropertyChanged("DestinationType")
                     _items = Nothing
+                    OnPropertyChanged("DestinationType")
                 End If
 
             End Set
@@ -114,8 +114,8 @@ Public Class PeriodSummaryreport_4
                 ' change.
                 If ((CObj(_orderDate) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _orderDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_orderDate) Is Nothing)) Then
                     _orderDate = value
-                    OnPropertyChanged("OrderDate")
                     _items = Nothing
+                    OnPropertyChanged("OrderDate")
                 End If
 
             End Set
@@ -130,8 +130,8 @@ Public Class PeriodSummaryreport_4
 
                 If ((CObj(_averageScore) Is Nothing AndAlso Not CObj(value) Is Nothing) OrElse (Not CObj(value) Is Nothing AndAlso Not _averageScore.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso Not CObj(_averageScore) Is Nothing)) Then
                     _averageScore = value
-                    OnPropertyChanged("AverageScore")
                     _items = Nothing
+                    OnPropertyChanged("AverageScore")
                 End If
 
             End Set
@@ -151,8 +151,8 @@ Public Class PeriodSummaryreport_4
 
                 If ((_recommended Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _recommended.Equals(value)) OrElse (value Is Nothing AndAlso Not _recommended Is Nothing)) Then
                     _recommended = value
-                    OnPropertyChanged("recommended")
                     _items = Nothing
+                    OnPropertyChanged("recommended")
                 End If
 
             End Set
@@ -167,8 +167,8 @@ Public Class PeriodSummaryreport_4
 
                 If ((_comments Is Nothing AndAlso Not value Is Nothing) OrElse (Not value Is Nothing AndAlso Not _comments.Equals(value)) OrElse (value Is Nothing AndAlso Not _comments Is Nothing)) Then
                     _comments = value
-                    OnPropertyChanged("comments")
                     _items = Nothing
+                    OnPropertyChanged("comments")
                 End If
 
             End Set

@@ -30,8 +30,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
         ' as no change.
         If CObj(_surveyCount) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not (_surveyCount.Equals(Value))) OrElse (CObj(Value) Is Nothing AndAlso Not (CObj(_surveyCount) Is Nothing)) Then
           _surveyCount = Value
-          OnPropertyChanged("SurveyCount")
           _items = Nothing
+          OnPropertyChanged("SurveyCount")
         End If
       End Set
     End Property
@@ -47,8 +47,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
         ' and raises no event.
         If CObj(_averageScore) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not (_averageScore.Equals(Value))) OrElse (CObj(Value) Is Nothing AndAlso Not (CObj(_averageScore) Is Nothing)) Then
           _averageScore = Value
-          OnPropertyChanged("AverageScore")
           _items = Nothing
+          OnPropertyChanged("AverageScore")
         End If
       End Set
     End Property
@@ -62,8 +62,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
 
         If CObj(_recommended) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not (_recommended.Equals(Value))) OrElse (CObj(Value) Is Nothing AndAlso Not (CObj(_recommended) Is Nothing)) Then
           _recommended = Value
-          OnPropertyChanged("Recommended")
           _items = Nothing
+          OnPropertyChanged("Recommended")
         End If
       End Set
     End Property
@@ -77,8 +77,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
 
         If CObj(_c) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not (_c.Equals(Value))) OrElse (CObj(Value) Is Nothing AndAlso Not (CObj(_c) Is Nothing)) Then
           _c = Value
-          OnPropertyChanged("C")
           _items = Nothing
+          OnPropertyChanged("C")
         End If
       End Set
     End Property
@@ -92,8 +92,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
 
         If CObj(_h) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not (_h.Equals(Value))) OrElse (CObj(Value) Is Nothing AndAlso Not (CObj(_h) Is Nothing)) Then
           _h = Value
-          OnPropertyChanged("H")
           _items = Nothing
+          OnPropertyChanged("H")
         End If
       End Set
     End Property
@@ -107,8 +107,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
 
         If CObj(_a) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not (_a.Equals(Value))) OrElse (CObj(Value) Is Nothing AndAlso Not (CObj(_a) Is Nothing)) Then
           _a = Value
-          OnPropertyChanged("A")
           _items = Nothing
+          OnPropertyChanged("A")
         End If
       End Set
     End Property
@@ -122,8 +122,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
 
         If CObj(_m) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not (_m.Equals(Value))) OrElse (CObj(Value) Is Nothing AndAlso Not (CObj(_m) Is Nothing)) Then
           _m = Value
-          OnPropertyChanged("M")
           _items = Nothing
+          OnPropertyChanged("M")
         End If
       End Set
     End Property
@@ -137,8 +137,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
 
         If CObj(_p) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not (_p.Equals(Value))) OrElse (CObj(Value) Is Nothing AndAlso Not (CObj(_p) Is Nothing)) Then
           _p = Value
-          OnPropertyChanged("P")
           _items = Nothing
+          OnPropertyChanged("P")
         End If
       End Set
     End Property
@@ -152,8 +152,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
 
         If CObj(_s) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not (_s.Equals(Value))) OrElse (CObj(Value) Is Nothing AndAlso Not (CObj(_s) Is Nothing)) Then
           _s = Value
-          OnPropertyChanged("S")
           _items = Nothing
+          OnPropertyChanged("S")
         End If
       End Set
     End Property
@@ -173,8 +173,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
         ' raises no event.
         If CObj(_weekStart) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not (_weekStart.Equals(Value))) OrElse (CObj(Value) Is Nothing AndAlso Not (CObj(_weekStart) Is Nothing)) Then
           _weekStart = Value
-          OnPropertyChanged("WeekStart")
           _items = Nothing
+          OnPropertyChanged("WeekStart")
         End If
       End Set
     End Property
@@ -188,8 +188,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
 
         If CObj(_weekEnd) Is Nothing AndAlso Not CObj(Value) Is Nothing OrElse (Not CObj(Value) Is Nothing AndAlso Not (_weekEnd.Equals(Value))) OrElse (CObj(Value) Is Nothing AndAlso Not (CObj(_weekEnd) Is Nothing)) Then
           _weekEnd = Value
-          OnPropertyChanged("WeekEnd")
           _items = Nothing
+          OnPropertyChanged("WeekEnd")
         End If
       End Set
     End Property

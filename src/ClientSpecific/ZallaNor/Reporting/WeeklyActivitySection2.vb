@@ -45,10 +45,10 @@ Namespace ClientSpecific.ZallaNor.Reporting
                    (value IsNot Nothing AndAlso Not _storeNumber.Equals(value)) OrElse _
                    (value Is Nothing AndAlso _storeNumber IsNot Nothing) Then
                     _storeNumber = value
-                    Me.OnPropertyChanged("StoreNumber")
                     ' The cache is cleared after OnPropertyChanged, so a handler that reads Items
                     ' during the event sees the dictionary built before this change.
                     _items = Nothing
+                    Me.OnPropertyChanged("StoreNumber")
                 End If
             End Set
         End Property
@@ -65,8 +65,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
                      (CObj(value) IsNot Nothing AndAlso Not _surveyID.Equals(value)) OrElse _
                      (CObj(value) Is Nothing AndAlso CObj(_surveyID) IsNot Nothing) Then
                     _surveyID = value
-                    Me.OnPropertyChanged("SurveyID")
                     _items = Nothing
+                    Me.OnPropertyChanged("SurveyID")
                 End If
             End Set
         End Property
@@ -81,8 +81,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
                    (value IsNot Nothing AndAlso Not _dayPart.Equals(value)) OrElse _
                    (value Is Nothing AndAlso _dayPart IsNot Nothing) Then
                     _dayPart = value
-                    Me.OnPropertyChanged("DayPart")
                     _items = Nothing
+                    Me.OnPropertyChanged("DayPart")
                 End If
             End Set
         End Property
@@ -97,8 +97,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
                    (value IsNot Nothing AndAlso Not _destinationType.Equals(value)) OrElse _
                    (value Is Nothing AndAlso _destinationType IsNot Nothing) Then
                     _destinationType = value
-                    Me.OnPropertyChanged("DestinationType")
                     _items = Nothing
+                    Me.OnPropertyChanged("DestinationType")
                 End If
             End Set
         End Property
@@ -115,8 +115,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
                      (CObj(value) IsNot Nothing AndAlso Not _orderDate.Equals(value)) OrElse _
                      (CObj(value) Is Nothing AndAlso CObj(_orderDate) IsNot Nothing) Then
                     _orderDate = value
-                    Me.OnPropertyChanged("OrderDate")
                     _items = Nothing
+                    Me.OnPropertyChanged("OrderDate")
                 End If
             End Set
         End Property
@@ -133,8 +133,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
                      (CObj(value) IsNot Nothing AndAlso Not _averageScore.Equals(value)) OrElse _
                      (CObj(value) Is Nothing AndAlso CObj(_averageScore) IsNot Nothing) Then
                     _averageScore = value
-                    Me.OnPropertyChanged("AverageScore")
                     _items = Nothing
+                    Me.OnPropertyChanged("AverageScore")
                 End If
             End Set
         End Property
@@ -149,8 +149,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
                    (value IsNot Nothing AndAlso Not _recommended.Equals(value)) OrElse _
                    (value Is Nothing AndAlso _recommended IsNot Nothing) Then
                     _recommended = value
-                    Me.OnPropertyChanged("Recommended")
                     _items = Nothing
+                    Me.OnPropertyChanged("Recommended")
                 End If
             End Set
         End Property
@@ -168,8 +168,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
                      (CObj(value) IsNot Nothing AndAlso Not _c.Equals(value)) OrElse _
                      (CObj(value) Is Nothing AndAlso CObj(_c) IsNot Nothing) Then
                     _c = value
-                    Me.OnPropertyChanged("C")
                     _items = Nothing
+                    Me.OnPropertyChanged("C")
                 End If
             End Set
         End Property
@@ -184,8 +184,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
                      (CObj(value) IsNot Nothing AndAlso Not _h.Equals(value)) OrElse _
                      (CObj(value) Is Nothing AndAlso CObj(_h) IsNot Nothing) Then
                     _h = value
-                    Me.OnPropertyChanged("H")
                     _items = Nothing
+                    Me.OnPropertyChanged("H")
                 End If
             End Set
         End Property
@@ -200,8 +200,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
                      (CObj(value) IsNot Nothing AndAlso Not _a.Equals(value)) OrElse _
                      (CObj(value) Is Nothing AndAlso CObj(_a) IsNot Nothing) Then
                     _a = value
-                    Me.OnPropertyChanged("A")
                     _items = Nothing
+                    Me.OnPropertyChanged("A")
                 End If
             End Set
         End Property
@@ -216,8 +216,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
                      (CObj(value) IsNot Nothing AndAlso Not _m.Equals(value)) OrElse _
                      (CObj(value) Is Nothing AndAlso CObj(_m) IsNot Nothing) Then
                     _m = value
-                    Me.OnPropertyChanged("M")
                     _items = Nothing
+                    Me.OnPropertyChanged("M")
                 End If
             End Set
         End Property
@@ -232,8 +232,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
                      (CObj(value) IsNot Nothing AndAlso Not _p.Equals(value)) OrElse _
                      (CObj(value) Is Nothing AndAlso CObj(_p) IsNot Nothing) Then
                     _p = value
-                    Me.OnPropertyChanged("P")
                     _items = Nothing
+                    Me.OnPropertyChanged("P")
                 End If
             End Set
         End Property
@@ -248,8 +248,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
                      (CObj(value) IsNot Nothing AndAlso Not _s.Equals(value)) OrElse _
                      (CObj(value) Is Nothing AndAlso CObj(_s) IsNot Nothing) Then
                     _s = value
-                    Me.OnPropertyChanged("S")
                     _items = Nothing
+                    Me.OnPropertyChanged("S")
                 End If
             End Set
         End Property

@@ -44,10 +44,10 @@ Namespace ClientSpecific.ZallaNor.Reporting
                    (value IsNot Nothing AndAlso Not _storeNumber.Equals(value)) OrElse _
                    (value Is Nothing AndAlso _storeNumber IsNot Nothing) Then
                     _storeNumber = value
-                    Me.OnPropertyChanged("StoreNumber")
                     ' The cache is cleared after the event fires, so Items read inside a handler
                     ' still returns the old values.
                     _items = Nothing
+                    Me.OnPropertyChanged("StoreNumber")
                 End If
             End Set
         End Property
@@ -64,8 +64,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
                      (CObj(value) IsNot Nothing AndAlso Not _surveyID.Equals(value)) OrElse _
                      (CObj(value) Is Nothing AndAlso CObj(_surveyID) IsNot Nothing) Then
                     _surveyID = value
-                    Me.OnPropertyChanged("SurveyID")
                     _items = Nothing
+                    Me.OnPropertyChanged("SurveyID")
                 End If
             End Set
         End Property
@@ -80,8 +80,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
                    (value IsNot Nothing AndAlso Not _destinationType.Equals(value)) OrElse _
                    (value Is Nothing AndAlso _destinationType IsNot Nothing) Then
                     _destinationType = value
-                    Me.OnPropertyChanged("DestinationType")
                     _items = Nothing
+                    Me.OnPropertyChanged("DestinationType")
                 End If
             End Set
         End Property
@@ -96,8 +96,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
                    (value IsNot Nothing AndAlso Not _dayPart.Equals(value)) OrElse _
                    (value Is Nothing AndAlso _dayPart IsNot Nothing) Then
                     _dayPart = value
-                    Me.OnPropertyChanged("DayPart")
                     _items = Nothing
+                    Me.OnPropertyChanged("DayPart")
                 End If
             End Set
         End Property
@@ -113,8 +113,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
                      (CObj(value) IsNot Nothing AndAlso Not _orderDate.Equals(value)) OrElse _
                      (CObj(value) Is Nothing AndAlso CObj(_orderDate) IsNot Nothing) Then
                     _orderDate = value
-                    Me.OnPropertyChanged("OrderDate")
                     _items = Nothing
+                    Me.OnPropertyChanged("OrderDate")
                 End If
             End Set
         End Property
@@ -130,8 +130,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
                      (CObj(value) IsNot Nothing AndAlso Not _averageScore.Equals(value)) OrElse _
                      (CObj(value) Is Nothing AndAlso CObj(_averageScore) IsNot Nothing) Then
                     _averageScore = value
-                    Me.OnPropertyChanged("AverageScore")
                     _items = Nothing
+                    Me.OnPropertyChanged("AverageScore")
                 End If
             End Set
         End Property
@@ -146,8 +146,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
                    (value IsNot Nothing AndAlso Not _recommended.Equals(value)) OrElse _
                    (value Is Nothing AndAlso _recommended IsNot Nothing) Then
                     _recommended = value
-                    Me.OnPropertyChanged("Recommended")
                     _items = Nothing
+                    Me.OnPropertyChanged("Recommended")
                 End If
             End Set
         End Property
@@ -162,8 +162,8 @@ Namespace ClientSpecific.ZallaNor.Reporting
                    (value IsNot Nothing AndAlso Not _comments.Equals(value)) OrElse _
                    (value Is Nothing AndAlso _comments IsNot Nothing) Then
                     _comments = value
-                    Me.OnPropertyChanged("Comments")
                     _items = Nothing
+                    Me.OnPropertyChanged("Comments")
                 End If
             End Set
         End Property
