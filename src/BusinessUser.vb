@@ -11,7 +11,6 @@ Imports RENVATEC.Utilities.Extensions
 Imports Brinofen.Common.Data
 Imports System.Collections.Generic
 Imports System.Diagnostics
-Imports System.Threading
 
 ''' <summary>
 ''' Entity for one user: identity and employee fields, password-policy data, and preferences
@@ -597,7 +596,7 @@ Public Class BusinessUser
           .PasswordPolicyExempt = False
           .User_Email = String.Empty
         End With
-        Interlocked.CompareExchange(_empty, instance, Nothing)
+        Global.System.Threading.Interlocked.CompareExchange(_empty, instance, Nothing)
       End If
 
       Return _empty
