@@ -59,12 +59,9 @@ Public Class J12_OrderInvoiceReceiptImports
 
     <Fact>
     Public Sub J12_An_invoice_without_its_tax_amount_is_checked_without_overflow()
-        Dim table As New DataTable()
-        For Each name In {"InvoiceType", "InvoiceNumber", "EntityID", "VendorCode", "VendorID", "InvoiceDate", "PurchaseOrderDate", "TotalAmount", "EntityTaxRate"}
-            table.Columns.Add(name)
-        Next
-        table.Rows.Add("Invoice", "INV-1", 101, "SYS", 4, "2024-03-01", "2024-02-27", "115", "0.15")
-        Dim documents As New TransactionSupplyOrderImportList(table.CreateDataReader())
+        Dim documents As New TransactionSupplyOrderImportList(SalesRows.Table(
+            "InvoiceType,InvoiceNumber,EntityID,VendorCode,VendorID,InvoiceDate,PurchaseOrderDate,TotalAmount,EntityTaxRate",
+            {"Invoice", "INV-1", 101, "SYS", 4, "2024-03-01", "2024-02-27", "115", "0.15"}).CreateDataReader())
         Assert.True(documents(0).IsValid)
     End Sub
 
