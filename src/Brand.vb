@@ -17,11 +17,11 @@ Public Class Brand
 		Set(ByVal value As Integer)
 			' The Items cache is cleared on every set, even when the value is unchanged and no
 			' event is raised.
+			Me._items = Nothing
 			If Me._brandID <> value Then
 				Me._brandID = value
 				Me.OnPropertyChanged("BrandID")
 			End If
-			Me._items = Nothing
 		End Set
 	End Property
 
@@ -34,11 +34,11 @@ Public Class Brand
 		Set(ByVal value As String)
 			' VB string comparison treats Nothing and String.Empty as equal, so switching
 			' between them raises no change event.
+			Me._items = Nothing
 			If Me._brand <> value Then
 				Me._brand = value
 				Me.OnPropertyChanged("Brand")
 			End If
-			Me._items = Nothing
 		End Set
 	End Property
 

@@ -233,10 +233,10 @@ Public Class BusinessCalendarImport
             ' a null _fiscalYear.
             If _fiscalYear Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso Not _fiscalYear.Equals(value) OrElse value Is Nothing AndAlso _fiscalYear IsNot Nothing Then
                 _fiscalYear = value
-                OnPropertyChanged("FiscalYear")
                 ' Clearing _items makes the next Items read rebuild the dictionary with the new
                 ' value instead of returning stale data.
                 _items = Nothing
+                OnPropertyChanged("FiscalYear")
             End If
         End Set
     End Property
@@ -251,8 +251,8 @@ Public Class BusinessCalendarImport
             ' reduces to "value differs from the current one".
             If CObj(_weekPeriodNo) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso Not _weekPeriodNo.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_weekPeriodNo) IsNot Nothing Then
                 _weekPeriodNo = value
-                OnPropertyChanged("WeekPeriodNo")
                 _items = Nothing
+                OnPropertyChanged("WeekPeriodNo")
             End If
         End Set
     End Property
@@ -265,8 +265,8 @@ Public Class BusinessCalendarImport
         Set(ByVal value As System.DateTime)
             If CObj(_weekStartDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso Not _weekStartDate.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_weekStartDate) IsNot Nothing Then
                 _weekStartDate = value
-                OnPropertyChanged("WeekStartDate")
                 _items = Nothing
+                OnPropertyChanged("WeekStartDate")
             End If
         End Set
     End Property
@@ -279,8 +279,8 @@ Public Class BusinessCalendarImport
         Set(ByVal value As System.DateTime)
             If CObj(_weekEndDate) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso Not _weekEndDate.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_weekEndDate) IsNot Nothing Then
                 _weekEndDate = value
-                OnPropertyChanged("WeekEndDate")
                 _items = Nothing
+                OnPropertyChanged("WeekEndDate")
             End If
         End Set
     End Property
@@ -293,8 +293,8 @@ Public Class BusinessCalendarImport
         Set(ByVal value As String)
             If _weekPeriodName Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso Not _weekPeriodName.Equals(value) OrElse value Is Nothing AndAlso _weekPeriodName IsNot Nothing Then
                 _weekPeriodName = value
-                OnPropertyChanged("WeekPeriodName")
                 _items = Nothing
+                OnPropertyChanged("WeekPeriodName")
             End If
         End Set
     End Property
@@ -307,8 +307,8 @@ Public Class BusinessCalendarImport
         Set(ByVal value As Integer)
             If CObj(_quarterNo) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso Not _quarterNo.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_quarterNo) IsNot Nothing Then
                 _quarterNo = value
-                OnPropertyChanged("QuarterNo")
                 _items = Nothing
+                OnPropertyChanged("QuarterNo")
             End If
         End Set
     End Property
@@ -321,8 +321,8 @@ Public Class BusinessCalendarImport
         Set(ByVal value As String)
             If _monthPeriodName Is Nothing AndAlso value IsNot Nothing OrElse value IsNot Nothing AndAlso Not _monthPeriodName.Equals(value) OrElse value Is Nothing AndAlso _monthPeriodName IsNot Nothing Then
                 _monthPeriodName = value
-                OnPropertyChanged("MonthPeriodName")
                 _items = Nothing
+                OnPropertyChanged("MonthPeriodName")
             End If
         End Set
     End Property
@@ -335,8 +335,8 @@ Public Class BusinessCalendarImport
         Set(ByVal value As Integer)
             If CObj(_monthPeriodNo) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso Not _monthPeriodNo.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_monthPeriodNo) IsNot Nothing Then
                 _monthPeriodNo = value
-                OnPropertyChanged("MonthPeriodNo")
                 _items = Nothing
+                OnPropertyChanged("MonthPeriodNo")
             End If
         End Set
     End Property
@@ -349,8 +349,8 @@ Public Class BusinessCalendarImport
         Set(ByVal value As Integer)
             If CObj(_sequence) Is Nothing AndAlso CObj(value) IsNot Nothing OrElse CObj(value) IsNot Nothing AndAlso Not _sequence.Equals(value) OrElse CObj(value) Is Nothing AndAlso CObj(_sequence) IsNot Nothing Then
                 _sequence = value
-                OnPropertyChanged("Sequence")
                 _items = Nothing
+                OnPropertyChanged("Sequence")
             End If
         End Set
     End Property

@@ -173,12 +173,11 @@ Public Class ComboImport
         Set(ByVal value As String)
             ' VB string = treats Nothing and "" as equal, so switching between them raises no
             ' PropertyChanged. The Items cache is dropped on every set, changed or not.
+            _items = Nothing
             If Not (_combo = value) Then
                 _combo = value
                 OnPropertyChanged("Combo")
             End If
-
-            _items = Nothing
         End Set
         Get
             Return _combo

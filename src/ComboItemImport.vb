@@ -187,12 +187,11 @@ Public Class ComboItemImport
         Set(ByVal value As String)
             ' VB string = treats Nothing and "" as equal, so switching between them raises no
             ' event. Items is dropped on every set.
+            _items = Nothing
             If Not (_itemCode = value) Then
                 _itemCode = value
                 OnPropertyChanged("ItemCode")
             End If
-
-            _items = Nothing
         End Set
         Get
             Return _itemCode
@@ -201,12 +200,11 @@ Public Class ComboItemImport
     Public Overridable Property Quantity As Decimal
         Set(ByVal value As Decimal)
             ' Decimal compares by value, so 1.0 and 1.00 count as equal and raise no event.
+            _items = Nothing
             If Not (_quantity = value) Then
                 _quantity = value
                 OnPropertyChanged("Quantity")
             End If
-
-            _items = Nothing
         End Set
         Get
             Return _quantity
@@ -214,12 +212,11 @@ Public Class ComboItemImport
     End Property
     Public Overridable Property Zone As String
         Set(ByVal value As String)
+            _items = Nothing
             If Not (_zone = value) Then
                 _zone = value
                 OnPropertyChanged("Zone")
             End If
-
-            _items = Nothing
         End Set
         Get
             Return _zone
@@ -227,12 +224,11 @@ Public Class ComboItemImport
     End Property
     Public Overridable Property ServiceType As String
         Set(ByVal value As String)
+            _items = Nothing
             If Not (_serviceType = value) Then
                 _serviceType = value
                 OnPropertyChanged("ServiceType")
             End If
-
-            _items = Nothing
         End Set
         Get
             Return _serviceType
@@ -242,12 +238,11 @@ Public Class ComboItemImport
         Set(ByVal value As Nullable(Of Long))
             ' The HasValue test catches Nothing to a value. Nullable.Equals catches a different
             ' value and a value cleared to Nothing; Nothing to Nothing is no change.
+            _items = Nothing
             If (Not _salesItemID.HasValue AndAlso value.HasValue) OrElse Not _salesItemID.Equals(value) Then
                 _salesItemID = value
                 OnPropertyChanged("SalesItemID")
             End If
-
-            _items = Nothing
         End Set
         Get
             Return _salesItemID
@@ -255,12 +250,11 @@ Public Class ComboItemImport
     End Property
     Public Overridable Property ZoneID As Nullable(Of Integer)
         Set(ByVal value As Nullable(Of Integer))
+            _items = Nothing
             If (Not _zoneID.HasValue AndAlso value.HasValue) OrElse Not _zoneID.Equals(value) Then
                 _zoneID = value
                 OnPropertyChanged("ZoneID")
             End If
-
-            _items = Nothing
         End Set
         Get
             Return _zoneID
@@ -268,12 +262,11 @@ Public Class ComboItemImport
     End Property
     Public Overridable Property ServiceTypeID As Nullable(Of Integer)
         Set(ByVal value As Nullable(Of Integer))
+            _items = Nothing
             If (Not _serviceTypeID.HasValue AndAlso value.HasValue) OrElse Not _serviceTypeID.Equals(value) Then
                 _serviceTypeID = value
                 OnPropertyChanged("ServiceTypeID")
             End If
-
-            _items = Nothing
         End Set
         Get
             Return _serviceTypeID

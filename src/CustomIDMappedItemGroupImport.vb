@@ -203,13 +203,13 @@ Imports RENVATEC.Utilities
         Set(ByVal value As String)
             ' VB treats Nothing and an empty string as equal here. Setting "" over Nothing
             ' leaves the field as Nothing and raises no change.
+            ' The Items cache is dropped on every assignment, even when the value did not
+            ' change, so Items always reflects the current fields.
+            _items = Nothing
             If _name <> value Then
                 _name = value
                 OnPropertyChanged("Name")
             End If
-            ' The Items cache is dropped on every assignment, even when the value did not
-            ' change, so Items always reflects the current fields.
-            _items = Nothing
         End Set
     End Property
 
@@ -218,11 +218,11 @@ Imports RENVATEC.Utilities
             Return _description
         End Get
         Set(ByVal value As String)
+            _items = Nothing
             If _description <> value Then
                 _description = value
                 OnPropertyChanged("Description")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -231,11 +231,11 @@ Imports RENVATEC.Utilities
             Return _externalLinkID
         End Get
         Set(ByVal value As Int32)
+            _items = Nothing
             If _externalLinkID <> value Then
                 _externalLinkID = value
                 OnPropertyChanged("ExternalLinkID")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -244,11 +244,11 @@ Imports RENVATEC.Utilities
             Return _operation
         End Get
         Set(ByVal value As String)
+            _items = Nothing
             If _operation <> value Then
                 _operation = value
                 OnPropertyChanged("Operation")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -257,11 +257,11 @@ Imports RENVATEC.Utilities
             Return _itemGroupID
         End Get
         Set(ByVal value As Int64)
+            _items = Nothing
             If _itemGroupID <> value Then
                 _itemGroupID = value
                 OnPropertyChanged("ItemGroupID")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -270,11 +270,11 @@ Imports RENVATEC.Utilities
             Return _importMapSourceSystemID
         End Get
         Set(ByVal value As Int64)
+            _items = Nothing
             If _importMapSourceSystemID <> value Then
                 _importMapSourceSystemID = value
                 OnPropertyChanged("ImportMapSourceSystemID")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -283,11 +283,11 @@ Imports RENVATEC.Utilities
             Return _importEntityID
         End Get
         Set(ByVal value As Int64)
+            _items = Nothing
             If _importEntityID <> value Then
                 _importEntityID = value
                 OnPropertyChanged("ImportEntityID")
             End If
-            _items = Nothing
         End Set
     End Property
 

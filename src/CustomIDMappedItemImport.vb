@@ -447,11 +447,11 @@ Public Class CustomIDMappedItemImport
         Set(ByVal value As Long)
             ' OnPropertyChanged is called only when the value actually differs, but the Items
             ' cache is dropped on every assignment, even an unchanged one.
+            _items = Nothing
             If _entityID <> value Then
                 _entityID = value
                 OnPropertyChanged("EntityID")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -462,11 +462,11 @@ Public Class CustomIDMappedItemImport
             Return _storeNumber
         End Get
         Set(ByVal value As Long)
+            _items = Nothing
             If _storeNumber <> value Then
                 _storeNumber = value
                 OnPropertyChanged("StoreNumber")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -479,11 +479,11 @@ Public Class CustomIDMappedItemImport
         Set(ByVal value As String)
             ' For strings, VB's <> treats Nothing and "" as equal, so replacing Nothing with
             ' "" does not call OnPropertyChanged.
+            _items = Nothing
             If _name <> value Then
                 _name = value
                 OnPropertyChanged("Name")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -494,11 +494,11 @@ Public Class CustomIDMappedItemImport
             Return _description
         End Get
         Set(ByVal value As String)
+            _items = Nothing
             If _description <> value Then
                 _description = value
                 OnPropertyChanged("Description")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -509,11 +509,11 @@ Public Class CustomIDMappedItemImport
             Return _sortOrder
         End Get
         Set(ByVal value As Integer)
+            _items = Nothing
             If _sortOrder <> value Then
                 _sortOrder = value
                 OnPropertyChanged("SortOrder")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -524,11 +524,11 @@ Public Class CustomIDMappedItemImport
             Return _stockCount
         End Get
         Set(ByVal value As Boolean)
+            _items = Nothing
             If _stockCount <> value Then
                 _stockCount = value
                 OnPropertyChanged("StockCount")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -539,11 +539,11 @@ Public Class CustomIDMappedItemImport
             Return _order
         End Get
         Set(ByVal value As Boolean)
+            _items = Nothing
             If _order <> value Then
                 _order = value
                 OnPropertyChanged("Order")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -554,11 +554,11 @@ Public Class CustomIDMappedItemImport
             Return _waste
         End Get
         Set(ByVal value As Boolean)
+            _items = Nothing
             If _waste <> value Then
                 _waste = value
                 OnPropertyChanged("Waste")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -569,11 +569,11 @@ Public Class CustomIDMappedItemImport
             Return _inUse
         End Get
         Set(ByVal value As Boolean)
+            _items = Nothing
             If _inUse <> value Then
                 _inUse = value
                 OnPropertyChanged("InUse")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -584,11 +584,11 @@ Public Class CustomIDMappedItemImport
             Return _inventoryUnit
         End Get
         Set(ByVal value As String)
+            _items = Nothing
             If _inventoryUnit <> value Then
                 _inventoryUnit = value
                 OnPropertyChanged("InventoryUnit")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -599,11 +599,11 @@ Public Class CustomIDMappedItemImport
             Return _externalLinkID
         End Get
         Set(ByVal value As Integer)
+            _items = Nothing
             If _externalLinkID <> value Then
                 _externalLinkID = value
                 OnPropertyChanged("ExternalLinkID")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -614,11 +614,11 @@ Public Class CustomIDMappedItemImport
             Return _groupExternalLinkID
         End Get
         Set(ByVal value As Integer)
+            _items = Nothing
             If _groupExternalLinkID <> value Then
                 _groupExternalLinkID = value
                 OnPropertyChanged("GroupExternalLinkID")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -629,11 +629,11 @@ Public Class CustomIDMappedItemImport
             Return _subGroupExternalLinkID
         End Get
         Set(ByVal value As Integer)
+            _items = Nothing
             If _subGroupExternalLinkID <> value Then
                 _subGroupExternalLinkID = value
                 OnPropertyChanged("SubGroupExternalLinkID")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -644,11 +644,11 @@ Public Class CustomIDMappedItemImport
             Return _operation
         End Get
         Set(ByVal value As String)
+            _items = Nothing
             If _operation <> value Then
                 _operation = value
                 OnPropertyChanged("Operation")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -659,11 +659,11 @@ Public Class CustomIDMappedItemImport
             Return _itemID
         End Get
         Set(ByVal value As Long)
+            _items = Nothing
             If _itemID <> value Then
                 _itemID = value
                 OnPropertyChanged("ItemID")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -674,11 +674,11 @@ Public Class CustomIDMappedItemImport
             Return _groupID
         End Get
         Set(ByVal value As Long)
+            _items = Nothing
             If _groupID <> value Then
                 _groupID = value
                 OnPropertyChanged("GroupID")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -689,11 +689,11 @@ Public Class CustomIDMappedItemImport
             Return _subGroupID
         End Get
         Set(ByVal value As Long)
+            _items = Nothing
             If _subGroupID <> value Then
                 _subGroupID = value
                 OnPropertyChanged("SubGroupID")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -704,11 +704,11 @@ Public Class CustomIDMappedItemImport
             Return _importMapSourceSystemID
         End Get
         Set(ByVal value As Long)
+            _items = Nothing
             If _importMapSourceSystemID <> value Then
                 _importMapSourceSystemID = value
                 OnPropertyChanged("ImportMapSourceSystemID")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -719,11 +719,11 @@ Public Class CustomIDMappedItemImport
             Return _importEntityID
         End Get
         Set(ByVal value As Long)
+            _items = Nothing
             If _importEntityID <> value Then
                 _importEntityID = value
                 OnPropertyChanged("ImportEntityID")
             End If
-            _items = Nothing
         End Set
     End Property
 

@@ -187,13 +187,13 @@ Public Class CustomIDMappedItemSubGroupImport
             ' VB string comparison treats Nothing and String.Empty as equal, so switching
             ' between them neither stores the new value nor raises a change. The same holds in
             ' every string setter here.
+            ' The cached Items snapshot is dropped on every assignment, even when the value is
+            ' unchanged, so the next Items read rebuilds it.
+            _items = Nothing
             If _name <> Value Then
                 _name = Value
                 OnPropertyChanged("Name")
             End If
-            ' The cached Items snapshot is dropped on every assignment, even when the value is
-            ' unchanged, so the next Items read rebuilds it.
-            _items = Nothing
 
         End Set
 
@@ -209,11 +209,11 @@ Public Class CustomIDMappedItemSubGroupImport
 
         Set(ByVal Value As String)
 
+            _items = Nothing
             If _description <> Value Then
                 _description = Value
                 OnPropertyChanged("Description")
             End If
-            _items = Nothing
 
         End Set
 
@@ -229,11 +229,11 @@ Public Class CustomIDMappedItemSubGroupImport
 
         Set(ByVal Value As Integer)
 
+            _items = Nothing
             If _externalLinkID <> Value Then
                 _externalLinkID = Value
                 OnPropertyChanged("ExternalLinkID")
             End If
-            _items = Nothing
 
         End Set
 
@@ -249,11 +249,11 @@ Public Class CustomIDMappedItemSubGroupImport
 
         Set(ByVal Value As Integer)
 
+            _items = Nothing
             If _groupExternalLinkID <> Value Then
                 _groupExternalLinkID = Value
                 OnPropertyChanged("GroupExternalLinkID")
             End If
-            _items = Nothing
 
         End Set
 
@@ -269,11 +269,11 @@ Public Class CustomIDMappedItemSubGroupImport
 
         Set(ByVal Value As String)
 
+            _items = Nothing
             If _operation <> Value Then
                 _operation = Value
                 OnPropertyChanged("Operation")
             End If
-            _items = Nothing
 
         End Set
 
@@ -289,11 +289,11 @@ Public Class CustomIDMappedItemSubGroupImport
 
         Set(ByVal Value As Long)
 
+            _items = Nothing
             If _itemGroupID <> Value Then
                 _itemGroupID = Value
                 OnPropertyChanged("ItemGroupID")
             End If
-            _items = Nothing
 
         End Set
 
@@ -309,11 +309,11 @@ Public Class CustomIDMappedItemSubGroupImport
 
         Set(ByVal Value As Long)
 
+            _items = Nothing
             If _itemSubGroupID <> Value Then
                 _itemSubGroupID = Value
                 OnPropertyChanged("ItemSubGroupID")
             End If
-            _items = Nothing
 
         End Set
 
@@ -329,11 +329,11 @@ Public Class CustomIDMappedItemSubGroupImport
 
         Set(ByVal Value As Long)
 
+            _items = Nothing
             If _importMapSourceSystemID <> Value Then
                 _importMapSourceSystemID = Value
                 OnPropertyChanged("ImportMapSourceSystemID")
             End If
-            _items = Nothing
 
         End Set
 
@@ -349,11 +349,11 @@ Public Class CustomIDMappedItemSubGroupImport
 
         Set(ByVal Value As Long)
 
+            _items = Nothing
             If _importEntityID <> Value Then
                 _importEntityID = Value
                 OnPropertyChanged("ImportEntityID")
             End If
-            _items = Nothing
 
         End Set
 

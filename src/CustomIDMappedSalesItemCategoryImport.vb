@@ -170,13 +170,12 @@ Public Class CustomIDMappedSalesItemCategoryImport
 		Set(ByVal Value As Int64)
    			' A change notification is raised only when the value differs, but the Items cache is
    			' cleared on every assignment. This makes the next Items read reflect current fields.
+			' Reset internal collection
+			_items = Nothing
    			If _itemSalesCategoryID <> Value Then
 				_itemSalesCategoryID = Value
 				OnPropertyChanged("ItemSalesCategoryID")
 			End If
-
-			' Reset internal collection
-			_items = Nothing
 		End Set
     End Property
 
@@ -187,13 +186,12 @@ Public Class CustomIDMappedSalesItemCategoryImport
             Return _posDepartmentCode
         End Get
         Set(ByVal Value As String)
+            ' Reset internal collection
+            _items = Nothing
             If _posDepartmentCode <> Value Then
                 _posDepartmentCode = Value
                 OnPropertyChanged("PosDepartmentCode")
             End If
-
-            ' Reset internal collection
-            _items = Nothing
         End Set
     End Property
 
@@ -207,13 +205,12 @@ Public Class CustomIDMappedSalesItemCategoryImport
    			' VB compares Nothing and "" as equal here, so switching a string between Nothing and
    			' "" neither assigns the field nor raises a change. The same holds for every string
    			' setter.
+			' Reset internal collection
+			_items = Nothing
    			If _itemSalesCategory <> Value Then
 				_itemSalesCategory = Value
 				OnPropertyChanged("ItemSalesCategory")
 			End If
-
-			' Reset internal collection
-			_items = Nothing
 		End Set
 	End Property
 
@@ -224,13 +221,12 @@ Public Class CustomIDMappedSalesItemCategoryImport
 			Return _description
 		End Get
 		Set(ByVal Value As String)
+			' Reset internal collection
+			_items = Nothing
    			If _description <> Value Then
 				_description = Value
 				OnPropertyChanged("Description")
 			End If
-
-			' Reset internal collection
-			_items = Nothing
 		End Set
 	End Property
 
@@ -241,13 +237,12 @@ Public Class CustomIDMappedSalesItemCategoryImport
 			Return _applyGST
 		End Get
 		Set(ByVal Value As Int32)
+			' Reset internal collection
+			_items = Nothing
    			If _applyGST <> Value Then
 				_applyGST = Value
 				OnPropertyChanged("ApplyGST")
 			End If
-
-			' Reset internal collection
-			_items = Nothing
 		End Set
 	End Property
 
@@ -258,13 +253,12 @@ Public Class CustomIDMappedSalesItemCategoryImport
 			Return _performSummary
 		End Get
 		Set(ByVal Value As Int32)
+			' Reset internal collection
+			_items = Nothing
    			If _performSummary <> Value Then
 				_performSummary = Value
 				OnPropertyChanged("PerformSummary")
 			End If
-
-			' Reset internal collection
-			_items = Nothing
 		End Set
 	End Property
 
@@ -275,13 +269,12 @@ Public Class CustomIDMappedSalesItemCategoryImport
 			Return _sortCode
 		End Get
 		Set(ByVal Value As Int32)
+			' Reset internal collection
+			_items = Nothing
    			If _sortCode <> Value Then
 				_sortCode = Value
 				OnPropertyChanged("SortCode")
 			End If
-
-			' Reset internal collection
-			_items = Nothing
 		End Set
 	End Property
 
@@ -292,13 +285,12 @@ Public Class CustomIDMappedSalesItemCategoryImport
 			Return _status
 		End Get
 		Set(ByVal Value As Int32)
+			' Reset internal collection
+			_items = Nothing
    			If _status <> Value Then
 				_status = Value
 				OnPropertyChanged("Status")
 			End If
-
-			' Reset internal collection
-			_items = Nothing
 		End Set
 	End Property
 
@@ -309,13 +301,12 @@ Public Class CustomIDMappedSalesItemCategoryImport
 			Return _itemSalesReportCategory
 		End Get
 		Set(ByVal Value As String)
+			' Reset internal collection
+			_items = Nothing
    			If _itemSalesReportCategory <> Value Then
 				_itemSalesReportCategory = Value
 				OnPropertyChanged("ItemSalesReportCategory")
 			End If
-
-			' Reset internal collection
-			_items = Nothing
 		End Set
 	End Property
 
@@ -326,13 +317,12 @@ Public Class CustomIDMappedSalesItemCategoryImport
 			Return _salesItemDeptID
 		End Get
 		Set(ByVal Value As Int64)
+			' Reset internal collection
+			_items = Nothing
    			If _salesItemDeptID <> Value Then
 				_salesItemDeptID = Value
 				OnPropertyChanged("SalesItemDeptID")
 			End If
-
-			' Reset internal collection
-			_items = Nothing
 		End Set
 	End Property
 
@@ -343,13 +333,12 @@ Public Class CustomIDMappedSalesItemCategoryImport
 			Return _inUse
 		End Get
 		Set(ByVal Value As Boolean)
+			' Reset internal collection
+			_items = Nothing
    			If _inUse <> Value Then
 				_inUse = Value
 				OnPropertyChanged("InUse")
 			End If
-
-			' Reset internal collection
-			_items = Nothing
 		End Set
 	End Property
 
@@ -360,13 +349,12 @@ Public Class CustomIDMappedSalesItemCategoryImport
 			Return _externalLinkID
 		End Get
 		Set(ByVal Value As Int32)
+			' Reset internal collection
+			_items = Nothing
    			If _externalLinkID <> Value Then
 				_externalLinkID = Value
 				OnPropertyChanged("ExternalLinkID")
 			End If
-
-			' Reset internal collection
-			_items = Nothing
 		End Set
 	End Property
 
@@ -377,13 +365,12 @@ Public Class CustomIDMappedSalesItemCategoryImport
 			Return _departmentExternalLinkID
 		End Get
 		Set(ByVal Value As Int32)
+			' Reset internal collection
+			_items = Nothing
    			If _departmentExternalLinkID <> Value Then
 				_departmentExternalLinkID = Value
 				OnPropertyChanged("DepartmentExternalLinkID")
 			End If
-
-			' Reset internal collection
-			_items = Nothing
 		End Set
 	End Property
 
@@ -394,13 +381,12 @@ Public Class CustomIDMappedSalesItemCategoryImport
 			Return _operation
 		End Get
 		Set(ByVal Value As String)
+			' Reset internal collection
+			_items = Nothing
    			If _operation <> Value Then
 				_operation = Value
 				OnPropertyChanged("Operation")
 			End If
-
-			' Reset internal collection
-			_items = Nothing
 		End Set
 	End Property
 
@@ -411,13 +397,12 @@ Public Class CustomIDMappedSalesItemCategoryImport
 			Return _importCacheKeyExtras
 		End Get
 		Set(ByVal Value As String)
+			' Reset internal collection
+			_items = Nothing
    			If _importCacheKeyExtras <> Value Then
 				_importCacheKeyExtras = Value
 				OnPropertyChanged("ImportCacheKeyExtras")
 			End If
-
-			' Reset internal collection
-			_items = Nothing
 		End Set
 	End Property
 
@@ -428,13 +413,12 @@ Public Class CustomIDMappedSalesItemCategoryImport
             Return _importMapSourceID
         End Get
         Set(ByVal Value As Int64)
+            ' Reset internal collection
+            _items = Nothing
             If _importMapSourceID <> Value Then
                 _importMapSourceID = Value
                 OnPropertyChanged("ImportMapSourceID")
             End If
-
-            ' Reset internal collection
-            _items = Nothing
         End Set
     End Property
 
@@ -445,13 +429,12 @@ Public Class CustomIDMappedSalesItemCategoryImport
             Return _importEntityID
         End Get
         Set(ByVal Value As Int64)
+            ' Reset internal collection
+            _items = Nothing
             If _importEntityID <> Value Then
                 _importEntityID = Value
                 OnPropertyChanged("ImportEntityID")
             End If
-
-            ' Reset internal collection
-            _items = Nothing
         End Set
     End Property
 

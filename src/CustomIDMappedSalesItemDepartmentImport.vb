@@ -216,13 +216,13 @@ Public Class CustomIDMappedSalesItemDepartmentImport
         End Get
         Set(ByVal value As Int64)
             ' PropertyChanged is raised only when the value actually differs.
+            ' The cache is cleared on every assignment, even an unchanged value, so the next
+            ' read of Items rebuilds it from the fields.
+            _items = Nothing
             If _salesItemDeptID <> value Then
                 _salesItemDeptID = value
                 OnPropertyChanged("SalesItemDeptID")
             End If
-            ' The cache is cleared on every assignment, even an unchanged value, so the next
-            ' read of Items rebuilds it from the fields.
-            _items = Nothing
         End Set
     End Property
 
@@ -233,11 +233,11 @@ Public Class CustomIDMappedSalesItemDepartmentImport
         Set(ByVal value As String)
             ' VB's string <> treats Nothing and "" as equal. Changing between them raises no
             ' notification and leaves the old value in the field.
+            _items = Nothing
             If _salesItemDept <> value Then
                 _salesItemDept = value
                 OnPropertyChanged("SalesItemDept")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -246,11 +246,11 @@ Public Class CustomIDMappedSalesItemDepartmentImport
             Return _description
         End Get
         Set(ByVal value As String)
+            _items = Nothing
             If _description <> value Then
                 _description = value
                 OnPropertyChanged("Description")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -259,11 +259,11 @@ Public Class CustomIDMappedSalesItemDepartmentImport
             Return _applyGST
         End Get
         Set(ByVal value As Integer)
+            _items = Nothing
             If _applyGST <> value Then
                 _applyGST = value
                 OnPropertyChanged("ApplyGST")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -272,11 +272,11 @@ Public Class CustomIDMappedSalesItemDepartmentImport
             Return _performSummary
         End Get
         Set(ByVal value As Integer)
+            _items = Nothing
             If _performSummary <> value Then
                 _performSummary = value
                 OnPropertyChanged("PerformSummary")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -285,11 +285,11 @@ Public Class CustomIDMappedSalesItemDepartmentImport
             Return _summaryID
         End Get
         Set(ByVal value As Int64)
+            _items = Nothing
             If _summaryID <> value Then
                 _summaryID = value
                 OnPropertyChanged("SummaryID")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -298,11 +298,11 @@ Public Class CustomIDMappedSalesItemDepartmentImport
             Return _sortCode
         End Get
         Set(ByVal value As Integer)
+            _items = Nothing
             If _sortCode <> value Then
                 _sortCode = value
                 OnPropertyChanged("SortCode")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -311,11 +311,11 @@ Public Class CustomIDMappedSalesItemDepartmentImport
             Return _status
         End Get
         Set(ByVal value As Integer)
+            _items = Nothing
             If _status <> value Then
                 _status = value
                 OnPropertyChanged("Status")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -324,11 +324,11 @@ Public Class CustomIDMappedSalesItemDepartmentImport
             Return _salesItemReportDept
         End Get
         Set(ByVal value As String)
+            _items = Nothing
             If _salesItemReportDept <> value Then
                 _salesItemReportDept = value
                 OnPropertyChanged("SalesItemReportDept")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -337,11 +337,11 @@ Public Class CustomIDMappedSalesItemDepartmentImport
             Return _kPICategoryID
         End Get
         Set(ByVal value As Int64)
+            _items = Nothing
             If _kPICategoryID <> value Then
                 _kPICategoryID = value
                 OnPropertyChanged("KPICategoryID")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -350,11 +350,11 @@ Public Class CustomIDMappedSalesItemDepartmentImport
             Return _splitByInOut
         End Get
         Set(ByVal value As Integer)
+            _items = Nothing
             If _splitByInOut <> value Then
                 _splitByInOut = value
                 OnPropertyChanged("SplitByInOut")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -363,11 +363,11 @@ Public Class CustomIDMappedSalesItemDepartmentImport
             Return _externalLinkID
         End Get
         Set(ByVal value As Integer)
+            _items = Nothing
             If _externalLinkID <> value Then
                 _externalLinkID = value
                 OnPropertyChanged("ExternalLinkID")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -376,11 +376,11 @@ Public Class CustomIDMappedSalesItemDepartmentImport
             Return _operation
         End Get
         Set(ByVal value As String)
+            _items = Nothing
             If _operation <> value Then
                 _operation = value
                 OnPropertyChanged("Operation")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -389,11 +389,11 @@ Public Class CustomIDMappedSalesItemDepartmentImport
             Return _importCacheKeyExtras
         End Get
         Set(ByVal value As String)
+            _items = Nothing
             If _importCacheKeyExtras <> value Then
                 _importCacheKeyExtras = value
                 OnPropertyChanged("ImportCacheKeyExtras")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -402,11 +402,11 @@ Public Class CustomIDMappedSalesItemDepartmentImport
             Return _importMapSourceID
         End Get
         Set(ByVal value As Int64)
+            _items = Nothing
             If _importMapSourceID <> value Then
                 _importMapSourceID = value
                 OnPropertyChanged("ImportMapSourceID")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -415,11 +415,11 @@ Public Class CustomIDMappedSalesItemDepartmentImport
             Return _importEntityID
         End Get
         Set(ByVal value As Int64)
+            _items = Nothing
             If _importEntityID <> value Then
                 _importEntityID = value
                 OnPropertyChanged("ImportEntityID")
             End If
-            _items = Nothing
         End Set
     End Property
 #End Region

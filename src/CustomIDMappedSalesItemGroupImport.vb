@@ -167,13 +167,13 @@ Public Class CustomIDMappedSalesItemGroupImport
 				Return _salesItemGroupID
 			End Get
 			Set(ByVal value As Long)
+				' The Items cache is cleared on every assignment, even when the value is
+				' unchanged. The next read of Items then rebuilds it from the current fields.
+				_items = Nothing
 				If _salesItemGroupID <> value Then
 					_salesItemGroupID = value
 					OnPropertyChanged("SalesItemGroupID")
 				End If
-				' The Items cache is cleared on every assignment, even when the value is
-				' unchanged. The next read of Items then rebuilds it from the current fields.
-				_items = Nothing
 			End Set
 		End Property
 
@@ -184,11 +184,11 @@ Public Class CustomIDMappedSalesItemGroupImport
 			Set(ByVal value As String)
 				' VB's string <> treats Nothing and String.Empty as equal. Assigning "" over
 				' Nothing keeps Nothing and raises no change notification.
+				_items = Nothing
 				If _salesItemGroup <> value Then
 					_salesItemGroup = value
 					OnPropertyChanged("SalesItemGroup")
 				End If
-				_items = Nothing
 			End Set
 		End Property
 
@@ -197,11 +197,11 @@ Public Class CustomIDMappedSalesItemGroupImport
 				Return _description
 			End Get
 			Set(ByVal value As String)
+				_items = Nothing
 				If _description <> value Then
 					_description = value
 					OnPropertyChanged("Description")
 				End If
-				_items = Nothing
 			End Set
 		End Property
 
@@ -210,11 +210,11 @@ Public Class CustomIDMappedSalesItemGroupImport
 				Return _externalLinkID
 			End Get
 			Set(ByVal value As Integer)
+				_items = Nothing
 				If _externalLinkID <> value Then
 					_externalLinkID = value
 					OnPropertyChanged("ExternalLinkID")
 				End If
-				_items = Nothing
 			End Set
 		End Property
 
@@ -223,11 +223,11 @@ Public Class CustomIDMappedSalesItemGroupImport
 				Return _operation
 			End Get
 			Set(ByVal value As String)
+				_items = Nothing
 				If _operation <> value Then
 					_operation = value
 					OnPropertyChanged("Operation")
 				End If
-				_items = Nothing
 			End Set
 		End Property
 
@@ -236,11 +236,11 @@ Public Class CustomIDMappedSalesItemGroupImport
 				Return _importCacheKeyExtras
 			End Get
 			Set(ByVal value As String)
+				_items = Nothing
 				If _importCacheKeyExtras <> value Then
 					_importCacheKeyExtras = value
 					OnPropertyChanged("ImportCacheKeyExtras")
 				End If
-				_items = Nothing
 			End Set
 		End Property
 
@@ -249,11 +249,11 @@ Public Class CustomIDMappedSalesItemGroupImport
 				Return _importMapSourceID
 			End Get
 			Set(ByVal value As Long)
+				_items = Nothing
 				If _importMapSourceID <> value Then
 					_importMapSourceID = value
 					OnPropertyChanged("ImportMapSourceID")
 				End If
-				_items = Nothing
 			End Set
 		End Property
 
@@ -262,11 +262,11 @@ Public Class CustomIDMappedSalesItemGroupImport
 				Return _importEntityID
 			End Get
 			Set(ByVal value As Long)
+				_items = Nothing
 				If _importEntityID <> value Then
 					_importEntityID = value
 					OnPropertyChanged("ImportEntityID")
 				End If
-				_items = Nothing
 			End Set
 		End Property
 

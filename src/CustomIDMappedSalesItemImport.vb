@@ -237,13 +237,13 @@
             ' VB string <> treats Nothing and "" as equal. Assigning String.Empty over Nothing
             ' therefore stores nothing and raises no change, and the same applies to the other
             ' String properties.
+            ' Clearing the cache on every set keeps Items in step with the fields. Every
+            ' property setter in this class follows this same pattern.
+            _items = Nothing
             If Me._entityID <> value Then
                 Me._entityID = value
                 Me.OnPropertyChanged("EntityID")
             End If
-            ' Clearing the cache on every set keeps Items in step with the fields. Every
-            ' property setter in this class follows this same pattern.
-            _items = Nothing
         End Set
     End Property
 
@@ -259,11 +259,11 @@
             Return Me._storeNumber
         End Get
         Set(ByVal value As String)
+            _items = Nothing
             If Me._storeNumber <> value Then
                 Me._storeNumber = value
                 Me.OnPropertyChanged("StoreNumber")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -279,11 +279,11 @@
             Return Me._pollPOSID
         End Get
         Set(ByVal value As Long)
+            _items = Nothing
             If Me._pollPOSID <> value Then
                 Me._pollPOSID = value
                 Me.OnPropertyChanged("PollPOSID")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -299,11 +299,11 @@
             Return Me._itemCode
         End Get
         Set(ByVal value As String)
+            _items = Nothing
             If Me._itemCode <> value Then
                 Me._itemCode = value
                 Me.OnPropertyChanged("ItemCode")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -319,11 +319,11 @@
             Return Me._description
         End Get
         Set(ByVal value As String)
+            _items = Nothing
             If Me._description <> value Then
                 Me._description = value
                 Me.OnPropertyChanged("Description")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -339,11 +339,11 @@
             Return Me._salesItemID
         End Get
         Set(ByVal value As Long)
+            _items = Nothing
             If Me._salesItemID <> value Then
                 Me._salesItemID = value
                 Me.OnPropertyChanged("SalesItemID")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -359,11 +359,11 @@
             Return Me._groupID
         End Get
         Set(ByVal value As Long)
+            _items = Nothing
             If Me._groupID <> value Then
                 Me._groupID = value
                 Me.OnPropertyChanged("GroupID")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -379,11 +379,11 @@
             Return Me._salesItemDeptID
         End Get
         Set(ByVal value As Long)
+            _items = Nothing
             If Me._salesItemDeptID <> value Then
                 Me._salesItemDeptID = value
                 Me.OnPropertyChanged("SalesItemDeptID")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -399,11 +399,11 @@
             Return Me._salesCategoryID
         End Get
         Set(ByVal value As Long)
+            _items = Nothing
             If Me._salesCategoryID <> value Then
                 Me._salesCategoryID = value
                 Me.OnPropertyChanged("SalesCategoryID")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -419,11 +419,11 @@
             Return Me._salesUnitPrice
         End Get
         Set(ByVal value As Decimal)
+            _items = Nothing
             If Me._salesUnitPrice <> value Then
                 Me._salesUnitPrice = value
                 Me.OnPropertyChanged("SalesUnitPrice")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -439,11 +439,11 @@
             Return Me._type
         End Get
         Set(ByVal value As String)
+            _items = Nothing
             If Me._type <> value Then
                 Me._type = value
                 Me.OnPropertyChanged("Type")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -459,11 +459,11 @@
             Return Me._inUse
         End Get
         Set(ByVal value As Integer)
+            _items = Nothing
             If Me._inUse <> value Then
                 Me._inUse = value
                 Me.OnPropertyChanged("InUse")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -479,11 +479,11 @@
             Return Me._waste
         End Get
         Set(ByVal value As Integer)
+            _items = Nothing
             If Me._waste <> value Then
                 Me._waste = value
                 Me.OnPropertyChanged("Waste")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -499,11 +499,11 @@
             Return Me._taxable
         End Get
         Set(ByVal value As Integer)
+            _items = Nothing
             If Me._taxable <> value Then
                 Me._taxable = value
                 Me.OnPropertyChanged("Taxable")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -519,11 +519,11 @@
             Return Me._pollCode
         End Get
         Set(ByVal value As String)
+            _items = Nothing
             If Me._pollCode <> value Then
                 Me._pollCode = value
                 Me.OnPropertyChanged("PollCode")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -539,11 +539,11 @@
             Return Me._pollCodeID
         End Get
         Set(ByVal value As Long)
+            _items = Nothing
             If Me._pollCodeID <> value Then
                 Me._pollCodeID = value
                 Me.OnPropertyChanged("PollCodeID")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -559,11 +559,11 @@
             Return Me._externalLinkID
         End Get
         Set(ByVal value As Integer)
+            _items = Nothing
             If Me._externalLinkID <> value Then
                 Me._externalLinkID = value
                 Me.OnPropertyChanged("ExternalLinkID")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -579,11 +579,11 @@
             Return Me._groupExternalLinkID
         End Get
         Set(ByVal value As Integer)
+            _items = Nothing
             If Me._groupExternalLinkID <> value Then
                 Me._groupExternalLinkID = value
                 Me.OnPropertyChanged("GroupExternalLinkID")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -599,11 +599,11 @@
             Return Me._departmentExternalLinkID
         End Get
         Set(ByVal value As Integer)
+            _items = Nothing
             If Me._departmentExternalLinkID <> value Then
                 Me._departmentExternalLinkID = value
                 Me.OnPropertyChanged("DepartmentExternalLinkID")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -619,11 +619,11 @@
             Return Me._categoryExternalLinkID
         End Get
         Set(ByVal value As Integer)
+            _items = Nothing
             If Me._categoryExternalLinkID <> value Then
                 Me._categoryExternalLinkID = value
                 Me.OnPropertyChanged("CategoryExternalLinkID")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -639,11 +639,11 @@
             Return Me._operation
         End Get
         Set(ByVal value As String)
+            _items = Nothing
             If Me._operation <> value Then
                 Me._operation = value
                 Me.OnPropertyChanged("Operation")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -659,11 +659,11 @@
             Return Me._importCacheKeyExtras
         End Get
         Set(ByVal value As String)
+            _items = Nothing
             If Me._importCacheKeyExtras <> value Then
                 Me._importCacheKeyExtras = value
                 Me.OnPropertyChanged("ImportCacheKeyExtras")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -679,11 +679,11 @@
             Return Me._importMapSourceID
         End Get
         Set(ByVal value As Long)
+            _items = Nothing
             If Me._importMapSourceID <> value Then
                 Me._importMapSourceID = value
                 Me.OnPropertyChanged("ImportMapSourceID")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -699,11 +699,11 @@
             Return Me._importEntityID
         End Get
         Set(ByVal value As Long)
+            _items = Nothing
             If Me._importEntityID <> value Then
                 Me._importEntityID = value
                 Me.OnPropertyChanged("ImportEntityID")
             End If
-            _items = Nothing
         End Set
     End Property
 

@@ -251,11 +251,11 @@ Public Class ExternalItemSummaryImport
         Set(value As System.Int32)
             ' Change notification fires only when the value really differs. _items is cleared on
             ' every set, changed or not, so the cached Items snapshot never shows a stale value.
+            _items = Nothing
             If _externalItemSummaryID <> value Then
                 _externalItemSummaryID = value
                 OnPropertyChanged("ExternalItemSummaryID")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -264,11 +264,11 @@ Public Class ExternalItemSummaryImport
             Return _entityID
         End Get
         Set(value As System.Int64)
+            _items = Nothing
             If _entityID <> value Then
                 _entityID = value
                 OnPropertyChanged("EntityID")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -279,11 +279,11 @@ Public Class ExternalItemSummaryImport
         Set(value As System.String)
             ' VB string comparison treats Nothing and "" as equal. Setting "" over Nothing
             ' therefore raises no change and leaves the field Nothing.
+            _items = Nothing
             If _storeNumber <> value Then
                 _storeNumber = value
                 OnPropertyChanged("StoreNumber")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -292,11 +292,11 @@ Public Class ExternalItemSummaryImport
             Return _businessDay
         End Get
         Set(value As System.DateTime)
+            _items = Nothing
             If _businessDay <> value Then
                 _businessDay = value
                 OnPropertyChanged("BusinessDay")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -305,11 +305,11 @@ Public Class ExternalItemSummaryImport
             Return _itemID
         End Get
         Set(value As System.Int64)
+            _items = Nothing
             If _itemID <> value Then
                 _itemID = value
                 OnPropertyChanged("ItemID")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -318,11 +318,11 @@ Public Class ExternalItemSummaryImport
             Return _itemType
         End Get
         Set(value As System.String)
+            _items = Nothing
             If _itemType <> value Then
                 _itemType = value
                 OnPropertyChanged("ItemType")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -331,11 +331,11 @@ Public Class ExternalItemSummaryImport
             Return _departmentName
         End Get
         Set(value As System.String)
+            _items = Nothing
             If _departmentName <> value Then
                 _departmentName = value
                 OnPropertyChanged("DepartmentName")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -344,11 +344,11 @@ Public Class ExternalItemSummaryImport
             Return _className
         End Get
         Set(value As System.String)
+            _items = Nothing
             If _className <> value Then
                 _className = value
                 OnPropertyChanged("ClassName")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -357,11 +357,11 @@ Public Class ExternalItemSummaryImport
             Return _stockCode
         End Get
         Set(value As System.String)
+            _items = Nothing
             If _stockCode <> value Then
                 _stockCode = value
                 OnPropertyChanged("StockCode")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -370,11 +370,11 @@ Public Class ExternalItemSummaryImport
             Return _itemName
         End Get
         Set(value As System.String)
+            _items = Nothing
             If _itemName <> value Then
                 _itemName = value
                 OnPropertyChanged("ItemName")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -383,11 +383,11 @@ Public Class ExternalItemSummaryImport
             Return _unitType
         End Get
         Set(value As System.String)
+            _items = Nothing
             If _unitType <> value Then
                 _unitType = value
                 OnPropertyChanged("UnitType")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -396,11 +396,11 @@ Public Class ExternalItemSummaryImport
             Return _externalLinkID
         End Get
         Set(value As System.Int32)
+            _items = Nothing
             If _externalLinkID <> value Then
                 _externalLinkID = value
                 OnPropertyChanged("ExternalLinkID")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -411,11 +411,11 @@ Public Class ExternalItemSummaryImport
         Set(value As System.Double)
             ' A NaN never compares equal, so setting NaN raises OnPropertyChanged on every
             ' assignment, even when the field already holds NaN.
+            _items = Nothing
             If _beginQuantity <> value Then
                 _beginQuantity = value
                 OnPropertyChanged("BeginQuantity")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -424,11 +424,11 @@ Public Class ExternalItemSummaryImport
             Return _receivedQuantity
         End Get
         Set(value As System.Double)
+            _items = Nothing
             If _receivedQuantity <> value Then
                 _receivedQuantity = value
                 OnPropertyChanged("ReceivedQuantity")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -437,11 +437,11 @@ Public Class ExternalItemSummaryImport
             Return _transferQuantity
         End Get
         Set(value As System.Double)
+            _items = Nothing
             If _transferQuantity <> value Then
                 _transferQuantity = value
                 OnPropertyChanged("TransferQuantity")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -450,11 +450,11 @@ Public Class ExternalItemSummaryImport
             Return _wasteQuantity
         End Get
         Set(value As System.Double)
+            _items = Nothing
             If _wasteQuantity <> value Then
                 _wasteQuantity = value
                 OnPropertyChanged("WasteQuantity")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -463,11 +463,11 @@ Public Class ExternalItemSummaryImport
             Return _endQuantity
         End Get
         Set(value As System.Double)
+            _items = Nothing
             If _endQuantity <> value Then
                 _endQuantity = value
                 OnPropertyChanged("EndQuantity")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -476,11 +476,11 @@ Public Class ExternalItemSummaryImport
             Return _actualUsage
         End Get
         Set(value As System.Double)
+            _items = Nothing
             If _actualUsage <> value Then
                 _actualUsage = value
                 OnPropertyChanged("ActualUsage")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -489,11 +489,11 @@ Public Class ExternalItemSummaryImport
             Return _theoreticalUsage
         End Get
         Set(value As System.Double)
+            _items = Nothing
             If _theoreticalUsage <> value Then
                 _theoreticalUsage = value
                 OnPropertyChanged("TheoreticalUsage")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -502,11 +502,11 @@ Public Class ExternalItemSummaryImport
             Return _varianceQuantity
         End Get
         Set(value As System.Double)
+            _items = Nothing
             If _varianceQuantity <> value Then
                 _varianceQuantity = value
                 OnPropertyChanged("VarianceQuantity")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -515,11 +515,11 @@ Public Class ExternalItemSummaryImport
             Return _varianceCost
         End Get
         Set(value As System.Double)
+            _items = Nothing
             If _varianceCost <> value Then
                 _varianceCost = value
                 OnPropertyChanged("VarianceCost")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -528,11 +528,11 @@ Public Class ExternalItemSummaryImport
             Return _variancePercentage
         End Get
         Set(value As System.Double)
+            _items = Nothing
             If _variancePercentage <> value Then
                 _variancePercentage = value
                 OnPropertyChanged("VariancePercentage")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -541,11 +541,11 @@ Public Class ExternalItemSummaryImport
             Return _percentageOfSales
         End Get
         Set(value As System.Double)
+            _items = Nothing
             If _percentageOfSales <> value Then
                 _percentageOfSales = value
                 OnPropertyChanged("PercentageOfSales")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -554,11 +554,11 @@ Public Class ExternalItemSummaryImport
             Return _actualCost
         End Get
         Set(value As System.Decimal)
+            _items = Nothing
             If _actualCost <> value Then
                 _actualCost = value
                 OnPropertyChanged("ActualCost")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -567,11 +567,11 @@ Public Class ExternalItemSummaryImport
             Return _importCacheKeyExtras
         End Get
         Set(value As System.String)
+            _items = Nothing
             If _importCacheKeyExtras <> value Then
                 _importCacheKeyExtras = value
                 OnPropertyChanged("ImportCacheKeyExtras")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -580,11 +580,11 @@ Public Class ExternalItemSummaryImport
             Return _importMapSourceID
         End Get
         Set(value As System.Int64)
+            _items = Nothing
             If _importMapSourceID <> value Then
                 _importMapSourceID = value
                 OnPropertyChanged("ImportMapSourceID")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -593,11 +593,11 @@ Public Class ExternalItemSummaryImport
             Return _importEntityID
         End Get
         Set(value As System.Int64)
+            _items = Nothing
             If _importEntityID <> value Then
                 _importEntityID = value
                 OnPropertyChanged("ImportEntityID")
             End If
-            _items = Nothing
         End Set
     End Property
 

@@ -322,8 +322,8 @@ Public Class InventoryExtensionOverheadReport
             ' pattern is used by every string property below.
             If (_entity Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _entity.Equals(value)) OrElse (value Is Nothing AndAlso _entity IsNot Nothing)) Then
                 _entity = value
-                OnPropertyChanged("Entity")
                 _items = Nothing 'Reset cached dictionary
+                OnPropertyChanged("Entity")
             End If
         End Set
     End Property
@@ -341,8 +341,8 @@ Public Class InventoryExtensionOverheadReport
             ' every numeric and date property below.
             If (CObj(_applyDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _applyDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_applyDate) IsNot Nothing)) Then
                 _applyDate = value
-                OnPropertyChanged("ApplyDate")
                 _items = Nothing 'Reset cached dictionary
+                OnPropertyChanged("ApplyDate")
             End If
         End Set
     End Property
@@ -357,8 +357,8 @@ Public Class InventoryExtensionOverheadReport
         Set(ByVal value As String)
             If (_itemGroup Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _itemGroup.Equals(value)) OrElse (value Is Nothing AndAlso _itemGroup IsNot Nothing)) Then
                 _itemGroup = value
-                OnPropertyChanged("ItemGroup")
                 _items = Nothing 'Reset cached dictionary
+                OnPropertyChanged("ItemGroup")
             End If
         End Set
     End Property
@@ -373,8 +373,8 @@ Public Class InventoryExtensionOverheadReport
         Set(ByVal value As String)
             If (_itemSubGroup Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _itemSubGroup.Equals(value)) OrElse (value Is Nothing AndAlso _itemSubGroup IsNot Nothing)) Then
                 _itemSubGroup = value
-                OnPropertyChanged("ItemSubGroup")
                 _items = Nothing 'Reset cached dictionary
+                OnPropertyChanged("ItemSubGroup")
             End If
         End Set
     End Property
@@ -389,8 +389,8 @@ Public Class InventoryExtensionOverheadReport
         Set(ByVal value As String)
             If (_itemCode Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _itemCode.Equals(value)) OrElse (value Is Nothing AndAlso _itemCode IsNot Nothing)) Then
                 _itemCode = value
-                OnPropertyChanged("ItemCode")
                 _items = Nothing 'Reset cached dictionary
+                OnPropertyChanged("ItemCode")
             End If
         End Set
     End Property
@@ -405,8 +405,8 @@ Public Class InventoryExtensionOverheadReport
         Set(ByVal value As String)
             If (_description Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _description.Equals(value)) OrElse (value Is Nothing AndAlso _description IsNot Nothing)) Then
                 _description = value
-                OnPropertyChanged("Description")
                 _items = Nothing 'Reset cached dictionary
+                OnPropertyChanged("Description")
             End If
         End Set
     End Property
@@ -421,8 +421,8 @@ Public Class InventoryExtensionOverheadReport
         Set(ByVal value As String)
             If (_inventoryUnit Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _inventoryUnit.Equals(value)) OrElse (value Is Nothing AndAlso _inventoryUnit IsNot Nothing)) Then
                 _inventoryUnit = value
-                OnPropertyChanged("InventoryUnit")
                 _items = Nothing 'Reset cached dictionary
+                OnPropertyChanged("InventoryUnit")
             End If
         End Set
     End Property
@@ -437,8 +437,8 @@ Public Class InventoryExtensionOverheadReport
         Set(ByVal value As String)
             If (_reportingUnit Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _reportingUnit.Equals(value)) OrElse (value Is Nothing AndAlso _reportingUnit IsNot Nothing)) Then
                 _reportingUnit = value
-                OnPropertyChanged("ReportingUnit")
                 _items = Nothing 'Reset cached dictionary
+                OnPropertyChanged("ReportingUnit")
             End If
         End Set
     End Property
@@ -455,8 +455,8 @@ Public Class InventoryExtensionOverheadReport
             ' change notification.
             If (CObj(_conversionRateInvToReportUnit) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _conversionRateInvToReportUnit.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_conversionRateInvToReportUnit) IsNot Nothing)) Then
                 _conversionRateInvToReportUnit = value
-                OnPropertyChanged("ConversionRateInvToReportUnit")
                 _items = Nothing 'Reset cached dictionary
+                OnPropertyChanged("ConversionRateInvToReportUnit")
             End If
         End Set
     End Property
@@ -471,8 +471,8 @@ Public Class InventoryExtensionOverheadReport
         Set(ByVal value As Decimal)
             If (CObj(_inventoryUnitCost) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _inventoryUnitCost.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_inventoryUnitCost) IsNot Nothing)) Then
                 _inventoryUnitCost = value
-                OnPropertyChanged("InventoryUnitCost")
                 _items = Nothing 'Reset cached dictionary
+                OnPropertyChanged("InventoryUnitCost")
             End If
         End Set
     End Property
@@ -487,8 +487,8 @@ Public Class InventoryExtensionOverheadReport
         Set(ByVal value As Double)
             If (CObj(_closingCountByInventoryUnit) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _closingCountByInventoryUnit.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_closingCountByInventoryUnit) IsNot Nothing)) Then
                 _closingCountByInventoryUnit = value
-                OnPropertyChanged("ClosingCountByInventoryUnit")
                 _items = Nothing 'Reset cached dictionary
+                OnPropertyChanged("ClosingCountByInventoryUnit")
             End If
         End Set
     End Property
@@ -503,8 +503,8 @@ Public Class InventoryExtensionOverheadReport
         Set(ByVal value As String)
             If (_vendorDescription Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _vendorDescription.Equals(value)) OrElse (value Is Nothing AndAlso _vendorDescription IsNot Nothing)) Then
                 _vendorDescription = value
-                OnPropertyChanged("VendorDescription")
                 _items = Nothing 'Reset cached dictionary
+                OnPropertyChanged("VendorDescription")
             End If
         End Set
     End Property
@@ -519,8 +519,8 @@ Public Class InventoryExtensionOverheadReport
         Set(ByVal value As String)
             If (_stocktakeUnit1 Is Nothing AndAlso value IsNot Nothing) OrElse ((value IsNot Nothing AndAlso Not _stocktakeUnit1.Equals(value)) OrElse (value Is Nothing AndAlso _stocktakeUnit1 IsNot Nothing)) Then
                 _stocktakeUnit1 = value
-                OnPropertyChanged("StocktakeUnit1")
                 _items = Nothing 'Reset cached dictionary
+                OnPropertyChanged("StocktakeUnit1")
             End If
         End Set
     End Property
@@ -535,8 +535,8 @@ Public Class InventoryExtensionOverheadReport
         Set(ByVal value As Integer)
             If (CObj(_sortOrder) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse ((CObj(value) IsNot Nothing AndAlso Not _sortOrder.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_sortOrder) IsNot Nothing)) Then
                 _sortOrder = value
-                OnPropertyChanged("SortOrder")
                 _items = Nothing 'Reset cached dictionary
+                OnPropertyChanged("SortOrder")
             End If
         End Set
     End Property

@@ -39,13 +39,13 @@ Public Class ItemSalesCategory
         Set(ByVal value As Int64)
             ' PropertyChanged is raised only when the value actually differs, so setting the same
             ' value again sends no notification.
+            ' The cached Items snapshot is cleared on every set, even an unchanged one, so the
+            ' next Items read rebuilds it from the current fields.
+            _items = Nothing
             If _itemSalesCategoryID <> value Then
                 _itemSalesCategoryID = value
                 OnPropertyChanged("ItemSalesCategoryID")
             End If
-            ' The cached Items snapshot is cleared on every set, even an unchanged one, so the
-            ' next Items read rebuilds it from the current fields.
-            _items = Nothing
         End Set
     End Property
 
@@ -54,11 +54,11 @@ Public Class ItemSalesCategory
             Return _posDepartmentCode
         End Get
         Set(ByVal value As String)
+            _items = Nothing
             If _posDepartmentCode <> value Then
                 _posDepartmentCode = value
                 OnPropertyChanged("PosDepartmentCode")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -67,11 +67,11 @@ Public Class ItemSalesCategory
             Return _itemSalesCategory
         End Get
         Set(ByVal value As String)
+            _items = Nothing
             If _itemSalesCategory <> value Then
                 _itemSalesCategory = value
                 OnPropertyChanged("ItemSalesCategory")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -80,11 +80,11 @@ Public Class ItemSalesCategory
             Return _description
         End Get
         Set(ByVal value As String)
+            _items = Nothing
             If _description <> value Then
                 _description = value
                 OnPropertyChanged("Description")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -93,11 +93,11 @@ Public Class ItemSalesCategory
             Return _applyGST
         End Get
         Set(ByVal value As Int32)
+            _items = Nothing
             If _applyGST <> value Then
                 _applyGST = value
                 OnPropertyChanged("ApplyGST")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -106,11 +106,11 @@ Public Class ItemSalesCategory
             Return _performSummary
         End Get
         Set(ByVal value As Int32)
+            _items = Nothing
             If _performSummary <> value Then
                 _performSummary = value
                 OnPropertyChanged("PerformSummary")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -119,11 +119,11 @@ Public Class ItemSalesCategory
             Return _summaryID
         End Get
         Set(ByVal value As Int64)
+            _items = Nothing
             If _summaryID <> value Then
                 _summaryID = value
                 OnPropertyChanged("SummaryID")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -132,11 +132,11 @@ Public Class ItemSalesCategory
             Return _sortCode
         End Get
         Set(ByVal value As Int32)
+            _items = Nothing
             If _sortCode <> value Then
                 _sortCode = value
                 OnPropertyChanged("SortCode")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -145,11 +145,11 @@ Public Class ItemSalesCategory
             Return _status
         End Get
         Set(ByVal value As Int32)
+            _items = Nothing
             If _status <> value Then
                 _status = value
                 OnPropertyChanged("Status")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -158,11 +158,11 @@ Public Class ItemSalesCategory
             Return _itemSalesReportCategory
         End Get
         Set(ByVal value As String)
+            _items = Nothing
             If _itemSalesReportCategory <> value Then
                 _itemSalesReportCategory = value
                 OnPropertyChanged("ItemSalesReportCategory")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -171,11 +171,11 @@ Public Class ItemSalesCategory
             Return _kPICategoryID
         End Get
         Set(ByVal value As Int64)
+            _items = Nothing
             If _kPICategoryID <> value Then
                 _kPICategoryID = value
                 OnPropertyChanged("KPICategoryID")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -184,11 +184,11 @@ Public Class ItemSalesCategory
             Return _salesItemDeptID
         End Get
         Set(ByVal value As Int64)
+            _items = Nothing
             If _salesItemDeptID <> value Then
                 _salesItemDeptID = value
                 OnPropertyChanged("SalesItemDeptID")
             End If
-            _items = Nothing
         End Set
     End Property
 

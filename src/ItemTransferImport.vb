@@ -336,12 +336,12 @@ Public Class ItemTransferImport
         Set(ByVal value As Long)
             ' The cache is cleared even when the value is unchanged. Every later Items read
             ' then rebuilds the dictionary.
+            'reset item dictionary
+            _items = Nothing
             If _entityID <> value Then
                 _entityID = value
                 OnPropertyChanged("EntityID")
             End If
-            'reset item dictionary
-            _items = Nothing
         End Set
     End Property
     Public Overridable Property StoreNumber() As String
@@ -352,12 +352,12 @@ Public Class ItemTransferImport
             ' VB string comparison treats Nothing and an empty string as equal. Setting ""
             ' over Nothing therefore leaves the field as Nothing and raises no event. The same
             ' applies to every string property below.
+            'reset item dictionary
+            _items = Nothing
             If _storeNumber <> value Then
                 _storeNumber = value
                 OnPropertyChanged("StoreNumber")
             End If
-            'reset item dictionary
-            _items = Nothing
         End Set
     End Property
     Public Overridable Property BusinessDay() As Date
@@ -365,13 +365,13 @@ Public Class ItemTransferImport
             Return _businessDay
         End Get
         Set(ByVal value As Date)
+            'reset item dictionary
+            _items = Nothing
             If _businessDay <> value Then
                 _businessDay = value
                 _businessDayShifted = False
                 OnPropertyChanged("BusinessDay")
             End If
-            'reset item dictionary
-            _items = Nothing
         End Set
     End Property
     Public Overridable Property TransferEntityID() As Long
@@ -379,12 +379,12 @@ Public Class ItemTransferImport
             Return _transferEntityID
         End Get
         Set(ByVal value As Long)
+            'reset item dictionary
+            _items = Nothing
             If _transferEntityID <> value Then
                 _transferEntityID = value
                 OnPropertyChanged("TransferEntityID")
             End If
-            'reset item dictionary
-            _items = Nothing
         End Set
     End Property
     Public Overridable Property TransferStore() As String
@@ -392,12 +392,12 @@ Public Class ItemTransferImport
             Return _transferStore
         End Get
         Set(ByVal value As String)
+            'reset item dictionary
+            _items = Nothing
             If _transferStore <> value Then
                 _transferStore = value
                 OnPropertyChanged("TransferStore")
             End If
-            'reset item dictionary
-            _items = Nothing
         End Set
     End Property
     Public Overridable Property Action() As TransferAction
@@ -405,12 +405,12 @@ Public Class ItemTransferImport
             Return _action
         End Get
         Set(ByVal value As TransferAction)
+            'reset item dictionary
+            _items = Nothing
             If _action <> value Then
                 _action = value
                 OnPropertyChanged("Action")
             End If
-            'reset item dictionary
-            _items = Nothing
         End Set
     End Property
     Public Overridable Property ItemID() As Long
@@ -418,12 +418,12 @@ Public Class ItemTransferImport
             Return _itemID
         End Get
         Set(ByVal value As Long)
+            'reset item dictionary
+            _items = Nothing
             If _itemID <> value Then
                 _itemID = value
                 OnPropertyChanged("ItemID")
             End If
-            'reset item dictionary
-            _items = Nothing
         End Set
     End Property
     Public Overridable Property ItemCode() As String
@@ -431,12 +431,12 @@ Public Class ItemTransferImport
             Return _itemCode
         End Get
         Set(ByVal value As String)
+            'reset item dictionary
+            _items = Nothing
             If _itemCode <> value Then
                 _itemCode = value
                 OnPropertyChanged("ItemCode")
             End If
-            'reset item dictionary
-            _items = Nothing
         End Set
     End Property
     Public Overridable Property ItemDescription() As String
@@ -444,12 +444,12 @@ Public Class ItemTransferImport
             Return _itemDescription
         End Get
         Set(ByVal value As String)
+            'reset item dictionary
+            _items = Nothing
             If _itemDescription <> value Then
                 _itemDescription = value
                 OnPropertyChanged("ItemDescription")
             End If
-            'reset item dictionary
-            _items = Nothing
         End Set
     End Property
     Public Overridable Property ExternalLinkID() As Integer
@@ -457,12 +457,12 @@ Public Class ItemTransferImport
             Return _externalLinkID
         End Get
         Set(ByVal value As Integer)
+            'reset item dictionary
+            _items = Nothing
             If _externalLinkID <> value Then
                 _externalLinkID = value
                 OnPropertyChanged("ExternalLinkID")
             End If
-            'reset item dictionary
-            _items = Nothing
         End Set
     End Property
     Public Overridable Property DepartmentName() As String
@@ -470,12 +470,12 @@ Public Class ItemTransferImport
             Return _departmentName
         End Get
         Set(ByVal value As String)
+            'reset item dictionary
+            _items = Nothing
             If _departmentName <> value Then
                 _departmentName = value
                 OnPropertyChanged("DepartmentName")
             End If
-            'reset item dictionary
-            _items = Nothing
         End Set
     End Property
     Public Overridable Property Quantity() As Double
@@ -483,12 +483,12 @@ Public Class ItemTransferImport
             Return _quantity
         End Get
         Set(ByVal value As Double)
+            'reset item dictionary
+            _items = Nothing
             If _quantity <> value Then
                 _quantity = value
                 OnPropertyChanged("Quantity")
             End If
-            'reset item dictionary
-            _items = Nothing
         End Set
     End Property
     Public Overridable Property TotalCost() As Decimal
@@ -496,12 +496,12 @@ Public Class ItemTransferImport
             Return _totalCost
         End Get
         Set(ByVal value As Decimal)
+            'reset item dictionary
+            _items = Nothing
             If _totalCost <> value Then
                 _totalCost = value
                 OnPropertyChanged("TotalCost")
             End If
-            'reset item dictionary
-            _items = Nothing
         End Set
     End Property
     Public Overridable Property TotalSalePrice() As Decimal
@@ -509,12 +509,12 @@ Public Class ItemTransferImport
             Return _totalSalePrice
         End Get
         Set(ByVal value As Decimal)
+            'reset item dictionary
+            _items = Nothing
             If _totalSalePrice <> value Then
                 _totalSalePrice = value
                 OnPropertyChanged("TotalSalePrice")
             End If
-            'reset item dictionary
-            _items = Nothing
         End Set
     End Property
     Public Overridable Property Unit() As String
@@ -522,12 +522,12 @@ Public Class ItemTransferImport
             Return _unit
         End Get
         Set(ByVal value As String)
+            'reset item dictionary
+            _items = Nothing
             If _unit <> value Then
                 _unit = value
                 OnPropertyChanged("Unit")
             End If
-            'reset item dictionary
-            _items = Nothing
         End Set
     End Property
     Public Overridable Property User() As String
@@ -535,12 +535,12 @@ Public Class ItemTransferImport
             Return _user
         End Get
         Set(ByVal value As String)
+            'reset item dictionary
+            _items = Nothing
             If _user <> value Then
                 _user = value
                 OnPropertyChanged("User")
             End If
-            'reset item dictionary
-            _items = Nothing
         End Set
     End Property
     Public Overridable Property Reason() As String
@@ -548,12 +548,12 @@ Public Class ItemTransferImport
             Return _reason
         End Get
         Set(ByVal value As String)
+            'reset item dictionary
+            _items = Nothing
             If _reason <> value Then
                 _reason = value
                 OnPropertyChanged("Reason")
             End If
-            'reset item dictionary
-            _items = Nothing
         End Set
     End Property
     Public Overridable Property ImportCacheKeyExtras() As String
@@ -561,12 +561,12 @@ Public Class ItemTransferImport
             Return _importCacheKeyExtras
         End Get
         Set(ByVal value As String)
+            'reset item dictionary
+            _items = Nothing
             If _importCacheKeyExtras <> value Then
                 _importCacheKeyExtras = value
                 OnPropertyChanged("ImportCacheKeyExtras")
             End If
-            'reset item dictionary
-            _items = Nothing
         End Set
     End Property
     Public Overridable Property ImportMapSourceID() As Long
@@ -574,12 +574,12 @@ Public Class ItemTransferImport
             Return _importMapSourceID
         End Get
         Set(ByVal value As Long)
+            'reset item dictionary
+            _items = Nothing
             If _importMapSourceID <> value Then
                 _importMapSourceID = value
                 OnPropertyChanged("ImportMapSourceID")
             End If
-            'reset item dictionary
-            _items = Nothing
         End Set
     End Property
     Public Overridable Property ImportEntityID() As Long
@@ -587,12 +587,12 @@ Public Class ItemTransferImport
             Return _importEntityID
         End Get
         Set(ByVal value As Long)
+            'reset item dictionary
+            _items = Nothing
             If _importEntityID <> value Then
                 _importEntityID = value
                 OnPropertyChanged("ImportEntityID")
             End If
-            'reset item dictionary
-            _items = Nothing
         End Set
     End Property
 

@@ -209,11 +209,11 @@ Public Class OrderConfirmationImport
             Return _entityID
         End Get
         Set(value As Long)
+            _items = Nothing
             If _entityID <> value Then
                 _entityID = value
                 OnPropertyChanged("EntityID")
             End If
-            _items = Nothing
         End Set
     End Property
     Private _entityID As Long
@@ -225,11 +225,11 @@ Public Class OrderConfirmationImport
         Set(value As String)
             ' In VB, <> treats Nothing and "" as equal, so switching between them raises no change
             ' event.
+            _items = Nothing
             If _storeNumber <> value Then
                 _storeNumber = value
                 OnPropertyChanged("StoreNumber")
             End If
-            _items = Nothing
         End Set
     End Property
     Private _storeNumber As String
@@ -239,11 +239,11 @@ Public Class OrderConfirmationImport
             Return _vendorName
         End Get
         Set(value As String)
+            _items = Nothing
             If _vendorName <> value Then
                 _vendorName = value
                 OnPropertyChanged("VendorName")
             End If
-            _items = Nothing
         End Set
     End Property
     Private _vendorName As String
@@ -253,11 +253,11 @@ Public Class OrderConfirmationImport
             Return _vendorCode
         End Get
         Set(value As String)
+            _items = Nothing
             If _vendorCode <> value Then
                 _vendorCode = value
                 OnPropertyChanged("VendorCode")
             End If
-            _items = Nothing
         End Set
     End Property
     Private _vendorCode As String
@@ -267,11 +267,11 @@ Public Class OrderConfirmationImport
             Return _purchaseOrderNumber
         End Get
         Set(value As Long)
+            _items = Nothing
             If _purchaseOrderNumber <> value Then
                 _purchaseOrderNumber = value
                 OnPropertyChanged("PurchaseOrderNumber")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -280,11 +280,11 @@ Public Class OrderConfirmationImport
             Return _vendorID
         End Get
         Set(value As Long)
+            _items = Nothing
             If _vendorID <> value Then
                 _vendorID = value
                 OnPropertyChanged("VendorID")
             End If
-            _items = Nothing
         End Set
     End Property
     Private _vendorID As Long

@@ -423,13 +423,13 @@ Public Class RecipeImport
             Return _recordType
         End Get
         Set(value As Short)
+            ' The snapshot is dropped on every set, even without a change, so the next Items
+            ' read rebuilds it.
+            _items = Nothing
             If _recordType <> value Then
                 _recordType = value
                 OnPropertyChanged("RecordType")
             End If
-            ' The snapshot is dropped on every set, even without a change, so the next Items
-            ' read rebuilds it.
-            _items = Nothing
         End Set
     End Property
 
@@ -440,11 +440,11 @@ Public Class RecipeImport
         Set(value As String)
             ' VB string comparison treats Nothing and "" as equal, so changing between them
             ' raises no change event.
+            _items = Nothing
             If _itemCode <> value Then
                 _itemCode = value
                 OnPropertyChanged("ItemCode")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -457,11 +457,11 @@ Public Class RecipeImport
             ' yields Nothing and counts as False, so no change is raised; when only one has a
             ' value, the HasValue test catches it. Example: Nothing to 5 raises ItemID, 5 to 5
             ' raises nothing.
+            _items = Nothing
             If (_itemID.HasValue <> value.HasValue) OrElse _itemID <> value Then
                 _itemID = value
                 OnPropertyChanged("ItemID")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -470,11 +470,11 @@ Public Class RecipeImport
             Return _itemType
         End Get
         Set(value As String)
+            _items = Nothing
             If _itemType <> value Then
                 _itemType = value
                 OnPropertyChanged("ItemType")
             End If
-            _items = Nothing
         End Set
     End Property
 

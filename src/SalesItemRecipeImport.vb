@@ -233,12 +233,12 @@ Public Class SalesItemRecipeImport
         Set(ByVal Value As String)
             ' VB string comparison treats Nothing and String.Empty as equal, so switching between
             ' them raises no change notification.
+            ' The cache is cleared even when the value did not change.
+            Me._items = Nothing
             If _salesItemRecipe <> Value Then
                 _salesItemRecipe = Value
                 OnPropertyChanged("SalesItemRecipe")
             End If
-            ' The cache is cleared even when the value did not change.
-            Me._items = Nothing
         End Set
     End Property
 

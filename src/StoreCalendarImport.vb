@@ -217,9 +217,9 @@
             ' guards the Equals call when the current value is Nothing.
             If (_calendar Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _calendar.Equals(value)) OrElse (value Is Nothing AndAlso _calendar IsNot Nothing) Then
                 _calendar = value
-                OnPropertyChanged("Calendar")
                 ' Dropping the cache makes Items rebuild with the new value on its next read.
                 _items = Nothing
+                OnPropertyChanged("Calendar")
             End If
         End Set
     End Property
@@ -231,8 +231,8 @@
         Set(ByVal value As String)
             If (_fiscalYear Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _fiscalYear.Equals(value)) OrElse (value Is Nothing AndAlso _fiscalYear IsNot Nothing) Then
                 _fiscalYear = value
-                OnPropertyChanged("FiscalYear")
                 _items = Nothing
+                OnPropertyChanged("FiscalYear")
             End If
         End Set
     End Property
@@ -246,8 +246,8 @@
             ' test.
             If (CObj(_weekPeriodNo) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _weekPeriodNo.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_weekPeriodNo) IsNot Nothing) Then
                 _weekPeriodNo = value
-                OnPropertyChanged("WeekPeriodNo")
                 _items = Nothing
+                OnPropertyChanged("WeekPeriodNo")
             End If
         End Set
     End Property
@@ -260,8 +260,8 @@
             ' A boxed Date is never Nothing, so only a different value raises a change.
             If (CObj(_weekStartDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _weekStartDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_weekStartDate) IsNot Nothing) Then
                 _weekStartDate = value
-                OnPropertyChanged("WeekStartDate")
                 _items = Nothing
+                OnPropertyChanged("WeekStartDate")
             End If
         End Set
     End Property
@@ -273,8 +273,8 @@
         Set(ByVal value As Date)
             If (CObj(_weekEndDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _weekEndDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_weekEndDate) IsNot Nothing) Then
                 _weekEndDate = value
-                OnPropertyChanged("WeekEndDate")
                 _items = Nothing
+                OnPropertyChanged("WeekEndDate")
             End If
         End Set
     End Property
@@ -286,8 +286,8 @@
         Set(ByVal value As String)
             If (_weekPeriodName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _weekPeriodName.Equals(value)) OrElse (value Is Nothing AndAlso _weekPeriodName IsNot Nothing) Then
                 _weekPeriodName = value
-                OnPropertyChanged("WeekPeriodName")
                 _items = Nothing
+                OnPropertyChanged("WeekPeriodName")
             End If
         End Set
     End Property
@@ -299,8 +299,8 @@
         Set(ByVal value As Integer)
             If (CObj(_quarterNo) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _quarterNo.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_quarterNo) IsNot Nothing) Then
                 _quarterNo = value
-                OnPropertyChanged("QuarterNo")
                 _items = Nothing
+                OnPropertyChanged("QuarterNo")
             End If
         End Set
     End Property
@@ -312,8 +312,8 @@
         Set(ByVal value As String)
             If (_monthPeriodName Is Nothing AndAlso value IsNot Nothing) OrElse (value IsNot Nothing AndAlso Not _monthPeriodName.Equals(value)) OrElse (value Is Nothing AndAlso _monthPeriodName IsNot Nothing) Then
                 _monthPeriodName = value
-                OnPropertyChanged("MonthPeriodName")
                 _items = Nothing
+                OnPropertyChanged("MonthPeriodName")
             End If
         End Set
     End Property
@@ -325,8 +325,8 @@
         Set(ByVal value As Integer)
             If (CObj(_monthPeriodNo) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _monthPeriodNo.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_monthPeriodNo) IsNot Nothing) Then
                 _monthPeriodNo = value
-                OnPropertyChanged("MonthPeriodNo")
                 _items = Nothing
+                OnPropertyChanged("MonthPeriodNo")
             End If
         End Set
     End Property
@@ -338,8 +338,8 @@
         Set(ByVal value As Integer)
             If (CObj(_sequence) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _sequence.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_sequence) IsNot Nothing) Then
                 _sequence = value
-                OnPropertyChanged("Sequence")
                 _items = Nothing
+                OnPropertyChanged("Sequence")
             End If
         End Set
     End Property

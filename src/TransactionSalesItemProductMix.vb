@@ -59,12 +59,12 @@
         Set(ByVal value As String)
             ' String.Equals treats two Nothing values as equal, so setting Nothing over Nothing
             ' raises no change.
+            ' Cleared even when the value is unchanged, so Items never keeps a stale snapshot.
+            _items = Nothing
             If Not String.Equals(_salesItemDept, value) Then
                 _salesItemDept = value
                 OnPropertyChanged("SalesItemDept")
             End If
-            ' Cleared even when the value is unchanged, so Items never keeps a stale snapshot.
-            _items = Nothing
         End Set
     End Property
 
@@ -73,11 +73,11 @@
             Return _salesItemDeptID
         End Get
         Set(ByVal value As Long)
+            _items = Nothing
             If Not _salesItemDeptID.Equals(value) Then
                 _salesItemDeptID = value
                 OnPropertyChanged("SalesItemDeptID")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -89,11 +89,11 @@
             ' Decimal equality ignores scale. With 1.0 stored, setting 1.00 counts as no change,
             ' so the field keeps 1.0 and no event fires. The other Decimal setters behave the same
             ' way.
+            _items = Nothing
             If Not _sales.Equals(value) Then
                 _sales = value
                 OnPropertyChanged("Sales")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -102,11 +102,11 @@
             Return _totalSales
         End Get
         Set(ByVal value As Decimal)
+            _items = Nothing
             If Not _totalSales.Equals(value) Then
                 _totalSales = value
                 OnPropertyChanged("TotalSales")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -115,11 +115,11 @@
             Return _itemCount
         End Get
         Set(ByVal value As Decimal)
+            _items = Nothing
             If Not _itemCount.Equals(value) Then
                 _itemCount = value
                 OnPropertyChanged("ItemCount")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -128,11 +128,11 @@
             Return _totalItemCount
         End Get
         Set(ByVal value As Decimal)
+            _items = Nothing
             If Not _totalItemCount.Equals(value) Then
                 _totalItemCount = value
                 OnPropertyChanged("TotalItemCount")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -141,11 +141,11 @@
             Return _transactionCount
         End Get
         Set(ByVal value As Decimal)
+            _items = Nothing
             If Not _transactionCount.Equals(value) Then
                 _transactionCount = value
                 OnPropertyChanged("TransactionCount")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -154,11 +154,11 @@
             Return _totalTransactionCount
         End Get
         Set(ByVal value As Decimal)
+            _items = Nothing
             If Not _totalTransactionCount.Equals(value) Then
                 _totalTransactionCount = value
                 OnPropertyChanged("TotalTransactionCount")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -167,11 +167,11 @@
             Return _salesLY
         End Get
         Set(ByVal value As Decimal)
+            _items = Nothing
             If Not _salesLY.Equals(value) Then
                 _salesLY = value
                 OnPropertyChanged("SalesLY")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -180,11 +180,11 @@
             Return _totalSalesLY
         End Get
         Set(ByVal value As Decimal)
+            _items = Nothing
             If Not _totalSalesLY.Equals(value) Then
                 _totalSalesLY = value
                 OnPropertyChanged("TotalSalesLY")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -193,11 +193,11 @@
             Return _itemCountLY
         End Get
         Set(ByVal value As Decimal)
+            _items = Nothing
             If Not _itemCountLY.Equals(value) Then
                 _itemCountLY = value
                 OnPropertyChanged("ItemCountLY")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -206,11 +206,11 @@
             Return _totalItemCountLY
         End Get
         Set(ByVal value As Decimal)
+            _items = Nothing
             If Not _totalItemCountLY.Equals(value) Then
                 _totalItemCountLY = value
                 OnPropertyChanged("TotalItemCountLY")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -219,11 +219,11 @@
             Return _transactionCountLY
         End Get
         Set(ByVal value As Decimal)
+            _items = Nothing
             If Not _transactionCountLY.Equals(value) Then
                 _transactionCountLY = value
                 OnPropertyChanged("TransactionCountLY")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -232,11 +232,11 @@
             Return _totalTransactionCountLY
         End Get
         Set(ByVal value As Decimal)
+            _items = Nothing
             If Not _totalTransactionCountLY.Equals(value) Then
                 _totalTransactionCountLY = value
                 OnPropertyChanged("TotalTransactionCountLY")
             End If
-            _items = Nothing
         End Set
     End Property
 

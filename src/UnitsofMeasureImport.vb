@@ -226,12 +226,12 @@ Public Class UnitsofMeasureImport
            Set(ByVal Value As String)
                ' VB string <> treats Nothing and "" as equal, so switching between them neither
                ' stores the value nor raises a change.
+               'reset the items to trigger a new parent export
+               Me._items = Nothing
                If Me._fromUnitName <> Value Then
                        Me._fromUnitName = Value
                        OnPropertyChanged("FromUnitName")
                End If
-               'reset the items to trigger a new parent export
-               Me._items = Nothing
            End Set
        End Property
 
@@ -241,12 +241,12 @@ Public Class UnitsofMeasureImport
                Return Me._fromUnitDescription
            End Get
            Set(ByVal Value As String)
+               'reset the items to trigger a new parent export
+               Me._items = Nothing
                If Me._fromUnitDescription <> Value Then
                        Me._fromUnitDescription = Value
                        OnPropertyChanged("FromUnitDescription")
                End If
-               'reset the items to trigger a new parent export
-               Me._items = Nothing
            End Set
        End Property
 
@@ -256,12 +256,12 @@ Public Class UnitsofMeasureImport
                Return Me._toUnitName
            End Get
            Set(ByVal Value As String)
+               'reset the items to trigger a new parent export
+               Me._items = Nothing
                If Me._toUnitName <> Value Then
                        Me._toUnitName = Value
                        OnPropertyChanged("ToUnitName")
                End If
-               'reset the items to trigger a new parent export
-               Me._items = Nothing
            End Set
        End Property
 
@@ -271,12 +271,12 @@ Public Class UnitsofMeasureImport
                Return Me._toUnitDescription
            End Get
            Set(ByVal Value As String)
+               'reset the items to trigger a new parent export
+               Me._items = Nothing
                If Me._toUnitDescription <> Value Then
                        Me._toUnitDescription = Value
                        OnPropertyChanged("ToUnitDescription")
                End If
-               'reset the items to trigger a new parent export
-               Me._items = Nothing
            End Set
        End Property
 
@@ -288,12 +288,12 @@ Public Class UnitsofMeasureImport
            Set(ByVal Value As Decimal)
                ' Only a real value change raises the event, but Items is rebuilt after any
                ' assignment.
+               'reset the items to trigger a new parent export
+               Me._items = Nothing
                If Me._conversionRate <> Value Then
                        Me._conversionRate = Value
                        OnPropertyChanged("ConversionRate")
                End If
-               'reset the items to trigger a new parent export
-               Me._items = Nothing
            End Set
        End Property
 

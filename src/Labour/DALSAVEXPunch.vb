@@ -43,13 +43,13 @@ Public Class DALSAVEXPunch
             Return _employeeID
         End Get
         Set(ByVal value As Long)
+            ' It is cleared even when the value is unchanged, so Items never lags behind the
+            ' fields.
+            _items = Nothing
             If _employeeID <> value Then
                 _employeeID = value
                 OnPropertyChanged("EmployeeID")
             End If
-            ' It is cleared even when the value is unchanged, so Items never lags behind the
-            ' fields.
-            _items = Nothing
         End Set
     End Property
 
@@ -60,11 +60,11 @@ Public Class DALSAVEXPunch
         Set(ByVal value As String)
             ' VB treats Nothing and String.Empty as equal here, so switching between them stores
             ' nothing and raises no change. The same holds for every String setter below.
+            _items = Nothing
             If _storeNumber <> value Then
                 _storeNumber = value
                 OnPropertyChanged("StoreNumber")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -73,11 +73,11 @@ Public Class DALSAVEXPunch
             Return _clockID
         End Get
         Set(ByVal value As String)
+            _items = Nothing
             If _clockID <> value Then
                 _clockID = value
                 OnPropertyChanged("ClockID")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -86,11 +86,11 @@ Public Class DALSAVEXPunch
             Return _sSN
         End Get
         Set(ByVal value As String)
+            _items = Nothing
             If _sSN <> value Then
                 _sSN = value
                 OnPropertyChanged("SSN")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -99,11 +99,11 @@ Public Class DALSAVEXPunch
             Return _firstName
         End Get
         Set(ByVal value As String)
+            _items = Nothing
             If _firstName <> value Then
                 _firstName = value
                 OnPropertyChanged("FirstName")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -112,11 +112,11 @@ Public Class DALSAVEXPunch
             Return _middleInitial
         End Get
         Set(ByVal value As String)
+            _items = Nothing
             If _middleInitial <> value Then
                 _middleInitial = value
                 OnPropertyChanged("MiddleInitial")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -125,11 +125,11 @@ Public Class DALSAVEXPunch
             Return _lastName
         End Get
         Set(ByVal value As String)
+            _items = Nothing
             If _lastName <> value Then
                 _lastName = value
                 OnPropertyChanged("LastName")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -138,11 +138,11 @@ Public Class DALSAVEXPunch
             Return _attendDate
         End Get
         Set(ByVal value As Date)
+            _items = Nothing
             If _attendDate <> value Then
                 _attendDate = value
                 OnPropertyChanged("AttendDate")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -151,11 +151,11 @@ Public Class DALSAVEXPunch
             Return _code
         End Get
         Set(ByVal value As Integer)
+            _items = Nothing
             If _code <> value Then
                 _code = value
                 OnPropertyChanged("Code")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -164,11 +164,11 @@ Public Class DALSAVEXPunch
             Return _recordType
         End Get
         Set(ByVal value As String)
+            _items = Nothing
             If _recordType <> value Then
                 _recordType = value
                 OnPropertyChanged("RecordType")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -177,11 +177,11 @@ Public Class DALSAVEXPunch
             Return _onClockTime
         End Get
         Set(ByVal value As Double)
+            _items = Nothing
             If _onClockTime <> value Then
                 _onClockTime = value
                 OnPropertyChanged("OnClockTime")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -190,11 +190,11 @@ Public Class DALSAVEXPunch
             Return _mealPeriodTime
         End Get
         Set(ByVal value As Double)
+            _items = Nothing
             If _mealPeriodTime <> value Then
                 _mealPeriodTime = value
                 OnPropertyChanged("MealPeriodTime")
             End If
-            _items = Nothing
         End Set
     End Property
 #End Region

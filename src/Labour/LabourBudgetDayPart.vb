@@ -42,13 +42,13 @@ Public Class LabourBudgetDayPart
             Return _daySegmentID
         End Get
         Set(ByVal value As Short)
+            ' It is cleared even when the value is unchanged, so Items never returns values older
+            ' than the fields.
+            _items = Nothing
             If _daySegmentID <> value Then
                 _daySegmentID = value
                 OnPropertyChanged("DaySegmentID")
             End If
-            ' It is cleared even when the value is unchanged, so Items never returns values older
-            ' than the fields.
-            _items = Nothing
         End Set
     End Property
 
@@ -59,11 +59,11 @@ Public Class LabourBudgetDayPart
         Set(ByVal value As String)
             ' VB compares Nothing and String.Empty as equal, so switching between them neither
             ' stores the new value nor raises a change.
+            _items = Nothing
             If _dayPartName <> value Then
                 _dayPartName = value
                 OnPropertyChanged("DayPartName")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -72,11 +72,11 @@ Public Class LabourBudgetDayPart
             Return _sun
         End Get
         Set(ByVal value As Double)
+            _items = Nothing
             If _sun <> value Then
                 _sun = value
                 OnPropertyChanged("Sun")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -85,11 +85,11 @@ Public Class LabourBudgetDayPart
             Return _mon
         End Get
         Set(ByVal value As Double)
+            _items = Nothing
             If _mon <> value Then
                 _mon = value
                 OnPropertyChanged("Mon")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -98,11 +98,11 @@ Public Class LabourBudgetDayPart
             Return _tue
         End Get
         Set(ByVal value As Double)
+            _items = Nothing
             If _tue <> value Then
                 _tue = value
                 OnPropertyChanged("Tue")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -111,11 +111,11 @@ Public Class LabourBudgetDayPart
             Return _wed
         End Get
         Set(ByVal value As Double)
+            _items = Nothing
             If _wed <> value Then
                 _wed = value
                 OnPropertyChanged("Wed")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -124,11 +124,11 @@ Public Class LabourBudgetDayPart
             Return _thu
         End Get
         Set(ByVal value As Double)
+            _items = Nothing
             If _thu <> value Then
                 _thu = value
                 OnPropertyChanged("Thu")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -137,11 +137,11 @@ Public Class LabourBudgetDayPart
             Return _fri
         End Get
         Set(ByVal value As Double)
+            _items = Nothing
             If _fri <> value Then
                 _fri = value
                 OnPropertyChanged("Fri")
             End If
-            _items = Nothing
         End Set
     End Property
 
@@ -150,11 +150,11 @@ Public Class LabourBudgetDayPart
             Return _sat
         End Get
         Set(ByVal value As Double)
+            _items = Nothing
             If _sat <> value Then
                 _sat = value
                 OnPropertyChanged("Sat")
             End If
-            _items = Nothing
         End Set
     End Property
 

@@ -34,12 +34,11 @@ Public Class TimePunchOverrideResult
 
             ' Unlike SimpleTimePunch, _items is cleared on every set, even when the value is
             ' unchanged. Only the change notification depends on a real change.
+            _items = Nothing
             If (_type <> Value) Then
                 _type = Value
                 OnPropertyChanged("Type")
             End If
-
-            _items = Nothing
 
         End Set
     End Property
@@ -52,12 +51,11 @@ Public Class TimePunchOverrideResult
         End Get
         Set(ByVal Value As TimePunchOverrideErrorType)
 
+            _items = Nothing
             If (_errorType <> Value) Then
                 _errorType = Value
                 OnPropertyChanged("ErrorType")
             End If
-
-            _items = Nothing
 
         End Set
     End Property
@@ -72,12 +70,11 @@ Public Class TimePunchOverrideResult
 
             ' VB string comparison treats Nothing and String.Empty as equal, so switching between
             ' them raises no PropertyChanged.
+            _items = Nothing
             If (_errorMessage <> Value) Then
                 _errorMessage = Value
                 OnPropertyChanged("ErrorMessage")
             End If
-
-            _items = Nothing
 
         End Set
     End Property
@@ -90,12 +87,11 @@ Public Class TimePunchOverrideResult
         End Get
         Set(ByVal Value As Long)
 
+            _items = Nothing
             If (_entityId <> Value) Then
                 _entityId = Value
                 OnPropertyChanged("EntityId")
             End If
-
-            _items = Nothing
 
         End Set
     End Property
@@ -108,12 +104,11 @@ Public Class TimePunchOverrideResult
         End Get
         Set(ByVal Value As Long)
 
+            _items = Nothing
             If (_managerId <> Value) Then
                 _managerId = Value
                 OnPropertyChanged("ManagerId")
             End If
-
-            _items = Nothing
 
         End Set
     End Property
@@ -126,12 +121,11 @@ Public Class TimePunchOverrideResult
         End Get
         Set(ByVal Value As Long)
 
+            _items = Nothing
             If (_userId <> Value) Then
                 _userId = Value
                 OnPropertyChanged("UserId")
             End If
-
-            _items = Nothing
 
         End Set
     End Property
@@ -144,12 +138,11 @@ Public Class TimePunchOverrideResult
         End Get
         Set(ByVal Value As DateTime)
 
+            _items = Nothing
             If (_time <> Value) Then
                 _time = Value
                 OnPropertyChanged("Time")
             End If
-
-            _items = Nothing
 
         End Set
     End Property

@@ -30,10 +30,10 @@ Namespace Projections
         If (CObj(_entityID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _entityID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_entityID) IsNot Nothing) Then
           '--set our value
           _entityID = value
-          '--tell all the watching people, our value just changed..
-          Me.OnPropertyChanged("EntityID")
           '--force the Items property to be recalculated
           _items=nothing
+          '--tell all the watching people, our value just changed..
+          Me.OnPropertyChanged("EntityID")
         End If
 	  End Set
 	End Property
@@ -48,10 +48,10 @@ Namespace Projections
         If (CObj(_salesItemID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _salesItemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_salesItemID) IsNot Nothing) Then
           '--set our value
           _salesItemID = value
-          '--tell all the watching people, our value just changed..
-          Me.OnPropertyChanged("SalesItemID")
           '--force the Items property to be recalculated
           _items=nothing
+          '--tell all the watching people, our value just changed..
+          Me.OnPropertyChanged("SalesItemID")
         End If
 	  End Set
 	End Property
@@ -66,10 +66,10 @@ Namespace Projections
         If (CObj(_itemID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _itemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_itemID) IsNot Nothing) Then
           '--set our value
           _itemID = value
-          '--tell all the watching people, our value just changed..
-          Me.OnPropertyChanged("ItemID")
           '--force the Items property to be recalculated
           _items=nothing
+          '--tell all the watching people, our value just changed..
+          Me.OnPropertyChanged("ItemID")
         End If
 	  End Set
 	End Property
@@ -86,10 +86,10 @@ Namespace Projections
         If (CObj(_date) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _date.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_date) IsNot Nothing) Then
           '--set our value
           _date = value
-          '--tell all the watching people, our value just changed..
-          Me.OnPropertyChanged("Date")
           '--force the Items property to be recalculated
           _items=nothing
+          '--tell all the watching people, our value just changed..
+          Me.OnPropertyChanged("Date")
         End If
 	  End Set
 	End Property
@@ -104,10 +104,10 @@ Namespace Projections
         If (CObj(_periodMinuteStart) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _periodMinuteStart.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_periodMinuteStart) IsNot Nothing) Then
           '--set our value
           _periodMinuteStart = value
-          '--tell all the watching people, our value just changed..
-          Me.OnPropertyChanged("PeriodMinuteStart")
           '--force the Items property to be recalculated
           _items=nothing
+          '--tell all the watching people, our value just changed..
+          Me.OnPropertyChanged("PeriodMinuteStart")
         End If
 	  End Set
 	End Property
@@ -124,10 +124,10 @@ Namespace Projections
         If (CObj(_originalForecastAmount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _originalForecastAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_originalForecastAmount) IsNot Nothing) Then
           '--set our value
           _originalForecastAmount = value
-          '--tell all the watching people, our value just changed..
-          Me.OnPropertyChanged("OriginalForecastAmount")
           '--force the Items property to be recalculated
           _items=nothing
+          '--tell all the watching people, our value just changed..
+          Me.OnPropertyChanged("OriginalForecastAmount")
         End If
 	  End Set
 	End Property
@@ -143,10 +143,10 @@ Namespace Projections
         If (CObj(_originalForecastTransaction) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _originalForecastTransaction.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_originalForecastTransaction) IsNot Nothing) Then
           '--set our value
           _originalForecastTransaction = value
-          '--tell all the watching people, our value just changed..
-          Me.OnPropertyChanged("OriginalForecastTransaction")
           '--force the Items property to be recalculated
           _items=nothing
+          '--tell all the watching people, our value just changed..
+          Me.OnPropertyChanged("OriginalForecastTransaction")
         End If
 	  End Set
 	End Property
@@ -161,10 +161,10 @@ Namespace Projections
         If (CObj(_originalForecastQuantity) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _originalForecastQuantity.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_originalForecastQuantity) IsNot Nothing) Then
           '--set our value
           _originalForecastQuantity = value
-          '--tell all the watching people, our value just changed..
-          Me.OnPropertyChanged("OriginalForecastQuantity")
           '--force the Items property to be recalculated
           _items=nothing
+          '--tell all the watching people, our value just changed..
+          Me.OnPropertyChanged("OriginalForecastQuantity")
         End If
 	  End Set
 	End Property
@@ -179,10 +179,10 @@ Namespace Projections
         If (CObj(_actualAmount) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _actualAmount.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_actualAmount) IsNot Nothing) Then
           '--set our value
           _actualAmount = value
-          '--tell all the watching people, our value just changed..
-          Me.OnPropertyChanged("ActualAmount")
           '--force the Items property to be recalculated
           _items=nothing
+          '--tell all the watching people, our value just changed..
+          Me.OnPropertyChanged("ActualAmount")
         End If
 	  End Set
 	End Property
@@ -197,10 +197,10 @@ Namespace Projections
         If (CObj(_actualTransaction) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _actualTransaction.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_actualTransaction) IsNot Nothing) Then
           '--set our value
           _actualTransaction = value
-          '--tell all the watching people, our value just changed..
-          Me.OnPropertyChanged("ActualTransaction")
           '--force the Items property to be recalculated
           _items=nothing
+          '--tell all the watching people, our value just changed..
+          Me.OnPropertyChanged("ActualTransaction")
         End If
 	  End Set
 	End Property
@@ -215,10 +215,10 @@ Namespace Projections
         If (CObj(_actualQuantity) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _actualQuantity.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_actualQuantity) IsNot Nothing) Then
           '--set our value
           _actualQuantity = value
-          '--tell all the watching people, our value just changed..
-          Me.OnPropertyChanged("ActualQuantity")
           '--force the Items property to be recalculated
           _items=nothing
+          '--tell all the watching people, our value just changed..
+          Me.OnPropertyChanged("ActualQuantity")
         End If
 	  End Set
 	End Property
@@ -233,10 +233,10 @@ Namespace Projections
         If (CObj(_startDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _startDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_startDate) IsNot Nothing) Then
           '--set our value
           _startDate = value
-          '--tell all the watching people, our value just changed..
-          Me.OnPropertyChanged("StartDate")
           '--force the Items property to be recalculated
           _items=nothing
+          '--tell all the watching people, our value just changed..
+          Me.OnPropertyChanged("StartDate")
         End If
 	  End Set
 	End Property
@@ -251,10 +251,10 @@ Namespace Projections
         If (CObj(_endDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _endDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_endDate) IsNot Nothing) Then
           '--set our value
           _endDate = value
-          '--tell all the watching people, our value just changed..
-          Me.OnPropertyChanged("EndDate")
           '--force the Items property to be recalculated
           _items=nothing
+          '--tell all the watching people, our value just changed..
+          Me.OnPropertyChanged("EndDate")
         End If
 	  End Set
 	End Property
@@ -269,10 +269,10 @@ Namespace Projections
         If (CObj(_interval) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _interval.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_interval) IsNot Nothing) Then
           '--set our value
           _interval = value
-          '--tell all the watching people, our value just changed..
-          Me.OnPropertyChanged("Interval")
           '--force the Items property to be recalculated
           _items=nothing
+          '--tell all the watching people, our value just changed..
+          Me.OnPropertyChanged("Interval")
         End If
 	  End Set
 	End Property
@@ -287,10 +287,10 @@ Namespace Projections
         If (CObj(_mirrorSalesItemID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _mirrorSalesItemID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_mirrorSalesItemID) IsNot Nothing) Then
           '--set our value
           _mirrorSalesItemID = value
-          '--tell all the watching people, our value just changed..
-          Me.OnPropertyChanged("MirrorSalesItemID")
           '--force the Items property to be recalculated
           _items=nothing
+          '--tell all the watching people, our value just changed..
+          Me.OnPropertyChanged("MirrorSalesItemID")
         End If
 	  End Set
 	End Property
@@ -305,10 +305,10 @@ Namespace Projections
         If (CObj(_mirrorDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse (CObj(value) IsNot Nothing AndAlso Not _mirrorDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_mirrorDate) IsNot Nothing) Then
           '--set our value
           _mirrorDate = value
-          '--tell all the watching people, our value just changed..
-          Me.OnPropertyChanged("MirrorDate")
           '--force the Items property to be recalculated
           _items=nothing
+          '--tell all the watching people, our value just changed..
+          Me.OnPropertyChanged("MirrorDate")
         End If
 	  End Set
 	End Property

@@ -152,10 +152,10 @@ Namespace Inventory.StockCount
                     Not value Is Nothing AndAlso Not _sameAS.Equals(value) OrElse _
                     value Is Nothing AndAlso Not _sameAS Is Nothing Then
                     _sameAS = value
-                    OnPropertyChanged("SameAS")
                     ' Cleared on every real change, so the next read of Items after this setter
                     ' returns holds the new value.
                     _items = Nothing 'need to clear out cache so get clean every time
+                    OnPropertyChanged("SameAS")
                 End If
             End Set
         End Property
@@ -172,8 +172,8 @@ Namespace Inventory.StockCount
                     Not CObj(value) Is Nothing AndAlso Not _transactionStockCountLocationDetailID.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso Not CObj(_transactionStockCountLocationDetailID) Is Nothing Then
                     _transactionStockCountLocationDetailID = value
-                    OnPropertyChanged("TransactionStockCountLocationDetailID")
                     _items = Nothing 'need to clear out cache so get clean every time
+                    OnPropertyChanged("TransactionStockCountLocationDetailID")
                 End If
             End Set
         End Property
@@ -187,8 +187,8 @@ Namespace Inventory.StockCount
                     Not value Is Nothing AndAlso Not _stockTakeGroup.Equals(value) OrElse _
                     value Is Nothing AndAlso Not _stockTakeGroup Is Nothing Then
                     _stockTakeGroup = value
-                    OnPropertyChanged("StockTakeGroup")
                     _items = Nothing 'need to clear out cache so get clean every time
+                    OnPropertyChanged("StockTakeGroup")
                 End If
             End Set
         End Property
@@ -204,8 +204,8 @@ Namespace Inventory.StockCount
                     Not CObj(value) Is Nothing AndAlso Not _sortOrder.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso Not CObj(_sortOrder) Is Nothing Then
                     _sortOrder = value
-                    OnPropertyChanged("SortOrder")
                     _items = Nothing 'need to clear out cache so get clean every time
+                    OnPropertyChanged("SortOrder")
                 End If
             End Set
         End Property
@@ -219,8 +219,8 @@ Namespace Inventory.StockCount
                     Not CObj(value) Is Nothing AndAlso Not _entityID.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso Not CObj(_entityID) Is Nothing Then
                     _entityID = value
-                    OnPropertyChanged("EntityID")
                     _items = Nothing 'need to clear out cache so get clean every time
+                    OnPropertyChanged("EntityID")
                 End If
             End Set
         End Property
@@ -234,8 +234,8 @@ Namespace Inventory.StockCount
                     Not CObj(value) Is Nothing AndAlso Not _locationID.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso Not CObj(_locationID) Is Nothing Then
                     _locationID = value
-                    OnPropertyChanged("LocationID")
                     _items = Nothing 'need to clear out cache so get clean every time
+                    OnPropertyChanged("LocationID")
                 End If
             End Set
         End Property
@@ -249,8 +249,8 @@ Namespace Inventory.StockCount
                     Not CObj(value) Is Nothing AndAlso Not _itemID.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso Not CObj(_itemID) Is Nothing Then
                     _itemID = value
-                    OnPropertyChanged("ItemID")
                     _items = Nothing 'need to clear out cache so get clean every time
+                    OnPropertyChanged("ItemID")
                 End If
             End Set
         End Property
@@ -264,8 +264,8 @@ Namespace Inventory.StockCount
                     Not value Is Nothing AndAlso Not _itemCode.Equals(value) OrElse _
                     value Is Nothing AndAlso Not _itemCode Is Nothing Then
                     _itemCode = value
-                    OnPropertyChanged("ItemCode")
                     _items = Nothing 'need to clear out cache so get clean every time
+                    OnPropertyChanged("ItemCode")
                 End If
             End Set
         End Property
@@ -279,8 +279,8 @@ Namespace Inventory.StockCount
                     Not value Is Nothing AndAlso Not _description.Equals(value) OrElse _
                     value Is Nothing AndAlso Not _description Is Nothing Then
                     _description = value
-                    OnPropertyChanged("Description")
                     _items = Nothing 'need to clear out cache so get clean every time
+                    OnPropertyChanged("Description")
                 End If
             End Set
         End Property
@@ -298,8 +298,8 @@ Namespace Inventory.StockCount
                     Not value Is Nothing AndAlso Not _inventoryUnit.Equals(value) OrElse _
                     value Is Nothing AndAlso Not _inventoryUnit Is Nothing Then
                     _inventoryUnit = value
-                    OnPropertyChanged("InventoryUnit")
                     _items = Nothing 'need to clear out cache so get clean every time
+                    OnPropertyChanged("InventoryUnit")
                 End If
             End Set
         End Property
@@ -313,8 +313,8 @@ Namespace Inventory.StockCount
                     Not value Is Nothing AndAlso Not _stockTakeUnit1.Equals(value) OrElse _
                     value Is Nothing AndAlso Not _stockTakeUnit1 Is Nothing Then
                     _stockTakeUnit1 = value
-                    OnPropertyChanged("StockTakeUnit1")
                     _items = Nothing 'need to clear out cache so get clean every time
+                    OnPropertyChanged("StockTakeUnit1")
                 End If
             End Set
         End Property
@@ -328,8 +328,8 @@ Namespace Inventory.StockCount
                     Not value Is Nothing AndAlso Not _stockTakeUnit2.Equals(value) OrElse _
                     value Is Nothing AndAlso Not _stockTakeUnit2 Is Nothing Then
                     _stockTakeUnit2 = value
-                    OnPropertyChanged("StockTakeUnit2")
                     _items = Nothing 'need to clear out cache so get clean every time
+                    OnPropertyChanged("StockTakeUnit2")
                 End If
             End Set
         End Property
@@ -343,8 +343,8 @@ Namespace Inventory.StockCount
                     Not value Is Nothing AndAlso Not _stockTakeUnit4.Equals(value) OrElse _
                     value Is Nothing AndAlso Not _stockTakeUnit4 Is Nothing Then
                     _stockTakeUnit4 = value
-                    OnPropertyChanged("StockTakeUnit4")
                     _items = Nothing 'need to clear out cache so get clean every time
+                    OnPropertyChanged("StockTakeUnit4")
                 End If
             End Set
         End Property
@@ -363,8 +363,8 @@ Namespace Inventory.StockCount
                     Not CObj(value) Is Nothing AndAlso Not _stockOnHand.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso Not CObj(_stockOnHand) Is Nothing Then
                     _stockOnHand = value
-                    OnPropertyChanged("StockOnHand")
                     _items = Nothing 'need to clear out cache so get clean every time
+                    OnPropertyChanged("StockOnHand")
                 End If
             End Set
         End Property
@@ -378,8 +378,8 @@ Namespace Inventory.StockCount
                     Not CObj(value) Is Nothing AndAlso Not _stockOnHand1.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso Not CObj(_stockOnHand1) Is Nothing Then
                     _stockOnHand1 = value
-                    OnPropertyChanged("StockOnHand1")
                     _items = Nothing 'need to clear out cache so get clean every time
+                    OnPropertyChanged("StockOnHand1")
                 End If
             End Set
         End Property
@@ -393,8 +393,8 @@ Namespace Inventory.StockCount
                     Not CObj(value) Is Nothing AndAlso Not _stockOnHand2.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso Not CObj(_stockOnHand2) Is Nothing Then
                     _stockOnHand2 = value
-                    OnPropertyChanged("StockOnHand2")
                     _items = Nothing 'need to clear out cache so get clean every time
+                    OnPropertyChanged("StockOnHand2")
                 End If
             End Set
         End Property
@@ -411,8 +411,8 @@ Namespace Inventory.StockCount
                     Not CObj(value) Is Nothing AndAlso Not _stockOnHand3.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso Not CObj(_stockOnHand3) Is Nothing Then
                     _stockOnHand3 = value
-                    OnPropertyChanged("StockOnHand3")
                     _items = Nothing 'need to clear out cache so get clean every time
+                    OnPropertyChanged("StockOnHand3")
                 End If
             End Set
         End Property
@@ -426,8 +426,8 @@ Namespace Inventory.StockCount
                     Not CObj(value) Is Nothing AndAlso Not _stockOnHand4.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso Not CObj(_stockOnHand4) Is Nothing Then
                     _stockOnHand4 = value
-                    OnPropertyChanged("StockOnHand4")
                     _items = Nothing 'need to clear out cache so get clean every time
+                    OnPropertyChanged("StockOnHand4")
                 End If
             End Set
         End Property
@@ -441,8 +441,8 @@ Namespace Inventory.StockCount
                     Not CObj(value) Is Nothing AndAlso Not _apply.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso Not CObj(_apply) Is Nothing Then
                     _apply = value
-                    OnPropertyChanged("Apply")
                     _items = Nothing 'need to clear out cache so get clean every time
+                    OnPropertyChanged("Apply")
                 End If
             End Set
         End Property
@@ -456,8 +456,8 @@ Namespace Inventory.StockCount
                     Not CObj(value) Is Nothing AndAlso Not _readyToApply.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso Not CObj(_readyToApply) Is Nothing Then
                     _readyToApply = value
-                    OnPropertyChanged("ReadyToApply")
                     _items = Nothing 'need to clear out cache so get clean every time
+                    OnPropertyChanged("ReadyToApply")
                 End If
             End Set
         End Property
@@ -471,8 +471,8 @@ Namespace Inventory.StockCount
                     Not CObj(value) Is Nothing AndAlso Not _readyToChange.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso Not CObj(_readyToChange) Is Nothing Then
                     _readyToChange = value
-                    OnPropertyChanged("ReadyToChange")
                     _items = Nothing 'need to clear out cache so get clean every time
+                    OnPropertyChanged("ReadyToChange")
                 End If
             End Set
         End Property
@@ -486,8 +486,8 @@ Namespace Inventory.StockCount
                     Not CObj(value) Is Nothing AndAlso Not _stocktakeUnit1ReadOnly.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso Not CObj(_stocktakeUnit1ReadOnly) Is Nothing Then
                     _stocktakeUnit1ReadOnly = value
-                    OnPropertyChanged("StocktakeUnit1ReadOnly")
                     _items = Nothing 'need to clear out cache so get clean every time
+                    OnPropertyChanged("StocktakeUnit1ReadOnly")
                 End If
             End Set
         End Property
@@ -501,8 +501,8 @@ Namespace Inventory.StockCount
                     Not CObj(value) Is Nothing AndAlso Not _stocktakeUnit2ReadOnly.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso Not CObj(_stocktakeUnit2ReadOnly) Is Nothing Then
                     _stocktakeUnit2ReadOnly = value
-                    OnPropertyChanged("StocktakeUnit2ReadOnly")
                     _items = Nothing 'need to clear out cache so get clean every time
+                    OnPropertyChanged("StocktakeUnit2ReadOnly")
                 End If
             End Set
         End Property
@@ -516,8 +516,8 @@ Namespace Inventory.StockCount
                     Not CObj(value) Is Nothing AndAlso Not _stocktakeUnit3ReadOnly.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso Not CObj(_stocktakeUnit3ReadOnly) Is Nothing Then
                     _stocktakeUnit3ReadOnly = value
-                    OnPropertyChanged("StocktakeUnit3ReadOnly")
                     _items = Nothing 'need to clear out cache so get clean every time
+                    OnPropertyChanged("StocktakeUnit3ReadOnly")
                 End If
             End Set
         End Property
@@ -531,8 +531,8 @@ Namespace Inventory.StockCount
                     Not CObj(value) Is Nothing AndAlso Not _stocktakeUnit4ReadOnly.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso Not CObj(_stocktakeUnit4ReadOnly) Is Nothing Then
                     _stocktakeUnit4ReadOnly = value
-                    OnPropertyChanged("StocktakeUnit4ReadOnly")
                     _items = Nothing 'need to clear out cache so get clean every time
+                    OnPropertyChanged("StocktakeUnit4ReadOnly")
                 End If
             End Set
         End Property
@@ -546,8 +546,8 @@ Namespace Inventory.StockCount
                     Not CObj(value) Is Nothing AndAlso Not _transactionStockCountLocationID.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso Not CObj(_transactionStockCountLocationID) Is Nothing Then
                     _transactionStockCountLocationID = value
-                    OnPropertyChanged("TransactionStockCountLocationID")
                     _items = Nothing 'need to clear out cache so get clean every time
+                    OnPropertyChanged("TransactionStockCountLocationID")
                 End If
             End Set
         End Property
@@ -561,8 +561,8 @@ Namespace Inventory.StockCount
                     Not CObj(value) Is Nothing AndAlso Not _subGroupID.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso Not CObj(_subGroupID) Is Nothing Then
                     _subGroupID = value
-                    OnPropertyChanged("SubGroupID")
                     _items = Nothing 'need to clear out cache so get clean every time
+                    OnPropertyChanged("SubGroupID")
                 End If
             End Set
         End Property
@@ -576,8 +576,8 @@ Namespace Inventory.StockCount
                     Not CObj(value) Is Nothing AndAlso Not _stockTakeGroupID.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso Not CObj(_stockTakeGroupID) Is Nothing Then
                     _stockTakeGroupID = value
-                    OnPropertyChanged("StockTakeGroupID")
                     _items = Nothing 'need to clear out cache so get clean every time
+                    OnPropertyChanged("StockTakeGroupID")
                 End If
             End Set
         End Property
@@ -591,8 +591,8 @@ Namespace Inventory.StockCount
                     Not CObj(value) Is Nothing AndAlso Not _travelPath.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso Not CObj(_travelPath) Is Nothing Then
                     _travelPath = value
-                    OnPropertyChanged("TravelPath")
                     _items = Nothing 'need to clear out cache so get clean every time
+                    OnPropertyChanged("TravelPath")
                 End If
             End Set
         End Property
@@ -608,8 +608,8 @@ Namespace Inventory.StockCount
                     Not CObj(value) Is Nothing AndAlso Not _autoStockCount.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso Not CObj(_autoStockCount) Is Nothing Then
                     _autoStockCount = value
-                    OnPropertyChanged("AutoStockCount")
                     _items = Nothing 'need to clear out cache so get clean every time
+                    OnPropertyChanged("AutoStockCount")
                 End If
             End Set
         End Property
@@ -627,8 +627,8 @@ Namespace Inventory.StockCount
                     Not CObj(value) Is Nothing AndAlso Not _variance.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso Not CObj(_variance) Is Nothing Then
                     _variance = value
-                    OnPropertyChanged("Variance")
                     _items = Nothing 'need to clear out cache so get clean every time
+                    OnPropertyChanged("Variance")
                 End If
             End Set
         End Property
@@ -642,8 +642,8 @@ Namespace Inventory.StockCount
                     Not CObj(value) Is Nothing AndAlso Not _varianceValue.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso Not CObj(_varianceValue) Is Nothing Then
                     _varianceValue = value
-                    OnPropertyChanged("VarianceValue")
                     _items = Nothing 'need to clear out cache so get clean every time
+                    OnPropertyChanged("VarianceValue")
                 End If
             End Set
         End Property
@@ -657,8 +657,8 @@ Namespace Inventory.StockCount
                     Not CObj(value) Is Nothing AndAlso Not _stockOnHandValue.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso Not CObj(_stockOnHandValue) Is Nothing Then
                     _stockOnHandValue = value
-                    OnPropertyChanged("StockOnHandValue")
                     _items = Nothing 'need to clear out cache so get clean every time
+                    OnPropertyChanged("StockOnHandValue")
                 End If
             End Set
         End Property
@@ -672,8 +672,8 @@ Namespace Inventory.StockCount
                     Not CObj(value) Is Nothing AndAlso Not _absValue.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso Not CObj(_absValue) Is Nothing Then
                     _absValue = value
-                    OnPropertyChanged("AbsValue")
                     _items = Nothing 'need to clear out cache so get clean every time
+                    OnPropertyChanged("AbsValue")
                 End If
             End Set
         End Property
@@ -687,8 +687,8 @@ Namespace Inventory.StockCount
                     Not value Is Nothing AndAlso Not _purchaseUnit.Equals(value) OrElse _
                     value Is Nothing AndAlso Not _purchaseUnit Is Nothing Then
                     _purchaseUnit = value
-                    OnPropertyChanged("PurchaseUnit")
                     _items = Nothing 'need to clear out cache so get clean every time
+                    OnPropertyChanged("PurchaseUnit")
                 End If
             End Set
         End Property
@@ -702,8 +702,8 @@ Namespace Inventory.StockCount
                     Not value Is Nothing AndAlso Not _reportingUnit.Equals(value) OrElse _
                     value Is Nothing AndAlso Not _reportingUnit Is Nothing Then
                     _reportingUnit = value
-                    OnPropertyChanged("ReportingUnit")
                     _items = Nothing 'need to clear out cache so get clean every time
+                    OnPropertyChanged("ReportingUnit")
                 End If
             End Set
         End Property
@@ -717,8 +717,8 @@ Namespace Inventory.StockCount
                     Not value Is Nothing AndAlso Not _vendorNumber.Equals(value) OrElse _
                     value Is Nothing AndAlso Not _vendorNumber Is Nothing Then
                     _vendorNumber = value
-                    OnPropertyChanged("VendorNumber")
                     _items = Nothing 'need to clear out cache so get clean every time
+                    OnPropertyChanged("VendorNumber")
                 End If
             End Set
         End Property
