@@ -32,4 +32,19 @@ Public Class J02_ChangeNotification
         Assert.Null(scheme.Items("BrandID"))
     End Sub
 
+    <Fact>
+    Public Sub J02_A_PropertyChanged_handler_reads_the_new_value_from_Items()
+        Dim voucher As New Welmera.VoucherItem()
+        Dim brand As New Brand(1, "House")
+        Dim seen As New List(Of Object)
+        AddHandler voucher.PropertyChanged, Sub(sender As Object, e As PropertyChangedEventArgs) seen.Add(voucher.Items(e.PropertyName))
+        AddHandler brand.PropertyChanged, Sub(sender As Object, e As PropertyChangedEventArgs) seen.Add(brand.Items(e.PropertyName))
+        Assert.Equal(0D, voucher.Items("Amount"))
+        Assert.Equal("House", brand.Items("Brand"))
+
+        voucher.Amount = 12.5D
+        brand.Brand = "Grill"
+        Assert.Equal(New Object() {12.5D, "Grill"}, seen)
+    End Sub
+
 End Class
