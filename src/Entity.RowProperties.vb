@@ -2,7 +2,7 @@ Imports Brinofen.Common.Domain
 
 Partial Public Class Entity
     Inherits EntityBase
-#Region "'v' ROW PROPERTIES"
+#Region "'Entity' ROW PROPERTIES"
 
     '* aBN
     Public Overridable Property ABN() As String
