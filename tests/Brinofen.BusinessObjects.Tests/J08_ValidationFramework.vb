@@ -1,4 +1,4 @@
-''' <summary>A validator that a caller hands in: it rejects the records whose Text field it names, and counts its calls.</summary>
+''' <summary>A validator that a caller hands in: it rejects the records that Rejects picks, and counts its calls.</summary>
 Public Class RejectingValidator
     Inherits ValidatorBase
 
