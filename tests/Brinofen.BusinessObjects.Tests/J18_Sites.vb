@@ -4,7 +4,7 @@ Imports RENVATEC.Utilities
 Public Class J18_Sites
 
     Private Shared Function SiteTable() As DataTable
-        ' Columns from both halves of Entity (Entity.vb/Entity.2.vb and the former class v).
+        ' Columns declared in several parts of the partial class Entity (Entity.vb, Entity.2.vb and v.vb).
         Dim table As New DataTable()
         table.Columns.Add("EntityID", GetType(Long))
         table.Columns.Add("Entity", GetType(String))
