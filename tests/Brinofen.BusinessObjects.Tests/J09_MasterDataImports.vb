@@ -36,7 +36,7 @@ Public Class J09_MasterDataImports
 
     <Fact>
     Public Sub J09_A_sales_item_row_read_without_a_Type_column_is_invalid_rather_than_throwing()
-        Dim reader = SalesRows.Table("ExternalLinkID,ItemCode", {5, "BURG"}).CreateDataReader()
+        Dim reader = StoredRows.Table("ExternalLinkID,ItemCode", {5, "BURG"}).CreateDataReader()
         reader.Read()
         Dim row As New CustomIDMappedSalesItemImport(reader, False)
         Assert.False(row.IsValid)

@@ -59,7 +59,7 @@ Public Class J12_OrderInvoiceReceiptImports
 
     <Fact>
     Public Sub J12_An_invoice_without_its_tax_amount_is_checked_without_overflow()
-        Dim documents As New TransactionSupplyOrderImportList(SalesRows.Table(
+        Dim documents As New TransactionSupplyOrderImportList(StoredRows.Table(
             "InvoiceType,InvoiceNumber,EntityID,VendorCode,VendorID,InvoiceDate,PurchaseOrderDate,TotalAmount,EntityTaxRate",
             {"Invoice", "INV-1", 101, "SYS", 4, "2024-03-01", "2024-02-27", "115", "0.15"}).CreateDataReader())
         Assert.True(documents(0).IsValid)

@@ -90,7 +90,7 @@ Public Class J20_LabourRules
         loaded.RuleData = New SqlXml(XmlReader.Create(New StringReader(retired)))
         Assert.Equal({"Common", "Scheduling"}, Names(loaded.RuleGroups))
 
-        Dim rows = SalesRows.Table("ModuleId,Ruledata",
+        Dim rows = StoredRows.Table("ModuleId,Ruledata",
             {CInt(RuleModule.Labour), active.RuleData.Value.Replace("<Name>Common</Name>", "<Name>Pause déjeuner über 30 Minuten</Name>")})
         Dim fromRow = New LabourRulesetCollection(rows.CreateDataReader()).Single()
         Assert.Equal("Pause déjeuner über 30 Minuten", fromRow.RuleGroups.FindByType(Of CommonRuleGroup)().Name)

@@ -4,7 +4,7 @@ Imports Brinofen.BusinessObjects.Reporting
 Imports Brinofen.BusinessObjects.Accounting
 
 ''' <summary>Rows as a stored procedure hands them over: columns named in one comma list, DBNull for Nothing.</summary>
-Friend Module SalesRows
+Friend Module StoredRows
     Function Table(ByVal columns As String, ByVal ParamArray rows As Object()()) As DataTable
         Dim result As New DataTable()
         For Each name As String In columns.Split(","c)
@@ -22,7 +22,7 @@ Public Class J32_SalesKpis
 
     <Fact>
     Public Sub J32_SameStoreSales_lines_give_averages_and_growth_and_no_value_where_a_divisor_is_missing()
-        Dim lines As New SameStoreSalesReportLineList(SalesRows.Table(
+        Dim lines As New SameStoreSalesReportLineList(StoredRows.Table(
             "Entity,Sales,SalesLY,StoreDays,NoOfDays,NoOfOpenStores,Cogs,CogsLY,CogsStoreDays",
             {"North", 100000D, 80000D, 70L, 7L, 10L, 30000D, 24000D, 70L},
             {"South", 50000D, Nothing, 0L, 0L, 4L, Nothing, Nothing, 0L}))
@@ -44,7 +44,7 @@ Public Class J32_SalesKpis
 
     <Fact>
     Public Sub J32_SideBySide_lines_take_a_zero_on_either_side_as_no_variance_and_average_per_trading_store()
-        Dim lines As New SideBySideReportLineList(SalesRows.Table(
+        Dim lines As New SideBySideReportLineList(StoredRows.Table(
             "StoreName,Sales,SalesLY,TransactionCount,StoreDays,NoOfDays,NoOfStores,GrossSales,LaborActualHour,LaborActualCost",
             {"A", 14000D, 10000D, 700D, 14L, 7L, 2L, 16000D, 400D, 3500D},
             {"B", 9000D, 0D, 0D, 7L, 7L, 1L, 9000D, 0D, 2000D}))
@@ -64,7 +64,7 @@ Public Class J32_SalesKpis
 
     <Fact>
     Public Sub J32_Dashboard_rows_give_fractions_of_their_base_and_zero_for_a_zero_base()
-        Dim days As New DailyDashboardSalesList(SalesRows.Table(
+        Dim days As New DailyDashboardSalesList(StoredRows.Table(
             "StoreName,GrossSales,NetSales,SalesLW,SalesLY,Target,Forecast,TransactionCount,TransLW,TransLY",
             {"A", 1100D, 1000D, 1000D, 0D, 1000D, 1200D, 50D, 50D, 0D},
             {"B", 900D, 800D, 0D, 1000D, 0D, 0D, 0D, 0D, 40D}))
@@ -78,12 +78,12 @@ Public Class J32_SalesKpis
         Assert.Equal(0D, days(1).AvgTicket)
         Assert.Equal(-1.0, days(1).VarianceTransactionLY, 10)
 
-        Dim weeks As New WeeklyDashboardSalesList(SalesRows.Table("StoreName,GrossSales,NetSales,Target", {"A", 750D, 600D, 1000D}, {"B", 500D, 400D, 0D}))
+        Dim weeks As New WeeklyDashboardSalesList(StoredRows.Table("StoreName,GrossSales,NetSales,Target", {"A", 750D, 600D, 1000D}, {"B", 500D, 400D, 0D}))
         Assert.Equal(0.75, weeks(0).SalesVsTarget, 10)
         Assert.Equal(0.4, weeks(0).TargetRemainingNet, 10)
         Assert.Equal(0.0, weeks(1).TargetRemaining)
 
-        Dim stores As New DailyDashboardByStoreList(SalesRows.Table(
+        Dim stores As New DailyDashboardByStoreList(StoredRows.Table(
             "EntityName,GrossSales,LabourCost,GrossSalesLW,LabourCostLW,WTDGrossSales,WTDTarget,CashOverUnder,CashOverUnderLW",
             {"A", 12000D, 3000D, 10000D, 2000D, 6000D, 8000D, 20D, -40D},
             {"B", 0D, 500D, 0D, 0D, 0D, 0D, 0D, 0D}))
@@ -97,7 +97,7 @@ Public Class J32_SalesKpis
 
     <Fact>
     Public Sub J32_Targets_product_order_and_product_mix_columns()
-        Dim targets As New SalesTargetList(SalesRows.Table("WtdGrossSales,WtdNetSales,WtdTarget,SPLYGrossSales,SPLYNetSales,SPLYTarget",
+        Dim targets As New SalesTargetList(StoredRows.Table("WtdGrossSales,WtdNetSales,WtdTarget,SPLYGrossSales,SPLYNetSales,SPLYTarget",
             {750D, 600D, 1000D, 600D, 0D, 1000D}, {500D, 400D, 0D, 0D, 0D, 0D}))
         Assert.Equal(0.75, targets(0).TargetAchievedWtd, 10)
         Assert.Equal(0.4, targets(0).TargetRemainingWtdNet, 10)
@@ -105,10 +105,10 @@ Public Class J32_SalesKpis
         Assert.Equal(0.0, targets(0).TargetAchievedWtdLYNet)
         Assert.Equal(0.0, targets(1).TargetAchievedWtd)
 
-        Dim products As New ProductPerformanceList(SalesRows.Table("SalesItemCategory", {"Beverages"}, {"food"}, {"Merchandise"}, {"Other"}))
+        Dim products As New ProductPerformanceList(StoredRows.Table("SalesItemCategory", {"Beverages"}, {"food"}, {"Merchandise"}, {"Other"}))
         Assert.Equal({2, 1, 3, 99}, products.Select(Function(p) p.SortOrder))
 
-        Dim mix As New DailyProductMixList(SalesRows.Table("WeekDay,ColumnHeading,NetItemSales,NetItemSalesLY,SIPT,SIPTLY",
+        Dim mix As New DailyProductMixList(StoredRows.Table("WeekDay,ColumnHeading,NetItemSales,NetItemSalesLY,SIPT,SIPTLY",
             {"Sunday", Nothing, 120D, 100D, 3D, 2.5D}, {Nothing, "WeekTDLY Sales", 50D, 0D, 1D, 0D}, {"", "TotalLY", 0D, 0D, 0D, 0D}, {"monday", Nothing, 0D, 0D, 0D, 0D}))
         Assert.Equal({7, 10, 9, 100}, mix.Select(Function(m) m.ColumnOrder))
         Assert.Equal(20.0, mix(0).Variance, 10)
@@ -118,7 +118,7 @@ Public Class J32_SalesKpis
 
     <Fact>
     Public Sub J32_WeeklySalesYTD_reads_the_labour_cost_under_one_name_from_a_row_and_from_a_reader()
-        Dim table = SalesRows.Table("EntityID,AdjustedSales,PreviousYearAdjustedSales,LaborCostYTD,Prev_LaborCost",
+        Dim table = StoredRows.Table("EntityID,AdjustedSales,PreviousYearAdjustedSales,LaborCostYTD,Prev_LaborCost",
             {1L, 10000D, 8000D, 2500D, 2400D}, {2L, 0D, 0D, 100D, 0D})
         Dim fromReader As New WeeklySalesYTDList(table.CreateDataReader())
         Dim fromRow As New WeeklySalesYTD(table.Rows(0))
@@ -144,7 +144,7 @@ Public Class J32_SalesKpis
         Assert.Null(kpi.ActualTicket)
         Assert.Null(kpi.TicketVariance)
 
-        Dim wtd As New WTDDashboard(SalesRows.Table("SalesCurrent,LYSales,LabourCost,[Measures].[GrossSales]", {1100D, 1000D, 300D, 1200D}).Rows(0))
+        Dim wtd As New WTDDashboard(StoredRows.Table("SalesCurrent,LYSales,LabourCost,[Measures].[GrossSales]", {1100D, 1000D, 300D, 1200D}).Rows(0))
         Assert.Equal(0.1, wtd.SalesComp, 10)
         Assert.Equal(0.25, wtd.LabourPercentage, 10)
         Assert.Equal(0.0, New WTDDashboard().LabourPercentage)
@@ -155,7 +155,7 @@ Public Class J32_SalesKpis
         day.LastYearSales = 0
         Assert.Equal(0D, day.SalesPercent)
 
-        Dim boxes As New BoxReportList(SalesRows.Table("Entity,Store,TheoreticalBoxUsage,ActualBoxUsage,TotalIceCreamRelatedSalesOnly",
+        Dim boxes As New BoxReportList(StoredRows.Table("Entity,Store,TheoreticalBoxUsage,ActualBoxUsage,TotalIceCreamRelatedSalesOnly",
             {"Store One", "A", 3.0, 40.0, 1000D}, {"Store Two", "B", 0.0, 0.0, 500D}).CreateDataReader())
         Assert.Equal({"Store One", "Store Two"}, New BoxReportList(boxes.CreateReader()).Select(Function(b) b.Entity))
         Assert.Equal(333.3333D, boxes(0).TheoreticalBoxTurnover)
@@ -169,7 +169,7 @@ Public Class J32_SalesKpis
     <Fact>
     Public Sub J32_DayTrack_rows_give_labour_productivity_and_hide_last_year_changes_from_today_on()
         Dim past = New Date(2020, 3, 2)
-        Dim table = SalesRows.Table(
+        Dim table = StoredRows.Table(
             "TradingDate,DayOfWeek,TradingDateLastYear,WeekNumber,SalesThisYear,SalesPercentChangeVsLastYear,LaborHoursUsed,LaborTargetHours,LaborWeightedWageRate",
             {past.ToString(), "Monday", Nothing, "10", 15000D, 0.1, 120.0, 100.0, 15D},
             {Date.Today.AddDays(1).ToString(), "Tuesday", Nothing, "10", 0D, 0.2, 0.0, 0.0, 15D})
@@ -193,7 +193,7 @@ Public Class J32_SalesKpis
 
     <Fact>
     Public Sub J32_SalesItemBudget_rolls_up_lines_and_flags_a_missing_budget()
-        Dim lines As New SalesItemBudgetList(SalesRows.Table("SalesItemID,BudgetQuantity,BudgetAmount,ActualQuantity,ActualAmount,SalesItemUnitPrice",
+        Dim lines As New SalesItemBudgetList(StoredRows.Table("SalesItemID,BudgetQuantity,BudgetAmount,ActualQuantity,ActualAmount,SalesItemUnitPrice",
             {1L, 3, 6D, 4, 9D, 2D}, {2L, Nothing, Nothing, 2, 4D, 5D}, {3L, 0, 0D, 0, 0D, 1D}).CreateDataReader())
         Assert.Equal(6D, lines(0).ExtendedPrice)
         Assert.Equal(0.5, lines(0).VarianceActualToBudgetAmount, 10)

@@ -5,7 +5,7 @@ Public Class J33_ComparableStores
 
     <Fact>
     Public Sub J33_Analysis_rows_give_tickets_growth_and_labels_and_fill_a_report_row()
-        Dim rows As New ComparableStoreAnalysisList(SalesRows.Table(
+        Dim rows As New ComparableStoreAnalysisList(StoredRows.Table(
             "PeriodNo,TradingDate,CompSales,CompSalesLY,CompTrans,CompTransLY,CompDays,NonCompSales,NonCompTrans,TotalSales,TotalTrans,TotalDays",
             {"2020-03", New Date(2020, 3, 9), 11000.0, 10000.0, 440.0, 500.0, 10.0, 2000.0, 100.0, 13000.0, 540.0, 12.0},
             {"2020-03", Nothing, 5000.0, 0.0, 200.0, 0.0, 0.0, Nothing, 0.0, 5000.0, 200.0, 0.0}))
@@ -44,7 +44,7 @@ Public Class J33_ComparableStores
 
     <Fact>
     Public Sub J33_A_period_row_with_no_matching_period_gets_an_empty_label()
-        Dim rows As New ComparableStoreAnalysisList(SalesRows.Table("PeriodNo,CompSales", {"2020-04", 5000.0}))
+        Dim rows As New ComparableStoreAnalysisList(StoredRows.Table("PeriodNo,CompSales", {"2020-04", 5000.0}))
         Dim periods As New MxPeriodList From {New MxPeriod("2020", 3, New Date(2020, 3, 1), New Date(2020, 3, 28), "March")}
         Assert.Equal("", rows(0).DayOrWeekCategory(periods))
     End Sub

@@ -26,7 +26,7 @@ Public Class J34_SpeedOfService
 
     <Fact>
     Public Sub J34_Threshold_rule_group_carries_its_settings_in_a_ruleset_and_is_one_group_whatever_they_hold()
-        Dim settings As New SOSThresholdSettingCollection(SalesRows.Table("SOSThresholdSettingID,TransactionType,ServiceEvent,Upper",
+        Dim settings As New SOSThresholdSettingCollection(StoredRows.Table("SOSThresholdSettingID,TransactionType,ServiceEvent,Upper",
             {"DT-ORDER", "DriveThru", "Order", 60}, {"FC-ORDER", "FrontCounter", "Order", 30}).CreateDataReader())
         Dim group As New SOSThresholdRuleGroup(New Hashtable From {{"SOSThresholdSettings", settings}}) With {.Name = "SOS"}
         Dim groups As New BaseSystem.Rules.RuleGroupCollection From {group}

@@ -7,9 +7,9 @@ Public Class J35_PriceTemplates
 
     <Fact>
     Public Sub J35_Price_rules_from_rows_sort_into_apply_order_and_match_their_template_windows()
-        Dim templates As New PriceTemplateList(SalesRows.Table("PriceTemplateID,Title,DaysOfWeek,TimesOfDay,PromotionID,PromotionNumber,PromotionTitle",
+        Dim templates As New PriceTemplateList(StoredRows.Table("PriceTemplateID,Title,DaysOfWeek,TimesOfDay,PromotionID,PromotionNumber,PromotionTitle",
             {1, "Happy hour", "1,3", "08:00-11:30,14:00-", 0L, Nothing, Nothing}, {2, "Summer", "", Nothing, 7L, 12, "Summer"}).CreateDataReader())
-        Dim rules As New PriceTemplateEntityList(SalesRows.Table("PriceTemplateEntityID,PriceTemplateID,EntityID,ZoneID,ApplySequence,StartDate,EndDate",
+        Dim rules As New PriceTemplateEntityList(StoredRows.Table("PriceTemplateEntityID,PriceTemplateID,EntityID,ZoneID,ApplySequence,StartDate,EndDate",
             {10, 1, 5L, Nothing, 1, Nothing, Nothing}, {11, 2, Nothing, Nothing, 5, New Date(2020, 3, 1), New Date(2020, 3, 31)},
             {12, 1, Nothing, 3, 0, Nothing, Nothing}, {13, 2, Nothing, Nothing, 2, Nothing, Nothing}).CreateDataReader())
         For Each rule In rules

@@ -8,7 +8,7 @@ Public Class J36_Dashboards
     <Fact>
     Public Sub J36_Cached_reports_tell_their_status_and_expire_only_before_their_stable_date()
         Dim now = DateTime.UtcNow
-        Dim reports As New CachedReportList(SalesRows.Table("CachedReportID,ReportStatus,GeneratedOn,StableDate",
+        Dim reports As New CachedReportList(StoredRows.Table("CachedReportID,ReportStatus,GeneratedOn,StableDate",
             {1, 9S, now.AddMinutes(-30), now.AddHours(1)}, {2, 5S, now.AddMinutes(-30), now.AddMinutes(-1)},
             {3, 6S, now.AddMinutes(-5), now.AddHours(1)}, {4, 4S, Nothing, Nothing}).CreateDataReader())
 
@@ -55,7 +55,7 @@ Public Class J36_Dashboards
 
     <Fact>
     Public Sub J36_Dashboards_and_widgets_load_their_stored_state_and_a_bad_state_falls_back_to_a_new_layout()
-        Dim table = SalesRows.Table("Id,Description,IsDefault,State",
+        Dim table = StoredRows.Table("Id,Description,IsDefault,State",
             {1, "Area", True, Stored(New DashboardLayout With {.ZoneTemplate = "A6,B6;C12", .Display = DashboardDisplay.NewWindow})},
             {2, "Store", False, New Byte() {1, 2, 3}})
         Dim reader = table.CreateDataReader()
@@ -68,7 +68,7 @@ Public Class J36_Dashboards
 
         Dim config As New WidgetConfig()
         config("Rows") = 5
-        Dim widgets = SalesRows.Table("Id,DashboardId,WidgetTemplateId,Name,ConfigurationData,LayoutData",
+        Dim widgets = StoredRows.Table("Id,DashboardId,WidgetTemplateId,Name,ConfigurationData,LayoutData",
             {7, 1, 3, "Sales", Stored(config), Stored(New WidgetLayout With {.UIControlPath = "~/Dashboard/Widgets/Sales.ascx"})},
             {8, 1, 4, "Labour", Nothing, Stored(New WidgetLayout())}).CreateDataReader()
         widgets.Read()

@@ -5,9 +5,9 @@ Public Class J37_BiFilters
 
     <Fact>
     Public Sub J37_Filter_tree_from_rows_counts_its_conditions_directly_or_through_subgroups()
-        Dim groups As New FilterGroupList(SalesRows.Table("FilterGroupId,ParentId,JoinType,Order",
+        Dim groups As New FilterGroupList(StoredRows.Table("FilterGroupId,ParentId,JoinType,Order",
             {1, Nothing, 1, 1}, {2, 1, "NotOr", 3}).CreateDataReader())
-        Dim conditions As New FilterConditionList(SalesRows.Table("FilterConditionId,FilterGroupId,FieldName,FilterOperator,FilterType,Value,Order",
+        Dim conditions As New FilterConditionList(StoredRows.Table("FilterConditionId,FilterGroupId,FieldName,FilterOperator,FilterType,Value,Order",
             {10, 1, "Store", 5, 1, "North", 2}, {11, 1, "Sales", 7, 4, "100", 0}, {12, 2, "Day", 9, 2, "2020-03-01", 1},
             {13, 2, "Item", 1, 1, "Cola", 2}, {14, 2, "Promo", 5, 3, "1", 3}).CreateDataReader())
 

@@ -2,18 +2,18 @@
 Public Class J41_SettingsAndExports
 
     Private Shared Function Settings(ByVal ParamArray rows As Object()()) As IDataReader
-        Return SalesRows.Table("SettingKey,SettingValue", rows).CreateDataReader()
+        Return StoredRows.Table("SettingKey,SettingValue", rows).CreateDataReader()
     End Function
 
     <Fact>
     Public Sub J41_Settings_take_the_global_row_the_first_row_per_key_and_export_values_their_parameter_type()
-        Dim reader = SalesRows.Table("EntityId,Value,Type", {0L, "A", 2}, {12L, "B", 0}, {12L, "C", 0}, {14L, "D", 0}).CreateDataReader()
+        Dim reader = StoredRows.Table("EntityId,Value,Type", {0L, "A", 2}, {12L, "B", 0}, {12L, "C", 0}, {14L, "D", 0}).CreateDataReader()
         Dim cache = ConfigurationSettingCacheFactory.Create(ConfigurationEnum.CashDeposit_Cards, reader)
         Assert.Equal("A", cache.Value)
         Assert.Equal(2, cache.Type)
         Assert.Equal({"B", "D"}, {cache.Exceptions(12), cache.Exceptions(14)})
         Assert.True(reader.IsClosed)
-        Assert.Null(ConfigurationSettingCacheFactory.Create(ConfigurationEnum.CashDeposit_Cards, SalesRows.Table("EntityId,Value").CreateDataReader()))
+        Assert.Null(ConfigurationSettingCacheFactory.Create(ConfigurationEnum.CashDeposit_Cards, StoredRows.Table("EntityId,Value").CreateDataReader()))
 
         Dim walkMe As New WalkMeSettings(Settings({"RENVATECEnabled", "1"}, {"WalkMeUrl", "https://guide.example"}, {"WalkMeUrl", "later"}), True)
         Assert.True(walkMe.IsEnabled)
@@ -45,7 +45,7 @@ Public Class J41_SettingsAndExports
     <Fact>
     Public Sub J41_Items_for_export_parse_their_script_however_they_are_loaded()
         Dim script = "COMBO=1" & vbCrLf & "SIZE=M" & vbCrLf & "SIZE=L" & vbCrLf & "NOTE=a=b"
-        Dim rows = SalesRows.Table("SalesItemID,ItemCode,Script", {1L, "MEAL", script}, {2L, "COLA", "SIZE=S"})
+        Dim rows = StoredRows.Table("SalesItemID,ItemCode,Script", {1L, "MEAL", script}, {2L, "COLA", "SIZE=S"})
         Dim loaded As New SalesItemForExportCollection(rows.CreateDataReader())
         Dim fromRow As New SalesItemForExport(New Hashtable From {{"SalesItemID", 1L}, {"Script", script}})
         For Each item In {loaded(1L), fromRow, loaded.Copy()(1L)}

@@ -33,7 +33,7 @@ Public Class J42_BaseSystem
         Assert.Equal("Red", ofItem.FindByCharacteristicID(8).Value)
         Assert.Null(ofItem.FindByCharacteristicID(9))
 
-        Dim alerts As New AlertList(SalesRows.Table("AlertID,CreatedByUser,Subject,Type,UserID,FirstName,LastName",
+        Dim alerts As New AlertList(StoredRows.Table("AlertID,CreatedByUser,Subject,Type,UserID,FirstName,LastName",
             {1, 300L, "Fridge", 1, 300L, "Ann", "Lee"}, {2, 12L, "Rota", 3, 12L, "Bob", "Ray"}).CreateDataReader())
         Assert.Equal({"Ann Lee", "Bob Ray"}, alerts.Select(Function(a) a.CreatingUser.DisplayName))
     End Sub

@@ -17,12 +17,12 @@ Public Class J43_CopiesAndDisplay
         Assert.Equal(2.5D, products(0).VendorPrice)
         Assert.Equal(3D, copy.Items("VendorPrice"))
 
-        Dim customers As New CustomerListingReportList(SalesRows.Table("CustomerMailAddress2,CustomerMailAddress3,CustomerMailCity,CustomerMailState,CustomerMailZip",
+        Dim customers As New CustomerListingReportList(StoredRows.Table("CustomerMailAddress2,CustomerMailAddress3,CustomerMailCity,CustomerMailState,CustomerMailZip",
             {"Suite 4", "Bldg B", "Springfield", "IL", "62701"}, {Nothing, "Bldg B", Nothing, "IL", "62701"}).CreateDataReader())
         Assert.Equal({"Springfield, IL 62701", " IL 62701"}, customers.Select(Function(c) c.Address))
         Assert.Equal({"Suite 4, Bldg B", "Bldg B"}, customers.Select(Function(c) c.MailAddress))
 
-        Dim exports As New XSLTManagerList(SalesRows.Table("Name,Frequency,CheckExportStatus", {"Sales", "W", False}, {"Stock", "X", True}).CreateDataReader())
+        Dim exports As New XSLTManagerList(StoredRows.Table("Name,Frequency,CheckExportStatus", {"Sales", "W", False}, {"Stock", "X", True}).CreateDataReader())
         Assert.Equal({"Sales", "Stock"}, exports.Select(Function(m) m.ToString()))
         exports.ForEach(Sub(m) m.EnhancedDisplay = True)
         Assert.Equal({"Sales (No Status Check)", "Stock (With Status Check)"}, exports.Select(Function(m) m.ToString()))
