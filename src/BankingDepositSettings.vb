@@ -765,35 +765,35 @@ Public Class BankingDepositSettings
                 ' Nothing to String.Empty, so those three raise PropertyChanged on the new
                 ' instance.
                 With BankingDepositSettings._empty
-                    .EntityID = CType(Int64.MinValue, Int64)
-                    .BankingDepositSettingsID = CType(Integer.MinValue, Integer)
-                    .ShowCollectionAmount = CType(False, Boolean)
-                    .ShowVariance = CType(False, Boolean)
-                    .ShowReceiptNo = CType(False, Boolean)
-                    .ShowDisclaimers = CType(False, Boolean)
-                    .ShowWitness = CType(False, Boolean)
-                    .AllowLostOption = CType(False, Boolean)
-                    .AllowSave = CType(False, Boolean)
-                    .ShowEFTPOS = CType(False, Boolean)
-                    .ShowReport = CType(False, Boolean)
-                    .ShowImport = CType(False, Boolean)
-                    .ShowAllUnconfirmed = CType(False, Boolean)
-                    .AuthorisationCheck = CType(False, Boolean)
-                    .ShowSumRecords = CType(False, Boolean)
-                    .ShowExpectedAmt = CType(False, Boolean)
-                    .SyncOffline = CType(False, Boolean)
-                    .AutoFillChubbAmount = CType(False, Boolean)
-                    .AutoFillEftposAmount = CType(False, Boolean)
-                    .SingleAuthorisationButton = CType(False, Boolean)
-                    .ShowChequeRecon = CType(False, Boolean)
-                    .ShowPettyCashRecon = CType(False, Boolean)
-                    .ShowHeaderCheckboxes = CType(False, Boolean)
-                    .ShowAlternateBagNo = CType(False, Boolean)
-                    .ShowBagDetailButton = CType(False, Boolean)
-                    .ShowCashInvestigationForm = CType(False, Boolean)
-                    .PrintOnVarianceFilePath = CType(String.Empty, String)
-                    .ShowVoucherRecon = CType(False, Boolean)
-                    .AutoFillVoucherAmount = CType(False, Boolean)
+                    .EntityID = Int64.MinValue
+                    .BankingDepositSettingsID = Integer.MinValue
+                    .ShowCollectionAmount = False
+                    .ShowVariance = False
+                    .ShowReceiptNo = False
+                    .ShowDisclaimers = False
+                    .ShowWitness = False
+                    .AllowLostOption = False
+                    .AllowSave = False
+                    .ShowEFTPOS = False
+                    .ShowReport = False
+                    .ShowImport = False
+                    .ShowAllUnconfirmed = False
+                    .AuthorisationCheck = False
+                    .ShowSumRecords = False
+                    .ShowExpectedAmt = False
+                    .SyncOffline = False
+                    .AutoFillChubbAmount = False
+                    .AutoFillEftposAmount = False
+                    .SingleAuthorisationButton = False
+                    .ShowChequeRecon = False
+                    .ShowPettyCashRecon = False
+                    .ShowHeaderCheckboxes = False
+                    .ShowAlternateBagNo = False
+                    .ShowBagDetailButton = False
+                    .ShowCashInvestigationForm = False
+                    .PrintOnVarianceFilePath = String.Empty
+                    .ShowVoucherRecon = False
+                    .AutoFillVoucherAmount = False
                 End With
             End If
             Return BankingDepositSettings._empty

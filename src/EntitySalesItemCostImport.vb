@@ -459,7 +459,7 @@ Public Class EntitySalesItemCostImport
 					.Zone = String.Empty
 					.StoreNumber = String.Empty
 					.ItemCode = String.Empty
-					.CostDate = CDate(DATETIME_NULL)
+					.CostDate = DATETIME_NULL
 					.CostType = String.Empty
 					.SalesCost = Decimal.MinValue
 					.EntityID = Nothing

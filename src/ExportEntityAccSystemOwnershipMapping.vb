@@ -253,7 +253,7 @@ Public Class ExportEntityAccSystemOwnershipMapping
 				With emptyInstance
 					.ExportEntityID = Long.MinValue
 					.AccSystemID = Long.MinValue
-					.EntityOwnershipID = CShort(Int16.MinValue)
+					.EntityOwnershipID = Int16.MinValue
 					.Ownership = String.Empty
 					.AccountNumber = String.Empty
 					.AccountName = String.Empty

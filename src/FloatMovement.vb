@@ -694,7 +694,7 @@ Public Class FloatMovement
                     .FloatMovementID = Integer.MinValue
                     .EntityID = Integer.MinValue
                     .FloatMovementTypeID = Short.MinValue
-                    .StoreTimestamp = CType(RENVATEC.Utilities.MxConstants.DATETIME_NULL, DateTime)
+                    .StoreTimestamp = RENVATEC.Utilities.MxConstants.DATETIME_NULL
                     .Amount = Decimal.MinValue
                     .ExpectedAmount = Decimal.MinValue
                     .RunningTotal = Decimal.MinValue
@@ -713,7 +713,7 @@ Public Class FloatMovement
                     .ManagerLastName = String.Empty
                     .TeamMemberFirstName = String.Empty
                     .TeamMemberLastName = String.Empty
-                    .FloatMovementDate = CType(RENVATEC.Utilities.MxConstants.DATETIME_NULL, DateTime)
+                    .FloatMovementDate = RENVATEC.Utilities.MxConstants.DATETIME_NULL
                     .Custom1 = Double.MinValue
                     .Custom2 = Double.MinValue
                     ' The field already has no value, so this assignment returns early without
