@@ -63,7 +63,7 @@ Public Class ExportEntityAccSystemPaymentTypeMappingList
         For Each item In Me
             result.Add( _
                 New ExportEntityAccSystemPaymentTypeMapping( _
-                    CType(item, ExportEntityAccSystemPaymentTypeMapping)))
+                    item))
         Next
 
         Return result

@@ -35,7 +35,7 @@
         End Get
         Set(value As DateTime)
             ' Seconds are dropped. For example, 13:45:30 stores 825.
-            MinuteStart = (CInt(value.Hour)*60) + CInt(value.Minute)
+            MinuteStart = (value.Hour*60) + value.Minute
         End Set
     End Property
 
@@ -47,7 +47,7 @@
             ' A window can end at midnight but not start there. An end time of 00:00 is stored
             ' as 1440, so the window runs to the end of the day, and the getter shows 1440
             ' again as 00:00.
-            MinuteEnd = (value.Hour*60) + CInt(value.Minute)
+            MinuteEnd = (value.Hour*60) + value.Minute
             ' This reads MinuteEnd back after setting it, so the property is assigned twice
             ' and the cache is cleared twice.
             If MinuteEnd = 0 Then MinuteEnd = 1440

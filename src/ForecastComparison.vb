@@ -136,7 +136,7 @@ Imports RENVATEC.Utilities
             If (Me.CountProjected = 0) Then
                 Return Double.MinValue
             Else
-                Return CDbl((Me.CountActual - Me.CountProjected) / Me.CountProjected * 100)
+                Return (Me.CountActual - Me.CountProjected) / Me.CountProjected * 100
             End If
         End Get
     End Property
@@ -154,7 +154,7 @@ Imports RENVATEC.Utilities
             If (Me.CountAdjusted = 0) Then
                 Return Double.MinValue
             Else
-                Return CDbl((Me.CountActual - Me.CountAdjusted) / Me.CountAdjusted * 100)
+                Return (Me.CountActual - Me.CountAdjusted) / Me.CountAdjusted * 100
             End If
         End Get
     End Property
