@@ -32,8 +32,7 @@ Imports Brinofen.Common.Domain
     Public Function ToBaseList() As List(Of EntityBase)
         ' The array cast relies on ActionItem deriving from EntityBase. The new list holds the
         ' same item objects as this one.
-        Dim list As New List(Of EntityBase)(CType(ToArray(), IEnumerable(Of EntityBase)))
-        Return list
+        Return New List(Of EntityBase)(CType(ToArray(), IEnumerable(Of EntityBase)))
     End Function
 
     Public Function CreateReader() As MxBusinessObjectDataReader(Of ActionItem)

@@ -285,8 +285,7 @@ Public Class DailyScorecardReport_2List
     Public Function ToBusinessObjectList() As List(Of MxBusinessObject)
         ' The new list holds the same object references, so edits through either list affect the
         ' same records.
-        Dim newList As List(Of MxBusinessObject) = New List(Of MxBusinessObject)(MyBase.ToArray())
-        Return newList
+        Return New List(Of MxBusinessObject)(MyBase.ToArray())
     End Function
 
     Public Function CreateReader() As MxBusinessObjectDataReader(Of DailyScorecardReport_2)

@@ -237,8 +237,7 @@ Public Class EntityList
     End Function
 
     Public Function CreateReader() As MxBusinessObjectDataReader(Of Entity)
-        Dim reader As New MxBusinessObjectDataReader(Of Entity)(Me, Entity.ReaderPropertyInformation)
-        Return reader
+        Return New MxBusinessObjectDataReader(Of Entity)(Me, Entity.ReaderPropertyInformation)
     End Function
 
     ''' <summary>
@@ -285,8 +284,7 @@ Public Class EntityFeeConcessionList
     End Function
 
     Public Function CreateReader() As MxBusinessObjectDataReader(Of EntityFeeConcession)
-        Dim reader As New MxBusinessObjectDataReader(Of EntityFeeConcession)(Me, EntityFeeConcession.PropertyInformation)
-        Return reader
+        Return New MxBusinessObjectDataReader(Of EntityFeeConcession)(Me, EntityFeeConcession.PropertyInformation)
     End Function
 
 End Class
@@ -567,8 +565,7 @@ Public Class EntityLocationList
     End Function
 
     Public Function CreateReader() As MxBusinessObjectDataReader(Of EntityLocation)
-        Dim reader As New MxBusinessObjectDataReader(Of EntityLocation)(Me, EntityLocation.PropertyInformation)
-        Return reader
+        Return New MxBusinessObjectDataReader(Of EntityLocation)(Me, EntityLocation.PropertyInformation)
     End Function
 
 
@@ -605,8 +602,7 @@ Public Class EntityRemittanceList
     End Function
 
     Public Function CreateReader() As MxBusinessObjectDataReader(Of EntityRemittance)
-        Dim reader As New MxBusinessObjectDataReader(Of EntityRemittance)(Me, EntityRemittance.ReaderPropertyInformation)
-        Return reader
+        Return New MxBusinessObjectDataReader(Of EntityRemittance)(Me, EntityRemittance.ReaderPropertyInformation)
     End Function
 
     ''' <summary>

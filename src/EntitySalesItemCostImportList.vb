@@ -39,8 +39,7 @@ Public Class EntitySalesItemCostImportList
     End Function
 
     Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of EntitySalesItemCostImport)
-        Dim propertyInfo As RENVATEC.Utilities.PropertyInfoCollection = EntitySalesItemCostImport.ReaderPropertyInformation()
-        Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of EntitySalesItemCostImport)(Me, propertyInfo)
+        Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of EntitySalesItemCostImport)(Me, EntitySalesItemCostImport.ReaderPropertyInformation())
     End Function
 
     ''' <summary>

@@ -81,9 +81,7 @@ Public Class EntitySalesItemList
    ''' New list of the same item references, typed as EntityBase.
    ''' </summary>
    Public Function ToBaseList() As List(Of EntityBase)
-     Dim baseList As New List(Of EntityBase)(ToArray())
-
-     Return baseList
+     Return New List(Of EntityBase)(ToArray())
    End Function
 
 

@@ -64,9 +64,7 @@ Public Class EntityTimeList
 #Region " Base Object List Conversion Support "
 
    Public Function ToBaseList() As List(Of EntityBase)
-     Dim baseList As New List(Of EntityBase)(ToArray())
-
-     Return baseList
+     Return New List(Of EntityBase)(ToArray())
    End Function
 
 

@@ -42,8 +42,7 @@ Public Class ExportEntityAccSystemSalesItemModifierMappingList
     End Function
 
     Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of ExportEntityAccSystemSalesItemModifierMapping)
-        Dim propertyInfo As RENVATEC.Utilities.PropertyInfoCollection = ExportEntityAccSystemSalesItemModifierMapping.ReaderPropertyInformation()
-        Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of ExportEntityAccSystemSalesItemModifierMapping)(Me, propertyInfo)
+        Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of ExportEntityAccSystemSalesItemModifierMapping)(Me, ExportEntityAccSystemSalesItemModifierMapping.ReaderPropertyInformation())
     End Function
 
     ''' <summary>

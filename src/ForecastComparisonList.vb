@@ -110,9 +110,7 @@ Imports RENVATEC.Utilities
             salesAmount = MxDataUtility.TryGetValueFromRow(Of Decimal)(salesRow, "AvgQty", 0D)
         End If
 
-        Dim f As New ForecastComparison(Long.MinValue, currentDate, 0, salesAmount, MxDataUtility.TryGetValueFromRow(Of Decimal)(projectionRow.Row, "AvgQty", 0D), 0, 0, salesCount, projectionCount, 0, 0, 0D, 0D, 0D, 0D, False)
-
-        Return f
+        Return New ForecastComparison(Long.MinValue, currentDate, 0, salesAmount, MxDataUtility.TryGetValueFromRow(Of Decimal)(projectionRow.Row, "AvgQty", 0D), 0, 0, salesCount, projectionCount, 0, 0, 0D, 0D, 0D, 0D, False)
     End Function
     Private Function CompareByDate(ByVal x As ForecastComparison, ByVal y As ForecastComparison) As Integer
         Return x.Date.CompareTo(y.Date)

@@ -40,8 +40,7 @@ Public Class ForecastImportList
     End Function
 
     Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of Brinofen.BusinessObjects.ForecastImport)
-        Dim propertyInfo As RENVATEC.Utilities.PropertyInfoCollection = Brinofen.BusinessObjects.ForecastImport.ReaderPropertyInformation()
-        Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of Brinofen.BusinessObjects.ForecastImport)(Me, propertyInfo)
+        Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of Brinofen.BusinessObjects.ForecastImport)(Me, Brinofen.BusinessObjects.ForecastImport.ReaderPropertyInformation())
     End Function
 
     ''' <summary>

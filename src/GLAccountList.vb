@@ -44,8 +44,7 @@ Public Class GLAccountList
     Public Function ToBaseList() As System.Collections.Generic.List(Of Brinofen.Common.Domain.EntityBase)
         ' Copies the references into a new list, so the GLAccount objects themselves are shared
         ' with this list.
-        Dim baseList As New System.Collections.Generic.List(Of Brinofen.Common.Domain.EntityBase)(Me.ToArray())
-        Return baseList
+        Return New System.Collections.Generic.List(Of Brinofen.Common.Domain.EntityBase)(Me.ToArray())
     End Function
     
     ''' <summary>

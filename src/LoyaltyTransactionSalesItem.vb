@@ -297,8 +297,7 @@ Public Class LoyaltyTransactionSalesItemList
     ''' Holds the same item references; only the list itself is new.
     ''' </summary>
     Public Function ToBaseList() As List(Of Brinofen.Common.Domain.EntityBase)
-        Dim baseList As New List(Of Brinofen.Common.Domain.EntityBase)(Me.ToArray())
-        Return baseList
+        Return New List(Of Brinofen.Common.Domain.EntityBase)(Me.ToArray())
     End Function
 
     Public Function CreateReader() As MxBusinessObjectDataReader(Of LoyaltyTransactionSalesItem)

@@ -42,8 +42,7 @@ Public Class LoyaltyVoucherImportList
     ''' Column set and order come from LoyaltyVoucherImport.ReaderPropertyInformation.
     ''' </summary>
     Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of LoyaltyVoucherImport)
-        Dim propertyInfo As RENVATEC.Utilities.PropertyInfoCollection = LoyaltyVoucherImport.ReaderPropertyInformation()
-        Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of LoyaltyVoucherImport)(Me, propertyInfo)
+        Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of LoyaltyVoucherImport)(Me, LoyaltyVoucherImport.ReaderPropertyInformation())
     End Function
 
     ''' <summary>
