@@ -188,7 +188,7 @@ Public Class EntityInventoryItem
         ' it is left as stored. ConvertValuesToDisplayUnits applies the same test. The two
         ' tests must stay identical, or a round trip leaves the number in a different unit
         ' from the one it started in.
-        If SafetyStockUnit = 3 Then
+        If SafetyStockUnit = EntityItem.EntityItemSafetyStock.InventoryUnits Then
             SafetyStockNumber = ConvertQuantityToBaseUnits(SafetyStockNumber)
         End If
     End Sub
@@ -206,7 +206,7 @@ Public Class EntityInventoryItem
         MinLevel_qty = ConvertQuantityToDisplayUnits(MinLevel_qty)
         MaxLevel_qty = ConvertQuantityToDisplayUnits(MaxLevel_qty)
         InventoryUnitCost = ConvertCostToDisplayUnits(InventoryUnitCost)
-        If SafetyStockUnit = 3 Then
+        If SafetyStockUnit = EntityItem.EntityItemSafetyStock.InventoryUnits Then
             SafetyStockNumber = ConvertQuantityToDisplayUnits(SafetyStockNumber)
         End If
     End Sub

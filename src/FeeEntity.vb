@@ -48,7 +48,7 @@ Public Class FeeEntity
     ''' </summary>
     Public ReadOnly Property IsCurrency() As Boolean
         Get
-            Return (Me.FeeTypeID = 2)
+            Return (Me.FeeTypeID = FeeTypeEnum.SetFee)
         End Get
     End Property
 

@@ -37,7 +37,7 @@ Public Class FeeTier
     ''' </summary>
     Public ReadOnly Property IsCurrency() As Boolean
         Get
-            Return FeeTypeID = 2
+            Return FeeTypeID = FeeEntity.FeeTypeEnum.SetFee
         End Get
     End Property
 
