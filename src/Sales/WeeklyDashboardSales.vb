@@ -26,7 +26,7 @@ Namespace Sales
                 Else
                     ' The Decimal quotient widens to Double on return, so very large or very
                     ' precise values lose digits.
-                    Return CType(Me.GrossSales - Me.SalesLW, Decimal) / Me.SalesLW
+                    Return (Me.GrossSales - Me.SalesLW) / Me.SalesLW
                 End If
             End Get
         End Property
@@ -36,7 +36,7 @@ Namespace Sales
                 If Me.SalesLY = 0 Then
                     Return 0
                 Else
-                    Return CType(Me.GrossSales - Me.SalesLY, Decimal) / Me.SalesLY
+                    Return (Me.GrossSales - Me.SalesLY) / Me.SalesLY
                 End If
             End Get
         End Property
@@ -46,7 +46,7 @@ Namespace Sales
                 If Me.SalesLWNet = 0 Then
                     Return 0
                 Else
-                    Return CType(Me.NetSales - Me.SalesLWNet, Decimal) / Me.SalesLWNet
+                    Return (Me.NetSales - Me.SalesLWNet) / Me.SalesLWNet
                 End If
             End Get
         End Property
@@ -56,7 +56,7 @@ Namespace Sales
                 If Me.SalesLYNet = 0 Then
                     Return 0
                 Else
-                    Return CType(Me.NetSales - Me.SalesLYNet, Decimal) / Me.SalesLYNet
+                    Return (Me.NetSales - Me.SalesLYNet) / Me.SalesLYNet
                 End If
             End Get
         End Property
@@ -68,7 +68,7 @@ Namespace Sales
                 Else
                     ' TransactionCount is Long and TransLW is Decimal, so the difference is
                     ' computed in Decimal. With 220 transactions against 200 the result is 0.1.
-                    Return CType(Me.TransactionCount - Me.TransLW, Decimal) / Me.TransLW
+                    Return (Me.TransactionCount - Me.TransLW) / Me.TransLW
                 End If
             End Get
         End Property
@@ -78,7 +78,7 @@ Namespace Sales
                 If Me.TransLY = 0 Then
                     Return 0
                 Else
-                    Return CType(Me.TransactionCount - Me.TransLY, Decimal) / Me.TransLY
+                    Return (Me.TransactionCount - Me.TransLY) / Me.TransLY
                 End If
             End Get
         End Property
@@ -91,7 +91,7 @@ Namespace Sales
                 If Me.TicketLW = 0 Then
                     Return 0
                 Else
-                    Return CType(Me.AvgTicket - Me.TicketLW, Decimal) / Me.TicketLW
+                    Return (Me.AvgTicket - Me.TicketLW) / Me.TicketLW
                 End If
             End Get
         End Property
@@ -101,7 +101,7 @@ Namespace Sales
                 If Me.TicketLY = 0 Then
                     Return 0
                 Else
-                    Return CType(Me.AvgTicket - Me.TicketLY, Decimal) / Me.TicketLY
+                    Return (Me.AvgTicket - Me.TicketLY) / Me.TicketLY
                 End If
             End Get
         End Property
@@ -111,7 +111,7 @@ Namespace Sales
                 If Me.TicketLWNet = 0 Then
                     Return 0
                 Else
-                    Return CType(Me.AvgTicketNet - Me.TicketLWNet, Decimal) / Me.TicketLWNet
+                    Return (Me.AvgTicketNet - Me.TicketLWNet) / Me.TicketLWNet
                 End If
             End Get
         End Property
@@ -121,7 +121,7 @@ Namespace Sales
                 If Me.TicketLYNet = 0 Then
                     Return 0
                 Else
-                    Return CType(Me.AvgTicketNet - Me.TicketLYNet, Decimal) / Me.TicketLYNet
+                    Return (Me.AvgTicketNet - Me.TicketLYNet) / Me.TicketLYNet
                 End If
             End Get
         End Property
@@ -134,7 +134,7 @@ Namespace Sales
                 If Me.Target = 0 Then
                     Return 0
                 Else
-                    Return CType(Me.GrossSales, Decimal) / Me.Target
+                    Return Me.GrossSales / Me.Target
                 End If
             End Get
         End Property
@@ -150,7 +150,7 @@ Namespace Sales
                 If Me.Target = 0 Then
                     Return 0
                 Else
-                    Return CType(Me.Target - Me.GrossSales, Decimal) / Me.Target
+                    Return (Me.Target - Me.GrossSales) / Me.Target
                 End If
             End Get
         End Property
@@ -166,7 +166,7 @@ Namespace Sales
                 If Me.Target = 0 Then
                     Return 0
                 Else
-                    Return CType(Me.Target - Me.NetSales, Decimal) / Me.Target
+                    Return (Me.Target - Me.NetSales) / Me.Target
                 End If
             End Get
         End Property
@@ -180,7 +180,7 @@ Namespace Sales
                 If Me.Target = 0 Then
                     Return 0
                 Else
-                    Return CType(Me.GrossSales, Decimal) / Me.Target
+                    Return Me.GrossSales / Me.Target
                 End If
             End Get
         End Property
