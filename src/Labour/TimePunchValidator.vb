@@ -45,11 +45,9 @@ Public Class TimePunchValidator
     ''' <returns>If the target is valid.</returns>
     Public Function Validate(ByVal target As SimpleTimePunch) As Boolean Implements Brinofen.Common.Domain.IValidator(Of SimpleTimePunch).Validate
 
-        'test that the target is cast correctly from the Object type (compile time checking doesn't exist
-        'because we are virtual interface inheritence)
         Dim timePunch As SimpleTimePunch
         ' The parameter is already typed, so only a Nothing target reaches the exception.
-        timePunch = TryCast(target, SimpleTimePunch)
+        timePunch = target
         If timePunch Is Nothing Then
             Throw New InvalidOperationException("Cannot validate target as object is null or not of type TimePunch")
         End If

@@ -643,7 +643,7 @@ Public Class ForecastingAdjustmentInfo
                             Return x.CopySalesItemID > 0
                         End Function).ToList()
                 If (isTransaction) Then
-                    Return ModifyByLinkedMirrorItems(originalForecast, 0, linkedMirrorItems, Function(x) CType(x.OriginalForecastTransaction, Double), _
+                    Return ModifyByLinkedMirrorItems(originalForecast, 0, linkedMirrorItems, Function(x) x.OriginalForecastTransaction, _
                                                      Function(x) x.ActualTransaction, Function(x, y) 1.0, -1)
                 Else : Return ModifyByLinkedMirrorItems(originalForecast, 0, linkedMirrorItems, Function(x) Convert.ToDouble(x.OriginalForecastAmount), _
                                                          Function(x) Convert.ToDouble(x.ActualAmount), Function(x, y) 1.0, -1)

@@ -195,7 +195,7 @@ Namespace Reporting
             Get
                 ' The key is EntityID, not DashboardID, so the collection holds at most one record
                 ' per entity. Two rows for the same entity on different dashboards share a key.
-                Return CType(Me.EntityID, Long)
+                Return Me.EntityID
             End Get
         End Property
 
