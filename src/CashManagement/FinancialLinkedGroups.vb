@@ -626,9 +626,7 @@ Namespace CashManagement
 
             ' Returns exactly the PropertyInformation list. A reader mapping built from it expects
             ' one column per stored property under the same name.
-            Dim coll As PropertyInfoCollection = PropertyInformation()
-
-            Return coll
+            Return PropertyInformation()
 
         End Function
 

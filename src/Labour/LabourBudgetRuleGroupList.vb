@@ -85,8 +85,7 @@ Namespace Labour
     ''' </summary>
     Public Function CreateReader() As MxBusinessObjectDataReader(Of LabourBudgetRuleGroup)
       ' The reader exposes Fixed and FixedValue only, in that order.
-      Dim reader As MxBusinessObjectDataReader(Of LabourBudgetRuleGroup) = New MxBusinessObjectDataReader(Of LabourBudgetRuleGroup)(Me, LabourBudgetRuleGroup.ReaderPropertyInformation)
-      Return reader
+      Return New MxBusinessObjectDataReader(Of LabourBudgetRuleGroup)(Me, LabourBudgetRuleGroup.ReaderPropertyInformation)
     End Function
 
 #End Region

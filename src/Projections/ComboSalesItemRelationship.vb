@@ -228,9 +228,7 @@ Namespace Projections
 
         Public Function CreateReader() As MxBusinessObjectDataReader(Of ComboSalesItemRelationship)
 
-            Dim reader As New MxBusinessObjectDataReader(Of ComboSalesItemRelationship)(Me, ComboSalesItemRelationship.ReaderPropertyInformation())
-
-            Return reader
+            Return New MxBusinessObjectDataReader(Of ComboSalesItemRelationship)(Me, ComboSalesItemRelationship.ReaderPropertyInformation())
 
         End Function
 

@@ -27,8 +27,7 @@ Namespace Projections
 #Region "Reader"
 
         Public Function CreateReader() As MxBusinessObjectDataReader(Of ForecastCannibalisationImport)
-            Dim reader As New MxBusinessObjectDataReader(Of ForecastCannibalisationImport)(Me, ForecastCannibalisationImport.ReaderPropertyInformation())
-            Return reader
+            Return New MxBusinessObjectDataReader(Of ForecastCannibalisationImport)(Me, ForecastCannibalisationImport.ReaderPropertyInformation())
         End Function
 
 #End Region

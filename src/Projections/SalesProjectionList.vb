@@ -517,9 +517,7 @@ Namespace Projections
 #Region "Reader"
 
         Public Function CreateReader() As MxBusinessObjectDataReader(Of SalesProjection)
-            Dim reader As New MxBusinessObjectDataReader(Of SalesProjection)(Me, SalesProjection.ReaderPropertyInformation())
-
-            Return reader
+            Return New MxBusinessObjectDataReader(Of SalesProjection)(Me, SalesProjection.ReaderPropertyInformation())
 
         End Function
 

@@ -310,9 +310,7 @@ Namespace Projections
 
         Public Function CreateReader() As MxBusinessObjectDataReader(Of TransposedForecastExport)
 
-            Dim reader As New MxBusinessObjectDataReader(Of TransposedForecastExport)(Me, TransposedForecastExport.ReaderPropertyInformation())
-
-            Return reader
+            Return New MxBusinessObjectDataReader(Of TransposedForecastExport)(Me, TransposedForecastExport.ReaderPropertyInformation())
 
         End Function
 

@@ -837,9 +837,7 @@ End Function
 ''' may change freely.
 ''' </summary>
 Public Shared Shadows Function ReaderPropertyInformation() As PropertyInfoCollection
-  Dim infoColl As PropertyInfoCollection = PropertyInformation()
-
-  Return infoColl
+  Return PropertyInformation()
 End Function
 
 #End Region
