@@ -258,7 +258,7 @@ Namespace Inventory.Reporting
             ' Only UnitsToDisplay 3 allows conversion. Every other value returns False, and
             ' quantities then stay in the inventory unit.
             Select Case UnitsToDisplay
-                Case 3
+                Case UOMUnit.ReportingUnit
                     ' IsNullOrEmpty covers both missing-value forms. The row and reader
                     ' constructors leave an absent unit as Nothing, and the dictionary constructor
                     ' leaves it as String.Empty.
@@ -298,7 +298,7 @@ Namespace Inventory.Reporting
                 ' conversion produced.
                 If CanBeConverted() Then
                     Select Case UnitsToDisplay
-                        Case 3
+                        Case UOMUnit.ReportingUnit
                             Return ReportingUnit
                     End Select
                 End If

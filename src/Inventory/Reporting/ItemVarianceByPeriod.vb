@@ -68,11 +68,11 @@ Namespace Inventory.Reporting
                 ' returned as the display unit.
                 If CanBeConverted() Then
                     Select Case UnitsToDisplay
-                        Case 1
+                        Case UOMUnit.PurchaseUnit
                             Return PurchaseUnit
-                        Case 2
+                        Case UOMUnit.StockTakeUnit1
                             Return StockTakeUnit1
-                        Case 3
+                        Case UOMUnit.ReportingUnit
                             Return ReportingUnit
                     End Select
                 End If
@@ -89,11 +89,11 @@ Namespace Inventory.Reporting
         ''' </summary>
         Public Overrides Function CanBeConverted() As Boolean
             Select Case UnitsToDisplay
-                Case 1
+                Case UOMUnit.PurchaseUnit
                     Return (Not String.IsNullOrEmpty(InventoryUnit) AndAlso Not String.IsNullOrEmpty(PurchaseUnit))
-                Case 2
+                Case UOMUnit.StockTakeUnit1
                     Return (Not String.IsNullOrEmpty(InventoryUnit) AndAlso Not String.IsNullOrEmpty(StockTakeUnit1))
-                Case 3
+                Case UOMUnit.ReportingUnit
                     Return (Not String.IsNullOrEmpty(InventoryUnit) AndAlso Not String.IsNullOrEmpty(ReportingUnit))
                 ' Any other UnitsToDisplay value means showing the base unit, which needs only
                 ' InventoryUnit.

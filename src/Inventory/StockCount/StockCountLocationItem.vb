@@ -78,11 +78,11 @@ Namespace Inventory.StockCount
                     ' The values 1, 2 and 3 must match the cases in CanBeConverted, or DisplayUnit
                     ' and the conversion check disagree.
                     Select Case Me.UnitsToDisplay
-                        Case 1
+                        Case UOMUnit.PurchaseUnit
                             Return Me.PurchaseUnit
-                        Case 2
+                        Case UOMUnit.StockTakeUnit1
                             Return Me.StockTakeUnit1
-                        Case 3
+                        Case UOMUnit.ReportingUnit
                             Return Me.ReportingUnit
                     End Select
                 End If
@@ -101,11 +101,11 @@ Namespace Inventory.StockCount
         ''' </summary>
         Public Overrides Function CanBeConverted() As Boolean
             Select Case Me.UnitsToDisplay
-                Case 1 'PurchaseUnit
+                Case UOMUnit.PurchaseUnit
                     Return Not String.IsNullOrEmpty(Me.InventoryUnit) AndAlso [String].IsNullOrEmpty(Me.PurchaseUnit) = False
-                Case 2 'StockTakeUnit1
+                Case UOMUnit.StockTakeUnit1
                     Return Not String.IsNullOrEmpty(Me.InventoryUnit) AndAlso [String].IsNullOrEmpty(Me.StockTakeUnit1) = False
-                Case 3 'ReportingUnit
+                Case UOMUnit.ReportingUnit
                     Return Not String.IsNullOrEmpty(Me.InventoryUnit) AndAlso [String].IsNullOrEmpty(Me.ReportingUnit) = False
                 Case Else
                     Return Not String.IsNullOrEmpty(Me.InventoryUnit)
