@@ -460,7 +460,7 @@ Imports RENVATEC.Utilities
                     .Monthly = Long.MinValue
                     .Periodically = Long.MinValue
                     .CustomDateDisplay = False
-                    .ApplyTimeVisible = CByte(Byte.MinValue)
+                    .ApplyTimeVisible = Byte.MinValue
                     .SmartSelectOn = False
                 End With
                 _empty = emptyInstance

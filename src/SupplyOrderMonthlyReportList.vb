@@ -66,7 +66,7 @@ Public Class SupplyOrderMonthlyReportList
         For Each item In Me
             result.Add( _
                 New SupplyOrderMonthlyReport( _
-                    CType(item, SupplyOrderMonthlyReport)))
+                    item))
         Next
 
         Return result

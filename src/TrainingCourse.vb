@@ -62,12 +62,12 @@ Imports RENVATEC.Utilities
         ' Reads only the current row and never calls Read. A missing Name or Description comes
         ' back as Nothing here, while the dictionary constructor gives String.Empty. Code that
         ' calls Name.Length needs to handle both.
-        _trainingCourseID = CType(DataHelper.TryGetValueFromReader(reader, "TrainingCourseID", Integer.MinValue), Integer)
-        _courseID = CType(DataHelper.TryGetValueFromReader(reader, "CourseID", Integer.MinValue), Integer)
-        _name = CType(DataHelper.TryGetValueFromReader(reader, "Name", CType(Nothing, String)), String)
-        _description = CType(DataHelper.TryGetValueFromReader(reader, "Description", CType(Nothing, String)), String)
-        _passMark = CType(DataHelper.TryGetValueFromReader(reader, "PassMark", CType(0, Byte)), Byte)
-        _trainingQualificationID = CType(DataHelper.TryGetValueFromReader(reader, "TrainingQualificationID", Integer.MinValue), Integer)
+        _trainingCourseID = DataHelper.TryGetValueFromReader(reader, "TrainingCourseID", Integer.MinValue)
+        _courseID = DataHelper.TryGetValueFromReader(reader, "CourseID", Integer.MinValue)
+        _name = DataHelper.TryGetValueFromReader(reader, "Name", CType(Nothing, String))
+        _description = DataHelper.TryGetValueFromReader(reader, "Description", CType(Nothing, String))
+        _passMark = DataHelper.TryGetValueFromReader(reader, "PassMark", CType(0, Byte))
+        _trainingQualificationID = DataHelper.TryGetValueFromReader(reader, "TrainingQualificationID", Integer.MinValue)
 
         ' A single-row load closes the reader by default. TrainingCourseList passes False so
         ' that it can read further rows.
@@ -80,13 +80,13 @@ Imports RENVATEC.Utilities
     ''' </summary>
     Public Sub New(ByVal dictionary As IDictionary)
 
-        _trainingCourseID = CType(DataHelper.TryGetValueFromDictionary(dictionary, "TrainingCourseID", Integer.MinValue), Integer)
-        _courseID = CType(DataHelper.TryGetValueFromDictionary(dictionary, "CourseID", Integer.MinValue), Integer)
-        _name = CType(DataHelper.TryGetValueFromDictionary(dictionary, "Name", CType(String.Empty, String)), String)
+        _trainingCourseID = DataHelper.TryGetValueFromDictionary(dictionary, "TrainingCourseID", Integer.MinValue)
+        _courseID = DataHelper.TryGetValueFromDictionary(dictionary, "CourseID", Integer.MinValue)
+        _name = DataHelper.TryGetValueFromDictionary(dictionary, "Name", CType(String.Empty, String))
         ' String.Empty here differs from the Nothing fallback used by the reader constructor.
-        _description = CType(DataHelper.TryGetValueFromDictionary(dictionary, "Description", CType(String.Empty, String)), String)
-        _passMark = CType(DataHelper.TryGetValueFromDictionary(dictionary, "PassMark", CType(0, Byte)), Byte)
-        _trainingQualificationID = CType(DataHelper.TryGetValueFromDictionary(dictionary, "TrainingQualificationID", Integer.MinValue), Integer)
+        _description = DataHelper.TryGetValueFromDictionary(dictionary, "Description", CType(String.Empty, String))
+        _passMark = DataHelper.TryGetValueFromDictionary(dictionary, "PassMark", CType(0, Byte))
+        _trainingQualificationID = DataHelper.TryGetValueFromDictionary(dictionary, "TrainingQualificationID", Integer.MinValue)
 
     End Sub
 

@@ -315,8 +315,8 @@ Public Class TransactionSupplyOrderImport
 				' Line amounts are compared with the tax-exclusive header total. For example,
 				' TotalAmount 115.00 and TaxAmount 15.00 need line items summing to 100.00. A
 				' sum of 99.99 gives a warning, since there is no tolerance.
-				If Me.TotalAmount <> Decimal.MinValue AndAlso Me.TaxAmount <> Decimal.MinValue AndAlso totalLineItemAmount <> CDec(Me.TotalAmount - Me.TaxAmount) Then
-					_validationErrors.Add(New MxEvent(MxEvent.EventType.WarningEvent, String.Format("Import Record #{0}: Total of Line Items {1} does not equal Document Total {2})", Me.RecordNumber, totalLineItemAmount, CDec(Me.TotalAmount - Me.TaxAmount))))
+				If Me.TotalAmount <> Decimal.MinValue AndAlso Me.TaxAmount <> Decimal.MinValue AndAlso totalLineItemAmount <> Me.TotalAmount - Me.TaxAmount Then
+					_validationErrors.Add(New MxEvent(MxEvent.EventType.WarningEvent, String.Format("Import Record #{0}: Total of Line Items {1} does not equal Document Total {2})", Me.RecordNumber, totalLineItemAmount, Me.TotalAmount - Me.TaxAmount)))
 				End If
 
 			End If
@@ -326,8 +326,8 @@ Public Class TransactionSupplyOrderImport
 				_validationErrors.Add(New MxEvent(MxEvent.EventType.WarningEvent, String.Format("Import Record #{0}: Total Tax of Line Items {1} does not equal Document Total Tax {2})", Me.RecordNumber, totalLineItemTax, Me.TaxAmount)))
 			End If
 
-			If Me.TotalAmount <> Decimal.MinValue AndAlso Me.TaxAmount <> Decimal.MinValue AndAlso totalLineItemAmount <> CDec(Me.TotalAmount - Me.TaxAmount) Then
-				_validationErrors.Add(New MxEvent(MxEvent.EventType.WarningEvent, String.Format("Import Record #{0}: Total of Line Items {1} does not equal Document Total {2})", Me.RecordNumber, totalLineItemAmount, CDec(Me.TotalAmount - Me.TaxAmount))))
+			If Me.TotalAmount <> Decimal.MinValue AndAlso Me.TaxAmount <> Decimal.MinValue AndAlso totalLineItemAmount <> Me.TotalAmount - Me.TaxAmount Then
+				_validationErrors.Add(New MxEvent(MxEvent.EventType.WarningEvent, String.Format("Import Record #{0}: Total of Line Items {1} does not equal Document Total {2})", Me.RecordNumber, totalLineItemAmount, Me.TotalAmount - Me.TaxAmount)))
 			End If
 
 		End If

@@ -202,7 +202,7 @@ Public Class TransactionSupplyOrderTotals
         Get
             If (_empty Is Nothing) Then
                 Dim emptyInstance As New TransactionSupplyOrderTotals
-                With DirectCast(emptyInstance, TransactionSupplyOrderTotals)
+                With emptyInstance
                     .NonTaxableAmount = Decimal.MinValue
                     .TaxableAmount = Decimal.MinValue
                     .TaxAmount = Double.MinValue
