@@ -57,8 +57,7 @@ Public Class MenuCustomSectionZoneExclusionList
     ''' Shares the element instances with this list.
     ''' </summary>
     Public Function ToBaseList() As List(Of EntityBase)
-        Dim baseList As New List(Of EntityBase)(ToArray())
-        Return baseList
+        Return New List(Of EntityBase)(ToArray())
     End Function
 
     Public Function CreateReader() As MxBusinessObjectDataReader(Of MenuCustomSectionZoneExclusion)

@@ -76,8 +76,7 @@ Public Class MenuSection
 
 		' Only the id is compared. Sections with different names but the same id are equal,
 		' including two that are both still at Int64.MinValue.
-		Dim returnValue As Boolean = (CType(obj, MenuSection).MenuCustomSectionID = MenuCustomSectionID)
-		Return returnValue
+		Return (CType(obj, MenuSection).MenuCustomSectionID = MenuCustomSectionID)
 	End Function
 	Private _menuCustomSectionID As Int64
 	Public Property MenuCustomSectionID() As Int64

@@ -168,8 +168,7 @@ Public Class POSCustomFunctionList
     Public Function ToBusinessObjectList() As Generic.List(Of MxBusinessObject)
         ' Copies into a new list of the base type. The elements are the same objects; only the
         ' list is new.
-        Dim result As New Generic.List(Of MxBusinessObject)(Me.ToArray)
-        Return result
+        Return New Generic.List(Of MxBusinessObject)(Me.ToArray)
     End Function
 #End Region
 

@@ -636,8 +636,7 @@ Public Class RecipeClassImport
 	''' readers.
 	''' </summary>
 	Public Shared Function ReaderPropertyInformation() As PropertyInfoCollection
-		Dim info As PropertyInfoCollection = PropertyInformation()
-		Return info
+		Return PropertyInformation()
 
 	End Function
 

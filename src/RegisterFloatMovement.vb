@@ -429,8 +429,7 @@ Public Class RegisterFloatMovementList
     Public Function ToBusinessObjectList() As Generic.List(Of MxBusinessObject)
         ' A shallow copy typed as the base class. Adding to or removing from the result does not
         ' change this list, but the elements are shared.
-        Dim result As New Generic.List(Of MxBusinessObject)(Me.ToArray)
-        Return result
+        Return New Generic.List(Of MxBusinessObject)(Me.ToArray)
     End Function
 #End Region
 

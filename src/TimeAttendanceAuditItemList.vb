@@ -47,7 +47,6 @@ Public Class TimeAttendanceAuditItemList
     End Function
 
     Public Function CreateReader() As MxBusinessObjectDataReader(Of TimeAttendanceAuditItem)
-        Dim propertyInfo As PropertyInfoCollection = TimeAttendanceAuditItem.ReaderPropertyInformation()
-        Return New MxBusinessObjectDataReader(Of TimeAttendanceAuditItem)(Me, propertyInfo)
+        Return New MxBusinessObjectDataReader(Of TimeAttendanceAuditItem)(Me, TimeAttendanceAuditItem.ReaderPropertyInformation())
     End Function
 End Class

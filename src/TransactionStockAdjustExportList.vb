@@ -56,8 +56,7 @@ Public Class TransactionStockAdjustExportList
     ''' New list holding the same element instances, not copies.
     ''' </summary>
     Public Function ToBaseList() As List(Of EntityBase)
-        Dim baseList As New List(Of EntityBase)(ToArray())
-        Return baseList
+        Return New List(Of EntityBase)(ToArray())
     End Function
 
     Public Function CreateReader() As MxBusinessObjectDataReader(Of TransactionStockAdjustExport)

@@ -43,8 +43,7 @@ Public Class TransactionSupplyOrderCreditNoteDetailImportList
     ''' Iterates this list's items through the properties from ReaderPropertyInformation.
     ''' </summary>
     Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of TransactionSupplyOrderCreditNoteDetailImport)
-        Dim propertyInfo As RENVATEC.Utilities.PropertyInfoCollection = TransactionSupplyOrderCreditNoteDetailImport.ReaderPropertyInformation()
-        Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of TransactionSupplyOrderCreditNoteDetailImport)(Me, propertyInfo)
+        Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of TransactionSupplyOrderCreditNoteDetailImport)(Me, TransactionSupplyOrderCreditNoteDetailImport.ReaderPropertyInformation())
     End Function
 
     ''' <summary>

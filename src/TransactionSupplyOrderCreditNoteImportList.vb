@@ -44,8 +44,7 @@ Public Class TransactionSupplyOrderCreditNoteImportList
     End Function
 
     Public Function CreateReader() As RENVATEC.Utilities.MxBusinessObjectDataReader(Of TransactionSupplyOrderCreditNoteImport)
-        Dim propertyInfo As RENVATEC.Utilities.PropertyInfoCollection = TransactionSupplyOrderCreditNoteImport.ReaderPropertyInformation()
-        Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of TransactionSupplyOrderCreditNoteImport)(Me, propertyInfo)
+        Return New RENVATEC.Utilities.MxBusinessObjectDataReader(Of TransactionSupplyOrderCreditNoteImport)(Me, TransactionSupplyOrderCreditNoteImport.ReaderPropertyInformation())
     End Function
 
     ''' <summary>

@@ -25,8 +25,7 @@ Public Class VersionUtil
 
         ' Minor is padded to two digits and only the low 16 bits of the revision are used. For
         ' example, 4.5.1234.7 gives "4.05.1234.7".
-        Dim appVersion As String = String.Format("{0}.{1:00}.{2}.{3}", a.GetName().Version.Major, a.GetName().Version.Minor, a.GetName().Version.Build, a.GetName().Version.MinorRevision)
-        Return appVersion
+        Return String.Format("{0}.{1:00}.{2}.{3}", a.GetName().Version.Major, a.GetName().Version.Minor, a.GetName().Version.Build, a.GetName().Version.MinorRevision)
     End Function
 
     Public Shared Function GetVersionInfo(Optional ByVal assemblyPath As String = Nothing) As VersionInfo

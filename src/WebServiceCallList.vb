@@ -44,8 +44,7 @@ Public Class WebServiceCallList
 
 	Public Function ToBaseList() As System.Collections.Generic.List(Of Brinofen.Common.Domain.EntityBase)
 		' The new list holds the same element references, not copies.
-		Dim baseList As New System.Collections.Generic.List(Of Brinofen.Common.Domain.EntityBase)(Me.ToArray())
-		Return baseList
+		Return New System.Collections.Generic.List(Of Brinofen.Common.Domain.EntityBase)(Me.ToArray())
 	End Function
 	
 	''' <summary>
