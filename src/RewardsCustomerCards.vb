@@ -858,9 +858,8 @@ Public Class RewardsCustomerCards
 #End Region
 
     ''' <summary>
-    ''' Returns the statuses this card may move to next, in the order they are added. The cases
-    ''' match the numeric values of CustomerCardStatus, so renumbering that enum means updating
-    ''' these cases too. Obsolete is always in the list. For example, a Registered card with
+    ''' Returns the statuses this card may move to next, in the order they are added. Obsolete is
+    ''' always in the list. For example, a Registered card with
     ''' allowDormant True gives Registered, Obsolete, Dormant, and a Dormant card with
     ''' allowDormant True gives Dormant, Registered, Obsolete.
     ''' </summary>
@@ -869,7 +868,7 @@ Public Class RewardsCustomerCards
         Select Case Me.Status
             ' An Inactive card's own status is never in its list. With a pre-issued card the
             ' only move is to Active.
-            Case 10 'Inactive
+            Case CustomerCardStatus.Inactive
                 If usingPreissuedCard Then
                     validStatus.Add(CustomerCardStatus.Active)
                 Else
@@ -877,20 +876,20 @@ Public Class RewardsCustomerCards
                     validStatus.Add(CustomerCardStatus.Registered)
                     validStatus.Add(CustomerCardStatus.Obsolete)
                 End If
-            Case 20 'Active
+            Case CustomerCardStatus.Active
                 validStatus.Add(CustomerCardStatus.Active)
                 validStatus.Add(CustomerCardStatus.Registered)
                 validStatus.Add(CustomerCardStatus.Obsolete)
-            Case 30 'Registered
+            Case CustomerCardStatus.Registered
                 validStatus.Add(CustomerCardStatus.Registered)
                 validStatus.Add(CustomerCardStatus.Obsolete)
                 If allowDormant Then
                     validStatus.Add(CustomerCardStatus.Dormant)
                 End If
-            Case 50 'In Transit
+            Case CustomerCardStatus.InTransit
                 validStatus.Add(CustomerCardStatus.InTransit)
                 validStatus.Add(CustomerCardStatus.Obsolete)
-            Case 60 'Dormant
+            Case CustomerCardStatus.Dormant
                 validStatus.Add(CustomerCardStatus.Dormant)
                 If allowDormant Then
                     validStatus.Add(CustomerCardStatus.Registered)

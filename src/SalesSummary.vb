@@ -33,12 +33,10 @@ Imports RENVATEC.Utilities
 #Region " Property - IsNonPolled "
     Public Property IsNonPolled() As Boolean
         Get
-            ' The literal -2 equals NonPolledIndicator; if that constant changes, this literal and
-            ' the one in the setter must change with it.
-            Return Me.POSTransactionID = -2
+            Return Me.POSTransactionID = NonPolledIndicator
         End Get
         Set(ByVal value As Boolean)
-            If value Then Me.POSTransactionID = -2
+            If value Then Me.POSTransactionID = NonPolledIndicator
         End Set
     End Property
 #End Region
@@ -46,12 +44,11 @@ Imports RENVATEC.Utilities
 #Region " Property - IsAdustment "
     Public Property IsAdustment() As Boolean
         Get
-            ' The literal -1 equals AdjustmentIndicator. Every other ID, including the -3 and -4
-            ' markers, reads False here.
-            Return Me.POSTransactionID = -1
+            ' Every other ID, including the -3 and -4 markers, reads False here.
+            Return Me.POSTransactionID = AdjustmentIndicator
         End Get
         Set(ByVal value As Boolean)
-            If value Then Me.POSTransactionID = -1
+            If value Then Me.POSTransactionID = AdjustmentIndicator
         End Set
     End Property
 #End Region
