@@ -46,7 +46,7 @@ Public Class TaxCode
         ' -32768 and Double.MinValue mark a missing value. Rows and readers give Nothing for a
         ' missing Description, while the dictionary constructor and Empty give String.Empty,
         ' so test for both.
-        _taxCodeID = DataHelper.TryGetValueFromRow(row, "TaxCodeID", CType(-32768, Short))
+        _taxCodeID = DataHelper.TryGetValueFromRow(row, "TaxCodeID", Short.MinValue)
         _description = DataHelper.TryGetValueFromRow(row, "Description", CType(Nothing, String))
         _tax = DataHelper.TryGetValueFromRow(row, "Tax", Double.MinValue)
         _defaultInItemTaxControl = DataHelper.TryGetValueFromRow(row, "DefaultInItemTaxControl", False)
@@ -64,7 +64,7 @@ Public Class TaxCode
     ''' otherwise the reader is closed after the first one.
     ''' </summary>
     Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
-        _taxCodeID = DataHelper.TryGetValueFromReader(reader, "TaxCodeID", CType(-32768, Int16))
+        _taxCodeID = DataHelper.TryGetValueFromReader(reader, "TaxCodeID", Int16.MinValue)
         _description = DataHelper.TryGetValueFromReader(reader, "Description", CType(Nothing, String))
         _tax = DataHelper.TryGetValueFromReader(reader, "Tax", Double.MinValue)
         _defaultInItemTaxControl = DataHelper.TryGetValueFromReader(reader, "DefaultInItemTaxControl", False)
@@ -75,7 +75,7 @@ Public Class TaxCode
     End Sub
 
     Public Sub New(ByVal dictionary As IDictionary)
-        _taxCodeID = DataHelper.TryGetValueFromDictionary(dictionary, "TaxCodeID", CType(-32768, Int16))
+        _taxCodeID = DataHelper.TryGetValueFromDictionary(dictionary, "TaxCodeID", Int16.MinValue)
         _description = DataHelper.TryGetValueFromDictionary(dictionary, "Description", String.Empty)
         _tax = DataHelper.TryGetValueFromDictionary(dictionary, "Tax", Double.MinValue)
         _defaultInItemTaxControl = DataHelper.TryGetValueFromDictionary(dictionary, "DefaultInItemTaxControl", False)
@@ -107,7 +107,7 @@ Public Class TaxCode
             If _empty Is Nothing Then
                 Dim emptyInstance As New TaxCode
                 With emptyInstance
-                    .TaxCodeID = CType(-32768, Int16)
+                    .TaxCodeID = Int16.MinValue
                     .Description = String.Empty
                     .Tax = Double.MinValue
                     .DefaultInItemTaxControl = False

@@ -365,26 +365,22 @@ If _empty Is Nothing Then
 		.Counter = Decimal.MinValue
 		.ReadyToGo = Decimal.MinValue
 		.DriveThrough = Decimal.MinValue
-		' -2147483648 is Integer.MinValue, the same sentinel the loaders use for
-		' missing Integer columns.
-		.DeliveryTransactionCount = CType(-2147483648, Integer)
-		.OnlineDeliveryTransactionCount = CType(-2147483648, Integer)
-		.PickupTransactionCount = CType(-2147483648, Integer)
-		.OnlinePickupTransactionCount = CType(-2147483648, Integer)
-		.CounterTransactionCount = CType(-2147483648, Integer)
-		.ReadyToGoTransactionCount = CType(-2147483648, Integer)
-		.DriveThroughTransactionCount = CType(-2147483648, Integer)
-		' -1.7976931348623157E+308 is Double.MinValue, matching the loaders'
-		' sentinel for the two Double counts.
-		.CancelledTransactionCount = CType(-1.7976931348623157E+308, Double)
-		.NoSaleTransactionCount = CType(-1.7976931348623157E+308, Double)
-		.ManagementDollars = CType(-2147483648, Integer)
-		.KitchenDollars = CType(-2147483648, Integer)
-		.DriverDollars = CType(-2147483648, Integer)
-		.FranchiseeDollars = CType(-2147483648, Integer)
-		.TotalHours = CType(-2147483648, Integer)
-		.PizzaCount = CType(-2147483648, Integer)
-		.EagleCar = CType(-2147483648, Integer)
+		.DeliveryTransactionCount = Integer.MinValue
+		.OnlineDeliveryTransactionCount = Integer.MinValue
+		.PickupTransactionCount = Integer.MinValue
+		.OnlinePickupTransactionCount = Integer.MinValue
+		.CounterTransactionCount = Integer.MinValue
+		.ReadyToGoTransactionCount = Integer.MinValue
+		.DriveThroughTransactionCount = Integer.MinValue
+		.CancelledTransactionCount = Double.MinValue
+		.NoSaleTransactionCount = Double.MinValue
+		.ManagementDollars = Integer.MinValue
+		.KitchenDollars = Integer.MinValue
+		.DriverDollars = Integer.MinValue
+		.FranchiseeDollars = Integer.MinValue
+		.TotalHours = Integer.MinValue
+		.PizzaCount = Integer.MinValue
+		.EagleCar = Integer.MinValue
 	End With
 	_empty = emptyInstance
 End If
