@@ -186,13 +186,13 @@ Public Class CheckedListDetailCategory
 	''' </summary>
 	Public Overloads Shared Function PropertyInformation() As PropertyInfoCollection
 		Dim propertyList As New PropertyInfoCollection
-		Dim obj As System.Type = GetType(CheckedListDetailCategory)
+		Dim t As System.Type = GetType(CheckedListDetailCategory)
 
 		' GetProperty returns Nothing for a name that matches no public property, so these strings
 		' must follow any property rename.
-		propertyList.Add(obj.GetProperty("CheckedListDetailCategoryID"))
-		propertyList.Add(obj.GetProperty("Category"))
-		propertyList.Add(obj.GetProperty("Description"))
+		propertyList.Add(t.GetProperty("CheckedListDetailCategoryID"))
+		propertyList.Add(t.GetProperty("Category"))
+		propertyList.Add(t.GetProperty("Description"))
 		Return propertyList
 
 	End Function

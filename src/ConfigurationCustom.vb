@@ -247,16 +247,16 @@ Public Class ConfigurationCustom
 		Dim propertyList As New PropertyInfoCollection
 		' System.Type is spelled out because this class has its own Type property, which an
 		' unqualified Type would resolve to.
-		Dim obj As System.Type = GetType(ConfigurationCustom)
+		Dim t As System.Type = GetType(ConfigurationCustom)
 
 		' GetProperty returns Nothing for a name with no matching public property, so these
 		' strings must follow any rename.
-		propertyList.Add(obj.GetProperty("ConfigurationSettingID"))
-		propertyList.Add(obj.GetProperty("Value"))
-		propertyList.Add(obj.GetProperty("Name"))
-		propertyList.Add(obj.GetProperty("EntityID"))
-		propertyList.Add(obj.GetProperty("Type"))
-		propertyList.Add(obj.GetProperty("ConfigurationEnum"))
+		propertyList.Add(t.GetProperty("ConfigurationSettingID"))
+		propertyList.Add(t.GetProperty("Value"))
+		propertyList.Add(t.GetProperty("Name"))
+		propertyList.Add(t.GetProperty("EntityID"))
+		propertyList.Add(t.GetProperty("Type"))
+		propertyList.Add(t.GetProperty("ConfigurationEnum"))
 		Return propertyList
 
 	End Function

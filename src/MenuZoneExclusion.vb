@@ -161,13 +161,13 @@ Public Class MenuZoneExclusion
 #Region "Methods"
     Public Shared Shadows Function PropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
         Dim infoList As New RENVATEC.Utilities.PropertyInfoCollection
-        Dim source As Type = GetType(MenuZoneExclusion)
+        Dim t As Type = GetType(MenuZoneExclusion)
 
-        infoList.Add(source.GetProperty("MenuType"))
-        infoList.Add(source.GetProperty("MenuID"))
-        infoList.Add(source.GetProperty("ZoneID"))
-        infoList.Add(source.GetProperty("Zone"))
-        infoList.Add(source.GetProperty("ZoneType"))
+        infoList.Add(t.GetProperty("MenuType"))
+        infoList.Add(t.GetProperty("MenuID"))
+        infoList.Add(t.GetProperty("ZoneID"))
+        infoList.Add(t.GetProperty("Zone"))
+        infoList.Add(t.GetProperty("ZoneType"))
         Return infoList
     End Function
 

@@ -160,12 +160,12 @@ Public Class MxModuleDependency
 	''' </summary>
 	Public Overloads Shared Function PropertyInformation() As PropertyInfoCollection
 		Dim propertyList As New PropertyInfoCollection
-		Dim obj As System.Type = GetType(MxModuleDependency)
+		Dim t As System.Type = GetType(MxModuleDependency)
 
 		' GetProperty returns Nothing for a name that no public property has, so these strings
 		' must follow any rename.
-		propertyList.Add(obj.GetProperty("MxModuleID"))
-		propertyList.Add(obj.GetProperty("DependentMxModuleID"))
+		propertyList.Add(t.GetProperty("MxModuleID"))
+		propertyList.Add(t.GetProperty("DependentMxModuleID"))
 		Return propertyList
 
 	End Function

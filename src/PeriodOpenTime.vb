@@ -216,14 +216,14 @@ Public Class PeriodOpenTime
     ''' </summary>
     Public Overloads Shared Function PropertyInformation() As PropertyInfoCollection
         Dim propertyList As New PropertyInfoCollection
-        Dim obj As System.Type = GetType(PeriodOpenTime)
+        Dim t As System.Type = GetType(PeriodOpenTime)
 
         ' GetProperty returns Nothing when no public property has this name, so these strings must
         ' follow any rename, including the casing of MxModuleId.
-        propertyList.Add(obj.GetProperty("EntityID"))
-        propertyList.Add(obj.GetProperty("MxModuleId"))
-        propertyList.Add(obj.GetProperty("CurrentOpenDay"))
-        propertyList.Add(obj.GetProperty("CurrentOpenTime"))
+        propertyList.Add(t.GetProperty("EntityID"))
+        propertyList.Add(t.GetProperty("MxModuleId"))
+        propertyList.Add(t.GetProperty("CurrentOpenDay"))
+        propertyList.Add(t.GetProperty("CurrentOpenTime"))
         Return propertyList
 
     End Function

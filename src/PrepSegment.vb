@@ -89,11 +89,11 @@ Imports System.Collections
 	''' </summary>
 	Public Shared Function PropertyInformation() As PropertyInfoCollection
 		Dim returnValue As New PropertyInfoCollection
-		Dim info As Type = GetType(PrepSegment)
-		returnValue.Add(info.GetProperty("PreparationStartTime"))
-		returnValue.Add(info.GetProperty("SegmentStartTime"))
-		returnValue.Add(info.GetProperty("SegmentEndTime"))
-		returnValue.Add(info.GetProperty("CalculationStartTime"))
+		Dim t As Type = GetType(PrepSegment)
+		returnValue.Add(t.GetProperty("PreparationStartTime"))
+		returnValue.Add(t.GetProperty("SegmentStartTime"))
+		returnValue.Add(t.GetProperty("SegmentEndTime"))
+		returnValue.Add(t.GetProperty("CalculationStartTime"))
 
 		Return returnValue
 	End Function

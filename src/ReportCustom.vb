@@ -219,16 +219,16 @@ Public Class ReportCustom
 #Region "Methods"
     Public Shared Shadows Function PropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
         Dim infoList As New RENVATEC.Utilities.PropertyInfoCollection
-        Dim source As Type = GetType(ReportCustom)
+        Dim t As Type = GetType(ReportCustom)
 
-        infoList.Add(source.GetProperty("ReportCustomID"))
-        infoList.Add(source.GetProperty("ReportName"))
-        infoList.Add(source.GetProperty("CallMethod"))
-        infoList.Add(source.GetProperty("CustomReportName"))
-        infoList.Add(source.GetProperty("ReportVersion"))
-        infoList.Add(source.GetProperty("Comments"))
-        infoList.Add(source.GetProperty("DefaultReportFormat"))
-        infoList.Add(source.GetProperty("ZoneID"))
+        infoList.Add(t.GetProperty("ReportCustomID"))
+        infoList.Add(t.GetProperty("ReportName"))
+        infoList.Add(t.GetProperty("CallMethod"))
+        infoList.Add(t.GetProperty("CustomReportName"))
+        infoList.Add(t.GetProperty("ReportVersion"))
+        infoList.Add(t.GetProperty("Comments"))
+        infoList.Add(t.GetProperty("DefaultReportFormat"))
+        infoList.Add(t.GetProperty("ZoneID"))
         Return infoList
     End Function
 

@@ -229,15 +229,15 @@ Public Class TransactionSupplyOrderTotals
     ''' </summary>
     Public Shared Function PropertyInformation() As PropertyInfoCollection
         Dim result As New PropertyInfoCollection
-        Dim entity As Type = GetType(TransactionSupplyOrderTotals)
+        Dim t As Type = GetType(TransactionSupplyOrderTotals)
 
-        result.Add(entity.GetProperty("NonTaxableAmount"))
-        result.Add(entity.GetProperty("TaxableAmount"))
-        result.Add(entity.GetProperty("TaxAmount"))
-        result.Add(entity.GetProperty("NoOfItems"))
-        result.Add(entity.GetProperty("fShipped_Qty"))
-        result.Add(entity.GetProperty("ShippedAmt"))
-        result.Add(entity.GetProperty("DiscountAmount"))
+        result.Add(t.GetProperty("NonTaxableAmount"))
+        result.Add(t.GetProperty("TaxableAmount"))
+        result.Add(t.GetProperty("TaxAmount"))
+        result.Add(t.GetProperty("NoOfItems"))
+        result.Add(t.GetProperty("fShipped_Qty"))
+        result.Add(t.GetProperty("ShippedAmt"))
+        result.Add(t.GetProperty("DiscountAmount"))
 
         Return result
 

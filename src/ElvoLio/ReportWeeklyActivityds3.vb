@@ -367,13 +367,13 @@ Namespace ElvoLio
             ' GetProperty returns Nothing for a name it does not find, so renaming a property
             ' without updating its string here adds Nothing.
             Dim retVal As New PropertyInfoCollection
-            Dim idx As Type = GetType(ReportWeeklyActivityds3)
+            Dim t As Type = GetType(ReportWeeklyActivityds3)
 
-            retVal.Add(idx.GetProperty("GrossSales"))
-            retVal.Add(idx.GetProperty("NetSales"))
-            retVal.Add(idx.GetProperty("TaxCollected"))
-            retVal.Add(idx.GetProperty("TaxableSales"))
-            retVal.Add(idx.GetProperty("TradingDate"))
+            retVal.Add(t.GetProperty("GrossSales"))
+            retVal.Add(t.GetProperty("NetSales"))
+            retVal.Add(t.GetProperty("TaxCollected"))
+            retVal.Add(t.GetProperty("TaxableSales"))
+            retVal.Add(t.GetProperty("TradingDate"))
 
             Return retVal
         End Function

@@ -335,12 +335,12 @@ Namespace ElvoLio
             ' The Add order sets the reader's column order. GetProperty returns Nothing for an
             ' unknown name, so a renamed property must be renamed here too.
             Dim retVal As New PropertyInfoCollection
-            Dim idx As Type = GetType(ReportWeeklyActivityds4)
+            Dim t As Type = GetType(ReportWeeklyActivityds4)
 
-            retVal.Add(idx.GetProperty("Bank"))
-            retVal.Add(idx.GetProperty("Tender"))
-            retVal.Add(idx.GetProperty("Cash"))
-            retVal.Add(idx.GetProperty("TradingDate"))
+            retVal.Add(t.GetProperty("Bank"))
+            retVal.Add(t.GetProperty("Tender"))
+            retVal.Add(t.GetProperty("Cash"))
+            retVal.Add(t.GetProperty("TradingDate"))
 
             Return retVal
         End Function

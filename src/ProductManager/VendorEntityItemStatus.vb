@@ -443,21 +443,21 @@ Namespace ProductManager
 
             Dim pic As New PropertyInfoCollection
 
-            Dim us As Type = GetType(VendorEntityItemStatus)
-            pic.Add(us.GetProperty("ItemGroup"))
-            pic.Add(us.GetProperty("VendorCode"))
-            pic.Add(us.GetProperty("VendorDescription"))
-            pic.Add(us.GetProperty("VendorID"))
-            pic.Add(us.GetProperty("EntityID"))
-            pic.Add(us.GetProperty("ItemID"))
-            pic.Add(us.GetProperty("InUse"))
-            pic.Add(us.GetProperty("NewITem"))
-            pic.Add(us.GetProperty("NewVendorItemComment"))
-            pic.Add(us.GetProperty("EntityItemStatus"))
-            pic.Add(us.GetProperty("VendorEntityItemStatus"))
-            pic.Add(us.GetProperty("DiscontinueDate"))
-            pic.Add(us.GetProperty("DiscontinueDateOverrideEnabled"))
-            pic.Add(us.GetProperty("DiscontinueDateOverridden"))
+            Dim t As Type = GetType(VendorEntityItemStatus)
+            pic.Add(t.GetProperty("ItemGroup"))
+            pic.Add(t.GetProperty("VendorCode"))
+            pic.Add(t.GetProperty("VendorDescription"))
+            pic.Add(t.GetProperty("VendorID"))
+            pic.Add(t.GetProperty("EntityID"))
+            pic.Add(t.GetProperty("ItemID"))
+            pic.Add(t.GetProperty("InUse"))
+            pic.Add(t.GetProperty("NewITem"))
+            pic.Add(t.GetProperty("NewVendorItemComment"))
+            pic.Add(t.GetProperty("EntityItemStatus"))
+            pic.Add(t.GetProperty("VendorEntityItemStatus"))
+            pic.Add(t.GetProperty("DiscontinueDate"))
+            pic.Add(t.GetProperty("DiscontinueDateOverrideEnabled"))
+            pic.Add(t.GetProperty("DiscontinueDateOverridden"))
             Return pic
 
         End Function

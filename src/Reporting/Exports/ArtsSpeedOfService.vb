@@ -350,18 +350,18 @@ Public Class ArtsSpeedOfService
         Dim pic As New PropertyInfoCollection()
         ' GetProperty returns Nothing for a name that does not match, so these strings must track
         ' the property declarations.
-        Dim on_type As Type = GetType(ArtsSpeedOfService)
+        Dim t As Type = GetType(ArtsSpeedOfService)
         ' This order is the order in which the properties are listed.
-        pic.Add(on_type.GetProperty("TransactionServiceTimeID"))
-        pic.Add(on_type.GetProperty("EntityID"))
-        pic.Add(on_type.GetProperty("DriverID"))
-        pic.Add(on_type.GetProperty("DriverName"))
-        pic.Add(on_type.GetProperty("ServiceTime"))
-        pic.Add(on_type.GetProperty("ServiceEvent"))
-        pic.Add(on_type.GetProperty("TransactionSummaryID"))
-        pic.Add(on_type.GetProperty("Value"))
-        pic.Add(on_type.GetProperty("ClerkID"))
-        pic.Add(on_type.GetProperty("ClerkName"))
+        pic.Add(t.GetProperty("TransactionServiceTimeID"))
+        pic.Add(t.GetProperty("EntityID"))
+        pic.Add(t.GetProperty("DriverID"))
+        pic.Add(t.GetProperty("DriverName"))
+        pic.Add(t.GetProperty("ServiceTime"))
+        pic.Add(t.GetProperty("ServiceEvent"))
+        pic.Add(t.GetProperty("TransactionSummaryID"))
+        pic.Add(t.GetProperty("Value"))
+        pic.Add(t.GetProperty("ClerkID"))
+        pic.Add(t.GetProperty("ClerkName"))
 
         Return pic
     End Function

@@ -303,14 +303,14 @@ Public Class SOSByAreaByHour
         ' Each name must match a declared property exactly, since GetProperty returns Nothing for
         ' an unknown name.
         Dim properties As PropertyInfoCollection = New PropertyInfoCollection
-        Dim classInstance As Type = GetType(SOSByAreaByHour)
+        Dim t As Type = GetType(SOSByAreaByHour)
 
-        properties.Add(classInstance.GetProperty("ServiceEvents"))
-        properties.Add(classInstance.GetProperty("ServiceTime"))
-        properties.Add(classInstance.GetProperty("Entity"))
-        properties.Add(classInstance.GetProperty("TradingDate"))
-        properties.Add(classInstance.GetProperty("DaySegment"))
-        properties.Add(classInstance.GetProperty("HourPart"))
+        properties.Add(t.GetProperty("ServiceEvents"))
+        properties.Add(t.GetProperty("ServiceTime"))
+        properties.Add(t.GetProperty("Entity"))
+        properties.Add(t.GetProperty("TradingDate"))
+        properties.Add(t.GetProperty("DaySegment"))
+        properties.Add(t.GetProperty("HourPart"))
 
         Return properties
     End Function

@@ -272,13 +272,13 @@ Public Class SOSByAreaByTimeAndRegister
     Public Shared Function PropertyInformation() As PropertyInfoCollection
         ' Names must match declared properties exactly, or GetProperty returns Nothing.
         Dim properties As PropertyInfoCollection = New PropertyInfoCollection
-        Dim classInstance As Type = GetType(SOSByAreaByTimeAndRegister)
+        Dim t As Type = GetType(SOSByAreaByTimeAndRegister)
 
-        properties.Add(classInstance.GetProperty("ServiceEvents"))
-        properties.Add(classInstance.GetProperty("ServiceTime"))
-        properties.Add(classInstance.GetProperty("RegisterID"))
-        properties.Add(classInstance.GetProperty("Entity"))
-        properties.Add(classInstance.GetProperty("TradingDate"))
+        properties.Add(t.GetProperty("ServiceEvents"))
+        properties.Add(t.GetProperty("ServiceTime"))
+        properties.Add(t.GetProperty("RegisterID"))
+        properties.Add(t.GetProperty("Entity"))
+        properties.Add(t.GetProperty("TradingDate"))
 
         Return properties
     End Function

@@ -271,13 +271,13 @@ Public Class SOSByAreaByWeek
     Public Shared Function PropertyInformation() As PropertyInfoCollection
         ' Each string must match a property name exactly, or GetProperty returns Nothing.
         Dim properties As PropertyInfoCollection = New PropertyInfoCollection
-        Dim classInstance As Type = GetType(SOSByAreaByWeek)
+        Dim t As Type = GetType(SOSByAreaByWeek)
 
-        properties.Add(classInstance.GetProperty("ServiceEvents"))
-        properties.Add(classInstance.GetProperty("ServiceTime"))
-        properties.Add(classInstance.GetProperty("RegisterID"))
-        properties.Add(classInstance.GetProperty("Entity"))
-        properties.Add(classInstance.GetProperty("FiscalWeekOfYear"))
+        properties.Add(t.GetProperty("ServiceEvents"))
+        properties.Add(t.GetProperty("ServiceTime"))
+        properties.Add(t.GetProperty("RegisterID"))
+        properties.Add(t.GetProperty("Entity"))
+        properties.Add(t.GetProperty("FiscalWeekOfYear"))
 
         Return properties
     End Function
