@@ -197,18 +197,18 @@ Public Class ClosingStock
     ''' </summary>
     Public Shared Function PropertyInformation() As PropertyInfoCollection
 
-        Dim collect As New PropertyInfoCollection
+        Dim pic As New PropertyInfoCollection
         Dim type As Type = GetType(ClosingStock)
 
-        collect.Add(type.GetProperty("EntityID"))
-        collect.Add(type.GetProperty("ItemID"))
-        collect.Add(type.GetProperty("CalendarDay"))
-        collect.Add(type.GetProperty("ClosingStockQty"))
-        collect.Add(type.GetProperty("ClosingStockValue"))
+        pic.Add(type.GetProperty("EntityID"))
+        pic.Add(type.GetProperty("ItemID"))
+        pic.Add(type.GetProperty("CalendarDay"))
+        pic.Add(type.GetProperty("ClosingStockQty"))
+        pic.Add(type.GetProperty("ClosingStockValue"))
 
      
 
-        Return collect
+        Return pic
     End Function
 
     ''' <summary>

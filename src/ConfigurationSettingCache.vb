@@ -148,16 +148,16 @@ Public Class ConfigurationSettingCache
     ''' Creates a collection of information about the properties of Type ConfigurationSettingCache
     ''' </summary>
     Public Shared Function PropertyInformation() As PropertyInfoCollection
-        Dim a As New PropertyInfoCollection
+        Dim pic As New PropertyInfoCollection
         Dim t As Type = GetType(ConfigurationSettingCache)
 
         ' GetProperty returns Nothing for a name with no matching public property, so these
         ' strings must follow any rename.
-        a.Add(t.GetProperty("Value"))
-        a.Add(t.GetProperty("Type"))
-        a.Add(t.GetProperty("Exceptions"))
+        pic.Add(t.GetProperty("Value"))
+        pic.Add(t.GetProperty("Type"))
+        pic.Add(t.GetProperty("Exceptions"))
 
-        Return a
+        Return pic
     End Function
 
     ''' <summary>

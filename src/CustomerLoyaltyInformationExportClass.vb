@@ -532,27 +532,27 @@ Public Overrides ReadOnly Property Items() As System.Collections.Generic.Diction
    ''' Nothing to the collection.
    ''' </summary>
    Public Shared Function PropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
-       Dim c As New RENVATEC.Utilities.PropertyInfoCollection()
+       Dim pic As New RENVATEC.Utilities.PropertyInfoCollection()
        ' Entries are added in the same order as the fields and the Items keys.
        With GetType(CustomerLoyaltyInformationExportClass)
-           c.Add(.GetProperty("CardNumber"))
-           c.Add(.GetProperty("CustomerStatus"))
-           c.Add(.GetProperty("CustomerName"))
-           c.Add(.GetProperty("DateJoined"))
-           c.Add(.GetProperty("Gender"))
-           c.Add(.GetProperty("CustomerEmail"))
-           c.Add(.GetProperty("CustomerZip"))
-           c.Add(.GetProperty("TransactionDate"))
-           c.Add(.GetProperty("TransactionNumber"))
-           c.Add(.GetProperty("StoreName"))
-           c.Add(.GetProperty("Sales_Incl_GST_EXCL"))
-           c.Add(.GetProperty("PointsEarned"))
-           c.Add(.GetProperty("VoucherRedeemed"))
-           c.Add(.GetProperty("VouchersOutstanding"))
-           c.Add(.GetProperty("VouchersExpired"))
-           c.Add(.GetProperty("Obletia_ID"))
+           pic.Add(.GetProperty("CardNumber"))
+           pic.Add(.GetProperty("CustomerStatus"))
+           pic.Add(.GetProperty("CustomerName"))
+           pic.Add(.GetProperty("DateJoined"))
+           pic.Add(.GetProperty("Gender"))
+           pic.Add(.GetProperty("CustomerEmail"))
+           pic.Add(.GetProperty("CustomerZip"))
+           pic.Add(.GetProperty("TransactionDate"))
+           pic.Add(.GetProperty("TransactionNumber"))
+           pic.Add(.GetProperty("StoreName"))
+           pic.Add(.GetProperty("Sales_Incl_GST_EXCL"))
+           pic.Add(.GetProperty("PointsEarned"))
+           pic.Add(.GetProperty("VoucherRedeemed"))
+           pic.Add(.GetProperty("VouchersOutstanding"))
+           pic.Add(.GetProperty("VouchersExpired"))
+           pic.Add(.GetProperty("Obletia_ID"))
        End With
-       Return c
+       Return pic
    End Function
 
    ''' <summary>

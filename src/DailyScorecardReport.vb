@@ -509,35 +509,35 @@ Public Class DailyScorecardReport
   ''' together with the properties.
   ''' </summary>
   Public Shared Function PropertyInformation() As PropertyInfoCollection
-    Dim dataTypeInfo As PropertyInfoCollection = New PropertyInfoCollection()
+    Dim pic As PropertyInfoCollection = New PropertyInfoCollection()
     Dim t As Type = GetType(DailyScorecardReport)
 
     ' Properties are added in declaration order, matching the order of the Items keys.
-    dataTypeInfo.Add(t.GetProperty("EntityID"))
-    dataTypeInfo.Add(t.GetProperty("Entity"))
+    pic.Add(t.GetProperty("EntityID"))
+    pic.Add(t.GetProperty("Entity"))
 
-    dataTypeInfo.Add(t.GetProperty("NetSales"))
-    dataTypeInfo.Add(t.GetProperty("NetSalesWTD"))
-    dataTypeInfo.Add(t.GetProperty("ForecastNetSales"))
-    dataTypeInfo.Add(t.GetProperty("ForecastTicketAvg"))
-    dataTypeInfo.Add(t.GetProperty("TicketAvg"))
-    dataTypeInfo.Add(t.GetProperty("TicketAvgWTD"))
-    dataTypeInfo.Add(t.GetProperty("NetSalesActVsLY"))
-    dataTypeInfo.Add(t.GetProperty("TicketAvgActVsLY"))
-    dataTypeInfo.Add(t.GetProperty("NetSalesActVsForecast"))
-    dataTypeInfo.Add(t.GetProperty("TicketAvgActVsForecast"))
-    dataTypeInfo.Add(t.GetProperty("CashOverShort"))
-    dataTypeInfo.Add(t.GetProperty("CashOverShortWTD"))
-    dataTypeInfo.Add(t.GetProperty("PaidOuts"))
-    dataTypeInfo.Add(t.GetProperty("PaidOutsWTD"))
-    dataTypeInfo.Add(t.GetProperty("TotalGap"))
-    dataTypeInfo.Add(t.GetProperty("TotalGapWTD"))
-    dataTypeInfo.Add(t.GetProperty("WasteGap"))
-    dataTypeInfo.Add(t.GetProperty("WasteGapWTD"))
-    dataTypeInfo.Add(t.GetProperty("MissingGap"))
-    dataTypeInfo.Add(t.GetProperty("MissingGapWTD"))
+    pic.Add(t.GetProperty("NetSales"))
+    pic.Add(t.GetProperty("NetSalesWTD"))
+    pic.Add(t.GetProperty("ForecastNetSales"))
+    pic.Add(t.GetProperty("ForecastTicketAvg"))
+    pic.Add(t.GetProperty("TicketAvg"))
+    pic.Add(t.GetProperty("TicketAvgWTD"))
+    pic.Add(t.GetProperty("NetSalesActVsLY"))
+    pic.Add(t.GetProperty("TicketAvgActVsLY"))
+    pic.Add(t.GetProperty("NetSalesActVsForecast"))
+    pic.Add(t.GetProperty("TicketAvgActVsForecast"))
+    pic.Add(t.GetProperty("CashOverShort"))
+    pic.Add(t.GetProperty("CashOverShortWTD"))
+    pic.Add(t.GetProperty("PaidOuts"))
+    pic.Add(t.GetProperty("PaidOutsWTD"))
+    pic.Add(t.GetProperty("TotalGap"))
+    pic.Add(t.GetProperty("TotalGapWTD"))
+    pic.Add(t.GetProperty("WasteGap"))
+    pic.Add(t.GetProperty("WasteGapWTD"))
+    pic.Add(t.GetProperty("MissingGap"))
+    pic.Add(t.GetProperty("MissingGapWTD"))
 
-    Return dataTypeInfo
+    Return pic
   End Function
 
 #End Region

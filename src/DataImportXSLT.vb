@@ -150,14 +150,14 @@ Public Class DataImportXSLT
     ''' rename. The order matches the keys in Items.
     ''' </summary>
     Public Shared Function [PropertyInformation]() As PropertyInfoCollection
-        Dim key As New PropertyInfoCollection
+        Dim pic As New PropertyInfoCollection
         With GetType(DataImportXSLT)
-            key.Add(.GetProperty("TaskDataImportXSLTID"))
-            key.Add(.GetProperty("TaskNameId"))
-            key.Add(.GetProperty("PhaseNumber"))
-            key.Add(.GetProperty("XSLTScript"))
+            pic.Add(.GetProperty("TaskDataImportXSLTID"))
+            pic.Add(.GetProperty("TaskNameId"))
+            pic.Add(.GetProperty("PhaseNumber"))
+            pic.Add(.GetProperty("XSLTScript"))
         End With
-        Return key
+        Return pic
     End Function
     Public Shared Function ReaderPropertyInformation() As PropertyInfoCollection
         Return DataImportXSLT.PropertyInformation

@@ -204,14 +204,14 @@ Imports RENVATEC.Utilities
   ''' property, because GetProperty returns Nothing for an unknown name.
   ''' </summary>
   Public Shared Function PropertyInformation() As PropertyInfoCollection
-    Dim prt As New PropertyInfoCollection
+    Dim pic As New PropertyInfoCollection
     With GetType(EntityDeliveryChannelTimeDetail)
-      prt.Add(.GetProperty("EntityChannelTimeID"))
-      prt.Add(.GetProperty("DeliveryChannelID"))
-      prt.Add(.GetProperty("Name"))
-      prt.Add(.GetProperty("Status"))
+      pic.Add(.GetProperty("EntityChannelTimeID"))
+      pic.Add(.GetProperty("DeliveryChannelID"))
+      pic.Add(.GetProperty("Name"))
+      pic.Add(.GetProperty("Status"))
     End With
-    Return prt
+    Return pic
   End Function
 
   ''' <summary>

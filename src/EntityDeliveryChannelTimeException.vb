@@ -200,14 +200,14 @@ Imports RENVATEC.Utilities
   ''' Nothing, because GetProperty returns Nothing when no property matches.
   ''' </summary>
   Public Shared Function PropertyInformation() As PropertyInfoCollection
-    Dim prt As New PropertyInfoCollection
+    Dim pic As New PropertyInfoCollection
     With GetType(EntityDeliveryChannelTimeException)
-      prt.Add(.GetProperty("EntityTimeExceptionID"))
-      prt.Add(.GetProperty("DeliveryChannelID"))
-      prt.Add(.GetProperty("Name"))
-      prt.Add(.GetProperty("Status"))
+      pic.Add(.GetProperty("EntityTimeExceptionID"))
+      pic.Add(.GetProperty("DeliveryChannelID"))
+      pic.Add(.GetProperty("Name"))
+      pic.Add(.GetProperty("Status"))
     End With
-    Return prt
+    Return pic
   End Function
 
   ''' <summary>

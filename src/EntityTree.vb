@@ -153,14 +153,14 @@ Public Class EntityTree
     ''' kept in step with the property names. The order matches the keys in Items.
     ''' </summary>
     Public Shared Function [PropertyInformation]() As PropertyInfoCollection
-        Dim key As New PropertyInfoCollection
+        Dim pic As New PropertyInfoCollection
         With GetType(EntityTree)
-            key.Add(.GetProperty("NodeKey"))
-            key.Add(.GetProperty("NodeValue"))
-            key.Add(.GetProperty("NodeType"))
-            key.Add(.GetProperty("ParentNodeKey"))
+            pic.Add(.GetProperty("NodeKey"))
+            pic.Add(.GetProperty("NodeValue"))
+            pic.Add(.GetProperty("NodeType"))
+            pic.Add(.GetProperty("ParentNodeKey"))
         End With
-        Return key
+        Return pic
     End Function
     Public Shared Function ReaderPropertyInformation() As PropertyInfoCollection
         Return EntityTree.PropertyInformation

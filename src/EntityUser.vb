@@ -139,14 +139,14 @@ Public Class EntityUser
 	''' its string here adds Nothing.
 	''' </summary>
 	Public Shared Function PropertyInformation() As PropertyInfoCollection
-		Dim productobjectproperty As PropertyInfoCollection = New PropertyInfoCollection
+		Dim pic As PropertyInfoCollection = New PropertyInfoCollection
 		Dim typ As Type = GetType(EntityUser)
 
-		productobjectproperty.Add(typ.GetProperty("EntityID"))
-		productobjectproperty.Add(typ.GetProperty("UserID"))
-		productobjectproperty.Add(typ.GetProperty("IsDefault"))
-		productobjectproperty.Add(typ.GetProperty("IsTemporary"))
-		Return productobjectproperty
+		pic.Add(typ.GetProperty("EntityID"))
+		pic.Add(typ.GetProperty("UserID"))
+		pic.Add(typ.GetProperty("IsDefault"))
+		pic.Add(typ.GetProperty("IsTemporary"))
+		Return pic
 	End Function
 
 	#End Region

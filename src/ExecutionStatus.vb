@@ -399,23 +399,23 @@ Public Class ExecutionStatus
     ''' these strings must be renamed together with the properties.
     ''' </summary>
     Public Shared Shadows Function PropertyInformation() As PropertyInfoCollection
-        Dim __ As New PropertyInfoCollection
+        Dim pic As New PropertyInfoCollection
         Dim t As Type = GetType(ExecutionStatus)
-        __.Add(t.GetProperty("ExecutionCode"))
-        __.Add(t.GetProperty("ReferenceObject"))
-        __.Add(t.GetProperty("IntegerReference"))
-        __.Add(t.GetProperty("IntegerReference2"))
-        __.Add(t.GetProperty("StringReference"))
-        __.Add(t.GetProperty("ExecutionState"))
-        __.Add(t.GetProperty("ExecutionText"))
-        __.Add(t.GetProperty("ObjectReference"))
-        __.Add(t.GetProperty("ObjectReference2"))
-        __.Add(t.GetProperty("ObjectReference3"))
-        __.Add(t.GetProperty("ListOfStringReference"))
-        __.Add(t.GetProperty("ExecutionStatusListReference"))
-        __.Add(t.GetProperty("BooleanReference"))
-        __.Add(t.GetProperty("ExceptionReference"))
-        Return __
+        pic.Add(t.GetProperty("ExecutionCode"))
+        pic.Add(t.GetProperty("ReferenceObject"))
+        pic.Add(t.GetProperty("IntegerReference"))
+        pic.Add(t.GetProperty("IntegerReference2"))
+        pic.Add(t.GetProperty("StringReference"))
+        pic.Add(t.GetProperty("ExecutionState"))
+        pic.Add(t.GetProperty("ExecutionText"))
+        pic.Add(t.GetProperty("ObjectReference"))
+        pic.Add(t.GetProperty("ObjectReference2"))
+        pic.Add(t.GetProperty("ObjectReference3"))
+        pic.Add(t.GetProperty("ListOfStringReference"))
+        pic.Add(t.GetProperty("ExecutionStatusListReference"))
+        pic.Add(t.GetProperty("BooleanReference"))
+        pic.Add(t.GetProperty("ExceptionReference"))
+        Return pic
     End Function
 #End Region
 

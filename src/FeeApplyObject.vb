@@ -118,13 +118,13 @@ Public Class FeeApplyObject
 	''' passed to GetProperty adds Nothing.
 	''' </summary>
 	Public Shared Function PropertyInformation() As PropertyInfoCollection
-		Dim productobjectproperty As PropertyInfoCollection = New PropertyInfoCollection
+		Dim pic As PropertyInfoCollection = New PropertyInfoCollection
 		Dim typ As Type = GetType(FeeApplyObject)
 
-		productobjectproperty.Add(typ.GetProperty("FeeApplyObjectID"))
-		productobjectproperty.Add(typ.GetProperty("FeeApplyObjectName"))
-		productobjectproperty.Add(typ.GetProperty("FeeApplyObjectFormula"))
-		Return productobjectproperty
+		pic.Add(typ.GetProperty("FeeApplyObjectID"))
+		pic.Add(typ.GetProperty("FeeApplyObjectName"))
+		pic.Add(typ.GetProperty("FeeApplyObjectFormula"))
+		Return pic
 	End Function
 
 	#End Region

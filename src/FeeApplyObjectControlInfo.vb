@@ -154,15 +154,15 @@ Public Class FeeApplyObjectControlInfo
 	''' a misspelt or renamed property.
 	''' </summary>
 	Public Shared Function PropertyInformation() As PropertyInfoCollection
-		Dim productobjectproperty As PropertyInfoCollection = New PropertyInfoCollection
+		Dim pic As PropertyInfoCollection = New PropertyInfoCollection
 		Dim typ As Type = GetType(FeeApplyObjectControlInfo)
 
-		productobjectproperty.Add(typ.GetProperty("FeeApplyObjectID"))
-		productobjectproperty.Add(typ.GetProperty("ControlInfoID"))
-		productobjectproperty.Add(typ.GetProperty("SubtractValue"))
-		productobjectproperty.Add(typ.GetProperty("FormulaName"))
-		productobjectproperty.Add(typ.GetProperty("Description"))
-		Return productobjectproperty
+		pic.Add(typ.GetProperty("FeeApplyObjectID"))
+		pic.Add(typ.GetProperty("ControlInfoID"))
+		pic.Add(typ.GetProperty("SubtractValue"))
+		pic.Add(typ.GetProperty("FormulaName"))
+		pic.Add(typ.GetProperty("Description"))
+		Return pic
 	End Function
 
 	#End Region

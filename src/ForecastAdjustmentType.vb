@@ -214,18 +214,18 @@ Public Class ForecastAdjustmentType
     ''' without changing its string here makes GetProperty return Nothing for that entry.
     ''' </summary>
     Public Shared Function PropertyInformation() As PropertyInfoCollection
-        Dim _propertyMap As PropertyInfoCollection = New PropertyInfoCollection()
+        Dim pic As PropertyInfoCollection = New PropertyInfoCollection()
 
         With GetType(ForecastAdjustmentType)
-            _propertyMap.Add(.GetProperty("ForecastAdjustmentTypeID"))
-            _propertyMap.Add(.GetProperty("Name"))
-            _propertyMap.Add(.GetProperty("Position"))
-            _propertyMap.Add(.GetProperty("EntityID"))
-            _propertyMap.Add(.GetProperty("WholeDayScale"))
-            _propertyMap.Add(.GetProperty("CreateOnDate"))
+            pic.Add(.GetProperty("ForecastAdjustmentTypeID"))
+            pic.Add(.GetProperty("Name"))
+            pic.Add(.GetProperty("Position"))
+            pic.Add(.GetProperty("EntityID"))
+            pic.Add(.GetProperty("WholeDayScale"))
+            pic.Add(.GetProperty("CreateOnDate"))
         End With
 
-        Return _propertyMap
+        Return pic
     End Function
 
 End Class

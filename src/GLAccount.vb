@@ -142,14 +142,14 @@ Public Class GLAccount
     ''' Creates a collection of information about the properties of Type GLAccount
     ''' </summary>
     Public Shared Function PropertyInformation() As PropertyInfoCollection
-        Dim a As New PropertyInfoCollection
+        Dim pic As New PropertyInfoCollection
         Dim t As Type = GetType(GLAccount)
         ' Names must match the public properties exactly, because GetProperty returns Nothing for
         ' an unknown name.
-        a.Add(t.GetProperty("GLAccountName"))
-        a.Add(t.GetProperty("GLAccountNumber"))
+        pic.Add(t.GetProperty("GLAccountName"))
+        pic.Add(t.GetProperty("GLAccountNumber"))
 
-        Return a
+        Return pic
     End Function
 
     ''' <summary>

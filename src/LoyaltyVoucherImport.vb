@@ -499,17 +499,17 @@ Imports Brinofen.Common.Domain
     ''' Shadows the base member. The order matches Items and the field constructor.
     ''' </summary>
     Public Shared Shadows Function PropertyInformation() As PropertyInfoCollection
-        Dim pi As New PropertyInfoCollection()
+        Dim pic As New PropertyInfoCollection()
         Dim thisType As Type = GetType(LoyaltyVoucherImport)
-        pi.Add(thisType.GetProperty("CardNumber"))
-        pi.Add(thisType.GetProperty("LoyaltyScheme"))
-        pi.Add(thisType.GetProperty("VoucherValue"))
-        pi.Add(thisType.GetProperty("DateIssued"))
-        pi.Add(thisType.GetProperty("DateExpires"))
-        pi.Add(thisType.GetProperty("CustomerInformationID"))
-        pi.Add(thisType.GetProperty("LoyaltySchemeID"))
+        pic.Add(thisType.GetProperty("CardNumber"))
+        pic.Add(thisType.GetProperty("LoyaltyScheme"))
+        pic.Add(thisType.GetProperty("VoucherValue"))
+        pic.Add(thisType.GetProperty("DateIssued"))
+        pic.Add(thisType.GetProperty("DateExpires"))
+        pic.Add(thisType.GetProperty("CustomerInformationID"))
+        pic.Add(thisType.GetProperty("LoyaltySchemeID"))
 
-        Return pi
+        Return pic
     End Function
 
     Public Shared Function ReaderPropertyInformation() As PropertyInfoCollection

@@ -122,13 +122,13 @@ Public Class OrderCategory
     ''' returns Nothing for an unknown name.
     ''' </summary>
     Public Shared Function PropertyInformation() As PropertyInfoCollection
-        Dim productobjectproperty As PropertyInfoCollection = New PropertyInfoCollection
+        Dim pic As PropertyInfoCollection = New PropertyInfoCollection
         Dim typ As Type = GetType(OrderCategory)
 
-        productobjectproperty.Add(typ.GetProperty("OrderCategoryID"))
-        productobjectproperty.Add(typ.GetProperty("OrderCategory"))
-        productobjectproperty.Add(typ.GetProperty("SortOrder"))
-        Return productobjectproperty
+        pic.Add(typ.GetProperty("OrderCategoryID"))
+        pic.Add(typ.GetProperty("OrderCategory"))
+        pic.Add(typ.GetProperty("SortOrder"))
+        Return pic
     End Function
 
     ''' <summary>

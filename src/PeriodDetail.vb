@@ -271,19 +271,19 @@ End Property
 ''' Creates a collection of information about the properties of Type PeriodDetail
 ''' </summary>
 Public Shared Function PropertyInformation() As PropertyInfoCollection
-    Dim a As New PropertyInfoCollection
+    Dim pic As New PropertyInfoCollection
     Dim t As Type = GetType(PeriodDetail)
 	' Only the stored properties are listed. The three read-only aliases are left out, so data
 	' readers expose the underlying names.
-	a.Add(t.GetProperty("sFiscalyear"))
-    a.Add(t.GetProperty("iPeriodBegin_dt"))
-    a.Add(t.GetProperty("iPeriodEnd_dt"))
-    a.Add(t.GetProperty("PeriodNo"))
-    a.Add(t.GetProperty("MonthNo"))
-    a.Add(t.GetProperty("SequenceCode"))
-    a.Add(t.GetProperty("MonthName"))
+	pic.Add(t.GetProperty("sFiscalyear"))
+    pic.Add(t.GetProperty("iPeriodBegin_dt"))
+    pic.Add(t.GetProperty("iPeriodEnd_dt"))
+    pic.Add(t.GetProperty("PeriodNo"))
+    pic.Add(t.GetProperty("MonthNo"))
+    pic.Add(t.GetProperty("SequenceCode"))
+    pic.Add(t.GetProperty("MonthName"))
 
-    Return a
+    Return pic
 End Function
 
 ''' <summary>

@@ -421,25 +421,25 @@ Public Class PurchaseOrderDetails
 		' Properties are looked up by name. Type.GetProperty returns Nothing for a name that
 		' does not match, so renaming a property without updating these strings would add a
 		' Nothing entry.
-		Dim operand As New PropertyInfoCollection
+		Dim pic As New PropertyInfoCollection
 		With GetType(PurchaseOrderDetails)
 			' The order added here is the column order exposed by CreateReader.
-			operand.Add(.GetProperty("OrderNumber"))
-			operand.Add(.GetProperty("Item"))
-			operand.Add(.GetProperty("ItemCode"))
-			operand.Add(.GetProperty("PurchaseUnit"))
-			operand.Add(.GetProperty("OrderQty"))
-			operand.Add(.GetProperty("ReceiveQty"))
-			operand.Add(.GetProperty("CreditQty"))
-			operand.Add(.GetProperty("InvoiceQty"))
-			operand.Add(.GetProperty("ExpectedAmount"))
-			operand.Add(.GetProperty("ExtendedAmount"))
-			operand.Add(.GetProperty("ExpectedTaxAmount"))
-			operand.Add(.GetProperty("InvoiceAmount"))
-			operand.Add(.GetProperty("UnitPrice"))
-			operand.Add(.GetProperty("SortOrder"))
+			pic.Add(.GetProperty("OrderNumber"))
+			pic.Add(.GetProperty("Item"))
+			pic.Add(.GetProperty("ItemCode"))
+			pic.Add(.GetProperty("PurchaseUnit"))
+			pic.Add(.GetProperty("OrderQty"))
+			pic.Add(.GetProperty("ReceiveQty"))
+			pic.Add(.GetProperty("CreditQty"))
+			pic.Add(.GetProperty("InvoiceQty"))
+			pic.Add(.GetProperty("ExpectedAmount"))
+			pic.Add(.GetProperty("ExtendedAmount"))
+			pic.Add(.GetProperty("ExpectedTaxAmount"))
+			pic.Add(.GetProperty("InvoiceAmount"))
+			pic.Add(.GetProperty("UnitPrice"))
+			pic.Add(.GetProperty("SortOrder"))
 		End With
-		Return operand
+		Return pic
 	End Function
 
 	''' <summary>

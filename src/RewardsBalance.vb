@@ -208,18 +208,18 @@ Public Class RewardsBalance
     ''' otherwise.
     ''' </summary>
     Public Shared Function PropertyInformation() As PropertyInfoCollection
-        Dim c As New PropertyInfoCollection
+        Dim pic As New PropertyInfoCollection
         Dim t As Type = GetType(RewardsBalance)
 
-        c.Add(t.GetProperty("RewardsCustomerPointsID"))
-        c.Add(t.GetProperty("CustomerInformationID"))
-        c.Add(t.GetProperty("RewardsSchemeID"))
-        c.Add(t.GetProperty("Quantity"))
-        c.Add(t.GetProperty("MonetaryValue"))
-        c.Add(t.GetProperty("RedeemQuantity"))
-        c.Add(t.GetProperty("RedeemMonetaryValue"))
+        pic.Add(t.GetProperty("RewardsCustomerPointsID"))
+        pic.Add(t.GetProperty("CustomerInformationID"))
+        pic.Add(t.GetProperty("RewardsSchemeID"))
+        pic.Add(t.GetProperty("Quantity"))
+        pic.Add(t.GetProperty("MonetaryValue"))
+        pic.Add(t.GetProperty("RedeemQuantity"))
+        pic.Add(t.GetProperty("RedeemMonetaryValue"))
 
-        Return c
+        Return pic
     End Function
 #End Region
 

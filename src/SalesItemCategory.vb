@@ -164,22 +164,22 @@ Public Class SalesItemCategory
     ''' updating its string therefore adds Nothing to the collection instead of failing here.
     ''' </summary>
     Public Shared Function PropertyInformation() As PropertyInfoCollection
-        Dim attributeTypeInfo As New PropertyInfoCollection
+        Dim pic As New PropertyInfoCollection
         Dim type As Type = GetType(SalesItemCategory)
 
-        attributeTypeInfo.Add(type.GetProperty("ItemSalesCategoryId"))
-        attributeTypeInfo.Add(type.GetProperty("CategoryName"))
-        attributeTypeInfo.Add(type.GetProperty("CategoryDescription"))
-        attributeTypeInfo.Add(type.GetProperty("CategorySortCode"))
-        attributeTypeInfo.Add(type.GetProperty("PosDepartmentCode"))
-        attributeTypeInfo.Add(type.GetProperty("SalesItemDeptId"))
-        attributeTypeInfo.Add(type.GetProperty("DepartmentName"))
-        attributeTypeInfo.Add(type.GetProperty("DepartmentDescription"))
-        attributeTypeInfo.Add(type.GetProperty("DepartmentSortCode"))
-        attributeTypeInfo.Add(type.GetProperty("CategoryApplyGST"))
-        attributeTypeInfo.Add(type.GetProperty("CategoryStatus"))
+        pic.Add(type.GetProperty("ItemSalesCategoryId"))
+        pic.Add(type.GetProperty("CategoryName"))
+        pic.Add(type.GetProperty("CategoryDescription"))
+        pic.Add(type.GetProperty("CategorySortCode"))
+        pic.Add(type.GetProperty("PosDepartmentCode"))
+        pic.Add(type.GetProperty("SalesItemDeptId"))
+        pic.Add(type.GetProperty("DepartmentName"))
+        pic.Add(type.GetProperty("DepartmentDescription"))
+        pic.Add(type.GetProperty("DepartmentSortCode"))
+        pic.Add(type.GetProperty("CategoryApplyGST"))
+        pic.Add(type.GetProperty("CategoryStatus"))
 
-        Return attributeTypeInfo
+        Return pic
     End Function
 
     ''' <summary>

@@ -336,18 +336,18 @@ Public Class SoldItem
     ''' strings as well, or the lookup no longer finds it.
     ''' </summary>
     Public Shared Function PropertyInformation() As PropertyInfoCollection
-        Dim c As New PropertyInfoCollection
+        Dim pic As New PropertyInfoCollection
         With GetType(SoldItem)
-            c.Add(.GetProperty("TransactionSummaryID"))
-            c.Add(.GetProperty("Entity"))
-            c.Add(.GetProperty("TransactionDate"))
-            c.Add(.GetProperty("Quantity"))
-            c.Add(.GetProperty("Price"))
-            c.Add(.GetProperty("JointDescription"))
-            c.Add(.GetProperty("Description"))
-            c.Add(.GetProperty("AlternateDescription"))
+            pic.Add(.GetProperty("TransactionSummaryID"))
+            pic.Add(.GetProperty("Entity"))
+            pic.Add(.GetProperty("TransactionDate"))
+            pic.Add(.GetProperty("Quantity"))
+            pic.Add(.GetProperty("Price"))
+            pic.Add(.GetProperty("JointDescription"))
+            pic.Add(.GetProperty("Description"))
+            pic.Add(.GetProperty("AlternateDescription"))
         End With
-        Return c
+        Return pic
     End Function
 
     ''' <summary>

@@ -322,16 +322,16 @@ Public Class StandardLinkedClassImport
     ''' </summary>
     Public Shared Function PropertyInformation() As PropertyInfoCollection
 
-        Dim p As New PropertyInfoCollection
+        Dim pic As New PropertyInfoCollection
 
         With GetType(StandardLinkedClassImport)
-            p.Add(.GetProperty("ClassCode"))
-            p.Add(.GetProperty("ClassID"))
-            p.Add(.GetProperty("SalesUnit"))
-            p.Add(.GetProperty("InventoryUnit"))
+            pic.Add(.GetProperty("ClassCode"))
+            pic.Add(.GetProperty("ClassID"))
+            pic.Add(.GetProperty("SalesUnit"))
+            pic.Add(.GetProperty("InventoryUnit"))
 
         End With
-        Return p
+        Return pic
     End Function
 
     ''' <summary>

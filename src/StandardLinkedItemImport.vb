@@ -322,16 +322,16 @@ Public Class StandardLinkedItemImport
     ''' </summary>
     Public Shared Function PropertyInformation() As PropertyInfoCollection
 
-        Dim p As New PropertyInfoCollection
+        Dim pic As New PropertyInfoCollection
 
         With GetType(StandardLinkedItemImport)
-            p.Add(.GetProperty("ItemCode"))
-            p.Add(.GetProperty("ItemID"))
-            p.Add(.GetProperty("SalesUnit"))
-            p.Add(.GetProperty("InventoryUnit"))
+            pic.Add(.GetProperty("ItemCode"))
+            pic.Add(.GetProperty("ItemID"))
+            pic.Add(.GetProperty("SalesUnit"))
+            pic.Add(.GetProperty("InventoryUnit"))
 
         End With
-        Return p
+        Return pic
     End Function
 
     ''' <summary>

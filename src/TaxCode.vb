@@ -125,14 +125,14 @@ Public Class TaxCode
     ''' not exist, so a renamed property needs its string changed here too.
     ''' </summary>
     Public Shared Function PropertyInformation() As PropertyInfoCollection
-        Dim dict As New PropertyInfoCollection
+        Dim pic As New PropertyInfoCollection
         With GetType(TaxCode)
-            dict.Add(.GetProperty("TaxCodeID"))
-            dict.Add(.GetProperty("Description"))
-            dict.Add(.GetProperty("Tax"))
-            dict.Add(.GetProperty("DefaultInItemTaxControl"))
+            pic.Add(.GetProperty("TaxCodeID"))
+            pic.Add(.GetProperty("Description"))
+            pic.Add(.GetProperty("Tax"))
+            pic.Add(.GetProperty("DefaultInItemTaxControl"))
         End With
-        Return dict
+        Return pic
     End Function
 
     ''' <summary>

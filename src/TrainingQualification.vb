@@ -297,19 +297,19 @@ Public Class TrainingQualification
     ''' strings must follow any property rename.
     ''' </summary>
     Public Shared Function PropertyInformation() As PropertyInfoCollection
-        Dim c As New PropertyInfoCollection
+        Dim pic As New PropertyInfoCollection
         Dim t As Type = GetType(TrainingQualification)
 
-        c.Add(t.GetProperty("TrainingQualificationID"))
-        c.Add(t.GetProperty("Name"))
-        c.Add(t.GetProperty("Code"))
-        c.Add(t.GetProperty("Description"))
-        c.Add(t.GetProperty("IsExternal"))
-        c.Add(t.GetProperty("LearningDuration"))
-        c.Add(t.GetProperty("ValidDuration"))
-        c.Add(t.GetProperty("EquivalentQualificationID"))
+        pic.Add(t.GetProperty("TrainingQualificationID"))
+        pic.Add(t.GetProperty("Name"))
+        pic.Add(t.GetProperty("Code"))
+        pic.Add(t.GetProperty("Description"))
+        pic.Add(t.GetProperty("IsExternal"))
+        pic.Add(t.GetProperty("LearningDuration"))
+        pic.Add(t.GetProperty("ValidDuration"))
+        pic.Add(t.GetProperty("EquivalentQualificationID"))
 
-        Return c
+        Return pic
     End Function
 
     ''' <summary>

@@ -375,17 +375,17 @@ Public Class TransactionBudgetImport
     Private _items As Dictionary(Of String, Object)
 
     Public Shared Function PropertyInformation() As PropertyInfoCollection
-        Dim p As New PropertyInfoCollection
+        Dim pic As New PropertyInfoCollection
         Dim t As Type = GetType(TransactionBudgetImport)
-        p.Add(t.GetProperty("StoreNumber"))
-        p.Add(t.GetProperty("BudgetDate"))
-        p.Add(t.GetProperty("BudgetValue"))
-        p.Add(t.GetProperty("Entity"))
-        p.Add(t.GetProperty("Forecast"))
-        p.Add(t.GetProperty("TransactionCount"))
-        p.Add(t.GetProperty("ForecastTransactionCount"))
+        pic.Add(t.GetProperty("StoreNumber"))
+        pic.Add(t.GetProperty("BudgetDate"))
+        pic.Add(t.GetProperty("BudgetValue"))
+        pic.Add(t.GetProperty("Entity"))
+        pic.Add(t.GetProperty("Forecast"))
+        pic.Add(t.GetProperty("TransactionCount"))
+        pic.Add(t.GetProperty("ForecastTransactionCount"))
 
-        Return p
+        Return pic
     End Function
 
     ''' <summary>

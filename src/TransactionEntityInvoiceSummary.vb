@@ -179,17 +179,17 @@ Public Class TransactionEntityInvoiceSummary
 #End Region
 
     Public Shared Function PropertyInformation() As PropertyInfoCollection
-        Dim items As PropertyInfoCollection = New PropertyInfoCollection()
+        Dim pic As PropertyInfoCollection = New PropertyInfoCollection()
         With GetType(TransactionEntityInvoiceSummary)
             ' GetProperty returns Nothing for a name that doesn't exist, so renaming a
             ' property requires updating these strings and the Items keys together.
-            items.Add(.GetProperty("InvoiceReconciliationID"))
-            items.Add(.GetProperty("StartDate"))
-            items.Add(.GetProperty("EndDate"))
-            items.Add(.GetProperty("PayAmount"))
-            items.Add(.GetProperty("PayDifferenceReason"))
+            pic.Add(.GetProperty("InvoiceReconciliationID"))
+            pic.Add(.GetProperty("StartDate"))
+            pic.Add(.GetProperty("EndDate"))
+            pic.Add(.GetProperty("PayAmount"))
+            pic.Add(.GetProperty("PayDifferenceReason"))
         End With
-        Return items
+        Return pic
     End Function
 
 #Region "Private"

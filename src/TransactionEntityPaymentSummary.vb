@@ -486,31 +486,31 @@ Inherits MxBusinessObject
     Public Shared Function PropertyInformation() As PropertyInfoCollection
 
         ' A new collection is built on every call, in the same order as the keys in Items.
-        Dim l As New PropertyInfoCollection
+        Dim pic As New PropertyInfoCollection
         With GetType(TransactionEntityPaymentSummary)
             ' Each name must match a public property exactly. GetProperty returns Nothing for an
             ' unknown or renamed name, and that Nothing would be added to the list without any
             ' error.
-            l.Add(.GetProperty("EntityID"))
-            l.Add(.GetProperty("StartDate"))
-            l.Add(.GetProperty("EndDate"))
-            l.Add(.GetProperty("AccountsLinkID"))
-            l.Add(.GetProperty("BankAccount"))
-            l.Add(.GetProperty("BSBNumber"))
-            l.Add(.GetProperty("BankAccountNumber"))
-            l.Add(.GetProperty("FeeTotal"))
-            l.Add(.GetProperty("InvoiceTotal"))
-            l.Add(.GetProperty("TotalDue"))
-            l.Add(.GetProperty("PayAmount"))
-            l.Add(.GetProperty("PayDifferenceReason"))
-            l.Add(.GetProperty("PaymentType"))
-            l.Add(.GetProperty("TransactionDirectDebitTotalID"))
-            l.Add(.GetProperty("DirectDebitStatus"))
-            l.Add(.GetProperty("DirectDebitApproved"))
-            l.Add(.GetProperty("DirectDebitVoid"))
-            l.Add(.GetProperty("Entity"))
+            pic.Add(.GetProperty("EntityID"))
+            pic.Add(.GetProperty("StartDate"))
+            pic.Add(.GetProperty("EndDate"))
+            pic.Add(.GetProperty("AccountsLinkID"))
+            pic.Add(.GetProperty("BankAccount"))
+            pic.Add(.GetProperty("BSBNumber"))
+            pic.Add(.GetProperty("BankAccountNumber"))
+            pic.Add(.GetProperty("FeeTotal"))
+            pic.Add(.GetProperty("InvoiceTotal"))
+            pic.Add(.GetProperty("TotalDue"))
+            pic.Add(.GetProperty("PayAmount"))
+            pic.Add(.GetProperty("PayDifferenceReason"))
+            pic.Add(.GetProperty("PaymentType"))
+            pic.Add(.GetProperty("TransactionDirectDebitTotalID"))
+            pic.Add(.GetProperty("DirectDebitStatus"))
+            pic.Add(.GetProperty("DirectDebitApproved"))
+            pic.Add(.GetProperty("DirectDebitVoid"))
+            pic.Add(.GetProperty("Entity"))
         End With
-        Return l
+        Return pic
     End Function
 
 End Class

@@ -222,14 +222,14 @@ Public Class TransactionSalesOrderTotals
     ''' same name. GetProperty returns Nothing for a name that doesn't match.
     ''' </summary>
     Public Shared Function PropertyInformation() As PropertyInfoCollection
-        Dim c As New PropertyInfoCollection
+        Dim pic As New PropertyInfoCollection
         Dim t As Type = GetType(TransactionSalesOrderTotals)
-        c.Add(t.GetProperty("NonTaxableAmount"))
-        c.Add(t.GetProperty("TaxableAmount"))
-        c.Add(t.GetProperty("TaxAmount"))
-        c.Add(t.GetProperty("ShippedAmt"))
-        c.Add(t.GetProperty("NoOfItems"))
-        Return c
+        pic.Add(t.GetProperty("NonTaxableAmount"))
+        pic.Add(t.GetProperty("TaxableAmount"))
+        pic.Add(t.GetProperty("TaxAmount"))
+        pic.Add(t.GetProperty("ShippedAmt"))
+        pic.Add(t.GetProperty("NoOfItems"))
+        Return pic
     End Function
 #End Region
 

@@ -378,22 +378,22 @@ Public Overridable Property TransactionServiceTimeID() As long
     ''' returns Nothing for a name that doesn't match.
     ''' </summary>
     Public Shared Function PropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
-        Dim c As New RENVATEC.Utilities.PropertyInfoCollection
+        Dim pic As New RENVATEC.Utilities.PropertyInfoCollection
         Dim t As Type = GetType(TransactionServiceTime)
-        c.Add(t.GetProperty("TransactionServiceTimeID"))
-        c.Add(t.GetProperty("EntityID"))
-        c.Add(t.GetProperty("DriverID"))
-        c.Add(t.GetProperty("DriverName"))
-        c.Add(t.GetProperty("ServiceTime"))
-        c.Add(t.GetProperty("ServiceEvent"))
-        c.Add(t.GetProperty("Value"))
-        c.Add(t.GetProperty("TransactionSummaryID"))
-        c.Add(t.GetProperty("Status"))
-        c.Add(t.GetProperty("Destination"))
-        c.Add(t.GetProperty("ClerkID"))
-        c.Add(t.GetProperty("ClerkName"))
-        c.Add(t.GetProperty("DeviceID"))
-        Return c
+        pic.Add(t.GetProperty("TransactionServiceTimeID"))
+        pic.Add(t.GetProperty("EntityID"))
+        pic.Add(t.GetProperty("DriverID"))
+        pic.Add(t.GetProperty("DriverName"))
+        pic.Add(t.GetProperty("ServiceTime"))
+        pic.Add(t.GetProperty("ServiceEvent"))
+        pic.Add(t.GetProperty("Value"))
+        pic.Add(t.GetProperty("TransactionSummaryID"))
+        pic.Add(t.GetProperty("Status"))
+        pic.Add(t.GetProperty("Destination"))
+        pic.Add(t.GetProperty("ClerkID"))
+        pic.Add(t.GetProperty("ClerkName"))
+        pic.Add(t.GetProperty("DeviceID"))
+        Return pic
     End Function
 
     ''' <summary>

@@ -241,33 +241,33 @@ Public Class TransactionStockCountLocationDetail
 	''' too, or Nothing is added to the collection. A new collection is built on every call.
 	''' </summary>
 	Public Shared Function PropertyInformation() As PropertyInfoCollection
-        Dim reader As New PropertyInfoCollection
+        Dim pic As New PropertyInfoCollection
         With GetType(TransactionStockCountLocationDetail)
-            reader.Add(.GetProperty("ItemID"))
-            reader.Add(.GetProperty("StockCount"))
-            reader.Add(.GetProperty("StockOnHand1"))
-            reader.Add(.GetProperty("StockOnHand2"))
-            reader.Add(.GetProperty("StockOnHand3"))
-            reader.Add(.GetProperty("StockOnHand4"))
-            reader.Add(.GetProperty("StockUnit1"))
-            reader.Add(.GetProperty("StockUnit2"))
-            reader.Add(.GetProperty("StockUnit3"))
-            reader.Add(.GetProperty("StockUnit4"))
-            reader.Add(.GetProperty("EntityID"))
-            reader.Add(.GetProperty("ApplyDate"))
-            reader.Add(.GetProperty("ClerkID"))
-            reader.Add(.GetProperty("ClerkName"))
-            reader.Add(.GetProperty("LocationID"))
-            reader.Add(.GetProperty("Apply"))
-            reader.Add(.GetProperty("ReadyToApply"))
-            reader.Add(.GetProperty("ReadyToChange"))
-            reader.Add(.GetProperty("CreateDate"))
-            reader.Add(.GetProperty("TransactionStockCountLocationID"))
-            reader.Add(.GetProperty("TransactionStockCountLocationDetailID"))
-            reader.Add(.GetProperty("CountTime"))
-            reader.Add(.GetProperty("VendorEntityItemID"))
+            pic.Add(.GetProperty("ItemID"))
+            pic.Add(.GetProperty("StockCount"))
+            pic.Add(.GetProperty("StockOnHand1"))
+            pic.Add(.GetProperty("StockOnHand2"))
+            pic.Add(.GetProperty("StockOnHand3"))
+            pic.Add(.GetProperty("StockOnHand4"))
+            pic.Add(.GetProperty("StockUnit1"))
+            pic.Add(.GetProperty("StockUnit2"))
+            pic.Add(.GetProperty("StockUnit3"))
+            pic.Add(.GetProperty("StockUnit4"))
+            pic.Add(.GetProperty("EntityID"))
+            pic.Add(.GetProperty("ApplyDate"))
+            pic.Add(.GetProperty("ClerkID"))
+            pic.Add(.GetProperty("ClerkName"))
+            pic.Add(.GetProperty("LocationID"))
+            pic.Add(.GetProperty("Apply"))
+            pic.Add(.GetProperty("ReadyToApply"))
+            pic.Add(.GetProperty("ReadyToChange"))
+            pic.Add(.GetProperty("CreateDate"))
+            pic.Add(.GetProperty("TransactionStockCountLocationID"))
+            pic.Add(.GetProperty("TransactionStockCountLocationDetailID"))
+            pic.Add(.GetProperty("CountTime"))
+            pic.Add(.GetProperty("VendorEntityItemID"))
         End With
-        Return reader
+        Return pic
 	End Function
 
 	''' <summary>

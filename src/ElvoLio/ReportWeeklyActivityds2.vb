@@ -306,19 +306,19 @@ Namespace ElvoLio
         ''' for an unknown name, so a rename that skips this list surfaces only at run time.
         ''' </summary>
         Public Shared Function PropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
-            Dim pi As New RENVATEC.Utilities.PropertyInfoCollection()
+            Dim pic As New RENVATEC.Utilities.PropertyInfoCollection()
             Dim t As Type = GetType(ReportWeeklyActivityds2)
-            pi.Add(t.GetProperty("CounterCount"))
-            pi.Add(t.GetProperty("SalesItemQuantity"))
-            pi.Add(t.GetProperty("TotalOnlinePickupCount"))
-            pi.Add(t.GetProperty("TotalPickupCount"))
-            pi.Add(t.GetProperty("TotalOnlineDelCount"))
-            pi.Add(t.GetProperty("TotalDeliveryCount"))
-            pi.Add(t.GetProperty("DinnerSalesTotal"))
-            pi.Add(t.GetProperty("Ready2GoCount"))
-            pi.Add(t.GetProperty("Other"))
-            pi.Add(t.GetProperty("TradingDate"))
-            Return pi
+            pic.Add(t.GetProperty("CounterCount"))
+            pic.Add(t.GetProperty("SalesItemQuantity"))
+            pic.Add(t.GetProperty("TotalOnlinePickupCount"))
+            pic.Add(t.GetProperty("TotalPickupCount"))
+            pic.Add(t.GetProperty("TotalOnlineDelCount"))
+            pic.Add(t.GetProperty("TotalDeliveryCount"))
+            pic.Add(t.GetProperty("DinnerSalesTotal"))
+            pic.Add(t.GetProperty("Ready2GoCount"))
+            pic.Add(t.GetProperty("Other"))
+            pic.Add(t.GetProperty("TradingDate"))
+            Return pic
         End Function
 
         ''' <summary>

@@ -465,24 +465,24 @@ Namespace FuelManagement
         ''' property must be renamed here too.
         ''' </summary>
         Public Shared Function PropertyInformation() As PropertyInfoCollection
-            Dim keys As New PropertyInfoCollection
+            Dim pic As New PropertyInfoCollection
             Dim t As Type = GetType(FuelPumpReconDetail)
 
-            keys.Add(t.GetProperty("NodeKey"))
-            keys.Add(t.GetProperty("ParentNodeKey"))
-            keys.Add(t.GetProperty("NodeType"))
-            keys.Add(t.GetProperty("NodeID"))
-            keys.Add(t.GetProperty("NodeValue"))
-            keys.Add(t.GetProperty("ClosingMeter"))
-            keys.Add(t.GetProperty("OpenningMeter"))
-            keys.Add(t.GetProperty("Tests"))
-            keys.Add(t.GetProperty("Sold"))
-            keys.Add(t.GetProperty("TillSales"))
-            keys.Add(t.GetProperty("Variance"))
-            keys.Add(t.GetProperty("VarianceMTD"))
-            keys.Add(t.GetProperty("ManualReading"))
-            keys.Add(t.GetProperty("VarianceToManual"))
-            Return keys
+            pic.Add(t.GetProperty("NodeKey"))
+            pic.Add(t.GetProperty("ParentNodeKey"))
+            pic.Add(t.GetProperty("NodeType"))
+            pic.Add(t.GetProperty("NodeID"))
+            pic.Add(t.GetProperty("NodeValue"))
+            pic.Add(t.GetProperty("ClosingMeter"))
+            pic.Add(t.GetProperty("OpenningMeter"))
+            pic.Add(t.GetProperty("Tests"))
+            pic.Add(t.GetProperty("Sold"))
+            pic.Add(t.GetProperty("TillSales"))
+            pic.Add(t.GetProperty("Variance"))
+            pic.Add(t.GetProperty("VarianceMTD"))
+            pic.Add(t.GetProperty("ManualReading"))
+            pic.Add(t.GetProperty("VarianceToManual"))
+            Return pic
         End Function
 
         ''' <summary>

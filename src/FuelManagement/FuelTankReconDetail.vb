@@ -418,22 +418,22 @@ Namespace FuelManagement
         ''' match, so a renamed property must be renamed here too.
         ''' </summary>
         Public Shared Function PropertyInformation() As PropertyInfoCollection
-            Dim keys As New PropertyInfoCollection
+            Dim pic As New PropertyInfoCollection
             Dim t As Type = GetType(FuelTankReconDetail)
 
-            keys.Add(t.GetProperty("NodeKey"))
-            keys.Add(t.GetProperty("ParentNodeKey"))
-            keys.Add(t.GetProperty("NodeType"))
-            keys.Add(t.GetProperty("NodeID"))
-            keys.Add(t.GetProperty("NodeValue"))
-            keys.Add(t.GetProperty("OpeningDip"))
-            keys.Add(t.GetProperty("Deliveries"))
-            keys.Add(t.GetProperty("Sales"))
-            keys.Add(t.GetProperty("ExpectedDip"))
-            keys.Add(t.GetProperty("ActualDip"))
-            keys.Add(t.GetProperty("Variance"))
-            keys.Add(t.GetProperty("VarianceMTD"))
-            Return keys
+            pic.Add(t.GetProperty("NodeKey"))
+            pic.Add(t.GetProperty("ParentNodeKey"))
+            pic.Add(t.GetProperty("NodeType"))
+            pic.Add(t.GetProperty("NodeID"))
+            pic.Add(t.GetProperty("NodeValue"))
+            pic.Add(t.GetProperty("OpeningDip"))
+            pic.Add(t.GetProperty("Deliveries"))
+            pic.Add(t.GetProperty("Sales"))
+            pic.Add(t.GetProperty("ExpectedDip"))
+            pic.Add(t.GetProperty("ActualDip"))
+            pic.Add(t.GetProperty("Variance"))
+            pic.Add(t.GetProperty("VarianceMTD"))
+            Return pic
         End Function
 
         ''' <summary>

@@ -389,26 +389,26 @@ Namespace GiftCard
         ''' unknown name.
         ''' </summary>
         Public Shared Function PropertyInformation() As PropertyInfoCollection
-            Dim items As New PropertyInfoCollection()
+            Dim pic As New PropertyInfoCollection()
             Dim t As System.Type = GetType(CustomerCreditCard)
-            items.Add(t.GetProperty("CustomerCreditCardId"))
-            items.Add(t.GetProperty("EntityId"))
-            items.Add(t.GetProperty("BusinessDate"))
-            items.Add(t.GetProperty("Time"))
-            items.Add(t.GetProperty("Trans"))
-            items.Add(t.GetProperty("CardType"))
-            items.Add(t.GetProperty("Type"))
-            items.Add(t.GetProperty("CardNumber"))
-            items.Add(t.GetProperty("CustomerName"))
-            items.Add(t.GetProperty("Swipe"))
+            pic.Add(t.GetProperty("CustomerCreditCardId"))
+            pic.Add(t.GetProperty("EntityId"))
+            pic.Add(t.GetProperty("BusinessDate"))
+            pic.Add(t.GetProperty("Time"))
+            pic.Add(t.GetProperty("Trans"))
+            pic.Add(t.GetProperty("CardType"))
+            pic.Add(t.GetProperty("Type"))
+            pic.Add(t.GetProperty("CardNumber"))
+            pic.Add(t.GetProperty("CustomerName"))
+            pic.Add(t.GetProperty("Swipe"))
             ' The brackets on [Action] exist only in VB source; reflection sees the plain name
             ' "Action".
-            items.Add(t.GetProperty("Action"))
-            items.Add(t.GetProperty("AuthCode"))
-            items.Add(t.GetProperty("Amount"))
-            items.Add(t.GetProperty("BatchID"))
-            items.Add(t.GetProperty("SettlementTime"))
-            Return items
+            pic.Add(t.GetProperty("Action"))
+            pic.Add(t.GetProperty("AuthCode"))
+            pic.Add(t.GetProperty("Amount"))
+            pic.Add(t.GetProperty("BatchID"))
+            pic.Add(t.GetProperty("SettlementTime"))
+            Return pic
         End Function
         ''' <summary>
         ''' CreateReader exposes exactly these properties as its columns, so adding a property here

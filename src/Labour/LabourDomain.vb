@@ -224,15 +224,15 @@ Namespace Labour
         ''' for that entry.
         ''' </summary>
         Public Shared Function PropertyInformation() As PropertyInfoCollection
-            Dim p As New PropertyInfoCollection()
+            Dim pic As New PropertyInfoCollection()
             With GetType(UserEvent)
-                p.Add(.GetProperty("UserEventID"))
-                p.Add(.GetProperty("UserID"))
-                p.Add(.GetProperty("EventDateTime"))
-                p.Add(.GetProperty("EventEnum"))
-                p.Add(.GetProperty("ByUserFullName"))
+                pic.Add(.GetProperty("UserEventID"))
+                pic.Add(.GetProperty("UserID"))
+                pic.Add(.GetProperty("EventDateTime"))
+                pic.Add(.GetProperty("EventEnum"))
+                pic.Add(.GetProperty("ByUserFullName"))
             End With
-            Return p
+            Return pic
         End Function
 
         ''' <summary>
@@ -480,15 +480,15 @@ Namespace Labour
             End Get
         End Property
         Public Shared Function PropertyInformation() As PropertyInfoCollection
-            Dim p As New PropertyInfoCollection()
+            Dim pic As New PropertyInfoCollection()
             With GetType(LabourPayAllocationStatus)
-                p.Add(.GetProperty("LabourPayAllocationStatusId"))
-                p.Add(.GetProperty("EntityId"))
-                p.Add(.GetProperty("PayAllocationStatus"))
-                p.Add(.GetProperty("JobID"))
-                p.Add(.GetProperty("ProcessTime"))
+                pic.Add(.GetProperty("LabourPayAllocationStatusId"))
+                pic.Add(.GetProperty("EntityId"))
+                pic.Add(.GetProperty("PayAllocationStatus"))
+                pic.Add(.GetProperty("JobID"))
+                pic.Add(.GetProperty("ProcessTime"))
             End With
-            Return p
+            Return pic
         End Function
 
         Public Shared Function ReaderPropertyInformation() As PropertyInfoCollection
@@ -821,12 +821,12 @@ Namespace Labour
             End Get
         End Property
         Public Shared Function PropertyInformation() As PropertyInfoCollection
-            Dim p As New PropertyInfoCollection()
+            Dim pic As New PropertyInfoCollection()
             With GetType(UserLogonAttempts)
-                p.Add(.GetProperty("FailedLogonAttempts"))
-                p.Add(.GetProperty("LogonDisabled"))
+                pic.Add(.GetProperty("FailedLogonAttempts"))
+                pic.Add(.GetProperty("LogonDisabled"))
             End With
-            Return p
+            Return pic
         End Function
 
         Public Shared Function ReaderPropertyInformation() As PropertyInfoCollection

@@ -145,11 +145,11 @@ Namespace Sales
     ''' too. The order of additions is the order handed to the reader from CreateReader.
     ''' </summary>
     Public Shared Function PropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
-      Dim _params As New RENVATEC.Utilities.PropertyInfoCollection()
+      Dim pic As New RENVATEC.Utilities.PropertyInfoCollection()
       Dim _type As Type = GetType(SalesItemDescription)
-      _params.Add(_type.GetProperty("SalesItemID"))
-      _params.Add(_type.GetProperty("ItemCode"))
-      Return _params
+      pic.Add(_type.GetProperty("SalesItemID"))
+      pic.Add(_type.GetProperty("ItemCode"))
+      Return pic
     End Function
 
     ''' <summary>
@@ -407,14 +407,14 @@ Namespace Sales
     ''' from GetProperty. Order here sets the order given to CreateReader.
     ''' </summary>
     Public Shared Function PropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
-      Dim _params As New RENVATEC.Utilities.PropertyInfoCollection()
+      Dim pic As New RENVATEC.Utilities.PropertyInfoCollection()
       Dim _type As Type = GetType(PromoType)
-      _params.Add(_type.GetProperty("PromoTypeID"))
-      _params.Add(_type.GetProperty("PollPOSID"))
-      _params.Add(_type.GetProperty("Code"))
-      _params.Add(_type.GetProperty("Description"))
-      _params.Add(_type.GetProperty("DateAdded"))
-      Return _params
+      pic.Add(_type.GetProperty("PromoTypeID"))
+      pic.Add(_type.GetProperty("PollPOSID"))
+      pic.Add(_type.GetProperty("Code"))
+      pic.Add(_type.GetProperty("Description"))
+      pic.Add(_type.GetProperty("DateAdded"))
+      Return pic
     End Function
 
     Public Shared Function ReaderPropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
@@ -644,14 +644,14 @@ Namespace Sales
     ''' Property names are matched by string and their order is the order given to CreateReader.
     ''' </summary>
     Public Shared Function PropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
-      Dim _params As New RENVATEC.Utilities.PropertyInfoCollection()
+      Dim pic As New RENVATEC.Utilities.PropertyInfoCollection()
       Dim _type As Type = GetType(DiscountType)
-      _params.Add(_type.GetProperty("DiscountTypeID"))
-      _params.Add(_type.GetProperty("PollPOSID"))
-      _params.Add(_type.GetProperty("Code"))
-      _params.Add(_type.GetProperty("Description"))
-      _params.Add(_type.GetProperty("DateAdded"))
-      Return _params
+      pic.Add(_type.GetProperty("DiscountTypeID"))
+      pic.Add(_type.GetProperty("PollPOSID"))
+      pic.Add(_type.GetProperty("Code"))
+      pic.Add(_type.GetProperty("Description"))
+      pic.Add(_type.GetProperty("DateAdded"))
+      Return pic
     End Function
 
     Public Shared Function ReaderPropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
@@ -881,14 +881,14 @@ Namespace Sales
     ''' Property names are matched by string and their order is the order given to CreateReader.
     ''' </summary>
     Public Shared Function PropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection
-      Dim _params As New RENVATEC.Utilities.PropertyInfoCollection()
+      Dim pic As New RENVATEC.Utilities.PropertyInfoCollection()
       Dim _type As Type = GetType(PaymentType)
-      _params.Add(_type.GetProperty("PaymentTypeID"))
-      _params.Add(_type.GetProperty("PollPOSID"))
-      _params.Add(_type.GetProperty("Code"))
-      _params.Add(_type.GetProperty("Description"))
-      _params.Add(_type.GetProperty("DateAdded"))
-      Return _params
+      pic.Add(_type.GetProperty("PaymentTypeID"))
+      pic.Add(_type.GetProperty("PollPOSID"))
+      pic.Add(_type.GetProperty("Code"))
+      pic.Add(_type.GetProperty("Description"))
+      pic.Add(_type.GetProperty("DateAdded"))
+      Return pic
     End Function
 
     Public Shared Function ReaderPropertyInformation() As RENVATEC.Utilities.PropertyInfoCollection

@@ -517,26 +517,26 @@ Namespace Welmera
 
         Public Shared Function PropertyInformation() As PropertyInfoCollection
 
-      Dim dictionary As PropertyInfoCollection = New PropertyInfoCollection()
+      Dim pic As PropertyInfoCollection = New PropertyInfoCollection()
       Dim type As System.Type = GetType(InventoryVoucherReport)
 
       ' GetProperty returns Nothing for a name it cannot find, so renaming a property needs this
       ' string changed too. The order of the Add calls sets the column order.
-      dictionary.Add(type.GetProperty("InventoryAccountCode"))
-      dictionary.Add(type.GetProperty("InventoryAccountName"))
-      dictionary.Add(type.GetProperty("InventoryTaxAccountCode"))
-      dictionary.Add(type.GetProperty("InventoryTaxAccountName"))
-      dictionary.Add(type.GetProperty("VendorID"))
-      dictionary.Add(type.GetProperty("SubGroupId"))
-      dictionary.Add(type.GetProperty("Amount"))
-      dictionary.Add(type.GetProperty("TaxAmount"))
-      dictionary.Add(type.GetProperty("NetAmount"))
-      dictionary.Add(type.GetProperty("StoreCode"))
-      dictionary.Add(type.GetProperty("SortOrder"))
-      dictionary.Add(type.GetProperty("RecordType"))
-      dictionary.Add(type.GetProperty("GlobalStoreNumber"))
+      pic.Add(type.GetProperty("InventoryAccountCode"))
+      pic.Add(type.GetProperty("InventoryAccountName"))
+      pic.Add(type.GetProperty("InventoryTaxAccountCode"))
+      pic.Add(type.GetProperty("InventoryTaxAccountName"))
+      pic.Add(type.GetProperty("VendorID"))
+      pic.Add(type.GetProperty("SubGroupId"))
+      pic.Add(type.GetProperty("Amount"))
+      pic.Add(type.GetProperty("TaxAmount"))
+      pic.Add(type.GetProperty("NetAmount"))
+      pic.Add(type.GetProperty("StoreCode"))
+      pic.Add(type.GetProperty("SortOrder"))
+      pic.Add(type.GetProperty("RecordType"))
+      pic.Add(type.GetProperty("GlobalStoreNumber"))
 
-      Return dictionary
+      Return pic
 
         End Function
 

@@ -233,17 +233,17 @@ Namespace Welmera
 
         Public Shared Function PropertyInformation() As PropertyInfoCollection
 
-      Dim dictionary As PropertyInfoCollection = New PropertyInfoCollection()
+      Dim pic As PropertyInfoCollection = New PropertyInfoCollection()
       Dim type As System.Type = GetType(LoyaltyBenefitsSummary)
 
       ' GetProperty returns Nothing for a name it cannot find, so renaming a property needs this
       ' string changed too. The order of the Add calls sets the column order.
-      dictionary.Add(type.GetProperty("StoreRegistered"))
-      dictionary.Add(type.GetProperty("Reward"))
-      dictionary.Add(type.GetProperty("StoreRedeemed"))
-      dictionary.Add(type.GetProperty("Redeems"))
+      pic.Add(type.GetProperty("StoreRegistered"))
+      pic.Add(type.GetProperty("Reward"))
+      pic.Add(type.GetProperty("StoreRedeemed"))
+      pic.Add(type.GetProperty("Redeems"))
 
-      Return dictionary
+      Return pic
 
         End Function
 

@@ -572,27 +572,27 @@ Namespace ZallaNor
         ''' return Nothing, and that Nothing is added.
         ''' </summary>
         Public Shared Shadows Function PropertyInformation() As PropertyInfoCollection
-            Dim propertyDictionary As New PropertyInfoCollection
+            Dim pic As New PropertyInfoCollection
             Dim type As Type = GetType(CustomerSurvey)
-            propertyDictionary.Add(type.GetProperty("SurveyID"))
-            propertyDictionary.Add(type.GetProperty("EntityID"))
-            propertyDictionary.Add(type.GetProperty("StoreVisitTime"))
-            propertyDictionary.Add(type.GetProperty("DestinationType"))
-            propertyDictionary.Add(type.GetProperty("SurveyTime"))
-            propertyDictionary.Add(type.GetProperty("Recommended"))
-            propertyDictionary.Add(type.GetProperty("Comments"))
-            propertyDictionary.Add(type.GetProperty("Answer1"))
-            propertyDictionary.Add(type.GetProperty("Answer2"))
-            propertyDictionary.Add(type.GetProperty("Answer3"))
-            propertyDictionary.Add(type.GetProperty("Answer4"))
-            propertyDictionary.Add(type.GetProperty("Answer5"))
-            propertyDictionary.Add(type.GetProperty("Answer6"))
-            propertyDictionary.Add(type.GetProperty("CustomerName"))
-            propertyDictionary.Add(type.GetProperty("PhoneNumber"))
-            propertyDictionary.Add(type.GetProperty("EmailAddress"))
+            pic.Add(type.GetProperty("SurveyID"))
+            pic.Add(type.GetProperty("EntityID"))
+            pic.Add(type.GetProperty("StoreVisitTime"))
+            pic.Add(type.GetProperty("DestinationType"))
+            pic.Add(type.GetProperty("SurveyTime"))
+            pic.Add(type.GetProperty("Recommended"))
+            pic.Add(type.GetProperty("Comments"))
+            pic.Add(type.GetProperty("Answer1"))
+            pic.Add(type.GetProperty("Answer2"))
+            pic.Add(type.GetProperty("Answer3"))
+            pic.Add(type.GetProperty("Answer4"))
+            pic.Add(type.GetProperty("Answer5"))
+            pic.Add(type.GetProperty("Answer6"))
+            pic.Add(type.GetProperty("CustomerName"))
+            pic.Add(type.GetProperty("PhoneNumber"))
+            pic.Add(type.GetProperty("EmailAddress"))
 
 
-            Return propertyDictionary
+            Return pic
 
         End Function
         ' Except for special cases, all column names should directly match properties and only those properties specified here.

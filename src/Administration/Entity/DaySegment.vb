@@ -175,15 +175,15 @@ Public Class DaySegment
 	''' Creates a collection of information about the properties of Type DaySegment
 	''' </summary>
 	Public Shared Function PropertyInformation() As PropertyInfoCollection
-		Dim a As New PropertyInfoCollection
+		Dim pic As New PropertyInfoCollection
 		Dim t As Type = GetType(DaySegment)
 		' GetProperty returns Nothing for a name that matches no public property, so keep these in
 		' step with any rename.
-		a.Add(t.GetProperty("DaySegmentID"))
-		a.Add(t.GetProperty("StartTime"))
-		a.Add(t.GetProperty("EndTime"))
+		pic.Add(t.GetProperty("DaySegmentID"))
+		pic.Add(t.GetProperty("StartTime"))
+		pic.Add(t.GetProperty("EndTime"))
 
-	Return a
+	Return pic
 	End Function
 
 	''' <summary>

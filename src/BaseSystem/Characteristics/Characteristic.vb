@@ -259,17 +259,17 @@ Namespace BaseSystem.Characteristics
         ''' GetProperty return Nothing.
         ''' </summary>
         Public Shared Function PropertyInformation() As PropertyInfoCollection
-            Dim pi As New PropertyInfoCollection
+            Dim pic As New PropertyInfoCollection
             With GetType(Characteristic)
-                pi.Add(.GetProperty("CharacteristicID"))
-                pi.Add(.GetProperty("CharacteristicTypeID"))
-                pi.Add(.GetProperty("Name"))
-                pi.Add(.GetProperty("CharacteristicValueID"))
-                pi.Add(.GetProperty("Usage"))
-                pi.Add(.GetProperty("IsDefining"))
-                pi.Add(.GetProperty("SortOrder"))
+                pic.Add(.GetProperty("CharacteristicID"))
+                pic.Add(.GetProperty("CharacteristicTypeID"))
+                pic.Add(.GetProperty("Name"))
+                pic.Add(.GetProperty("CharacteristicValueID"))
+                pic.Add(.GetProperty("Usage"))
+                pic.Add(.GetProperty("IsDefining"))
+                pic.Add(.GetProperty("SortOrder"))
             End With
-            Return pi
+            Return pic
         End Function
 
         Public Shared Function ReaderPropertyInformation() As PropertyInfoCollection

@@ -132,13 +132,13 @@ Namespace BaseSystem.Characteristics
         ''' string, so renaming a property makes GetProperty return Nothing.
         ''' </summary>
         Public Shared Function PropertyInformation() As PropertyInfoCollection
-            Dim pi As New PropertyInfoCollection
+            Dim pic As New PropertyInfoCollection
             With GetType(CharacteristicValueDetail)
-                pi.Add(.GetProperty("Attribute"))
-                pi.Add(.GetProperty("Value"))
-                pi.Add(.GetProperty("IsCustomisable"))
+                pic.Add(.GetProperty("Attribute"))
+                pic.Add(.GetProperty("Value"))
+                pic.Add(.GetProperty("IsCustomisable"))
             End With
-            Return pi
+            Return pic
         End Function
 
         Public Shared Function ReaderPropertyInformation() As PropertyInfoCollection

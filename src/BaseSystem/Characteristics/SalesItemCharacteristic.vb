@@ -234,16 +234,16 @@ Namespace BaseSystem.Characteristics
         ''' so a renamed property yields Nothing from GetProperty.
         ''' </summary>
         Public Shared Function PropertyInformation() As PropertyInfoCollection
-            Dim pi As New PropertyInfoCollection
+            Dim pic As New PropertyInfoCollection
             With GetType(SalesItemCharacteristic)
-                pi.Add(.GetProperty("SalesItemID"))
-                pi.Add(.GetProperty("CharacteristicValueID"))
-                pi.Add(.GetProperty("CharacteristicID"))
-                pi.Add(.GetProperty("IsTopLevel"))
-                pi.Add(.GetProperty("PosProductKey"))
-                pi.Add(.GetProperty("Value"))
+                pic.Add(.GetProperty("SalesItemID"))
+                pic.Add(.GetProperty("CharacteristicValueID"))
+                pic.Add(.GetProperty("CharacteristicID"))
+                pic.Add(.GetProperty("IsTopLevel"))
+                pic.Add(.GetProperty("PosProductKey"))
+                pic.Add(.GetProperty("Value"))
             End With
-            Return pi
+            Return pic
         End Function
 
         Public Shared Function ReaderPropertyInformation() As PropertyInfoCollection

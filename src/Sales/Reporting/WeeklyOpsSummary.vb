@@ -407,24 +407,24 @@ Namespace Sales.Reporting
         ''' property without changing its string here adds a Nothing entry.
         ''' </summary>
         Public Shared Function PropertyInformation() As PropertyInfoCollection
-            Dim propertyMapArray As New PropertyInfoCollection
+            Dim pic As New PropertyInfoCollection
             Dim targetType As Type = GetType(WeeklyOpsSummary)
 
-            propertyMapArray.Add(targetType.GetProperty("EntityID"))
-            propertyMapArray.Add(targetType.GetProperty("TradingDay"))
-            propertyMapArray.Add(targetType.GetProperty("Budget"))
-            propertyMapArray.Add(targetType.GetProperty("NetSales"))
-            propertyMapArray.Add(targetType.GetProperty("StaffMeals"))
-            propertyMapArray.Add(targetType.GetProperty("PromoMeals"))
-            propertyMapArray.Add(targetType.GetProperty("CustomerCount"))
-            propertyMapArray.Add(targetType.GetProperty("Waste"))
-            propertyMapArray.Add(targetType.GetProperty("RosteredHours"))
-            propertyMapArray.Add(targetType.GetProperty("ActualHours"))
-            propertyMapArray.Add(targetType.GetProperty("DirectLabour"))
-            propertyMapArray.Add(targetType.GetProperty("RegisterType"))
-            propertyMapArray.Add(targetType.GetProperty("CashOverShort"))
+            pic.Add(targetType.GetProperty("EntityID"))
+            pic.Add(targetType.GetProperty("TradingDay"))
+            pic.Add(targetType.GetProperty("Budget"))
+            pic.Add(targetType.GetProperty("NetSales"))
+            pic.Add(targetType.GetProperty("StaffMeals"))
+            pic.Add(targetType.GetProperty("PromoMeals"))
+            pic.Add(targetType.GetProperty("CustomerCount"))
+            pic.Add(targetType.GetProperty("Waste"))
+            pic.Add(targetType.GetProperty("RosteredHours"))
+            pic.Add(targetType.GetProperty("ActualHours"))
+            pic.Add(targetType.GetProperty("DirectLabour"))
+            pic.Add(targetType.GetProperty("RegisterType"))
+            pic.Add(targetType.GetProperty("CashOverShort"))
 
-            Return propertyMapArray
+            Return pic
         End Function
 
         ''' <summary>
