@@ -97,10 +97,10 @@ Public Class EnterpriseOrderImport
                         _isValid = False
                         _validationErrors.Add(New MxEvent(MxEvent.EventType.Error, String.Format("Import Record #{0}: Missing a quantity", RecordNumber)))
                     Else
-                        Dim items As Decimal
+                        Dim parsedQuantity As Decimal
                         ' TryParse uses the current culture, as does CDec below, so the two agree
                         ' on what a valid number looks like.
-                        If Not Decimal.TryParse(tmpQuantity, items) Then
+                        If Not Decimal.TryParse(tmpQuantity, parsedQuantity) Then
                             _isValid = False
                             _validationErrors.Add(New MxEvent(MxEvent.EventType.Error, String.Format("Import Record #{0}: Quantity '{1}' not valid Decimal", RecordNumber, tmpQuantity)))
                         Else

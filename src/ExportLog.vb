@@ -286,13 +286,13 @@ End Class
        ''' </summary>
        Public Sub New(ByVal reader As IDataReader, ByVal closeAfterRead As Boolean)
            MyBase.New()
-           Dim ID As FeeEntity
+           Dim fee As FeeEntity
            Try
                While reader.Read
                    ' Passing False stops each Fee from closing the shared reader while rows remain.
                    ' Without it, the loop would end after the first row.
-                   ID = New FeeEntity(reader, False)
-                   MyBase.Add(ID)
+                   fee = New FeeEntity(reader, False)
+                   MyBase.Add(fee)
                End While
            Finally
                ' After the loop the reader is exhausted. It is closed only if it is still open and
@@ -318,11 +318,11 @@ End Class
 
        Public Function Copy() As FeeList
            Dim newList As New FeeList
-           Dim index As FeeEntity
-           For Each index In Me
+           Dim fee As FeeEntity
+           For Each fee In Me
                ' Each Fee goes through Fee's own constructor instead of being added as is, so the
                ' copy does not hold the same Fee references as this list.
-               newList.Add(New FeeEntity(index))
+               newList.Add(New FeeEntity(fee))
            Next
            Return newList
        End Function

@@ -236,13 +236,13 @@ Public Class WeeklyActivityReportCogsList
     End Function
 
     Public Function Copy() As WeeklyActivityReportCogsList
-        Dim t As New WeeklyActivityReportCogsList
+        Dim newList As New WeeklyActivityReportCogsList
         Dim item As WeeklyActivityReportCogs
         For Each item In Me
             ' Each item is copied, so changing a copy leaves the original unchanged.
-            t.Add(New WeeklyActivityReportCogs(item))
+            newList.Add(New WeeklyActivityReportCogs(item))
         Next
-        Return t
+        Return newList
     End Function
 
 End Class
