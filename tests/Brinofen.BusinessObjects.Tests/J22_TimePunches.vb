@@ -31,8 +31,8 @@ Public Class J22_TimePunches
     ''' <summary>Shifts 09:00-17:00 and 19:00-23:00, each with ten minutes' grace on either side.</summary>
     Private Shared Function Roster() As ScheduleInfoCollection
         Dim result As New ScheduleInfoCollection
-        For Each bar In {(1, 9, 17), (2, 19, 23)}
-            result.Add(New ScheduleInfo(bar.Item1, 1, 7, 0D, Day.AddHours(bar.Item2), Day.AddHours(bar.Item3), "", 0, 0D, 0, 0, 3, "Crew", True, 0D, 1, True, 10, 10, 10, 10, 0))
+        For Each shift In {(1, 9, 17), (2, 19, 23)}
+            result.Add(New ScheduleInfo(shift.Item1, 1, 7, 0D, Day.AddHours(shift.Item2), Day.AddHours(shift.Item3), "", 0, 0D, 0, 0, 3, "Crew", True, 0D, 1, True, 10, 10, 10, 10, 0))
         Next
         Return result
     End Function
