@@ -1041,10 +1041,10 @@ Public Class ForecastingAdjustmentInfo
         ''' Returns InventoryQty for the pair, or 0 if the pair is absent.
         ''' </summary>
         Private Function GetRatioItemSalesItem(ByVal salesItemId As Long, ByVal itemId As Long) As Double
-            For Each RatioItemSalesItem As ItemSalesItemRelationship In Me.ItemSalesItemRelationships
-                If (RatioItemSalesItem.SalesItemID = salesItemId AndAlso RatioItemSalesItem.ItemID = itemId) Then
+            For Each relationship As ItemSalesItemRelationship In Me.ItemSalesItemRelationships
+                If (relationship.SalesItemID = salesItemId AndAlso relationship.ItemID = itemId) Then
 
-                    Return RatioItemSalesItem.InventoryQty
+                    Return relationship.InventoryQty
                 End If
             Next
             Return 0.0
@@ -1054,9 +1054,9 @@ Public Class ForecastingAdjustmentInfo
         ''' Returns SalesUnitQty for the pair, or 0 if the pair is absent.
         ''' </summary>
         Private Function GetRatioComboSalesItem(ByVal comboId As Long, ByVal salesItemId As Long) As Double
-            For Each RatioComboSalesItem As ComboSalesItemRelationship In Me.ComboSalesItemRelationships
-                If (RatioComboSalesItem.ComboID = comboId AndAlso RatioComboSalesItem.SalesItemID = salesItemId) Then
-                    Return RatioComboSalesItem.SalesUnitQty
+            For Each relationship As ComboSalesItemRelationship In Me.ComboSalesItemRelationships
+                If (relationship.ComboID = comboId AndAlso relationship.SalesItemID = salesItemId) Then
+                    Return relationship.SalesUnitQty
                 End If
             Next
             Return 0.0

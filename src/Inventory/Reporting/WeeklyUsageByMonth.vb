@@ -333,18 +333,18 @@ Namespace Inventory.Reporting
 		''' </summary>
 		Public ReadOnly Property UPT As Double
 			Get
-				Dim ____upt As Double
+				Dim usagePerThousand As Double
 
 				' A zero in either value gives 0 instead of dividing by zero. And evaluates both
 				' sides. Sentinel values such as Integer.MinValue are not zero, so they pass this
 				' test.
 				If Used <> 0 And Sales <> 0 Then
-					____upt = (Used / Sales) * 1000
+					usagePerThousand = (Used / Sales) * 1000
 				Else
-					____upt = 0
+					usagePerThousand = 0
 				End If
 
-				Return ____upt
+				Return usagePerThousand
 			End Get
 		End Property
 
