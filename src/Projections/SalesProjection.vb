@@ -212,17 +212,17 @@ Namespace Projections
         ''' no-past-adjustment values keep any NaN or infinity.
         ''' </summary>
         Public Sub CheckNan()
-            If IsNan(Me.OriginalForecastTransaction) Then Me.OriginalForecastTransaction = 0
-            If IsNan(Me.OriginalForecastQuantity) Then Me.OriginalForecastQuantity = 0
+            If IsNaNOrInfinity(Me.OriginalForecastTransaction) Then Me.OriginalForecastTransaction = 0
+            If IsNaNOrInfinity(Me.OriginalForecastQuantity) Then Me.OriginalForecastQuantity = 0
 
-            If IsNan(Me.ActualTransaction) Then Me.ActualTransaction = 0
-            If IsNan(Me.ActualQuantity) Then Me.ActualQuantity = 0
+            If IsNaNOrInfinity(Me.ActualTransaction) Then Me.ActualTransaction = 0
+            If IsNaNOrInfinity(Me.ActualQuantity) Then Me.ActualQuantity = 0
         End Sub
 
         ''' <summary>
         ''' Returns True for both infinities as well as for NaN.
         ''' </summary>
-        Private Shared Function IsNan(ByVal value As Double) As Boolean
+        Private Shared Function IsNaNOrInfinity(ByVal value As Double) As Boolean
 
             If Double.IsInfinity(value) OrElse Double.IsNaN(value) Then
                 Return True
