@@ -17,9 +17,9 @@ Public Class BusinessUserList
   ''' no EmployeeID hold Int64.MinValue and match that value.
   ''' </summary>
   Public Function FindByEmployeeId(ByVal employeeid As Long) As BusinessUser
-    For Each stu As BusinessUser In Me
-      If stu.EmployeeID = employeeid Then
-        Return stu
+    For Each user As BusinessUser In Me
+      If user.EmployeeID = employeeid Then
+        Return user
       End If
     Next
     Return Nothing
@@ -70,10 +70,10 @@ Public Class BusinessUserList
 
   Public Function Copy() As BusinessUserList
     Dim result As New BusinessUserList()
-    For Each stu As BusinessUser In Me
+    For Each user As BusinessUser In Me
       ' Uses the copy constructor, so password, version, salt and preference values are not
       ' carried over.
-      result.Add(New BusinessUser(stu))
+      result.Add(New BusinessUser(user))
     Next
     Return result
   End Function

@@ -55,8 +55,8 @@ Public Class PeriodOpenTimeList
 	Public Function Copy() As PeriodOpenTimeList
 		Dim newListing As New PeriodOpenTimeList
 
-		For Each pcModule As PeriodOpenTime In Me
-			newListing.Add(New PeriodOpenTime(pcModule))
+		For Each openTime As PeriodOpenTime In Me
+			newListing.Add(New PeriodOpenTime(openTime))
 		Next
 		Return newListing
 	End Function

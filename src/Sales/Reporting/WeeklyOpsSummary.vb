@@ -571,8 +571,8 @@ Namespace Sales.Reporting
         ''' ones for that day are dropped.
         ''' </summary>
         Public Overloads Sub AddRange(ByVal rangeToAdd As IList(Of WeeklyOpsSummary))
-            For Each add As WeeklyOpsSummary In rangeToAdd
-                If Not Me.Contains(add.Key) Then Me.Add(add)
+            For Each item As WeeklyOpsSummary In rangeToAdd
+                If Not Me.Contains(item.Key) Then Me.Add(item)
             Next
         End Sub
 
