@@ -35,14 +35,14 @@ Public Class LabourDayShiftList
        Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
            MyBase.New()
 
-           Dim childReader As LabourDayShift
+           Dim item As LabourDayShift
 
            ' Children get closeAfterRead False so only this constructor decides when the reader
            ' closes. No rows gives an empty list.
            Try
                Do While reader.Read
-                   childReader = New LabourDayShift(reader, False)
-                   MyBase.Add(childReader)
+                   item = New LabourDayShift(reader, False)
+                   MyBase.Add(item)
                Loop
            Finally
                ' Closes only if the caller asks and the reader is still open.

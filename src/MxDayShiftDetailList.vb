@@ -35,14 +35,14 @@ Public Class MxDayShiftDetailList
        Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
            MyBase.New()
 
-           Dim childReader As MxDayShiftDetail
+           Dim item As MxDayShiftDetail
 
            ' Children are created with closeAfterRead False so the shared reader stays open
            ' between rows. A reader with no rows gives an empty list.
            Try
                Do While reader.Read
-                   childReader = New MxDayShiftDetail(reader, False)
-                   MyBase.Add(childReader)
+                   item = New MxDayShiftDetail(reader, False)
+                   MyBase.Add(item)
                Loop
            Finally
                ' Closes only when requested and only if the reader is not already closed.

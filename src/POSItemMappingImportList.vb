@@ -28,14 +28,14 @@ Public Class POSItemMappingImportList
     Public Sub New(ByVal reader As IDataReader, Optional ByVal closeAfterRead As Boolean = True)
         MyBase.New()
 
-        Dim childReader As POSItemMappingImport
+        Dim item As POSItemMappingImport
 
         ' Each child is built with closeAfterRead False so it does not close the shared reader
         ' before the later rows are read. A result with no rows gives an empty list.
         Try
             Do While reader.Read
-                childReader = New POSItemMappingImport(reader, False)
-                Add(childReader)
+                item = New POSItemMappingImport(reader, False)
+                Add(item)
             Loop
         Finally
             ' The reader is closed only when the caller asks and it is still open. Pass False to
