@@ -641,8 +641,8 @@ Public Class WeeklyOpsReportList
     ''' </summary>
     Public Function Copy() As WeeklyOpsReportList
         Copy = New WeeklyOpsReportList
-        For Each sourcelist As WeeklyOpsReport In Me
-            Copy.Add(New WeeklyOpsReport(sourcelist))
+        For Each source As WeeklyOpsReport In Me
+            Copy.Add(New WeeklyOpsReport(source))
         Next
     End Function
 
@@ -688,9 +688,9 @@ Public Class WeeklyOpsReportCollection
     ''' added wins, whether it was already in the collection or came earlier in rangeToAdd.
     ''' </summary>
     Public Overloads Sub AddRange(ByVal rangeToAdd As IList(Of WeeklyOpsReport))
-        For Each column As WeeklyOpsReport In rangeToAdd
-            If Not Me.Contains(column.Key) Then
-                Add(column)
+        For Each item As WeeklyOpsReport In rangeToAdd
+            If Not Me.Contains(item.Key) Then
+                Add(item)
             End If
         Next
     End Sub
@@ -701,8 +701,8 @@ Public Class WeeklyOpsReportCollection
     ''' </summary>
     Public Function Copy() As WeeklyOpsReportCollection
         Copy = New WeeklyOpsReportCollection
-        For Each sourcelist As WeeklyOpsReport In Me
-            Copy.Add(New WeeklyOpsReport(sourcelist))
+        For Each source As WeeklyOpsReport In Me
+            Copy.Add(New WeeklyOpsReport(source))
         Next
     End Function
 
