@@ -52,7 +52,7 @@ Namespace BaseSystem.Rules
             Dim results As New RuleGroupCollection
             ' Walks levels in ascending order, so a group found at several levels is taken from
             ' the lowest one. Groups already passed in or already collected are skipped.
-            For Each ruleset As ILabourRuleset In Me.OrderBy(Function(ors) ors.Level)
+            For Each ruleset As ILabourRuleset In Me.OrderBy(Function(rs) rs.Level)
                 results.AddRange(ruleset.RuleGroups.Except(groups.Union(results)))
             Next
             Return results
