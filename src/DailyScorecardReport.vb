@@ -509,35 +509,35 @@ Public Class DailyScorecardReport
   ''' together with the properties.
   ''' </summary>
   Public Shared Function PropertyInformation() As PropertyInfoCollection
-    Dim dataTypeInfo As PropertyInfoCollection = New PropertyInfoCollection()
-    Dim timeType As Type = GetType(DailyScorecardReport)
+    Dim pic As PropertyInfoCollection = New PropertyInfoCollection()
+    Dim t As Type = GetType(DailyScorecardReport)
 
     ' Properties are added in declaration order, matching the order of the Items keys.
-    dataTypeInfo.Add(timeType.GetProperty("EntityID"))
-    dataTypeInfo.Add(timeType.GetProperty("Entity"))
+    pic.Add(t.GetProperty("EntityID"))
+    pic.Add(t.GetProperty("Entity"))
 
-    dataTypeInfo.Add(timeType.GetProperty("NetSales"))
-    dataTypeInfo.Add(timeType.GetProperty("NetSalesWTD"))
-    dataTypeInfo.Add(timeType.GetProperty("ForecastNetSales"))
-    dataTypeInfo.Add(timeType.GetProperty("ForecastTicketAvg"))
-    dataTypeInfo.Add(timeType.GetProperty("TicketAvg"))
-    dataTypeInfo.Add(timeType.GetProperty("TicketAvgWTD"))
-    dataTypeInfo.Add(timeType.GetProperty("NetSalesActVsLY"))
-    dataTypeInfo.Add(timeType.GetProperty("TicketAvgActVsLY"))
-    dataTypeInfo.Add(timeType.GetProperty("NetSalesActVsForecast"))
-    dataTypeInfo.Add(timeType.GetProperty("TicketAvgActVsForecast"))
-    dataTypeInfo.Add(timeType.GetProperty("CashOverShort"))
-    dataTypeInfo.Add(timeType.GetProperty("CashOverShortWTD"))
-    dataTypeInfo.Add(timeType.GetProperty("PaidOuts"))
-    dataTypeInfo.Add(timeType.GetProperty("PaidOutsWTD"))
-    dataTypeInfo.Add(timeType.GetProperty("TotalGap"))
-    dataTypeInfo.Add(timeType.GetProperty("TotalGapWTD"))
-    dataTypeInfo.Add(timeType.GetProperty("WasteGap"))
-    dataTypeInfo.Add(timeType.GetProperty("WasteGapWTD"))
-    dataTypeInfo.Add(timeType.GetProperty("MissingGap"))
-    dataTypeInfo.Add(timeType.GetProperty("MissingGapWTD"))
+    pic.Add(t.GetProperty("NetSales"))
+    pic.Add(t.GetProperty("NetSalesWTD"))
+    pic.Add(t.GetProperty("ForecastNetSales"))
+    pic.Add(t.GetProperty("ForecastTicketAvg"))
+    pic.Add(t.GetProperty("TicketAvg"))
+    pic.Add(t.GetProperty("TicketAvgWTD"))
+    pic.Add(t.GetProperty("NetSalesActVsLY"))
+    pic.Add(t.GetProperty("TicketAvgActVsLY"))
+    pic.Add(t.GetProperty("NetSalesActVsForecast"))
+    pic.Add(t.GetProperty("TicketAvgActVsForecast"))
+    pic.Add(t.GetProperty("CashOverShort"))
+    pic.Add(t.GetProperty("CashOverShortWTD"))
+    pic.Add(t.GetProperty("PaidOuts"))
+    pic.Add(t.GetProperty("PaidOutsWTD"))
+    pic.Add(t.GetProperty("TotalGap"))
+    pic.Add(t.GetProperty("TotalGapWTD"))
+    pic.Add(t.GetProperty("WasteGap"))
+    pic.Add(t.GetProperty("WasteGapWTD"))
+    pic.Add(t.GetProperty("MissingGap"))
+    pic.Add(t.GetProperty("MissingGapWTD"))
 
-    Return dataTypeInfo
+    Return pic
   End Function
 
 #End Region
