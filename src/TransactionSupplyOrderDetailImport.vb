@@ -110,15 +110,14 @@ Partial Public Class TransactionSupplyOrderDetailImport
             _validationErrors.Add(New MxEvent(MxEvent.EventType.Error, String.Format("Import Record #{0}, Line Item #{1}: Missing Vendor Item Code", HeaderRecordNumber, RecordNumber)))
         End If
 
-        ' Make sure the item is able to map to the system, if we are allowed to ignore the item create return (IsValid Always True)
+        ' Make sure the item is able to map to the system, if we are allowed to ignore the item create raise no mapping error
         If Me.ItemID = Long.MinValue AndAlso _validator IsNot Nothing AndAlso _
             CheckFieldDirective(_validator.ValidationDirective, "ItemCode", "InsertVendorEntityItem") AndAlso _
             Me.ItemCodeItemID <> Long.MinValue Then
 
-            ' An unmatched ItemID passes only when the validator's ItemCode field carries the
-            ' InsertVendorEntityItem directive and ItemCode resolves to an item. Without a
-            ' validator, an unmatched ItemID is an error.
-            _isValid = True
+            ' An unmatched ItemID raises no mapping error only when the validator's ItemCode field
+            ' carries the InsertVendorEntityItem directive and ItemCode resolves to an item; IsValid
+            ' is left as it is. Without a validator, an unmatched ItemID is an error.
         Else
             If Me.ItemID = Long.MinValue Then
                 _isValid = False

@@ -39,6 +39,13 @@ Public Class J12_OrderInvoiceReceiptImports
                       "Import Record #2 : Import success with warnings - OrderNo : , OrderDate : " & documents(1).PurchaseOrderDate.ToString() & ", InvoiceNo :   StoreNo :  "},
                      documents(1).ValidationErrors.Select(Function(e) e.Text))
         Assert.Equal("Import Record #3, Line Item #0: Unrecognised Vendor Item Code X-9 ", documents(2).ValidationErrors.First().Text)
+
+        ' An unknown item let through by the InsertVendorEntityItem directive keeps an earlier error.
+        Dim line = Lines({Nothing, Nothing, 1, 1, "10", "10", "0", False})(0)
+        line.ItemCodeItemID = 7
+        line.ExternalValidator = New RejectingValidator("ItemCode", "InsertVendorEntityItem")
+        Assert.False(line.IsValid)
+        Assert.Equal("Import Record #0, Line Item #0: Missing Vendor Item Code", line.ValidationErrors.Single().Text)
     End Sub
 
     <Fact>
