@@ -314,7 +314,7 @@ Public Class EntityCharacteristicImport
     Dim internalValid As Boolean
     'Hard Code validation for the object here
 
-    If EntityID = 0 Then
+    If EntityID = 0 OrElse EntityID = Long.MinValue Then
       _isValid = False
       ' The message quotes StoreNumber, not the ID. A Nothing store number shows as empty text in
       ' the message.
@@ -1014,7 +1014,7 @@ Public Class EntityCharacteristicImport
   ''' <summary>
   ''' A single shared instance, created on first read and returned to every caller. Its setters are
   ''' public, so changing it changes it for everyone who uses Empty. Its EntityID is Int64.MinValue,
-  ''' not 0.
+  ''' which fails the EntityID check in Validate.
   ''' </summary>
   Public Shared ReadOnly Property [Empty]() As EntityCharacteristicImport
     Get

@@ -148,9 +148,9 @@ Public Class InventoryItemCharacteristicImport
         ' The result starts at True, and the ItemID check and the helper below can turn it False.
         _isValid = True
 
-        ' Only zero fails this check. The reader and dictionary constructors and Empty all use
-        ' Long.MinValue as the ItemID default, and that value is not zero, so it passes here.
-        If Me.ItemID = 0 Then
+        ' Zero and Long.MinValue fail this check. The reader and dictionary constructors and Empty
+        ' all use Long.MinValue as the ItemID default, so a row without an ItemID fails here.
+        If Me.ItemID = 0 OrElse Me.ItemID = Long.MinValue Then
             _isValid = False
             _validationErrors.Add(New MxEvent(MxEvent.EventType.ImportValidationError, String.Format("Inventory Item Code: {0} is invalid.", Me.InventoryItemCode)))
         End If
@@ -1040,8 +1040,7 @@ Public Class InventoryItemCharacteristicImport
     <DebuggerBrowsable(DebuggerBrowsableState.Never)> Private Shared _empty As InventoryItemCharacteristicImport
     ''' <summary>
     ''' Every caller shares this single instance. Changing a property on it changes it for all
-    ''' later users. Its ItemID is Long.MinValue, not zero, so it passes the ItemID check in
-    ''' Validate.
+    ''' later users. Its ItemID is Long.MinValue, so it fails the ItemID check in Validate.
     ''' </summary>
     Public Shared ReadOnly Property Empty() As InventoryItemCharacteristicImport
         Get

@@ -32,6 +32,13 @@ Public Class J09_MasterDataImports
         Assert.Equal({False, False, False, False, False, True}, rows.Select(Function(r) r.IsValid))
         Assert.Equal("Import Record #0: Hierarchy Level 1 not defined but has subsequent level(s) defined.", rows(0).ValidationErrors.Single().Text)
         Assert.Equal("Import Record #0: Atttribute Colour has no value.", rows(4).ValidationErrors.Single().Text)
+
+        ' A row without EntityID / ItemID reads them as Long.MinValue, which is unresolved.
+        Dim noID As New Hashtable(good)
+        noID.Remove("EntityID") : noID.Remove("ItemID")
+        Dim unresolved As IValidatable() = {New EntityCharacteristicImport(noID), New InventoryItemCharacteristicImport(noID)}
+        Assert.Equal({False, False}, unresolved.Select(Function(r) r.IsValid))
+        Assert.Equal({"Store Number: 101 is invalid.", "Inventory Item Code: MILK is invalid."}, unresolved.Select(Function(r) r.ValidationErrors.Single().Text))
     End Sub
 
     <Fact>
