@@ -49,6 +49,9 @@ Public Class J14_StoreOperationsImports
     Public Sub J14_EntityItemImport_copy_keeps_the_UPT_quantity()
         Dim source As New EntityItemImport() With {.UptQuantity = 2.5}
         Assert.Equal(2.5, New EntityItemImport(source).UptQuantity)
+        Assert.Equal(2.5, CDbl(source.Items("UptQuantity")))
+        Assert.Equal(2.5, New EntityItemImport(source.Items).UptQuantity)
+        Assert.Equal(2.5, New EntityItemImportList(New EntityItemImportList({source}).CreateReader()).Single().UptQuantity)
     End Sub
 
     <Fact>
