@@ -216,12 +216,8 @@ Public Class EntityMxModule
         <EnumDescription("Yearly By Business Calendar")> _
         YearBC = 9
 
-        ''' <summary>
-        ''' Period has the same value as YearBC, 9, so a stored 9 matches both members, and
-        ''' converting 9 to a name can yield either.
-        ''' </summary>
         <EnumDescription("Period")> _
-        Period = 9
+        Period = 10
 
     End Enum
 

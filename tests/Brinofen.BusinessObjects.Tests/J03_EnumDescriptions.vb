@@ -14,6 +14,7 @@ Public Class J03_EnumDescriptions
         Assert.Equal({"Data Import Event", "Order Allocation Stopped", "9999"}, audit.Select(Function(a) a.AuditEventType))
 
         Assert.Equal("Database Issue", ExecutionStatus.GetDescription(ExecutionStatus.DatabaseIssue().ExecutionCode))
+        Assert.Equal({"Yearly By Business Calendar", "Period"}, {EntityMxModule.MxModuleCloseType.YearBC, EntityMxModule.MxModuleCloseType.Period}.Select(Function(c) RENVATEC.Utilities.EnumUtils(Of EntityMxModule.MxModuleCloseType).GetDescription(c)))
     End Sub
 
 End Class
