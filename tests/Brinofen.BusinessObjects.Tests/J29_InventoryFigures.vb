@@ -20,7 +20,7 @@ Public Class J29_InventoryFigures
     <Fact>
     Public Sub J29_Cost_and_quantity_figures_take_off_sales_and_waste_and_guard_against_no_sales()
         Dim costs As New Inventory.Reporting.InventoryActivity With {.UsedCost = 120D, .SoldCost = 90D, .WasteCost = 10D, .UnitCost = 2.5D, .Used = 40, .Sold = 30, .Waste = 4}
-        Assert.Equal({110D, 30D, 20D, 15D}, {costs.MissingCost, costs.VarianceCost, costs.MissingCostValue, costs.MissingCostCFA})
+        Assert.Equal({20D, 30D, 20D, 15D}, {costs.MissingCost, costs.VarianceCost, costs.MissingCostValue, costs.MissingCostCFA})
 
         Dim usage As New Inventory.Reporting.InventoryUsage With {.Used = 12, .Sold = 10, .Waste = 1.5}
         Dim unsold As New Inventory.Reporting.InventoryUsage With {.Used = 3, .Sold = 0}

@@ -57,18 +57,16 @@ Namespace Inventory.Reporting
         ''' </summary>
         Public ReadOnly Property MissingCost() As Decimal
             Get
-                ' Only waste is taken off usage here, not sales. With UsedCost 120 and WasteCost
-                ' 10 this returns 110. Use MissingCostValue for the figure that also takes off
-                ' SoldCost.
-                Return Me.UsedCost - Me.WasteCost
+                ' Sales and waste are taken off usage. With UsedCost 120, SoldCost 90 and
+                ' WasteCost 10 this returns 20, the same as MissingCostValue.
+                Return Me.UsedCost - Me.SoldCost - Me.WasteCost
             End Get
         End Property
 
         Public ReadOnly Property MissingCostValue() As Decimal
             Get
                 ' Expands to UsedCost - SoldCost - WasteCost. Example: UsedCost 120, SoldCost 90
-                ' and WasteCost 10 give VarianceCost 30 and MissingCostValue 20. MissingCost gives
-                ' 110 for the same row because it does not take sales off.
+                ' and WasteCost 10 give VarianceCost 30 and MissingCostValue 20, as MissingCost does.
                 Return Me.VarianceCost - Me.WasteCost
             End Get
         End Property
