@@ -81,6 +81,8 @@ Public Class J20_LabourRules
 
         Dim loaded As New LabourRulesetBase With {.RuleModule = RuleModule.Labour}
         loaded.RuleData = active.RuleData
+        Assert.True(New LabourRulesetBase With {.LabourRulesetId = 5} = New LabourRulesetBase With {.LabourRulesetId = 5})
+        Assert.False(loaded = New LabourRulesetBase With {.RuleModule = RuleModule.Labour})
         Assert.Equal(Names(active.RuleGroups), Names(loaded.RuleGroups))
         Assert.Equal(6D, loaded.RuleGroups.FindByType(Of CommonRuleGroup)().MaxLeaveHoursPerDay)
         Assert.All(loaded.RuleGroups, Sub(g) Assert.Same(loaded, g.Parent))

@@ -95,7 +95,8 @@ Namespace BaseSystem.Rules
         End Property
         ''' <summary>
         ''' Two Nothing values are equal, and one Nothing is unequal. Otherwise both sides reduce to
-        ''' the id text followed by the raw XML, e.g. id 5 with "&lt;A/&gt;" gives "5&lt;A/&gt;".
+        ''' the id text followed by the raw XML, e.g. id 5 with "&lt;A/&gt;" gives "5&lt;A/&gt;";
+        ''' a ruleset with no RuleData gives the id text alone.
         ''' </summary>
         Public Shared Shadows Operator =(ByVal ruleSet1 As LabourRulesetBase, ByVal ruleSet2 As LabourRulesetBase) As Boolean
             If ruleSet1 Is Nothing AndAlso ruleSet2 IsNot Nothing OrElse ruleSet1 IsNot Nothing AndAlso ruleSet2 Is Nothing Then
@@ -107,7 +108,7 @@ Namespace BaseSystem.Rules
             End If
 
 
-            Return (ruleSet1.LabourRulesetId.ToString + ruleSet1.RuleData.Value.ToString = ruleSet2.LabourRulesetId.ToString + ruleSet2.RuleData.Value.ToString)
+            Return (ruleSet1.LabourRulesetId.ToString + If(ruleSet1.RuleData IsNot Nothing, ruleSet1.RuleData.Value, "") = ruleSet2.LabourRulesetId.ToString + If(ruleSet2.RuleData IsNot Nothing, ruleSet2.RuleData.Value, ""))
 
 
         End Operator
