@@ -152,8 +152,8 @@ Public Class BankingVoucherReconTotal
             If (CObj(_bankingCloseID) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse _
                ((CObj(value) IsNot Nothing AndAlso Not _bankingCloseID.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_bankingCloseID) IsNot Nothing)) Then
                 _bankingCloseID = value
-                OnPropertyChanged("BankingCloseID")
                 m_items = Nothing
+                OnPropertyChanged("BankingCloseID")
             End If
         End Set
     End Property
@@ -170,8 +170,8 @@ Public Class BankingVoucherReconTotal
             If (CObj(_transactionDate) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse _
                ((CObj(value) IsNot Nothing AndAlso Not _transactionDate.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_transactionDate) IsNot Nothing)) Then
                 _transactionDate = value
-                OnPropertyChanged("TransactionDate")
                 m_items = Nothing
+                OnPropertyChanged("TransactionDate")
             End If
         End Set
     End Property
@@ -185,8 +185,8 @@ Public Class BankingVoucherReconTotal
             If (CObj(_collected) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse _
                ((CObj(value) IsNot Nothing AndAlso Not _collected.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_collected) IsNot Nothing)) Then
                 _collected = value
-                OnPropertyChanged("Collected")
                 m_items = Nothing
+                OnPropertyChanged("Collected")
             End If
         End Set
     End Property
@@ -202,8 +202,8 @@ Public Class BankingVoucherReconTotal
             If (CObj(_dailyAmountTotal) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse _
                ((CObj(value) IsNot Nothing AndAlso Not _dailyAmountTotal.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_dailyAmountTotal) IsNot Nothing)) Then
                 _dailyAmountTotal = value
-                OnPropertyChanged("DailyAmountTotal")
                 m_items = Nothing
+                OnPropertyChanged("DailyAmountTotal")
             End If
         End Set
     End Property
@@ -217,8 +217,8 @@ Public Class BankingVoucherReconTotal
             If (CObj(_dailyAmountCollectedTotal) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse _
                ((CObj(value) IsNot Nothing AndAlso Not _dailyAmountCollectedTotal.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_dailyAmountCollectedTotal) IsNot Nothing)) Then
                 _dailyAmountCollectedTotal = value
-                OnPropertyChanged("DailyAmountCollectedTotal")
                 m_items = Nothing
+                OnPropertyChanged("DailyAmountCollectedTotal")
             End If
         End Set
     End Property
@@ -232,8 +232,8 @@ Public Class BankingVoucherReconTotal
             If (CObj(_dailyVarianceTotal) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse _
                ((CObj(value) IsNot Nothing AndAlso Not _dailyVarianceTotal.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_dailyVarianceTotal) IsNot Nothing)) Then
                 _dailyVarianceTotal = value
-                OnPropertyChanged("DailyVarianceTotal")
                 m_items = Nothing
+                OnPropertyChanged("DailyVarianceTotal")
             End If
         End Set
     End Property
@@ -247,8 +247,8 @@ Public Class BankingVoucherReconTotal
             If (CObj(_weeklyAmountTotal) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse _
                ((CObj(value) IsNot Nothing AndAlso Not _weeklyAmountTotal.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_weeklyAmountTotal) IsNot Nothing)) Then
                 _weeklyAmountTotal = value
-                OnPropertyChanged("WeeklyAmountTotal")
                 m_items = Nothing
+                OnPropertyChanged("WeeklyAmountTotal")
             End If
         End Set
     End Property
@@ -262,8 +262,8 @@ Public Class BankingVoucherReconTotal
             If (CObj(_weeklyAmountCollectedTotal) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse _
                ((CObj(value) IsNot Nothing AndAlso Not _weeklyAmountCollectedTotal.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_weeklyAmountCollectedTotal) IsNot Nothing)) Then
                 _weeklyAmountCollectedTotal = value
-                OnPropertyChanged("WeeklyAmountCollectedTotal")
                 m_items = Nothing
+                OnPropertyChanged("WeeklyAmountCollectedTotal")
             End If
         End Set
     End Property
@@ -277,8 +277,8 @@ Public Class BankingVoucherReconTotal
             If (CObj(_weeklyVarianceTotal) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse _
                ((CObj(value) IsNot Nothing AndAlso Not _weeklyVarianceTotal.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_weeklyVarianceTotal) IsNot Nothing)) Then
                 _weeklyVarianceTotal = value
-                OnPropertyChanged("WeeklyVarianceTotal")
                 m_items = Nothing
+                OnPropertyChanged("WeeklyVarianceTotal")
             End If
         End Set
     End Property

@@ -62,10 +62,10 @@ Namespace ExportAndImports
                 If (CObj(_vendorId) Is Nothing AndAlso CObj(value) IsNot Nothing) OrElse _
                    ((CObj(value) IsNot Nothing AndAlso Not _vendorId.Equals(value)) OrElse (CObj(value) Is Nothing AndAlso CObj(_vendorId) IsNot Nothing)) Then
                     _vendorId = value
-                    OnPropertyChanged("VendorId")
                     ' Items holds a boxed copy of the old value, so clearing it makes the next
                     ' read rebuild from the fields.
                     m_items = Nothing
+                    OnPropertyChanged("VendorId")
                 End If
             End Set
         End Property
@@ -83,8 +83,8 @@ Namespace ExportAndImports
                 If (_vendorName Is Nothing AndAlso value IsNot Nothing) OrElse _
                    ((value IsNot Nothing AndAlso Not _vendorName.Equals(value)) OrElse (value Is Nothing AndAlso _vendorName IsNot Nothing)) Then
                     _vendorName = value
-                    OnPropertyChanged("VendorName")
                     m_items = Nothing
+                    OnPropertyChanged("VendorName")
                 End If
             End Set
         End Property

@@ -173,10 +173,10 @@ Namespace ExportAndImports
                     Return
                 End If
                 _safetystockexportvendorrules = value
-                OnPropertyChanged("SafetyStockExportVendorRules")
                 ' Items holds the old list reference, so it is cleared and rebuilt on the next
                 ' read.
                 m_items = Nothing
+                OnPropertyChanged("SafetyStockExportVendorRules")
             End Set
         End Property
 

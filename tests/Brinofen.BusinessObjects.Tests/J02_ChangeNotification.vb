@@ -45,6 +45,27 @@ Public Class J02_ChangeNotification
         voucher.Amount = 12.5D
         brand.Brand = "Grill"
         Assert.Equal(New Object() {12.5D, "Grill"}, seen)
+
+        ' The same holds where the cache field is named m_items, _items or [_items].
+        seen.Clear()
+        Dim total As New BankingVoucherReconTotal()
+        Dim rule As New ExportAndImports.SafetyStockExportVendorRule(1, "Acme")
+        Dim group As New ExportAndImports.SafetyStockExportVendorRuleGroup()
+        Dim safe As New CashManagement.Reporting.SafeCount()
+        Dim opening As New CashManagement.Reporting.OpeningCount()
+        For Each entity As Brinofen.Common.Domain.EntityBase In New Brinofen.Common.Domain.EntityBase() {total, rule, group, safe, opening}
+            Dim owner As Brinofen.Common.Domain.EntityBase = entity
+            Assert.NotEmpty(owner.Items)
+            AddHandler owner.PropertyChanged, Sub(sender As Object, e As PropertyChangedEventArgs) seen.Add(owner.Items(e.PropertyName))
+        Next
+        Dim rules As New ExportAndImports.SafetyStockExportVendorRuleList(New ExportAndImports.SafetyStockExportVendorRule() {rule})
+        total.DailyAmountTotal = 7D
+        rule.VendorId = 2
+        rule.VendorName = "Zenith"
+        group.SafetyStockExportVendorRules = rules
+        safe.CashOverShort = 3D
+        opening.Amount = 4D
+        Assert.Equal(New Object() {7D, 2, "Zenith", rules, 3D, 4D}, seen)
     End Sub
 
 End Class

@@ -52,11 +52,11 @@ Namespace CashManagement.Reporting
                     (Not CObj(value) Is Nothing AndAlso Not _orderBy.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso Not CObj(_orderBy) Is Nothing) Then
                     _orderBy = value
-                    OnPropertyChanged("OrderBy")
                     ' Drops the cached Items snapshot so the next read rebuilds it with the new
                     ' value. Every setter does this. A new property needs the same line, or Items
                     ' will return stale data.
                     [_items] = Nothing
+                    OnPropertyChanged("OrderBy")
                 End If
             End Set
         End Property
@@ -72,8 +72,8 @@ Namespace CashManagement.Reporting
                     (Not CObj(value) Is Nothing AndAlso Not _entityID.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso Not CObj(_entityID) Is Nothing) Then
                     _entityID = value
-                    OnPropertyChanged("EntityID")
                     [_items] = Nothing
+                    OnPropertyChanged("EntityID")
                 End If
             End Set
         End Property
@@ -89,8 +89,8 @@ Namespace CashManagement.Reporting
                     (Not value Is Nothing AndAlso Not _normalBalance.Equals(value) OrElse _
                     value Is Nothing AndAlso Not _normalBalance Is Nothing) Then
                     _normalBalance = value
-                    OnPropertyChanged("NormalBalance")
                     [_items] = Nothing
+                    OnPropertyChanged("NormalBalance")
                 End If
             End Set
         End Property
@@ -106,8 +106,8 @@ Namespace CashManagement.Reporting
                     (Not value Is Nothing AndAlso Not _totalDescription.Equals(value) OrElse _
                     value Is Nothing AndAlso Not _totalDescription Is Nothing) Then
                     _totalDescription = value
-                    OnPropertyChanged("TotalDescription")
                     [_items] = Nothing
+                    OnPropertyChanged("TotalDescription")
                 End If
             End Set
         End Property
@@ -123,8 +123,8 @@ Namespace CashManagement.Reporting
                     (Not CObj(value) Is Nothing AndAlso Not _amount.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso Not CObj(_amount) Is Nothing) Then
                     _amount = value
-                    OnPropertyChanged("Amount")
                     [_items] = Nothing
+                    OnPropertyChanged("Amount")
                 End If
             End Set
         End Property
@@ -140,8 +140,8 @@ Namespace CashManagement.Reporting
                     (Not value Is Nothing AndAlso Not _messageAmount.Equals(value) OrElse _
                     value Is Nothing AndAlso Not _messageAmount Is Nothing) Then
                     _messageAmount = value
-                    OnPropertyChanged("MessageAmount")
                     [_items] = Nothing
+                    OnPropertyChanged("MessageAmount")
                 End If
             End Set
         End Property
@@ -157,8 +157,8 @@ Namespace CashManagement.Reporting
                     (Not value Is Nothing AndAlso Not _messageText.Equals(value) OrElse _
                     value Is Nothing AndAlso Not _messageText Is Nothing) Then
                     _messageText = value
-                    OnPropertyChanged("MessageText")
                     [_items] = Nothing
+                    OnPropertyChanged("MessageText")
                 End If
             End Set
         End Property
@@ -174,8 +174,8 @@ Namespace CashManagement.Reporting
                     (Not value Is Nothing AndAlso Not _messageName.Equals(value) OrElse _
                     value Is Nothing AndAlso Not _messageName Is Nothing) Then
                     _messageName = value
-                    OnPropertyChanged("MessageName")
                     [_items] = Nothing
+                    OnPropertyChanged("MessageName")
                 End If
             End Set
         End Property
@@ -191,8 +191,8 @@ Namespace CashManagement.Reporting
                     (Not CObj(value) Is Nothing AndAlso Not _messageDate.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso Not CObj(_messageDate) Is Nothing) Then
                     _messageDate = value
-                    OnPropertyChanged("MessageDate")
                     [_items] = Nothing
+                    OnPropertyChanged("MessageDate")
                 End If
             End Set
         End Property
@@ -208,8 +208,8 @@ Namespace CashManagement.Reporting
                     (Not CObj(value) Is Nothing AndAlso Not _showLine.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso Not CObj(_showLine) Is Nothing) Then
                     _showLine = value
-                    OnPropertyChanged("ShowLine")
                     [_items] = Nothing
+                    OnPropertyChanged("ShowLine")
                 End If
             End Set
         End Property
@@ -225,8 +225,8 @@ Namespace CashManagement.Reporting
                     (Not value Is Nothing AndAlso Not _backgroundColour.Equals(value) OrElse _
                     value Is Nothing AndAlso Not _backgroundColour Is Nothing) Then
                     _backgroundColour = value
-                    OnPropertyChanged("BackgroundColour")
                     [_items] = Nothing
+                    OnPropertyChanged("BackgroundColour")
                 End If
             End Set
         End Property
@@ -242,8 +242,8 @@ Namespace CashManagement.Reporting
                     (Not CObj(value) Is Nothing AndAlso Not _dontRepeat.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso Not CObj(_dontRepeat) Is Nothing) Then
                     _dontRepeat = value
-                    OnPropertyChanged("DontRepeat")
                     [_items] = Nothing
+                    OnPropertyChanged("DontRepeat")
                 End If
             End Set
         End Property
@@ -259,8 +259,8 @@ Namespace CashManagement.Reporting
                     (Not CObj(value) Is Nothing AndAlso Not _showOpenCashierMsg.Equals(value) OrElse _
                     CObj(value) Is Nothing AndAlso Not CObj(_showOpenCashierMsg) Is Nothing) Then
                     _showOpenCashierMsg = value
-                    OnPropertyChanged("ShowOpenCashierMsg")
                     [_items] = Nothing
+                    OnPropertyChanged("ShowOpenCashierMsg")
                 End If
             End Set
         End Property

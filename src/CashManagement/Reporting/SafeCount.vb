@@ -120,8 +120,8 @@ Namespace CashManagement.Reporting
 						Not value Is Nothing AndAlso Not _countType.Equals(value) OrElse _
 						value Is Nothing AndAlso Not _countType Is Nothing Then
 					_countType = value
-					OnPropertyChanged ("CountType")
 					_items = Nothing
+					OnPropertyChanged ("CountType")
 				End If
 			End Set
 		End Property
@@ -138,8 +138,8 @@ Namespace CashManagement.Reporting
 						Not CObj(value) Is Nothing AndAlso Not _cashOverShort.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso Not CObj(_cashOverShort) Is Nothing Then
 					_cashOverShort = value
-					OnPropertyChanged ("CashOverShort")
 					_items = Nothing
+					OnPropertyChanged ("CashOverShort")
 				End If
 			End Set
 		End Property
@@ -153,8 +153,8 @@ Namespace CashManagement.Reporting
 						Not CObj(value) Is Nothing AndAlso Not _lastClosing.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso Not CObj(_lastClosing) Is Nothing Then
 					_lastClosing = value
-					OnPropertyChanged ("LastClosing")
 					_items = Nothing
+					OnPropertyChanged ("LastClosing")
 				End If
 			End Set
 		End Property
@@ -168,8 +168,8 @@ Namespace CashManagement.Reporting
 						Not CObj(value) Is Nothing AndAlso Not _tillTopup.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso Not CObj(_tillTopup) Is Nothing Then
 					_tillTopup = value
-					OnPropertyChanged ("TillTopup")
 					_items = Nothing
+					OnPropertyChanged ("TillTopup")
 				End If
 			End Set
 		End Property
@@ -183,8 +183,8 @@ Namespace CashManagement.Reporting
 						Not CObj(value) Is Nothing AndAlso Not _tillSkim.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso Not CObj(_tillSkim) Is Nothing Then
 					_tillSkim = value
-					OnPropertyChanged ("TillSkim")
 					_items = Nothing
+					OnPropertyChanged ("TillSkim")
 				End If
 			End Set
 		End Property
@@ -198,8 +198,8 @@ Namespace CashManagement.Reporting
 						Not CObj(value) Is Nothing AndAlso Not _notesBanking.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso Not CObj(_notesBanking) Is Nothing Then
 					_notesBanking = value
-					OnPropertyChanged ("NotesBanking")
 					_items = Nothing
+					OnPropertyChanged ("NotesBanking")
 				End If
 			End Set
 		End Property
@@ -213,8 +213,8 @@ Namespace CashManagement.Reporting
 						Not CObj(value) Is Nothing AndAlso Not _changeReceived.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso Not CObj(_changeReceived) Is Nothing Then
 					_changeReceived = value
-					OnPropertyChanged ("ChangeReceived")
 					_items = Nothing
+					OnPropertyChanged ("ChangeReceived")
 				End If
 			End Set
 		End Property
@@ -228,8 +228,8 @@ Namespace CashManagement.Reporting
 						Not CObj(value) Is Nothing AndAlso Not _expectedCount.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso Not CObj(_expectedCount) Is Nothing Then
 					_expectedCount = value
-					OnPropertyChanged ("ExpectedCount")
 					_items = Nothing
+					OnPropertyChanged ("ExpectedCount")
 				End If
 			End Set
 		End Property
@@ -243,8 +243,8 @@ Namespace CashManagement.Reporting
 						Not CObj(value) Is Nothing AndAlso Not _actualCount.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso Not CObj(_actualCount) Is Nothing Then
 					_actualCount = value
-					OnPropertyChanged ("ActualCount")
 					_items = Nothing
+					OnPropertyChanged ("ActualCount")
 				End If
 			End Set
 		End Property
@@ -258,8 +258,8 @@ Namespace CashManagement.Reporting
 						Not CObj(value) Is Nothing AndAlso Not _movement.Equals(value) OrElse _
 						CObj(value) Is Nothing AndAlso Not CObj(_movement) Is Nothing Then
 					_movement = value
-					OnPropertyChanged ("Movement")
 					_items = Nothing
+					OnPropertyChanged ("Movement")
 				End If
 			End Set
 		End Property
@@ -273,8 +273,8 @@ Namespace CashManagement.Reporting
 						Not value Is Nothing AndAlso Not _shiftRunner.Equals(value) OrElse _
 						value Is Nothing AndAlso Not _shiftRunner Is Nothing Then
 					_shiftRunner = value
-					OnPropertyChanged ("ShiftRunner")
 					_items = Nothing
+					OnPropertyChanged ("ShiftRunner")
 				End If
 			End Set
 		End Property
@@ -288,8 +288,8 @@ Namespace CashManagement.Reporting
 						Not value Is Nothing AndAlso Not _witness.Equals(value) OrElse _
 						value Is Nothing AndAlso Not _witness Is Nothing Then
 					_witness = value
-					OnPropertyChanged ("Witness")
 					_items = Nothing
+					OnPropertyChanged ("Witness")
 				End If
 			End Set
 		End Property
