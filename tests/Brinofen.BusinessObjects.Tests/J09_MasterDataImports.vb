@@ -42,6 +42,18 @@ Public Class J09_MasterDataImports
     End Sub
 
     <Fact>
+    Public Sub J09_An_item_master_row_edited_after_IsValid_is_validated_again()
+        Dim row As New InventoryItemMasterImport() With {.Description = "Milk", .ItemType = "Regular"}
+        Assert.False(row.IsValid)
+        Assert.Equal("Import Record #0': Missing ItemCode", row.ValidationErrors(0).Text)
+        Dim errorCount = row.ValidationErrors.Count
+        row.ItemCode = "MILK"
+        Assert.False(row.IsValid)
+        Assert.Equal(errorCount - 1, row.ValidationErrors.Count)
+        Assert.Equal("Import Record #0, Item Code 'MILK': Missing Group", row.ValidationErrors(0).Text)
+    End Sub
+
+    <Fact>
     Public Sub J09_A_sales_item_row_read_without_a_Type_column_is_invalid_rather_than_throwing()
         Dim reader = StoredRows.Table("ExternalLinkID,ItemCode", {5, "BURG"}).CreateDataReader()
         reader.Read()
